@@ -1,0 +1,1293 @@
+Partial Class F_Setup
+    Inherits System.Windows.Forms.Form
+
+    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    'Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.HelpProvider01 = New System.Windows.Forms.HelpProvider
+        Me.TabPage06 = New System.Windows.Forms.TabPage
+        Me.DisplayFullScreenCheckBox = New System.Windows.Forms.CheckBox
+        Me.Label80 = New System.Windows.Forms.Label
+        Me.NumericUpDown81 = New System.Windows.Forms.NumericUpDown
+        Me.CheckBox79 = New System.Windows.Forms.CheckBox
+        Me.CheckBox78 = New System.Windows.Forms.CheckBox
+        Me.Label07 = New System.Windows.Forms.Label
+        Me.Label08 = New System.Windows.Forms.Label
+        Me.Label09 = New System.Windows.Forms.Label
+        Me.Button10 = New System.Windows.Forms.Button
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.ComboBox12 = New System.Windows.Forms.ComboBox
+        Me.TabPage13 = New System.Windows.Forms.TabPage
+        Me.CheckBox85 = New System.Windows.Forms.CheckBox
+        Me.CheckBox14 = New System.Windows.Forms.CheckBox
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.Label16 = New System.Windows.Forms.Label
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.Label18 = New System.Windows.Forms.Label
+        Me.NumericUpDown19 = New System.Windows.Forms.NumericUpDown
+        Me.TextBox20 = New System.Windows.Forms.TextBox
+        Me.TextBox21 = New System.Windows.Forms.TextBox
+        Me.CheckBox22 = New System.Windows.Forms.CheckBox
+        Me.TextBox23 = New System.Windows.Forms.TextBox
+        Me.TabPage24 = New System.Windows.Forms.TabPage
+        Me.TextBox25 = New System.Windows.Forms.TextBox
+        Me.Label26 = New System.Windows.Forms.Label
+        Me.Label27 = New System.Windows.Forms.Label
+        Me.NumericUpDown28 = New System.Windows.Forms.NumericUpDown
+        Me.CheckBox29 = New System.Windows.Forms.CheckBox
+        Me.NumericUpDown30 = New System.Windows.Forms.NumericUpDown
+        Me.CheckBox31 = New System.Windows.Forms.CheckBox
+        Me.CheckBox32 = New System.Windows.Forms.CheckBox
+        Me.Label33 = New System.Windows.Forms.Label
+        Me.Label34 = New System.Windows.Forms.Label
+        Me.TextBox35 = New System.Windows.Forms.TextBox
+        Me.Button36 = New System.Windows.Forms.Button
+        Me.Label37 = New System.Windows.Forms.Label
+        Me.Button38 = New System.Windows.Forms.Button
+        Me.Label39 = New System.Windows.Forms.Label
+        Me.TabPage40 = New System.Windows.Forms.TabPage
+        Me.GroupBox41 = New System.Windows.Forms.GroupBox
+        Me.Label42 = New System.Windows.Forms.Label
+        Me.Label43 = New System.Windows.Forms.Label
+        Me.RadioButton44 = New System.Windows.Forms.RadioButton
+        Me.RadioButton45 = New System.Windows.Forms.RadioButton
+        Me.Label46 = New System.Windows.Forms.Label
+        Me.Label47 = New System.Windows.Forms.Label
+        Me.Label48 = New System.Windows.Forms.Label
+        Me.Button49 = New System.Windows.Forms.Button
+        Me.Label50 = New System.Windows.Forms.Label
+        Me.Label51 = New System.Windows.Forms.Label
+        Me.Button52 = New System.Windows.Forms.Button
+        Me.TabPage53 = New System.Windows.Forms.TabPage
+        Me.Label83 = New System.Windows.Forms.Label
+        Me.Button84 = New System.Windows.Forms.Button
+        Me.Label82 = New System.Windows.Forms.Label
+        Me.ComboBox54 = New System.Windows.Forms.ComboBox
+        Me.Label55 = New System.Windows.Forms.Label
+        Me.Label56 = New System.Windows.Forms.Label
+        Me.TabPage57 = New System.Windows.Forms.TabPage
+        Me.Label58 = New System.Windows.Forms.Label
+        Me.NumericUpDown59 = New System.Windows.Forms.NumericUpDown
+        Me.TextBox60 = New System.Windows.Forms.TextBox
+        Me.Label61 = New System.Windows.Forms.Label
+        Me.Label62 = New System.Windows.Forms.Label
+        Me.Label63 = New System.Windows.Forms.Label
+        Me.TabPage64 = New System.Windows.Forms.TabPage
+        Me.DisablePerfoDBCheckBox = New System.Windows.Forms.CheckBox
+        Me.PrinterLabel = New System.Windows.Forms.Label
+        Me.DefaultPrinterCheckBox = New System.Windows.Forms.CheckBox
+        Me.Label65 = New System.Windows.Forms.Label
+        Me.CheckBox66 = New System.Windows.Forms.CheckBox
+        Me.Label67 = New System.Windows.Forms.Label
+        Me.CheckBox68 = New System.Windows.Forms.CheckBox
+        Me.Label69 = New System.Windows.Forms.Label
+        Me.Button70 = New System.Windows.Forms.Button
+        Me.Button71 = New System.Windows.Forms.Button
+        Me.Label72 = New System.Windows.Forms.Label
+        Me.Button73 = New System.Windows.Forms.Button
+        Me.Label74 = New System.Windows.Forms.Label
+        Me.Label75 = New System.Windows.Forms.Label
+        Me.SplitContainer02 = New System.Windows.Forms.SplitContainer
+        Me.SplitContainer03 = New System.Windows.Forms.SplitContainer
+        Me.BufferedTreeView04 = New GesFineClass.BufferedTreeView
+        Me.TabControl05 = New System.Windows.Forms.TabControl
+        Me.Button76 = New System.Windows.Forms.Button
+        Me.Button77 = New System.Windows.Forms.Button
+        Me.TabPage06.SuspendLayout()
+        CType(Me.NumericUpDown81, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage13.SuspendLayout()
+        CType(Me.NumericUpDown19, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage24.SuspendLayout()
+        CType(Me.NumericUpDown28, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NumericUpDown30, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage40.SuspendLayout()
+        Me.GroupBox41.SuspendLayout()
+        Me.TabPage53.SuspendLayout()
+        Me.TabPage57.SuspendLayout()
+        CType(Me.NumericUpDown59, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage64.SuspendLayout()
+        CType(Me.SplitContainer02, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer02.Panel1.SuspendLayout()
+        Me.SplitContainer02.Panel2.SuspendLayout()
+        Me.SplitContainer02.SuspendLayout()
+        CType(Me.SplitContainer03, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer03.Panel1.SuspendLayout()
+        Me.SplitContainer03.Panel2.SuspendLayout()
+        Me.SplitContainer03.SuspendLayout()
+        Me.TabControl05.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'HelpProvider01
+        '
+        Me.HelpProvider01.HelpNamespace = ""
+        '
+        'TabPage06
+        '
+        Me.TabPage06.Controls.Add(Me.DisplayFullScreenCheckBox)
+        Me.TabPage06.Controls.Add(Me.Label80)
+        Me.TabPage06.Controls.Add(Me.NumericUpDown81)
+        Me.TabPage06.Controls.Add(Me.CheckBox79)
+        Me.TabPage06.Controls.Add(Me.CheckBox78)
+        Me.TabPage06.Controls.Add(Me.Label07)
+        Me.TabPage06.Controls.Add(Me.Label08)
+        Me.TabPage06.Controls.Add(Me.Label09)
+        Me.TabPage06.Controls.Add(Me.Button10)
+        Me.TabPage06.Controls.Add(Me.Label11)
+        Me.TabPage06.Controls.Add(Me.ComboBox12)
+        Me.HelpProvider01.SetHelpKeyword(Me.TabPage06, "Utilisation_du_logiciel/Configuration_du_logiciel/Compte.htm")
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage06, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage06.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage06.Name = "TabPage06"
+        Me.TabPage06.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider01.SetShowHelp(Me.TabPage06, True)
+        Me.TabPage06.Size = New System.Drawing.Size(478, 432)
+        Me.TabPage06.TabIndex = 2
+        Me.TabPage06.UseVisualStyleBackColor = True
+        '
+        'DisplayFullScreenCheckBox
+        '
+        Me.DisplayFullScreenCheckBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.DisplayFullScreenCheckBox.AutoEllipsis = True
+        Me.DisplayFullScreenCheckBox.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.DisplayFullScreenCheckBox.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.DisplayFullScreenCheckBox.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.DisplayFullScreenCheckBox.Location = New System.Drawing.Point(2, 184)
+        Me.DisplayFullScreenCheckBox.Name = "DisplayFullScreenCheckBox"
+        Me.DisplayFullScreenCheckBox.Size = New System.Drawing.Size(470, 25)
+        Me.DisplayFullScreenCheckBox.TabIndex = 9
+        Me.DisplayFullScreenCheckBox.Text = "Stockage des données sous l'année en cours"
+        Me.DisplayFullScreenCheckBox.UseVisualStyleBackColor = True
+        '
+        'Label80
+        '
+        Me.Label80.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label80.AutoEllipsis = True
+        Me.Label80.Location = New System.Drawing.Point(4, 153)
+        Me.Label80.Name = "Label80"
+        Me.Label80.Size = New System.Drawing.Size(357, 20)
+        Me.Label80.TabIndex = 7
+        Me.Label80.Text = "Année courante (utilisée pour le stockage des données) :"
+        Me.Label80.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown81
+        '
+        Me.NumericUpDown81.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown81.Location = New System.Drawing.Point(377, 150)
+        Me.NumericUpDown81.Maximum = New Decimal(New Integer() {40, 0, 0, 0})
+        Me.NumericUpDown81.Minimum = New Decimal(New Integer() {15, 0, 0, 0})
+        Me.NumericUpDown81.Name = "NumericUpDown81"
+        Me.NumericUpDown81.Size = New System.Drawing.Size(95, 20)
+        Me.NumericUpDown81.TabIndex = 8
+        Me.NumericUpDown81.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown81.ThousandsSeparator = True
+        Me.NumericUpDown81.Value = New Decimal(New Integer() {20, 0, 0, 0})
+        '
+        'CheckBox79
+        '
+        Me.CheckBox79.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox79.AutoEllipsis = True
+        Me.CheckBox79.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox79.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox79.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox79.Location = New System.Drawing.Point(2, 248)
+        Me.CheckBox79.Name = "CheckBox79"
+        Me.CheckBox79.Size = New System.Drawing.Size(470, 25)
+        Me.CheckBox79.TabIndex = 11
+        Me.CheckBox79.Text = "Enregistrer les montants en €uros sans les centimes"
+        Me.CheckBox79.UseVisualStyleBackColor = True
+        '
+        'CheckBox78
+        '
+        Me.CheckBox78.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox78.AutoEllipsis = True
+        Me.CheckBox78.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox78.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox78.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox78.Location = New System.Drawing.Point(2, 216)
+        Me.CheckBox78.Name = "CheckBox78"
+        Me.CheckBox78.Size = New System.Drawing.Size(470, 25)
+        Me.CheckBox78.TabIndex = 10
+        Me.CheckBox78.Text = "Impression après enregistrement d'un investissement, d'un versement ou d'un créan" & _
+            "cier"
+        Me.CheckBox78.UseVisualStyleBackColor = True
+        '
+        'Label07
+        '
+        Me.Label07.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label07.AutoEllipsis = True
+        Me.Label07.Location = New System.Drawing.Point(3, 126)
+        Me.Label07.Name = "Label07"
+        Me.Label07.Size = New System.Drawing.Size(469, 20)
+        Me.Label07.TabIndex = 6
+        Me.Label07.Text = "Gestion classique > nombre d'unités monétaires sur lesquelles vous gérez"
+        Me.Label07.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label08
+        '
+        Me.Label08.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label08.AutoEllipsis = True
+        Me.Label08.Location = New System.Drawing.Point(3, 91)
+        Me.Label08.Name = "Label08"
+        Me.Label08.Size = New System.Drawing.Size(369, 35)
+        Me.Label08.TabIndex = 4
+        '
+        'Label09
+        '
+        Me.Label09.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label09.AutoEllipsis = True
+        Me.Label09.Location = New System.Drawing.Point(3, 66)
+        Me.Label09.Name = "Label09"
+        Me.Label09.Size = New System.Drawing.Size(469, 20)
+        Me.Label09.TabIndex = 3
+        Me.Label09.Text = "Monnaie en cours"
+        Me.Label09.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Button10
+        '
+        Me.Button10.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button10.Location = New System.Drawing.Point(377, 88)
+        Me.Button10.Name = "Button10"
+        Me.Button10.Size = New System.Drawing.Size(98, 23)
+        Me.Button10.TabIndex = 5
+        Me.Button10.UseVisualStyleBackColor = True
+        '
+        'Label11
+        '
+        Me.Label11.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label11.AutoEllipsis = True
+        Me.Label11.Location = New System.Drawing.Point(3, 3)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(469, 20)
+        Me.Label11.TabIndex = 1
+        Me.Label11.Text = "Activation du compte"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ComboBox12
+        '
+        Me.ComboBox12.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ComboBox12.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox12.FormattingEnabled = True
+        Me.ComboBox12.Location = New System.Drawing.Point(6, 27)
+        Me.ComboBox12.Name = "ComboBox12"
+        Me.ComboBox12.Size = New System.Drawing.Size(289, 21)
+        Me.ComboBox12.TabIndex = 2
+        '
+        'TabPage13
+        '
+        Me.TabPage13.Controls.Add(Me.CheckBox85)
+        Me.TabPage13.Controls.Add(Me.CheckBox14)
+        Me.TabPage13.Controls.Add(Me.Label15)
+        Me.TabPage13.Controls.Add(Me.Label16)
+        Me.TabPage13.Controls.Add(Me.Label17)
+        Me.TabPage13.Controls.Add(Me.Label18)
+        Me.TabPage13.Controls.Add(Me.NumericUpDown19)
+        Me.TabPage13.Controls.Add(Me.TextBox20)
+        Me.TabPage13.Controls.Add(Me.TextBox21)
+        Me.TabPage13.Controls.Add(Me.CheckBox22)
+        Me.TabPage13.Controls.Add(Me.TextBox23)
+        Me.HelpProvider01.SetHelpKeyword(Me.TabPage13, "")
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage13, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage13.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage13.Name = "TabPage13"
+        Me.TabPage13.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider01.SetShowHelp(Me.TabPage13, True)
+        Me.TabPage13.Size = New System.Drawing.Size(478, 432)
+        Me.TabPage13.TabIndex = 1
+        Me.TabPage13.UseVisualStyleBackColor = True
+        '
+        'CheckBox85
+        '
+        Me.CheckBox85.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox85.AutoEllipsis = True
+        Me.CheckBox85.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox85.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox85.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox85.Location = New System.Drawing.Point(2, 26)
+        Me.CheckBox85.Name = "CheckBox85"
+        Me.CheckBox85.Size = New System.Drawing.Size(462, 21)
+        Me.CheckBox85.TabIndex = 2
+        Me.CheckBox85.Text = ""
+        Me.CheckBox85.UseVisualStyleBackColor = True
+        '
+        'CheckBox14
+        '
+        Me.CheckBox14.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox14.AutoEllipsis = True
+        Me.CheckBox14.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox14.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox14.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox14.Location = New System.Drawing.Point(108, 136)
+        Me.CheckBox14.Name = "CheckBox14"
+        Me.CheckBox14.Size = New System.Drawing.Size(252, 20)
+        Me.CheckBox14.TabIndex = 10
+        Me.CheckBox14.Text = ""
+        Me.CheckBox14.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox14.UseVisualStyleBackColor = True
+        '
+        'Label15
+        '
+        Me.Label15.AutoEllipsis = True
+        Me.Label15.Location = New System.Drawing.Point(3, 136)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(99, 20)
+        Me.Label15.TabIndex = 9
+        Me.Label15.Text = ""
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label16
+        '
+        Me.Label16.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label16.AutoEllipsis = True
+        Me.Label16.Location = New System.Drawing.Point(3, 107)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(357, 20)
+        Me.Label16.TabIndex = 7
+        Me.Label16.Text = ""
+        Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label17
+        '
+        Me.Label17.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label17.AutoEllipsis = True
+        Me.Label17.Location = New System.Drawing.Point(3, 80)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(357, 20)
+        Me.Label17.TabIndex = 5
+        Me.Label17.Text = ""
+        Me.Label17.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label18
+        '
+        Me.Label18.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label18.AutoEllipsis = True
+        Me.Label18.Location = New System.Drawing.Point(3, 53)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(278, 20)
+        Me.Label18.TabIndex = 3
+        Me.Label18.Text = ""
+        Me.Label18.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown19
+        '
+        Me.NumericUpDown19.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown19.Location = New System.Drawing.Point(366, 80)
+        Me.NumericUpDown19.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
+        Me.NumericUpDown19.Name = "NumericUpDown19"
+        Me.NumericUpDown19.Size = New System.Drawing.Size(105, 20)
+        Me.NumericUpDown19.TabIndex = 6
+        Me.NumericUpDown19.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown19.ThousandsSeparator = True
+        '
+        'TextBox20
+        '
+        Me.TextBox20.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox20.Location = New System.Drawing.Point(366, 134)
+        Me.TextBox20.Name = "TextBox20"
+        Me.TextBox20.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
+        Me.TextBox20.Size = New System.Drawing.Size(106, 20)
+        Me.TextBox20.TabIndex = 11
+        Me.TextBox20.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'TextBox21
+        '
+        Me.TextBox21.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox21.Location = New System.Drawing.Point(366, 107)
+        Me.TextBox21.Name = "TextBox21"
+        Me.TextBox21.Size = New System.Drawing.Size(105, 20)
+        Me.TextBox21.TabIndex = 8
+        Me.TextBox21.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'CheckBox22
+        '
+        Me.CheckBox22.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox22.AutoEllipsis = True
+        Me.CheckBox22.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox22.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox22.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox22.Location = New System.Drawing.Point(2, -1)
+        Me.CheckBox22.Name = "CheckBox22"
+        Me.CheckBox22.Size = New System.Drawing.Size(462, 25)
+        Me.CheckBox22.TabIndex = 1
+        Me.CheckBox22.Text = "Classe de prêts"
+        Me.CheckBox22.UseVisualStyleBackColor = True
+        '
+        'TextBox23
+        '
+        Me.TextBox23.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox23.Location = New System.Drawing.Point(288, 53)
+        Me.TextBox23.Name = "TextBox23"
+        Me.TextBox23.Size = New System.Drawing.Size(184, 20)
+        Me.TextBox23.TabIndex = 4
+        '
+        'TabPage24
+        '
+        Me.TabPage24.Controls.Add(Me.TextBox25)
+        Me.TabPage24.Controls.Add(Me.Label26)
+        Me.TabPage24.Controls.Add(Me.Label27)
+        Me.TabPage24.Controls.Add(Me.NumericUpDown28)
+        Me.TabPage24.Controls.Add(Me.CheckBox29)
+        Me.TabPage24.Controls.Add(Me.NumericUpDown30)
+        Me.TabPage24.Controls.Add(Me.CheckBox31)
+        Me.TabPage24.Controls.Add(Me.CheckBox32)
+        Me.TabPage24.Controls.Add(Me.Label33)
+        Me.TabPage24.Controls.Add(Me.Label34)
+        Me.TabPage24.Controls.Add(Me.TextBox35)
+        Me.TabPage24.Controls.Add(Me.Button36)
+        Me.TabPage24.Controls.Add(Me.Label37)
+        Me.TabPage24.Controls.Add(Me.Button38)
+        Me.TabPage24.Controls.Add(Me.Label39)
+        Me.HelpProvider01.SetHelpKeyword(Me.TabPage24, "Utilisation_du_logiciel/Configuration_du_logiciel/Impressions.htm")
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage24, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage24.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage24.Name = "TabPage24"
+        Me.HelpProvider01.SetShowHelp(Me.TabPage24, True)
+        Me.TabPage24.Size = New System.Drawing.Size(478, 432)
+        Me.TabPage24.TabIndex = 0
+        Me.TabPage24.UseVisualStyleBackColor = True
+        '
+        'TextBox25
+        '
+        Me.TextBox25.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox25.BackColor = System.Drawing.SystemColors.Window
+        Me.TextBox25.Location = New System.Drawing.Point(6, 50)
+        Me.TextBox25.Name = "TextBox25"
+        Me.TextBox25.ReadOnly = True
+        Me.TextBox25.Size = New System.Drawing.Size(437, 20)
+        Me.TextBox25.TabIndex = 3
+        '
+        'Label26
+        '
+        Me.Label26.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label26.AutoEllipsis = True
+        Me.Label26.Location = New System.Drawing.Point(429, 232)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(43, 20)
+        Me.Label26.TabIndex = 15
+        Me.Label26.Text = "2"
+        Me.Label26.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label27
+        '
+        Me.Label27.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label27.AutoEllipsis = True
+        Me.Label27.Location = New System.Drawing.Point(429, 194)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(46, 20)
+        Me.Label27.TabIndex = 12
+        Me.Label27.Text = "2"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown28
+        '
+        Me.NumericUpDown28.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown28.Location = New System.Drawing.Point(357, 194)
+        Me.NumericUpDown28.Maximum = New Decimal(New Integer() {999, 0, 0, 0})
+        Me.NumericUpDown28.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NumericUpDown28.Name = "NumericUpDown28"
+        Me.NumericUpDown28.Size = New System.Drawing.Size(66, 20)
+        Me.NumericUpDown28.TabIndex = 11
+        Me.NumericUpDown28.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown28.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'CheckBox29
+        '
+        Me.CheckBox29.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox29.AutoEllipsis = True
+        Me.CheckBox29.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox29.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox29.Location = New System.Drawing.Point(9, 232)
+        Me.CheckBox29.Name = "CheckBox29"
+        Me.CheckBox29.Size = New System.Drawing.Size(336, 24)
+        Me.CheckBox29.TabIndex = 13
+        Me.CheckBox29.Text = "Classe de prêts > Pas de la classe et du sous-compte :"
+        Me.CheckBox29.UseVisualStyleBackColor = True
+        '
+        'NumericUpDown30
+        '
+        Me.NumericUpDown30.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown30.Location = New System.Drawing.Point(357, 232)
+        Me.NumericUpDown30.Maximum = New Decimal(New Integer() {999, 0, 0, 0})
+        Me.NumericUpDown30.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NumericUpDown30.Name = "NumericUpDown30"
+        Me.NumericUpDown30.Size = New System.Drawing.Size(66, 20)
+        Me.NumericUpDown30.TabIndex = 14
+        Me.NumericUpDown30.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown30.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'CheckBox31
+        '
+        Me.CheckBox31.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox31.AutoEllipsis = True
+        Me.CheckBox31.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox31.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox31.Location = New System.Drawing.Point(9, 192)
+        Me.CheckBox31.Name = "CheckBox31"
+        Me.CheckBox31.Size = New System.Drawing.Size(336, 24)
+        Me.CheckBox31.TabIndex = 10
+        Me.CheckBox31.Text = ""
+        Me.CheckBox31.UseVisualStyleBackColor = True
+        '
+        'CheckBox32
+        '
+        Me.CheckBox32.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox32.AutoEllipsis = True
+        Me.CheckBox32.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox32.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox32.Location = New System.Drawing.Point(9, 164)
+        Me.CheckBox32.Name = "CheckBox32"
+        Me.CheckBox32.Size = New System.Drawing.Size(466, 24)
+        Me.CheckBox32.TabIndex = 9
+        Me.CheckBox32.Text = ""
+        Me.CheckBox32.UseVisualStyleBackColor = True
+        '
+        'Label33
+        '
+        Me.Label33.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label33.AutoEllipsis = True
+        Me.Label33.Location = New System.Drawing.Point(3, 109)
+        Me.Label33.Name = "Label33"
+        Me.Label33.Size = New System.Drawing.Size(469, 20)
+        Me.Label33.TabIndex = 6
+        Me.Label33.Text = ""
+        Me.Label33.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label34
+        '
+        Me.Label34.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label34.AutoEllipsis = True
+        Me.Label34.Location = New System.Drawing.Point(3, 28)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(469, 20)
+        Me.Label34.TabIndex = 2
+        Me.Label34.Text = ""
+        Me.Label34.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox35
+        '
+        Me.TextBox35.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox35.BackColor = System.Drawing.SystemColors.Window
+        Me.TextBox35.Location = New System.Drawing.Point(6, 131)
+        Me.TextBox35.Name = "TextBox35"
+        Me.TextBox35.ReadOnly = True
+        Me.TextBox35.Size = New System.Drawing.Size(437, 20)
+        Me.TextBox35.TabIndex = 7
+        '
+        'Button36
+        '
+        Me.Button36.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button36.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Button36.Location = New System.Drawing.Point(449, 129)
+        Me.Button36.Name = "Button36"
+        Me.Button36.Size = New System.Drawing.Size(24, 23)
+        Me.Button36.TabIndex = 8
+        Me.Button36.Text = "..."
+        Me.Button36.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Button36.UseVisualStyleBackColor = True
+        '
+        'Label37
+        '
+        Me.Label37.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label37.AutoEllipsis = True
+        Me.Label37.Location = New System.Drawing.Point(3, 84)
+        Me.Label37.Name = "Label37"
+        Me.Label37.Size = New System.Drawing.Size(469, 20)
+        Me.Label37.TabIndex = 5
+        Me.Label37.Text = ""
+        Me.Label37.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Button38
+        '
+        Me.Button38.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button38.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Button38.Location = New System.Drawing.Point(449, 48)
+        Me.Button38.Name = "Button38"
+        Me.Button38.Size = New System.Drawing.Size(24, 23)
+        Me.Button38.TabIndex = 4
+        Me.Button38.Text = "..."
+        Me.Button38.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Button38.UseVisualStyleBackColor = True
+        '
+        'Label39
+        '
+        Me.Label39.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label39.AutoEllipsis = True
+        Me.Label39.Location = New System.Drawing.Point(3, 3)
+        Me.Label39.Name = "Label39"
+        Me.Label39.Size = New System.Drawing.Size(469, 20)
+        Me.Label39.TabIndex = 1
+        Me.Label39.Text = "URL d'affichage des pdf"
+        Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TabPage40
+        '
+        Me.TabPage40.Controls.Add(Me.GroupBox41)
+        Me.TabPage40.Controls.Add(Me.Label46)
+        Me.TabPage40.Controls.Add(Me.Label47)
+        Me.TabPage40.Controls.Add(Me.Label48)
+        Me.TabPage40.Controls.Add(Me.Button49)
+        Me.TabPage40.Controls.Add(Me.Label50)
+        Me.TabPage40.Controls.Add(Me.Label51)
+        Me.TabPage40.Controls.Add(Me.Button52)
+        Me.HelpProvider01.SetHelpKeyword(Me.TabPage40, "Utilisation_du_logiciel/Configuration_du_logiciel/Rapports.htm")
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage40, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage40.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage40.Name = "TabPage40"
+        Me.TabPage40.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider01.SetShowHelp(Me.TabPage40, True)
+        Me.TabPage40.Size = New System.Drawing.Size(478, 432)
+        Me.TabPage40.TabIndex = 8
+        Me.TabPage40.UseVisualStyleBackColor = True
+        '
+        'GroupBox41
+        '
+        Me.GroupBox41.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox41.Controls.Add(Me.Label42)
+        Me.GroupBox41.Controls.Add(Me.Label43)
+        Me.GroupBox41.Controls.Add(Me.RadioButton44)
+        Me.GroupBox41.Controls.Add(Me.RadioButton45)
+        Me.GroupBox41.Location = New System.Drawing.Point(9, 166)
+        Me.GroupBox41.Name = "GroupBox41"
+        Me.GroupBox41.Size = New System.Drawing.Size(462, 165)
+        Me.GroupBox41.TabIndex = 8
+        Me.GroupBox41.TabStop = False
+        Me.GroupBox41.Text = "Comptes court terme"
+        '
+        'Label42
+        '
+        Me.Label42.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label42.AutoEllipsis = True
+        Me.Label42.Location = New System.Drawing.Point(28, 126)
+        Me.Label42.Name = "Label42"
+        Me.Label42.Size = New System.Drawing.Size(428, 35)
+        Me.Label42.TabIndex = 9
+        '
+        'Label43
+        '
+        Me.Label43.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label43.AutoEllipsis = True
+        Me.Label43.Location = New System.Drawing.Point(25, 54)
+        Me.Label43.Name = "Label43"
+        Me.Label43.Size = New System.Drawing.Size(430, 35)
+        Me.Label43.TabIndex = 8
+        '
+        'RadioButton44
+        '
+        Me.RadioButton44.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RadioButton44.Location = New System.Drawing.Point(7, 92)
+        Me.RadioButton44.Name = "RadioButton44"
+        Me.RadioButton44.Size = New System.Drawing.Size(449, 30)
+        Me.RadioButton44.TabIndex = 1
+        Me.RadioButton44.TabStop = True
+        Me.RadioButton44.Text = "en prise de date de mise en stock"
+        Me.RadioButton44.UseVisualStyleBackColor = True
+        '
+        'RadioButton45
+        '
+        Me.RadioButton45.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.RadioButton45.Location = New System.Drawing.Point(7, 20)
+        Me.RadioButton45.Name = "RadioButton45"
+        Me.RadioButton45.Size = New System.Drawing.Size(449, 30)
+        Me.RadioButton45.TabIndex = 0
+        Me.RadioButton45.TabStop = True
+        Me.RadioButton45.Text = "en prise de date deversement"
+        Me.RadioButton45.UseVisualStyleBackColor = True
+        '
+        'Label46
+        '
+        Me.Label46.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label46.AutoEllipsis = True
+        Me.Label46.Location = New System.Drawing.Point(3, 141)
+        Me.Label46.Name = "Label46"
+        Me.Label46.Size = New System.Drawing.Size(469, 20)
+        Me.Label46.TabIndex = 7
+        Me.Label46.Text = "Gestion des versements et appels de cotisations"
+        Me.Label46.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label47
+        '
+        Me.Label47.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label47.AutoEllipsis = True
+        Me.Label47.Location = New System.Drawing.Point(3, 72)
+        Me.Label47.Name = "Label47"
+        Me.Label47.Size = New System.Drawing.Size(469, 20)
+        Me.Label47.TabIndex = 6
+        Me.Label47.Text = "Utilisation de la prise de date souhaitée par défaut :"
+        Me.Label47.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label48
+        '
+        Me.Label48.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label48.AutoEllipsis = True
+        Me.Label48.Location = New System.Drawing.Point(3, 97)
+        Me.Label48.Name = "Label48"
+        Me.Label48.Size = New System.Drawing.Size(369, 35)
+        Me.Label48.TabIndex = 4
+        '
+        'Button49
+        '
+        Me.Button49.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button49.Location = New System.Drawing.Point(376, 94)
+        Me.Button49.Name = "Button49"
+        Me.Button49.Size = New System.Drawing.Size(98, 23)
+        Me.Button49.TabIndex = 5
+        Me.Button49.UseVisualStyleBackColor = True
+        '
+        'Label50
+        '
+        Me.Label50.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label50.AutoEllipsis = True
+        Me.Label50.Location = New System.Drawing.Point(3, 28)
+        Me.Label50.Name = "Label50"
+        Me.Label50.Size = New System.Drawing.Size(369, 35)
+        Me.Label50.TabIndex = 2
+        '
+        'Label51
+        '
+        Me.Label51.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label51.AutoEllipsis = True
+        Me.Label51.Location = New System.Drawing.Point(3, 3)
+        Me.Label51.Name = "Label51"
+        Me.Label51.Size = New System.Drawing.Size(469, 20)
+        Me.Label51.TabIndex = 1
+        Me.Label51.Text = "Chemin de la liste"
+        Me.Label51.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Button52
+        '
+        Me.Button52.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button52.Location = New System.Drawing.Point(376, 25)
+        Me.Button52.Name = "Button52"
+        Me.Button52.Size = New System.Drawing.Size(98, 23)
+        Me.Button52.TabIndex = 3
+        Me.Button52.UseVisualStyleBackColor = True
+        '
+        'TabPage53
+        '
+        Me.TabPage53.Controls.Add(Me.Label83)
+        Me.TabPage53.Controls.Add(Me.Button84)
+        Me.TabPage53.Controls.Add(Me.Label82)
+        Me.TabPage53.Controls.Add(Me.ComboBox54)
+        Me.TabPage53.Controls.Add(Me.Label55)
+        Me.TabPage53.Controls.Add(Me.Label56)
+        Me.HelpProvider01.SetHelpKeyword(Me.TabPage53, "")
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage53, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage53.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage53.Name = "TabPage53"
+        Me.TabPage53.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider01.SetShowHelp(Me.TabPage53, True)
+        Me.TabPage53.Size = New System.Drawing.Size(478, 432)
+        Me.TabPage53.TabIndex = 9
+        Me.TabPage53.UseVisualStyleBackColor = True
+        '
+        'Label83
+        '
+        Me.Label83.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label83.AutoEllipsis = True
+        Me.Label83.Location = New System.Drawing.Point(3, 94)
+        Me.Label83.Name = "Label83"
+        Me.Label83.Size = New System.Drawing.Size(366, 123)
+        Me.Label83.TabIndex = 5
+        '
+        'Button84
+        '
+        Me.Button84.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button84.Location = New System.Drawing.Point(377, 91)
+        Me.Button84.Name = "Button84"
+        Me.Button84.Size = New System.Drawing.Size(98, 23)
+        Me.Button84.TabIndex = 6
+        Me.Button84.UseVisualStyleBackColor = True
+        '
+        'Label82
+        '
+        Me.Label82.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label82.AutoEllipsis = True
+        Me.Label82.Location = New System.Drawing.Point(3, 69)
+        Me.Label82.Name = "Label82"
+        Me.Label82.Size = New System.Drawing.Size(469, 20)
+        Me.Label82.TabIndex = 4
+        Me.Label82.Text = ""
+        Me.Label82.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ComboBox54
+        '
+        Me.ComboBox54.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ComboBox54.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox54.FormattingEnabled = True
+        Me.ComboBox54.Location = New System.Drawing.Point(377, 25)
+        Me.ComboBox54.Name = "ComboBox54"
+        Me.ComboBox54.Size = New System.Drawing.Size(97, 21)
+        Me.ComboBox54.TabIndex = 3
+        '
+        'Label55
+        '
+        Me.Label55.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label55.AutoEllipsis = True
+        Me.Label55.Location = New System.Drawing.Point(3, 28)
+        Me.Label55.Name = "Label55"
+        Me.Label55.Size = New System.Drawing.Size(366, 35)
+        Me.Label55.TabIndex = 2
+        Me.Label55.Text = ""
+        '
+        'Label56
+        '
+        Me.Label56.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label56.AutoEllipsis = True
+        Me.Label56.Location = New System.Drawing.Point(3, 3)
+        Me.Label56.Name = "Label56"
+        Me.Label56.Size = New System.Drawing.Size(469, 20)
+        Me.Label56.TabIndex = 1
+        Me.Label56.Text = ""
+        Me.Label56.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TabPage57
+        '
+        Me.TabPage57.Controls.Add(Me.Label58)
+        Me.TabPage57.Controls.Add(Me.NumericUpDown59)
+        Me.TabPage57.Controls.Add(Me.TextBox60)
+        Me.TabPage57.Controls.Add(Me.Label61)
+        Me.TabPage57.Controls.Add(Me.Label62)
+        Me.TabPage57.Controls.Add(Me.Label63)
+        Me.HelpProvider01.SetHelpKeyword(Me.TabPage57, "Utilisation_du_logiciel/Configuration_du_logiciel/Sauvegarde_automatique_des_" & _
+                "données.htm")
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage57, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage57.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage57.Name = "TabPage57"
+        Me.TabPage57.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider01.SetShowHelp(Me.TabPage57, True)
+        Me.TabPage57.Size = New System.Drawing.Size(478, 432)
+        Me.TabPage57.TabIndex = 5
+        Me.TabPage57.UseVisualStyleBackColor = True
+        '
+        'Label58
+        '
+        Me.Label58.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label58.AutoEllipsis = True
+        Me.Label58.Location = New System.Drawing.Point(3, 28)
+        Me.Label58.Name = "Label58"
+        Me.Label58.Size = New System.Drawing.Size(398, 35)
+        Me.Label58.TabIndex = 10
+        Me.Label58.Text = "Chemin de sauvegarde :"
+        '
+        'NumericUpDown59
+        '
+        Me.NumericUpDown59.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown59.Location = New System.Drawing.Point(408, 25)
+        Me.NumericUpDown59.Maximum = New Decimal(New Integer() {6, 0, 0, 0})
+        Me.NumericUpDown59.Minimum = New Decimal(New Integer() {3, 0, 0, 0})
+        Me.NumericUpDown59.Name = "NumericUpDown59"
+        Me.NumericUpDown59.Size = New System.Drawing.Size(66, 20)
+        Me.NumericUpDown59.TabIndex = 11
+        Me.NumericUpDown59.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown59.Value = New Decimal(New Integer() {3, 0, 0, 0})
+        '
+        'TextBox60
+        '
+        Me.TextBox60.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox60.Location = New System.Drawing.Point(157, 94)
+        Me.TextBox60.Name = "TextBox60"
+        Me.TextBox60.Size = New System.Drawing.Size(317, 20)
+        Me.TextBox60.TabIndex = 22
+        '
+        'Label61
+        '
+        Me.Label61.AutoEllipsis = True
+        Me.Label61.Location = New System.Drawing.Point(3, 96)
+        Me.Label61.Name = "Label61"
+        Me.Label61.Size = New System.Drawing.Size(148, 20)
+        Me.Label61.TabIndex = 21
+        Me.Label61.Text = "Nombre de sauvegarde :"
+        Me.Label61.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label62
+        '
+        Me.Label62.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label62.AutoEllipsis = True
+        Me.Label62.Location = New System.Drawing.Point(3, 71)
+        Me.Label62.Name = "Label62"
+        Me.Label62.Size = New System.Drawing.Size(469, 20)
+        Me.Label62.TabIndex = 20
+        Me.Label62.Text = "Fréquence de sauvegarde :"
+        Me.Label62.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label63
+        '
+        Me.Label63.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label63.AutoEllipsis = True
+        Me.Label63.Location = New System.Drawing.Point(3, 3)
+        Me.Label63.Name = "Label63"
+        Me.Label63.Size = New System.Drawing.Size(469, 20)
+        Me.Label63.TabIndex = 1
+        Me.Label63.Text = ""
+        Me.Label63.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TabPage64
+        '
+        Me.TabPage64.Controls.Add(Me.DisablePerfoDBCheckBox)
+        Me.TabPage64.Controls.Add(Me.PrinterLabel)
+        Me.TabPage64.Controls.Add(Me.DefaultPrinterCheckBox)
+        Me.TabPage64.Controls.Add(Me.Label65)
+        Me.TabPage64.Controls.Add(Me.CheckBox66)
+        Me.TabPage64.Controls.Add(Me.Label67)
+        Me.TabPage64.Controls.Add(Me.CheckBox68)
+        Me.TabPage64.Controls.Add(Me.Label69)
+        Me.TabPage64.Controls.Add(Me.Button70)
+        Me.TabPage64.Controls.Add(Me.Button71)
+        Me.TabPage64.Controls.Add(Me.Label72)
+        Me.TabPage64.Controls.Add(Me.Button73)
+        Me.TabPage64.Controls.Add(Me.Label74)
+        Me.TabPage64.Controls.Add(Me.Label75)
+        Me.HelpProvider01.SetHelpKeyword(Me.TabPage64, "Utilisation_du_logiciel/Configuration_du_logiciel/Impessions.htm")
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage64, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage64.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage64.Name = "TabPage64"
+        Me.TabPage64.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider01.SetShowHelp(Me.TabPage64, True)
+        Me.TabPage64.Size = New System.Drawing.Size(478, 432)
+        Me.TabPage64.TabIndex = 3
+        Me.TabPage64.UseVisualStyleBackColor = True
+        '
+        'DisablePerfoDBCheckBox
+        '
+        Me.DisablePerfoDBCheckBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.DisablePerfoDBCheckBox.AutoEllipsis = True
+        Me.DisablePerfoDBCheckBox.CheckAlign = System.Drawing.ContentAlignment.TopRight
+        Me.DisablePerfoDBCheckBox.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.DisablePerfoDBCheckBox.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.DisablePerfoDBCheckBox.Location = New System.Drawing.Point(2, 152)
+        Me.DisablePerfoDBCheckBox.Name = "DisablePerfoDBCheckBox"
+        Me.DisablePerfoDBCheckBox.Size = New System.Drawing.Size(470, 49)
+        Me.DisablePerfoDBCheckBox.TabIndex = 14
+        Me.DisablePerfoDBCheckBox.Text = ""
+        Me.DisablePerfoDBCheckBox.TextAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.DisablePerfoDBCheckBox.UseVisualStyleBackColor = True
+        '
+        'PrinterLabel
+        '
+        Me.PrinterLabel.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.PrinterLabel.AutoEllipsis = True
+        Me.PrinterLabel.Location = New System.Drawing.Point(3, 317)
+        Me.PrinterLabel.Name = "PrinterLabel"
+        Me.PrinterLabel.Size = New System.Drawing.Size(469, 20)
+        Me.PrinterLabel.TabIndex = 12
+        Me.PrinterLabel.Text = ""
+        Me.PrinterLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'DefaultPrinterCheckBox
+        '
+        Me.DefaultPrinterCheckBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.DefaultPrinterCheckBox.AutoEllipsis = True
+        Me.DefaultPrinterCheckBox.CheckAlign = System.Drawing.ContentAlignment.TopRight
+        Me.DefaultPrinterCheckBox.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.DefaultPrinterCheckBox.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.DefaultPrinterCheckBox.Location = New System.Drawing.Point(2, 340)
+        Me.DefaultPrinterCheckBox.Name = "DefaultPrinterCheckBox"
+        Me.DefaultPrinterCheckBox.Size = New System.Drawing.Size(470, 49)
+        Me.DefaultPrinterCheckBox.TabIndex = 13
+        Me.DefaultPrinterCheckBox.Text = ""
+        Me.DefaultPrinterCheckBox.TextAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.DefaultPrinterCheckBox.UseVisualStyleBackColor = True
+        '
+        'Label65
+        '
+        Me.Label65.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label65.AutoEllipsis = True
+        Me.Label65.Location = New System.Drawing.Point(3, 263)
+        Me.Label65.Name = "Label65"
+        Me.Label65.Size = New System.Drawing.Size(469, 20)
+        Me.Label65.TabIndex = 10
+        Me.Label65.Text = ""
+        Me.Label65.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'CheckBox66
+        '
+        Me.CheckBox66.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox66.AutoEllipsis = True
+        Me.CheckBox66.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox66.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox66.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox66.Location = New System.Drawing.Point(2, 286)
+        Me.CheckBox66.Name = "CheckBox66"
+        Me.CheckBox66.Size = New System.Drawing.Size(470, 25)
+        Me.CheckBox66.TabIndex = 11
+        Me.CheckBox66.Text = ""
+        Me.CheckBox66.UseVisualStyleBackColor = True
+        '
+        'Label67
+        '
+        Me.Label67.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label67.AutoEllipsis = True
+        Me.Label67.Location = New System.Drawing.Point(3, 209)
+        Me.Label67.Name = "Label67"
+        Me.Label67.Size = New System.Drawing.Size(469, 20)
+        Me.Label67.TabIndex = 8
+        Me.Label67.Text = ""
+        Me.Label67.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'CheckBox68
+        '
+        Me.CheckBox68.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox68.AutoEllipsis = True
+        Me.CheckBox68.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox68.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox68.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox68.Location = New System.Drawing.Point(2, 232)
+        Me.CheckBox68.Name = "CheckBox68"
+        Me.CheckBox68.Size = New System.Drawing.Size(470, 25)
+        Me.CheckBox68.TabIndex = 9
+        Me.CheckBox68.Text = ""
+        Me.CheckBox68.UseVisualStyleBackColor = True
+        '
+        'Label69
+        '
+        Me.Label69.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label69.AutoEllipsis = True
+        Me.Label69.Location = New System.Drawing.Point(3, 32)
+        Me.Label69.Name = "Label69"
+        Me.Label69.Size = New System.Drawing.Size(366, 35)
+        Me.Label69.TabIndex = 2
+        '
+        'Button70
+        '
+        Me.Button70.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button70.Location = New System.Drawing.Point(377, 29)
+        Me.Button70.Name = "Button70"
+        Me.Button70.Size = New System.Drawing.Size(98, 23)
+        Me.Button70.TabIndex = 3
+        Me.Button70.UseVisualStyleBackColor = True
+        '
+        'Button71
+        '
+        Me.Button71.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button71.Location = New System.Drawing.Point(377, 69)
+        Me.Button71.Name = "Button71"
+        Me.Button71.Size = New System.Drawing.Size(98, 23)
+        Me.Button71.TabIndex = 5
+        Me.Button71.UseVisualStyleBackColor = True
+        '
+        'Label72
+        '
+        Me.Label72.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label72.AutoEllipsis = True
+        Me.Label72.Location = New System.Drawing.Point(3, 112)
+        Me.Label72.Name = "Label72"
+        Me.Label72.Size = New System.Drawing.Size(366, 35)
+        Me.Label72.TabIndex = 6
+        '
+        'Button73
+        '
+        Me.Button73.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button73.Location = New System.Drawing.Point(377, 109)
+        Me.Button73.Name = "Button73"
+        Me.Button73.Size = New System.Drawing.Size(98, 23)
+        Me.Button73.TabIndex = 7
+        Me.Button73.UseVisualStyleBackColor = True
+        '
+        'Label74
+        '
+        Me.Label74.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label74.AutoEllipsis = True
+        Me.Label74.Location = New System.Drawing.Point(3, 72)
+        Me.Label74.Name = "Label74"
+        Me.Label74.Size = New System.Drawing.Size(366, 35)
+        Me.Label74.TabIndex = 4
+        '
+        'Label75
+        '
+        Me.Label75.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label75.AutoEllipsis = True
+        Me.Label75.Location = New System.Drawing.Point(3, 3)
+        Me.Label75.Name = "Label75"
+        Me.Label75.Size = New System.Drawing.Size(469, 20)
+        Me.Label75.TabIndex = 1
+        Me.Label75.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'SplitContainer02
+        '
+        Me.SplitContainer02.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer02.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
+        Me.SplitContainer02.IsSplitterFixed = True
+        Me.SplitContainer02.Location = New System.Drawing.Point(10, 10)
+        Me.SplitContainer02.Name = "SplitContainer02"
+        Me.SplitContainer02.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer02.Panel1
+        '
+        Me.SplitContainer02.Panel1.Controls.Add(Me.SplitContainer03)
+        Me.SplitContainer02.Panel1.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
+        '
+        'SplitContainer02.Panel2
+        '
+        Me.SplitContainer02.Panel2.Controls.Add(Me.Button76)
+        Me.SplitContainer02.Panel2.Controls.Add(Me.Button77)
+        Me.SplitContainer02.Size = New System.Drawing.Size(684, 482)
+        Me.SplitContainer02.SplitterDistance = 451
+        Me.SplitContainer02.TabIndex = 1
+        '
+        'SplitContainer03
+        '
+        Me.SplitContainer03.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.SplitContainer03.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer03.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer03.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer03.Name = "SplitContainer03"
+        '
+        'SplitContainer03.Panel1
+        '
+        Me.SplitContainer03.Panel1.Controls.Add(Me.BufferedTreeView04)
+        '
+        'SplitContainer03.Panel2
+        '
+        Me.SplitContainer03.Panel2.Controls.Add(Me.TabControl05)
+        Me.SplitContainer03.Size = New System.Drawing.Size(684, 445)
+        Me.SplitContainer03.SplitterDistance = 190
+        Me.SplitContainer03.TabIndex = 0
+        '
+        'BufferedTreeView04
+        '
+        Me.BufferedTreeView04.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.BufferedTreeView04.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.BufferedTreeView04.HideSelection = False
+        Me.BufferedTreeView04.Location = New System.Drawing.Point(0, 0)
+        Me.BufferedTreeView04.Name = "BufferedTreeView04"
+        Me.BufferedTreeView04.Size = New System.Drawing.Size(186, 441)
+        Me.BufferedTreeView04.TabIndex = 0
+        '
+        'TabControl05
+        '
+        Me.TabControl05.Appearance = System.Windows.Forms.TabAppearance.Buttons
+        Me.TabControl05.Controls.Add(Me.TabPage06)
+        Me.TabControl05.Controls.Add(Me.TabPage13)
+        Me.TabControl05.Controls.Add(Me.TabPage24)
+        Me.TabControl05.Controls.Add(Me.TabPage40)
+        Me.TabControl05.Controls.Add(Me.TabPage53)
+        Me.TabControl05.Controls.Add(Me.TabPage57)
+        Me.TabControl05.Controls.Add(Me.TabPage64)
+        Me.TabControl05.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl05.ItemSize = New System.Drawing.Size(0, 1)
+        Me.TabControl05.Location = New System.Drawing.Point(0, 0)
+        Me.TabControl05.Margin = New System.Windows.Forms.Padding(0)
+        Me.TabControl05.Multiline = True
+        Me.TabControl05.Name = "TabControl05"
+        Me.TabControl05.SelectedIndex = 0
+        Me.TabControl05.Size = New System.Drawing.Size(486, 441)
+        Me.TabControl05.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TabControl05.TabIndex = 1
+        Me.TabControl05.TabStop = False
+        '
+        'Button76
+        '
+        Me.Button76.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button76.Location = New System.Drawing.Point(489, 0)
+        Me.Button76.Name = "Button76"
+        Me.Button76.Size = New System.Drawing.Size(94, 25)
+        Me.Button76.TabIndex = 13
+        Me.Button76.Text = "Plein écran"
+        '
+        'Button77
+        '
+        Me.Button77.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button77.Location = New System.Drawing.Point(589, 0)
+        Me.Button77.Name = "Button77"
+        Me.Button77.Size = New System.Drawing.Size(94, 25)
+        Me.Button77.TabIndex = 14
+        Me.Button77.Text = "Aide"
+        '
+        'F_Setup
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(704, 502)
+        Me.Controls.Add(Me.SplitContainer02)
+        Me.HelpProvider01.SetHelpKeyword(Me, "Utilisation_du_logiciel/Configuration_du_logiciel.htm")
+        Me.HelpProvider01.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MinimumSize = New System.Drawing.Size(638, 454)
+        Me.Name = "F_Setup"
+        Me.Padding = New System.Windows.Forms.Padding(10)
+        Me.HelpProvider01.SetShowHelp(Me, True)
+        Me.ShowInTaskbar = False
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.TabPage06.ResumeLayout(False)
+        CType(Me.NumericUpDown81, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage13.ResumeLayout(False)
+        Me.TabPage13.PerformLayout()
+        CType(Me.NumericUpDown19, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage24.ResumeLayout(False)
+        Me.TabPage24.PerformLayout()
+        CType(Me.NumericUpDown28, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NumericUpDown30, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage40.ResumeLayout(False)
+        Me.GroupBox41.ResumeLayout(False)
+        Me.TabPage53.ResumeLayout(False)
+        Me.TabPage57.ResumeLayout(False)
+        Me.TabPage57.PerformLayout()
+        CType(Me.NumericUpDown59, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage64.ResumeLayout(False)
+        Me.SplitContainer02.Panel1.ResumeLayout(False)
+        Me.SplitContainer02.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer02, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer02.ResumeLayout(False)
+        Me.SplitContainer03.Panel1.ResumeLayout(False)
+        Me.SplitContainer03.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer03, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer03.ResumeLayout(False)
+        Me.TabControl05.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class

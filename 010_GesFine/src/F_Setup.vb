@@ -1,0 +1,152 @@
+Imports System.Resources
+Imports GesFineClass.ClassUtil
+Imports GesFineClass.ClassAction
+Imports GesFineClass.ClassFileDir
+Imports GesFineClass.ClassForm
+Imports GesFineClass.ClassList
+Imports GesFineClass.ClassLog
+Imports GesFineClass.ClassSql
+Imports GesFineClass.ClassTreeView
+Imports GesFineClass.ClassXml
+Imports GesFineBdd.BddCurrencyMod
+Imports GesFineBdd.BddMod
+Imports System.Data.SQLite
+
+''' <summary>Formulaire de configuration du logiciels</summary>
+<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class F_Setup
+    Inherits System.Windows.Forms.Form
+
+    'Requise par le Concepteur Windows Form
+    Private _components As System.ComponentModel.IContainer
+
+    Friend WithEvents TV_Setup As GesFineClass.BufferedTreeView
+    Friend WithEvents TC_Setup As System.Windows.Forms.TabControl
+    Friend WithEvents TP_Language As System.Windows.Forms.TabPage
+    Friend WithEvents L_Display As System.Windows.Forms.Label
+    Friend WithEvents L_FontDefault As System.Windows.Forms.Label
+    Friend WithEvents L_Font As System.Windows.Forms.Label
+    Friend WithEvents Btn_Font As System.Windows.Forms.Button
+    Friend WithEvents L_Language As System.Windows.Forms.Label
+    Friend WithEvents CB_Language As System.Windows.Forms.ComboBox
+    Friend WithEvents TP_Connection As System.Windows.Forms.TabPage
+    Friend WithEvents CB_ProxyDisplayPass As System.Windows.Forms.CheckBox
+    Friend WithEvents L_ProxyPass As System.Windows.Forms.Label
+    Friend WithEvents L_ProxyUser As System.Windows.Forms.Label
+    Friend WithEvents L_ProxyPort As System.Windows.Forms.Label
+    Friend WithEvents L_ProxyName As System.Windows.Forms.Label
+    Friend WithEvents NUD_ProxyPort As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TB_ProxyPass As System.Windows.Forms.TextBox
+    Friend WithEvents TB_ProxyUser As System.Windows.Forms.TextBox
+    Friend WithEvents CB_ProxyEnabled As System.Windows.Forms.CheckBox
+    Friend WithEvents TB_ProxyName As System.Windows.Forms.TextBox
+    Friend WithEvents TP_Backup As System.Windows.Forms.TabPage
+    Friend WithEvents TB_BackupCurrentDirectory As System.Windows.Forms.TextBox
+    Friend WithEvents L_BackupDeleteUnit As System.Windows.Forms.Label
+    Friend WithEvents L_BackupPeriodicUnit As System.Windows.Forms.Label
+    Friend WithEvents NUD_BackupPeriodic As System.Windows.Forms.NumericUpDown
+    Friend WithEvents CB_BackupDelete As System.Windows.Forms.CheckBox
+    Friend WithEvents NUD_BackupDelete As System.Windows.Forms.NumericUpDown
+    Friend WithEvents CB_BackupPeriodic As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_BackupOpening As System.Windows.Forms.CheckBox
+    Friend WithEvents L_BackupAutomaticDirectory As System.Windows.Forms.Label
+    Friend WithEvents L_BackupCurrentDirectory As System.Windows.Forms.Label
+    Friend WithEvents TB_BackupAutomaticDirectory As System.Windows.Forms.TextBox
+    Friend WithEvents B_BackupAutomaticDirectory As System.Windows.Forms.Button
+    Friend WithEvents L_BackupAutomatic As System.Windows.Forms.Label
+    Friend WithEvents B_BackupCurrentDirectory As System.Windows.Forms.Button
+    Friend WithEvents L_BackupCurrent As System.Windows.Forms.Label
+    Friend WithEvents TP_Security As System.Windows.Forms.TabPage
+    Friend WithEvents GB_SecuritySellOption As System.Windows.Forms.GroupBox
+    Friend WithEvents L_SecuritySellGroup As System.Windows.Forms.Label
+    Friend WithEvents L_SecuritySellKeep As System.Windows.Forms.Label
+    Friend WithEvents RB_SecuritySellGroup As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_SecuritySellKeep As System.Windows.Forms.RadioButton
+    Friend WithEvents L_SecuritySellOption As System.Windows.Forms.Label
+    Friend WithEvents L_SecurityAlert As System.Windows.Forms.Label
+    Friend WithEvents L_SecurityAlertDelete As System.Windows.Forms.Label
+    Friend WithEvents Btn_SecurityAlertDelete As System.Windows.Forms.Button
+    Friend WithEvents L_SecurityIndiceRefresh As System.Windows.Forms.Label
+    Friend WithEvents L_SecurityIndice As System.Windows.Forms.Label
+    Friend WithEvents Btn_SecurityIndiceRefresh As System.Windows.Forms.Button
+    Friend WithEvents TP_Price As System.Windows.Forms.TabPage
+    Friend WithEvents CB_LiveFrequency As System.Windows.Forms.ComboBox
+    Friend WithEvents L_LiveFrequency As System.Windows.Forms.Label
+    Friend WithEvents L_PriceLive As System.Windows.Forms.Label
+    Friend WithEvents TP_Advanced As System.Windows.Forms.TabPage
+    Friend WithEvents L_NbNumberMaxCurrency As System.Windows.Forms.Label
+    Friend WithEvents NUD_NbNumberMaxCurrency As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TB_ToolCalc As System.Windows.Forms.TextBox
+    Friend WithEvents L_ToolCalc As System.Windows.Forms.Label
+    Friend WithEvents L_ToolsName As System.Windows.Forms.Label
+    Friend WithEvents L_Precision As System.Windows.Forms.Label
+    Friend WithEvents TP_Maintenance As System.Windows.Forms.TabPage
+    Friend WithEvents L_Log As System.Windows.Forms.Label
+    Friend WithEvents CB_EnablePerfoNextSession As System.Windows.Forms.CheckBox
+    Friend WithEvents L_Update As System.Windows.Forms.Label
+    Friend WithEvents CB_UpdateGesFineAtStartUp As System.Windows.Forms.CheckBox
+    Friend WithEvents L_Check As System.Windows.Forms.Label
+    Friend WithEvents Btn_Check As System.Windows.Forms.Button
+    Friend WithEvents Btn_Compact As System.Windows.Forms.Button
+    Friend WithEvents L_ResetBdd As System.Windows.Forms.Label
+    Friend WithEvents Btn_ResetBdd As System.Windows.Forms.Button
+    Friend WithEvents L_Compact As System.Windows.Forms.Label
+    Friend WithEvents L_Maintenance As System.Windows.Forms.Label
+    Friend WithEvents OK As System.Windows.Forms.Button
+    Friend WithEvents Cancel As System.Windows.Forms.Button
+    Friend WithEvents CB_ResetDisplay As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_ResetColor As System.Windows.Forms.CheckBox
+    Friend WithEvents L_RowHeight As System.Windows.Forms.Label
+    Friend WithEvents NUD_RowHeight As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_PriceControl As System.Windows.Forms.Label
+    Friend WithEvents L_PriceControlRun As System.Windows.Forms.Label
+    Friend WithEvents Btn_PriceControlRun As System.Windows.Forms.Button
+    Friend WithEvents CB_ProxyGetSystem As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_DisplayFullScreen As System.Windows.Forms.CheckBox
+    Friend WithEvents L_Printer As System.Windows.Forms.Label
+    Friend WithEvents CB_SetWindowsDefaultPrinterToPrint As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_DisablePerfoDB As System.Windows.Forms.CheckBox
+
+    Private _previousTabIndex As Integer
+    Private _currentTabIndex As Integer
+    ''' <summary>
+    ''' This is kept separately from _backupConnectionId, so the two connection ids can differ.
+    ''' </summary>
+    Private _connectionId As GesFineBdd.BddMod.ConnectionIdType
+    Private _backupConnectionId As GesFineBdd.BddMod.ConnectionIdType
+    ''' <summary>
+    ''' This starts False on each new instance.
+    ''' </summary>
+    Private _fontChanged As Boolean = False
+    ''' <summary>
+    ''' This stays IntPtr.Zero until the caller sets it.
+    ''' </summary>
+    Public oHandleParent As IntPtr
+
+    ''' <summary>
+    ''' InitializeComponent creates every control field declared above. Until it returns those
+    ''' fields are Nothing, so any code that touches them has to come after this call.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form remplace la méthode Dispose pour nettoyer la liste des composants.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The Finally block makes the base Dispose run even if disposing the components throws, so
+        ' the form's own resources are still released.
+        Try
+            ' When disposing is False the call comes from the finalizer, and managed objects such
+            ' as the component container must not be touched. _components stays Nothing unless
+            ' something was added to it.
+            If disposing AndAlso _components IsNot Nothing Then
+                _components.Dispose()
+            End If
+        Finally
+            ' This must run last, after the form's own members are released.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+End Class

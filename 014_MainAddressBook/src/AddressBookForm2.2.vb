@@ -1,0 +1,617 @@
+Partial Public Class AddressBookForm2
+    Inherits System.Windows.Forms.Form
+
+    <DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me._components = New System.ComponentModel.Container()
+        Me.HelpProvider = New System.Windows.Forms.HelpProvider()
+        Me.DataGridView = New System.Windows.Forms.DataGridView()
+        Me.CheckBoxColumn = New System.Windows.Forms.DataGridViewCheckBoxColumn()
+        Me.ImageColumn = New System.Windows.Forms.DataGridViewImageColumn()
+        Me.TextBoxColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn5 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn6 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn7 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn8 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn9 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn10 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn11 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn12 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.TextBoxColumn13 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.ContextMenuStrip = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem13 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripMenuItem11 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStrip = New System.Windows.Forms.ToolStrip()
+        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripButton3 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripButton5 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripButton4 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripDropDownButton1 = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripLabel = New System.Windows.Forms.ToolStripLabel()
+        Me.ToolStripDropDownButton2 = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem15 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem16 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem17 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripTextBox = New System.Windows.Forms.ToolStripTextBox()
+        Me.SplitContainer = New System.Windows.Forms.SplitContainer()
+        Me.ComboBox5 = New System.Windows.Forms.ComboBox()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.ComboBox4 = New System.Windows.Forms.ComboBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.ComboBox3 = New System.Windows.Forms.ComboBox()
+        Me.DateTimePicker = New System.Windows.Forms.DateTimePicker()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.ComboBox2 = New System.Windows.Forms.ComboBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.TextBox = New System.Windows.Forms.TextBox()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        CType(Me.DataGridView, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.ContextMenuStrip.SuspendLayout()
+        Me.ToolStrip.SuspendLayout()
+        CType(Me.SplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer.Panel1.SuspendLayout()
+        Me.SplitContainer.Panel2.SuspendLayout()
+        Me.SplitContainer.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'HelpProvider
+        '
+        Me.HelpProvider.HelpNamespace = System.String.Empty
+        '
+        'DataGridView
+        '
+        Me.DataGridView.AllowUserToAddRows = False
+        Me.DataGridView.AllowUserToDeleteRows = False
+        Me.DataGridView.AllowUserToOrderColumns = True
+        Me.DataGridView.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.DataGridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.CheckBoxColumn, Me.ImageColumn, Me.TextBoxColumn1, Me.TextBoxColumn2, Me.TextBoxColumn3, Me.TextBoxColumn4, Me.TextBoxColumn5, Me.TextBoxColumn6, Me.TextBoxColumn7, Me.TextBoxColumn8, Me.TextBoxColumn9, Me.TextBoxColumn10, Me.TextBoxColumn11, Me.TextBoxColumn12, Me.TextBoxColumn13})
+        Me.DataGridView.ContextMenuStrip = Me.ContextMenuStrip
+        Me.DataGridView.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DataGridView.Location = New System.Drawing.Point(0, 0)
+        Me.DataGridView.Name = "GW"
+        Me.DataGridView.RowHeadersWidth = 21
+        Me.DataGridView.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.DataGridView.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridView.Size = New System.Drawing.Size(861, 433)
+        Me.DataGridView.TabIndex = 4
+        Me.DataGridView.VirtualMode = True
+        '
+        'CheckBoxColumn
+        '
+        Me.CheckBoxColumn.HeaderText = ""
+        Me.CheckBoxColumn.Name = ""
+        Me.CheckBoxColumn.Width = 21
+        '
+        'ImageColumn
+        '
+        Me.ImageColumn.HeaderText = "photo"
+        Me.ImageColumn.Name = "photo"
+        Me.ImageColumn.ReadOnly = True
+        Me.ImageColumn.Width = 19
+        '
+        'TextBoxColumn1
+        '
+        Me.TextBoxColumn1.HeaderText = "n"
+        Me.TextBoxColumn1.Name = "n"
+        Me.TextBoxColumn1.ReadOnly = True
+        Me.TextBoxColumn1.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.TextBoxColumn1.Width = 160
+        '
+        'TextBoxColumn2
+        '
+        Me.TextBoxColumn2.HeaderText = "prenom"
+        Me.TextBoxColumn2.Name = "prenom"
+        Me.TextBoxColumn2.ReadOnly = True
+        Me.TextBoxColumn2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.TextBoxColumn2.Width = 120
+        '
+        'TextBoxColumn3
+        '
+        Me.TextBoxColumn3.HeaderText = "nom"
+        Me.TextBoxColumn3.Name = "nom"
+        Me.TextBoxColumn3.ReadOnly = True
+        Me.TextBoxColumn3.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.TextBoxColumn3.Width = 140
+        '
+        'TextBoxColumn4
+        '
+        Me.TextBoxColumn4.HeaderText = "societe"
+        Me.TextBoxColumn4.Name = "societe"
+        Me.TextBoxColumn4.ReadOnly = True
+        Me.TextBoxColumn4.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.TextBoxColumn4.Width = 80
+        '
+        'TextBoxColumn5
+        '
+        Me.TextBoxColumn5.HeaderText = "eMail"
+        Me.TextBoxColumn5.Name = "eMail"
+        Me.TextBoxColumn5.ReadOnly = True
+        Me.TextBoxColumn5.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.TextBoxColumn5.Width = 120
+        '
+        'TextBoxColumn6
+        '
+        Me.TextBoxColumn6.HeaderText = "adresses"
+        Me.TextBoxColumn6.Name = "adresses"
+        Me.TextBoxColumn6.ReadOnly = True
+        Me.TextBoxColumn6.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.TextBoxColumn6.Width = 120
+        '
+        'TextBoxColumn7
+        '
+        Me.TextBoxColumn7.HeaderText = "tags"
+        Me.TextBoxColumn7.Name = "tags"
+        Me.TextBoxColumn7.ReadOnly = True
+        Me.TextBoxColumn7.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.TextBoxColumn7.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'TextBoxColumn8
+        '
+        Me.TextBoxColumn8.HeaderText = "tel"
+        Me.TextBoxColumn8.Name = "tel"
+        Me.TextBoxColumn8.ReadOnly = True
+        Me.TextBoxColumn8.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.TextBoxColumn8.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'TextBoxColumn9
+        '
+        Me.TextBoxColumn9.HeaderText = "portable"
+        Me.TextBoxColumn9.Name = "portable"
+        Me.TextBoxColumn9.ReadOnly = True
+        Me.TextBoxColumn9.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.TextBoxColumn9.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'TextBoxColumn10
+        '
+        Me.TextBoxColumn10.HeaderText = "fax"
+        Me.TextBoxColumn10.Name = "fax"
+        Me.TextBoxColumn10.ReadOnly = True
+        Me.TextBoxColumn10.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.TextBoxColumn10.Width = 160
+        '
+        'TextBoxColumn11
+        '
+        Me.TextBoxColumn11.HeaderText = "anniv"
+        Me.TextBoxColumn11.Name = "anniv"
+        Me.TextBoxColumn11.ReadOnly = True
+        Me.TextBoxColumn11.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.TextBoxColumn11.Width = 60
+        '
+        'TextBoxColumn12
+        '
+        Me.TextBoxColumn12.HeaderText = "industry"
+        Me.TextBoxColumn12.Name = "industry"
+        Me.TextBoxColumn12.ReadOnly = True
+        Me.TextBoxColumn12.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.TextBoxColumn12.Width = 80
+        '
+        'TextBoxColumn13
+        '
+        Me.TextBoxColumn13.HeaderText = "classification"
+        Me.TextBoxColumn13.Name = "classification"
+        Me.TextBoxColumn13.ReadOnly = True
+        Me.TextBoxColumn13.Visible = False
+        '
+        'ContextMenuStrip
+        '
+        Me.ContextMenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem3, Me.ToolStripMenuItem4, Me.ToolStripMenuItem13, Me.ToolStripMenuItem5, Me.ToolStripMenuItem12, Me.ToolStripSeparator2, Me.ToolStripMenuItem7, Me.ToolStripMenuItem8, Me.ToolStripSeparator3, Me.ToolStripMenuItem11, Me.ToolStripSeparator4, Me.ToolStripMenuItem6, Me.ToolStripMenuItem10, Me.ToolStripMenuItem9})
+        Me.ContextMenuStrip.Name = "cmsListe"
+        Me.ContextMenuStrip.Size = New System.Drawing.Size(380, 264)
+        '
+        'ToolStripMenuItem3
+        '
+        Me.ToolStripMenuItem3.Name = "editerFiche"
+        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem3.Text = "Editer la fiche"
+        '
+        'ToolStripMenuItem4
+        '
+        Me.ToolStripMenuItem4.Name = "supprimerFiches"
+        Me.ToolStripMenuItem4.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem4.Text = "Supprimer la (les) fiche(s)"
+        '
+        'ToolStripMenuItem13
+        '
+        Me.ToolStripMenuItem13.Name = "imprimer"
+        Me.ToolStripMenuItem13.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem13.Text = "Imprimer la (les) fiche(s)"
+        '
+        'ToolStripMenuItem5
+        '
+        Me.ToolStripMenuItem5.Name = "envoiPdf"
+        Me.ToolStripMenuItem5.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem5.Text = "Envoyer au format PDF"
+        '
+        'ToolStripMenuItem12
+        '
+        Me.ToolStripMenuItem12.Name = "sonerie"
+        Me.ToolStripMenuItem12.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem12.Text = "Programmer une sonnerie"
+        '
+        'ToolStripSeparator2
+        '
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator2.Size = New System.Drawing.Size(376, 6)
+        '
+        'ToolStripMenuItem7
+        '
+        Me.ToolStripMenuItem7.Name = "ctrsBL"
+        Me.ToolStripMenuItem7.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem7.Text = "Contrôle BL"
+        '
+        'ToolStripMenuItem8
+        '
+        Me.ToolStripMenuItem8.Name = "ctrsTarif"
+        Me.ToolStripMenuItem8.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem8.Text = "Contrôle tarif"
+        '
+        'ToolStripSeparator3
+        '
+        Me.ToolStripSeparator3.Name = "ToolStripSeparator7"
+        Me.ToolStripSeparator3.Size = New System.Drawing.Size(376, 6)
+        '
+        'ToolStripMenuItem11
+        '
+        Me.ToolStripMenuItem11.Name = "cacherCol"
+        Me.ToolStripMenuItem11.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem11.Text = "Cacher cette colonne"
+        '
+        'ToolStripSeparator4
+        '
+        Me.ToolStripSeparator4.Name = "ToolStripSeparator9"
+        Me.ToolStripSeparator4.Size = New System.Drawing.Size(376, 6)
+        '
+        'ToolStripMenuItem6
+        '
+        Me.ToolStripMenuItem6.Name = "initialColonne"
+        Me.ToolStripMenuItem6.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem6.Text = "Initialiser les colonnes"
+        '
+        'ToolStripMenuItem10
+        '
+        Me.ToolStripMenuItem10.Name = "cacheRubuLocalis"
+        Me.ToolStripMenuItem10.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem10.Text = "Cacher RubuLocalis"
+        '
+        'ToolStripMenuItem9
+        '
+        Me.ToolStripMenuItem9.Name = "rejoinRubuLocalis"
+        Me.ToolStripMenuItem9.Size = New System.Drawing.Size(379, 22)
+        Me.ToolStripMenuItem9.Text = "Rejoindre RubuLocalis"
+        '
+        'ToolStrip
+        '
+        Me.ToolStrip.AutoSize = False
+        Me.ToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton2, Me.ToolStripButton3, Me.ToolStripSeparator1, Me.ToolStripButton5, Me.ToolStripButton4, Me.ToolStripButton1, Me.ToolStripDropDownButton1, Me.ToolStripLabel, Me.ToolStripDropDownButton2})
+        Me.ToolStrip.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip.Name = "TS_AdBM"
+        Me.ToolStrip.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.ToolStrip.Size = New System.Drawing.Size(861, 25)
+        Me.ToolStrip.TabIndex = 5
+        '
+        'ToolStripButton2
+        '
+        Me.ToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton2.Name = "PS_Sauver"
+        Me.ToolStripButton2.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton3
+        '
+        Me.ToolStripButton3.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton3.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton3.Name = "PS_SearchFab"
+        Me.ToolStripButton3.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Margin = New System.Windows.Forms.Padding(5, 0, 5, 0)
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator5"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 25)
+        '
+        'ToolStripButton5
+        '
+        Me.ToolStripButton5.CheckOnClick = True
+        Me.ToolStripButton5.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton5.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton5.Name = "B_reseau"
+        Me.ToolStripButton5.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton4
+        '
+        Me.ToolStripButton4.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton4.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton4.Name = "B_Imprimer"
+        Me.ToolStripButton4.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton1
+        '
+        Me.ToolStripButton1.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton1.Name = "B_annuRech"
+        Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripDropDownButton1
+        '
+        Me.ToolStripDropDownButton1.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolStripDropDownButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripDropDownButton1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripMenuItem2})
+        Me.ToolStripDropDownButton1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripDropDownButton1.Name = "B_meilleures"
+        Me.ToolStripDropDownButton1.Size = New System.Drawing.Size(13, 22)
+        '
+        'ToolStripMenuItem1
+        '
+        Me.ToolStripMenuItem1.Name = "B_M_MajMeilleures"
+        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(257, 22)
+        Me.ToolStripMenuItem1.Text = "Mettre à jour les meilleures maintenant"
+        '
+        'ToolStripMenuItem2
+        '
+        Me.ToolStripMenuItem2.Name = "B_aff_mm_menu"
+        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(257, 22)
+        Me.ToolStripMenuItem2.Text = "(placeholder)"
+        '
+        'ToolStripLabel
+        '
+        Me.ToolStripLabel.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
+        Me.ToolStripLabel.Name = "B_M_access"
+        Me.ToolStripLabel.Size = New System.Drawing.Size(33, 22)
+        Me.ToolStripLabel.Text = "Accès"
+        '
+        'ToolStripDropDownButton2
+        '
+        Me.ToolStripDropDownButton2.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolStripDropDownButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripDropDownButton2.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem14, Me.ToolStripMenuItem15, Me.ToolStripMenuItem16, Me.ToolStripMenuItem17, Me.ToolStripTextBox})
+        Me.ToolStripDropDownButton2.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripDropDownButton2.Margin = New System.Windows.Forms.Padding(0, 1, 5, 2)
+        Me.ToolStripDropDownButton2.Name = "B_SL"
+        Me.ToolStripDropDownButton2.Size = New System.Drawing.Size(13, 22)
+        '
+        'ToolStripMenuItem14
+        '
+        Me.ToolStripMenuItem14.Name = "B_SL_all"
+        Me.ToolStripMenuItem14.Size = New System.Drawing.Size(220, 22)
+        Me.ToolStripMenuItem14.Text = "« All Contacts »"
+        '
+        'ToolStripMenuItem15
+        '
+        Me.ToolStripMenuItem15.Name = "B_SL_droit"
+        Me.ToolStripMenuItem15.Size = New System.Drawing.Size(220, 22)
+        Me.ToolStripMenuItem15.Text = "Direct Link"
+        '
+        'ToolStripMenuItem16
+        '
+        Me.ToolStripMenuItem16.Name = "B_SL_echappe"
+        Me.ToolStripMenuItem16.Size = New System.Drawing.Size(220, 22)
+        Me.ToolStripMenuItem16.Text = "Escaping Link"
+        '
+        'ToolStripMenuItem17
+        '
+        Me.ToolStripMenuItem17.Name = "B_SL_unique"
+        Me.ToolStripMenuItem17.Size = New System.Drawing.Size(220, 22)
+        Me.ToolStripMenuItem17.Text = "Unique Link"
+        '
+        'ToolStripTextBox
+        '
+        Me.ToolStripTextBox.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.ToolStripTextBox.Name = "B_GoCtec_ctrl"
+        Me.ToolStripTextBox.Size = New System.Drawing.Size(160, 16)
+        '
+        'SplitContainer
+        '
+        Me.SplitContainer.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer.IsSplitterFixed = True
+        Me.SplitContainer.Location = New System.Drawing.Point(0, 25)
+        Me.SplitContainer.Name = "T1"
+        Me.SplitContainer.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer.Panel1
+        '
+        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox5)
+        Me.SplitContainer.Panel1.Controls.Add(Me.Label7)
+        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox4)
+        Me.SplitContainer.Panel1.Controls.Add(Me.Label6)
+        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox3)
+        Me.SplitContainer.Panel1.Controls.Add(Me.DateTimePicker)
+        Me.SplitContainer.Panel1.Controls.Add(Me.Label5)
+        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox2)
+        Me.SplitContainer.Panel1.Controls.Add(Me.Label4)
+        Me.SplitContainer.Panel1.Controls.Add(Me.TextBox)
+        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox1)
+        Me.SplitContainer.Panel1.Controls.Add(Me.Label1)
+        Me.SplitContainer.Panel1.Controls.Add(Me.Label2)
+        Me.SplitContainer.Panel1.Controls.Add(Me.Label3)
+        '
+        'SplitContainer.Panel2
+        '
+        Me.SplitContainer.Panel2.Controls.Add(Me.DataGridView)
+        Me.SplitContainer.Size = New System.Drawing.Size(861, 530)
+        Me.SplitContainer.SplitterDistance = 93
+        Me.SplitContainer.TabIndex = 6
+        Me.SplitContainer.TabStop = False
+        '
+        'ComboBox5
+        '
+        Me.ComboBox5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox5.FormattingEnabled = True
+        Me.ComboBox5.Location = New System.Drawing.Point(366, 23)
+        Me.ComboBox5.MaxDropDownItems = 30
+        Me.ComboBox5.Name = "B_visibiliteSousGroupe"
+        Me.ComboBox5.Size = New System.Drawing.Size(120, 21)
+        Me.ComboBox5.TabIndex = 7
+        '
+        'Label7
+        '
+        Me.Label7.AutoEllipsis = True
+        Me.Label7.Location = New System.Drawing.Point(260, 23)
+        Me.Label7.Name = "B_lbl_visibiliteSous"
+        Me.Label7.Size = New System.Drawing.Size(104, 20)
+        Me.Label7.TabIndex = 6
+        Me.Label7.Text = "Visibilité Sous-Group"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ComboBox4
+        '
+        Me.ComboBox4.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox4.FormattingEnabled = True
+        Me.ComboBox4.Location = New System.Drawing.Point(366, 47)
+        Me.ComboBox4.MaxDropDownItems = 30
+        Me.ComboBox4.Name = "B_triSousGroupes"
+        Me.ComboBox4.Size = New System.Drawing.Size(120, 21)
+        Me.ComboBox4.TabIndex = 9
+        '
+        'Label6
+        '
+        Me.Label6.AutoEllipsis = True
+        Me.Label6.Location = New System.Drawing.Point(260, 47)
+        Me.Label6.Name = "B_lbl_triSousGroupe"
+        Me.Label6.Size = New System.Drawing.Size(104, 20)
+        Me.Label6.TabIndex = 8
+        Me.Label6.Text = "Tri Sous-groupe"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ComboBox3
+        '
+        Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox3.FormattingEnabled = True
+        Me.ComboBox3.Location = New System.Drawing.Point(600, 47)
+        Me.ComboBox3.Name = "B_triGroupes"
+        Me.ComboBox3.Size = New System.Drawing.Size(120, 21)
+        Me.ComboBox3.TabIndex = 13
+        '
+        'DateTimePicker
+        '
+        Me.DateTimePicker.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.DateTimePicker.Location = New System.Drawing.Point(720, 47)
+        Me.DateTimePicker.Name = "PS_DernModif"
+        Me.DateTimePicker.Size = New System.Drawing.Size(100, 20)
+        Me.DateTimePicker.TabIndex = 14
+        '
+        'Label5
+        '
+        Me.Label5.AutoEllipsis = True
+        Me.Label5.Location = New System.Drawing.Point(494, 47)
+        Me.Label5.Name = "B_lblModif"
+        Me.Label5.Size = New System.Drawing.Size(104, 20)
+        Me.Label5.TabIndex = 12
+        Me.Label5.Text = "Dern. Modif"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ComboBox2
+        '
+        Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox2.FormattingEnabled = True
+        Me.ComboBox2.Location = New System.Drawing.Point(600, 23)
+        Me.ComboBox2.Name = "B_VisibiliteGroupe"
+        Me.ComboBox2.Size = New System.Drawing.Size(120, 21)
+        Me.ComboBox2.TabIndex = 11
+        '
+        'Label4
+        '
+        Me.Label4.AutoEllipsis = True
+        Me.Label4.Location = New System.Drawing.Point(494, 23)
+        Me.Label4.Name = "B_lblModes"
+        Me.Label4.Size = New System.Drawing.Size(104, 20)
+        Me.Label4.TabIndex = 10
+        Me.Label4.Text = "Visibilité groupe"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox
+        '
+        Me.TextBox.Location = New System.Drawing.Point(129, 23)
+        Me.TextBox.MaxLength = 30
+        Me.TextBox.Name = "PS_RechFab"
+        Me.TextBox.Size = New System.Drawing.Size(120, 20)
+        Me.TextBox.TabIndex = 3
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.FormattingEnabled = True
+        Me.ComboBox1.Location = New System.Drawing.Point(129, 47)
+        Me.ComboBox1.Name = "B_visibiliteTag"
+        Me.ComboBox1.Size = New System.Drawing.Size(120, 21)
+        Me.ComboBox1.TabIndex = 5
+        '
+        'Label1
+        '
+        Me.Label1.AutoEllipsis = True
+        Me.Label1.Location = New System.Drawing.Point(3, 47)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(125, 20)
+        Me.Label1.TabIndex = 4
+        Me.Label1.Text = "Visibilité des tags"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label2
+        '
+        Me.Label2.AutoEllipsis = True
+        Me.Label2.Location = New System.Drawing.Point(3, 23)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(125, 20)
+        Me.Label2.TabIndex = 2
+        Me.Label2.Text = "Recherche fiche contact"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(3, 3)
+        Me.Label3.Name = "Label7"
+        Me.Label3.Size = New System.Drawing.Size(41, 13)
+        Me.Label3.TabIndex = 1
+        Me.Label3.Text = "Label7"
+        '
+        'AddressBookForm2
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(861, 555)
+        Me.Controls.Add(Me.SplitContainer)
+        Me.Controls.Add(Me.ToolStrip)
+        Me.HelpProvider.SetHelpKeyword(Me, "cAdBM.htm")
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.Name = "F_AdBM"
+        Me.HelpProvider.SetShowHelp(Me, True)
+        CType(Me.DataGridView, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ContextMenuStrip.ResumeLayout(False)
+        Me.ToolStrip.ResumeLayout(False)
+        Me.ToolStrip.PerformLayout()
+        Me.SplitContainer.Panel1.ResumeLayout(False)
+        Me.SplitContainer.Panel1.PerformLayout()
+        Me.SplitContainer.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class

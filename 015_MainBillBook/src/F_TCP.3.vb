@@ -1,0 +1,264 @@
+Imports GesFineBdd
+Imports GesFineBdd.BddMod
+
+Partial Public Class F_TCP
+    Inherits Form
+
+    ''' <summary>
+    ''' Attaches every control handler in a single pass. Each AddHandler adds another subscription,
+    ''' so calling this twice before the form is created makes each handler run twice per event.
+    ''' Once the form is created, the guard makes any later call do nothing.
+    ''' </summary>
+    Private Sub BindEvents()
+        Try
+            ' Handlers must be attached before the form is created so that Load and Shown are
+            ' caught the first time they fire.
+            If Not Me.Created Then
+                AddHandler Me.Load, AddressOf HandleFormLoad
+                AddHandler Me.Shown, AddressOf HandleActivated
+                AddHandler Me.Resize, AddressOf HandleResize
+
+                AddHandler Me.FormClosing, AddressOf HandleFormClosing
+                AddHandler Me.FormClosed, AddressOf HandleFormClosed
+
+                AddHandler ValidateButton.Click, AddressOf SaveTransaction
+                AddHandler Button8.Click, AddressOf HandleCloseClick
+
+                AddHandler ExpandTreeCheckBox.CheckedChanged, AddressOf OnExpandTreeChecked
+                AddHandler AllTreeCheckBox.CheckedChanged, AddressOf OnAllTreeChecked
+                AddHandler ComboBox5.SelectedIndexChanged, AddressOf OnDisplayRefresh
+                AddHandler CheckBox2.CheckedChanged, AddressOf OnPartySelected
+
+                AddHandler ComboBox5.KeyDown, AddressOf OnComboKeyDown
+                AddHandler ComboBox2.SelectedIndexChanged, AddressOf OnTreeRefresh
+                AddHandler ComboBox2.KeyDown, AddressOf OnComboKeyPress
+                AddHandler ComboBox1.SelectedIndexChanged, AddressOf OnSelectThirdParty
+                AddHandler ComboBox1.KeyDown, AddressOf OnComboKeyDownTab
+
+                AddHandler ComboBox4.KeyDown, AddressOf OnNumberKeyDown
+                AddHandler ComboBox4.SelectedIndexChanged, AddressOf OnDateRangeChanged
+
+                AddHandler DateTimePicker2.KeyPress, AddressOf OnTextKeyPress
+                AddHandler DateTimePicker2.ValueChanged, AddressOf OnDateBeginChanged
+                AddHandler DateTimePicker1.KeyPress, AddressOf OnNumberKeyPress
+                AddHandler DateTimePicker1.ValueChanged, AddressOf OnDateEndChanged
+
+                AddHandler OccurrenceNumericUpDown.ValueChanged, AddressOf OnOccurrenceCountChanged
+                AddHandler OccurrenceNumericUpDown.KeyDown, AddressOf OnOccurrenceKeyDown
+                AddHandler OccurrenceNumericUpDown.Enter, AddressOf OnCountEnter
+
+                AddHandler NumericUpDown1.ValueChanged, AddressOf OnAmountFormat
+                AddHandler NumericUpDown1.KeyPress, AddressOf OnAmountKeyPress
+                AddHandler NumericUpDown1.KeyDown, AddressOf OnAmountKeyDown
+                AddHandler NumericUpDown1.Enter, AddressOf OnAccountEnter
+
+                AddHandler GetMaturityAmountButton.Click, AddressOf OpenTcpEditor
+
+                AddHandler ComboBox3.SelectedValueChanged, AddressOf LoadLastCategory
+                AddHandler ComboBox3.KeyDown, AddressOf HandleEnterOrTabKey
+                AddHandler ComboBox3.KeyPress, AddressOf CloseDropDownOnKeyPress
+
+                AddHandler Button4.Click, AddressOf SelectAddressFromPlugin
+                AddHandler EditAddressButton.Click, AddressOf EditAddressDetails
+                AddHandler GetAddDeleteButton.Click, AddressOf ResetThirdPartyAddress
+                AddHandler Button6.Click, AddressOf OnBrowseDocumentClick
+                AddHandler Button5.Click, AddressOf OnClearLinkClick
+                AddHandler Button7.Click, AddressOf OnOpenLinkClick
+                AddHandler Button2.Click, AddressOf OnAddEventClick
+                AddHandler Button1.Click, AddressOf OnDeleteEventClick
+                AddHandler Button3.Click, AddressOf OpenTransactionForm
+                AddHandler ReloadCategoriesButton.Click, AddressOf ConfirmReloadCategories
+
+
+                AddHandler CategoryTreeView.KeyPress, AddressOf FocusCategoryControl
+                AddHandler CategoryTreeView.AfterSelect, AddressOf OnCategoryAfterSelect
+                AddHandler CategoryTreeView.DoubleClick, AddressOf RemoveSelectedCategory
+                AddHandler CategoryTreeView.NodeMouseClick, AddressOf SelectNodeOnRightClick
+                AddHandler CategoryTreeView.MouseMove, AddressOf KeepTreeFocused
+
+                AddHandler ToolStrip1.MouseHover, AddressOf FocusFirstCategory
+
+                AddHandler ToolStripButton3.Click, AddressOf AddCategoryClick
+
+                AddHandler AddSubCategoryToolStripButton.Click, AddressOf AddSubCategoryClick
+                AddHandler EditCategoryToolStripButton.Click, AddressOf EditCategoryClick
+
+                AddHandler ToolStripButton7.Click, AddressOf MoveCategoryUpClick
+                AddHandler ToolStripButton6.Click, AddressOf MoveCategoryDownClick
+                AddHandler ToolStripButton2.Click, AddressOf CollapseTreeClick
+                AddHandler ToolStripButton1.Click, AddressOf ExpandTreeClick
+
+                AddHandler ToolStripMenuItem1.Click, AddressOf EditCategoryMenuClick
+                AddHandler ToolStripMenuItem2.Click, AddressOf CollapseTreeMenuClick
+
+                AddHandler ToolStripMenuItem3.Click, AddressOf ExpandTreeMenuClick
+                AddHandler MoveFirstToolStripMenuItem.Click, AddressOf MoveCategoryFirstClick
+                AddHandler ToolStripMenuItem5.Click, AddressOf MoveCategoryUpMenuClick
+                AddHandler ToolStripMenuItem6.Click, AddressOf MoveCategoryDownMenuClick
+
+                AddHandler MoveLastToolStripMenuItem.Click, AddressOf MoveCategoryLastClick
+                AddHandler PluginToolStripMenuItem.Click, AddressOf OpenPluginFormClick
+
+                AddHandler AddCategoryToolStripMenuItem.Click, AddressOf AddCategoryMenuClick
+                AddHandler ToolStripMenuItem9.Click, AddressOf AddSubCategoryMenuClick
+                AddHandler ToolStripMenuItem10.Click, AddressOf DeleteCategoryClick
+                AddHandler ToolStripMenuItem11.Click, AddressOf MergeCategoryClick
+
+
+                AddHandler BufferedTreeView2.KeyPress, AddressOf TabOnEnterKey
+                AddHandler BufferedTreeView2.AfterCheck, AddressOf OnMarkerAfterCheck
+                AddHandler BufferedTreeView2.AfterSelect, AddressOf ShowMarkerColor
+                AddHandler BufferedTreeView2.NodeMouseDoubleClick, AddressOf ToggleMarkerCheckOnClick
+                AddHandler BufferedTreeView2.NodeMouseClick, AddressOf SelectMarkerNodeOnRightClick
+
+                AddHandler ToolStrip2.MouseHover, AddressOf FocusMarkerTree
+
+                AddHandler ToolStripButton8.Click, AddressOf AddMarkerClick
+                AddHandler ToolStripButton9.Click, AddressOf ModifyMarkerClick
+                AddHandler ToolStripMenuItem12.Click, AddressOf ModifyMarkerMenuClick
+                AddHandler ToolStripMenuItem13.Click, AddressOf AddMarkerMenuClick
+                AddHandler ToolStripMenuItem14.Click, AddressOf DeleteMarkerClick
+                AddHandler MergeMarkerToolStripMenuItem.Click, AddressOf MergeMarkerClick
+
+
+            End If
+        Catch ex As Exception
+            ' A failure part-way through leaves the handlers attached before it still in place.
+            ' Nothing is rolled back. The message and stack trace are shown, and then the form
+            ' carries on.
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, StringTable.Lookup(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Applies localized texts to the form passed in as target. The tooltips go through this
+    ''' instance's _toolTip, not one belonging to target. Returns True only if every assignment
+    ''' succeeds. Any exception leaves the earlier captions applied and returns False, and the error
+    ''' itself is discarded.
+    ''' </summary>
+    Private Function RefreshCaptions(ByVal target As F_TCP, ByVal alternate As Boolean) As Boolean
+        Try
+            ' The title, both action buttons and Label17 depend on the form type. Every caption
+            ' after the Select is the same for all types.
+            Select Case target.eFormType
+                ' Creating and modifying an entry share one set of captions.
+                Case FormType.CREATION, FormType.MODIFICATION
+                    target.Text = oRM.GetString(StringTable.Lookup(-1841024288))
+
+
+                    ' The same looked-up prefix comes before both button texts in every branch. It
+                    ' is added as is, not passed through oRM.GetString.
+                    target.ValidateButton.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024499))
+                    target.Button8.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024486))
+                    target.Label17.Text = oRM.GetString(StringTable.Lookup(-1841024467))
+                Case FormType.DUPLICATION
+                    ' When duplicating, alternate only chooses between two window titles. The
+                    ' buttons and Label17 do not depend on it.
+                    If Not alternate Then
+                        target.Text = oRM.GetString(StringTable.Lookup(-1841024432))
+                    Else
+                        target.Text = oRM.GetString(StringTable.Lookup(-1841024392))
+                    End If
+
+                    target.ValidateButton.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024598))
+                    target.Button8.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024579))
+                    ' Label17 is cleared while duplicating so that text left from a creation or
+                    ' modification caption does not carry over.
+                    target.Label17.Text = String.Empty
+            End Select
+
+            ' ToUpper uses the current culture's casing rules, so the result depends on the UI
+            ' culture in effect.
+            target.ExpandTreeCheckBox.Text = oRM.GetString(StringTable.Lookup(-1841033979)).ToUpper
+            target.AllTreeCheckBox.Text = oRM.GetString(StringTable.Lookup(-1841033750)).ToUpper
+            target.Label13.Text = oRM.GetString(StringTable.Lookup(-1841024560))
+
+
+            target.Label3.Text = oRM.GetString(StringTable.Lookup(-1841032906))
+            target.Label12.Text = oRM.GetString(StringTable.Lookup(-1841032710))
+            target.CheckBox1.Text = oRM.GetString(StringTable.Lookup(-1841024534))
+            target.GetDateLabel.Text = oRM.GetString(StringTable.Lookup(-1841024746))
+            target.Label10.Text = oRM.GetString(StringTable.Lookup(-1841033725))
+
+            target.Label6.Text = oRM.GetString(StringTable.Lookup(-1841024730))
+
+            target.Label9.Text = oRM.GetString(StringTable.Lookup(-1841032852))
+            target.Label11.Text = oRM.GetString(StringTable.Lookup(-1841033633))
+
+            target.Label8.Text = oRM.GetString(StringTable.Lookup(-1841024690))
+            target.Label5.Text = oRM.GetString(StringTable.Lookup(-1841033595))
+
+            target.HeaderLabel1.Text = oRM.GetString(StringTable.Lookup(-1841033531))
+            target.Label7.Text = oRM.GetString(StringTable.Lookup(-1841033568))
+            target.HeaderLabel2.Text = oRM.GetString(StringTable.Lookup(-1841033606))
+
+            target.ToolStripButton3.Text = oRM.GetString(StringTable.Lookup(-1841024653))
+
+
+            target.AddSubCategoryToolStripButton.Text = oRM.GetString(StringTable.Lookup(-1841024892))
+            target.EditCategoryToolStripButton.Text = oRM.GetString(StringTable.Lookup(-1841024870))
+
+            target.ToolStripButton7.Text = oRM.GetString(StringTable.Lookup(-1841024848))
+            target.ToolStripButton6.Text = oRM.GetString(StringTable.Lookup(-1841024834))
+
+            target.ToolStripButton1.Text = oRM.GetString(StringTable.Lookup(-1841024818))
+            target.ToolStripButton2.Text = oRM.GetString(StringTable.Lookup(-1841024800))
+
+            ' Each context-menu item reuses the key of its matching toolbar button, so the two
+            ' always show the same text. Change both together if one is renamed.
+            target.ToolStripMenuItem1.Text = oRM.GetString(StringTable.Lookup(-1841024870))
+            target.ToolStripMenuItem3.Text = oRM.GetString(StringTable.Lookup(-1841024818))
+
+            target.ToolStripMenuItem2.Text = oRM.GetString(StringTable.Lookup(-1841024800))
+            target.MoveFirstToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841024780))
+
+            target.ToolStripMenuItem5.Text = oRM.GetString(StringTable.Lookup(-1841024848))
+            target.ToolStripMenuItem6.Text = oRM.GetString(StringTable.Lookup(-1841024834))
+
+            target.MoveLastToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841025017))
+            target.PluginToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841025001))
+
+            target.AddCategoryToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841024653))
+            target.ToolStripMenuItem9.Text = oRM.GetString(StringTable.Lookup(-1841024892))
+            target.ToolStripMenuItem10.Text = oRM.GetString(StringTable.Lookup(-1841024980))
+            target.ToolStripMenuItem11.Text = oRM.GetString(StringTable.Lookup(-1841024958))
+
+            target.Label15.Text = oRM.GetString(StringTable.Lookup(-1841024935))
+            target.ToolStripButton8.Text = oRM.GetString(StringTable.Lookup(-1841024924))
+            target.ToolStripButton9.Text = oRM.GetString(StringTable.Lookup(-1841024905))
+            ' The marker menu items reuse the texts of ToolStripButton9 and ToolStripButton8, in
+            ' swapped order, matching the handlers bound in BindEvents.
+            target.ToolStripMenuItem12.Text = oRM.GetString(StringTable.Lookup(-1841024905))
+            target.ToolStripMenuItem13.Text = oRM.GetString(StringTable.Lookup(-1841024924))
+
+            target.ToolStripMenuItem14.Text = oRM.GetString(StringTable.Lookup(-1841025141))
+            target.MergeMarkerToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841025121))
+
+
+            ' Keeps a tooltip visible for 10000 ms, which is 10 seconds, while the pointer stays
+            ' on the control.
+            _toolTip.AutoPopDelay = 10000
+
+            ' SetToolTip replaces any earlier text for that control. This lets repeated calls, for
+            ' example after a change of form type, refresh the tooltips without stacking them.
+            _toolTip.SetToolTip(target.GetMaturityAmountButton, oRM.GetString(StringTable.Lookup(-1841025104)))
+            _toolTip.SetToolTip(target.Button4, oRM.GetString(StringTable.Lookup(-1841025061)))
+            _toolTip.SetToolTip(target.GetAddDeleteButton, oRM.GetString(StringTable.Lookup(-1841025032)))
+
+
+            _toolTip.SetToolTip(target.ReloadCategoriesButton, oRM.GetString(StringTable.Lookup(-1841025256)))
+            _toolTip.SetToolTip(target.Button3, oRM.GetString(StringTable.Lookup(-1841025223)))
+
+            _toolTip.SetToolTip(target.Button5, oRM.GetString(StringTable.Lookup(-1841025192)))
+            _toolTip.SetToolTip(target.Button1, oRM.GetString(StringTable.Lookup(-1841025161)))
+
+
+            ' Reached only when every caption and tooltip has been set.
+            Return True
+        Catch oErr As Exception
+            Return False
+        End Try
+
+    End Function
+
+End Class

@@ -1,0 +1,15 @@
+Partial Class PluginClass
+    Inherits System.Windows.Forms.Form
+
+    Private components As System.ComponentModel.Container = Nothing
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If (components IsNot Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+End Class

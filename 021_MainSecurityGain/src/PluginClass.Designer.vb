@@ -1,0 +1,16 @@
+Partial Class PluginClass
+    Inherits System.Windows.Forms.Form
+
+    Private components As System.ComponentModel.Container = Nothing
+
+    ' dispose the resources
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If components IsNot Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+End Class

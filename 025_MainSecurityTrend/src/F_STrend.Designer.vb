@@ -1,0 +1,553 @@
+Partial Class F_STrend
+    Inherits System.Windows.Forms.Form
+
+    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    'Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me._components = New System.ComponentModel.Container
+        Dim _DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim _DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Me.MainSplit = New System.Windows.Forms.SplitContainer
+        Me.ChartTypeCombo = New System.Windows.Forms.ComboBox
+        Me.UnitLabel = New System.Windows.Forms.Label
+        Me.EndDatePicker = New GesFineClass.BufferedDateTimePicker
+        Me.StartDatePicker = New GesFineClass.BufferedDateTimePicker
+        Me.ProductCombo = New System.Windows.Forms.ComboBox
+        Me.RegionCombo = New System.Windows.Forms.ComboBox
+        Me.ThresholdSpin = New System.Windows.Forms.NumericUpDown
+        Me.TitleLabel = New System.Windows.Forms.Label
+        Me.FromLabel = New System.Windows.Forms.Label
+        Me.ToLabel = New System.Windows.Forms.Label
+        Me.SecurityLabel = New System.Windows.Forms.Label
+        Me.TrendGrid = New System.Windows.Forms.DataGridView
+        Me.TrendChart = New ZedGraph.ZedGraphControl
+        Me.MainToolStrip = New System.Windows.Forms.ToolStrip
+        Me.ShowPointsButton = New System.Windows.Forms.ToolStripButton
+        Me.ShowLinesButton = New System.Windows.Forms.ToolStripButton
+        Me.ExportButton = New System.Windows.Forms.ToolStripButton
+        Me.MoreButton = New System.Windows.Forms.ToolStripDropDownButton
+        Me.ExportMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.PrintMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ReportDropDown = New System.Windows.Forms.ToolStripDropDownButton
+        Me.SaveMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.CopyMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.PrintPreviewMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.OptionsMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.SearchBox = New System.Windows.Forms.ToolStripTextBox
+        Me.ToolbarProductCombo = New System.Windows.Forms.ToolStripComboBox
+        Me.ToolbarTitleLabel = New System.Windows.Forms.ToolStripLabel
+        Me.ToolbarSeparator = New System.Windows.Forms.ToolStripSeparator
+        Me.RefreshButton = New System.Windows.Forms.ToolStripButton
+        Me.ToolbarUnitLabel = New System.Windows.Forms.ToolStripLabel
+        Me.ToolbarPeriodCombo = New System.Windows.Forms.ToolStripComboBox
+        Me.ToolbarPeriodLabel = New System.Windows.Forms.ToolStripLabel
+        Me.HelpSource = New System.Windows.Forms.HelpProvider
+        Me.AlertIconColumn = New System.Windows.Forms.DataGridViewImageColumn
+        Me.TrendIconColumn = New System.Windows.Forms.DataGridViewImageColumn
+        Me.DateColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.ProductColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.RegionColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.ValueColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.ChangeColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.ShareColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.RankColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.AverageColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.MinColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.MaxColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.TrendColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.NoteColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        CType(Me.MainSplit, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.MainSplit.Panel1.SuspendLayout()
+        Me.MainSplit.Panel2.SuspendLayout()
+        Me.MainSplit.SuspendLayout()
+        CType(Me.ThresholdSpin, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TrendGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.MainToolStrip.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'MainSplit
+        '
+        Me.MainSplit.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MainSplit.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.MainSplit.IsSplitterFixed = True
+        Me.MainSplit.Location = New System.Drawing.Point(0, 25)
+        Me.MainSplit.Name = "SplitContainer"
+        Me.MainSplit.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'MainSplit.Panel1
+        '
+        Me.MainSplit.Panel1.Controls.Add(Me.ChartTypeCombo)
+        Me.MainSplit.Panel1.Controls.Add(Me.UnitLabel)
+        Me.MainSplit.Panel1.Controls.Add(Me.EndDatePicker)
+        Me.MainSplit.Panel1.Controls.Add(Me.StartDatePicker)
+        Me.MainSplit.Panel1.Controls.Add(Me.ProductCombo)
+        Me.MainSplit.Panel1.Controls.Add(Me.RegionCombo)
+        Me.MainSplit.Panel1.Controls.Add(Me.ThresholdSpin)
+        Me.MainSplit.Panel1.Controls.Add(Me.TitleLabel)
+        Me.MainSplit.Panel1.Controls.Add(Me.FromLabel)
+        Me.MainSplit.Panel1.Controls.Add(Me.ToLabel)
+        Me.MainSplit.Panel1.Controls.Add(Me.SecurityLabel)
+        '
+        'MainSplit.Panel2
+        '
+        Me.MainSplit.Panel2.Controls.Add(Me.TrendGrid)
+        Me.MainSplit.Panel2.Controls.Add(Me.TrendChart)
+        Me.MainSplit.Size = New System.Drawing.Size(1052, 537)
+        Me.MainSplit.SplitterDistance = 28
+        Me.MainSplit.TabIndex = 2
+        Me.MainSplit.TabStop = False
+        '
+        'ChartTypeCombo
+        '
+        Me.ChartTypeCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ChartTypeCombo.FormattingEnabled = True
+        Me.ChartTypeCombo.Location = New System.Drawing.Point(652, 3)
+        Me.ChartTypeCombo.MaxDropDownItems = 30
+        Me.ChartTypeCombo.Name = "CmBChart"
+        Me.ChartTypeCombo.Size = New System.Drawing.Size(133, 21)
+        Me.ChartTypeCombo.TabIndex = 11
+        '
+        'UnitLabel
+        '
+        Me.UnitLabel.AutoEllipsis = True
+        Me.UnitLabel.Location = New System.Drawing.Point(507, 3)
+        Me.UnitLabel.Name = "lblChart"
+        Me.UnitLabel.Size = New System.Drawing.Size(145, 20)
+        Me.UnitLabel.TabIndex = 10
+        Me.UnitLabel.Text = "#SecTrend_lblChart#"
+        Me.UnitLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'EndDatePicker
+        '
+        Me.EndDatePicker.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.EndDatePicker.Location = New System.Drawing.Point(401, 4)
+        Me.EndDatePicker.Name = "DtEndDt"
+        Me.EndDatePicker.Size = New System.Drawing.Size(100, 20)
+        Me.EndDatePicker.TabIndex = 7
+        '
+        'StartDatePicker
+        '
+        Me.StartDatePicker.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.StartDatePicker.Location = New System.Drawing.Point(204, 4)
+        Me.StartDatePicker.Name = "DtStartDt"
+        Me.StartDatePicker.Size = New System.Drawing.Size(100, 20)
+        Me.StartDatePicker.TabIndex = 4
+        '
+        'ProductCombo
+        '
+        Me.ProductCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ProductCombo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.ProductCombo.FormattingEnabled = True
+        Me.ProductCombo.Location = New System.Drawing.Point(383, 3)
+        Me.ProductCombo.MaxDropDownItems = 10
+        Me.ProductCombo.Name = "CmBChartType"
+        Me.ProductCombo.Size = New System.Drawing.Size(17, 21)
+        Me.ProductCombo.TabIndex = 6
+        Me.ProductCombo.TabStop = False
+        '
+        'RegionCombo
+        '
+        Me.RegionCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.RegionCombo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.RegionCombo.FormattingEnabled = True
+        Me.RegionCombo.Location = New System.Drawing.Point(186, 3)
+        Me.RegionCombo.MaxDropDownItems = 10
+        Me.RegionCombo.Name = "CmBChartPeriodicity"
+        Me.RegionCombo.Size = New System.Drawing.Size(17, 21)
+        Me.RegionCombo.TabIndex = 3
+        Me.RegionCombo.TabStop = False
+        '
+        'ThresholdSpin
+        '
+        Me.ThresholdSpin.DecimalPlaces = 2
+        Me.ThresholdSpin.Location = New System.Drawing.Point(919, 4)
+        Me.ThresholdSpin.Maximum = New Decimal(New Integer() {10000, 0, 0, 0})
+        Me.ThresholdSpin.Minimum = New Decimal(New Integer() {10000, 0, 0, -2147483648})
+        Me.ThresholdSpin.Name = "NUDSize"
+        Me.ThresholdSpin.Size = New System.Drawing.Size(71, 20)
+        Me.ThresholdSpin.TabIndex = 9
+        Me.ThresholdSpin.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'TitleLabel
+        '
+        Me.TitleLabel.AutoEllipsis = True
+        Me.TitleLabel.Location = New System.Drawing.Point(791, 3)
+        Me.TitleLabel.Name = "lblSize"
+        Me.TitleLabel.Size = New System.Drawing.Size(128, 20)
+        Me.TitleLabel.TabIndex = 8
+        Me.TitleLabel.Text = "#SecTrend_lblSize#:"
+        Me.TitleLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'FromLabel
+        '
+        Me.FromLabel.AutoEllipsis = True
+        Me.FromLabel.Location = New System.Drawing.Point(333, 3)
+        Me.FromLabel.Name = "lblChartPeriodicity"
+        Me.FromLabel.Size = New System.Drawing.Size(45, 20)
+        Me.FromLabel.TabIndex = 5
+        Me.FromLabel.Text = "#SecTrend_lblChartPeriodicity#:"
+        Me.FromLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'ToLabel
+        '
+        Me.ToLabel.AutoEllipsis = True
+        Me.ToLabel.Location = New System.Drawing.Point(136, 3)
+        Me.ToLabel.Name = "lblChartType"
+        Me.ToLabel.Size = New System.Drawing.Size(45, 20)
+        Me.ToLabel.TabIndex = 2
+        Me.ToLabel.Text = "#SecTrend_lblChartType#:"
+        Me.ToLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'SecurityLabel
+        '
+        Me.SecurityLabel.AutoEllipsis = True
+        Me.SecurityLabel.AutoSize = True
+        Me.SecurityLabel.Location = New System.Drawing.Point(3, 3)
+        Me.SecurityLabel.Name = "lblMainSecurity"
+        Me.SecurityLabel.Size = New System.Drawing.Size(78, 13)
+        Me.SecurityLabel.TabIndex = 1
+        Me.SecurityLabel.Text = "#Main Security#"
+        '
+        'TrendGrid
+        '
+        Me.TrendGrid.AllowUserToAddRows = False
+        Me.TrendGrid.AllowUserToDeleteRows = False
+        Me.TrendGrid.AllowUserToOrderColumns = True
+        Me.TrendGrid.BorderStyle = System.Windows.Forms.BorderStyle.None
+        _DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        _DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.TrendGrid.ColumnHeadersDefaultCellStyle = _DataGridViewCellStyle2
+        Me.TrendGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.TrendGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.AlertIconColumn, Me.TrendIconColumn, Me.DateColumn, Me.ProductColumn, Me.RegionColumn, Me.ValueColumn, Me.ChangeColumn, Me.ShareColumn, Me.RankColumn, Me.AverageColumn, Me.MinColumn, Me.MaxColumn, Me.TrendColumn, Me.NoteColumn})
+        _DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        _DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Window
+        _DataGridViewCellStyle3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        _DataGridViewCellStyle3.ForeColor = System.Drawing.SystemColors.ControlText
+        _DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        _DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        _DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.TrendGrid.DefaultCellStyle = _DataGridViewCellStyle3
+        Me.TrendGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TrendGrid.Location = New System.Drawing.Point(0, 0)
+        Me.TrendGrid.Name = "DGV"
+        Me.TrendGrid.RowHeadersWidth = 21
+        Me.TrendGrid.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.TrendGrid.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.TrendGrid.Size = New System.Drawing.Size(1052, 505)
+        Me.TrendGrid.TabIndex = 5
+        Me.TrendGrid.VirtualMode = True
+        '
+        'TrendChart
+        '
+        Me.TrendChart.Cursor = System.Windows.Forms.Cursors.Cross
+        Me.TrendChart.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TrendChart.Location = New System.Drawing.Point(0, 0)
+        Me.TrendChart.Margin = New System.Windows.Forms.Padding(4)
+        Me.TrendChart.Name = "ZGC"
+        Me.TrendChart.ScrollGrace = 0
+        Me.TrendChart.ScrollMaxX = 0
+        Me.TrendChart.ScrollMaxY = 0
+        Me.TrendChart.ScrollMaxY2 = 0
+        Me.TrendChart.ScrollMinX = 0
+        Me.TrendChart.ScrollMinY = 0
+        Me.TrendChart.ScrollMinY2 = 0
+        Me.TrendChart.Size = New System.Drawing.Size(1052, 505)
+        Me.TrendChart.TabIndex = 6
+        Me.TrendChart.TabStop = False
+        '
+        'MainToolStrip
+        '
+        Me.MainToolStrip.AutoSize = False
+        Me.MainToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.MainToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShowPointsButton, Me.ShowLinesButton, Me.ExportButton, Me.MoreButton, Me.ReportDropDown, Me.ToolbarProductCombo, Me.ToolbarTitleLabel, Me.ToolbarSeparator, Me.RefreshButton, Me.ToolbarUnitLabel, Me.ToolbarPeriodCombo, Me.ToolbarPeriodLabel})
+        Me.MainToolStrip.Location = New System.Drawing.Point(0, 0)
+        Me.MainToolStrip.Name = "ToolStrip"
+        Me.MainToolStrip.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.MainToolStrip.Size = New System.Drawing.Size(1052, 25)
+        Me.MainToolStrip.TabIndex = 0
+        '
+        'ShowPointsButton
+        '
+        Me.ShowPointsButton.CheckOnClick = True
+        Me.ShowPointsButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ShowPointsButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ShowPointsButton.Name = "TSBIsCross"
+        Me.ShowPointsButton.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.ShowPointsButton.Size = New System.Drawing.Size(23, 22)
+        '
+        'ShowLinesButton
+        '
+        Me.ShowLinesButton.CheckOnClick = True
+        Me.ShowLinesButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ShowLinesButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ShowLinesButton.Name = "TSBProperties"
+        Me.ShowLinesButton.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.ShowLinesButton.Size = New System.Drawing.Size(23, 22)
+        '
+        'ExportButton
+        '
+        Me.ExportButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ExportButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ExportButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ExportButton.Name = "TSBHelp"
+        Me.ExportButton.Size = New System.Drawing.Size(23, 22)
+        '
+        'MoreButton
+        '
+        Me.MoreButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.MoreButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.MoreButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ExportMenuItem, Me.PrintMenuItem})
+        Me.MoreButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.MoreButton.Name = "TSDDBChart"
+        Me.MoreButton.Size = New System.Drawing.Size(13, 22)
+        '
+        'ExportMenuItem
+        '
+        Me.ExportMenuItem.Name = "TSMICrossPanel"
+        Me.ExportMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.ExportMenuItem.Text = "#SecTrend_TSMICrossPanel#"
+        '
+        'PrintMenuItem
+        '
+        Me.PrintMenuItem.Name = "TSMIGraphPanel"
+        Me.PrintMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.PrintMenuItem.Text = "#SecTrend_TSMIGraphPanel#"
+        '
+        'ReportDropDown
+        '
+        Me.ReportDropDown.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ReportDropDown.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ReportDropDown.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SaveMenuItem, Me.CopyMenuItem, Me.PrintPreviewMenuItem, Me.OptionsMenuItem, Me.SearchBox})
+        Me.ReportDropDown.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ReportDropDown.Margin = New System.Windows.Forms.Padding(0, 1, 5, 2)
+        Me.ReportDropDown.Name = "TSDDBPreferences"
+        Me.ReportDropDown.Size = New System.Drawing.Size(13, 22)
+        '
+        'SaveMenuItem
+        '
+        Me.SaveMenuItem.Name = "TSMIMainValues"
+        Me.SaveMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.SaveMenuItem.Text = "#SecTrend_TSMIMainValues#..."
+        '
+        'CopyMenuItem
+        '
+        Me.CopyMenuItem.Name = "TSMIPeriod"
+        Me.CopyMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.CopyMenuItem.Text = "#SecTrend_TSMIPeriod#..."
+        '
+        'PrintPreviewMenuItem
+        '
+        Me.PrintPreviewMenuItem.Name = "TSMIPreferences"
+        Me.PrintPreviewMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.PrintPreviewMenuItem.Text = "#SecTrend_TSMIPreference#..."
+        '
+        'OptionsMenuItem
+        '
+        Me.OptionsMenuItem.Name = "TSMIPrintPreview"
+        Me.OptionsMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.OptionsMenuItem.Text = "#SecTrend_TSMIPrintPreview#..."
+        '
+        'SearchBox
+        '
+        Me.SearchBox.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.SearchBox.Name = "TSTBSize"
+        Me.SearchBox.Size = New System.Drawing.Size(160, 16)
+        '
+        'ToolbarProductCombo
+        '
+        Me.ToolbarProductCombo.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolbarProductCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ToolbarProductCombo.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
+        Me.ToolbarProductCombo.Name = "TSCBChartPeriodicity"
+        Me.ToolbarProductCombo.Size = New System.Drawing.Size(100, 25)
+        '
+        'ToolbarTitleLabel
+        '
+        Me.ToolbarTitleLabel.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolbarTitleLabel.BackColor = System.Drawing.Color.Transparent
+        Me.ToolbarTitleLabel.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolbarTitleLabel.Name = "TSLblChartPeriodicity"
+        Me.ToolbarTitleLabel.Size = New System.Drawing.Size(57, 22)
+        Me.ToolbarTitleLabel.Text = "#SecTrend_lblPeriodicity#:"
+        '
+        'ToolbarSeparator
+        '
+        Me.ToolbarSeparator.Margin = New System.Windows.Forms.Padding(5, 0, 5, 0)
+        Me.ToolbarSeparator.Name = "TSSeparator"
+        Me.ToolbarSeparator.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.ToolbarSeparator.Size = New System.Drawing.Size(6, 25)
+        '
+        'RefreshButton
+        '
+        Me.RefreshButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.RefreshButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.RefreshButton.Name = "TSBPrint"
+        Me.RefreshButton.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.RefreshButton.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolbarUnitLabel
+        '
+        Me.ToolbarUnitLabel.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
+        Me.ToolbarUnitLabel.Name = "TSLblChartType"
+        Me.ToolbarUnitLabel.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.ToolbarUnitLabel.Size = New System.Drawing.Size(33, 22)
+        Me.ToolbarUnitLabel.Text = "#SecTrend_lblChartType#:"
+        '
+        'ToolbarPeriodCombo
+        '
+        Me.ToolbarPeriodCombo.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolbarPeriodCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ToolbarPeriodCombo.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
+        Me.ToolbarPeriodCombo.Name = "TSCbChartType"
+        Me.ToolbarPeriodCombo.Size = New System.Drawing.Size(100, 25)
+        '
+        'ToolbarPeriodLabel
+        '
+        Me.ToolbarPeriodLabel.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolbarPeriodLabel.BackColor = System.Drawing.Color.Transparent
+        Me.ToolbarPeriodLabel.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolbarPeriodLabel.Name = "TSLblSize"
+        Me.ToolbarPeriodLabel.Size = New System.Drawing.Size(77, 22)
+        Me.ToolbarPeriodLabel.Text = "#SecTrend_lblSize#:"
+        '
+        'HelpSource
+        '
+        Me.HelpSource.HelpNamespace = String.Empty
+        '
+        'AlertIconColumn
+        '
+        Me.AlertIconColumn.HeaderText = "dgcCmnCode"
+        Me.AlertIconColumn.Name = "dgcCmnCode"
+        Me.AlertIconColumn.ReadOnly = True
+        Me.AlertIconColumn.Width = 23
+        '
+        'TrendIconColumn
+        '
+        Me.TrendIconColumn.HeaderText = "dgcCmnName"
+        Me.TrendIconColumn.Name = "dgcCmnName"
+        Me.TrendIconColumn.ReadOnly = True
+        Me.TrendIconColumn.Width = 23
+        '
+        'DateColumn
+        '
+        Me.DateColumn.HeaderText = "dgCmnCurrency"
+        Me.DateColumn.Name = "dgCmnCurrency"
+        Me.DateColumn.ReadOnly = True
+        Me.DateColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.DateColumn.Width = 140
+        '
+        'ProductColumn
+        '
+        Me.ProductColumn.HeaderText = "dgcCmnPeriodicity"
+        Me.ProductColumn.Name = "dgcCmnPeriodicity"
+        Me.ProductColumn.ReadOnly = True
+        Me.ProductColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.ProductColumn.Width = 40
+        '
+        'RegionColumn
+        '
+        Me.RegionColumn.HeaderText = "dgcCmnDateType"
+        Me.RegionColumn.Name = "dgcCmnDateType"
+        Me.RegionColumn.ReadOnly = True
+        Me.RegionColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.RegionColumn.Width = 80
+        '
+        'ValueColumn
+        '
+        Me.ValueColumn.HeaderText = "dgcCmnCmnote"
+        Me.ValueColumn.Name = "dgcCmnCmnote"
+        Me.ValueColumn.ReadOnly = True
+        Me.ValueColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.ValueColumn.Width = 70
+        '
+        'ChangeColumn
+        '
+        Me.ChangeColumn.HeaderText = "dgcCmnDate1"
+        Me.ChangeColumn.Name = "dgcCmnDate1"
+        Me.ChangeColumn.ReadOnly = True
+        Me.ChangeColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.ChangeColumn.Width = 80
+        '
+        'ShareColumn
+        '
+        Me.ShareColumn.HeaderText = "dgcCmnDate2"
+        Me.ShareColumn.Name = "dgcCmnDate2"
+        Me.ShareColumn.ReadOnly = True
+        Me.ShareColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.ShareColumn.Width = 70
+        '
+        'RankColumn
+        '
+        Me.RankColumn.HeaderText = "dgcCmnDate3"
+        Me.RankColumn.Name = "dgcCmnDate3"
+        Me.RankColumn.ReadOnly = True
+        Me.RankColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.RankColumn.Width = 60
+        '
+        'AverageColumn
+        '
+        Me.AverageColumn.HeaderText = "dgcCmnDate4"
+        Me.AverageColumn.Name = "dgcCmnDate4"
+        Me.AverageColumn.ReadOnly = True
+        Me.AverageColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.AverageColumn.Width = 80
+        '
+        'MinColumn
+        '
+        Me.MinColumn.HeaderText = "dgcCmnDate5"
+        Me.MinColumn.Name = "dgcCmnDate5"
+        Me.MinColumn.ReadOnly = True
+        Me.MinColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.MinColumn.Width = 80
+        '
+        'MaxColumn
+        '
+        Me.MaxColumn.HeaderText = "dgcCmnDate6"
+        Me.MaxColumn.Name = "dgcCmnDate6"
+        Me.MaxColumn.ReadOnly = True
+        Me.MaxColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.MaxColumn.Width = 140
+        '
+        'TrendColumn
+        '
+        Me.TrendColumn.HeaderText = "dgcCmnIsPrime"
+        Me.TrendColumn.Name = "dgcCmnIsPrime"
+        Me.TrendColumn.ReadOnly = True
+        Me.TrendColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.TrendColumn.Width = 90
+        '
+        'NoteColumn
+        '
+        Me.NoteColumn.HeaderText = "NoteColumn"
+        Me.NoteColumn.Name = "NoteColumn"
+        Me.NoteColumn.ReadOnly = True
+        Me.NoteColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.NoteColumn.Visible = False
+        '
+        'F_STrend
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1052, 562)
+        Me.Controls.Add(Me.MainSplit)
+        Me.Controls.Add(Me.MainToolStrip)
+        Me.HelpSource.SetHelpKeyword(Me, "SecurityTrend.htm")
+        Me.HelpSource.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.Name = "F_STrend"
+        Me.HelpSource.SetShowHelp(Me, True)
+        Me.MainSplit.Panel1.ResumeLayout(False)
+        Me.MainSplit.Panel1.PerformLayout()
+        Me.MainSplit.Panel2.ResumeLayout(False)
+        CType(Me.MainSplit, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.MainSplit.ResumeLayout(False)
+        CType(Me.ThresholdSpin, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TrendGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.MainToolStrip.ResumeLayout(False)
+        Me.MainToolStrip.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

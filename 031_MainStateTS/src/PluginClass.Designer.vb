@@ -1,0 +1,11 @@
+Partial Class PluginClass
+    Inherits Form
+
+    Private components As System.ComponentModel.Container = Nothing
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+End Class

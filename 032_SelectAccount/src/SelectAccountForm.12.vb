@@ -1,0 +1,207 @@
+Imports GesFineBdd
+
+Partial Public Class SelectAccountForm
+    Inherits System.Windows.Forms.Form
+
+#Region "ObjectEvent"
+
+#Region "TV"
+
+    ''' <summary>
+    ''' The clicked node becomes the selected node for any mouse button, so later handlers act on
+    ''' the node under the pointer rather than the previous selection.
+    ''' </summary>
+    Private Sub OnTreeNodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
+
+        Try
+            'On positionne la sélection sur le nœud cliqué
+            CType(BufferedTreeView43, TreeView).SelectedNode = e.Node
+
+        Catch ex As Exception
+            BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+
+    End Sub
+
+#End Region
+
+#Region "CB"
+
+    Private Sub OnOptionCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        UpdateDependentControls()
+
+    End Sub
+
+    ''' <summary>
+    ''' CheckBox12 controls the format settings for the balance reset entry. Its four dependent
+    ''' controls are enabled or disabled together, so a control added to one branch must also be
+    ''' added to the other.
+    ''' </summary>
+    Private Sub UpdateDependentControls()
+
+        'Activation/Desactivation des informations de format de l'écriture comptable de réinitialisation de la balance
+        Try
+
+            If Not (CheckBox12.Checked = True) Then
+
+                Label09.Enabled = False
+                ComboBox08.Enabled = False
+                CheckBox44.Enabled = False
+                CheckBox11.Enabled = False
+
+            Else
+
+                Label09.Enabled = True
+                ComboBox08.Enabled = True
+                CheckBox44.Enabled = True
+                CheckBox11.Enabled = True
+
+            End If
+
+        Catch ex As Exception
+            BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+
+    End Sub
+
+    Private Sub OnFirstComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+
+        BddMod.CB_KeyEnterToTab(e)
+
+    End Sub
+
+    Private Sub OnSecondComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+
+        BddMod.CB_KeyEnterToTab(e)
+
+    End Sub
+
+    Private Sub OnThirdComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+
+        BddMod.CB_KeyEnterToTab(e)
+
+    End Sub
+
+    Private Sub OnFourthComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+
+        BddMod.CB_KeyEnterToTab(e)
+
+    End Sub
+
+#End Region
+
+#Region "Button"
+
+    ''' <summary>
+    ''' If TextBox19 holds an existing folder, the browser opens there; otherwise it opens in My
+    ''' Documents. TextBox19 changes only when the user confirms with OK, so Cancel keeps the
+    ''' previous path.
+    ''' </summary>
+    Private Sub OnBrowseFolderClick(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        Try
+
+            With BddMod.oFolderBrowserDialog
+                .Description = BddMod.oRM.GetString(StringLookup.ao(1398017941))
+                .RootFolder = Environment.SpecialFolder.Desktop
+                .ShowNewFolderButton = True
+                If BddMod.oFileFolder.DirectoryExists(TextBox19.Text) Then
+                    .SelectedPath = TextBox19.Text
+                Else
+                    .SelectedPath = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+                End If
+            End With
+
+            If BddMod.oFolderBrowserDialog.ShowDialog() = DialogResult.OK Then
+                ' Pending window messages from the closing dialog are processed before the text
+                ' box is updated.
+                Application.DoEvents()
+                TextBox19.Text = BddMod.oFolderBrowserDialog.SelectedPath
+            End If
+
+        Catch ex As Exception
+            BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+
+    End Sub
+
+#End Region
+
+#Region "NUD"
+
+    Private Sub OnFirstNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        BddMod.NUD_Select(NumericUpDown15, BddMod.FormType.FormUpdate)
+
+    End Sub
+
+    Private Sub OnSecondNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        BddMod.NUD_Select(NumericUpDown40, BddMod.FormType.FormUpdate)
+
+    End Sub
+
+    Private Sub OnThirdNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        BddMod.NUD_Select(NumericUpDown37, BddMod.FormType.FormUpdate)
+
+    End Sub
+
+    Private Sub OnFirstNumericKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+
+        BddMod.NUD_KeyEnterToTab(e)
+
+    End Sub
+
+    Private Sub OnSecondNumericKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+
+        BddMod.NUD_KeyEnterToTab(e)
+
+    End Sub
+
+    Private Sub OnThirdNumericKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+
+        BddMod.NUD_KeyEnterToTab(e)
+
+    End Sub
+
+    ''' <summary>
+    ''' NumericUpDown40 and NumericUpDown37 supply the two format parameters for all three
+    ''' transaction number controls. Convert.ToInt32 rounds a decimal Value half to even, so 2.5
+    ''' becomes 2 and 3.5 becomes 4. A value outside the Int32 range throws here, and nothing in
+    ''' this handler catches it.
+    ''' </summary>
+    Private Sub OnFormatAllTransactions(ByVal sender As Object, ByVal e As System.EventArgs)
+        BddMod.NUD_Format_Transaction(GetNumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(GetNumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(GetNumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+    End Sub
+
+    ''' <summary>
+    ''' This handler does the same work as OnFormatAllTransactions, so a change to one must be made
+    ''' in both.
+    ''' </summary>
+    Private Sub OnRefreshTransactionFormats(ByVal sender As Object, ByVal e As System.EventArgs)
+        BddMod.NUD_Format_Transaction(GetNumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(GetNumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(GetNumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+    End Sub
+
+#End Region
+
+#Region "TB"
+
+    Private Sub OnFirstTextKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        BddMod.TB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub OnSecondTextKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        BddMod.TB_KeyEnterToTab(e)
+    End Sub
+
+#End Region
+
+#End Region
+
+End Class

@@ -1,0 +1,347 @@
+Imports GesFineClass
+Imports GesFineBdd
+Imports GesFineBdd.BddMod
+Imports GesFineIcon.Icon
+Imports GesFineMsg
+Partial Public Class SelectAccountForm
+    Inherits Form
+
+#Region "Declaration"
+
+#End Region
+
+#Region "Initialize"
+
+    ''' <summary>
+    ''' Any exception ends the function with False and skips every step after it, so the form can be
+    ''' left partly scaled, styled or without icons.
+    ''' </summary>
+    Private Function ApplyScalingAndFonts(_oForm As SelectAccountForm) As Boolean
+
+        Try
+
+            '---------------------------------------------
+            'Initialisationde la police d'écriture et de l'icon
+            '---------------------------------------------
+            _oForm.Icon = oIconLogoGesFine
+            _oForm.Font = oFontMain
+
+            '---------------------------------------------
+            'Set le scale du formulaire à appliquer
+            '---------------------------------------------
+            Set_ScalePanel(_oForm, _oForm.Controls, Nothing)
+
+            ' The columns of the three grids are scaled after the panels, in the same pass as the
+            ' rest of the form.
+            Set_ScaleDGVColumns(_oForm, _oForm.GetDataGridView1)
+            Set_ScaleDGVColumns(_oForm, _oForm.DataGridView29)
+            Set_ScaleDGVColumns(_oForm, _oForm.DataGridView54)
+
+            '---------------------------------------------
+            'Changer les dimensions minimales en variables
+            '---------------------------------------------
+            Set_ScaleVariableForm(_oForm, 780, 505, _formWidth, _currencyIndex)
+
+            '---------------------------------------------
+            'Font COLUMN
+            '---------------------------------------------
+            _oForm.GetTextBox1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            ' Each control gets its own Font with the main font's name and size. Only the style is
+            ' changed: bold for these controls, underline for Label17.
+            _oForm.GetComboBox5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.ComboBox49.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetLabel16.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label13.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown15.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown40.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown37.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label73.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.TextBox71.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label07.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label10.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label22.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            ' Label17 is the only control here that is underlined instead of bold.
+            _oForm.Label17.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
+            _oForm.Label38.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.CaptionControl1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetComboBox1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetNumericUpDown1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetNumericUpDown4.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetNumericUpDown5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.CaptionControl2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.CaptionControl3.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetDateTimePicker1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetDateTimePicker2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.CaptionControl4.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.CaptionControl5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetNumericUpDown2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetLabel19.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown01.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.GetNumericUpDown6.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown03.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+
+            _oForm.BufferedTreeView43.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+
+            ' Both tree views take their colours from GesFineColor, not from their designer
+            ' settings.
+            _oForm.GetBufferedTreeView1.BackColor = GesFineColor.ColorBack
+            _oForm.GetBufferedTreeView1.ForeColor = GesFineColor.ColorText
+            _oForm.BufferedTreeView43.BackColor = GesFineColor.ColorBack
+            _oForm.BufferedTreeView43.ForeColor = GesFineColor.ColorText
+
+            '---------------------------------------------
+            'Change Image
+            '---------------------------------------------
+            _oForm.GetButton3.Image = oIcon.ImageList_generic.Images(Icon_generic01)
+            _oForm.Button67.Image = oIcon.ImageList_generic.Images(Icon_generic02)
+            _oForm.Button47.Image = oIcon.ImageList_generic.Images(Icon_generic03)
+            _oForm.Button46.Image = oIcon.ImageList_generic.Images(Icon_generic04)
+            _oForm.Button48.Image = oIcon.ImageList_generic.Images(Icon_generic05)
+            _oForm.GetButton1.Image = oIcon.ImageList_generic.Images(Icon_check_vert)
+            _oForm.GetButton2.Image = oIcon.ImageList_generic.Images(Icon_check_vert)
+            _oForm.GetToolStripButton1.Image = oIcon.ImageList_generic.Images(Icon_generic06)
+            _oForm.GetToolStripButton2.Image = oIcon.ImageList_generic.Images(Icon_generic07)
+
+            ' The id column is right-aligned after the grid is made read-only.
+            Presentation_DGVReadOnly(_oForm.GetDataGridView1)
+            _oForm.DataGridViewTextBoxColumn70.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            _oForm.GetPictureBox3.Image = oIcon.ImageList_flag.Images(Index_Account01)
+            _oForm.GetPictureBox2.Image = oIcon.ImageList_flag.Images(Index_Account03)
+            _oForm.GetPictureBox1.Image = oIcon.ImageList_flag.Images(Index_Account02)
+            _oForm.PictureBox05.Image = oIcon.ImageList_flag.Images(Index_Account04)
+
+            _oForm.ToolStripButton25.Image = oIcon.ImageList_generic.Images(Icon_information)
+            _oForm.ToolStripButton26.Image = oIcon.ImageList_generic.Images(Icon_attention)
+            _oForm.NavButton1.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
+            _oForm.ToolStripButton27.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
+            _oForm.GetToolStripMenuItem6.Image = oIcon.ImageList_generic.Images(Icon_information)
+            _oForm.GetToolStripMenuItem1.Image = oIcon.ImageList_generic.Images(Icon_attention)
+            _oForm.GetToolStripMenuItem7.Image = oIcon.ImageList_generic.Images(Icon_reduire)
+            _oForm.NavButton2.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_right)
+            _oForm.NavButton3.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
+            _oForm.NavButton4.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
+            _oForm.GetToolStripMenuItem5.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_up)
+
+            Presentation_DGVReadOnly(_oForm.DataGridView29)
+            ' The header and the cells of this column are both left-aligned so that the header
+            ' lines up with the values.
+            _oForm.DataGridViewTextBoxColumn76.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
+            _oForm.DataGridViewTextBoxColumn76.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            _oForm.ToolStripButton52.Image = oIcon.ImageList_generic.Images(Icon_check_horizontal)
+            _oForm.ToolStripButton53.Image = oIcon.ImageList_generic.Images(Icon_contrelevee)
+            _oForm.ToolStripMenuItem58.Image = oIcon.ImageList_generic.Images(Icon_check_horizontal)
+            _oForm.ToolStripMenuItem56.Image = oIcon.ImageList_generic.Images(Icon_contrelevee)
+            _oForm.ToolStripMenuItem59.Image = oIcon.ImageList_generic.Images(Icon_generic08)
+
+            Presentation_DGVReadOnly(_oForm.DataGridView54)
+            _oForm.DataGridViewTextBoxColumn62.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
+            _oForm.DataGridViewTextBoxColumn62.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+
+            ' The tree view's node images come from ImageList_h, so node image indexes must refer
+            ' to that list.
+            _oForm.BufferedTreeView43.ImageList = oIcon.ImageList_h
+
+            _oForm.ToolStripButton33.Image = oIcon.ImageList_generic.Images(Icon_ajouter)
+            _oForm.ToolStripButton34.Image = oIcon.ImageList_generic.Images(Icon_corbeille)
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+
+    End Function
+
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        Try
+
+            ' The two fields are the ones passed to Set_ScaleVariableForm with 780 and 505 in
+            ' ApplyScalingAndFonts. If they are still zero, the form gets no minimum size.
+            MinimumSize = New Size(_formWidth, _currencyIndex)
+
+            '---------------------------------------------
+            'Instance du Namespace d'aide
+            '---------------------------------------------
+            GetHelpProvider1.HelpNamespace = GetXml_KeyString(XmlDocReference, "maindoc", String.Empty)
+            '---------------------------------------------
+            'Chargement des Images Accessory
+            '---------------------------------------------
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineFrmStaticIcon.dll"), "GesFineFrmStaticIcon.frm_s_icon", "Load_Icons_In_ImageList_Accessorise", New Object() {True})
+
+        Catch ex As Exception
+            ' The message and the full stack trace are both shown to the user, and the form still
+            ' opens.
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "information", MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+
+    End Sub
+
+    Private Sub ReleaseTopMost(ByVal sender As Object, ByVal e As EventArgs)
+        ' After this the form no longer stays above other windows.
+        TopMost = False
+    End Sub
+
+    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+        ' This is the only call made while closing can still be cancelled. The call with False
+        ' comes after the form is closed.
+        CloseFormTopMost(sender, oHandleParent, True)
+    End Sub
+
+    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+
+        Try
+            CloseFormTopMost(sender, oHandleParent, False)
+
+            ' The tables belong to the shared dataset and outlive the form. Removing them means
+            ' the next opening reads fresh data from the database.
+            If oDataSetMain IsNot Nothing Then
+
+                ' The collection's indexer gives Nothing for a missing name, but Remove throws for
+                ' one, so each table is checked first. A table is only there if something loaded
+                ' it while the form was open.
+                If oDataSetMain.Tables(s_T_Data_s) IsNot Nothing Then
+                    oDataSetMain.Tables.Remove(s_T_Data_s)
+                End If
+
+                If oDataSetMain.Tables(s_V_Transactions_s) IsNot Nothing Then
+                    oDataSetMain.Tables.Remove(s_V_Transactions_s)
+                End If
+
+                If oDataSetMain.Tables(s_V_AccountsTransactions_s) IsNot Nothing Then
+                    oDataSetMain.Tables.Remove(s_V_AccountsTransactions_s)
+                End If
+
+                If oDataSetMain.Tables(s_V_AccountSigle_Concerned_s) IsNot Nothing Then
+                    oDataSetMain.Tables.Remove(s_V_AccountSigle_Concerned_s)
+                End If
+
+                If oDataSetMain.Tables(s_V_CountLabelbyTransaction_s) IsNot Nothing Then
+                    oDataSetMain.Tables.Remove(s_V_CountLabelbyTransaction_s)
+                End If
+
+                If oDataSetMain.Tables(s_V_Account__Labels_s) IsNot Nothing Then
+                    oDataSetMain.Tables.Remove(s_V_Account__Labels_s)
+                End If
+
+                If oDataSetMain.Tables(s_V_IdTransaction_Label_s) IsNot Nothing Then
+                    oDataSetMain.Tables.Remove(s_V_IdTransaction_Label_s)
+                End If
+
+                If oDataSetMain.Tables(s_V_Account__Forfait_s) IsNot Nothing Then
+                    oDataSetMain.Tables.Remove(s_V_Account__Forfait_s)
+                End If
+
+            End If
+
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "information", MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+
+    End Sub
+
+#End Region
+
+#Region "Traitement"
+
+    Private Sub LoadAccountRows(ByVal iKey01 As Integer)
+        Dim sRequete As String
+
+        Try
+
+            ' The query returns only the rows of the given account, with the highest transaction
+            ' key first. For example, iKey01 = 7 places the text 7 after the equals sign, followed
+            ' by a space before the ordering clause.
+            sRequete = s_Select & " * " & s_From & s_V_Transactions_s & s_Where & s_KeyAccount_s & " = " & iKey01 & " " & s_Order_by & s_KeyTransaction_s & s_Desc_s
+
+            'Charge ma Table
+            LoadTableBddInTableDts(s_V_Transactions_s, sRequete, oConnection, oDataSetMain, Nothing)
+
+            'Le nombre de ligne disponnible dans le DGV
+            Me.DataGridView29.RowCount = 0
+            ' The grid is in virtual mode: going to zero first throws away the rows already drawn,
+            ' so every cell is asked again through OnCellValueNeeded even when the new account has
+            ' the same number of transactions as the last one.
+            Me.DataGridView29.RowCount = oDataSetMain.Tables(s_V_Transactions_s).Rows.Count
+
+        Catch ex As Exception
+            ' If the load fails, the row count is not updated and the grid keeps whatever count it
+            ' already had.
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "information", MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+
+    End Sub
+
+    Private Sub OnCellValueNeeded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs)
+        Dim oRowData As DataRow
+        Dim sStringId As GesFineClass.EncryptData
+
+        Try
+
+            If oDataSetMain.Tables(s_V_Transactions_s) IsNot Nothing Then
+
+                ' The grid can ask for a row the table no longer has, for example while the count
+                ' is being reset; such a request leaves e.Value unset and the cell empty.
+                If e.RowIndex < oDataSetMain.Tables(s_V_Transactions_s).Rows.Count Then
+
+                    oRowData = oDataSetMain.Tables(s_V_Transactions_s).Rows(e.RowIndex)
+
+                    Select Case e.ColumnIndex
+
+                        Case Me.DataGridViewTextBoxColumn76.Index
+                            ' The decryptor is rebuilt for each id cell from _accountId. A failed
+                            ' decryption is caught here so one bad id shows the error text in its
+                            ' cell instead of reaching the outer handler's dialog.
+                            sStringId = New GesFineClass.EncryptData(Get_StringId(0, Int32.MaxValue), Get_StringId(_accountId, Int32.MaxValue))
+                            Try
+                                ' The stored key is read as text from the transaction key column
+                                ' and decrypted before it is shown.
+                                e.Value = sStringId.DecryptData(oRowData.Item(s_KeyTransaction_s).ToString)
+                            Catch ex1 As Exception
+                                e.Value = oRM.GetString("error_decrypt_id")
+                            End Try
+
+                        Case Me.DataGridViewCheckBoxColumn75.Index
+                            ' A DBNull in any of these columns makes CType throw, and the outer
+                            ' handler then shows a dialog for every cell the grid requests.
+                            e.Value = CType(oRowData.Item(s_IsSame_s), Boolean)
+
+                        Case Me.DataGridViewCheckBoxColumn78.Index
+                            e.Value = CType(oRowData.Item(s_IsInvisible_s), Boolean)
+
+                        Case Me.Column_data_idanttransaclnk.Index
+                            e.Value = CType(oRowData.Item(s_KeySimilarity_s), Integer)
+
+                        Case Me.DataGridViewCheckBoxColumn79.Index
+                            e.Value = CType(oRowData.Item(s_IsSimilar_s), Boolean)
+
+                        Case Me.DataGridViewTextBoxColumn80.Index
+                            ' The two sound values are only filled for similar transactions; for
+                            ' the others e.Value stays as the grid gave it and the cell shows
+                            ' nothing.
+                            If CType(oRowData.Item(s_IsSimilar_s), Boolean) Then
+                                e.Value = CType(oRowData.Item(s_IsInvisible_Sound_s), Integer)
+                            End If
+
+                        Case Me.DataGridViewTextBoxColumn81.Index
+                            If CType(oRowData.Item(s_IsSimilar_s), Boolean) Then
+                                e.Value = CType(oRowData.Item(s_IsVisible_Sound_s), Integer)
+                            End If
+
+                        Case Me.GetDgvCbIdCbColumn.Index
+                            ' The account key is shown as read from the row, not taken from
+                            ' _accountId.
+                            e.Value = CType(oRowData.Item(s_KeyAccount_s), Integer)
+
+                    End Select
+
+                End If
+
+            End If
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "information", MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,585 @@
+Imports GesFineBdd.BddMod
+
+Partial Public Class SelectAccountForm
+    Inherits Form
+
+    'True si les données sont en cours de modification
+    'True si modification de la tabs control en cours
+
+    Private Sub OnCloseClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+
+            ' Plugin tables and data are refreshed on close only when classifications were edited
+            ' or deleted.
+            If _hasChanges = True Then
+
+                Update_PluginTables(StringLookup.ao(1398029793), False, MultiOrSingleMode.Multi)
+                Update_PluginData(RefreshType.All, String.Empty)
+
+            End If
+
+            Me.Close()
+
+        Catch ex As Exception
+            ' Each handler shows the message and stack trace instead of letting the exception
+            ' leave the event.
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub ValidateAccountName(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            ' The typed name is trimmed and compared ignoring case, so changing only the case of
+            ' the original name skips the lookup.
+            If String.Compare(_originalName, GetTextBox1.Text.Trim, True) <> 0 Then
+
+                Dim sRequestSQL As String
+                Dim dr As DataRow
+                Dim bExist As Boolean
+                Dim oEncryptData As GesFineClass.EncryptData
+                Dim sEncryptData As String
+
+                sRequestSQL = StringLookup.ao(1398019223)
+
+                LoadTableBddInTableDts(StringLookup.ao(1398019250), sRequestSQL, oConnection, oDataSetMain, Nothing)
+
+                bExist = False
+                oEncryptData = New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(0, Integer.MaxValue))
+                sEncryptData = oEncryptData.EncryptData(GetTextBox1.Text.Trim)
+
+                ' Names are stored encrypted, so each stored value is decrypted and compared here
+                ' rather than matched in the query. The comparison ignores case, so "Bank" and
+                ' "BANK" count as duplicates, and the loop stops at the first match.
+                For Each dr In oDataSetMain.Tables(StringLookup.ao(1398019250)).Rows
+                    If String.Compare(oEncryptData.DecryptData(dr(StringLookup.ao(1398019235)).ToString), GetTextBox1.Text.Trim, True) = 0 Then
+                        bExist = True
+                        Exit For
+                    End If
+                Next
+
+                ' The temporary table is taken out of the shared data set as soon as the loop has
+                ' read it.
+                oDataSetMain.Tables.Remove(StringLookup.ao(1398019250))
+
+                If bExist = True Then
+
+                    ' On a duplicate, modification restores the original name and creation empties
+                    ' the field; any other form type keeps the text as typed.
+                    Select Case eFormType
+                        Case FormType.ModificationForm
+                            GetTextBox1.Text = _originalName.Trim
+                        Case FormType.CreationForm
+                            GetTextBox1.Text = String.Empty
+                    End Select
+
+                    ' Focus goes back to the name field before the message, so the user lands on
+                    ' it once the box is closed.
+                    GetTextBox1.Select()
+
+                    oMsg.ShowDialog(oRM.GetString(StringLookup.ao(1398019245)), oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+                End If
+
+            End If
+
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnAmountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        TB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub OnFormLoad2(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            ' The plugin gets this form's handle.
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, StringLookup.ao(1398026204)), StringLookup.ao(1398026190), StringLookup.ao(1398019904), New Object() {Me.Handle})
+
+            ' The current currency stays selected when the combo is reloaded; with no selection,
+            ' an empty string is passed.
+            If GetComboBox5.SelectedItem IsNot Nothing Then
+                Get_CurrencyCombo(GetComboBox5, False, GetComboBox5.SelectedItem.ToString, AccountVariable.bGlobalInProgress)
+            Else
+                Get_CurrencyCombo(GetComboBox5, False, String.Empty, AccountVariable.bGlobalInProgress)
+            End If
+
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnConvertAmountClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+
+            Dim oResult As Object = Nothing
+
+            Dim oF_Input As New F_Input
+
+            oF_Input.eInputType = AccountVariable.InputType.ConvertAmount
+            oF_Input.oHandleParent = Me.Handle
+            oF_Input.Open(oResult)
+
+            If oResult IsNot Nothing Then
+
+                ' Lets pending window messages run, so the input dialog has finished closing
+                ' before the next modal box opens.
+                Application.DoEvents()
+
+                If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398019961)), GetTextBox1.Text.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
+                                   MessageBoxButtons.YesNo, _
+                                   MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) _
+                              = Windows.Forms.DialogResult.Yes Then
+
+                    Application.DoEvents()
+
+                    Dim oValues() As Object
+                    Dim oRateValue As Decimal
+                    Dim sRequestSQL As String
+
+                    oValues = CType(oResult, Object())
+
+                    ' The input dialog must return a flag and a rate; a result of any other length
+                    ' does nothing.
+                    If oValues.Length = 2 Then
+
+                        oRateValue = CDec(oValues(1))
+
+                        If CBool(oValues(0)) = True Then
+                            ' A true first value means the rate was entered the other way round,
+                            ' so its reciprocal is used: a rate of 4 becomes 0.25. A rate of zero
+                            ' makes this Decimal division throw DivideByZeroException, the handler
+                            ' below shows it, and no statement is run.
+                            oRateValue = 1 / oRateValue
+                        End If
+
+                        ' The rate is written with the invariant culture so the decimal separator
+                        ' is always a dot, e.g. 0.25 and not 0,25 under a French locale. CInt
+                        ' rounds NumericUpDown40.Value half to even, so 2.5 gives 2.
+                        sRequestSQL = _
+                            StringLookup.ao(1398019949) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
+                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398019894) & _accountId & StringLookup.ao(1398021610)
+
+                        sRequestSQL &= _
+                            Environment.NewLine & _
+                            StringLookup.ao(1398019884) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
+                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398019894) & _accountId & StringLookup.ao(1398021610)
+
+                        sRequestSQL &= _
+                            Environment.NewLine & _
+                            StringLookup.ao(1398020088) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
+                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398019972) & _accountId & StringLookup.ao(1398020763)
+
+                        sRequestSQL &= _
+                            Environment.NewLine & _
+                            StringLookup.ao(1398019585) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
+                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398019628) & _accountId & StringLookup.ao(1398020763)
+
+                        sRequestSQL &= _
+                            Environment.NewLine & _
+                            StringLookup.ao(1398018384) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
+                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398018431) & _accountId & StringLookup.ao(1398020763)
+
+                        ' The five statements are joined by newlines and sent in a single call,
+                        ' all with the same rate and the same rounded value.
+                        ExecuteSQLNonQuery(sRequestSQL, oConnection, True, True, True, Nothing, String.Empty)
+
+                        Update_PluginData(RefreshType.All, String.Empty)
+
+                    End If
+
+                End If
+
+            End If
+
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnComboBoxKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+        CB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub OnNameKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        TB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub OnAddClassificationClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            Dim oResult As String = String.Empty
+
+            Dim oParametersSQL As New ArrayList
+            oParametersSQL.Add(FormType.CreationForm)
+            oParametersSQL.Add(String.Empty)
+
+            Dim OF_Classif As New F_Classif
+            OF_Classif.oHandleParent = Me.Handle
+            OF_Classif.Open(Me, oParametersSQL, oResult)
+
+            ' An empty result means the dialog was cancelled and nothing is inserted.
+            If oResult <> String.Empty Then
+
+                Dim oEncryptData As New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(0, Integer.MaxValue))
+
+                Dim sRequestSQL As String = StringLookup.ao(1398018531) & oEncryptData.EncryptData(oResult) & StringLookup.ao(1398019093)
+                Dim sMessageError As String = String.Empty
+
+                ' A failed insert is reported with its error text; the combo is reloaded in both
+                ' cases.
+                If ExecuteSQLNonQuery(sRequestSQL, oConnection, True, False, True, Nothing, sMessageError) = False Then
+                    oMsg.ShowDialog(oRM.GetString(StringLookup.ao(1398020738)) & Environment.NewLine & Environment.NewLine & sMessageError, StringLookup.ao(1398020790), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
+
+                ' The current value is passed back so the selection survives the reload.
+                Get_AccountClassificationCombo(ComboBox49, StringLookup.ao(1398026147), True, ComboBox49.SelectedValue, AccountVariable.bGlobalInProgress)
+            End If
+
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnEditClassificationClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+
+            ' Index 0 is the placeholder item, so only a real classification can be edited.
+            If ComboBox49.SelectedIndex > 0 Then
+
+                Dim oResult As String = String.Empty
+
+                Dim oParametersSQL As New ArrayList
+                oParametersSQL.Add(FormType.ModificationForm)
+                oParametersSQL.Add(ComboBox49.Text)
+
+                Dim OF_Classif As New F_Classif
+                OF_Classif.oHandleParent = Me.Handle
+                OF_Classif.Open(Me, oParametersSQL, oResult)
+
+                If oResult <> String.Empty Then
+
+                    _hasChanges = True
+
+                    Dim oEncryptData As New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(0, Integer.MaxValue))
+
+                    ' Read before the combo is reloaded below, since the reload rebuilds its
+                    ' items.
+                    Dim iAccountClassificationId As Integer = ComboBox49.SelectedValue
+                    Dim sRequestSQL As String = StringLookup.ao(1398018442) & oEncryptData.EncryptData(oResult) & StringLookup.ao(1398018474) & iAccountClassificationId & StringLookup.ao(1398021610)
+
+                    ExecuteSQLNonQuery(sRequestSQL, oConnection, True, True, True, Nothing, String.Empty)
+
+                    ' The current value is passed back so the renamed classification stays
+                    ' selected.
+                    Get_AccountClassificationCombo(ComboBox49, StringLookup.ao(1398026147), True, ComboBox49.SelectedValue, AccountVariable.bGlobalInProgress)
+                End If
+
+            End If
+
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnDeleteClassificationClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+
+            If ComboBox49.SelectedIndex > 0 Then ' Permet de supprimer l'élément "sélectionner"
+
+                If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398018115)), ComboBox49.Text.ToString.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+
+                    ' Set once the user confirms, even when the deletion is then refused below.
+                    _hasChanges = True
+
+                    Dim iIdAccountClassif As Integer = ComboBox49.SelectedValue
+                    Dim sRequestSQL As String
+
+                    ' On vérifie qu'il n'y a pas de comptes associés à cette classification
+
+                    sRequestSQL = StringLookup.ao(1398018166) & iIdAccountClassif & StringLookup.ao(1398021610)
+                    ' The classification is deleted only when this lookup returns no rows.
+                    LoadTableBddInTableDts(StringLookup.ao(1398018050), sRequestSQL, oConnection, oDataSetMain, Nothing)
+
+                    Dim iCount As Integer = oDataSetMain.Tables(StringLookup.ao(1398018050)).Rows.Count
+                    oDataSetMain.Tables.Remove(StringLookup.ao(1398018050))
+
+                    If iCount = 0 Then ' Si aucuns comptes associés
+
+                        sRequestSQL = StringLookup.ao(1398018103) & iIdAccountClassif & StringLookup.ao(1398021610)
+
+                        ExecuteSQLNonQuery(sRequestSQL, oConnection, True, True, True, Nothing, String.Empty)
+
+                        ' -1 because the deleted item no longer exists in the list.
+                        Get_AccountClassificationCombo(ComboBox49, StringLookup.ao(1398026147), True, -1, AccountVariable.bGlobalInProgress)
+
+                    Else ' Si présence de compte associés
+
+                        oMsg.ShowDialog(oRM.GetString(StringLookup.ao(1398018271)) & Environment.NewLine & Environment.NewLine & oRM.GetString(StringLookup.ao(1398018292)), oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+                    End If
+
+                End If
+
+            End If
+
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            ' Skipped while a global load is in progress, so that filling the controls does not
+            ' recompute their states.
+            If AccountVariable.bGlobalInProgress = False Then
+
+                RefreshControlStates()
+
+            End If
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub RefreshControlStates()
+        Try
+
+            ' An unselected combo gives Nothing, which CInt turns into 0, so it falls to Case Else
+            ' with the tabs hidden and everything disabled.
+            Select Case CInt(AccountTypeComboBox.SelectedValue)
+
+                Case 1
+
+                    ReferenceLabel.Visible = False
+                    GetComboBox1.Visible = False
+
+                    DetailsTabControl.SelectTab(GetTabPage2)
+                    DetailsTabControl.Visible = True
+
+                    DataGridView29.Enabled = True
+                    ToolStrip24.Enabled = True
+                    DataGridView54.Enabled = True
+                    ToolStrip51.Enabled = True
+
+                    GetTextBox3.Enabled = True
+                    GetMaskedTextBox1.Enabled = True
+                    GetTextBox4.Enabled = True
+
+                Case 2
+
+                    ReferenceLabel.Visible = True
+                    GetComboBox1.Visible = True
+
+                    DetailsTabControl.SelectTab(ReferenceTabPage)
+                    DetailsTabControl.Visible = True
+
+                    DataGridView29.Enabled = False
+                    ToolStrip24.Enabled = False
+                    DataGridView54.Enabled = False
+                    ToolStrip51.Enabled = False
+
+                    GetTextBox3.Enabled = True
+                    GetMaskedTextBox1.Enabled = True
+                    GetTextBox4.Enabled = True
+
+                Case 3
+
+                    ReferenceLabel.Visible = False
+                    GetComboBox1.Visible = False
+
+                    DetailsTabControl.SelectTab(GetTabPage4)
+                    DetailsTabControl.Visible = True
+
+                    If GetRadioButton1.Checked = True Then
+
+                        DataGridView29.Enabled = False
+                        ToolStrip24.Enabled = False
+                        DataGridView54.Enabled = False
+                        ToolStrip51.Enabled = False
+
+                    Else
+
+                        DataGridView29.Enabled = True
+                        ToolStrip24.Enabled = True
+                        DataGridView54.Enabled = True
+                        ToolStrip51.Enabled = True
+
+                    End If
+
+                    ' The grids were set above while neither button was checked, through the Else
+                    ' branch, which already matches the state of the second option defaulted here.
+                    If GetRadioButton1.Checked = False AndAlso GetRadioButton2.Checked = False Then
+                        GetRadioButton2.Checked = True
+                    End If
+
+                    GetTextBox3.Enabled = True
+                    GetMaskedTextBox1.Enabled = True
+                    GetTextBox4.Enabled = True
+
+                Case 4
+
+                    ReferenceLabel.Visible = False
+                    GetComboBox1.Visible = False
+
+                    DetailsTabControl.SelectTab(GetTabPage2)
+                    DetailsTabControl.Visible = True
+
+                    DataGridView29.Enabled = True
+                    ToolStrip24.Enabled = True
+                    DataGridView54.Enabled = True
+                    ToolStrip51.Enabled = True
+
+                    GetTextBox3.Enabled = True
+                    GetMaskedTextBox1.Enabled = True
+                    GetTextBox4.Enabled = True
+
+                Case 5
+
+                    ReferenceLabel.Visible = False
+                    GetComboBox1.Visible = False
+
+                    DetailsTabControl.SelectTab(GetTabPage4)
+                    DetailsTabControl.Visible = True
+
+                    If GetRadioButton1.Checked = True Then
+
+                        DataGridView29.Enabled = False
+                        ToolStrip24.Enabled = False
+                        DataGridView54.Enabled = False
+                        ToolStrip51.Enabled = False
+
+                    Else
+
+                        DataGridView29.Enabled = True
+                        ToolStrip24.Enabled = True
+                        DataGridView54.Enabled = True
+                        ToolStrip51.Enabled = True
+
+                    End If
+
+                    If GetRadioButton1.Checked = False AndAlso GetRadioButton2.Checked = False Then
+                        GetRadioButton2.Checked = True
+                    End If
+
+                    GetTextBox3.Enabled = True
+                    GetMaskedTextBox1.Enabled = True
+                    GetTextBox4.Enabled = True
+
+                ' Like type 2, this shows the reference combo and tab, but it also disables the
+                ' three text fields.
+                Case 6
+
+                    ReferenceLabel.Visible = True
+                    GetComboBox1.Visible = True
+
+                    DetailsTabControl.SelectTab(ReferenceTabPage)
+                    DetailsTabControl.Visible = True
+
+                    DataGridView29.Enabled = False
+                    ToolStrip24.Enabled = False
+                    DataGridView54.Enabled = False
+                    ToolStrip51.Enabled = False
+
+                    GetTextBox3.Enabled = False
+                    GetMaskedTextBox1.Enabled = False
+                    GetTextBox4.Enabled = False
+
+                Case Else
+
+                    ReferenceLabel.Visible = False
+                    GetComboBox1.Visible = False
+
+                    DetailsTabControl.Visible = False
+
+                    DataGridView29.Enabled = False
+                    ToolStrip24.Enabled = False
+                    DataGridView54.Enabled = False
+                    ToolStrip51.Enabled = False
+
+                    GetTextBox3.Enabled = False
+                    GetMaskedTextBox1.Enabled = False
+                    GetTextBox4.Enabled = False
+
+            End Select
+
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnNameComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+        CB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub OnPrimaryOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            If GetRadioButton1.Checked = True Then
+
+                ' _isLocked is raised only around SelectTab, so that OnTabSelectionChanged does
+                ' not write the radio buttons back while this handler is the one moving the tab.
+                _isLocked = True
+                GetTabControl3.SelectTab(GetTabPage5)
+                _isLocked = False
+
+                ' Only DataGridView29 and ToolStrip24 follow the options; DataGridView54 and
+                ' ToolStrip51 keep the state RefreshControlStates gave them.
+                DataGridView29.Enabled = False
+                ToolStrip24.Enabled = False
+
+            Else
+
+                DataGridView29.Enabled = True
+                ToolStrip24.Enabled = True
+
+            End If
+        Catch ex As Exception
+            ' Lowered here as well, so that an exception thrown during SelectTab cannot leave tab
+            ' changes ignored for the rest of the form's life.
+            _isLocked = False
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnSecondaryOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            If GetRadioButton2.Checked = True Then
+
+                _isLocked = True
+                GetTabControl3.SelectTab(GetTabPage6)
+                _isLocked = False
+
+                DataGridView29.Enabled = True
+                ToolStrip24.Enabled = True
+
+            Else
+
+                DataGridView29.Enabled = False
+                ToolStrip24.Enabled = False
+
+            End If
+        Catch ex As Exception
+            _isLocked = False
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+    Private Sub OnTabSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            ' Index 0 checks the first option and index 1 the second; any other index changes
+            ' nothing.
+            If _isLocked = False Then
+
+                Select Case GetTabControl3.SelectedIndex
+                    Case 0
+                        GetRadioButton1.Checked = True
+
+                    Case 1
+                        GetRadioButton2.Checked = True
+                End Select
+            End If
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
+    End Sub
+
+End Class

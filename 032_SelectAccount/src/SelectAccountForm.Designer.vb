@@ -1,0 +1,2332 @@
+Partial Class SelectAccountForm
+    Inherits System.Windows.Forms.Form
+
+    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    'Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me._components = New System.ComponentModel.Container
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem
+        Me.HelpProvider1 = New System.Windows.Forms.HelpProvider
+        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.Button67 = New System.Windows.Forms.Button
+        Me.Label45 = New System.Windows.Forms.Label
+        Me.Button46 = New System.Windows.Forms.Button
+        Me.Button47 = New System.Windows.Forms.Button
+        Me.Button48 = New System.Windows.Forms.Button
+        Me.ComboBox49 = New System.Windows.Forms.ComboBox
+        Me.TabControl2 = New System.Windows.Forms.TabControl
+        Me.TabPage2 = New System.Windows.Forms.TabPage
+        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.NumericUpDown1 = New System.Windows.Forms.NumericUpDown
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.TabPage3 = New System.Windows.Forms.TabPage
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox
+        Me.TabPage4 = New System.Windows.Forms.TabPage
+        Me.TabControl3 = New System.Windows.Forms.TabControl
+        Me.TabPage5 = New System.Windows.Forms.TabPage
+        Me.NumericUpDown2 = New System.Windows.Forms.NumericUpDown
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.NumericUpDown3 = New System.Windows.Forms.NumericUpDown
+        Me.Button1 = New System.Windows.Forms.Button
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.DateTimePicker2 = New System.Windows.Forms.DateTimePicker
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.NumericUpDown4 = New System.Windows.Forms.NumericUpDown
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.TabPage6 = New System.Windows.Forms.TabPage
+        Me.DateTimePicker3 = New System.Windows.Forms.DateTimePicker
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.NumericUpDown5 = New System.Windows.Forms.NumericUpDown
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.Panel74 = New System.Windows.Forms.Panel
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
+        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
+        Me.DataGridView1 = New System.Windows.Forms.DataGridView
+        Me.Button2 = New System.Windows.Forms.Button
+        Me.ComboBox2 = New System.Windows.Forms.ComboBox
+        Me.GetLabel10 = New System.Windows.Forms.Label
+        Me.ComboBox3 = New System.Windows.Forms.ComboBox
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.RadioButton1 = New System.Windows.Forms.RadioButton
+        Me.RadioButton2 = New System.Windows.Forms.RadioButton
+        Me.Button3 = New System.Windows.Forms.Button
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.ComboBox4 = New System.Windows.Forms.ComboBox
+        Me.ComboBox5 = New System.Windows.Forms.ComboBox
+        Me.GetLabel13 = New System.Windows.Forms.Label
+        Me.GetLabel14 = New System.Windows.Forms.Label
+        Me.TabPage7 = New System.Windows.Forms.TabPage
+        Me.CheckBox2 = New System.Windows.Forms.CheckBox
+        Me.TextBox2 = New System.Windows.Forms.TextBox
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.Label16 = New System.Windows.Forms.Label
+        Me.TextBox3 = New System.Windows.Forms.TextBox
+        Me.GetLabel17 = New System.Windows.Forms.Label
+        Me.MaskedTextBox1 = New System.Windows.Forms.MaskedTextBox
+        Me.GetLabel18 = New System.Windows.Forms.Label
+        Me.TextBox4 = New System.Windows.Forms.TextBox
+        Me.Label19 = New System.Windows.Forms.Label
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
+        Me.NumericUpDown6 = New System.Windows.Forms.NumericUpDown
+        Me.Label24 = New System.Windows.Forms.Label
+        Me.Label21 = New System.Windows.Forms.Label
+        Me.Label25 = New System.Windows.Forms.Label
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox
+        Me.PictureBox2 = New System.Windows.Forms.PictureBox
+        Me.PictureBox3 = New System.Windows.Forms.PictureBox
+        Me.Label23 = New System.Windows.Forms.Label
+        Me.NumericUpDown01 = New System.Windows.Forms.NumericUpDown
+        Me.Label02 = New System.Windows.Forms.Label
+        Me.NumericUpDown03 = New System.Windows.Forms.NumericUpDown
+        Me.Label04 = New System.Windows.Forms.Label
+        Me.PictureBox05 = New System.Windows.Forms.PictureBox
+        Me.TabPage06 = New System.Windows.Forms.TabPage
+        Me.CheckBox44 = New System.Windows.Forms.CheckBox
+        Me.Label07 = New System.Windows.Forms.Label
+        Me.ComboBox08 = New System.Windows.Forms.ComboBox
+        Me.Label09 = New System.Windows.Forms.Label
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.CheckBox11 = New System.Windows.Forms.CheckBox
+        Me.CheckBox12 = New System.Windows.Forms.CheckBox
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.NumericUpDown15 = New System.Windows.Forms.NumericUpDown
+        Me.TabPage16 = New System.Windows.Forms.TabPage
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.Label18 = New System.Windows.Forms.Label
+        Me.TextBox19 = New System.Windows.Forms.TextBox
+        Me.Label20 = New System.Windows.Forms.Label
+        Me.Button21 = New System.Windows.Forms.Button
+        Me.Label22 = New System.Windows.Forms.Label
+        Me.TabPage23 = New System.Windows.Forms.TabPage
+        Me.DataGridView29 = New System.Windows.Forms.DataGridView
+        Me.ToolStrip24 = New System.Windows.Forms.ToolStrip
+        Me.ToolStripButton25 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton26 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton27 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton28 = New System.Windows.Forms.ToolStripButton
+        Me.TabPage30 = New System.Windows.Forms.TabPage
+        Me.ToolStrip31 = New System.Windows.Forms.ToolStrip
+        Me.ToolStripLabel32 = New System.Windows.Forms.ToolStripLabel
+        Me.ToolStripButton33 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton34 = New System.Windows.Forms.ToolStripButton
+        Me.TabPage35 = New System.Windows.Forms.TabPage
+        Me.TextBox71 = New System.Windows.Forms.TextBox
+        Me.Label72 = New System.Windows.Forms.Label
+        Me.Label73 = New System.Windows.Forms.Label
+        Me.Label36 = New System.Windows.Forms.Label
+        Me.NumericUpDown37 = New System.Windows.Forms.NumericUpDown
+        Me.Label38 = New System.Windows.Forms.Label
+        Me.Label39 = New System.Windows.Forms.Label
+        Me.NumericUpDown40 = New System.Windows.Forms.NumericUpDown
+        Me.TabPage50 = New System.Windows.Forms.TabPage
+        Me.DataGridView54 = New System.Windows.Forms.DataGridView
+        Me.DataGridViewCheckBoxColumn60 = New System.Windows.Forms.DataGridViewCheckBoxColumn
+        Me.ContextMenuStrip55 = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.ToolStripMenuItem56 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator57 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripMenuItem58 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem59 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStrip51 = New System.Windows.Forms.ToolStrip
+        Me.ToolStripButton52 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton53 = New System.Windows.Forms.ToolStripButton
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
+        Me.SplitContainer2 = New System.Windows.Forms.SplitContainer
+        Me.TabControl1 = New System.Windows.Forms.TabControl
+        Me.Button41 = New System.Windows.Forms.Button
+        Me.Button42 = New System.Windows.Forms.Button
+        Me.DataGridViewTextBoxColumn68 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn69 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn70 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn61 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn62 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn63 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn64 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn65 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn66 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.BufferedTreeView1 = New GesFineClass.BufferedTreeView
+        Me.BufferedTreeView43 = New GesFineClass.BufferedTreeView
+        Me.DataGridViewCheckBoxColumn75 = New System.Windows.Forms.DataGridViewCheckBoxColumn
+        Me.DataGridViewTextBoxColumn76 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewTextBoxColumn77 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DataGridViewCheckBoxColumn78 = New System.Windows.Forms.DataGridViewCheckBoxColumn
+        Me.DataGridViewCheckBoxColumn79 = New System.Windows.Forms.DataGridViewCheckBoxColumn
+        Me.DataGridViewTextBoxColumn80 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DgvCbFDdColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DgvCbIdCbColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.ContextMenuStrip1.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        Me.TabControl2.SuspendLayout()
+        Me.TabPage2.SuspendLayout()
+        CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage3.SuspendLayout()
+        Me.TabPage4.SuspendLayout()
+        Me.TabControl3.SuspendLayout()
+        Me.TabPage5.SuspendLayout()
+        CType(Me.NumericUpDown2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NumericUpDown3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NumericUpDown4, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage6.SuspendLayout()
+        CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel74.SuspendLayout()
+        Me.ToolStrip1.SuspendLayout()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox1.SuspendLayout()
+        Me.TabPage7.SuspendLayout()
+        Me.TableLayoutPanel1.SuspendLayout()
+        CType(Me.NumericUpDown6, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NumericUpDown01, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NumericUpDown03, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox05, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage06.SuspendLayout()
+        CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage16.SuspendLayout()
+        Me.TabPage23.SuspendLayout()
+        CType(Me.DataGridView29, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.ToolStrip24.SuspendLayout()
+        Me.TabPage30.SuspendLayout()
+        Me.ToolStrip31.SuspendLayout()
+        Me.TabPage35.SuspendLayout()
+        CType(Me.NumericUpDown37, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NumericUpDown40, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage50.SuspendLayout()
+        CType(Me.DataGridView54, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.ContextMenuStrip55.SuspendLayout()
+        Me.ToolStrip51.SuspendLayout()
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        CType(Me.SplitContainer2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer2.Panel1.SuspendLayout()
+        Me.SplitContainer2.Panel2.SuspendLayout()
+        Me.SplitContainer2.SuspendLayout()
+        Me.TabControl1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ContextMenuStrip1
+        '
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripSeparator1, Me.ToolStripMenuItem2, Me.ToolStripMenuItem3, Me.ToolStripMenuItem4, Me.ToolStripMenuItem5, Me.ToolStripSeparator2, Me.ToolStripMenuItem6, Me.ToolStripMenuItem7})
+        Me.ContextMenuStrip1.Name = "ContextMenuStrip_AccountView_Result"
+        Me.ContextMenuStrip1.Size = New System.Drawing.Size(255, 170)
+        '
+        'ToolStripMenuItem1
+        '
+        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem_ExpandAll"
+        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(254, 22)
+        Me.ToolStripMenuItem1.Text = "Tout afficher "
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator3"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(251, 6)
+        '
+        'ToolStripMenuItem2
+        '
+        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem_Activate"
+        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(254, 22)
+        Me.ToolStripMenuItem2.Text = "Activer"
+        '
+        'ToolStripMenuItem3
+        '
+        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem_Inactivate"
+        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(254, 22)
+        Me.ToolStripMenuItem3.Text = "Desactiver"
+        '
+        'ToolStripMenuItem4
+        '
+        Me.ToolStripMenuItem4.Name = "ToolStripMenuItem_ActivateAccountAndChildrens"
+        Me.ToolStripMenuItem4.Size = New System.Drawing.Size(254, 22)
+        Me.ToolStripMenuItem4.Text = "Activer avec les sous-comptes"
+        '
+        'ToolStripMenuItem5
+        '
+        Me.ToolStripMenuItem5.Name = "ToolStripMenuItem_InactivateAccountAndChildrens"
+        Me.ToolStripMenuItem5.Size = New System.Drawing.Size(254, 22)
+        Me.ToolStripMenuItem5.Text = "Desactiver avec les sous-comptes"
+        '
+        'ToolStripSeparator2
+        '
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator2.Size = New System.Drawing.Size(251, 6)
+        '
+        'ToolStripMenuItem6
+        '
+        Me.ToolStripMenuItem6.Name = "ToolStripMenuItem_DeleteAccount"
+        Me.ToolStripMenuItem6.Size = New System.Drawing.Size(254, 22)
+        Me.ToolStripMenuItem6.Text = "Supprimer compte"
+        '
+        'ToolStripMenuItem7
+        '
+        Me.ToolStripMenuItem7.Name = "ToolStripMenuItem_History"
+        Me.ToolStripMenuItem7.Size = New System.Drawing.Size(254, 22)
+        Me.ToolStripMenuItem7.Text = "Créer Evènements"
+        '
+        'HelpProvider1
+        '
+        Me.HelpProvider1.HelpNamespace = String.Empty
+        '
+        'TabPage1
+        '
+        Me.TabPage1.Controls.Add(Me.Button67)
+        Me.TabPage1.Controls.Add(Me.Label45)
+        Me.TabPage1.Controls.Add(Me.Button46)
+        Me.TabPage1.Controls.Add(Me.Button47)
+        Me.TabPage1.Controls.Add(Me.Button48)
+        Me.TabPage1.Controls.Add(Me.ComboBox49)
+        Me.TabPage1.Controls.Add(Me.TabControl2)
+        Me.TabPage1.Controls.Add(Me.Button3)
+        Me.TabPage1.Controls.Add(Me.Label12)
+        Me.TabPage1.Controls.Add(Me.CheckBox1)
+        Me.TabPage1.Controls.Add(Me.TextBox1)
+        Me.TabPage1.Controls.Add(Me.ComboBox4)
+        Me.TabPage1.Controls.Add(Me.ComboBox5)
+        Me.TabPage1.Controls.Add(Me.GetLabel13)
+        Me.TabPage1.Controls.Add(Me.GetLabel14)
+        Me.HelpProvider1.SetHelpKeyword(Me.TabPage1, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
+        Me.HelpProvider1.SetHelpNavigator(Me.TabPage1, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TabPage1, True)
+        Me.TabPage1.Size = New System.Drawing.Size(501, 388)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "Recherche"
+        Me.TabPage1.UseVisualStyleBackColor = True
+        '
+        'Button67
+        '
+        Me.Button67.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button67.Location = New System.Drawing.Point(472, 32)
+        Me.Button67.Name = "Button_SearchAccountCriteria"
+        Me.Button67.Size = New System.Drawing.Size(24, 23)
+        Me.Button67.TabIndex = 5
+        Me.Button67.TabStop = False
+        Me.Button67.UseVisualStyleBackColor = True
+        '
+        'Label45
+        '
+        Me.Label45.AutoEllipsis = True
+        Me.Label45.Location = New System.Drawing.Point(3, 62)
+        Me.Label45.Name = "Label8"
+        Me.Label45.Size = New System.Drawing.Size(226, 20)
+        Me.Label45.TabIndex = 6
+        Me.Label45.Text = "Liste des comptes potentiels :"
+        Me.Label45.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Button46
+        '
+        Me.Button46.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button46.Location = New System.Drawing.Point(447, 62)
+        Me.Button46.Name = "Button_ClearSearchAccount"
+        Me.Button46.Size = New System.Drawing.Size(24, 23)
+        Me.Button46.TabIndex = 9
+        Me.Button46.TabStop = False
+        Me.Button46.UseVisualStyleBackColor = True
+        '
+        'Button47
+        '
+        Me.Button47.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button47.Location = New System.Drawing.Point(422, 62)
+        Me.Button47.Name = "Button_SearchAccount"
+        Me.Button47.Size = New System.Drawing.Size(24, 23)
+        Me.Button47.TabIndex = 8
+        Me.Button47.TabStop = False
+        Me.Button47.UseVisualStyleBackColor = True
+        '
+        'Button48
+        '
+        Me.Button48.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button48.Location = New System.Drawing.Point(472, 62)
+        Me.Button48.Name = "Button4"
+        Me.Button48.Size = New System.Drawing.Size(24, 23)
+        Me.Button48.TabIndex = 10
+        Me.Button48.TabStop = False
+        Me.Button48.UseVisualStyleBackColor = True
+        '
+        'ComboBox49
+        '
+        Me.ComboBox49.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ComboBox49.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox49.FormattingEnabled = True
+        Me.ComboBox49.Location = New System.Drawing.Point(231, 63)
+        Me.ComboBox49.MaxDropDownItems = 30
+        Me.ComboBox49.Name = "ComboBox1"
+        Me.ComboBox49.Size = New System.Drawing.Size(187, 21)
+        Me.ComboBox49.TabIndex = 7
+        '
+        'TabControl2
+        '
+        Me.TabControl2.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TabControl2.Appearance = System.Windows.Forms.TabAppearance.Buttons
+        Me.TabControl2.Controls.Add(Me.TabPage2)
+        Me.TabControl2.Controls.Add(Me.TabPage3)
+        Me.TabControl2.Controls.Add(Me.TabPage4)
+        Me.TabControl2.ItemSize = New System.Drawing.Size(0, 1)
+        Me.TabControl2.Location = New System.Drawing.Point(0, 117)
+        Me.TabControl2.Margin = New System.Windows.Forms.Padding(0)
+        Me.TabControl2.Multiline = True
+        Me.TabControl2.Name = "TabControl1"
+        Me.TabControl2.SelectedIndex = 0
+        Me.TabControl2.Size = New System.Drawing.Size(501, 241)
+        Me.TabControl2.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TabControl2.TabIndex = 15
+        Me.TabControl2.TabStop = False
+        '
+        'TabPage2
+        '
+        Me.TabPage2.Controls.Add(Me.DateTimePicker1)
+        Me.TabPage2.Controls.Add(Me.Label1)
+        Me.TabPage2.Controls.Add(Me.NumericUpDown1)
+        Me.TabPage2.Controls.Add(Me.Label2)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage2.Name = "TabPage_SearchByName"
+        Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage2.Size = New System.Drawing.Size(493, 232)
+        Me.TabPage2.TabIndex = 0
+        Me.TabPage2.UseVisualStyleBackColor = True
+        '
+        'DateTimePicker1
+        '
+        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.DateTimePicker1.Location = New System.Drawing.Point(3, 25)
+        Me.DateTimePicker1.Name = "DateTimePicker2"
+        Me.DateTimePicker1.Size = New System.Drawing.Size(130, 20)
+        Me.DateTimePicker1.TabIndex = 7
+        '
+        'Label1
+        '
+        Me.Label1.AutoEllipsis = True
+        Me.Label1.Location = New System.Drawing.Point(3, 3)
+        Me.Label1.Name = "Label5"
+        Me.Label1.Size = New System.Drawing.Size(123, 20)
+        Me.Label1.TabIndex = 6
+        Me.Label1.Text = "Entre le "
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown1
+        '
+        Me.NumericUpDown1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown1.DecimalPlaces = 2
+        Me.NumericUpDown1.Location = New System.Drawing.Point(3, 74)
+        Me.NumericUpDown1.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
+        Me.NumericUpDown1.Minimum = New Decimal(New Integer() {-727379968, 232, 0, -2147483648})
+        Me.NumericUpDown1.Name = "NumericUpDown2"
+        Me.NumericUpDown1.Size = New System.Drawing.Size(179, 20)
+        Me.NumericUpDown1.TabIndex = 9
+        Me.NumericUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NumericUpDown1.ThousandsSeparator = True
+        '
+        'Label2
+        '
+        Me.Label2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label2.AutoEllipsis = True
+        Me.Label2.Location = New System.Drawing.Point(3, 52)
+        Me.Label2.Name = "Label3"
+        Me.Label2.Size = New System.Drawing.Size(179, 20)
+        Me.Label2.TabIndex = 8
+        Me.Label2.Text = "Et le "
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TabPage3
+        '
+        Me.TabPage3.Controls.Add(Me.Label3)
+        Me.TabPage3.Controls.Add(Me.ComboBox1)
+        Me.TabPage3.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage3.Name = "TabPage_SearchByLevel"
+        Me.TabPage3.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage3.Size = New System.Drawing.Size(493, 232)
+        Me.TabPage3.TabIndex = 2
+        Me.TabPage3.UseVisualStyleBackColor = True
+        '
+        'Label3
+        '
+        Me.Label3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label3.AutoEllipsis = True
+        Me.Label3.Location = New System.Drawing.Point(6, 3)
+        Me.Label3.Name = "Label15"
+        Me.Label3.Size = New System.Drawing.Size(272, 20)
+        Me.Label3.TabIndex = 8
+        Me.Label3.Text = "Niveau :"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.FormattingEnabled = True
+        Me.ComboBox1.Location = New System.Drawing.Point(6, 25)
+        Me.ComboBox1.MaxDropDownItems = 30
+        Me.ComboBox1.Name = "ComboBox_SearchByLevel_Level"
+        Me.ComboBox1.Size = New System.Drawing.Size(275, 21)
+        Me.ComboBox1.TabIndex = 9
+        '
+        'TabPage4
+        '
+        Me.TabPage4.Controls.Add(Me.TabControl3)
+        Me.TabPage4.Controls.Add(Me.GroupBox1)
+        Me.TabPage4.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage4.Name = "TabPage_SearchByNumber"
+        Me.TabPage4.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
+        Me.TabPage4.Size = New System.Drawing.Size(493, 232)
+        Me.TabPage4.TabIndex = 1
+        Me.TabPage4.UseVisualStyleBackColor = True
+        '
+        'TabControl3
+        '
+        Me.TabControl3.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TabControl3.Appearance = System.Windows.Forms.TabAppearance.Buttons
+        Me.TabControl3.Controls.Add(Me.TabPage5)
+        Me.TabControl3.Controls.Add(Me.TabPage6)
+        Me.TabControl3.ItemSize = New System.Drawing.Size(0, 1)
+        Me.TabControl3.Location = New System.Drawing.Point(2, 73)
+        Me.TabControl3.Margin = New System.Windows.Forms.Padding(0)
+        Me.TabControl3.Multiline = True
+        Me.TabControl3.Name = "TabControl3"
+        Me.TabControl3.SelectedIndex = 0
+        Me.TabControl3.Size = New System.Drawing.Size(491, 163)
+        Me.TabControl3.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TabControl3.TabIndex = 24
+        Me.TabControl3.TabStop = False
+        '
+        'TabPage5
+        '
+        Me.TabPage5.Controls.Add(Me.NumericUpDown2)
+        Me.TabPage5.Controls.Add(Me.Label4)
+        Me.TabPage5.Controls.Add(Me.NumericUpDown3)
+        Me.TabPage5.Controls.Add(Me.Button1)
+        Me.TabPage5.Controls.Add(Me.Label5)
+        Me.TabPage5.Controls.Add(Me.DateTimePicker2)
+        Me.TabPage5.Controls.Add(Me.Label6)
+        Me.TabPage5.Controls.Add(Me.NumericUpDown4)
+        Me.TabPage5.Controls.Add(Me.Label7)
+        Me.TabPage5.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage5.Name = "TabPage5"
+        Me.TabPage5.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage5.Size = New System.Drawing.Size(483, 154)
+        Me.TabPage5.TabIndex = 0
+        Me.TabPage5.UseVisualStyleBackColor = True
+        '
+        'NumericUpDown2
+        '
+        Me.NumericUpDown2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown2.DecimalPlaces = 2
+        Me.NumericUpDown2.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.NumericUpDown2.Location = New System.Drawing.Point(387, 25)
+        Me.NumericUpDown2.Name = "NumericUpDown2"
+        Me.NumericUpDown2.Size = New System.Drawing.Size(94, 20)
+        Me.NumericUpDown2.TabIndex = 14
+        Me.NumericUpDown2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label4
+        '
+        Me.Label4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label4.AutoEllipsis = True
+        Me.Label4.Location = New System.Drawing.Point(384, 3)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(97, 20)
+        Me.Label4.TabIndex = 13
+        Me.Label4.Text = "Label4"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown3
+        '
+        Me.NumericUpDown3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown3.Location = New System.Drawing.Point(144, 25)
+        Me.NumericUpDown3.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
+        Me.NumericUpDown3.Name = "NumericUpDown3"
+        Me.NumericUpDown3.Size = New System.Drawing.Size(142, 20)
+        Me.NumericUpDown3.TabIndex = 12
+        Me.NumericUpDown3.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NumericUpDown3.ThousandsSeparator = True
+        '
+        'Button1
+        '
+        Me.Button1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button1.AutoEllipsis = True
+        Me.Button1.Location = New System.Drawing.Point(225, 127)
+        Me.Button1.Name = "Button_Cancel"
+        Me.Button1.Size = New System.Drawing.Size(255, 25)
+        Me.Button1.TabIndex = 17
+        Me.Button1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.Button1.UseVisualStyleBackColor = True
+        '
+        'Label5
+        '
+        Me.Label5.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label5.AutoEllipsis = True
+        Me.Label5.Location = New System.Drawing.Point(144, 3)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(188, 20)
+        Me.Label5.TabIndex = 11
+        Me.Label5.Text = "Label5"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'DateTimePicker2
+        '
+        Me.DateTimePicker2.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.DateTimePicker2.Location = New System.Drawing.Point(6, 25)
+        Me.DateTimePicker2.Name = "DateTimePicker2"
+        Me.DateTimePicker2.Size = New System.Drawing.Size(123, 20)
+        Me.DateTimePicker2.TabIndex = 10
+        '
+        'Label6
+        '
+        Me.Label6.AutoEllipsis = True
+        Me.Label6.Location = New System.Drawing.Point(6, 3)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(123, 20)
+        Me.Label6.TabIndex = 9
+        Me.Label6.Text = "Entre le "
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown4
+        '
+        Me.NumericUpDown4.DecimalPlaces = 2
+        Me.NumericUpDown4.Location = New System.Drawing.Point(6, 74)
+        Me.NumericUpDown4.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
+        Me.NumericUpDown4.Name = "NumericUpDown4"
+        Me.NumericUpDown4.Size = New System.Drawing.Size(123, 20)
+        Me.NumericUpDown4.TabIndex = 16
+        Me.NumericUpDown4.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NumericUpDown4.ThousandsSeparator = True
+        '
+        'Label7
+        '
+        Me.Label7.AutoEllipsis = True
+        Me.Label7.Location = New System.Drawing.Point(6, 52)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(123, 20)
+        Me.Label7.TabIndex = 15
+        Me.Label7.Text = "Et le "
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TabPage6
+        '
+        Me.TabPage6.Controls.Add(Me.DateTimePicker3)
+        Me.TabPage6.Controls.Add(Me.Label8)
+        Me.TabPage6.Controls.Add(Me.NumericUpDown5)
+        Me.TabPage6.Controls.Add(Me.Label9)
+        Me.TabPage6.Controls.Add(Me.Panel74)
+        Me.TabPage6.Controls.Add(Me.DataGridView1)
+        Me.TabPage6.Controls.Add(Me.Button2)
+        Me.TabPage6.Controls.Add(Me.ComboBox2)
+        Me.TabPage6.Controls.Add(Me.GetLabel10)
+        Me.TabPage6.Controls.Add(Me.ComboBox3)
+        Me.TabPage6.Controls.Add(Me.Label11)
+        Me.TabPage6.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage6.Name = "TabPage6"
+        Me.TabPage6.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
+        Me.TabPage6.Size = New System.Drawing.Size(483, 154)
+        Me.TabPage6.TabIndex = 1
+        Me.TabPage6.UseVisualStyleBackColor = True
+        '
+        'DateTimePicker3
+        '
+        Me.DateTimePicker3.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.DateTimePicker3.Location = New System.Drawing.Point(6, 128)
+        Me.DateTimePicker3.Name = "DateTimePicker1"
+        Me.DateTimePicker3.Size = New System.Drawing.Size(106, 20)
+        Me.DateTimePicker3.TabIndex = 14
+        '
+        'Label8
+        '
+        Me.Label8.AutoEllipsis = True
+        Me.Label8.Location = New System.Drawing.Point(6, 105)
+        Me.Label8.Name = "Label2"
+        Me.Label8.Size = New System.Drawing.Size(106, 20)
+        Me.Label8.TabIndex = 13
+        Me.Label8.Text = "Entre le "
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown5
+        '
+        Me.NumericUpDown5.DecimalPlaces = 2
+        Me.NumericUpDown5.Location = New System.Drawing.Point(118, 128)
+        Me.NumericUpDown5.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
+        Me.NumericUpDown5.Name = "NumericUpDown1"
+        Me.NumericUpDown5.Size = New System.Drawing.Size(101, 20)
+        Me.NumericUpDown5.TabIndex = 16
+        Me.NumericUpDown5.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NumericUpDown5.ThousandsSeparator = True
+        '
+        'Label9
+        '
+        Me.Label9.AutoEllipsis = True
+        Me.Label9.Location = New System.Drawing.Point(118, 105)
+        Me.Label9.Name = "Label4"
+        Me.Label9.Size = New System.Drawing.Size(101, 20)
+        Me.Label9.TabIndex = 15
+        Me.Label9.Text = "Et le "
+        Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Panel74
+        '
+        Me.Panel74.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Panel74.Controls.Add(Me.ToolStrip1)
+        Me.Panel74.Location = New System.Drawing.Point(225, 4)
+        Me.Panel74.Name = "Panel74"
+        Me.Panel74.Size = New System.Drawing.Size(255, 25)
+        Me.Panel74.TabIndex = 30
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.AutoSize = False
+        Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton1, Me.ToolStripButton2})
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip1.Name = "ToolStrip2"
+        Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.ToolStrip1.Size = New System.Drawing.Size(255, 25)
+        Me.ToolStrip1.TabIndex = 17
+        Me.ToolStrip1.TabStop = True
+        '
+        'ToolStripButton1
+        '
+        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton1.Name = "ToolStripButton9"
+        Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton2
+        '
+        Me.ToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton2.Name = "ToolStripButton10"
+        Me.ToolStripButton2.Size = New System.Drawing.Size(23, 22)
+        '
+        'DataGridView1
+        '
+        Me.DataGridView1.AllowUserToAddRows = False
+        Me.DataGridView1.AllowUserToDeleteRows = False
+        Me.DataGridView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.DataGridView1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DataGridView1.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
+        Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn68, Me.DataGridViewTextBoxColumn69, Me.DataGridViewTextBoxColumn70})
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle2.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle2.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridView1.DefaultCellStyle = DataGridViewCellStyle2
+        Me.DataGridView1.Location = New System.Drawing.Point(225, 30)
+        Me.DataGridView1.Name = "DataGridView_MoveAccount"
+        Me.DataGridView1.RowHeadersWidth = 21
+        Me.DataGridView1.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridView1.Size = New System.Drawing.Size(258, 93)
+        Me.DataGridView1.TabIndex = 18
+        Me.DataGridView1.TabStop = False
+        Me.DataGridView1.VirtualMode = True
+        '
+        'Button2
+        '
+        Me.Button2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button2.AutoEllipsis = True
+        Me.Button2.Location = New System.Drawing.Point(225, 127)
+        Me.Button2.Name = "Button_MoveAccountCriteria"
+        Me.Button2.Size = New System.Drawing.Size(255, 25)
+        Me.Button2.TabIndex = 19
+        Me.Button2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.Button2.UseVisualStyleBackColor = True
+        '
+        'ComboBox2
+        '
+        Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox2.FormattingEnabled = True
+        Me.ComboBox2.Location = New System.Drawing.Point(6, 78)
+        Me.ComboBox2.MaxDropDownItems = 30
+        Me.ComboBox2.Name = "ComboBox_RootType"
+        Me.ComboBox2.Size = New System.Drawing.Size(189, 21)
+        Me.ComboBox2.TabIndex = 12
+        '
+        'GetLabel10
+        '
+        Me.GetLabel10.AutoEllipsis = True
+        Me.GetLabel10.Location = New System.Drawing.Point(6, 56)
+        Me.GetLabel10.Name = "Label1"
+        Me.GetLabel10.Size = New System.Drawing.Size(213, 20)
+        Me.GetLabel10.TabIndex = 11
+        Me.GetLabel10.Text = "Niveaux racines"
+        Me.GetLabel10.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ComboBox3
+        '
+        Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox3.FormattingEnabled = True
+        Me.ComboBox3.Location = New System.Drawing.Point(6, 30)
+        Me.ComboBox3.MaxDropDownItems = 30
+        Me.ComboBox3.Name = "ComboBox3"
+        Me.ComboBox3.Size = New System.Drawing.Size(189, 21)
+        Me.ComboBox3.TabIndex = 10
+        '
+        'Label11
+        '
+        Me.Label11.AutoEllipsis = True
+        Me.Label11.Location = New System.Drawing.Point(6, 8)
+        Me.Label11.Name = "Label33"
+        Me.Label11.Size = New System.Drawing.Size(213, 20)
+        Me.Label11.TabIndex = 9
+        Me.Label11.Text = "Type :"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.RadioButton1)
+        Me.GroupBox1.Controls.Add(Me.RadioButton2)
+        Me.GroupBox1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.GroupBox1.Location = New System.Drawing.Point(0, 0)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Padding = New System.Windows.Forms.Padding(14, 6, 6, 3)
+        Me.GroupBox1.Size = New System.Drawing.Size(493, 73)
+        Me.GroupBox1.TabIndex = 8
+        Me.GroupBox1.TabStop = False
+        Me.GroupBox1.Text = "Options d'extraction"
+        '
+        'RadioButton1
+        '
+        Me.RadioButton1.AutoEllipsis = True
+        Me.RadioButton1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.RadioButton1.Location = New System.Drawing.Point(14, 44)
+        Me.RadioButton1.Name = "RadioButton_IsRangeCanMovedAccounts"
+        Me.RadioButton1.Size = New System.Drawing.Size(473, 26)
+        Me.RadioButton1.TabIndex = 1
+        Me.RadioButton1.TabStop = True
+        Me.RadioButton1.Text = "Extraire seulement les comptes qui sont autoriser à l'extraction "
+        '
+        'RadioButton2
+        '
+        Me.RadioButton2.AutoEllipsis = True
+        Me.RadioButton2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.RadioButton2.Location = New System.Drawing.Point(14, 19)
+        Me.RadioButton2.Name = "RadioButton_IsRangeCanNotMovedAccounts"
+        Me.RadioButton2.Size = New System.Drawing.Size(473, 23)
+        Me.RadioButton2.TabIndex = 2
+        Me.RadioButton2.TabStop = True
+        Me.RadioButton2.Text = "Extraire seulement les comptes qui seront désactiver"
+        '
+        'Button3
+        '
+        Me.Button3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button3.Location = New System.Drawing.Point(447, 32)
+        Me.Button3.Name = "Button_MoveFrom"
+        Me.Button3.Size = New System.Drawing.Size(24, 23)
+        Me.Button3.TabIndex = 5
+        Me.Button3.TabStop = False
+        Me.Button3.UseVisualStyleBackColor = True
+        '
+        'Label12
+        '
+        Me.Label12.AutoEllipsis = True
+        Me.Label12.Location = New System.Drawing.Point(3, 92)
+        Me.Label12.Name = "Label9"
+        Me.Label12.Size = New System.Drawing.Size(226, 20)
+        Me.Label12.TabIndex = 11
+        Me.Label12.Text = "Inclure les sous-comptes "
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'CheckBox1
+        '
+        Me.CheckBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox1.AutoEllipsis = True
+        Me.CheckBox1.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox1.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox1.Location = New System.Drawing.Point(1, 360)
+        Me.CheckBox1.Name = "CheckBox_MoveAccount_Subtree"
+        Me.CheckBox1.Size = New System.Drawing.Size(467, 24)
+        Me.CheckBox1.TabIndex = 30
+        Me.CheckBox1.Text = "Extraire toute la hiérarchie du compte"
+        Me.CheckBox1.UseVisualStyleBackColor = True
+        '
+        'TextBox1
+        '
+        Me.TextBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox1.Location = New System.Drawing.Point(231, 3)
+        Me.TextBox1.MaxLength = 40
+        Me.TextBox1.Name = "TextBox_FromAccount"
+        Me.TextBox1.Size = New System.Drawing.Size(265, 20)
+        Me.TextBox1.TabIndex = 2
+        '
+        'ComboBox4
+        '
+        Me.ComboBox4.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ComboBox4.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox4.FormattingEnabled = True
+        Me.ComboBox4.Location = New System.Drawing.Point(231, 93)
+        Me.ComboBox4.Name = "ComboBox_MoveAccount_Account"
+        Me.ComboBox4.Size = New System.Drawing.Size(187, 21)
+        Me.ComboBox4.TabIndex = 12
+        '
+        'ComboBox5
+        '
+        Me.ComboBox5.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ComboBox5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox5.FormattingEnabled = True
+        Me.ComboBox5.Location = New System.Drawing.Point(231, 33)
+        Me.ComboBox5.MaxDropDownItems = 30
+        Me.ComboBox5.Name = "ComboBox_MoveAccount_ToType"
+        Me.ComboBox5.Size = New System.Drawing.Size(187, 21)
+        Me.ComboBox5.TabIndex = 4
+        '
+        'GetLabel13
+        '
+        Me.GetLabel13.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GetLabel13.AutoEllipsis = True
+        Me.GetLabel13.Location = New System.Drawing.Point(3, 32)
+        Me.GetLabel13.Name = "Label11"
+        Me.GetLabel13.Size = New System.Drawing.Size(226, 20)
+        Me.GetLabel13.TabIndex = 3
+        Me.GetLabel13.Text = "Transférer hiérarchie du niveau :"
+        Me.GetLabel13.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'GetLabel14
+        '
+        Me.GetLabel14.AutoEllipsis = True
+        Me.GetLabel14.Location = New System.Drawing.Point(3, 2)
+        Me.GetLabel14.Name = "Label6"
+        Me.GetLabel14.Size = New System.Drawing.Size(226, 20)
+        Me.GetLabel14.TabIndex = 1
+        Me.GetLabel14.Text = "Associer les hiérarchie du compte"
+        Me.GetLabel14.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TabPage7
+        '
+        Me.TabPage7.Controls.Add(Me.CheckBox2)
+        Me.TabPage7.Controls.Add(Me.TextBox2)
+        Me.TabPage7.Controls.Add(Me.Label15)
+        Me.TabPage7.Controls.Add(Me.Label16)
+        Me.TabPage7.Controls.Add(Me.TextBox3)
+        Me.TabPage7.Controls.Add(Me.GetLabel17)
+        Me.TabPage7.Controls.Add(Me.MaskedTextBox1)
+        Me.TabPage7.Controls.Add(Me.GetLabel18)
+        Me.TabPage7.Controls.Add(Me.TextBox4)
+        Me.TabPage7.Controls.Add(Me.Label19)
+        Me.TabPage7.Controls.Add(Me.TableLayoutPanel1)
+        Me.HelpProvider1.SetHelpKeyword(Me.TabPage7, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
+        Me.HelpProvider1.SetHelpNavigator(Me.TabPage7, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage7.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage7.Name = "Recherche"
+        Me.TabPage7.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TabPage7, True)
+        Me.TabPage7.Size = New System.Drawing.Size(501, 388)
+        Me.TabPage7.TabIndex = 1
+        Me.TabPage7.Text = "Informations"
+        Me.TabPage7.UseVisualStyleBackColor = True
+        '
+        'CheckBox2
+        '
+        Me.CheckBox2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox2.AutoEllipsis = True
+        Me.CheckBox2.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox2.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox2.Location = New System.Drawing.Point(45, 58)
+        Me.CheckBox2.Name = "CheckBox_Information_HideRewindStatements"
+        Me.CheckBox2.Size = New System.Drawing.Size(411, 21)
+        Me.CheckBox2.TabIndex = 15
+        Me.CheckBox2.Text = "Afficher seulement les comptes contenant ce code dans son historique"
+        '
+        'TextBox2
+        '
+        Me.TextBox2.AcceptsReturn = True
+        Me.TextBox2.AcceptsTab = True
+        Me.TextBox2.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox2.Location = New System.Drawing.Point(3, 264)
+        Me.TextBox2.Multiline = True
+        Me.TextBox2.Name = "TextBox_Information_Notes"
+        Me.TextBox2.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TextBox2.Size = New System.Drawing.Size(495, 121)
+        Me.TextBox2.TabIndex = 23
+        Me.TextBox2.TabStop = False
+        '
+        'Label15
+        '
+        Me.Label15.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label15.AutoEllipsis = True
+        Me.Label15.Location = New System.Drawing.Point(3, 241)
+        Me.Label15.Name = "Label38"
+        Me.Label15.Size = New System.Drawing.Size(495, 20)
+        Me.Label15.TabIndex = 22
+        Me.Label15.Text = "Notes :"
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label16
+        '
+        Me.Label16.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label16.AutoEllipsis = True
+        Me.Label16.Location = New System.Drawing.Point(3, 96)
+        Me.Label16.Name = "Label37"
+        Me.Label16.Size = New System.Drawing.Size(492, 20)
+        Me.Label16.TabIndex = 16
+        Me.Label16.Text = "Nom :"
+        Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox3
+        '
+        Me.TextBox3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox3.Location = New System.Drawing.Point(3, 118)
+        Me.TextBox3.MaxLength = 50
+        Me.TextBox3.Name = "TextBox_Information_Name"
+        Me.TextBox3.Size = New System.Drawing.Size(495, 20)
+        Me.TextBox3.TabIndex = 17
+        '
+        'GetLabel17
+        '
+        Me.GetLabel17.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GetLabel17.AutoEllipsis = True
+        Me.GetLabel17.Location = New System.Drawing.Point(46, 144)
+        Me.GetLabel17.Name = "Label36"
+        Me.GetLabel17.Size = New System.Drawing.Size(380, 20)
+        Me.GetLabel17.TabIndex = 18
+        Me.GetLabel17.Text = "Code comptable :"
+        Me.GetLabel17.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'MaskedTextBox1
+        '
+        Me.MaskedTextBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.MaskedTextBox1.Culture = New System.Globalization.CultureInfo("")
+        Me.MaskedTextBox1.Location = New System.Drawing.Point(46, 166)
+        Me.MaskedTextBox1.Mask = "L"
+        Me.MaskedTextBox1.Name = "MaskedTextBox_Information_Code"
+        Me.MaskedTextBox1.Size = New System.Drawing.Size(380, 20)
+        Me.MaskedTextBox1.TabIndex = 19
+        '
+        'GetLabel18
+        '
+        Me.GetLabel18.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GetLabel18.AutoEllipsis = True
+        Me.GetLabel18.Location = New System.Drawing.Point(46, 192)
+        Me.GetLabel18.Name = "Label39"
+        Me.GetLabel18.Size = New System.Drawing.Size(380, 20)
+        Me.GetLabel18.TabIndex = 20
+        Me.GetLabel18.Text = "Toujours ois la balance est :"
+        Me.GetLabel18.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox4
+        '
+        Me.TextBox4.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox4.Location = New System.Drawing.Point(46, 214)
+        Me.TextBox4.MaxLength = 50
+        Me.TextBox4.Name = "TextBox_Information_AccountBalanceTriggerPrevention_TriggerValue"
+        Me.TextBox4.Size = New System.Drawing.Size(380, 20)
+        Me.TextBox4.TabIndex = 21
+        '
+        'Label19
+        '
+        Me.Label19.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label19.AutoEllipsis = True
+        Me.Label19.Location = New System.Drawing.Point(3, 3)
+        Me.Label19.Name = "Label40"
+        Me.Label19.Size = New System.Drawing.Size(495, 20)
+        Me.Label19.TabIndex = 1
+        Me.Label19.Text = "Prévention contre la volatilité du solde :"
+        Me.Label19.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TableLayoutPanel1.ColumnCount = 13
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 89.0!))
+        Me.TableLayoutPanel1.Controls.Add(Me.NumericUpDown6, 6, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label24, 5, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label21, 3, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label25, 1, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.PictureBox1, 8, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.PictureBox2, 4, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.PictureBox3, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label23, 7, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.NumericUpDown01, 2, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label02, 9, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.NumericUpDown03, 10, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Label04, 11, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.PictureBox05, 12, 0)
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(6, 27)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel2"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(489, 22)
+        Me.TableLayoutPanel1.TabIndex = 0
+        '
+        'NumericUpDown6
+        '
+        Me.NumericUpDown6.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.NumericUpDown6.Increment = New Decimal(New Integer() {100, 0, 0, 0})
+        Me.NumericUpDown6.Location = New System.Drawing.Point(195, 0)
+        Me.NumericUpDown6.Margin = New System.Windows.Forms.Padding(0)
+        Me.NumericUpDown6.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
+        Me.NumericUpDown6.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
+        Me.NumericUpDown6.Name = "NumericUpDown_Information_AccountBalancePartiallyNegativeGreenTarget"
+        Me.NumericUpDown6.Size = New System.Drawing.Size(95, 20)
+        Me.NumericUpDown6.TabIndex = 8
+        Me.NumericUpDown6.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown6.ThousandsSeparator = True
+        '
+        'Label24
+        '
+        Me.Label24.AutoSize = True
+        Me.Label24.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label24.Location = New System.Drawing.Point(178, 0)
+        Me.Label24.Name = "Label41"
+        Me.Label24.Size = New System.Drawing.Size(14, 22)
+        Me.Label24.TabIndex = 7
+        Me.Label24.Text = "-"
+        Me.Label24.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label21
+        '
+        Me.Label21.AutoSize = True
+        Me.Label21.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label21.Location = New System.Drawing.Point(138, 0)
+        Me.Label21.Name = "Label42"
+        Me.Label21.Size = New System.Drawing.Size(14, 22)
+        Me.Label21.TabIndex = 5
+        Me.Label21.Text = "-"
+        Me.Label21.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label25
+        '
+        Me.Label25.AutoSize = True
+        Me.Label25.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label25.Location = New System.Drawing.Point(23, 0)
+        Me.Label25.Name = "Label43"
+        Me.Label25.Size = New System.Drawing.Size(14, 22)
+        Me.Label25.TabIndex = 3
+        Me.Label25.Text = "-"
+        Me.Label25.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'PictureBox1
+        '
+        Me.PictureBox1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PictureBox1.Location = New System.Drawing.Point(313, 3)
+        Me.PictureBox1.Name = "PictureBox_Information_AccountBalanceTotallyNegativeIcon"
+        Me.PictureBox1.Size = New System.Drawing.Size(14, 16)
+        Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PictureBox1.TabIndex = 0
+        Me.PictureBox1.TabStop = False
+        '
+        'PictureBox2
+        '
+        Me.PictureBox2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PictureBox2.Location = New System.Drawing.Point(158, 3)
+        Me.PictureBox2.Name = "PictureBox_Information_AccountBalancePartiallyNegativeIcon"
+        Me.PictureBox2.Size = New System.Drawing.Size(14, 16)
+        Me.PictureBox2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PictureBox2.TabIndex = 1
+        Me.PictureBox2.TabStop = False
+        '
+        'PictureBox3
+        '
+        Me.PictureBox3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PictureBox3.Location = New System.Drawing.Point(3, 3)
+        Me.PictureBox3.Name = "PictureBox_Information_AccountBalanceTotallyPositiveIcon"
+        Me.PictureBox3.Size = New System.Drawing.Size(14, 16)
+        Me.PictureBox3.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PictureBox3.TabIndex = 2
+        Me.PictureBox3.TabStop = False
+        '
+        'Label23
+        '
+        Me.Label23.AutoSize = True
+        Me.Label23.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label23.Location = New System.Drawing.Point(293, 0)
+        Me.Label23.Name = "Label44"
+        Me.Label23.Size = New System.Drawing.Size(14, 22)
+        Me.Label23.TabIndex = 9
+        Me.Label23.Text = "-"
+        Me.Label23.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'NumericUpDown01
+        '
+        Me.NumericUpDown01.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.NumericUpDown01.Increment = New Decimal(New Integer() {100, 0, 0, 0})
+        Me.NumericUpDown01.Location = New System.Drawing.Point(40, 0)
+        Me.NumericUpDown01.Margin = New System.Windows.Forms.Padding(0)
+        Me.NumericUpDown01.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
+        Me.NumericUpDown01.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
+        Me.NumericUpDown01.Name = "NumericUpDown_Information_AccountBalanceTotallyPositiveGreenTarget"
+        Me.NumericUpDown01.Size = New System.Drawing.Size(95, 20)
+        Me.NumericUpDown01.TabIndex = 4
+        Me.NumericUpDown01.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown01.ThousandsSeparator = True
+        '
+        'Label02
+        '
+        Me.Label02.AutoSize = True
+        Me.Label02.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label02.Location = New System.Drawing.Point(333, 0)
+        Me.Label02.Name = "Label45"
+        Me.Label02.Size = New System.Drawing.Size(14, 22)
+        Me.Label02.TabIndex = 11
+        Me.Label02.Text = "-"
+        Me.Label02.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'NumericUpDown03
+        '
+        Me.NumericUpDown03.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.NumericUpDown03.Increment = New Decimal(New Integer() {100, 0, 0, 0})
+        Me.NumericUpDown03.Location = New System.Drawing.Point(350, 0)
+        Me.NumericUpDown03.Margin = New System.Windows.Forms.Padding(0)
+        Me.NumericUpDown03.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
+        Me.NumericUpDown03.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
+        Me.NumericUpDown03.Name = "NumericUpDown_Information_AccountBalanceTotallyNegativeRedTarget"
+        Me.NumericUpDown03.Size = New System.Drawing.Size(95, 20)
+        Me.NumericUpDown03.TabIndex = 12
+        Me.NumericUpDown03.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown03.ThousandsSeparator = True
+        '
+        'Label04
+        '
+        Me.Label04.AutoSize = True
+        Me.Label04.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label04.Location = New System.Drawing.Point(448, 0)
+        Me.Label04.Name = "Label46"
+        Me.Label04.Size = New System.Drawing.Size(14, 22)
+        Me.Label04.TabIndex = 13
+        Me.Label04.Text = "-"
+        Me.Label04.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'PictureBox05
+        '
+        Me.PictureBox05.Dock = System.Windows.Forms.DockStyle.Left
+        Me.PictureBox05.Location = New System.Drawing.Point(468, 3)
+        Me.PictureBox05.Name = "PictureBox1"
+        Me.PictureBox05.Size = New System.Drawing.Size(14, 16)
+        Me.PictureBox05.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PictureBox05.TabIndex = 19
+        Me.PictureBox05.TabStop = False
+        '
+        'TabPage06
+        '
+        Me.TabPage06.Controls.Add(Me.CheckBox44)
+        Me.TabPage06.Controls.Add(Me.Label07)
+        Me.TabPage06.Controls.Add(Me.ComboBox08)
+        Me.TabPage06.Controls.Add(Me.Label09)
+        Me.TabPage06.Controls.Add(Me.Label10)
+        Me.TabPage06.Controls.Add(Me.CheckBox11)
+        Me.TabPage06.Controls.Add(Me.CheckBox12)
+        Me.TabPage06.Controls.Add(Me.Label13)
+        Me.TabPage06.Controls.Add(Me.Label14)
+        Me.TabPage06.Controls.Add(Me.NumericUpDown15)
+        Me.HelpProvider1.SetHelpKeyword(Me.TabPage06, Global.SelectAccount.My.Resources.Ressource_GesFine.R00334)
+        Me.HelpProvider1.SetHelpNavigator(Me.TabPage06, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage06.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage06.Name = "TabPage_History"
+        Me.TabPage06.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TabPage06, True)
+        Me.TabPage06.Size = New System.Drawing.Size(501, 388)
+        Me.TabPage06.TabIndex = 4
+        Me.TabPage06.Text = "TabPage_History"
+        Me.TabPage06.UseVisualStyleBackColor = True
+        '
+        'CheckBox44
+        '
+        Me.CheckBox44.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox44.CheckAlign = System.Drawing.ContentAlignment.TopRight
+        Me.CheckBox44.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox44.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox44.Location = New System.Drawing.Point(3, 284)
+        Me.CheckBox44.Name = "CheckBox_ShowAccountCodeHistoty"
+        Me.CheckBox44.Size = New System.Drawing.Size(492, 42)
+        Me.CheckBox44.TabIndex = 18
+        Me.CheckBox44.Text = "Afficher seulement les comptes contenant ce code dans son historique"
+        Me.CheckBox44.TextAlign = System.Drawing.ContentAlignment.TopLeft
+        '
+        'Label07
+        '
+        Me.Label07.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label07.AutoEllipsis = True
+        Me.Label07.Location = New System.Drawing.Point(4, 85)
+        Me.Label07.Name = "Label25"
+        Me.Label07.Size = New System.Drawing.Size(492, 20)
+        Me.Label07.TabIndex = 13
+        Me.Label07.Text = "Niveau de la racine :"
+        Me.Label07.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ComboBox08
+        '
+        Me.ComboBox08.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ComboBox08.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox08.FormattingEnabled = True
+        Me.ComboBox08.Location = New System.Drawing.Point(6, 182)
+        Me.ComboBox08.Name = "ComboBox_History_Level"
+        Me.ComboBox08.Size = New System.Drawing.Size(489, 21)
+        Me.ComboBox08.TabIndex = 15
+        '
+        'Label09
+        '
+        Me.Label09.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label09.AutoEllipsis = True
+        Me.Label09.Location = New System.Drawing.Point(3, 110)
+        Me.Label09.Name = "Label27"
+        Me.Label09.Size = New System.Drawing.Size(492, 71)
+        Me.Label09.TabIndex = 14
+        Me.Label09.Text = "Niveau :"
+        '
+        'Label10
+        '
+        Me.Label10.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label10.AutoEllipsis = True
+        Me.Label10.Location = New System.Drawing.Point(3, 214)
+        Me.Label10.Name = "Label26"
+        Me.Label10.Size = New System.Drawing.Size(492, 20)
+        Me.Label10.TabIndex = 16
+        Me.Label10.Text = "Dont succède :"
+        Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'CheckBox11
+        '
+        Me.CheckBox11.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox11.CheckAlign = System.Drawing.ContentAlignment.TopRight
+        Me.CheckBox11.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox11.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox11.Location = New System.Drawing.Point(3, 329)
+        Me.CheckBox11.Name = "NumericUpDown_History_Level"
+        Me.CheckBox11.Size = New System.Drawing.Size(492, 42)
+        Me.CheckBox11.TabIndex = 19
+        Me.CheckBox11.Text = "Afficher seulement les comptes concernés par cet niveau dans son historique"
+        Me.CheckBox11.TextAlign = System.Drawing.ContentAlignment.TopLeft
+        '
+        'CheckBox12
+        '
+        Me.CheckBox12.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CheckBox12.CheckAlign = System.Drawing.ContentAlignment.TopRight
+        Me.CheckBox12.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CheckBox12.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CheckBox12.Location = New System.Drawing.Point(3, 239)
+        Me.CheckBox12.Name = "Button_History_Search"
+        Me.CheckBox12.Size = New System.Drawing.Size(492, 42)
+        Me.CheckBox12.TabIndex = 17
+        Me.CheckBox12.Text = "Afficher seulement les comptes contenant duquel des codes suivant de son historiqu" & _
+            "e"
+        Me.CheckBox12.TextAlign = System.Drawing.ContentAlignment.TopLeft
+        '
+        'Label13
+        '
+        Me.Label13.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label13.AutoEllipsis = True
+        Me.Label13.Location = New System.Drawing.Point(3, 3)
+        Me.Label13.Name = "Label24"
+        Me.Label13.Size = New System.Drawing.Size(495, 20)
+        Me.Label13.TabIndex = 10
+        Me.Label13.Text = "Rechercher dans l'historique :"
+        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label14
+        '
+        Me.Label14.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label14.AutoEllipsis = True
+        Me.Label14.Location = New System.Drawing.Point(3, 28)
+        Me.Label14.Name = "Label29"
+        Me.Label14.Size = New System.Drawing.Size(420, 53)
+        Me.Label14.TabIndex = 11
+        Me.Label14.Text = "Seuls inclure les évènements entre cette date, et "
+        '
+        'NumericUpDown15
+        '
+        Me.NumericUpDown15.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown15.Location = New System.Drawing.Point(429, 29)
+        Me.NumericUpDown15.Maximum = New Decimal(New Integer() {12, 0, 0, 0})
+        Me.NumericUpDown15.Name = "DateTimePicker3"
+        Me.NumericUpDown15.Size = New System.Drawing.Size(66, 20)
+        Me.NumericUpDown15.TabIndex = 12
+        Me.NumericUpDown15.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'TabPage16
+        '
+        Me.TabPage16.Controls.Add(Me.Label17)
+        Me.TabPage16.Controls.Add(Me.Label18)
+        Me.TabPage16.Controls.Add(Me.TextBox19)
+        Me.TabPage16.Controls.Add(Me.Label20)
+        Me.TabPage16.Controls.Add(Me.Button21)
+        Me.TabPage16.Controls.Add(Me.Label22)
+        Me.HelpProvider1.SetHelpKeyword(Me.TabPage16, Global.SelectAccount.My.Resources.Ressource_GesFine.R00397)
+        Me.HelpProvider1.SetHelpNavigator(Me.TabPage16, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage16.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage16.Name = "TabPage_Limits"
+        Me.TabPage16.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TabPage16, True)
+        Me.TabPage16.Size = New System.Drawing.Size(501, 388)
+        Me.TabPage16.TabIndex = 6
+        Me.TabPage16.Text = "TabPage_Limits"
+        Me.TabPage16.UseVisualStyleBackColor = True
+        '
+        'Label17
+        '
+        Me.Label17.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label17.AutoEllipsis = True
+        Me.Label17.Location = New System.Drawing.Point(3, 78)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(492, 20)
+        Me.Label17.TabIndex = 11
+        Me.Label17.Text = "Label17"
+        Me.Label17.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label18
+        '
+        Me.Label18.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label18.Location = New System.Drawing.Point(16, 105)
+        Me.Label18.Name = "Label50"
+        Me.Label18.Size = New System.Drawing.Size(479, 280)
+        Me.Label18.TabIndex = 12
+        Me.Label18.Text = "Par période indéfinissable. La première ou la dernière transaction délimite la pé" & _
+            "riode temporelle."
+        '
+        'TextBox19
+        '
+        Me.TextBox19.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox19.BackColor = System.Drawing.SystemColors.Window
+        Me.TextBox19.Location = New System.Drawing.Point(6, 52)
+        Me.TextBox19.Name = "TextBox19"
+        Me.TextBox19.ReadOnly = True
+        Me.TextBox19.Size = New System.Drawing.Size(459, 20)
+        Me.TextBox19.TabIndex = 9
+        '
+        'Label20
+        '
+        Me.Label20.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label20.AutoEllipsis = True
+        Me.Label20.Location = New System.Drawing.Point(3, 28)
+        Me.Label20.Name = "Label61"
+        Me.Label20.Size = New System.Drawing.Size(492, 20)
+        Me.Label20.TabIndex = 8
+        Me.Label20.Text = "Fréquentielle transformationnel, dans le temps par intervales. "
+        Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Button21
+        '
+        Me.Button21.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button21.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Button21.Location = New System.Drawing.Point(471, 51)
+        Me.Button21.Name = "Button21"
+        Me.Button21.Size = New System.Drawing.Size(24, 23)
+        Me.Button21.TabIndex = 10
+        Me.Button21.Text = "Button21"
+        Me.Button21.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Button21.UseVisualStyleBackColor = True
+        '
+        'Label22
+        '
+        Me.Label22.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label22.AutoEllipsis = True
+        Me.Label22.Location = New System.Drawing.Point(3, 3)
+        Me.Label22.Name = "Label49"
+        Me.Label22.Size = New System.Drawing.Size(492, 20)
+        Me.Label22.TabIndex = 7
+        Me.Label22.Text = "Balance dans le temps :"
+        Me.Label22.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TabPage23
+        '
+        Me.TabPage23.Controls.Add(Me.DataGridView29)
+        Me.TabPage23.Controls.Add(Me.ToolStrip24)
+        Me.HelpProvider1.SetHelpKeyword(Me.TabPage23, Global.SelectAccount.My.Resources.Ressource_GesFine.R00339)
+        Me.HelpProvider1.SetHelpNavigator(Me.TabPage23, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage23.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage23.Name = "TabPage23"
+        Me.TabPage23.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TabPage23, True)
+        Me.TabPage23.Size = New System.Drawing.Size(501, 388)
+        Me.TabPage23.TabIndex = 2
+        Me.TabPage23.Text = "TabPage23"
+        Me.TabPage23.UseVisualStyleBackColor = True
+        '
+        'DataGridView29
+        '
+        Me.DataGridView29.AllowUserToAddRows = False
+        Me.DataGridView29.AllowUserToDeleteRows = False
+        Me.DataGridView29.BorderStyle = System.Windows.Forms.BorderStyle.None
+        DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DataGridView29.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
+        Me.DataGridView29.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView29.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn75, Me.DataGridViewTextBoxColumn76, Me.DataGridViewTextBoxColumn77, Me.DataGridViewCheckBoxColumn78, Me.DataGridViewCheckBoxColumn79, Me.DataGridViewTextBoxColumn80, Me.DgvCbFDdColumn, Me.DgvCbIdCbColumn})
+        Me.DataGridView29.ContextMenuStrip = Me.ContextMenuStrip1
+        DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle4.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle4.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle4.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridView29.DefaultCellStyle = DataGridViewCellStyle4
+        Me.DataGridView29.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DataGridView29.Location = New System.Drawing.Point(3, 28)
+        Me.DataGridView29.Name = "DataGridView_Root"
+        Me.DataGridView29.RowHeadersWidth = 21
+        Me.DataGridView29.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.DataGridView29.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridView29.Size = New System.Drawing.Size(495, 357)
+        Me.DataGridView29.TabIndex = 0
+        Me.DataGridView29.VirtualMode = True
+        '
+        'ToolStrip24
+        '
+        Me.ToolStrip24.AutoSize = False
+        Me.ToolStrip24.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip24.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton25, Me.ToolStripButton26, Me.ToolStripButton27, Me.ToolStripButton28})
+        Me.ToolStrip24.Location = New System.Drawing.Point(3, 3)
+        Me.ToolStrip24.Name = "ToolStrip24"
+        Me.ToolStrip24.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.ToolStrip24.Size = New System.Drawing.Size(495, 25)
+        Me.ToolStrip24.TabIndex = 0
+        '
+        'ToolStripButton25
+        '
+        Me.ToolStripButton25.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton25.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton25.Name = "ToolStripButton25"
+        Me.ToolStripButton25.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton26
+        '
+        Me.ToolStripButton26.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton26.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton26.Name = "ToolStripButton26"
+        Me.ToolStripButton26.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton27
+        '
+        Me.ToolStripButton27.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolStripButton27.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton27.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton27.Name = "ToolStripButton27"
+        Me.ToolStripButton27.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton28
+        '
+        Me.ToolStripButton28.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolStripButton28.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton28.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton28.Name = "ToolStripButton28"
+        Me.ToolStripButton28.Size = New System.Drawing.Size(23, 22)
+        '
+        'TabPage30
+        '
+        Me.TabPage30.Controls.Add(Me.BufferedTreeView43)
+        Me.TabPage30.Controls.Add(Me.ToolStrip31)
+        Me.HelpProvider1.SetHelpKeyword(Me.TabPage30, "TabPage30")
+        Me.HelpProvider1.SetHelpNavigator(Me.TabPage30, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage30.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage30.Name = "TabPage30"
+        Me.TabPage30.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TabPage30, True)
+        Me.TabPage30.Size = New System.Drawing.Size(501, 388)
+        Me.TabPage30.TabIndex = 3
+        Me.TabPage30.Text = "TabPage30"
+        Me.TabPage30.UseVisualStyleBackColor = True
+        '
+        'ToolStrip31
+        '
+        Me.ToolStrip31.AutoSize = False
+        Me.ToolStrip31.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip31.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripLabel32, Me.ToolStripButton33, Me.ToolStripButton34})
+        Me.ToolStrip31.Location = New System.Drawing.Point(3, 3)
+        Me.ToolStrip31.Name = "ToolStrip3"
+        Me.ToolStrip31.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.ToolStrip31.Size = New System.Drawing.Size(495, 25)
+        Me.ToolStrip31.TabIndex = 1
+        '
+        'ToolStripLabel32
+        '
+        Me.ToolStripLabel32.Name = "Label31"
+        Me.ToolStripLabel32.Size = New System.Drawing.Size(68, 22)
+        Me.ToolStripLabel32.Text = "Restaurer :"
+        '
+        'ToolStripButton33
+        '
+        Me.ToolStripButton33.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton33.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton33.Name = "ToolStripButton11"
+        Me.ToolStripButton33.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton34
+        '
+        Me.ToolStripButton34.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton34.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton34.Name = "ToolStripButton12"
+        Me.ToolStripButton34.Size = New System.Drawing.Size(23, 22)
+        '
+        'TabPage35
+        '
+        Me.TabPage35.Controls.Add(Me.TextBox71)
+        Me.TabPage35.Controls.Add(Me.Label72)
+        Me.TabPage35.Controls.Add(Me.Label73)
+        Me.TabPage35.Controls.Add(Me.Label36)
+        Me.TabPage35.Controls.Add(Me.NumericUpDown37)
+        Me.TabPage35.Controls.Add(Me.Label38)
+        Me.TabPage35.Controls.Add(Me.Label39)
+        Me.TabPage35.Controls.Add(Me.NumericUpDown40)
+        Me.HelpProvider1.SetHelpKeyword(Me.TabPage35, "TabPage35")
+        Me.HelpProvider1.SetHelpNavigator(Me.TabPage35, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage35.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage35.Name = "TabPage35"
+        Me.TabPage35.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TabPage35, True)
+        Me.TabPage35.Size = New System.Drawing.Size(501, 388)
+        Me.TabPage35.TabIndex = 5
+        Me.TabPage35.Text = "TabPage35"
+        Me.TabPage35.UseVisualStyleBackColor = True
+        '
+        'TextBox71
+        '
+        Me.TextBox71.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TextBox71.Location = New System.Drawing.Point(312, 122)
+        Me.TextBox71.MaxLength = 20
+        Me.TextBox71.Name = "TextBox71"
+        Me.TextBox71.Size = New System.Drawing.Size(183, 20)
+        Me.TextBox71.TabIndex = 8
+        Me.TextBox71.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'Label72
+        '
+        Me.Label72.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label72.AutoEllipsis = True
+        Me.Label72.Location = New System.Drawing.Point(3, 121)
+        Me.Label72.Name = "Label72"
+        Me.Label72.Size = New System.Drawing.Size(303, 20)
+        Me.Label72.TabIndex = 7
+        Me.Label72.Text = "Saisie de valeur"
+        Me.Label72.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label73
+        '
+        Me.Label73.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label73.AutoEllipsis = True
+        Me.Label73.Location = New System.Drawing.Point(3, 95)
+        Me.Label73.Name = "Label73"
+        Me.Label73.Size = New System.Drawing.Size(492, 20)
+        Me.Label73.TabIndex = 6
+        Me.Label73.Text = "Label73"
+        Me.Label73.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label36
+        '
+        Me.Label36.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label36.AutoEllipsis = True
+        Me.Label36.Location = New System.Drawing.Point(3, 57)
+        Me.Label36.Name = "Label28"
+        Me.Label36.Size = New System.Drawing.Size(421, 20)
+        Me.Label36.TabIndex = 4
+        Me.Label36.Text = "Seuls inclure les évènements acienne que"
+        Me.Label36.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown37
+        '
+        Me.NumericUpDown37.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown37.Location = New System.Drawing.Point(430, 57)
+        Me.NumericUpDown37.Maximum = New Decimal(New Integer() {6, 0, 0, 0})
+        Me.NumericUpDown37.Name = "NumericUpDown_History_Number"
+        Me.NumericUpDown37.Size = New System.Drawing.Size(66, 20)
+        Me.NumericUpDown37.TabIndex = 5
+        Me.NumericUpDown37.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown37.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'Label38
+        '
+        Me.Label38.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label38.AutoEllipsis = True
+        Me.Label38.Location = New System.Drawing.Point(3, 3)
+        Me.Label38.Name = "Label47"
+        Me.Label38.Size = New System.Drawing.Size(492, 20)
+        Me.Label38.TabIndex = 1
+        Me.Label38.Text = "Seulement les autorisations de saisi avec un nombre maximale de chiffres :"
+        Me.Label38.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label39
+        '
+        Me.Label39.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label39.AutoEllipsis = True
+        Me.Label39.Location = New System.Drawing.Point(3, 29)
+        Me.Label39.Name = "Label48"
+        Me.Label39.Size = New System.Drawing.Size(421, 20)
+        Me.Label39.TabIndex = 2
+        Me.Label39.Text = "Saisie de valeur"
+        Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'NumericUpDown40
+        '
+        Me.NumericUpDown40.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NumericUpDown40.Location = New System.Drawing.Point(430, 29)
+        Me.NumericUpDown40.Maximum = New Decimal(New Integer() {6, 0, 0, 0})
+        Me.NumericUpDown40.Name = "NumericUpDown_Information_MaxDigits"
+        Me.NumericUpDown40.Size = New System.Drawing.Size(66, 20)
+        Me.NumericUpDown40.TabIndex = 3
+        Me.NumericUpDown40.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NumericUpDown40.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'TabPage50
+        '
+        Me.TabPage50.Controls.Add(Me.DataGridView54)
+        Me.TabPage50.Controls.Add(Me.ToolStrip51)
+        Me.HelpProvider1.SetHelpKeyword(Me.TabPage50, Global.SelectAccount.My.Resources.Ressource_GesFine.R00342)
+        Me.HelpProvider1.SetHelpNavigator(Me.TabPage50, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TabPage50.Location = New System.Drawing.Point(4, 5)
+        Me.TabPage50.Name = "TabPage_Options"
+        Me.TabPage50.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TabPage50, True)
+        Me.TabPage50.Size = New System.Drawing.Size(501, 388)
+        Me.TabPage50.TabIndex = 7
+        Me.TabPage50.Text = "TabPage_Options"
+        Me.TabPage50.UseVisualStyleBackColor = True
+        '
+        'DataGridView54
+        '
+        Me.DataGridView54.AllowUserToAddRows = False
+        Me.DataGridView54.AllowUserToDeleteRows = False
+        Me.DataGridView54.BorderStyle = System.Windows.Forms.BorderStyle.None
+        DataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle5.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DataGridView54.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle5
+        Me.DataGridView54.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView54.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn60, Me.DataGridViewTextBoxColumn61, Me.DataGridViewTextBoxColumn62, Me.DataGridViewTextBoxColumn63, Me.DataGridViewTextBoxColumn64, Me.DataGridViewTextBoxColumn65, Me.DataGridViewTextBoxColumn66})
+        Me.DataGridView54.ContextMenuStrip = Me.ContextMenuStrip55
+        DataGridViewCellStyle6.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle6.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle6.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle6.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle6.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle6.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle6.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridView54.DefaultCellStyle = DataGridViewCellStyle6
+        Me.DataGridView54.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DataGridView54.Location = New System.Drawing.Point(3, 28)
+        Me.DataGridView54.Name = "DataGridView_Filter_Result"
+        Me.DataGridView54.RowHeadersWidth = 21
+        Me.DataGridView54.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.DataGridView54.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DataGridView54.Size = New System.Drawing.Size(495, 357)
+        Me.DataGridView54.TabIndex = 0
+        '
+        'DataGridViewCheckBoxColumn60
+        '
+        Me.DataGridViewCheckBoxColumn60.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DataGridViewCheckBoxColumn60.HeaderText = "Solde de fin exercice"
+        Me.DataGridViewCheckBoxColumn60.Name = "Solde de fin exercice"
+        Me.DataGridViewCheckBoxColumn60.Width = 91
+        '
+        'ContextMenuStrip55
+        '
+        Me.ContextMenuStrip55.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem56, Me.ToolStripSeparator57, Me.ToolStripMenuItem58, Me.ToolStripMenuItem59})
+        Me.ContextMenuStrip55.Name = "ContextMenuStrip_AccountView_Result"
+        Me.ContextMenuStrip55.Size = New System.Drawing.Size(252, 76)
+        '
+        'ToolStripMenuItem56
+        '
+        Me.ToolStripMenuItem56.Name = "ToolStripMenuItem_GotAccount"
+        Me.ToolStripMenuItem56.Size = New System.Drawing.Size(251, 22)
+        Me.ToolStripMenuItem56.Text = "Aller au compte "
+        '
+        'ToolStripSeparator57
+        '
+        Me.ToolStripSeparator57.Name = "ToolStripSeparator4"
+        Me.ToolStripSeparator57.Size = New System.Drawing.Size(248, 6)
+        '
+        'ToolStripMenuItem58
+        '
+        Me.ToolStripMenuItem58.Name = "ToolStripMenuItem_DeleteRecentVisitedAccount"
+        Me.ToolStripMenuItem58.Size = New System.Drawing.Size(251, 22)
+        Me.ToolStripMenuItem58.Text = "Supprimer l'entrée de cette liste"
+        '
+        'ToolStripMenuItem59
+        '
+        Me.ToolStripMenuItem59.Name = "ToolStripMenuItem_DeleteAllRecentVisitedAccount"
+        Me.ToolStripMenuItem59.Size = New System.Drawing.Size(251, 22)
+        Me.ToolStripMenuItem59.Text = "Vider la liste tout entier"
+        '
+        'ToolStrip51
+        '
+        Me.ToolStrip51.AutoSize = False
+        Me.ToolStrip51.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip51.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton52, Me.ToolStripButton53})
+        Me.ToolStrip51.Location = New System.Drawing.Point(3, 3)
+        Me.ToolStrip51.Name = "ToolStrip1"
+        Me.ToolStrip51.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.ToolStrip51.Size = New System.Drawing.Size(495, 25)
+        Me.ToolStrip51.TabIndex = 0
+        '
+        'ToolStripButton52
+        '
+        Me.ToolStripButton52.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton52.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton52.Name = "ToolStripButton6"
+        Me.ToolStripButton52.Size = New System.Drawing.Size(23, 22)
+        '
+        'ToolStripButton53
+        '
+        Me.ToolStripButton53.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton53.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton53.Name = "ToolStripButton7"
+        Me.ToolStripButton53.Size = New System.Drawing.Size(23, 22)
+        '
+        'SplitContainer1
+        '
+        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
+        Me.SplitContainer1.IsSplitterFixed = True
+        Me.SplitContainer1.Location = New System.Drawing.Point(10, 10)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.Controls.Add(Me.SplitContainer2)
+        Me.SplitContainer1.Panel1.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Button41)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Button42)
+        Me.SplitContainer1.Size = New System.Drawing.Size(707, 438)
+        Me.SplitContainer1.SplitterDistance = 407
+        Me.SplitContainer1.TabIndex = 4
+        '
+        'SplitContainer2
+        '
+        Me.SplitContainer2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.SplitContainer2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer2.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer2.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer2.Name = "SplitContainer2"
+        '
+        'SplitContainer2.Panel1
+        '
+        Me.SplitContainer2.Panel1.Controls.Add(Me.BufferedTreeView1)
+        '
+        'SplitContainer2.Panel2
+        '
+        Me.SplitContainer2.Panel2.Controls.Add(Me.TabControl1)
+        Me.SplitContainer2.Size = New System.Drawing.Size(707, 401)
+        Me.SplitContainer2.SplitterDistance = 190
+        Me.SplitContainer2.TabIndex = 0
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Appearance = System.Windows.Forms.TabAppearance.Buttons
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage7)
+        Me.TabControl1.Controls.Add(Me.TabPage06)
+        Me.TabControl1.Controls.Add(Me.TabPage16)
+        Me.TabControl1.Controls.Add(Me.TabPage23)
+        Me.TabControl1.Controls.Add(Me.TabPage50)
+        Me.TabControl1.Controls.Add(Me.TabPage30)
+        Me.TabControl1.Controls.Add(Me.TabPage35)
+        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl1.ItemSize = New System.Drawing.Size(0, 1)
+        Me.TabControl1.Location = New System.Drawing.Point(0, 0)
+        Me.TabControl1.Margin = New System.Windows.Forms.Padding(0)
+        Me.TabControl1.Multiline = True
+        Me.TabControl1.Name = "TabControl2"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(509, 397)
+        Me.TabControl1.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TabControl1.TabIndex = 1
+        Me.TabControl1.TabStop = False
+        '
+        'Button41
+        '
+        Me.Button41.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button41.Location = New System.Drawing.Point(512, 0)
+        Me.Button41.Name = "Button_DescendLevel"
+        Me.Button41.Size = New System.Drawing.Size(94, 25)
+        Me.Button41.TabIndex = 24
+        Me.Button41.Text = "Réduire"
+        '
+        'Button42
+        '
+        Me.Button42.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button42.Location = New System.Drawing.Point(612, 0)
+        Me.Button42.Name = "Button_IncreaseLevel"
+        Me.Button42.Size = New System.Drawing.Size(94, 25)
+        Me.Button42.TabIndex = 25
+        Me.Button42.Text = "Augmenter"
+        '
+        'DataGridViewTextBoxColumn68
+        '
+        Me.DataGridViewTextBoxColumn68.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
+        Me.DataGridViewTextBoxColumn68.HeaderText = "Compte Cible"
+        Me.DataGridViewTextBoxColumn68.Name = "Compte Cible"
+        Me.DataGridViewTextBoxColumn68.ReadOnly = True
+        Me.DataGridViewTextBoxColumn68.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn68.Width = 85
+        '
+        'DataGridViewTextBoxColumn69
+        '
+        Me.DataGridViewTextBoxColumn69.HeaderText = "Type"
+        Me.DataGridViewTextBoxColumn69.Name = "Type"
+        Me.DataGridViewTextBoxColumn69.ReadOnly = True
+        Me.DataGridViewTextBoxColumn69.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DataGridViewTextBoxColumn70
+        '
+        Me.DataGridViewTextBoxColumn70.HeaderText = "Compte"
+        Me.DataGridViewTextBoxColumn70.Name = "Compte"
+        Me.DataGridViewTextBoxColumn70.ReadOnly = True
+        Me.DataGridViewTextBoxColumn70.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn70.Width = 80
+        '
+        'DataGridViewTextBoxColumn61
+        '
+        Me.DataGridViewTextBoxColumn61.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DataGridViewTextBoxColumn61.HeaderText = "Type"
+        Me.DataGridViewTextBoxColumn61.Name = "Type"
+        Me.DataGridViewTextBoxColumn61.ReadOnly = True
+        Me.DataGridViewTextBoxColumn61.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DataGridViewTextBoxColumn62
+        '
+        Me.DataGridViewTextBoxColumn62.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.DataGridViewTextBoxColumn62.HeaderText = "Compte"
+        Me.DataGridViewTextBoxColumn62.Name = "Compte"
+        Me.DataGridViewTextBoxColumn62.ReadOnly = True
+        Me.DataGridViewTextBoxColumn62.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DataGridViewTextBoxColumn63
+        '
+        Me.DataGridViewTextBoxColumn63.HeaderText = "Code"
+        Me.DataGridViewTextBoxColumn63.Name = "Code"
+        Me.DataGridViewTextBoxColumn63.ReadOnly = True
+        Me.DataGridViewTextBoxColumn63.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DataGridViewTextBoxColumn64
+        '
+        Me.DataGridViewTextBoxColumn64.HeaderText = "Vers la balance"
+        Me.DataGridViewTextBoxColumn64.Name = "Vers la balance"
+        Me.DataGridViewTextBoxColumn64.ReadOnly = True
+        Me.DataGridViewTextBoxColumn64.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DataGridViewTextBoxColumn65
+        '
+        Me.DataGridViewTextBoxColumn65.HeaderText = "Style"
+        Me.DataGridViewTextBoxColumn65.Name = "Style"
+        Me.DataGridViewTextBoxColumn65.ReadOnly = True
+        Me.DataGridViewTextBoxColumn65.Visible = False
+        '
+        'DataGridViewTextBoxColumn66
+        '
+        Me.DataGridViewTextBoxColumn66.HeaderText = "DataGridViewTextBoxColumn66"
+        Me.DataGridViewTextBoxColumn66.Name = "DataGridViewTextBoxColumn66"
+        Me.DataGridViewTextBoxColumn66.ReadOnly = True
+        Me.DataGridViewTextBoxColumn66.Visible = False
+        '
+        'BufferedTreeView1
+        '
+        Me.BufferedTreeView1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.BufferedTreeView1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.BufferedTreeView1.HideSelection = False
+        Me.BufferedTreeView1.Location = New System.Drawing.Point(0, 0)
+        Me.BufferedTreeView1.Name = "BufferedTreeView2"
+        Me.BufferedTreeView1.Size = New System.Drawing.Size(186, 397)
+        Me.BufferedTreeView1.TabIndex = 0
+        '
+        'BufferedTreeView43
+        '
+        Me.BufferedTreeView43.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.BufferedTreeView43.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.BufferedTreeView43.Location = New System.Drawing.Point(3, 28)
+        Me.BufferedTreeView43.Name = "BufferedTreeView1"
+        Me.BufferedTreeView43.Size = New System.Drawing.Size(495, 357)
+        Me.BufferedTreeView43.TabIndex = 0
+        '
+        'DataGridViewCheckBoxColumn75
+        '
+        Me.DataGridViewCheckBoxColumn75.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DataGridViewCheckBoxColumn75.HeaderText = "Compte Cible"
+        Me.DataGridViewCheckBoxColumn75.Name = "Compte Cible"
+        Me.DataGridViewCheckBoxColumn75.Width = 68
+        '
+        'DataGridViewTextBoxColumn76
+        '
+        Me.DataGridViewTextBoxColumn76.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.DataGridViewTextBoxColumn76.HeaderText = "Compte"
+        Me.DataGridViewTextBoxColumn76.Name = "Compte"
+        Me.DataGridViewTextBoxColumn76.ReadOnly = True
+        Me.DataGridViewTextBoxColumn76.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'DataGridViewTextBoxColumn77
+        '
+        Me.DataGridViewTextBoxColumn77.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DataGridViewTextBoxColumn77.HeaderText = "Code"
+        Me.DataGridViewTextBoxColumn77.Name = "Code"
+        Me.DataGridViewTextBoxColumn77.ReadOnly = True
+        Me.DataGridViewTextBoxColumn77.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn77.Width = 80
+        '
+        'DataGridViewCheckBoxColumn78
+        '
+        Me.DataGridViewCheckBoxColumn78.HeaderText = "Vers la balance"
+        Me.DataGridViewCheckBoxColumn78.Name = "Vers la balance"
+        Me.DataGridViewCheckBoxColumn78.Width = 68
+        '
+        'DataGridViewCheckBoxColumn79
+        '
+        Me.DataGridViewCheckBoxColumn79.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DataGridViewCheckBoxColumn79.HeaderText = "DataGridViewCheckBoxColumn79"
+        Me.DataGridViewCheckBoxColumn79.Name = "DataGridViewCheckBoxColumn79"
+        Me.DataGridViewCheckBoxColumn79.Width = 77
+        '
+        'DataGridViewTextBoxColumn80
+        '
+        Me.DataGridViewTextBoxColumn80.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DataGridViewTextBoxColumn80.HeaderText = "DataGridViewTextBoxColumn80"
+        Me.DataGridViewTextBoxColumn80.Name = "DataGridViewTextBoxColumn80"
+        Me.DataGridViewTextBoxColumn80.ReadOnly = True
+        Me.DataGridViewTextBoxColumn80.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DataGridViewTextBoxColumn80.Width = 80
+        '
+        'DgvCbFDdColumn
+        '
+        Me.DgvCbFDdColumn.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DgvCbFDdColumn.HeaderText = "Contre Balance"
+        Me.DgvCbFDdColumn.Name = "Contre Balance"
+        Me.DgvCbFDdColumn.ReadOnly = True
+        Me.DgvCbFDdColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DgvCbFDdColumn.Width = 83
+        '
+        'DgvCbIdCbColumn
+        '
+        Me.DgvCbIdCbColumn.HeaderText = "Style"
+        Me.DgvCbIdCbColumn.Name = "Style"
+        Me.DgvCbIdCbColumn.ReadOnly = True
+        Me.DgvCbIdCbColumn.Visible = False
+        '
+        'SelectAccountForm
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(727, 458)
+        Me.Controls.Add(Me.SplitContainer1)
+        Me.HelpProvider1.SetHelpKeyword(Me, Global.SelectAccount.My.Resources.Ressource_GesFine.R00422)
+        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.Name = "SelectAccountForm"
+        Me.Padding = New System.Windows.Forms.Padding(10)
+        Me.HelpProvider1.SetShowHelp(Me, True)
+        Me.ShowInTaskbar = False
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.ContextMenuStrip1.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.TabPage1.PerformLayout()
+        Me.TabControl2.ResumeLayout(False)
+        Me.TabPage2.ResumeLayout(False)
+        CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage3.ResumeLayout(False)
+        Me.TabPage4.ResumeLayout(False)
+        Me.TabControl3.ResumeLayout(False)
+        Me.TabPage5.ResumeLayout(False)
+        CType(Me.NumericUpDown2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NumericUpDown3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NumericUpDown4, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage6.ResumeLayout(False)
+        CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel74.ResumeLayout(False)
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox1.ResumeLayout(False)
+        Me.TabPage7.ResumeLayout(False)
+        Me.TabPage7.PerformLayout()
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        Me.TableLayoutPanel1.PerformLayout()
+        CType(Me.NumericUpDown6, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NumericUpDown01, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NumericUpDown03, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox05, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage06.ResumeLayout(False)
+        CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage16.ResumeLayout(False)
+        Me.TabPage16.PerformLayout()
+        Me.TabPage23.ResumeLayout(False)
+        CType(Me.DataGridView29, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ToolStrip24.ResumeLayout(False)
+        Me.ToolStrip24.PerformLayout()
+        Me.TabPage30.ResumeLayout(False)
+        Me.ToolStrip31.ResumeLayout(False)
+        Me.ToolStrip31.PerformLayout()
+        Me.TabPage35.ResumeLayout(False)
+        Me.TabPage35.PerformLayout()
+        CType(Me.NumericUpDown37, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NumericUpDown40, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage50.ResumeLayout(False)
+        CType(Me.DataGridView54, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ContextMenuStrip55.ResumeLayout(False)
+        Me.ToolStrip51.ResumeLayout(False)
+        Me.ToolStrip51.PerformLayout()
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer1.ResumeLayout(False)
+        Me.SplitContainer2.Panel1.ResumeLayout(False)
+        Me.SplitContainer2.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer2.ResumeLayout(False)
+        Me.TabControl1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Private _components As System.ComponentModel.IContainer
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents Button67 As System.Windows.Forms.Button
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents Button46 As System.Windows.Forms.Button
+    Friend WithEvents Button47 As System.Windows.Forms.Button
+    Friend WithEvents Button48 As System.Windows.Forms.Button
+    Friend WithEvents ComboBox49 As System.Windows.Forms.ComboBox
+    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TabControl3 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents NumericUpDown2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents DateTimePicker2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown4 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents DateTimePicker3 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown5 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Panel74 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents GetLabel10 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents GetLabel13 As System.Windows.Forms.Label
+    Friend WithEvents GetLabel14 As System.Windows.Forms.Label
+    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents GetLabel17 As System.Windows.Forms.Label
+    Friend WithEvents MaskedTextBox1 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents GetLabel18 As System.Windows.Forms.Label
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents NumericUpDown6 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown01 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label02 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown03 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label04 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox05 As System.Windows.Forms.PictureBox
+    Friend WithEvents TabPage06 As System.Windows.Forms.TabPage
+    Friend WithEvents CheckBox44 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label07 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox08 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label09 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox11 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox12 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown15 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TabPage16 As System.Windows.Forms.TabPage
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Button21 As System.Windows.Forms.Button
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents TabPage23 As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridView29 As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStrip24 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton25 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton26 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton27 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton28 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TabPage30 As System.Windows.Forms.TabPage
+    Friend WithEvents ToolStrip31 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabel32 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripButton33 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton34 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TabPage35 As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox71 As System.Windows.Forms.TextBox
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown37 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown40 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TabPage50 As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridView54 As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewCheckBoxColumn60 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents ContextMenuStrip55 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem56 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator57 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem58 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem59 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip51 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton52 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton53 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents Button41 As System.Windows.Forms.Button
+    Friend WithEvents Button42 As System.Windows.Forms.Button
+    Friend WithEvents DataGridViewTextBoxColumn68 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn69 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn70 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn61 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn62 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn63 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn64 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn65 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn66 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents BufferedTreeView1 As GesFineClass.BufferedTreeView
+    Friend WithEvents BufferedTreeView43 As GesFineClass.BufferedTreeView
+    Friend WithEvents DataGridViewCheckBoxColumn75 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn76 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn77 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewCheckBoxColumn78 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewCheckBoxColumn79 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn80 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DgvCbFDdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DgvCbIdCbColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+
+End Class

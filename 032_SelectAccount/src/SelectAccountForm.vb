@@ -1,0 +1,254 @@
+Imports GesFineBdd.BddMod
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Public Class SelectAccountForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Assigning a WithEvents field hooks its Handles-clause handlers to the new object and
+    ''' unhooks them from the old one, so replacing a control through its field keeps its
+    ''' handlers. Friend access also lets any code in the same assembly reach these controls
+    ''' directly.
+    ''' </summary>
+    Friend WithEvents ContextMenu_CB As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TSMI_CBModify As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TSMI_CBFirst As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBUp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBDown As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBLast As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TSMI_CBAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
+    Friend WithEvents TV_Account As GesFineClass.BufferedTreeView
+    Friend WithEvents TC_Account As System.Windows.Forms.TabControl
+    Friend WithEvents TP_Kind As System.Windows.Forms.TabPage
+    Friend WithEvents TC_Kind As System.Windows.Forms.TabControl
+    Friend WithEvents TP_Current As System.Windows.Forms.TabPage
+    Friend WithEvents DTP_DateBeginCurrent As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_DateBeginCurrent As System.Windows.Forms.Label
+    Friend WithEvents NUD_InitialBalanceCurrent As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_InitialBalanceCurrent As System.Windows.Forms.Label
+    Friend WithEvents TP_Security As System.Windows.Forms.TabPage
+    Friend WithEvents L_AccountCurrentAssociated As System.Windows.Forms.Label
+    Friend WithEvents CB_AccountCurrentAssociated As System.Windows.Forms.ComboBox
+    Friend WithEvents TP_Paid As System.Windows.Forms.TabPage
+    Friend WithEvents TC_KindPaid As System.Windows.Forms.TabControl
+    Friend WithEvents TP_ToTerm As System.Windows.Forms.TabPage
+    Friend WithEvents NUD_RateToTerm As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_RateToTerm As System.Windows.Forms.Label
+    Friend WithEvents NUD_NbMonth As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Btn_SimulToTerm As System.Windows.Forms.Button
+    Friend WithEvents L_NbMonth As System.Windows.Forms.Label
+    Friend WithEvents DTP_DateBeginToTerm As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_DateBeginToTerm As System.Windows.Forms.Label
+    Friend WithEvents NUD_InitialBalancePaidToTerm As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_InitialBalancePaidToTerm As System.Windows.Forms.Label
+    Friend WithEvents TP_ByPeriod As System.Windows.Forms.TabPage
+    Friend WithEvents DTP_DateBeginByPeriod As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_DateBeginByPeriod As System.Windows.Forms.Label
+    Friend WithEvents NUD_InitialBalancePaidByPeriod As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_InitialBalancePaidByPeriod As System.Windows.Forms.Label
+    Friend WithEvents Tool_Rate As System.Windows.Forms.ToolStrip
+    Friend WithEvents Btn_RateAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_RateDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DGV_Rate As System.Windows.Forms.DataGridView
+    Friend WithEvents Btn_SimulByPeriod As System.Windows.Forms.Button
+    Friend WithEvents CB_PaymentDate As System.Windows.Forms.ComboBox
+    Friend WithEvents L_PaymentDate As System.Windows.Forms.Label
+    Friend WithEvents CB_ValuePeriod As System.Windows.Forms.ComboBox
+    Friend WithEvents L_ValuePeriod As System.Windows.Forms.Label
+    Friend WithEvents GP_PaidKind As System.Windows.Forms.GroupBox
+    Friend WithEvents RB_ToTerm As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_ByPeriod As System.Windows.Forms.RadioButton
+    Friend WithEvents Btn_Currency As System.Windows.Forms.Button
+    Friend WithEvents L_Kind As System.Windows.Forms.Label
+    Friend WithEvents CB_Archived As System.Windows.Forms.CheckBox
+    Friend WithEvents TB_Account As System.Windows.Forms.TextBox
+    Friend WithEvents CB_Kind As System.Windows.Forms.ComboBox
+    Friend WithEvents CB_Currency As System.Windows.Forms.ComboBox
+    Friend WithEvents L_Currency As System.Windows.Forms.Label
+    Friend WithEvents L_Account As System.Windows.Forms.Label
+    Friend WithEvents TP_Property As System.Windows.Forms.TabPage
+    Friend WithEvents CB_Notification As System.Windows.Forms.CheckBox
+    Friend WithEvents TB_Notes As System.Windows.Forms.TextBox
+    Friend WithEvents L_Notes As System.Windows.Forms.Label
+    Friend WithEvents L_Bank As System.Windows.Forms.Label
+    Friend WithEvents TB_Bank As System.Windows.Forms.TextBox
+    Friend WithEvents L_IBAN As System.Windows.Forms.Label
+    Friend WithEvents MTB_IBAN As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents L_BIC As System.Windows.Forms.Label
+    Friend WithEvents TB_BIC As System.Windows.Forms.TextBox
+    Friend WithEvents L_Alert As System.Windows.Forms.Label
+    Friend WithEvents TLP_Alert As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents NUD_Alert2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_Alert3 As System.Windows.Forms.Label
+    Friend WithEvents L_Alert2 As System.Windows.Forms.Label
+    Friend WithEvents L_Alert1 As System.Windows.Forms.Label
+    Friend WithEvents PB_Med2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PB_Med1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PB_Inf As System.Windows.Forms.PictureBox
+    Friend WithEvents L_Alert4 As System.Windows.Forms.Label
+    Friend WithEvents NUD_Alert1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_Alert5 As System.Windows.Forms.Label
+    Friend WithEvents NUD_Alert3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_Alert6 As System.Windows.Forms.Label
+    Friend WithEvents PB_Sup As System.Windows.Forms.PictureBox
+    Friend WithEvents TP_Transaction As System.Windows.Forms.TabPage
+    Friend WithEvents L_Locking As System.Windows.Forms.Label
+    Friend WithEvents CB_CheckDate As System.Windows.Forms.ComboBox
+    Friend WithEvents L_CheckDate As System.Windows.Forms.Label
+    Friend WithEvents L_Validated As System.Windows.Forms.Label
+    Friend WithEvents CB_AddLine As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_CheckBalance As System.Windows.Forms.CheckBox
+    Friend WithEvents L_DisplayDate As System.Windows.Forms.Label
+    Friend WithEvents L_NbMonthToDisplayDate As System.Windows.Forms.Label
+    Friend WithEvents NUD_NbMonthToDisplayDate As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TP_Doc As System.Windows.Forms.TabPage
+    Friend WithEvents L_DocCurrentRq As System.Windows.Forms.Label
+    Friend WithEvents L_DocCurrentNote As System.Windows.Forms.Label
+    Friend WithEvents TB_DocCurrentDirectory As System.Windows.Forms.TextBox
+    Friend WithEvents L_DocCurrentDirectory As System.Windows.Forms.Label
+    Friend WithEvents B_DocCurrentDirectory As System.Windows.Forms.Button
+    Friend WithEvents L_DocCurrent As System.Windows.Forms.Label
+    Friend WithEvents TP_CB As System.Windows.Forms.TabPage
+    Friend WithEvents Tool_CB As System.Windows.Forms.ToolStrip
+    Friend WithEvents Btn_CBAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_CBModify As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_CBDown As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_CBUp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DGV_CB As System.Windows.Forms.DataGridView
+    Friend WithEvents TP_Holder As System.Windows.Forms.TabPage
+    Friend WithEvents Tool_Holder As System.Windows.Forms.ToolStrip
+    Friend WithEvents TSL_Associate As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents Btn_HolderAssociate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_HolderDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TP_Advanced As System.Windows.Forms.TabPage
+    Friend WithEvents L_NbDecimalDisplay As System.Windows.Forms.Label
+    Friend WithEvents NUD_NbDecimalDisplay As System.Windows.Forms.NumericUpDown
+    Friend WithEvents L_Precision As System.Windows.Forms.Label
+    Friend WithEvents L_NbDecimalMax As System.Windows.Forms.Label
+    Friend WithEvents NUD_NbDecimalMax As System.Windows.Forms.NumericUpDown
+    Friend WithEvents OK As System.Windows.Forms.Button
+    Friend WithEvents Cancel As System.Windows.Forms.Button
+    Friend WithEvents TV_Holder As GesFineClass.BufferedTreeView
+    Friend WithEvents CB_CheckPointed As System.Windows.Forms.CheckBox
+    Friend WithEvents L_Classification As System.Windows.Forms.Label
+    Friend WithEvents Btn_ClassificationModify As System.Windows.Forms.Button
+    Friend WithEvents Btn_ClassificationAdd As System.Windows.Forms.Button
+    Friend WithEvents Btn_ClassificationDel As System.Windows.Forms.Button
+    Friend WithEvents CB_Classification As System.Windows.Forms.ComboBox
+    Friend WithEvents TP_Cheque As System.Windows.Forms.TabPage
+    Friend WithEvents Tool_Cheque As System.Windows.Forms.ToolStrip
+    Friend WithEvents Btn_ChequeAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_ChequeModify As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DGV_CheckBook As System.Windows.Forms.DataGridView
+    Friend WithEvents ContextMenu_Cheque As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TSMI_ChequeModify As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_ChequeAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_ChequeDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DGV_Cheque_a As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DGV_Cheque_d_r As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_f_b As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_f_e As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_id_a As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_id_ch As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Btn_ConvertAmount As System.Windows.Forms.Button
+    Friend WithEvents DGV_Rate_d As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Rate_f_r As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Rate_f_m As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TB_RefMask As System.Windows.Forms.TextBox
+    Friend WithEvents L_RefMask As System.Windows.Forms.Label
+    Friend WithEvents L_Display As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents DGV_CB_a As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DGV_CB_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_f_et As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_f_dwd As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DGV_CB_f_k As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DGV_CB_f_df As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_f_dd As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_id_cb As System.Windows.Forms.DataGridViewTextBoxColumn
+
+    ''' <summary>
+    ''' Until assigned, the Integer fields hold 0 and the Boolean fields hold False.
+    ''' </summary>
+    Private _formWidth As Integer
+    Private _currencyIndex As Integer
+    Private _accountId As Integer
+    ''' <summary>
+    ''' _originalName and _accountNotes start as Nothing, unlike _blankValue, which starts as
+    ''' String.Empty. Code reading them must allow for Nothing.
+    ''' </summary>
+    Private _originalName As String
+    Private _isAccountFormOpen As Boolean
+    Private _initialAlert1 As Integer
+    Private _originalAlert1 As Integer
+    Private _initialAlert2 As Integer
+    Private _displayMonths As Integer
+    Private _decimalCount As Integer
+    Private _maxDecimals As Integer
+    Private _paidValuePeriod As APaidValuePeriod
+    Private _paidPaymentDate As APaidPaymentDate
+    Private _alertCount As Integer
+    Private _accountType As Integer
+    Private _accountNotes As String
+    Private _blankValue As String = String.Empty
+    ''' <summary>
+    ''' Each form instance creates its own lists at construction, so they are never Nothing at
+    ''' first and two open dialogs do not share them. ArrayList is untyped, so items come back
+    ''' as Object and need a cast.
+    ''' </summary>
+    Private _kindList As New ArrayList
+    Private _pendingAccountUpdates As New ArrayList
+    Private _checkBookUpdates As New ArrayList
+    Private _holderList As New ArrayList
+    ''' <summary>
+    ''' Unlike the other flags, _isBusy starts True.
+    ''' </summary>
+    Private _isBusy As Boolean = True
+    Private _isCustomNodeSelected As Boolean = False
+    Private _hasChanges As Boolean = False
+    Private _isLocked As Boolean = False
+    Private _accountListForm As SelectAccountForm2
+    ''' <summary>
+    ''' Any caller can set these public fields before showing the form, and nothing here checks
+    ''' them. Until they are set, eFormType holds its type's default value and oHandleParent
+    ''' holds IntPtr.Zero.
+    ''' </summary>
+    Public eFormType As FormType
+    Public oHandleParent As IntPtr
+
+    ''' <summary>
+    ''' Every WithEvents field below stays Nothing until InitializeComponent assigns it. No
+    ''' control may be touched before that call returns, or a NullReferenceException follows.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>
+    ''' Marked as non-user code, so with Just My Code enabled the debugger steps over this
+    ''' method.
+    ''' </summary>
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The Try/Finally makes MyBase.Dispose run even if releasing the container throws, so
+        ' the form's window and child controls are still released.
+        Try
+            ' disposing is False when the call comes from the finalizer. Managed objects must
+            ' not be touched on that path, so the container is only released on an explicit
+            ' Dispose. The second test covers a form whose _components was never assigned.
+            If disposing AndAlso _components IsNot Nothing Then
+                ' This releases only the components held in the container. Controls placed on
+                ' the form are released by the base Dispose through the Controls collection.
+                _components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,119 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class F_ClassS
+    Inherits System.Windows.Forms.Form
+
+    'Form remplace la méthode dispose pour nettoyer la liste des composants.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requise par le Concepteur Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    'Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.HelpProvider = New System.Windows.Forms.HelpProvider()
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
+        Me.CB_Combo = New System.Windows.Forms.ComboBox()
+        Me.OK = New System.Windows.Forms.Button()
+        Me.Cancel = New System.Windows.Forms.Button()
+        CType(Me.SplitContainer1,System.ComponentModel.ISupportInitialize).BeginInit
+        Me.SplitContainer1.Panel1.SuspendLayout
+        Me.SplitContainer1.Panel2.SuspendLayout
+        Me.SplitContainer1.SuspendLayout
+        Me.SuspendLayout
+        '
+        'HelpProvider
+        '
+        Me.HelpProvider.HelpNamespace = ""
+        '
+        'SplitContainer1
+        '
+        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
+        Me.SplitContainer1.IsSplitterFixed = true
+        Me.SplitContainer1.Location = New System.Drawing.Point(10, 10)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.Controls.Add(Me.CB_Combo)
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.Controls.Add(Me.OK)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Cancel)
+        Me.SplitContainer1.Size = New System.Drawing.Size(284, 97)
+        Me.SplitContainer1.SplitterDistance = 66
+        Me.SplitContainer1.TabIndex = 4
+        '
+        'CB_Combo
+        '
+        Me.CB_Combo.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left)  _
+            Or System.Windows.Forms.AnchorStyles.Right),System.Windows.Forms.AnchorStyles)
+        Me.CB_Combo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_Combo.FormattingEnabled = true
+        Me.CB_Combo.Location = New System.Drawing.Point(3, 3)
+        Me.CB_Combo.MaxDropDownItems = 30
+        Me.CB_Combo.Name = "CB_Combo"
+        Me.CB_Combo.Size = New System.Drawing.Size(278, 21)
+        Me.CB_Combo.TabIndex = 2
+        '
+        'OK
+        '
+        Me.OK.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right),System.Windows.Forms.AnchorStyles)
+        Me.OK.Location = New System.Drawing.Point(88, 0)
+        Me.OK.Name = "OK"
+        Me.OK.Size = New System.Drawing.Size(94, 25)
+        Me.OK.TabIndex = 13
+        Me.OK.Text = "codeTexteBouton compilé"
+        '
+        'Cancel
+        '
+        Me.Cancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right),System.Windows.Forms.AnchorStyles)
+        Me.Cancel.Location = New System.Drawing.Point(188, 0)
+        Me.Cancel.Name = "Cancel"
+        Me.Cancel.Size = New System.Drawing.Size(94, 25)
+        Me.Cancel.TabIndex = 14
+        Me.Cancel.Text = "codeTexteBouton compilé"
+        '
+        'F_ClassS
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6!, 13!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(304, 117)
+        Me.Controls.Add(Me.SplitContainer1)
+        Me.HelpProvider.SetHelpKeyword(Me, "")
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MaximizeBox = false
+        Me.MinimizeBox = false
+        Me.Name = "F_ClassS"
+        Me.Padding = New System.Windows.Forms.Padding(10, 10, 10, 10)
+        Me.HelpProvider.SetShowHelp(Me, true)
+        Me.ShowInTaskbar = false
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.SplitContainer1.Panel1.ResumeLayout(false)
+        Me.SplitContainer1.Panel2.ResumeLayout(false)
+        CType(Me.SplitContainer1,System.ComponentModel.ISupportInitialize).EndInit
+        Me.SplitContainer1.ResumeLayout(false)
+        Me.ResumeLayout(false)
+
+End Sub
+    Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents CB_Combo As System.Windows.Forms.ComboBox
+    Friend WithEvents OK As System.Windows.Forms.Button
+    Friend WithEvents Cancel As System.Windows.Forms.Button
+End Class
