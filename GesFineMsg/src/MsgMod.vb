@@ -1,0 +1,4 @@
+''' <summary>Message helpers of GesFine.</summary>
+Partial Public Module MsgMod
+
+End Module
