@@ -64,7 +64,7 @@ Public Class PluginClass
         oF_BM.Handler_F_BM
         oF_BM.Translate_F_BM(oF_BM)
         oF_BM.Presentation_F_BM(oF_BM)
-        oF_BM.GetHelpProvider().HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, "HelpChmFile", String.Empty)
+        oF_BM.HelpProvider.HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, "HelpChmFile", String.Empty)
         oF_BM.Show()
 
         Me.FormBorderStyle = FormBorderStyle.None
@@ -126,13 +126,13 @@ Public Class PluginClass
         Return String.Empty
     End Function 'ReturnParametersSaved
 
-    Public Sub DefineParametersSaved(ByVal iIndexOfSubPlugin As Integer, ByVal stParameters As String)
+    Public Sub DefineParametersSaved(ByVal iIndexOfSubPlugin As Integer, ByVal stParameters As String) Implements PluginUIInterface.IPlugin.DefineParametersSaved
     End Sub 'DefineParametersSaved
 
     Public Function ReturnSelectedItem() As System.Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
         If Not oF_BM Is Nothing Then
             ' Returns the Tag of the tree's selected node, cast to a bookmark.
-            Return CType(CType(oF_BM.GetTreeBookmarks(), System.Windows.Forms.TreeView).SelectedNode.Tag, GesFineBdd.BddMod.Bookmark)
+            Return CType(CType(oF_BM.TV_B, System.Windows.Forms.TreeView).SelectedNode.Tag, GesFineBdd.BddMod.Bookmark)
         Else : Return Nothing
         End If
     End Function 'ReturnSelectedItem
@@ -144,7 +144,7 @@ Public Class PluginClass
     Public Function ReturnAllItems() As System.Object Implements PluginUIInterface.IPlugin.ReturnAllItems
         If Not oF_BM Is Nothing Then
             ' Returns the tree's own node collection.
-            Return CType(oF_BM.GetTreeBookmarks(), System.Windows.Forms.TreeView).Nodes
+            Return CType(oF_BM.TV_B, System.Windows.Forms.TreeView).Nodes
         Else
             Return Nothing
         End If
@@ -152,7 +152,7 @@ Public Class PluginClass
 
     Public Function ReturnControlOfItems() As System.Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
         If Not oF_BM Is Nothing Then
-            Return oF_BM.GetTreeBookmarks()
+            Return oF_BM.TV_B
         Else
             Return Nothing
         End If

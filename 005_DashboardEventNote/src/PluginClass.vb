@@ -15,7 +15,7 @@ Public Class PluginClass
     End Function
 
 
-    Public Sub LoadDataAll(oRefreshType As Integer) Implements PluginUIInterface.IPlugin.LoadData
+    Public Sub LoadDataAll(oRefreshType As Integer) Implements PluginUIInterface.IPlugin.LoadDataAll
         ' Invoke needs a live window handle and throws on a disposed form, so every call into
         ' oF_ENM first checks it exists, has a handle and is not being disposed. Otherwise the
         ' call does nothing.
@@ -79,7 +79,7 @@ Public Class PluginClass
         If Not oF_ENM Is Nothing AndAlso oF_ENM.IsHandleCreated AndAlso Not oF_ENM.Disposing AndAlso Not oF_ENM.IsDisposed Then
             ' Returns the grid's live SelectedRows collection, or Nothing when the form is
             ' unavailable. Callers must handle Nothing.
-            Return oF_ENM.DgDev.SelectedRows
+            Return oF_ENM.DGV_EV.SelectedRows
         End If
         Return Nothing
     End Function
@@ -90,14 +90,14 @@ Public Class PluginClass
 
     Public Function ReturnAllItems() As Object Implements PluginUIInterface.IPlugin.ReturnAllItems
         If Not oF_ENM Is Nothing AndAlso oF_ENM.IsHandleCreated AndAlso Not oF_ENM.Disposing AndAlso Not oF_ENM.IsDisposed Then
-            Return oF_ENM.DgDev.Rows
+            Return oF_ENM.DGV_EV.Rows
         End If
         Return Nothing
     End Function
 
     Public Function ReturnControlOfItems() As Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
         If Not oF_ENM Is Nothing AndAlso oF_ENM.IsHandleCreated AndAlso Not oF_ENM.Disposing AndAlso Not oF_ENM.IsDisposed Then
-            Return oF_ENM.DgDev
+            Return oF_ENM.DGV_EV
         End If
         Return Nothing
     End Function
@@ -180,10 +180,10 @@ Public Class PluginClass
             If bExistCursor = True Then
                 ' DgNote is set to Default explicitly so it keeps the arrow instead of taking an
                 ' ambient cursor. The else branch leaves DgNote as it is.
-                oF_ENM.SplitContainer1.Panel1.Cursor = System.Windows.Forms.Cursors.NoMove2D
-                oF_ENM.DgNote.Cursor = System.Windows.Forms.Cursors.Default
+                oF_ENM.Split_EventNote.Panel1.Cursor = System.Windows.Forms.Cursors.NoMove2D
+                oF_ENM.RTB_NotePad.Cursor = System.Windows.Forms.Cursors.Default
             Else
-                oF_ENM.SplitContainer1.Panel1.Cursor = System.Windows.Forms.Cursors.Default
+                oF_ENM.Split_EventNote.Panel1.Cursor = System.Windows.Forms.Cursors.Default
             End If
         End If
     End Sub

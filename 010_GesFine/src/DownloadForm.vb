@@ -66,7 +66,7 @@ Public Class DownloadForm
             End If
 
             WebClientVar.DownloadFileAsync(ValidFileName, stDLDestinationFile)
-            LogNetONOFF(MainContext.MainForm.TS_Main, BddMod.oIcon.ImageList_connection, True, BddMod.ImportType.Online)
+            LogNetONOFF(SharedContext.MainForm.StatusBar, BddMod.oIcon.ImageList_connection, True, BddMod.ImportType.Online)
             'on recommence la mesure
             stpFile.Reset()
             stpFile.Start()
@@ -172,28 +172,28 @@ Public Class DownloadForm
                 Select Case eDLType
                     Case BddMod.DLType.Update
                         WebClientVar.DownloadString("TagVersionImport" + stDLFileName)
-                        LogNetONOFF(MainContext.MainForm.TS_Main, BddMod.oIcon.ImageList_connection, False, BddMod.ImportType.Online)
+                        LogNetONOFF(SharedContext.MainForm.StatusBar, BddMod.oIcon.ImageList_connection, False, BddMod.ImportType.Online)
                         Me.Close()
                         Process.Start(stDLDestinationFile)
-                        MainContext.MainForm.Close()
+                        SharedContext.MainForm.Close()
                 End Select
             Else
                 If Not e.Cancelled AndAlso e.Error IsNot Nothing Then
-                    LogNetONOFF(MainContext.MainForm.TS_Main, BddMod.oIcon.ImageList_connection, False, BddMod.ImportType.Online)
-                    TSReset(MainContext.MainForm, MainContext.MainForm.TS_Main, True)
+                    LogNetONOFF(SharedContext.MainForm.StatusBar, BddMod.oIcon.ImageList_connection, False, BddMod.ImportType.Online)
+                    TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
                     Me.Close()
                     oMsg.ShowDialog(e.Error.Message + System.Environment.NewLine + System.Environment.NewLine + oRM.GetString("FDL_LastError"), oRM.GetString("FDL_ReleaseDownload"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
-                    LogNetONOFF(MainContext.MainForm.TS_Main, BddMod.oIcon.ImageList_connection, False, BddMod.ImportType.Online)
-                    TSReset(MainContext.MainForm, MainContext.MainForm.TS_Main, True)
+                    LogNetONOFF(SharedContext.MainForm.StatusBar, BddMod.oIcon.ImageList_connection, False, BddMod.ImportType.Online)
+                    TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
                 End If
-                MainContext.MainForm.Mod_Menu.Enabled = True
-                MainContext.MainForm.TSMI_DatabaseOpen.Enabled = True
-                MainContext.MainForm.TSMI_internetStart.Enabled = True
+                SharedContext.MainForm.Mod_Menu.Enabled = True
+                SharedContext.MainForm.TSMI_DatabaseOpen.Enabled = True
+                SharedContext.MainForm.TSMI_internetStart.Enabled = True
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message, BddMod.Temp_Folder, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            TSReset(MainContext.MainForm, MainContext.MainForm.TS_Main, True)
+            TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
         End Try
     End Sub
     Private Sub F_DL_MouseDown(state As MouseEventArgs)

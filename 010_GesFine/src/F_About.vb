@@ -17,7 +17,7 @@ Public Class F_About
 
     Sub Open()
         Try
-            TSEnter(SharedContext.MainForm, SharedContext.MainForm.MainToolStrip, oRM.GetString("Information"), True)
+            TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, oRM.GetString("Information"), True)
             AddHandlerObject()
             SetControlAttributes(Me)
             Dim oComSystem As New ComSystem
@@ -174,7 +174,7 @@ Public Class F_About
     Private Sub F_About_Load(ByVal e As Object, ByVal Arg As EventArgs)
         Try
             Me.MinimumSize = New Size(iMinWidth, iMinHeight)
-            TSReset(SharedContext.MainForm, SharedContext.MainForm.MainToolStrip, True)
+            TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
         Catch Ex As Exception
             oMsg.ShowDialog(Ex.Message + Environment.NewLine + Ex.StackTrace, GesFineConst.stGesFine, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

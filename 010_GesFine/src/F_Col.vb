@@ -25,7 +25,7 @@ Public Sub Open(ByVal slBoardInput As SortedList, ByVal iIndexSelected As Intege
     Dim oProperty As Reflection.PropertyInfo
     Dim oType As Type
     Try
-        BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.TS_Main, BddMod.oRM.GetString("CM68"), True)         'Desactive toolstrip
+        BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, BddMod.oRM.GetString("CM68"), True)         'Desactive toolstrip
         slBoard = slBoardInput                                                          'Assign value
         oType = DGV_Column.GetType()                                                    'Class of DGV_Column
         ' DoubleBuffered is not public on DataGridView, so it is set through reflection to reduce
@@ -141,9 +141,9 @@ End Function
 Private Sub Set_Form(ByVal sender As Object, ByVal e As System.EventArgs)
     Try
         MinimumSize = New Size(iMinWidth, iMinHeight)                   'Minimal size on resize
-        HelpProvider.HelpNamespace = SharedContext.MainForm.GetHelp.HelpNamespace   'Open File before change language because helpProvider is used on each form
+        HelpProvider.HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace   'Open File before change language because helpProvider is used on each form
         ' The toolstrip disabled at the start of Open is enabled again once the form has loaded.
-        BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.TS_Main, True)                        'Reactive toolstrip
+        BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)                        'Reactive toolstrip
     Catch ex As Exception
         BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "CMBTNError", MessageBoxButtons.OK, MessageBoxIcon.None)  'Error message Handled
     End Try
@@ -310,7 +310,7 @@ End Sub
 #Region "OnClick button "
 Private Sub Onclick_OK(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Try
-        BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.TS_Main, BddMod.oRM.GetString("CM68"), True)         'Desactive toolstrip
+        BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, BddMod.oRM.GetString("CM68"), True)         'Desactive toolstrip
         ' The plugin named by the first board supplies the apply flags for all boards.
         Dim oColumnfrozen As BddMod.ListColumns = slBoard.Item(0)                      'Make copy on item 0 because all board share the save setting columns
         ' One entry per board, indexed like slBoard; 1 means that board's grids get the new
@@ -328,7 +328,7 @@ Private Sub Onclick_OK(ByVal sender As System.Object, ByVal e As System.EventArg
         Next
         ' Close does not end this handler, so TSReset below still runs.
         Me.Close()         'method ends, and close
-        BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.TS_Main, True)              'Reactive toolstrip
+        BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)              'Reactive toolstrip
     Catch ex As Exception
         BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "CMBTNError", MessageBoxButtons.OK, MessageBoxIcon.None)   'Error message handler
     End Try

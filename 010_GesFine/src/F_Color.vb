@@ -41,7 +41,7 @@ Public Class F_Color
         Try
 
             'Enter in Menu
-            BddMod.TSEnter(MainContext.MainForm, MainContext.MainForm.TSMM_Main, BddMod.oRM.GetString("Color"), True)
+            BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, BddMod.oRM.GetString("Color"), True)
 
             'Enable DoubleBuffered on the grid
             Dim _Type As Type = Me.ColorGrid.GetType()
@@ -1183,7 +1183,7 @@ Public Class F_Color
             CallbackHub.SerializeSortedList(IO.Path.Combine(IO.Path.GetDirectoryName(BddMod.stPathFileDB), "color.xml"), True, Nothing)
 
             'Presentation of Main Form, in case if color of another component than Grid
-            MainContext.MainForm.Presentation_F_Main()
+            SharedContext.MainForm.Presentation_F_Main()
 
             'Reload All Plugin
             SyncLock BddMod.oLock_T_Plugin
@@ -1199,26 +1199,26 @@ Public Class F_Color
             Next
 
             'Reload Selector Form
-            MainContext.SelectorForm.Close()
+            SharedContext.SelectorForm.Close()
             ' The selector is closed, disposed and built again after the colour reload. From here
-            ' on MainContext.SelectorForm points to the new instance.
-            MainContext.SelectorForm.Dispose()
-            MainContext.SelectorForm = New F_Selector()
-            MainContext.SelectorForm.Open()
+            ' on SharedContext.SelectorForm points to the new instance.
+            SharedContext.SelectorForm.Dispose()
+            SharedContext.SelectorForm = New F_Selector()
+            SharedContext.SelectorForm.Open()
 
             'Build Selector
-            MainContext.MainForm.Build_Selector(ItemRegistry.l_Enter())
+            SharedContext.MainForm.Build_Selector(ItemRegistry.l_Enter())
 
             'Colorize the form selector
-            MainContext.MainForm.TSL_Item_Get_Image(MainContext.MainForm.TSL_Selector, False, False, GesFineColor.ColorBackBookmark, GesFineColor.ColorBackBookmark)
+            SharedContext.MainForm.TSL_Item_Get_Image(SharedContext.MainForm.ToolBarLabel, False, False, GesFineColor.ColorBackBookmark, GesFineColor.ColorBackBookmark)
             ' The tag colours match the bookmark back colour passed to TSL_Item_Get_Image just
             ' above.
-            oSelectorItem = CType(MainContext.MainForm.TSL_Selector.Tag, BddMod.SelectorItem)
+            oSelectorItem = CType(SharedContext.MainForm.ToolBarLabel.Tag, BddMod.SelectorItem)
             oSelectorItem.oBackColor1 = GesFineColor.ColorBackBookmark
             oSelectorItem.oBackColor2 = GesFineColor.ColorBackBookmark
             ' The item is written back to Tag so the change is kept even if SelectorItem is a
             ' value type.
-            MainContext.MainForm.TSL_Selector.Tag = oSelectorItem
+            SharedContext.MainForm.ToolBarLabel.Tag = oSelectorItem
 
             'Close the Form
             Me.Close()

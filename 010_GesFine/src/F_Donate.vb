@@ -17,7 +17,7 @@ Public Class F_Donate
             '------------------------------------------------------------------------
             'AJOUTER AU WINDOWS D'ALERTE 
             '------------------------------------------------------------------------
-            BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.TS(), BddMod.oRM.GetString("CstBtnDonate"), True)
+            BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, BddMod.oRM.GetString("CstBtnDonate"), True)
             '------------------------------------------------------------------------
             'EVENEMENT
             '------------------------------------------------------------------------
@@ -121,8 +121,8 @@ Public Class F_Donate
             ' the dialog below its opening size.
             Me.MinimumSize = New Size(mFormWidth, mFormHeight)
             ' The help file is read from the main form each time the dialog loads.
-            Me.HelpProviderComponent.HelpNamespace = SharedContext.MainForm.A_AideSommaire().HelpNamespace
-            BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.TS(), True)
+            Me.HelpProviderComponent.HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
+            BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, "ElementErrortObligatoire", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

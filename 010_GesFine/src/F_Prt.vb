@@ -21,7 +21,7 @@ Public Class F_Prt
     Public Sub Open(stNamePlugin As String, stNameDisplay As String, oListColumnsSelected As DataGridViewColumnCollection, oPrintingProfile As BddMod.PrintingProfile)
 
         Try
-            BddMod.TSEnter(MainForm, MainForm.Tool_Main, BddMod.oRM.GetString("G_RM_TS_Search"), True)
+            BddMod.TSEnter(MainForm, MainForm.StatusBar, BddMod.oRM.GetString("G_RM_TS_Search"), True)
 
             Me.oListColumnsSelected = oListColumnsSelected
             Me.stNamePlugin = stNamePlugin
@@ -256,9 +256,9 @@ Public Class F_Prt
             Me.MinimumSize = New System.Drawing.Size(iLargeMin, iHauteurMin)
 
             'Context Help
-            Me.HelpProvider.HelpNamespace = MainForm.HelpProvider.HelpNamespace
+            Me.HelpProvider.HelpNamespace = MainForm.HelpSupport.HelpNamespace
 
-            BddMod.TSReset(MainForm, MainForm.Tool_Main, True)
+            BddMod.TSReset(MainForm, MainForm.StatusBar, True)
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, "G_RM_MsgBox_Title_Error", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -383,7 +383,7 @@ Public Class F_Prt
     Private Function Profile_Save(ByRef node As TreeNode) As Boolean
         Try
 
-            BddMod.TSEnter(MainForm, MainForm.Tool_Main, BddMod.oRM.GetString("G_RM_TS_Search"), True)
+            BddMod.TSEnter(MainForm, MainForm.StatusBar, BddMod.oRM.GetString("G_RM_TS_Search"), True)
 
             ' With no node nothing is written, but the Save state is still reset and the profiles
             ' reloaded.
@@ -481,7 +481,7 @@ Public Class F_Prt
             'SQLITE
             BddMod.PrintingProfiles_LoadData()
 
-            BddMod.TSReset(MainForm, MainForm.Tool_Main, True)
+            BddMod.TSReset(MainForm, MainForm.StatusBar, True)
 
             Return True
 
@@ -885,7 +885,7 @@ Public Class F_Prt
             ' Button2 makes No the default answer.
             If ProfileTree.SelectedNode IsNot Nothing AndAlso ProfileTree.SelectedNode.IsEditing = False AndAlso BddMod.oMsg.ShowDialog(String.Format(BddMod.oRM.GetString("G_RM_MsgBox_DeleteQuestion"), ProfileTree.SelectedNode.Text.ToUpper), BddMod.oRM.GetString("G_RM_Theme_Color_Title"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 Application.DoEvents()
-                BddMod.TSEnter(MainForm, MainForm.Tool_Main, BddMod.oRM.GetString("G_RM_TS_Search"), True)
+                BddMod.TSEnter(MainForm, MainForm.StatusBar, BddMod.oRM.GetString("G_RM_TS_Search"), True)
                 Dim stSQL As String
 
                 Dim oPrintingProfile As BddMod.PrintingProfile = CType(ProfileTree.SelectedNode.Tag, BddMod.PrintingProfile)
@@ -912,7 +912,7 @@ Public Class F_Prt
                     ProfileTree.SelectedNode.EnsureVisible()
                 End If
 
-                BddMod.TSReset(MainForm, MainForm.Tool_Main, True)
+                BddMod.TSReset(MainForm, MainForm.StatusBar, True)
             End If
 
         Catch ex As Exception

@@ -237,7 +237,7 @@ Public Class F_Selector
             ' + 14 + 14 + 40 = 218.
             Me.sizeDefault = max_width + Me.Padding.Left + Me.Padding.Right + Me.MenuPanel.Padding.Left + Me.MenuPanel.Padding.Right + 40
             ' The height follows the main form's panel.
-            Me.minSizeHeight = SharedContext.MainForm.MainPanel.Height
+            Me.minSizeHeight = SharedContext.MainForm.ContentPanel.Height
             Me.Size = New Size(Me.sizeDefault, Me.minSizeHeight)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, C_LANG_MESSAGEBOX_ERROR, MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -13,9 +13,9 @@ Partial Public Class F_Setup
     ''' </summary>
     Private Sub PurgeAndLoadThirdParty(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            MainContext.MainForm.StatusLabel.Text = oRM.GetString("Winstatus_Purge")
+            SharedContext.MainForm.StatusLabelOne.Text = oRM.GetString("Winstatus_Purge")
             ' Refresh forces the status text to paint now, before the purge blocks the UI thread.
-            MainContext.MainForm.StatusBar.Refresh() : Windows.Forms.Cursor.Current = Cursors.WaitCursor
+            SharedContext.MainForm.StatusBar.Refresh() : Windows.Forms.Cursor.Current = Cursors.WaitCursor
             ' Purge first, so the list reloaded below no longer holds the purged third parties.
             Call Purge_ThirdPartyNotMoreUsed()
             '/-----
@@ -36,7 +36,7 @@ Partial Public Class F_Setup
                 End If
             End If
 
-            MainContext.MainForm.StatusLabel.Text = oRM.GetString("Winstatus_ReadySetup")
+            SharedContext.MainForm.StatusLabelOne.Text = oRM.GetString("Winstatus_ReadySetup")
             Windows.Forms.Cursor.Current = Cursors.Default
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Msg_Title_Error", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.None)
@@ -48,8 +48,8 @@ Partial Public Class F_Setup
     ''' </summary>
     Private Sub ExportBddLog(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            MainContext.MainForm.StatusLabel.Text = oRM.GetString("Winstatus_Purge")
-            MainContext.MainForm.StatusBar.Refresh() : Windows.Forms.Cursor.Current = Cursors.WaitCursor
+            SharedContext.MainForm.StatusLabelOne.Text = oRM.GetString("Winstatus_Purge")
+            SharedContext.MainForm.StatusBar.Refresh() : Windows.Forms.Cursor.Current = Cursors.WaitCursor
             ' Keeps third parties whose reference appears on no invoice. Under SQL rules, a single
             ' NULL invoice reference makes NOT IN match no row at all.
             Dim stQuery As String = AC_FIELD_THIRD_PARTY_REFERENCE & _
@@ -98,7 +98,7 @@ Partial Public Class F_Setup
             'delete dtset
             oDataSetMain.Tables.Remove(AC_TABLE_THIRDPARTY)
             '------------------------
-            MainContext.MainForm.StatusLabel.Text = oRM.GetString("Winstatus_ReadySetup")
+            SharedContext.MainForm.StatusLabelOne.Text = oRM.GetString("Winstatus_ReadySetup")
             Windows.Forms.Cursor.Current = Cursors.Default
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Msg_Title_Error", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.None)

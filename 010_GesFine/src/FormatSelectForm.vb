@@ -19,7 +19,7 @@ Public Class FormatSelectForm
 
     Public Sub Open(ByVal oInputData As Object, ByRef oOutputData As Object)
         Try
-            TSEnter(MainForm, MainForm.ToolStrip, oRM.GetString([Ressource].Message), True)
+            TSEnter(MainForm, MainForm.StatusBar, oRM.GetString([Ressource].Message), True)
 
             'Set IO for Transmit Information between forms
             Me.oInputData = oInputData
@@ -251,9 +251,9 @@ Public Class FormatSelectForm
             Me.MinimumSize = New Size(Me.iWidthMinimum, Me.iHeightMinimum)
 
             'HELP
-            Me.HelpProvider.HelpNamespace = MainForm.HelpProvider.HelpNamespace
+            Me.HelpProvider.HelpNamespace = MainForm.HelpSupport.HelpNamespace
 
-            TSReset(MainForm, MainForm.ToolStrip, True)
+            TSReset(MainForm, MainForm.StatusBar, True)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, [Ressource].MsgBoxTitle_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

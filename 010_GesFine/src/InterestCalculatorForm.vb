@@ -48,7 +48,7 @@ Partial Public Class InterestCalculatorForm
         ' must run before the resize, because it fills iWidth and iHeight.
         Try
             'Mise en route de la Toolstrip lors du lancement de la form
-            Call TSEnter(MainContext.MainForm, MainContext.MainForm.TSR_Main, oRM.GetString("TOOL_RADIO_SIMULATION_SAVINGS_PLAN"), True)
+            Call TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, oRM.GetString("TOOL_RADIO_SIMULATION_SAVINGS_PLAN"), True)
 
 
             'Enregistrement des évènements de la form (Load, Formclosing, FormClosed)
@@ -65,7 +65,7 @@ Partial Public Class InterestCalculatorForm
             Me.Size = New System.Drawing.Size(iWidth, iHeight)
 
             'Affectations ---------------------------------------
-            MainContext.IsRunning = True
+            SharedContext.IsRunning = True
 
             ' The saved value must lie in the control's default range of 0 to 100, or the Value
             ' setter throws. The catch then runs and the form is never shown. ValueChanged fires
@@ -74,7 +74,7 @@ Partial Public Class InterestCalculatorForm
             NUD_RateAnnual.Value = GetXml_KeyDouble(XmlDocReference, XML_NODE_SIMULATION_SAVINGS_PLAN, String.Empty)
             ' Must be reset before the default radio is checked, or Set_Computing would skip the
             ' first calculation.
-            MainContext.IsRunning = False
+            SharedContext.IsRunning = False
 
             'Valeur par defaut
             RB_SavingsGrowNoReinvest.Checked = True
@@ -87,7 +87,7 @@ Partial Public Class InterestCalculatorForm
             Me.Show()
         Catch ex As Exception
             'Invalidation automatique
-            MainContext.IsRunning = False
+            SharedContext.IsRunning = False
 
             'Afficher un message
             Call oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, MSG_ERROR_GESFINE, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -347,10 +347,10 @@ Partial Public Class InterestCalculatorForm
             Me.MinimumSize = New Size(iWidth, iHeight)
 
             'Reset Menu
-            Me.HelpProvider.HelpNamespace = MainContext.MainForm.HelpProvider.HelpNamespace
+            Me.HelpProvider.HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
             ' The designer leaves HelpNamespace empty. The topic ids set there only resolve after
             ' this copy from the main form.
-            Call TSReset(MainContext.MainForm, MainContext.MainForm.TSR_Main, True)
+            Call TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
 
         Catch ex As Exception
             'Afficher un message
@@ -554,9 +554,9 @@ Partial Public Class InterestCalculatorForm
         Dim int_NumberMonths As Integer
 
         Try
-            ' MainContext.IsRunning is raised by Open while it loads the saved rate. Every input
+            ' SharedContext.IsRunning is raised by Open while it loads the saved rate. Every input
             ' handler ends here, so nothing is computed during that load.
-            If Not MainContext.IsRunning Then
+            If Not SharedContext.IsRunning Then
                 decimal_TauxAnnuel = NUD_RateAnnual.Value
 
                 'Onglet Increase, avec réinvestissement
@@ -716,7 +716,7 @@ Partial Public Class InterestCalculatorForm
     ''' <remarks></remarks>
     Private Sub NumericRateAnnual_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         'Formatage du montant
-        Call NUD_Format_Transaction(NUD_RateAnnual, 2, 2, MainContext.IsRunning)
+        Call NUD_Format_Transaction(NUD_RateAnnual, 2, 2, SharedContext.IsRunning)
 
         'Enregistrement du taux à la mise a jour
         Call SetXml_KeyValue(XML_NODE_SIMULATION_SAVINGS_PLAN, NUD_RateAnnual.Value, String.Empty)
@@ -747,7 +747,7 @@ Partial Public Class InterestCalculatorForm
     ''' </summary>
     Private Sub NumericIncr_AmountContrib_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Formatage du montant
-        Call NUD_Format_Transaction(NUD_Incr_AmountContrib, 15, 0, MainContext.IsRunning)
+        Call NUD_Format_Transaction(NUD_Incr_AmountContrib, 15, 0, SharedContext.IsRunning)
 
         Call Set_Computing()
 
@@ -794,7 +794,7 @@ Partial Public Class InterestCalculatorForm
 
     Private Sub NumericIncr_AmountMonth_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Formatage du montant
-        Call NUD_Format_Transaction(NUD_Incr_AmountMonth, 15, 0, MainContext.IsRunning)
+        Call NUD_Format_Transaction(NUD_Incr_AmountMonth, 15, 0, SharedContext.IsRunning)
 
         Call Set_Computing()
 
@@ -819,7 +819,7 @@ Partial Public Class InterestCalculatorForm
 
     Private Sub NumericDesc_InitialCapital_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Formatage du montant
-        Call NUD_Format_Transaction(NUD_Desc_InitialCapital, 15, 0, MainContext.IsRunning)
+        Call NUD_Format_Transaction(NUD_Desc_InitialCapital, 15, 0, SharedContext.IsRunning)
 
         Call Set_Computing()
 
@@ -865,7 +865,7 @@ Partial Public Class InterestCalculatorForm
 
     Private Sub NumericCons_Capital_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Formatage du montant
-        Call NUD_Format_Transaction(NUD_Cons_Capital, 15, 0, MainContext.IsRunning)
+        Call NUD_Format_Transaction(NUD_Cons_Capital, 15, 0, SharedContext.IsRunning)
 
         Call Set_Computing()
 

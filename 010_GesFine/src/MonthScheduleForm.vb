@@ -38,7 +38,7 @@ Public Class MonthScheduleForm
         ' event fills the grid. A year outside 1970 to 9999 throws here and ends up in the Catch.
         Try
             'Reactive the toolstrip if it was disable previously
-            BddMod.TSEnter(MainContext.MainForm, MainContext.MainForm.TS_Form, BddMod.oRM.GetString("bCadencier"), True)
+            BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, BddMod.oRM.GetString("bCadencier"), True)
 
             'Active le double buffering du datagridview
             Dim typeIn As Type = Me.DGV_DS.GetType()
@@ -70,7 +70,7 @@ Public Class MonthScheduleForm
 
         Catch ex As Exception
             ' Any failure while opening clears the running flag before the error is shown.
-            MainContext.IsRunning = False
+            SharedContext.IsRunning = False
 
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "bInfoTitle", MessageBoxButtons.OK, Nothing)
 
@@ -189,10 +189,10 @@ Public Class MonthScheduleForm
             Me.MinimumSize = New Size(iMinWidthForm, iMinHeightForm)
 
             'Help Topic
-            HelpProvider.HelpNamespace = MainContext.MainForm.HelpProvider.HelpNamespace
+            HelpProvider.HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
 
             'Reactive the toolstrip if it was disable previously
-            BddMod.TSReset(MainContext.MainForm, MainContext.MainForm.TS_Form, True)
+            BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "bInfoTitle", MessageBoxButtons.OK, Nothing)

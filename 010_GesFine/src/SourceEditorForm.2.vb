@@ -20,7 +20,7 @@ Partial Public Class SourceEditorForm
 
     Public Sub Open()
         Try
-            TSEnter(MainContext.MainForm, MainContext.MainForm.ToolStripMain, oRM.GetString("cms05"), True)
+            TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, oRM.GetString("cms05"), True)
             'Mise à la norme des datagridview (fix)========================
             Dim Type As Type = DataGridView1.GetType()
             ' DoubleBuffered is a protected member of Control, so it can only be set from outside
@@ -37,10 +37,10 @@ Partial Public Class SourceEditorForm
             ApplyLocalizedText(Me)
             ApplyLayout(Me)
 
-            Get_SourceEncodingCombo(ComboBox7, "sdf000", 0, MainContext.IsRunning)
-            Get_SourceTimeZoneInfoCombo(TimeZoneComboBox, "sdf001", 0, MainContext.IsRunning)
-            Get_SourceMethodCombo(ComboBox1, "sdf002", SourceMethod.None, MainContext.IsRunning)
-            Get_SourceIdentificationCombo(ContentTypeComboBox, "sdf003", SourceContentType.unspecified, MainContext.IsRunning)
+            Get_SourceEncodingCombo(ComboBox7, "sdf000", 0, SharedContext.IsRunning)
+            Get_SourceTimeZoneInfoCombo(ComboBox6, "sdf001", 0, SharedContext.IsRunning)
+            Get_SourceMethodCombo(ComboBox1, "sdf002", SourceMethod.None, SharedContext.IsRunning)
+            Get_SourceIdentificationCombo(ComboBox5, "sdf003", SourceContentType.unspecified, SharedContext.IsRunning)
 
             Get_SourceElementNavigationCombo("SourceElementNavigationid")
             ' The combo column is bound to the table just loaded into oDataSetMain. It shows Name
@@ -99,7 +99,7 @@ Partial Public Class SourceEditorForm
                 AddHandler ToolStripButton11.Click, AddressOf ImportSource
                 AddHandler ToolStripButton12.Click, AddressOf ExportSource
 
-                AddHandler TimeZoneComboBox.SelectedIndexChanged, AddressOf OnImportToolClick
+                AddHandler ComboBox6.SelectedIndexChanged, AddressOf OnImportToolClick
                 AddHandler ComboBox4.SelectedIndexChanged, AddressOf OnExportToolClick
                 AddHandler CheckBox1.CheckedChanged, AddressOf OnResetToolClick
                 AddHandler TextBox6.TextChanged, AddressOf OnPrintToolClick
@@ -111,11 +111,11 @@ Partial Public Class SourceEditorForm
                 AddHandler Button3.Click, AddressOf OnOpenDataFormat
                 AddHandler ComboBox3.SelectedIndexChanged, AddressOf OnFormatToolClick
                 AddHandler NumericUpDown2.ValueChanged, AddressOf OnColumnToolClick
-                AddHandler ContentTypeComboBox.SelectedIndexChanged, AddressOf OnInsertToolClick
+                AddHandler ComboBox5.SelectedIndexChanged, AddressOf OnInsertToolClick
                 AddHandler TextBox5.TextChanged, AddressOf OnEditToolClick
                 AddHandler TextBox4.TextChanged, AddressOf OnMaskToolClick
                 AddHandler TextBox7.TextChanged, AddressOf OnCopyToolClick
-                AddHandler DescriptionTextBox.TextChanged, AddressOf OnPasteToolClick
+                AddHandler TextBox8.TextChanged, AddressOf OnPasteToolClick
                 AddHandler TextBox3.TextChanged, AddressOf OnClearToolClick
 
                 AddHandler ToolStripButton3.Click, AddressOf OnAddRowClick
@@ -154,23 +154,23 @@ Partial Public Class SourceEditorForm
         Try
             oForm.Text = String.Format(oRM.GetString("sdp00")) 'Configuration de la source
 
-            oForm.SourceTitleLabel.Text = oRM.GetString("common04")
+            oForm.Label1.Text = oRM.GetString("common04")
             'ToolStrip-----------------------------------
             oForm.ToolStripButton1.Text = oRM.GetString("cms00") 'ajouter
             oForm.ToolStripButton2.Text = oRM.GetString("cms02") 'supprimer
             oForm.ToolStripButton11.Text = oRM.GetString("cms01")
             oForm.ToolStripButton12.Text = oRM.GetString("cms03")
-            oForm.RepositoryLabel.Text = oRM.GetString("common11")
+            oForm.Label7.Text = oRM.GetString("common11")
             oForm.CheckBox1.Text = oRM.GetString("common20")
             'DESCRIPTION-----------------------------------
             oForm.Label13.Text = oRM.GetString("common05")
-            oForm.SourceNameLabel.Text = oRM.GetString("common00")
+            oForm.Label12.Text = oRM.GetString("common00")
             oForm.Label19.Text = oRM.GetString("common21")
             oForm.Label17.Text = oRM.GetString("common14")
             oForm.Label4.Text = oRM.GetString("common15")
             oForm.Label5.Text = oRM.GetString("common16")
             oForm.Label2.Text = oRM.GetString("common17")
-            oForm.PublicationLabel.Text = oRM.GetString("common18")
+            oForm.Label3.Text = oRM.GetString("common18")
             oForm.Label6.Text = oRM.GetString("common19")
             oForm.Label14.Text = oRM.GetString("common22")
             oForm.Label8.Text = oRM.GetString("common23")
@@ -182,8 +182,8 @@ Partial Public Class SourceEditorForm
             oForm.Label15.Text = oRM.GetString("common06")
             ' IsRunning is True only across these caption assignments. The catch below also clears
             ' it, so the function returns with it False whether or not a string lookup throws.
-            MainContext.IsRunning = True
-            oForm.ElementsTitleLabel.Text = oRM.GetString("common43")
+            SharedContext.IsRunning = True
+            oForm.ToolStripLabel1.Text = oRM.GetString("common43")
             oForm.ToolStripButton3.Text = oRM.GetString("cms00") 'ajouter
             oForm.ToolStripButton4.Text = oRM.GetString("cms02") 'supprimer
             oForm.ToolStripButton5.Text = oRM.GetString("common60")
@@ -197,10 +197,10 @@ Partial Public Class SourceEditorForm
             oForm.ToolStripButton10.Text = oRM.GetString("common61")
             oForm.DataGridViewTextBoxColumn4.HeaderText = oRM.GetString("common07")
             oForm.DataGridViewComboBoxColumn2.HeaderText = oRM.GetString("common30")
-            oForm.ElementValueColumn.HeaderText = oRM.GetString("common31")
+            oForm.DataGridViewComboBoxColumn3.HeaderText = oRM.GetString("common31")
             oForm.DataGridViewTextBoxColumn5.HeaderText = oRM.GetString("common33")
             oForm.DataGridViewComboBoxColumn4.HeaderText = oRM.GetString("common09")
-            MainContext.IsRunning = False
+            SharedContext.IsRunning = False
 
             ' Both button captions are a plus sign, a space, then the localized text.
             oForm.Button1.Text = "+" & " " & oRM.GetString("common10")
@@ -211,16 +211,16 @@ Partial Public Class SourceEditorForm
             ' AutoPopDelay is in milliseconds, so each tooltip stays up for 10 seconds.
             tooltip1.AutoPopDelay = 10000
             tooltip1.SetToolTip(oForm.TextBox2, oRM.GetString("sdp01"))
-            tooltip1.SetToolTip(oForm.DescriptionTextBox, oRM.GetString("sdp02"))
+            tooltip1.SetToolTip(oForm.TextBox8, oRM.GetString("sdp02"))
             tooltip1.SetToolTip(oForm.CheckBox1, oRM.GetString("sdp03"))
             tooltip1.SetToolTip(oForm.TextBox6, oRM.GetString("sdp04"))
             tooltip1.SetToolTip(oForm.NumericUpDown1, oRM.GetString("sdp05"))
-            tooltip1.SetToolTip(oForm.TimeZoneComboBox, oRM.GetString("sdp07"))
+            tooltip1.SetToolTip(oForm.ComboBox6, oRM.GetString("sdp07"))
             tooltip1.SetToolTip(oForm.NumericUpDown2, oRM.GetString("sdp08"))
             tooltip1.SetToolTip(oForm.Button3, oRM.GetString("sdp09"))
             Return True
         Catch ex As Exception
-            MainContext.IsRunning = False
+            SharedContext.IsRunning = False
             Return False
         End Try
     End Function
@@ -247,7 +247,7 @@ Partial Public Class SourceEditorForm
 
             ' Top, Left and Right anchoring makes these fields stretch horizontally when the form
             ' is resized.
-            oForm.TimeZoneComboBox.Anchor = CType((AnchorStyles.Top Or AnchorStyles.Left) Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+            oForm.ComboBox6.Anchor = CType((AnchorStyles.Top Or AnchorStyles.Left) Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
             oForm.TextBox1.Anchor = CType((AnchorStyles.Top Or AnchorStyles.Left) Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
             oForm.TextBox2.Anchor = CType((AnchorStyles.Top Or AnchorStyles.Left) Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
 
@@ -258,7 +258,7 @@ Partial Public Class SourceEditorForm
             ' edge, so they move down as the form grows.
             oForm.Label8.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
 
-            oForm.ContentTypeComboBox.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+            oForm.ComboBox5.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
             oForm.Label11.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
             oForm.TextBox5.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
             oForm.Label10.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
@@ -270,20 +270,20 @@ Partial Public Class SourceEditorForm
 
             ' These text boxes stick to the bottom and also stretch with the form's width.
             oForm.TextBox7.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left) Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
-            oForm.DescriptionTextBox.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left) Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+            oForm.TextBox8.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left) Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
             oForm.TextBox3.Anchor = CType((AnchorStyles.Bottom Or AnchorStyles.Left) Or AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
 
             ' The combos use the family and size of oFontMain with bold added.
             oForm.ComboBox4.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             oForm.ComboBox7.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            oForm.TimeZoneComboBox.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            oForm.ComboBox6.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             oForm.ComboBox1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             oForm.ComboBox2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             oForm.ComboBox3.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            oForm.ContentTypeComboBox.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            oForm.ComboBox5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
 
-            oForm.SourceTitleLabel.ForeColor = GesFineColor.ColorTextControl
-            oForm.ElementsTitleLabel.ForeColor = GesFineColor.ColorTextControl
+            oForm.Label1.ForeColor = GesFineColor.ColorTextControl
+            oForm.ToolStripLabel1.ForeColor = GesFineColor.ColorTextControl
             oForm.ToolStripLabel2.ForeColor = GesFineColor.ColorTextControl
             oForm.Label8.ForeColor = GesFineColor.ColorTextControl
 
@@ -334,9 +334,9 @@ Partial Public Class SourceEditorForm
             TextBox4.UseSystemPasswordChar = True
 
             ' Help for this dialog comes from the same help file as the main form.
-            SourceHelpProvider.HelpNamespace = MainContext.MainForm.HelpProvider_main.HelpNamespace
+            HelpProvider1.HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
 
-            TSReset(MainContext.MainForm, MainContext.MainForm.ToolStripMain, True)
+            TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Pb initialisation", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

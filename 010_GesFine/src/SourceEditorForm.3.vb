@@ -155,7 +155,7 @@ Partial Public Class SourceEditorForm
             If oNode IsNot Nothing Then
 
                 ' The progress indicator is reset on both outcomes of the check below.
-                BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.ToolStrip1, BddMod.oRM.GetString("progress_update_source"), True)
+                BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, BddMod.oRM.GetString("progress_update_source"), True)
 
                 Dim oSource As BddMod.Source = CType(oNode.Tag, BddMod.Source)
                 ' The name comes from the node text, so a rename made in the tree is what gets
@@ -168,12 +168,12 @@ Partial Public Class SourceEditorForm
                 ' becomes 4.
                 oSource.iCodeNbMax = System.Convert.ToInt32(NumericUpDown1.Value)
                 oSource.iEncoding = CInt(ComboBox7.SelectedValue)
-                If ComboBoxTimeZone.SelectedValue Is Nothing Then
+                If ComboBox6.SelectedValue Is Nothing Then
                     ' -1 stands for no time zone. The check below rejects it only for Edition and
                     ' Result sources that have a URL.
                     oSource.iTimeZoneInfo = -1
                 Else
-                    oSource.iTimeZoneInfo = CInt(ComboBoxTimeZone.SelectedValue)
+                    oSource.iTimeZoneInfo = CInt(ComboBox6.SelectedValue)
                 End If
                 oSource.stURL = TextBox1.Text.Trim()
                 oSource.stParametersString = TextBox2.Text.Trim()
@@ -181,11 +181,11 @@ Partial Public Class SourceEditorForm
                 oSource.oSourceContentType = CInt(ComboBox2.SelectedValue)
                 oSource.iIdFormat = CInt(ComboBox3.SelectedValue)
                 oSource.iDataNbMax = System.Convert.ToInt32(NumericUpDown2.Value)
-                oSource.oSourceIdentification = CInt(ComboBoxIdentification.SelectedValue)
+                oSource.oSourceIdentification = CInt(ComboBox5.SelectedValue)
                 oSource.stLogin = TextBox5.Text.Trim()
                 oSource.stPassword = TextBox4.Text.Trim()
                 oSource.stIdentificationURL = TextBox7.Text.Trim()
-                oSource.stIdentificationParameters = TextBoxIdentificationParameters.Text.Trim()
+                oSource.stIdentificationParameters = TextBox8.Text.Trim()
                 oSource.stCookiesString = TextBox3.Text.Trim()
                 If DataGridView1.RowCount > 0 Then
                     Dim iInc As Integer
@@ -235,8 +235,8 @@ Partial Public Class SourceEditorForm
                         Else
                             oElement.oElementNavigation = BddMod.SourceElementNavigation.None
                         End If
-                        If Not oGridViewLigne.Cells(ColumnElementMethode.Index).Value Is Nothing Then
-                            oElement.oElementMethode = CInt(oGridViewLigne.Cells(ColumnElementMethode.Index).Value)
+                        If Not oGridViewLigne.Cells(DataGridViewComboBoxColumn3.Index).Value Is Nothing Then
+                            oElement.oElementMethode = CInt(oGridViewLigne.Cells(DataGridViewComboBoxColumn3.Index).Value)
                         Else
                             oElement.oElementMethode = BddMod.SourceElementMethode.None
                         End If
@@ -276,10 +276,10 @@ Partial Public Class SourceEditorForm
                     ' node keeps its previous values.
                     oNode.Tag = oSource
                     SetActionButtonsEnabled(False)
-                    BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.ToolStrip1, True)
+                    BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
                     Return True
                 Else
-                    BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.ToolStrip1, True)
+                    BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
                     Return False
                 End If
             Else

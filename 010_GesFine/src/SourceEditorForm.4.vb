@@ -23,7 +23,7 @@ Partial Public Class SourceEditorForm
             NumericUpDown1.Value = 0
             ComboBox7.SelectedIndex = -1
 
-            C_FUSEAUHORAIRE.SelectedIndex = -1
+            ComboBox6.SelectedIndex = -1
             TextBox1.Text = String.Empty
             TextBox2.Text = String.Empty
             ComboBox1.SelectedIndex = -1
@@ -31,11 +31,11 @@ Partial Public Class SourceEditorForm
             ComboBox3.SelectedIndex = -1
             NumericUpDown2.Value = 0
 
-            C_CONNECT.SelectedIndex = -1
+            ComboBox5.SelectedIndex = -1
             TextBox5.Text = String.Empty
             TextBox4.Text = String.Empty
             TextBox7.Text = String.Empty
-            T_IDPARAMSTR.Text = String.Empty
+            TextBox8.Text = String.Empty
             TextBox3.Text = String.Empty
 
             If e Then
@@ -117,14 +117,14 @@ Partial Public Class SourceEditorForm
 
                 Label13.Visible = False
                 TextBox6.Visible = False
-                L_NB_MULTIPLE.Visible = False
+                Label12.Visible = False
                 NumericUpDown1.Visible = False
 
             Else
 
                 Label13.Visible = True
                 TextBox6.Visible = True
-                L_NB_MULTIPLE.Visible = True
+                Label12.Visible = True
                 NumericUpDown1.Visible = True
 
             End If
@@ -133,11 +133,11 @@ Partial Public Class SourceEditorForm
 
                 Case BddMod.SourceImportedData.Lexique, BddMod.SourceImportedData.Nomenclature
 
-                    C_FUSEAUHORAIRE.Enabled = e
+                    ComboBox6.Enabled = e
 
                 Case Else
 
-                    C_FUSEAUHORAIRE.Enabled = False
+                    ComboBox6.Enabled = False
 
             End Select
 
@@ -207,9 +207,9 @@ Partial Public Class SourceEditorForm
 
             End If
 
-            C_CONNECT.Enabled = e
+            ComboBox5.Enabled = e
 
-            oEnumIDF = C_CONNECT.SelectedValue
+            oEnumIDF = ComboBox5.SelectedValue
 
             Select Case oEnumIDF
 
@@ -218,7 +218,7 @@ Partial Public Class SourceEditorForm
                     TextBox5.Enabled = False
                     TextBox4.Enabled = False
                     TextBox7.Enabled = False
-                    T_IDPARAMSTR.Enabled = False
+                    TextBox8.Enabled = False
                     TextBox3.Enabled = False
 
                 Case Else
@@ -226,7 +226,7 @@ Partial Public Class SourceEditorForm
                     TextBox5.Enabled = e
                     TextBox4.Enabled = e
                     TextBox7.Enabled = e
-                    T_IDPARAMSTR.Enabled = e
+                    TextBox8.Enabled = e
                     TextBox3.Enabled = e
 
             End Select
@@ -356,11 +356,11 @@ Partial Public Class SourceEditorForm
                     ' The current value is read before the DataSource is replaced and written back
                     ' afterwards, so a manual element already in the row is kept through the
                     ' reload.
-                    If DataGridView2.Rows(iRow).Cells(C_DGV_LOC_ELEMENT.Index).Value IsNot Nothing Then str = DataGridView2.Rows(iRow).Cells(C_DGV_LOC_ELEMENT.Index).Value.ToString
+                    If DataGridView2.Rows(iRow).Cells(DataGridViewComboBoxColumn3.Index).Value IsNot Nothing Then str = DataGridView2.Rows(iRow).Cells(DataGridViewComboBoxColumn3.Index).Value.ToString
 
                     'elements de saisie manuelle
                     Dim oDGVC_COMBO_LOC_E As DataGridViewComboBoxCell
-                    oDGVC_COMBO_LOC_E = DataGridView2.Rows(iRow).Cells(C_DGV_LOC_ELEMENT.Index)
+                    oDGVC_COMBO_LOC_E = DataGridView2.Rows(iRow).Cells(DataGridViewComboBoxColumn3.Index)
                     With oDGVC_COMBO_LOC_E
                         .DisplayStyle = DataGridViewComboBoxDisplayStyle.DropDownButton
                         .ReadOnly = False
@@ -377,7 +377,7 @@ Partial Public Class SourceEditorForm
                     oDGVC_COMBO_LOC_E.DropDownWidth = Get_ComboWidthFromColumn("dbo_SOURCE_PARAMETRE_ELEMENT", "PARAMETRE_TYPE_MODELE")
 
                     'afficher le resultat de la localisation
-                    If str <> String.Empty Then DataGridView2.Rows(iRow).Cells(C_DGV_LOC_ELEMENT.Index).Value = str
+                    If str <> String.Empty Then DataGridView2.Rows(iRow).Cells(DataGridViewComboBoxColumn3.Index).Value = str
 
                     'recuperer valeur de la structure
                     Dim str2 As String
@@ -442,7 +442,7 @@ Partial Public Class SourceEditorForm
                     ' For other navigations there is nothing to locate, so every locator cell is
                     ' locked and emptied.
                     Dim oDGVC_COMBO_LOC_E As DataGridViewComboBoxCell
-                    oDGVC_COMBO_LOC_E = DataGridView2.Rows(iRow).Cells(C_DGV_LOC_ELEMENT.Index)
+                    oDGVC_COMBO_LOC_E = DataGridView2.Rows(iRow).Cells(DataGridViewComboBoxColumn3.Index)
                     With oDGVC_COMBO_LOC_E
                         .ReadOnly = True
                         .Style.BackColor = SystemColors.Control
@@ -629,7 +629,7 @@ Partial Public Class SourceEditorForm
             NumericUpDown1.Value = oSrc.iCodeNbMax
 
             ComboBox7.SelectedValue = oSrc.iEncoding
-            C_FUSEAUHORAIRE.SelectedValue = oSrc.iTimeZoneInfo
+            ComboBox6.SelectedValue = oSrc.iTimeZoneInfo
             TextBox1.Text = oSrc.stURL
             TextBox2.Text = oSrc.stParametersString
 
@@ -650,12 +650,12 @@ Partial Public Class SourceEditorForm
             'charger les preferences
             NumericUpDown2.Value = oSrc.iDataNbMax
 
-            C_CONNECT.SelectedValue = CInt(oSrc.oSourceIdentification)
+            ComboBox5.SelectedValue = CInt(oSrc.oSourceIdentification)
 
             TextBox5.Text = oSrc.stLogin
             TextBox4.Text = oSrc.stPassword
             TextBox7.Text = oSrc.stIdentificationURL
-            T_IDPARAMSTR.Text = oSrc.stIdentificationParameters
+            TextBox8.Text = oSrc.stIdentificationParameters
             TextBox3.Text = oSrc.stCookiesString
 
             'charger la portion du grid matrice
@@ -718,7 +718,7 @@ Partial Public Class SourceEditorForm
                     ConfigureElementRow(oSrc.oSourceImportedData, oSEL.oElementNavigation, oSEL.oElementMethode, j)
 
                     'selectionner element de saisie manuelle
-                    DataGridView2.Rows(j).Cells(C_DGV_LOC_ELEMENT.Index).Value = CInt(oSEL.oElementMethode).ToString()
+                    DataGridView2.Rows(j).Cells(DataGridViewComboBoxColumn3.Index).Value = CInt(oSEL.oElementMethode).ToString()
 
                     'si element de strucutre selectionner element saisie manuellle
                     If oSEL.oElementStructure > 0 Then DataGridView2.Rows(j).Cells(DataGridViewComboBoxColumn4.Index).Value = CInt(oSEL.oElementStructure).ToString()

@@ -173,7 +173,7 @@ Partial Public Class SourceEditorForm
                     Dim stQuery As String
 
                     Application.DoEvents()
-                    Call TSEnter(MainContext.MainForm, MainContext.MainForm.ToolStrip, oRM.GetString("stMODORDER"), True)
+                    Call TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, oRM.GetString("stMODORDER"), True)
                     oSource = BufferedTreeView1.SelectedNode.Tag
                     ' The row is removed from the database before the node is removed from the
                     ' tree. If the query throws, the tree keeps the node.
@@ -195,7 +195,7 @@ Partial Public Class SourceEditorForm
                     End If
                     ' This pairs with the TSEnter call above. An exception between the two skips
                     ' the reset.
-                    Call TSReset(MainContext.MainForm, MainContext.MainForm.ToolStrip, True)
+                    Call TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
                 End If
             End If
         Catch ex As Exception
@@ -240,9 +240,9 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnImportToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             ' Each tool handler marks the source as modified only when its field is enabled.
-            ' Changes made while MainContext.IsRunning is set never mark it.
+            ' Changes made while SharedContext.IsRunning is set never mark it.
             If TextBox8.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -250,7 +250,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnExportToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If ComboBox4.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -258,7 +258,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnResetToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If CheckBox1.Enabled Then
                 Call Me.SetSourceEditState(True)
                 Call Me.SetActionButtonsEnabled(True)
@@ -267,7 +267,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnPrintToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If TextBox6.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -275,7 +275,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnSearchToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If NumericUpDown1.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -283,7 +283,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnFilterToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If TextBox1.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -291,7 +291,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnSortToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If TextBox2.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -299,7 +299,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnRefreshToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If ComboBox1.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -308,7 +308,7 @@ Partial Public Class SourceEditorForm
 
     Private Sub OnApplyContentType(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If Not MainContext.IsRunning Then
+            If Not SharedContext.IsRunning Then
                 If ComboBox2.Enabled Then
                     Call Me.SetSourceEditState(True)
                     Dim oSource As Source
@@ -374,7 +374,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnFormatToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If ComboBox3.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -382,7 +382,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnColumnToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If NumericUpDown2.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -390,8 +390,8 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnInsertToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
-            If CheckBox2.Enabled Then
+        If Not SharedContext.IsRunning Then
+            If ComboBox5.Enabled Then
                 Call Me.SetSourceEditState(True)
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -399,7 +399,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnEditToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If TextBox5.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -407,7 +407,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnMaskToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If TextBox4.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -426,7 +426,7 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnCopyToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If TextBox7.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
@@ -434,15 +434,15 @@ Partial Public Class SourceEditorForm
     End Sub
 
     Private Sub OnPasteToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
-            If TextBox9.Enabled Then
+        If Not SharedContext.IsRunning Then
+            If TextBox8.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If
         End If
     End Sub
 
     Private Sub OnClearToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not MainContext.IsRunning Then
+        If Not SharedContext.IsRunning Then
             If TextBox3.Enabled Then
                 Call Me.SetActionButtonsEnabled(True)
             End If

@@ -69,7 +69,7 @@ Partial Public Class SourceEditorForm
     Friend WithEvents _maxCodeCountNumericUpDown As System.Windows.Forms.NumericUpDown
     Friend WithEvents _codeSeparatorTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _codeSeparatorLabel As System.Windows.Forms.Label
-    Friend WithEvents _toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _sourceToolStripSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _importSourceButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents _exportSourceButton As System.Windows.Forms.ToolStripButton
     ''' <summary>

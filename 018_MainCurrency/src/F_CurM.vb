@@ -153,12 +153,12 @@ Public Class F_CurM
 
             BddMod.Set_ScalePanel(oF_CurM, oF_CurM.Controls, Nothing)
 
-            oF_CurM.CalcButton.Image = BddMod.oIcon.ImageList_generic.Images("CurrencyCalc")
-            oF_CurM.ColumnMenuButton.Image = BddMod.oIcon.ImageList_generic.Images("CurrencyColumn")
+            oF_CurM.CalcButton.Image = BddMod.oIcon.ImageList_generic.Images("icon_calc.ico")
+            oF_CurM.ColumnMenuButton.Image = BddMod.oIcon.ImageList_generic.Images("icon_columns.ico")
             oF_CurM.ColumnMenuButton.DropDownDirection = ToolStripDropDownDirection.BelowLeft
-            oF_CurM.ConverterButton.Image = BddMod.oIcon.ImageList_generic.Images("CurrencyConverter")
-            oF_CurM.DisplayBoardButton.Image = BddMod.oIcon.ImageList_generic.Images("ButtonBoard")
-            oF_CurM.SwapButton.Image = BddMod.oIcon.ImageList_generic.Images("ButtonSwap")
+            oF_CurM.ConverterButton.Image = BddMod.oIcon.ImageList_generic.Images("icon_convertamount.ico")
+            oF_CurM.DisplayBoardButton.Image = BddMod.oIcon.ImageList_generic.Images("icon_board.ico")
+            oF_CurM.SwapButton.Image = BddMod.oIcon.ImageList_generic.Images("icon_swap.ico")
             oF_CurM.GraphSplit.Panel1.ForeColor = GesFineColor.ColorTextControl
 
             oF_CurM.PeriodLabel.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
@@ -642,7 +642,7 @@ Public Class F_CurM
             Dim oCurrencyGraphShowPointValue As New System.Windows.Forms.ToolStripMenuItem
             oCurrencyGraphShowPointValue.Name = My.Resources.C_Currency_ColumnsFormName_IsCurrencyGraphMouseValue
             oCurrencyGraphShowPointValue.Text = BddMod.oRM.GetString("MN_IsCurrencyGraphMouseValue")
-            oCurrencyGraphShowPointValue.Image = BddMod.oIcon.ImageList_graphmenu.Images("MenuGraphMouseValue")
+            oCurrencyGraphShowPointValue.Image = BddMod.oIcon.ImageList_graphmenu.Images("icon_reticule.ico")
             ' This item's check state and its click handler both work on the
             ' IsCurrencyGraphMouseLine key, not on IsCurrencyGraphMouseValue.
             If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, "IsCurrencyGraphMouseLine", My.Resources.PT_Plugin) = True Then
@@ -658,7 +658,7 @@ Public Class F_CurM
             Dim oCurrencyGraphStepMouse As New System.Windows.Forms.ToolStripMenuItem
             oCurrencyGraphStepMouse.Name = My.Resources.C_Currency_ColumnsFormName_IsCurrencyGraphMouseStep
             oCurrencyGraphStepMouse.Text = BddMod.oRM.GetString("MN_IsCurrencyGraphMouseStep")
-            oCurrencyGraphStepMouse.Image = BddMod.oIcon.ImageList_graphmenu.Images("MenuGraphStep")
+            oCurrencyGraphStepMouse.Image = BddMod.oIcon.ImageList_graphmenu.Images("icon_graphstepcurve.ico")
             If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, "IsCurrencyGraphMouseStep", My.Resources.PT_Plugin) = True Then
                 oCurrencyGraphStepMouse.CheckState = CheckState.Checked
             Else

@@ -125,7 +125,7 @@ Public Class F_CurV
         Dim bReturn As Boolean
         Try
             Select Case xform.eFormType
-                Case FormType.Adding
+                Case FormType.Add
                     xform.Text = oRM.GetString(strMainKey14)
                     xform.OkButton.Text = strSpaceFour & oRM.GetString(strMainKey7)
                     xform.CancelButton.Text = strSpaceFour & oRM.GetString(strMainKey8)
@@ -188,7 +188,7 @@ Public Class F_CurV
             CloseFormTopMost(sender, oHandleParent, False)
             ' Only Adding sets the flag here, so Cancel after several saves still reports an
             ' update. Modify sets it itself before closing.
-            If eFormType = FormType.Adding Then
+            If eFormType = FormType.Add Then
                 If NeedUpdateData Then
                     oCurrencyValueSelectedForm.bNeedUpdateData = True
                 Else
@@ -210,7 +210,7 @@ Public Class F_CurV
                 oMsg.ShowDialog(oRM.GetString(strMainKey9), oRM.GetString(strMsgAll13), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Else
                 Select Case eFormType
-                    Case FormType.Adding
+                    Case FormType.Add
                         ' The time of day is dropped, so the duplicate check and the stored date
                         ' compare whole days only.
                         oCurrencyValueSelectedForm.dDate = DatePicker.Value.Date
@@ -284,7 +284,7 @@ Public Class F_CurV
         NUD_KeyEnterToTab(e)
     End Sub
     Private Sub NumericUpDown_Enter(sender As Object, e As EventArgs)
-        NUD_Select(NudValue, FormType.Adding)
+        NUD_Select(NudValue, FormType.Add)
     End Sub
 
 #End Region

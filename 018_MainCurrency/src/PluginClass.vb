@@ -100,13 +100,13 @@ Public Class PluginClass : Implements IPlugin
         ' With the chart shown, the info label follows the splitter. With it collapsed, the label
         ' spans the whole first panel. Both leave a 5 px margin.
         If GetXml_KeyBoolean(XmlDocReference, ResourceLookup.ao(1507920902), ResourceLookup.ao(1507921008)) Then
-            Me.oF_CurM.ChartAllToolStripMenuItem.CheckState = CheckState.Checked
-            Me.oF_CurM.GraphSplit.Panel2Collapsed = False
-            Me.oF_CurM.CurrencyInfoLabel.Width = Me.oF_CurM.GraphSplit.SplitterDistance - 5
+            Me.oF_CurM.DisplayBoardButton.CheckState = CheckState.Checked
+            Me.oF_CurM.BoardSplit.Panel2Collapsed = False
+            Me.oF_CurM.CurrencyInfoLabel.Width = Me.oF_CurM.BoardSplit.SplitterDistance - 5
         Else
-            Me.oF_CurM.ChartAllToolStripMenuItem.CheckState = CheckState.Unchecked
-            Me.oF_CurM.GraphSplit.Panel2Collapsed = True
-            Me.oF_CurM.CurrencyInfoLabel.Width = Me.oF_CurM.GraphSplit.Panel1.Width - 5
+            Me.oF_CurM.DisplayBoardButton.CheckState = CheckState.Unchecked
+            Me.oF_CurM.BoardSplit.Panel2Collapsed = True
+            Me.oF_CurM.CurrencyInfoLabel.Width = Me.oF_CurM.BoardSplit.Panel1.Width - 5
         End If
 
         Me.oF_CurM.Handler_F_CurM()

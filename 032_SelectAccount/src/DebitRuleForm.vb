@@ -34,7 +34,7 @@ Public Class DebitRuleForm
     '________________________________________________________________________________________________________________
     Public Sub Add(ByRef strCBSelected As CardDebit)
         Try
-            Run_SubStaticFromPlugin(IO.Path.Combine(ApplicationContext.ThisHost.Info.DirectoryPath, FCT_FILENAME_DLL_PLUGIN_BDD), FCT_NAMESPACE_DLL_PLUGIN_BDD, FCT_NAMECLASS_DLL_PLUGIN_BDD, New Object() {oRM.GetString(FCT_NAMESPUBSUB_ACTIVATE_CULTUREINFO), True})
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, FCT_FILENAME_DLL_PLUGIN_BDD), FCT_NAMESPACE_DLL_PLUGIN_BDD, FCT_NAMECLASS_DLL_PLUGIN_BDD, New Object() {oRM.GetString(FCT_NAMESPUBSUB_ACTIVATE_CULTUREINFO), True})
             ' The dialog works on StrCB_Selected, and the caller sees the result only through the
             ' write-back after ShowDialog.
             StrCB_Selected = strCBSelected
@@ -73,7 +73,7 @@ Public Class DebitRuleForm
     Public Sub Modify(ByRef strCBSelected As CardDebit)
         Try
             Dim i As Integer
-            Run_SubStaticFromPlugin(IO.Path.Combine(ApplicationContext.ThisHost.Info.DirectoryPath, FCT_FILENAME_DLL_PLUGIN_BDD), FCT_NAMESPACE_DLL_PLUGIN_BDD, FCT_NAMECLASS_DLL_PLUGIN_BDD, New Object() {oRM.GetString(FCT_NAMESPUBSUB_ACTIVATE_CULTUREINFO), True})
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, FCT_FILENAME_DLL_PLUGIN_BDD), FCT_NAMESPACE_DLL_PLUGIN_BDD, FCT_NAMECLASS_DLL_PLUGIN_BDD, New Object() {oRM.GetString(FCT_NAMESPUBSUB_ACTIVATE_CULTUREINFO), True})
             StrCB_Selected = strCBSelected
             Init_Control()
             Set_ControlText(Me)
@@ -247,7 +247,7 @@ Public Class DebitRuleForm
             ' retyping "Card A" as "card a " is not flagged as a duplicate of its own row. On Add
             ' it holds the empty box.
             StrCB_Selected.stNameDecrypted = TbCb.Text
-            Run_SubStaticFromPlugin(IO.Path.Combine(ApplicationContext.ThisHost.Info.DirectoryPath, FCT_FILENAME_DLL_PLUGIN_BDD), FCT_NAMESPACE_DLL_PLUGIN_BDD, "", New Object() {True})
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, FCT_FILENAME_DLL_PLUGIN_BDD), FCT_NAMESPACE_DLL_PLUGIN_BDD, "", New Object() {True})
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "MSGTXT_ERROR_MODULE_GESTION_FORM_CALL", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.None)
         End Try

@@ -27,7 +27,7 @@ Partial Class PluginClass
         Principal_UC_SA.Translate_F_AM(Principal_UC_SA)
         Principal_UC_SA.Presentation_F_AM(Principal_UC_SA)
 
-        Principal_UC_SA.GetHelpProvider().HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "GesFineHelp.chm", String.Empty)
+        Principal_UC_SA.HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "GesFineHelp.chm", String.Empty)
         Principal_UC_SA.Show()
 
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None

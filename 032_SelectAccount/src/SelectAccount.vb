@@ -75,9 +75,9 @@ Public Class PluginClass
                 Dim oStrTemp2() As String = oStrTemp(0).Trim.Split("|"c)
                 Dim oMultiOrSingleMode As MultiOrSingleMode
                 If oStrTemp2.Length = 1 OrElse oStrTemp2(1) = "comGESFINEuiSELECTAccountMultiModeSelectedAccounts" Then
-                    oMultiOrSingleMode = MultiOrSingleMode.MultiMode
+                    oMultiOrSingleMode = MultiOrSingleMode.Multi
                 Else
-                    oMultiOrSingleMode = MultiOrSingleMode.SingleMode
+                    oMultiOrSingleMode = MultiOrSingleMode.Single
                 End If
                 Principal_UC_SA.Invoke(Principal_UC_SA.SelectAccountModeTickingDelegate, oMultiOrSingleMode)
                 If oStrTemp.Length > 1 Then
@@ -87,7 +87,7 @@ Public Class PluginClass
                         Dim bListsJoined As Boolean
                         ' Only the second level of the tree holds accounts, and their Tag must be
                         ' an AccountHolder. Root nodes are never ticked or read.
-                        For Each oNode As TreeNode In CType(Principal_UC_SA.GetAccountTreeView(), TreeView).Nodes
+                        For Each oNode As TreeNode In CType(Principal_UC_SA.TV_A, TreeView).Nodes
                             For Each oChildNode As TreeNode In oNode.Nodes
                                 oAccount = oChildNode.Tag
                                 bListsJoined = BddMod.Ctrl_IfListsJoined(oAccount.iIdAccount.ToString, oStrTemp3(0), String.Empty)
@@ -101,7 +101,7 @@ Public Class PluginClass
                                     If Not oChildNode.Checked Then oChildNode.Checked = True
                                     ' Only single mode scrolls the ticked account into view. In
                                     ' multi mode many nodes may be ticked.
-                                    If oMultiOrSingleMode = MultiOrSingleMode.SingleMode Then
+                                    If oMultiOrSingleMode = MultiOrSingleMode.Single Then
                                         oChildNode.EnsureVisible()
                                     End If
                                 Else
@@ -127,8 +127,8 @@ Public Class PluginClass
     Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
         If Not Principal_UC_SA Is Nothing AndAlso Principal_UC_SA.IsHandleCreated AndAlso Not Principal_UC_SA.Disposing AndAlso Not Principal_UC_SA.IsDisposed Then
             ' Level 1 restricts the result to account nodes. A selected root node returns Nothing.
-            If CType(Principal_UC_SA.GetAccountTreeView(), TreeView).SelectedNode IsNot Nothing AndAlso CType(Principal_UC_SA.GetAccountTreeView(), TreeView).SelectedNode.Level = 1 Then
-                Return CType(CType(Principal_UC_SA.GetAccountTreeView(), TreeView).SelectedNode.Tag, AccountHolder)
+            If CType(Principal_UC_SA.TV_A, TreeView).SelectedNode IsNot Nothing AndAlso CType(Principal_UC_SA.TV_A, TreeView).SelectedNode.Level = 1 Then
+                Return CType(CType(Principal_UC_SA.TV_A, TreeView).SelectedNode.Tag, AccountHolder)
             Else
                 Return Nothing
             End If
@@ -146,7 +146,7 @@ Public Class PluginClass
                 Dim iStrBuildUnChecked As New StringBuilder
                 Dim iIndexCheck, iCountChecked, iCountUnChecked As Integer
                 iIndexCheck = -1
-                For Each oNode As TreeNode In CType(Principal_UC_SA.GetAccountTreeView(), TreeView).Nodes
+                For Each oNode As TreeNode In CType(Principal_UC_SA.TV_A, TreeView).Nodes
                     For Each oChildNode As TreeNode In oNode.Nodes
                         If oChildNode.Checked Then
                             iIndexCheck = iIndexCheck + 1
@@ -198,14 +198,14 @@ Public Class PluginClass
         If Not Principal_UC_SA Is Nothing AndAlso Principal_UC_SA.IsHandleCreated AndAlso Not Principal_UC_SA.Disposing AndAlso Not Principal_UC_SA.IsDisposed Then
             ' This returns the live root collection of the tree, not a copy, so callers see later
             ' changes.
-            Return CType(Principal_UC_SA.GetAccountTreeView(), TreeView).Nodes
+            Return CType(Principal_UC_SA.TV_A, TreeView).Nodes
         Else
             Return Nothing
         End If
     End Function
     Public Function ReturnControlOfItems() As Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
         If Not Principal_UC_SA Is Nothing AndAlso Principal_UC_SA.IsHandleCreated AndAlso Not Principal_UC_SA.Disposing AndAlso Not Principal_UC_SA.IsDisposed Then
-            Return Principal_UC_SA.GetAccountTreeView()
+            Return Principal_UC_SA.TV_A
         Else
             Return Nothing
         End If
@@ -245,9 +245,9 @@ Public Class PluginClass
             oF_SA.eFormType = oOpeningType
             oF_SA.oHandleParent = oHandleParent
             Select Case oF_SA.eFormType
-                Case FormType.Main
+                Case FormType.Add
                     oF_SA.Add(Principal_UC_SA)
-                Case FormType.Modify
+                Case FormType.Modification
                     ' Modify needs exactly two arguments: the account and a Boolean. Any other
                     ' count opens nothing, and a Nothing array throws and is reported below.
                     If Arg.Length = 2 Then
@@ -271,13 +271,13 @@ Public Class PluginClass
 	Public Sub ChangeCursor(ByVal bExistCursor As Boolean) Implements PluginUIInterface.IPlugin.ChangeCursor
 		If Not Principal_UC_SA Is Nothing AndAlso Principal_UC_SA.IsHandleCreated AndAlso Not Principal_UC_SA.Disposing AndAlso Not Principal_UC_SA.IsDisposed Then
             If bExistCursor Then
-                Principal_UC_SA.GetAccountLabel().Cursor = Windows.Forms.Cursors.Hand
-                Principal_UC_SA.GetAccountButton().Cursor = Windows.Forms.Cursors.Hand
-                Principal_UC_SA.GetSplitContainer().Panel1.Cursor = Windows.Forms.Cursors.Hand
+                Principal_UC_SA.L_A.Cursor = Windows.Forms.Cursors.Hand
+                Principal_UC_SA.L_Check.Cursor = Windows.Forms.Cursors.Hand
+                Principal_UC_SA.Split_SelectAccount.Panel1.Cursor = Windows.Forms.Cursors.Hand
             Else
-                Principal_UC_SA.GetAccountLabel().Cursor = Windows.Forms.Cursors.Default
-                Principal_UC_SA.GetAccountButton().Cursor = Windows.Forms.Cursors.Default
-                Principal_UC_SA.GetSplitContainer().Panel1.Cursor = Windows.Forms.Cursors.Default
+                Principal_UC_SA.L_A.Cursor = Windows.Forms.Cursors.Default
+                Principal_UC_SA.L_Check.Cursor = Windows.Forms.Cursors.Default
+                Principal_UC_SA.Split_SelectAccount.Panel1.Cursor = Windows.Forms.Cursors.Default
 		    End If
 		End If
     End Sub
@@ -288,7 +288,7 @@ Public Class PluginClass
         If Not Principal_UC_SA Is Nothing AndAlso Principal_UC_SA.IsHandleCreated AndAlso Not Principal_UC_SA.Disposing AndAlso Not Principal_UC_SA.IsDisposed Then
             ' The button may use the panel width left to the right of the label. For example, a
             ' 300-pixel panel with an 80-pixel label at X = 10 leaves 210.
-            BddMod.Set_SizeControlFromText(Principal_UC_SA.GetAccountButton(), Principal_UC_SA.GetAccountButton().Text, True, True, Principal_UC_SA.GetSplitContainer().Panel1.Width - Principal_UC_SA.GetAccountLabel().Width - Principal_UC_SA.GetAccountLabel().Location.X)
+            BddMod.Set_SizeControlFromText(Principal_UC_SA.L_Check, Principal_UC_SA.L_Check.Text, True, True, Principal_UC_SA.Split_SelectAccount.Panel1.Width - Principal_UC_SA.L_A.Width - Principal_UC_SA.L_A.Location.X)
 		End If
         Return Nothing
     End Function

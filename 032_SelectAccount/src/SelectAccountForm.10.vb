@@ -40,10 +40,10 @@ Partial Public Class SelectAccountForm
         NUD_KeyEnterToTab(e)
     End Sub
     Private Sub OnMinValueSelected(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(GetNumericUpDown6, BddMod.FormType.Modify)
+        NUD_Select(NumericUpDown6, BddMod.FormType.Modify)
     End Sub
     ''' <summary>
-    ''' Keeps NumericUpDown03 consistent with GetNumericUpDown6 once the user leaves the field.
+    ''' Keeps NumericUpDown03 consistent with NumericUpDown6 once the user leaves the field.
     ''' </summary>
     Private Sub OnDayValueLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
@@ -54,10 +54,10 @@ Partial Public Class SelectAccountForm
 
                 NUD_Format_Transaction(NumericUpDown03, 0, 0, AccountVariable.bGlobalInProgress)
 
-                ' Zero is always accepted. A non-zero value below GetNumericUpDown6 is replaced by
-                ' the last accepted value. For example, with GetNumericUpDown6 at 5, entering 3
+                ' Zero is always accepted. A non-zero value below NumericUpDown6 is replaced by
+                ' the last accepted value. For example, with NumericUpDown6 at 5, entering 3
                 ' restores the previous value, while 0 or 7 is kept and stored.
-                If NumericUpDown03.Value <> 0 AndAlso NumericUpDown03.Value < GetNumericUpDown6.Value Then
+                If NumericUpDown03.Value <> 0 AndAlso NumericUpDown03.Value < NumericUpDown6.Value Then
                     NumericUpDown03.Value = _decimalCount
                 Else
                     _decimalCount = NumericUpDown03.Value

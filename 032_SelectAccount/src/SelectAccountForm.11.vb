@@ -324,11 +324,11 @@ Partial Public Class SelectAccountForm
         Try
             ' Tree nodes are matched to tab pages by name, so each node must carry its page's
             ' name; showing a grid's page clears that grid's selection.
-            If CType(GetBufferedTreeView1, TreeView).SelectedNode.Name = iTabPageCB.Name Then
+            If CType(BufferedTreeView1, TreeView).SelectedNode.Name = iTabPageCB.Name Then
                 DataGridView29.MultiSelect = False
                 DataGridView29.MultiSelect = True
             End If
-            If CType(GetBufferedTreeView1, TreeView).SelectedNode.Name = TabPage50.Name Then
+            If CType(BufferedTreeView1, TreeView).SelectedNode.Name = TabPage50.Name Then
                 DataGridView54.MultiSelect = False
                 DataGridView54.MultiSelect = True
             End If
@@ -401,7 +401,7 @@ Partial Public Class SelectAccountForm
                         ' The holder is only queued as an insert, with no account attached.
                         _holderList.Add(holderUpdate)
                     Else ' Doublon
-                        oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017179)), GetTextBox1.Text.ToUpper, newHolder.stNameDecrypted.ToUpper), _
+                        oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017179)), TextBox1.Text.ToUpper, newHolder.stNameDecrypted.ToUpper), _
                         oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
 
@@ -434,10 +434,10 @@ Partial Public Class SelectAccountForm
                 If Not associatedAccounts Is Nothing Then
                     ' Suppression interdite à cause des comptes associés
                     oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017189)), _
-                    GetTextBox1.Text.ToUpper, associatedAccounts(0).stNameDecrypted.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
+                    TextBox1.Text.ToUpper, associatedAccounts(0).stNameDecrypted.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
-                    If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017880)), GetTextBox1.Text.ToUpper, CType(BufferedTreeView43, TreeView).SelectedNode.Text.ToUpper), _
+                    If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017880)), TextBox1.Text.ToUpper, CType(BufferedTreeView43, TreeView).SelectedNode.Text.ToUpper), _
                     oRM.GetString(StringLookup.ao(1398025978)), _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then

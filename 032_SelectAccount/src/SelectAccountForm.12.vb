@@ -173,9 +173,9 @@ Partial Public Class SelectAccountForm
     ''' this handler catches it.
     ''' </summary>
     Private Sub OnFormatAllTransactions(ByVal sender As Object, ByVal e As System.EventArgs)
-        BddMod.NUD_Format_Transaction(GetNumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(GetNumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(GetNumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
     End Sub
 
     ''' <summary>
@@ -183,9 +183,9 @@ Partial Public Class SelectAccountForm
     ''' in both.
     ''' </summary>
     Private Sub OnRefreshTransactionFormats(ByVal sender As Object, ByVal e As System.EventArgs)
-        BddMod.NUD_Format_Transaction(GetNumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(GetNumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(GetNumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
     End Sub
 
 #End Region

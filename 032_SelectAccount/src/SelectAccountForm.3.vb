@@ -32,7 +32,7 @@ Partial Public Class SelectAccountForm
                 ApplyScalingAndFonts(Me)
 
                 Me.cb_p_im.Visible = False
-                Me.GetComboBox1().Visible = False
+                Me.ComboBox1.Visible = False
 
                 ' Init value increment
                 Me.NumericUpDown40.Value = New Decimal(2L)
@@ -43,13 +43,13 @@ Partial Public Class SelectAccountForm
                 ' Init currency combo
                 strCurrency = GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, StringLookup.GetString(1398026204)), StringLookup.GetString(1398026001), StringLookup.GetString(1398026121), Nothing).ToString
 
-                Call Get_CurrencyCombo(Me.GetComboBox5(), False, strCurrency, AccountVariable.bGlobalInProgress)
+                Call Get_CurrencyCombo(Me.ComboBox5, False, strCurrency, AccountVariable.bGlobalInProgress)
 
                 ' Init Classification Combo
                 Call Get_AccountClassificationCombo(Me.ComboBox49, StringLookup.GetString(1398026147), True, -1, AccountVariable.bGlobalInProgress)
 
                 ' Init type
-                Me.GetRadioButton2().Checked = True
+                Me.RadioButton2.Checked = True
 
                 ' Init account kind combo
                 Call Get_AccountKindCombo(Me.cb_pn_aatvb, StringLookup.GetString(1398025793), AType.None, AccountVariable.bGlobalInProgress)
@@ -57,7 +57,7 @@ Partial Public Class SelectAccountForm
                 Call RefreshControlStates()
 
                 ' Init Account link to with combo
-                Call Get_AccountCombo(Me.GetComboBox1(), StringLookup.GetString(1398025845), True, 0, False, False, False, AccountVariable.bGlobalInProgress, False)
+                Call Get_AccountCombo(Me.ComboBox1, StringLookup.GetString(1398025845), True, 0, False, False, False, AccountVariable.bGlobalInProgress, False)
 
                 ' Init Value Period Paid combo
                 Call Get_AccountValuePeriodPaidCombo(Me.cb_pnb_ovp, StringLookup.GetString(1398025829), APaidValuePeriod.None, AccountVariable.bGlobalInProgress)
@@ -85,16 +85,16 @@ Partial Public Class SelectAccountForm
                 Call LoadCheckBooks(0)
 
                 ' Init some variable
-                _originalName = Me.GetTextBox1().Text
+                _originalName = Me.TextBox1.Text
                 ' These snapshots are taken after the defaults and loaders above.
                 _isAccountFormOpen = Me.cb_p_a.Checked
                 _initialAlert1 = Me.NumericUpDown01.Value
-                _initialAlert2 = Me.GetNumericUpDown6().Value
+                _initialAlert2 = Me.NumericUpDown6.Value
                 _decimalCount = Me.NumericUpDown03.Value
 
                 ' Notifications start on, and a new account cannot be created archived.
-                Me.GetCheckBox2().Checked = True
-                Me.GetButton2().Enabled = False
+                Me.CheckBox2.Checked = True
+                Me.Button2.Enabled = False
                 Me.cb_p_a.Enabled = False
 
                 ' The table lives in the shared main dataset, so it is emptied before a new
@@ -108,10 +108,10 @@ Partial Public Class SelectAccountForm
                 Me.Size = New System.Drawing.Size(_formWidth, _currencyIndex)
 
                 ' Change focus
-                Me.GetTextBox1().Select()
+                Me.TextBox1.Select()
 
                 ' Set treeview
-                DirectCast(Me.GetBufferedTreeView1(), System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.GetBufferedTreeView1(), System.Windows.Forms.TreeView).Nodes(Me.GetTabPage1().Name)
+                DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).Nodes(Me.TabPage1.Name)
 
                 ' Affiche le menu et interdit le reste
                 Me.TopMost = True
@@ -178,23 +178,23 @@ Partial Public Class SelectAccountForm
                     Me.TextBox71.Text = strAccountChanged.stChequeMask
 
                     ' Init currency combo
-                    Get_CurrencyCombo(Me.GetComboBox5(), False, strAccountChanged.stCurrency, AccountVariable.bGlobalInProgress)
+                    Get_CurrencyCombo(Me.ComboBox5, False, strAccountChanged.stCurrency, AccountVariable.bGlobalInProgress)
 
                     Call Get_AccountClassificationCombo(Me.ComboBox49, StringLookup.GetString(1398026147), True, strAccountChanged.iIdClassification, AccountVariable.bGlobalInProgress)
 
                     If strAccountChanged.KindPaid = APaidType.Debit Then
-                        Me.GetRadioButton1().Checked = True
+                        Me.RadioButton1.Checked = True
                     End If
 
                     If strAccountChanged.KindPaid = APaidType.Credit Then
-                        Me.GetRadioButton2().Checked = True
+                        Me.RadioButton2.Checked = True
                     End If
 
                     Get_AccountKindCombo(Me.cb_pn_aatvb, StringLookup.GetString(1398025793), strAccountChanged.Kind, AccountVariable.bGlobalInProgress)
 
                     Call RefreshControlStates()
 
-                    Call GesFineBdd.BddMod.Get_AccountCombo(Me.GetComboBox1(), StringLookup.GetString(1398025845), True, strAccountChanged.iIdCurrentAssociated, strAccountChanged.bArchived, False, False, AccountVariable.bGlobalInProgress, False)
+                    Call GesFineBdd.BddMod.Get_AccountCombo(Me.ComboBox1, StringLookup.GetString(1398025845), True, strAccountChanged.iIdCurrentAssociated, strAccountChanged.bArchived, False, False, AccountVariable.bGlobalInProgress, False)
 
                     Call Get_AccountValuePeriodPaidCombo(Me.cb_pnb_ovp, StringLookup.GetString(1398025829), strAccountChanged.ValuePeriodByPeriod, AccountVariable.bGlobalInProgress)
                     Call Get_AccountPaymentDatePaidCombo(Me.cb_pnb_opdp, StringLookup.GetString(1398025758), strAccountChanged.PaymentDateByPeriod, AccountVariable.bGlobalInProgress)
@@ -203,12 +203,12 @@ Partial Public Class SelectAccountForm
 
                     ' Clears the grid's default selection of its first visible cell. The check
                     ' avoids a null when the grid shows no cell.
-                    If Me.GetDataGridView1().FirstDisplayedCell IsNot Nothing Then
-                        Me.GetDataGridView1().FirstDisplayedCell.Selected = False
+                    If Me.DataGridView1.FirstDisplayedCell IsNot Nothing Then
+                        Me.DataGridView1.FirstDisplayedCell.Selected = False
 
                     End If
 
-                    Me.GetTextBox1().Text = strAccountChanged.stNameDecrypted
+                    Me.TextBox1.Text = strAccountChanged.stNameDecrypted
                     ' The flag is raised while the archived box is set, so change handlers that
                     ' read it can tell a load from a user edit. It must be lowered again, and the
                     ' Catch also lowers it if an exception escapes first.
@@ -218,9 +218,9 @@ Partial Public Class SelectAccountForm
 
                     ' NumericUpDown and DateTimePicker throw when a stored value falls outside
                     ' their range. The outer Catch then reports it and the form is not shown.
-                    Me.GetNumericUpDown4().Value = strAccountChanged.dcInitialBalance
-                    Me.GetNumericUpDown2().Value = strAccountChanged.dcRateToTerm
-                    Me.GetDateTimePicker2().Value = strAccountChanged.dDateBeginToTerm
+                    Me.NumericUpDown4.Value = strAccountChanged.dcInitialBalance
+                    Me.NumericUpDown2.Value = strAccountChanged.dcRateToTerm
+                    Me.DateTimePicker2.Value = strAccountChanged.dDateBeginToTerm
                     Me.nud_pnb_nbmtt.Value = New Decimal(strAccountChanged.iNbMOnthToTerm)
 
                     ' One instance decrypts the bank name, IBAN, BIC and notes.
@@ -231,52 +231,52 @@ Partial Public Class SelectAccountForm
                     ' IBAN, BIC and notes.
                     If strAccountChanged.stBankCrypted <> String.Empty Then
                         Try
-                            Me.GetTextBox3().Text = EncryptData.DecryptData(strAccountChanged.stBankCrypted)
+                            Me.TextBox3.Text = EncryptData.DecryptData(strAccountChanged.stBankCrypted)
                         Catch ex As Exception
-                            Me.GetTextBox3().Text = String.Empty
+                            Me.TextBox3.Text = String.Empty
                         End Try
                     Else
-                        Me.GetTextBox3().Text = String.Empty
+                        Me.TextBox3.Text = String.Empty
                     End If
 
                     If strAccountChanged.stIBANCrypted <> String.Empty Then
                         Try
-                            Me.GetMaskedTextBox1().Text = EncryptData.DecryptData(strAccountChanged.stIBANCrypted)
+                            Me.MaskedTextBox1.Text = EncryptData.DecryptData(strAccountChanged.stIBANCrypted)
                         Catch ex As Exception
-                            Me.GetMaskedTextBox1().Text = String.Empty
+                            Me.MaskedTextBox1.Text = String.Empty
                         End Try
                     Else
-                        Me.GetMaskedTextBox1().Text = String.Empty
+                        Me.MaskedTextBox1.Text = String.Empty
                     End If
 
                     If strAccountChanged.stBICCrypted <> String.Empty Then
                         Try
-                            Me.GetTextBox4().Text = EncryptData.DecryptData(strAccountChanged.stBICCrypted)
+                            Me.TextBox4.Text = EncryptData.DecryptData(strAccountChanged.stBICCrypted)
                         Catch ex As Exception
-                            Me.GetTextBox4().Text = String.Empty
+                            Me.TextBox4.Text = String.Empty
                         End Try
                     Else
-                        Me.GetTextBox4().Text = String.Empty
+                        Me.TextBox4.Text = String.Empty
                     End If
 
                     ' Same flag guard as for the archived box, this time around the three alert
                     ' values.
                     AccountVariable.bGlobalInProgress = True
                     Me.NumericUpDown01.Value = strAccountChanged.iAlert1
-                    Me.GetNumericUpDown6().Value = strAccountChanged.iAlert2
+                    Me.NumericUpDown6.Value = strAccountChanged.iAlert2
                     Me.NumericUpDown03.Value = strAccountChanged.iAlert3
                     AccountVariable.bGlobalInProgress = False
 
-                    Me.GetCheckBox2().Checked = strAccountChanged.bEnableNotification
+                    Me.CheckBox2.Checked = strAccountChanged.bEnableNotification
 
                     If strAccountChanged.stNotesCrypted <> String.Empty Then
                         Try
-                            Me.GetTextBox2().Text = EncryptData.DecryptData(strAccountChanged.stNotesCrypted)
+                            Me.TextBox2.Text = EncryptData.DecryptData(strAccountChanged.stNotesCrypted)
                         Catch ex As Exception
-                            Me.GetTextBox2().Text = String.Empty
+                            Me.TextBox2.Text = String.Empty
                         End Try
                     Else
-                        Me.GetTextBox2().Text = String.Empty
+                        Me.TextBox2.Text = String.Empty
                     End If
 
                     Me.NumericUpDown15.Value = New Decimal(strAccountChanged.iNbMonthToDisplayTCP)
@@ -297,33 +297,33 @@ Partial Public Class SelectAccountForm
                     Call LoadHolderTree(strAccountChanged.iIdAccount)
 
                     ' Init object visibility
-                    Me.GetNumericUpDown1().Visible = False
-                    Me.GetLabel2().Visible = False
-                    Me.GetDateTimePicker1().Visible = False
-                    Me.GetLabel1().Visible = False
-                    Me.GetNumericUpDown5().Visible = False
-                    Me.GetLabel9().Visible = False
+                    Me.NumericUpDown1.Visible = False
+                    Me.Label2.Visible = False
+                    Me.DateTimePicker1.Visible = False
+                    Me.Label1.Visible = False
+                    Me.NumericUpDown5.Visible = False
+                    Me.Label9.Visible = False
                     Me.txb_pnb_ddp.Visible = False
-                    Me.GetLabel8().Visible = False
+                    Me.Label8.Visible = False
 
                     ' Only the unchecked direction is disabled, so an existing account cannot
                     ' switch between debit and credit. If KindPaid was neither, the designer
                     ' default decides which radio stays checked.
-                    If Me.GetRadioButton1().Checked Then
-                        Me.GetRadioButton2().Enabled = False
+                    If Me.RadioButton1.Checked Then
+                        Me.RadioButton2.Enabled = False
                     Else
-                        Me.GetRadioButton1().Enabled = False
+                        Me.RadioButton1.Enabled = False
                     End If
 
                     ' The initial balance and the start date are frozen by setting both bounds to
                     ' the loaded value, so an existing account keeps the balance and start date it
                     ' was created with. The grey background marks the balance field as not
                     ' editable.
-                    Me.GetNumericUpDown4().Maximum = Me.GetNumericUpDown4().Value
-                    Me.GetNumericUpDown4().Minimum = Me.GetNumericUpDown4().Value
-                    Me.GetNumericUpDown4().BackColor = System.Drawing.SystemColors.Control
-                    Me.GetDateTimePicker2().MaxDate = Me.GetDateTimePicker2().Value.Date
-                    Me.GetDateTimePicker2().MinDate = Me.GetDateTimePicker2().Value.Date
+                    Me.NumericUpDown4.Maximum = Me.NumericUpDown4.Value
+                    Me.NumericUpDown4.Minimum = Me.NumericUpDown4.Value
+                    Me.NumericUpDown4.BackColor = System.Drawing.SystemColors.Control
+                    Me.DateTimePicker2.MaxDate = Me.DateTimePicker2.Value.Date
+                    Me.DateTimePicker2.MinDate = Me.DateTimePicker2.Value.Date
 
                     ' For the two kinds tested here, both period combos switch to Simple style and
                     ' are greyed, so their choice is shown as fixed.
@@ -341,10 +341,10 @@ Partial Public Class SelectAccountForm
                     ' Snapshots are taken after every loader has run, so they hold exactly what
                     ' the user starts from. Each initial/original pair holds the same value at
                     ' load.
-                    _originalName = Me.GetTextBox1().Text
+                    _originalName = Me.TextBox1.Text
                     _isAccountFormOpen = Me.cb_p_a.Checked
                     _initialAlert1 = Me.NumericUpDown01.Value
-                    _initialAlert2 = Me.GetNumericUpDown6().Value
+                    _initialAlert2 = Me.NumericUpDown6.Value
                     _decimalCount = Me.NumericUpDown03.Value
                     _originalAlert1 = _initialAlert1
                     _displayMonths = _initialAlert2
@@ -362,9 +362,9 @@ Partial Public Class SelectAccountForm
                     ' The start page is chosen by tree node key, which is the tab page's name. If
                     ' no node has that key, no node gets selected.
                     If bSelectTabKind Then
-                        DirectCast(Me.GetBufferedTreeView1(), System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.GetBufferedTreeView1(), System.Windows.Forms.TreeView).Nodes(Me.TabPage16.Name)
+                        DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).Nodes(Me.TabPage16.Name)
                     Else
-                        DirectCast(Me.GetBufferedTreeView1(), System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.GetBufferedTreeView1(), System.Windows.Forms.TreeView).Nodes(Me.GetTabPage1().Name)
+                        DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).Nodes(Me.TabPage1.Name)
                     End If
 
                     ' Affiche le menu et interdit le reste

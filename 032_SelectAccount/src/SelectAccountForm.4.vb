@@ -18,36 +18,36 @@ Partial Public Class SelectAccountForm
             Dim oTT As New ToolTip
             oTT.AutoPopDelay = 10000
 
-            frm.GetBufferedTreeView1.ImageList = oIcon.ImageList_generic
+            frm.BufferedTreeView1.ImageList = oIcon.ImageList_generic
             ' Clearing first keeps a repeated call from adding a second set of nodes.
-            frm.GetBufferedTreeView1.Nodes.Clear()
+            frm.BufferedTreeView1.Nodes.Clear()
             ' Each node's key is the tab page's Name, so a selected node's key can find its page.
             ' The order of these calls sets the order shown in the tree.
-            frm.GetBufferedTreeView1.Nodes.Add(frm.GetTabPage1.Name, oRM.GetString(StringLookup.ao(1398025960)), StringLookup.ao(1398025859))
-            frm.GetBufferedTreeView1.Nodes.Add(frm.TabPage02.Name, oRM.GetString(StringLookup.ao(1398025917)), StringLookup.ao(1398024531))
-            frm.GetBufferedTreeView1.Nodes.Add(frm.TabPage06.Name, oRM.GetString(StringLookup.ao(1398024518)), StringLookup.ao(1398024546))
-            frm.GetBufferedTreeView1.Nodes.Add(frm.TabPage16.Name, oRM.GetString(StringLookup.ao(1398024452)), StringLookup.ao(1398024504))
-            frm.GetBufferedTreeView1.Nodes.Add(frm.TabPage09.Name, oRM.GetString(StringLookup.ao(1398024656)), StringLookup.ao(1398024645))
-            frm.GetBufferedTreeView1.Nodes.Add(frm.TabPage50.Name, oRM.GetString(StringLookup.ao(1398024695)), StringLookup.ao(1398024593))
-            frm.GetBufferedTreeView1.Nodes.Add(frm.TabPage30.Name, oRM.GetString(StringLookup.ao(1398024583)), StringLookup.ao(1398024636))
-            frm.GetBufferedTreeView1.Nodes.Add(frm.TabPage35.Name, oRM.GetString(StringLookup.ao(1398024274)), StringLookup.ao(1398024262))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage1.Name, oRM.GetString(StringLookup.ao(1398025960)), StringLookup.ao(1398025859))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage02.Name, oRM.GetString(StringLookup.ao(1398025917)), StringLookup.ao(1398024531))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage06.Name, oRM.GetString(StringLookup.ao(1398024518)), StringLookup.ao(1398024546))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage16.Name, oRM.GetString(StringLookup.ao(1398024452)), StringLookup.ao(1398024504))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage09.Name, oRM.GetString(StringLookup.ao(1398024656)), StringLookup.ao(1398024645))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage50.Name, oRM.GetString(StringLookup.ao(1398024695)), StringLookup.ao(1398024593))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage30.Name, oRM.GetString(StringLookup.ao(1398024583)), StringLookup.ao(1398024636))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage35.Name, oRM.GetString(StringLookup.ao(1398024274)), StringLookup.ao(1398024262))
 
             ' Only Creation and Modification set the title. Any other form type keeps the designer
             ' title and gets none of the tooltips from the Modification branch.
             Select Case frm.eFormType
 
-                Case FormType.Creation
+                Case FormType.Add
                     Dim the_EncryptData As GesFineClass.EncryptData
                     ' The plugin call's result is converted with ToString. If the call returns
                     ' Nothing, this throws and the form reports failure instead of opening with an
                     ' empty key.
-                    Dim decryptKey As String = Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(PluginHost.th().Info.DirectoryPath, StringLookup.ao(1398026050)), StringLookup.ao(1398026104)), StringLookup.ao(1398026001), StringLookup.ao(1398024318), Nothing).ToString
+                    Dim decryptKey As String = Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, StringLookup.ao(1398026050)), StringLookup.ao(1398026104)), StringLookup.ao(1398026001), StringLookup.ao(1398024318), Nothing).ToString
                     ' The key must be fetched before this object is built, because the second
                     ' plugin call below returns data that only this instance decrypts.
                     the_EncryptData = New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), decryptKey)
                     ' The decrypted value is upper-cased and placed into the {0} slot of the
                     ' localized title format.
-                    frm.Text = String.Format(oRM.GetString(StringLookup.ao(1398024193)), the_EncryptData.DecryptData(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(PluginHost.th().Info.DirectoryPath, StringLookup.ao(1398026050)), StringLookup.ao(1398026104)), StringLookup.ao(1398026001), StringLookup.ao(1398026047), Nothing).ToString).ToUpper)
+                    frm.Text = String.Format(oRM.GetString(StringLookup.ao(1398024193)), the_EncryptData.DecryptData(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, StringLookup.ao(1398026050)), StringLookup.ao(1398026104)), StringLookup.ao(1398026001), StringLookup.ao(1398026047), Nothing).ToString).ToUpper)
 
                 Case FormType.Modification
                     ' The key is trimmed and upper-cased for the title only. A key of " ab12 "
@@ -56,8 +56,8 @@ Partial Public Class SelectAccountForm
 
                     ' These two tooltips exist only when editing, so in Creation mode the controls
                     ' show none.
-                    oTT.SetToolTip(frm.GetNumericUpDown4, oRM.GetString(StringLookup.ao(1398024402)))
-                    oTT.SetToolTip(frm.GetDateTimePicker2, oRM.GetString(StringLookup.ao(1398024402)))
+                    oTT.SetToolTip(frm.NumericUpDown4, oRM.GetString(StringLookup.ao(1398024402)))
+                    oTT.SetToolTip(frm.DateTimePicker2, oRM.GetString(StringLookup.ao(1398024402)))
             End Select
 
             ' This caption starts with a fixed prefix outside the resource manager, so changing
@@ -65,7 +65,7 @@ Partial Public Class SelectAccountForm
             frm.Button42.Text = StringLookup.ao(1398024396) & oRM.GetString(StringLookup.ao(1398024436))
             frm.GetLabel14.Text = oRM.GetString(StringLookup.ao(1398024427))
             frm.GetLabel13.Text = oRM.GetString(StringLookup.ao(1398024325))
-            oTT.SetToolTip(frm.GetButton3, oRM.GetString(StringLookup.ao(1398024377)))
+            oTT.SetToolTip(frm.Button3, oRM.GetString(StringLookup.ao(1398024377)))
 
 
             oTT.SetToolTip(frm.Button67, oRM.GetString(StringLookup.ao(1398025043)))
@@ -79,24 +79,24 @@ Partial Public Class SelectAccountForm
             frm.Label55.Text = oRM.GetString(StringLookup.ao(1398025155))
             frm.Label23.Text = oRM.GetString(StringLookup.ao(1398025187))
             oTT.SetToolTip(frm.Button43, oRM.GetString(StringLookup.ao(1398025108)))
-            frm.GetGroupBox1.Text = oRM.GetString(StringLookup.ao(1398025102))
-            frm.GetRadioButton1.Text = oRM.GetString(StringLookup.ao(1398025127))
+            frm.GroupBox1.Text = oRM.GetString(StringLookup.ao(1398025102))
+            frm.RadioButton1.Text = oRM.GetString(StringLookup.ao(1398025127))
 
-            frm.GetRadioButton2.Text = oRM.GetString(StringLookup.ao(1398024794))
-            frm.GetLabel2.Text = oRM.GetString(StringLookup.ao(1398024819))
+            frm.RadioButton2.Text = oRM.GetString(StringLookup.ao(1398024794))
+            frm.Label2.Text = oRM.GetString(StringLookup.ao(1398024819))
             ' These three labels, like the next group of three, share one resource entry. Changing
             ' that entry renames all of them.
-            frm.GetLabel7.Text = oRM.GetString(StringLookup.ao(1398024819))
-            frm.GetLabel9.Text = oRM.GetString(StringLookup.ao(1398024819))
+            frm.Label7.Text = oRM.GetString(StringLookup.ao(1398024819))
+            frm.Label9.Text = oRM.GetString(StringLookup.ao(1398024819))
             frm.Label03.Text = oRM.GetString(StringLookup.ao(1398024814))
-            frm.GetLabel1.Text = oRM.GetString(StringLookup.ao(1398024713))
-            frm.GetLabel6.Text = oRM.GetString(StringLookup.ao(1398024713))
-            frm.GetLabel8.Text = oRM.GetString(StringLookup.ao(1398024713))
+            frm.Label1.Text = oRM.GetString(StringLookup.ao(1398024713))
+            frm.Label6.Text = oRM.GetString(StringLookup.ao(1398024713))
+            frm.Label8.Text = oRM.GetString(StringLookup.ao(1398024713))
 
-            frm.GetLabel5.Text = oRM.GetString(StringLookup.ao(1398024737))
+            frm.Label5.Text = oRM.GetString(StringLookup.ao(1398024737))
 
             frm.GetLabel10.Text = oRM.GetString(StringLookup.ao(1398024919))
-            frm.GetLabel11.Text = oRM.GetString(StringLookup.ao(1398024945))
+            frm.Label11.Text = oRM.GetString(StringLookup.ao(1398024945))
 
 
             frm.DataGridViewTextBoxColumn68.HeaderText = oRM.GetString(StringLookup.ao(1398024939))
@@ -105,26 +105,26 @@ Partial Public Class SelectAccountForm
 
 
             ' Both buttons share one caption. The tooltips set below are what tell them apart.
-            frm.GetButton2.Text = oRM.GetString(StringLookup.ao(1398024890))
-            frm.GetButton1.Text = oRM.GetString(StringLookup.ao(1398024890))
-            frm.GetToolStripButton1.Text = oRM.GetString(StringLookup.ao(1398023507))
-            frm.GetToolStripButton2.Text = oRM.GetString(StringLookup.ao(1398023497))
+            frm.Button2.Text = oRM.GetString(StringLookup.ao(1398024890))
+            frm.Button1.Text = oRM.GetString(StringLookup.ao(1398024890))
+            frm.ToolStripButton1.Text = oRM.GetString(StringLookup.ao(1398023507))
+            frm.ToolStripButton2.Text = oRM.GetString(StringLookup.ao(1398023497))
 
-            oTT.SetToolTip(frm.GetButton1, oRM.GetString(StringLookup.ao(1398023520)))
-            oTT.SetToolTip(frm.GetButton2, oRM.GetString(StringLookup.ao(1398023450)))
+            oTT.SetToolTip(frm.Button1, oRM.GetString(StringLookup.ao(1398023520)))
+            oTT.SetToolTip(frm.Button2, oRM.GetString(StringLookup.ao(1398023450)))
 
 
             frm.Label12.Text = oRM.GetString(StringLookup.ao(1398023478))
-            frm.GetLabel16.Text = oRM.GetString(StringLookup.ao(1398023471))
+            frm.Label16.Text = oRM.GetString(StringLookup.ao(1398023471))
             frm.GetLabel17.Text = oRM.GetString(StringLookup.ao(1398023616))
             frm.GetLabel18.Text = oRM.GetString(StringLookup.ao(1398023669))
-            frm.GetLabel19.Text = oRM.GetString(StringLookup.ao(1398023655))
+            frm.Label19.Text = oRM.GetString(StringLookup.ao(1398023655))
 
-            frm.GetLabel15.Text = oRM.GetString(StringLookup.ao(1398023579))
-            frm.GetCheckBox2.Text = oRM.GetString(StringLookup.ao(1398023562))
+            frm.Label15.Text = oRM.GetString(StringLookup.ao(1398023579))
+            frm.CheckBox2.Text = oRM.GetString(StringLookup.ao(1398023562))
 
             oTT.SetToolTip(frm.NumericUpDown01, oRM.GetString(StringLookup.ao(1398023591)))
-            oTT.SetToolTip(frm.GetNumericUpDown6, oRM.GetString(StringLookup.ao(1398023258)))
+            oTT.SetToolTip(frm.NumericUpDown6, oRM.GetString(StringLookup.ao(1398023258)))
 
             oTT.SetToolTip(frm.NumericUpDown03, oRM.GetString(StringLookup.ao(1398023281)))
 
@@ -145,14 +145,14 @@ Partial Public Class SelectAccountForm
             frm.ToolStripButton26.Text = oRM.GetString(StringLookup.ao(1398024177))
             frm.ToolStripButton29.Text = oRM.GetString(StringLookup.ao(1398024161))
             frm.ToolStripButton27.Text = oRM.GetString(StringLookup.ao(1398024175))
-            frm.GetToolStripMenuItem1.Text = oRM.GetString(StringLookup.ao(1398024177))
+            frm.ToolStripMenuItem1.Text = oRM.GetString(StringLookup.ao(1398024177))
             frm.ToolStripMenuItem2.Text = oRM.GetString(StringLookup.ao(1398024095))
             frm.ToolStripMenuItem3.Text = oRM.GetString(StringLookup.ao(1398024161))
             frm.ToolStripMenuItem4.Text = oRM.GetString(StringLookup.ao(1398024175))
 
-            frm.GetToolStripMenuItem5.Text = oRM.GetString(StringLookup.ao(1398024078))
-            frm.GetToolStripMenuItem6.Text = oRM.GetString(StringLookup.ao(1398024130))
-            frm.GetToolStripMenuItem7.Text = oRM.GetString(StringLookup.ao(1398024126))
+            frm.ToolStripMenuItem5.Text = oRM.GetString(StringLookup.ao(1398024078))
+            frm.ToolStripMenuItem6.Text = oRM.GetString(StringLookup.ao(1398024130))
+            frm.ToolStripMenuItem7.Text = oRM.GetString(StringLookup.ao(1398024126))
 
             frm.DataGridViewTextBoxColumn76.HeaderText = oRM.GetString(StringLookup.ao(1398024110))
             frm.DataGridViewCheckBoxColumn75.HeaderText = oRM.GetString(StringLookup.ao(1398023749))

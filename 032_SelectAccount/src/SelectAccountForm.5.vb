@@ -33,7 +33,7 @@ Partial Public Class SelectAccountForm
 
             ' The columns of the three grids are scaled after the panels, in the same pass as the
             ' rest of the form.
-            Set_ScaleDGVColumns(_oForm, _oForm.GetDataGridView1)
+            Set_ScaleDGVColumns(_oForm, _oForm.DataGridView1)
             Set_ScaleDGVColumns(_oForm, _oForm.DataGridView29)
             Set_ScaleDGVColumns(_oForm, _oForm.DataGridView54)
 
@@ -45,12 +45,12 @@ Partial Public Class SelectAccountForm
             '---------------------------------------------
             'Font COLUMN
             '---------------------------------------------
-            _oForm.GetTextBox1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.TextBox1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             ' Each control gets its own Font with the main font's name and size. Only the style is
             ' changed: bold for these controls, underline for Label17.
-            _oForm.GetComboBox5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.ComboBox5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.ComboBox49.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetLabel16.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label16.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.Label13.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown15.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown40.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
@@ -64,63 +64,63 @@ Partial Public Class SelectAccountForm
             _oForm.Label17.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
             _oForm.Label38.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.CaptionControl1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetComboBox1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetNumericUpDown1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetNumericUpDown4.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetNumericUpDown5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.ComboBox1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown4.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.CaptionControl2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.CaptionControl3.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetDateTimePicker1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetDateTimePicker2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.DateTimePicker1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.DateTimePicker2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.CaptionControl4.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.CaptionControl5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetNumericUpDown2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetLabel19.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label19.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown01.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.GetNumericUpDown6.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.NumericUpDown6.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown03.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
 
             _oForm.BufferedTreeView43.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
 
             ' Both tree views take their colours from GesFineColor, not from their designer
             ' settings.
-            _oForm.GetBufferedTreeView1.BackColor = GesFineColor.ColorBack
-            _oForm.GetBufferedTreeView1.ForeColor = GesFineColor.ColorText
+            _oForm.BufferedTreeView1.BackColor = GesFineColor.ColorBack
+            _oForm.BufferedTreeView1.ForeColor = GesFineColor.ColorText
             _oForm.BufferedTreeView43.BackColor = GesFineColor.ColorBack
             _oForm.BufferedTreeView43.ForeColor = GesFineColor.ColorText
 
             '---------------------------------------------
             'Change Image
             '---------------------------------------------
-            _oForm.GetButton3.Image = oIcon.ImageList_generic.Images(Icon_generic01)
+            _oForm.Button3.Image = oIcon.ImageList_generic.Images(Icon_generic01)
             _oForm.Button67.Image = oIcon.ImageList_generic.Images(Icon_generic02)
             _oForm.Button47.Image = oIcon.ImageList_generic.Images(Icon_generic03)
             _oForm.Button46.Image = oIcon.ImageList_generic.Images(Icon_generic04)
             _oForm.Button48.Image = oIcon.ImageList_generic.Images(Icon_generic05)
-            _oForm.GetButton1.Image = oIcon.ImageList_generic.Images(Icon_check_vert)
-            _oForm.GetButton2.Image = oIcon.ImageList_generic.Images(Icon_check_vert)
-            _oForm.GetToolStripButton1.Image = oIcon.ImageList_generic.Images(Icon_generic06)
-            _oForm.GetToolStripButton2.Image = oIcon.ImageList_generic.Images(Icon_generic07)
+            _oForm.Button1.Image = oIcon.ImageList_generic.Images(Icon_check_vert)
+            _oForm.Button2.Image = oIcon.ImageList_generic.Images(Icon_check_vert)
+            _oForm.ToolStripButton1.Image = oIcon.ImageList_generic.Images(Icon_generic06)
+            _oForm.ToolStripButton2.Image = oIcon.ImageList_generic.Images(Icon_generic07)
 
             ' The id column is right-aligned after the grid is made read-only.
-            Presentation_DGVReadOnly(_oForm.GetDataGridView1)
+            Presentation_DGVReadOnly(_oForm.DataGridView1)
             _oForm.DataGridViewTextBoxColumn70.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            _oForm.GetPictureBox3.Image = oIcon.ImageList_flag.Images(Index_Account01)
-            _oForm.GetPictureBox2.Image = oIcon.ImageList_flag.Images(Index_Account03)
-            _oForm.GetPictureBox1.Image = oIcon.ImageList_flag.Images(Index_Account02)
+            _oForm.PictureBox3.Image = oIcon.ImageList_flag.Images(Index_Account01)
+            _oForm.PictureBox2.Image = oIcon.ImageList_flag.Images(Index_Account03)
+            _oForm.PictureBox1.Image = oIcon.ImageList_flag.Images(Index_Account02)
             _oForm.PictureBox05.Image = oIcon.ImageList_flag.Images(Index_Account04)
 
             _oForm.ToolStripButton25.Image = oIcon.ImageList_generic.Images(Icon_information)
             _oForm.ToolStripButton26.Image = oIcon.ImageList_generic.Images(Icon_attention)
             _oForm.NavButton1.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
             _oForm.ToolStripButton27.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
-            _oForm.GetToolStripMenuItem6.Image = oIcon.ImageList_generic.Images(Icon_information)
-            _oForm.GetToolStripMenuItem1.Image = oIcon.ImageList_generic.Images(Icon_attention)
-            _oForm.GetToolStripMenuItem7.Image = oIcon.ImageList_generic.Images(Icon_reduire)
+            _oForm.ToolStripMenuItem6.Image = oIcon.ImageList_generic.Images(Icon_information)
+            _oForm.ToolStripMenuItem1.Image = oIcon.ImageList_generic.Images(Icon_attention)
+            _oForm.ToolStripMenuItem7.Image = oIcon.ImageList_generic.Images(Icon_reduire)
             _oForm.NavButton2.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_right)
             _oForm.NavButton3.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
             _oForm.NavButton4.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
-            _oForm.GetToolStripMenuItem5.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_up)
+            _oForm.ToolStripMenuItem5.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_up)
 
             Presentation_DGVReadOnly(_oForm.DataGridView29)
             ' The header and the cells of this column are both left-aligned so that the header
@@ -161,7 +161,7 @@ Partial Public Class SelectAccountForm
             '---------------------------------------------
             'Instance du Namespace d'aide
             '---------------------------------------------
-            GetHelpProvider1.HelpNamespace = GetXml_KeyString(XmlDocReference, "maindoc", String.Empty)
+            HelpProvider1.HelpNamespace = GetXml_KeyString(XmlDocReference, "maindoc", String.Empty)
             '---------------------------------------------
             'Chargement des Images Accessory
             '---------------------------------------------

@@ -203,8 +203,8 @@ Partial Public Class SelectAccountForm
             strSql = String.Concat(StringLookup.ao(1398021216), CStr(iIdAccount), StringLookup.ao(1398021173))
             BddMod.LoadTableBddInTableDts(StringLookup.ao(1398025942), strSql, BddMod.oConnection, BddMod.oDataSetMain, Nothing)
 
-            Me.GetDataGridView1.RowCount = 0
-            Me.GetDataGridView1.RowCount = BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows.Count
+            Me.DataGridView1.RowCount = 0
+            Me.DataGridView1.RowCount = BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows.Count
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -319,37 +319,37 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnTreeNodeSelected(ByVal sender As Object, ByVal e As TreeViewEventArgs)
         Try
-            Select Case CType(Me.GetBufferedTreeView1, TreeView).SelectedNode.Name
-                Case Me.GetTabPage1.Name
-                    Me.GetTabControl1.SelectTab(Me.GetTabPage1)
+            Select Case CType(Me.BufferedTreeView1, TreeView).SelectedNode.Name
+                Case Me.TabPage1.Name
+                    Me.TabControl1.SelectTab(Me.TabPage1)
                     e.Node.SelectedImageKey = StringLookup.ao(1398025859)
                 Case Me.tabPageCB.Name
-                    Me.GetTabControl1.SelectTab(Me.tabPageCB)
+                    Me.TabControl1.SelectTab(Me.tabPageCB)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024531)
                 Case Me.TabPage06.Name
-                    Me.GetTabControl1.SelectTab(Me.TabPage06)
+                    Me.TabControl1.SelectTab(Me.TabPage06)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024546)
                 Case Me.TabPage16.Name
-                    Me.GetTabControl1.SelectTab(Me.TabPage16)
+                    Me.TabControl1.SelectTab(Me.TabPage16)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024504)
                 Case Me.tabPageCheckBook.Name
-                    Me.GetTabControl1.SelectTab(Me.tabPageCheckBook)
+                    Me.TabControl1.SelectTab(Me.tabPageCheckBook)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024645)
                 Case Me.TabPage50.Name
-                    Me.GetTabControl1.SelectTab(Me.TabPage50)
+                    Me.TabControl1.SelectTab(Me.TabPage50)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024593)
                 Case Me.TabPage30.Name
-                    Me.GetTabControl1.SelectTab(Me.TabPage30)
+                    Me.TabControl1.SelectTab(Me.TabPage30)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024636)
                 Case Me.TabPage35.Name
-                    Me.GetTabControl1.SelectTab(Me.TabPage35)
+                    Me.TabControl1.SelectTab(Me.TabPage35)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024262)
                     Me._isCustomNodeSelected = True
             End Select
 
             ' The first caption appears only in edit mode, when the selected node is not the last
             ' one, and when the TabPage35 node has not been chosen.
-            If Me.eFormType = FormType.edit AndAlso CType(Me.GetBufferedTreeView1, TreeView).SelectedNode.Index < CType(Me.GetBufferedTreeView1, TreeView).Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
+            If Me.eFormType = FormType.Modification AndAlso CType(Me.BufferedTreeView1, TreeView).SelectedNode.Index < CType(Me.BufferedTreeView1, TreeView).Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021680)))
             Else
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021664)))
@@ -366,7 +366,7 @@ Partial Public Class SelectAccountForm
     ''' </summary>
     Private Sub OnTabIndexSynced(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            CType(Me.GetBufferedTreeView1, TreeView).SelectedNode = CType(Me.GetBufferedTreeView1, TreeView).Nodes(Me.GetTabControl1.SelectedIndex)
+            CType(Me.BufferedTreeView1, TreeView).SelectedNode = CType(Me.BufferedTreeView1, TreeView).Nodes(Me.TabControl1.SelectedIndex)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

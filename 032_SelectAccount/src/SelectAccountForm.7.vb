@@ -15,9 +15,9 @@ Partial Public Class SelectAccountForm
             ' SelectedNode must not be Nothing, or the Catch handles the exception.
             If eFormType = GesFineBdd.BddMod.FormType.Add Then
                 ' Count - 1 > Index means the selected node is not the last top-level node.
-                If Me.GetBufferedTreeView1().Nodes.Count - 1 > Me.GetBufferedTreeView1().SelectedNode.Index Then
+                If Me.BufferedTreeView1.Nodes.Count - 1 > Me.BufferedTreeView1.SelectedNode.Index Then
                     If _isCustomNodeSelected = False Then
-                        Me.GetBufferedTreeView1().SelectedNode = Me.GetBufferedTreeView1().Nodes(Me.GetBufferedTreeView1().SelectedNode.Index + 1)
+                        Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.BufferedTreeView1.SelectedNode.Index + 1)
                         Exit Sub
                     End If
                 End If
@@ -52,8 +52,8 @@ Partial Public Class SelectAccountForm
 
             ' The name, the type and ComboBox5 are required. ComboBox5's SelectedItem is written
             ' later as Sit, so an index below 0 would otherwise fail there.
-            If Me.GetTextBox1().Text.Trim = String.Empty OrElse Me._cbType.SelectedIndex < 0 OrElse Me.GetComboBox5().SelectedIndex < 0 Then
-                Me.GetBufferedTreeView1().SelectedNode = Me.GetBufferedTreeView1().Nodes(Me.GetTabPage1().Name)
+            If Me.TextBox1.Text.Trim = String.Empty OrElse Me._cbType.SelectedIndex < 0 OrElse Me.ComboBox5.SelectedIndex < 0 Then
+                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorName"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
 
@@ -64,13 +64,13 @@ Partial Public Class SelectAccountForm
                 bOk = False
                 Select Case CInt(Me._cbType.SelectedValue)
                     Case GesFineBdd.BddMod.AType.CheckBook
-                        If CInt(Me.GetComboBox1().SelectedValue) = 0 Then
+                        If CInt(Me.ComboBox1.SelectedValue) = 0 Then
                             ' The default button is No, so pressing Enter cancels and returns to
                             ' the first page.
                             If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorHolderCB") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                 bOk = True
                             Else
-                                Me.GetBufferedTreeView1().SelectedNode = Me.GetBufferedTreeView1().Nodes(Me.GetTabPage1().Name)
+                                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                             End If
                         Else
                             bOk = True
@@ -78,33 +78,33 @@ Partial Public Class SelectAccountForm
 
 
                     Case GesFineBdd.BddMod.AType.Cash
-                        If CInt(Me.GetComboBox1().SelectedValue) = 0 Then
+                        If CInt(Me.ComboBox1.SelectedValue) = 0 Then
                             If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorHolder") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                 bOk = True
                             Else
-                                Me.GetBufferedTreeView1().SelectedNode = Me.GetBufferedTreeView1().Nodes(Me.GetTabPage1().Name)
+                                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                             End If
                         Else
                             bOk = True
                         End If
                     Case GesFineBdd.BddMod.AType.LifeInsurance, GesFineBdd.BddMod.AType.Loan
 
-                        If Me.GetRadioButton1().Checked = True Then
+                        If Me.RadioButton1.Checked = True Then
 
-                            If Me.GetNumericUpDown4().Value = 0 OrElse (Me.NumericUpDown8.Value = 0 OrElse Me.GetNumericUpDown2().Value = 0) Then
-                                Me.GetBufferedTreeView1().SelectedNode = Me.GetBufferedTreeView1().Nodes(Me.GetTabPage1().Name)
+                            If Me.NumericUpDown4.Value = 0 OrElse (Me.NumericUpDown8.Value = 0 OrElse Me.NumericUpDown2.Value = 0) Then
+                                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorCredit"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
 
                                 bOk = True
                             End If
                         End If
-                        If Me.GetRadioButton2().Checked = True Then
+                        If Me.RadioButton2.Checked = True Then
                             ' Period mode needs both methods chosen and at least one dated row in
                             ' the grid.
-                            If Me._cbmethodvalue.SelectedIndex < 0 OrElse Me._cbdatemethodvalue.SelectedIndex < 0 OrElse Me.GetDataGridView1().RowCount < 1 Then
+                            If Me._cbmethodvalue.SelectedIndex < 0 OrElse Me._cbdatemethodvalue.SelectedIndex < 0 OrElse Me.DataGridView1.RowCount < 1 Then
 
-                                Me.GetBufferedTreeView1().SelectedNode = Me.GetBufferedTreeView1().Nodes(Me.GetTabPage1().Name)
+                                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDate"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
@@ -117,7 +117,7 @@ Partial Public Class SelectAccountForm
                                     ' cell that CDate cannot convert throws.
                                     Dim dCurrentPeriodicDateSmall As Date = Date.MaxValue.Date
 
-                                    For Each strItem As DataGridViewRow In Me.GetDataGridView1().Rows
+                                    For Each strItem As DataGridViewRow In Me.DataGridView1.Rows
                                         If CDate(strItem.Cells(0).Value) < dCurrentPeriodicDateSmall Then
                                             dCurrentPeriodicDateSmall = CDate(strItem.Cells(0).Value)
                                         End If
@@ -129,7 +129,7 @@ Partial Public Class SelectAccountForm
                                         If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDateBefore") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                             bOk = True
                                         Else
-                                            Me.GetBufferedTreeView1().SelectedNode = Me.GetBufferedTreeView1().Nodes(Me.GetTabPage1().Name)
+                                            Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                                         End If
                                     Else
                                         bOk = True
@@ -154,7 +154,7 @@ Partial Public Class SelectAccountForm
 
                     ' The plugin path, type and method are plain strings, so a rename in plugin_fg
                     ' only fails at run time.
-                    GesFineBdd.BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(ApplicationContext.ThisPlugin().Info.DirectoryPath, "plugin_fg.dll"), "plugin_fg.PFGMainInitMod", "StartTransaction", New Object() {GesFineBdd.BddMod.oRM.GetString("Account"), True})
+                    GesFineBdd.BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "plugin_fg.dll"), "plugin_fg.PFGMainInitMod", "StartTransaction", New Object() {GesFineBdd.BddMod.oRM.GetString("Account"), True})
 
                     ' This one instance encrypts the name, holder, overdraft, cash, currency and
                     ' folder, so all of them share its key inputs.
@@ -162,33 +162,33 @@ Partial Public Class SelectAccountForm
 
 
                     'crypt
-                    stName = _EncryptData.EncryptData(Me.GetTextBox1().Text.Trim)
+                    stName = _EncryptData.EncryptData(Me.TextBox1.Text.Trim)
                     ' Each optional value is either quoted ciphertext or the unquoted SQLNull, so
                     ' it can be pasted as is into both the INSERT and the UPDATE. A disabled box
                     ' stores NULL even if it still holds text.
-                    If Me.GetTextBox3().Enabled = True AndAlso Me.GetTextBox3().Text.Trim <> String.Empty Then
-                        stConnect = "'" & _EncryptData.EncryptData(Me.GetTextBox3().Text.Trim) & "'"
+                    If Me.TextBox3.Enabled = True AndAlso Me.TextBox3.Text.Trim <> String.Empty Then
+                        stConnect = "'" & _EncryptData.EncryptData(Me.TextBox3.Text.Trim) & "'"
                     Else
                         stConnect = GesFineBdd.BddMod.SQLNull
                     End If
                     ' Characters matching SpaceEx(1) are removed before the emptiness test, so a
                     ' mask holding only those characters stores NULL.
-                    If Me.GetMaskedTextBox1().Enabled = True AndAlso Me.GetMaskedTextBox1().Text.Replace(GesFineBdd.BddMod.SpaceEx(1), String.Empty).Trim <> String.Empty Then
-                        stOverdraft = "'" & _EncryptData.EncryptData(Me.GetMaskedTextBox1().Text.Replace(GesFineBdd.BddMod.SpaceEx(1), String.Empty)) & "'"
+                    If Me.MaskedTextBox1.Enabled = True AndAlso Me.MaskedTextBox1.Text.Replace(GesFineBdd.BddMod.SpaceEx(1), String.Empty).Trim <> String.Empty Then
+                        stOverdraft = "'" & _EncryptData.EncryptData(Me.MaskedTextBox1.Text.Replace(GesFineBdd.BddMod.SpaceEx(1), String.Empty)) & "'"
                     Else
                         stOverdraft = GesFineBdd.BddMod.SQLNull
                     End If
 
-                    If Me.GetTextBox4().Enabled = True AndAlso Me.GetTextBox4().Text.Trim <> String.Empty Then
-                        stlwater = "'" & _EncryptData.EncryptData(Me.GetTextBox4().Text.Trim) & "'"
+                    If Me.TextBox4.Enabled = True AndAlso Me.TextBox4.Text.Trim <> String.Empty Then
+                        stlwater = "'" & _EncryptData.EncryptData(Me.TextBox4.Text.Trim) & "'"
                     Else
                         stlwater = GesFineBdd.BddMod.SQLNull
                     End If
 
                     ' The currency is stored whenever it has text, whether or not the box is
                     ' enabled.
-                    If Me.GetTextBox2().Text.Trim <> String.Empty Then
-                        stCurrency = "'" & _EncryptData.EncryptData(Me.GetTextBox2().Text.Trim) & "'"
+                    If Me.TextBox2.Text.Trim <> String.Empty Then
+                        stCurrency = "'" & _EncryptData.EncryptData(Me.TextBox2.Text.Trim) & "'"
                     Else
                         stCurrency = GesFineBdd.BddMod.SQLNull
                     End If
@@ -227,25 +227,25 @@ Partial Public Class SelectAccountForm
 
                     Select Case CInt(Me._cbType.SelectedValue)
                         Case GesFineBdd.BddMod.AType.CheckBook, GesFineBdd.BddMod.AType.Cash
-                            If CInt(Me.GetComboBox1().SelectedValue) > 0 Then
-                                stIdCurrentAssociated = CInt(Me.GetComboBox1().SelectedValue).ToString
+                            If CInt(Me.ComboBox1.SelectedValue) > 0 Then
+                                stIdCurrentAssociated = CInt(Me.ComboBox1.SelectedValue).ToString
                             End If
                         Case GesFineBdd.BddMod.AType.LifeInsurance, GesFineBdd.BddMod.AType.Loan
-                            If Me.GetRadioButton1().Checked = True Then
+                            If Me.RadioButton1.Checked = True Then
                                 ' Kind is "1" for the term mode and "2" for the period mode.
                                 stKind = "1"
                                 ' InvariantCulture keeps a dot as the decimal separator, because
                                 ' these values are pasted straight into the SQL. In a culture
                                 ' using a comma, 1234.5 would print as 1234,5 and split into two
                                 ' SQL values.
-                                stValueDate = Me.GetNumericUpDown4().Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
-                                stDateKey = Me.GetNumericUpDown2().Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
-                                stDateRef = "'" & GesFineBdd.BddMod.FormatDate_DateToBdd(Me.GetDateTimePicker2().Value) & "'"
+                                stValueDate = Me.NumericUpDown4.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                                stDateKey = Me.NumericUpDown2.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                                stDateRef = "'" & GesFineBdd.BddMod.FormatDate_DateToBdd(Me.DateTimePicker2.Value) & "'"
                                 ' Convert.ToInt32 on a Decimal rounds halves to even: 2.5 gives 2,
                                 ' 3.5 gives 4.
                                 stValueCalendar = Convert.ToInt32(Me.NumericUpDown8.Value).ToString
                             End If
-                            If Me.GetRadioButton2().Checked = True Then
+                            If Me.RadioButton2.Checked = True Then
                                 stKind = "2"
                                 stValuePeriod = CInt(Me._cbmethodvalue.SelectedValue).ToString
                                 stPaymentDate = CInt(Me._cbdatemethodvalue.SelectedValue).ToString
@@ -284,7 +284,7 @@ Partial Public Class SelectAccountForm
 
 
                     Select Case eFormType
-                        Case GesFineBdd.BddMod.FormType.Update
+                        Case GesFineBdd.BddMod.FormType.Modification
 
 
                             ' The UPDATE overwrites every column, including the NULL type fields
@@ -299,16 +299,16 @@ Partial Public Class SelectAccountForm
                                    ",DateKey=" & stDateKey & ",DateRef=" & stDateRef & ",ValueCalendar=" & stValueCalendar & _
                                    ",ValuePeriod=" & stValuePeriod & ",PaymentDate=" & stPaymentDate & _
                                    ",IdCurrentAssociated=" & stIdCurrentAssociated & ",IdLinked=" & stIdLinked & _
-                                   ",Sit='" & Me.GetComboBox5().SelectedItem.ToString & "',LimitGraph=" & Convert.ToInt32(Me.NumericUpDown01.Value) & _
-                                   ",NumberCOutstanding=" & Convert.ToInt32(Me.GetNumericUpDown6().Value) & ",DefaultValue=" & Convert.ToInt32(Me.NumericUpDown03.Value) & _
-                                   ",AlertEnabled=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.GetCheckBox2().Checked) & ",FAccountCrypted=" & stFolderfile & _
+                                   ",Sit='" & Me.ComboBox5.SelectedItem.ToString & "',LimitGraph=" & Convert.ToInt32(Me.NumericUpDown01.Value) & _
+                                   ",NumberCOutstanding=" & Convert.ToInt32(Me.NumericUpDown6.Value) & ",DefaultValue=" & Convert.ToInt32(Me.NumericUpDown03.Value) & _
+                                   ",AlertEnabled=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox2.Checked) & ",FAccountCrypted=" & stFolderfile & _
                                    ",Description=" & stDescription & " Where IdAccount=" & _accountId & ";")
 
                             ' The Thing rows are rewritten only when the name changed, the name
                             ' has leading or trailing spaces, or _isAccountFormOpen differs from
                             ' the archive checkbox. That guarantees at least one of the two parts
                             ' built below is non-empty.
-                            If _originalName <> Me.GetTextBox1().Text OrElse Me.GetTextBox1().Text.Trim <> Me.GetTextBox1().Text OrElse _isAccountFormOpen <> Me.CheckBoxArchived.Checked Then
+                            If _originalName <> Me.TextBox1.Text OrElse Me.TextBox1.Text.Trim <> Me.TextBox1.Text OrElse _isAccountFormOpen <> Me.CheckBoxArchived.Checked Then
 
                                 stTestUpdate = "Select * from Account WHERE IdAccount=" & _accountId & ";"
 
@@ -318,7 +318,7 @@ Partial Public Class SelectAccountForm
                                     'check
                                     Dim stCheckChangeAccount As String = String.Empty
 
-                                    If _originalName <> Me.GetTextBox1().Text OrElse Me.GetTextBox1().Text.Trim <> Me.GetTextBox1().Text Then
+                                    If _originalName <> Me.TextBox1.Text OrElse Me.TextBox1.Text.Trim <> Me.TextBox1.Text Then
                                         Dim _EncryptData_Test As EncryptData
                                         _EncryptData_Test = New EncryptData(GesFineBdd.BddMod.Get_StringId(0, Int32.MaxValue), strRow("IdAccount").ToString & strRow("DateLast").ToString.Substring(0, 9) & _accountId.ToString & stName.Substring(0, 9))
 
@@ -368,7 +368,7 @@ Partial Public Class SelectAccountForm
                             ' Every other type gets the DateLast and version bump. A loan or
                             ' insurance in term mode gets neither.
                             If (CInt(Me._cbType.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me._cbType.SelectedValue) = GesFineBdd.BddMod.AType.Loan) Then
-                                If Me.GetRadioButton2().Checked = True AndAlso _kindList.Count > 0 Then
+                                If Me.RadioButton2.Checked = True AndAlso _kindList.Count > 0 Then
 
                                     stSQL = stSQL & Environment.NewLine & GesFineBdd.BddMod.Get_SQLUpdateAccountRate(_accountId, _kindList)
 
@@ -383,7 +383,7 @@ Partial Public Class SelectAccountForm
                             ' This is the last statement in the batch and has no trailing
                             ' semicolon. Anything appended after it must add a ";" first. The row
                             ' stores today's date with Period1..Period6 set to 1..6.
-                            If _originalAlert1 <> CInt(Me.NumericUpDown01.Value) OrElse _displayMonths <> CInt(Me.GetNumericUpDown6().Value) OrElse _maxDecimals <> CInt(Me.NumericUpDown03.Value) Then
+                            If _originalAlert1 <> CInt(Me.NumericUpDown01.Value) OrElse _displayMonths <> CInt(Me.NumericUpDown6.Value) OrElse _maxDecimals <> CInt(Me.NumericUpDown03.Value) Then
                                 stSQL = String.Concat(stSQL, Environment.NewLine, "INSERT INTO Account_PeriodicDate(IdAccount, DateDate, Period1, Period2, Period3, Period4, Period5, Period6) VALUES (", _
                                     _accountId, ", '", GesFineBdd.BddMod.FormatDate_DateToBdd(Date.Today), _
                                     "', ", 1, ",", 2, ",", 3, ",", 4, ",", 5, ",", 6, ")")
@@ -397,17 +397,17 @@ Partial Public Class SelectAccountForm
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorAddModify") & System.Environment.NewLine & System.Environment.NewLine & stError, "ErrorTitleDatabase", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Else
 
-                                If Me._originalName <> Me.GetTextBox1().Text OrElse Me.GetTextBox1().Text.Trim <> Me.GetTextBox1().Text Then
+                                If Me._originalName <> Me.TextBox1.Text OrElse Me.TextBox1.Text.Trim <> Me.TextBox1.Text Then
                                     ' Third parties are renamed only after the batch succeeds,
                                     ' using the trimmed new name.
-                                    GesFineBdd.BddMod.Set_ThirdPartyRename(Me._originalName, Me.GetTextBox1().Text.Trim)
+                                    GesFineBdd.BddMod.Set_ThirdPartyRename(Me._originalName, Me.TextBox1.Text.Trim)
                                 End If
                             End If
                             'refresh if archive
                             If (_isAccountFormOpen = True AndAlso Me.CheckBoxArchived.Checked = False) Then
                                 ' The caches are reloaded only when an archived account is brought
                                 ' back.
-                                Dim date0 As Integer = CInt(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(ApplicationContext.ThisPlugin().Info.DirectoryPath, "Plugin_Calendar"), "plugin_calendar.dll"), "plugin_calendar.PluginCalendar", "CD_GetDate", Nothing))
+                                Dim date0 As Integer = CInt(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin_Calendar"), "plugin_calendar.dll"), "plugin_calendar.PluginCalendar", "CD_GetDate", Nothing))
 
                                 'reload Cache
                                 GesFineBdd.BddMod.Get_ThirdPartyList(AccountSetting.DisplayArchivedAccount, date0)
@@ -433,9 +433,9 @@ Partial Public Class SelectAccountForm
                                     stName & "'," & Convert.ToInt32(Me.NumericUpDown40.Value) & "," & Convert.ToInt32(Me.NumericUpDown37.Value) & _
                                     "," & Convert.ToInt32(Me.NumericUpDown15.Value) & "," & CInt(Me.ComboBox08.SelectedValue) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox12.Checked) & _
                                     "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox44.Checked) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
-                                    ",'" & Me.GetComboBox5().SelectedItem.ToString & "'," & Convert.ToInt32(Me.NumericUpDown01.Value) & _
-                                    "," & Convert.ToInt32(Me.GetNumericUpDown6().Value) & "," & Convert.ToInt32(Me.NumericUpDown03.Value) & _
-                                    "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.GetCheckBox2().Checked) & "," & CInt(Me._cbType.SelectedValue) & _
+                                    ",'" & Me.ComboBox5.SelectedItem.ToString & "'," & Convert.ToInt32(Me.NumericUpDown01.Value) & _
+                                    "," & Convert.ToInt32(Me.NumericUpDown6.Value) & "," & Convert.ToInt32(Me.NumericUpDown03.Value) & _
+                                    "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox2.Checked) & "," & CInt(Me._cbType.SelectedValue) & _
                                     "," & stKind & "," & stValueDate & _
                                     "," & stDateKey & "," & stDateRef & "," & stValueCalendar & "," & stValuePeriod & _
                                     "," & stPaymentDate & "," & stIdCurrentAssociated & "," & stIdLinked & "," & stConnect & "," & stOverdraft & _
@@ -486,11 +486,11 @@ Partial Public Class SelectAccountForm
                                     Case GesFineBdd.BddMod.AType.Asset, GesFineBdd.BddMod.AType.Linvest
                                         ' An amount of zero creates no opening transaction. A
                                         ' positive amount is a credit and a negative one a debit.
-                                        If Me.GetNumericUpDown1().Value <> 0 Then
-                                            iCTR.dcAmount = Me.GetNumericUpDown1().Value
-                                            iCTR.dDateReal = CDate(Me.GetDateTimePicker1().Value).Date
-                                            iCTR.dDateValue = CDate(Me.GetDateTimePicker1().Value).Date
-                                            If Me.GetNumericUpDown1().Value > 0 Then
+                                        If Me.NumericUpDown1.Value <> 0 Then
+                                            iCTR.dcAmount = Me.NumericUpDown1.Value
+                                            iCTR.dDateReal = CDate(Me.DateTimePicker1.Value).Date
+                                            iCTR.dDateValue = CDate(Me.DateTimePicker1.Value).Date
+                                            If Me.NumericUpDown1.Value > 0 Then
                                                 iCTR.Kind = GesFineBdd.BddMod.TCType.Credit
                                                 iCTR.iIdCategory = GesFineBdd.BddMod.Get_IdSubCategoryFromG(4)
                                             Else
@@ -506,11 +506,11 @@ Partial Public Class SelectAccountForm
                                         End If
                                     Case GesFineBdd.BddMod.AType.LifeInsurance, GesFineBdd.BddMod.AType.Loan
 
-                                        If Me.GetRadioButton1().Checked = True Then
+                                        If Me.RadioButton1.Checked = True Then
 
-                                            iCTR.dcAmount = Me.GetNumericUpDown4().Value
-                                            iCTR.dDateReal = Me.GetDateTimePicker2().Value.Date
-                                            iCTR.dDateValue = Me.GetDateTimePicker2().Value.Date
+                                            iCTR.dcAmount = Me.NumericUpDown4.Value
+                                            iCTR.dDateReal = Me.DateTimePicker2.Value.Date
+                                            iCTR.dDateValue = Me.DateTimePicker2.Value.Date
                                             iCTR.Kind = GesFineBdd.BddMod.TCType.Credit
                                             iCTR.iIdCategory = GesFineBdd.BddMod.Get_IdSubCategoryFromG(4) 'investment
                                             iCTR.IdKind = GesFineBdd.BddMod.TCLinkType.Link_AP
@@ -522,9 +522,9 @@ Partial Public Class SelectAccountForm
 
                                         End If
 
-                                        If Me.GetRadioButton2().Checked = True Then
+                                        If Me.RadioButton2.Checked = True Then
 
-                                            If _kindList.Count > 0 AndAlso Me.GetDataGridView1().RowCount > 0 Then
+                                            If _kindList.Count > 0 AndAlso Me.DataGridView1.RowCount > 0 Then
 
 
                                                 stSQL = GesFineBdd.BddMod.Get_SQLUpdateAccountRate(_accountId, _kindList)
@@ -532,14 +532,14 @@ Partial Public Class SelectAccountForm
                                                 GesFineBdd.BddMod.ExecuteSQLNonQuery(stSQL, GesFineBdd.BddMod.oConnection, True, True, True, Nothing, String.Empty)
                                             End If
 
-                                            If Me.GetRadioButton2().Checked Then
-                                                If Me.GetNumericUpDown5().Value <> 0 Then
+                                            If Me.RadioButton2.Checked Then
+                                                If Me.NumericUpDown5.Value <> 0 Then
 
 
-                                                    iCTR.dcAmount = Me.GetNumericUpDown5().Value
+                                                    iCTR.dcAmount = Me.NumericUpDown5.Value
                                                     iCTR.dDateReal = Me._datenecessary.Value.Date
                                                     iCTR.dDateValue = Me._datenecessary.Value.Date
-                                                    If Me.GetNumericUpDown5().Value > 0 Then
+                                                    If Me.NumericUpDown5.Value > 0 Then
                                                         iCTR.Kind = GesFineBdd.BddMod.TCType.Credit
                                                         iCTR.iIdCategory = GesFineBdd.BddMod.Get_IdSubCategoryFromG(4) 'investment
                                                     Else
@@ -609,7 +609,7 @@ Partial Public Class SelectAccountForm
 
                             holderUpdate.strAccount.bArchived = Me.CheckBoxArchived.Checked
                             holderUpdate.strAccount.Kind = CType(CInt(Me._cbType.SelectedValue), GesFineBdd.BddMod.AType)
-                            holderUpdate.strAccount.iIdCurrentAssociated = CInt(Me.GetComboBox1().SelectedValue)
+                            holderUpdate.strAccount.iIdCurrentAssociated = CInt(Me.ComboBox1.SelectedValue)
 
                             Select Case holderUpdate.UpdateKind
                                 Case GesFineBdd.BddMod.UpdateType.Add
@@ -728,14 +728,14 @@ Partial Public Class SelectAccountForm
                     If CInt(Me._cbType.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me._cbType.SelectedValue) = GesFineBdd.BddMod.AType.Loan Then
                         ' Schedules are recalculated only for accounts that are not archived.
                         If Me.CheckBoxArchived.Checked = False Then
-                            If Me.GetRadioButton1().Checked = True Then
+                            If Me.RadioButton1.Checked = True Then
 
-                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.GetDateTimePicker2().Value.Date, Me.GetNumericUpDown4().Value, Convert.ToInt32(Me.NumericUpDown8.Value), Me.GetNumericUpDown2().Value, False)
+                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.DateTimePicker2.Value.Date, Me.NumericUpDown4.Value, Convert.ToInt32(Me.NumericUpDown8.Value), Me.NumericUpDown2.Value, False)
 
                             End If
-                            If Me.GetRadioButton2().Checked Then
+                            If Me.RadioButton2.Checked Then
                                 'by period
-                                Dim scenarioplaning As Integer = CInt(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(ApplicationContext.ThisPlugin().Info.DirectoryPath, "Plugin_Calendar"), "plugin_calendar.dll"), "plugin_calendar.PluginCalendar", "CD_GetDate", Nothing))
+                                Dim scenarioplaning As Integer = CInt(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin_Calendar"), "plugin_calendar.dll"), "plugin_calendar.PluginCalendar", "CD_GetDate", Nothing))
 
                                 ' A new account starts its schedule at _datenecessary. An edited
                                 ' one starts from today.
@@ -758,17 +758,17 @@ Partial Public Class SelectAccountForm
                     ' The selection is captured before the refresh and restored by position,
                     ' parent index and then child index. If the order changes, a different account
                     ' may be selected. Top-level nodes are not reselected.
-                    n1 = _accountListForm.GetAccountTreeView().SelectedNode
+                    n1 = _accountListForm.TV_A.SelectedNode
                     GesFineBdd.BddMod.Update_PluginTables("Information", False, GesFineBdd.BddMod.MultiOrSingleMode.Multi)
                     GesFineBdd.BddMod.Update_PluginData(GesFineBdd.BddMod.RefreshType.All, String.Empty)
 
                     'reload
                     If n1 IsNot Nothing Then
                         If (n1.Parent IsNot Nothing) Then
-                            If _accountListForm.GetAccountTreeView().Nodes.Count > n1.Parent.Index Then
-                                If _accountListForm.GetAccountTreeView().Nodes(n1.Parent.Index).Nodes.Count > n1.Index Then
-                                    _accountListForm.GetAccountTreeView().SelectedNode = _accountListForm.GetAccountTreeView().Nodes(n1.Parent.Index).Nodes(n1.Index)
-                                    _accountListForm.GetAccountTreeView().SelectedNode.EnsureVisible()
+                            If _accountListForm.TV_A.Nodes.Count > n1.Parent.Index Then
+                                If _accountListForm.TV_A.Nodes(n1.Parent.Index).Nodes.Count > n1.Index Then
+                                    _accountListForm.TV_A.SelectedNode = _accountListForm.TV_A.Nodes(n1.Parent.Index).Nodes(n1.Index)
+                                    _accountListForm.TV_A.SelectedNode.EnsureVisible()
 
                                 End If
                             End If
@@ -776,7 +776,7 @@ Partial Public Class SelectAccountForm
                     End If
 
                     ' This is updated before closing, so a later comparison sees the saved name.
-                    _originalName = Me.GetTextBox1().Text
+                    _originalName = Me.TextBox1.Text
 
 
                     Me.Close()

@@ -31,7 +31,7 @@ Partial Public Class SelectAccountForm
         Try
             ' The typed name is trimmed and compared ignoring case, so changing only the case of
             ' the original name skips the lookup.
-            If String.Compare(_originalName, GetTextBox1.Text.Trim, True) <> 0 Then
+            If String.Compare(_originalName, TextBox1.Text.Trim, True) <> 0 Then
 
                 Dim sRequestSQL As String
                 Dim dr As DataRow
@@ -45,13 +45,13 @@ Partial Public Class SelectAccountForm
 
                 bExist = False
                 oEncryptData = New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(0, Integer.MaxValue))
-                sEncryptData = oEncryptData.EncryptData(GetTextBox1.Text.Trim)
+                sEncryptData = oEncryptData.EncryptData(TextBox1.Text.Trim)
 
                 ' Names are stored encrypted, so each stored value is decrypted and compared here
                 ' rather than matched in the query. The comparison ignores case, so "Bank" and
                 ' "BANK" count as duplicates, and the loop stops at the first match.
                 For Each dr In oDataSetMain.Tables(StringLookup.ao(1398019250)).Rows
-                    If String.Compare(oEncryptData.DecryptData(dr(StringLookup.ao(1398019235)).ToString), GetTextBox1.Text.Trim, True) = 0 Then
+                    If String.Compare(oEncryptData.DecryptData(dr(StringLookup.ao(1398019235)).ToString), TextBox1.Text.Trim, True) = 0 Then
                         bExist = True
                         Exit For
                     End If
@@ -66,15 +66,15 @@ Partial Public Class SelectAccountForm
                     ' On a duplicate, modification restores the original name and creation empties
                     ' the field; any other form type keeps the text as typed.
                     Select Case eFormType
-                        Case FormType.ModificationForm
-                            GetTextBox1.Text = _originalName.Trim
-                        Case FormType.CreationForm
-                            GetTextBox1.Text = String.Empty
+                        Case FormType.Modification
+                            TextBox1.Text = _originalName.Trim
+                        Case FormType.Add
+                            TextBox1.Text = String.Empty
                     End Select
 
                     ' Focus goes back to the name field before the message, so the user lands on
                     ' it once the box is closed.
-                    GetTextBox1.Select()
+                    TextBox1.Select()
 
                     oMsg.ShowDialog(oRM.GetString(StringLookup.ao(1398019245)), oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -98,10 +98,10 @@ Partial Public Class SelectAccountForm
 
             ' The current currency stays selected when the combo is reloaded; with no selection,
             ' an empty string is passed.
-            If GetComboBox5.SelectedItem IsNot Nothing Then
-                Get_CurrencyCombo(GetComboBox5, False, GetComboBox5.SelectedItem.ToString, AccountVariable.bGlobalInProgress)
+            If ComboBox5.SelectedItem IsNot Nothing Then
+                Get_CurrencyCombo(ComboBox5, False, ComboBox5.SelectedItem.ToString, AccountVariable.bGlobalInProgress)
             Else
-                Get_CurrencyCombo(GetComboBox5, False, String.Empty, AccountVariable.bGlobalInProgress)
+                Get_CurrencyCombo(ComboBox5, False, String.Empty, AccountVariable.bGlobalInProgress)
             End If
 
         Catch ex As Exception
@@ -126,7 +126,7 @@ Partial Public Class SelectAccountForm
                 ' before the next modal box opens.
                 Application.DoEvents()
 
-                If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398019961)), GetTextBox1.Text.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
+                If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398019961)), TextBox1.Text.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
                                    MessageBoxButtons.YesNo, _
                                    MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) _
                               = Windows.Forms.DialogResult.Yes Then
@@ -351,9 +351,9 @@ Partial Public Class SelectAccountForm
                 Case 1
 
                     ReferenceLabel.Visible = False
-                    GetComboBox1.Visible = False
+                    ComboBox1.Visible = False
 
-                    DetailsTabControl.SelectTab(GetTabPage2)
+                    DetailsTabControl.SelectTab(TabPage2)
                     DetailsTabControl.Visible = True
 
                     DataGridView29.Enabled = True
@@ -361,14 +361,14 @@ Partial Public Class SelectAccountForm
                     DataGridView54.Enabled = True
                     ToolStrip51.Enabled = True
 
-                    GetTextBox3.Enabled = True
-                    GetMaskedTextBox1.Enabled = True
-                    GetTextBox4.Enabled = True
+                    TextBox3.Enabled = True
+                    MaskedTextBox1.Enabled = True
+                    TextBox4.Enabled = True
 
                 Case 2
 
                     ReferenceLabel.Visible = True
-                    GetComboBox1.Visible = True
+                    ComboBox1.Visible = True
 
                     DetailsTabControl.SelectTab(ReferenceTabPage)
                     DetailsTabControl.Visible = True
@@ -378,19 +378,19 @@ Partial Public Class SelectAccountForm
                     DataGridView54.Enabled = False
                     ToolStrip51.Enabled = False
 
-                    GetTextBox3.Enabled = True
-                    GetMaskedTextBox1.Enabled = True
-                    GetTextBox4.Enabled = True
+                    TextBox3.Enabled = True
+                    MaskedTextBox1.Enabled = True
+                    TextBox4.Enabled = True
 
                 Case 3
 
                     ReferenceLabel.Visible = False
-                    GetComboBox1.Visible = False
+                    ComboBox1.Visible = False
 
-                    DetailsTabControl.SelectTab(GetTabPage4)
+                    DetailsTabControl.SelectTab(TabPage4)
                     DetailsTabControl.Visible = True
 
-                    If GetRadioButton1.Checked = True Then
+                    If RadioButton1.Checked = True Then
 
                         DataGridView29.Enabled = False
                         ToolStrip24.Enabled = False
@@ -408,20 +408,20 @@ Partial Public Class SelectAccountForm
 
                     ' The grids were set above while neither button was checked, through the Else
                     ' branch, which already matches the state of the second option defaulted here.
-                    If GetRadioButton1.Checked = False AndAlso GetRadioButton2.Checked = False Then
-                        GetRadioButton2.Checked = True
+                    If RadioButton1.Checked = False AndAlso RadioButton2.Checked = False Then
+                        RadioButton2.Checked = True
                     End If
 
-                    GetTextBox3.Enabled = True
-                    GetMaskedTextBox1.Enabled = True
-                    GetTextBox4.Enabled = True
+                    TextBox3.Enabled = True
+                    MaskedTextBox1.Enabled = True
+                    TextBox4.Enabled = True
 
                 Case 4
 
                     ReferenceLabel.Visible = False
-                    GetComboBox1.Visible = False
+                    ComboBox1.Visible = False
 
-                    DetailsTabControl.SelectTab(GetTabPage2)
+                    DetailsTabControl.SelectTab(TabPage2)
                     DetailsTabControl.Visible = True
 
                     DataGridView29.Enabled = True
@@ -429,19 +429,19 @@ Partial Public Class SelectAccountForm
                     DataGridView54.Enabled = True
                     ToolStrip51.Enabled = True
 
-                    GetTextBox3.Enabled = True
-                    GetMaskedTextBox1.Enabled = True
-                    GetTextBox4.Enabled = True
+                    TextBox3.Enabled = True
+                    MaskedTextBox1.Enabled = True
+                    TextBox4.Enabled = True
 
                 Case 5
 
                     ReferenceLabel.Visible = False
-                    GetComboBox1.Visible = False
+                    ComboBox1.Visible = False
 
-                    DetailsTabControl.SelectTab(GetTabPage4)
+                    DetailsTabControl.SelectTab(TabPage4)
                     DetailsTabControl.Visible = True
 
-                    If GetRadioButton1.Checked = True Then
+                    If RadioButton1.Checked = True Then
 
                         DataGridView29.Enabled = False
                         ToolStrip24.Enabled = False
@@ -457,20 +457,20 @@ Partial Public Class SelectAccountForm
 
                     End If
 
-                    If GetRadioButton1.Checked = False AndAlso GetRadioButton2.Checked = False Then
-                        GetRadioButton2.Checked = True
+                    If RadioButton1.Checked = False AndAlso RadioButton2.Checked = False Then
+                        RadioButton2.Checked = True
                     End If
 
-                    GetTextBox3.Enabled = True
-                    GetMaskedTextBox1.Enabled = True
-                    GetTextBox4.Enabled = True
+                    TextBox3.Enabled = True
+                    MaskedTextBox1.Enabled = True
+                    TextBox4.Enabled = True
 
                 ' Like type 2, this shows the reference combo and tab, but it also disables the
                 ' three text fields.
                 Case 6
 
                     ReferenceLabel.Visible = True
-                    GetComboBox1.Visible = True
+                    ComboBox1.Visible = True
 
                     DetailsTabControl.SelectTab(ReferenceTabPage)
                     DetailsTabControl.Visible = True
@@ -480,14 +480,14 @@ Partial Public Class SelectAccountForm
                     DataGridView54.Enabled = False
                     ToolStrip51.Enabled = False
 
-                    GetTextBox3.Enabled = False
-                    GetMaskedTextBox1.Enabled = False
-                    GetTextBox4.Enabled = False
+                    TextBox3.Enabled = False
+                    MaskedTextBox1.Enabled = False
+                    TextBox4.Enabled = False
 
                 Case Else
 
                     ReferenceLabel.Visible = False
-                    GetComboBox1.Visible = False
+                    ComboBox1.Visible = False
 
                     DetailsTabControl.Visible = False
 
@@ -496,9 +496,9 @@ Partial Public Class SelectAccountForm
                     DataGridView54.Enabled = False
                     ToolStrip51.Enabled = False
 
-                    GetTextBox3.Enabled = False
-                    GetMaskedTextBox1.Enabled = False
-                    GetTextBox4.Enabled = False
+                    TextBox3.Enabled = False
+                    MaskedTextBox1.Enabled = False
+                    TextBox4.Enabled = False
 
             End Select
 
@@ -513,12 +513,12 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnPrimaryOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If GetRadioButton1.Checked = True Then
+            If RadioButton1.Checked = True Then
 
                 ' _isLocked is raised only around SelectTab, so that OnTabSelectionChanged does
                 ' not write the radio buttons back while this handler is the one moving the tab.
                 _isLocked = True
-                GetTabControl3.SelectTab(GetTabPage5)
+                TabControl3.SelectTab(TabPage5)
                 _isLocked = False
 
                 ' Only DataGridView29 and ToolStrip24 follow the options; DataGridView54 and
@@ -542,10 +542,10 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnSecondaryOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If GetRadioButton2.Checked = True Then
+            If RadioButton2.Checked = True Then
 
                 _isLocked = True
-                GetTabControl3.SelectTab(GetTabPage6)
+                TabControl3.SelectTab(TabPage6)
                 _isLocked = False
 
                 DataGridView29.Enabled = True
@@ -569,12 +569,12 @@ Partial Public Class SelectAccountForm
             ' nothing.
             If _isLocked = False Then
 
-                Select Case GetTabControl3.SelectedIndex
+                Select Case TabControl3.SelectedIndex
                     Case 0
-                        GetRadioButton1.Checked = True
+                        RadioButton1.Checked = True
 
                     Case 1
-                        GetRadioButton2.Checked = True
+                        RadioButton2.Checked = True
                 End Select
             End If
         Catch ex As Exception

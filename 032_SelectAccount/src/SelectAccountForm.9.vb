@@ -13,7 +13,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericFormatOnChange(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(GetNumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -31,7 +31,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeOne(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(GetNumericUpDown1, FormType.Debit)
+        Call NUD_Select(NumericUpDown1, FormType.Debit)
 
     End Sub
 
@@ -41,8 +41,8 @@ Partial Public Class SelectAccountForm
 
             ' Switching MultiSelect off and back on drops the current selection and leaves
             ' multi-select enabled.
-            GetDataGridView1.MultiSelect = False
-            GetDataGridView1.MultiSelect = True
+            DataGridView1.MultiSelect = False
+            DataGridView1.MultiSelect = True
 
         End If
 
@@ -61,11 +61,11 @@ Partial Public Class SelectAccountForm
 
         Try
 
-            If eFormType = FormType.Credit Then
+            If eFormType = FormType.Modification Then
 
                 If Not AccountVariable.bGlobalInProgress Then
 
-                    If GetCheckBox1.Checked Then
+                    If CheckBox1.Checked Then
 
                         ' Any returned row blocks turning interest on, and the box is unticked
                         ' again.
@@ -82,7 +82,7 @@ Partial Public Class SelectAccountForm
                             ' checks. Without it the revert would query again and show the warning
                             ' a second time.
                             AccountVariable.bGlobalInProgress = True
-                            GetCheckBox1.Checked = False
+                            CheckBox1.Checked = False
                             AccountVariable.bGlobalInProgress = False
 
                         End If
@@ -92,12 +92,12 @@ Partial Public Class SelectAccountForm
 
                     End If
 
-                    ' Only for GetComboBox2 values 2 and 6, and only when interest is off.
-                    If CInt(GetComboBox2.SelectedValue) = 2 OrElse CInt(GetComboBox2.SelectedValue) = 6 Then
+                    ' Only for ComboBox2 values 2 and 6, and only when interest is off.
+                    If CInt(ComboBox2.SelectedValue) = 2 OrElse CInt(ComboBox2.SelectedValue) = 6 Then
 
-                        If Not GetCheckBox1.Checked Then
+                        If Not CheckBox1.Checked Then
 
-                            sQueryDebit = "SELECT AK_SearchBalance FROM T_AccountKind WHERE AK_Id = " & _accountType & " AND AK_Interest = " & CInt(GetComboBox1.SelectedValue) & " ORDER BY AK_Sort"
+                            sQueryDebit = "SELECT AK_SearchBalance FROM T_AccountKind WHERE AK_Id = " & _accountType & " AND AK_Interest = " & CInt(ComboBox1.SelectedValue) & " ORDER BY AK_Sort"
 
                             Call LoadTableBddInTableDts("T_AccountKindCredit", sQueryDebit, oConnection, oDataSetMain, Nothing)
 
@@ -110,14 +110,14 @@ Partial Public Class SelectAccountForm
                                     oMsg.ShowDialog(oRM.GetString("msg_NoSearchBalance"), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                                     AccountVariable.bGlobalInProgress = True
-                                    GetCheckBox1.Checked = True
+                                    CheckBox1.Checked = True
                                     AccountVariable.bGlobalInProgress = False
 
                                 End If
 
                             End If
 
-                            Call Get_AccountCombo(GetComboBox1, StringLookup.GetText(1398025845), True, CInt(GetComboBox1.SelectedValue), _isAccountFormOpen, False, False, AccountVariable.bGlobalInProgress, False)
+                            Call Get_AccountCombo(ComboBox1, StringLookup.GetText(1398025845), True, CInt(ComboBox1.SelectedValue), _isAccountFormOpen, False, False, AccountVariable.bGlobalInProgress, False)
 
                             oDataSetMain.Tables.Remove("T_AccountKindCredit")
 
@@ -160,7 +160,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeTwo(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(GetNumericUpDown3, FormType.Credit)
+        Call NUD_Select(NumericUpDown3, FormType.Credit)
 
     End Sub
 
@@ -168,7 +168,7 @@ Partial Public Class SelectAccountForm
 
         ' Unlike the amount fields, this one always uses 2 and 2, whatever NumericUpDown40 and
         ' NumericUpDown37 hold.
-        Call NUD_Format_Transaction(GetNumericUpDown2, 2, 2, AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NumericUpDown2, 2, 2, AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -186,13 +186,13 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeThree(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(GetNumericUpDown2, FormType.Credit)
+        Call NUD_Select(NumericUpDown2, FormType.Credit)
 
     End Sub
 
     Private Sub NumericFormatOnChangeThree(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(GetNumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -210,7 +210,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeFour(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(GetNumericUpDown4, FormType.Debit)
+        Call NUD_Select(NumericUpDown4, FormType.Debit)
 
     End Sub
 
@@ -222,7 +222,7 @@ Partial Public Class SelectAccountForm
 
             ' All three inputs must be non-zero and a currency item chosen before an estimate is
             ' shown.
-            If GetNumericUpDown4.Value = 0 OrElse GetNumericUpDown3.Value = 0 OrElse GetNumericUpDown2.Value = 0 OrElse GetComboBox5.SelectedItem Is Nothing Then
+            If NumericUpDown4.Value = 0 OrElse NumericUpDown3.Value = 0 OrElse NumericUpDown2.Value = 0 OrElse ComboBox5.SelectedItem Is Nothing Then
 
                 oMsg.ShowDialog(oRM.GetString("msg_AbsentValue"), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -232,9 +232,9 @@ Partial Public Class SelectAccountForm
 
             ' The term in months is added to the start date; AddMonths clamps the day, so 31
             ' January plus 1 month gives the end of February.
-            dEndDate = GetDateTimePicker2.Value.AddMonths(Convert.ToInt32(GetNumericUpDown3.Value))
+            dEndDate = DateTimePicker2.Value.AddMonths(Convert.ToInt32(NumericUpDown3.Value))
 
-            oMsg.ShowDialog(oRM.GetString("msg_InterestMaxValue") & " " & dEndDate.ToShortDateString() & " = " & FormatNumber_Transaction(Get_InterestAccountToTerm(Convert.ToInt32(NumericUpDown40.Value), GetNumericUpDown4.Value, Convert.ToInt32(GetNumericUpDown3.Value), GetNumericUpDown2.Value), Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & GetComboBox5.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            oMsg.ShowDialog(oRM.GetString("msg_InterestMaxValue") & " " & dEndDate.ToShortDateString() & " = " & FormatNumber_Transaction(Get_InterestAccountToTerm(Convert.ToInt32(NumericUpDown40.Value), NumericUpDown4.Value, Convert.ToInt32(NumericUpDown3.Value), NumericUpDown2.Value), Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & ComboBox5.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch oExcept As Exception
 
@@ -252,7 +252,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericFormatOnChangeFour(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(GetNumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -270,7 +270,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeFive(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(GetNumericUpDown5, FormType.Debit)
+        Call NUD_Select(NumericUpDown5, FormType.Debit)
 
     End Sub
 
@@ -282,11 +282,11 @@ Partial Public Class SelectAccountForm
 
     Private Sub SyncPaidValuePeriodSelection(ByVal sender As Object, ByVal e As EventArgs)
 
-        If eFormType = FormType.Credit AndAlso _paidValuePeriod <> 0 Then
+        If eFormType = FormType.Modification AndAlso _paidValuePeriod <> 0 Then
 
             ' Stored enum values start at 1 and 0 means not set, so the index is value - 1. A
             ' value of 3 selects index 2. The combo items must follow the enum order.
-            GetComboBox3.SelectedIndex = CInt(_paidValuePeriod) - 1
+            ComboBox3.SelectedIndex = CInt(_paidValuePeriod) - 1
 
         End If
 
@@ -300,9 +300,9 @@ Partial Public Class SelectAccountForm
 
     Private Sub SyncPaidPaymentDateSelection(ByVal sender As Object, ByVal e As EventArgs)
 
-        If eFormType = FormType.Credit AndAlso _paidPaymentDate <> 0 Then
+        If eFormType = FormType.Modification AndAlso _paidPaymentDate <> 0 Then
 
-            GetComboBox4.SelectedIndex = CInt(_paidPaymentDate) - 1
+            ComboBox4.SelectedIndex = CInt(_paidPaymentDate) - 1
 
         End If
 
@@ -326,7 +326,7 @@ Partial Public Class SelectAccountForm
             ' A value left in F_MdAcRate_Id after Open is taken as a RateUpd.
             If F_MdAcRate_Id IsNot Nothing Then
 
-                GetButton2.Enabled = False
+                Button2.Enabled = False
 
                 Dim bFound As Boolean
                 Dim iIndex As Integer
@@ -398,14 +398,14 @@ Partial Public Class SelectAccountForm
 
                 ' The grid row count is set directly rather than bound. Dropping it to zero first
                 ' makes every row be read again from the table.
-                GetDataGridView1.RowCount = 0
-                GetDataGridView1.RowCount = oDataSetMain.Tables(StringLookup.GetText(1398025942)).Rows.Count
+                DataGridView1.RowCount = 0
+                DataGridView1.RowCount = oDataSetMain.Tables(StringLookup.GetText(1398025942)).Rows.Count
 
                 ' Clears the cell selected when rows reappear, so the next delete only acts on a
                 ' row the user picks.
-                If GetDataGridView1.FirstDisplayedCell IsNot Nothing Then
+                If DataGridView1.FirstDisplayedCell IsNot Nothing Then
 
-                    GetDataGridView1.FirstDisplayedCell.Selected = False
+                    DataGridView1.FirstDisplayedCell.Selected = False
 
                 End If
 
@@ -429,13 +429,13 @@ Partial Public Class SelectAccountForm
 
         Try
 
-            If GetDataGridView1.RowCount > 0 Then
+            If DataGridView1.RowCount > 0 Then
 
-                Call DGV_SelectLineFromCell(GetDataGridView1)
+                Call DGV_SelectLineFromCell(DataGridView1)
 
-                If GetDataGridView1.SelectedRows.Count > 0 Then
+                If DataGridView1.SelectedRows.Count > 0 Then
 
-                    For Each Row As DataGridViewRow In GetDataGridView1.SelectedRows
+                    For Each Row As DataGridViewRow In DataGridView1.SelectedRows
 
                         ' Only the first selected row is used. Its grid index is its table index,
                         ' because the grid's rows mirror the table's order.
@@ -454,7 +454,7 @@ Partial Public Class SelectAccountForm
 
                     If oMsg.ShowDialog(oRM.GetString("msg_DeleteRate"), oRM.GetString("msg_Warning"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
-                        GetButton2.Enabled = False
+                        Button2.Enabled = False
 
                         ' A delete carries rate 0. Begin date and begin amount are what identify
                         ' the removed row.
@@ -471,12 +471,12 @@ Partial Public Class SelectAccountForm
                         ' match the grid again.
                         oRow.AcceptChanges()
 
-                        GetDataGridView1.RowCount = 0
-                        GetDataGridView1.RowCount = oDataSetMain.Tables(StringLookup.GetText(1398025942)).Rows.Count
+                        DataGridView1.RowCount = 0
+                        DataGridView1.RowCount = oDataSetMain.Tables(StringLookup.GetText(1398025942)).Rows.Count
 
-                        If GetDataGridView1.FirstDisplayedCell IsNot Nothing Then
+                        If DataGridView1.FirstDisplayedCell IsNot Nothing Then
 
-                            GetDataGridView1.FirstDisplayedCell.Selected = False
+                            DataGridView1.FirstDisplayedCell.Selected = False
 
                         End If
 
@@ -510,10 +510,10 @@ Partial Public Class SelectAccountForm
         Try
 
             ' Needs a choice in both combos and at least one rate row.
-            If GetComboBox3.SelectedIndex >= 0 AndAlso GetComboBox4.SelectedIndex >= 0 AndAlso GetDataGridView1.RowCount >= 1 Then
+            If ComboBox3.SelectedIndex >= 0 AndAlso ComboBox4.SelectedIndex >= 0 AndAlso DataGridView1.RowCount >= 1 Then
 
                 ' Any other value leaves dEndDate at Date's default value.
-                Select Case CInt(GetComboBox4.SelectedValue)
+                Select Case CInt(ComboBox4.SelectedValue)
 
                     Case APaidPaymentDate.EndOfYear
 
@@ -536,15 +536,15 @@ Partial Public Class SelectAccountForm
                 End Select
 
                 ' CInt on the plugin result means a non-numeric return ends in the catch below.
-                iIdCurrency = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(ApplicationContext.GetPlugin().Info.DirectoryPath, StringLookup.GetText(1398026050)), StringLookup.GetText(1398026104)), StringLookup.GetText(1398026001), StringLookup.GetText(1398025989), Nothing))
+                iIdCurrency = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, StringLookup.GetText(1398026050)), StringLookup.GetText(1398026104)), StringLookup.GetText(1398026001), StringLookup.GetText(1398025989), Nothing))
 
                 ' dcInterestAmount is passed in here and read back for the first figure of the
                 ' message below.
-                sInterestAmount = FormatNumber_Transaction(Get_InterestAccountByPeriod(iIdCurrency, _accountId, Convert.ToInt32(NumericUpDown40.Value), CType(GetComboBox3.SelectedValue, APaidValuePeriod), CType(GetComboBox4.SelectedValue, APaidPaymentDate), CultureInfo.CurrentCulture, bLoadingGesFine, dEndDate, dcInterestAmount), Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False)
+                sInterestAmount = FormatNumber_Transaction(Get_InterestAccountByPeriod(iIdCurrency, _accountId, Convert.ToInt32(NumericUpDown40.Value), CType(ComboBox3.SelectedValue, APaidValuePeriod), CType(ComboBox4.SelectedValue, APaidPaymentDate), CultureInfo.CurrentCulture, bLoadingGesFine, dEndDate, dcInterestAmount), Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False)
 
                 sAdditionalLine = String.Empty
 
-                ' The label follows the stored _paidPaymentDate, not the current GetComboBox4
+                ' The label follows the stored _paidPaymentDate, not the current ComboBox4
                 ' choice. A value of 0 or any other value leaves it empty.
                 Select Case _paidPaymentDate
 
@@ -562,7 +562,7 @@ Partial Public Class SelectAccountForm
 
                 End Select
 
-                oMsg.ShowDialog(oRM.GetString("msg_InterestMaxDate") & " " & FormatNumber_Transaction(dcInterestAmount, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & GetComboBox5.SelectedItem.ToString() & System.Environment.NewLine & System.Environment.NewLine & sAdditionalLine & " " & sInterestAmount & SpaceEx(3) & GetComboBox5.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+                oMsg.ShowDialog(oRM.GetString("msg_InterestMaxDate") & " " & FormatNumber_Transaction(dcInterestAmount, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & ComboBox5.SelectedItem.ToString() & System.Environment.NewLine & System.Environment.NewLine & sAdditionalLine & " " & sInterestAmount & SpaceEx(3) & ComboBox5.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             Else
 
@@ -608,7 +608,7 @@ Partial Public Class SelectAccountForm
 
                 ' The first alert may not exceed the second. An out-of-range value goes back to
                 ' the last accepted one; otherwise it becomes the new fallback.
-                If NumericUpDown01.Value > GetNumericUpDown6.Value Then
+                If NumericUpDown01.Value > NumericUpDown6.Value Then
 
                     NumericUpDown01.Value = _initialAlert1
 
@@ -652,18 +652,18 @@ Partial Public Class SelectAccountForm
 
             If Not AccountVariable.bGlobalInProgress Then
 
-                Call NUD_Format_Transaction(GetNumericUpDown6, 0, 0, AccountVariable.bGlobalInProgress)
+                Call NUD_Format_Transaction(NumericUpDown6, 0, 0, AccountVariable.bGlobalInProgress)
 
                 ' The second alert must be at least the first and, when NumericUpDown03 is
                 ' non-zero, at most that value; 0 means no upper limit. With the first alert at 10
                 ' and a limit of 50, 40 is kept and 60 is reverted.
-                If GetNumericUpDown6.Value < NumericUpDown01.Value OrElse (NumericUpDown03.Value <> 0 AndAlso (NumericUpDown03.Value < GetNumericUpDown6.Value)) Then
+                If NumericUpDown6.Value < NumericUpDown01.Value OrElse (NumericUpDown03.Value <> 0 AndAlso (NumericUpDown03.Value < NumericUpDown6.Value)) Then
 
-                    GetNumericUpDown6.Value = _initialAlert2
+                    NumericUpDown6.Value = _initialAlert2
 
                 Else
 
-                    _initialAlert2 = Convert.ToInt32(GetNumericUpDown6.Value)
+                    _initialAlert2 = Convert.ToInt32(NumericUpDown6.Value)
 
                 End If
 

@@ -42,7 +42,7 @@ Partial Class SelectAccountForm2
         Me.TSMI_A_Associate = New System.Windows.Forms.ToolStripMenuItem()
         Me.TSMI_A_Delete = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpProvider = New System.Windows.Forms.HelpProvider()
-        Me.TV_A = New SelnoViaClass.BufferedTreeView()
+        Me.TV_A = New GesFineClass.BufferedTreeView()
         Me.Split_SelectAccount = New System.Windows.Forms.SplitContainer()
         Me.L_Check = New System.Windows.Forms.Label()
         Me.L_A = New System.Windows.Forms.Label()
@@ -332,7 +332,7 @@ Partial Class SelectAccountForm2
     Friend WithEvents Btn_A_Collapse As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_A_AllCheck As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_A_NoCheck As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TV_A As SelnoViaClass.BufferedTreeView
+    Friend WithEvents TV_A As GesFineClass.BufferedTreeView
     Friend WithEvents L_Check As System.Windows.Forms.Label
     Friend WithEvents TSMI_A_Collapse As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TSMI_A_Expand As System.Windows.Forms.ToolStripMenuItem

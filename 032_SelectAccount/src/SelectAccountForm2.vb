@@ -1,6 +1,6 @@
-Imports SelnoViaBdd
-Imports SelnoViaMsg
-Imports SelnoViaClass
+Imports GesFineBdd
+Imports GesFineMsg
+Imports GesFineClass
 Imports PluginUIInterface
 Imports System.IO
 ''' <summary>
@@ -181,11 +181,11 @@ Public Class SelectAccountForm2
             ' End Toolbar account
             ' Color
             '#########################################################################################
-            Color_PluginSelect(oF_AM.Split_SelectAccount, SelnoViaColor.ColorBackAccount) ' Background
-            oF_AM.TV_A.BackColor = SelnoViaColor.ColorBack
-            oF_AM.L_A.ForeColor = SelnoViaColor.ColorTextTitle ' Label title
-            oF_AM.TV_A.ForeColor = SelnoViaColor.ColorText
-            oF_AM.L_Check.ForeColor = SelnoViaColor.ColorTextTitleSelect ' Select
+            Color_PluginSelect(oF_AM.Split_SelectAccount, GesFineColor.ColorBackAccount) ' Background
+            oF_AM.TV_A.BackColor = GesFineColor.ColorBack
+            oF_AM.L_A.ForeColor = GesFineColor.ColorTextTitle ' Label title
+            oF_AM.TV_A.ForeColor = GesFineColor.ColorText
+            oF_AM.L_Check.ForeColor = GesFineColor.ColorTextTitleSelect ' Select
             Return True
         Catch ex As Exception
             Return False
@@ -345,7 +345,7 @@ Public Class SelectAccountForm2
                                     AccountVariable.bGlobalInProgress = True
                                     TV_A.Nodes(iInc - 1).Nodes(oAccount.stNameCrypted).Checked = True
                                     AccountVariable.bGlobalInProgress = False
-                                    TV_A.Nodes(iInc - 1).Nodes(oAccount.stNameCrypted).ForeColor = SelnoViaColor.ColorTextSelect
+                                    TV_A.Nodes(iInc - 1).Nodes(oAccount.stNameCrypted).ForeColor = GesFineColor.ColorTextSelect
                                 End If
                             End If
                         End If
@@ -360,7 +360,7 @@ Public Class SelectAccountForm2
             If TV_A.Nodes.Count > 0 Then
                 ' Nodes(0) throws on an empty tree, hence the count guard; the same applies at the
                 ' first-node selection below.
-                Treeview_ColorCheckAllNodeslevel01(TV_A, TV_A.Nodes(0), SelnoViaColor.ColorTextSelect, SelnoViaColor.ColorText, AccountVariable.bGlobalInProgress)
+                Treeview_ColorCheckAllNodeslevel01(TV_A, TV_A.Nodes(0), GesFineColor.ColorTextSelect, GesFineColor.ColorText, AccountVariable.bGlobalInProgress)
             End If
             ' Refresh Operation label
             SetLabelContent()
@@ -687,7 +687,7 @@ Public Class SelectAccountForm2
             Dim strRequest As String
             If oNodeCheck.Checked = True Then
                 If AccountSetting.oMultiOrSingleMode = MultiOrSingleMode.Multi Then
-                    Treeview_NoCheckAllExceptOne(TV_A, oNodeCheck, True, SelnoViaColor.ColorTextSelect, AccountVariable.bGlobalInProgress, 1)
+                    Treeview_NoCheckAllExceptOne(TV_A, oNodeCheck, True, GesFineColor.ColorTextSelect, AccountVariable.bGlobalInProgress, 1)
                     strRequest = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(False) &
                         "', SingleChecked = '" & Get_BoolToSQL(False) &
                         "', Affichage = '" & Get_BoolToSQL(True) &
@@ -704,7 +704,7 @@ Public Class SelectAccountForm2
                         oNodeCheck.Expand()
                     End If
                 Else
-                    Treeview_ColorCurrentNodeCheckDown(TV_A, oNodeCheck, True, SelnoViaColor.ColorTextSelect, SelnoViaColor.ColorText, AccountVariable.bGlobalInProgress)
+                    Treeview_ColorCurrentNodeCheckDown(TV_A, oNodeCheck, True, GesFineColor.ColorTextSelect, GesFineColor.ColorText, AccountVariable.bGlobalInProgress)
                     strRequest = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(True) &
                         "', Selected = '" & Get_BoolToSQL(True) &
                         "', id_account_last = '" & stIdAccount &
@@ -714,13 +714,13 @@ Public Class SelectAccountForm2
                 Update_PluginTables("TA_account", True, AccountSetting.oMultiOrSingleMode)
             Else
                 If AccountSetting.oMultiOrSingleMode = MultiOrSingleMode.Multi Then
-                    Treeview_ColorCurrentNodeCheckDown(TV_A, oNodeCheck, True, SelnoViaColor.ColorTextSelect, SelnoViaColor.ColorText, AccountVariable.bGlobalInProgress)
+                    Treeview_ColorCurrentNodeCheckDown(TV_A, oNodeCheck, True, GesFineColor.ColorTextSelect, GesFineColor.ColorText, AccountVariable.bGlobalInProgress)
                     strRequest = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(False) &
                         "', SingleChecked = '" & Get_BoolToSQL(False) &
                         "', id_account_last = '" & stIdAccount &
                         "' WHERE id_holder <> '" & iTotalAccount & "'"
                 Else
-                    Treeview_ColorCurrentNodeCheckDown(TV_A, oNodeCheck, True, SelnoViaColor.ColorTextSelect, SelnoViaColor.ColorText, AccountVariable.bGlobalInProgress)
+                    Treeview_ColorCurrentNodeCheckDown(TV_A, oNodeCheck, True, GesFineColor.ColorTextSelect, GesFineColor.ColorText, AccountVariable.bGlobalInProgress)
                     strRequest = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(False) &
                         "', Selected = '" & Get_BoolToSQL(False) &
                         "', id_account_last = '" & stIdAccount &
@@ -730,7 +730,7 @@ Public Class SelectAccountForm2
                 Update_PluginTables("TA_account", True, AccountSetting.oMultiOrSingleMode)
             End If
             If oNodeCheck.Level = 1 Then
-                Treeview_NodeCheckColorCurrent(TV_A, oNodeCheck.Parent, SelnoViaColor.ColorTextSelect, SelnoViaColor.ColorText, AccountVariable.bGlobalInProgress)
+                Treeview_NodeCheckColorCurrent(TV_A, oNodeCheck.Parent, GesFineColor.ColorTextSelect, GesFineColor.ColorText, AccountVariable.bGlobalInProgress)
             End If
             '#####################################################################################################################################
             SetLabelContent()
@@ -834,9 +834,9 @@ Public Class SelectAccountForm2
                                 oNodeAccount.Checked = bCheck
                                 AccountVariable.bGlobalInProgress = False
                                 If bCheck Then
-                                    oNodeAccount.ForeColor = SelnoViaColor.ColorTextSelect
+                                    oNodeAccount.ForeColor = GesFineColor.ColorTextSelect
                                 Else
-                                    oNodeAccount.ForeColor = SelnoViaColor.ColorText
+                                    oNodeAccount.ForeColor = GesFineColor.ColorText
                                 End If
                             End If
                             ' In Multi mode the selection moves to each checked node in turn, so
@@ -850,7 +850,7 @@ Public Class SelectAccountForm2
                     Next
                 Next
                 If TV_A.Nodes.Count > 0 Then
-                    Treeview_ColorCheckAllNodeslevel01(TV_A, TV_A.Nodes(0), SelnoViaColor.ColorTextSelect, SelnoViaColor.ColorText, AccountVariable.bGlobalInProgress)
+                    Treeview_ColorCheckAllNodeslevel01(TV_A, TV_A.Nodes(0), GesFineColor.ColorTextSelect, GesFineColor.ColorText, AccountVariable.bGlobalInProgress)
                 End If
                 TV_A.ResumeLayout()
                 oDataSetMain.Tables.Remove("TA_account_check")
@@ -943,7 +943,7 @@ Public Class SelectAccountForm2
     Private Sub Add_Account_Selection()
         Try
             Dim oF_A As New SelectAccountForm()
-            oF_A.eFormType = FormType.Ajout
+            oF_A.eFormType = FormType.Add
             oF_A.oHandleParent = Handle
             oF_A.Add(Me)
         Catch ex As Exception
@@ -1419,7 +1419,7 @@ Public Class SelectAccountForm2
                     " AND id_holder = '" & iTotalAccount & "'"
                 ExecuteSQLNonQuery(strRequest, oConnection, True, True, False)
                 Update_PluginTables("TA_account", True, MultiOrSingleMode.Single)
-                Treeview_CheckUnCheck(True, TV_A, True, SelnoViaColor.ColorTextSelect, AccountVariable.bGlobalInProgress, 1)
+                Treeview_CheckUnCheck(True, TV_A, True, GesFineColor.ColorTextSelect, AccountVariable.bGlobalInProgress, 1)
                 SetLabelContent()
                 Update_PluginTables("TW_account", False, MultiOrSingleMode.Single)
                 Update_PluginData()
@@ -1453,7 +1453,7 @@ Public Class SelectAccountForm2
                 Update_PluginTables("TA_account", True, MultiOrSingleMode.Single)
                 ' The tree is unchecked through Treeview_CheckUnCheck with the shared flag, so no
                 ' per-node AfterCheck update runs.
-                Treeview_CheckUnCheck(False, TV_A, True, SelnoViaColor.ColorText, AccountVariable.bGlobalInProgress, 1)
+                Treeview_CheckUnCheck(False, TV_A, True, GesFineColor.ColorText, AccountVariable.bGlobalInProgress, 1)
                 AccountSetting.A_NbDecimalMax = 0
                 AccountSetting.A_NbDecimalDisplay = 0
                 ' The label is set directly to li4 instead of through SetLabelContent, matching

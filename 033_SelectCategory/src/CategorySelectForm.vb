@@ -46,7 +46,7 @@ Public Class CategorySelectForm
         Try
             ' With no node selected nothing happens and the dialog is not shown.
             If oTreeviewSelected.SelectedNode IsNot Nothing Then
-                Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetHost().Info.DirectoryPath, GesFineFolder), GesFineName, "ShowMessage", oRM.GetString("msg_No_plugin_can_launch_when_using_dialogbox"), True)
+                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "ShowMessage", oRM.GetString("msg_No_plugin_can_launch_when_using_dialogbox"), True)
 
                 'keep data in a module variable
                 oF_CatMMain = oF_CatMSelected
@@ -136,7 +136,7 @@ Public Class CategorySelectForm
         Dim sWhere As String
         Try
             If oTreeviewSelected.SelectedNode IsNot Nothing Then
-                Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetHost().Info.DirectoryPath, GesFineFolder), GesFineName, "ShowMessage", oRM.GetString("msg_No_plugin_can_launch_when_using_dialogbox"), True)
+                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "ShowMessage", oRM.GetString("msg_No_plugin_can_launch_when_using_dialogbox"), True)
 
                 'save data in a module  variable
                 oF_CatMMain = oF_CatMSelected
@@ -337,7 +337,7 @@ Public Class CategorySelectForm
             iCBId = CB_Combo.SelectedIndex
 
             HelpProvider.HelpNamespace = GetXml_KeyString(XmlDocReference, "helpcategory", String.Empty)
-            Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetHost().Info.DirectoryPath, GesFineFolder), GesFineName, "SetDefaultRowFilter", True)
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "SetDefaultRowFilter", True)
         Catch oException As Exception
             oMsg.ShowDialog(oException.Message _
                      & System.Environment.NewLine _
@@ -561,7 +561,7 @@ Public Class CategorySelectForm
             ' message is shown and the dialog stays open.
             If TB_Category.Text.Trim <> String.Empty AndAlso CB_Combo.Text <> String.Empty Then
 
-                Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetHost().Info.DirectoryPath, GesFineFolder), GesFineName, "ShowMessage", oRM.GetString("msg_No_plugin_can_launch_when_using_dialogbox"), True)
+                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "ShowMessage", oRM.GetString("msg_No_plugin_can_launch_when_using_dialogbox"), True)
 
                 Select Case eCategoryType
                     Case GesFineBdd.BddMod.CategoryType.cSubCategory
@@ -572,7 +572,7 @@ Public Class CategorySelectForm
                         Dim oEncrypt As New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(0, Integer.MaxValue))
                         Dim stEncrypted As String = oEncrypt.EncryptData(TB_Category.Text.Trim)
                         Dim sql As String = "UPDATE " _
-                                  & GetXml_KeyString(XmlDocReference, "table_subcategory", String.Empty) _
+                                  & GetXml_KeyString(XmlDocReference, "table_category", String.Empty) _
                                   & " SET " & GetXml_KeyString(XmlDocReference, "field_namecrypted", String.Empty) _
                                   & " = '" & stEncrypted _
                                   & "' WHERE " & GetXml_KeyString(XmlDocReference, "field_category_id", String.Empty) _
@@ -596,9 +596,9 @@ Public Class CategorySelectForm
                         ' TreeView1 of the selection form is always updated; the caller's tree is
                         ' updated too only when it is a different control, so one tree is never
                         ' edited twice.
-                        oF_CatMMain.TreeView1.Nodes(kindString).Nodes(oCategoryTemp.iCategory.ToString).Text = TB_Category.Text.Trim
-                        oF_CatMMain.TreeView1.Nodes(kindString).Nodes(oCategoryTemp.iCategory.ToString).Tag = oCategoryTemp
-                        If oTreeviewMain IsNot oF_CatMMain.TreeView1 Then
+                        oF_CatMMain.TV_Cat.Nodes(kindString).Nodes(oCategoryTemp.iCategory.ToString).Text = TB_Category.Text.Trim
+                        oF_CatMMain.TV_Cat.Nodes(kindString).Nodes(oCategoryTemp.iCategory.ToString).Tag = oCategoryTemp
+                        If oTreeviewMain IsNot oF_CatMMain.TV_Cat Then
                             oTreeviewMain.Nodes(kindString).Nodes(oCategoryTemp.iCategory.ToString).Text = TB_Category.Text.Trim
                             oTreeviewMain.Nodes(kindString).Nodes(oCategoryTemp.iCategory.ToString).Tag = oCategoryTemp
                         End If
@@ -665,9 +665,9 @@ Public Class CategorySelectForm
 
                                 ' The checked state is read before the node is removed, so it can
                                 ' be put back on the node re-created under the new parent.
-                                Dim bCheckedStored As Boolean = oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Checked
-                                oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Remove()
-                                If oTreeviewMain IsNot oF_CatMMain.TreeView1 Then
+                                Dim bCheckedStored As Boolean = oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Checked
+                                oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Remove()
+                                If oTreeviewMain IsNot oF_CatMMain.TV_Cat Then
                                     oTreeviewMain.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Remove()
                                 End If
 
@@ -680,26 +680,26 @@ Public Class CategorySelectForm
 
                                 ' The subcategory node is re-created under the new parent with the
                                 ' same key, the typed text and the updated Category.
-                                oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes.Add(oCategoryTemp.iSubCategory.ToString, TB_Category.Text.Trim, Category_insert_Treenode)
-                                oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Tag = oCategoryTemp
-                                oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).ForeColor = sKindStringColor
+                                oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes.Add(oCategoryTemp.iSubCategory.ToString, TB_Category.Text.Trim, Category_insert_Treenode)
+                                oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Tag = oCategoryTemp
+                                oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).ForeColor = sKindStringColor
 
                                 ' The flag is raised while Checked is set, so handlers that test
                                 ' bGlobalInProgress ignore this change made by code.
                                 CategoryVariable.bGlobalInProgress = True
-                                oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Checked = bCheckedStored
+                                oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Checked = bCheckedStored
                                 CategoryVariable.bGlobalInProgress = False
 
                                 'must done now, because change of check status in previos command
                                 'keep same status
-                                If oTreeviewMain Is oF_CatMMain.TreeView1 Then
-                                    oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Expand()
-                                    oF_CatMMain.TreeView1.SelectedNode = oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString)
-                                    oF_CatMMain.TreeView1.SelectedNode.EnsureVisible()
+                                If oTreeviewMain Is oF_CatMMain.TV_Cat Then
+                                    oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Expand()
+                                    oF_CatMMain.TV_Cat.SelectedNode = oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString)
+                                    oF_CatMMain.TV_Cat.SelectedNode.EnsureVisible()
                                 End If
-                                Treeview_ColorCheckAllNodeslevel01(oF_CatMMain.TreeView1, oF_CatMMain.TreeView1.Nodes(sKindString).FirstNode, ColorTextSelect, sKindStringColor, CategoryVariable.bGlobalInProgress)
+                                Treeview_ColorCheckAllNodeslevel01(oF_CatMMain.TV_Cat, oF_CatMMain.TV_Cat.Nodes(sKindString).FirstNode, ColorTextSelect, sKindStringColor, CategoryVariable.bGlobalInProgress)
 
-                                If oTreeviewMain IsNot oF_CatMMain.TreeView1 Then
+                                If oTreeviewMain IsNot oF_CatMMain.TV_Cat Then
                                     oTreeviewMain.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes.Add(oCategoryTemp.iSubCategory.ToString, TB_Category.Text.Trim, Category_insert_Treenode)
                                     oTreeviewMain.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Tag = oCategoryTemp
                                     oTreeviewMain.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).ForeColor = sKindStringColor
@@ -734,9 +734,9 @@ Public Class CategorySelectForm
                                 'modify the node
                                 oCategoryTemp.stNameCrypted = stEncrypted
 
-                                oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Text = TB_Category.Text.Trim
-                                oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Tag = oCategoryTemp
-                                If oTreeviewMain IsNot oF_CatMMain.TreeView1 Then
+                                oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Text = TB_Category.Text.Trim
+                                oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Tag = oCategoryTemp
+                                If oTreeviewMain IsNot oF_CatMMain.TV_Cat Then
                                     oTreeviewMain.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Text = TB_Category.Text.Trim
                                     oTreeviewMain.Nodes(sKindString).Nodes(oCategoryTemp.iCategory.ToString).Nodes(oCategoryTemp.iSubCategory.ToString).Tag = oCategoryTemp
                                 End If
@@ -768,19 +768,19 @@ Public Class CategorySelectForm
                         Dim stNameCrypted As String = String.Empty
                         ' TreeView1 is passed to Add_Category and the new node is looked up there
                         ' below without being added here; an id above 0 means success.
-                        Dim iId As Integer = BddMod.Add_Category(Me.oF_CatMMain.TreeView1, TB_Category.Text.Trim, bkind, stNameCrypted)
+                        Dim iId As Integer = BddMod.Add_Category(Me.oF_CatMMain.TV_Cat, TB_Category.Text.Trim, bkind, stNameCrypted)
                         If iId > 0 Then
 
-                            If oTreeviewMain Is oF_CatMMain.TreeView1 Then
-                                oF_CatMMain.TreeView1.Nodes(sKindString).Expand()
-                                oF_CatMMain.TreeView1.SelectedNode = oF_CatMMain.TreeView1.Nodes(sKindString).Nodes(iId.ToString)
-                                oF_CatMMain.TreeView1.SelectedNode.EnsureVisible()
+                            If oTreeviewMain Is oF_CatMMain.TV_Cat Then
+                                oF_CatMMain.TV_Cat.Nodes(sKindString).Expand()
+                                oF_CatMMain.TV_Cat.SelectedNode = oF_CatMMain.TV_Cat.Nodes(sKindString).Nodes(iId.ToString)
+                                oF_CatMMain.TV_Cat.SelectedNode.EnsureVisible()
                             End If
-                            Treeview_ColorCheckAllNodeslevel01(oF_CatMMain.TreeView1, oF_CatMMain.TreeView1.Nodes(sKindString).FirstNode, ColorTextSelect, sKindStringColor, CategoryVariable.bGlobalInProgress)
+                            Treeview_ColorCheckAllNodeslevel01(oF_CatMMain.TV_Cat, oF_CatMMain.TV_Cat.Nodes(sKindString).FirstNode, ColorTextSelect, sKindStringColor, CategoryVariable.bGlobalInProgress)
 
                             ' Only a separate caller tree needs its node built here, with level 1
                             ' and the returned id.
-                            If oTreeviewMain IsNot oF_CatMMain.TreeView1 Then
+                            If oTreeviewMain IsNot oF_CatMMain.TV_Cat Then
                                 oCategoryTemp.iLevel = 1
                                 oCategoryTemp.Kind = bkind
                                 oCategoryTemp.stNameCrypted = stNameCrypted
@@ -803,7 +803,7 @@ Public Class CategorySelectForm
                         ' The new subcategory takes its kind from the row loaded for the chosen
                         ' parent; Rows(0) throws when no row comes back, which the outer Catch
                         ' reports.
-                        Dim sWhere As String = GetXml_KeyString(xmlDocReference, "subcategory", String.Empty) & iIdCombo & "';"
+                        Dim sWhere As String = GetXml_KeyString(xmlDocReference, "category", String.Empty) & iIdCombo & "';"
                         LoadTableBddInTableDts("subcategory", sWhere, oConnection, oDataSetMain, Nothing)
                         Dim bkind As Boolean = CBool(BddMod.oDataSetMain.Tables.Item("subcategory").Rows(0).Item("SCKind"))
                         'remove 
@@ -818,7 +818,7 @@ Public Class CategorySelectForm
                             kindStringColor = GesFineColor.ColorTextCredit
                         End If
                         Dim stNameCrypted As String = String.Empty
-                        Dim OID_SUBCATEGORY As Integer = Add_SubCategory(Me.oF_CatMMain.TreeView1, _
+                        Dim OID_SUBCATEGORY As Integer = Add_SubCategory(Me.oF_CatMMain.TV_Cat, _
                                                                          TB_Category.Text.Trim, _
                                                                          iIdCombo, _
                                                                          bkind, _
@@ -826,15 +826,15 @@ Public Class CategorySelectForm
                                                                          stNameCrypted)
                         If OID_SUBCATEGORY > 0 Then
 
-                            If oTreeviewMain Is oF_CatMMain.TreeView1 Then
-                                oF_CatMMain.TreeView1.Nodes(kindString).Nodes(iIdCombo.ToString).Expand()
-                                oF_CatMMain.TreeView1.SelectedNode = oF_CatMMain.TreeView1.Nodes(kindString).Nodes(iIdCombo.ToString).Nodes(OID_SUBCATEGORY.ToString)
-                                oF_CatMMain.TreeView1.SelectedNode.EnsureVisible()
+                            If oTreeviewMain Is oF_CatMMain.TV_Cat Then
+                                oF_CatMMain.TV_Cat.Nodes(kindString).Nodes(iIdCombo.ToString).Expand()
+                                oF_CatMMain.TV_Cat.SelectedNode = oF_CatMMain.TV_Cat.Nodes(kindString).Nodes(iIdCombo.ToString).Nodes(OID_SUBCATEGORY.ToString)
+                                oF_CatMMain.TV_Cat.SelectedNode.EnsureVisible()
                             End If
-                            Treeview_ColorCheckAllNodeslevel01(oF_CatMMain.TreeView1, oF_CatMMain.TreeView1.Nodes(kindString).FirstNode, ColorTextSelect, kindStringColor, CategoryVariable.bGlobalInProgress)
+                            Treeview_ColorCheckAllNodeslevel01(oF_CatMMain.TV_Cat, oF_CatMMain.TV_Cat.Nodes(kindString).FirstNode, ColorTextSelect, kindStringColor, CategoryVariable.bGlobalInProgress)
                             ' As for categories, TreeView1 already holds the new node, so only a
                             ' separate caller tree gets one built here with level 2.
-                            If oTreeviewMain IsNot oF_CatMMain.TreeView1 Then
+                            If oTreeviewMain IsNot oF_CatMMain.TV_Cat Then
                                 oCategoryTemp.iLevel = 2
                                 oCategoryTemp.Kind = bkind
                                 oCategoryTemp.stNameCrypted = stNameCrypted
@@ -852,8 +852,8 @@ Public Class CategorySelectForm
                 End Select
 
                 'synchronize all 
-                If oTreeviewMain IsNot oF_CatMMain.TreeView1 Then
-                    Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetHost().Info.DirectoryPath, GesFineFolder), GesFineName, "SetDefaultRowFilter", True)
+                If oTreeviewMain IsNot oF_CatMMain.TV_Cat Then
+                    Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "SetDefaultRowFilter", True)
                 Else
                     Update_PluginData(RefreshType.refresh_all, String.Empty)
                 End If

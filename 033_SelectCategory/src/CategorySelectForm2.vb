@@ -25,7 +25,7 @@ Public Class CategorySelectForm2
                     ByRef iIdSubCatReturn As Integer)
         Try
             'Ajout dll si besoin
-            Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.oPluginMain.Info.DirectoryPath, "GesFineGuiClass.dll"), "GesFineGuiClass", "GesFineGuiClass.MsgVariable", New Object() {oRM.GetString("Msg_DoNotAskAgain"), True})
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineGuiClass.dll"), "GesFineGuiClass", "GesFineGuiClass.MsgVariable", New Object() {oRM.GetString("Msg_DoNotAskAgain"), True})
 
             'Affectation
             oCatParent = strCategorySelected
@@ -168,7 +168,7 @@ Public Class CategorySelectForm2
                                                           String.Empty)
 
             'Ajout dll si besoin
-            Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.oPluginMain.Info.DirectoryPath, "GesFineGuiClass.dll"), "GesFineGuiClass", "GesFineGuiClass.Var_Button", New Object() {True})
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineGuiClass.dll"), "GesFineGuiClass", "GesFineGuiClass.Var_Button", New Object() {True})
 
 
         Catch ex As Exception

@@ -33,6 +33,7 @@ Partial Public Class PluginClass
         (String.Format(oXmlpath, TextResources.ao(1383336479), TextResources.ao(1383336450))) Is Nothing = True Then
             GesFineBdd.BddMod.SetXml_KeyValue(TextResources.ao(1383336450), True, TextResources.ao(1383336479))
         End If
+        GesFineBdd.BddMod.SetXml_CategoryDefault()
 
         Me.fr = New SelectCategoryForm
         Me.SuspendLayout()

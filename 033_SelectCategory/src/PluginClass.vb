@@ -274,9 +274,9 @@ Public Class PluginClass
                 ' Top-level expense and income types open the dialog in add mode, and sub types
                 ' open it in modify mode. Any other type opens nothing.
                 Select Case oFormCategory.eCategoryType
-                    Case GesFineBdd.BddMod.CategoryType.Expenses, GesFineBdd.BddMod.CategoryType.Incomes
+                    Case GesFineBdd.BddMod.CategoryType.cPlanCategory, GesFineBdd.BddMod.CategoryType.cSubCategoryRawMaterial
                         oFormCategory.Add(Me.fr, Arg(0))
-                    Case GesFineBdd.BddMod.CategoryType.SubExpenses, GesFineBdd.BddMod.CategoryType.SubIncomes
+                    Case GesFineBdd.BddMod.CategoryType.cSubCategory, GesFineBdd.BddMod.CategoryType.cProjectSubCategory
                         oFormCategory.Modify(Me.fr, Arg(0))
                 End Select
             End If

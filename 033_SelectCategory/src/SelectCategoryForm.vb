@@ -869,4 +869,22 @@ Public Class SelectCategoryForm
         '-------------------------------------------------------------
         SelectCategoryUpdateLabel()
     End Sub
+    ' -----------------------------------------------------------------
+    ' Controls handed to the plug-in host
+    ' -----------------------------------------------------------------
+    Public Function GetCategoryTree() As TreeView
+        Return TV_Cat
+    End Function
+    Public Function GetCategoryToolStrip() As ToolStrip
+        Return Tool_Cat
+    End Function
+    Public Function GetCheckLabel() As Label
+        Return L_Check
+    End Function
+    Public Function GetSplitContainer() As SplitContainer
+        Return Split_SelectCategory
+    End Function
+    Public Function GetHelpProvider() As HelpProvider
+        Return HelpProvider
+    End Function
 End Class

@@ -39,7 +39,7 @@ Public Class F_Class
         ' Stays 0 when no node is selected, so the combo then gets no preselected parent.
         Dim nClassificationSelectedUpdate As Integer
         Try
-            Run_SubStaticFromPlugin(Path.Combine(AppHost.GetPluginAssembly().Info.DirectoryPath, "SelectClassification.dll"), _
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectClassification.dll"), _
                                     "SelectClassification.F_Class", "bGlobalInProgress", oRM.GetString("msg_ClassificationVariable"), True)
 
             oF_ClassMMain = oF_ClassMSelected
@@ -90,7 +90,7 @@ Public Class F_Class
             ' With no node selected there is nothing to rename, and the method returns without
             ' showing anything.
             If oTreeviewSelected.SelectedNode IsNot Nothing Then
-                Run_SubStaticFromPlugin(Path.Combine(AppHost.GetPluginAssembly().Info.DirectoryPath, "SelectClassification.dll"), _
+                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectClassification.dll"), _
                                         "SelectClassification.F_Class", "bGlobalInProgress", oRM.GetString("msg_ClassificationVariable"), True)
 
                 oF_ClassMMain = oF_ClassMSelected
@@ -224,7 +224,7 @@ Public Class F_Class
             nSearch = CB_Combo.SelectedIndex
 
             HelpProvider.HelpNamespace = GetXml_KeyString(XmlDocReference, "C_HelpFileLng", String.Empty)
-            Run_SubStaticFromPlugin(Path.Combine(AppHost.GetPluginAssembly().Info.DirectoryPath, "SelectClassification.dll"), _
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectClassification.dll"), _
                                     "SelectClassification.F_Class", "Form_Open_Create_StaticOptionReadFile", True)
         Catch oExcepFormLoad As Exception
             oMsg.ShowDialog(oExcepFormLoad.Message & Environment.NewLine & oExcepFormLoad.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -392,7 +392,7 @@ Public Class F_Class
                 End If
             Else
 
-                Run_SubStaticFromPlugin(Path.Combine(AppHost.GetPluginAssembly().Info.DirectoryPath, "SelectClassification.dll"), _
+                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectClassification.dll"), _
                                         "SelectClassification.F_Class", "bGlobalInProgress", oRM.GetString("msg_ClassificationVariable"), True)
 
                 Select Case eClassificationType
@@ -469,7 +469,7 @@ Public Class F_Class
                 ' When the dialog came from a tree other than the class tree, the plugin call is
                 ' made; otherwise Update_PluginData is called.
                 If oTreeviewMain IsNot oF_ClassMMain.GetClassTree() Then
-                    Run_SubStaticFromPlugin(Path.Combine(AppHost.GetPluginAssembly().Info.DirectoryPath, "SelectClassification.dll"), _
+                    Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectClassification.dll"), _
                                             "SelectClassification.F_Class", "Form_Open_Create_StaticOptionReadFile", True)
                 Else
                     Update_PluginData(RefreshType.None, String.Empty)

@@ -34,7 +34,7 @@ Partial Class F_ClassM
         Me.Btn_Class_Add = New System.Windows.Forms.ToolStripButton()
         Me.Btn_Class_SubAdd = New System.Windows.Forms.ToolStripButton()
         Me.Btn_Class_Modify = New System.Windows.Forms.ToolStripButton()
-        Me.TV_Class = New SelnoViaClass.BufferedTreeView()
+        Me.TV_Class = New GesFineClass.BufferedTreeView()
         Me.ContextMenu_Class = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.TSMI_Class_Modify = New System.Windows.Forms.ToolStripMenuItem()
         Me.TSMI_Class_Separator1 = New System.Windows.Forms.ToolStripSeparator()
@@ -290,7 +290,7 @@ Partial Class F_ClassM
     Friend WithEvents Btn_Class_Add As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_Class_SubAdd As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_Class_Modify As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TV_Class As SelnoViaClass.BufferedTreeView
+    Friend WithEvents TV_Class As GesFineClass.BufferedTreeView
     Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
     Friend WithEvents ContextMenu_Class As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents TSMI_Class_Modify As System.Windows.Forms.ToolStripMenuItem

@@ -1,10 +1,10 @@
 Option Strict Off
 Option Explicit On
 
-Imports SelnoViaBdd.BddMod
-Imports SelnoViaBdd.SelnoViaColor
-Imports SelnoViaClass
-Imports SelnoViaClass.ClassificationSQL
+Imports GesFineBdd.BddMod
+Imports GesFineBdd.GesFineColor
+Imports GesFineClass
+Imports SelectClassification.ClassificationModule
 
 Imports System.IO.Path
 Imports System.Threading.Thread
@@ -687,4 +687,28 @@ Public Class F_ClassM
    End Sub
 
 #End Region 'Bubble info
+#Region "Controls handed to the plug-in host"
+    Public Function GetClassTree() As TreeView
+        Return TV_Class
+    End Function
+
+    ''' <summary>
+    ''' The panel has no update button of its own; its tool strip plays that part.
+    ''' </summary>
+    Public Function GetUpdateButton() As ToolStrip
+        Return Tool_Class
+    End Function
+
+    Public Function GetCheckLabel() As Label
+        Return L_Check
+    End Function
+
+    Public Function GetSplitContainer() As SplitContainer
+        Return Split_SelectClassification
+    End Function
+
+    Public Function GetHelpProvider() As HelpProvider
+        Return HelpProvider
+    End Function
+#End Region 'Controls handed to the plug-in host
 End Class

@@ -39,7 +39,7 @@ Public Class F_ClassS
             '
             ' Selectionne la page de base
             '
-            Run_SubStaticFromPlugin(Path.Combine(AppHost.Application.Info.DirectoryPath, SC_SELECTCLASSLABRARY), SC_CLASSNAME, "bn_change", New Object() {oRM.GetString(""), True})
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, SC_SELECTCLASSLABRARY), SC_CLASSNAME, "bn_change", New Object() {oRM.GetString(""), True})
 
             ' Recupere la classification recherchée
             oClassification = strClassificationSelected
@@ -200,7 +200,7 @@ Public Class F_ClassS
             '
             ' Selectionne la page de base
             '
-            Run_SubStaticFromPlugin(Path.Combine(AppHost.Application.Info.DirectoryPath, SC_SELECTCLASSLABRARY), SC_CLASSNAME, "bn_show", New Object() {True})
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, SC_SELECTCLASSLABRARY), SC_CLASSNAME, "bn_show", New Object() {True})
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, SC_MESSAGEBOXTITLE, MessageBoxButtons.OK, MessageBoxIcon.None)

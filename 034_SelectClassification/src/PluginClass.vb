@@ -258,9 +258,9 @@ Partial Public Class PluginClass
                 oF_Class.eClassificationType = oOpeningType
                 oF_Class.oHandleParent = oHandleParent
                 Select Case oF_Class.eClassificationType
-                    Case BddMod.ClassificationType.ClassificationType_Create, BddMod.ClassificationType.ClassificationType_Create_Group
+                    Case BddMod.ClassificationType.Classification, BddMod.ClassificationType.SubClassificationType
                         oF_Class.Add(Me.oF_ClassM, CType(Arg(0), TreeView))
-                    Case BddMod.ClassificationType.ClassificationType_Update, BddMod.ClassificationType.ClassificationType_Update_Group
+                    Case BddMod.ClassificationType.SubClassification, BddMod.ClassificationType.Classificationtype
                         oF_Class.Modify(Me.oF_ClassM, CType(Arg(0), TreeView))
                 End Select
             End If

@@ -31,7 +31,7 @@ Public Class HolderSelectForm
     Public Sub Add(ByVal oF_HMSelected As HolderSelectForm2)
         'CREER UN IDENTIFIANT
         Try
-            GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(PluginHost.ep.Info.DirectoryPath, StringTable.ao(414991319)), _
+            GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, StringTable.ao(414991319)), _
                                 StringTable.ao(414991329), StringTable.ao(414991345), _
                                 New Object() {GesFineBdd.oRM.GetString(StringTable.ao(414991246)), True})
             'RECUPERER L'OWNER HolderSelectForm2 DE L'IDENTIFIANT
@@ -72,12 +72,12 @@ Public Class HolderSelectForm
             'RECUPERER L'OWNER HolderSelectForm2 DE L'IDENTIFIANT
             OwnerForm = oF_HMSelected
             'VERIFIE SI IL Y A UN IDENTIFIANT DANS LA HolderSelectForm2
-            If OwnerForm.TV_Holder.SelectedNode Is Nothing Then
+            If OwnerForm.TV_H.SelectedNode Is Nothing Then
                 ' Modify with no selected holder returns without showing anything.
                 Exit Sub
             End If
             'FERMER LES PLUGINS APPELE PAR UN MENU "FERMER TOUT" POUR DEBLOCAGE
-            GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(PluginHost.ep.Info.DirectoryPath, StringTable.ao(414991319)), _
+            GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, StringTable.ao(414991319)), _
                                 StringTable.ao(414991329), StringTable.ao(414991345), _
                                 New Object() {GesFineBdd.oRM.GetString(StringTable.ao(414991246)), True})
             'AJOUTE LES EVENTS HANDLES
@@ -88,7 +88,7 @@ Public Class HolderSelectForm
             Set_FormatDataInForm(Me)
             ' The node Tag must be a Holder. Any other value makes the cast throw, and the catch
             ' reports it.
-            HolderSelected = CType(OwnerForm.TV_Holder.SelectedNode.Tag, GesFineBdd.BddMod.Holder)
+            HolderSelected = CType(OwnerForm.TV_H.SelectedNode.Tag, GesFineBdd.BddMod.Holder)
             ' The name is decrypted with a key built from Get_StringId and the holder's stored
             ' password ciphertext, so the name can only be read together with that exact password
             ' column value.
@@ -221,7 +221,7 @@ Public Class HolderSelectForm
             'AFFICHE L'AIDE DE LA HolderSelectForm
             Help.HelpNamespace = GesFineBdd.GetXml_KeyString(GesFineBdd.XmlDocReference, StringTable.ao(414990578), String.Empty)
             'APPEL DU PLUGIN A L'OUVERTURE
-            GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(PluginHost.ep.Info.DirectoryPath, StringTable.ao(414991319)), _
+            GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, StringTable.ao(414991319)), _
                                 StringTable.ao(414991329), StringTable.ao(414990478), _
                                 New Object() {True})
 
@@ -348,13 +348,13 @@ Public Class HolderSelectForm
             'VERIFIE SI LA ZONE IDENTIFIANT N'EST PAS VIDE
             If HolderTextBox.Text.Trim <> String.Empty Then
                 'FERMER LES PLUGINS APPELE PAR UN MENU "FERMER TOUT" POUR DEBLOCAGE
-                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(PluginHost.ep.Info.DirectoryPath, StringTable.ao(414991319)), _
+                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, StringTable.ao(414991319)), _
                                     StringTable.ao(414991329), StringTable.ao(414991345), _
                                     New Object() {GesFineBdd.oRM.GetString(StringTable.ao(414991246)), True})
                 'CONTROL SI C'EST MODIFICATION DE HOLDER ALORS RECUPERE LE PASSWORD ENCRYPT
                 If PasswordTextBox.Text = StringTable.ao(414991285) AndAlso eFormType = GesFineBdd.FormType.Modify Then
                     'RECUPERER LE PASSWORD ENCRYPTE DANS LA FORM TYPE MODIFICATION
-                    HolderCheckedSelected = CType(OwnerForm.TV_Holder.SelectedNode.Tag, GesFineBdd.BddMod.Holder)
+                    HolderCheckedSelected = CType(OwnerForm.TV_H.SelectedNode.Tag, GesFineBdd.BddMod.Holder)
                     ' The placeholder is still in place in Modify mode, so the stored password
                     ' ciphertext is reused unchanged and the password is not re-hashed.
                     stPassEncrypt = HolderCheckedSelected.stPassCrypted
@@ -381,7 +381,7 @@ Public Class HolderSelectForm
                     Case GesFineBdd.FormType.Modify
                         'MODIFIER L'IDENTIFIANT
                         'RECUPERE L'IDENTIFIANT TYPE DE LA LIGNE SELECTIONNEE
-                        HolderChecked = CType(OwnerForm.TV_Holder.SelectedNode.Tag, GesFineBdd.BddMod.Holder)
+                        HolderChecked = CType(OwnerForm.TV_H.SelectedNode.Tag, GesFineBdd.BddMod.Holder)
                         'UPDATE DES VALEUR DE LA LIGNE IDENTIFIANT
                         If ArchivedCheckBox.Checked = False Then
                             'UPDATE ONLY HOLDER
@@ -399,7 +399,7 @@ Public Class HolderSelectForm
                         End If
                         GesFineBdd.ExecuteSQLNonQuery(stSQL, GesFineBdd.oConnection, True, True, False, Nothing, String.Empty)
                         'CONTROL SI C'EST L'IDENTIFIANT PAR DEFAUT
-                        If OwnerForm.TV_Holder.SelectedNode.Checked Then
+                        If OwnerForm.TV_H.SelectedNode.Checked Then
                             HolderSetting.HolderDefaultCrypted = stHolderEncryt
                         End If
                         'MODIFIE LES PROPRIETES DES COMPTES
@@ -453,7 +453,7 @@ Public Class HolderSelectForm
                         'CREER LES LISTES BY HOLDER
                         '***************************
                         'VERIFIE SI MODE ARCHIVED
-                        BoolSuccess = CType(GesFineBdd.Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(PluginHost.ep.Info.DirectoryPath, StringTable.ao(414991980)), _
+                        BoolSuccess = CType(GesFineBdd.Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, StringTable.ao(414991980)), _
                                         StringTable.ao(414991994)), StringTable.ao(414991890), StringTable.ao(414991918), Nothing), Boolean)
                         'RECUPERE LES LISTES
                         GesFineBdd.Get_ThirdPartyList(BoolSuccess, HolderSetting.IdHolderDefault)
@@ -472,7 +472,7 @@ Public Class HolderSelectForm
                 'SELECTIONNE LE NOEUD AVANT LE RESET DE LA HolderSelectForm2
                 Dim SelectedNodeTemp As TreeNode
                 ' The node is saved because the plugin refresh rebuilds the tree.
-                SelectedNodeTemp = OwnerForm.TV_Holder.SelectedNode
+                SelectedNodeTemp = OwnerForm.TV_H.SelectedNode
                 'MET A JOUR LES TABLES DES PLUGINS
                 GesFineBdd.Update_PluginTables(StringTable.ao(414991258), False, GesFineBdd.BddMod.MultiOrSingleMode.Multi)
                 'UPDATE DE LA FORM HOLDER MAIN
@@ -481,7 +481,7 @@ Public Class HolderSelectForm
                 If Not SelectedNodeTemp Is Nothing Then
                     ' The node is looked up again by Name. If no node has that name any more, the
                     ' indexer returns Nothing and the selection is cleared.
-                    OwnerForm.TV_Holder.SelectedNode = OwnerForm.TV_Holder.Nodes(SelectedNodeTemp.Name)
+                    OwnerForm.TV_H.SelectedNode = OwnerForm.TV_H.Nodes(SelectedNodeTemp.Name)
                 End If
                 'CACHE LA FORM DURANT LE TRANSFERT DE DONNEES
                 stHolderInput = HolderTextBox.Text.Trim

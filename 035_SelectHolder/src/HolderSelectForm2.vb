@@ -1048,4 +1048,30 @@ Public Class HolderSelectForm2
 
 #End Region
 
+#Region " Controls handed to the plug-in host "
+   Public Function GetHolderTreeView() As TreeView
+      Return Me.TV_H
+   End Function
+
+   Public Function GetTitleLabel() As Label
+      Return Me.L_H
+   End Function
+
+   ''' <summary>
+   ''' The panel has no search box; the label of the active holder is the control sized beside the
+   ''' title.
+   ''' </summary>
+   Public Function GetSearchTextBox() As Label
+      Return Me.L_Check
+   End Function
+
+   Public Function GetHolderSplitContainer() As SplitContainer
+      Return Me.Split_SelectHolder
+   End Function
+
+   Public Function GetHelpProvider() As HelpProvider
+      Return Me.HelpProvider
+   End Function
+#End Region
+
 End Class

@@ -96,9 +96,9 @@ Public Class HolderSetting
     End Property
 
     ''' <summary>
-    ''' Has no initializer, so it starts at the enum's zero value.
+    ''' Starts at NoCheckClick, the idle state (the shared enum's zero value is another member).
     ''' </summary>
-    Private Shared _InCheck As CheckStatus
+    Private Shared _InCheck As CheckStatus = CheckStatus.NoCheckClick
     Public Shared Property eInCheck As CheckStatus
         Get
             Return _InCheck

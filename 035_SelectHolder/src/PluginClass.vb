@@ -205,9 +205,9 @@ Public Class PluginClass
             oHolder.eFormType = oOpeningType
             oHolder.oHandleParent = oHandleParent
             Select Case oHolder.eFormType
-                Case FormType.eAddForm
+                Case FormType.Add
                     oHolder.Add(c_Select_Holder)
-                Case FormType.eModifyForm
+                Case FormType.Modify
                     oHolder.Modify(c_Select_Holder)
             End Select
 
@@ -266,7 +266,7 @@ Public Class PluginClass
     End Function
 
 
-    Public Function ReturnIndexOfColumnsCollectionToApply() As Integer()
+    Public Function ReturnIndexOfColumnsCollectionToApply() As Integer() Implements PluginUIInterface.IPlugin.ReturnIndexOfColumnsCollectionToApply
         Return Nothing
     End Function
 

@@ -77,7 +77,7 @@ Public Class LoanForm
 			oF_LnM = oF_LnMSelected
 
 			' With no loan selected in the list, Modify does nothing and no dialog is shown.
-			If oF_LnM.GetLoanTreeView.SelectedNode IsNot Nothing Then
+			If oF_LnM.TV_Loan.SelectedNode IsNot Nothing Then
 				'activate plugin
 				Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, STR_SelectLoan), STR_SelectLoan, "PluginActivationForm", _
 				New Object() {oRM.GetString("STR_ActivatePlugin46"), True})
@@ -87,7 +87,7 @@ Public Class LoanForm
 				Set_Properties_ControlsSelectLoan(Me)
 
 				'Set the values
-				Dim Loan As Loan = oF_LnM.GetLoanTreeView.SelectedNode.Tag
+				Dim Loan As Loan = oF_LnM.TV_Loan.SelectedNode.Tag
 				' Name and notes are encrypted with a key built from the loan's holder id.
 				' Decrypting with any other holder id fails, so this must use Loan.iIdHolder.
 				Dim oEncryptLoan As New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(Loan.iIdHolder, Integer.MaxValue))
@@ -201,9 +201,9 @@ Public Class LoanForm
 			' eFormType must be set by the caller before Add or Modify. It decides the title, the
 			' duplicate-name reset and whether OK updates or inserts.
 			Select Case oF_Ln.eFormType
-				Case BddMod.FormType.Input
+				Case BddMod.FormType.Add
 					oF_Ln.Text = oRM.GetString("STR_F_LnAdd")
-				Case BddMod.FormType.Output
+				Case BddMod.FormType.Modify
 					oF_Ln.Text = oRM.GetString("STR_F_LnModify")
 			End Select
 			oF_Ln.LoanNameLabel.Text = oRM.GetString("STR_TB_Loan")
@@ -329,7 +329,7 @@ Public Class LoanForm
 				Dim dr As DataRow
 				Dim stQuery As String
 				Dim bNameInDb As Boolean
-				stQuery = "SELECT Ln.IdHolder,Ln.Name FROM Ln"
+				stQuery = "SELECT Ln.IdHolder,Ln.NameCrypted FROM Ln"
 				LoadTableBddInTableDts(STR_TbLn_Table, stQuery, oConnection, oDataSetMain, Nothing)
 				bNameInDb = False
 
@@ -338,7 +338,7 @@ Public Class LoanForm
 						' Each row is decrypted with its own holder's key, so duplicates are found
 						' across all holders and not only the current one.
 						Dim oEncrypt As New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(CInt(dr(STR_TbLn_IdHolder)), Integer.MaxValue))
-						If String.Compare(oEncrypt.DecryptData(dr(STR_TbLn_Name).ToString), LoanNameBox.Text.Trim, True) = 0 Then
+						If String.Compare(oEncrypt.DecryptData(dr(STR_TbLn_NameCrypted).ToString), LoanNameBox.Text.Trim, True) = 0 Then
 							bNameInDb = True
 							Exit For
 						End If
@@ -355,9 +355,9 @@ Public Class LoanForm
 					' On a duplicate, modify mode puts back the previous name and add mode clears
 					' the box. The OK button then refuses to save an empty name.
 					Select Case eFormType
-						Case BddMod.FormType.Output
+						Case BddMod.FormType.Modify
 							LoanNameBox.Text = stOldNameLoan
-						Case BddMod.FormType.Input
+						Case BddMod.FormType.Add
 							LoanNameBox.Text = String.Empty
 					End Select
 
@@ -444,13 +444,14 @@ Public Class LoanForm
 				oParam.Add(STR_TbLn_NotesCrypted, oNotesCrypted, DbType.String)
 
 				Select Case eFormType
-					Case BddMod.FormType.Output
+					Case BddMod.FormType.Modify
 						Dim oLoanSelected As Loan
 						' This relies on the tree selection being unchanged since Modify loaded
 						' it. The dialog is modal, so the list form cannot change it meanwhile.
-						oLoanSelected = oF_LnM.GetLoanTreeView.SelectedNode.Tag
+						oLoanSelected = oF_LnM.TV_Loan.SelectedNode.Tag
 
 						oParam.Add(STR_TbLn_IdLoan, oLoanSelected.iIdLoan, DbType.Int64)
+						oParam.Add(STR_TbLn_IdHolder, iIdHolder, DbType.Int64)
 						Dim stquery As String = "UPDATE Ln SET IdHolder=@IdHolder, NameCrypted=@NameCrypted, AnnualRate=@AnnualRate, " &
 							"nPer=@nPer, PV=@PV,MonthCharges=@MonthCharges, InitialCharges=@InitialCharges, KindInstalment=@KindInstalment, " &
 							"FirstMonth=@FirstMonth, RedemptionFrom=@RedemptionFrom, NotesCrypted=@NotesCrypted " &
@@ -480,19 +481,19 @@ Public Class LoanForm
 						' Tree nodes are keyed by IdLoan as a string. The node's text and Tag must
 						' be updated together, or the list would show a name that differs from the
 						' stored loan.
-						oF_LnM.GetLoanTreeView.Nodes.Item(oLoanSelected.iIdLoan.ToString).Text = LoanNameBox.Text.Trim
-						oF_LnM.GetLoanTreeView.Nodes.Item(oLoanSelected.iIdLoan.ToString).Tag = oLoanSelected
+						oF_LnM.TV_Loan.Nodes.Item(oLoanSelected.iIdLoan.ToString).Text = LoanNameBox.Text.Trim
+						oF_LnM.TV_Loan.Nodes.Item(oLoanSelected.iIdLoan.ToString).Tag = oLoanSelected
 						' Only a checked loan takes part in the plugin's computed data, so only
 						' then is a full refresh run. Otherwise the plugin form is only
 						' reactivated.
-						If oF_LnM.GetLoanTreeView.Nodes.Item(oLoanSelected.iIdLoan.ToString).Checked Then
+						If oF_LnM.TV_Loan.Nodes.Item(oLoanSelected.iIdLoan.ToString).Checked Then
 							Update_PluginData(RefreshType.BddCrypt, String.Empty)
 						Else
 							Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, STR_SelectLoan), STR_SelectLoan, "PluginActivationForm", _
 							New Object() {True})
 						End If
 
-					Case BddMod.FormType.Input
+					Case BddMod.FormType.Add
 						Dim oNameTableInDataset() As String = New String() {iIdHolder.ToString}
 						Dim oIdColumnInDataset() As String = New String() {STR_TbLn_IdHolder}
 						' The new loan's sequence number for its holder is the existing count plus
@@ -524,7 +525,7 @@ Public Class LoanForm
 						Dim StrQuery2 As String = "SELECT MAX(Ln.IdLoan) FROM Ln"
 						Dim oIdParentInDataset() As Integer = New Integer() {iIdHolder}
 
-						Dim iIdLoan As Integer = Get_IdMaxTableNoInDataset(StrQuery2, _
+						Dim iIdLoan As Integer = Get_IdMaxTableNoInDataset(STR_TbLn_IdLoan, _
 																	  oIdParentInDataset, New String() {STR_TbLn_IdHolder}, _
 						STR_TbLn_Table, oConnection, oDataSetMain)
 						' A non-positive id means the new row was not found. In that case no node
@@ -551,13 +552,13 @@ Public Class LoanForm
 
 							' The node is keyed by the new id, with image key "1". It is checked
 							' and coloured as selected so that it joins the computed data.
-							oF_LnM.GetLoanTreeView.Nodes.Add(oLnNew.iIdLoan.ToString, LoanNameBox.Text.Trim, "1")
-							oF_LnM.GetLoanTreeView.Nodes.Item(oLnNew.iIdLoan.ToString).Tag = oLnNew
-							oF_LnM.GetLoanTreeView.Nodes.Item(oLnNew.iIdLoan.ToString).Checked = True
-							oF_LnM.GetLoanTreeView.Nodes.Item(oLnNew.iIdLoan.ToString).ForeColor = GesFineColor.ColorTextSelect
+							oF_LnM.TV_Loan.Nodes.Add(oLnNew.iIdLoan.ToString, LoanNameBox.Text.Trim, "1")
+							oF_LnM.TV_Loan.Nodes.Item(oLnNew.iIdLoan.ToString).Tag = oLnNew
+							oF_LnM.TV_Loan.Nodes.Item(oLnNew.iIdLoan.ToString).Checked = True
+							oF_LnM.TV_Loan.Nodes.Item(oLnNew.iIdLoan.ToString).ForeColor = GesFineColor.ColorTextSelect
 
-							oF_LnM.GetLoanTreeView.SelectedNode = oF_LnM.GetLoanTreeView.Nodes.Item(oLnNew.iIdLoan.ToString)
-							oF_LnM.GetLoanTreeView.SelectedNode.EnsureVisible()
+							oF_LnM.TV_Loan.SelectedNode = oF_LnM.TV_Loan.Nodes.Item(oLnNew.iIdLoan.ToString)
+							oF_LnM.TV_Loan.SelectedNode.EnsureVisible()
 
 						End If
 						Update_PluginData(RefreshType.BddCrypt, String.Empty)

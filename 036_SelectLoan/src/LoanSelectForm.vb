@@ -181,7 +181,7 @@ Public Class LoanSelectForm
 
             ' Récupère le nombre max d'éléments
             Dim iCountLoan As Integer = Run_FunctionStaticFromPlugin( _
-                                Path.Combine(Path.Combine(AppHost.oPlug.Info.DirectoryPath, "SelectLoan"), "M_Config.vb"), "M_Config", "GetCountLoan", Nothing)
+                                Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, "SelectLoan"), "M_Config.vb"), "M_Config", "GetCountLoan", Nothing)
 
             Dim stSQL As String = String.Empty
 
@@ -334,11 +334,11 @@ Public Class LoanSelectForm
                 Run_After_Check(e)
 
                 ' Relance un thread temporisation
-                If eInCheck <> CheckStatus.Dbl Then
+                If LoanSetting.eInCheck <> CheckStatus.Dbl Then
                     ' A double-click sets Dbl before it toggles the box. In that case the delayed
                     ' refresh is not started, because the double-click handler refreshes itself.
-                    eInCheck = CheckStatus.Check
-                    SelectStartTempoThread(eInCheck)
+                    LoanSetting.eInCheck = CheckStatus.Check
+                    SelectStartTempoThread(LoanSetting.eInCheck)
                 End If
 
             End If
@@ -374,9 +374,9 @@ Public Class LoanSelectForm
         Try
             ' The box is toggled only when no other check is being handled. Either way the state
             ' returns to None at the end.
-            If eInCheck = CheckStatus.None Then
+            If LoanSetting.eInCheck = CheckStatus.None Then
                 ' Setting Checked raises AfterCheck at once, so Dbl must be set before the toggle.
-                eInCheck = CheckStatus.Dbl
+                LoanSetting.eInCheck = CheckStatus.Dbl
                 If e.Node.Checked Then
                     e.Node.Checked = False
                 Else
@@ -387,7 +387,7 @@ Public Class LoanSelectForm
                 ' refresh. This call does the single refresh for the double-click.
                 Update_PluginData(RefreshType.All, String.Empty)
             End If
-            eInCheck = CheckStatus.None
+            LoanSetting.eInCheck = CheckStatus.None
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, ModuleName, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -442,7 +442,7 @@ Public Class LoanSelectForm
             ' Unknown means Checked was set by code rather than by the user. Only user actions
             ' open the order transaction here and refresh the data at the end.
             If e.Action <> TreeViewAction.Unknown Then
-                Run_SubStaticFromPlugin(Path.Combine(AppHost.oPlug.Info.DirectoryPath, "SelectLoan"), "M_Order", "EnableTransaction", New Object() {oRM.GetString("RM_SelectLoan_Order_Transaction_Update"), True})
+                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectLoan"), "M_Order", "EnableTransaction", New Object() {oRM.GetString("RM_SelectLoan_Order_Transaction_Update"), True})
             End If
 
             Dim oNode As TreeNode = e.Node
@@ -452,7 +452,7 @@ Public Class LoanSelectForm
             If oNode.Checked Then
                 ' The clearing UPDATE below uses this value to reset only rows of this ID_Module.
                 Dim iCountLoan As Integer = Run_FunctionStaticFromPlugin( _
-                                Path.Combine(Path.Combine(AppHost.oPlug.Info.DirectoryPath, "SelectLoan"), "M_Config.vb"), "M_Config", "GetCountLoan", Nothing)
+                                Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, "SelectLoan"), "M_Config.vb"), "M_Config", "GetCountLoan", Nothing)
 
                 ' Décoche les autres prêts
                 Treeview_NoCheckAllExceptOne(TV_Loan, oNode, True, ColorTextSelect, bGlobalInProgress, 0)
@@ -574,7 +574,7 @@ Public Class LoanSelectForm
 
         Try
             Dim iCountLoan As Integer = Run_FunctionStaticFromPlugin( _
-                                                Path.Combine(Path.Combine(AppHost.oPlug.Info.DirectoryPath, "SelectLoan"), "M_Config.vb"), "M_Config", "GetCountLoan", Nothing)
+                                                Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, "SelectLoan"), "M_Config.vb"), "M_Config", "GetCountLoan", Nothing)
 
             ' A loan can be added only when iCountLoan is above zero. Zero or less shows the "no
             ' more" message.
@@ -611,7 +611,7 @@ Public Class LoanSelectForm
                 If oMsg.ShowDialog(String.Format(oRM.GetString("RM_SelectLoan_Delete_Loan"), TV_Loan.SelectedNode.Text.ToUpper), oRM.GetString("RM_SelectLoan_Information"), _
                    MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
-                    Run_SubStaticFromPlugin(Path.Combine(AppHost.oPlug.Info.DirectoryPath, "SelectLoan"), "M_Order", "EnableTransaction", New Object() {oRM.GetString("RM_SelectLoan_Order_Transaction_Update"), True})
+                    Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectLoan"), "M_Order", "EnableTransaction", New Object() {oRM.GetString("RM_SelectLoan_Order_Transaction_Update"), True})
 
                     ' ==============================================================
                     '                   SUPPRESSION DU PRET
@@ -650,7 +650,7 @@ Public Class LoanSelectForm
                         Update_PluginData(RefreshType.All, String.Empty)
                     Else
                         ' Actualise l'ordre
-                        Run_SubStaticFromPlugin(Path.Combine(AppHost.oPlug.Info.DirectoryPath, "SelectLoan"), "M_Order", "UpdateSortSelectLoan", New Object() {True})
+                        Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectLoan"), "M_Order", "UpdateSortSelectLoan", New Object() {True})
                     End If
 
                 End If

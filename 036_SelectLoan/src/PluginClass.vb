@@ -35,7 +35,7 @@ Public Class PluginClass
         frmLoanSelect.Presentation_F_LnM(frmLoanSelect)
 
         ' Falls back to an empty help namespace when the XML key is absent.
-        frmLoanSelect.GetHelpProvider().HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, "ftxtStandard_SelectLoan_3fa38e21-b016-4ae5-8076-5ea75b23154a", String.Empty)
+        frmLoanSelect.HelpProvider.HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, "ftxtStandard_SelectLoan_3fa38e21-b016-4ae5-8076-5ea75b23154a", String.Empty)
 
         ' A non-top-level form stays hidden until shown.
         frmLoanSelect.Show()
@@ -121,7 +121,7 @@ Public Class PluginClass
                     oItem = Nothing
                     ' Only top-level nodes are walked. Each Tag must hold a Loan, or the cast or
                     ' the id read throws.
-                    For Each oTreeNode In frmLoanSelect.GetLoanTreeView().Nodes
+                    For Each oTreeNode In frmLoanSelect.TV_Loan.Nodes
 
                         oItem = CType(oTreeNode.Tag, GesFineBdd.BddMod.Loan)
                         Dim bJoined As Boolean = GesFineBdd.BddMod.Ctrl_IfListsJoined(oItem.iIdLoan.ToString, tbstDisplayData(0), String.Empty)
@@ -169,7 +169,7 @@ Public Class PluginClass
         Dim oItem As GesFineBdd.BddMod.Loan
         If frmLoanSelect IsNot Nothing AndAlso frmLoanSelect.IsHandleCreated AndAlso Not frmLoanSelect.Disposing AndAlso Not frmLoanSelect.IsDisposed Then
             ' Throws if no node is selected or its Tag is not a Loan.
-            oItem = CType(frmLoanSelect.GetLoanTreeView().SelectedNode.Tag, GesFineBdd.BddMod.Loan)
+            oItem = CType(frmLoanSelect.TV_Loan.SelectedNode.Tag, GesFineBdd.BddMod.Loan)
             Return oItem
         End If
         Return Nothing
@@ -183,7 +183,7 @@ Public Class PluginClass
 
         If frmLoanSelect IsNot Nothing AndAlso frmLoanSelect.IsHandleCreated AndAlso Not frmLoanSelect.Disposing AndAlso Not frmLoanSelect.IsDisposed Then
 
-            oItem = CType(GesFineBdd.BddMod.Get_TagCheckedFromTreeview(frmLoanSelect.GetLoanTreeView()), GesFineBdd.BddMod.Loan)
+            oItem = CType(GesFineBdd.BddMod.Get_TagCheckedFromTreeview(frmLoanSelect.TV_Loan), GesFineBdd.BddMod.Loan)
 
             ' An id of zero or less counts as nothing checked. A checked id 12 yields
             ' "12#Checked". The tree must return a Loan here, never Nothing.
@@ -204,14 +204,14 @@ Public Class PluginClass
     Public Function ReturnAllItems() As Object Implements IPlugin.ReturnAllItems
         If frmLoanSelect IsNot Nothing AndAlso frmLoanSelect.IsHandleCreated AndAlso Not frmLoanSelect.Disposing AndAlso Not frmLoanSelect.IsDisposed Then
             ' Returns the tree's own node collection, so later tree changes show through it.
-            Return frmLoanSelect.GetLoanTreeView().Nodes
+            Return frmLoanSelect.TV_Loan.Nodes
         End If
         Return Nothing
     End Function
 
     Public Function ReturnControlOfItems() As Object Implements IPlugin.ReturnControlOfItems
         If frmLoanSelect IsNot Nothing AndAlso frmLoanSelect.IsHandleCreated AndAlso Not frmLoanSelect.Disposing AndAlso Not frmLoanSelect.IsDisposed Then
-            Return frmLoanSelect.GetLoanTreeView()
+            Return frmLoanSelect.TV_Loan
         End If
         Return Nothing
     End Function
@@ -307,13 +307,13 @@ Public Class PluginClass
             ' The hand cursor is set on both labels and the left panel together, and reset
             ' together.
             If bExistCursor Then
-                frmLoanSelect.GetLoanLabel().Cursor = Cursors.Hand
-                frmLoanSelect.GetCheckLabel().Cursor = Cursors.Hand
-                frmLoanSelect.GetSplitContainer().Panel1.Cursor = Cursors.Hand
+                frmLoanSelect.L_Ln.Cursor = Cursors.Hand
+                frmLoanSelect.L_Check.Cursor = Cursors.Hand
+                frmLoanSelect.Split_SelectLoan.Panel1.Cursor = Cursors.Hand
             Else
-                frmLoanSelect.GetLoanLabel().Cursor = Cursors.Default
-                frmLoanSelect.GetCheckLabel().Cursor = Cursors.Default
-                frmLoanSelect.GetSplitContainer().Panel1.Cursor = Cursors.Default
+                frmLoanSelect.L_Ln.Cursor = Cursors.Default
+                frmLoanSelect.L_Check.Cursor = Cursors.Default
+                frmLoanSelect.Split_SelectLoan.Panel1.Cursor = Cursors.Default
             End If
         End If
 
@@ -331,7 +331,7 @@ Public Class PluginClass
         If frmLoanSelect IsNot Nothing AndAlso frmLoanSelect.IsHandleCreated AndAlso Not frmLoanSelect.Disposing AndAlso Not frmLoanSelect.IsDisposed Then
             ' Sizes the check label to its text within the panel width left of the loan label. For
             ' example, a panel of 300 with the label 80 wide at X 10 leaves 210.
-            Call Set_SizeControlFromText(frmLoanSelect.GetCheckLabel(), frmLoanSelect.GetCheckLabel().Text, True, True, (frmLoanSelect.GetSplitContainer().Panel1.Width - frmLoanSelect.GetLoanLabel().Width) - frmLoanSelect.GetLoanLabel().Location.X)
+            Call Set_SizeControlFromText(frmLoanSelect.L_Check, frmLoanSelect.L_Check.Text, True, True, (frmLoanSelect.Split_SelectLoan.Panel1.Width - frmLoanSelect.L_Ln.Width) - frmLoanSelect.L_Ln.Location.X)
         End If
         ' Only the sizing side effect matters; the result is always Nothing.
         Return Nothing

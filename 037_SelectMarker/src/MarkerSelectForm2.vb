@@ -32,7 +32,7 @@ Public Class MarkerSelectForm2
     Public Sub Open(ByVal oTVMarkerSelected As TreeView, ByRef iIdMarkerReturn As Integer)
         Try
             ' Load_Plug runs before any setup of this form.
-            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(AppHost.oInitPlugin.Info.DirectoryPath, ParagraphText.dll), ClassName.mdlFonc, ProcName.Load_Plug, BddMod.oRM.GetString(MsgText.SearchMod), True)
+            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, ParagraphText.dll), ClassName.mdlFonc, ProcName.Load_Plug, New Object() {BddMod.oRM.GetString(MsgText.SearchMod), True})
             'assegno l'id iniziale
             iIdMarkerOpen = iIdMarkerReturn
             'carico gli eventi
@@ -170,7 +170,7 @@ Public Class MarkerSelectForm2
             'carico la lingua
             HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, RootsElement.Lang, String.Empty)
             'Carica la connessione al db
-            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(AppHost.oInitPlugin.Info.DirectoryPath, ParagraphText.dll), ClassName.mdlFonc, ProcName.Load_Conn, True)
+            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, ParagraphText.dll), ClassName.mdlFonc, ProcName.Load_Conn, New Object() {True})
         Catch ex As Exception
             'do message
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, MsgText.ErrGen, MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -146,7 +146,7 @@ Public Class SelectMarkerForm
         Try
             ' The instance number filters the relation rows by channel and is also part of the
             ' decryption key below.
-            iNumInstance = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(AppHost.oPlugin.Info.DirectoryPath, Dir_FunctionStatic), Name_DllFunctionStatic),
+            iNumInstance = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, Dir_FunctionStatic), Name_DllFunctionStatic),
                                                              "S_Get_NumInstance",
                                                              IdPluginSelect,
                                                              Nothing))
@@ -395,7 +395,7 @@ Public Class SelectMarkerForm
             ' Only checks made by the user call the static plug-in and refresh the data. Changes
             ' made from code only update the label and the tables.
             If e.Action <> TreeViewAction.Unknown Then
-                Run_SubStaticFromPlugin(Path.Combine(AppHost.oPlugin.Info.DirectoryPath, StringResolver.ao(-902362384)),
+                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, StringResolver.ao(-902362384)),
                                         StringResolver.ao(-902362426),
                                         StringResolver.ao(-902362410),
                                         New Object() {oRM.GetString(StringResolver.ao(-902362327)), True})
@@ -489,7 +489,7 @@ Public Class SelectMarkerForm
 
     Private Sub AllCheck_Marker()
         Try
-            Run_SubStaticFromPlugin(Path.Combine(AppHost.oPlugin.Info.DirectoryPath, StringResolver.ao(-902362384)),
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, StringResolver.ao(-902362384)),
                                     StringResolver.ao(-902362426),
                                     StringResolver.ao(-902362410),
                                     New Object() {oRM.GetString(StringResolver.ao(-902362327)), True})
@@ -505,7 +505,7 @@ Public Class SelectMarkerForm
 
     Private Sub NoCheck_Marker()
         Try
-            Run_SubStaticFromPlugin(Path.Combine(AppHost.oPlugin.Info.DirectoryPath, StringResolver.ao(-902362384)),
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, StringResolver.ao(-902362384)),
                                     StringResolver.ao(-902362426),
                                     StringResolver.ao(-902362410),
                                     New Object() {oRM.GetString(StringResolver.ao(-902362327)), True})

@@ -404,7 +404,7 @@ END_ApplyParameters:
 
     End Function
 
-    Public Function ReturnIndexOfColumnsCollectionToApply() As Integer()
+    Public Function ReturnIndexOfColumnsCollectionToApply() As Integer() Implements PluginUIInterface.IPlugin.ReturnIndexOfColumnsCollectionToApply
         Return Nothing
     End Function
 #End Region

@@ -72,7 +72,7 @@ Partial Public Class F_ToolGraph
             End If
         Catch ex As Exception
             ' Errors are reported with the message and stack trace rather than rethrown.
-            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, RM.GetOMsg(OMsg.MsgId.MsgSev2), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, stError, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -149,59 +149,59 @@ Partial Public Class F_ToolGraph
             For Each Item In oF_ToolGraph.Tool_Graph.Items
                 Select Case Item.Name
                     Case oF_ToolGraph.Btn_Graph_Text.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Text")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_text.ico")
                     Case oF_ToolGraph.Btn_Graph_Ellipse.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Ellipse")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_ellipse.ico")
                     Case oF_ToolGraph.Btn_Graph_Box.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Box")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_rectangle.ico")
                     Case oF_ToolGraph.Btn_Graph_ChannelTrend.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("ChannelTrend")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_channeltrend.ico")
                     Case oF_ToolGraph.Btn_Graph_ChannelRaff.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("ChannelRaff")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_channelraff.ico")
                     Case oF_ToolGraph.Btn_Graph_Arrow.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Arrow")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_arrow.ico")
                     Case oF_ToolGraph.Btn_Graph_LineO.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("LineOblique")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_lineo.ico")
                     Case oF_ToolGraph.Btn_Graph_LineH.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("LineHorizontal")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_lineh.ico")
                     Case oF_ToolGraph.Btn_Graph_LineV.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("LineVertical")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_linev.ico")
                     Case oF_ToolGraph.Btn_Graph_Move.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Move")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_graphmove.ico")
                     Case oF_ToolGraph.Btn_Graph_Modify.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Modify")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_graphmodify.ico")
                     Case oF_ToolGraph.Btn_Graph_Delete.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Erase")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_graphdelete.ico")
                     Case oF_ToolGraph.Btn_Graph_Font.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Font")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_font.ico")
                     Case oF_ToolGraph.Btn_Graph_RetH.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("RetH")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_reticuleh.ico")
                     Case oF_ToolGraph.Btn_Graph_RetV.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("RetV")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_reticulev.ico")
                     Case oF_ToolGraph.Btn_Graph_Color.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("Color")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_color.ico")
                     Case oF_ToolGraph.TSDDB_Graph_LineWidth.Name
-                        Item.Image = oIcon.ImageList_graphtool.Images("LineWidth")
+                        Item.Image = oIcon.ImageList_graphtool.Images("icon_linewidth.ico")
                     Case oF_ToolGraph.TSDDB_Graph_LineType.Name
                         ToolStripDDBI = CType(Item, ToolStripDropDownItem)
-                        ToolStripDDBI.DropDownItems(0).Image = oIcon.ImageList_graphtool.Images("TSMI_LineSolid")
+                        ToolStripDDBI.DropDownItems(0).Image = oIcon.ImageList_graphtool.Images("icon_linesolid.ico")
                         ' Each Tag holds the DashStyle that TSMI_Graph_LineType_Click maps back
                         ' through CInt.
                         ToolStripDDBI.DropDownItems(0).Tag = System.Drawing.Drawing2D.DashStyle.Solid
-                        ToolStripDDBI.DropDownItems(1).Image = oIcon.ImageList_graphtool.Images("TSMI_LineDash")
+                        ToolStripDDBI.DropDownItems(1).Image = oIcon.ImageList_graphtool.Images("icon_linedash.ico")
                         ToolStripDDBI.DropDownItems(1).Tag = System.Drawing.Drawing2D.DashStyle.Dash
-                        ToolStripDDBI.DropDownItems(2).Image = oIcon.ImageList_graphtool.Images("TSMI_LineDot")
+                        ToolStripDDBI.DropDownItems(2).Image = oIcon.ImageList_graphtool.Images("icon_linedot.ico")
                         ToolStripDDBI.DropDownItems(2).Tag = System.Drawing.Drawing2D.DashStyle.Dot
-                        ToolStripDDBI.DropDownItems(3).Image = oIcon.ImageList_graphtool.Images("TSMI_LineDashDot")
+                        ToolStripDDBI.DropDownItems(3).Image = oIcon.ImageList_graphtool.Images("icon_linedashdot.ico")
                         ToolStripDDBI.DropDownItems(3).Tag = System.Drawing.Drawing2D.DashStyle.DashDot
-                        ToolStripDDBI.DropDownItems(4).Image = oIcon.ImageList_graphtool.Images("TSMI_LineDashDotDot")
+                        ToolStripDDBI.DropDownItems(4).Image = oIcon.ImageList_graphtool.Images("icon_linedashdotdot.ico")
                         ToolStripDDBI.DropDownItems(4).Tag = System.Drawing.Drawing2D.DashStyle.DashDotDot
                 End Select
             Next
             ' This is in milliseconds, so tooltips on the graph stay up for 10 seconds.
             TooltipOnGraph.AutoPopDelay = 10000
             oGraphTools = New GraphTools
-            oGraphTools.oGraphObj = GraphObject.None
+            oGraphTools.oGraphObj = GraphObject.NoObject
             oGraphTools.oColor = ColorTextControl
             ' The drawing font is the main font enlarged by 4 points, so a 9 pt main font gives 13
             ' pt text on the chart.
@@ -265,34 +265,34 @@ Partial Public Class F_ToolGraph
             If oBtn.CheckState = CheckState.Checked Then
                 Select Case oBtn.Name
                     Case Me.Btn_Graph_LineV.Name
-                        oGraphTools.oGraphObj = GraphObject.LineVertical
+                        oGraphTools.oGraphObj = GraphObject.LineV
                     Case Me.Btn_Graph_LineH.Name
-                        oGraphTools.oGraphObj = GraphObject.LineHorizontal
+                        oGraphTools.oGraphObj = GraphObject.LineH
                     Case Me.Btn_Graph_LineO.Name
-                        oGraphTools.oGraphObj = GraphObject.LineOblique
+                        oGraphTools.oGraphObj = GraphObject.LineVH
                     Case Me.Btn_Graph_ChannelRaff.Name
-                        oGraphTools.oGraphObj = GraphObject.ChannelRaff
+                        oGraphTools.oGraphObj = GraphObject.RegChannelIn
                     Case Me.Btn_Graph_ChannelTrend.Name
-                        oGraphTools.oGraphObj = GraphObject.ChannelTrend
+                        oGraphTools.oGraphObj = GraphObject.RegChannelOut
                     Case Me.Btn_Graph_Arrow.Name
                         oGraphTools.oGraphObj = GraphObject.Arrow
                     Case Me.Btn_Graph_Box.Name
-                        oGraphTools.oGraphObj = GraphObject.Box
+                        oGraphTools.oGraphObj = GraphObject.Rectangle
                     Case Me.Btn_Graph_Ellipse.Name
                         oGraphTools.oGraphObj = GraphObject.Ellipse
                     Case Me.Btn_Graph_Text.Name
-                        oGraphTools.oGraphObj = GraphObject.Text
+                        oGraphTools.oGraphObj = GraphObject.GraphTextCaption
                     Case Me.Btn_Graph_Move.Name
-                        oGraphTools.oGraphObj = GraphObject.Move
+                        oGraphTools.oGraphObj = GraphObject.CursorMove
                     Case Me.Btn_Graph_Modify.Name
-                        oGraphTools.oGraphObj = GraphObject.Modify
+                        oGraphTools.oGraphObj = GraphObject.MouseObject
                     Case Me.Btn_Graph_Delete.Name
-                        oGraphTools.oGraphObj = GraphObject.Delete
+                        oGraphTools.oGraphObj = GraphObject.DeleteObject
                 End Select
             Else
                 ' Switching the active mode off drops any object being moved or built and shows
                 ' the reticule again.
-                oGraphTools.oGraphObj = GraphObject.None
+                oGraphTools.oGraphObj = GraphObject.NoObject
                 bDisplayGraphReticule = True
                 oGraphObjectInMove = Nothing
                 oGraphObjectInBuild = Nothing
@@ -301,7 +301,7 @@ Partial Public Class F_ToolGraph
             ' type, the change would be lost without this.
             Tool_Graph.Tag = oGraphTools
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, RM.GetOMsg(OMsg.MsgId.MsgSev2), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, stError, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -327,7 +327,7 @@ Partial Public Class F_ToolGraph
                 ToolStrip.Tag = oGraphTools
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, RM.GetOMsg(OMsg.MsgId.MsgSev2), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, stError, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -352,7 +352,7 @@ Partial Public Class F_ToolGraph
                 oBtn.BackColor = oGraphTools.oColor
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, RM.GetOMsg(OMsg.MsgId.MsgSev2), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, stError, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -374,7 +374,7 @@ Partial Public Class F_ToolGraph
             ' The drop-down button shows the current width as its text.
             ToolStripI.Text = oTSMI.Text
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, RM.GetOMsg(OMsg.MsgId.MsgSev2), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, stError, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -414,7 +414,7 @@ Partial Public Class F_ToolGraph
             ToolStripI.Image = oTSMI.Image
             ToolStripI.Text = sTemp
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, RM.GetOMsg(OMsg.MsgId.MsgSev2), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, stError, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -428,7 +428,7 @@ Partial Public Class F_ToolGraph
                 bGraphReticuleV = False
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, RM.GetOMsg(OMsg.MsgId.MsgSev2), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, stError, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -440,7 +440,7 @@ Partial Public Class F_ToolGraph
                 bGraphReticuleH = False
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, RM.GetOMsg(OMsg.MsgId.MsgSev2), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & vbNewLine & ex.StackTrace, stError, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 

@@ -1022,9 +1022,9 @@ Public Class ToolGraphEx
                                             'Form TradingSystem Load
                                             CType(Get_Plugin(stPluginTradingSystem, True), IPlugin).OpenForm1(FormType.TradingSystem, _
                                                                                    oGraph.ParentForm.Handle, _
-                                                                                    oSecurityStock, _
+                                                                                    New Object() {oSecurityStock, _
                                                                                     SItem.TradingSystem, _
-                                                                                   CInt(oGraphObjTag.stName.Replace(stGraphTSSupportActionGroupOpen, String.Empty)))
+                                                                                   CInt(oGraphObjTag.stName.Replace(stGraphTSSupportActionGroupOpen, String.Empty))})
 
                                             ' The click opened a form, so the zoom stays off.
                                             bEventAllow = False

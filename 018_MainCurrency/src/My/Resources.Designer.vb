@@ -1,0 +1,64 @@
+Option Strict On
+Option Explicit On
+
+Namespace My.Resources
+
+    '''<summary>
+    '''  A strongly-typed resource class, for looking up localized strings, etc.
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Private resourceCulture As Global.System.Globalization.CultureInfo
+
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("MainCurrency.Resources", GetType(Resources).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set
+                resourceCulture = value
+            End Set
+        End Property
+
+        Friend ReadOnly Property PT_Plugin() As String
+            Get
+                Return ResourceManager.GetString("PT_Plugin", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property DT_S_GraphBoard_Value() As String
+            Get
+                Return ResourceManager.GetString("DT_S_GraphBoard_Value", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property C_Currency_ColumnsFormName_IsCurrencyGraphMouseValue() As String
+            Get
+                Return ResourceManager.GetString("C_Currency_ColumnsFormName_IsCurrencyGraphMouseValue", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property C_Currency_ColumnsFormName_IsCurrencyGraphMouseStep() As String
+            Get
+                Return ResourceManager.GetString("C_Currency_ColumnsFormName_IsCurrencyGraphMouseStep", resourceCulture)
+            End Get
+        End Property
+    End Module
+End Namespace

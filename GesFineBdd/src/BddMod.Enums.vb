@@ -1,0 +1,511 @@
+' The enumerations shared by the parts. Each holds the member names that the parts' code uses;
+' a part that needs one more adds its member line here.
+Partial Public Module BddMod
+
+    Public Enum FormType
+        Add
+        Modify
+        Dialog
+        FormMain
+        Main
+        TypeForm_Code_SearchFolder
+        Instrument
+        Simulation_Checkbook
+        INSERT
+        UPDATE
+        Transaction
+        Debit
+        Credit
+        Normal
+        Ajout
+        Modification
+        edit
+        FormUpdate
+        FormTypeModify
+        FormTypeRegister
+        ModificationForm
+        CreationForm
+        Creation
+        Computation
+        New_Struct
+        Duplicate
+        BillBook_Town_Info
+        PeriodicM
+        Maturity
+        TC
+        TCP
+        bbs_e
+        frmSearch
+        TransactionAdd
+        DUPLICATION
+        MAIN_FORM_MODIFY
+        MAIN_FORM_CREATE
+        Modify_Copy
+        BillBook
+        eAddForm
+        eModifyForm
+        MainForm
+        ManageGeneral
+        [Single]
+        MultipleStep
+        AddCopy
+        GesFine
+        Copy
+        delete
+        F_S
+        AddModify
+        RequestAdd
+        ModifyName
+        Create
+        Copie
+        Input
+        Output
+        TradingSystem
+        ADD_NEW
+        MODIF
+        COPY_MODIF
+        oFormTrans
+        TCPeriodicModifAndCustomizeView
+        Transfer
+        Post_Modification
+        Display
+        DisplayTransfer
+        Retrospective
+        Forecast
+        Split
+        SplitTransaction
+        ModifyValue
+        ContentPanel
+        InitBP
+        Calc
+        Child
+        Address
+        Adding
+        Current
+        [New]
+        FTAdd
+        FTModify
+        eFormTypeLinkToPresenter
+        AddMulti
+        AddFromDropDown
+        InputForm
+        FormAdd
+        FormModify
+        iFormAddData
+        iFormModifyData
+        AddOn
+        Plugin
+        AddForm
+        ModForm
+    End Enum
+
+    Public Enum RefreshType
+        None
+        All
+        RefreshNull
+        RefreshDllAndDataTable
+        c_AllPlugin
+        Reset
+        Calc
+        Value
+        NoRefresh
+        Initialise
+        Refresh_AfterModification
+        Called_By_ForceDB
+        Called_By_RefreshButtonDB
+        Called_By_UserAction
+        UpdateAll
+        UpdateOnlyDisplay
+        SecurityList
+        NewLoad
+        GraphAndGrid
+        Info
+        LoadXml
+        csv
+        CurrentEquityFromXml
+        ComboAccount
+        PlugIn
+        UpdateMainAllControls
+        refresh_all
+        LOAD_GRAPH_NULL_WITHOUT_LIVE_DATA
+        Reinitialize
+        Header
+        FirstLoad
+        MustRefresh
+        CanRefresh
+        AllData
+        FollowedSecurity
+        Month
+        Security
+        eAll_Process
+        WithDataOnly
+        BddCrypt
+        UserFilterSelection
+        FreshAndSaveVersion1
+        Full_List
+        RefreshData
+        DisplayGridView
+        Add
+        UserDefined_Group
+        UserDefined_Market
+        BddTransactionChange
+        CodeYourSelf
+        PluginInfo
+        eRefreshAllData
+        FromDataBase
+        RefreshAll
+    End Enum
+
+    Public Enum LoginStatus
+        ' 0: no change of status (F_Login's progress reports); the state before any step.
+        ActionAnnuler
+        Success
+        Failed
+        Cancel
+        Account_AccessAuthorized
+        Account_AccessDenied
+        ChargementOk
+        ChargementERROR
+        Err
+        Refresh_Pic
+        FaultCritical
+        CancelFinalToCheck
+        LoginAskFileNotFound
+        ChangeDBRequested
+        LoginSuccess
+        LoginFailed
+    End Enum
+
+    Public Enum LoginType
+        First_Login
+        Connexion
+        SetDatabase
+        ResetPassword
+        LoginUser
+        Setting
+        Edit_Row
+        Delete_Row
+        RequestPasswordDBEncryption
+        RequestPasswordDBLogin
+        AskPluginDB
+        RequestPasswordUser
+        AskDataBaseFile
+        Deconnexion
+        SelectedPassword
+        ModifDeletePassword
+    End Enum
+
+    Public Enum MultiOrSingleMode
+        [Single]
+        Multi
+        MultiMode
+        SingleMode
+        MultiOrSingleMode_Single
+        MultiSecurity
+        eSingleMode
+        eMultiMode
+        Modify
+        UpSingle
+        eMulti
+    End Enum
+
+    Public Enum CheckStatus
+        None
+        InCheck
+        InTempo
+        Null
+        UIProgress
+        Treeview
+        InAfterCheck
+        NotInCheck
+        runStart
+        startWait
+        normalStop
+        DoubleClic
+        CheckClick
+        NoCheckClick
+        SelectAll
+        SelectOne
+        Inactive
+        eInCheckNodeMouse
+        eInCheckOuterControl
+        eIdle = None
+        Dbl
+        Check
+        NodeEvent
+        CheckEvent
+        Normal
+        Wait
+        Idle = None
+    End Enum
+
+    Public Enum ImportType
+        DB
+        Online
+        Standard
+        Addressco
+        EngineInstance
+        Transaction
+        ImportType_Lines
+        Currency
+        Security
+    End Enum
+
+    Public Enum UpdateType
+        None
+        Add
+        Update
+        Delete
+        Insert
+        Modify
+        Normal
+        Update_Order
+        Insert_Line
+        Update_Line
+        Delete_Order
+        First
+        Up
+        Down
+        Last
+        Save
+        UpdateCB
+        UpdateArchiveCH
+        AddCB
+        ModifyCB
+        DeleteCB
+        FirstCB
+        UpCB
+        DownCB
+        Cancel
+        iAdd
+        iDelete
+        txt_Update
+        txt_Add
+        txt_Delete
+        Added
+        Updated
+        Deleted
+        Import
+        Create
+        AddNew
+        CollectInsert
+        CollectModify
+        CollectDelete
+        Add_New
+    End Enum
+
+    Public Enum FormatType
+        Import
+        Export
+        GetData
+        Address
+        ImportTCSelect
+        Security
+        SecurityExport
+    End Enum
+
+    Public Enum WorkingDayType
+        Standard
+        BankOpen
+        TypeWorkingDay_Code_DayNegative
+        PreviousWorkingday
+        Auto
+    End Enum
+
+    Public Enum DLType
+        Update
+    End Enum
+
+    Public Enum PrintOrientation
+        Portrait
+        LandScape
+    End Enum
+
+    Public Enum PrintContent
+        Text
+        Duration
+    End Enum
+
+    Public Enum APaidType
+        Credit
+        Debit
+        Carte_debit
+        Carte_prepayee
+        AccruelType
+        ByPeriod
+        CTP_ByPeriod
+        PaidBlocked
+        PaidByPeriod
+        PaidManual
+        Payment
+        PeriodByPeriod
+        WithoutLinkAccount
+        ePaidByPeriod
+    End Enum
+
+    Public Enum ACtrlDateType
+        None
+        Less
+        Was
+        Present
+        Blocking
+        Warning
+        NoType
+        SelectDate
+        ValideType
+        WarningType
+        Date_Blocage_Historique
+        Date_Blocage_Saisie
+        Date_Blocage_Solde
+    End Enum
+
+    Public Enum AType
+        None
+        AccountHolder
+        Account
+        CardDeferred
+        CardImmediate
+        Boursorama
+        LCl
+        CheckBook
+        Cash
+        LifeInsurance
+        Loan
+        Asset
+        Linvest
+        Compte_courant
+        Carte_prepayee_aes
+        Carte_credit
+        Compte_rider_anniversaire
+        Carte_paiement
+        Compte_poche
+        PortfolioAccount
+        TotalPortfolioAccount
+        BankAccount1
+        BankAccount2
+        DynamicAccount
+        ReportingAccount
+        Bank
+        CapitalizeIncome
+        SecurityDebit
+        SecurityLoan
+        Security
+        Titre
+        AssuranceVie
+        PEA
+        CreditCard
+        Transit
+        Outside
+        Group
+        LineOfCredit
+        Distribution
+        Expense
+        Income
+        CreditRevolving
+        RetailCredit
+        JournalAccount
+        AccountCard
+        AccountCardForced
+        CreditLine
+        XC
+        LIVRET
+        CreditCardAccountType
+        CreditLineAccountType
+        Cumul
+        Fixed_Deposit
+        Maturity
+        CEL
+        CAT
+        cAccount_Holder
+        Transaction_Withdraw
+        Transaction_Credit
+        Savings
+        Fund
+        CashID
+        Credit
+        Liability
+        Debit
+        Saving
+        Wallet
+        Budget
+        Fonds
+        Dpm
+        Hors_driver
+        Future
+        User
+        Portfolio
+        Mandate
+        Benchmark
+        Model
+        Associate
+        Business
+        Couple
+        Joint
+        Particular
+        Insurance
+        CurrentSecurity
+        eCPT
+        eTITRE
+        Securities
+        Invest
+        Common
+        CTP
+        LPendingBudget
+        Normal
+        TypeFuture
+        TypeMargin
+        TypeSRD
+        TypeCFD
+        TypeTransfer
+    End Enum
+
+    Public Enum GraphType
+        HISTO
+        GraphCat
+        PerBR
+        SecurityTrend
+        CurrencyGraph
+        ModGain
+        Price
+        PopupWithPrice
+        PopupWithoutPrice
+        TotalNetWorth
+        PortfolioSecurities
+    End Enum
+
+    ''' <summary>The objects of the graph tool (040): drawing tools, editing tools, crosshair parts.</summary>
+    Public Enum GraphObject
+        NoObject
+        LineV
+        LineH
+        LineVH
+        RegChannelIn
+        RegChannelOut
+        Arrow
+        Rectangle
+        Ellipse
+        GraphTextCaption
+        CursorMove
+        MouseObject
+        DeleteObject
+        VR
+        HR
+        PEN
+        GraphReticuleXYCaption
+        Point
+        Line
+    End Enum
+
+    ''' <summary>The panes of a price graph (GraphPane.Tag); the graph tool reads the close-price pane.</summary>
+    Public Enum PGraphPrice
+        NoObject = 0
+        ClosePrice = 1
+    End Enum
+
+    ''' <summary>The layout of the crosshair caption: on the close-price pane or on another one.</summary>
+    Public Enum PGraphReticule
+        Close
+        Volume
+    End Enum
+
+End Module

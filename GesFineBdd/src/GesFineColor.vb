@@ -1,0 +1,66 @@
+' The colours of GesFine, one field a use; F_Color lets the user change them (kept in the colour file).
+Public Module GesFineColor
+
+    Public ColorBack As Color = Color.White
+    Public ColorBackAccount As Color = Color.FromArgb(230, 240, 255)
+    Public ColorBackAlert As Color = Color.FromArgb(255, 230, 230)
+    Public ColorBackAlterRow As Color = Color.FromArgb(245, 245, 245)
+    Public ColorBackBookmark As Color = Color.FromArgb(255, 250, 230)
+    Public ColorBackCategory As Color = Color.FromArgb(235, 250, 235)
+    Public ColorBackClassification As Color = Color.FromArgb(245, 235, 250)
+    Public ColorBackCurrency As Color = Color.FromArgb(235, 250, 250)
+    Public ColorBackDark As Color = Color.FromArgb(60, 70, 90)
+    Public ColorBackEventNote As Color = Color.FromArgb(255, 245, 230)
+    Public ColorBackFlash As Color = Color.FromArgb(255, 255, 180)
+    Public ColorBackHolder As Color = Color.FromArgb(240, 240, 255)
+    Public ColorBackLoan As Color = Color.FromArgb(250, 240, 235)
+    Public ColorBackMarker As Color = Color.FromArgb(250, 235, 245)
+    Public ColorBackReadOnly2 As Color = Color.FromArgb(240, 240, 240)
+    Public ColorBackReadOnly3 As Color = Color.FromArgb(230, 230, 230)
+    Public ColorBackReadOnly4 As Color = Color.FromArgb(220, 220, 220)
+    Public ColorBackRowReadOnly As Color = Color.FromArgb(240, 240, 240)
+    Public ColorBackRowWrite As Color = Color.White
+    Public ColorBackSecurity As Color = Color.FromArgb(240, 250, 240)
+    Public ColorBackThirdParty As Color = Color.FromArgb(245, 245, 235)
+    Public ColorGraphAxis As Color = Color.Gray
+    Public ColorGraphBack As Color = Color.White
+    Public ColorGraphBackChart As Color = Color.White
+    Public ColorGraphBarBalance1 As Color = Color.FromArgb(120, 160, 220)
+    Public ColorGraphBarBalance2 As Color = Color.FromArgb(60, 100, 180)
+    Public ColorGraphBarCredit1 As Color = Color.FromArgb(140, 210, 140)
+    Public ColorGraphBarCredit2 As Color = Color.FromArgb(40, 150, 40)
+    Public ColorGraphBarDebit1 As Color = Color.FromArgb(240, 150, 150)
+    Public ColorGraphBarDebit2 As Color = Color.FromArgb(200, 40, 40)
+    Public ColorGraphGrid As Color = Color.LightGray
+    Public ColorGraphIndicator1 As Color = Color.Blue
+    Public ColorGraphIndicator2 As Color = Color.Orange
+    Public ColorGraphIndicator3 As Color = Color.Green
+    Public ColorGraphIndicator4 As Color = Color.Purple
+    Public ColorGraphIndicator5 As Color = Color.Brown
+    Public ColorGraphIndicator6 As Color = Color.Teal
+    Public ColorGraphIndicatorMain As Color = Color.Black
+    Public ColorGraphIndicatorSignal As Color = Color.Red
+    Public ColorGraphLineSelect As Color = Color.Red
+    Public ColorGraphLineValue As Color = Color.Blue
+    Public ColorGraphReticule As Color = Color.DarkGray
+    Public ColorGraphText As Color = Color.Black
+    Public ColorGraphTextReticule As Color = Color.Black
+    Public ColorLink As Color = Color.FromArgb(0, 70, 160)
+    Public ColorLinkActive As Color = Color.Red
+    Public ColorLinkVisited As Color = Color.FromArgb(90, 50, 140)
+    Public ColorMarkerDefault As Color = Color.Orange
+    Public ColorText As Color = Color.Black
+    Public ColorTextAlert As Color = Color.Red
+    Public ColorTextControl As Color = Color.FromArgb(64, 64, 64)
+    Public ColorTextCredit As Color = Color.FromArgb(0, 128, 0)
+    Public ColorTextDebit As Color = Color.FromArgb(192, 0, 0)
+    Public ColorTextSelect As Color = Color.FromArgb(0, 70, 160)
+    Public ColorTextTitle As Color = Color.FromArgb(30, 50, 90)
+    Public ColorTextTitleSelect As Color = Color.FromArgb(0, 70, 160)
+    Public ColorTextValue As Color = Color.Black
+    Public ColorTextValueDark As Color = Color.White
+    Public ColorTextZero As Color = Color.Gray
+    Public ColorGrid As Color = Color.LightGray
+    Public ColorGroup As Color = Color.FromArgb(30, 50, 90)
+
+End Module
