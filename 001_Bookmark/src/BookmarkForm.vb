@@ -159,7 +159,7 @@ Public Class BookmarkForm
             Dim st_bookmark As BddMod.Bookmark
 
             'Load of data
-            i_holder = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_BOOKMARK), CLASS_HOLDER), NMSPC_PLUG_BOOKMARK, CLASS_HOLDER_GETSELECTED))
+            i_holder = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_BOOKMARK), CLASS_HOLDER), NMSPC_PLUG_BOOKMARK, CLASS_HOLDER_GETSELECTED))
 
             Dim stSQLCmd As String = ""
             stSQLCmd = "SELECT * FROM " & TB_BOOKMARKS & " LEFT JOIN " & TB_PLUGINMAIN & " ON " & TB_BOOKMARKS & "." & PLGNM_KEY & " = " & TB_PLUGINMAIN & "." & PLGNM_KEY & SQL_JOIN_LASTSELECTED & GetXml_KeyInteger(XmlDocReference, XML_LASTSELECTED_ID, String.Empty) & _
@@ -176,7 +176,7 @@ Public Class BookmarkForm
             ' This stays Nothing when no row matches the last-selected id, and then no node is
             ' scrolled into view.
             Dim o_lastbookmarkexpanded As TreeNode = Nothing
-            s_keyplugin = Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_BOOKMARK, CLASS_AVAILABLEFUNC_KEYOF_PMN).ToString
+            s_keyplugin = Get_PluginMainSelected()
             Dim s_lastkeyplugin As String = ""
             Dim s_valueSeal As EncryptData
             ' The seal is built from the selected holder id, so each holder's notes are decrypted
@@ -447,9 +447,9 @@ Public Class BookmarkForm
         Try
             'Hide Bookmark
             SetXml_KeyValue(XML_BMP_VALUE, False, PRGM)
-            Dim o_ToolStripMenu As ToolStripMenuItem = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_BTN_BOOKMARK), ToolStripMenuItem)
+            Dim o_ToolStripMenu As ToolStripMenuItem = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_BTN_BOOKMARK), ToolStripMenuItem)
             o_ToolStripMenu.Image = Nothing
-            Dim o_mainTableLayout As TableLayoutPanel = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MAIN), TableLayoutPanel)
+            Dim o_mainTableLayout As TableLayoutPanel = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MAIN), TableLayoutPanel)
             o_mainTableLayout.RowStyles(0).Height = 0
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, PRGM, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -468,12 +468,12 @@ Public Class BookmarkForm
             Dim b_found As Boolean
 
             'Check default holder or selected holder
-            i_holder = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_BOOKMARK), CLASS_HOLDER), NMSPC_PLUG_BOOKMARK, CLASS_HOLDER_GETSELECTED))
+            i_holder = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_BOOKMARK), CLASS_HOLDER), NMSPC_PLUG_BOOKMARK, CLASS_HOLDER_GETSELECTED))
             ' Bookmarks belong to a holder. With no holder selected (0 or less), nothing is added
             ' and the user is asked to pick one.
             If i_holder > 0 Then
                 'Get key text of the selected plugin
-                s_keyplugin = Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_BOOKMARK, CLASS_AVAILABLEFUNC_KEYOF_PMN).ToString
+                s_keyplugin = Get_PluginMainSelected()
 
                 ' The default holder section takes no bookmarks. When it is the current section,
                 ' the add does nothing and shows no message.
@@ -507,7 +507,7 @@ Public Class BookmarkForm
                         ' row is updated in place, and its node must already exist under the
                         ' plugin key.
                         If st_bookmark.iIdBookmark > 0 Then
-                            s_TSQLCmd = SQL_UPDATE & TB_BOOKMARKS & SQL_SET & BK_TEXT & SQL_EQUAL & s_parameters & SQL_COMMA & BK_NOTESCRYPTED & SQL_EQUAL & s_notescrypted & SQL_WHERE & BK_ID & SQL_EQUAL & st_bookmark.iIdBookmark & SQL_SEMICOLON
+                            s_TSQLCmd = SQL_UPDATE & TB_BOOKMARKS & SQL_SET & BK_PARAMETERS & SQL_EQUAL & s_parameters & SQL_COMMA & BK_NOTESCRYPTED & SQL_EQUAL & s_notescrypted & SQL_WHERE & BK_ID & SQL_EQUAL & st_bookmark.iIdBookmark & SQL_SEMICOLON
                             ExecuteSQLNonQuery(s_TSQLCmd, oConnection)
                             TV_B.Nodes(st_bookmark.stKeyPlugin).Nodes(st_bookmark.iIdBookmark.ToString).Tag = st_bookmark
                             TV_B.Nodes(st_bookmark.stKeyPlugin).Nodes(st_bookmark.iIdBookmark.ToString).ForeColor = GesFineColor.ColorLinkVisited
@@ -635,7 +635,7 @@ Public Class BookmarkForm
                     If oMsg.ShowDialog(String.Format(oRM.GetString(MSG_CONFIRM_DELETE_OF), TV_B.SelectedNode.Text.ToUpper), oRM.GetString(PRGM), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                         ' The loading message is shown before the delete and the notes view is
                         ' shown again after it, in that order.
-                        Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MODIFYVALUENOTES, oRM.GetString(MESSAGE_LOADING_2), True)
+                        Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MODIFYVALUENOTES, oRM.GetString(MESSAGE_LOADING_2), True)
 
                         Dim st_bookmark As BddMod.Bookmark = CType(TV_B.SelectedNode.Tag, BddMod.Bookmark)
 
@@ -651,7 +651,7 @@ Public Class BookmarkForm
                             TV_B.Nodes.Remove(TV_B.Nodes(st_bookmark.stKeyPlugin))
                         End If
 
-                        Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_SHOWHIDE_NOTES, True)
+                        Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_SHOWHIDE_NOTES, True)
                     End If
                 Else
                     oMsg.ShowDialog(String.Format(oRM.GetString(MSG_EXPLAIN_SELECT_BOOKMARK), TV_B.SelectedNode.Text.ToUpper), oRM.GetString(PRGM), MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -669,13 +669,13 @@ Public Class BookmarkForm
         Try
             TV_B.HideSelection = False
             If TV_B.SelectedNode IsNot Nothing Then
-                Dim i_holder As Integer = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_BOOKMARK), CLASS_HOLDER), NMSPC_PLUG_BOOKMARK, CLASS_HOLDER_GETSELECTED))
+                Dim i_holder As Integer = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_BOOKMARK), CLASS_HOLDER), NMSPC_PLUG_BOOKMARK, CLASS_HOLDER_GETSELECTED))
                 Dim st_bookmark As BddMod.Bookmark = CType(TV_B.SelectedNode.Tag, BddMod.Bookmark)
                 If i_holder > 0 Then
                     ' Group headers (id 0 and not the default key) cannot become the default. The
                     ' same test enables the menu item in Event_Opening_F_BM.
                     If st_bookmark.iIdBookmark > 0 OrElse st_bookmark.stKeyPlugin = PLGNMDFRNM Then
-                        Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MODIFYVALUENOTES, oRM.GetString(MESSAGE_LOADING_2), True)
+                        Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MODIFYVALUENOTES, oRM.GetString(MESSAGE_LOADING_2), True)
                         Dim s_idbookmark As String, s_text As String
                         If st_bookmark.iIdBookmark > 0 Then
                             s_idbookmark = st_bookmark.iIdBookmark.ToString
@@ -690,7 +690,7 @@ Public Class BookmarkForm
                         Dim s_TSQLCmd As String = SQL_UPDATE & TB_PARAMETERS & SQL_SET & PARAM_VALUE & SQL_EQUAL & s_idbookmark & SQL_WHERE & PARAM_ID & SQL_EQUAL & i_holder & SQL_SEMICOLON
                         ExecuteSQLNonQuery(s_TSQLCmd, oConnection)
                         oMsg.ShowDialog(String.Format(oRM.GetString(MSG_PARAMETER_DEFAULT_BOOKMARK_ASSOCIATED), s_text.ToUpper), oRM.GetString(PRGM), MessageBoxButtons.OK, MessageBoxIcon.Information)
-                        Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_SHOWHIDE_NOTES, True)
+                        Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_SHOWHIDE_NOTES, True)
                     End If
                 End If
             End If
@@ -789,8 +789,8 @@ Public Class BookmarkForm
         Try
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 'Modify the size of the panel and add ghost splitter
-                Dim o_mainTableLayout As TableLayoutPanel = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MAIN), TableLayoutPanel)
-                Dim o_MainSplit As SplitContainer = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_SPLIT), SplitContainer)
+                Dim o_mainTableLayout As TableLayoutPanel = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MAIN), TableLayoutPanel)
+                Dim o_MainSplit As SplitContainer = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_SPLIT), SplitContainer)
                 i_oldY = e.Location.Y
                 ' While dragging, the separator's top is the row height minus 7, and mouse-up adds
                 ' the 7 back. A 200 px row puts the bar at 193; a bar dropped at 250 gives a 257
@@ -831,7 +831,7 @@ Public Class BookmarkForm
                 ' current top plus the drift from the press offset. Pressed 2 px down and now at 7
                 ' px down, the bar moves by 5 px.
                 Dim i_y As Integer = CInt(i_oldheight + e.Y - i_oldY)
-                Dim o_mainTableLayout As TableLayoutPanel = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MAIN), TableLayoutPanel)
+                Dim o_mainTableLayout As TableLayoutPanel = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MAIN), TableLayoutPanel)
                 ' A move outside this band is ignored and the bar stays at its last accepted
                 ' place. With a scale of 20, four rows and a 600 px table, the top must stay
                 ' between 61 and 499.
@@ -849,7 +849,7 @@ Public Class BookmarkForm
         Try
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 'Modify the size of the panel to 7 more
-                Dim o_mainTableLayout As TableLayoutPanel = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MAIN), TableLayoutPanel)
+                Dim o_mainTableLayout As TableLayoutPanel = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, DIR_PLUGIN_GENERALVARIABLES), NMSPC_PLUG_GENERALVARIABLES, FC_GENERALVARIABLES_MAIN), TableLayoutPanel)
                 o_mainTableLayout.RowStyles(0).Height = CInt(i_oldheight + 7)
                 Split_Bookmark.Panel2.Controls.Add(PB_BSeparator)
                 PB_BSeparator.Dock = DockStyle.Bottom

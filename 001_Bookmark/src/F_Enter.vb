@@ -91,9 +91,9 @@ Public Class F_Enter
             ' eFormType must be set before Add or Modify. Any other value leaves the title
             ' unchanged.
             Select Case Me.eFormType 'Libellés
-                Case FormType.INSERT
+                Case FormType.Add
                     sender.Text = BddMod.oRM.GetString("Enter_INSERT")
-                Case FormType.UPDATE
+                Case FormType.Modify
                     sender.Text = BddMod.oRM.GetString("Enter_UPDATE")
             End Select
 
@@ -163,14 +163,14 @@ Public Class F_Enter
     Private Sub ButtonOK_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             Select Case Me.eFormType
-                Case FormType.INSERT
+                Case FormType.Add
                     strBookMarkSelected.stText = CB_Combo.Text.Trim
                     CB_Combo.Text = strBookMarkSelected.stText
                     ' In INSERT mode, text typed in the combo that matches no list item leaves
                     ' SelectedValue at Nothing, and CInt(Nothing) gives 0, so the bookmark goes
                     ' back with id 0.
                     strBookMarkSelected.iIdBookmark = CInt(CB_Combo.SelectedValue)
-                Case FormType.UPDATE
+                Case FormType.Modify
                     strBookMarkSelected.stText = TB_Enter.Text.Trim
             End Select
 
@@ -207,7 +207,7 @@ Public Class F_Enter
             ' Selection changes made while bGlobalInProgress is set, or in UPDATE mode, do not
             ' reload the bookmark or its notes.
             If BookmarkVariable.bGlobalInProgress = False _
-            AndAlso Me.eFormType = FormType.INSERT _
+            AndAlso Me.eFormType = FormType.Add _
             AndAlso oTVBookmarkSelected.Nodes(strBookMarkSelected.stKeyPlugin) IsNot Nothing Then
                 If oTVBookmarkSelected.Nodes(strBookMarkSelected.stKeyPlugin).Nodes(CInt(CB_Combo.SelectedValue).ToString) IsNot Nothing Then
                     ' Picking an existing entry replaces the whole bookmark with the one stored in

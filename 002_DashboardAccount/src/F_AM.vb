@@ -363,8 +363,9 @@ Public Class F_AM
                     Dim iIdCurrentGainCat As Integer = CInt(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginCurrency), PluginCurrencyGain_DLL), PluginUIInterface_class, "Get_CurrentGainIdCat", Nothing))
                     Dim CurrRef As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginParameters), PluginUIInterface_class, "Get_CurrencyRefIso", Nothing).ToString
 
-                    Dim QuerySelect As String = QuerySelectAccount & 2 & QuerySelectColumns & 3 & QueryDefValueLong & iIdUser & QueryAndAccount & iIdCurrencyRef & QueryAndAlert & QueryAndClose & " = " & Get_BoolToSQL(True) & " AND " & KeyLastDate & " = " & FormatDate_DateToBdd(Date.Today) & QueryOrderCase & 2 & QueryOrderWhen & FormatDate_DateToBdd(Date.Today) & QueryOrderThen & 2 & QueryOrderEnd
-                    LoadTableBddInTableDts(TlAccount, QuerySelect, oConnection, oDataSetMain, Nothing)
+                    Dim oParameters As New GesFineBdd.ParametersSQL
+                    oParameters.Add("@DateEnd", FormatDate_DateToBdd(Date.Today.AddDays(1)))
+                    LoadTableBddInTableDts(TlAccount, QuerySelectAccount, oConnection, oDataSetMain, oParameters)
                     Dim aCol_Account() As DataColumn = {oDataSetMain.Tables(TlAccount).Columns(KeyIdAccount)}
                     oDataSetMain.Tables(TlAccount).PrimaryKey = aCol_Account
 
@@ -549,7 +550,7 @@ Public Class F_AM
 
                 ' The colour pass runs only when the grandparent is a FlowLayoutPanel.
                 If TypeOf Me.Parent.Parent Is FlowLayoutPanel Then
-                    Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginParameters), DashboardParameters, ColorBackApplyRecursif, New Object() {CType(Me.Parent.Parent, FlowLayoutPanel)})
+                    Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, FC_DASHBOARD_AJUSTSIZE, New Object() {CType(Me.Parent.Parent, FlowLayoutPanel)})
                 End If
             End If
         Catch ex As Exception

@@ -142,7 +142,7 @@ Public Class F_CatM
             ' Skipped while the application is loading, or while code is setting the combo
             ' selections itself under bGlobalInProgress.
             If bLoadingGesFine = False AndAlso bGlobalInProgress = False Then
-                Dim iIdHolderDefault As Integer = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(Get_Plugin.Info.DirectoryPath, "Category"), "F_CatMPlugin"), "F_CatMPlugin", "Get_IdHolderDefault", Nothing)
+                Dim iIdHolderDefault As Integer = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, HOLDER_DLL), HOLDER_CLASS, HOLDER_SELECTED, Nothing)
                 Dim iIdAccountDefault As Integer = 0
                 ' Index 0 is the empty entry, index 1 is the current holder and accounts start at
                 ' 2. The value stored is -1 for the holder, the account id for an account, and 0
@@ -253,7 +253,7 @@ Public Class F_CatM
     Private Sub Get_CategoryGraphWithoutParameters(ByVal sender As Object, ByVal e As EventArgs)
         Try
             If bLoadingGesFine = False AndAlso bGlobalInProgress = False Then
-                Dim iIdHolderDefault As Integer = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(Get_Plugin.Info.DirectoryPath, "Category"), "F_CatMPlugin"), "F_CatMPlugin", "Get_IdHolderDefault", Nothing)
+                Dim iIdHolderDefault As Integer = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, HOLDER_DLL), HOLDER_CLASS, HOLDER_SELECTED, Nothing)
                 Get_CategoryGraph(iIdHolderDefault, Get_IdAccountFromRegistry(iIdHolderDefault))
             End If
         Catch ex As Exception
@@ -304,7 +304,7 @@ Public Class F_CatM
                 'account holder and load graph
                 Me.TSC_AccountCat.Items.Clear()
                 Dim iIndex As Integer = -1
-                Dim iIdHolderDefault As Integer = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(Get_Plugin.Info.DirectoryPath, "Category"), "F_CatMPlugin"), "F_CatMPlugin", "Get_IdHolderDefault", Nothing)
+                Dim iIdHolderDefault As Integer = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, HOLDER_DLL), HOLDER_CLASS, HOLDER_SELECTED, Nothing)
                 Dim iIdAccountDefault As Integer = Get_IdAccountFromRegistry(iIdHolderDefault)
                 ' Accounts start at index 2, after the empty entry and the current-holder entry.
                 Dim I As Integer = 2
@@ -636,9 +636,9 @@ Public Class F_CatM
                     ' Only when hosted in a dashboard FlowLayoutPanel is the container asked to
                     ' re-lay its widgets for the new height.
                     Run_SubStaticFromPlugin( _
-                         System.IO.Path.Combine(Get_Plugin.Info.DirectoryPath, "Dashboard") _
-                        , "F_DashboardPlugin" _
-                        , "Set_HeightWidget" _
+                         System.IO.Path.Combine(oPlugin.Info.DirectoryPath, GFExeName) _
+                        , GFForPluginClass _
+                        , FC_DASHBOARD_AJUSTSIZE _
                         , New Object() {CType(Me.Parent.Parent, System.Windows.Forms.FlowLayoutPanel)})
                 End If
             End If

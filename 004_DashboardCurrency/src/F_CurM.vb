@@ -475,7 +475,7 @@ Public Class F_CurM
                                     Dim dPercent As Decimal = (dValueRef / dValueOther) - (dValueRefGap / dValueOtherGap)
 
                                     'Ajoute la Devise etrangère dans la table virtuelle
-                                    oDataSetMain.Tables(_cTableCurrencyVirtual).Rows.Add(New Object() {sSymbolRef & cKeySlash & sSymbolOther, dDateFilterMaxPeriod.ToShortDateString, FormatNumber_DigitDisplay(dValueRef / dValueOther, NbDecimalDigitSignificant(dValueRef / dValueOther, GetXml_KeyInteger(XmlDocReference, _cKeyValue, String.Empty))), Math.Round((dPercent * 100) / (dValueRefGap / dValueOtherGap), 2).ToString("+#;-#;#")})
+                                    oDataSetMain.Tables(_cTableCurrencyVirtual).Rows.Add(New Object() {sSymbolRef & cKeySlash & sSymbolOther, dDateFilterMaxPeriod.ToShortDateString, FormatNumber_DigitDisplay(dValueRef / dValueOther, NbDecimalDigitSignificant(dValueRef / dValueOther, GetXml_KeyInteger(XmlDocReference, _cKeyValue, String.Empty))), Math.Round((dPercent * 100) / (dValueRefGap / dValueOtherGap), 2).ToString("+0;-0;0")})
 
                                     iItemIndex += 1
 
@@ -529,7 +529,7 @@ Public Class F_CurM
 
                 'Le Listview doit être rafraichi s'il se trouve dans FlowLayoutPanel
                 If TypeOf (Me.Parent.Parent) Is FlowLayoutPanel Then
-                    Run_SubStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, sAssembly_Currency), cModule_Dashboard, cProc_DashFlPn, New Object() {CType(Me.Parent.Parent, FlowLayoutPanel)})
+                    Run_SubStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, GFExeName), GFForPluginClass, FC_DASHBOARD_AJUSTSIZE, New Object() {CType(Me.Parent.Parent, FlowLayoutPanel)})
                 End If
 
             End If

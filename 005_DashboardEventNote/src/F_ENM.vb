@@ -657,7 +657,7 @@ Public Class F_ENM
                     Dim stSQLReferenceOnly As String
                     stSQLReferenceOnly = String.Empty
                     If CInt(oDTR.Item("Event_id_f_ty")) = 1 Then
-                        stSQLReferenceOnly = ", Event_id_ref=" & CInt(oDTR.Item("Event_id_ref"))
+                        stSQLReferenceOnly = " AND Event_id_ref=" & CInt(oDTR.Item("Event_id_ref"))
                     End If
 
                     stSQLReference = "UPDATE " & CpnBddTbNm & " SET Event_f_st=" & iIsActiveDTB & " WHERE Event_id=" & iIdEventDTB & stSQLReferenceOnly & ";"
@@ -915,7 +915,7 @@ Public Class F_ENM
                     Dim stTmpDelete As String
                     stTmpDelete = String.Empty
                     If CInt(oDTR.Item("Event_id_f_ty")) = 1 Then
-                        stTmpDelete = ", Event_id_ref=" & CInt(oDTR.Item("Event_id_ref"))
+                        stTmpDelete = " AND Event_id_ref=" & CInt(oDTR.Item("Event_id_ref"))
                     End If
                     Dim stSQL As String
                     stSQL = "DELETE FROM " & CpnBddTbNm & " WHERE Event_id=" & CStr(CInt(oDTRSelect.Item("Event_id"))) & stTmpDelete & ";"

@@ -181,7 +181,7 @@ Public Class F_Ev
                     oForm.L_Last.Text = String.Empty
                 Case Else
                     Select Case oForm.eFormType
-                        Case FormType.AddForm
+                        Case FormType.Add
                             ' Both plugin results go through ToString, so a Nothing return throws
                             ' here and ends in the Catch.
                             Dim sIVEventNote As String = Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, sPCGesFineTools), sIDGesFineTools), _
@@ -197,7 +197,7 @@ Public Class F_Ev
                             oForm.OK.Text = cShortcutClickLaunch & oRM.GetString("KeyEventNoteTSOFormTitleAddBtnOk")
                             oForm.Cancel.Text = cShortcutClickLaunch & oRM.GetString("KeyEventNoteTSOFormTitleAddBtnCancel")
                             oForm.L_Last.Text = oRM.GetString("KeyEventNoteTSOFormTitleAddLast")
-                        Case FormType.ModForm
+                        Case FormType.Modify
                             oForm.Text = oRM.GetString("KeyEventNoteTSOFormTitleMod")
                             oForm.OK.Text = cShortcutClickLaunch & oRM.GetString("KeyEventNoteBtnUpdate")
                             oForm.Cancel.Text = cShortcutClickLaunch & oRM.GetString("KeyEventNoteBtnCancel")
@@ -282,7 +282,7 @@ Public Class F_Ev
         Try
             ' These formulas must match the sizes chosen in Add and Modify, or the user could
             ' shrink the form below its content.
-            If eFormType = FormType.AddForm AndAlso strEventNoteTmp.oFormParent = TCorTCPorTSO.TCor Then
+            If eFormType = FormType.Add AndAlso strEventNoteTmp.oFormParent = TCorTCPorTSO.TCor Then
                 Me.MinimumSize = New Size(stWidthMin, stHeightMin + LastDataSplitScale - stHeightDescToAdd)
             Else
                 Me.MinimumSize = New Size(stWidthMin, stHeightMin - stHeightDescToAdd)
@@ -312,7 +312,7 @@ Public Class F_Ev
             If Not oDataSetMain Is Nothing AndAlso Not oDataSetMain.Tables(CN_Criticality) Is Nothing Then oDataSetMain.Tables.Remove(CN_Criticality)
             ' An add dialog stays open across several saves, so whether the caller must reload is
             ' decided only here, at close.
-            If eFormType = FormType.AddForm Then
+            If eFormType = FormType.Add Then
                 If bUpdateDased Then
                     strEventNoteTmp.bNeedUpdateData = True
                 Else
@@ -353,12 +353,12 @@ Public Class F_Ev
                     End If
                     Dim strListEvent As New ArrayList
                     Select Case eFormType
-                        Case FormType.AddForm
+                        Case FormType.Add
                             Dim updEvent As New EventNotificationUpd
                             updEvent.strEvent = strEventNoteTmp
                             updEvent.UpdateKind = UpdateType.Insert
                             strListEvent.Add(updEvent)
-                        Case FormType.ModForm
+                        Case FormType.Modify
                             Dim sStringReference As String = String.Empty
                             ' A Reference note is matched on its reference id as well as its event
                             ' id.
@@ -393,7 +393,7 @@ Public Class F_Ev
                         ExecuteSQLNonQuery(sRequestEventNote, oConnection, True, True, True, Nothing, String.Empty)
                     End If
                     Select Case eFormType
-                        Case FormType.AddForm
+                        Case FormType.Add
                             ' Saving in an add dialog keeps the dialog open for the next entry.
                             ' Only title and description are cleared, so date, criticality and
                             ' reminder days carry over.
@@ -412,7 +412,7 @@ Public Class F_Ev
                             Presentation_LastDataAdd(L_LastData)
                             TB_Wording.Text = String.Empty
                             TB_Description.Text = String.Empty
-                        Case FormType.ModForm
+                        Case FormType.Modify
                             strEventNoteTmp.bNeedUpdateData = True
                             Me.Close()
                     End Select
@@ -479,7 +479,7 @@ Public Class F_Ev
     End Sub
 
     Private Sub Form_NUD_NbDaysForNotification_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(NUD_NbDaysForNotification, FormType.AddForm)
+        NUD_Select(NUD_NbDaysForNotification, FormType.Add)
     End Sub
 
 #End Region

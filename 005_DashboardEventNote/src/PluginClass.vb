@@ -152,9 +152,9 @@ Public Class PluginClass
                 ' A form type other than Ajout or Modif opens no dialog and returns Arg(0)
                 ' unchanged.
                 Select Case oF_Ev.eFormType
-                    Case FormType.Ajout
+                    Case FormType.Add
                         oF_Ev.Add(oEvCurrent)
-                    Case FormType.Modif
+                    Case FormType.Modify
                         oF_Ev.Modify(oEvCurrent)
                 End Select
             End If

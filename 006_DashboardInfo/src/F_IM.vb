@@ -189,7 +189,7 @@ Public Class F_IM
 
                 'Si c'est un flow layout panel, on run la sub globale
                 If TypeOf Me.Parent.Parent Is FlowLayoutPanel = True Then
-                    Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, "Common\Common_Function.vb"), "DashboardInfo", "GlobalActionAtResize", New Object() {CType(Me.Parent.Parent, FlowLayoutPanel)})
+                    Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, GFExeName), GFForPluginClass, FC_DASHBOARD_AJUSTSIZE, New Object() {CType(Me.Parent.Parent, FlowLayoutPanel)})
                 End If
 
                 bGlobalInProgress = False
@@ -245,7 +245,9 @@ Public Class F_IM
 
             'Si meme source et si ! = Cash soit fonds, alors c'est bon
             stgSQLQuery = "SELECT [SecurityID], [Code], [SourceID] FROM [tblSecurity] WHERE [Type] <> @Type"
-            LoadTableBddInTableDts("tblSecurity", stgSQLQuery, oConnection, oDataSetMain, Nothing)
+            Dim oParameters As New GesFineBdd.ParametersSQL
+            oParameters.Add("@Type", SecurityTypeCash, DbType.Int32)
+            LoadTableBddInTableDts("tblSecurity", stgSQLQuery, oConnection, oDataSetMain, oParameters)
 
             'Where
             stgSQLWhereSecurity = Get_SQLWhereFromDataTable("SecurityID", "tblSecurity", oDataSetMain, True)

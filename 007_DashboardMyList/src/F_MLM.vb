@@ -394,7 +394,7 @@ Partial Public Class F_MLM
             ' The dashboard dll is loaded from this module's directory, and the named static
             ' routine receives the hosting FlowLayoutPanel.
             If TypeOf Parent.Parent Is FlowLayoutPanel Then
-               BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(CurrentModule.Info.DirectoryPath, Define.PluginDashboardDll), Define.sPluginDashboardNameSpace & "." & Define.sPluginDashboardClass, Define.sPluginDashboardDisposeFlowLayoutPanel, New Object() {CType(Parent.Parent, FlowLayoutPanel)})
+               BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, Define.PluginDashboardDll), Define.sPluginDashboardNameSpace & "." & Define.sPluginDashboardClass, Define.sPluginDashboardDisposeFlowLayoutPanel, New Object() {CType(Parent.Parent, FlowLayoutPanel)})
             End If
          End If
       Catch ex As Exception

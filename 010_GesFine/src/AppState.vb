@@ -1,4 +1,4 @@
-Public NotInheritable Class AppState
+Partial Public NotInheritable Class AppState
     Private Shared _Synchronizer As Boolean = False
     Private Shared _UpdateType As String = String.Empty
     ''' <summary>

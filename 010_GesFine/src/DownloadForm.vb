@@ -187,9 +187,9 @@ Public Class DownloadForm
                     LogNetONOFF(SharedContext.MainForm.StatusBar, BddMod.oIcon.ImageList_connection, False, BddMod.ImportType.Online)
                     TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
                 End If
-                SharedContext.MainForm.Mod_Menu.Enabled = True
-                SharedContext.MainForm.TSMI_DatabaseOpen.Enabled = True
-                SharedContext.MainForm.TSMI_internetStart.Enabled = True
+                SharedContext.MainForm.MainMenu.Enabled = True
+                SharedContext.MainForm.MenuEntry08.Enabled = True
+                SharedContext.MainForm.MenuEntry23.Enabled = True
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message, BddMod.Temp_Folder, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -242,7 +242,7 @@ Public Class F_Color
             Me.HelpSource.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "HelpNamespace", String.Empty)
 
             'Load Toolstrip Buttons Status 
-            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(ProjectServices.GetApplication().Info.DirectoryPath, "Plugin.exe"),
+            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin.exe"),
                                     "GesFine.P_TBT",
                                     "Load_ToolStrip_ConfigData",
                                     {True})
@@ -345,7 +345,7 @@ Public Class F_Color
             oColorItem.stRMKey = "No Use 1 Title"
             oColorItem.oColorNature = BddMod.ColorNature.c_Theme
             oColorItem.oColorType = BddMod.ColorType.c_Text
-            oColorItem.oColorText = BddMod.ColorText.c_Second
+            oColorItem.oColorText = BddMod.ColorTextType.c_Second
             If bReset Then
                 oColorItem.ForeColor = GesFineColor.ColorTextTitle
                 oColorItem.BackColor = GesFineColor.ColorBackDark
@@ -515,7 +515,7 @@ Public Class F_Color
             oColorItem.stRMKey = "No Use 20 Line Readonly"
             oColorItem.oColorNature = BddMod.ColorNature.c_Theme
             oColorItem.oColorType = BddMod.ColorType.c_Back
-            oColorItem.oColorText = BddMod.ColorText.c_None
+            oColorItem.oColorText = BddMod.ColorTextType.c_None
             ' Back kinds set ForeColor to Nothing, which is Color.Empty. Only their BackColor is
             ' read when saving.
             oColorItem.ForeColor = Nothing
@@ -756,7 +756,7 @@ Public Class F_Color
             oColorItem.stRMKey = "No Use 50 Graph Reticule"
             oColorItem.oColorNature = BddMod.ColorNature.c_Reticule
             oColorItem.oColorType = BddMod.ColorType.c_Back
-            oColorItem.oColorText = BddMod.ColorText.c_None
+            oColorItem.oColorText = BddMod.ColorTextType.c_None
             oColorItem.ForeColor = Nothing
             If bReset Then
                 oColorItem.BackColor = GesFineColor.ColorGraphReticule
@@ -773,7 +773,7 @@ Public Class F_Color
             ' BackColor is not set here, so the reticule text preview keeps the reticule colour
             ' from item 50.
             oColorItem.oColorType = BddMod.ColorType.c_Text
-            oColorItem.oColorText = BddMod.ColorText.c_Second
+            oColorItem.oColorText = BddMod.ColorTextType.c_Second
             If bReset Then
                 oColorItem.ForeColor = GesFineColor.ColorGraphTextReticule
             Else
@@ -788,7 +788,7 @@ Public Class F_Color
             oColorItem.stRMKey = "No Use 55 Graph Back"
             oColorItem.oColorNature = BddMod.ColorNature.c_Graph
             oColorItem.oColorType = BddMod.ColorType.c_Back
-            oColorItem.oColorText = BddMod.ColorText.c_None
+            oColorItem.oColorText = BddMod.ColorTextType.c_None
             oColorItem.ForeColor = Nothing
             If bReset Then
                 oColorItem.BackColor = GesFineColor.ColorGraphBack
@@ -803,7 +803,7 @@ Public Class F_Color
             oColorItem.stRMKey = "No Use 56 Graph Text"
             ' BackColor is not set here, so Graph Text keeps the Graph Back colour as its back.
             oColorItem.oColorType = BddMod.ColorType.c_Text
-            oColorItem.oColorText = BddMod.ColorText.c_Second
+            oColorItem.oColorText = BddMod.ColorTextType.c_Second
             If bReset Then
                 oColorItem.ForeColor = GesFineColor.ColorGraphText
             Else
@@ -816,7 +816,7 @@ Public Class F_Color
             oColorItem.stKey = "c_No Use 57 Graph Back Chart"
             oColorItem.stRMKey = "No Use 57 Graph Back Chart"
             oColorItem.oColorType = BddMod.ColorType.c_Back
-            oColorItem.oColorText = BddMod.ColorText.c_None
+            oColorItem.oColorText = BddMod.ColorTextType.c_None
             oColorItem.ForeColor = Nothing
             If bReset Then
                 oColorItem.BackColor = GesFineColor.ColorGraphBackChart
@@ -832,7 +832,7 @@ Public Class F_Color
             ' Items 58 to 69 keep the Back Chart colour from item 57 as their back. Nature Graph
             ' and type Text carry forward until item 70 changes the type.
             oColorItem.oColorType = BddMod.ColorType.c_Text
-            oColorItem.oColorText = BddMod.ColorText.c_First
+            oColorItem.oColorText = BddMod.ColorTextType.c_First
             If bReset Then
                 oColorItem.ForeColor = GesFineColor.ColorGraphAxis
             Else
@@ -968,7 +968,7 @@ Public Class F_Color
             oColorItem.stKey = "c_No Use 70 Graph Bar Debit"
             oColorItem.stRMKey = "No Use 70 Graph Bar Debit"
             oColorItem.oColorType = BddMod.ColorType.c_Back
-            oColorItem.oColorText = BddMod.ColorText.c_None
+            oColorItem.oColorText = BddMod.ColorTextType.c_None
             oColorItem.ForeColor = Nothing
             If bReset Then
                 oColorItem.BackColor = GesFineColor.ColorGraphBarDebit1
@@ -1068,11 +1068,11 @@ Public Class F_Color
 
                 'if Text oColorkind, add suffix
                 Select Case oColorItemArray(ifct).oColorText
-                    Case BddMod.ColorText.c_Second
+                    Case BddMod.ColorTextType.c_Second
                         ' Only text kinds get a caption, so their preview shows text in ForeColor
                         ' over BackColor. Back kinds show only their colour.
                         Me.ColorGrid.Rows(iCount).Cells(DisplayColumn.Index).Value = " - Second"
-                    Case BddMod.ColorText.c_First
+                    Case BddMod.ColorTextType.c_First
                         Me.ColorGrid.Rows(iCount).Cells(DisplayColumn.Index).Value = " - First"
                 End Select
 
@@ -1145,7 +1145,7 @@ Public Class F_Color
         Try
 
             'Save Toolstrip Buttons Status 
-            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(ProjectServices.GetApplication().Info.DirectoryPath, "Plugin.exe"),
+            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin.exe"),
                                     "GesFine.P_TBT",
                                     "Save_ToolStrip_ConfigData",
                                     {BddMod.oRM.GetString("Color"), True})

@@ -1227,7 +1227,7 @@ Partial Public Class F_Login
                 ' The log gets ex.Message and ex.StackTrace joined by a line break; the display
                 ' gets only the stErrorSQLQuery resource text.
                 WriteLog(StringDecoder.DecodeString(-1934102684), ex.Message & Environment.NewLine & ex.StackTrace)
-                Check(LoginStatus.Err)
+                LoginStatusChanged(LoginStatus.Err)
             End If
 
             ' The exception is not rethrown, so the caller sees only False.

@@ -14,7 +14,7 @@ Partial Public Class F_Login
         Dim tsCorrect, tsCurrent As String()
         Dim sCheck As String
         Try
-            sError = FormCallbacks.av(sLink, BddMod.oDataSetMain)
+            sError = FormCallbacks.GetDBVersion(sLink, BddMod.oDataSetMain)
             ' An empty result is treated as a failed check (error5).
             If sError <> String.Empty Then
 

@@ -10,32 +10,32 @@ Partial Class F_Login
             AddHandler Me.Shown, AddressOf OnLoginFormShown
             AddHandler Me.FormClosing, AddressOf HandleFormClosing
             AddHandler Me.FormClosed, AddressOf LogLoginState
-            AddHandler OK.Click, AddressOf OnLoginButtonClick
-            AddHandler Quit.Click, AddressOf OnLoginFormClosed
-            AddHandler CB_DisplayPassword.CheckedChanged, AddressOf OnShowPasswordChanged
-            AddHandler TB_Password.TextChanged, AddressOf OnPasswordTextChanged
-            AddHandler TB_Directory.TextChanged, AddressOf OnLoginPathTextChanged
+            AddHandler ButtonOk.Click, AddressOf OnLoginButtonClick
+            AddHandler ButtonQuit.Click, AddressOf OnLoginFormClosed
+            AddHandler CheckBoxDisplayPassword.CheckedChanged, AddressOf OnShowPasswordChanged
+            AddHandler TextBoxPassword.TextChanged, AddressOf OnPasswordTextChanged
+            AddHandler TextBoxDirectory.TextChanged, AddressOf OnLoginPathTextChanged
             ' Validated fires only when focus leaves the box and validation is not cancelled, so
             ' the folder check does not run on every keystroke.
-            AddHandler TB_Directory.Validated, AddressOf OnCreateFolderChecked
-            AddHandler TB_Password.KeyPress, AddressOf OnKeyPressEnterNext
-            AddHandler CB_DisplayPassword.KeyDown, AddressOf OnKeyDownEnterToTab
-            AddHandler TB_Directory.KeyPress, AddressOf OnKeyPressEnterAdvance
-            AddHandler B_Directory.Click, AddressOf OnBrowseButtonClick
-            AddHandler RB_DataBaseNew.CheckedChanged, AddressOf OnFileOptionChanged
-            AddHandler RB_DataBaseExisting.CheckedChanged, AddressOf OnFolderOptionChanged
+            AddHandler TextBoxDirectory.Validated, AddressOf OnCreateFolderChecked
+            AddHandler TextBoxPassword.KeyPress, AddressOf OnKeyPressEnterNext
+            AddHandler CheckBoxDisplayPassword.KeyDown, AddressOf OnKeyDownEnterToTab
+            AddHandler TextBoxDirectory.KeyPress, AddressOf OnKeyPressEnterAdvance
+            AddHandler ButtonDirectory.Click, AddressOf OnBrowseButtonClick
+            AddHandler RadioButtonDataBaseNew.CheckedChanged, AddressOf OnFileOptionChanged
+            AddHandler RadioButtonDataBaseExisting.CheckedChanged, AddressOf OnFolderOptionChanged
             ' The form, background picture, both labels and logo share the same mouse handlers, so
             ' pressing on any of them behaves the same.
             AddHandler Me.MouseDown, AddressOf OnFormMouseDown
             AddHandler Me.MouseMove, AddressOf OnFormMouseMove
-            AddHandler PB_Back.MouseDown, AddressOf OnFormMouseDown
-            AddHandler PB_Back.MouseMove, AddressOf OnFormMouseMove
-            AddHandler L_Log1.MouseDown, AddressOf OnFormMouseDown
-            AddHandler L_Log1.MouseMove, AddressOf OnFormMouseMove
-            AddHandler L_Log2.MouseDown, AddressOf OnFormMouseDown
-            AddHandler L_Log2.MouseMove, AddressOf OnFormMouseMove
-            AddHandler PB_Logo.MouseDown, AddressOf OnFormMouseDown
-            AddHandler PB_Logo.MouseMove, AddressOf OnFormMouseMove
+            AddHandler PictureBack.MouseDown, AddressOf OnFormMouseDown
+            AddHandler PictureBack.MouseMove, AddressOf OnFormMouseMove
+            AddHandler LabelLog1.MouseDown, AddressOf OnFormMouseDown
+            AddHandler LabelLog1.MouseMove, AddressOf OnFormMouseMove
+            AddHandler LabelLog2.MouseDown, AddressOf OnFormMouseDown
+            AddHandler LabelLog2.MouseMove, AddressOf OnFormMouseMove
+            AddHandler PictureLogo.MouseDown, AddressOf OnFormMouseDown
+            AddHandler PictureLogo.MouseMove, AddressOf OnFormMouseMove
             ' _loginWorker must already be created before this runs. AddHandler on a Nothing field
             ' throws, which lands in the Catch and skips the remaining handlers.
             AddHandler _loginWorker.DoWork, AddressOf OnLoaderDoWork
@@ -63,17 +63,17 @@ Partial Class F_Login
                 ' The Quit caption uses a different resource key depending on bLoadingGesFine. OK
                 ' uses one key in both cases.
                 If bLoadingGesFine Then
-                    .Quit.Text = StringDecoder.DecodeString(-1934160104) + oRM.GetString(StringDecoder.DecodeString(-1934098728))
+                    .ButtonQuit.Text = StringDecoder.DecodeString(-1934160104) + oRM.GetString(StringDecoder.DecodeString(-1934098728))
                 Else
-                    .Quit.Text = StringDecoder.DecodeString(-1934160104) + oRM.GetString(StringDecoder.DecodeString(-1934160125))
+                    .ButtonQuit.Text = StringDecoder.DecodeString(-1934160104) + oRM.GetString(StringDecoder.DecodeString(-1934160125))
                 End If
-                .OK.Text = StringDecoder.DecodeString(-1934160104) + oRM.GetString(StringDecoder.DecodeString(-1934160112))
-                .L_Password.Text = oRM.GetString(StringDecoder.DecodeString(-1934098739))
-                .CB_DisplayPassword.Text = oRM.GetString(StringDecoder.DecodeString(-1934098703))
-                .L_Directory.Text = oRM.GetString(StringDecoder.DecodeString(-1934098790))
-                .GP_OptionInstall.Text = oRM.GetString(StringDecoder.DecodeString(-1934098803))
-                .RB_DataBaseNew.Text = SpaceEx(3) + oRM.GetString(StringDecoder.DecodeString(-1934098761))
-                .RB_DataBaseExisting.Text = SpaceEx(3) + oRM.GetString(StringDecoder.DecodeString(-1934102181))
+                .ButtonOk.Text = StringDecoder.DecodeString(-1934160104) + oRM.GetString(StringDecoder.DecodeString(-1934160112))
+                .LabelPassword.Text = oRM.GetString(StringDecoder.DecodeString(-1934098739))
+                .CheckBoxDisplayPassword.Text = oRM.GetString(StringDecoder.DecodeString(-1934098703))
+                .LabelDirectory.Text = oRM.GetString(StringDecoder.DecodeString(-1934098790))
+                .GroupBoxOptionInstall.Text = oRM.GetString(StringDecoder.DecodeString(-1934098803))
+                .RadioButtonDataBaseNew.Text = SpaceEx(3) + oRM.GetString(StringDecoder.DecodeString(-1934098761))
+                .RadioButtonDataBaseExisting.Text = SpaceEx(3) + oRM.GetString(StringDecoder.DecodeString(-1934102181))
             End With
             Return True
         Catch ex As Exception

@@ -31,7 +31,7 @@ Partial Public Class F_Login
             'Chemin XML de la clef dans la ruche de base de registre
             stPathXmlUser = RegKeyRoot & Regex.Replace(Environment.UserName, "\s", String.Empty)
             'Chemin XML de la clef dans la ruche de base de registre avec NomOrdinateur
-            stPathXmlUserAndMachine = stPathXmlUser & "\" & Regex.Replace(Environment.MachineName, "\s", String.Empty) & stRegDev
+            stPathXmlUserAndMachine = stPathXmlUser & "/" & Regex.Replace(Environment.MachineName, "\s", String.Empty) & stRegDev
             'XPath Filter: 'Search filter for singleNode query.
             'http://support.microsoft.com/kb/316725
 
@@ -100,7 +100,7 @@ Partial Public Class F_Login
                     End If
                 End If
 
-                XmlNodeUserAndMachine = XmlDocReference.SelectSingleNode(stPathXmlUserAndMachine & "\Plugin") 'XPath query
+                XmlNodeUserAndMachine = XmlDocReference.SelectSingleNode(stPathXmlUserAndMachine & "/Plugin") 'XPath query
                 If XmlNodeUserAndMachine IsNot Nothing AndAlso XmlNodeUserAndMachine.HasChildNodes Then
                     ' Same pattern as above: the bound is fixed at entry, so the guard and j -= 1
                     ' keep the walk valid while entries are removed.
@@ -196,8 +196,8 @@ Partial Public Class F_Login
             'Loading the UI according the database exist or not and the data exist or not.
             If Not (oFileFolder.FileExists(stPathFileDB)) Then
                 eLoginType = LoginType.SetDatabase
-                GetTabControlDesign().SelectTab(GetTabPageInstall())
-                GetTabControlDesign().TabPages.Remove(GetTabPagePass())
+                TabControlDesign.SelectTab(TabPageInstall)
+                TabControlDesign.TabPages.Remove(TabPagePass)
                 ' Heights are scaled from a 13-pixel design font height, e.g. a current height of
                 ' 16 gives 155 * 16 / 13 = 190.77, stored as 191. MinimumSize is not scaled.
                 Me.Height = 155 * CurrentAutoScaleDimensions.Height / 13
@@ -221,8 +221,8 @@ Partial Public Class F_Login
                 Me.Refresh()
                 Me.MinimumSize = New Size(535, 240)
             End If
-                GetTabControlDesign().SelectTab(GetTabPagePass())
-                GetTabControlDesign().TabPages.Remove(GetTabPageInstall())
+                TabControlDesign.SelectTab(TabPagePass)
+                TabControlDesign.TabPages.Remove(TabPageInstall)
 
 
         End If
@@ -238,11 +238,11 @@ Partial Public Class F_Login
         Dim r As Drawing.Rectangle
         Dim gr As Drawing2D.LinearGradientBrush
 
-        bmp = New Bitmap(GetPictureBack().Width, GetPictureBack().Height, Imaging.PixelFormat.Format32bppArgb)
+        bmp = New Bitmap(PictureBack.Width, PictureBack.Height, Imaging.PixelFormat.Format32bppArgb)
         ' Create new bitmap 
         Gfx = Graphics.FromImage(bmp)
 
-        r = New Drawing.Rectangle(0, 0, GetPictureBack().Width, GetPictureBack().Height)
+        r = New Drawing.Rectangle(0, 0, PictureBack.Width, PictureBack.Height)
         gr = New Drawing2D.LinearGradientBrush(r, Color.FromArgb(241, 115, 50), Color.Orange, Drawing2D.LinearGradientMode.ForwardDiagonal)
 
         Gfx.FillRectangle(gr, r)
@@ -253,35 +253,35 @@ Partial Public Class F_Login
 
         ' Both brush colours are equal, so this is a solid dark band between the margins, leaving
         ' a gradient strip of CacheTopBottom at the top and the bottom.
-        Gfx.FillRectangle(New Drawing2D.LinearGradientBrush(New Drawing.Rectangle(0, CacheTopBottom, GetPictureBack().Width, GetPictureBack().Height - (2 * CacheTopBottom)), Color.FromArgb(40, 40, 40), Color.FromArgb(40, 40, 40), Drawing2D.LinearGradientMode.Horizontal), New Drawing.Rectangle(0, CacheTopBottom, GetPictureBack().Width, GetPictureBack().Height - (2 * CacheTopBottom)))
+        Gfx.FillRectangle(New Drawing2D.LinearGradientBrush(New Drawing.Rectangle(0, CacheTopBottom, PictureBack.Width, PictureBack.Height - (2 * CacheTopBottom)), Color.FromArgb(40, 40, 40), Color.FromArgb(40, 40, 40), Drawing2D.LinearGradientMode.Horizontal), New Drawing.Rectangle(0, CacheTopBottom, PictureBack.Width, PictureBack.Height - (2 * CacheTopBottom)))
 
         Gfx.DrawImage(ResourceAccessor.GetBitmapResource1(), New Drawing.Rectangle(12 * CurrentAutoScaleDimensions.Width / 6, 25 * CurrentAutoScaleDimensions.Height / 13, 170 * CurrentAutoScaleDimensions.Width / 6, 82 * CurrentAutoScaleDimensions.Height / 13))
 
         Gfx.Dispose()
 
         ' The bitmap stays alive as the picture box image, so it is not disposed here.
-        GetPictureBack().Image = bmp
+        PictureBack.Image = bmp
 
         'Set transparent background for the UI Label
-        GetLabelLog1().Parent = GetPictureBack()
-        GetLabelLog2().Parent = GetPictureBack()
+        LabelLog1.Parent = PictureBack
+        LabelLog2.Parent = PictureBack
 
-        GetLabelLog1().Location = New Point(CacheLeftRight, GetLabelLog1().Location.Y)
-        GetLabelLog2().Location = New Point(CacheLeftRight, GetLabelLog2().Location.Y)
+        LabelLog1.Location = New Point(CacheLeftRight, LabelLog1.Location.Y)
+        LabelLog2.Location = New Point(CacheLeftRight, LabelLog2.Location.Y)
         ' Labels span the header minus CacheLeftRight on each side.
-        GetLabelLog1().Width = GetPictureBack().Width - (2 * CacheLeftRight)
-        GetLabelLog2().Width = GetPictureBack().Width - (2 * CacheLeftRight)
+        LabelLog1.Width = PictureBack.Width - (2 * CacheLeftRight)
+        LabelLog2.Width = PictureBack.Width - (2 * CacheLeftRight)
 
-        GetPictureLogo().Location = New Point(GetPictureBack().Width - GetPictureLogo().Width - CacheLeftRight, GetPictureLogo().Location.Y)
-        GetButtonQuit().Location = New Point(GetPanelButtons().Width - GetButtonQuit().Width, GetButtonQuit().Location.Y)
+        PictureLogo.Location = New Point(PictureBack.Width - PictureLogo.Width - CacheLeftRight, PictureLogo.Location.Y)
+        ButtonQuit.Location = New Point(SplitDesign.Panel2.Width - ButtonQuit.Width, ButtonQuit.Location.Y)
         ' Ok sits left of Quit with a gap of CacheLeftRight and takes Quit's Y so both buttons
         ' line up.
-        GetButtonOk().Location = New Point(GetPanelButtons().Width - GetButtonOk().Width - GetButtonQuit().Width - CacheLeftRight, GetButtonQuit().Location.Y)
+        ButtonOk.Location = New Point(SplitDesign.Panel2.Width - ButtonOk.Width - ButtonQuit.Width - CacheLeftRight, ButtonQuit.Location.Y)
 
-        GetTextBoxPassword().Text = String.Empty
-        GetTextBoxPassword().PasswordChar = "*"c
+        TextBoxPassword.Text = String.Empty
+        TextBoxPassword.PasswordChar = "*"c
         ' When set, the system password character replaces the PasswordChar above.
-        GetTextBoxPassword().UseSystemPasswordChar = True
+        TextBoxPassword.UseSystemPasswordChar = True
 
         WriteLog(StTitrePgrm, "Stopwatch: ")
 

@@ -184,10 +184,10 @@ Partial Public Class F_Login
                         If GetXml_KeyBoolean(XmlDocReference, "Info_ConnexionPrivee", String.Empty) = False Then
                             SetXml_KeyValue("Info_ConnexionPrivee", True, String.Empty)
 
-                            SharedContext.MainForm.ChkHelp_Prefences.Text = oRM.GetString("Helps_Info_Pref")
-                            SharedContext.MainForm.SplitContainer1.Panel1Collapsed = False
-                            SharedContext.MainForm.ChkHelp_Prefences.ShortcutKeys = Keys.Control Or Keys.Left
-                            SharedContext.MainForm.ChkHelp_Prefences.Image = oIcon.ImageList_generic.Images.Item(VI_Infobulles)
+                            SharedContext.MainForm.MenuEntry31.Text = oRM.GetString("Helps_Info_Pref")
+                            SharedContext.MainForm.MainSplitContainer.Panel1Collapsed = False
+                            SharedContext.MainForm.MenuEntry31.ShortcutKeys = Keys.Control Or Keys.Left
+                            SharedContext.MainForm.MenuEntry31.Image = oIcon.ImageList_generic.Images.Item(VI_Infobulles)
                         End If
 
                         CType(Get_Plugin(stPIP_Notify, True), IPlugin).ResetData()
@@ -386,8 +386,8 @@ Partial Public Class F_Login
                 With oOpenFileDialog
                     .Title = oRM.GetString("stDialog_Database_Select_File") & stDDSonFile
                     ' When a database is already set, the dialog starts in its folder.
-                    If AppState.stPathFileDB <> String.Empty Then
-                        .InitialDirectory = System.IO.Path.GetDirectoryName(AppState.stPathFileDB)
+                    If BddMod.stPathFileDB <> String.Empty Then
+                        .InitialDirectory = System.IO.Path.GetDirectoryName(BddMod.stPathFileDB)
                     End If
                     .Filter = oRM.GetString("About_Zip_Compress_ASCII")
                     ' The default database name is filled in, and CheckFileExists means only an

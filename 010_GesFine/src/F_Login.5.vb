@@ -9,7 +9,7 @@ Partial Public Class F_Login
 #Region "Acquisition Param Generaux"
     Private Sub AttemptLogin()
         Try
-            FormCallbacks.ADianalog(SharedContext.Timer, "op004")
+            FormCallbacks.LogStep(SharedContext.Timer, "op004")
 
             ' Progress is sent only while the worker runs; each payload is {user message, status
             ' text, LoginStatus, Nothing}.

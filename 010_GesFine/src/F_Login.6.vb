@@ -12,7 +12,7 @@ Partial Public Class F_Login
     ''' </summary>
     Private Sub ApplyStartupSettings()
         Try
-            FormCallbacks.TrackStep(SharedContext.Timer, StringDecoder.DecodeString(-1934104065))
+            FormCallbacks.LogStep(SharedContext.Timer, StringDecoder.DecodeString(-1934104065))
             ' Progress is sent only while the worker is running. When this method is called
             ' directly, nothing is reported.
             If Me._loginWorker.IsBusy = True Then
@@ -290,9 +290,9 @@ Partial Public Class F_Login
             End If
 
             '*** DEB *** MAJ HelpNamespace
-            Me.GetHelpProvider.HelpNamespace = CallbackHub.GetHelpNamespace()
+            Me.HelpProvider.HelpNamespace = CallbackHub.GetHelpNamespace()
             ' The main form's help provider uses the same namespace as the login form.
-            SharedContext.MainForm.HelpSupport.HelpNamespace = Me.GetHelpProvider.HelpNamespace
+            SharedContext.MainForm.HelpSupport.HelpNamespace = Me.HelpProvider.HelpNamespace
             '*** FIN *** MAJ HelpNamespace
 
             If GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934103676), String.Empty) = String.Empty Then
@@ -311,7 +311,7 @@ Partial Public Class F_Login
             'ToolBar (NetLive Request desactivé)
             SharedContext.MainForm.MenuEntry34.Enabled = False
             SharedContext.MainForm.MenuEntry35.Enabled = False
-            SharedContext.MainForm.NetLiveRequestEntry.Enabled = False
+            SharedContext.MainForm.MenuEntry11.Enabled = False
             SharedContext.MainForm.MenuEntry13.Enabled = False
             SharedContext.MainForm.MenuEntry12.Enabled = False
 
@@ -342,7 +342,7 @@ Partial Public Class F_Login
                     SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry28.Image
                     SharedContext.MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104046))
                 Case 30
-                    SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.DelayThirtyEntry.Image
+                    SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry29.Image
                     SharedContext.MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104013))
             End Select
             ' This is skipped when the database path is Nothing or empty. The registry is checked
@@ -358,17 +358,17 @@ Partial Public Class F_Login
                     ' in the lookups above.
                     Dim obj As Object = reg.GetValue(StringDecoder.DecodeString(-1934141200))
                     If obj Is Nothing Then
-                        SharedContext.MainForm.TrayIconEntry.Image = Nothing
+                        SharedContext.MainForm.MenuEntry04.Image = Nothing
                         Call oSystem.KillProcess(StringDecoder.DecodeString(-1934103838))
                     Else
                         ' This is an exact string comparison against a path built from
                         ' Environment.CurrentDirectory, which can differ from the startup path.
                         If obj.ToString() = System.IO.Path.Combine(Environment.CurrentDirectory, StringDecoder.DecodeString(-1934103838)) Then
                             'Icon Main
-                            SharedContext.MainForm.TrayIconEntry.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934101161))
+                            SharedContext.MainForm.MenuEntry04.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934101161))
                         Else
                             'Icon Main
-                            SharedContext.MainForm.TrayIconEntry.Image = Nothing
+                            SharedContext.MainForm.MenuEntry04.Image = Nothing
                             ' An entry pointing anywhere else is removed, and then the named
                             ' process is stopped.
                             reg.DeleteValue(StringDecoder.DecodeString(-1934141200))

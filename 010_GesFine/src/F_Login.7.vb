@@ -30,7 +30,7 @@ Partial Public Class F_Login
 
         Try
 
-            FormCallbacks.LogToFile(SharedContext.Timer, "Start")
+            FormCallbacks.LogStep(SharedContext.Timer, "Start")
 
             If _loginWorker.IsBusy Then
                 _loginWorker.ReportProgress(20, _
@@ -97,7 +97,7 @@ Partial Public Class F_Login
 
             If eLoginStatus <> LoginStatus.Cancel Then
 
-                FormCallbacks.LogToFile(SharedContext.Timer, "La demande d'annulation de la fenêtre est activée")
+                FormCallbacks.LogStep(SharedContext.Timer, "La demande d'annulation de la fenêtre est activée")
 
                 If _loginWorker.IsBusy Then
                     _loginWorker.ReportProgress(25, _
@@ -388,7 +388,7 @@ Partial Public Class F_Login
             Else
                 DisplayLog(oRM.GetString("STR_F_LOGIN_4215"))
                 WriteLog("Backup database", ex.Message & Environment.NewLine & ex.StackTrace)
-                AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                LoginStatusChanged(LoginStatus.Cancel)
             End If
 
         End Try
@@ -402,7 +402,7 @@ Partial Public Class F_Login
         Try
 
             If eLoginStatus <> LoginStatus.Cancel Then
-                FormCallbacks.LogToFile(SharedContext.Timer, "La demande d'annulation de la fenêtre est activée")
+                FormCallbacks.LogStep(SharedContext.Timer, "La demande d'annulation de la fenêtre est activée")
 
                 If _loginWorker.IsBusy Then
                     _loginWorker.ReportProgress(30, _
@@ -520,7 +520,7 @@ Partial Public Class F_Login
                                             Else
                                                 DisplayLog(oRM.GetString("STR_F_LOGIN_4225"))
                                                 WriteLog("Update database", "La conversion de la base de données actuel en SQL acces à échouée!")
-                                                AnnuleLogin_With_ReturnCode(LoginStatus.FaultCritical)
+                                                LoginStatusChanged(LoginStatus.FaultCritical)
                                             End If
 
                                             ' On arrete tout
@@ -539,7 +539,7 @@ Partial Public Class F_Login
                                         Else
                                             DisplayLog(oRM.GetString("STR_F_LOGIN_4223"))
                                             WriteLog("Update database", "La conversion de la base de données actuel en SQL acces à échouée!")
-                                            AnnuleLogin_With_ReturnCode(LoginStatus.FaultCritical)
+                                            LoginStatusChanged(LoginStatus.FaultCritical)
                                         End If
 
                                     End If
@@ -553,7 +553,7 @@ Partial Public Class F_Login
                                                                          LoginStatus.Cancel, _
                                                                          Nothing})
                                     Else
-                                        AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                                        LoginStatusChanged(LoginStatus.Cancel)
                                     End If
 
                                 End If
@@ -570,7 +570,7 @@ Partial Public Class F_Login
                                 Else
                                     DisplayLog(oRM.GetString("STR_F_LOGIN_4232"))
                                     WriteLog("Update database", "La connexion SQL ! Lancement de OSC !")
-                                    AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                                    LoginStatusChanged(LoginStatus.Cancel)
                                 End If
 
                             End If
@@ -591,7 +591,7 @@ Partial Public Class F_Login
                             Else
                                 DisplayLog(oRM.GetString("STR_F_LOGIN_4226"))
                                 WriteLog("Update database", "Les disques du serveur sont HS ! La base est par sécurité en lecture seule !")
-                                AnnuleLogin_With_ReturnCode(LoginStatus.FaultCritical)
+                                LoginStatusChanged(LoginStatus.FaultCritical)
                             End If
 
 
@@ -607,7 +607,7 @@ Partial Public Class F_Login
                             Else
                                 DisplayLog(oRM.GetString("STR_F_LOGIN_4231"))
                                 WriteLog("Update database", "L'exécutable Python de mise à jour de la base de données est introuvable.")
-                                AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                                LoginStatusChanged(LoginStatus.Cancel)
                             End If
 
 
@@ -621,7 +621,7 @@ Partial Public Class F_Login
                                                     LoginStatus.Success, _
                                                     Nothing})
                             Else
-                                AnnuleLogin_With_ReturnCode(LoginStatus.Success)
+                                LoginStatusChanged(LoginStatus.Success)
                             End If
 
                     End Select
@@ -641,7 +641,7 @@ Partial Public Class F_Login
                     Else
                         DisplayLog(oRM.GetString("STR_F_LOGIN_4227"))
                         WriteLog("Update database", "Le fichier de base de données est absent !")
-                        AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                        LoginStatusChanged(LoginStatus.Cancel)
                     End If
 
                 End If
@@ -661,7 +661,7 @@ Partial Public Class F_Login
             Else
                 DisplayLog(oRM.GetString("STR_F_LOGIN_4227"))
                 WriteLog("Update database", ex.Message & Environment.NewLine & ex.StackTrace)
-                AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                LoginStatusChanged(LoginStatus.Cancel)
             End If
 
         End Try
@@ -694,7 +694,7 @@ Partial Public Class F_Login
 
                 If eLoginStatus <> LoginStatus.Cancel Then
 
-                    FormCallbacks.LogToFile(SharedContext.Timer, "Initialirser le combo et le binding de la fenêtre de login")
+                    FormCallbacks.LogStep(SharedContext.Timer, "Initialirser le combo et le binding de la fenêtre de login")
 
                     If _loginWorker.IsBusy Then
                         _loginWorker.ReportProgress(35, _
@@ -743,7 +743,7 @@ Partial Public Class F_Login
                                 ' Ici ON AUTORISE l'utilisateur
 
 
-                                AnnuleLogin_With_ReturnCode(LoginStatus.Success)
+                                LoginStatusChanged(LoginStatus.Success)
                             End If
 
 
@@ -770,7 +770,7 @@ Partial Public Class F_Login
                             Else
                                 DisplayLog(oRM.GetString("STR_F_LOGIN_4228"))
                                 WriteLog("Update log date user", "La connexion à la base de données a échouée >> Si soucis persiste merci de contacter l'administrateur !")
-                                AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                                LoginStatusChanged(LoginStatus.Cancel)
                             End If
 
                         End If
@@ -787,7 +787,7 @@ Partial Public Class F_Login
                         Else
                             DisplayLog(oRM.GetString("STR_F_LOGIN_4229"))
                             WriteLog("Update log date user", "La connexion à la base de données a échouée >> Si soucis persiste merci de contacter l'administrateur !")
-                            AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                            LoginStatusChanged(LoginStatus.Cancel)
                         End If
 
                     End If
@@ -814,7 +814,7 @@ Partial Public Class F_Login
             Else
                 DisplayLog(oRM.GetString("STR_F_LOGIN_4229"))
                 WriteLog("Update log date user", ex.Message & Environment.NewLine & ex.StackTrace)
-                AnnuleLogin_With_ReturnCode(LoginStatus.Cancel)
+                LoginStatusChanged(LoginStatus.Cancel)
             End If
 
         End Try

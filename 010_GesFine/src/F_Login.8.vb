@@ -54,7 +54,7 @@ Partial Public Class F_Login
             ' report.
             If eLoginStatus = BddMod.LoginStatus.LoginAskFileNotFound OrElse eLoginStatus = BddMod.LoginStatus.ChangeDBRequested Then Exit Sub
 
-            FormCallbacks.TraceStep(SharedContext.Timer, Global.StringDecoder.DecodeString(-1934106251))
+            FormCallbacks.LogStep(SharedContext.Timer, Global.StringDecoder.DecodeString(-1934106251))
 
             ' When the worker is not running, the same message goes straight to DisplayLog and
             ' WriteLog. Both branches must be changed together.
@@ -172,7 +172,7 @@ Partial Public Class F_Login
                 _loginWorker.ReportProgress(42, New Object() {String.Empty, Global.StringDecoder.DecodeString(-1934106159), BddMod.LoginStatus.LoginSuccess, Nothing})
             Else
                 WriteLog(Global.StringDecoder.DecodeString(-1934106172), Global.StringDecoder.DecodeString(-1934106159))
-                LoginLoadCheck(BddMod.LoginStatus.LoginSuccess)
+                LoginStatusChanged(BddMod.LoginStatus.LoginSuccess)
             End If
 
         Catch ex As Exception
@@ -182,7 +182,7 @@ Partial Public Class F_Login
             Else
                 DisplayLog(BddMod.oRM.GetString("102"))
                 WriteLog(Global.StringDecoder.DecodeString(-1934106144), ex.Message & System.Environment.NewLine & ex.StackTrace)
-                LoginLoadCheck(BddMod.LoginStatus.LoginFailed)
+                LoginStatusChanged(BddMod.LoginStatus.LoginFailed)
             End If
         End Try
     End Sub
@@ -202,7 +202,7 @@ Partial Public Class F_Login
             Select Case eLoginType
                 Case BddMod.LoginType.RequestPasswordDBEncryption
                     'Récupération du mot de passe mémorisé
-                    FormCallbacks.TraceStep(SharedContext.Timer, Global.StringDecoder.DecodeString(-1934106213))
+                    FormCallbacks.LogStep(SharedContext.Timer, Global.StringDecoder.DecodeString(-1934106213))
 
                     Dim stPassword As String =
                         Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, Global.StringDecoder.DecodeString(-1934140060)), Global.StringDecoder.DecodeString(-1934140150)),
@@ -341,11 +341,11 @@ Partial Public Class F_Login
                     Thread.Sleep(500)
 
                     If bLoadingGesFine = True Then
-                        SharedContext.MainForm.PanelMenu1.Hide()
+                        SharedContext.MainForm.LayoutPanelOne.Hide()
 
                         ' The second menu panel is hidden only when the menu layout holds exactly
                         ' one control.
-                        If SharedContext.MainForm.TableLayoutPanelMenu.Controls.Count = 1 Then SharedContext.MainForm.PanelMenu2.Hide()
+                        If SharedContext.MainForm.ContentPanel.Controls.Count = 1 Then SharedContext.MainForm.LayoutPanelTwo.Hide()
 
                         If GetXml_KeyBoolean(XmlDocReference, Global.StringDecoder.DecodeString(-1934104138), String.Empty) = True Then SharedContext.MainForm.WindowState = FormWindowState.Maximized
                         ' The login form is made invisible before the main form appears, then

@@ -106,16 +106,16 @@ Partial Public Class F_Main
                         End If
 
                     Else
-                        ExpensesMenuItem.Enabled = True
+                        MenuEntry11.Enabled = True
                         MenuEntry13.Enabled = True
                         MenuEntry12.Enabled = True
                     End If
 
                 Else
-                    ' A non-null image on AutoStartMenuItem acts as the auto-start setting. The
+                    ' A non-null image on MenuEntry04 acts as the auto-start setting. The
                     ' process starts only if it is not already running. Its path is built from the
                     ' current working directory, not the program folder.
-                    If AutoStartMenuItem.Image IsNot Nothing Then
+                    If MenuEntry04.Image IsNot Nothing Then
                         Dim oComSystem As New GesFineClass.ComSystem
                         If Not oComSystem.ExistProcess(StringDecoder.DecodeString(-1934103838)) Then oComSystem.RunProcess(IO.Path.Combine(Environment.CurrentDirectory, StringDecoder.DecodeString(-1934103838)), String.Empty, String.Empty)
                     End If
@@ -334,7 +334,7 @@ Partial Public Class F_Main
 
                 ' An import runs on every PollTimer tick while AppState.CanRefresh allows it, with
                 ' no delay.
-                FormCallbacks.RunImport(GesFineBdd.BddMod.Get_StatusImport(GesFineBdd.BddMod.oConnection, GesFineBdd.BddMod.oDataSetMain), 0, True, False, GesFineBdd.BddMod.stPathFileDB)
+                FormCallbacks.ScheduleImport(GesFineBdd.BddMod.Get_StatusImport(GesFineBdd.BddMod.oConnection, GesFineBdd.BddMod.oDataSetMain), 0, True, False, GesFineBdd.BddMod.stPathFileDB)
             End If
 
         Catch ex As Exception
@@ -361,9 +361,9 @@ Partial Public Class F_Main
             AddHandler ToolBarLabel.MouseMove, New MouseEventHandler(AddressOf Me.OnItemMouseEnter)
             AddHandler ToolBarLabel.MouseLeave, AddressOf OnItemMouseLeave
             AddHandler MenuEntry43.Click, AddressOf OpenListForm
-            AddHandler AutoStartMenuItem.Click, AddressOf ToggleAutoStart
+            AddHandler MenuEntry04.Click, AddressOf ToggleAutoStart
             AddHandler MenuEntry05.Click, AddressOf ToggleStatusIcon
-            AddHandler CloseMenuItem.Click, AddressOf CloseForm
+            AddHandler MenuEntry06.Click, AddressOf CloseForm
             AddHandler MenuEntry32.Click, AddressOf ToggleHeaderRow
             AddHandler MenuEntry31.Click, AddressOf ToggleMenuPanel
             AddHandler MenuEntry36.Click, AddressOf ToggleCursorMode
@@ -371,19 +371,19 @@ Partial Public Class F_Main
             AddHandler MenuEntry35.Click, AddressOf ResetColumnLayout
             AddHandler MenuEntry08.Click, AddressOf ImportDatabaseFile
             AddHandler MenuEntry09.Click, AddressOf ChooseImportFile
-            AddHandler ExpensesMenuItem.Click, AddressOf RefreshData
+            AddHandler MenuEntry11.Click, AddressOf RefreshData
             AddHandler MenuEntry12.Click, AddressOf ReloadSettings
             AddHandler MenuEntry13.Click, AddressOf SaveState
             AddHandler MenuEntry44.Click, AddressOf ApplyToWindow
             AddHandler MenuEntry14.Click, AddressOf ShowHandle
-            AddHandler FiMenuItem.Click, AddressOf OpenFiForm
+            AddHandler MenuEntry17.Click, AddressOf OpenFiForm
             AddHandler MenuEntry42.Click, AddressOf OpenSdForm
             AddHandler MenuEntry16.Click, AddressOf OpenCurrencyForm
             AddHandler MenuEntry18.Click, AddressOf OpenColorForm
             AddHandler MenuEntry19.Click, AddressOf LoginAndInitialize
             AddHandler MenuEntry20.Click, AddressOf OpenSetupForm
             AddHandler MenuEntry22.Click, AddressOf OpenHelp
-            AddHandler UpdateMenuItem.Click, AddressOf CheckForUpdates
+            AddHandler MenuEntry23.Click, AddressOf CheckForUpdates
             AddHandler MenuEntry24.Click, AddressOf OpenWebsite
             AddHandler MenuEntry25.Click, AddressOf OpenDonateForm
             AddHandler MenuEntry26.Click, AddressOf OpenAboutForm
@@ -395,7 +395,7 @@ Partial Public Class F_Main
             AddHandler ToolBarComboBox.SelectedIndexChanged, AddressOf RunSelectedPlugin
             AddHandler MenuEntry27.Click, AddressOf SelectInterval10
             AddHandler MenuEntry28.Click, AddressOf SelectInterval20
-            AddHandler Interval30MenuItem.Click, AddressOf SelectInterval30
+            AddHandler MenuEntry29.Click, AddressOf SelectInterval30
 
         Catch ex As Exception
             GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)

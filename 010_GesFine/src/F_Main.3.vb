@@ -15,13 +15,13 @@ Partial Public Class F_Main
         Try
 
             MainForm.MenuEntry03.Text = oRM.GetString(StringDecoder.DecodeString(-1934216600))
-            MainForm.ToolStripMenuItem_CloseGesFine.Text = oRM.GetString(StringDecoder.DecodeString(-1934216680))
-            MainForm.ToolStripMenuItem_CloseGesFine.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216643))
+            MainForm.MenuEntry06.Text = oRM.GetString(StringDecoder.DecodeString(-1934216680))
+            MainForm.MenuEntry06.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216643))
             MainForm.MenuEntry43.Text = oRM.GetString(StringDecoder.DecodeString(-1934216495))
             MainForm.MenuEntry43.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216456))
             MainForm.MenuEntry05.Text = oRM.GetString(StringDecoder.DecodeString(-1934216552))
             MainForm.MenuEntry05.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216563))
-            MainForm.ToolStripMenuItem_Iconize.Text = oRM.GetString(StringDecoder.DecodeString(-1934216521))
+            MainForm.MenuEntry05.Text = oRM.GetString(StringDecoder.DecodeString(-1934216521))
             MainForm.MenuEntry30.Text = oRM.GetString(StringDecoder.DecodeString(-1934216537))
             MainForm.MenuEntry32.Text = oRM.GetString(StringDecoder.DecodeString(-1934215864))
             MainForm.MenuEntry33.Text = oRM.GetString(StringDecoder.DecodeString(-1934215819))
@@ -33,27 +33,27 @@ Partial Public Class F_Main
             MainForm.MenuEntry08.Text = oRM.GetString(StringDecoder.DecodeString(-1934215756))
             MainForm.MenuEntry09.Text = oRM.GetString(StringDecoder.DecodeString(-1934216100))
             MainForm.MenuEntry10.Text = oRM.GetString(StringDecoder.DecodeString(-1934216124))
-            MainForm.ToolStripMenuItem_UnRegister.Text = oRM.GetString(StringDecoder.DecodeString(-1934216074))
+            MainForm.MenuEntry11.Text = oRM.GetString(StringDecoder.DecodeString(-1934216074))
             MainForm.MenuEntry12.Text = oRM.GetString(StringDecoder.DecodeString(-1934216176))
             MainForm.MenuEntry13.Text = oRM.GetString(StringDecoder.DecodeString(-1934216135))
             MainForm.MenuEntry44.Text = oRM.GetString(StringDecoder.DecodeString(-1934216158))
             MainForm.MenuEntry14.Text = oRM.GetString(StringDecoder.DecodeString(-1934215992))
             MainForm.MenuEntry15.Text = oRM.GetString(StringDecoder.DecodeString(-1934215939))
-            MainForm.ToolStripMenuItem_Sp.Text = oRM.GetString(StringDecoder.DecodeString(-1934110033))
+            MainForm.MenuEntry17.Text = oRM.GetString(StringDecoder.DecodeString(-1934110033))
             MainForm.MenuEntry42.Text = oRM.GetString(StringDecoder.DecodeString(-1934215964))
             MainForm.MenuEntry16.Text = oRM.GetString(StringDecoder.DecodeString(-1934155313))
             MainForm.MenuEntry18.Text = oRM.GetString(StringDecoder.DecodeString(-1934160217))
             MainForm.MenuEntry19.Text = oRM.GetString(StringDecoder.DecodeString(-1934216059))
             MainForm.MenuEntry20.Text = oRM.GetString(StringDecoder.DecodeString(-1934216010))
             MainForm.MenuEntry22.Text = oRM.GetString(StringDecoder.DecodeString(-1934215335))
-            MainForm.ToolStripMenuItem_Ja.Text = oRM.GetString(StringDecoder.DecodeString(-1934107828))
+            MainForm.MenuEntry23.Text = oRM.GetString(StringDecoder.DecodeString(-1934107828))
             MainForm.MenuEntry24.Text = oRM.GetString(StringDecoder.DecodeString(-1934215351))
             MainForm.MenuEntry25.Text = oRM.GetString(StringDecoder.DecodeString(-1934215301))
             MainForm.MenuEntry26.Text = oRM.GetString(StringDecoder.DecodeString(-1934215315))
             MainForm.StatusLabelFour.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934215396))
             MainForm.MenuEntry27.Text = oRM.GetString(StringDecoder.DecodeString(-1934103945))
             MainForm.MenuEntry28.Text = oRM.GetString(StringDecoder.DecodeString(-1934104046))
-            MainForm.ToolStripButton_start_None.Text = oRM.GetString(StringDecoder.DecodeString(-1934104013))
+            MainForm.MenuEntry29.Text = oRM.GetString(StringDecoder.DecodeString(-1934104013))
             ' The toolbar label text is padded with four spaces on each side.
             MainForm.ToolBarLabel.Text = SpaceEx(4) & oRM.GetString(StringDecoder.DecodeString(-1934217135)) & SpaceEx(4)
 
@@ -87,14 +87,14 @@ Partial Public Class F_Main
                 End If
             End If
 
-            MainForm.ToolStripMenuItem_Iconize.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215176))
+            MainForm.MenuEntry05.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215176))
             MainForm.MenuEntry08.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215188))
             MainForm.MenuEntry09.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215278))
             MainForm.MenuEntry12.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215240))
-            MainForm.ToolStripMenuItem_UnRegister.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215259))
+            MainForm.MenuEntry11.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215259))
             MainForm.MenuEntry44.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934109431))
             MainForm.MenuEntry14.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934109431))
-            MainForm.ToolStripMenuItem_Sp.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934100329))
+            MainForm.MenuEntry17.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934100329))
             MainForm.MenuEntry42.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215613))
             MainForm.MenuEntry16.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934108935))
             MainForm.MenuEntry18.Image = oIcon.ImageList_edit.Images.Item(StringDecoder.DecodeString(-1934215575))
@@ -108,7 +108,7 @@ Partial Public Class F_Main
             MainForm.MenuEntry27.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215521))
             MainForm.MenuEntry28.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215494))
 
-            MainForm.ToolStripButton_start_None.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934218917))
+            MainForm.MenuEntry29.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934218917))
 
 
             ' Panel2 of the main splitter cannot be made narrower than 500 px.
@@ -155,7 +155,7 @@ Partial Public Class F_Main
 
     Private Sub SelectInterval30(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            DropDownButton.Image = ToolStripButton_start_None.Image
+            DropDownButton.Image = MenuEntry29.Image
             MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104013))
             SetXml_KeyValue(StringDecoder.DecodeString(-1934104413), 30, String.Empty)
 

@@ -339,7 +339,7 @@ Partial Public Class F_Main
 
             '-----
 
-            If ToolStripMenuItem_AutoRun.Image Is Nothing Then
+            If MenuEntry04.Image Is Nothing Then
 
                 ' The registry value is written only when the database lies outside the startup
                 ' directory.
@@ -356,7 +356,7 @@ Partial Public Class F_Main
 
                 ' The check image is set only when the process actually started.
                 If bRetValue = True Then
-                    ToolStripMenuItem_AutoRun.Image = oIcon.ImageList_generic.Images(iIconDefault)
+                    MenuEntry04.Image = oIcon.ImageList_generic.Images(iIconDefault)
                 Else
                     oMsg.ShowDialog(sError, oRM.GetString(ksErrorStartExe), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
@@ -368,7 +368,7 @@ Partial Public Class F_Main
                     oRegKey.DeleteValue(ksProfil, False)
                 End If
                 oComSys.KillProcess(ksMainGesFineExeFile)
-                ToolStripMenuItem_AutoRun.Image = Nothing
+                MenuEntry04.Image = Nothing
             End If
 
             '-----

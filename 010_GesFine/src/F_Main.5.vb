@@ -292,17 +292,17 @@ Partial Public Class F_Main
         ' DoEvents handles pending window messages before the callback runs, and the same applies
         ' to the other menu handlers here.
         Application.DoEvents()
-        FormCallbacks.RefreshDisplay()
+        FormCallbacks.ImportCurrencyByUser()
     End Sub
 
     Private Sub ReloadSettings(sender As System.Object, e As System.EventArgs)
         Application.DoEvents()
-        FormCallbacks.ReloadSettings()
+        FormCallbacks.ImportPriceByUser()
     End Sub
 
     Private Sub SaveState(sender As System.Object, e As System.EventArgs)
         Application.DoEvents()
-        FormCallbacks.SaveSettings()
+        FormCallbacks.ImportPriceLiveByUser()
     End Sub
 
     Private Sub ApplyToWindow(sender As System.Object, e As System.EventArgs)
@@ -450,7 +450,7 @@ Partial Public Class F_Main
                     End If
                 End If
 
-                mi_ViewFI.Enabled = True
+                MenuEntry11.Enabled = True
                 MenuEntry12.Enabled = True
                 MenuEntry13.Enabled = True
             Else
@@ -508,10 +508,10 @@ Partial Public Class F_Main
 
             ' AndAlso means the confirmation is asked only when CheckStartUpdater returns True,
             ' and No is the default button. stReturn is passed from this check into RunUpdater.
-            If FormCallbacks.CheckStartUpdater(bRunUpdater, True, stReturn) = True AndAlso GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString(StringDecoder.DecodeString(-1934216985)) & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString(StringDecoder.DecodeString(-1934107785)), StringDecoder.DecodeString(-1934141200), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
+            If FormCallbacks.CheckForUpdate(bRunUpdater, True, stReturn) = True AndAlso GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString(StringDecoder.DecodeString(-1934216985)) & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString(StringDecoder.DecodeString(-1934107785)), StringDecoder.DecodeString(-1934141200), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                 'Start Updater
                 Application.DoEvents()
-                FormCallbacks.RunUpdater(Me.Handle, stReturn)
+                FormCallbacks.RunUpdate(Me.Handle, stReturn)
             End If
 
         Catch ex As Exception

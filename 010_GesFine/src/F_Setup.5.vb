@@ -29,7 +29,7 @@ Partial Public Class F_Setup
                 ' Reached only when the DROP returned True; otherwise no index is created and no
                 ' message shows.
                 If ExecuteSQLNonQuery("CREATE INDEX ie_thirdparty_name ON " & _
-                                      AC_TABLE_THIRDPARTY & " (" & AC_FIELD_THIRD_PARTY_NAME & ")", oConnection, True, True, False, Nothing, String.Empty) Then
+                                      C_TABLE_THIRDPARTY & " (" & AC_FIELD_THIRD_PARTY_NAME & ")", oConnection, True, True, False, Nothing, String.Empty) Then
                     ' Shown only when both the drop and the re-creation succeed.
                     oMsg.ShowDialog(oRM.GetString("Msg_ImportAddressBook_Update"), _
                                     oRM.GetString("Msg_Title_Information"), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
@@ -56,15 +56,15 @@ Partial Public Class F_Setup
                                     " not in (Select distinct " & AC_FIELD_INVOICE_THIRDPARTY_REFERENCE & " from " & AC_TABLE_INVOICE & ")"
             ' The table loaded here is removed from oDataSetMain at the end, unless an exception
             ' skips that step.
-            LoadTableBddInTableDts(AC_TABLE_THIRDPARTY, _
+            LoadTableBddInTableDts(C_TABLE_THIRDPARTY, _
                                     stQuery, oConnection, oDataSetMain, Nothing)
             Dim oExport As String = String.Empty
             Dim bHasNotUsed As Boolean = False
 
             ' An empty result arrives as one row whose first column equals AC_NODATA, not as zero
             ' rows.
-            If oDataSetMain.Tables(AC_TABLE_THIRDPARTY).Rows.Count = 1 AndAlso _
-               oDataSetMain.Tables(AC_TABLE_THIRDPARTY).Rows(0)(0).ToString() = AC_NODATA Then
+            If oDataSetMain.Tables(C_TABLE_THIRDPARTY).Rows.Count = 1 AndAlso _
+               oDataSetMain.Tables(C_TABLE_THIRDPARTY).Rows(0)(0).ToString() = AC_NODATA Then
                 oMsg.ShowDialog(oRM.GetString("Msg_PurgeThirdPartyNotMoreUsed_DATASETVOID"), _
                                 oRM.GetString("Msg_Title_Information"), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
                 ' Here bHasNotUsed True means there is nothing to export, so no file is written.
@@ -76,7 +76,7 @@ Partial Public Class F_Setup
                 Dim stDataToExport As String = BddMod.Get_LogHeader() & AC_NEWKEYWORD & FormCallbacks.GetFileHeader() & _
                                                Environment.NewLine & Environment.NewLine
                 Dim oData As New StringBuilder()
-                For Each oDataRow As DataRow In oDataSetMain.Tables(AC_TABLE_THIRDPARTY).Rows
+                For Each oDataRow As DataRow In oDataSetMain.Tables(C_TABLE_THIRDPARTY).Rows
                     ' Only the first column of each row is exported, one value per line.
                     oData.Append(oDataRow(0).ToString())
                     oData.AppendLine()
@@ -96,7 +96,7 @@ Partial Public Class F_Setup
                                 oRM.GetString("Msg_Title_Information"), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
             End If
             'delete dtset
-            oDataSetMain.Tables.Remove(AC_TABLE_THIRDPARTY)
+            oDataSetMain.Tables.Remove(C_TABLE_THIRDPARTY)
             '------------------------
             SharedContext.MainForm.StatusLabelOne.Text = oRM.GetString("Winstatus_ReadySetup")
             Windows.Forms.Cursor.Current = Cursors.Default
@@ -131,9 +131,9 @@ Partial Public Class F_Setup
         Call NUD_KeyEnterToTab(e)
     End Sub
     Private Sub NumericSelectOnEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ' The sender is ignored, so this handler always selects NUD_AnneeFiscale, whatever control
+        ' The sender is ignored, so this handler always selects NumericUpDown59, whatever control
         ' it is wired to.
-        NUD_Select(NUD_AnneeFiscale, BddMod.FormType.FormMain)
+        NUD_Select(NumericUpDown59, BddMod.FormType.FormMain)
     End Sub
     Private Sub TextBoxKeyPressEnterToTab(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Call TB_KeyEnterToTab(e)

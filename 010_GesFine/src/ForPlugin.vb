@@ -65,7 +65,7 @@ Public Class ForPlugin
 
         ' Unlike the other accessors, this reads from SharedContext.SelectorForm, not from the
         ' main form.
-        Return SharedContext.SelectorForm.oFlp_Menu
+        Return SharedContext.SelectorForm.MenuPanel
 
 
     End Function
@@ -358,7 +358,7 @@ Public Class ForPlugin
                                                    , ByVal iTempo As Integer, ByVal bCheckedInternet As Boolean, ByVal bInternetOpen As Boolean _
                                                     , ByVal stSetupFileBdd As String)
 
-        FormCallbacks.ImportPriceLiveThread(oStatutImport, iTempo, bCheckedInternet, bInternetOpen, stPathFileDB)
+        FormCallbacks.ScheduleImport(oStatutImport, iTempo, bCheckedInternet, bInternetOpen, stPathFileDB)
 
     End Sub
 

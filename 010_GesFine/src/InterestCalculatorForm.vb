@@ -642,7 +642,7 @@ Partial Public Class InterestCalculatorForm
                         'Display with formating
                         TB_Desc_AmountMonth.Text = FormatNumber_Transaction(decimal_AmountContrib, 2, 2, True, False)
                         TB_Desc_AmountInterest.Text = FormatNumber_Transaction(decimal_AmountInterest, 2, 2, True, False)
-                        TB_Desc_AnnualRate.Text = FormatNumber_Transaction(decimal_InterestByMonth, 2, 2, True, False) & SPACE & CHAR_PERCENT
+                        TB_Desc_AnnualRate.Text = FormatNumber_Transaction(decimal_InterestByMonth, 2, 2, True, False) & SpaceEx(1) & CHAR_PERCENT
                     Else
                         ' Zero months or zero capital clears the outputs instead of showing stale
                         ' figures from earlier inputs.

@@ -1,4 +1,4 @@
-Public NotInheritable Class ItemRegistry
+Partial Public NotInheritable Class ItemRegistry
     ''' <summary>
     ''' Untyped ArrayList: entries come back as Object and need casting.
     ''' </summary>

@@ -93,7 +93,7 @@ Partial Class SourceEditorForm
         Me.SplitContainer3.Orientation = Orientation.Horizontal
         Me.SplitContainer3.Name = "SplitContainer3"
         Me.SplitContainer3.Size = New System.Drawing.Size(780, 620)
-        Me.SplitContainer3.SplitterDistance = 300
+        Me.SplitContainer3.SplitterDistance = 290
         Me.SplitContainer3.Panel1.AutoScroll = True
         Me.SplitContainer3.Panel2.AutoScroll = True
         PlaceField(Me.SplitContainer3.Panel1, Me.Label7, Me.ComboBox4, 10, 300)
@@ -125,7 +125,7 @@ Partial Class SourceEditorForm
         '
         Me.Panel1.Location = New System.Drawing.Point(10, 6)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(330, 118)
+        Me.Panel1.Size = New System.Drawing.Size(330, 150)
         Me.Panel1.Controls.Add(Me.DataGridView1)
         Me.Panel1.Controls.Add(Me.ToolStrip2)
         Me.ToolStrip2.GripStyle = ToolStripGripStyle.Hidden
@@ -150,7 +150,7 @@ Partial Class SourceEditorForm
         '
         Me.Panel2.Location = New System.Drawing.Point(350, 6)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(420, 118)
+        Me.Panel2.Size = New System.Drawing.Size(420, 150)
         Me.Panel2.Controls.Add(Me.DataGridView2)
         Me.Panel2.Controls.Add(Me.ToolStrip3)
         Me.ToolStrip3.GripStyle = ToolStripGripStyle.Hidden
@@ -178,13 +178,13 @@ Partial Class SourceEditorForm
         '
         'Identification of the source, under the grids
         '
-        PlaceField(Me.SplitContainer3.Panel2, Me.Label8, Me.ComboBox5, 130, 300)
-        PlaceField(Me.SplitContainer3.Panel2, Me.Label11, Me.TextBox5, 158, 300)
-        PlaceField(Me.SplitContainer3.Panel2, Me.Label10, Me.TextBox4, 186, 300)
-        PlaceField(Me.SplitContainer3.Panel2, Me.Label16, Me.TextBox7, 214, 600)
-        PlaceField(Me.SplitContainer3.Panel2, Me.Label18, Me.TextBox8, 242, 600)
-        PlaceField(Me.SplitContainer3.Panel2, Me.Label9, Me.TextBox3, 270, 600)
-        Me.Label15.Location = New System.Drawing.Point(480, 160)
+        PlaceField(Me.SplitContainer3.Panel2, Me.Label8, Me.ComboBox5, 162, 300)
+        PlaceField(Me.SplitContainer3.Panel2, Me.Label11, Me.TextBox5, 190, 300)
+        PlaceField(Me.SplitContainer3.Panel2, Me.Label10, Me.TextBox4, 218, 300)
+        PlaceField(Me.SplitContainer3.Panel2, Me.Label16, Me.TextBox7, 246, 600)
+        PlaceField(Me.SplitContainer3.Panel2, Me.Label18, Me.TextBox8, 274, 600)
+        PlaceField(Me.SplitContainer3.Panel2, Me.Label9, Me.TextBox3, 302, 600)
+        Me.Label15.Location = New System.Drawing.Point(480, 192)
         Me.Label15.Name = "Label15"
         Me.Label15.Size = New System.Drawing.Size(290, 40)
         Me.SplitContainer3.Panel2.Controls.Add(Me.Label15)

@@ -5,7 +5,7 @@ Partial Class F_Main
     'Elle peut être modifiée à l'aide du Concepteur Windows Forms.  
     'Ne la modifiez pas à l'aide de l'éditeur de code.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub ft() Handles MyBase.Load
+    Private Sub InitializeComponent()
         ' Every control is built when the form's Load event fires, so all these fields are Nothing
         ' until Load has run. The components container owns the image lists, tray icon, menu and
         ' timer, and disposing it disposes them.

@@ -26,80 +26,72 @@ Partial Public Class F_Main
     ''' <remarks></remarks>
     Public Sub Handler_F_Main()
         Try
-            AddHandler Shown, AddressOf fu
-            AddHandler VisibleChanged, AddressOf fv
-            AddHandler ResizeEnd, AddressOf fw
 
-            AddHandler FormClosed, AddressOf ft
-            AddHandler oTimer.Tick, AddressOf oTimer_Tick
-            AddHandler oNotifyIconMain.MouseClick, AddressOf ft
-            AddHandler oContextMenuStripMain.Opening, AddressOf RefreshToolStripState
-            AddHandler oDataGridViewMain.CellValueNeeded, AddressOf ft
-            AddHandler oDataGridViewMain.CellToolTipTextNeeded, AddressOf ft
+            AddHandler TimClear.Tick, AddressOf oTimer_Tick
+            AddHandler NtfIMain.MouseClick, AddressOf pn_Move_MouseUp
+            AddHandler CmsIMain.Opening, AddressOf RefreshToolStripState
+            AddHandler DgvWait.CellValueNeeded, AddressOf dt_CellFormatting
+            AddHandler DgvWait.CellToolTipTextNeeded, AddressOf dt_CellToolTipTextNeeded
 
-            AddHandler oMenuItemDisplayAlert.Click, AddressOf fy
-            AddHandler oToolStripButtonThumb.Click, AddressOf gh
+            AddHandler BtnOpt.Click, AddressOf AlertShow
 
-            AddHandler oDataGridViewMain.Click, AddressOf gg
-            AddHandler oDataGridViewMain.Scroll, AddressOf ft
+            AddHandler DgvWait.Click, AddressOf tm_mg_Tick
+            AddHandler DgvWait.Scroll, AddressOf dt_Scroll
 
-            AddHandler oPanelStatus.Panel1.Click, AddressOf gi
-            AddHandler oPanelStatus.Panel2.Click, AddressOf gj
-            AddHandler Me.Click, AddressOf gk
-            AddHandler oToolStripButtonDynamic.Click, AddressOf fz
+            AddHandler TsmSectorMonitoring.Click, AddressOf bn_close_Click
 
-            AddHandler oPictureBoxDev.Click, AddressOf ga
-            AddHandler oToolStripButtonIsArchived.Click, AddressOf gc
-            AddHandler oToolStripButtonShow.Click, AddressOf gd
-            AddHandler oToolStripButtonIsLocked.Click, AddressOf gb
-            AddHandler oToolStripButton_Quitter.Click, AddressOf ge
+            AddHandler Actualiser.Click, AddressOf bn_refresh_Click
+            AddHandler PauseMonitoring.Click, AddressOf bn_enable_circuit_Click
+            AddHandler Labels.Click, AddressOf bn_gesfine_Click
+            AddHandler TsmRefresh.Click, AddressOf bn_move_Click
+            AddHandler QuitApplication.Click, AddressOf bn_exit_Click
 
-            AddHandler oMenuItemSettings.Click, AddressOf gf
+            AddHandler ThemeMonitoring.Click, AddressOf bn_setup_Click
 
-            AddHandler MouseDown, AddressOf fu
-            AddHandler MouseMove, AddressOf fv
-            AddHandler MouseUp, AddressOf fw
+            AddHandler MouseDown, AddressOf pn_Move_MouseDown
+            AddHandler MouseMove, AddressOf pn_Move_MouseMove
+            AddHandler MouseUp, AddressOf pn_Move_MouseUp_2
 
-            AddHandler oPictureBoxTitleBar.MouseDown, AddressOf fx
-            AddHandler oPictureBoxTitleBar.MouseMove, AddressOf fy
-            AddHandler oPictureBoxTitleBar.MouseUp, AddressOf fz
+            AddHandler LblSecteur.MouseDown, AddressOf pn_refresh_MouseDown
+            AddHandler LblSecteur.MouseMove, AddressOf pn_refresh_MouseMove
+            AddHandler LblSecteur.MouseUp, AddressOf pn_refresh_MouseUp
 
-            AddHandler oToolStripButtonThumb.MouseDown, AddressOf ga
-            AddHandler oToolStripButtonThumb.MouseMove, AddressOf gb
-            AddHandler oToolStripButtonThumb.MouseUp, AddressOf gc
+            AddHandler LbStop.MouseDown, AddressOf pb_refresh_MouseDown
+            AddHandler LbStop.MouseMove, AddressOf pb_refresh_MouseMove
+            AddHandler LbStop.MouseUp, AddressOf pb_refresh_MouseUp
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "msgError", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, FormStartPosition.CenterScreen)
         End Try
     End Sub
 
 
-    Private Sub RefreshToolStripState(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Load
+    Private Sub RefreshToolStripState(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
 
         Try
             ' These check states are rebuilt each time the menu opens, so they follow
             ' IsAlertDisplayed, the IsArchived setting and fj.
             If IsAlertDisplayed = True Then
-                oToolStripButtonDynamic.Image = oImageList.Images(C_Img16.REPLY)
-                oToolStripButtonDynamic.CheckState = CheckState.Checked
+                TsmSectorMonitoring.Image = MenuImages.Images(C_Img16.REPLY)
+                TsmSectorMonitoring.CheckState = CheckState.Checked
             Else
-                oToolStripButtonDynamic.Image = Nothing
-                oToolStripButtonDynamic.CheckState = CheckState.Unchecked
+                TsmSectorMonitoring.Image = Nothing
+                TsmSectorMonitoring.CheckState = CheckState.Unchecked
             End If
 
             If GetXml_KeyBoolean(XmlDocReference, C_XN.IsArchived, String.Empty) = True Then
-                oToolStripButtonIsArchived.Image = oImageList.Images(C_Img16.REPLY)
-                oToolStripButtonIsArchived.CheckState = CheckState.Checked
+                PauseMonitoring.Image = MenuImages.Images(C_Img16.REPLY)
+                PauseMonitoring.CheckState = CheckState.Checked
             Else
-                oToolStripButtonIsArchived.Image = Nothing
-                oToolStripButtonIsArchived.CheckState = CheckState.Unchecked
+                PauseMonitoring.Image = Nothing
+                PauseMonitoring.CheckState = CheckState.Unchecked
             End If
             If fj = True Then
-                oToolStripButtonIsLocked.Image = oImageList.Images(C_Img16.REPLY)
-                oToolStripButtonIsLocked.CheckState = CheckState.Checked
+                TsmRefresh.Image = MenuImages.Images(C_Img16.REPLY)
+                TsmRefresh.CheckState = CheckState.Checked
 
             Else
-                oToolStripButtonIsLocked.Image = Nothing
-                oToolStripButtonIsLocked.CheckState = CheckState.Unchecked
+                TsmRefresh.Image = Nothing
+                TsmRefresh.CheckState = CheckState.Unchecked
             End If
 
         Catch ex As Exception
@@ -124,8 +116,8 @@ Partial Public Class F_Main
             ' fires after 500 ms.
             If fp = True Then
                 Dim oDelayMs As Integer = 500
-                oTimer.Interval = oDelayMs
-                oTimer.Start()
+                TimClear.Interval = oDelayMs
+                TimClear.Start()
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "msgError", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, FormStartPosition.CenterScreen)
@@ -148,14 +140,14 @@ Partial Public Class F_Main
                 fp = False
                 ' The timer is stopped here, and each branch below either restarts it or leaves
                 ' that to ShowAlert.
-                oTimer.Stop()
+                TimClear.Stop()
 
                 ' Keep the current icon so it can be put back once the alert is shown; the
                 ' searching icon covers the check. On failure, UpdateNotifyIcon picks the icon
                 ' instead.
-                Dim ioldIcon As System.Drawing.Icon = oNotifyIconMain.Icon
-                oNotifyIconMain.Icon = My.Resources.IconSearching
-                If Connexion_Check(True, False, False) = True Then
+                Dim ioldIcon As System.Drawing.Icon = NtfIMain.Icon
+                NtfIMain.Icon = My.Resources.IconSearching
+                If Connexion_Check() = True Then
                     fl = True
 
                     'Display
@@ -167,18 +159,18 @@ Partial Public Class F_Main
                     ' TimeDuration is in seconds, so 10 becomes 10000 ms. While fl is True, the
                     ' next tick goes to the Else branch and hides the alert as Checked, so the
                     ' alert closes by itself after this delay.
-                    oTimer.Interval = GetXml_KeyInteger(XmlDocReference, C_XN.TimeDuration, String.Empty) * 1000
+                    TimClear.Interval = GetXml_KeyInteger(XmlDocReference, C_XN.TimeDuration, String.Empty) * 1000
 
                     ShowAlert(NotificationDisplay.Show, True, 99)
 
-                    oNotifyIconMain.Icon = ioldIcon
+                    NtfIMain.Icon = ioldIcon
                     ' This must come after ShowAlert, because ShowAlert stops the timer.
-                    oTimer.Start()
+                    TimClear.Start()
                 Else
                     UpdateNotifyIcon()
                     ' TimerReceiptDisconnected is in minutes, so 5 becomes 300000 ms.
-                    oTimer.Interval = GetXml_KeyInteger(XmlDocReference, C_XN.TimerReceiptDisconnected, String.Empty) * 60 * 1000
-                    oTimer.Start()
+                    TimClear.Interval = GetXml_KeyInteger(XmlDocReference, C_XN.TimerReceiptDisconnected, String.Empty) * 60 * 1000
+                    TimClear.Start()
                 End If
             Else
                 If fl = True Then
@@ -208,12 +200,12 @@ Partial Public Class F_Main
     ''' <remarks></remarks>
     Private Sub ShowAlert(ByVal eDisplay As NotificationDisplay, ByVal bFadeIn As Boolean, ByVal iOpacity As Integer)
         Try
-            oTimer.Stop()
+            TimClear.Stop()
             If bFadeIn = True Then
                 ' When fading in, the form is hidden at zero opacity first. It is resized and
                 ' moved before it becomes visible.
                 Visible = False
-                oF_Main.Opacity = 0
+                Opacity = 0
             End If
 
             'get sizeX and sizeY
@@ -265,19 +257,19 @@ Partial Public Class F_Main
             End If
 
             'Set final
-            oF_Main.Location = New Point(iX3, iy3)
+            Location = New Point(iX3, iy3)
             Size = New Size(ix, iy)
 
             Select Case eDisplay
                 Case NotificationDisplay.Show
-                    oF_Main.oTabControl_Holder.SelectTab(oF_Main.oTabPage_Holder)
+                    TabControl1.SelectTab(TabPage1)
                 Case NotificationDisplay.SeeMe
-                    oF_Main.oTabControl_Holder.SelectTab(oF_Main.oTabPage_Root)
+                    TabControl1.SelectTab(TabPage2)
             End Select
-            oF_Main.oMenuItemDisplayAlert.Select()
+            BtnOpt.Select()
 
-            If oDataGridViewMain.FirstDisplayedCell IsNot Nothing Then
-                oDataGridViewMain.FirstDisplayedCell.Selected = False
+            If DgvWait.FirstDisplayedCell IsNot Nothing Then
+                DgvWait.FirstDisplayedCell.Selected = False
             End If
 
             Me.Visible = True
@@ -289,7 +281,7 @@ Partial Public Class F_Main
                 ' 79, 99. Math.Abs turns the first step into 0.01, and the last step lands on 0.99
                 ' with no sleep after it.
                 For i As Integer = -1 To iOpacity Step 20
-                    oF_Main.Opacity = Math.Abs(i / 100)
+                    Opacity = Math.Abs(i / 100)
                     Application.DoEvents()
                     If i < iOpacity Then
                         Threading.Thread.Sleep(20)
@@ -299,7 +291,7 @@ Partial Public Class F_Main
 
             ' Set the target opacity exactly, because the loop stops short when iOpacity + 1 is
             ' not a multiple of 20. For example, iOpacity 90 ends the loop at 79, which is 0.79.
-            oF_Main.Opacity = (iOpacity) / 100
+            Opacity = (iOpacity) / 100
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "msgError", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, FormStartPosition.CenterScreen)
@@ -314,7 +306,7 @@ Partial Public Class F_Main
     ''' <remarks></remarks>
     Private Sub HideAlert(ByVal eStatus As NotificationStatus, ByVal iOpacity As Integer)
         Try
-            oTimer.Stop()
+            TimClear.Stop()
 
             'fadeout
             For i As Integer = iOpacity To -1 Step -20
@@ -399,8 +391,8 @@ Partial Public Class F_Main
             ' The timer restarts only when the IsArchived setting is False. Otherwise it stays
             ' stopped from HideAlert.
             If GetXml_KeyBoolean(XmlDocReference, C_XN.IsArchived, String.Empty) = False Then
-                oTimer.Interval = GetXml_KeyInteger(XmlDocReference, C_XN.TimerReceiptDisconnected, String.Empty) * 60 * 1000
-                oTimer.Start()
+                TimClear.Interval = GetXml_KeyInteger(XmlDocReference, C_XN.TimerReceiptDisconnected, String.Empty) * 60 * 1000
+                TimClear.Start()
             End If
 
         Catch ex As Exception
@@ -421,12 +413,12 @@ Partial Public Class F_Main
 
             ' The database counts as present only for a non-empty path to an existing file. The
             ' settings XML is loaded from the same folder, using the file name in
-            ' oXmlDocumentKeyBinaryRead.Text. If that file is missing, Load throws and the method
+            ' NomFicSetting. If that file is missing, Load throws and the method
             ' returns False.
             If stPathFileDB IsNot Nothing AndAlso stPathFileDB <> String.Empty _
                             AndAlso oFileFolder.FileExists(stPathFileDB) Then
                 bPropertyFileDb = True
-                oXmlDocumentDb.Load(Path.Combine(Path.GetDirectoryName(stPathFileDB), oXmlDocumentKeyBinaryRead.Text))
+                oXmlDocumentDb.Load(Path.Combine(Path.GetDirectoryName(stPathFileDB), NomFicSetting))
             End If
 
             If bPropertyFileDb = True Then 'Exists DB
@@ -485,24 +477,24 @@ Partial Public Class F_Main
                     odatarowTmp = oDataSetMain.Tables(C_TN.MessageAlert).Select(stCriteriaStatus & C_DFN.MessageAlert_IsArchived & "=" & 2)
 
                     If odatarowTmp.Length > 0 Then
-                        If oNotifyIconMain.Icon IsNot My.Resources.IconNotifyAlert Then
-                            oNotifyIconMain.Icon = My.Resources.IconNotifyAlert
+                        If NtfIMain.Icon IsNot My.Resources.IconNotifyAlert Then
+                            NtfIMain.Icon = My.Resources.IconNotifyAlert
                         End If
                     Else
-                        If oNotifyIconMain.Icon IsNot My.Resources.IconNotify Then
-                            oNotifyIconMain.Icon = My.Resources.IconNotify
+                        If NtfIMain.Icon IsNot My.Resources.IconNotify Then
+                            NtfIMain.Icon = My.Resources.IconNotify
                         End If
                     End If
                 Else
-                    If oNotifyIconMain.Icon IsNot My.Resources.IconNotify Then
-                        oNotifyIconMain.Icon = My.Resources.IconNotify
+                    If NtfIMain.Icon IsNot My.Resources.IconNotify Then
+                        NtfIMain.Icon = My.Resources.IconNotify
                     End If
                 End If
 
                 Return True
             Else
-                If oNotifyIconMain.Icon IsNot My.Resources.IconNotifyDisconnected Then
-                    oNotifyIconMain.Icon = My.Resources.IconNotifyDisconnected
+                If NtfIMain.Icon IsNot My.Resources.IconNotifyDisconnected Then
+                    NtfIMain.Icon = My.Resources.IconNotifyDisconnected
                 End If
                 Return False
             End If
@@ -521,7 +513,7 @@ Partial Public Class F_Main
                 ' must match, otherwise an empty Holder is returned.
                 Dim stCriteriaSelectHolder As String = C_DFN.Id & "=" & IdHolderConnected & " AND " & C_DFN.IsArchived & "=0"
 
-                LoadTableBddInTableDts(C_TN.Holder, stCriteriaSelectHolder, oConnection, oDataSetMain, Nothing)
+                LoadTableBddInTableDts(C_TN.Holder, "SELECT * FROM " & C_TN.Holder & " WHERE " & stCriteriaSelectHolder, oConnection, oDataSetMain, Nothing)
                 With oDataSetMain.Tables(C_TN.Holder)
                     If .Rows.Count = 1 Then
                         Dim odatarow As DataRow = .Rows(0)

@@ -19,13 +19,13 @@ Partial Public Class F_Main
                                ByVal pbSetDataGridView2Fields As Boolean,
                                ByVal pbFromWebService As Boolean) As Boolean
         Try
-            formMain.Enabled = False
-            formMain.TS_Connexion.Text = (oRM.GetString("msgWaitPlease") & Environment.NewLine & oRM.GetString("msgLoadData"))
+            Enabled = False
+            NtfIMain.Text = (oRM.GetString("msgWaitPlease") & Environment.NewLine & oRM.GetString("msgLoadData"))
             If Connexion_Check() = True Then
 
                 ' Mémorise le Holder précédemment sélectionné puis récupère le Holder courant.
                 iIdHolderPrec = Me.oSelectedHolder.iIdHolder
-                Me.oSelectedHolder = GetIdHolder()
+                Me.oSelectedHolder = LoadHolder()
                 Dim _stTableNameOfHolder As String = "Holder"
 
                 ' AndAlso binds tighter than OrElse: reload when the table is missing, or when the
@@ -33,7 +33,7 @@ Partial Public Class F_Main
                 If oDataSetMain.Tables("Notifications") Is Nothing OrElse _
                    iIdHolderPrec <> Me.oSelectedHolder.iIdHolder AndAlso Me.oSelectedHolder.iIdHolder <> 0 Then
 
-                    LoadTableBddInTableDts("Notifications", _stTableNameOfHolder, _
+                    LoadTableBddInTableDts("Notifications", "SELECT * FROM " & _stTableNameOfHolder, _
                                            oConnection, oDataSetMain, Nothing)
 
                     ' Ajoute une colonne permettant d'enregistrer un identifiant utilisé pour contrôler l'invalidation
@@ -43,7 +43,7 @@ Partial Public Class F_Main
                 Else
 
                     ' Charge la table de gestion et adaptation des données.
-                    LoadTableBddInTableDts("HolderData", _stTableNameOfHolder, _
+                    LoadTableBddInTableDts("HolderData", "SELECT * FROM " & _stTableNameOfHolder, _
                                            oConnection, oDataSetMain, Nothing)
 
                     ' Récupère la liste de tous les identifiants datas.
@@ -77,7 +77,7 @@ Partial Public Class F_Main
                 ' holder; otherwise the grid uses local data only.
                 If pbSelectAll = True OrElse _
                   (iIdHolderPrec <> Me.oSelectedHolder.iIdHolder AndAlso Me.oSelectedHolder.iIdHolder <> 0) Then
-                    bHasWSLoadedData = Load_Data_From_Service(pbFromWebService)
+                    bHasWSLoadedData = Load_Notifications(pbFromWebService)
                 End If
 
                 ' Met à jour la table permettant d'afficher les données dans la grille de la fenêtre principale.
@@ -117,36 +117,36 @@ Partial Public Class F_Main
 
                     ' Affiche le Holder sélectionné dans le label associé.
                     If Me.oSelectedHolder.iIdHolder > 0 Then
-                        formMain.Lbl_Holder.Text = oRM.GetString("msgHolderSelected") & SpaceEx(1) & _
+                        LblSecteur.Text = oRM.GetString("msgHolderSelected") & SpaceEx(1) & _
                                                    Me.oSelectedHolder.stNameDecrypted
                     Else
-                        formMain.Lbl_Holder.Text = oRM.GetString("msgNoHolderSelected")
+                        LblSecteur.Text = oRM.GetString("msgNoHolderSelected")
                     End If
                     ' Affiche les données chargées dans la grille de la fenêtre principale.
-                    formMain.oDgv_Holder.RowCount = 0
+                    DgvWait.RowCount = 0
                     Try
                         ' If this fails, the grid stays at zero rows.
-                        formMain.oDgv_Holder.RowCount = oDataSetMain.Tables("NotificationsHolder").Rows.Count
+                        DgvWait.RowCount = oDataSetMain.Tables("NotificationsHolder").Rows.Count
 
                     Catch psError As Exception
                     End Try
 
                     ' Every exit path re-enables the form, which was disabled during the load.
-                    formMain.Enabled = True
-                    formMain.TS_Connexion.Text = (oRM.GetString("msgWaitPlease"))
+                    Enabled = True
+                    NtfIMain.Text = (oRM.GetString("msgWaitPlease"))
                     Return True
                 End If
-                formMain.Enabled = True
-                formMain.TS_Connexion.Text = (oRM.GetString("msgWaitPlease"))
+                Enabled = True
+                NtfIMain.Text = (oRM.GetString("msgWaitPlease"))
                 Return False
             Else
                 ' Affiche le message d'absence de données dans le label associé.
-                formMain.Lbl_Holder.Text = oRM.GetString("msgNoData")
+                LblSecteur.Text = oRM.GetString("msgNoData")
                 ' Vide la grille de la fenêtre principale.
-                formMain.oDgv_Holder.RowCount = 0
+                DgvWait.RowCount = 0
                 ' Réactive les éléments de la fenêtre principale.
-                formMain.Enabled = True
-                formMain.TS_Connexion.Text = (oRM.GetString("msgWaitPlease"))
+                Enabled = True
+                NtfIMain.Text = (oRM.GetString("msgWaitPlease"))
                 Return False
             End If
 
@@ -154,9 +154,9 @@ Partial Public Class F_Main
         Catch pError As Exception
             ' An error clears fbEndApp before the message is shown.
             fbEndApp = False
-            formMain.Enabled = True
-            formMain.TS_Connexion.Text = (oRM.GetString("msgWaitPlease"))
-            oMsg.ShowDialog(pError.Message & Environment.NewLine & pError.StackTrace, msgErreur, _
+            Enabled = True
+            NtfIMain.Text = (oRM.GetString("msgWaitPlease"))
+            oMsg.ShowDialog(pError.Message & Environment.NewLine & pError.StackTrace, "msgError", _
                             MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, _
                             Windows.Forms.FormStartPosition.CenterScreen)
             Return False

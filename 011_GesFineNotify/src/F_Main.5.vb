@@ -62,14 +62,14 @@ Partial Public Class F_Main
             OrElse BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, Res.Text(1473716683), String.Empty) Then
 
                 'Protection contre le multi-appel
-                If v_oIdHolder.iIdHolder <> 0 Then
+                If oSelectedHolder.iIdHolder <> 0 Then
                     ' The balance and periodic updates rerun only when the holder differs from
                     ' v_iHolderBalanceAccountLast or the stored date is before today.
-                    If v_iHolderBalanceAccountLast <> v_oIdHolder.iIdHolder OrElse Date.Compare(HolderInfo.Get_DateBalanceAccountLast(), Date.Today) < 0 Then
+                    If v_iHolderBalanceAccountLast <> oSelectedHolder.iIdHolder OrElse Date.Compare(HolderInfo.Get_DateBalanceAccountLast(), Date.Today) < 0 Then
 
                         'Déclenchement du traitement
-                        BddMod.UpdatePaidAccount(AppGlobal.CurrentConnection(), v_oIdHolder.iIdHolder, CultureInfo.CurrentCulture, True, True)
-                        BddMod.UpdateTransactionPeriodic(AppGlobal.CurrentConnection(), v_oIdHolder.iIdHolder, CultureInfo.CurrentCulture, True)
+                        BddMod.UpdatePaidAccount(AppGlobal.CurrentConnection(), oSelectedHolder.iIdHolder, CultureInfo.CurrentCulture, True, True)
+                        BddMod.UpdateTransactionPeriodic(AppGlobal.CurrentConnection(), oSelectedHolder.iIdHolder, CultureInfo.CurrentCulture, True)
 
                         ' Storing today makes further calls on the same day skip the updates
                         ' above.
@@ -83,7 +83,7 @@ Partial Public Class F_Main
             '----------------------------------------------------------------------------
             'Recalcul de la table des soldes des comptes espèces
             '----------------------------------------------------------------------------
-            BddMod.SecurityTSLoad(AppGlobal.CurrentConnection(), v_oIdHolder.iIdHolder, BddMod.RefreshType.RefreshNull, _
+            BddMod.SecurityTSLoad(AppGlobal.CurrentConnection(), oSelectedHolder.iIdHolder, BddMod.RefreshType.RefreshNull, _
                                         Res.Text(1473719616), Nothing, 0, True, Nothing, _
                                         True, Nothing, Date.Today, False, Nothing, True)
 
@@ -91,11 +91,11 @@ Partial Public Class F_Main
             'Traitement pour alerte si solde de comptes espèces dans négatif ou taux d'utilisation cde découvert
             '----------------------------------------------------------------------------
             If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, Res.Text(1473716618), String.Empty) _
-            AndAlso v_oIdHolder.iIdHolder <> 0 Then
+            AndAlso oSelectedHolder.iIdHolder <> 0 Then
 
                 'Requêtes
                 strRequest = Res.Text(1473718969) & 2 & Res.Text(1473719004) & 3 & Res.Text(1473719176) & AppGlobal.CurrentConnection() & _
-                    Res.Text(1473719264) & v_oIdHolder.iIdHolder & Res.Text(1473719257) & BddMod.Get_BoolToSQL(False) & Res.Text(1473719089) & BddMod.Get_BoolToSQL(True) & _
+                    Res.Text(1473719264) & oSelectedHolder.iIdHolder & Res.Text(1473719257) & BddMod.Get_BoolToSQL(False) & Res.Text(1473719089) & BddMod.Get_BoolToSQL(True) & _
                     Res.Text(1473719084) & BddMod.FormatDate_DateToBdd(Date.Today) & _
                     Res.Text(1473719041) & 2 & Res.Text(1473719135) & BddMod.FormatDate_DateToBdd(Date.Today) & _
                     Res.Text(1473718457) & 2 & Res.Text(1473718429)
@@ -107,7 +107,7 @@ Partial Public Class F_Main
                 BddMod.Get_CurrencyLast(Res.Text(1473718495), Date.Today) 'Chargement table dtCurrencyLast
 
                 'Requêtes
-                strRequest = Res.Text(1473718325) & AppGlobal.CurrentConnection() & Res.Text(1473719264) & v_oIdHolder.iIdHolder & _
+                strRequest = Res.Text(1473718325) & AppGlobal.CurrentConnection() & Res.Text(1473719264) & oSelectedHolder.iIdHolder & _
                     Res.Text(1473719257) & BddMod.Get_BoolToSQL(False) & Res.Text(1473719089) & BddMod.Get_BoolToSQL(True) & Res.Text(1473719419)
                 BddMod.LoadTableBddInTableDts(Res.Text(1473718755), strRequest, BddMod.oConnection, BddMod.oDataSetMain, Nothing)
                 BddMod.oDataSetMain.Tables(Res.Text(1473718755)).Columns.Add(Res.Text(1473718746), GetType(System.DateTime)) 'Date du solde à 0
@@ -375,7 +375,7 @@ Partial Public Class F_Main
 
 
                     'Création notification
-                    Call_Notification(drAccountLast, Notification_Alerte_Account, eNotificationType, eNotificationCriticality, _
+                    AddNotificationValue(drAccountLast, Notification_Alerte_Account, eNotificationType, eNotificationCriticality, _
                         eNotificationIcon, strNotif_AlerteAccount, dtmNotification, bHaveNotification, _
                         strNotificationSQL)
 
@@ -453,7 +453,7 @@ Partial Public Class F_Main
 
 
                     'Création notification
-                    Call_Notification(drAccountLast, NotificationDate_CreditCard_Alert, eNotificationType, eNotificationCriticality, _
+                    AddNotificationValue(drAccountLast, NotificationDate_CreditCard_Alert, eNotificationType, eNotificationCriticality, _
                         eNotificationIcon, strNotif_AlerteAccount, dtmNotification, bHaveNotification, _
                         strNotificationSQL)
 
@@ -467,10 +467,10 @@ Partial Public Class F_Main
             'Notification de non impayés
             '----------------------------------------------------------------------------
             If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, Res.Text(1473716683), String.Empty) _
-            AndAlso v_oIdHolder.iIdHolder <> 0 Then
+            AndAlso oSelectedHolder.iIdHolder <> 0 Then
 
                 'Requêtes
-                strRequest = Res.Text(1473722310) & AppGlobal.CurrentConnection() & Res.Text(1473719264) & v_oIdHolder.iIdHolder & _
+                strRequest = Res.Text(1473722310) & AppGlobal.CurrentConnection() & Res.Text(1473719264) & oSelectedHolder.iIdHolder & _
                     Res.Text(1473721526) & 1 & Res.Text(1473721512)
                 BddMod.LoadTableBddInTableDts(Res.Text(1473721559), strRequest, BddMod.oConnection, BddMod.oDataSetMain, Nothing)
 
@@ -499,7 +499,7 @@ Partial Public Class F_Main
                     End If
 
                     'Création notification
-                    Call_Notification(drCurrent, dtmNotification, bHaveNotification, strNotificationSQL)
+                    AddNotificationEvolIdea(drCurrent, dtmNotification, bHaveNotification, strNotificationSQL)
 
                 Next
 
@@ -511,12 +511,12 @@ Partial Public Class F_Main
             'Notification de prélèvements compte courant
             '----------------------------------------------------------------------------
             If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, Res.Text(1473716515), String.Empty) _
-            AndAlso v_oIdHolder.iIdHolder <> 0 Then
+            AndAlso oSelectedHolder.iIdHolder <> 0 Then
 
                 Dim bHasPrelevementAuto As Boolean = False
 
                 'Requêtes
-                strRequest = Res.Text(1473721387) & AppGlobal.CurrentConnection() & Res.Text(1473719264) & v_oIdHolder.iIdHolder & _
+                strRequest = Res.Text(1473721387) & AppGlobal.CurrentConnection() & Res.Text(1473719264) & oSelectedHolder.iIdHolder & _
                     Res.Text(1473719257) & BddMod.Get_BoolToSQL(False) & _
                     Res.Text(1473721846) & 2 & Res.Text(1473721832) & 4 & _
                     Res.Text(1473721832) & 5 & Res.Text(1473720134)
@@ -553,7 +553,7 @@ Partial Public Class F_Main
                     If (Date.Compare(dtmToday, DateTo_Notification) >= 0) AndAlso (Date.Compare(dtmToday, DateFrom_Notification) <= 0) Then
 
                         Dim tsDifference As TimeSpan = DateFrom_Notification - DateTo_Notification
-                        Call_Notification(dtmRealDebit, tsDifference.Days, dtmNotification, bHaveNotification, strNotificationSQL)
+                        SchedulerEP_Logon(dtmRealDebit, tsDifference.Days, dtmNotification, bHaveNotification, strNotificationSQL)
 
                     End If
 
@@ -741,7 +741,7 @@ Partial Public Class F_Main
                             Dim oSecurityLiveAlert As BddMod.SecurityLiveAlert = _
                                 CType(arrayLiveAlert.Item(I), BddMod.SecurityLiveAlert)
 
-                            Call_Notification(drCurrency, oSecurityLiveAlert, dtmNotification, bHaveNotification, strNotificationSQL)
+                            reassurance(drCurrency, oSecurityLiveAlert, dtmNotification, bHaveNotification, strNotificationSQL)
 
                         Next
 
@@ -751,7 +751,7 @@ Partial Public Class F_Main
 
                 'Notifications utilisant les courbes expertés 
                 '---------------------------------------------------------------------------------
-                If v_oIdHolder.iIdHolder <> 0 Then
+                If oSelectedHolder.iIdHolder <> 0 Then
 
                     Dim drsPercentExpo() As DataRow = _
                         BddMod.oDataSetMain.Tables(Res.Text(1473719616)) _
@@ -770,7 +770,7 @@ Partial Public Class F_Main
 
                         For Each drCurrency As DataRow In drsCurrencyLive
 
-                            Call_NotificationExpert(drCurrency, dtmNotification, bHaveNotification, strNotificationSQL)
+                            ExceedMore(drCurrency, dtmNotification, bHaveNotification, strNotificationSQL)
 
                         Next
 

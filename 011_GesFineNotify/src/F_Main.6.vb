@@ -222,7 +222,7 @@ Partial Public Class F_Main
                 ' Only notifications timed today or later count as existing. Older ones are left
                 ' alone and a new one is created beside them. The time is compared as text, and
                 ' oHolderInfo must be set before this runs.
-                oNotiSEL = .Select("id_holder = " & oHolderInfo.iIdHolder & stSelect & _
+                oNotiSEL = .Select("id_holder = " & oSelectedHolder.iIdHolder & stSelect & _
                                    " AND id_reference = " & CInt(e(cFieldAccountID)) & _
                                    " AND time >= '" & FormatDate_DateToBdd(Date.Today) & "'")
             End With
@@ -284,7 +284,7 @@ Partial Public Class F_Main
 
                             oNotiRead = New Notification
 
-                            oNotiRead.iIdHolder = oHolderInfo.iIdHolder
+                            oNotiRead.iIdHolder = oSelectedHolder.iIdHolder
                             oNotiRead.iIdReference = CInt(e(cFieldAccountID))
                             oNotiRead.dcValueReference = dValRef
                             oNotiRead.oGrowth = PGrowth.NoApplicable
@@ -389,7 +389,7 @@ Partial Public Class F_Main
 
                 oNotiRead = New Notification
 
-                oNotiRead.iIdHolder = oHolderInfo.iIdHolder
+                oNotiRead.iIdHolder = oSelectedHolder.iIdHolder
                 oNotiRead.iIdReference = CInt(e(cFieldIdeaId))
                 oNotiRead.dcValueReference = 0
                 oNotiRead.oGrowth = PGrowth.NoApplicable

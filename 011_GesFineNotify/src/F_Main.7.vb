@@ -72,8 +72,8 @@ Partial Public Class F_Main
                     oNotif.dDateReference = CDate(e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PriceDate))
                     oNotif.dTime = oToday_France
                     oNotif.oAlreadyShow = NotificationStatus.NEXT_TO_BE_SHOWN
-                    oNotif.iIdNotification = CreateNotification(oNotif)
-                    Notifier(oNotif)
+                    oNotif.iIdNotification = AddNotificationGeneric(oNotif)
+                    AddNotificationInMemory(oNotif)
                     r = True
                 Else
                     ' Only the price is compared. An equal price keeps the stored text and shown
@@ -120,7 +120,7 @@ Partial Public Class F_Main
                  Math.Abs(CDec(e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PercentageChangeVsBam))) >= GesFineBdd.BddMod.GetXml_KeyDouble(GesFineBdd.BddMod.XmlDocReference, GesFineBdd.BddMod.XmlNode_temp_Limitgap, String.Empty) Then
 
                 'Create ExceedMore notification
-                Dim dataRowNotification() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableNotification_Field_idHolder & "=" & oHolder.iIdHolder & " AND " &
+                Dim dataRowNotification() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableNotification_Field_idHolder & "=" & oSelectedHolder.iIdHolder & " AND " &
                                                                                                                               GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idAlert & "=" & 8 & " AND " &
                                                                                                                               GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idReference & "=" & CInt(e(GesFineBdd.BddMod.sDataSetMainTableSecurity_Field_idSecurity)) & " AND " &
                                                                                                                               GesFineBdd.BddMod.sDataSetMainTableAlert_Field_dateLastNotification & "=#" & FormatDate_DateToBdd(CDate(e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PriceDate))) & "#")
@@ -148,7 +148,7 @@ Partial Public Class F_Main
                 If dataRowNotification.Length = 0 Then
 
                     Dim oNotif As New GesFineBdd.BddMod.Notification
-                    oNotif.iIdHolder = oHolder.iIdHolder
+                    oNotif.iIdHolder = oSelectedHolder.iIdHolder
                     oNotif.iIdReference = CInt(e(GesFineBdd.BddMod.sDataSetMainTableSecurity_Field_idSecurity))
                     oNotif.dcValueReference = CDec(e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PercentageChangeVsBam))
                     ' A fresh notification has no earlier value to compare with, so its growth is
@@ -176,8 +176,8 @@ Partial Public Class F_Main
                     oNotif.dDateReference = CDate(e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PriceDate))
                     oNotif.dTime = oToday_France
                     oNotif.oAlreadyShow = NotificationStatus.NEXT_TO_BE_SHOWN
-                    oNotif.iIdNotification = CreateNotification(oNotif)
-                    Notifier(oNotif)
+                    oNotif.iIdNotification = AddNotificationGeneric(oNotif)
+                    AddNotificationInMemory(oNotif)
                     r = True
                 Else
 
@@ -249,13 +249,13 @@ Partial Public Class F_Main
     Private Sub SchedulerEP_Logon(ByVal EnablePeriodic As Date, ByVal iTimeEpDelay As Integer, ByVal oToday_France As Date, ByRef r As Boolean, ByRef rTextForLog As String)
         Try
             'Create EP_Logon notification
-            Dim MyData() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableNotification_Field_idHolder & "=" & oHolder.iIdHolder & " AND " & _
+            Dim MyData() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableNotification_Field_idHolder & "=" & oSelectedHolder.iIdHolder & " AND " & _
                                                                                                                   GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idAlert & "=" & 9 & " AND " & _
                                                                                                                   GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idReference & "=" & CInt(EnablePeriodic.ToOADate) & " AND " & _
                                                                                                                   GesFineBdd.BddMod.sDataSetMainTableAlert_Field_dateLastNotification & "=#" & FormatDate_DateToBdd(DateTime.Today) & "#")
             If MyData.Length = 0 Then
                 Dim oNotif As New GesFineBdd.BddMod.Notification
-                oNotif.iIdHolder = oHolder.iIdHolder
+                oNotif.iIdHolder = oSelectedHolder.iIdHolder
                 ' The same rounded day number as the lookup above, so the next check finds this
                 ' row.
                 oNotif.iIdReference = CInt(EnablePeriodic.ToOADate)
@@ -271,8 +271,8 @@ Partial Public Class F_Main
                 oNotif.dDateReference = EnablePeriodic
                 oNotif.dTime = oToday_France
                 oNotif.oAlreadyShow = NotificationStatus.NEXT_TO_BE_SHOWN
-                oNotif.iIdNotification = CreateNotification(oNotif)
-                Notifier(oNotif)
+                oNotif.iIdNotification = AddNotificationGeneric(oNotif)
+                AddNotificationInMemory(oNotif)
                 r = True
             End If
         Catch ex As Exception

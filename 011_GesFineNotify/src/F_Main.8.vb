@@ -23,7 +23,7 @@ Partial Public Class F_Main
     Private bRefreshRequested As Boolean
 
     ''' <summary>
-    ''' Supplies each cell's value from the table c.nl, with grid row N read from table row N. A row
+    ''' Supplies each cell's value from the table "NotificationsHolder", with grid row N read from table row N. A row
     ''' index past the table's end leaves the cell untouched.
     ''' </summary>
     Private Sub dt_CellFormatting(ByVal e As Object, ByVal ds As System.Windows.Forms.DataGridViewCellValueEventArgs)
@@ -34,15 +34,15 @@ Partial Public Class F_Main
 
         Try
 
-            If (oDataSetMain.Tables(c.nl) IsNot Nothing) Then
+            If (oDataSetMain.Tables("NotificationsHolder") IsNot Nothing) Then
 
-                If (ds.RowIndex < oDataSetMain.Tables(c.nl).Rows.Count) Then
+                If (ds.RowIndex < oDataSetMain.Tables("NotificationsHolder").Rows.Count) Then
 
-                    drListe = oDataSetMain.Tables(c.nl).Rows(ds.RowIndex)
+                    drListe = oDataSetMain.Tables("NotificationsHolder").Rows(ds.RowIndex)
 
-                    Select Case dt.Columns(ds.ColumnIndex).Name
+                    Select Case DgvWait.Columns(ds.ColumnIndex).Name
 
-                        Case c_state.Name
+                        Case IconCol.Name
 
                             ' Same condition as for the content colour: rows dated after today, or
                             ' with bx other than 2, get an icon from cz; rows dated today or
@@ -52,10 +52,10 @@ Partial Public Class F_Main
                                 Select Case CInt(drListe(ComGesFineDbParams.cz))
 
                                     Case 0
-                                        ds.Value = il_icons.Images(b.l)
+                                        ds.Value = ImageList1.Images(b.l)
 
                                     Case 1
-                                        ds.Value = il_icons.Images(b.jz)
+                                        ds.Value = ImageList1.Images(b.jz)
 
                                     Case 3
 
@@ -65,18 +65,18 @@ Partial Public Class F_Main
                                             Select Case CInt(drListe(ComGesFineDbParams.cx))
 
                                                 Case 1
-                                                    ds.Value = il_icons.Images(b.ky)
+                                                    ds.Value = ImageList1.Images(b.ky)
 
                                                 Case 2
-                                                    ds.Value = il_icons.Images(b.kx)
+                                                    ds.Value = ImageList1.Images(b.kx)
 
                                                 Case Else
-                                                    ds.Value = il_icons.Images(b.kz)
+                                                    ds.Value = ImageList1.Images(b.kz)
 
                                             End Select
 
                                         Else
-                                            ds.Value = il_icons.Images(b.kz)
+                                            ds.Value = ImageList1.Images(b.kz)
 
                                         End If
 
@@ -87,30 +87,30 @@ Partial Public Class F_Main
                                             Select Case CInt(drListe(ComGesFineDbParams.cx))
 
                                                 Case 1
-                                                    ds.Value = il_icons.Images(b.k)
+                                                    ds.Value = ImageList1.Images(b.k)
 
                                                 Case 2
-                                                    ds.Value = il_icons.Images(b.l2)
+                                                    ds.Value = ImageList1.Images(b.l2)
 
                                                 Case Else
-                                                    ds.Value = il_icons.Images(b.l4)
+                                                    ds.Value = ImageList1.Images(b.l4)
                                             End Select
 
                                         Else
-                                            ds.Value = il_icons.Images(b.l4)
+                                            ds.Value = ImageList1.Images(b.l4)
                                         End If
 
                                     Case 6
-                                        ds.Value = il_icons.Images(b.l0)
+                                        ds.Value = ImageList1.Images(b.l0)
 
                                     Case 5
-                                        ds.Value = il_icons.Images(b.k3)
+                                        ds.Value = ImageList1.Images(b.k3)
 
                                     Case 2
-                                        ds.Value = il_icons.Images(b.k4)
+                                        ds.Value = ImageList1.Images(b.k4)
 
                                     Case 7
-                                        ds.Value = il_icons.Images(b.n6)
+                                        ds.Value = ImageList1.Images(b.n6)
 
                                 End Select
 
@@ -119,31 +119,31 @@ Partial Public Class F_Main
                                 Select Case CInt(drListe(ComGesFineDbParams.cz))
 
                                     Case 0, 1, 2, 3, 4, 5, 6
-                                        ds.Value = il_icons.Images(b.mf)
+                                        ds.Value = ImageList1.Images(b.mf)
 
                                     Case 7
-                                        ds.Value = il_icons.Images(b.me)
+                                        ds.Value = ImageList1.Images(b.me)
                                 End Select
 
                             End If
 
-                        Case c_task.Name
+                        Case DtcrCol.Name
 
                             Select Case CInt(drListe(ComGesFineDbParams.cd))
 
                                 Case 0
-                                    ds.Value = il_icons.Images(b.k2)
+                                    ds.Value = ImageList1.Images(b.k2)
 
                                 Case 1, 2, 3, 4, 5, 6
-                                    ds.Value = il_icons.Images(b.k1)
+                                    ds.Value = ImageList1.Images(b.k1)
 
                                 Case 7, 8, 9
-                                    ds.Value = il_icons.Images(b.k0)
+                                    ds.Value = ImageList1.Images(b.k0)
 
                             End Select
 
 
-                        Case c_content.Name
+                        Case NumaffCol.Name
 
                             ' The second part is indented by ten spaces, and so is every line
                             ' break inside aa, so that every line of it lines up. "Rent" with aa
@@ -155,7 +155,7 @@ Partial Public Class F_Main
                             ' column being filled too.
                             If (CInt(drListe(ComGesFineDbParams.bx)) <> 2) Then
 
-                                dt.Rows(ds.RowIndex).Cells(c_date.Index).Style.Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+                                DgvWait.Rows(ds.RowIndex).Cells(DcrCol.Index).Style.Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
 
                             End If
 
@@ -181,15 +181,15 @@ Partial Public Class F_Main
                             End If
 
                             ' The colour goes on the whole row, not just this cell.
-                            dt.Rows(ds.RowIndex).DefaultCellStyle.ForeColor = dColor
+                            DgvWait.Rows(ds.RowIndex).DefaultCellStyle.ForeColor = dColor
 
 
-                        Case c_date.Name
+                        Case DcrCol.Name
                             ' Date and time go on two lines of the same cell.
                             ds.Value = CDate(drListe(ComGesFineDbParams.cu)).ToShortDateString & Environment.NewLine & CDate(drListe(ComGesFineDbParams.cu)).ToShortTimeString
 
 
-                        Case c_hide.Name
+                        Case DlmtCol.Name
                             ds.Value = CInt(drListe(ComGesFineDbParams.cw))
 
                     End Select
@@ -214,11 +214,11 @@ Partial Public Class F_Main
 
             ' Tooltips appear only on the task column and only when they are not turned off in the
             ' options. A cd value outside 0 to 8 sets no tooltip.
-            If NotifyOptions.NoToolTips = False AndAlso ds.RowIndex >= 0 AndAlso ds.ColumnIndex >= 0 AndAlso ds.ColumnIndex = c_task.Index Then
-                If (oDataSetMain.Tables(c.nl) IsNot Nothing) Then
-                    If (ds.RowIndex < oDataSetMain.Tables(c.nl).Rows.Count) Then
+            If NotifyOptions.NoToolTips = False AndAlso ds.RowIndex >= 0 AndAlso ds.ColumnIndex >= 0 AndAlso ds.ColumnIndex = DtcrCol.Index Then
+                If (oDataSetMain.Tables("NotificationsHolder") IsNot Nothing) Then
+                    If (ds.RowIndex < oDataSetMain.Tables("NotificationsHolder").Rows.Count) Then
 
-                        drListe = oDataSetMain.Tables(c.nl).Rows(ds.RowIndex)
+                        drListe = oDataSetMain.Tables("NotificationsHolder").Rows(ds.RowIndex)
 
                         Select Case CInt(drListe(ComGesFineDbParams.cd))
 
@@ -250,7 +250,7 @@ Partial Public Class F_Main
 
         ' A left click on the enabled move panel does the same as the close button: it opens a
         ' closed popup and closes an open one.
-        If (pn_Move.Enabled AndAlso ds.Button = MouseButtons.Left) Then
+        If (LbStop.Enabled AndAlso ds.Button = MouseButtons.Left) Then
             bn_close_Click(Nothing, Nothing)
         End If
 
@@ -259,7 +259,7 @@ Partial Public Class F_Main
     Private Sub AlertShow(ByVal e As Object, ByVal ds As System.EventArgs)
 
         ' The current opacity is passed on as a percentage, e.g. 0.85 becomes 85.
-        ShowNotification(NotificationStatus.Normal, CInt(Me.Opacity * 100))
+        HideAlert(NotificationStatus.Normal, CInt(Me.Opacity * 100))
 
     End Sub
 
@@ -271,28 +271,28 @@ Partial Public Class F_Main
                 AlertShow(Nothing, Nothing)
 
             Else
-                tm_mg.Stop()
+                TimClear.Stop()
                 ' The popup is marked closed and the refresh flag is set before the refresh
                 ' starts. A successful refresh then redraws with the closed state.
                 NotifyState.Closed(True)
                 bMoveMode = False
                 bRefreshRequested = True
-                Dim oIconOld As System.Drawing.Icon = ni_icon.Icon
+                Dim oIconOld As System.Drawing.Icon = NtfIMain.Icon
                 ' The busy icon appears only when the hl key (in minutes) equals the timer
                 ' interval in minutes, e.g. 300000 ms / 60000 = 5.
-                If (GetXml_KeyInteger(XmlDocReference, ComGesFineDefaultParams.hl, String.Empty) = tm_mg.Interval / 60000) Then
-                    ni_icon.Icon = NotifyIcons.Busy()
+                If (GetXml_KeyInteger(XmlDocReference, C_XN.TimerReceiptDisconnected, String.Empty) = TimClear.Interval / 60000) Then
+                    NtfIMain.Icon = My.Resources.IconSearching
                 End If
                 With New ComSystem
                     ' The refresh is told whether the main application process is running.
-                    If (ShowRefresh(.ExistProcess(ComShared.gv), True, False)) Then
-                        ShowNotification(NotificationDisplay.Refresh, True, 99)
+                    If (Load_Data(.ExistProcess(ComShared.gv), True, False)) Then
+                        ShowAlert(NotificationDisplay.Refresh, True, 99)
                         ' The previous icon comes back only after a successful refresh. Otherwise
                         ' ShowNotificationIco sets the icon.
-                        ni_icon.Icon = oIconOld
+                        NtfIMain.Icon = oIconOld
 
                     Else
-                        ShowNotificationIco()
+                        UpdateNotifyIcon()
                     End If
                 End With
             End If
@@ -322,18 +322,18 @@ Partial Public Class F_Main
                 AlertShow(Nothing, Nothing)
             End If
 
-            tm_mg.Stop()
+            TimClear.Stop()
             NotifyState.Closed(True)
             bMoveMode = False
             bRefreshRequested = True
-            Dim oIconOld As System.Drawing.Icon = ni_icon.Icon
-            ni_icon.Icon = NotifyIcons.Busy()
-            If (ShowRefresh(True, True, True)) Then
-                ShowNotification(NotificationDisplay.Refresh, bShow, 99)
-                ni_icon.Icon = oIconOld
+            Dim oIconOld As System.Drawing.Icon = NtfIMain.Icon
+            NtfIMain.Icon = My.Resources.IconSearching
+            If (Load_Data(True, True, True)) Then
+                ShowAlert(NotificationDisplay.Refresh, bShow, 99)
+                NtfIMain.Icon = oIconOld
 
             Else
-                ShowNotificationIco()
+                UpdateNotifyIcon()
             End If
 
         Catch oEx As Exception
@@ -345,35 +345,35 @@ Partial Public Class F_Main
     Private Sub bn_move_Click(ByVal e As Object, ByVal ds As System.EventArgs)
         If (bMoveMode) Then
             ' A second press of the move button closes the move display.
-            ShowNotification(NotificationStatus.Close, CInt(Me.Opacity * 100))
+            HideAlert(NotificationStatus.Close, CInt(Me.Opacity * 100))
         Else
             NotifyState.Closed(False)
             bMoveMode = True
-            ShowNotification(NotificationDisplay.Move, True, 85)
+            ShowAlert(NotificationDisplay.Move, True, 85)
         End If
     End Sub
 
     Private Sub bn_enable_circuit_Click(ByVal e As Object, ByVal ds As System.EventArgs)
         ' A true d1 means the timer is off. Each click flips it, then checks the connection and
         ' redraws the toolbar.
-        If (GetXml_KeyBoolean(XmlDocReference, ComGesFineDefaultParams.d1, String.Empty)) Then
+        If (GetXml_KeyBoolean(XmlDocReference, C_XN.IsArchived, String.Empty)) Then
 
-            SetXml_KeyValue(ComGesFineDefaultParams.d1, False, String.Empty)
+            SetXml_KeyValue(C_XN.IsArchived, False, String.Empty)
 
             ' jk is in minutes: 5 gives 5 * 60 * 1000 = 300000 ms. The key must hold at least 1,
             ' because a Windows Forms timer rejects an interval below 1 ms.
-            tm_mg.Interval = GetXml_KeyInteger(XmlDocReference, ComGesFineDefaultParams.jk, String.Empty) * 60 * 1000
+            TimClear.Interval = GetXml_KeyInteger(XmlDocReference, C_XN.TimerReceiptDisconnected, String.Empty) * 60 * 1000
 
-            tm_mg.Start()
+            TimClear.Start()
 
         Else
-            SetXml_KeyValue(ComGesFineDefaultParams.d1, True, String.Empty)
-            tm_mg.Stop()
+            SetXml_KeyValue(C_XN.IsArchived, True, String.Empty)
+            TimClear.Stop()
 
         End If
 
         Connexion_Check()
-        Refresh_Toolbar()
+        RefreshToolStripState(Nothing, Nothing)
 
     End Sub
 
@@ -425,37 +425,37 @@ Partial Public Class F_Main
 
     Private Sub tm_mg_Tick(ByVal e As Object, ByVal ds As System.EventArgs)
         ' The tick only stops the timer, so each Start gives at most one tick here.
-        tm_mg.Stop()
+        TimClear.Stop()
     End Sub
 
     Private Sub dt_Scroll(ByVal e As Object, ByVal ds As System.Windows.Forms.ScrollEventArgs)
         ' Scrolling the grid stops the timer.
-        tm_mg.Stop()
+        TimClear.Stop()
     End Sub
 
     Private Sub dt_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Any mouse or focus activity on the grid stops the timer.
-        tm_mg.Stop()
-        dt.MultiSelect = False
-        dt.MultiSelect = True
+        TimClear.Stop()
+        DgvWait.MultiSelect = False
+        DgvWait.MultiSelect = True
     End Sub
 
     Private Sub dt_MouseCaptureChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        tm_mg.Stop()
-        dt.MultiSelect = False
-        dt.MultiSelect = True
+        TimClear.Stop()
+        DgvWait.MultiSelect = False
+        DgvWait.MultiSelect = True
     End Sub
 
     Private Sub dt_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
-        tm_mg.Stop()
-        dt.MultiSelect = False
-        dt.MultiSelect = True
+        TimClear.Stop()
+        DgvWait.MultiSelect = False
+        DgvWait.MultiSelect = True
     End Sub
 
     Private Sub dt_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
-        tm_mg.Stop()
-        dt.MultiSelect = False
-        dt.MultiSelect = True
+        TimClear.Stop()
+        DgvWait.MultiSelect = False
+        DgvWait.MultiSelect = True
     End Sub
 
     Private Sub MoveForm_MouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -495,9 +495,9 @@ Partial Public Class F_Main
         ' in move mode.
         If (e.Button = MouseButtons.Left AndAlso bMoveMode) Then
             bMoving = False
-            SetXml_KeyValue(ComGesFineDefaultParams.ct, Me.Location.X, String.Empty)
-            SetXml_KeyValue(ComGesFineDefaultParams.cs, Me.Location.Y, String.Empty)
-            ShowNotification(NotificationDisplay.Move, False, 85)
+            SetXml_KeyValue(C_XN.PositionX, Me.Location.X, String.Empty)
+            SetXml_KeyValue(C_XN.PositionY, Me.Location.Y, String.Empty)
+            ShowAlert(NotificationDisplay.Move, False, 85)
         End If
 
     End Sub

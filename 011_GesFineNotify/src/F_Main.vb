@@ -24,40 +24,40 @@ Partial Public Class F_Main
 
     Friend WithEvents TSMI_Disable As System.Windows.Forms.ToolStripMenuItem
 
-    Friend WithEvents TSMI_Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuitApplication As System.Windows.Forms.ToolStripMenuItem
 
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
 
     'Conteneur principal de notification type lync (au dessus de la barre des taches)
-    Friend WithEvents SplitContainer0 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
 
-    Friend WithEvents TabControl_Type As System.Windows.Forms.TabControl
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
 
-    Friend WithEvents TP_History As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
 
-    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
 
-    Friend WithEvents L_Holder As System.Windows.Forms.Label
+    Friend WithEvents LblSecteur As System.Windows.Forms.Label
 
-    Friend WithEvents DGV_Notification As System.Windows.Forms.DataGridView
+    Friend WithEvents DgvWait As System.Windows.Forms.DataGridView
 
-    Friend WithEvents TP_Position As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
 
-    Friend WithEvents L_Position As System.Windows.Forms.Label
+    Friend WithEvents LbStop As System.Windows.Forms.Label
 
-    Friend WithEvents Btn_Mask As System.Windows.Forms.Button
+    Friend WithEvents BtnOpt As System.Windows.Forms.Button
 
-    Friend WithEvents TimerMain As System.Windows.Forms.Timer
+    Friend WithEvents TimClear As System.Windows.Forms.Timer
 
-    Friend WithEvents ImageListHistory As System.Windows.Forms.ImageList
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
 
     Friend WithEvents TSMI_RefreshNotification As System.Windows.Forms.ToolStripMenuItem
 
-    Friend WithEvents DGV_IconInfo As System.Windows.Forms.DataGridViewImageColumn
-    Friend WithEvents DGV_Text As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_IconType As System.Windows.Forms.DataGridViewImageColumn
-    Friend WithEvents DGV_Date As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_id_n As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents IconCol As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents NumaffCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DtcrCol As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents DcrCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DlmtCol As System.Windows.Forms.DataGridViewTextBoxColumn
 
 #Region "Mise en forme du splash screen"
     Private _layoutValue1 As Integer
@@ -106,6 +106,9 @@ Partial Public Class F_Main
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        Translate_F_Main()
+        Handler_F_Main()
+        ResetAlertState()
     End Sub
 
     ''' <summary>

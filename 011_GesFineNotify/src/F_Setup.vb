@@ -122,7 +122,7 @@ Public Class F_Setup
             ' missing, stPath stays empty and the defaults below are shown.
             If oFileFolder.FileExists(stPathFileDB) = True Then
 
-                stPath = Path.Combine(Path.GetDirectoryName(stPathFileDB), FileNameXmlBackup)
+                stPath = Path.Combine(Path.GetDirectoryName(stPathFileDB), NomFicSetting)
             End If
 
             If stPath <> String.Empty AndAlso oFileFolder.FileExists(stPath) = True Then

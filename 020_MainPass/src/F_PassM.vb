@@ -1,7 +1,7 @@
 Imports GesFineBdd.BddMod
 
 ''' <summary>
-''' The plug-in's main form: the logins of the checked holder in a grid, filtered by kind and by a
+''' The plug-in's main form: the logins of the holder ticked in the holder panel (Get_IdHolderChecked) in a grid, filtered by kind and by a
 ''' search text. Add and Modify open F_Pass; F_Pass manages the kinds through PassKindAdd,
 ''' PassKindModify and PassKindDelete. The grid shows the table StringTable.ap(789106321) of
 ''' oDataSetMain, the one ReturnAllItems hands to the host.
@@ -71,24 +71,11 @@ Partial Public Class F_PassM
             oF_PassM.Btn_Pass_Erase.Image = oIcon.ImageList_generic.Images("icon_erase.ico")
             Presentation_DGVReadOnly(oF_PassM.Dgv_Main)
             ' The kind filter offers "all kinds" (0) first and selects the saved kind.
-            Get_PassKindCombo(oF_PassM.Cb_Pass_Kind.ComboBox, stTableKind, Get_IdHolder(), True, PassSetting.iKind, PassVariable.bGlobalInProgress)
+            Get_PassKindCombo(oF_PassM.Cb_Pass_Kind.ComboBox, stTableKind, Get_IdHolderChecked(), True, PassSetting.iKind, PassVariable.bGlobalInProgress)
             Return True
         Catch ex As Exception
             Return False
         End Try
-    End Function
-
-    ''' <summary>
-    ''' The holder checked in the select panel named by ReturnPluginSelectToShow; 0 (the logins kept
-    ''' without holder) when none is checked or the panel is not there.
-    ''' </summary>
-    Private Function Get_IdHolder() As Integer
-        Dim oPlugin As PluginUIInterface.IPlugin = TryCast(Get_Plugin(StringTable.ap(789106836), False), PluginUIInterface.IPlugin)
-        If oPlugin IsNot Nothing Then
-            Dim oHolder As Object = oPlugin.ReturnCheckedItem(String.Empty)
-            If oHolder IsNot Nothing Then Return CInt(oHolder.iIdHolder)
-        End If
-        Return 0
     End Function
 
     ''' <summary>
@@ -99,9 +86,9 @@ Partial Public Class F_PassM
         Try
             If Me.Disposing OrElse Me.IsDisposed Then Exit Sub
 
-            Dim iIdHolder As Integer = Get_IdHolder()
+            Dim iIdHolder As Integer = Get_IdHolderChecked()
             Dim stTable As String = StringTable.ap(789106321)
-            Dim oParameters As New ParametersSQL
+            Dim oParameters As New GesFineBdd.ParametersSQL
             oParameters.Add("@IdHolder", iIdHolder, DbType.Int32)
             LoadTableBddInTableDts(stTable, "SELECT Pass_Id, Pass_IdHolder, Pass_IdKind, Kind_Name AS Pass_Kind, Pass_Name, Pass_UserLogin, Pass_UserPass, Pass_eMail, Pass_Notes FROM Pass LEFT JOIN " & stTableKind & " ON Kind_Id = Pass_IdKind WHERE Pass_IdHolder = @IdHolder ORDER BY Pass_Id", oConnection, oDataSetMain, oParameters)
             Dim oTable As DataTable = oDataSetMain.Tables(stTable)
@@ -153,7 +140,7 @@ Partial Public Class F_PassM
     Private Sub Btn_Pass_Add_Click(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Dim oLoginPass As New LoginPass
-            oLoginPass.iIdHolder = Get_IdHolder()
+            oLoginPass.iIdHolder = Get_IdHolderChecked()
             Dim oFormPass As New F_Pass
             oFormPass.eFormType = FormType.Add
             oFormPass.oHandleParent = Me.Handle
@@ -234,7 +221,7 @@ Partial Public Class F_PassM
         Try
             Dim stName As String = Get_KindName()
             If stName = String.Empty Then Exit Sub
-            Dim oParameters As New ParametersSQL
+            Dim oParameters As New GesFineBdd.ParametersSQL
             oParameters.Add("@IdHolder", iIdHolder, DbType.Int32)
             oParameters.Add("@Name", stName)
             If ExecuteSQLNonQuery("INSERT INTO " & stTable & " (Kind_IdHolder, Kind_Name) VALUES (@IdHolder, @Name)", oConnection, True, True, False, oParameters) Then
@@ -253,7 +240,7 @@ Partial Public Class F_PassM
             Dim iIdKind As Integer = CInt(oComboBox.SelectedValue)
             Dim stName As String = Get_KindName()
             If stName = String.Empty Then Exit Sub
-            Dim oParameters As New ParametersSQL
+            Dim oParameters As New GesFineBdd.ParametersSQL
             oParameters.Add("@Name", stName)
             oParameters.Add("@IdKind", iIdKind, DbType.Int32)
             If ExecuteSQLNonQuery("UPDATE " & stTable & " SET Kind_Name = @Name WHERE Kind_Id = @IdKind", oConnection, True, True, False, oParameters) Then
@@ -269,7 +256,7 @@ Partial Public Class F_PassM
         Try
             If oComboBox.SelectedValue Is Nothing OrElse CInt(oComboBox.SelectedValue) <= 0 Then Exit Sub
             If oMsg.ShowDialog(String.Format(oRM.GetString("Kind_DeleteConfirm"), oComboBox.Text), oRM.GetString("Kind"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                Dim oParameters As New ParametersSQL
+                Dim oParameters As New GesFineBdd.ParametersSQL
                 oParameters.Add("@IdKind", CInt(oComboBox.SelectedValue), DbType.Int32)
                 If ExecuteSQLNonQuery("DELETE FROM " & stTable & " WHERE Kind_Id = @IdKind", oConnection, True, True, False, oParameters) Then
                     Get_PassKindCombo(oComboBox, stTable, iIdHolder, bAllKind, -1, PassVariable.bGlobalInProgress)

@@ -24,7 +24,7 @@ Imports GesFineClass.GF_Form
 Imports GesFineClass.GF_RadioButton
 Imports GesFineClass.GF_ComboBox
 Imports GesFineClass.GF_Label
-Imports GesFineBdd.BddMod
+Imports GesFineBdd
 Imports GesFineBdd.ShowDataDelete
 Imports GesFineIcon.Icone
 Imports SelectAccount.PILOTAGE

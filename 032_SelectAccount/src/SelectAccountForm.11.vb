@@ -84,10 +84,10 @@ Partial Public Class SelectAccountForm
             cardDebitData.iIdAccount = _accountId
             cardDebitData.stNameDecrypted = DataGridView29.Rows(rowIndex).Cells(DataGridViewTextBoxColumn76.Index).Value.ToString
             cardDebitData.bDefferedDebit = CBool(DataGridView29.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn79.Index).Value)
-            cardDebitData.iDebitDay = CInt(DataGridView29.Rows(rowIndex).Cells(DataGridViewTextBoxColumn81.Index).Value)
+            cardDebitData.iDebitDay = CInt(DataGridView29.Rows(rowIndex).Cells(DgvCbFDdColumn.Index).Value)
             cardDebitData.iFixedDay = CInt(DataGridView29.Rows(rowIndex).Cells(DataGridViewTextBoxColumn80.Index).Value)
             cardDebitData.bWorkingDayDebit = CBool(DataGridView29.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn78.Index).Value)
-            cardDebitData.iPeriodOfConsideration = CInt(DataGridView29.Rows(rowIndex).Cells(ColumnPeriodOfConsiderationCB.Index).Value)
+            cardDebitData.iPeriodOfConsideration = CInt(DataGridView29.Rows(rowIndex).Cells(DataGridViewTextBoxColumn77.Index).Value)
             cardDebitData.bArchived = CBool(DataGridView29.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn75.Index).Value)
             cardDebitData.iIndexLineDGV = rowIndex
             ' Grid cells and table rows are read with the same rowIndex, so the grid must show the
@@ -324,7 +324,7 @@ Partial Public Class SelectAccountForm
         Try
             ' Tree nodes are matched to tab pages by name, so each node must carry its page's
             ' name; showing a grid's page clears that grid's selection.
-            If CType(BufferedTreeView1, TreeView).SelectedNode.Name = iTabPageCB.Name Then
+            If CType(BufferedTreeView1, TreeView).SelectedNode.Name = TabPage23.Name Then
                 DataGridView29.MultiSelect = False
                 DataGridView29.MultiSelect = True
             End If

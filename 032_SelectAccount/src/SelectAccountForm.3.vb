@@ -31,7 +31,7 @@ Partial Public Class SelectAccountForm
                 InitializeForm(Me, String.Empty)
                 ApplyScalingAndFonts(Me)
 
-                Me.cb_p_im.Visible = False
+                Me.Label3.Visible = False
                 Me.ComboBox1.Visible = False
 
                 ' Init value increment
@@ -52,7 +52,7 @@ Partial Public Class SelectAccountForm
                 Me.RadioButton2.Checked = True
 
                 ' Init account kind combo
-                Call Get_AccountKindCombo(Me.cb_pn_aatvb, StringLookup.GetString(1398025793), AType.None, AccountVariable.bGlobalInProgress)
+                Call Get_AccountKindCombo(Me.ComboBox2, StringLookup.GetString(1398025793), AType.None, AccountVariable.bGlobalInProgress)
 
                 Call RefreshControlStates()
 
@@ -60,12 +60,12 @@ Partial Public Class SelectAccountForm
                 Call Get_AccountCombo(Me.ComboBox1, StringLookup.GetString(1398025845), True, 0, False, False, False, AccountVariable.bGlobalInProgress, False)
 
                 ' Init Value Period Paid combo
-                Call Get_AccountValuePeriodPaidCombo(Me.cb_pnb_ovp, StringLookup.GetString(1398025829), APaidValuePeriod.None, AccountVariable.bGlobalInProgress)
+                Call Get_AccountValuePeriodPaidCombo(Me.ComboBox3, StringLookup.GetString(1398025829), APaidValuePeriod.None, AccountVariable.bGlobalInProgress)
 
                 ' Init Payment Date Paid combo
-                Call Get_AccountPaymentDatePaidCombo(Me.cb_pnb_opdp, StringLookup.GetString(1398025758), APaidPaymentDate.None, AccountVariable.bGlobalInProgress)
+                Call Get_AccountPaymentDatePaidCombo(Me.ComboBox4, StringLookup.GetString(1398025758), APaidPaymentDate.None, AccountVariable.bGlobalInProgress)
 
-                Me.dtp_pnb_d.Visible = False
+                Me.DateTimePicker3.Visible = False
 
                 ' Default months to display for a new account. Modify fills this from
                 ' iNbMonthToDisplayTCP.
@@ -87,7 +87,7 @@ Partial Public Class SelectAccountForm
                 ' Init some variable
                 _originalName = Me.TextBox1.Text
                 ' These snapshots are taken after the defaults and loaders above.
-                _isAccountFormOpen = Me.cb_p_a.Checked
+                _isAccountFormOpen = Me.CheckBox1.Checked
                 _initialAlert1 = Me.NumericUpDown01.Value
                 _initialAlert2 = Me.NumericUpDown6.Value
                 _decimalCount = Me.NumericUpDown03.Value
@@ -95,7 +95,7 @@ Partial Public Class SelectAccountForm
                 ' Notifications start on, and a new account cannot be created archived.
                 Me.CheckBox2.Checked = True
                 Me.Button2.Enabled = False
-                Me.cb_p_a.Enabled = False
+                Me.CheckBox1.Enabled = False
 
                 ' The table lives in the shared main dataset, so it is emptied before a new
                 ' account is entered. If the table does not exist, this step is skipped.
@@ -190,14 +190,14 @@ Partial Public Class SelectAccountForm
                         Me.RadioButton2.Checked = True
                     End If
 
-                    Get_AccountKindCombo(Me.cb_pn_aatvb, StringLookup.GetString(1398025793), strAccountChanged.Kind, AccountVariable.bGlobalInProgress)
+                    Get_AccountKindCombo(Me.ComboBox2, StringLookup.GetString(1398025793), strAccountChanged.Kind, AccountVariable.bGlobalInProgress)
 
                     Call RefreshControlStates()
 
                     Call GesFineBdd.BddMod.Get_AccountCombo(Me.ComboBox1, StringLookup.GetString(1398025845), True, strAccountChanged.iIdCurrentAssociated, strAccountChanged.bArchived, False, False, AccountVariable.bGlobalInProgress, False)
 
-                    Call Get_AccountValuePeriodPaidCombo(Me.cb_pnb_ovp, StringLookup.GetString(1398025829), strAccountChanged.ValuePeriodByPeriod, AccountVariable.bGlobalInProgress)
-                    Call Get_AccountPaymentDatePaidCombo(Me.cb_pnb_opdp, StringLookup.GetString(1398025758), strAccountChanged.PaymentDateByPeriod, AccountVariable.bGlobalInProgress)
+                    Call Get_AccountValuePeriodPaidCombo(Me.ComboBox3, StringLookup.GetString(1398025829), strAccountChanged.ValuePeriodByPeriod, AccountVariable.bGlobalInProgress)
+                    Call Get_AccountPaymentDatePaidCombo(Me.ComboBox4, StringLookup.GetString(1398025758), strAccountChanged.PaymentDateByPeriod, AccountVariable.bGlobalInProgress)
 
                     Call LoadAccountRows2(strAccountChanged.iIdAccount)
 
@@ -213,7 +213,7 @@ Partial Public Class SelectAccountForm
                     ' read it can tell a load from a user edit. It must be lowered again, and the
                     ' Catch also lowers it if an exception escapes first.
                     AccountVariable.bGlobalInProgress = True
-                    Me.cb_p_a.Checked = strAccountChanged.bArchived
+                    Me.CheckBox1.Checked = strAccountChanged.bArchived
                     AccountVariable.bGlobalInProgress = False
 
                     ' NumericUpDown and DateTimePicker throw when a stored value falls outside
@@ -221,7 +221,7 @@ Partial Public Class SelectAccountForm
                     Me.NumericUpDown4.Value = strAccountChanged.dcInitialBalance
                     Me.NumericUpDown2.Value = strAccountChanged.dcRateToTerm
                     Me.DateTimePicker2.Value = strAccountChanged.dDateBeginToTerm
-                    Me.nud_pnb_nbmtt.Value = New Decimal(strAccountChanged.iNbMOnthToTerm)
+                    Me.NumericUpDown3.Value = New Decimal(strAccountChanged.iNbMOnthToTerm)
 
                     ' One instance decrypts the bank name, IBAN, BIC and notes.
                     EncryptData = New GesFineClass.EncryptData(GesFineBdd.BddMod.Get_StringId(0, Integer.MaxValue), GesFineBdd.BddMod.Get_StringId(0, Integer.MaxValue))
@@ -303,7 +303,7 @@ Partial Public Class SelectAccountForm
                     Me.Label1.Visible = False
                     Me.NumericUpDown5.Visible = False
                     Me.Label9.Visible = False
-                    Me.txb_pnb_ddp.Visible = False
+                    Me.DateTimePicker3.Visible = False
                     Me.Label8.Visible = False
 
                     ' Only the unchecked direction is disabled, so an existing account cannot
@@ -328,12 +328,12 @@ Partial Public Class SelectAccountForm
                     ' For the two kinds tested here, both period combos switch to Simple style and
                     ' are greyed, so their choice is shown as fixed.
                     If strAccountChanged.Kind = AType.Boursorama OrElse strAccountChanged.Kind = AType.LCl Then
-                        Me.cb_pnb_opdp.DropDownStyle = ComboBoxStyle.Simple
-                        Me.cb_pnb_ovp.DropDownStyle = ComboBoxStyle.Simple
+                        Me.ComboBox4.DropDownStyle = ComboBoxStyle.Simple
+                        Me.ComboBox3.DropDownStyle = ComboBoxStyle.Simple
 
                         ' on grise les choix
-                        Me.cb_pnb_opdp.BackColor = System.Drawing.SystemColors.Control
-                        Me.cb_pnb_ovp.BackColor = System.Drawing.SystemColors.Control
+                        Me.ComboBox4.BackColor = System.Drawing.SystemColors.Control
+                        Me.ComboBox3.BackColor = System.Drawing.SystemColors.Control
                     End If
 
                     ' Init value int the form
@@ -342,7 +342,7 @@ Partial Public Class SelectAccountForm
                     ' the user starts from. Each initial/original pair holds the same value at
                     ' load.
                     _originalName = Me.TextBox1.Text
-                    _isAccountFormOpen = Me.cb_p_a.Checked
+                    _isAccountFormOpen = Me.CheckBox1.Checked
                     _initialAlert1 = Me.NumericUpDown01.Value
                     _initialAlert2 = Me.NumericUpDown6.Value
                     _decimalCount = Me.NumericUpDown03.Value

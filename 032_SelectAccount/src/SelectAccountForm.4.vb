@@ -24,10 +24,10 @@ Partial Public Class SelectAccountForm
             ' Each node's key is the tab page's Name, so a selected node's key can find its page.
             ' The order of these calls sets the order shown in the tree.
             frm.BufferedTreeView1.Nodes.Add(frm.TabPage1.Name, oRM.GetString(StringLookup.ao(1398025960)), StringLookup.ao(1398025859))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage02.Name, oRM.GetString(StringLookup.ao(1398025917)), StringLookup.ao(1398024531))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage7.Name, oRM.GetString(StringLookup.ao(1398025917)), StringLookup.ao(1398024531))
             frm.BufferedTreeView1.Nodes.Add(frm.TabPage06.Name, oRM.GetString(StringLookup.ao(1398024518)), StringLookup.ao(1398024546))
             frm.BufferedTreeView1.Nodes.Add(frm.TabPage16.Name, oRM.GetString(StringLookup.ao(1398024452)), StringLookup.ao(1398024504))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage09.Name, oRM.GetString(StringLookup.ao(1398024656)), StringLookup.ao(1398024645))
+            frm.BufferedTreeView1.Nodes.Add(frm.TabPage23.Name, oRM.GetString(StringLookup.ao(1398024656)), StringLookup.ao(1398024645))
             frm.BufferedTreeView1.Nodes.Add(frm.TabPage50.Name, oRM.GetString(StringLookup.ao(1398024695)), StringLookup.ao(1398024593))
             frm.BufferedTreeView1.Nodes.Add(frm.TabPage30.Name, oRM.GetString(StringLookup.ao(1398024583)), StringLookup.ao(1398024636))
             frm.BufferedTreeView1.Nodes.Add(frm.TabPage35.Name, oRM.GetString(StringLookup.ao(1398024274)), StringLookup.ao(1398024262))
@@ -76,9 +76,9 @@ Partial Public Class SelectAccountForm
             oTT.SetToolTip(frm.Button46, oRM.GetString(StringLookup.ao(1398024964)))
             oTT.SetToolTip(frm.Button48, oRM.GetString(StringLookup.ao(1398024996)))
 
-            frm.Label55.Text = oRM.GetString(StringLookup.ao(1398025155))
+            frm.Label02.Text = oRM.GetString(StringLookup.ao(1398025155))
             frm.Label23.Text = oRM.GetString(StringLookup.ao(1398025187))
-            oTT.SetToolTip(frm.Button43, oRM.GetString(StringLookup.ao(1398025108)))
+            oTT.SetToolTip(frm.Button3, oRM.GetString(StringLookup.ao(1398025108)))
             frm.GroupBox1.Text = oRM.GetString(StringLookup.ao(1398025102))
             frm.RadioButton1.Text = oRM.GetString(StringLookup.ao(1398025127))
 
@@ -88,7 +88,7 @@ Partial Public Class SelectAccountForm
             ' that entry renames all of them.
             frm.Label7.Text = oRM.GetString(StringLookup.ao(1398024819))
             frm.Label9.Text = oRM.GetString(StringLookup.ao(1398024819))
-            frm.Label03.Text = oRM.GetString(StringLookup.ao(1398024814))
+            frm.Label4.Text = oRM.GetString(StringLookup.ao(1398024814))
             frm.Label1.Text = oRM.GetString(StringLookup.ao(1398024713))
             frm.Label6.Text = oRM.GetString(StringLookup.ao(1398024713))
             frm.Label8.Text = oRM.GetString(StringLookup.ao(1398024713))
@@ -143,7 +143,7 @@ Partial Public Class SelectAccountForm
             frm.Label18.Text = oRM.GetString(StringLookup.ao(1398023977))
             frm.ToolStripButton25.Text = oRM.GetString(StringLookup.ao(1398024130))
             frm.ToolStripButton26.Text = oRM.GetString(StringLookup.ao(1398024177))
-            frm.ToolStripButton29.Text = oRM.GetString(StringLookup.ao(1398024161))
+            frm.ToolStripButton28.Text = oRM.GetString(StringLookup.ao(1398024161))
             frm.ToolStripButton27.Text = oRM.GetString(StringLookup.ao(1398024175))
             frm.ToolStripMenuItem1.Text = oRM.GetString(StringLookup.ao(1398024177))
             frm.ToolStripMenuItem2.Text = oRM.GetString(StringLookup.ao(1398024095))
@@ -158,8 +158,8 @@ Partial Public Class SelectAccountForm
             frm.DataGridViewCheckBoxColumn75.HeaderText = oRM.GetString(StringLookup.ao(1398023749))
             frm.DataGridViewCheckBoxColumn79.HeaderText = oRM.GetString(StringLookup.ao(1398023800))
             frm.DataGridViewTextBoxColumn80.HeaderText = oRM.GetString(StringLookup.ao(1398023698))
-            frm.DataGridViewTextBoxColumn81.HeaderText = oRM.GetString(StringLookup.ao(1398023684))
-            frm.DataGridViewColumn82.HeaderText = oRM.GetString(StringLookup.ao(1398023734))
+            frm.DgvCbFDdColumn.HeaderText = oRM.GetString(StringLookup.ao(1398023684))
+            frm.DataGridViewTextBoxColumn77.HeaderText = oRM.GetString(StringLookup.ao(1398023734))
             frm.DataGridViewCheckBoxColumn78.HeaderText = oRM.GetString(StringLookup.ao(1398023896))
 
             frm.ToolStripButton52.Text = oRM.GetString(StringLookup.ao(1398023886))
@@ -188,7 +188,7 @@ Partial Public Class SelectAccountForm
             frm.Label39.Text = oRM.GetString(StringLookup.ao(1398022535))
             frm.Label36.Text = oRM.GetString(StringLookup.ao(1398022573))
             frm.Label73.Text = oRM.GetString(StringLookup.ao(1398022263))
-            frm.Label74.Text = oRM.GetString(StringLookup.ao(1398022248))
+            frm.Label72.Text = oRM.GetString(StringLookup.ao(1398022248))
 
 
             Return True

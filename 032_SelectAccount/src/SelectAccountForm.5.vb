@@ -63,17 +63,17 @@ Partial Public Class SelectAccountForm
             ' Label17 is the only control here that is underlined instead of bold.
             _oForm.Label17.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
             _oForm.Label38.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.CaptionControl1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label3.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.ComboBox1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown4.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.CaptionControl2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.CaptionControl3.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label7.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label9.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.DateTimePicker1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.DateTimePicker2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.CaptionControl4.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            _oForm.CaptionControl5.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label6.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.Label8.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown2.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.Label19.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown01.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
@@ -112,14 +112,14 @@ Partial Public Class SelectAccountForm
 
             _oForm.ToolStripButton25.Image = oIcon.ImageList_generic.Images(Icon_information)
             _oForm.ToolStripButton26.Image = oIcon.ImageList_generic.Images(Icon_attention)
-            _oForm.NavButton1.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
+            _oForm.ToolStripButton28.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
             _oForm.ToolStripButton27.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
             _oForm.ToolStripMenuItem6.Image = oIcon.ImageList_generic.Images(Icon_information)
             _oForm.ToolStripMenuItem1.Image = oIcon.ImageList_generic.Images(Icon_attention)
             _oForm.ToolStripMenuItem7.Image = oIcon.ImageList_generic.Images(Icon_reduire)
-            _oForm.NavButton2.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_right)
-            _oForm.NavButton3.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
-            _oForm.NavButton4.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
+            _oForm.ToolStripMenuItem2.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_right)
+            _oForm.ToolStripMenuItem3.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
+            _oForm.ToolStripMenuItem4.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
             _oForm.ToolStripMenuItem5.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_up)
 
             Presentation_DGVReadOnly(_oForm.DataGridView29)
@@ -307,7 +307,7 @@ Partial Public Class SelectAccountForm
                         Case Me.DataGridViewCheckBoxColumn78.Index
                             e.Value = CType(oRowData.Item(s_IsInvisible_s), Boolean)
 
-                        Case Me.Column_data_idanttransaclnk.Index
+                        Case Me.DataGridViewTextBoxColumn77.Index
                             e.Value = CType(oRowData.Item(s_KeySimilarity_s), Integer)
 
                         Case Me.DataGridViewCheckBoxColumn79.Index
@@ -321,12 +321,12 @@ Partial Public Class SelectAccountForm
                                 e.Value = CType(oRowData.Item(s_IsInvisible_Sound_s), Integer)
                             End If
 
-                        Case Me.DataGridViewTextBoxColumn81.Index
+                        Case Me.DgvCbFDdColumn.Index
                             If CType(oRowData.Item(s_IsSimilar_s), Boolean) Then
                                 e.Value = CType(oRowData.Item(s_IsVisible_Sound_s), Integer)
                             End If
 
-                        Case Me.GetDgvCbIdCbColumn.Index
+                        Case Me.DgvCbIdCbColumn.Index
                             ' The account key is shown as read from the row, not taken from
                             ' _accountId.
                             e.Value = CType(oRowData.Item(s_KeyAccount_s), Integer)

@@ -41,10 +41,10 @@ Partial Public Class SelectAccountForm
 
                     ' A cell that does not convert throws here, before the DataSet or the queue is
                     ' touched, so a failed edit changes nothing.
-                    oCB.iIdCB = CInt(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.GetDgvCbIdCbColumn.Index).Value)
+                    oCB.iIdCB = CInt(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DgvCbIdCbColumn.Index).Value)
                     oCB.iIdAccount = Me._accountId
                     oCB.stNameDecrypted = CStr(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn76.Index).Value.ToString)
-                    oCB.iDebitDay = CInt(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn81.Index).Value)
+                    oCB.iDebitDay = CInt(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DgvCbFDdColumn.Index).Value)
                     oCB.iFixedDay = CInt(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn80.Index).Value)
                     oCB.iIndexLineDGV = e.RowIndex
 
@@ -323,8 +323,8 @@ Partial Public Class SelectAccountForm
                 Case Me.TabPage1.Name
                     Me.TabControl1.SelectTab(Me.TabPage1)
                     e.Node.SelectedImageKey = StringLookup.ao(1398025859)
-                Case Me.tabPageCB.Name
-                    Me.TabControl1.SelectTab(Me.tabPageCB)
+                Case Me.TabPage7.Name
+                    Me.TabControl1.SelectTab(Me.TabPage7)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024531)
                 Case Me.TabPage06.Name
                     Me.TabControl1.SelectTab(Me.TabPage06)
@@ -332,8 +332,8 @@ Partial Public Class SelectAccountForm
                 Case Me.TabPage16.Name
                     Me.TabControl1.SelectTab(Me.TabPage16)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024504)
-                Case Me.tabPageCheckBook.Name
-                    Me.TabControl1.SelectTab(Me.tabPageCheckBook)
+                Case Me.TabPage23.Name
+                    Me.TabControl1.SelectTab(Me.TabPage23)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024645)
                 Case Me.TabPage50.Name
                     Me.TabControl1.SelectTab(Me.TabPage50)
@@ -349,7 +349,7 @@ Partial Public Class SelectAccountForm
 
             ' The first caption appears only in edit mode, when the selected node is not the last
             ' one, and when the TabPage35 node has not been chosen.
-            If Me.eFormType = FormType.Modification AndAlso CType(Me.BufferedTreeView1, TreeView).SelectedNode.Index < CType(Me.BufferedTreeView1, TreeView).Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
+            If Me.eFormType = FormType.Add AndAlso CType(Me.BufferedTreeView1, TreeView).SelectedNode.Index < CType(Me.BufferedTreeView1, TreeView).Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021680)))
             Else
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021664)))

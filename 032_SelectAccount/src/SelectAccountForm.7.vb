@@ -52,7 +52,7 @@ Partial Public Class SelectAccountForm
 
             ' The name, the type and ComboBox5 are required. ComboBox5's SelectedItem is written
             ' later as Sit, so an index below 0 would otherwise fail there.
-            If Me.TextBox1.Text.Trim = String.Empty OrElse Me._cbType.SelectedIndex < 0 OrElse Me.ComboBox5.SelectedIndex < 0 Then
+            If Me.TextBox1.Text.Trim = String.Empty OrElse Me.ComboBox2.SelectedIndex < 0 OrElse Me.ComboBox5.SelectedIndex < 0 Then
                 Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorName"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
@@ -62,7 +62,7 @@ Partial Public Class SelectAccountForm
                 ' loan or insurance with neither option button checked, bOk stays False and
                 ' nothing is saved.
                 bOk = False
-                Select Case CInt(Me._cbType.SelectedValue)
+                Select Case CInt(Me.ComboBox2.SelectedValue)
                     Case GesFineBdd.BddMod.AType.CheckBook
                         If CInt(Me.ComboBox1.SelectedValue) = 0 Then
                             ' The default button is No, so pressing Enter cancels and returns to
@@ -91,7 +91,7 @@ Partial Public Class SelectAccountForm
 
                         If Me.RadioButton1.Checked = True Then
 
-                            If Me.NumericUpDown4.Value = 0 OrElse (Me.NumericUpDown8.Value = 0 OrElse Me.NumericUpDown2.Value = 0) Then
+                            If Me.NumericUpDown4.Value = 0 OrElse (Me.NumericUpDown3.Value = 0 OrElse Me.NumericUpDown2.Value = 0) Then
                                 Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorCredit"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
@@ -102,7 +102,7 @@ Partial Public Class SelectAccountForm
                         If Me.RadioButton2.Checked = True Then
                             ' Period mode needs both methods chosen and at least one dated row in
                             ' the grid.
-                            If Me._cbmethodvalue.SelectedIndex < 0 OrElse Me._cbdatemethodvalue.SelectedIndex < 0 OrElse Me.DataGridView1.RowCount < 1 Then
+                            If Me.ComboBox3.SelectedIndex < 0 OrElse Me.ComboBox4.SelectedIndex < 0 OrElse Me.DataGridView1.RowCount < 1 Then
 
                                 Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDate"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -124,8 +124,8 @@ Partial Public Class SelectAccountForm
                                     Next
 
                                     ' Only new accounts are checked. When the earliest periodic
-                                    ' date falls after _datenecessary, the user must confirm.
-                                    If dCurrentPeriodicDateSmall > CDate(Me._datenecessary.Value).Date Then
+                                    ' date falls after DateTimePicker3, the user must confirm.
+                                    If dCurrentPeriodicDateSmall > CDate(Me.DateTimePicker3.Value).Date Then
                                         If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDateBefore") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                             bOk = True
                                         Else
@@ -196,7 +196,7 @@ Partial Public Class SelectAccountForm
 
                     ' This value is not written to Account. It is used only in the Thing update
                     ' and in the Account_LVersion row.
-                    stDisplayArchivedAccount = GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBoxArchived.Checked)
+                    stDisplayArchivedAccount = GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox1.Checked)
 
                     ' CInt of an empty selection gives 0, so no selection or a value of 0 or below
                     ' stores NULL.
@@ -225,7 +225,7 @@ Partial Public Class SelectAccountForm
                     stPaymentDate = GesFineBdd.BddMod.SQLNull
 
 
-                    Select Case CInt(Me._cbType.SelectedValue)
+                    Select Case CInt(Me.ComboBox2.SelectedValue)
                         Case GesFineBdd.BddMod.AType.CheckBook, GesFineBdd.BddMod.AType.Cash
                             If CInt(Me.ComboBox1.SelectedValue) > 0 Then
                                 stIdCurrentAssociated = CInt(Me.ComboBox1.SelectedValue).ToString
@@ -243,12 +243,12 @@ Partial Public Class SelectAccountForm
                                 stDateRef = "'" & GesFineBdd.BddMod.FormatDate_DateToBdd(Me.DateTimePicker2.Value) & "'"
                                 ' Convert.ToInt32 on a Decimal rounds halves to even: 2.5 gives 2,
                                 ' 3.5 gives 4.
-                                stValueCalendar = Convert.ToInt32(Me.NumericUpDown8.Value).ToString
+                                stValueCalendar = Convert.ToInt32(Me.NumericUpDown3.Value).ToString
                             End If
                             If Me.RadioButton2.Checked = True Then
                                 stKind = "2"
-                                stValuePeriod = CInt(Me._cbmethodvalue.SelectedValue).ToString
-                                stPaymentDate = CInt(Me._cbdatemethodvalue.SelectedValue).ToString
+                                stValuePeriod = CInt(Me.ComboBox3.SelectedValue).ToString
+                                stPaymentDate = CInt(Me.ComboBox4.SelectedValue).ToString
                             End If
 
                     End Select
@@ -294,7 +294,7 @@ Partial Public Class SelectAccountForm
                                    ",DefaultMethodCheck=" & CInt(Me.ComboBox08.SelectedValue) & ",DefaultProfil=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox12.Checked) & _
                                    ",DefaultPeriodicity=" & CInt(Me.CheckBox44.Checked) & ",Visible=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
                                    ",DesCurrencyCrypted=" & stCurrency & ",IdHolder=" & stConnect & ",DesOverDraftCrypted=" & stOverdraft & _
-                                   ",DesCashCrypted=" & stlwater & ",IdKind=" & CInt(Me._cbType.SelectedValue) & ",Kind=" & _
+                                   ",DesCashCrypted=" & stlwater & ",IdKind=" & CInt(Me.ComboBox2.SelectedValue) & ",Kind=" & _
                                    stKind & ",ValueDate=" & stValueDate & _
                                    ",DateKey=" & stDateKey & ",DateRef=" & stDateRef & ",ValueCalendar=" & stValueCalendar & _
                                    ",ValuePeriod=" & stValuePeriod & ",PaymentDate=" & stPaymentDate & _
@@ -308,7 +308,7 @@ Partial Public Class SelectAccountForm
                             ' has leading or trailing spaces, or _isAccountFormOpen differs from
                             ' the archive checkbox. That guarantees at least one of the two parts
                             ' built below is non-empty.
-                            If _originalName <> Me.TextBox1.Text OrElse Me.TextBox1.Text.Trim <> Me.TextBox1.Text OrElse _isAccountFormOpen <> Me.CheckBoxArchived.Checked Then
+                            If _originalName <> Me.TextBox1.Text OrElse Me.TextBox1.Text.Trim <> Me.TextBox1.Text OrElse _isAccountFormOpen <> Me.CheckBox1.Checked Then
 
                                 stTestUpdate = "Select * from Account WHERE IdAccount=" & _accountId & ";"
 
@@ -330,8 +330,8 @@ Partial Public Class SelectAccountForm
 
                                     Dim strArchived As String = String.Empty
 
-                                    If _isAccountFormOpen <> Me.CheckBoxArchived.Checked Then
-                                        If Me.CheckBoxArchived.Checked = False Then
+                                    If _isAccountFormOpen <> Me.CheckBox1.Checked Then
+                                        If Me.CheckBox1.Checked = False Then
                                             strArchived = "DisplayArchivedAccount = " & stDisplayArchivedAccount
                                         Else
                                             ' The in-memory setting changes before the batch runs
@@ -367,7 +367,7 @@ Partial Public Class SelectAccountForm
                             ' A loan or insurance in period mode appends its rate statements.
                             ' Every other type gets the DateLast and version bump. A loan or
                             ' insurance in term mode gets neither.
-                            If (CInt(Me._cbType.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me._cbType.SelectedValue) = GesFineBdd.BddMod.AType.Loan) Then
+                            If (CInt(Me.ComboBox2.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me.ComboBox2.SelectedValue) = GesFineBdd.BddMod.AType.Loan) Then
                                 If Me.RadioButton2.Checked = True AndAlso _kindList.Count > 0 Then
 
                                     stSQL = stSQL & Environment.NewLine & GesFineBdd.BddMod.Get_SQLUpdateAccountRate(_accountId, _kindList)
@@ -404,7 +404,7 @@ Partial Public Class SelectAccountForm
                                 End If
                             End If
                             'refresh if archive
-                            If (_isAccountFormOpen = True AndAlso Me.CheckBoxArchived.Checked = False) Then
+                            If (_isAccountFormOpen = True AndAlso Me.CheckBox1.Checked = False) Then
                                 ' The caches are reloaded only when an archived account is brought
                                 ' back.
                                 Dim date0 As Integer = CInt(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin_Calendar"), "plugin_calendar.dll"), "plugin_calendar.PluginCalendar", "CD_GetDate", Nothing))
@@ -435,7 +435,7 @@ Partial Public Class SelectAccountForm
                                     "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox44.Checked) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
                                     ",'" & Me.ComboBox5.SelectedItem.ToString & "'," & Convert.ToInt32(Me.NumericUpDown01.Value) & _
                                     "," & Convert.ToInt32(Me.NumericUpDown6.Value) & "," & Convert.ToInt32(Me.NumericUpDown03.Value) & _
-                                    "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox2.Checked) & "," & CInt(Me._cbType.SelectedValue) & _
+                                    "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox2.Checked) & "," & CInt(Me.ComboBox2.SelectedValue) & _
                                     "," & stKind & "," & stValueDate & _
                                     "," & stDateKey & "," & stDateRef & "," & stValueCalendar & "," & stValuePeriod & _
                                     "," & stPaymentDate & "," & stIdCurrentAssociated & "," & stIdLinked & "," & stConnect & "," & stOverdraft & _
@@ -482,7 +482,7 @@ Partial Public Class SelectAccountForm
                                 iCTR = New GesFineBdd.BddMod.Transaction
                                 Dim bCreateTransactionR As Boolean = False
 
-                                Select Case CInt(Me._cbType.SelectedValue)
+                                Select Case CInt(Me.ComboBox2.SelectedValue)
                                     Case GesFineBdd.BddMod.AType.Asset, GesFineBdd.BddMod.AType.Linvest
                                         ' An amount of zero creates no opening transaction. A
                                         ' positive amount is a credit and a negative one a debit.
@@ -537,8 +537,8 @@ Partial Public Class SelectAccountForm
 
 
                                                     iCTR.dcAmount = Me.NumericUpDown5.Value
-                                                    iCTR.dDateReal = Me._datenecessary.Value.Date
-                                                    iCTR.dDateValue = Me._datenecessary.Value.Date
+                                                    iCTR.dDateReal = Me.DateTimePicker3.Value.Date
+                                                    iCTR.dDateValue = Me.DateTimePicker3.Value.Date
                                                     If Me.NumericUpDown5.Value > 0 Then
                                                         iCTR.Kind = GesFineBdd.BddMod.TCType.Credit
                                                         iCTR.iIdCategory = GesFineBdd.BddMod.Get_IdSubCategoryFromG(4) 'investment
@@ -607,8 +607,8 @@ Partial Public Class SelectAccountForm
                             holderUpdate.strAccount.iIdAccount = _accountId
                             holderUpdate.strAccount.stNameCrypted = stName
 
-                            holderUpdate.strAccount.bArchived = Me.CheckBoxArchived.Checked
-                            holderUpdate.strAccount.Kind = CType(CInt(Me._cbType.SelectedValue), GesFineBdd.BddMod.AType)
+                            holderUpdate.strAccount.bArchived = Me.CheckBox1.Checked
+                            holderUpdate.strAccount.Kind = CType(CInt(Me.ComboBox2.SelectedValue), GesFineBdd.BddMod.AType)
                             holderUpdate.strAccount.iIdCurrentAssociated = CInt(Me.ComboBox1.SelectedValue)
 
                             Select Case holderUpdate.UpdateKind
@@ -725,25 +725,25 @@ Partial Public Class SelectAccountForm
                     End If
 
 
-                    If CInt(Me._cbType.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me._cbType.SelectedValue) = GesFineBdd.BddMod.AType.Loan Then
+                    If CInt(Me.ComboBox2.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me.ComboBox2.SelectedValue) = GesFineBdd.BddMod.AType.Loan Then
                         ' Schedules are recalculated only for accounts that are not archived.
-                        If Me.CheckBoxArchived.Checked = False Then
+                        If Me.CheckBox1.Checked = False Then
                             If Me.RadioButton1.Checked = True Then
 
-                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.DateTimePicker2.Value.Date, Me.NumericUpDown4.Value, Convert.ToInt32(Me.NumericUpDown8.Value), Me.NumericUpDown2.Value, False)
+                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.DateTimePicker2.Value.Date, Me.NumericUpDown4.Value, Convert.ToInt32(Me.NumericUpDown3.Value), Me.NumericUpDown2.Value, False)
 
                             End If
                             If Me.RadioButton2.Checked Then
                                 'by period
                                 Dim scenarioplaning As Integer = CInt(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin_Calendar"), "plugin_calendar.dll"), "plugin_calendar.PluginCalendar", "CD_GetDate", Nothing))
 
-                                ' A new account starts its schedule at _datenecessary. An edited
+                                ' A new account starts its schedule at DateTimePicker3. An edited
                                 ' one starts from today.
                                 If eFormType = GesFineBdd.BddMod.FormType.Add Then
 
-                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me._cbmethodvalue.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me._cbdatemethodvalue.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Me._datenecessary.Value, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
+                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.ComboBox3.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.ComboBox4.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Me.DateTimePicker3.Value, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
                                 Else
-                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me._cbmethodvalue.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me._cbdatemethodvalue.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Date.Today, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
+                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.ComboBox3.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.ComboBox4.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Date.Today, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
 
                                 End If
 

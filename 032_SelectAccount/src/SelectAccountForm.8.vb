@@ -346,15 +346,15 @@ Partial Public Class SelectAccountForm
 
             ' An unselected combo gives Nothing, which CInt turns into 0, so it falls to Case Else
             ' with the tabs hidden and everything disabled.
-            Select Case CInt(AccountTypeComboBox.SelectedValue)
+            Select Case CInt(ComboBox2.SelectedValue)
 
                 Case 1
 
-                    ReferenceLabel.Visible = False
+                    Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    DetailsTabControl.SelectTab(TabPage2)
-                    DetailsTabControl.Visible = True
+                    TabControl2.SelectTab(TabPage2)
+                    TabControl2.Visible = True
 
                     DataGridView29.Enabled = True
                     ToolStrip24.Enabled = True
@@ -367,11 +367,11 @@ Partial Public Class SelectAccountForm
 
                 Case 2
 
-                    ReferenceLabel.Visible = True
+                    Label3.Visible = True
                     ComboBox1.Visible = True
 
-                    DetailsTabControl.SelectTab(ReferenceTabPage)
-                    DetailsTabControl.Visible = True
+                    TabControl2.SelectTab(TabPage3)
+                    TabControl2.Visible = True
 
                     DataGridView29.Enabled = False
                     ToolStrip24.Enabled = False
@@ -384,11 +384,11 @@ Partial Public Class SelectAccountForm
 
                 Case 3
 
-                    ReferenceLabel.Visible = False
+                    Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    DetailsTabControl.SelectTab(TabPage4)
-                    DetailsTabControl.Visible = True
+                    TabControl2.SelectTab(TabPage4)
+                    TabControl2.Visible = True
 
                     If RadioButton1.Checked = True Then
 
@@ -418,11 +418,11 @@ Partial Public Class SelectAccountForm
 
                 Case 4
 
-                    ReferenceLabel.Visible = False
+                    Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    DetailsTabControl.SelectTab(TabPage2)
-                    DetailsTabControl.Visible = True
+                    TabControl2.SelectTab(TabPage2)
+                    TabControl2.Visible = True
 
                     DataGridView29.Enabled = True
                     ToolStrip24.Enabled = True
@@ -435,11 +435,11 @@ Partial Public Class SelectAccountForm
 
                 Case 5
 
-                    ReferenceLabel.Visible = False
+                    Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    DetailsTabControl.SelectTab(TabPage4)
-                    DetailsTabControl.Visible = True
+                    TabControl2.SelectTab(TabPage4)
+                    TabControl2.Visible = True
 
                     If RadioButton1.Checked = True Then
 
@@ -469,11 +469,11 @@ Partial Public Class SelectAccountForm
                 ' three text fields.
                 Case 6
 
-                    ReferenceLabel.Visible = True
+                    Label3.Visible = True
                     ComboBox1.Visible = True
 
-                    DetailsTabControl.SelectTab(ReferenceTabPage)
-                    DetailsTabControl.Visible = True
+                    TabControl2.SelectTab(TabPage3)
+                    TabControl2.Visible = True
 
                     DataGridView29.Enabled = False
                     ToolStrip24.Enabled = False
@@ -486,10 +486,10 @@ Partial Public Class SelectAccountForm
 
                 Case Else
 
-                    ReferenceLabel.Visible = False
+                    Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    DetailsTabControl.Visible = False
+                    TabControl2.Visible = False
 
                     DataGridView29.Enabled = False
                     ToolStrip24.Enabled = False

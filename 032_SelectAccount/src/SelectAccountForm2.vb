@@ -214,7 +214,7 @@ Public Class SelectAccountForm2
                 ' replaced by the holder_delete_aftercrash text instead of aborting the load.
                 If Not oDataRow("holder").ToString = String.Empty Then
                     Try
-                        oDataRow("holder") = oEncryptData.DecryptData(oDataRow("holder").ToString)
+                        oDataRow("holder") = New EncryptData(Get_StringId(), oDataRow("password").ToString).DecryptData(oDataRow("holder").ToString)
                     Catch ex As Exception
                         oDataRow("holder") = oRM.GetString("holder_delete_aftercrash")
                     End Try
@@ -231,7 +231,7 @@ Public Class SelectAccountForm2
             ' AND id_holder <> '5' ORDER BY id_holder, Affichage. Each holder's accounts are
             ' loaded in their stored Affichage order.
             strRequest = "SELECT * FROM TA_account WHERE id_layer = '" & GetXml_KeyInteger(XmlDocReference, "Layer", String.Empty) &
-                "' AND id_holder <> '" & iPlugActivate &
+                "' AND id_holder = '" & iPlugActivate &
                 "' ORDER BY id_holder, Affichage"
             LoadTableBddInTableDts("TA_account_list", strRequest, oConnection, oDataSetMain)
             ' Add Datas
@@ -690,15 +690,13 @@ Public Class SelectAccountForm2
                     Treeview_NoCheckAllExceptOne(TV_A, oNodeCheck, True, GesFineColor.ColorTextSelect, AccountVariable.bGlobalInProgress, 1)
                     strRequest = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(False) &
                         "', SingleChecked = '" & Get_BoolToSQL(False) &
-                        "', Affichage = '" & Get_BoolToSQL(True) &
-                        "', Auth = '" & Get_BoolToSQL(True) &
-                        "' WHERE id_holder <> '" & iTotalAccount & "'"
+                        "' WHERE id_holder = '" & iTotalAccount & "';"
                     If oNodeCheck.Level = 1 Then
                         strRequest = strRequest & Environment.NewLine &
                             "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(True) &
                             "', SingleChecked = '" & Get_BoolToSQL(True) &
                             "', id_account_last = '" & stIdAccount &
-                            "' WHERE id_holder <> '" & iTotalAccount & "'"
+                            "' WHERE id_holder = '" & iTotalAccount & "' AND id_account IN (" & stIdAccount & ")"
                     Else
                         ' Checking a holder in Multi mode expands it so its accounts are visible.
                         oNodeCheck.Expand()
@@ -706,9 +704,9 @@ Public Class SelectAccountForm2
                 Else
                     Treeview_ColorCurrentNodeCheckDown(TV_A, oNodeCheck, True, GesFineColor.ColorTextSelect, GesFineColor.ColorText, AccountVariable.bGlobalInProgress)
                     strRequest = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(True) &
-                        "', Selected = '" & Get_BoolToSQL(True) &
+                        "', SingleChecked = '" & Get_BoolToSQL(True) &
                         "', id_account_last = '" & stIdAccount &
-                        "' WHERE id_holder <> '" & iTotalAccount & "'"
+                        "' WHERE id_holder = '" & iTotalAccount & "' AND id_account IN (" & stIdAccount & ")"
                 End If
                 ExecuteSQLNonQuery(strRequest, oConnection, True, True, False)
                 Update_PluginTables("TA_account", True, AccountSetting.oMultiOrSingleMode)
@@ -718,13 +716,13 @@ Public Class SelectAccountForm2
                     strRequest = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(False) &
                         "', SingleChecked = '" & Get_BoolToSQL(False) &
                         "', id_account_last = '" & stIdAccount &
-                        "' WHERE id_holder <> '" & iTotalAccount & "'"
+                        "' WHERE id_holder = '" & iTotalAccount & "' AND id_account IN (" & stIdAccount & ")"
                 Else
                     Treeview_ColorCurrentNodeCheckDown(TV_A, oNodeCheck, True, GesFineColor.ColorTextSelect, GesFineColor.ColorText, AccountVariable.bGlobalInProgress)
                     strRequest = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(False) &
-                        "', Selected = '" & Get_BoolToSQL(False) &
+                        "', SingleChecked = '" & Get_BoolToSQL(False) &
                         "', id_account_last = '" & stIdAccount &
-                        "' WHERE id_holder <> '" & iTotalAccount & "'"
+                        "' WHERE id_holder = '" & iTotalAccount & "' AND id_account IN (" & stIdAccount & ")"
                 End If
                 ExecuteSQLNonQuery(strRequest, oConnection, True, True, False)
                 Update_PluginTables("TA_account", True, AccountSetting.oMultiOrSingleMode)
@@ -817,7 +815,7 @@ Public Class SelectAccountForm2
             If iTotalActive > 0 Then
                 ' The Checked column is read under the alias IsChecked whatever the mode.
                 Dim strRequest As String = "SELECT id_account, Checked AS IsChecked FROM TA_account WHERE id_layer = '" & GetXml_KeyInteger(XmlDocReference, "Layer", String.Empty) &
-                    "' AND id_holder <> '" & iTotalActive & "'"
+                    "' AND id_holder = '" & iTotalActive & "'"
                 LoadTableBddInTableDts("TA_account_check", strRequest, oConnection, oDataSetMain)
                 ' Rows.Find needs a primary key on id_account and throws without one.
                 oDataSetMain.Tables("TA_account_check").PrimaryKey = New DataColumn() {oDataSetMain.Tables("TA_account_check").Columns("id_account")}
@@ -1175,7 +1173,7 @@ Public Class SelectAccountForm2
                             bConfirmation = True
                         End If
                     Else
-                        Dim chCheque As Holder = CType(CType(Get_Plugin("Holder", True), IPlugin).ReturnCheckedItem(), Holder)
+                        Dim chCheque As Holder = CType(CType(Get_Plugin("Holder", True), IPlugin).ReturnCheckedItem(Nothing), Holder)
                         Dim stHolder As String = chCheque.stNameDecrypted
                         If oMsg.ShowDialog(String.Format(oRM.GetString("acs_m03"), TV_A.SelectedNode.Text.ToUpper, stHolder.ToUpper), oRM.GetString("L_A"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                             bConfirmation = True
@@ -1227,26 +1225,25 @@ Public Class SelectAccountForm2
         Try
             Dim strRequest As String = "DELETE FROM TA_budget WHERE id_account = " & iIdAccount &
               " AND id_holder = '" & iIdHolder & "'"
-            If bAlsoDeleteAccount Then
-                strRequest = strRequest & Environment.NewLine &
-                        "DELETE FROM TA_account WHERE id_account = '" & iIdAccount & "'"
-            End If
+            ' The account goes with all its links, or only this holder's link while other holders keep it.
+            strRequest = strRequest & ";" & Environment.NewLine &
+                    "DELETE FROM TA_account WHERE id_account = '" & iIdAccount & "'" & If(bAlsoDeleteAccount, String.Empty, " AND id_holder = '" & iIdHolder & "'")
 
             ' In SQL, AND binds before OR. Inside the parentheses this reads id_account = account
             ' OR (id_holder_dest = holder AND presence = 1). With the outer conditions, it removes
             ' the holder's present events that either use this account or have the holder as their
             ' destination.
-            strRequest = strRequest & Environment.NewLine &
+            strRequest = strRequest & ";" & Environment.NewLine &
                           "DELETE FROM TW_event WHERE id_holder = '" & iIdHolder &
                           "' AND presence = '" & 1 &
                           "' AND (id_account = '" & iIdAccount &
                           "' OR id_holder_dest = '" & iIdHolder &
                           "' AND presence = '" & 1 & "')"
 
-            strRequest = strRequest & Environment.NewLine &
+            strRequest = strRequest & ";" & Environment.NewLine &
                           "DELETE FROM TA_scenario WHERE (id_account = '" & iIdAccount &
                           "' AND id_account_Orig = '" & iIdHolder & "')"
-            strRequest = strRequest & Environment.NewLine &
+            strRequest = strRequest & ";" & Environment.NewLine &
                           "DELETE FROM TA_scenario WHERE (id_account_Dest = '" & iIdAccount &
                           "' AND id_account_Orig = '" & iIdHolder & "')"
 
@@ -1412,9 +1409,7 @@ Public Class SelectAccountForm2
                     stFilterArchive = " AND Archiver = " & Get_BoolToSQL(False)
                 End If
                 Dim strRequest As String = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(True) &
-                    "', Selected = '" & Get_BoolToSQL(True) &
-                    "', Affichage = '" & Get_BoolToSQL(False) &
-                    "', Expanded = '" & Get_BoolToSQL(False) &
+                    "', SingleChecked = '" & Get_BoolToSQL(True) &
                     "' WHERE id_account > 0" & stFilterArchive &
                     " AND id_holder = '" & iTotalAccount & "'"
                 ExecuteSQLNonQuery(strRequest, oConnection, True, True, False)
@@ -1445,10 +1440,8 @@ Public Class SelectAccountForm2
                 ' UPDATE
                 '##########################################################################
                 Dim strRequest As String = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(False) &
-                   "', Selected = '" & Get_BoolToSQL(False) &
-                   "', Affichage = '" & Get_BoolToSQL(True) &
-                   "', Expanded = '" & Get_BoolToSQL(True) &
-                   "' WHERE id_holder <> '" & iTotalAccount & "'"
+                   "', SingleChecked = '" & Get_BoolToSQL(False) &
+                   "' WHERE id_holder = '" & iTotalAccount & "'"
                 ExecuteSQLNonQuery(strRequest, oConnection, True, True, False)
                 Update_PluginTables("TA_account", True, MultiOrSingleMode.Single)
                 ' The tree is unchecked through Treeview_CheckUnCheck with the shared flag, so no
@@ -1574,12 +1567,7 @@ Public Class SelectAccountForm2
                 ' GetIdHolderActivate holder, so no hidden account stays selected.
                 Dim strRequest As String = "UPDATE TA_account SET Checked = '" & Get_BoolToSQL(False) &
                     "', SingleChecked = '" & Get_BoolToSQL(False) &
-                    "', Selected = '" & Get_BoolToSQL(False) &
-                    "', Visible = '" & Get_BoolToSQL(True) &
-                    "', Enabled = '" & Get_BoolToSQL(True) &
-                    "', Auth = '" & Get_BoolToSQL(True) &
-                    "', Expanded = '" & Get_BoolToSQL(True) &
-                    "' WHERE id_holder <> '" & iIdHolder & "'"
+                    "' WHERE id_holder = '" & iIdHolder & "'"
                 ExecuteSQLNonQuery(strRequest, oConnection, True, True, False)
             End If
             Dim iLevel As Integer = 0

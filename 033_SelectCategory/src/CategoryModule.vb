@@ -1,3 +1,4 @@
+Imports GesFineBdd
 Imports GesFineBdd.BddMod
 
 ''' <summary>

@@ -623,8 +623,8 @@ Public Class CategorySelectForm
                         If oCategoryTemp.iCategory <> iIdCombo Then
                             'next order in the new category
                             Dim iOrder As Integer = Get_NbRecordTableNoInDataset(New String() {iIdCombo.ToString}, _
-                                                                                 New String() {"field_category_id"}, _
-                                                                                 "getnbsubcategory", _
+                                                                                 New String() {GetXml_KeyString(XmlDocReference, "field_category_id", String.Empty)}, _
+                                                                                 GetXml_KeyString(XmlDocReference, "table_subcategory", String.Empty), _
                                                                                  oConnection) + 1
 
                             ' Parent changed: the subcategory moves and gets the count of
@@ -655,10 +655,10 @@ Public Class CategorySelectForm
                                 LoadTableBddInTableDts("getsubcategory", sqlnew, oConnection, oDataSetMain, Nothing)
 
                                 'sort datatable 
-                                Set_SortDelete("field_subcategory_id", _
+                                Set_SortDelete(GetXml_KeyString(XmlDocReference, "field_order", String.Empty), _
                                                oCategoryTemp.iCategory, _
-                                               "field_category_id", _
-                                               "getnbsubcategory", _
+                                               GetXml_KeyString(XmlDocReference, "field_category_id", String.Empty), _
+                                               GetXml_KeyString(XmlDocReference, "table_subcategory", String.Empty), _
                                                "getsubcategory", _
                                                True, _
                                                True)

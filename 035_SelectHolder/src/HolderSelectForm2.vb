@@ -761,7 +761,7 @@ Public Class HolderSelectForm2
                LoadTableBddInTableDts("Holder", stQuery, oConnection, oDataSetMain, Nothing)
                ' Set_SortDelete works on the Holder table read just above, which no longer holds
                ' the deleted row.
-               Set_SortDelete("Holder", 0, String.Empty, "PropertySelectHolder", "Holder", True, True)
+               Set_SortDelete("SortOrder", 0, String.Empty, "Holder", "Holder", True, True)
 
                ' The tree is rebuilt from the database, and the lists below are then reloaded for
                ' whichever holder is active afterwards.
@@ -819,7 +819,7 @@ Public Class HolderSelectForm2
 
             stQuery = "SELECT * FROM Holder"
             LoadTableBddInTableDts("Holder", stQuery, oConnection, oDataSetMain, Nothing)
-            Set_SortFirst(oHolderSelected.iIdHolder, "IdHolder", 0, String.Empty, "Holder", "PropertySelectHolder", "Holder", True, True)
+            Set_SortFirst(oHolderSelected.iIdHolder, "IdHolder", 0, String.Empty, "SortOrder", "Holder", "Holder", True, True)
             TreeviewMoveNode(Me.TV_H, Me.TV_H.SelectedNode, Nothing, 0)
 
          End If
@@ -848,7 +848,7 @@ Public Class HolderSelectForm2
             End If
             LoadTableBddInTableDts("Holder", stQuery, oConnection, oDataSetMain, Nothing)
 
-            Set_SortUp(oHolderSelected.iIdHolder, "IdHolder", 0, String.Empty, "Holder", "PropertySelectHolder", "Holder", True, True, 0, 0)
+            Set_SortUp(oHolderSelected.iIdHolder, "IdHolder", 0, String.Empty, "SortOrder", "Holder", "Holder", True, True, 0, 0)
             ' At index 0 the node stays first instead of moving to -1.
             If iIndex > 0 Then
                TreeviewMoveNode(Me.TV_H, Me.TV_H.SelectedNode, Nothing, iIndex - 1)
@@ -879,7 +879,7 @@ Public Class HolderSelectForm2
             End If
             LoadTableBddInTableDts("Holder", stQuery, oConnection, oDataSetMain, Nothing)
 
-            Set_SortDown(oHolderSelected.iIdHolder, "IdHolder", 0, String.Empty, "Holder", "PropertySelectHolder", "Holder", True, True, 0, 0)
+            Set_SortDown(oHolderSelected.iIdHolder, "IdHolder", 0, String.Empty, "SortOrder", "Holder", "Holder", True, True, 0, 0)
             ' The last node stays last instead of moving past the end.
             If iIndex < Me.TV_H.Nodes.Count - 1 Then
                TreeviewMoveNode(Me.TV_H, Me.TV_H.SelectedNode, Nothing, iIndex + 1)
@@ -903,7 +903,7 @@ Public Class HolderSelectForm2
 
             stQuery = "SELECT * FROM Holder"
             LoadTableBddInTableDts("Holder", stQuery, oConnection, oDataSetMain, Nothing)
-            Set_SortLast(oHolderSelected.iIdHolder, "IdHolder", 0, String.Empty, "Holder", "PropertySelectHolder", "Holder", True, True)
+            Set_SortLast(oHolderSelected.iIdHolder, "IdHolder", 0, String.Empty, "SortOrder", "Holder", "Holder", True, True)
             TreeviewMoveNode(Me.TV_H, Me.TV_H.SelectedNode, Nothing, Me.TV_H.Nodes.Count - 1)
          End If
 

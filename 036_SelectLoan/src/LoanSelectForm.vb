@@ -237,6 +237,7 @@ Public Class LoanSelectForm
                 oLoan.dcAnnualRate = foRow("dcAnnualRate")
                 oLoan.dcInitialCharges = foRow("dcInitialCharges")
                 oLoan.dcMonthCharges = foRow("dcMonthCharges")
+                oLoan.iKindInstalment = foRow("iKindInstalment")
                 ' A missing first month becomes the default Date value instead of raising an
                 ' exception.
                 If foRow("dFirstMonth") IsNot System.DBNull.Value Then 'if no date then System.DBNull.Value
@@ -632,7 +633,7 @@ Public Class LoanSelectForm
                     ' The holder's remaining loans are loaded in iSort order for Set_SortDelete,
                     ' which runs right after.
                     LoadTableBddInTableDts("TableLoan", stSQL, oConnection, oDataSetMain, Nothing)
-                    Set_SortDelete("T_Loan", oLoan.iIdHolder, "iIdHolder", ModuleName, "TableLoan", True, True)
+                    Set_SortDelete("iSort", oLoan.iIdHolder, "iIdHolder", "T_Loan", "TableLoan", True, True)
 
                     ' Supression du node
                     TV_Loan.Nodes(oLoan.iIdLoan.ToString).Remove()
@@ -721,7 +722,7 @@ Public Class LoanSelectForm
 
                 ' The database order is changed first and the tree node is moved afterwards.
                 LoadTableBddInTableDts("TableLoan", stSQL, oConnection, oDataSetMain, Nothing)
-                Set_SortDown(oLoan.iIdLoan, "iIdLoan", oLoan.iIdHolder, "iIdHolder", "T_Loan", ModuleName, "TableLoan", True, True, 0, 0)
+                Set_SortDown(oLoan.iIdLoan, "iIdLoan", oLoan.iIdHolder, "iIdHolder", "iSort", "T_Loan", "TableLoan", True, True, 0, 0)
 
                 Dim iNodeCount As Integer = TV_Loan.SelectedNode.Index
                 ' The last node is moved to its own index, so the tree is unchanged. With 3 loans,
@@ -759,7 +760,7 @@ Public Class LoanSelectForm
                                         " ORDER BY iSort"
 
                 LoadTableBddInTableDts("TableLoan", stSQL, oConnection, oDataSetMain, Nothing)
-                Set_SortUp(oLoan.iIdLoan, "iIdLoan", oLoan.iIdHolder, "iIdHolder", "T_Loan", ModuleName, "TableLoan", True, True, 0, 0)
+                Set_SortUp(oLoan.iIdLoan, "iIdLoan", oLoan.iIdHolder, "iIdHolder", "iSort", "T_Loan", "TableLoan", True, True, 0, 0)
 
                 Dim iNodeCount As Integer = TV_Loan.SelectedNode.Index
                 ' The first node is moved to index 0, where it already is, so the tree is
@@ -797,7 +798,7 @@ Public Class LoanSelectForm
                                         " ORDER BY iSort"
 
                 LoadTableBddInTableDts("TableLoan", stSQL, oConnection, oDataSetMain, Nothing)
-                Set_SortFirst(oLoan.iIdLoan, "iIdLoan", oLoan.iIdHolder, "iIdHolder", "T_Loan", ModuleName, "TableLoan", True, True)
+                Set_SortFirst(oLoan.iIdLoan, "iIdLoan", oLoan.iIdHolder, "iIdHolder", "iSort", "T_Loan", "TableLoan", True, True)
 
                 ' The node goes to index 0 whatever its current position.
                 TreeviewMoveNode(TV_Loan, TV_Loan.SelectedNode, Nothing, 0)
@@ -829,7 +830,7 @@ Public Class LoanSelectForm
                                         " ORDER BY iSort"
 
                 LoadTableBddInTableDts("TableLoan", stSQL, oConnection, oDataSetMain, Nothing)
-                Set_SortLast(oLoan.iIdLoan, "iIdLoan", oLoan.iIdHolder, "iIdHolder", "T_Loan", ModuleName, "TableLoan", True, True)
+                Set_SortLast(oLoan.iIdLoan, "iIdLoan", oLoan.iIdHolder, "iIdHolder", "iSort", "T_Loan", "TableLoan", True, True)
 
                 ' Count - 1 is the last index. With 4 loans the node goes to index 3.
                 TreeviewMoveNode(TV_Loan, TV_Loan.SelectedNode, Nothing, TV_Loan.Nodes.Count - 1)

@@ -6,6 +6,11 @@ Public Module MarkerConstant
     ''' <summary>Key of this plug-in (its DLL's name; other parts ask for it as "Marker") and suffix of its tables t_SelectMarker / r_SelectMarker.</summary>
     Public Const Name_DllMarker As String = "SelectMarker"
 
+    ''' <summary>Where LoadSelectMarker asks for the channel of the markers: class S_Get_NumInstance, function IdPluginSelect.</summary>
+    Public Const Dir_FunctionStatic As String = "SelectMarker"
+    Public Const Name_DllFunctionStatic As String = "SelectMarker.dll"
+    Public Const IdPluginSelect As String = "IdPluginSelect"
+
 End Module
 
 ''' <summary>File and text pieces of MarkerSelectForm2.</summary>

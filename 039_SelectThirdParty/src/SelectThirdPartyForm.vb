@@ -289,6 +289,7 @@ Partial Public Class SelectThirdPartyForm
                         "    LinkAccountPlugin.NumberLink As [Count]" & vbCrLf & _
                         "    From AccountOfTable" & vbCrLf & _
                         "   Inner Join LinkAccountPlugin On AccountOfTable.Id = LinkAccountPlugin.IdAccount" & vbCrLf & _
+                        "   Left Join CurrencyOfTable On CurrencyOfTable.Id = AccountOfTable.IdCurrency" & vbCrLf & _
                         "Where LinkAccountPlugin.IdPlugin = " & CStr(iIdPlugin) & _
                         vbCrLf & "    And LinkAccountPlugin.IdObjectType = " & CStr(iIdObjectType) & _
                         vbCrLf & "    And LinkAccountPlugin.AddLink = " & Get_BoolToSQL(True)
@@ -305,11 +306,11 @@ Partial Public Class SelectThirdPartyForm
                     If iInd = 0 Then
                         ' Rows are sorted by NameDecrypted so that rows sharing a name sit next to
                         ' each other. The grouping loop below depends on that order.
-                        oDR = oDataSetMain.Tables("ThirdPartyMoneyTable").Select("(" & stFilter & ") And Credit = " & CStr(False), "NameDecrypted")
+                        oDR = oDataSetMain.Tables("ThirdPartyMoneyTable").Select("IdAccount IN (" & stFilter & ") And Credit = " & CStr(False), "NameDecrypted")
                         bCredit = False
                         stRoot = CStr(False)
                     Else
-                        oDR = oDataSetMain.Tables("ThirdPartyMoneyTable").Select("(" & stFilter & ") And Credit = " & CStr(True), "NameDecrypted")
+                        oDR = oDataSetMain.Tables("ThirdPartyMoneyTable").Select("IdAccount IN (" & stFilter & ") And Credit = " & CStr(True), "NameDecrypted")
                         bCredit = True
                         stRoot = CStr(True)
                     End If
@@ -639,7 +640,7 @@ Partial Public Class SelectThirdPartyForm
                                         iIdThirdParty = .iIdThirdParty(iInd)
                                         iIdAccount = .iIdAccount(iInd)
 
-                                        oDR = oDataSetMain.Tables("ThirdPartyMoneyTable").Select("Id = " & CStr(iIdThirdParty) & " And IdAccount = " & CStr(iIdAccount) & " And Credit = " & CStr(.bCredit) & " And NameCrypted = " & SQLQuoteSecure(.stNameDecrypted))
+                                        oDR = oDataSetMain.Tables("ThirdPartyMoneyTable").Select("Id = " & CStr(iIdThirdParty) & " And IdAccount = " & CStr(iIdAccount) & " And Credit = " & CStr(.bCredit) & " And NameCrypted = '" & SQLQuoteSecure(.stNameDecrypted) & "'")
 
                                         Select Case oDR.Length
                                             Case 0
@@ -658,7 +659,7 @@ Partial Public Class SelectThirdPartyForm
                                                     ' the row's IdAccount, so each account's rows are
                                                     ' encrypted with their own key.
                                                     oED = New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(iIdAccount, Integer.MaxValue))
-                                                    stResult = stResult & Environment.NewLine & "UPDATE [ThirdPartyMoneyTable]" & vbCrLf & "SET NameCrypted = " & oED.EncryptData(.stNameDecrypted) & vbCrLf & "WHERE ID = " & CStr(iIdThirdParty) & ";"
+                                                    stResult = stResult & Environment.NewLine & "UPDATE [ThirdPartyMoneyTable]" & vbCrLf & "SET NameCrypted = '" & SQLQuoteSecure(oED.EncryptData(.stNameDecrypted)) & "'" & vbCrLf & "WHERE ID = " & CStr(iIdThirdParty) & ";"
                                                 End If
                                             Case Is > 0
                                                 oDrModify = oDataSetMain.Tables("ThirdPartyMoneyTable").Rows.Find(iIdThirdParty)

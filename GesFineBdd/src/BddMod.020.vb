@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.Text.RegularExpressions
 
 ' Members of BddMod that the password book (020_MainPass) uses.
@@ -69,6 +70,84 @@ Partial Public Module BddMod
         Finally
             bInProgress = bInProgressBefore
         End Try
+    End Sub
+
+    ' The display settings of a grid's columns ("display;order;width;minimum width;frozen" for each column, joined
+    ' by "|", as DGV_Apply_DisplayColumn reads them) and the last-entry area of the input dialogs, shared with the
+    ' other parts that show a grid or an input dialog.
+
+    ''' <summary>The default display setting of a grid as designed; the columns from iIndexAlwaysInvisible on (-1: none) hidden.</summary>
+    Public Function DGV_Reset_DisplayColumn(ByVal oColumns As DataGridViewColumnCollection, ByVal iIndexAlwaysInvisible As Integer) As String
+        Dim astEntries As New List(Of String)
+        For Each oColumn As DataGridViewColumn In oColumns
+            Dim bVisible As Boolean = oColumn.Visible AndAlso (iIndexAlwaysInvisible < 0 OrElse oColumn.Index < iIndexAlwaysInvisible)
+            astEntries.Add(String.Join(";", bVisible.ToString, oColumn.DisplayIndex.ToString(CultureInfo.InvariantCulture), oColumn.Width.ToString(CultureInfo.InvariantCulture), oColumn.MinimumWidth.ToString(CultureInfo.InvariantCulture), oColumn.Frozen.ToString))
+        Next
+        Return String.Join("|", astEntries)
+    End Function
+
+    ''' <summary>True when stSetting is a display setting of iNbColumns columns (each entry well formed, each order once).</summary>
+    Public Function DGV_Ctrl_DisplayColumn(ByVal iNbColumns As Integer, ByVal stSetting As String) As Boolean
+        If String.IsNullOrEmpty(stSetting) Then Return False
+        Dim astEntries As String() = stSetting.Split("|"c)
+        If astEntries.Length <> iNbColumns Then Return False
+        Dim oOrders As New HashSet(Of Integer)
+        For Each stEntry As String In astEntries
+            Dim astFields As String() = stEntry.Split(";"c)
+            Dim bValue As Boolean, iValue As Integer
+            If astFields.Length <> 5 OrElse Not Boolean.TryParse(astFields(0), bValue) OrElse Not Boolean.TryParse(astFields(4), bValue) Then Return False
+            If Not Integer.TryParse(astFields(2), iValue) OrElse Not Integer.TryParse(astFields(3), iValue) Then Return False
+            If Not Integer.TryParse(astFields(1), iValue) OrElse iValue < 0 OrElse iValue >= iNbColumns OrElse Not oOrders.Add(iValue) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>Writes the width of the column iIndex into the display setting.</summary>
+    Public Sub DGV_Set_DisplayColumnWidth(ByRef stSetting As String, ByVal iIndex As Integer, ByVal iWidth As Integer)
+        If String.IsNullOrEmpty(stSetting) Then Exit Sub
+        Dim astEntries As String() = stSetting.Split("|"c)
+        If iIndex < 0 OrElse iIndex >= astEntries.Length Then Exit Sub
+        Dim astFields As String() = astEntries(iIndex).Split(";"c)
+        If astFields.Length < 3 Then Exit Sub
+        astFields(2) = iWidth.ToString(CultureInfo.InvariantCulture)
+        astEntries(iIndex) = String.Join(";", astFields)
+        stSetting = String.Join("|", astEntries)
+    End Sub
+
+    ''' <summary>Writes the display order of every column into the display setting.</summary>
+    Public Sub DGV_Set_DisplayColumnIndex(ByVal oColumns As DataGridViewColumnCollection, ByRef stSetting As String)
+        If String.IsNullOrEmpty(stSetting) Then Exit Sub
+        Dim astEntries As String() = stSetting.Split("|"c)
+        For i As Integer = 0 To Math.Min(astEntries.Length, oColumns.Count) - 1
+            Dim astFields As String() = astEntries(i).Split(";"c)
+            If astFields.Length < 2 Then Continue For
+            astFields(1) = oColumns(i).DisplayIndex.ToString(CultureInfo.InvariantCulture)
+            astEntries(i) = String.Join(";", astFields)
+        Next
+        stSetting = String.Join("|", astEntries)
+    End Sub
+
+    ''' <summary>The height an input dialog grows by to show its last entries, and that area's label height and top, at the program's font.</summary>
+    Public ReadOnly Property LastDataSplitScale As Integer
+        Get
+            Return CInt(Math.Ceiling(55 * Get_ScaleFactor()))
+        End Get
+    End Property
+    Public ReadOnly Property LastDataHeightScale As Integer
+        Get
+            Return CInt(Math.Ceiling(45 * Get_ScaleFactor()))
+        End Get
+    End Property
+    Public ReadOnly Property LastDataLocationScale As Integer
+        Get
+            Return CInt(Math.Ceiling(30 * Get_ScaleFactor()))
+        End Get
+    End Property
+
+    ''' <summary>Shows the label of the last entries as holding an entry just added.</summary>
+    Public Sub Presentation_LastDataAdd(ByVal oLabel As Label)
+        oLabel.ForeColor = GesFineColor.ColorTextSelect
+        oLabel.BackColor = GesFineColor.ColorBackFlash
     End Sub
 
 End Module

@@ -3,6 +3,9 @@ Imports System.Globalization
 ' Members of BddMod that the graph tool (040_ToolGraph) uses and no other part does.
 Partial Public Module BddMod
 
+    ''' <summary>The caption of the graph tool's error messages.</summary>
+    Public Const stError As String = "Error"
+
     ''' <summary>The trading-system plug-in, opened on a click on a trading-system object of a graph.</summary>
     Public Const stPluginTradingSystem As String = "MainSecurityTS"
 
@@ -38,6 +41,28 @@ Partial Public Module BddMod
     Public Const stGraphDetectionPrefix As String = "Detection_"
     Public Const stGraphCrossingPrefix As String = "Crossing_"
     Public Const stGraphTSSupportActionGroupOpen As String = "TSSupportActionGroup_"
+
+    ' Helpers the graph tool shares with other parts (004, 012, 015, 017, 018, 022).
+
+    ''' <summary>True when both are True (the first value, or False when the second is False).</summary>
+    Public Function Get_BooleanOrFalse(ByVal bValue As Boolean, ByVal bCondition As Boolean) As Boolean
+        Return bValue AndAlso bCondition
+    End Function
+
+    ''' <summary>
+    ''' The number of decimals that shows iNbDigit significant digits of the value: 2 for 123.456 with 5 digits,
+    ''' 7 for 0.0012345 with 5, 0 for 0 or when the integer part has iNbDigit digits or more.
+    ''' </summary>
+    Public Function NbDecimalDigitSignificant(ByVal decValue As Decimal, ByVal iNbDigit As Integer) As Integer
+        If decValue = 0 Then Return 0
+        Dim iIntegerDigits As Integer = CInt(Math.Floor(Math.Log10(Math.Abs(CDbl(decValue))))) + 1
+        Return Math.Min(28, Math.Max(0, iNbDigit - iIntegerDigits))
+    End Function
+
+    ''' <summary>A value with iNbDecimal decimals and the group separator of the user's culture.</summary>
+    Public Function FormatNumber_DigitDisplay(ByVal decValue As Decimal, ByVal iNbDecimal As Integer) As String
+        Return decValue.ToString("N" & Math.Max(0, iNbDecimal).ToString(CultureInfo.InvariantCulture), CultureInfo.CurrentCulture)
+    End Function
 
     ''' <summary>Removes the crosshair from a pane: every object that the user did not create.</summary>
     Public Sub Graph_Clear(ByVal oGraphPane As ZedGraph.GraphPane)

@@ -12,12 +12,12 @@ Partial Public Module BddMod
     ''' <summary>The program's icon.</summary>
     Public oIconLogoGesFine As Icon = SystemIcons.Application
     ''' <summary>The message box of the program, drawn with oFontMain and oIconLogoGesFine.</summary>
-    Public oMsg As New GesFineMsg.MessageBoxEx(oFontMain, oIconLogoGesFine)
+    Public oMsg As New Global.GesFineMsg.MessageBoxEx(oFontMain, oIconLogoGesFine)
     Public oFontDialog As New FontDialog
     Public oColorDialog As New ColorDialog
 
     ''' <summary>The connection to the SQLite database (stPathFileDB).</summary>
-    Public oConnection As SQLiteConnection
+    Public oConnection As New SQLiteConnection
     ''' <summary>The tables of the database loaded in memory (LoadTableBddInTableDts) and the plug-in table.</summary>
     Public oDataSetMain As New DataSet("GesFine")
     ''' <summary>The live (downloaded) data.</summary>
@@ -85,9 +85,9 @@ Partial Public Module BddMod
         Return New String(" "c, Math.Max(0, iNb))
     End Function
 
-    ''' <summary>A text in SQL quotes, its own quotes doubled.</summary>
+    ''' <summary>A text made safe inside SQL quotes (its own quotes doubled); the caller writes the quotes around it.</summary>
     Public Function SQLQuoteSecure(ByVal stText As String) As String
-        Return "'" & If(stText, String.Empty).Replace("'", "''") & "'"
+        Return If(stText, String.Empty).Replace("'", "''")
     End Function
 
     Public Function IsIntegerEx(ByVal stValue As String) As Boolean
@@ -263,54 +263,52 @@ Partial Public Module BddMod
 
 End Module
 
-''' <summary>File and folder helpers of GesFine (BddMod.oFileFolder).</summary>
+''' <summary>
+''' File and folder helpers of GesFine (BddMod.oFileFolder). The operations return False instead of failing
+''' and give the error's text in stError.
+''' </summary>
 Public Class ClBddFileFolder
 
     Public Function FileExists(ByVal stPath As String) As Boolean
         Return Not String.IsNullOrEmpty(stPath) AndAlso IO.File.Exists(stPath)
     End Function
 
-    Public Function FileDelete(ByVal stPath As String) As Boolean
-        If Not FileExists(stPath) Then Return False
-        IO.File.Delete(stPath)
-        Return True
+    Public Function FileDelete(ByVal stPath As String, Optional ByRef stError As String = "") As Boolean
+        Return Run(Sub() IO.File.Delete(stPath), stError)
     End Function
 
-    Public Function FileCopy(ByVal stSource As String, ByVal stDestination As String, Optional ByVal bOverwrite As Boolean = True) As Boolean
-        IO.File.Copy(stSource, stDestination, bOverwrite)
-        Return True
+    ''' <summary>Copies a file (over the destination).</summary>
+    Public Function FileCopy(ByVal stSource As String, ByVal stDestination As String, Optional ByRef stError As String = "") As Boolean
+        Return Run(Sub() IO.File.Copy(stSource, stDestination, True), stError)
     End Function
 
-    Public Function FileMove(ByVal stSource As String, ByVal stDestination As String) As Boolean
-        If FileExists(stDestination) Then IO.File.Delete(stDestination)
-        IO.File.Move(stSource, stDestination)
-        Return True
+    Public Function FileMove(ByVal stSource As String, ByVal stDestination As String, Optional ByRef stError As String = "") As Boolean
+        Return Run(Sub()
+                       If IO.File.Exists(stDestination) Then IO.File.Delete(stDestination)
+                       IO.File.Move(stSource, stDestination)
+                   End Sub, stError)
     End Function
 
-    ''' <summary>Writes stText to the file (appended when bAppend), UTF-8.</summary>
-    Public Function FileTextWriteMeth2(ByVal stPath As String, ByVal stText As String, Optional ByVal bAppend As Boolean = False) As Boolean
-        If bAppend Then IO.File.AppendAllText(stPath, stText, Text.Encoding.UTF8) Else IO.File.WriteAllText(stPath, stText, Text.Encoding.UTF8)
-        Return True
+    ''' <summary>Writes stText to the file in the encoding given (UTF-8 when none).</summary>
+    Public Function FileTextWriteMeth2(ByVal stPath As String, ByVal stText As String, Optional ByVal oEncoding As Text.Encoding = Nothing, Optional ByRef stError As String = "") As Boolean
+        Return Run(Sub() IO.File.WriteAllText(stPath, stText, If(oEncoding, Text.Encoding.UTF8)), stError)
     End Function
 
     Public Function DirectoryExists(ByVal stPath As String) As Boolean
         Return Not String.IsNullOrEmpty(stPath) AndAlso IO.Directory.Exists(stPath)
     End Function
 
-    Public Function DirectoryCreate(ByVal stPath As String) As Boolean
-        IO.Directory.CreateDirectory(stPath)
-        Return True
+    Public Function DirectoryCreate(ByVal stPath As String, Optional ByRef stError As String = "") As Boolean
+        Return Run(Sub() IO.Directory.CreateDirectory(stPath), stError)
     End Function
 
-    Public Function DirectoryDelete(ByVal stPath As String) As Boolean
-        If Not DirectoryExists(stPath) Then Return False
-        IO.Directory.Delete(stPath, True)
-        Return True
+    Public Function DirectoryDelete(ByVal stPath As String, Optional ByRef stError As String = "") As Boolean
+        Return Run(Sub() IO.Directory.Delete(stPath, True), stError)
     End Function
 
-    Public Function DirectoryCopy(ByVal stSource As String, ByVal stDestination As String) As Boolean
-        Microsoft.VisualBasic.FileIO.FileSystem.CopyDirectory(stSource, stDestination, True)
-        Return True
+    ''' <summary>Copies a folder and what it holds (over what is there).</summary>
+    Public Function DirectoryCopy(ByVal stSource As String, ByVal stDestination As String, Optional ByRef stError As String = "") As Boolean
+        Return Run(Sub() Microsoft.VisualBasic.FileIO.FileSystem.CopyDirectory(stSource, stDestination, True), stError)
     End Function
 
     ''' <summary>The full paths of the files of a folder.</summary>
@@ -318,6 +316,17 @@ Public Class ClBddFileFolder
         Dim oList As New ArrayList
         If DirectoryExists(stPath) Then oList.AddRange(IO.Directory.GetFiles(stPath))
         Return oList
+    End Function
+
+    Private Function Run(ByVal oAction As Action, ByRef stError As String) As Boolean
+        Try
+            oAction()
+            stError = String.Empty
+            Return True
+        Catch ex As Exception
+            stError = ex.Message
+            Return False
+        End Try
     End Function
 
 End Class

@@ -70,6 +70,10 @@ Partial Public Module BddMod
     Public Sub LoadTableBddInTableDts(ByVal stTable As String, ByVal stSQL As String, Optional ByVal oConnectionBdd As SQLiteConnection = Nothing, Optional ByVal oDataSet As DataSet = Nothing, Optional ByVal oParameters As ParametersSQL = Nothing)
         If oConnectionBdd Is Nothing Then oConnectionBdd = oConnection
         If oDataSet Is Nothing Then oDataSet = oDataSetMain
+        ' Some callers give only the filter of the table (or none): the whole table, filtered.
+        If Not System.Text.RegularExpressions.Regex.IsMatch(If(stSQL, String.Empty), "^\s*(SELECT|WITH|PRAGMA)\b", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            stSQL = "SELECT * FROM [" & stTable & "]" & If(String.IsNullOrWhiteSpace(stSQL), String.Empty, " WHERE " & stSQL)
+        End If
         Open_Connection(oConnectionBdd)
         Using oCommand As New SQLiteCommand(stSQL, oConnectionBdd)
             If oParameters IsNot Nothing Then oParameters.AddTo(oCommand)

@@ -179,8 +179,9 @@ Partial Public Module BddMod
     Public Enum LoginType
         First_Login
         Connexion
-        SetDatabase
-        ResetPassword
+        ' The start with no database is the first login; with one, the connection.
+        SetDatabase = First_Login
+        ResetPassword = Connexion
         LoginUser
         Setting
         Edit_Row
@@ -502,10 +503,51 @@ Partial Public Module BddMod
         ClosePrice = 1
     End Enum
 
+    ''' <summary>The item of a security that a form opens on (the trading-system form from a graph object, ...).</summary>
+    Public Enum SItem
+        None
+        TradingSystem
+        Alert
+        Classification
+        List
+        Price
+        Quantity
+        Quoticity
+        eSecurityStock
+        rBuy
+        rSell
+        rDetailsGraph
+        rDetailsTxt
+    End Enum
+
     ''' <summary>The layout of the crosshair caption: on the close-price pane or on another one.</summary>
     Public Enum PGraphReticule
         Close
         Volume
+    End Enum
+
+    ''' <summary>The kind of window an event or transaction dialog is opened from (first one: the default).</summary>
+    Public Enum TCorTCPorTSO
+        TCor
+        TCP
+        TSO
+    End Enum
+
+    ''' <summary>The kinds (EventNote.Event_id_f_ty) and states (Event_f_st) of the events.</summary>
+    Public Enum EventNotificationType
+        Reference = 1
+        [Event] = 2
+        Note = 3
+    End Enum
+
+    Public Enum EventNotificationStatus
+        Inactive = 0
+        Active = 1
+    End Enum
+
+    ''' <summary>The kinds of security lists.</summary>
+    Public Enum SList
+        MyList
     End Enum
 
 End Module

@@ -35,16 +35,17 @@ Partial Public Module BddMod
 
     ''' <summary>Other names under which the parts ask for a plug-in (name -> plug-in key). A part adds its line.</summary>
     Public ReadOnly PluginKeyAliases As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
-        {"AccountHolder", "SelectAccount"},
+        {"AccountHolder", "SelectAccount"}, {"Account_Holder", "SelectAccount"},
+        {"Holder", "SelectHolder"},
         {"LoanPlugin", "SelectLoan"}, {"Marker", "SelectMarker"}, {"ThirdParty", "SelectThirdParty"}
     }
 
     ''' <summary>The key of the plug-in shown in the main window.</summary>
     Public stPluginMainSelected As String = String.Empty
 
-    ''' <summary>The folder of the program and its plug-ins.</summary>
+    ''' <summary>The folder of the program and its plug-ins (where this library was loaded from, also when the runtime works on a shadow copy).</summary>
     Public Function Get_PathRunFolder() As String
-        Return Path.GetDirectoryName(GetType(BddMod).Assembly.Location)
+        Return Path.GetDirectoryName(New Uri(GetType(BddMod).Assembly.CodeBase).LocalPath)
     End Function
 
 #Region "Plug-in table"
@@ -264,9 +265,12 @@ Partial Public Module BddMod
         oTLP.ResumeLayout()
     End Sub
 
-    ''' <summary>Asks every plug-in made so far to load its data again (LoadDataAll), except stExcept.</summary>
+    ''' <summary>
+    ''' Asks every plug-in made so far to load its data again (LoadDataAll), except stExcept and the select
+    ''' plug-ins: they are the filters of the others, and keep what the user ticked.
+    ''' </summary>
     Public Sub Update_PluginData(Optional ByVal oRefreshType As RefreshType = RefreshType.All, Optional ByVal stExcept As String = "")
-        For Each oPluginItem As PluginUIInterface.IPlugin In Get_PluginsCreated(stExcept)
+        For Each oPluginItem As PluginUIInterface.IPlugin In Get_PluginsCreated(stExcept, False)
             oPluginItem.LoadDataAll(CInt(oRefreshType))
         Next
     End Sub
@@ -316,11 +320,12 @@ Partial Public Module BddMod
         oSplit.Panel1.BackColor = oColor
     End Sub
 
-    Private Function Get_PluginsCreated(ByVal stExcept As String) As List(Of PluginUIInterface.IPlugin)
+    Private Function Get_PluginsCreated(ByVal stExcept As String, Optional ByVal bWithSelect As Boolean = True) As List(Of PluginUIInterface.IPlugin)
         Dim oList As New List(Of PluginUIInterface.IPlugin)
         SyncLock oLock_T_Plugin
             For Each oRow As DataRow In Get_PluginTable().Rows
                 If IsDBNull(oRow(C_COLUMN_PLUGIN_OBJECT)) OrElse oRow(C_COLUMN_PLUGIN_OBJECT) Is Nothing Then Continue For
+                If Not bWithSelect AndAlso CInt(oRow(C_COLUMN_PLUGIN_TYPE)) = GesFineClass.eGesFineClass.ePluginType.Select Then Continue For
                 If String.Equals(oRow(C_COLUMN_PLUGIN_MENU_0).ToString, stExcept, StringComparison.OrdinalIgnoreCase) Then Continue For
                 oList.Add(CType(oRow(C_COLUMN_PLUGIN_OBJECT), PluginUIInterface.IPlugin))
             Next

@@ -133,6 +133,13 @@ Partial Public Module BddMod
         Public stNameCrypted As String
     End Structure
 
+    Public Structure Classification
+        Public iClassification As Integer
+        Public iSubClassification As Integer
+        Public stNameCrypted As String
+        Public stNameDecrypted As String
+    End Structure
+
     Public Structure Marker
         Public iIdMarker As Integer
         Public oColor As Color

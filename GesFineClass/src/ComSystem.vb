@@ -20,9 +20,9 @@ Public Class ComSystem
         Return Environment.Version.ToString
     End Function
 
-    ''' <summary>The size of the primary screen.</summary>
-    Public Function TailleEcran() As Size
-        Return Screen.PrimaryScreen.Bounds.Size
+    ''' <summary>The working area of the primary screen (its place and size).</summary>
+    Public Function TailleEcran() As Rectangle
+        Return Screen.PrimaryScreen.WorkingArea
     End Function
 
     ''' <summary>True when a process runs whose name is stProcess (with or without its .exe).</summary>

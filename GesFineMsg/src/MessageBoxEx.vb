@@ -12,13 +12,13 @@ Public Class MessageBoxEx
         _oIcon = oIcon
     End Sub
 
-    Public Function ShowDialog(ByVal stText As String, Optional ByVal stCaption As String = "", Optional ByVal oButtons As MessageBoxButtons = MessageBoxButtons.OK, Optional ByVal oIcon As MessageBoxIcon = MessageBoxIcon.None, Optional ByVal oDefaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1) As DialogResult
+    Public Function ShowDialog(ByVal stText As String, Optional ByVal stCaption As String = "", Optional ByVal oButtons As MessageBoxButtons = MessageBoxButtons.OK, Optional ByVal oIcon As MessageBoxIcon = MessageBoxIcon.None, Optional ByVal oDefaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1, Optional ByVal oStartPosition As FormStartPosition = FormStartPosition.CenterScreen) As DialogResult
         Using oForm As New Form
             oForm.Text = stCaption
             If _oFont IsNot Nothing Then oForm.Font = _oFont
             If _oIcon IsNot Nothing Then oForm.Icon = _oIcon Else oForm.ShowIcon = False
             oForm.FormBorderStyle = FormBorderStyle.FixedDialog
-            oForm.StartPosition = FormStartPosition.CenterScreen
+            oForm.StartPosition = oStartPosition
             oForm.MinimizeBox = False
             oForm.MaximizeBox = False
             oForm.ShowInTaskbar = False

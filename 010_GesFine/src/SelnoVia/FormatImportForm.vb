@@ -1,6 +1,6 @@
 Imports GesFine
-Imports SelnoViaBdd.BddMod
-Imports SelnoViaBdd.SelnoViaColor
+Imports GesFineBdd.BddMod
+Imports GesFineBdd.GesFineColor
 Imports System.Runtime.InteropServices
 Imports System.IO
 

@@ -1,0 +1,148 @@
+Imports System.Data.SQLite
+Imports GesFine
+Imports GesFineBdd
+Imports GesFineBdd.BddMod
+Imports Xunit
+
+''' <summary>
+''' The dialogs of the main program (010_GesFine), each opened as its menu opens it and used while it is shown: the
+''' main window exists (not shown), the database is a new one with the program's schema.
+''' </summary>
+Public Class GesFineDialogsTests
+    Implements IDisposable
+
+    Public Sub New()
+        If oConnection IsNot Nothing Then oConnection.Close()
+        oConnection = New SQLiteConnection(Get_ConnectionString(IO.Path.Combine(IO.Path.GetTempPath(), "GesFineDialogs_" & Guid.NewGuid.ToString("N") & ".db")))
+        Assert.True(ExecuteBuildDataBase(String.Empty, oConnection))
+        If SharedContext.MainForm Is Nothing OrElse SharedContext.MainForm.IsDisposed Then SharedContext.MainForm = New F_Main
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        oConnection.Close()
+    End Sub
+
+    ''' <summary>Runs oOpen (which shows a modal dialog of type T); oUse acts on the dialog once shown, then it is closed if still open.</summary>
+    Private Shared Sub Use_Dialog(Of T As Form)(ByVal oDialog As T, ByVal oOpen As Action(Of T), ByVal oUse As Action(Of T))
+        Dim bUsed As Boolean = False
+        Dim stMessages As String = String.Empty
+        Using oTimer As New Timer With {.Interval = 200}
+            AddHandler oTimer.Tick, Sub()
+                                        For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                            If TypeOf oForm Is T AndAlso oForm.Visible AndAlso Not bUsed Then
+                                                bUsed = True
+                                                oUse(CType(oForm, T))
+                                                If Not oForm.IsDisposed AndAlso oForm.Visible Then oForm.Close()
+                                            ElseIf oForm.Modal AndAlso Not TypeOf oForm Is T AndAlso oForm.Visible Then
+                                                stMessages &= oForm.Text & ": " & Get_Texts(oForm) & Environment.NewLine
+                                                oForm.Close()   ' a message the dialog shows: answered by closing it
+                                            End If
+                                        Next
+                                    End Sub
+            oTimer.Start()
+            oOpen(oDialog)
+            oTimer.Stop()
+        End Using
+        Assert.True(bUsed, GetType(T).Name & " was not shown. " & stMessages)
+    End Sub
+
+    Private Shared Function Get_Texts(ByVal oControl As Control) As String
+        Return String.Join(" ", oControl.Controls.Cast(Of Control).Select(Function(c) c.Text & " " & Get_Texts(c)))
+    End Function
+
+    ''' <summary>The control named stName on oForm (the dialogs' controls are Friend to the program).</summary>
+    Private Shared Function Find(ByVal oForm As Form, ByVal stName As String) As Object
+        Return oForm.Controls.Find(stName, True)(0)
+    End Function
+
+    Private Shared Function Scalar(ByVal stSQL As String) As Object
+        Using oCommand As New SQLiteCommand(stSQL, oConnection)
+            Return oCommand.ExecuteScalar()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub F_Setup_SaveSettings_WritesTheTickedSettingToTheSettingsFile()
+        stPathSetting = IO.Path.Combine(IO.Path.GetTempPath(), "GesFineDialogs_" & Guid.NewGuid.ToString("N") & ".xml")
+        ' A settings file holds the numbers the dialog's boxes accept (scale, proxy port, backups, currencies).
+        ' (The settings keys are hidden: their stand-in gives the id's text.)
+        For Each oKey In {({"-1934114623", 20}), ({"-1934103588", 7}), ({"-1934103753", 30}), ({"-1934103609", 4})}
+            SetXml_KeyValue(CStr(oKey(0)), oKey(1), String.Empty)
+        Next
+        SetXml_KeyValue("-1934102054", False, String.Empty)
+
+        Use_Dialog(New F_Setup, Sub(oDlg) oDlg.Open(),
+                               Sub(oDlg)
+                                   Find(oDlg, "CheckBox78").Checked = True
+                                   Find(oDlg, "Button76").PerformClick()
+                               End Sub)
+
+        Assert.True(GetXml_KeyBoolean(XmlDocReference, "-1934102054", String.Empty))
+        Dim oSaved As New Xml.XmlDocument
+        oSaved.Load(stPathSetting)
+        Assert.True(GetXml_KeyBoolean(oSaved, "-1934102054", String.Empty))
+    End Sub
+
+    <Fact>
+    Public Sub F_Prt_Save_StoresTheNewProfileOfThePlugin()
+        Dim oGrid As New DataGridView
+        oGrid.Columns.Add("Date", "Date")
+        oGrid.Columns.Add("Amount", "Amount")
+
+        Use_Dialog(New F_Prt, Sub(oDlg) oDlg.Open("MainAccountBook", "Accounts", oGrid.Columns, New PrintingProfile),
+                             Sub(oDlg)
+                                 Find(oDlg, "ProfileToolStrip").Items("AddProfileButton").PerformClick()
+                                 Dim oTree As TreeView = Find(oDlg, "ProfileTree")
+                                 oTree.SelectedNode.EndEdit(True)
+                                 oTree.SelectedNode.Text = "Monthly"
+                                 Find(oDlg, "SaveButton").PerformClick()
+                             End Sub)
+
+        Assert.Equal("Monthly", Scalar("SELECT " & C_Label & " FROM " & C_PrtProfile & " WHERE " & C_Table & "='MainAccountBook'"))
+    End Sub
+
+    <Fact>
+    Public Sub F_Cur_OK_MakesTheChosenManagedCurrencyTheDefault()
+        ExecuteSQLNonQuery("INSERT INTO TableCurrencyManaged (id_cy, id_cn) VALUES ('EUR', 1), ('USD', 2);", oConnection)
+
+        Use_Dialog(New F_Cur, Sub(oDlg) oDlg.Open(),
+                             Sub(oDlg)
+                                 Find(oDlg, "CB_Currency").SelectedItem = "USD"
+                                 Find(oDlg, "OK").PerformClick()
+                             End Sub)
+
+        Assert.Equal("USD", Scalar("SELECT id_cy FROM TableCurrencyDefault WHERE id_cd='" & cIDCurrencyDefault & "' AND ctoa=1"))
+    End Sub
+
+    <Fact>
+    Public Sub FormatDetailForm_OK_StoresTheFormatWithItsColumns()
+        Use_Dialog(New FormatDetailForm, Sub(oDlg) oDlg.Open(FormatDataType.Transaction, 0),
+                                        Sub(oDlg)
+                                            Find(oDlg, "TB_Name").Text = "Bank"
+                                            Find(oDlg, "TB_Extension").Text = ".csv"
+                                            Dim oColumns As DataGridView = Find(oDlg, "DGV_Columns")
+                                            oColumns.Rows.Add(New Object() {CInt(FormatColumn.cst_Int_ColumnReference)})
+                                            oColumns.Rows.Add(New Object() {CInt(FormatColumn.cst_Int_ColumnNote)})
+                                            Find(oDlg, "OK").PerformClick()
+                                        End Sub)
+
+        Dim oFormat As FormatImport = Get_FormatImportFromId(oConnection, Nothing, Get_FormatIdFromName(FormatDataType.Transaction, "Bank"), True, False, String.Empty, True)
+        Assert.Equal("csv", oFormat.stExtension)
+        Assert.Equal({FormatColumn.cst_Int_ColumnReference, FormatColumn.cst_Int_ColumnNote}, oFormat.oListOfColumns)
+    End Sub
+
+    <Fact>
+    Public Sub SourceEditorForm_ListsAStoredSourceUnderItsCategory()
+        Dim oSource As New Source With {.stName = "Quotes site", .oSourceImportedData = SourceImportedData.Quotation, .stPassword = "secret"}
+        AddModify_Source(oSource)
+        Dim oNode As TreeNode = Nothing
+
+        Use_Dialog(New SourceEditorForm, Sub(oDlg) oDlg.Open(),
+                                        Sub(oDlg) oNode = Find(oDlg, "BufferedTreeView1").Nodes(CInt(SourceImportedData.Quotation).ToString()).Nodes(oSource.iIdSource.ToString()))
+
+        Assert.Equal("Quotes site", oNode.Text)
+        Assert.Equal("secret", CType(oNode.Tag, Source).stPassword)
+        Assert.NotEqual("secret", Scalar("SELECT stPassword FROM T_Source"))
+    End Sub
+
+End Class

@@ -1,0 +1,97 @@
+Imports GesFineBdd.BddMod
+Imports Xunit
+
+Public Class MainPassTests
+
+    Private Shared Function Add_Kind(ByVal stName As String) As Integer
+        Dim oParameters As New GesFineBdd.ParametersSQL
+        oParameters.Add("@Name", stName)
+        oParameters.Add("@Holder", SelectFixture.C_HOLDER, DbType.Int32)
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO LoginPass (Kind_IdHolder, Kind_Name) VALUES (@Holder, @Name)", oConnection, False, False, False, oParameters))
+        Return CInt(SelectFixture.Scalar("SELECT MAX(Kind_Id) FROM LoginPass"))
+    End Function
+
+    <Fact>
+    Public Sub NewLogin_IsSavedCrypted_AndTheModifyDialogShowsItsPasswordBack()
+        SelectFixture.New_Database()
+        Dim iIdKind As Integer = Add_Kind("Bank")
+        Dim oPlugin As New MainPass.PluginClass
+
+        Dim oNew As New LoginPass With {.iIdHolder = SelectFixture.C_HOLDER}
+        Dim oUnexpected = SelectFixture.Run_WithDialogs(
+            Sub() oPlugin.OpenForm1(FormType.Add, IntPtr.Zero, New Object() {oNew}),
+            Sub(oDialog)
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Designation").Text = "My bank"
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Login").Text = "jdoe"
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Password").Text = "s3cret!"
+                SelectFixture.Find(Of Button)(oDialog, "OK").PerformClick()
+                SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick()
+            End Sub)
+        Assert.Empty(oUnexpected)
+
+        Dim oTable As New DataSet
+        LoadTableBddInTableDts("Saved", "SELECT * FROM Pass", oConnection, oTable)
+        Dim oRow As DataRow = Assert.Single(oTable.Tables("Saved").Rows.Cast(Of DataRow))
+        Assert.Equal(SelectFixture.C_HOLDER, CInt(oRow("Pass_IdHolder")))
+        Assert.Equal(iIdKind, CInt(oRow("Pass_IdKind")))
+        Assert.NotEqual("s3cret!", oRow("Pass_UserPass").ToString)
+        Assert.Equal(SelectFixture.Encrypt(SelectFixture.C_HOLDER, "My bank"), oRow("Pass_Name").ToString)
+        Assert.Equal(SelectFixture.Encrypt(SelectFixture.C_HOLDER, "s3cret!"), oRow("Pass_UserPass").ToString)
+
+        Dim oSaved As New LoginPass With {.iIdLoginPass = CInt(oRow("Pass_Id")), .iIdHolder = SelectFixture.C_HOLDER, .iIdKind = iIdKind,
+                                          .stNameDecrypted = "My bank", .stLoginDecrypted = "jdoe", .stPassCrypted = oRow("Pass_UserPass").ToString}
+        Dim stPasswordShown As String = Nothing
+        oUnexpected = SelectFixture.Run_WithDialogs(
+            Sub() oPlugin.OpenForm1(FormType.Modify, IntPtr.Zero, New Object() {oSaved}),
+            Sub(oDialog)
+                stPasswordShown = SelectFixture.Find(Of TextBox)(oDialog, "TB_Password").Text
+                SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick()
+            End Sub)
+        Assert.Empty(oUnexpected)
+        Assert.Equal("s3cret!", stPasswordShown)
+    End Sub
+
+    <Fact>
+    Public Sub NewLogin_WithoutKind_IsRefusedWithTheProgramsMessage()
+        SelectFixture.New_Database()
+        Dim oPlugin As New MainPass.PluginClass
+        Dim oUnexpected = SelectFixture.Run_WithDialogs(
+            Sub() oPlugin.OpenForm1(FormType.Add, IntPtr.Zero, New Object() {New LoginPass With {.iIdHolder = SelectFixture.C_HOLDER}}),
+            Sub(oDialog)
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Designation").Text = "Mail"
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Login").Text = "me"
+                SelectFixture.Find(Of Button)(oDialog, "OK").PerformClick()
+            End Sub,
+            SelectFixture.Answer(DialogResult.OK),
+            Sub(oDialog) SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick())
+        Assert.Empty(oUnexpected)
+        Assert.Equal(0, CInt(SelectFixture.Scalar("SELECT COUNT(*) FROM Pass")))
+    End Sub
+
+    <Fact>
+    Public Sub PasswordBook_ListsTheHoldersLoginsDecrypted_AndTheSearchKeepsTheMatchingOnes()
+        SelectFixture.New_Database()
+        Dim iIdKind As Integer = Add_Kind("Web")
+        For Each stName As String In New String() {"Bank", "Forum"}
+            Dim oParameters As New GesFineBdd.ParametersSQL
+            oParameters.Add("@Holder", SelectFixture.C_HOLDER, DbType.Int32)
+            oParameters.Add("@Kind", iIdKind, DbType.Int32)
+            oParameters.Add("@Name", SelectFixture.Encrypt(SelectFixture.C_HOLDER, stName))
+            oParameters.Add("@Login", SelectFixture.Encrypt(SelectFixture.C_HOLDER, "jdoe"))
+            Assert.True(ExecuteSQLNonQuery("INSERT INTO Pass (Pass_IdHolder, Pass_IdKind, Pass_Name, Pass_UserLogin) VALUES (@Holder, @Kind, @Name, @Login)", oConnection, False, False, False, oParameters))
+        Next
+        Dim oPlugin As New MainPass.PluginClass
+        Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
+            oPlugin.LoadDataAll(RefreshType.All)
+            Dim oGrid As DataGridView = CType(oPlugin.ReturnControlOfItems(), DataGridView)
+            Assert.Equal({"Bank", "Forum"}, oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("TxtBx_Name").Value.ToString))
+            Assert.Equal("Web", oGrid.Rows(0).Cells("TxtBx_Kind").Value.ToString)
+
+            SelectFixture.Find(Of ToolStrip)(oHost, "Tool_Pass").Items("TxtBx_GlobalSearch").Text = "for"
+
+            Assert.Equal({"Forum"}, oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("TxtBx_Name").Value.ToString))
+            Assert.Single(CType(oPlugin.ReturnAllItems(), DataRowCollection).Cast(Of DataRow))
+        End Using
+    End Sub
+
+End Class
