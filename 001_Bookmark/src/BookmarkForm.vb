@@ -290,11 +290,13 @@ Public Class BookmarkForm
                 'Draw the background and node text with the desired 
                 Dim nodeFont As Font = e.Node.NodeFont
                 If nodeFont Is Nothing Then nodeFont = myTreeView.Font
-                e.Node.NodeFont = New Font(nodeFont.Name, nodeFont.Size, BddMod.Set_FontStyleAddOnly(nodeFont.Style, FontStyle.Underline))
+                ' The font is set only when it changes: under Mono every assignment repaints the node (and calls DrawNode again).
+                Dim oFontHot As New Font(nodeFont.Name, nodeFont.Size, BddMod.Set_FontStyleAddOnly(nodeFont.Style, FontStyle.Underline))
+                If Not oFontHot.Equals(e.Node.NodeFont) Then e.Node.NodeFont = oFontHot
                 e.Graphics.DrawString(e.Node.Text, nodeFont, New SolidBrush(myTreeView.BackColor), e.Bounds.Left, e.Bounds.Top)
                 e.DrawDefault = True
             Else
-                e.Node.NodeFont = CType(sender, System.Windows.Forms.TreeView).Font
+                If Not CType(sender, System.Windows.Forms.TreeView).Font.Equals(e.Node.NodeFont) Then e.Node.NodeFont = CType(sender, System.Windows.Forms.TreeView).Font
                 e.DrawDefault = True
             End If
 

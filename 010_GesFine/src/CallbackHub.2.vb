@@ -126,29 +126,54 @@ Partial Public Module CallbackHub
         Return GetFileArrayList(stFolder)
     End Function
 
-    ''' <summary>Writes a list of colours (key -> Color) to an XML file.</summary>
+    ''' <summary>The colours of F_Color (its keys) and the member of GesFineColor each one sets, as F_Color.Load_Data pairs them.</summary>
+    Private ReadOnly ColorKeyMembers As New Dictionary(Of String, String) From {
+        {"c_No Use 1 Title", "ColorTextTitle"}, {"c_No Use 21 Separator - Empty Row", "ColorBackDark"}, {"c_No Use 2 Title Selected", "ColorTextTitleSelect"},
+        {"c_No Use 3 Line", "ColorText"}, {"c_No Use 20 Line Readonly", "ColorBack"}, {"c_No Use 4 Line Selected", "ColorTextSelect"},
+        {"c_No Use 5 Line Debit", "ColorTextDebit"}, {"c_No Use 6 Line Credit", "ColorTextCredit"}, {"c_No Use 7 Line Negative", "ColorTextValue"},
+        {"c_No Use 8 Group Negative Selected", "ColorTextValueDark"}, {"c_No Use 9 Line Zero", "ColorTextZero"}, {"c_No Use 10 Line Alert", "ColorTextAlert"},
+        {"c_No Use 11 Line Control", "ColorTextControl"}, {"c_No Use 12 Link", "ColorLink"}, {"c_No Use 13 Link Visited", "ColorLinkVisited"},
+        {"c_No Use 14 Link Active", "ColorLinkActive"}, {"c_No Use 22 Holder Header", "ColorBackHolder"}, {"c_No Use 23 Account Header", "ColorBackAccount"},
+        {"c_No Use 24 ThirdParty Header", "ColorBackThirdParty"}, {"c_No Use 25 Categorie Header", "ColorBackCategory"}, {"c_No Use 26 Marker Header", "ColorBackMarker"},
+        {"c_No Use 27 Security Header", "ColorBackSecurity"}, {"c_No Use 28 Classification Header", "ColorBackClassification"}, {"c_No Use 29 Currency Header", "ColorBackCurrency"},
+        {"c_No Use 30 Loan Header", "ColorBackLoan"}, {"c_No Use 31 Alert Header", "ColorBackAlert"}, {"c_No Use 32 EventNote Header", "ColorBackEventNote"},
+        {"c_No Use 33 Bookmark Header", "ColorBackBookmark"}, {"c_No Use 34 Flash Header", "ColorBackFlash"}, {"c_No Use 35 RowAlter", "ColorBackAlterRow"},
+        {"c_No Use 36 DGV Readonly", "ColorBackRowReadOnly"}, {"c_No Use 37 DGV Write", "ColorBackRowWrite"}, {"c_No Use 38 ReadOnly 2", "ColorBackReadOnly2"},
+        {"c_No Use 39 ReadOnly 3", "ColorBackReadOnly3"}, {"c_No Use 40 ReadOnly 4", "ColorBackReadOnly4"}, {"c_No Use 50 Graph Reticule", "ColorGraphReticule"},
+        {"c_No Use 51 Graph Reticule Text", "ColorGraphTextReticule"}, {"c_No Use 55 Graph Back", "ColorGraphBack"}, {"c_No Use 56 Graph Text", "ColorGraphText"},
+        {"c_No Use 57 Graph Back Chart", "ColorGraphBackChart"}, {"c_No Use 58 Graph Axis", "ColorGraphAxis"}, {"c_No Use 59 Graph Grid", "ColorGraphGrid"},
+        {"c_No Use 60 Graph Line Value", "ColorGraphLineValue"}, {"c_No Use 61 Graph Line Select", "ColorGraphLineSelect"}, {"c_No Use 62 Graph Line Indicator 1", "ColorGraphIndicator1"},
+        {"c_No Use 63 Graph Line Indicator 2", "ColorGraphIndicator2"}, {"c_No Use 64 Graph Line Indicator 3", "ColorGraphIndicator3"}, {"c_No Use 65 Graph Line Indicator 4", "ColorGraphIndicator4"},
+        {"c_No Use 66 Graph Line Indicator 5", "ColorGraphIndicator5"}, {"c_No Use 67 Graph Line Indicator 6", "ColorGraphIndicator6"}, {"c_No Use 68 Graph Line Indicator Signal", "ColorGraphIndicatorSignal"},
+        {"c_No Use 69 Graph Line Indicator Main", "ColorGraphIndicatorMain"}, {"c_No Use 70 Graph Bar Debit", "ColorGraphBarDebit1"}, {"c_No Use 71 Graph Bar Debit 2", "ColorGraphBarDebit2"},
+        {"c_No Use 72 Graph Bar Credit 1", "ColorGraphBarCredit1"}, {"c_No Use 73 Graph Bar Credit 2", "ColorGraphBarCredit2"}, {"c_No Use 74 Graph Bar Balance 1", "ColorGraphBarBalance1"},
+        {"c_No Use 75 Graph Bar Balance 2", "ColorGraphBarBalance2"}
+    }
+
+    ''' <summary>Writes F_Color's list of colours (key -> ARGB value) to an XML file.</summary>
     Public Sub SerializeSortedList(ByVal stPathFile As String, ByVal oSortedList As SortedList)
         Dim oRoot As New XElement("Colors")
         For Each oEntry As DictionaryEntry In oSortedList
-            oRoot.Add(New XElement("Color", New XAttribute("Key", oEntry.Key.ToString), New XAttribute("Argb", CType(oEntry.Value, Color).ToArgb())))
+            Dim iArgb As Integer = If(TypeOf oEntry.Value Is Color, CType(oEntry.Value, Color).ToArgb(), CInt(oEntry.Value))
+            oRoot.Add(New XElement("Color", New XAttribute("Key", oEntry.Key.ToString), New XAttribute("Argb", iArgb)))
         Next
         oRoot.Save(stPathFile)
     End Sub
 
     ''' <summary>
-    ''' Reads a colour file written by SerializeSortedList: the colours are given to the program (GesFineColor)
-    ''' when bApply, otherwise added to oSortedList. A missing file changes nothing.
+    ''' Reads a colour file written by SerializeSortedList: the colours are given to the program (the GesFineColor
+    ''' member of each key) when bApply, otherwise added to oSortedList as ARGB values. A missing file changes nothing.
     ''' </summary>
     Public Sub SerializeSortedList(ByVal stPathFile As String, ByVal bApply As Boolean, ByVal oSortedList As SortedList)
         If Not File.Exists(stPathFile) Then Return
         For Each oElement As XElement In XElement.Load(stPathFile).Elements("Color")
             Dim stKey As String = oElement.Attribute("Key").Value
-            Dim oColor As Color = Color.FromArgb(CInt(oElement.Attribute("Argb").Value))
+            Dim iArgb As Integer = CInt(oElement.Attribute("Argb").Value)
             If bApply Then
-                Dim oField As Reflection.FieldInfo = GetType(GesFineColor).GetField(stKey)
-                If oField IsNot Nothing Then oField.SetValue(Nothing, oColor)
+                Dim stMember As String = Nothing
+                If ColorKeyMembers.TryGetValue(stKey, stMember) Then GetType(GesFineColor).GetField(stMember).SetValue(Nothing, Color.FromArgb(iArgb))
             ElseIf oSortedList IsNot Nothing Then
-                oSortedList(stKey) = oColor
+                oSortedList(stKey) = iArgb
             End If
         Next
     End Sub

@@ -242,7 +242,7 @@ Public Class F_Color
             Me.HelpSource.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "HelpNamespace", String.Empty)
 
             'Load Toolstrip Buttons Status 
-            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin.exe"),
+            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(ProjectServices.GetApplication().Info.DirectoryPath, "Plugin.exe"),
                                     "GesFine.P_TBT",
                                     "Load_ToolStrip_ConfigData",
                                     {True})
@@ -1145,7 +1145,7 @@ Public Class F_Color
         Try
 
             'Save Toolstrip Buttons Status 
-            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin.exe"),
+            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(ProjectServices.GetApplication().Info.DirectoryPath, "Plugin.exe"),
                                     "GesFine.P_TBT",
                                     "Save_ToolStrip_ConfigData",
                                     {BddMod.oRM.GetString("Color"), True})

@@ -598,7 +598,7 @@ Public Class F_Cur
                 'Close the currency form of the plugin if it is open
                 Dim VarPointerOnForm As Object
 
-                VarPointerOnForm = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineCalendar.dll"), _
+                VarPointerOnForm = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(ProjectServices.GetApplication().Info.DirectoryPath, "GesFineCalendar.dll"), _
                s_FunctionDLLStaticGetIntPtrEnabled, _
                i_sCalendar_FunctionPCurrencyExistingHandle, _
                New Object() {"PCurrencyExisting"})
@@ -608,7 +608,7 @@ Public Class F_Cur
                 If CType(VarPointerOnForm, IntPtr) <> IntPtr.Zero Then
                     Dim frmForm As Object
 
-                    frmForm = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineCalendar.dll"), _
+                    frmForm = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(ProjectServices.GetApplication().Info.DirectoryPath, "GesFineCalendar.dll"), _
                           s_FunctionDLLStaticGetIntPtrEnabled, _
                           i_sCalendar_FunctionPCurrencyExistingGetFormByHandle, _
                           New Object() {CType(VarPointerOnForm, IntPtr)})

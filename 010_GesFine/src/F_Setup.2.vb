@@ -6,6 +6,8 @@ Partial Public Class F_Setup
 
 #Region "Fields"
 
+    Friend WithEvents GetProxyGetSystemCheckBox As CheckBox
+
     ' The controls that InitializeComponent (F_Setup.Designer) creates, by the names it gives them.
     Friend WithEvents HelpProvider01 As HelpProvider
     Friend WithEvents SplitContainer02, SplitContainer03 As SplitContainer
@@ -21,6 +23,207 @@ Partial Public Class F_Setup
     Friend WithEvents TextBox20, TextBox21, TextBox23, TextBox25, TextBox35, TextBox60 As TextBox
     Friend WithEvents GroupBox41 As GroupBox
     Friend WithEvents RadioButton44, RadioButton45 As RadioButton
+
+    ' The names the code gives these controls. Numbers 86 to 99 and the named ones are the controls the designer
+    ' numbers otherwise (same place in the tabs, same settings key as the code reads and saves).
+    Friend Function GetBufferedTreeView04() As GesFineClass.BufferedTreeView
+        Return BufferedTreeView04 : End Function
+    Friend Function GetBusinessHoursCheckBox() As CheckBox
+        Return CheckBox68 : End Function
+    Friend Function GetButton10() As Button
+        Return Button10 : End Function
+    Friend Function GetButton36() As Button
+        Return Button36 : End Function
+    Friend Function GetButton38() As Button
+        Return Button38 : End Function
+    Friend Function GetButton49() As Button
+        Return Button49 : End Function
+    Friend Function GetButton52() As Button
+        Return Button52 : End Function
+    Friend Function GetButton70() As Button
+        Return Button70 : End Function
+    Friend Function GetButton71() As Button
+        Return Button71 : End Function
+    Friend Function GetButton76() As Button
+        Return Button76 : End Function
+    Friend Function GetButton77() As Button
+        Return Button77 : End Function
+    Friend Function GetButton84() As Button
+        Return Button84 : End Function
+    Friend Function GetButton91() As Button
+        Return Button73 : End Function
+    Friend Function GetCheckBox14() As CheckBox
+        Return CheckBox14 : End Function
+    Friend Function GetCheckBox22() As CheckBox
+        Return CheckBox22 : End Function
+    Friend Function GetCheckBox29() As CheckBox
+        Return CheckBox29 : End Function
+    Friend Function GetCheckBox31() As CheckBox
+        Return CheckBox31 : End Function
+    Friend Function GetCheckBox32() As CheckBox
+        Return CheckBox32 : End Function
+    Friend Function GetCheckBox66() As CheckBox
+        Return CheckBox66 : End Function
+    Friend Function GetCheckBox78() As CheckBox
+        Return CheckBox78 : End Function
+    Friend Function GetCheckBox85() As CheckBox
+        Return CheckBox85 : End Function
+    Friend Function GetCheckBox87() As CheckBox
+        Return CheckBox79 : End Function
+    Friend Function GetCheckBox90() As CheckBox
+        Return CheckBox68 : End Function
+    Friend Function GetComboBox12() As ComboBox
+        Return ComboBox12 : End Function
+    Friend Function GetComboBox54() As ComboBox
+        Return ComboBox54 : End Function
+    Friend Function GetDatabaseFolderTextBox() As TextBox
+        Return TextBox25 : End Function
+    Friend Function GetDatabaseTabPage() As TabPage
+        Return TabPage24 : End Function
+    Friend Function GetDefaultPrinterCheckBox() As CheckBox
+        Return DefaultPrinterCheckBox : End Function
+    Friend Function GetDisablePerfoDBCheckBox() As CheckBox
+        Return DisablePerfoDBCheckBox : End Function
+    Friend Function GetDisplayFullScreenCheckBox() As CheckBox
+        Return DisplayFullScreenCheckBox : End Function
+    Friend Function GetFormScaleNumericUpDown() As NumericUpDown
+        Return NumericUpDown81 : End Function
+    Friend Function GetGroupBox41() As GroupBox
+        Return GroupBox41 : End Function
+    Friend Function GetHelpProvider01() As HelpProvider
+        Return HelpProvider01 : End Function
+    Friend Function GetLabel07() As Label
+        Return Label07 : End Function
+    Friend Function GetLabel08() As Label
+        Return Label08 : End Function
+    Friend Function GetLabel09() As Label
+        Return Label09 : End Function
+    Friend Function GetLabel11() As Label
+        Return Label11 : End Function
+    Friend Function GetLabel16() As Label
+        Return Label16 : End Function
+    Friend Function GetLabel17() As Label
+        Return Label17 : End Function
+    Friend Function GetLabel18() As Label
+        Return Label18 : End Function
+    Friend Function GetLabel26() As Label
+        Return Label26 : End Function
+    Friend Function GetLabel27() As Label
+        Return Label27 : End Function
+    Friend Function GetLabel33() As Label
+        Return Label33 : End Function
+    Friend Function GetLabel39() As Label
+        Return Label39 : End Function
+    Friend Function GetLabel42() As Label
+        Return Label42 : End Function
+    Friend Function GetLabel43() As Label
+        Return Label43 : End Function
+    Friend Function GetLabel47() As Label
+        Return Label47 : End Function
+    Friend Function GetLabel48() As Label
+        Return Label48 : End Function
+    Friend Function GetLabel50() As Label
+        Return Label50 : End Function
+    Friend Function GetLabel56() As Label
+        Return Label56 : End Function
+    Friend Function GetLabel58() As Label
+        Return Label58 : End Function
+    Friend Function GetLabel61() As Label
+        Return Label61 : End Function
+    Friend Function GetLabel62() As Label
+        Return Label62 : End Function
+    Friend Function GetLabel63() As Label
+        Return Label63 : End Function
+    Friend Function GetLabel65() As Label
+        Return Label65 : End Function
+    Friend Function GetLabel67() As Label
+        Return Label67 : End Function
+    Friend Function GetLabel69() As Label
+        Return Label69 : End Function
+    Friend Function GetLabel72() As Label
+        Return Label72 : End Function
+    Friend Function GetLabel74() As Label
+        Return Label74 : End Function
+    Friend Function GetLabel75() As Label
+        Return Label75 : End Function
+    Friend Function GetLabel80() As Label
+        Return Label80 : End Function
+    Friend Function GetLabel82() As Label
+        Return Label82 : End Function
+    Friend Function GetLabel83() As Label
+        Return Label83 : End Function
+    Friend Function GetLabel94() As Label
+        Return Label15 : End Function
+    Friend Function GetLabel95() As Label
+        Return Label34 : End Function
+    Friend Function GetLabel96() As Label
+        Return Label37 : End Function
+    Friend Function GetLabel97() As Label
+        Return Label51 : End Function
+    Friend Function GetLabel98() As Label
+        Return Label46 : End Function
+    Friend Function GetLabel99() As Label
+        Return Label55 : End Function
+    Friend Function GetLogPathTextBox() As TextBox
+        Return TextBox25 : End Function
+    Friend Function GetMaxBackupFileNumericUpDown() As NumericUpDown
+        Return NumericUpDown59 : End Function
+    Friend Function GetNumericUpDown19() As NumericUpDown
+        Return NumericUpDown19 : End Function
+    Friend Function GetNumericUpDown28() As NumericUpDown
+        Return NumericUpDown28 : End Function
+    Friend Function GetNumericUpDown30() As NumericUpDown
+        Return NumericUpDown30 : End Function
+    Friend Function GetNumericUpDown86() As NumericUpDown
+        Return NumericUpDown81 : End Function
+    Friend Function GetNumericUpDown89() As NumericUpDown
+        Return NumericUpDown59 : End Function
+    Friend Function GetParametersLabel() As Label
+        Return Label37 : End Function
+    Friend Function GetPasswordLabel() As Label
+        Return Label15 : End Function
+    Friend Function GetPluginTabPage() As TabPage
+        Return TabPage13 : End Function
+    Friend Function GetPrinterLabel() As Label
+        Return PrinterLabel : End Function
+    Friend Function GetProcessBackupLabel() As Label
+        Return Label51 : End Function
+    Friend Function GetRadioButton44() As RadioButton
+        Return RadioButton44 : End Function
+    Friend Function GetRadioButton45() As RadioButton
+        Return RadioButton45 : End Function
+    Friend Function GetTabControl05() As TabControl
+        Return TabControl05 : End Function
+    Friend Function GetTabPage06() As TabPage
+        Return TabPage06 : End Function
+    Friend Function GetTabPage40() As TabPage
+        Return TabPage40 : End Function
+    Friend Function GetTabPage53() As TabPage
+        Return TabPage53 : End Function
+    Friend Function GetTabPage57() As TabPage
+        Return TabPage57 : End Function
+    Friend Function GetTabPage64() As TabPage
+        Return TabPage64 : End Function
+    Friend Function GetTabPage92() As TabPage
+        Return TabPage13 : End Function
+    Friend Function GetTabPage93() As TabPage
+        Return TabPage24 : End Function
+    Friend Function GetTextBox20() As TextBox
+        Return TextBox20 : End Function
+    Friend Function GetTextBox21() As TextBox
+        Return TextBox21 : End Function
+    Friend Function GetTextBox23() As TextBox
+        Return TextBox23 : End Function
+    Friend Function GetTextBox35() As TextBox
+        Return TextBox35 : End Function
+    Friend Function GetTextBox60() As TextBox
+        Return TextBox60 : End Function
+    Friend Function GetTextBox88() As TextBox
+        Return TextBox25 : End Function
+    Friend Function GetTimeRefreshLabel() As Label
+        Return Label46 : End Function
+    Friend Function GetUpdateSearchCheckBox() As CheckBox
+        Return CheckBox79 : End Function
 
 #Region "Dimensions"
 #End Region
@@ -61,24 +264,24 @@ Partial Public Class F_Setup
 
             ' Nodes are keyed by tab page name in ApplyLocalization, so that call must come first.
             ' If the key is absent, Item returns Nothing and no node is selected.
-            BufferedTreeView04.SelectedNode = BufferedTreeView04.Nodes.Item(TabPage06.Name)
+            GetBufferedTreeView04.SelectedNode = GetBufferedTreeView04.Nodes.Item(GetTabPage06.Name)
 
-            BddMod.Get_LangueCombo(ComboBox12, StringDecoder.DecodeString(-1934180056), Threading.Thread.CurrentThread.CurrentUICulture, SharedContext.IsRunning)
+            BddMod.Get_LangueCombo(GetComboBox12, StringDecoder.DecodeString(-1934180056), Threading.Thread.CurrentThread.CurrentUICulture, SharedContext.IsRunning)
 
-            Label08.Text = BddMod.oFontMain.Name
+            GetLabel08.Text = BddMod.oFontMain.Name
             ' NumericUpDown.Value throws when the stored integer lies outside the control's
             ' Minimum and Maximum. The outer catch then shows the error and the dialog never
             ' opens.
-            NumericUpDown81.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934114623), String.Empty)
-            DisplayFullScreenCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104138), String.Empty)
-            CheckBox78.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102054), String.Empty)
-            CheckBox79.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102466), String.Empty)
-            CheckBox22.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104376), String.Empty)
-            CheckBox85.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104326), String.Empty)
-            TextBox23.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104352), String.Empty)
-            NumericUpDown19.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104432), String.Empty)
+            GetNumericUpDown86.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934114623), String.Empty)
+            GetDisplayFullScreenCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104138), String.Empty)
+            GetCheckBox78.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102054), String.Empty)
+            GetCheckBox87.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102466), String.Empty)
+            GetCheckBox22.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104376), String.Empty)
+            GetCheckBox85.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104326), String.Empty)
+            GetTextBox23.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104352), String.Empty)
+            GetNumericUpDown19.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104432), String.Empty)
 
-            TextBox21.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104448), String.Empty)
+            GetTextBox21.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104448), String.Empty)
 
             ' Decryption is attempted only for a non-empty stored value. An empty key leaves the
             ' field as designed.
@@ -88,41 +291,41 @@ Partial Public Class F_Setup
                 ' saved key is cleared, so the next opening does not fail on it again and the
                 ' password must be entered anew.
                 Try
-                    TextBox20.Text = EncrypterData.DecryptData(BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104397), String.Empty))
+                    GetTextBox20.Text = EncrypterData.DecryptData(BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104397), String.Empty))
                 Catch ex As Exception
-                    TextBox20.Text = String.Empty
+                    GetTextBox20.Text = String.Empty
                     BddMod.SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), String.Empty, String.Empty)
                 End Try
             End If
 
             UpdateControlStates()
 
-            TextBox25.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
-            TextBox35.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
-            CheckBox32.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103805), String.Empty)
-            CheckBox31.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103701), String.Empty)
-            NumericUpDown28.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103588), String.Empty)
-            CheckBox29.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103778), String.Empty)
-            NumericUpDown30.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103753), String.Empty)
+            GetTextBox88.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
+            GetTextBox35.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
+            GetCheckBox32.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103805), String.Empty)
+            GetCheckBox31.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103701), String.Empty)
+            GetNumericUpDown28.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103588), String.Empty)
+            GetCheckBox29.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103778), String.Empty)
+            GetNumericUpDown30.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103753), String.Empty)
 
             UpdateDependentControls()
             ' A False or missing key checks 45, otherwise 44, so exactly one of the pair is set by
             ' the load.
             If (Not BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103583), String.Empty)) Then
-                RadioButton45.Checked = True
+                GetRadioButton45.Checked = True
             Else
-                RadioButton44.Checked = True
+                GetRadioButton44.Checked = True
             End If
-            NumericUpDown59.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103609), String.Empty)
-            TextBox60.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103676), String.Empty)
+            GetNumericUpDown89.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103609), String.Empty)
+            GetTextBox60.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103676), String.Empty)
 
-            DisablePerfoDBCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104497), String.Empty)
-            CheckBox68.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104531), String.Empty)
-            CheckBox66.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102316), String.Empty)
-            DefaultPrinterCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104457), String.Empty)
+            GetDisablePerfoDBCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104497), String.Empty)
+            GetCheckBox90.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104531), String.Empty)
+            GetCheckBox66.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102316), String.Empty)
+            GetDefaultPrinterCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104457), String.Empty)
 
             ' Initial focus goes to the button bound to ApplyFontAndClose.
-            Button77.Select()
+            GetButton77.Select()
 
             SharedContext.IsRunning = False
 
@@ -164,55 +367,55 @@ Partial Public Class F_Setup
                 AddHandler Disposed, AddressOf LoadLocaleSettings
                 AddHandler FormClosing, AddressOf HandleFormClosing
                 AddHandler FormClosed, AddressOf HandleFormClosed
-                AddHandler BufferedTreeView04.AfterSelect, AddressOf HandleTreeNodeSelected
+                AddHandler GetBufferedTreeView04.AfterSelect, AddressOf HandleTreeNodeSelected
 
-                AddHandler TabControl05.SelectedIndexChanged, AddressOf SyncTreeSelectionFromTab
-                AddHandler Button76.Click, AddressOf SaveSettings
-                AddHandler Button77.Click, AddressOf ApplyFontAndClose
+                AddHandler GetTabControl05.SelectedIndexChanged, AddressOf SyncTreeSelectionFromTab
+                AddHandler GetButton76.Click, AddressOf SaveSettings
+                AddHandler GetButton77.Click, AddressOf ApplyFontAndClose
                 ' Get_LangueCombo fills this combo after binding, so this handler can fire during
                 ' Open.
-                AddHandler ComboBox12.SelectedIndexChanged, AddressOf OnFormShown
-                AddHandler ComboBox12.KeyDown, AddressOf HandleKeyDown
-                AddHandler Button10.Click, AddressOf ChooseFont
-                AddHandler CheckBox78.KeyDown, AddressOf ComboKeyEnterToTab1
-                AddHandler CheckBox79.KeyDown, AddressOf ComboKeyEnterToTab2
-                AddHandler CheckBox22.CheckedChanged, AddressOf RefreshControlStates1
-                AddHandler CheckBox22.KeyDown, AddressOf ComboKeyEnterToTab3
-                AddHandler CheckBox85.CheckedChanged, AddressOf RefreshControlStates2
-                AddHandler CheckBox85.KeyDown, AddressOf ComboKeyEnterToTab4
-                AddHandler CheckBox14.CheckedChanged, AddressOf TogglePasswordVisibility
-                AddHandler CheckBox14.KeyDown, AddressOf ComboKeyEnterToTab5
-                AddHandler TextBox23.KeyPress, AddressOf TextKeyEnterToTab1
-                AddHandler NumericUpDown19.KeyDown, AddressOf NumericKeyEnterToTab1
-                AddHandler NumericUpDown19.Enter, AddressOf NumericSelect1
-                AddHandler TextBox21.KeyPress, AddressOf TextKeyEnterToTab2
-                AddHandler TextBox20.KeyPress, AddressOf TextKeyEnterToTab3
-                AddHandler Button38.Click, AddressOf BrowseDatabaseFolder
-                AddHandler Button36.Click, AddressOf BrowseSecondaryFolder
-                AddHandler CheckBox32.CheckedChanged, AddressOf RefreshDependentControls
-                AddHandler TextBox25.KeyPress, AddressOf TextKeyEnterToTab4
-                AddHandler TextBox35.KeyPress, AddressOf TextKeyEnterToTab5
-                AddHandler NumericUpDown28.KeyDown, AddressOf NumericKeyEnterToTab2
-                AddHandler NumericUpDown28.Enter, AddressOf NumericSelect2
-                AddHandler NumericUpDown30.KeyDown, AddressOf NumericKeyEnterToTab3
-                AddHandler NumericUpDown30.Enter, AddressOf NumericSelect3
-                AddHandler CheckBox32.KeyDown, AddressOf ComboKeyEnterToTab6
-                AddHandler CheckBox31.KeyDown, AddressOf ComboKeyEnterToTab7
-                AddHandler CheckBox29.KeyDown, AddressOf ComboKeyEnterToTab8
-                AddHandler ComboBox54.KeyDown, AddressOf ComboKeyEnterToTab11
-                AddHandler Button84.Click, AddressOf GenerateReport
-                AddHandler Button52.Click, AddressOf ConfirmAndRunAction
-                AddHandler Button49.Click, AddressOf ConfirmAndExecuteSql
-                AddHandler RadioButton44.KeyDown, AddressOf ComboKeyEnterToTab9
-                AddHandler RadioButton45.KeyDown, AddressOf ComboKeyEnterToTab10
-                AddHandler Button71.Click, AddressOf PurgeAndLoadThirdParty
-                AddHandler Button70.Click, AddressOf ExportBddLog
-                AddHandler Button73.Click, AddressOf ResetImportStatus
-                AddHandler CheckBox68.KeyDown, AddressOf ComboFirstKeyEnterToTab
-                AddHandler CheckBox66.KeyDown, AddressOf ComboSecondKeyEnterToTab
-                AddHandler NumericUpDown59.KeyDown, AddressOf NumericKeyEnterToTab
-                AddHandler NumericUpDown59.Enter, AddressOf NumericSelectOnEnter
-                AddHandler TextBox60.KeyPress, AddressOf TextBoxKeyPressEnterToTab
+                AddHandler GetComboBox12.SelectedIndexChanged, AddressOf OnFormShown
+                AddHandler GetComboBox12.KeyDown, AddressOf HandleKeyDown
+                AddHandler GetButton10.Click, AddressOf ChooseFont
+                AddHandler GetCheckBox78.KeyDown, AddressOf ComboKeyEnterToTab1
+                AddHandler GetCheckBox87.KeyDown, AddressOf ComboKeyEnterToTab2
+                AddHandler GetCheckBox22.CheckedChanged, AddressOf RefreshControlStates1
+                AddHandler GetCheckBox22.KeyDown, AddressOf ComboKeyEnterToTab3
+                AddHandler GetCheckBox85.CheckedChanged, AddressOf RefreshControlStates2
+                AddHandler GetCheckBox85.KeyDown, AddressOf ComboKeyEnterToTab4
+                AddHandler GetCheckBox14.CheckedChanged, AddressOf TogglePasswordVisibility
+                AddHandler GetCheckBox14.KeyDown, AddressOf ComboKeyEnterToTab5
+                AddHandler GetTextBox23.KeyPress, AddressOf TextKeyEnterToTab1
+                AddHandler GetNumericUpDown19.KeyDown, AddressOf NumericKeyEnterToTab1
+                AddHandler GetNumericUpDown19.Enter, AddressOf NumericSelect1
+                AddHandler GetTextBox21.KeyPress, AddressOf TextKeyEnterToTab2
+                AddHandler GetTextBox20.KeyPress, AddressOf TextKeyEnterToTab3
+                AddHandler GetButton38.Click, AddressOf BrowseDatabaseFolder
+                AddHandler GetButton36.Click, AddressOf BrowseSecondaryFolder
+                AddHandler GetCheckBox32.CheckedChanged, AddressOf RefreshDependentControls
+                AddHandler GetTextBox88.KeyPress, AddressOf TextKeyEnterToTab4
+                AddHandler GetTextBox35.KeyPress, AddressOf TextKeyEnterToTab5
+                AddHandler GetNumericUpDown28.KeyDown, AddressOf NumericKeyEnterToTab2
+                AddHandler GetNumericUpDown28.Enter, AddressOf NumericSelect2
+                AddHandler GetNumericUpDown30.KeyDown, AddressOf NumericKeyEnterToTab3
+                AddHandler GetNumericUpDown30.Enter, AddressOf NumericSelect3
+                AddHandler GetCheckBox32.KeyDown, AddressOf ComboKeyEnterToTab6
+                AddHandler GetCheckBox31.KeyDown, AddressOf ComboKeyEnterToTab7
+                AddHandler GetCheckBox29.KeyDown, AddressOf ComboKeyEnterToTab8
+                AddHandler GetComboBox54.KeyDown, AddressOf ComboKeyEnterToTab11
+                AddHandler GetButton84.Click, AddressOf GenerateReport
+                AddHandler GetButton52.Click, AddressOf ConfirmAndRunAction
+                AddHandler GetButton49.Click, AddressOf ConfirmAndExecuteSql
+                AddHandler GetRadioButton44.KeyDown, AddressOf ComboKeyEnterToTab9
+                AddHandler GetRadioButton45.KeyDown, AddressOf ComboKeyEnterToTab10
+                AddHandler GetButton71.Click, AddressOf PurgeAndLoadThirdParty
+                AddHandler GetButton70.Click, AddressOf ExportBddLog
+                AddHandler GetButton91.Click, AddressOf ResetImportStatus
+                AddHandler GetCheckBox90.KeyDown, AddressOf ComboFirstKeyEnterToTab
+                AddHandler GetCheckBox66.KeyDown, AddressOf ComboSecondKeyEnterToTab
+                AddHandler GetNumericUpDown89.KeyDown, AddressOf NumericKeyEnterToTab
+                AddHandler GetNumericUpDown89.Enter, AddressOf NumericSelectOnEnter
+                AddHandler GetTextBox60.KeyPress, AddressOf TextBoxKeyPressEnterToTab
 
             End If
 
@@ -233,157 +436,157 @@ Partial Public Class F_Setup
         ' False, and the remaining captions keep their designer text. Open ignores the result.
         Try
 
-            F.BufferedTreeView04.ImageList = BddMod.oIcon.ImageList_generic
+            F.GetBufferedTreeView04.ImageList = BddMod.oIcon.ImageList_generic
 
             ' Clearing first lets this run again without duplicating nodes.
-            F.BufferedTreeView04.Nodes.Clear()
+            F.GetBufferedTreeView04.Nodes.Clear()
 
             ' Each node's key is its tab page's Name, which ties a tree entry to its tab. Open
             ' looks nodes up by this key.
-            F.BufferedTreeView04.Nodes.Add(F.TabPage06.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179873)), StringDecoder.DecodeString(-1934179900))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage06.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179873)), StringDecoder.DecodeString(-1934179900))
 
-            F.BufferedTreeView04.Nodes.Add(F.TabPage13.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179860)), StringDecoder.DecodeString(-1934179945))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage92.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179860)), StringDecoder.DecodeString(-1934179945))
 
-            F.BufferedTreeView04.Nodes.Add(F.TabPage24.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179919)), StringDecoder.DecodeString(-1934179932))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage93.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179919)), StringDecoder.DecodeString(-1934179932))
 
-            F.BufferedTreeView04.Nodes.Add(F.TabPage40.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180275)), StringDecoder.DecodeString(-1934180238))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage40.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180275)), StringDecoder.DecodeString(-1934180238))
 
-            F.BufferedTreeView04.Nodes.Add(F.TabPage53.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180336)), StringDecoder.DecodeString(-1934108782))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage53.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180336)), StringDecoder.DecodeString(-1934108782))
 
-            F.BufferedTreeView04.Nodes.Add(F.TabPage57.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180348)), StringDecoder.DecodeString(-1934180312))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage57.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180348)), StringDecoder.DecodeString(-1934180312))
 
-            F.BufferedTreeView04.Nodes.Add(F.TabPage64.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180144)), StringDecoder.DecodeString(-1934180102))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage64.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180144)), StringDecoder.DecodeString(-1934180102))
 
             F.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934216010))
 
             ' The same decoded prefix is placed before every button caption, here and on buttons
             ' 77, 10, 52, 49, 71, 70 and 91. Button 84 has no prefix.
-            F.Button76.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160112))
+            F.GetButton76.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160112))
 
-            F.Button77.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160125))
+            F.GetButton77.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160125))
 
-            F.Label11.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180126))
+            F.GetLabel11.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180126))
 
-            F.Label09.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180215))
+            F.GetLabel09.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180215))
 
-            F.Button10.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180175))
+            F.GetButton10.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180175))
 
-            F.Label07.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180192))
+            F.GetLabel07.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180192))
 
-            F.Label80.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179500))
+            F.GetLabel80.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179500))
 
-            F.DisplayFullScreenCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179462))
+            F.GetDisplayFullScreenCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179462))
 
-            F.CheckBox78.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179560))
+            F.GetCheckBox78.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179560))
 
-            F.CheckBox79.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179581))
+            F.GetCheckBox87.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179581))
 
-            F.CheckBox22.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179544))
+            F.GetCheckBox22.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179544))
 
-            F.CheckBox85.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179372))
+            F.GetCheckBox85.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179372))
 
-            F.Label18.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179349))
+            F.GetLabel18.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179349))
 
-            F.Label17.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179445))
+            F.GetLabel17.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179445))
 
-            F.Label16.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179413))
+            F.GetLabel16.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179413))
 
-            F.Label15.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098739))
+            F.GetLabel94.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098739))
 
-            F.CheckBox14.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098703))
+            F.GetCheckBox14.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098703))
 
-            F.Label39.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179765))
+            F.GetLabel39.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179765))
 
-            F.Label34.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179723))
+            F.GetLabel95.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179723))
 
-            F.Label37.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179818))
+            F.GetLabel96.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179818))
 
-            F.Label33.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179790))
+            F.GetLabel33.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179790))
 
-            F.CheckBox32.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179639))
+            F.GetCheckBox32.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179639))
 
-            F.CheckBox31.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179597))
+            F.GetCheckBox31.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179597))
 
-            F.CheckBox29.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179684))
+            F.GetCheckBox29.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179684))
 
-            F.Label27.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
+            F.GetLabel27.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
 
             ' Labels 27 and 26 share one resource key and always show the same text.
-            F.Label26.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
+            F.GetLabel26.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
 
-            F.Label51.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934157048))
+            F.GetLabel97.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934157048))
 
-            F.Label50.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179672))
+            F.GetLabel50.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179672))
 
-            F.Button52.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178987))
+            F.GetButton52.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178987))
 
-            F.Label47.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179001))
+            F.GetLabel47.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179001))
 
-            F.Label48.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178966))
+            F.GetLabel48.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178966))
 
-            F.Button49.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179072))
+            F.GetButton49.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179072))
 
-            F.Label46.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179022))
+            F.GetLabel98.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179022))
 
-            F.GroupBox41.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178858))
+            F.GetGroupBox41.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178858))
 
-            F.RadioButton45.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178833))
+            F.GetRadioButton45.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178833))
 
-            F.Label43.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178883))
+            F.GetLabel43.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178883))
 
-            F.RadioButton44.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179249))
+            F.GetRadioButton44.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179249))
 
-            F.Label42.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179300))
+            F.GetLabel42.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179300))
 
-            F.Label56.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934155891))
+            F.GetLabel56.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934155891))
 
-            F.Label55.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179295))
+            F.GetLabel99.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179295))
 
             ' The frequency combo is filled here with SharedContext.IsRunning as it stands when
             ' ApplyLocalization is called. Open calls this before it raises the flag.
-            BddMod.Get_PriceLiveFrequencyCombo(ComboBox54, StringDecoder.DecodeString(-1934179124), BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104413), String.Empty), SharedContext.IsRunning)
+            BddMod.Get_PriceLiveFrequencyCombo(GetComboBox54, StringDecoder.DecodeString(-1934179124), BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104413), String.Empty), SharedContext.IsRunning)
 
-            F.Label82.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179084))
+            F.GetLabel82.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179084))
 
-            F.Label83.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179169))
+            F.GetLabel83.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179169))
 
-            F.Button84.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179139))
+            F.GetButton84.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179139))
 
-            F.Label75.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178471))
+            F.GetLabel75.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178471))
 
-            F.Label74.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178496))
+            F.GetLabel74.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178496))
 
-            F.Button71.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178444))
+            F.GetButton71.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178444))
 
-            F.Label69.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178531))
+            F.GetLabel69.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178531))
 
-            F.Button70.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178545))
+            F.GetButton70.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178545))
 
-            F.Label72.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178510))
+            F.GetLabel72.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178510))
 
-            F.Button73.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178343))
+            F.GetButton91.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178343))
 
-            F.DisablePerfoDBCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178356))
+            F.GetDisablePerfoDBCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178356))
 
-            F.Label67.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178327))
+            F.GetLabel67.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178327))
 
-            F.CheckBox68.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178411))
+            F.GetCheckBox90.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178411))
 
-            F.Label65.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178378))
+            F.GetLabel65.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178378))
 
-            F.CheckBox66.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178394))
+            F.GetCheckBox66.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178394))
 
-            F.PrinterLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178693))
+            F.GetPrinterLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178693))
 
-            F.DefaultPrinterCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178705))
+            F.GetDefaultPrinterCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178705))
 
-            F.Label63.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178803))
+            F.GetLabel63.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178803))
 
-            F.Label58.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178768))
+            F.GetLabel58.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178768))
 
-            F.Label62.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178608))
+            F.GetLabel62.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178608))
 
-            F.Label61.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178618))
+            F.GetLabel61.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178618))
 
             Return True
 

@@ -16,26 +16,26 @@ Partial Public Class F_Setup
       [oF].Font = oFontMain
       Set_ScalePanel([oF], [oF].Controls, Nothing)
       Set_ScaleVariableForm([oF], 720, 540, _previousTabIndex, _currentTabIndex)
-      [oF].Label11.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label09.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label07.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].CheckBox22.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label67.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label39.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label37.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label56.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label82.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label51.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label47.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label46.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label75.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label63.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label62.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].Label65.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].PrinterLabel.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GroupBox41.ForeColor = GesFineColor.ColorText
-      [oF].BufferedTreeView04.BackColor = GesFineColor.ColorBack
-      [oF].BufferedTreeView04.ForeColor = GesFineColor.ColorText
+      [oF].GetLabel11().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel09().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel07().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetCheckBox22().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel67().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel39().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetParametersLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel56().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel82().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetProcessBackupLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel47().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetTimeRefreshLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel75().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel63().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel62().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLabel65().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetPrinterLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetGroupBox41().ForeColor = GesFineColor.ColorText
+      [oF].GetBufferedTreeView04().BackColor = GesFineColor.ColorBack
+      [oF].GetBufferedTreeView04().ForeColor = GesFineColor.ColorText
       Return True
     Catch ex As Exception
       Return False
@@ -43,13 +43,13 @@ Partial Public Class F_Setup
   End Function
   Private Sub InitializeSettingsView(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Try
-      BufferedTreeView04.SelectedNode = BufferedTreeView04.Nodes.Item(TabPage06.Name)
+      GetBufferedTreeView04().SelectedNode = GetBufferedTreeView04().Nodes.Item(GetTabPage06().Name)
       Me.MinimumSize = New System.Drawing.Size(_previousTabIndex, _currentTabIndex)
       ' With UseSystemPasswordChar set to True, the system character takes precedence over the
       ' asterisk.
-      TextBox20.PasswordChar = "*"c
-      TextBox20.UseSystemPasswordChar = True
-      HelpProvider01.HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
+      GetTextBox20().PasswordChar = "*"c
+      GetTextBox20().UseSystemPasswordChar = True
+      GetHelpProvider01().HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
       TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
     Catch ex As Exception
       oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -94,26 +94,26 @@ Partial Public Class F_Setup
     Try
       Dim oKey As String = e.Node.Name
       Select Case oKey
-        Case TabPage06.Name
-          TabControl05.SelectTab(TabPage06)
+        Case GetTabPage06().Name
+          GetTabControl05().SelectTab(GetTabPage06())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179900)
-        Case TabPage13.Name
-          TabControl05.SelectTab(TabPage13)
+        Case GetPluginTabPage().Name
+          GetTabControl05().SelectTab(GetPluginTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179945)
-        Case TabPage24.Name
-          TabControl05.SelectTab(TabPage24)
+        Case GetDatabaseTabPage().Name
+          GetTabControl05().SelectTab(GetDatabaseTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179932)
-        Case TabPage53.Name
-          TabControl05.SelectTab(TabPage53)
+        Case GetTabPage53().Name
+          GetTabControl05().SelectTab(GetTabPage53())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934108782)
-        Case TabPage40.Name
-          TabControl05.SelectTab(TabPage40)
+        Case GetTabPage40().Name
+          GetTabControl05().SelectTab(GetTabPage40())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180238)
-        Case TabPage57.Name
-          TabControl05.SelectTab(TabPage57)
+        Case GetTabPage57().Name
+          GetTabControl05().SelectTab(GetTabPage57())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180312)
-        Case TabPage64.Name
-          TabControl05.SelectTab(TabPage64)
+        Case GetTabPage64().Name
+          GetTabControl05().SelectTab(GetTabPage64())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180102)
       End Select
     Catch ex As Exception
@@ -124,7 +124,7 @@ Partial Public Class F_Setup
     Try
       ' Tree nodes are looked up by tab index here and by tab page name elsewhere. Node order must
       ' therefore match tab order, and node names must match tab page names.
-      BufferedTreeView04.SelectedNode = BufferedTreeView04.Nodes.Item(TabControl05.SelectedIndex)
+      GetBufferedTreeView04().SelectedNode = GetBufferedTreeView04().Nodes.Item(GetTabControl05().SelectedIndex)
     Catch ex As Exception
       oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)
     End Try
@@ -144,9 +144,9 @@ Partial Public Class F_Setup
       ' Language, scale and font are written only when something changed. The stored language is
       ' compared with the thread's current UI culture, while the value written comes from the
       ' combo box.
-      If _fontChanged OrElse GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934102347), String.Empty) <> Thread.CurrentThread.CurrentUICulture.LCID OrElse GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934114623), String.Empty) <> CInt(NumericUpDown81.Value) Then
-        SetXml_KeyValue(StringDecoder.DecodeString(-1934102347), CInt(ComboBox12.SelectedValue), String.Empty)
-        SetXml_KeyValue(StringDecoder.DecodeString(-1934114623), CInt(NumericUpDown81.Value), String.Empty)
+      If _fontChanged OrElse GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934102347), String.Empty) <> Thread.CurrentThread.CurrentUICulture.LCID OrElse GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934114623), String.Empty) <> CInt(GetFormScaleNumericUpDown().Value) Then
+        SetXml_KeyValue(StringDecoder.DecodeString(-1934102347), CInt(GetComboBox12().SelectedValue), String.Empty)
+        SetXml_KeyValue(StringDecoder.DecodeString(-1934114623), CInt(GetFormScaleNumericUpDown().Value), String.Empty)
         CallbackHub.SetSetupMaxWindowSize(Me)
         ' FontConverter formats through the current culture, so the culture is switched to
         ' invariant for this call and restored afterwards. A 9.75 pt size is then written with a
@@ -157,27 +157,27 @@ Partial Public Class F_Setup
         SetXml_KeyValue(StringDecoder.DecodeString(-1934102030), oTypeConverter.ConvertToString(oFontMain), String.Empty)
         Thread.CurrentThread.CurrentCulture = oCultureNow
       End If
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104138), DisplayFullScreenCheckBox.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934102054), CheckBox78.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934102466), CheckBox79.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104376), CheckBox22.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104326), CheckBox85.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104352), TextBox23.Text, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104432), CInt(NumericUpDown19.Value), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104448), TextBox21.Text, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104138), GetDisplayFullScreenCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934102054), GetCheckBox78().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934102466), GetUpdateSearchCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104376), GetCheckBox22().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104326), GetCheckBox85().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104352), GetTextBox23().Text, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104432), CInt(GetNumericUpDown19().Value), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104448), GetTextBox21().Text, String.Empty)
       ' An empty password is stored as an empty string rather than encrypted, so clearing the box
       ' clears the saved value.
-      If TextBox20.Text <> String.Empty Then
+      If GetTextBox20().Text <> String.Empty Then
         oCrypt = New GesFineClass.EncryptData(Get_StringId(0, Int32.MaxValue), Get_StringId(0, Int32.MaxValue))
-        SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), oCrypt.EncryptData(TextBox20.Text), String.Empty)
+        SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), oCrypt.EncryptData(GetTextBox20().Text), String.Empty)
       Else
         SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), String.Empty, String.Empty)
       End If
       ' If the new log folder neither exists nor can be created, the text box falls back to the
       ' stored folder. The paths then match and no file is moved.
-      If Not oFileFolder.DirectoryExists(TextBox25.Text) Then
-        If Not oFileFolder.DirectoryCreate(TextBox25.Text) Then
-          TextBox25.Text = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
+      If Not oFileFolder.DirectoryExists(GetLogPathTextBox().Text) Then
+        If Not oFileFolder.DirectoryCreate(GetLogPathTextBox().Text) Then
+          GetLogPathTextBox().Text = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
         End If
       End If
       ' The stored log path must be read here, before it is overwritten further down, so the move
@@ -185,17 +185,17 @@ Partial Public Class F_Setup
       sFilePath = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
       ' The folders are compared case-insensitively, so changing only the letter case moves
       ' nothing.
-      If oFileFolder.FileExists(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961))) AndAlso String.Compare(System.IO.Path.Combine(sFilePath, String.Empty), System.IO.Path.Combine(TextBox25.Text, String.Empty), True) <> 0 Then
-        oFileFolder.FileMove(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961)), System.IO.Path.Combine(TextBox25.Text, StringDecoder.DecodeString(-1934158961)), String.Empty)
+      If oFileFolder.FileExists(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961))) AndAlso String.Compare(System.IO.Path.Combine(sFilePath, String.Empty), System.IO.Path.Combine(GetLogPathTextBox().Text, String.Empty), True) <> 0 Then
+        oFileFolder.FileMove(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961)), System.IO.Path.Combine(GetLogPathTextBox().Text, StringDecoder.DecodeString(-1934158961)), String.Empty)
       End If
 
-      If Not oFileFolder.DirectoryExists(TextBox35.Text) Then
-        If Not oFileFolder.DirectoryCreate(TextBox35.Text) Then
-          TextBox35.Text = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
+      If Not oFileFolder.DirectoryExists(GetTextBox35().Text) Then
+        If Not oFileFolder.DirectoryCreate(GetTextBox35().Text) Then
+          GetTextBox35().Text = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
         End If
       End If
       sFolderPath = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
-      If oFileFolder.DirectoryExists(sFolderPath) AndAlso String.Compare(System.IO.Path.Combine(sFolderPath, String.Empty), System.IO.Path.Combine(TextBox35.Text, String.Empty), True) <> 0 Then
+      If oFileFolder.DirectoryExists(sFolderPath) AndAlso String.Compare(System.IO.Path.Combine(sFolderPath, String.Empty), System.IO.Path.Combine(GetTextBox35().Text, String.Empty), True) <> 0 Then
         oLs = New ArrayList()
         oLs = CallbackHub.GetBackupFileNumbers(sFolderPath)
         For iNoFile = 0 To oLs.Count - 1
@@ -204,25 +204,25 @@ Partial Public Class F_Setup
           ' marker on. The marker must occur in the template, because IndexOf returning -1 makes
           ' Substring throw, which the catch below reports. The same name is used in the old and
           ' the new folder.
-          oFileFolder.FileMove(System.IO.Path.Combine(sFolderPath, StringDecoder.DecodeString(-1934158868).Substring(0, StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)) & StringDecoder.DecodeString(-1934158953) & oLs.Item(iNoFile).ToString()) & StringDecoder.DecodeString(-1934158868).Substring(StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)), System.IO.Path.Combine(TextBox35.Text, StringDecoder.DecodeString(-1934158868).Substring(0, StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)) & StringDecoder.DecodeString(-1934158953) & oLs.Item(iNoFile).ToString()) & StringDecoder.DecodeString(-1934158868).Substring(StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)), String.Empty)
+          oFileFolder.FileMove(System.IO.Path.Combine(sFolderPath, StringDecoder.DecodeString(-1934158868).Substring(0, StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)) & StringDecoder.DecodeString(-1934158953) & oLs.Item(iNoFile).ToString()) & StringDecoder.DecodeString(-1934158868).Substring(StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)), System.IO.Path.Combine(GetTextBox35().Text, StringDecoder.DecodeString(-1934158868).Substring(0, StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)) & StringDecoder.DecodeString(-1934158953) & oLs.Item(iNoFile).ToString()) & StringDecoder.DecodeString(-1934158868).Substring(StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)), String.Empty)
         Next iNoFile
       End If
       ' These two writes come after both moves because the moves read the old values from the same
       ' keys.
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934161013), System.IO.Path.Combine(TextBox25.Text, String.Empty), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103734), System.IO.Path.Combine(TextBox35.Text, String.Empty), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103805), CheckBox32.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103701), CheckBox31.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103588), CInt(NumericUpDown28.Value), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103778), CheckBox29.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103753), CInt(NumericUpDown30.Value), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934161013), System.IO.Path.Combine(GetLogPathTextBox().Text, String.Empty), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103734), System.IO.Path.Combine(GetTextBox35().Text, String.Empty), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103805), GetCheckBox32().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103701), GetCheckBox31().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103588), CInt(GetNumericUpDown28().Value), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103778), GetCheckBox29().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103753), CInt(GetNumericUpDown30().Value), String.Empty)
       ' The stored flag is the inverse of this radio button: checked saves False.
-      If RadioButton45.Checked Then
+      If GetRadioButton45().Checked Then
         SetXml_KeyValue(StringDecoder.DecodeString(-1934103583), False, String.Empty)
       Else
         SetXml_KeyValue(StringDecoder.DecodeString(-1934103583), True, String.Empty)
       End If
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104413), CInt(ComboBox54.SelectedValue), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104413), CInt(GetComboBox54().SelectedValue), String.Empty)
       iCol = GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934104413), String.Empty)
       ' The stored value counts minutes, so 10 gives 10 * 60 * 1000 = 600,000 ms. Zero or negative
       ' values leave the timer interval as it was. Values above 35,791 overflow Integer and throw.
@@ -238,12 +238,12 @@ Partial Public Class F_Setup
         Case 30
           SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry29.Image
       End Select
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103676), TextBox60.Text, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103609), CInt(NumericUpDown59.Value), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104497), DisablePerfoDBCheckBox.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104531), CheckBox68.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934102316), CheckBox66.Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104457), DefaultPrinterCheckBox.Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103676), GetTextBox60().Text, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103609), CInt(GetMaxBackupFileNumericUpDown().Value), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104497), GetDisablePerfoDBCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104531), GetBusinessHoursCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934102316), GetCheckBox66().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104457), GetDefaultPrinterCheckBox().Checked, String.Empty)
       ' The form closes before the settings file is written, and DoEvents lets queued window
       ' messages run first. Any later error is still shown through oMsg after the form has gone.
       Close()
@@ -281,9 +281,9 @@ Partial Public Class F_Setup
   Private Sub OnFormShown(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Try
       If Not SharedContext.IsRunning Then
-        Thread.CurrentThread.CurrentUICulture = System.Globalization.CultureInfo.GetCultureInfo(CInt(ComboBox12.SelectedValue))
+        Thread.CurrentThread.CurrentUICulture = System.Globalization.CultureInfo.GetCultureInfo(CInt(GetComboBox12().SelectedValue))
         ApplyLocalization(Me)
-        BufferedTreeView04.Focus()
+        GetBufferedTreeView04().Focus()
       End If
     Catch ex As Exception
       oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)

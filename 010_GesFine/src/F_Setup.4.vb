@@ -50,7 +50,7 @@ Partial Public Class F_Setup
                 TryApplyStyling(Me)
 
                 '___ Display current font
-                Label08.Text = oFontMain.Name
+                GetLabel08.Text = oFontMain.Name
 
                 '___ Changed MsgBoxEx if the font is changed
                 oMsg = New MessageBoxEx(oFontMain, oIconLogoGesFine)
@@ -111,46 +111,46 @@ Partial Public Class F_Setup
     Private Sub UpdateControlStates()
         Try
             ' When this box is unchecked, every proxy control is disabled whatever the state of
-            ' CheckBox85.
-            If CheckBox22.Checked = False Then
+            ' GetCheckBox85.
+            If GetCheckBox22.Checked = False Then
 
-                CheckBox85.Enabled = False
-                Label18.Enabled = False
-                TextBox23.Enabled = False
-                Label16.Enabled = False
-                TextBox21.Enabled = False
-                Label15.Enabled = False
-                TextBox20.Enabled = False
-                Label17.Enabled = False
-                NumericUpDown19.Enabled = False
-                CheckBox14.Enabled = False
+                GetCheckBox85.Enabled = False
+                GetLabel18.Enabled = False
+                GetTextBox23.Enabled = False
+                GetLabel16.Enabled = False
+                GetTextBox21.Enabled = False
+                GetPasswordLabel.Enabled = False
+                GetTextBox20.Enabled = False
+                GetLabel17.Enabled = False
+                GetNumericUpDown19.Enabled = False
+                GetCheckBox14.Enabled = False
 
             Else
 
-                CheckBox85.Enabled = True
+                GetCheckBox85.Enabled = True
 
-                ' When CheckBox85 is checked, only CheckBox85 stays enabled, and the host,
+                ' When GetCheckBox85 is checked, only GetCheckBox85 stays enabled, and the host,
                 ' port and credential fields are disabled.
-                If CheckBox85.Checked = True Then
-                    Label18.Enabled = False
-                    TextBox23.Enabled = False
-                    Label17.Enabled = False
-                    NumericUpDown19.Enabled = False
-                    Label16.Enabled = False
-                    TextBox21.Enabled = False
-                    Label15.Enabled = False
-                    TextBox20.Enabled = False
-                    CheckBox14.Enabled = False
+                If GetCheckBox85.Checked = True Then
+                    GetLabel18.Enabled = False
+                    GetTextBox23.Enabled = False
+                    GetLabel17.Enabled = False
+                    GetNumericUpDown19.Enabled = False
+                    GetLabel16.Enabled = False
+                    GetTextBox21.Enabled = False
+                    GetPasswordLabel.Enabled = False
+                    GetTextBox20.Enabled = False
+                    GetCheckBox14.Enabled = False
                 Else
-                    Label18.Enabled = True
-                    TextBox23.Enabled = True
-                    Label17.Enabled = True
-                    NumericUpDown19.Enabled = True
-                    Label16.Enabled = True
-                    TextBox21.Enabled = True
-                    Label15.Enabled = True
-                    TextBox20.Enabled = True
-                    CheckBox14.Enabled = True
+                    GetLabel18.Enabled = True
+                    GetTextBox23.Enabled = True
+                    GetLabel17.Enabled = True
+                    GetNumericUpDown19.Enabled = True
+                    GetLabel16.Enabled = True
+                    GetTextBox21.Enabled = True
+                    GetPasswordLabel.Enabled = True
+                    GetTextBox20.Enabled = True
+                    GetCheckBox14.Enabled = True
                 End If
 
             End If
@@ -167,15 +167,15 @@ Partial Public Class F_Setup
 
         Try
             ' Hiding sets both the mask character and the system password character.
-            If CheckBox14.Checked = False Then
-                TextBox20.PasswordChar = "*"c
-                TextBox20.UseSystemPasswordChar = True
+            If GetCheckBox14.Checked = False Then
+                GetTextBox20.PasswordChar = "*"c
+                GetTextBox20.UseSystemPasswordChar = True
             Else
                 ' Revealing clears the text first, so the password already typed is never shown in
                 ' clear.
-                TextBox20.Text = String.Empty
-                TextBox20.PasswordChar = Nothing
-                TextBox20.UseSystemPasswordChar = False
+                GetTextBox20.Text = String.Empty
+                GetTextBox20.PasswordChar = Nothing
+                GetTextBox20.UseSystemPasswordChar = False
             End If
         Catch ex As System.Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace,
@@ -208,7 +208,7 @@ Partial Public Class F_Setup
         ByVal sender As System.Object,
         ByVal e As System.EventArgs)
 
-        NUD_Select(NumericUpDown19, FormType.Main)
+        NUD_Select(GetNumericUpDown19, FormType.Main)
     End Sub ' NumericSelect1
 
     Private Sub TextKeyEnterToTab2(
@@ -239,8 +239,8 @@ Partial Public Class F_Setup
 
                 ' When the typed folder does not exist, the dialog starts in the folder of the
                 ' current database file instead.
-                If oFileFolder.DirectoryExists(TextBox25.Text) Then
-                    .SelectedPath = TextBox25.Text
+                If oFileFolder.DirectoryExists(GetDatabaseFolderTextBox.Text) Then
+                    .SelectedPath = GetDatabaseFolderTextBox.Text
                 Else
                     .SelectedPath = System.IO.Path.GetDirectoryName(stPathFileDB)
                 End If
@@ -248,7 +248,7 @@ Partial Public Class F_Setup
 
             If oFolderBrowserDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 System.Windows.Forms.Application.DoEvents()
-                TextBox25.Text = oFolderBrowserDialog.SelectedPath
+                GetDatabaseFolderTextBox.Text = oFolderBrowserDialog.SelectedPath
             End If
         Catch ex As System.Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace,
@@ -268,8 +268,8 @@ Partial Public Class F_Setup
 
                 ' The same fallback applies to this folder: when the typed path does not exist,
                 ' the dialog starts in the database file's folder.
-                If oFileFolder.DirectoryExists(TextBox35.Text) Then
-                    .SelectedPath = TextBox35.Text
+                If oFileFolder.DirectoryExists(GetTextBox35.Text) Then
+                    .SelectedPath = GetTextBox35.Text
                 Else
                     .SelectedPath = System.IO.Path.GetDirectoryName(stPathFileDB)
                 End If
@@ -277,7 +277,7 @@ Partial Public Class F_Setup
 
             If oFolderBrowserDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 System.Windows.Forms.Application.DoEvents()
-                TextBox35.Text = oFolderBrowserDialog.SelectedPath
+                GetTextBox35.Text = oFolderBrowserDialog.SelectedPath
             End If
         Catch ex As System.Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace,
@@ -297,17 +297,17 @@ Partial Public Class F_Setup
     ''' <summary> Enabled/Disabled days to store </summary>
     Private Sub UpdateDependentControls()
         Try
-            ' Checking CheckBox32 also unchecks CheckBox31 and disables it. Unchecking
-            ' CheckBox32 re-enables it but does not restore its earlier value.
-            If CheckBox32.Checked = True Then
-                CheckBox31.Checked = False
-                CheckBox31.Enabled = False
-                NumericUpDown28.Enabled = False
-                Label27.Enabled = False
+            ' Checking GetCheckBox32 also unchecks GetCheckBox31 and disables it. Unchecking
+            ' GetCheckBox32 re-enables it but does not restore its earlier value.
+            If GetCheckBox32.Checked = True Then
+                GetCheckBox31.Checked = False
+                GetCheckBox31.Enabled = False
+                GetNumericUpDown28.Enabled = False
+                GetLabel27.Enabled = False
             Else
-                CheckBox31.Enabled = True
-                NumericUpDown28.Enabled = True
-                Label27.Enabled = True
+                GetCheckBox31.Enabled = True
+                GetNumericUpDown28.Enabled = True
+                GetLabel27.Enabled = True
             End If
 
         Catch ex As System.Exception
@@ -341,7 +341,7 @@ Partial Public Class F_Setup
         ByVal sender As System.Object,
         ByVal e As System.EventArgs)
 
-        NUD_Select(NumericUpDown28, FormType.Main)
+        NUD_Select(GetNumericUpDown28, FormType.Main)
     End Sub ' NumericSelect2
 
     Private Sub NumericKeyEnterToTab3(
@@ -355,7 +355,7 @@ Partial Public Class F_Setup
         ByVal sender As System.Object,
         ByVal e As System.EventArgs)
 
-        NUD_Select(NumericUpDown30, FormType.Main)
+        NUD_Select(GetNumericUpDown30, FormType.Main)
     End Sub ' NumericSelect3
 
     Private Sub ComboKeyEnterToTab6(

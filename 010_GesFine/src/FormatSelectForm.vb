@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Windows.Forms
-Imports GesFine.GesFineBdd.BddMod
+Imports GesFineBdd.BddMod
 
 Public Class FormatSelectForm
     Private iHeightForm As Integer

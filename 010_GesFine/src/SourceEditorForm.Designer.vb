@@ -115,6 +115,11 @@ Partial Class SourceEditorForm
         Me.SplitContainer3.Panel1.Controls.Add(Me.CheckBox1)
         PlaceField(Me.SplitContainer3.Panel1, Me.Label13, Me.TextBox6, 262, 60, 220)
         PlaceField(Me.SplitContainer3.Panel1, Me.Label12, Me.NumericUpDown1, 262, 60, 450)
+        Me.ComboBox1.Name = "ComboBox1" : Me.ComboBox2.Name = "ComboBox2" : Me.ComboBox3.Name = "ComboBox3" : Me.ComboBox4.Name = "ComboBox4"
+        Me.ComboBox5.Name = "ComboBox5" : Me.ComboBox6.Name = "ComboBox6" : Me.ComboBox7.Name = "ComboBox7"
+        Me.TextBox1.Name = "TextBox1" : Me.TextBox2.Name = "TextBox2" : Me.TextBox3.Name = "TextBox3" : Me.TextBox4.Name = "TextBox4"
+        Me.TextBox5.Name = "TextBox5" : Me.TextBox6.Name = "TextBox6" : Me.TextBox7.Name = "TextBox7" : Me.TextBox8.Name = "TextBox8"
+        Me.NumericUpDown1.Name = "NumericUpDown1" : Me.NumericUpDown2.Name = "NumericUpDown2"
         Me.NumericUpDown1.Maximum = 1000
         Me.NumericUpDown2.Maximum = 100000
         For Each oCombo As ComboBox In New ComboBox() {Me.ComboBox1, Me.ComboBox2, Me.ComboBox3, Me.ComboBox4, Me.ComboBox5, Me.ComboBox6, Me.ComboBox7}

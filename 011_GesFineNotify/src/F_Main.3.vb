@@ -513,7 +513,7 @@ Partial Public Class F_Main
                 ' must match, otherwise an empty Holder is returned.
                 Dim stCriteriaSelectHolder As String = C_DFN.Id & "=" & IdHolderConnected & " AND " & C_DFN.IsArchived & "=0"
 
-                LoadTableBddInTableDts(C_TN.Holder, "SELECT * FROM " & C_TN.Holder & " WHERE " & stCriteriaSelectHolder, oConnection, oDataSetMain, Nothing)
+                LoadTableBddInTableDts(C_TN.Holder, stCriteriaSelectHolder, oConnection, oDataSetMain, Nothing)
                 With oDataSetMain.Tables(C_TN.Holder)
                     If .Rows.Count = 1 Then
                         Dim odatarow As DataRow = .Rows(0)

@@ -33,7 +33,7 @@ Partial Public Class F_Main
                 If oDataSetMain.Tables("Notifications") Is Nothing OrElse _
                    iIdHolderPrec <> Me.oSelectedHolder.iIdHolder AndAlso Me.oSelectedHolder.iIdHolder <> 0 Then
 
-                    LoadTableBddInTableDts("Notifications", "SELECT * FROM " & _stTableNameOfHolder, _
+                    LoadTableBddInTableDts("Notifications", _stTableNameOfHolder, _
                                            oConnection, oDataSetMain, Nothing)
 
                     ' Ajoute une colonne permettant d'enregistrer un identifiant utilisé pour contrôler l'invalidation
@@ -43,7 +43,7 @@ Partial Public Class F_Main
                 Else
 
                     ' Charge la table de gestion et adaptation des données.
-                    LoadTableBddInTableDts("HolderData", "SELECT * FROM " & _stTableNameOfHolder, _
+                    LoadTableBddInTableDts("HolderData", _stTableNameOfHolder, _
                                            oConnection, oDataSetMain, Nothing)
 
                     ' Récupère la liste de tous les identifiants datas.

@@ -53,7 +53,9 @@ Friend Module ModMain
 
     ''' <summary>
     ''' Starts the notifier on the database given as first argument (its settings beside it, as the main
-    ''' program keeps them), with the popup's timings when they were never set, and runs the popup.
+    ''' program keeps them), with the popup's timings when they were never set. The tray icon and the check
+    ''' timer run; the popup stays hidden until a check shows it (its zero opacity, which hides it on Windows,
+    ''' needs a compositing window manager under Mono).
     ''' </summary>
     <STAThread()>
     Friend Sub Main(ByVal args As String())
@@ -69,7 +71,7 @@ Friend Module ModMain
         oFormMain = New F_Main
         If GetXml_KeyInteger(XmlDocReference, C_XN.SizeX) < 1 Then SetXml_KeyValue(C_XN.SizeX, oFormMain.Width)
         If GetXml_KeyInteger(XmlDocReference, C_XN.SizeY) < 1 Then SetXml_KeyValue(C_XN.SizeY, oFormMain.Height)
-        Application.Run(oFormMain)
+        Application.Run()
     End Sub
 
 End Module

@@ -91,6 +91,7 @@ Partial Class F_PassM
         '
         'TxtBx_GlobalSearch
         '
+        Me.TxtBx_GlobalSearch.TextBox.MinimumSize = New System.Drawing.Size(150, 0)
         Me.TxtBx_GlobalSearch.Name = "TxtBx_GlobalSearch"
         Me.TxtBx_GlobalSearch.Size = New System.Drawing.Size(150, 25)
         '

@@ -3,8 +3,7 @@ Imports GesFineBdd.BddMod
 ''' <summary>
 ''' The plug-in's main form: the logins of the holder ticked in the holder panel (Get_IdHolderChecked) in a grid, filtered by kind and by a
 ''' search text. Add and Modify open F_Pass; F_Pass manages the kinds through PassKindAdd,
-''' PassKindModify and PassKindDelete. The grid shows the table StringTable.ap(789106321) of
-''' oDataSetMain, the one ReturnAllItems hands to the host.
+''' PassKindModify and PassKindDelete. The grid shows the table "Pass" of oDataSetMain.
 ''' </summary>
 Partial Public Class F_PassM
 
@@ -23,6 +22,8 @@ Partial Public Class F_PassM
 
     ''' <summary>The table of the kinds, the one F_Pass names too.</summary>
     Private Const stTableKind As String = "LoginPass"
+    ''' <summary>The table of oDataSetMain that the grid shows.</summary>
+    Private Const stTablePass As String = "Pass"
 
     ''' <summary>
     ''' Wires the handlers, only while the form is not created yet (a second call would attach them twice).
@@ -38,7 +39,7 @@ Partial Public Class F_PassM
                 AddHandler Me.TxtBx_GlobalSearch.TextChanged, AddressOf Me.TxtBx_GlobalSearch_TextChanged
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.ap(789110447), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -87,7 +88,7 @@ Partial Public Class F_PassM
             If Me.Disposing OrElse Me.IsDisposed Then Exit Sub
 
             Dim iIdHolder As Integer = Get_IdHolderChecked()
-            Dim stTable As String = StringTable.ap(789106321)
+            Dim stTable As String = stTablePass
             Dim oParameters As New GesFineBdd.ParametersSQL
             oParameters.Add("@IdHolder", iIdHolder, DbType.Int32)
             LoadTableBddInTableDts(stTable, "SELECT Pass_Id, Pass_IdHolder, Pass_IdKind, Kind_Name AS Pass_Kind, Pass_Name, Pass_UserLogin, Pass_UserPass, Pass_eMail, Pass_Notes FROM Pass LEFT JOIN " & stTableKind & " ON Kind_Id = Pass_IdKind WHERE Pass_IdHolder = @IdHolder ORDER BY Pass_Id", oConnection, oDataSetMain, oParameters)
@@ -117,13 +118,13 @@ Partial Public Class F_PassM
 
             If Not Me.Dgv_Main.DataSource Is oTable Then Me.Dgv_Main.DataSource = oTable
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.ap(789110447), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
     ''' <summary>The login of the line selected in the grid, its texts decrypted and its password crypted.</summary>
     Private Function Get_LoginPassSelected(ByRef oLoginPass As LoginPass) As Boolean
-        Dim oRow As DataRow = DGV_Get_DataRowSelected(Me.Dgv_Main, StringTable.ap(789106321), 0)
+        Dim oRow As DataRow = DGV_Get_DataRowSelected(Me.Dgv_Main, stTablePass, 0)
         If oRow Is Nothing Then Return False
         oLoginPass.iIdLoginPass = CInt(oRow("Pass_Id"))
         oLoginPass.iIdHolder = CInt(oRow("Pass_IdHolder"))
@@ -150,7 +151,7 @@ Partial Public Class F_PassM
             If oLoginPass.bNeedUpdateData Then LoadMain(RefreshType.All)
         Catch ex As Exception
             PassVariable.bDeSelectOnLostFocusMain = True
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.ap(789110447), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -168,7 +169,7 @@ Partial Public Class F_PassM
             End If
         Catch ex As Exception
             PassVariable.bDeSelectOnLostFocusMain = True
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.ap(789110447), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -191,7 +192,7 @@ Partial Public Class F_PassM
             LoadMain(RefreshType.All)
         Catch ex As Exception
             PassVariable.bGlobalInProgress = False
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.ap(789110447), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -229,7 +230,7 @@ Partial Public Class F_PassM
                 Get_PassKindCombo(oComboBox, stTable, iIdHolder, bAllKind, iIdKind, PassVariable.bGlobalInProgress)
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.ap(789110447), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -247,7 +248,7 @@ Partial Public Class F_PassM
                 Get_PassKindCombo(oComboBox, stTable, iIdHolder, bAllKind, iIdKind, PassVariable.bGlobalInProgress)
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.ap(789110447), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -263,7 +264,7 @@ Partial Public Class F_PassM
                 End If
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.ap(789110447), MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 #End Region

@@ -168,9 +168,9 @@ Public Class DebitRuleForm
             ' eFormType is read here, so it must be set before Add or Modify. Any other value
             ' keeps the designer title.
             Select Case FormName.eFormType
-                Case FormType.FormTypeModify
+                Case FormType.Modify
                     FormName.Text = oRM.GetString(FCT1_LABELTXT_CB_MODIFICATION_TITLE)
-                Case FormType.FormTypeRegister
+                Case FormType.Add
                     FormName.Text = oRM.GetString(FCT1_LABELTXT_CB_CREATION_TITLE)
             End Select
             '------DESIGNATION------
@@ -320,9 +320,9 @@ Public Class DebitRuleForm
                 ' again.
                 If FlagLineExists Then
                     Select Case eFormType
-                        Case FormType.FormTypeModify
+                        Case FormType.Modify
                             TbCb.Text = StrCB_Selected.stNameDecrypted
-                        Case FormType.FormTypeRegister
+                        Case FormType.Add
                             TbCb.Text = String.Empty
                     End Select
 

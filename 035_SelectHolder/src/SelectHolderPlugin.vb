@@ -79,10 +79,10 @@ Public Class HolderLoginForm
     Public stPasswordCrypted As String = String.Empty
     Public oHandleParent As IntPtr
 
-    Friend WithEvents PasswordLabel As New Label
-    Friend WithEvents PasswordTextBox As New TextBox
-    Friend WithEvents OkButton As New Button
-    Friend WithEvents CancelButton_ As New Button
+    Public WithEvents PasswordLabel As New Label
+    Public WithEvents PasswordTextBox As New TextBox
+    Public WithEvents OkButton As New Button
+    Public WithEvents CancelButton_ As New Button
 
     Public Sub New()
         Text = oRM.GetString("Holder")

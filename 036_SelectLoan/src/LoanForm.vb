@@ -444,7 +444,7 @@ Public Class LoanForm
 				oParam.Add(STR_TbLn_NotesCrypted, oNotesCrypted, DbType.String)
 
 				Select Case eFormType
-					Case BddMod.FormType.Output
+					Case BddMod.FormType.Modify
 						Dim oLoanSelected As Loan
 						' This relies on the tree selection being unchanged since Modify loaded
 						' it. The dialog is modal, so the list form cannot change it meanwhile.

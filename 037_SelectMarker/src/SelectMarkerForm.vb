@@ -166,7 +166,7 @@ Public Class SelectMarkerForm
             ' The crypted column is added after loading. It holds the plain name used for sorting
             ' and display.
             LoadTableBddInTableDts("t_" & Name_DllMarker, stQuery, oConnection, oDataSetMain, Nothing)
-            oDataSetMain.Tables.Item("t_" & Name_DllMarker).Columns.Add("crypted", GetType(System.String))
+            If Not oDataSetMain.Tables.Item("t_" & Name_DllMarker).Columns.Contains("crypted") Then oDataSetMain.Tables.Item("t_" & Name_DllMarker).Columns.Add("crypted", GetType(System.String))
             ' idmrk is the primary key of the in-memory table.
             oDataSetMain.Tables.Item("t_" & Name_DllMarker).PrimaryKey = New DataColumn() {oDataSetMain.Tables.Item("t_" & Name_DllMarker).Columns.Item("idmrk")}
 

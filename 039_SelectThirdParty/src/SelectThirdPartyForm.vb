@@ -627,7 +627,7 @@ Partial Public Class SelectThirdPartyForm
                         Case False
                             Call Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "SystemGesFine_Files\Maj.vb"), "Maj", "Run_FirstMaj", New Object() {oRM.GetString("Maj_MsgBox_Text"), True})
                             If .iIdAddress > 0 Then
-                                Call DirectCast(Get_Plugin("316", True), PluginUIInterface.IPlugin).OpenForm1(FormType.Address, Me.Handle, New Object() {Get_AddressFromId(.iIdAddress), True})
+                                Call DirectCast(Get_Plugin("316", True), PluginUIInterface.IPlugin).OpenForm1(FormType.Modify, Me.Handle, New Object() {Get_AddressFromId(.iIdAddress), True})
                             Else
                                 oF_TP = New ThirdPartyEditForm
                                 oF_TP.oHandleParent = Me.Handle

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ' Members of BddMod that only the dialogs of 010_GesFine use (F_Setup, F_About, F_Cur, F_Selector, FormatSelectForm,
-' SourceEditorForm, InterestCalculatorForm, MonthScheduleForm, LicenseForm, DownloadForm, SelnoVia.FormatImportForm).
+' SourceEditorForm, InterestCalculatorForm, MonthScheduleForm, LicenseForm, DownloadForm).
 Partial Public Module BddMod
 
 #Region "Captions and button prefixes"
@@ -237,34 +237,6 @@ Partial Public Module BddMod
     ''' <summary>The installer of the program, and the temporary folder its download goes to.</summary>
     Public Const Application_Installer As String = "GesFineSetup.exe"
     Public Const Temp_Folder As String = "GesFine"
-
-#End Region
-
-#Region "SelnoVia.FormatImportForm"
-
-    ''' <summary>Operators of the conditions of an import rule (SelnoVia.FormatImportForm).</summary>
-    Public Enum FormatRulesOperator
-        Equal = 1
-        IsNull
-        NotNull
-        OpenedDoor
-        FridgeOpenedDoor
-        FridgeClosedDoor
-    End Enum
-
-    ''' <summary>Actions of an import rule (SelnoVia.FormatImportForm).</summary>
-    Public Enum FormatRulesAction
-        I_SetTemperatureModule = 1
-        I_SetTemperatureModuleACH
-        I_SetTemperatureModuleModulEmpty
-        I_SetTemperatureModuleChambEmpty
-        I_MoveAlertIlotToArchive
-        I_MoveAlertToArchive
-        I_CycleCoolingDeviceStart
-        I_CycleCoolingDeviceStop
-        I_DeviceProtectionBreaker
-        I_DeviceProtectionUnLocked
-    End Enum
 
 #End Region
 

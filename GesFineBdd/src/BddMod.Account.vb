@@ -17,4 +17,38 @@ Partial Public Module BddMod
         Return New AccountHolder With {.stNameDecrypted = String.Empty, .stNameCrypted = String.Empty}
     End Function
 
+    ''' <summary>
+    ''' Fills oComboBox (through the table stTable of oDataSetMain: Id, Name) with the accounts of the holder ticked in the
+    ''' holder panel, in the account panel's order (TA_account), the archived ones only when bWithArchived (or when it
+    ''' is iIdSelected), after an empty item (Id 0) when bWithNone; iIdSelected is selected. What bOption1, bOption2
+    ''' and bOption3 ask for is not known from the callers: they change nothing.
+    ''' </summary>
+    Public Sub Get_AccountCombo(ByVal oComboBox As ComboBox, ByVal stTable As String, ByVal bWithNone As Boolean, ByVal iIdSelected As Integer, ByVal bWithArchived As Boolean, ByVal bOption1 As Boolean, ByVal bOption2 As Boolean, ByRef bGlobalInProgress As Boolean, ByVal bOption3 As Boolean)
+        bGlobalInProgress = True
+        Try
+            Dim oTable As New DataTable(stTable)
+            oTable.Columns.Add("Id", GetType(Integer))
+            oTable.Columns.Add("Name", GetType(String))
+            If bWithNone Then oTable.Rows.Add(0, String.Empty)
+            Dim oParameters As New ParametersSQL
+            oParameters.Add("@holder", Get_IdHolderChecked(), DbType.Int32)
+            LoadTableBddInTableDts("Account_Combo", "SELECT * FROM TA_account WHERE id_holder = @holder ORDER BY Affichage", oConnection, oDataSetMain, oParameters)
+            For Each oRow As DataRow In oDataSetMain.Tables("Account_Combo").Rows
+                Dim oAccount As AccountHolder = Get_AccountStructureFromDataRow(oRow)
+                If oAccount.bArchived AndAlso Not bWithArchived AndAlso oAccount.iIdAccount <> iIdSelected Then Continue For
+                oTable.Rows.Add(oAccount.iIdAccount, oAccount.stNameDecrypted)
+            Next
+            oDataSetMain.Tables.Remove("Account_Combo")
+            If oDataSetMain.Tables.Contains(stTable) Then oDataSetMain.Tables.Remove(stTable)
+            oDataSetMain.Tables.Add(oTable)
+            oComboBox.DataSource = Nothing
+            oComboBox.DisplayMember = "Name"
+            oComboBox.ValueMember = "Id"
+            oComboBox.DataSource = oTable
+            If oTable.Select("Id = " & iIdSelected).Length > 0 Then oComboBox.SelectedValue = iIdSelected Else oComboBox.SelectedIndex = -1
+        Finally
+            bGlobalInProgress = False
+        End Try
+    End Sub
+
 End Module

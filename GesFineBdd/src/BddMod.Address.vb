@@ -7,6 +7,9 @@ Partial Public Module BddMod
     Public Structure Address
         Public iIdAddress As Integer
         Public iIdHolder As Integer
+        Public oKind As Object
+        Public bNeedUpdateData As Boolean
+        Public stNameDecrypted As String
     End Structure
 
     ''' <summary>The table of the addresses and its id / holder columns.</summary>

@@ -97,6 +97,8 @@ Partial Public Module BddMod
         Plugin
         AddForm
         ModForm
+        MngData
+        AddData
     End Enum
 
     Public Enum RefreshType
@@ -531,6 +533,10 @@ Partial Public Module BddMod
         TCor
         TCP
         TSO
+        TC = TCor
+        Transaction = TCor
+        M_SQL_T_CASH = TCor
+        TCPType = TCP
     End Enum
 
     ''' <summary>The kinds (EventNote.Event_id_f_ty) and states (Event_f_st) of the events.</summary>
@@ -538,6 +544,7 @@ Partial Public Module BddMod
         Reference = 1
         [Event] = 2
         Note = 3
+        RepayDeferred
     End Enum
 
     Public Enum EventNotificationStatus

@@ -36,8 +36,10 @@ Partial Public Module BddMod
     ''' <summary>Other names under which the parts ask for a plug-in (name -> plug-in key). A part adds its line.</summary>
     Public ReadOnly PluginKeyAliases As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
         {"AccountHolder", "SelectAccount"}, {"Account_Holder", "SelectAccount"},
+        {"Account", "SelectAccount"}, {"F_Account", "SelectAccount"}, {"PluginAccount", "SelectAccount"}, {"PlugIn_Account_Data", "SelectAccount"}, {"TV_ACCOUNT_ASSOCIATED", "SelectAccount"}, {"AccountList", "SelectAccount"},
         {"Holder", "SelectHolder"},
-        {"LoanPlugin", "SelectLoan"}, {"Marker", "SelectMarker"}, {"ThirdParty", "SelectThirdParty"}
+        {"Category", "SelectCategory"}, {"PlugIn_CatMng", "SelectCategory"}, {"CH", "SelectCategory"},
+        {"LoanPlugin", "SelectLoan"}, {"Marker", "SelectMarker"}, {"ThirdParty", "SelectThirdParty"}, {"316", "MainAddressBook"}
     }
 
     ''' <summary>The key of the plug-in shown in the main window.</summary>
@@ -200,15 +202,16 @@ Partial Public Module BddMod
 
     ''' <summary>
     ''' Shows the plug-in stKey in the main window's plug-in panel, with stParameters when given: the plug-in that
-    ''' leaves keeps its parameters (bSaveParametersByLeaving), the history gets the new one, the tool bar its path,
-    ''' and the select panel the select plug-ins that it asks for.
+    ''' leaves keeps its parameters (bSaveParametersByLeaving), the history gets the new one and the select panel
+    ''' the select plug-ins that it asks for (the tool bar's path, F_Main.Build_Selector, reads the plug-in table under
+    ''' hidden names, so it is not called here).
     ''' </summary>
     Public Sub Select_PluginMain(ByVal stKey As String, Optional ByVal bSaveParametersByLeaving As Boolean = True, Optional ByVal stParameters As String = Nothing)
         Dim oPluginMain As PluginUIInterface.IPlugin = Get_Plugin(stKey, True)
         If oPluginMain Is Nothing Then Return
         Dim stName As String = Get_PluginRow(stKey)(C_COLUMN_PLUGIN_MENU_0).ToString
 
-        Run_Host("F_Main_HistoryUpdate", stPluginMainSelected, bSaveParametersByLeaving)
+        If bSaveParametersByLeaving AndAlso stPluginMainSelected <> String.Empty Then Run_Host("F_Main_HistoryUpdate", stPluginMainSelected, True)
 
         Dim oPanel As Panel = TryCast(Run_Host("F_Main_Panel_MainPlugin_Return"), Panel)
         Dim oForm As Form = oPluginMain.ReturnPlugin()
@@ -232,7 +235,6 @@ Partial Public Module BddMod
 
         Show_PluginSelect(oPluginMain.ReturnPluginSelectToShow())
         Run_Host("F_Main_HistoryUpdate", stName, False)
-        Run_Host("F_Main_Build_Selector", stName)
         Run_Host("F_Main_TSStatusLoad", stName)
     End Sub
 

@@ -362,40 +362,42 @@ Partial Public Module BddMod
 
     ''' <summary>Table stTable (id, Name) of the element navigations, for the element grid.</summary>
     Public Sub Get_SourceElementNavigationCombo(ByVal stTable As String)
-        New_SourceEnumTable(stTable, GetType(SourceElementNavigation), "id", "Name")
+        New_SourceEnumTable(stTable, GetType(SourceElementNavigation), "id", "Name", True)
     End Sub
 
     ''' <summary>Table stTable (PARAMETRE_TYPE_ID, PARAMETRE_TYPE_MODELE) of the parameter types, for the parameter grid.</summary>
     Public Sub Get_SourceParameterTypeCombo(ByVal stTable As String, ByVal oImportedData As SourceImportedData)
-        New_SourceEnumTable(stTable, GetType(SourceParameterType), "PARAMETRE_TYPE_ID", "PARAMETRE_TYPE_MODELE")
+        New_SourceEnumTable(stTable, GetType(SourceParameterType), "PARAMETRE_TYPE_ID", "PARAMETRE_TYPE_MODELE", True)
     End Sub
 
     ''' <summary>Table stTable (ELEMENT_METHODE_ID, PARAMETRE_TYPE_MODELE) of the element methods.</summary>
     Public Sub Get_SourceElementMethodeCombo(ByVal stTable As String, ByVal oNavigation As SourceElementNavigation)
-        New_SourceEnumTable(stTable, GetType(SourceElementMethode), "ELEMENT_METHODE_ID", "PARAMETRE_TYPE_MODELE")
+        New_SourceEnumTable(stTable, GetType(SourceElementMethode), "ELEMENT_METHODE_ID", "PARAMETRE_TYPE_MODELE", True)
     End Sub
 
     ''' <summary>Table stTable (ELEMENT_STRUCTURE_ID, PARAMETRE_TYPE_MODELE) of the columns an element may fill.</summary>
     Public Sub Get_SourceElementStructureCombo(ByVal stTable As String, ByVal oImportedData As SourceImportedData, ByVal oNavigation As SourceElementNavigation, ByVal oMethode As SourceElementMethode)
-        New_SourceEnumTable(stTable, GetType(FormatColumn), "ELEMENT_STRUCTURE_ID", "PARAMETRE_TYPE_MODELE")
+        New_SourceEnumTable(stTable, GetType(FormatColumn), "ELEMENT_STRUCTURE_ID", "PARAMETRE_TYPE_MODELE", True)
     End Sub
 
     ' The values of an enumeration as a table of oDataSetMain (value as text, as the grids' cells hold it).
-    Private Function New_SourceEnumTable(ByVal stTable As String, ByVal oEnumType As Type, ByVal stValue As String, ByVal stDisplay As String) As DataTable
-        Dim oTable As DataTable = New_SourceListTable(stTable, stValue, stDisplay)
+    ' The values of an enumeration as a table of oDataSetMain: as Integer for a combo box (its SelectedValue is set
+    ' with CInt), as text for a grid's combo column (its cells hold the value's text).
+    Private Function New_SourceEnumTable(ByVal stTable As String, ByVal oEnumType As Type, ByVal stValue As String, ByVal stDisplay As String, Optional ByVal bText As Boolean = False) As DataTable
+        Dim oTable As DataTable = New_SourceListTable(stTable, stValue, stDisplay, bText)
         For Each oValue As Object In [Enum].GetValues(oEnumType)
             If CInt(oValue) > 0 Then
                 Dim stText As String = oRM.GetString(oEnumType.Name & "_" & oValue.ToString())
-                oTable.Rows.Add(CInt(oValue).ToString(), If(stText, oValue.ToString()))
+                oTable.Rows.Add(If(bText, CObj(CInt(oValue).ToString()), CObj(CInt(oValue))), If(stText, oValue.ToString()))
             End If
         Next
         Return oTable
     End Function
 
-    Private Function New_SourceListTable(ByVal stTable As String, ByVal stValue As String, ByVal stDisplay As String) As DataTable
+    Private Function New_SourceListTable(ByVal stTable As String, ByVal stValue As String, ByVal stDisplay As String, Optional ByVal bText As Boolean = False) As DataTable
         If oDataSetMain.Tables.Contains(stTable) Then oDataSetMain.Tables.Remove(stTable)
         Dim oTable As DataTable = oDataSetMain.Tables.Add(stTable)
-        oTable.Columns.Add(stValue, GetType(String))
+        oTable.Columns.Add(stValue, If(bText, GetType(String), GetType(Integer)))
         oTable.Columns.Add(stDisplay, GetType(String))
         Return oTable
     End Function

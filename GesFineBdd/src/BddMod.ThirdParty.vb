@@ -63,4 +63,43 @@ Partial Public Module BddMod
         End If
     End Sub
 
+    ''' <summary>
+    ''' The third party stName (credit or debit, bCredit) of the account iIdAccount: its id in iId. It is added when the
+    ''' account has none of that name and kind yet; True when it was added.
+    ''' </summary>
+    Public Function CtrlAdd_ThirdParty(ByVal iIdAccount As Integer, ByVal stName As String, ByVal bCredit As Boolean, ByRef iId As Integer) As Boolean
+        Dim oEncrypt As New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(iIdAccount, Integer.MaxValue))
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@Account", iIdAccount, DbType.Int32)
+        oParameters.Add("@Credit", bCredit, DbType.Boolean)
+        oParameters.Add("@Name", oEncrypt.EncryptData(If(stName, String.Empty).Trim))
+        Dim oId As Object = Nothing
+        ExecuteSQLScalar("SELECT Id FROM " & C_TABLE_THIRDPARTY & " WHERE IdAccount = @Account AND Credit = @Credit AND NameCrypted = @Name", oConnection, oId, True, oParameters)
+        If oId IsNot Nothing Then
+            iId = Convert.ToInt32(oId, CultureInfo.InvariantCulture)
+            Return False
+        End If
+        If Not ExecuteSQLNonQuery("INSERT INTO " & C_TABLE_THIRDPARTY & " (IdAccount, Credit, NameCrypted) VALUES (@Account, @Credit, @Name)", oConnection, True, True, False, oParameters) Then Return False
+        ExecuteSQLScalar("SELECT MAX(Id) FROM " & C_TABLE_THIRDPARTY & " WHERE IdAccount = @Account AND Credit = @Credit AND NameCrypted = @Name", oConnection, oId, True, oParameters)
+        iId = Convert.ToInt32(oId, CultureInfo.InvariantCulture)
+        Return True
+    End Function
+
+    ''' <summary>Renames the third parties named stOldName (an account, a security...) to stNewName, in every account.</summary>
+    Public Sub Set_ThirdPartyRename(ByVal stOldName As String, ByVal stNewName As String)
+        If String.IsNullOrEmpty(stOldName) OrElse stOldName = stNewName Then Exit Sub
+        LoadTableBddInTableDts("ThirdPartyRename", "SELECT Id, IdAccount, NameCrypted FROM " & C_TABLE_THIRDPARTY, oConnection, oDataSetMain)
+        Dim oSQL As New Text.StringBuilder
+        Dim oParameters As New ParametersSQL
+        For Each oRow As DataRow In oDataSetMain.Tables("ThirdPartyRename").Rows
+            Dim oEncrypt As New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(Convert.ToInt32(oRow("IdAccount"), CultureInfo.InvariantCulture), Integer.MaxValue))
+            If oEncrypt.DecryptData(oRow("NameCrypted").ToString) <> stOldName Then Continue For
+            Dim stId As String = Convert.ToString(oRow("Id"), CultureInfo.InvariantCulture)
+            oParameters.Add("@Name" & stId, oEncrypt.EncryptData(stNewName))
+            oSQL.Append("UPDATE " & C_TABLE_THIRDPARTY & " SET NameCrypted = @Name" & stId & " WHERE Id = " & stId & ";")
+        Next
+        oDataSetMain.Tables.Remove("ThirdPartyRename")
+        If oSQL.Length > 0 AndAlso ExecuteSQLNonQuery(oSQL.ToString, oConnection, True, True, True, oParameters) AndAlso iIdHolderThirdPartyList >= 0 Then Get_ThirdPartyList(True, iIdHolderThirdPartyList)
+    End Sub
+
 End Module

@@ -50,7 +50,7 @@ Public Class BookmarkTests
         Assert.Equal("since May", Encrypt_Reverse(Scalar("SELECT NotesCrypted FROM Bookmark").ToString))
 
         ' Read back from the database: the view's group holds the bookmark, the holder's home view comes first.
-        oPlugin.LoadDataAll(0)
+        Assert.Empty(Run_WithDialogs(Sub() oPlugin.LoadDataAll(0)))
         Assert.Equal(PLGNMDFRNM, Tree.Nodes(0).Name)
         Dim oBookmark As GesFineBdd.BddMod.Bookmark = CType(Tree.Nodes(C_PLUGIN).Nodes(0).Tag, GesFineBdd.BddMod.Bookmark)
         Assert.Equal("Dollar rates", oBookmark.stText)
@@ -102,25 +102,3 @@ Public Class BookmarkTests
     End Function
 
 End Class
-
-Namespace Global.GesFine
-
-    ''' <summary>The main program's services to the plug-ins (010's ForPlugin) as the tests stand without a main window.</summary>
-    Public Class ForPlugin
-
-        Public Shared Sub F_Main_TSEnter(ByVal stTS1Text As String, ByVal bDisplayCursor As Boolean)
-        End Sub
-
-        Public Shared Sub F_Main_TSReset(ByVal bDisplayCursor As Boolean)
-        End Sub
-
-        ''' <summary>The dashboard columns laid out again, most recent last.</summary>
-        Public Shared ReadOnly ColumnsArranged As New List(Of FlowLayoutPanel)
-
-        Public Shared Sub F_Main_FLP_Dashboard_AjustSize(ByVal oFLP As FlowLayoutPanel)
-            ColumnsArranged.Add(oFLP)
-        End Sub
-
-    End Class
-
-End Namespace

@@ -26,12 +26,17 @@ Public Class GesFineDialogsTests
     Private Shared Sub Use_Dialog(Of T As Form)(ByVal oDialog As T, ByVal oOpen As Action(Of T), ByVal oUse As Action(Of T))
         Dim bUsed As Boolean = False
         Dim stMessages As String = String.Empty
+        Dim oError As Exception = Nothing
         Using oTimer As New Timer With {.Interval = 200}
             AddHandler oTimer.Tick, Sub()
                                         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList()
                                             If TypeOf oForm Is T AndAlso oForm.Visible AndAlso Not bUsed Then
                                                 bUsed = True
-                                                oUse(CType(oForm, T))
+                                                Try
+                                                    oUse(CType(oForm, T))
+                                                Catch ex As Exception
+                                                    oError = ex
+                                                End Try
                                                 If Not oForm.IsDisposed AndAlso oForm.Visible Then oForm.Close()
                                             ElseIf oForm.Modal AndAlso Not TypeOf oForm Is T AndAlso oForm.Visible Then
                                                 stMessages &= oForm.Text & ": " & Get_Texts(oForm) & Environment.NewLine
@@ -43,6 +48,7 @@ Public Class GesFineDialogsTests
             oOpen(oDialog)
             oTimer.Stop()
         End Using
+        If oError IsNot Nothing Then Throw New Exception("While the dialog was shown", oError)
         Assert.True(bUsed, GetType(T).Name & " was not shown. " & stMessages)
     End Sub
 
@@ -132,17 +138,64 @@ Public Class GesFineDialogsTests
     End Sub
 
     <Fact>
-    Public Sub SourceEditorForm_ListsAStoredSourceUnderItsCategory()
-        Dim oSource As New Source With {.stName = "Quotes site", .oSourceImportedData = SourceImportedData.Quotation, .stPassword = "secret"}
+    Public Sub SourceEditorForm_ShowsAStoredSourceUnderItsCategory_WithItsFields()
+        Dim oSource As New Source With {.stName = "Quotes site", .oSourceImportedData = SourceImportedData.Quotation, .stPassword = "secret",
+                                        .oSourceMethod = SourceMethod.Post, .iEncoding = 65001, .stURL = "https://quotes.example/q"}
         AddModify_Source(oSource)
         Dim oNode As TreeNode = Nothing
+        Dim oMethod, oEncoding As Object
+        Dim stURL As String = Nothing
 
         Use_Dialog(New SourceEditorForm, Sub(oDlg) oDlg.Open(),
-                                        Sub(oDlg) oNode = Find(oDlg, "BufferedTreeView1").Nodes(CInt(SourceImportedData.Quotation).ToString()).Nodes(oSource.iIdSource.ToString()))
+                   Sub(oDlg)
+                       Dim oTree As TreeView = CType(Find(oDlg, "BufferedTreeView1"), TreeView)
+                       oNode = oTree.Nodes(CInt(SourceImportedData.Quotation).ToString()).Nodes(oSource.iIdSource.ToString())
+                       oTree.SelectedNode = oNode
+                       oMethod = CType(Find(oDlg, "ComboBox1"), ComboBox).SelectedValue
+                       oEncoding = CType(Find(oDlg, "ComboBox7"), ComboBox).SelectedValue
+                       stURL = CType(Find(oDlg, "TextBox1"), TextBox).Text
+                   End Sub)
 
         Assert.Equal("Quotes site", oNode.Text)
+        Assert.Equal(CInt(SourceMethod.Post), oMethod)
+        Assert.Equal(65001, oEncoding)
+        Assert.Equal("https://quotes.example/q", stURL)
         Assert.Equal("secret", CType(oNode.Tag, Source).stPassword)
         Assert.NotEqual("secret", Scalar("SELECT stPassword FROM T_Source"))
+    End Sub
+
+    <Fact>
+    Public Sub F_Color_OK_SavesTheColoursBesideTheDatabase()
+        stPathFileDB = IO.Path.Combine(IO.Path.GetTempPath(), "GesFineDialogs_" & Guid.NewGuid.ToString("N"), NomFicDb)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(stPathFileDB))
+        SharedContext.SelectorForm = New F_Selector
+        SharedContext.SelectorForm.Open()
+
+        Use_Dialog(New F_Color, Sub(oDlg) oDlg.Open(), Sub(oDlg) CType(Find(oDlg, "OkButton"), Button).PerformClick())
+
+        Dim oColors As XElement = XElement.Load(IO.Path.Combine(IO.Path.GetDirectoryName(stPathFileDB), "color.xml"))
+        Assert.Contains(oColors.Elements("Color"), Function(e) e.Attribute("Key").Value = "c_No Use 3 Line")
+    End Sub
+
+    <Fact>
+    Public Sub F_Selector_ScheduleAction_OpensTheMonthlySchedule()
+        Dim oSelector As New F_Selector
+        oSelector.Open()
+        Dim oLink As LinkLabel = CType(Find(oSelector, C_NAME_ACTION_EMAIL_TREASURER_CS_PROFIL), LinkLabel)
+        Try
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oLink, {New LinkLabelLinkClickedEventArgs(oLink.Links(0))})
+            Dim oSchedule As MonthScheduleForm = Application.OpenForms.OfType(Of MonthScheduleForm).Single()
+            ' One row a month of the current year, each with its deferred-settlement liquidation day (a business day).
+            Dim oGrid As DataGridView = CType(Find(oSchedule, "DGV_DS"), DataGridView)
+            Assert.Equal(12, oGrid.Rows.Count)
+            Dim dLiquidation As Date = Date.Parse(oGrid.Rows(0).Cells(1).Value.ToString())
+            Assert.Equal(1, dLiquidation.Month)
+            Assert.NotEqual(DayOfWeek.Saturday, dLiquidation.DayOfWeek)
+            Assert.NotEqual(DayOfWeek.Sunday, dLiquidation.DayOfWeek)
+            oSchedule.Close()
+        Finally
+            oSelector.Dispose()
+        End Try
     End Sub
 
 End Class

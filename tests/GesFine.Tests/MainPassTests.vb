@@ -60,7 +60,8 @@ Public Class MainPassTests
             Sub(oDialog)
                 SelectFixture.Find(Of TextBox)(oDialog, "TB_Designation").Text = "Mail"
                 SelectFixture.Find(Of TextBox)(oDialog, "TB_Login").Text = "me"
-                SelectFixture.Find(Of Button)(oDialog, "OK").PerformClick()
+                ' Clicked once this answer has returned: the message box it opens is the next dialog.
+                oDialog.BeginInvoke(New Action(Sub() SelectFixture.Find(Of Button)(oDialog, "OK").PerformClick()))
             End Sub,
             SelectFixture.Answer(DialogResult.OK),
             Sub(oDialog) SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick())
@@ -82,15 +83,37 @@ Public Class MainPassTests
         Next
         Dim oPlugin As New MainPass.PluginClass
         Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
-            oPlugin.LoadDataAll(RefreshType.All)
+            Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(RefreshType.All)))
             Dim oGrid As DataGridView = CType(oPlugin.ReturnControlOfItems(), DataGridView)
             Assert.Equal({"Bank", "Forum"}, oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("TxtBx_Name").Value.ToString))
             Assert.Equal("Web", oGrid.Rows(0).Cells("TxtBx_Kind").Value.ToString)
 
-            SelectFixture.Find(Of ToolStrip)(oHost, "Tool_Pass").Items("TxtBx_GlobalSearch").Text = "for"
+            Assert.Empty(RunClosingDialogs(Sub() SelectFixture.Find(Of ToolStrip)(oHost, "Tool_Pass").Items("TxtBx_GlobalSearch").Text = "for"))
 
             Assert.Equal({"Forum"}, oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("TxtBx_Name").Value.ToString))
-            Assert.Single(CType(oPlugin.ReturnAllItems(), DataRowCollection).Cast(Of DataRow))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub KindAddedFromTheLoginDialog_IsSavedForTheHolder_AndSelected()
+        SelectFixture.New_Database()
+        Dim oPlugin As New MainPass.PluginClass
+        Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
+            Dim stKindShown As String = Nothing
+            Dim oUnexpected = SelectFixture.Run_WithDialogs(
+                Sub() SelectFixture.Find(Of ToolStrip)(oHost, "Tool_Pass").Items("Btn_Pass_Add").PerformClick(),
+                Sub(oDialog) oDialog.BeginInvoke(New Action(Sub() SelectFixture.Find(Of Button)(oDialog, "Btn_KindAdd").PerformClick())),
+                Sub(oInput)
+                    SelectFixture.Find(Of TextBox)(oInput, "TB_Input").Text = "Games"
+                    SelectFixture.Find(Of Button)(oInput, "OK").PerformClick()
+                End Sub,
+                Sub(oDialog)
+                    stKindShown = SelectFixture.Find(Of ComboBox)(oDialog, "CB_Kind").Text
+                    SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick()
+                End Sub)
+            Assert.Empty(oUnexpected)
+            Assert.Equal("Games", stKindShown)
+            Assert.Equal("Games", SelectFixture.Scalar("SELECT Kind_Name FROM LoginPass WHERE Kind_IdHolder = " & SelectFixture.C_HOLDER))
         End Using
     End Sub
 

@@ -14,13 +14,17 @@ Public Class SelectCategoryTests
     ''' <summary>
     ''' Runs oAction while a timer answers the dialogs it opens: oDialog gets the first form of type T; any other
     ''' dialog (a message) is closed and its texts kept in astMessages. The answers run after the timer's turn
-    ''' (BeginInvoke), since a timer does not tick again while its own handler waits in a dialog.
+    ''' (BeginInvoke), since a timer does not tick again while its own handler waits in a dialog. Nothing waits for a
+    ''' user: after 10 s every dialog still open is closed (the test then fails on what was not done).
     ''' </summary>
     Friend Shared Sub Run_WithDialog(Of T As Form)(ByVal oAction As Action, ByVal oDialog As Action(Of T), ByVal astMessages As List(Of String))
         Dim oDone As New HashSet(Of Form)
+        Dim iTicks As Integer = 0
         Using oTimer As New Timer With {.Interval = 200}
             AddHandler oTimer.Tick, Sub()
+                                        iTicks += 1
                                         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                            If iTicks > 50 AndAlso oForm.Modal Then oForm.Close()
                                             If Not oForm.Modal OrElse Not oForm.Visible OrElse oDone.Contains(oForm) Then Continue For
                                             oDone.Add(oForm)
                                             Dim oOpen As Form = oForm

@@ -11,15 +11,29 @@ Friend Module SelectFixture
 
     Friend Const C_HOLDER As Integer = 7
 
-    ''' <summary>A new database file with the schema, as the connection of the program; the plug-in table emptied but for the holder panel.</summary>
+    ''' <summary>
+    ''' A new database file with the schema, as the connection of the program; the plug-in table of the run folder with
+    ''' the holder panel made (the test class calls Update_PluginReset when done).
+    ''' </summary>
     Friend Sub New_Database()
         If oConnection IsNot Nothing Then oConnection.Close()
         Dim stFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "GesFineSelect_" & Guid.NewGuid.ToString("N") & ".db")
         oConnection = New SQLiteConnection(Get_ConnectionString(stFile))
         Assert.True(ExecuteBuildDataBase(String.Empty, oConnection))
-        Dim oTable As DataTable = Get_PluginTable()
-        oTable.Rows.Clear()
-        oTable.Rows.Add(C_PLUGIN_HOLDER, 0, "", "", 0, "", "", New HolderPanel, 0)
+        Load_PluginTable()
+        Set_PluginMade(C_PLUGIN_HOLDER, New HolderPanel)
+    End Sub
+
+    ''' <summary>The plug-in object of the key in the plug-in table, as Get_Plugin keeps it once made.</summary>
+    Friend Sub Set_PluginMade(ByVal stKey As String, ByVal oPlugin As PluginUIInterface.IPlugin)
+        Dim oRow As DataRow = Get_PluginTable().Rows.Find(stKey)
+        If oRow Is Nothing Then oRow = Get_PluginTable().Rows.Add(stKey, 0, "", "", 0, "", "", Nothing, 0)
+        oRow(C_COLUMN_PLUGIN_OBJECT) = oPlugin
+    End Sub
+
+    ''' <summary>Runs oAction; it must show no message (one shown is closed and fails the test).</summary>
+    Friend Sub Quiet(ByVal oAction As Action)
+        Assert.Empty(Run_WithDialogs(oAction))
     End Sub
 
     Friend Function Encrypt(ByVal iKey As Integer, ByVal stText As String) As String
@@ -209,6 +223,7 @@ Public Class SelectLoanTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         oHost.Dispose()
+        Update_PluginReset()
     End Sub
 
     ''' <summary>A loan written as the loan dialog writes it (view Ln), its mode row ticked when bSelect.</summary>
@@ -233,7 +248,7 @@ Public Class SelectLoanTests
 
     <Fact>
     Public Sub Load_ListsTheTickedHoldersLoansInTheirOrder_AndTheHostReadsTheTickedOne()
-        oPlugin.LoadDataAll(0)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
 
         Assert.Equal({"Car", "House"}, Tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
         Assert.True(Tree.Nodes(0).Checked)
@@ -245,10 +260,22 @@ Public Class SelectLoanTests
     End Sub
 
     <Fact>
-    Public Sub Tick_KeepsOneTickedLoanInTheDatabase()
-        oPlugin.LoadDataAll(0)
+    Public Sub ApplyParameters_TicksTheListedLoan()
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+        Dim iHouse As Integer = CType(Tree.Nodes(1).Tag, Loan).iIdLoan
 
-        Tree.Nodes(1).Checked = True
+        Quiet(Sub() oPlugin.ApplyParameters("Loan/" & iHouse & "|Checked"))
+
+        Assert.False(Tree.Nodes(0).Checked)
+        Assert.True(Tree.Nodes(1).Checked)
+        Assert.Equal(CLng(iHouse), Scalar("SELECT iIdLoan FROM T_LoanMode WHERE fSelect = 1 AND ID_Module = " & C_HOLDER))
+    End Sub
+
+    <Fact>
+    Public Sub Tick_KeepsOneTickedLoanInTheDatabase()
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+
+        Quiet(Sub() Tree.Nodes(1).Checked = True)
 
         Assert.False(Tree.Nodes(0).Checked)
         Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM T_LoanMode WHERE fSelect = 1 AND ID_Module = " & C_HOLDER))
@@ -267,7 +294,7 @@ Public Class SelectLoanTests
 
     <Fact>
     Public Sub Add_WritesTheLoanForTheTickedHolder_AndTicksItsNewNode()
-        oPlugin.LoadDataAll(0)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
 
         Assert.Empty(Run_WithDialogs(Sub() Click("Btn_Ln_Add"), Fill_LoanForm("Boat", 5000, 24)))
 
@@ -281,7 +308,7 @@ Public Class SelectLoanTests
 
     <Fact>
     Public Sub Modify_ShowsTheSelectedLoan_AndWritesItBack()
-        oPlugin.LoadDataAll(0)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
         Tree.SelectedNode = Tree.Nodes(1)
         Dim stShown As String = Nothing
 
@@ -300,7 +327,7 @@ Public Class SelectLoanTests
 
     <Fact>
     Public Sub Delete_RemovesTheLoanAfterTheQuestion_AndClosesTheGapInTheOrder()
-        oPlugin.LoadDataAll(0)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
         Tree.SelectedNode = Tree.Nodes(0)
 
         Assert.Empty(Run_WithDialogs(Sub() Tree.ContextMenuStrip.Items("TSMI_Ln_Delete").PerformClick(), Answer(DialogResult.Yes)))
@@ -313,19 +340,19 @@ Public Class SelectLoanTests
 
     <Fact>
     Public Sub Down_MovesTheLoanInTheTreeAndInTheStoredOrder()
-        oPlugin.LoadDataAll(0)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
         Tree.SelectedNode = Tree.Nodes(0)
 
-        Click("Btn_Ln_Down")
+        Quiet(Sub() Click("Btn_Ln_Down"))
 
         Assert.Equal({"House", "Car"}, Tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
-        oPlugin.LoadDataAll(0)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
         Assert.Equal({"House", "Car"}, Tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
     End Sub
 
     <Fact>
     Public Sub NameOfAnotherLoan_IsRefusedInTheDialog()
-        oPlugin.LoadDataAll(0)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
         Dim stAfter As String = Nothing
 
         Dim oLeft As List(Of String) = Run_WithDialogs(Sub() Click("Btn_Ln_Add"),

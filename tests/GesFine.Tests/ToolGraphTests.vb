@@ -32,11 +32,12 @@ Public Class ToolGraphTests
         Using oForm As New Form
             Dim oTool As ToolGraph.ToolGraphEx = Nothing
             Dim oGraph As ZedGraph.ZedGraphControl = New_Graph(oForm, {10, 12, 11, 14, 13, 15}, ZedGraph.AxisType.Linear, oTool)
-            oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_LineO").PerformClick()
-
-            oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 1, 11), False)
-            oTool.Graph_MouseMove(oGraph, Nothing, Mouse(oGraph, MouseButtons.Left, 4, 14), False, True, False, False)
-            oTool.Graph_MouseUpEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 4, 14))
+            Assert.Empty(RunClosingDialogs(Sub()
+                                               oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_LineO").PerformClick()
+                                               oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 1, 11), False)
+                                               oTool.Graph_MouseMove(oGraph, Nothing, Mouse(oGraph, MouseButtons.Left, 4, 14), False, True, False, False)
+                                               oTool.Graph_MouseUpEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 4, 14))
+                                           End Sub))
 
             Dim oLine As ZedGraph.LineObj = Assert.IsType(Of ZedGraph.LineObj)(Assert.Single(oGraph.GraphPane.GraphObjList))
             Assert.Equal(1, oLine.Location.X1, 1)
@@ -54,11 +55,12 @@ Public Class ToolGraphTests
             Dim oTool As ToolGraph.ToolGraphEx = Nothing
             ' Points 1 to 5: (1,14) (2,12) (3,16) (4,14) (5,18): regression y = x + 11.8, largest deviation 1.8.
             Dim oGraph As ZedGraph.ZedGraphControl = New_Graph(oForm, {10, 14, 12, 16, 14, 18, 30}, ZedGraph.AxisType.DateAsOrdinal, oTool)
-            oTool.oF_ToolGraph.Btn_Graph_ChannelRaff.PerformClick()
-
-            oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 0.6, 12), False)
-            oTool.Graph_MouseMove(oGraph, Nothing, Mouse(oGraph, MouseButtons.Left, 5.4, 16), False, True, False, False)
-            oTool.Graph_MouseUpEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 5.4, 16))
+            Assert.Empty(RunClosingDialogs(Sub()
+                                               oTool.oF_ToolGraph.Btn_Graph_ChannelRaff.PerformClick()
+                                               oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 0.6, 12), False)
+                                               oTool.Graph_MouseMove(oGraph, Nothing, Mouse(oGraph, MouseButtons.Left, 5.4, 16), False, True, False, False)
+                                               oTool.Graph_MouseUpEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 5.4, 16))
+                                           End Sub))
 
             Dim dbX1 As Double = oTool.oF_ToolGraph.oGraphAddObjetPoint1.X
             Dim adbY1 As Double() = oGraph.GraphPane.GraphObjList.Select(Function(o) o.Location.Y1).OrderBy(Function(y) y).ToArray()
@@ -78,15 +80,16 @@ Public Class ToolGraphTests
         Using oForm As New Form
             Dim oTool As ToolGraph.ToolGraphEx = Nothing
             Dim oGraph As ZedGraph.ZedGraphControl = New_Graph(oForm, {10, 12, 11, 14, 13, 15}, ZedGraph.AxisType.DateAsOrdinal, oTool)
-            oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_LineH").PerformClick()
-            oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 1.5, 12), False)
-            oTool.Graph_MouseMove(oGraph, Nothing, Mouse(oGraph, MouseButtons.Left, 4.5, 12), False, True, False, False)
-            oTool.Graph_MouseUpEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 4.5, 12))
-            oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_LineH").PerformClick()
-            oTool.oF_ToolGraph.Btn_Graph_RetV.PerformClick()
-
             Dim oStatus As New ToolStripStatusLabel
-            oTool.Graph_MouseMove(oGraph, oStatus, Mouse(oGraph, MouseButtons.None, 3.5, 13), True, False, False, False)
+            Assert.Empty(RunClosingDialogs(Sub()
+                                               oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_LineH").PerformClick()
+                                               oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 1.5, 12), False)
+                                               oTool.Graph_MouseMove(oGraph, Nothing, Mouse(oGraph, MouseButtons.Left, 4.5, 12), False, True, False, False)
+                                               oTool.Graph_MouseUpEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 4.5, 12))
+                                               oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_LineH").PerformClick()
+                                               oTool.oF_ToolGraph.Btn_Graph_RetV.PerformClick()
+                                               oTool.Graph_MouseMove(oGraph, oStatus, Mouse(oGraph, MouseButtons.None, 3.5, 13), True, False, False, False)
+                                           End Sub))
 
             ' The cursor is over the third point (3 January 2020): its date in the status line, a vertical line at the cursor.
             Assert.Contains(New Date(2020, 1, 3).ToShortDateString, oStatus.Text)
@@ -94,10 +97,67 @@ Public Class ToolGraphTests
             Assert.Equal(3.5, oVertical.Location.X, 1)
             Assert.Contains(oGraph.GraphPane.GraphObjList, Function(o) CType(o.Tag, GraphObjTag).oGraphObject = GraphObject.GraphReticuleXYCaption)
 
-            oTool.Graph_Resize(oGraph)
+            Assert.Empty(RunClosingDialogs(Sub() oTool.Graph_Resize(oGraph)))
 
             Dim oLeft As ZedGraph.GraphObj = Assert.Single(oGraph.GraphPane.GraphObjList)
             Assert.Equal(GraphObject.LineH, CType(oLeft.Tag, GraphObjTag).oGraphObject)
+        End Using
+    End Sub
+
+    ''' <summary>Draws a horizontal line at Y = 12 from X = 1 to X = 4 with the toolbar's line tool.</summary>
+    Private Shared Sub Draw_Line(ByVal oGraph As ZedGraph.ZedGraphControl, ByVal oTool As ToolGraph.ToolGraphEx)
+        oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_LineH").PerformClick()
+        oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 1, 12), False)
+        oTool.Graph_MouseMove(oGraph, Nothing, Mouse(oGraph, MouseButtons.Left, 4, 12), False, True, False, False)
+        oTool.Graph_MouseUpEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 4, 12))
+    End Sub
+
+    <Fact>
+    Public Sub ModifyTool_GivesTheClickedDrawingTheWidthAndStyleChosenOnTheToolbar()
+        Using oForm As New Form
+            Dim oTool As ToolGraph.ToolGraphEx = Nothing
+            Dim oGraph As ZedGraph.ZedGraphControl = New_Graph(oForm, {10, 12, 11, 14, 13, 15}, ZedGraph.AxisType.Linear, oTool)
+            Assert.Empty(RunClosingDialogs(Sub()
+                                               Draw_Line(oGraph, oTool)
+                                               oTool.oF_ToolGraph.TSDDB_Graph_LineWidth.DropDownItems("TSMI_Graph_LineWidth4").PerformClick()
+                                               oTool.oF_ToolGraph.TSDDB_Graph_LineType.DropDownItems("TSMI_Graph_LineDash").PerformClick()
+                                               oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_Modify").PerformClick()
+                                               oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 2.5, 12), False)
+                                           End Sub))
+            Dim oLine As ZedGraph.LineObj = Assert.IsType(Of ZedGraph.LineObj)(Assert.Single(oGraph.GraphPane.GraphObjList))
+            Assert.Equal(4.0F, oLine.Line.Width)
+            Assert.Equal(Drawing2D.DashStyle.Dash, oLine.Line.Style)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteTool_RemovesTheClickedDrawing()
+        Using oForm As New Form
+            Dim oTool As ToolGraph.ToolGraphEx = Nothing
+            Dim oGraph As ZedGraph.ZedGraphControl = New_Graph(oForm, {10, 12, 11, 14, 13, 15}, ZedGraph.AxisType.Linear, oTool)
+            Assert.Empty(RunClosingDialogs(Sub()
+                                               Draw_Line(oGraph, oTool)
+                                               oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_Delete").PerformClick()
+                                               oTool.Graph_MouseDownEvent(oGraph, Mouse(oGraph, MouseButtons.Left, 2.5, 12), False)
+                                           End Sub))
+            Assert.Empty(oGraph.GraphPane.GraphObjList)
+            Assert.False(oTool.Graph_ExistObject(oGraph))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Reload_AsksBeforeWipingTheDrawings_AndFollowsTheAnswer()
+        Using oForm As New Form
+            Dim oTool As ToolGraph.ToolGraphEx = Nothing
+            Dim oGraph As ZedGraph.ZedGraphControl = New_Graph(oForm, {10, 12, 11, 14, 13, 15}, ZedGraph.AxisType.Linear, oTool)
+            Dim bLoad As Boolean = True
+            Assert.Empty(RunClosingDialogs(Sub() bLoad = oTool.Ctrl_IfLoadEvenIfExistGraphObject(oGraph)))
+            Assert.True(bLoad)
+
+            Assert.Empty(RunClosingDialogs(Sub() Draw_Line(oGraph, oTool)))
+            Dim astShown As List(Of String) = RunClosingDialogs(Sub() bLoad = oTool.Ctrl_IfLoadEvenIfExistGraphObject(oGraph), DialogResult.No)
+            Assert.Contains(oRM.GetString(stLoadObjectOverwritten), Assert.Single(astShown))
+            Assert.False(bLoad)
         End Using
     End Sub
 

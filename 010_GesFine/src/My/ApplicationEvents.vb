@@ -11,7 +11,12 @@ Namespace My
             GesFineBdd.BddMod.Load_PluginTable()
             SharedContext.MainForm = Global.GesFine.F_Main
             Using oLogin As New F_Login
-                oLogin.ShowDialog()
+                Try
+                    oLogin.ShowDialog()
+                Catch ex As ObjectDisposedException
+                    ' Under Mono a login that ends the program while it loads (Application.Exit in its Load)
+                    ' is disposed inside ShowDialog: the program ends as the login asked.
+                End Try
             End Using
             ' Quitting the login (or a start that failed) ends the program before the main window.
             If SharedContext.MainForm.IsDisposed OrElse Not SharedContext.MainForm.Visible Then

@@ -1,6 +1,6 @@
 Imports GesFine
-Imports GesFineBdd.BddMod
-Imports GesFineBdd.GesFineColor
+Imports SelnoViaBdd.BddMod
+Imports SelnoViaBdd.SelnoViaColor
 Imports System.Runtime.InteropServices
 Imports System.IO
 

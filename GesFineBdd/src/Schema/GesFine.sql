@@ -69,20 +69,19 @@ CREATE TRIGGER T_Loan_Delete AFTER DELETE ON T_Loan BEGIN DELETE FROM T_LoanMode
 CREATE TABLE t_SelectMarker (idmrk INTEGER PRIMARY KEY AUTOINCREMENT, name_crypt TEXT, color INTEGER);
 CREATE TABLE r_SelectMarker (idmrk INTEGER NOT NULL, idele INTEGER NOT NULL DEFAULT 0, idchannel INTEGER NOT NULL DEFAULT 0);
 
--- 039_SelectThirdParty: third parties of the accounts (name crypted with the account's key), the accounts and
--- their currency, the accounts shown by a plug-in for an object (IdObjectType: the holder), the categories of a
--- third party.
-CREATE TABLE AccountOfTable (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL, IdCurrency INTEGER, NameCrypted TEXT);
+-- 039_SelectThirdParty: third parties of the accounts (name crypted with the account's key), the categories of a
+-- third party, the currencies' signs. The panel's accounts of a holder (AccountOfTable) and the accounts it shows
+-- for an object (LinkAccountPlugin, IdObjectType: the holder; IdPlugin 0; not those linked with No_plugin) are the
+-- holders' links to the accounts of 032 (TA_account).
 CREATE TABLE CurrencyOfTable (Id INTEGER PRIMARY KEY AUTOINCREMENT, Sign TEXT);
-CREATE TABLE LinkAccountPlugin (IdAccount INTEGER NOT NULL, IdPlugin INTEGER NOT NULL, IdObjectType INTEGER NOT NULL, NumberLink INTEGER NOT NULL DEFAULT 0, AddLink BOOLEAN NOT NULL DEFAULT 1);
 CREATE TABLE ThirdPartyMoneyTable (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdAccount INTEGER NOT NULL, Credit BOOLEAN NOT NULL DEFAULT 0, NameCrypted TEXT, IdAddress INTEGER);
 CREATE TABLE LinkThirdPartyCategory (IdThirdParty INTEGER NOT NULL, IdAccount INTEGER NOT NULL, iCategory INTEGER, iSubCategory INTEGER);
 
 -- 001_Bookmark: the bookmarks (saved views: a main plug-in's key and parameters) of a holder, their notes crypted
--- with the holder's keys; the last bookmark opened of each main plug-in per session; Holder.IdBookmarkDefault is
+-- with the holder's keys; the last bookmark opened of each main plug-in per session (no key: the panel reads it through a LEFT JOIN); Holder.IdBookmarkDefault is
 -- the holder's default bookmark (NULL: the holder's default view).
 CREATE TABLE Bookmark (IdBookmark INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL, PluginKey TEXT NOT NULL, Text TEXT NOT NULL, Parameters TEXT, NotesCrypted TEXT);
-CREATE TABLE PluginMain (PluginKey TEXT NOT NULL, IdSession INTEGER NOT NULL DEFAULT 0, IdBookmarkLast INTEGER, PRIMARY KEY (PluginKey, IdSession));
+CREATE TABLE PluginMain (PluginKey TEXT, IdSession INTEGER, IdBookmarkLast INTEGER);
 CREATE TRIGGER Bookmark_Delete AFTER DELETE ON Bookmark BEGIN UPDATE Holder SET IdBookmarkDefault = NULL WHERE IdBookmarkDefault = OLD.IdBookmark; END;
 
 -- 002_DashboardAccount, 003_DashboardCategory: the transactions and split transactions of the accounts (value
@@ -107,7 +106,7 @@ CREATE TABLE SecurityPrice (IdSecurity INTEGER NOT NULL, Date TEXT NOT NULL, Val
 -- and SingleChecked for the single mode, Auth the crypted mark that the link was made by the program); deleting
 -- a link clears the holder's budget, events and scenarios of the account. The account dialog (SelectAccountForm)
 -- writes the account itself (Account, in the columns SaveAccount names), its rates, cheque books and card debits.
-CREATE VIEW TA_holder AS SELECT IdHolder AS id_holder, NameCrypted AS holder, PasswordCrypted AS password FROM Holder;
+CREATE VIEW TA_holder AS SELECT IdHolder AS id_holder, NameCrypted AS holder, '' || PasswordCrypted AS password FROM Holder;
 CREATE TABLE TA_account (id_account INTEGER NOT NULL, id_holder INTEGER NOT NULL, id_layer INTEGER NOT NULL DEFAULT 0, id_account_associated INTEGER NOT NULL DEFAULT 0, account TEXT, Archiver BOOLEAN NOT NULL DEFAULT 0, Affichage INTEGER NOT NULL DEFAULT 0, Checked BOOLEAN NOT NULL DEFAULT 0, SingleChecked BOOLEAN NOT NULL DEFAULT 0, No_plugin BOOLEAN NOT NULL DEFAULT 0, Auth TEXT, id_account_last TEXT, PRIMARY KEY (id_account, id_holder));
 CREATE TABLE TA_budget (id_account INTEGER NOT NULL, id_holder INTEGER NOT NULL);
 CREATE TABLE TA_scenario (id_account INTEGER, id_account_Orig INTEGER, id_account_Dest INTEGER);
@@ -126,3 +125,19 @@ CREATE TABLE T_AccountKind (AK_Id INTEGER PRIMARY KEY, AK_Interest BOOLEAN NOT N
 
 -- 011_GesFineNotify: the notifications of the tray notifier (F_Main.6: AddNotificationGeneric inserts them and reads their id back)
 CREATE TABLE Tnotification (id INTEGER PRIMARY KEY AUTOINCREMENT, id_holder INTEGER, id_reference INTEGER, date_reference TEXT, value_reference REAL, type INTEGER, criticality INTEGER, icon INTEGER, title TEXT, text TEXT, time TEXT, already_show INTEGER);
+-- 011_GesFineNotify: the popup's notifications of the holder and their data (F_Main.4 Load_Data reads them with the filter Holder)
+CREATE TABLE Notifications (Id_Data INTEGER, Holder INTEGER, dtDateNotification TEXT);
+CREATE TABLE HolderData (Id_Data INTEGER, Holder INTEGER);
+
+-- 012_MainAccountBook: the transactions of the accounts ([transaction]: the columns the account book's own SQL names
+-- (idLine the id, idAccount, Kind, dDateReal, dDateCompared, bChecked = validated, bArchived, bCompared, idHistory,
+-- idEChequeSlave = the card), the others named after the fields of BddMod.Transaction; texts crypted with the
+-- account's key; a debit has a negative amount) and the periodic transactions that the login turns into
+-- transactions (TransactionPeriodic, columns named after BddMod.TransactionPeriodic). BddMod.Transaction.vb.
+CREATE TABLE [transaction] (idLine INTEGER PRIMARY KEY AUTOINCREMENT, idAccount INTEGER NOT NULL, idHistory INTEGER NOT NULL DEFAULT 0, Kind INTEGER NOT NULL DEFAULT 0, IdKind INTEGER NOT NULL DEFAULT 0, dDateReal TEXT NOT NULL, dDateValue TEXT, dDateCompared TEXT, dcAmount NUMERIC NOT NULL DEFAULT 0, bChecked BOOLEAN NOT NULL DEFAULT 0, bArchived BOOLEAN NOT NULL DEFAULT 0, bCompared BOOLEAN NOT NULL DEFAULT 0, idEChequeSlave INTEGER, iIdCH INTEGER, iIdCategory INTEGER NOT NULL DEFAULT 0, iIdThirdParty INTEGER, iIdLinkTransaction INTEGER, iIdLinkTCP INTEGER, stChequeCrypted TEXT, stLinkCrypted TEXT, stNoteCrypted TEXT, stIdImport TEXT);
+CREATE INDEX transaction_account ON [transaction] (idAccount, dDateReal);
+CREATE TABLE TransactionPeriodic (iIdTransaction INTEGER PRIMARY KEY AUTOINCREMENT, iIdAccount INTEGER NOT NULL, iIdCategory INTEGER NOT NULL DEFAULT 0, iIdThirdParty INTEGER, iIdCB INTEGER, iIdLinkTransaction INTEGER, Kind INTEGER NOT NULL DEFAULT 0, KindTC INTEGER NOT NULL DEFAULT 0, IdKind INTEGER NOT NULL DEFAULT 0, dcAmount NUMERIC NOT NULL DEFAULT 0, dDateBegin TEXT NOT NULL, dDateLast TEXT, dDateEnd TEXT, bWorkingDay BOOLEAN NOT NULL DEFAULT 0, bArchived BOOLEAN NOT NULL DEFAULT 0, stLinkCrypted TEXT, stNoteCrypted TEXT);
+
+-- 039_SelectThirdParty (after 032): the accounts of a holder, and those the third-party panel shows for him.
+CREATE VIEW AccountOfTable AS SELECT id_account AS Id, id_holder AS IdHolder, NULL AS IdCurrency, account AS NameCrypted FROM TA_account;
+CREATE VIEW LinkAccountPlugin AS SELECT id_account AS IdAccount, 0 AS IdPlugin, id_holder AS IdObjectType, 1 AS NumberLink, CASE WHEN No_plugin THEN 0 ELSE 1 END AS AddLink FROM TA_account;

@@ -1,0 +1,12 @@
+' Stand-in for the hidden-string class SC of 012_MainAccountBook (the names of the dialogs plug-in and of the account book's plug-in key (F_ABM.8)).
+' It decodes nothing: these members have no number, so each one returns its own name as the id's text.
+' Parts add only the members they call.
+
+Friend NotInheritable Class SC
+
+    Friend Const lMasterDialogues As String = "lMasterDialogues"
+    Friend Const setsuAccountBookPluginID As String = "setsuAccountBookPluginID"
+    Friend Const setsuMasterDialoguesDlgIds As String = "setsuMasterDialoguesDlgIds"
+    Friend Const setsuMasterDialoguesFct As String = "setsuMasterDialoguesFct"
+
+End Class

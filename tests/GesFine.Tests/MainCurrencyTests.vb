@@ -1,0 +1,103 @@
+Imports GesFineBdd.BddMod
+Imports Xunit
+
+Public Class MainCurrencyTests
+
+    ''' <summary>A new database managing EUR and USD, with USD rates (units for 1 EUR) 1, 2 and 3 days ago.</summary>
+    Private Shared Sub New_RateDatabase(ByVal adbUSD As Double())
+        SelectFixture.New_Database()
+        For Each stCurrency As String In New String() {"EUR", "USD"}
+            Assert.True(ExecuteSQLNonQuery("INSERT INTO TableCurrencyManaged (id_cy) VALUES ('" & stCurrency & "')", oConnection, False, False))
+        Next
+        For i As Integer = 0 To adbUSD.Length - 1
+            Assert.Equal("USD", Add_CurrencyValue(New CurrencyValue With {.stIdCurrency = "USD", .dDate = Date.Today.AddDays(-1 - i), .dbValue = adbUSD(i)}, False))
+        Next
+        Add_CurrencyEURValueMissing(oConnection, oDataSetMain)
+        SetXml_KeyValue("PrecisionValue", 5)
+    End Sub
+
+    ''' <summary>The rate form as the plug-in builds it (graph toolbar in the parameters panel), loaded for stCurrency in stDefault over the last month.</summary>
+    Private Shared Function Show_Rates(ByVal oHost As Form, ByVal stCurrency As String, ByVal stDefault As String) As MainCurrency.F_CurM
+        SetXml_KeyValue("Currency", stCurrency, "MainCurrency")
+        SetXml_KeyValue("Currency_Default", stDefault, "MainCurrency")
+        SetXml_KeyValue("Period_DateMin", CInt(CalendarDateMinFromDateMax.OneMonth), "MainCurrency")
+        SetXml_KeyValue("Period_DateMax", CInt(CalendarDateMaxFromToday.Today), "MainCurrency")
+        MainCurrency.CurrencySetting.Currency = String.Empty
+        MainCurrency.CurrencySetting.CurrencyDefault = String.Empty
+        Dim oRates As New MainCurrency.F_CurM With {.TopLevel = False, .FormBorderStyle = FormBorderStyle.None, .Dock = DockStyle.Fill}
+        oHost.Size = New Size(900, 600)
+        oHost.Controls.Add(oRates)
+        oRates.oToolGraph = New ToolGraph.ToolGraphEx With {.Height = 25, .Dock = DockStyle.Bottom}
+        SelectFixture.Find(Of SplitContainer)(oRates, "GraphSplit").Panel1.Controls.Add(oRates.oToolGraph)
+        oRates.Handler_F_CurM()
+        oRates.Translate_F_CurM(oRates)
+        oRates.Presentation_F_CurM(oRates)
+        oRates.Show()
+        oHost.Show()
+        Application.DoEvents()
+        Assert.Empty(RunClosingDialogs(Sub()
+                                           oRates.Invoke(oRates.LoadParameterDelegate)
+                                           oRates.Invoke(oRates.LoadMainDelegate, RefreshType.All)
+                                       End Sub))
+        Return oRates
+    End Function
+
+    Private Shared Function Values(ByVal oRates As MainCurrency.F_CurM) As String()
+        Dim oGrid As DataGridView = SelectFixture.Find(Of DataGridView)(oRates, "CurrencyGrid")
+        Return oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ValueColumn").FormattedValue.ToString).ToArray
+    End Function
+
+    <Fact>
+    Public Sub RateHistory_ShowsTheRatesOfTheCurrencyInTheDefaultOne_NewestFirst_AndTheSwapInvertsThem()
+        New_RateDatabase({1.25, 1.1, 1.0})
+        Using oHost As New Form
+            Dim oRates As MainCurrency.F_CurM = Show_Rates(oHost, "USD", "EUR")
+            Assert.Equal({1.25.ToString("N4"), 1.1.ToString("N4"), 1.0.ToString("N4")}, Values(oRates))
+            Dim oCurve As ZedGraph.CurveItem = Assert.Single(SelectFixture.Find(Of ZedGraph.ZedGraphControl)(oRates, "GraphControl").GraphPane.CurveList)
+            Assert.Equal({1.0, 1.1, 1.25}, Enumerable.Range(0, oCurve.NPts).Select(Function(i) oCurve.Points(i).Y))
+
+            Assert.Empty(RunClosingDialogs(Sub() SelectFixture.Find(Of Button)(oRates, "SwapButton").PerformClick()))
+
+            Assert.Equal({0.8.ToString("N5"), (1 / 1.1).ToString("N5"), 1.0.ToString("N4")}, Values(oRates))
+            Assert.Equal("USD", GetXml_KeyString(XmlDocReference, "Currency_Default", "MainCurrency"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRate_RemovesTheSelectedDateOfTheCurrency_AfterTheUserConfirms()
+        New_RateDatabase({1.25, 1.1, 1.0})
+        Using oHost As New Form
+            Dim oRates As MainCurrency.F_CurM = Show_Rates(oHost, "USD", "EUR")
+            Dim oGrid As DataGridView = SelectFixture.Find(Of DataGridView)(oRates, "CurrencyGrid")
+            oGrid.CurrentCell = oGrid.Rows(1).Cells("ValueColumn")
+
+            Dim oUnexpected = SelectFixture.Run_WithDialogs(Sub() oGrid.ContextMenuStrip.Items("DeleteItem").PerformClick(), SelectFixture.Answer(DialogResult.Yes))
+
+            Assert.Empty(oUnexpected)
+            Assert.Equal(0L, SelectFixture.Scalar("SELECT COUNT(*) FROM CurrencyValue WHERE IdCurrency = 'USD' AND Date = '" & FormatDate_DateToBdd(Date.Today.AddDays(-2)) & "'"))
+            Assert.Equal(2L, SelectFixture.Scalar("SELECT COUNT(*) FROM CurrencyValue WHERE IdCurrency = 'USD'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Converter_ConvertsWithTheLastRatesKnownOnTheDate()
+        New_RateDatabase({1.25, 1.1})
+        Dim oConverter As New MainCurrency.F_CurC
+        Try
+            Assert.Empty(RunClosingDialogs(Sub()
+                                               oConverter.Open()
+                                               SelectFixture.Find(Of ComboBox)(oConverter, "CB_CurSource").SelectedItem = "USD"
+                                               SelectFixture.Find(Of ComboBox)(oConverter, "CB_CurTarget").SelectedItem = "EUR"
+                                               SelectFixture.Find(Of NumericUpDown)(oConverter, "NUD_AmountSource").Value = 100
+                                               SelectFixture.Find(Of DateTimePicker)(oConverter, "DTP_Date").Value = Date.Today
+                                           End Sub))
+
+            ' No rate today: the date goes back to yesterday's USD rate 1.25, so 100 USD are 80 EUR.
+            Assert.Equal("80", SelectFixture.Find(Of TextBox)(oConverter, "TB_AmountTarget").Text)
+            Assert.Equal(Date.Today.AddDays(-1), SelectFixture.Find(Of DateTimePicker)(oConverter, "DTP_Date").Value.Date)
+        Finally
+            oConverter.Close()
+        End Try
+    End Sub
+
+End Class
