@@ -263,10 +263,10 @@ Public Class F_AM
                     LV_Account.SuspendLayout()
                     LV_Account.BeginUpdate()
 
-                    LVCol_Account.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-                    LVCol_Amount.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-                    LVCol_Currency.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-                    LVCol_Date.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
+                    Set_ColumnWidthFromHeader(LVCol_Account)
+                    Set_ColumnWidthFromHeader(LVCol_Amount)
+                    Set_ColumnWidthFromHeader(LVCol_Currency)
+                    Set_ColumnWidthFromHeader(LVCol_Date)
 
 
                     ' The width left for the last column. For example, 400 - 160 - 80 - 60 - 70 -

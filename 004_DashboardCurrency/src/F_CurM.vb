@@ -247,10 +247,10 @@ Public Class F_CurM
                     Me.LV_Currency.BeginUpdate()
 
                     'Remet tous les en-tetes à leur dimension par défaut
-                    Me.LVCol_Currency.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-                    Me.LVCol_Date.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-                    Me.LVCol_Value.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-                    Me.LVCol_Percent.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
+                    Set_ColumnWidthFromHeader(Me.LVCol_Currency)
+                    Set_ColumnWidthFromHeader(Me.LVCol_Date)
+                    Set_ColumnWidthFromHeader(Me.LVCol_Value)
+                    Set_ColumnWidthFromHeader(Me.LVCol_Percent)
 
                     'Met toute la place à l'intitulé de la devise
                     Dim iSizeNotAutoscale As Integer = CInt(Me.LV_Currency.Width) - Me.LVCol_Currency.Width - Me.LVCol_Date.Width - Me.LVCol_Value.Width - Me.LVCol_Percent.Width - 1

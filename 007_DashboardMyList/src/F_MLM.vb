@@ -222,10 +222,10 @@ Partial Public Class F_MLM
                bGlobalInProgress = True
                LV_MyList.SuspendLayout()
                LV_MyList.BeginUpdate()
-               LVCol_Security.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-               LVCol_Date.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-               LVCol_Value.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
-               LVCol_Percent.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
+               Set_ColumnWidthFromHeader(LVCol_Security)
+               Set_ColumnWidthFromHeader(LVCol_Date)
+               Set_ColumnWidthFromHeader(LVCol_Value)
+               Set_ColumnWidthFromHeader(LVCol_Percent)
                ' This is the width left for the filler column. Example: 290 wide with columns of
                ' 100, 70, 60 and 45 gives 14.
                Dim iLVColWidthLast As Integer = LV_MyList.Width - LVCol_Security.Width - LVCol_Date.Width - LVCol_Value.Width - LVCol_Percent.Width - 1

@@ -13,6 +13,18 @@ Partial Public Module AccountBookVariable
     ''' <summary>The sort of the transactions (the order part of the SQL), read from the search settings.</summary>
     Public stSortData As String = String.Empty
 
+    ''' <summary>
+    ''' Tells the result of a bank-file import: iResult lines imported, 0 none to import, -1 none read, -2 an error
+    ''' (shown already).
+    ''' </summary>
+    Public Sub ImportTCMsg(ByVal iResult As Integer)
+        Select Case iResult
+            Case Is > 0 : GesFineBdd.BddMod.oMsg.ShowDialog(String.Format(GesFineBdd.BddMod.oRM.GetString("ImportTC_Done"), iResult), GesFineBdd.BddMod.oRM.GetString("ImportTC_Title"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Case 0 : GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ImportTC_Nothing"), GesFineBdd.BddMod.oRM.GetString("ImportTC_Title"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Case -1 : GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ImportTC_NoneRead"), GesFineBdd.BddMod.oRM.GetString("ImportTC_Title"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Select
+    End Sub
+
     ''' <summary>The value F_Input asks for.</summary>
     Public Enum InputType
         Compare
@@ -38,3 +50,34 @@ Public Module AccountBookSetting
     Public bDisplayWithoutTCOld As Boolean = False
 
 End Module
+
+''' <summary>The default column settings of the account book's grids (written by PluginClass.Init from the grids' columns).</summary>
+Partial Public Module ColumnDefault
+
+    Public TC As String = String.Empty
+    Public TCSynthesis As String = String.Empty
+
+End Module
+
+''' <summary>The kinds of the lines the bulk edit of the account book changes (F_ABM.16).</summary>
+Public Enum TransactionKind
+    NormalTransfer
+    UnilateralTransfer
+    Debit_Holder_Balance
+    Credit_Holder_Balance
+    Holder_Transfer
+    Encaissement_immediat
+    Decaissement_immediat
+    Encaissement_a_terme
+    Decaissement_a_terme
+    VALEUR_ASSOCIEE
+    Espece
+    Credit_Card
+    Cheque
+End Enum
+
+''' <summary>What the account panel allows (IPlugin.ApplyMultiModeTicking): ticking several accounts or not.</summary>
+Public Enum eTicking
+    CanTicking
+    BanTicking
+End Enum

@@ -33,7 +33,7 @@ Partial Public Class F_ABM
 
                     Dim oAH As AccountHolder = Nothing
                     Dim oIPluginLoad As IPlugin = Get_Plugin(("Account"), True)
-                    Dim oAH_S() As AccountHolder = CType(oIPluginLoad.ReturnCheckedItem(), AccountHolder())
+                    Dim oAH_S() As AccountHolder = CType(oIPluginLoad.ReturnCheckedItem(String.Empty), AccountHolder())
 
                     ' An account is taken only when exactly one is checked. Otherwise oAH stays
                     ' Nothing.
@@ -659,7 +659,7 @@ Partial Public Class F_ABM
 
                 Dim oAH As AccountHolder = Nothing
                 Dim oIPluginLoad As IPlugin = Get_Plugin(("Account"), True)
-                Dim oAH_S() As AccountHolder = CType(oIPluginLoad.ReturnCheckedItem(), AccountHolder())
+                Dim oAH_S() As AccountHolder = CType(oIPluginLoad.ReturnCheckedItem(String.Empty), AccountHolder())
 
                 ' oAH stays Nothing unless exactly one account is checked, and it is passed on as
                 ' it is.

@@ -19,7 +19,7 @@ Partial Class F_ABM
                     ' iRet is the target chosen in the plugin form, and 0 means nothing was
                     ' chosen. A positive iRet takes the per-row branch below; any other non-zero
                     ' value takes the single UPDATE branch.
-                    Dim iRet As Integer = CInt(CType(oPlugin, IPlugin).OpenForm2(BddMod.MarkerType.ManageSearch, Me.Handle, tv))
+                    Dim iRet As Integer = CInt(CType(oPlugin, IPlugin).OpenForm2(BddMod.MarkerType.ManageSearch, Me.Handle, New Object() {tv}))
                     If (iRet <> 0) Then
                         Application.DoEvents()
                         ' The default button is No (Button2), so pressing Enter does not confirm

@@ -11,8 +11,8 @@ Partial Public Class F_ABM
     Friend WithEvents __n0767800bb21320714c9e15b3 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents __n2b1e1ccfc342c3cb6f91a40b As System.Windows.Forms.ComboBox
     Friend WithEvents __n345e6115aee5ccf5a0b7215d As System.Windows.Forms.ComboBox
-    Friend WithEvents __n45cb1cbfc2de29d8acc5ab62 As System.Windows.Forms.CheckBox
-    Friend WithEvents __n5ff2871337320b2e61537439 As System.Windows.Forms.CheckBox
+    Friend WithEvents __n45cb1cbfc2de29d8acc5ab62 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents __n5ff2871337320b2e61537439 As System.Windows.Forms.DateTimePicker
     Friend WithEvents __n6ff6346f79ef6bd76653af69 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents __n76a8fe5b90f642b2105d9366 As System.Windows.Forms.ComboBox
     Friend WithEvents __n81a102bbc92c141a3e41b99a As System.Windows.Forms.DataGridView
@@ -26,7 +26,7 @@ Partial Public Class F_ABM
     Friend WithEvents AllRowsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents B_OpenMultiModeAccount As System.Windows.Forms.Button
     Friend WithEvents btn_RefreshWhere As System.Windows.Forms.CheckBox
-    Friend WithEvents ButtonParamAccountFilterRAZView As System.Windows.Forms.Button
+    Friend WithEvents ButtonParamAccountFilterRAZView As System.Windows.Forms.ToolStripButton
     Friend WithEvents C_CB_CheckCompare As System.Windows.Forms.ComboBox
     Friend WithEvents C_CB_FilterValidated As System.Windows.Forms.ComboBox
     Friend WithEvents C_CHK_AccountCPFilterBalance As System.Windows.Forms.CheckBox
@@ -311,8 +311,8 @@ Partial Public Class F_ABM
     Friend WithEvents TabPageList As System.Windows.Forms.TabPage
     Friend WithEvents tc_cb As System.Windows.Forms.ComboBox
     Friend WithEvents TextBox_Conclusion_MovementInDate As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox_Conclusion_SynthesisFile As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox_Conclusion_SynthesisWeb As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox_Conclusion_SynthesisFile As System.Windows.Forms.Label
+    Friend WithEvents TextBox_Conclusion_SynthesisWeb As System.Windows.Forms.Label
     Friend WithEvents TextBox_Filter_Remarks As System.Windows.Forms.TextBox
     Friend WithEvents ToolStripButtonInfo As System.Windows.Forms.ToolStripButton
     Friend WithEvents ts_All_QuantityOperation As System.Windows.Forms.ToolStripMenuItem
@@ -347,11 +347,24 @@ Partial Public Class F_ABM
     Friend WithEvents tssl_MessageInformationComparedAmountRealBefore As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents TSTXTB_TitleSearch As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents txbSearch As System.Windows.Forms.TextBox
-    Friend WithEvents txdAmount As System.Windows.Forms.DateTimePicker
-    Friend WithEvents txdAmountComma As System.Windows.Forms.DateTimePicker
+    Friend WithEvents txdAmount As System.Windows.Forms.NumericUpDown
+    Friend WithEvents txdAmountComma As System.Windows.Forms.NumericUpDown
     Friend WithEvents txdDateMax As System.Windows.Forms.DateTimePicker
     Friend WithEvents txdDateMin As System.Windows.Forms.DateTimePicker
     Friend WithEvents UcLabelInfo_IInfo_Account_Status As System.Windows.Forms.Label
     Friend WithEvents ValidateCompareMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+    Friend WithEvents ComboBoxDateReference As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboMaxDate As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboMinDate As System.Windows.Forms.ComboBox
+    Friend WithEvents DateTimePickerMinDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents LabelOperatorSelectionCriteria01 As System.Windows.Forms.Label
+    Friend WithEvents MonthCalendarMaxDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents NumericUpDownSelectionCriteria01 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ItemCheckBox_Profiles As System.Windows.Forms.ToolStripDropDownButton
+
+    Friend WithEvents C_CB_AccountFilterBalance As System.Windows.Forms.ComboBox
+    Friend WithEvents Filter_DateDay As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Filter_DateDay_End As System.Windows.Forms.DateTimePicker
 
 End Class

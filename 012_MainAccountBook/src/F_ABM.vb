@@ -196,7 +196,7 @@ Partial Public Class F_ABM
     Public LoadMainDelegate As New LoadMainDelegateHandler(AddressOf LoadMain)
     Public AccountBookSearchDelegate As New AccountBookSearchDelegateHandler(AddressOf AccountBookSearch)
     Public AccountBookSearchEraseDelegate As New AccountBookSearchEraseDelegateHandler(AddressOf AccountBookSearchErase)
-    Public EnableMultiAccountDelegate As New EnableMultiAccountDelegateHandler(AddressOf EnableMultiAccount)
+    Public EnableMultiAccountDelegate As New EnableMultiAccountDelegateHandler(AddressOf MultiAccountConfig)
 #End Region
 
 

@@ -967,7 +967,7 @@ SuiteControleDate:
                                         ' For a cheque, the next number is filled in for the next
                                         ' entry.
                                         If kindTC = TCType.Cheque Then
-                                            txtNoCheck.Text = GetLastNoCheck()
+                                            txtNoCheck.Text = GetNumeroCheque()
                                         End If
                                         If kindTC = TCType.EGV Then
                                             'Select the cheque number for the next transaction creation.

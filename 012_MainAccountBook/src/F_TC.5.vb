@@ -355,10 +355,10 @@ Partial Public Class F_TC
                             If bExchangeRateAfterChangingCurrency = True Then
                                 ' With several checkbooks and none chosen yet, no number is
                                 ' proposed. With one checkbook, or a chosen one, txt_Cheque takes
-                                ' acq().
+                                ' GetNumeroCheque().
                                 If Me.cbo_CheckBook.Items.Count > 1 AndAlso CType(cbo_CheckBook.SelectedValue, Integer) <= 0 Then
                                 Else
-                                    Me.txt_Cheque.Text = acq()
+                                    Me.txt_Cheque.Text = GetNumeroCheque()
                                 End If
                             End If
                             ' Focus goes to the first missing input: the checkbook, then the
@@ -539,7 +539,7 @@ Partial Public Class F_TC
                     If eFormType <> FormType.Modification Then
                         Me.txt_Cheque.Text = String.Empty
                     End If
-                    Me.txt_Cheque.Text = Me.acq()
+                    Me.txt_Cheque.Text = Me.GetNumeroCheque()
 
                     If Me.txt_Cheque.Text = String.Empty Then
                         Me.txt_Cheque.Select()

@@ -104,7 +104,7 @@ Partial Public Class F_TC
             Dim oForm As New F_TCV
             oForm.oHandleParent = Me.Handle
 
-            oForm.Open(tv_Category, px.iIdTransaction, qh.iIdAccount, px.iIdCategory, rb_Credit.Checked, tb_Date.Value, qc)
+            oForm.Open(tv_Category, px.iIdTransaction, qh.iIdAccount, px.iIdCategory, rb_Credit.Checked, px.dcAmount, qc)
 
             ' positionnement des variables sur l'etat en cours
             qw()

@@ -113,7 +113,7 @@ gt_ResetButtonDone:
             End If
             '______________
             Dim sFilterQuery As String = sInclusionPlus
-            sFilterQuery = sFilterQuery & BddMod.Get_Marker_StringWhere(oTreeviewMarker, BddMod.TransactionSourceKind.TSO, bOkMarker, StringLookup.ao(-1841035457))
+            sFilterQuery = sFilterQuery & BddMod.Get_Marker_StringWhere(oTreeviewMarker, BddMod.TCorTCPorTSO.TSO, bOkMarker, StringLookup.ao(-1841035457))
             sFilterQuery = sFilterQuery & BddMod.Get_ThirdParty_StringWhere(oTreeviewThirdParty, bOkThirdParty)
 
             ' Collects identifiers from the split-line rows that matched the amount or third-party

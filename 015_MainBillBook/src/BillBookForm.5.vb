@@ -60,7 +60,7 @@ Partial Public Class BillBookForm
 
                     Case GetDataGridViewImageColumn4().Index                    'category
                         Dim stColorCat As String = String.Empty
-                        Dim stImageIndex As String = Get_stMarkerFromTC(vrRowView.Item(FIELD_TC_ID), TransactionSourceKind.TC, stColorCat)
+                        Dim stImageIndex As String = Get_stMarkerFromTC(vrRowView.Item(FIELD_TC_ID), TCorTCPorTSO.TC, stColorCat)
                         If stImageIndex <> String.Empty Then
                             If stColorCat <> String.Empty Then
                                 e.Value = oIcon.ImageList_mrk.Images.Item(stColorCat)

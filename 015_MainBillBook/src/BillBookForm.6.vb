@@ -57,7 +57,7 @@ Partial Public Class BillBookForm
                             End If
                         Case GetDataGridViewImageColumn4.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
-                            e.ToolTipText = Get_stMarkerFromTC(CInt(drV.Item(sC_Account)), TransactionSourceKind.TC, Nothing)
+                            e.ToolTipText = Get_stMarkerFromTC(CInt(drV.Item(sC_Account)), TCorTCPorTSO.TC, Nothing)
                         Case GetDataGridViewImageColumn5.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             Dim rowMethpmt As DataRow = oDataSetMain.Tables(sT_AccountHolders).Rows.Find(CInt(drV.Item(sC_Account)))
@@ -173,7 +173,7 @@ Partial Public Class BillBookForm
                                     Dim iPlugin As PluginUIInterface.IPlugin = CType(resultCheck, PluginUIInterface.IPlugin)
                                     Dim treeCategories = CType(iPlugin.ReturnControlOfItems(), TreeView)
                                     e.ToolTipText = Get_stCatRepartToolTipFromTC(treeCategories, CInt(drV.Item(sC_Account)), bIsDepense,
-                                                                                 TransactionSourceKind.TC, A_NbDecimalMax, A_NbDecimalDisplay)
+                                                                                 TCorTCPorTSO.TC, A_NbDecimalMax, A_NbDecimalDisplay)
                                 End If
                             End If
                         Case GetDataGridViewTextBoxColumn10.Index

@@ -179,7 +179,7 @@ Partial Public Class BillBookForm
                             ' lk_target 34 gives "12-34" for DeleteTransactionMaturity.
                             stClauseSupp = "-" & CStr(CInt(drBBM.Item("lk_target")))
 
-                            Dim oA As AccountHolder = Get_AccountFromIdTransaction(CInt(drBBM("lk_target")), TransactionSourceKind.TCP, False)
+                            Dim oA As AccountHolder = Get_AccountFromIdTransaction(CInt(drBBM("lk_target")), TCorTCPorTSO.TCP, False)
 
                             ' When no account is found for the target, its name is blanked so the
                             ' message shows no name.

@@ -17,19 +17,19 @@ Partial Public Class BillBookForm
         ' Resets the search criteria, the filter plugins and optionally the grid. With
         ' bEraseBeforeNavigation True, only the criteria controls are reset: no plugin is
         ' reset and nothing is reloaded. With it False, the criteria are kept whenever the
-        ' stored boolean read with form.bbm as both key and section is True.
+        ' stored boolean read with BillBookFormKey.bbm as both key and section is True.
         Try
 
             'si on doit effacer et qu'une nav ne sera pas faites a la suite
-            If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, form.bbm, form.bbm) = False OrElse bEraseBeforeNavigation = True Then
+            If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, BillBookFormKey.bbm, BillBookFormKey.bbm) = False OrElse bEraseBeforeNavigation = True Then
 
                 ' Zero is used both as the first list index and as the numeric reset value for
                 ' every control below.
                 Dim fp As Integer = 0
 
                 'réinitilaliser les valeurs
-                BddMod.SetXml_KeyValue("Account", 0, form.bbm)
-                BddMod.SetXml_KeyValue("Book", fp, form.bbm)
+                BddMod.SetXml_KeyValue("Account", 0, BillBookFormKey.bbm)
+                BddMod.SetXml_KeyValue("Book", fp, BillBookFormKey.bbm)
 
                 'ne pas relancer de recherche
                 BillBookVariable.bGlobalInProgress = True
@@ -72,7 +72,7 @@ Partial Public Class BillBookForm
             If bEraseBeforeNavigation = False Then
 
                 'Group = plugin1
-                Dim iOrganizer As Object = BddMod.Get_Plugin(form.iOrganizer, False)
+                Dim iOrganizer As Object = BddMod.Get_Plugin(BillBookFormKey.iOrganizer, False)
                 ' Each filter plugin is optional here. When Get_Plugin returns Nothing, that
                 ' plugin is simply not reset.
                 If iOrganizer Is Nothing = False Then
@@ -80,13 +80,13 @@ Partial Public Class BillBookForm
                 End If
 
                 'Filtre = plugin2
-                Dim iFilter As Object = BddMod.Get_Plugin(form.iFilter, False)
+                Dim iFilter As Object = BddMod.Get_Plugin(BillBookFormKey.iFilter, False)
                 If iFilter Is Nothing = False Then
                     DirectCast(iFilter, PluginUIInterface.IPlugin).ResetData()
                 End If
 
                 'Filtre_2 = plugin3
-                Dim iFilter_2 As Object = BddMod.Get_Plugin(form.iFilter_2, False)
+                Dim iFilter_2 As Object = BddMod.Get_Plugin(BillBookFormKey.iFilter_2, False)
                 If iFilter_2 Is Nothing = False Then
                     DirectCast(iFilter_2, PluginUIInterface.IPlugin).ResetData()
                 End If
@@ -112,13 +112,13 @@ Partial Public Class BillBookForm
                 End If
                 RefreshTransactionGrid(oCurrentAccount)
                 ' Called only after the grid has been refreshed with the reset criteria.
-                BddMod.Update_PluginDone(form.bbm)
+                BddMod.Update_PluginDone(BillBookFormKey.bbm)
             End If
         Catch ex As Exception
             ' Cleared here too, so an exception part way through the reset doesn't leave those
             ' handlers disabled.
             BillBookVariable.bGlobalInProgress = False
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -174,19 +174,19 @@ Partial Public Class BillBookForm
             ' The "TCP" setting holds the main grid's column layout as one string. It is read,
             ' changed for this column and written back. The guard skips the layout changes
             ' made by code while bGlobalInProgress is set.
-            Dim sList As String = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "TCP", form.bbm)
+            Dim sList As String = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "TCP", BillBookFormKey.bbm)
             BddMod.DGV_Set_DisplayColumnWidth(sList, e.Column.Index, e.Column.Width)
-            BddMod.SetXml_KeyValue("TCP", sList, form.bbm)
+            BddMod.SetXml_KeyValue("TCP", sList, BillBookFormKey.bbm)
         End If
     End Sub
 
     Private Sub OnMainGridColumnDisplayIndexChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs)
         If BillBookVariable.bGlobalInProgress = False Then
-            Dim sList As String = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "TCP", form.bbm)
+            Dim sList As String = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "TCP", BillBookFormKey.bbm)
             ' Passes the whole column collection rather than e.Column, so the stored order is
             ' rebuilt from every column's display index.
             BddMod.DGV_Set_DisplayColumnIndex(Me.DataGridView2.Columns, sList)
-            BddMod.SetXml_KeyValue("TCP", sList, form.bbm)
+            BddMod.SetXml_KeyValue("TCP", sList, BillBookFormKey.bbm)
         End If
     End Sub
 #End Region
@@ -204,11 +204,11 @@ Partial Public Class BillBookForm
 
     Private Sub OnSecondGridColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs)
         If BillBookVariable.bGlobalInProgress = False Then
-            ' The second grid's widths are kept under form.bbm_synthesis, apart from the "TCP"
+            ' The second grid's widths are kept under BillBookFormKey.bbm_synthesis, apart from the "TCP"
             ' layout of the main grid.
-            Dim sList As String = BddMod.GetXml_KeyString(BddMod.XmlDocReference, form.bbm_synthesis, form.bbm)
+            Dim sList As String = BddMod.GetXml_KeyString(BddMod.XmlDocReference, BillBookFormKey.bbm_synthesis, BillBookFormKey.bbm)
             BddMod.DGV_Set_DisplayColumnWidth(sList, e.Column.Index, e.Column.Width)
-            BddMod.SetXml_KeyValue(form.bbm_synthesis, sList, form.bbm)
+            BddMod.SetXml_KeyValue(BillBookFormKey.bbm_synthesis, sList, BillBookFormKey.bbm)
         End If
     End Sub
 
@@ -281,7 +281,7 @@ Partial Public Class BillBookForm
                 CheckBox1.Checked = True
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -298,7 +298,7 @@ Partial Public Class BillBookForm
                 ToolStripButton6.CheckState = CheckState.Unchecked
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -313,7 +313,7 @@ Partial Public Class BillBookForm
                 ToolStripButton4.CheckState = CheckState.Checked
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -377,7 +377,7 @@ Partial Public Class BillBookForm
             End If
         Catch ex As Exception
             BillBookVariable.bDeSelectOnLostFocusMain = True
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -387,7 +387,7 @@ Partial Public Class BillBookForm
 
     ''' <summary>
     ''' Sends the layouts of both grids to the grouping board: key 0 is the main grid under
-    ''' "TCP", key 1 is the synthesis grid under form.bbm_synthesis.
+    ''' "TCP", key 1 is the synthesis grid under BillBookFormKey.bbm_synthesis.
     ''' </summary>
     Private Sub OnColumnLayoutPluginRequested(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
@@ -396,13 +396,13 @@ Partial Public Class BillBookForm
             Dim lc As BddMod.ListColumns = Nothing
 
             'populate informations from this list
-            lc.stPluginName = form.bbm
+            lc.stPluginName = BillBookFormKey.bbm
             lc.stBoardName = oRM.GetString("mnuDGVB_Grouping")
             lc.oColumns = New DataGridViewColumnCollection() {Me.DataGridView2.Columns}
             lc.stKeyRegistry = "TCP"
 
             'list column to grouping
-            lc.stColumnSetting = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "TCP", form.bbm)
+            lc.stColumnSetting = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "TCP", BillBookFormKey.bbm)
             ' The main grid passes the index of its id column, and the synthesis grid passes
             ' -1.
             lc.iColumnBeginIndexAlwaysInvisible = DataGridViewTextBoxColumn15.Index
@@ -414,19 +414,19 @@ Partial Public Class BillBookForm
             lc.stBoardName = oRM.GetString("mnuSEP_Synthesis")
             ' Entry 1 reuses lc, so the stPluginName set for entry 0 also applies to entry 1.
             lc.oColumns = New DataGridViewColumnCollection() {Me.DataGridView1.Columns}
-            lc.stKeyRegistry = form.bbm_synthesis
+            lc.stKeyRegistry = BillBookFormKey.bbm_synthesis
 
             'list column to grouping
-            lc.stColumnSetting = BddMod.GetXml_KeyString(BddMod.XmlDocReference, form.bbm_synthesis, form.bbm)
+            lc.stColumnSetting = BddMod.GetXml_KeyString(BddMod.XmlDocReference, BillBookFormKey.bbm_synthesis, BillBookFormKey.bbm)
             lc.iColumnBeginIndexAlwaysInvisible = -1
 
             'load information
             sl.Add(1, lc)
 
-            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, form.incident), form.ices, form.ices_DGV_Grouping_NoPlugin.ToString, New Object() {Me.Handle, sl, 0})
+            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_DGV_Grouping_NoPlugin.ToString, New Object() {Me.Handle, sl, 0})
 
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 #End Region
@@ -439,12 +439,12 @@ Partial Public Class BillBookForm
     Private Sub OnApplyDefaultColumnsClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             'insert in setting default column
-            BddMod.SetXml_KeyValue("TCP", ColumnDefault.TCP, form.bbm)
+            BddMod.SetXml_KeyValue("TCP", ColumnDefault.TCP, BillBookFormKey.bbm)
             'show it in interface
             BddMod.DGV_Apply_DisplayColumn(Me.DataGridView2.Columns, ColumnDefault.TCP, BillBookVariable.bGlobalInProgress)
 
             'insert in setting default column
-            BddMod.SetXml_KeyValue(form.bbm_synthesis, ColumnDefault.TCPSynthesis, form.bbm)
+            BddMod.SetXml_KeyValue(BillBookFormKey.bbm_synthesis, ColumnDefault.TCPSynthesis, BillBookFormKey.bbm)
             'show it in interface
             BddMod.DGV_Apply_DisplayColumn(Me.DataGridView1.Columns, CType(ColumnDefault.TCPSynthesis, String), BillBookVariable.bGlobalInProgress)
 
@@ -464,7 +464,7 @@ Partial Public Class BillBookForm
             End If
             RefreshTransactionGrid(oCurrentAccount)
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -480,22 +480,22 @@ Partial Public Class BillBookForm
                 Me.PrintNameTextBox.Text = BddMod.stNameOfSelectedBookmark
             End If
 
-            Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, form.incident), form.ices, form.ices_getCurrentAccountTransaction, Nothing)).ToString
+            Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_getCurrentAccountTransaction, Nothing)).ToString
             BddMod.PrintingProfiles_LoadItem(Me.ToolStripDropDownButton2, stAccount)
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub
 
     Private Sub OnPrintSettingsClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, form.incident), form.ices, form.ices_getCurrentAccountTransaction, Nothing)).ToString
+            Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_getCurrentAccountTransaction, Nothing)).ToString
             Dim sName As String = BddMod.Get_PluginNameDisplay(stAccount)
-            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, form.incident), form.ices, form.ices_ViewInAPrintGrid, New Object() {Me.Handle, stAccount, sName, Me.DataGridView2.Columns, BddMod.PrintingProfiles_GetItemChecked(Me.ToolStripDropDownButton2)})
+            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_ViewInAPrintGrid, New Object() {Me.Handle, stAccount, sName, Me.DataGridView2.Columns, BddMod.PrintingProfiles_GetItemChecked(Me.ToolStripDropDownButton2)})
 
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub
@@ -504,14 +504,14 @@ Partial Public Class BillBookForm
         Try
             BddMod.oPrintGrid.PageSetup()
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
     Private Sub OnPrintPreviewClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             'get account name
-            Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, form.incident), form.ices, form.ices_getCurrentAccountTransaction, Nothing)).ToString
+            Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_getCurrentAccountTransaction, Nothing)).ToString
 
             'get plugin name and get name to call up printing
             Dim sName As String = BddMod.Get_PluginNameDisplay(stAccount)
@@ -527,9 +527,9 @@ Partial Public Class BillBookForm
                     ' The account name is added in front only when the untrimmed text doesn't
                     ' already start with it, so repeated prints don't double the prefix. For
                     ' example, with account "Main" and text "May", sName becomes "Main" +
-                    ' SpaceEx(2) + form.plDocumentSource + SpaceEx(2) + "May".
+                    ' SpaceEx(2) + BillBookFormKey.plDocumentSource + SpaceEx(2) + "May".
                     If Me.PrintNameTextBox.Text.StartsWith(lAccount(0).stNameDecrypted) = False Then
-                        sName = lAccount(0).stNameDecrypted + BddMod.SpaceEx(2) + form.plDocumentSource + BddMod.SpaceEx(2) + sName
+                        sName = lAccount(0).stNameDecrypted + BddMod.SpaceEx(2) + BillBookFormKey.plDocumentSource + BddMod.SpaceEx(2) + sName
                     End If
                 End If
             End If
@@ -541,14 +541,14 @@ Partial Public Class BillBookForm
             BddMod.oPrintGrid.PrintPreview(sName, New DataGridView() {Me.DataGridView2}, BddMod.DGVType.bb, BddMod.PrintingProfiles_GetItemChecked(Me.ToolStripDropDownButton2), Nothing, oFromBodySynthesis)
             oFromBodySynthesis = Nothing
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
     Private Sub OnPrintClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             'récup le nom du compte pour l'impression
-            Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, form.incident), form.ices, form.ices_getCurrentAccountTransaction, Nothing)).ToString
+            Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_getCurrentAccountTransaction, Nothing)).ToString
 
             'get plugin name and get name to call up printing
             Dim sName As String = BddMod.Get_PluginNameDisplay(stAccount)
@@ -563,7 +563,7 @@ Partial Public Class BillBookForm
                     ' Keep this in step with OnPrintPreviewClicked: the two differ only in
                     ' calling PrintRun instead of PrintPreview.
                     If Me.PrintNameTextBox.Text.StartsWith(lAccount(0).stNameDecrypted) = False Then
-                        sName = lAccount(0).stNameDecrypted + BddMod.SpaceEx(2) + form.plDocumentSource + BddMod.SpaceEx(2) + sName
+                        sName = lAccount(0).stNameDecrypted + BddMod.SpaceEx(2) + BillBookFormKey.plDocumentSource + BddMod.SpaceEx(2) + sName
                     End If
                 End If
             End If
@@ -573,7 +573,7 @@ Partial Public Class BillBookForm
             BddMod.oPrintGrid.PrintRun(sName, New DataGridView() {Me.DataGridView2}, BddMod.DGVType.bb, BddMod.PrintingProfiles_GetItemChecked(Me.ToolStripDropDownButton2), Nothing, oFromBodySynthesis)
             oFromBodySynthesis = Nothing
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 #End Region
@@ -590,7 +590,7 @@ Partial Public Class BillBookForm
             If BillBookVariable.bGlobalInProgress = False Then
                 ' The account selection is saved before the date limits and the grid are
                 ' refreshed.
-                BddMod.SetXml_KeyValue("Account", CInt(ComboBox2.SelectedValue), form.bbm)
+                BddMod.SetXml_KeyValue("Account", CInt(ComboBox2.SelectedValue), BillBookFormKey.bbm)
 
                 'set min of date time picker if it's book of bank
                 BddMod.Get_DateMinDTP(BufferedDateTimePicker2, CType(ComboBox2.SelectedValue, BddMod.CalendarDateMinFromDateMax), BufferedDateTimePicker1, BillBookVariable.bGlobalInProgress, False)
@@ -612,7 +612,7 @@ Partial Public Class BillBookForm
             End If
 
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, form.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub

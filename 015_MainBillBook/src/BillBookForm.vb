@@ -35,9 +35,9 @@ Partial Public Class BillBookForm
     Private _currentFilter As String = String.Empty
 
     'Traduction des composants
-    Public Translate_F_BBMDelegate As New Translate_F_BBMDelegateHandler(AddressOf InvokeTranslateForm)
+    Public Translate_F_BBMDelegate As New Translate_F_BBMDelegateHandler(AddressOf Translate_F_BBM)
     'Mise en forme des composants
-    Public Presentation_F_BBMDelegate As New Presentation_F_BBMDelegateHandler(AddressOf InvokePresentationForm)
+    Public Presentation_F_BBMDelegate As New Presentation_F_BBMDelegateHandler(AddressOf Presentation_F_BBM)
     'Chargement des paramètres
     Public LoadParameterDelegate As New LoadParameterDelegateHandler(AddressOf LoadDecimalSettings)
     'Chargement des informations
@@ -46,7 +46,7 @@ Partial Public Class BillBookForm
     ''' This delegate and LoadMainDelegate both call RefreshTransactions, so a host-driven search
     ''' and a full load run the same refresh. A change to that method affects both paths.
     ''' </summary>
-    Public BillBookSearchDelegate As New BillBookSearchDelegateHandler(AddressOf RefreshTransactions)
+    Public BillBookSearchDelegate As New BillBookSearchDelegateHandler(Sub(bReLoadData As Boolean) RefreshTransactions(GesFineBdd.BddMod.RefreshType.All))
     ''' <summary>
     ''' The delegate fields are created per instance, so each form's delegates target that form's
     ''' own methods and its own controls.

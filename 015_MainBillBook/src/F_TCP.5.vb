@@ -323,7 +323,7 @@ Partial Public Class F_TCP
                                         ' as a third party in the counterpart account, with the
                                         ' opposite credit flag. That id is written to the linked
                                         ' row later.
-                                        Dim oCBToCreditAdd As AccountHolder = Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TransactionSourceKind.TCP, True)
+                                        Dim oCBToCreditAdd As AccountHolder = Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TCorTCPorTSO.TCP, True)
                                         CtrlAdd_ThirdParty(oCBToCreditAdd.iIdAccount, _accountHolder.stNameDecrypted, Not chkCredit.Checked,
                                                            iIdThirdPartySaveRecipro)
                                     End If
@@ -627,7 +627,7 @@ Partial Public Class F_TCP
                                                             _categories(j) = oCategoryRepart
 
                                                         Next
-                                                        strSQLTP = Get_SQLUpdateCategoryRepart(_categories, TransactionSourceKind.TCP)
+                                                        strSQLTP = Get_SQLUpdateCategoryRepart(_categories, TCorTCPorTSO.TCP)
 
                                                         If Not ExecuteSQLNonQuery(strSQLTP, oConnection, True, False, True, Nothing, strNewErr) Then
                                                             oMsg.ShowDialog(oRM.GetString("msgErrRequest") _
@@ -721,7 +721,7 @@ Partial Public Class F_TCP
                                                             End With
                                                             _categoryItems(j) = oMarkerUpdData
                                                         Next
-                                                        strSQLTP = Get_SQLUpdateMarker(_categoryItems, TransactionSourceKind.TCP)
+                                                        strSQLTP = Get_SQLUpdateMarker(_categoryItems, TCorTCPorTSO.TCP)
                                                         If Not ExecuteSQLNonQuery(strSQLTP, oConnection, True, False, True, Nothing, strNewErr) Then
                                                             oMsg.ShowDialog(oRM.GetString("msgErrRequest") _
                                                                             & System.Environment.NewLine & System.Environment.NewLine & strNewErr, _
@@ -935,7 +935,7 @@ Partial Public Class F_TCP
                                             strSQLTP = strSQLTP & System.Environment.NewLine & strSQLDeleteCategoryRepart & CStr(_periodicTransaction.iIdTransaction) & strSQLSeparator
 
                                         ElseIf _categories.Count > 0 Then
-                                            strSQLTP += System.Environment.NewLine & Get_SQLUpdateCategoryRepart(_categories, TransactionSourceKind.TCP)
+                                            strSQLTP += System.Environment.NewLine & Get_SQLUpdateCategoryRepart(_categories, TCorTCPorTSO.TCP)
                                         End If
 
                                         ' Events are attached to this row's own id and the holder
@@ -955,7 +955,7 @@ Partial Public Class F_TCP
 
                                         'Ajout des marqueurs
                                         If _categoryItems.Count > 0 Then
-                                            strSQLTP += System.Environment.NewLine & Get_SQLUpdateMarker(_categoryItems, TransactionSourceKind.TCP)
+                                            strSQLTP += System.Environment.NewLine & Get_SQLUpdateMarker(_categoryItems, TCorTCPorTSO.TCP)
 
                                         End If
 

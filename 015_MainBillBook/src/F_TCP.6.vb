@@ -116,7 +116,7 @@ Partial Public Class F_TCP
                 ' With no account selected, a transaction being modified still keeps the account
                 ' of its linked transaction. Otherwise there is none.
                 If eFormType = FormType.Modify AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
-                    _associatedAccount = BddMod.Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TransactionSourceKind.TCP, False)
+                    _associatedAccount = BddMod.Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TCorTCPorTSO.TCP, False)
                 Else
                     _associatedAccount = Nothing
                 End If
@@ -154,7 +154,7 @@ Partial Public Class F_TCP
             BillBookVariable.bGlobalInProgress = False
             CheckBox2.Visible = False
             If eFormType = FormType.Modify AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
-                _associatedAccount = BddMod.Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TransactionSourceKind.TCP, False)
+                _associatedAccount = BddMod.Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TCorTCPorTSO.TCP, False)
             Else
                 _associatedAccount = Nothing
             End If

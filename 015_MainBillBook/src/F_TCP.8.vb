@@ -297,7 +297,7 @@ Partial Public Class F_TCP
     ''=================================================================================
     Private Sub OnAddEventClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            _editedEvent.oFormParent = GesFineBdd.BddMod.TransactionSourceKind.TSO
+            _editedEvent.oFormParent = GesFineBdd.BddMod.TCorTCPorTSO.TSO
 
             _editedEvent.bNeedUpdateData = True
             ' The plugin form's return value replaces _editedEvent. bNeedUpdateData, set True

@@ -1105,7 +1105,7 @@ FinalStep:
             End If
 
             'Getting data
-            Dim oSubCategory As SubCategory = Get_SubCategoryData(Me.TV_Category, iIdCategory)
+            Dim oSubCategory As Category = Get_SubCategoryData(Me.TV_Category, iIdCategory)
             ' The parent category id of the subcategory, used as the key of the level-one node.
             Dim oCategory As Integer = oSubCategory.iCategory
 
@@ -1458,7 +1458,7 @@ FinalStep:
             ' is.
             If Me.TV_Category.Nodes(0).Name = Boolean.FalseString Then
                 If siCategorySource > 0 Then
-                    Dim oCatSource As SubCategory
+                    Dim oCatSource As Category
                     oCatSource = Get_SubCategoryData(Me.TV_Category, siCategorySource)
                     ' A returned iSubCategory of 0 means the stored id was not found in the tree.
                     ' The text and id are cleared, which blocks OK until a new category is chosen.
@@ -1470,7 +1470,7 @@ FinalStep:
 
             Else
                 If siCategoryTarget > 0 Then
-                    Dim oCatTarget As SubCategory = Get_SubCategoryData(Me.TV_Category, siCategoryTarget)
+                    Dim oCatTarget As Category = Get_SubCategoryData(Me.TV_Category, siCategoryTarget)
                     If oCatTarget.iSubCategory = 0 Then
                         Me.TB_SelectedCategoryTarget.Text = String.Empty
                         siCategoryTarget = 0

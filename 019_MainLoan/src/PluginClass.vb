@@ -39,20 +39,20 @@ Public Class PluginClass
 
         ' The default layout is captured before any saved choice is applied, so it can serve as
         ' the fallback below.
-        ColumnDefault.Loan = BddMod.DGV_Reset_DisplayColumn(_LoanMainForm.GetLoanDataGridView().Columns, -1)
+        ColumnDefault.Loan = BddMod.DGV_Reset_DisplayColumn(_LoanMainForm.DGV_Loan.Columns, -1)
         ' A saved column list that fails the check against the current column count is overwritten
         ' with the default.
-        If BddMod.DGV_Ctrl_DisplayColumn(_LoanMainForm.GetLoanDataGridView().Columns.Count, BddMod.GetXml_KeyString(BddMod.XmlDocReference, SharedConstants.stKey_SelectedColumn, SharedConstants.P_SecurityPI)) = False Then
+        If BddMod.DGV_Ctrl_DisplayColumn(_LoanMainForm.DGV_Loan.Columns.Count, BddMod.GetXml_KeyString(BddMod.XmlDocReference, SharedConstants.stKey_SelectedColumn, SharedConstants.P_SecurityPI)) = False Then
             BddMod.SetXml_KeyValue(SharedConstants.stKey_SelectedColumn, ColumnDefault.Loan, SharedConstants.P_SecurityPI)
         End If
         ' The key is re-read here, so a default written just above is the value applied.
-        BddMod.DGV_Apply_DisplayColumn(_LoanMainForm.GetLoanDataGridView().Columns, BddMod.GetXml_KeyString(BddMod.XmlDocReference, SharedConstants.stKey_SelectedColumn, SharedConstants.P_SecurityPI), bGlobalInProgress)
+        BddMod.DGV_Apply_DisplayColumn(_LoanMainForm.DGV_Loan.Columns, BddMod.GetXml_KeyString(BddMod.XmlDocReference, SharedConstants.stKey_SelectedColumn, SharedConstants.P_SecurityPI), bGlobalInProgress)
         _LoanMainForm.Handler_F_LnM()
 
         _LoanMainForm.Translate_F_LnM(_LoanMainForm)
         _LoanMainForm.Presentation_F_LnM(_LoanMainForm)
 
-        _LoanMainForm.GetHelpProvider().HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, SharedConstants.stKey_LanguageHelp, String.Empty)
+        _LoanMainForm.HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, SharedConstants.stKey_LanguageHelp, String.Empty)
 
         ' A non-top-level child form stays hidden until it is shown.
         _LoanMainForm.Show()

@@ -5,53 +5,53 @@ Imports GesFineClass
 Partial Public Class F_SM
     Inherits System.Windows.Forms.Form
 
-    Private ToolTip_S_Multiaxis As System.Windows.Forms.ToolTip
+    Private ToolTip_S_Multiaxis As New System.Windows.Forms.ToolTip
 
     Public Sub Handler_F_SM()
         Try
             ' Handlers are wired only while the form is not yet created, so calls made after
             ' creation add nothing. Two calls before creation would attach every handler twice.
             If Not Created Then
-                AddHandler Label_ReturnMain.Click, AddressOf TV_S_ReturnValueSelected
-                AddHandler L_Check.Click, AddressOf TV_S_CheckSelected
-                AddHandler SplitC_SM.Panel1.Click, AddressOf TV_S_PanelTVClick
-                AddHandler TV_S.AfterCheck, AddressOf TV_S_AfterCheck
+                AddHandler L_S.Click, AddressOf Button_UnSelectSecurity_Click
+                AddHandler L_Check.Click, AddressOf Button_SizeUp_Click
+                AddHandler Split_S.Panel1.Click, AddressOf Button_SizeDown_Click
+                AddHandler TV_S.AfterCheck, AddressOf TVSecurity_AfterCheck
                 AddHandler TV_S.AfterSelect, AddressOf TV_S_AfterSelect
                 AddHandler TV_S.NodeMouseDoubleClick, AddressOf TV_S_NodeMouseDoubleClick
-                AddHandler TV_S.NodeMouseClick, AddressOf TV_S_NodeMouseClick
-                AddHandler TV_S.MouseMove, AddressOf TV_S_MouseMove
+                AddHandler TV_S.NodeMouseClick, AddressOf TVSecurity_MouseClick
+                AddHandler TV_S.MouseMove, AddressOf TVSecurity_MouseMove
                 AddHandler TSTB_S_Search.KeyPress, AddressOf TSTB_S_Search_KeyPress
-                AddHandler Btn_S_Erase.Click, AddressOf Btn_S_bErase_Click
-                AddHandler Btn_S_Refresh.Click, AddressOf Btn_S_bRefresh_Click
+                AddHandler Btn_S_Erase.Click, AddressOf mnContext_TvNew_Click
+                AddHandler Btn_S_Refresh.Click, AddressOf VSToolStripdt_bt_Refresh_Click
                 AddHandler Btn_S_Add.Click, AddressOf Btn_S_Add_Click
                 AddHandler Btn_S_SubAdd.Click, AddressOf Btn_S_SubAdd_Click
                 AddHandler Btn_S_Modify.Click, AddressOf Btn_S_Modify_Click
                 AddHandler Btn_S_ModifyBoard.Click, AddressOf Btn_S_ModifyBoard_Click
-                AddHandler Btn_S_AllCheck.Click, AddressOf Btn_S_AllCheck_Click
-                AddHandler Btn_S_NoCheck.Click, AddressOf Btn_S_NoCheck_Click
-                AddHandler Btn_S_Collapse.Click, AddressOf Btn_S_Collapse_Click
-                AddHandler Btn_S_Expand.Click, AddressOf Btn_S_Expand_Click
+                AddHandler Btn_S_AllCheck.Click, AddressOf mnContext_TvSelect_Click
+                AddHandler Btn_S_NoCheck.Click, AddressOf mnContext_TvUnSelect_Click
+                AddHandler Btn_S_Collapse.Click, AddressOf mnContext_TvUndo_Click
+                AddHandler Btn_S_Expand.Click, AddressOf mnContext_TvRedo_Click
                 AddHandler Tool_S_Search.Resize, AddressOf Tool_S_Search_Resize
                 AddHandler PB_S_Multiaxis.MouseHover, AddressOf PB_S_Multiaxis_MouseHover
                 AddHandler TSMI_S_Modify.Click, AddressOf TSMI_S_Modify_Click
                 AddHandler TSMI_S_ModifyBoard.Click, AddressOf Btn_S_Modify_Board_Click
-                AddHandler TSMI_S_AllCheck.Click, AddressOf MainBtn_SelectAll
-                AddHandler TSMI_S_NoCheck.Click, AddressOf MainBtn_UnSelectAll
-                AddHandler TSMI_S_Collapse.Click, AddressOf TV_S_Collapse_Click
-                AddHandler TSMI_S_Expand.Click, AddressOf TV_S_Expand_Click
+                AddHandler TSMI_S_AllCheck.Click, AddressOf mnContext_TvSelect_Click
+                AddHandler TSMI_S_NoCheck.Click, AddressOf mnContext_TvUnSelect_Click
+                AddHandler TSMI_S_Collapse.Click, AddressOf mnContext_TvUndo_Click
+                AddHandler TSMI_S_Expand.Click, AddressOf mnContext_TvRedo_Click
                 AddHandler TSMI_S_Add.Click, AddressOf TV_S_AddNode_Click
                 AddHandler TSMI_S_SubAdd.Click, AddressOf TV_S_AddSubNode_Click
                 AddHandler TSMI_S_Copy.Click, AddressOf TV_S_btnCopy_Click
-                AddHandler TSMI_S_Associate.Click, AddressOf TV_S_AddBoardFromTV_Click
+                AddHandler TSMI_S_Associate.Click, AddressOf VSToolStripdt_bt_IdList_Click
                 AddHandler TSMI_S_Delete.Click, AddressOf TV_S_DeleteNode_Click
-                AddHandler TSMI_S_DeleteWithoutList.Click, AddressOf TV_S_DeleteFromBoard_Click
-                AddHandler Menu_Tree_S.Opening, AddressOf Menu_Tree_S_Opening
-                AddHandler Menu_Tree_S.Closed, AddressOf Menu_Tree_S_Closed
+                AddHandler TSMI_S_DeleteWithoutList.Click, AddressOf mnContext_TvRemove_Click
+                AddHandler ContextMenu_S.Opening, AddressOf TVSecurityAfterSelect
+                AddHandler ContextMenu_S.Closed, AddressOf SecurityContext_Opening
             End If
         Catch oEx As Exception
             ' Handlers attached before the failure stay attached. The error is shown with its
             ' stack trace under the plugin title instead of being rethrown.
-            oMsg.ShowDialog(oEx.Message & Environment.NewLine & oEx.StackTrace, AT_PLUGIN, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(oEx.Message & Environment.NewLine & oEx.StackTrace, stSelectSecurity, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -59,7 +59,7 @@ Partial Public Class F_SM
         Try
             ' The tooltip joins two resource strings, the hint text followed by its newline hint.
             oF_SM.TSTB_S_Search.ToolTipText = oRM.GetString("AdvancedTextToolTip") & oRM.GetString("NewLineHint")
-            oF_SM.Label_ReturnMain.Text = oRM.GetString("str_Security")
+            oF_SM.L_S.Text = oRM.GetString("str_Security")
             oF_SM.Btn_S_Refresh.Text = oRM.GetString("TV_Command_Refresh")
             oF_SM.Btn_S_Erase.Text = oRM.GetString("TV_Command_Erase")
             oF_SM.Btn_S_Add.Text = oRM.GetString("TV_Command_Add")
@@ -87,7 +87,7 @@ Partial Public Class F_SM
 
             ' The plugin tables are refreshed only once the window handle exists. Before that,
             ' only the texts change.
-            If oF_SM.IsHandleCreated Then Call Update_PluginTables(AT_PLUGIN, False, MultiOrSingleMode.Multi)
+            If oF_SM.IsHandleCreated Then Call Update_PluginTables(stSelectSecurity, False, MultiOrSingleMode.Multi)
 
             Return True
         Catch oEx As Exception
@@ -142,9 +142,9 @@ Partial Public Class F_SM
 
             ' The split container gets the security background, while the tree keeps the general
             ' background set below.
-            Call Color_PluginSelect(oF_SM.SplitC_SM, [GesFineColor].ColorBackSecurity)
+            Call Color_PluginSelect(oF_SM.Split_S, [GesFineColor].ColorBackSecurity)
             oF_SM.TV_S.BackColor = [GesFineColor].ColorBack
-            oF_SM.Label_ReturnMain.ForeColor = [GesFineColor].ColorTextTitle
+            oF_SM.L_S.ForeColor = [GesFineColor].ColorTextTitle
             oF_SM.TV_S.ForeColor = [GesFineColor].ColorText
             oF_SM.L_Check.ForeColor = [GesFineColor].ColorTextTitleSelect
 

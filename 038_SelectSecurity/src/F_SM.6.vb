@@ -60,9 +60,9 @@ Partial Public Class F_SM
                             ' the list are kept.
                             htIdSecurityChecked = stSecurityList.htIdSecurityCheckedMultiMode
                         End If
-                        ' Check states are read from Me.TVSecurity, whatever oTVRef is. A list
+                        ' Check states are read from Me.TV_S, whatever oTVRef is. A list
                         ' missing from it throws, and the Catch shows it.
-                        For Each oTreeNode As TreeNode In Me.TVSecurity.Nodes.Item(strSecurityList.iIdList.ToString).Nodes
+                        For Each oTreeNode As TreeNode In Me.TV_S.Nodes.Item(strSecurityList.iIdList.ToString).Nodes
                             'L'element est déjà present ?, On le modifie
                             If htIdSecurityChecked.ContainsKey(CInt(oTreeNode.Name)) Then
                                 ' Remove then Add overwrites the stored state with the current
@@ -81,7 +81,7 @@ Partial Public Class F_SM
                 oTVRef.Nodes.Item(oTreeNodeList.Name).Tag = stSecurityList
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
     End Sub
 
@@ -92,19 +92,19 @@ Partial Public Class F_SM
         Dim oTVRef As TreeView
         Dim stSecurityList As New SecurityList
         Try
-            ' The Tag of TVSecurity holds a second TreeView. It keeps the saved state of each list
+            ' The Tag of TV_S holds a second TreeView. It keeps the saved state of each list
             ' by list id. Lists -1 and -2 keep their state in their own node Tag instead.
-            oTVRef = Me.TVSecurity.Tag
+            oTVRef = Me.TV_S.Tag
             'Recupere l'element TV associé
             iIdSecurityCheckedSingleMode = -1
             htIdSecurityChecked = Nothing
             ' While this flag is set, TVSecurity_AfterCheck ignores the Checked changes made
             ' below. The Catch clears it too, so a failure cannot block later checks.
             SecurityVariable.bGlobalInProgress = True
-            For Each oTreeNodeList As TreeNode In Me.TVSecurity.Nodes
+            For Each oTreeNodeList As TreeNode In Me.TV_S.Nodes
                 If (oTreeNodeList.Checked) AndAlso (bExceptNoCheckBox = False) Then
                     oTreeNodeList.EnsureVisible()
-                    Me.TVSecurity.SelectedNode = oTreeNodeList
+                    Me.TV_S.SelectedNode = oTreeNodeList
                 End If
                 ' Lists -1 and -2 are refreshed only when bUniqueCheckBox is True.
                 If ((CInt(oTreeNodeList.Name) <> -1) AndAlso (CInt(oTreeNodeList.Name) <> -2)) OrElse (bUniqueCheckBox = True) Then
@@ -133,7 +133,7 @@ Partial Public Class F_SM
                                 oTreeNodeElt.Checked = True
                                 If oTreeNodeList.Checked AndAlso (bExceptNoCheckBox = False) Then
                                     oTreeNodeElt.EnsureVisible()
-                                    Me.TVSecurity.SelectedNode = oTreeNodeElt
+                                    Me.TV_S.SelectedNode = oTreeNodeElt
                                 End If
                             Else
                                 oTreeNodeElt.Checked = False
@@ -158,7 +158,7 @@ Partial Public Class F_SM
 
         Catch ex As Exception
             SecurityVariable.bGlobalInProgress = False
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
 
     End Sub
@@ -180,7 +180,7 @@ Partial Public Class F_SM
             End If
 
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
 
     End Sub
@@ -192,17 +192,17 @@ Partial Public Class F_SM
                 ' selected image key is the state name plus "Select". eNotSharling keeps its
                 ' current key.
                 Select Case CType(e.Node.Tag, SecurityList).eSList
-                    Case SecurityList.eSList.eSInit
-                        e.Node.SelectedImageKey = SecurityList.eSList.eSInit.ToString + "Select"
-                    Case SecurityList.eSList.eISharing_InProgress
-                        e.Node.SelectedImageKey = SecurityList.eSList.eISharing_InProgress.ToString + "Select"
-                    Case SecurityList.eSList.eFailled
-                        e.Node.SelectedImageKey = SecurityList.eSList.eFailled.ToString + "Select"
-                    Case SecurityList.eSList.eIntegrityProblem
-                        e.Node.SelectedImageKey = SecurityList.eSList.eIntegrityProblem.ToString + "Select"
-                    Case SecurityList.eSList.eNotSharling
-                    Case SecurityList.eSList.eISharing_Success
-                        e.Node.SelectedImageKey = SecurityList.eSList.eISharing_Success.ToString + "Select"
+                    Case SecurityListStatus.eSInit
+                        e.Node.SelectedImageKey = SecurityListStatus.eSInit.ToString + "Select"
+                    Case SecurityListStatus.eISharing_InProgress
+                        e.Node.SelectedImageKey = SecurityListStatus.eISharing_InProgress.ToString + "Select"
+                    Case SecurityListStatus.eFailled
+                        e.Node.SelectedImageKey = SecurityListStatus.eFailled.ToString + "Select"
+                    Case SecurityListStatus.eIntegrityProblem
+                        e.Node.SelectedImageKey = SecurityListStatus.eIntegrityProblem.ToString + "Select"
+                    Case SecurityListStatus.eNotSharling
+                    Case SecurityListStatus.eISharing_Success
+                        e.Node.SelectedImageKey = SecurityListStatus.eISharing_Success.ToString + "Select"
 
                 End Select
 
@@ -215,7 +215,7 @@ Partial Public Class F_SM
                 e.Node.SelectedImageKey = stImageKey
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
 
     End Sub
@@ -241,7 +241,7 @@ Partial Public Class F_SM
             End If
 
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
     End Sub
 
@@ -249,10 +249,10 @@ Partial Public Class F_SM
         Try
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 ' A right click moves SelectedNode to the node under the pointer.
-                Me.TVSecurity.SelectedNode = e.Node
+                Me.TV_S.SelectedNode = e.Node
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
     End Sub
 
@@ -264,7 +264,7 @@ Partial Public Class F_SM
         Try
 
             'Mise a jour du tooltip
-            oTreeNode = Me.TVSecurity.GetNodeAt(e.X, e.Y)
+            oTreeNode = Me.TV_S.GetNodeAt(e.X, e.Y)
             If oTreeNode IsNot Nothing Then
 
                 If oTreeNode.Level = 1 Then
@@ -276,7 +276,7 @@ Partial Public Class F_SM
                         If oToolTip.Active = True Then
                             oToolTip.Active = False
                         End If
-                        oToolTip.SetToolTip(Me.TVSecurity, Infos_TVSecurity(CType(oTreeNode.Tag, SecurityStock)))
+                        oToolTip.SetToolTip(Me.TV_S, Infos_TVSecurity(CType(oTreeNode.Tag, SecurityStock)))
                         oToolTip.Active = True
                     End If
                 Else
@@ -290,7 +290,7 @@ Partial Public Class F_SM
 
         Catch ex1 As Exception
             ex = ex1
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
 
     End Sub
@@ -304,7 +304,7 @@ Partial Public Class F_SM
         Dim ex As Exception
         Try
 
-            strFormat = SpaceEx(1) & STRSEPARATOR & SpaceEx(1)
+            strFormat = SpaceEx(1) & C_Barvertical & SpaceEx(1)
             'Source par default
             strPriceClose = String.Empty
             ' A source id of 0 means no source, so that line is left out. For example, closing 3
@@ -349,31 +349,31 @@ Partial Public Class F_SM
                 ' and the data is refreshed.
                 e.Handled = True
                 Dim arBuffer() As Object = New Object() {oRM.GetString("NC_BDD0006"), True}
-                Run_SubStaticFromPlugin(Path.Combine(me_FMyHandler.Info.DirectoryPath, MYSUBNAME), BDDRUNCLASS, BDDRUNSUB, arBuffer)
-                TVSecurity_SetNodeDefault(False, False, Me.TVSecurity.SelectedNode, False)
-                Update_PluginTables(PLUGINNAME, False, MultiOrSingleMode.eMultiMode)
+                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), f.ao(-1176782662), arBuffer)
+                LoadSelectSecurity(False, False, Me.TV_S.SelectedNode, False)
+                Update_PluginTables(stSelectSecurity, False, MultiOrSingleMode.eMultiMode)
                 Update_PluginData(RefreshType.eAll_Process, String.Empty)
             End If
 
         Catch ex1 As Exception
             ex = ex1
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
 
     End Sub
 
     Private Sub Button_UnSelectSecurity_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Expand_PluginSelect(BDDTAG, True)
+        Expand_PluginSelect(stCatRoot_SecuritySetting, True)
     End Sub
 
 
     Private Sub Button_SizeUp_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Expand_PluginSelect(BDDTAG, True)
+        Expand_PluginSelect(stCatRoot_SecuritySetting, True)
     End Sub
 
 
     Private Sub Button_SizeDown_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Expand_PluginSelect(BDDTAG, True)
+        Expand_PluginSelect(stCatRoot_SecuritySetting, True)
     End Sub
 
     Private Sub TLPSinglePluginBottom_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -384,7 +384,7 @@ Partial Public Class F_SM
                 Me.Button_UnSelectSecurity.Width = Me.TLPSinglePluginBottom.Width - Me.Button_SizeDown.Width - Me.Button_SizeUp.Width - 20
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
     End Sub
 
@@ -398,10 +398,10 @@ Partial Public Class F_SM
             ' the plugin sub here and refresh the data below.
             If e.Action <> TreeViewAction.Unknown Then
                 arBuffer = New Object() {oRM.GetString("NC_BDD0006"), True}
-                Run_SubStaticFromPlugin(Path.Combine(me_FMyHandler.Info.DirectoryPath, MYSUBNAME), BDDRUNCLASS, BDDRUNSUB, arBuffer)
+                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), f.ao(-1176782662), arBuffer)
             End If
 
-            Me.TVSecurity.SuspendLayout()
+            Me.TV_S.SuspendLayout()
 
             Dim oTreeNodeModified As TreeNode = e.Node
 
@@ -411,7 +411,7 @@ Partial Public Class F_SM
                     ' At most one list stays checked. The flag keeps the unchecks below from
                     ' re-entering this handler.
                     SecurityVariable.bGlobalInProgress = True
-                    For Each oTreeNode As TreeNode In Me.TVSecurity.Nodes
+                    For Each oTreeNode As TreeNode In Me.TV_S.Nodes
                         If oTreeNode Is oTreeNodeModified Then
                             oTreeNode.ForeColor = GesFineColor.ColorTextSelect
                             If SecuritySetting.oMultiOrSingleMode = MultiOrSingleMode.eSingleMode Then
@@ -428,29 +428,29 @@ Partial Public Class F_SM
                     If SecuritySetting.oMultiOrSingleMode = MultiOrSingleMode.eSingleMode Then
                         ' The checked list id is saved under a key for each mode. Unchecking a
                         ' list saves 0.
-                        SetXml_KeyValue(IDSECURITYSELECTSINGLEMODE, CInt(oTreeNodeModified.Name), BDDTAG)
+                        SetXml_KeyValue(stMultiOrSingleTicking, CInt(oTreeNodeModified.Name), stCatRoot_SecuritySetting)
                     Else
-                        SetXml_KeyValue(IDSECURITYSELECTMULTIMODE, CInt(oTreeNodeModified.Name), BDDTAG)
+                        SetXml_KeyValue(stMultiOrSingleSelect, CInt(oTreeNodeModified.Name), stCatRoot_SecuritySetting)
                     End If
 
                 Else
                     oTreeNodeModified.Collapse()
                     oTreeNodeModified.ForeColor = GesFineColor.ColorText
                     If SecuritySetting.oMultiOrSingleMode = MultiOrSingleMode.eSingleMode Then
-                        SetXml_KeyValue(IDSECURITYSELECTSINGLEMODE, 0, BDDTAG)
+                        SetXml_KeyValue(stMultiOrSingleTicking, 0, stCatRoot_SecuritySetting)
                     Else
-                        SetXml_KeyValue(IDSECURITYSELECTMULTIMODE, 0, BDDTAG)
+                        SetXml_KeyValue(stMultiOrSingleSelect, 0, stCatRoot_SecuritySetting)
                     End If
                 End If
 
-                Update_PluginTables(SECURITYTABLENAME, True, SecuritySetting.oMultiOrSingleMode)
+                Update_PluginTables(stSelectSecurity, True, SecuritySetting.oMultiOrSingleMode)
                 If e.Action <> TreeViewAction.Unknown Then
                     Update_PluginData(RefreshType.eAll_Process, String.Empty)
                 End If
 
                 ' After the table update the node may be out of the tree. If so, it is looked up
                 ' again by its Name, and a Nothing result is skipped.
-                If oTreeNodeModified.TreeView Is Nothing Then oTreeNodeModified = Me.TVSecurity.Nodes.Item(oTreeNodeModified.Name)
+                If oTreeNodeModified.TreeView Is Nothing Then oTreeNodeModified = Me.TV_S.Nodes.Item(oTreeNodeModified.Name)
                 If Not oTreeNodeModified Is Nothing Then
                     oTreeNodeModified.TreeView.SelectedNode = oTreeNodeModified
                 End If
@@ -468,9 +468,9 @@ Partial Public Class F_SM
                         ' -1 is stored as the single-mode id when the security is unchecked.
                         iIdSelected = -1
                     End If
-                    TVSecuritySetCheckedDefault(Me.TVSecurity, stSecurityList, False, False, True, iIdSelected)
+                    TVSecuritySetCheckedDefault(Me.TV_S, stSecurityList, False, False, True, iIdSelected)
                 Else
-                    TVSecuritySetCheckedDefault(Me.TVSecurity, stSecurityList, False, True, False, 0)
+                    TVSecuritySetCheckedDefault(Me.TV_S, stSecurityList, False, True, False, 0)
                 End If
 
                 ' Setting Checked from code raises AfterCheck again with Action Unknown. That pass
@@ -480,7 +480,7 @@ Partial Public Class F_SM
                     oTreeNodeModified.Parent.Checked = True
                 End If
 
-                Update_PluginTables(PLUGINNAME, True, SecuritySetting.oMultiOrSingleMode)
+                Update_PluginTables(stSelectSecurity, True, SecuritySetting.oMultiOrSingleMode)
                 If e.Action <> TreeViewAction.Unknown Then
                     oMyNodeClick = Nothing
                     Update_PluginData(RefreshType.eAll_Process, String.Empty)
@@ -492,7 +492,7 @@ Partial Public Class F_SM
 
                 ' The child is looked up again under its list by id, in case the refresh put new
                 ' nodes in the tree.
-                If oTreeNodeModified.TreeView Is Nothing Then oTreeNodeModified = Me.TVSecurity.Nodes.Item(stSecurityList.iIdList.ToString).Nodes.Item(oTreeNodeModified.Name)
+                If oTreeNodeModified.TreeView Is Nothing Then oTreeNodeModified = Me.TV_S.Nodes.Item(stSecurityList.iIdList.ToString).Nodes.Item(oTreeNodeModified.Name)
                 If Not oTreeNodeModified Is Nothing Then
                     If oMyNodeClick IsNot Nothing Then
                         oTreeNodeModified.TreeView.SelectedNode = oMyNodeClick
@@ -503,7 +503,7 @@ Partial Public Class F_SM
                 End If
             End If
 
-            Me.TVSecurity.ResumeLayout()
+            Me.TV_S.ResumeLayout()
             Refresh_Display()
 
         Catch ex1 As Exception
@@ -511,7 +511,7 @@ Partial Public Class F_SM
             ' The flag is cleared so a failure halfway through the loop does not leave later
             ' AfterCheck events ignored.
             SecurityVariable.bGlobalInProgress = False
-            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BDDTAG, MessageBoxButtons.OK, Nothing)
+            oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
 
     End Sub

@@ -31,7 +31,7 @@ Partial Public Class F_SM
                         DisplayOnGestockToolStripMenuItem.Enabled = False
                         DisplayLocal_SubListToolStripMenuItem.Enabled = False
 
-                        Me.TreeView_SelectSecurity.SuspendLayout()
+                        Me.TV_S.SuspendLayout()
 
                         If bInternalUsage = False Then
                             ' The flag is raised only while the loop sets Checked on nodes. The
@@ -41,7 +41,7 @@ Partial Public Class F_SM
 
                             ' Only root nodes, which are lists, are visited. CInt throws on a node
                             ' whose Name is not numeric, and the catch then reports it.
-                            For Each oNode In TreeView_SelectSecurity.Nodes
+                            For Each oNode In TV_S.Nodes
                                 ' In single mode only the last selected list is checked and
                                 ' expanded; every other list is unchecked and collapsed.
                                 If CInt(oNode.Name) = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "SSelectLastList", cG_MsgBox_Caption) Then
@@ -62,7 +62,7 @@ Partial Public Class F_SM
 
                         Call SetDisplay_ItemChecked(SecuritySetting.oMultiOrSingleMode, True, bInternalUsage)
 
-                        Me.TreeView_SelectSecurity.ResumeLayout()
+                        Me.TV_S.ResumeLayout()
 
                         If bInternalUsage = False Then
                             Call Save_SelectSecurityModel_List()
@@ -77,12 +77,12 @@ Partial Public Class F_SM
                         DisplayOnGestockToolStripMenuItem.Enabled = True
                         DisplayLocal_SubListToolStripMenuItem.Enabled = True
 
-                        Me.TreeView_SelectSecurity.SuspendLayout()
+                        Me.TV_S.SuspendLayout()
 
                         If bInternalUsage = False Then
                             SecurityVariable.bGlobalInProgress = True
 
-                            For Each oNode In TreeView_SelectSecurity.Nodes
+                            For Each oNode In TV_S.Nodes
                                 ' In multi mode the stored multi list is checked but, unlike
                                 ' single mode, stays collapsed.
                                 If CInt(oNode.Name) = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "SSelectMultiList", cG_MsgBox_Caption) Then
@@ -101,7 +101,7 @@ Partial Public Class F_SM
 
                         Call SetDisplay_ItemChecked(SecuritySetting.oMultiOrSingleMode, True, bInternalUsage)
 
-                        Me.TreeView_SelectSecurity.ResumeLayout()
+                        Me.TV_S.ResumeLayout()
 
                         If bInternalUsage = False Then
                             Call Save_SelectSecurityModel_List()
@@ -144,13 +144,13 @@ Partial Public Class F_SM
     ''' </summary>
     Private Sub Modify_SelectedItem()
         Try
-            If TreeView_SelectSecurity.SelectedNode IsNot Nothing Then
+            If TV_S.SelectedNode IsNot Nothing Then
                 ' Keeps the selection visible while the edit form holds the focus.
-                TreeView_SelectSecurity.HideSelection = False
+                TV_S.HideSelection = False
 
-                If TreeView_SelectSecurity.SelectedNode.Level = 0 Then
+                If TV_S.SelectedNode.Level = 0 Then
                     Dim oList As BddMod.SecurityList
-                    oList = CType(TreeView_SelectSecurity.SelectedNode.Tag, BddMod.SecurityList)
+                    oList = CType(TV_S.SelectedNode.Tag, BddMod.SecurityList)
 
                     ' Only user lists can be edited. Index and other list kinds only get a
                     ' message.
@@ -162,27 +162,27 @@ Partial Public Class F_SM
                             oF_LS.oHandleParent = Me.Handle
                             oF_LS.Modify(Me)
                         Case BddMod.SList.Indice
-                            oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeView_SelectSecurity.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                            oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                         Case Else
-                            oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeView_SelectSecurity.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                            oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                     End Select
                 Else
                     Dim oStock As BddMod.SecurityStock
                     Dim oF_S As F_S
-                    oStock = CType(TreeView_SelectSecurity.SelectedNode.Tag, BddMod.SecurityStock)
+                    oStock = CType(TV_S.SelectedNode.Tag, BddMod.SecurityStock)
                     oF_S = New F_S
                     oF_S.eFormType = BddMod.FormType.Modify
                     oF_S.oHandleParent = Me.Handle
                     oF_S.ModifyCopy(Me, oStock, BddMod.SItem.None, 0)
                 End If
 
-                TreeView_SelectSecurity.HideSelection = True
+                TV_S.HideSelection = True
                 ' Focus goes back to the parent form after the edit form returns.
                 Me.ParentForm.Select()
                 Me.ParentForm.Focus()
             End If
         Catch ex As Exception
-            TreeView_SelectSecurity.HideSelection = True
+            TV_S.HideSelection = True
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
@@ -194,15 +194,15 @@ Partial Public Class F_SM
         Dim oEx As Exception
 
         Try
-            If TreeView_SelectSecurity.SelectedNode IsNot Nothing Then
-                TreeView_SelectSecurity.HideSelection = False
+            If TV_S.SelectedNode IsNot Nothing Then
+                TV_S.HideSelection = False
 
                 ' On a security node the board opens for its parent list, so a board always gets a
                 ' list.
-                If TreeView_SelectSecurity.SelectedNode.Level = 0 Then
-                    oNode = TreeView_SelectSecurity.SelectedNode
+                If TV_S.SelectedNode.Level = 0 Then
+                    oNode = TV_S.SelectedNode
                 Else
-                    oNode = TreeView_SelectSecurity.SelectedNode.Parent
+                    oNode = TV_S.SelectedNode.Parent
                 End If
 
                 oList = CType(oNode.Tag, BddMod.SecurityList)
@@ -211,10 +211,10 @@ Partial Public Class F_SM
                 oF_SBoard.oHandleParent = Me.Handle
                 oF_SBoard.Open(Me, oList)
 
-                TreeView_SelectSecurity.HideSelection = True
+                TV_S.HideSelection = True
             End If
         Catch oEx
-            TreeView_SelectSecurity.HideSelection = True
+            TV_S.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
@@ -225,13 +225,13 @@ Partial Public Class F_SM
         Dim oEx As Exception
 
         Try
-            If TreeView_SelectSecurity.SelectedNode IsNot Nothing Then
-                TreeView_SelectSecurity.HideSelection = False
+            If TV_S.SelectedNode IsNot Nothing Then
+                TV_S.HideSelection = False
 
                 ' Only security nodes can be copied; on a list node nothing happens apart from the
                 ' selection toggling.
-                If TreeView_SelectSecurity.SelectedNode.Level = 1 Then
-                    oStock = CType(TreeView_SelectSecurity.SelectedNode.Tag, BddMod.SecurityStock)
+                If TV_S.SelectedNode.Level = 1 Then
+                    oStock = CType(TV_S.SelectedNode.Tag, BddMod.SecurityStock)
 
                     ' Clears the identifying fields and the index link so the copy form starts
                     ' without the source's ISIN, name or source codes.
@@ -248,10 +248,10 @@ Partial Public Class F_SM
                     oF_S.ModifyCopy(Me, oStock, BddMod.SItem.None, 0)
                 End If
 
-                TreeView_SelectSecurity.HideSelection = True
+                TV_S.HideSelection = True
             End If
         Catch oEx
-            TreeView_SelectSecurity.HideSelection = True
+            TV_S.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
@@ -278,16 +278,16 @@ Partial Public Class F_SM
             ' No delete of any kind runs while a data, price or index import is in progress. The
             ' user only gets the message in the Else branch.
             If Not oStatutImport.bImportData AndAlso Not oStatutImport.bImportPrice AndAlso Not oStatutImport.bImportIndice Then
-                If TreeView_SelectSecurity.SelectedNode IsNot Nothing Then
-                    TreeView_SelectSecurity.HideSelection = False
+                If TV_S.SelectedNode IsNot Nothing Then
+                    TV_S.HideSelection = False
 
-                    If TreeView_SelectSecurity.SelectedNode.Level = 0 Then
-                        oList = CType(TreeView_SelectSecurity.SelectedNode.Tag, BddMod.SecurityList)
+                    If TV_S.SelectedNode.Level = 0 Then
+                        oList = CType(TV_S.SelectedNode.Tag, BddMod.SecurityList)
 
                         Select Case oList.eSList
                             Case BddMod.SList.User
                                 ' Button2 makes No the default, so pressing Enter does not delete.
-                                If oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeView_SelectSecurity.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+                                If oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                                     ' The plugin is called before the SQL delete runs.
                                     BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, ""), "", "", New Object() {oRM.GetString(""), True})
 
@@ -296,13 +296,13 @@ Partial Public Class F_SM
 
                                     ' Captured before the model tree changes and is refreshed, so
                                     ' it reflects the checked state the user saw.
-                                    bChecked = TreeView_SelectSecurity.SelectedNode.Checked
+                                    bChecked = TV_S.SelectedNode.Checked
 
                                     ' The model tree is the TreeView kept in
-                                    ' TreeView_SelectSecurity.Tag. Its root nodes are keyed by the
+                                    ' TV_S.Tag. Its root nodes are keyed by the
                                     ' list id as a string. If no node has that key, Remove fails
                                     ' and the catch handles it.
-                                    oTreeView = CType(TreeView_SelectSecurity.Tag, System.Windows.Forms.TreeView)
+                                    oTreeView = CType(TV_S.Tag, System.Windows.Forms.TreeView)
                                     oTreeView.Nodes(oList.iIdList.ToString()).Remove()
                                     Call Refresh_TreeViewModel(oTreeView)
 
@@ -316,15 +316,15 @@ Partial Public Class F_SM
                                     End If
                                 End If
                             Case BddMod.SList.Indice
-                                oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeView_SelectSecurity.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & String.Format(oRM.GetString(""), TreeView_SelectSecurity.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                                oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                             Case Else
-                                oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeView_SelectSecurity.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                                oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                         End Select
                     Else
                         ' The parent's list kind, not the security, decides whether this removes a
                         ' link or deletes the security.
-                        oStock = CType(TreeView_SelectSecurity.SelectedNode.Tag, BddMod.SecurityStock)
-                        oParentList = CType(TreeView_SelectSecurity.SelectedNode.Parent.Tag, BddMod.SecurityList)
+                        oStock = CType(TV_S.SelectedNode.Tag, BddMod.SecurityStock)
+                        oParentList = CType(TV_S.SelectedNode.Parent.Tag, BddMod.SecurityList)
 
                         Select Case oParentList.eSList
                             Case BddMod.SList.User
@@ -339,11 +339,11 @@ Partial Public Class F_SM
                                     bRefresh = False
                                     ' A full refresh is needed only when both the list and the
                                     ' security were checked.
-                                    If TreeView_SelectSecurity.SelectedNode.Parent.Checked AndAlso TreeView_SelectSecurity.SelectedNode.Checked Then
+                                    If TV_S.SelectedNode.Parent.Checked AndAlso TV_S.SelectedNode.Checked Then
                                         bRefresh = True
                                     End If
 
-                                    oTreeViewModel = CType(TreeView_SelectSecurity.Tag, System.Windows.Forms.TreeView)
+                                    oTreeViewModel = CType(TV_S.Tag, System.Windows.Forms.TreeView)
                                     ' Security nodes sit under their list node and are keyed by
                                     ' the security id as a string.
                                     oTreeViewModel.Nodes(oParentList.iIdList.ToString()).Nodes(oStock.iIdSecurity.ToString()).Remove()
@@ -395,7 +395,7 @@ Partial Public Class F_SM
                                         ' Read before LoadSelectSecurity reloads the tree, so the
                                         ' test uses the node the user picked.
                                         bRefreshAll = False
-                                        If TreeView_SelectSecurity.SelectedNode.Parent.Checked AndAlso TreeView_SelectSecurity.SelectedNode.Checked Then
+                                        If TV_S.SelectedNode.Parent.Checked AndAlso TV_S.SelectedNode.Checked Then
                                             bRefreshAll = True
                                         End If
 
@@ -417,13 +417,13 @@ Partial Public Class F_SM
                         End Select
                     End If
 
-                    TreeView_SelectSecurity.HideSelection = True
+                    TV_S.HideSelection = True
                 End If
             Else
                 oMsg.ShowDialog(oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End If
         Catch oEx
-            TreeView_SelectSecurity.HideSelection = True
+            TV_S.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub

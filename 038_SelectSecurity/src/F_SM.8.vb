@@ -26,19 +26,19 @@ Partial Public Class F_SM
             '---Enregistre la sélection
             '----------------------------------
             stErrorMessage = String.Empty
-            oSecurityList = Get_SecurityListCheck(oTvSecurity, stErrorMessage)
+            oSecurityList = Get_SecurityListCheck(TV_S, stErrorMessage)
 
             ' Single mode reapplies the defaults around the one checked security, whose id is
             ' passed last. Multi mode passes 0 and a different set of flags.
             If SecuritySetting.oMultiOrSingleMode = MultiOrSingleMode.SingleMode Then
-                TVSecuritySetCheckedDefault(oTvSecurity,
+                TVSecuritySetCheckedDefault(TV_S,
                                             oSecurityList,
                                             False,
                                             False,
                                             True,
-                                            Get_SecurityCheckUnique(oTvSecurity, oSecurityList.iIdList).iIdSecurity)
+                                            Get_SecurityCheckUnique(TV_S, oSecurityList.iIdList).iIdSecurity)
             Else
-                TVSecuritySetCheckedDefault(oTvSecurity, oSecurityList, False, True, False, 0)
+                TVSecuritySetCheckedDefault(TV_S, oSecurityList, False, True, False, 0)
             End If
 
             stTSOFilter = k.TSO_TitreRVTous
@@ -69,7 +69,7 @@ Partial Public Class F_SM
                     End If
 
                     oTreeView.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, oTVNodeNew)
-                    oTvSecurity.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, oTVNodeNew)
+                    TV_S.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, oTVNodeNew)
                 End If
                 ' The counter advances on every row, skipped or not, so a new node is inserted at
                 ' the index of its row and keeps the table order.
@@ -79,8 +79,8 @@ Partial Public Class F_SM
             ' tmpSecurity into the next load.
             oDataSetMain.Tables.Remove("tmpSecurity")
 
-            oTvSecurity.Tag = oTreeView
-            TVSecurityDisp(False, False, Nothing, False)
+            TV_S.Tag = oTreeView
+            LoadSelectSecurity(False, False, Nothing, False)
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur",
@@ -114,15 +114,15 @@ Partial Public Class F_SM
                 Not oStatusImport.bImportIndice Then
 
                 'sélectionner le premier noeud
-                oTvSecurity.SelectedNode = oTvSecurity.Nodes((-4).ToString)
-                oTvSecurity.SelectedNode.Expand()
-                oTvSecurity.SelectedNode.EnsureVisible()
+                TV_S.SelectedNode = TV_S.Nodes((-4).ToString)
+                TV_S.SelectedNode.Expand()
+                TV_S.SelectedNode.EnsureVisible()
                 ' The root's check state is taken before the import runs; it later decides whether
                 ' the reload also refreshes the plugin data.
-                bNodeCheck = oTvSecurity.SelectedNode.Checked
+                bNodeCheck = TV_S.SelectedNode.Checked
 
                 'confirmer import
-                oTvSecurity.HideSelection = False
+                TV_S.HideSelection = False
                 ' Button2 makes No the default, so pressing Enter does not start the import.
                 If oMsg.ShowDialog(String.Format(oRM.GetString("k_ConfirmImportMode"), oRM.GetString("k_RES_01").ToUpper) &
                                   Environment.NewLine & Environment.NewLine &
@@ -132,14 +132,14 @@ Partial Public Class F_SM
 
                     'lancer transfert en tabtemp
                     Run_SubStaticFromPlugin(
-                                Path.Combine(My.Application.Info.DirectoryPath, k.FILENAME_Config),
-                                              PluginEnum.PLUGIN.ToString,
-                                              k_CtrlUI,
+                                Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)),
+                                              f.ao(-1176782710),
+                                              f.ao(-1176782662),
                                               oRM.GetString("k_LoadTsoMoreData"), True)
 
                     'controler IdSecurity manquant apres import
                     stSecurityNotImport = String.Empty
-                    For Each oTVNode As TreeNode In oTvSecurity.Nodes((-4).ToString).Nodes()
+                    For Each oTVNode As TreeNode In TV_S.Nodes((-4).ToString).Nodes()
                         oSecurity = CType(oTVNode.Tag, SecurityStock)
 
                         ' Only checked securities are verified, and Ctrl_IfExistTSO returning 0
@@ -183,14 +183,14 @@ Partial Public Class F_SM
                         LoadSelectSecurity(False, False, Nothing, True)
                     End If
                 End If
-                oTvSecurity.HideSelection = True
+                TV_S.HideSelection = True
             Else
                 oMsg.ShowDialog(oRM.GetString("k_ImportAlreadyLaunch"), oRM.GetString("k_GEST"),
                                   MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             End If
         Catch ex As Exception
-            oTvSecurity.HideSelection = True
+            TV_S.HideSelection = True
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur",
                                MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -216,17 +216,17 @@ Partial Public Class F_SM
 
             ' Only a level-1 node can be added. With no selection, or with a root selected, the
             ' method does nothing.
-            If oTvSecurity.SelectedNode IsNot Nothing AndAlso
-                oTvSecurity.SelectedNode.Level = 1 Then
+            If TV_S.SelectedNode IsNot Nothing AndAlso
+                TV_S.SelectedNode.Level = 1 Then
 
-                oTvSecurity.HideSelection = False
+                TV_S.HideSelection = False
 
                 'Ouvrir fenêtre de sélection
                 Dim oFSL As New F_SL
                 oErrorList = New SecurityList
 
                 oFSL.oHandleParent = Me.Handle
-                oFSL.Open(oTvSecurity, oErrorList)
+                oFSL.Open(TV_S, oErrorList)
 
                 'intégrer liste sélectionnée si valide
                 If oErrorList.iIdList > 0 Then
@@ -239,12 +239,12 @@ Partial Public Class F_SM
                     '---Lance la sauvegarde en cas de modification BDD
                     '--------------------------------------------------
                     Run_SubStaticFromPlugin(
-                               Path.Combine(My.Application.Info.DirectoryPath, k.FILENAME_Config),
-                               PluginEnum.PLUGIN.ToString,
-                               k_CtrlUI,
+                               Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)),
+                               f.ao(-1176782710),
+                               f.ao(-1176782662),
                                oRM.GetString("k_LoadTsoMoreData"), True)
 
-                    oSecurity = CType(oTvSecurity.SelectedNode.Tag, SecurityStock)
+                    oSecurity = CType(TV_S.SelectedNode.Tag, SecurityStock)
 
                     '-------------------------------------------
                     '---Rechercher le titre dans la liste
@@ -291,7 +291,7 @@ Partial Public Class F_SM
 
                         ' The reload and plugin update run whether or not the insert succeeded; a
                         ' failed insert only adds the error box.
-                        LoadSelectSecurity(False, False, oTvSecurity.SelectedNode, False)
+                        LoadSelectSecurity(False, False, TV_S.SelectedNode, False)
                         Update_PluginData()
                     Else
 
@@ -303,9 +303,9 @@ Partial Public Class F_SM
                         '---Lancer la sauvegarde en cas de modification BDD
                         '--------------------------------------------------
                         Run_SubStaticFromPlugin(
-                               Path.Combine(My.Application.Info.DirectoryPath, k.FILENAME_Config),
-                               PluginEnum.PLUGIN.ToString,
-                               k_SavePluginParam,
+                               Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)),
+                               f.ao(-1176782710),
+                               f.ao(-1176782463),
                                True)
 
                     End If
@@ -313,12 +313,12 @@ Partial Public Class F_SM
                 End If
 
                 'Supprimer sélection
-                oTvSecurity.HideSelection = True
+                TV_S.HideSelection = True
                 Me.ParentForm.Select()
                 Me.ParentForm.Focus()
             End If
         Catch ex As Exception
-            oTvSecurity.HideSelection = True
+            TV_S.HideSelection = True
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur",
                                MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -329,7 +329,7 @@ Partial Public Class F_SM
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub TVSecurityExpand1Level()
-        Treeview_Expand1Level(oTvSecurity)
+        Treeview_Expand1Level(TV_S)
     End Sub
 
     ''' <summary>
@@ -337,7 +337,7 @@ Partial Public Class F_SM
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub TVSecurityCollapse1Level()
-        Treeview_Collapse1Level(oTvSecurity)
+        Treeview_Collapse1Level(TV_S)
     End Sub
 
     ''' <summary>
@@ -350,30 +350,30 @@ Partial Public Class F_SM
 
         Try
             stErrorMessage = String.Empty
-            oSecurityList = Get_SecurityListCheck(oTvSecurity, stErrorMessage)
+            oSecurityList = Get_SecurityListCheck(TV_S, stErrorMessage)
 
             ' A non-empty stErrorMessage is used as the key of the root whose children are
             ' checked. If it stays empty, nothing changes.
             If stErrorMessage <> String.Empty Then
                 '---Lance la sauvegarde en cas de modification BDD
                 Run_SubStaticFromPlugin(
-                              Path.Combine(My.Application.Info.DirectoryPath, k.FILENAME_Config),
-                              PluginEnum.PLUGIN.ToString,
-                              k_CtrlUI,
+                              Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)),
+                              f.ao(-1176782710),
+                              f.ao(-1176782662),
                               oRM.GetString("k_LoadTsoMoreData"), True)
 
                 ' bGlobalInProgress is raised only for the bulk check and is cleared again in the
                 ' handler, so an exception cannot leave it set.
                 bGlobalInProgress = True
                 'tout cochée
-                Treeview_CheckDown(True, oTvSecurity.Nodes.Item(stErrorMessage).Nodes, False, GesFineColor.ColorText, 1, bGlobalInProgress)
+                Treeview_CheckDown(True, TV_S.Nodes.Item(stErrorMessage).Nodes, False, GesFineColor.ColorText, 1, bGlobalInProgress)
                 bGlobalInProgress = False
 
                 ' The defaults are reapplied from the list read before the bulk check, then the
                 ' label and the plugin tables follow.
-                TVSecuritySetCheckedDefault(oTvSecurity, oSecurityList, False, True, False, 0)
+                TVSecuritySetCheckedDefault(TV_S, oSecurityList, False, True, False, 0)
                 TVSecurityDispTextSelection()
-                Update_PluginTables(PluginEnum.PLUGIN.ToString, True)
+                Update_PluginTables(stSelectSecurity, True)
 
             End If
 
@@ -395,25 +395,25 @@ Partial Public Class F_SM
         Try
 
             stErrorMessage = String.Empty
-            oSecurityList = Get_SecurityListCheck(oTvSecurity, stErrorMessage)
+            oSecurityList = Get_SecurityListCheck(TV_S, stErrorMessage)
 
             If stErrorMessage <> String.Empty Then
                 '---Lance la sauvegarde en cas de modification BDD
                 Run_SubStaticFromPlugin(
-                                Path.Combine(My.Application.Info.DirectoryPath, k.FILENAME_Config),
-                                PluginEnum.PLUGIN.ToString,
-                                k_CtrlUI,
+                                Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)),
+                                f.ao(-1176782710),
+                                f.ao(-1176782662),
                                 oRM.GetString("k_LoadTsoMoreData"), True)
 
                 ' Cleared in the handler as well, so a failure cannot leave it raised.
                 bGlobalInProgress = True
                 'aucun coché
-                Treeview_CheckDown(False, oTvSecurity.Nodes.Item(stErrorMessage).Nodes, False, GesFineColor.ColorText, 1, bGlobalInProgress)
+                Treeview_CheckDown(False, TV_S.Nodes.Item(stErrorMessage).Nodes, False, GesFineColor.ColorText, 1, bGlobalInProgress)
                 bGlobalInProgress = False
 
-                TVSecuritySetCheckedDefault(oTvSecurity, oSecurityList, False, True, False, 0)
+                TVSecuritySetCheckedDefault(TV_S, oSecurityList, False, True, False, 0)
                 TVSecurityDispTextSelection()
-                Update_PluginTables(PluginEnum.PLUGIN.ToString, True)
+                Update_PluginTables(stSelectSecurity, True)
 
             End If
 
@@ -442,7 +442,7 @@ Partial Public Class F_SM
             '----calcule récupérer liste sélection-----------
             '---------------------------------------------------------------------
             stErrorMessage = String.Empty
-            oListSelection = Get_SecurityListCheck(oTvSecurity, stErrorMessage)
+            oListSelection = Get_SecurityListCheck(TV_S, stErrorMessage)
 
             stList = String.Empty
             ' With no root key there is nothing to count, and the label falls back to the null
@@ -454,7 +454,7 @@ Partial Public Class F_SM
                 '---décompte noeud coché---
                 '---------------------------------------------------------------------
 
-                For Each oNode In oTvSecurity.Nodes.Item(stErrorMessage).Nodes
+                For Each oNode In TV_S.Nodes.Item(stErrorMessage).Nodes
                     If oNode.Checked Then
                         iCounterCheckChild += 1
                         ' Only the text of the last checked child is kept. In single mode it is
@@ -473,8 +473,8 @@ Partial Public Class F_SM
                     ' In multi mode {0} takes the null, no-filter or partial text. When exactly
                     ' one child is checked, or the only child is checked, that child's name
                     ' replaces the whole label.
-                    stList = oTvSecurity.Nodes.Item(stErrorMessage).Text & SpaceEx(1) & "({0})"
-                    If oTvSecurity.Nodes.Item(stErrorMessage).Nodes.Count = 0 Then
+                    stList = TV_S.Nodes.Item(stErrorMessage).Text & SpaceEx(1) & "({0})"
+                    If TV_S.Nodes.Item(stErrorMessage).Nodes.Count = 0 Then
                         stList = String.Format(stList, oRM.GetString("k_TagText_Null"))
                     Else
 
@@ -483,16 +483,16 @@ Partial Public Class F_SM
                         ' text. None checked gives 5 and the null text. 1 checked gives 4 and that
                         ' child's name. 3 checked gives 2 and the partial text. With a single
                         ' child, both of its states are settled by the first two cases.
-                        Select Case oTvSecurity.Nodes.Item(stErrorMessage).Nodes.Count - iCounterCheckChild
+                        Select Case TV_S.Nodes.Item(stErrorMessage).Nodes.Count - iCounterCheckChild
                             Case 0 'tout coché
-                                If oTvSecurity.Nodes.Item(stErrorMessage).Nodes.Count = 1 Then
+                                If TV_S.Nodes.Item(stErrorMessage).Nodes.Count = 1 Then
                                     stList = stNodeNamsge
                                 Else
                                     stList = String.Format(stList, oRM.GetString("k_TagText_NoFilter"))
                                 End If
-                            Case (oTvSecurity.Nodes.Item(stErrorMessage).Nodes.Count) 'tout décoché
+                            Case (TV_S.Nodes.Item(stErrorMessage).Nodes.Count) 'tout décoché
                                 stList = String.Format(stList, oRM.GetString("k_TagText_Null"))
-                            Case (oTvSecurity.Nodes.Item(stErrorMessage).Nodes.Count - 1) 'que un
+                            Case (TV_S.Nodes.Item(stErrorMessage).Nodes.Count - 1) 'que un
                                 stList = stNodeNamsge
                             Case Else 'autre
                                 stList = String.Format(stList, oRM.GetString("k_TagText_PartialFilter"))
@@ -510,7 +510,7 @@ Partial Public Class F_SM
             '---------------------------------------------------------------------
             '---Libellé sélection
             '---------------------------------------------------------------------
-            Set_SizeControlFromText(tstxt_Currency, stList, True, False, (oSplitPanel.Panel1.Width - tsbt_CancelCurrency.Width) - tsbt_CancelCurrency.Location.X)
+            Set_SizeControlFromText(L_Check, stList, True, False, (Split_S.Panel1.Width - L_S.Width) - L_S.Location.X)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -521,15 +521,15 @@ Partial Public Class F_SM
         Try
             'gérer activation des menus contextuels
 
-            If oTvSecurity.SelectedNode IsNot Nothing Then
+            If TV_S.SelectedNode IsNot Nothing Then
                 ' A level-0 root disables the list and remove entries, and any deeper level
                 ' enables them. With no selection they keep their previous state.
-                If oTvSecurity.SelectedNode.Level = 0 Then
-                    Me.mnContext_Tvlist.Enabled = False
-                    Me.mnContext_TvRemove.Enabled = False
+                If TV_S.SelectedNode.Level = 0 Then
+                    Me.TSMI_S_Associate.Enabled = False
+                    Me.TSMI_S_DeleteWithoutList.Enabled = False
                 Else
-                    Me.mnContext_Tvlist.Enabled = True
-                    Me.mnContext_TvRemove.Enabled = True
+                    Me.TSMI_S_Associate.Enabled = True
+                    Me.TSMI_S_DeleteWithoutList.Enabled = True
                 End If
             End If
         Catch ex As Exception
@@ -548,15 +548,15 @@ Partial Public Class F_SM
 
         '---Lance la sauvegarde en cas de modification BDD
         Run_SubStaticFromPlugin(
-                             Path.Combine(My.Application.Info.DirectoryPath, k.FILENAME_Config),
-                             PluginEnum.PLUGIN.ToString,
-                             k_CtrlUI,
+                             Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)),
+                             f.ao(-1176782710),
+                             f.ao(-1176782662),
                              oRM.GetString("k_LoadTsoMoreData"), True)
 
-        ' Unlike mnContext_TvNew2_Click, this handler clears tstxt_Security before redisplaying.
-        tstxt_Security.Text = String.Empty
-        TVSecurityDisp(False, False, oTvSecurity.SelectedNode, False)
-        Update_PluginTables(PluginEnum.PLUGIN.ToString, False)
+        ' Unlike mnContext_TvNew2_Click, this handler clears TSTB_S_Search before redisplaying.
+        TSTB_S_Search.Text = String.Empty
+        LoadSelectSecurity(False, False, TV_S.SelectedNode, False)
+        Update_PluginTables(stSelectSecurity, False)
         Update_PluginData()
     End Sub
 
@@ -565,14 +565,14 @@ Partial Public Class F_SM
 
         '---Lance la sauvegarde en cas de modification BDD
         Run_SubStaticFromPlugin(
-                             Path.Combine(My.Application.Info.DirectoryPath, k.FILENAME_Config),
-                             PluginEnum.PLUGIN.ToString,
-                             k_CtrlUI,
+                             Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)),
+                             f.ao(-1176782710),
+                             f.ao(-1176782662),
                              oRM.GetString("k_LoadTsoMoreData"), True)
 
 
-        TVSecurityDisp(False, False, oTvSecurity.SelectedNode, False)
-        Update_PluginTables(PluginEnum.PLUGIN.ToString, False)
+        LoadSelectSecurity(False, False, TV_S.SelectedNode, False)
+        Update_PluginTables(stSelectSecurity, False)
         Update_PluginData()
 
     End Sub
@@ -623,7 +623,7 @@ Partial Public Class F_SM
 
     Private Sub oTvSecurity_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            oTvSecurity.Focus()
+            TV_S.Focus()
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

@@ -99,8 +99,8 @@ Partial Public Class F_SM
     Public LoadSelectSecurityAlertDelegate As New LoadSelectSecurityAlertDelegateHandler(AddressOf LoadSelectSecurityAlert)
     Public TVSecuritySetCheckedDefaultDelegate As New TVSecuritySetCheckedDefaultDelegateHandler(AddressOf Me.TVSecuritySetCheckedDefault)
     Public SelectSecurityModeTickingDelegate As New SelectSecurityModeTickingDelegateHandler(AddressOf SelectSecurityModeTicking)
-    Public SelectSecurityAllCheckDelegate As New SelectSecurityAllCheckDelegateHandler(AddressOf SelectSecurityAllCheck)
-    Public SelectSecurityUpdateLabelDelegate As New SelectSecurityUpdateLabelDelegateHandler(AddressOf SelectSecurityUpdateLabel)
+    Public SelectSecurityAllCheckDelegate As New SelectSecurityAllCheckDelegateHandler(AddressOf TVSecurityCheck)
+    Public SelectSecurityUpdateLabelDelegate As New SelectSecurityUpdateLabelDelegateHandler(AddressOf TVSecurityDispTextSelection)
 #End Region
 
 

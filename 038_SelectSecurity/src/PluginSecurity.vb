@@ -144,7 +144,7 @@ Public Class PluginClass
 
                                 ' Each root node's Tag must be a SecurityList and each child's Tag
                                 ' a SecurityStock, or DirectCast throws.
-                                For Each tnFound As TreeNode In DirectCast(xFormContent.TVSecurity, TreeView).Nodes
+                                For Each tnFound As TreeNode In DirectCast(xFormContent.TV_S, TreeView).Nodes
 
                                     'Récupération de la structure
                                     oSecurityList = DirectCast(tnFound.Tag, SecurityList)
@@ -182,7 +182,7 @@ Public Class PluginClass
                                                     ' Each matching stock overwrites the previous one,
                                                     ' so the last matching stock ends up as the selected
                                                     ' node.
-                                                    DirectCast(xFormContent.TVSecurity, TreeView).SelectedNode = tnFoundStock
+                                                    DirectCast(xFormContent.TV_S, TreeView).SelectedNode = tnFoundStock
                                                 End If
                                             Else
                                                 If tnFoundStock.Checked = True Then tnFoundStock.Checked = False
@@ -207,7 +207,7 @@ Public Class PluginClass
                                 xFormContent.Invoke(xFormContent.SelectSecurityUpdateLabelDelegate)
 
                                 'On sauv le résultat
-                                Dim oSecurityListCheck As SecurityList = Get_SecurityListCheck(DirectCast(xFormContent.TVSecurity, TreeView), String.Empty)
+                                Dim oSecurityListCheck As SecurityList = Get_SecurityListCheck(DirectCast(xFormContent.TV_S, TreeView), String.Empty)
 
                                 ' Branches on the shared SecuritySetting mode, not on the
                                 ' oMultiOrSingleMode parsed from the parameters. In Multi mode the
@@ -218,11 +218,11 @@ Public Class PluginClass
 
                                     ' Multi mode passes the id returned by Get_SecurityCheckUnique
                                     ' for the checked lists. Single mode passes 0.
-                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.TVSecurity, oSecurityListCheck, False, False, True, Get_SecurityCheckUnique(DirectCast(xFormContent.TVSecurity, TreeView), oSecurityListCheck.iIdList).iIdSecurity})
+                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.TV_S, oSecurityListCheck, False, False, True, Get_SecurityCheckUnique(DirectCast(xFormContent.TV_S, TreeView), oSecurityListCheck.iIdList).iIdSecurity})
                                 Else
                                     SetXml_KeyValue(stMultiOrSingleTicking, oSecurityListCheck.iIdList, stCatRoot_SecuritySetting)
 
-                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.TVSecurity, oSecurityListCheck, False, True, False, 0})
+                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.TV_S, oSecurityListCheck, False, True, False, 0})
                                 End If
 
                                 ' Runs after the checked state has been written to XML and applied
@@ -256,7 +256,7 @@ Public Class PluginClass
     Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
-                Return DirectCast(DirectCast(xFormContent.TVSecurity, TreeView).SelectedNode.Tag, SecurityStock)
+                Return DirectCast(DirectCast(xFormContent.TV_S, TreeView).SelectedNode.Tag, SecurityStock)
             End If
         End If
 
@@ -280,7 +280,7 @@ Public Class PluginClass
                 Dim stRootToShow As String = stKeyCheckStatusNone
 
 
-                For Each tnFound As TreeNode In DirectCast(xFormContent.TVSecurity, TreeView).Nodes
+                For Each tnFound As TreeNode In DirectCast(xFormContent.TV_S, TreeView).Nodes
                     If tnFound.Checked = True Then
                         ' Holds the name of the last checked list node. Only children of checked
                         ' lists are counted.
@@ -343,7 +343,7 @@ Public Class PluginClass
     Public Function ReturnAllItems() As Object Implements PluginUIInterface.IPlugin.ReturnAllItems
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
-                Return DirectCast(xFormContent.TVSecurity, TreeView).Nodes
+                Return DirectCast(xFormContent.TV_S, TreeView).Nodes
             End If
         End If
 
@@ -353,7 +353,7 @@ Public Class PluginClass
     Public Function ReturnControlOfItems() As Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
-                Return DirectCast(xFormContent.TVSecurity, GesFineClass.BufferedTreeView)
+                Return DirectCast(xFormContent.TV_S, GesFineClass.BufferedTreeView)
             End If
         End If
 
@@ -443,13 +443,13 @@ Public Class PluginClass
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
                 If bExistCursor = True Then
-                    xFormContent.BtnMenu.Cursor = Cursors.Hand
-                    xFormContent.BtnTitle.Cursor = Cursors.Hand
-                    xFormContent.SplitContainer1.Panel1.Cursor = Cursors.Hand
+                    xFormContent.L_S.Cursor = Cursors.Hand
+                    xFormContent.L_Check.Cursor = Cursors.Hand
+                    xFormContent.Split_S.Panel1.Cursor = Cursors.Hand
                 Else
-                    xFormContent.BtnMenu.Cursor = Cursors.Default
-                    xFormContent.BtnTitle.Cursor = Cursors.Default
-                    xFormContent.SplitContainer1.Panel1.Cursor = Cursors.Default
+                    xFormContent.L_S.Cursor = Cursors.Default
+                    xFormContent.L_Check.Cursor = Cursors.Default
+                    xFormContent.Split_S.Panel1.Cursor = Cursors.Default
                 End If
             End If
         End If
@@ -465,7 +465,7 @@ Public Class PluginClass
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
                 'On traite la position et la taille des boutons
-                Set_SizeControlFromText(xFormContent.BtnTitle, xFormContent.BtnTitle.Text, True, True, (xFormContent.SplitContainer1.Panel1.Width - xFormContent.BtnMenu.Width) - xFormContent.BtnMenu.Location.X)
+                Set_SizeControlFromText(xFormContent.L_Check, xFormContent.L_Check.Text, True, True, (xFormContent.Split_S.Panel1.Width - xFormContent.L_S.Width) - xFormContent.L_S.Location.X)
             End If
         End If
 

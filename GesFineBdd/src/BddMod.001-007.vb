@@ -18,6 +18,19 @@ Partial Public Module BddMod
 
 #End Region
 
+#Region "Virtual lists of the tiles (002, 004, 007)"
+
+    ''' <summary>
+    ''' Gives a column the width of its header text, as ColumnHeader.AutoResize(HeaderSize) does under .NET: Mono
+    ''' sizes a column of width -2 to its items too, which a list in virtual mode cannot list (InvalidOperationException).
+    ''' </summary>
+    Public Sub Set_ColumnWidthFromHeader(ByVal oColumn As ColumnHeader)
+        Dim oFont As Font = If(oColumn.ListView IsNot Nothing, oColumn.ListView.Font, oFontMain)
+        oColumn.Width = TextRenderer.MeasureText(If(oColumn.Text, String.Empty), oFont).Width + 12
+    End Sub
+
+#End Region
+
 #Region "001_Bookmark"
 
     ''' <summary>The section of the panel's settings, the key of its title and its messages' caption.</summary>
@@ -328,7 +341,7 @@ Partial Public Module BddMod
     Public Const cKeyValue As String = "DashboardCurrency_Rate"
     Public Const cKeyPercent As String = "DashboardCurrency_Percent"
     Public Const _cKeyDate As String = "DateReference"
-    Public Const _cKeyValue As String = "CurrencyNbDecimal"
+    Public Const _cKeyValue As String = "PrecisionValue"
     ''' <summary>Images of oIcon.ImageList_growth.</summary>
     Public Const _cIconCreditSmall As String = "icon_increase.ico"
     Public Const _cIconEqualSmall As String = "icon_egal.ico"
@@ -354,6 +367,15 @@ Partial Public Module BddMod
             bInProgress = False
         End Try
     End Sub
+
+    ''' <summary>The last working day on or before dDate: Saturday and Sunday are not (banks are closed).</summary>
+    Public Function Get_DateLastWorkingDay(ByVal dDate As Date, ByVal oCulture As CultureInfo, ByVal eWorkingDayType As WorkingDayType) As Date
+        Dim dDay As Date = dDate.Date
+        While dDay.DayOfWeek = DayOfWeek.Saturday OrElse dDay.DayOfWeek = DayOfWeek.Sunday
+            dDay = dDay.AddDays(-1)
+        End While
+        Return dDay
+    End Function
 
     ''' <summary>The day the program was last used before today (settings key DateLastUse), today when never.</summary>
     Public Function Get_DateLastReferenceUse() As Date

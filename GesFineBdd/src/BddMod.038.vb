@@ -2,6 +2,48 @@
 ' The security types the other security parts (021-031) read too are written here, from 038's callers.
 Partial Public Module BddMod
 
+    ' The security panel's settings (XML section and keys), its plug-in key and the table names it announces.
+    Public Const stCatRoot_SecuritySetting As String = "SecuritySetting"
+    Public Const stCatRoot_HelpNamespace As String = "HelpChmFile"
+    Public Const stMultiOrSingleSelect As String = "MultiOrSingleSelect"
+    Public Const stMultiOrSingleTicking As String = "MultiOrSingleTicking"
+    Public Const stMultiOrSingleTickingList As String = "MultiOrSingleTickingList"
+    Public Const stSelectSecurity As String = "SelectSecurity"
+    Public Const stSecurity As String = "T_Security"
+    Public Const stRanking_Security As String = "SelectSecurity"
+    Public Const stSelectSecurityShow As String = "SelectSecurity"
+
+    ' The tokens of the security panel's parameters (ApplyParameters) and of its checked items (ReturnCheckedItem).
+    Public Const stSingle As String = "comGESFINEuiSELECTSecuritySingleModeSelectedSecurities"
+    Public Const lsValueINList As String = "comGESFINEuiSELECTSecurityCheckedTheseSecurities"
+    Public Const lsValueNOTINList As String = "comGESFINEuiSELECTSecurityUnCheckedTheseSecurities"
+    Public Const stKeyCheckStatusNone As String = ""
+    Public Const stStart As String = "|"
+    Public Const stEnd As String = ";"
+    Public Const stInferiorToHalfSelect As String = "/" & lsValueINList
+    Public Const stSuperiorToHalfSelect As String = "/" & lsValueNOTINList
+    Public Const stEverythingAll As String = "comGESFINEuiSELECTSecurityCheckedAllSecurities"
+    Public Const stEverythingNone As String = "comGESFINEuiSELECTSecurityUnCheckedAllSecurities"
+
+
+    ' Image keys (008 ImageList_generic) of the security panel's buttons and menu items.
+    Public Const IMG_REFRESH As String = "icon_refresh.ico"
+    Public Const IMG_ERASE As String = "icon_erase.ico"
+    Public Const IMG_ADD As String = "icon_securitygroupadd.ico"
+    Public Const IMG_SUBADD As String = "icon_securityadd.ico"
+    Public Const IMG_LINK As String = "icon_securitymodify.ico"
+    Public Const IMG_EDIT As String = "icon_securitymodifyboard.ico"
+    Public Const IMG_DELETE As String = "icon_securitydelete.ico"
+    Public Const IMG_EXPAND As String = "icon_expand.ico"
+    Public Const IMG_COLLAPSE As String = "icon_collapse.ico"
+    Public Const IMG_UNLOCK As String = "icon_unlocked.ico"
+    Public Const IMG_LOCK As String = "icon_locked.ico"
+
+    ' Text keys of the tooltips on the years of price history kept.
+    Public Const stElevePreservationPriceFor1Year As String = "ElevePreservationPriceFor1Year"
+    Public Const stCorrectPreservationPriceFor1Year As String = "CorrectPreservationPriceFor1Year"
+    Public Const stVeryElevePreservationPriceFor1Year As String = "VeryElevePreservationPriceFor1Year"
+
     ''' <summary>The kind of a security.</summary>
     Public Enum SKind
         Equity = 0
@@ -10,6 +52,12 @@ Partial Public Module BddMod
         Index
         Options
         sStrategy
+    End Enum
+
+    ''' <summary>The nature of a security.</summary>
+    Public Enum SNature
+        Security = 0
+        Change
     End Enum
 
     ''' <summary>The kind of a security's split.</summary>
@@ -57,5 +105,67 @@ Partial Public Module BddMod
         Public UpdateKind As UpdateType
         Public strAlert As SecurityAlert
     End Structure
+
+    ''' <summary>The sharing state of a security list (the selected image key of its node is the state's name + "Select").</summary>
+    Public Enum SecurityListStatus
+        eSInit = 0
+        eISharing_InProgress
+        eFailled
+        eIntegrityProblem
+        eNotSharling
+        eISharing_Success
+    End Enum
+
+    ''' <summary>
+    ''' The name shown for a security list: its own name, or for the fixed lists (all, unsorted, portfolio) the
+    ''' text of the kind.
+    ''' </summary>
+    Public Function Get_ListName(ByVal oSecurityList As SecurityList) As String
+        If Not String.IsNullOrEmpty(oSecurityList.stList) Then Return oSecurityList.stList
+        If oSecurityList.eSList Is Nothing Then Return String.Empty
+        Return oRM.GetString("SList_" & CType(oSecurityList.eSList, SList).ToString)
+    End Function
+
+    ''' <summary>
+    ''' The security list ticked in the security tree (its level-0 node's Tag), with stListKey set to that node's
+    ''' key; an empty list (iIdList 0) and stListKey unchanged when none is ticked.
+    ''' </summary>
+    Public Function Get_SecurityListCheck(ByVal oTreeView As TreeView, ByRef stListKey As String) As SecurityList
+        For Each oNode As TreeNode In oTreeView.Nodes
+            If oNode.Checked AndAlso TypeOf oNode.Tag Is SecurityList Then
+                stListKey = oNode.Name
+                Return DirectCast(oNode.Tag, SecurityList)
+            End If
+        Next
+        Return New SecurityList
+    End Function
+
+    ''' <summary>Ticks (bCheck) or unticks the nodes and all their sub-nodes; bColor gives the ticked ones oColor.</summary>
+    Public Sub Treeview_CheckDown(ByVal bCheck As Boolean, ByVal oNodes As TreeNodeCollection, ByVal bColor As Boolean, ByVal oColor As Color, ByVal iLevel As Integer, ByRef bGlobalInProgress As Boolean)
+        For Each oNode As TreeNode In oNodes
+            oNode.Checked = bCheck
+            If bColor AndAlso bCheck Then oNode.ForeColor = oColor
+            Treeview_CheckDown(bCheck, oNode.Nodes, bColor, oColor, iLevel + 1, bGlobalInProgress)
+        Next
+    End Sub
+
+    ''' <summary>Unticks every node of oNodes except oNodeKept; bColor gives oNodeKept oColor.</summary>
+    Public Sub Treeview_NoCheckExceptOne(ByVal oNodes As TreeNodeCollection, ByVal oNodeKept As TreeNode, ByVal bColor As Boolean, ByVal oColor As Color, ByVal iLevel As Integer, ByRef bGlobalInProgress As Boolean)
+        For Each oNode As TreeNode In oNodes
+            If oNode IsNot oNodeKept AndAlso oNode.Checked Then oNode.Checked = False
+        Next
+        If bColor AndAlso oNodeKept IsNot Nothing Then oNodeKept.ForeColor = oColor
+    End Sub
+
+    ''' <summary>The first security ticked in the list iIdList of the security tree; an empty one (iIdSecurity 0) when none.</summary>
+    Public Function Get_SecurityCheckUnique(ByVal oTreeView As TreeView, ByVal iIdList As Integer) As SecurityStock
+        Dim oListNode As TreeNode = oTreeView.Nodes(iIdList.ToString)
+        If oListNode IsNot Nothing Then
+            For Each oNode As TreeNode In oListNode.Nodes
+                If oNode.Checked AndAlso TypeOf oNode.Tag Is SecurityStock Then Return DirectCast(oNode.Tag, SecurityStock)
+            Next
+        End If
+        Return New SecurityStock
+    End Function
 
 End Module

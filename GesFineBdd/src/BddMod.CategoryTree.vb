@@ -1,6 +1,7 @@
 ' The category trees of the transaction dialogs (012 F_TC/F_TCT/F_TCV, 015): the categories of one kind (credit or
-' debit; tables Category and SubCategory of 033) as nodes keyed by their id (the categories at the first level, their
-' sub-categories under them), each Tag a Category. The category dialog of the category plug-in (033) adds them; the
+' debit; tables Category and SubCategory of 033) as in the category panel's tree: under a root node keyed by the kind
+' ("True" income, "False" expense; Tag a Category of level 0), the categories keyed by their id (level 1) and under
+' them their sub-categories (level 2), each Tag a Category. The category dialog of the category plug-in (033) adds them; the
 ' order (iOrder) is kept with Set_Sort*.
 Partial Public Module BddMod
 
@@ -13,14 +14,16 @@ Partial Public Module BddMod
         oTreeView.BeginUpdate()
         Try
             oTreeView.Nodes.Clear()
+            Dim oRoot As TreeNode = oTreeView.Nodes.Add(bKind.ToString, oRM.GetString(If(bKind, "Txt_Income", "Txt_Expense")), "TreeNode_Error.png")
+            oRoot.Tag = New Category With {.iLevel = 0, .Kind = bKind, .stNameCrypted = bKind.ToString}
             For Each oRow As DataRow In oDataSetMain.Tables("CategoryTree_Category").Rows
                 Dim oCategory As New Category With {.iLevel = 1, .Kind = bKind, .iCategory = CInt(oRow("iCategory")), .iGesFine = CInt(oRow("iGesFine")), .stNameCrypted = oRow("Category").ToString}
-                Dim oNode As TreeNode = oTreeView.Nodes.Add(oCategory.iCategory.ToString, Get_CategoryName(oRow), Category_insert_Treenode_Main)
+                Dim oNode As TreeNode = oRoot.Nodes.Add(oCategory.iCategory.ToString, Get_CategoryName(oRow), Category_insert_Treenode_Main)
                 oNode.Tag = oCategory
                 oNode.ForeColor = If(bKind, GesFineColor.ColorTextCredit, GesFineColor.ColorTextDebit)
             Next
             For Each oRow As DataRow In oDataSetMain.Tables("CategoryTree_SubCategory").Rows
-                Dim oParent As TreeNode = oTreeView.Nodes(oRow("iCategory").ToString)
+                Dim oParent As TreeNode = oRoot.Nodes(oRow("iCategory").ToString)
                 If oParent Is Nothing Then Continue For
                 Dim oCategory As New Category With {.iLevel = 2, .Kind = bKind, .iCategory = CInt(oRow("iCategory")), .iSubCategory = CInt(oRow("iSubCategory")), .iGesFine = CInt(oRow("iGesFine2")), .stNameCrypted = oRow("SubCategory").ToString}
                 Dim oNode As TreeNode = oParent.Nodes.Add(oCategory.iSubCategory.ToString, Get_CategoryName(oRow), Category_insert_Treenode)
@@ -32,12 +35,18 @@ Partial Public Module BddMod
             oDataSetMain.Tables.Remove("CategoryTree_Category")
             oDataSetMain.Tables.Remove("CategoryTree_SubCategory")
         End Try
-        oTreeView.Tag = bKind
+        oTreeView.Nodes(0).Expand()
     End Sub
 
-    ''' <summary>The kind of the categories the tree shows (set by TVCategoryLoad).</summary>
+    ''' <summary>The kind of the categories the tree shows (its root's key).</summary>
     Private Function Get_TVCategoryKind(ByVal oTreeView As TreeView) As Boolean
-        Return TypeOf oTreeView.Tag Is Boolean AndAlso CBool(oTreeView.Tag)
+        Return oTreeView.Nodes.Count > 0 AndAlso oTreeView.Nodes(0).Name = Boolean.TrueString
+    End Function
+
+    ''' <summary>The categories of the tree (the nodes under its root).</summary>
+    Private Function Get_TVCategoryNodes(ByVal oTreeView As TreeView) As TreeNodeCollection
+        If oTreeView.Nodes.Count > 0 AndAlso TypeOf oTreeView.Nodes(0).Tag Is Category AndAlso CType(oTreeView.Nodes(0).Tag, Category).iLevel = 0 Then Return oTreeView.Nodes(0).Nodes
+        Return oTreeView.Nodes
     End Function
 
     ''' <summary>The Category of the selected node (an empty one when none is selected).</summary>
@@ -102,11 +111,8 @@ Partial Public Module BddMod
                 Case 2 : Set_SortLast(oCategory.iSubCategory, "iSubCategory", oCategory.iCategory, "iCategory", "iOrder", "SubCategory", String.Empty, True, True)
             End Select
         End If
-        Dim stKey As String = oTreeView.SelectedNode.Name
-        Dim stParentKey As String = If(oTreeView.SelectedNode.Parent Is Nothing, String.Empty, oTreeView.SelectedNode.Parent.Name)
         TVCategoryLoad(oTreeView, oCategory.Kind)
-        Dim oNodes As TreeNodeCollection = If(stParentKey = String.Empty, oTreeView.Nodes, oTreeView.Nodes(stParentKey).Nodes)
-        If oNodes.ContainsKey(stKey) Then oTreeView.SelectedNode = oNodes(stKey)
+        oTreeView.SelectedNode = If(oCategory.iSubCategory = 0, Get_CatNodeFromID(oTreeView, False, oCategory.iCategory, 0), Get_CatNodeFromID(oTreeView, True, oCategory.iCategory, oCategory.iSubCategory))
     End Sub
 
     Public Sub TVCategoryUp(ByVal oTreeView As TreeView)
@@ -172,20 +178,21 @@ Partial Public Module BddMod
 
     ''' <summary>A click on a category node opens it (its sub-categories are the ones chosen).</summary>
     Public Sub TVCategoryAfterSelect(ByVal e As TreeViewEventArgs)
-        If e.Node IsNot Nothing AndAlso e.Node.Parent Is Nothing AndAlso e.Action <> TreeViewAction.Unknown Then e.Node.Expand()
+        If e.Node IsNot Nothing AndAlso e.Node.Level <= 1 AndAlso e.Action <> TreeViewAction.Unknown Then e.Node.Expand()
     End Sub
 
     ''' <summary>The node of the category iIdCategory (bSubCategory False), or of its sub-category iIdSubCategory; an empty node when it is not in the tree.</summary>
     Public Function Get_CatNodeFromID(ByVal oTreeView As TreeView, ByVal bSubCategory As Boolean, ByVal iIdCategory As Object, ByVal iIdSubCategory As Object) As TreeNode
         If oTreeView IsNot Nothing Then
+            Dim oCategories As TreeNodeCollection = Get_TVCategoryNodes(oTreeView)
             Dim stCategory As String = CInt(If(iIdCategory, 0)).ToString
             If Not bSubCategory Then
-                If oTreeView.Nodes.ContainsKey(stCategory) Then Return oTreeView.Nodes(stCategory)
+                If oCategories.ContainsKey(stCategory) Then Return oCategories(stCategory)
             Else
                 Dim stSub As String = CInt(If(iIdSubCategory, 0)).ToString
-                Dim aoNodes As TreeNode() = If(oTreeView.Nodes.ContainsKey(stCategory), oTreeView.Nodes(stCategory).Nodes.Find(stSub, False), oTreeView.Nodes.Find(stSub, True))
+                Dim aoNodes As TreeNode() = If(oCategories.ContainsKey(stCategory), oCategories(stCategory).Nodes.Find(stSub, False), oTreeView.Nodes.Find(stSub, True))
                 For Each oNode As TreeNode In aoNodes
-                    If oNode.Parent IsNot Nothing Then Return oNode
+                    If TypeOf oNode.Tag Is Category AndAlso CType(oNode.Tag, Category).iLevel = 2 Then Return oNode
                 Next
             End If
         End If
@@ -196,7 +203,7 @@ Partial Public Module BddMod
     Public Function Get_SubCategoryData(ByVal oTreeView As TreeView, ByVal iIdSubCategory As Integer) As Category
         If oTreeView IsNot Nothing AndAlso iIdSubCategory > 0 Then
             For Each oNode As TreeNode In oTreeView.Nodes.Find(iIdSubCategory.ToString, True)
-                If oNode.Parent IsNot Nothing AndAlso TypeOf oNode.Tag Is Category Then Return CType(oNode.Tag, Category)
+                If TypeOf oNode.Tag Is Category AndAlso CType(oNode.Tag, Category).iLevel = 2 Then Return CType(oNode.Tag, Category)
             Next
         End If
         Return New Category
@@ -284,14 +291,17 @@ Partial Public Module BddMod
             Return
         End If
         Dim oCatNode As TreeNode = Nothing
-        For Each oNode As TreeNode In oTreeView.Nodes
+        For Each oNode As TreeNode In Get_TVCategoryNodes(oTreeView)
             If String.Equals(oNode.Text, stCategory.Trim, StringComparison.CurrentCultureIgnoreCase) Then oCatNode = oNode
         Next
         Dim bKind As Boolean = Get_TVCategoryKind(oTreeView)
         If oCatNode Is Nothing Then
             If Not bAdd Then Return
             Dim stCrypted As String = String.Empty
-            iIdCat = Add_Category(New TreeView() With {.Tag = bKind}, stCategory.Trim, bKind, stCrypted)
+            ' Add_Category puts its node under the root of its kind, as in the category panel's tree.
+            Dim oTreeAdd As New TreeView
+            oTreeAdd.Nodes.Add(bKind.ToString, String.Empty)
+            iIdCat = Add_Category(oTreeAdd, stCategory.Trim, bKind, stCrypted)
             TVCategoryLoad(oTreeView, bKind)
             oCatNode = Get_CatNodeFromID(oTreeView, False, iIdCat, 0)
         Else
@@ -306,7 +316,10 @@ Partial Public Module BddMod
         Next
         If Not bAdd OrElse iIdCat = 0 Then Return
         Dim stSubCrypted As String = String.Empty
-        iIdSubCat = Add_SubCategory(oTreeView, stSub, iIdCat, bKind, False, stSubCrypted)
+        Dim oTreeSub As New TreeView
+        oTreeSub.Nodes.Add(bKind.ToString, String.Empty).Nodes.Add(iIdCat.ToString, String.Empty)
+        iIdSubCat = Add_SubCategory(oTreeSub, stSub, iIdCat, bKind, False, stSubCrypted)
+        TVCategoryLoad(oTreeView, bKind)
     End Sub
 
 End Module

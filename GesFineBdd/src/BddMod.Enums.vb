@@ -204,12 +204,12 @@ Partial Public Module BddMod
         MultiMode
         SingleMode
         MultiOrSingleMode_Single
-        MultiSecurity
-        eSingleMode
-        eMultiMode
-        Modify
-        UpSingle
-        eMulti
+        MultiSecurity = Multi ' 038's names for the same two modes
+        eSingleMode = [Single]
+        eMultiMode = Multi
+        Modify = 8
+        UpSingle = 9
+        eMulti = 10
     End Enum
 
     Public Enum CheckStatus
@@ -554,7 +554,23 @@ Partial Public Module BddMod
 
     ''' <summary>The kinds of security lists.</summary>
     Public Enum SList
-        MyList
+        MyList = 0
+        ' 038: the portfolio lists -1 and -2 keep their state in their own node; the fixed lists are negative too.
+        AllPortfolio = -1
+        UnsortedPortfolio = -2
+        All = -3
+        Unsorted = -4
+        Child = 1
+        LoadInTv = 2
+        User = 3
+        Indice = 4
+        Live = 5
+        Undefined = 6
+        None = 7
+        Inclusion = 8
+        Exclusion = 9
+        Checked = 10
+        Notchecked = 11
     End Enum
 
 End Module

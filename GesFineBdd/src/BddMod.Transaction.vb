@@ -896,16 +896,33 @@ Partial Public Module BddMod
         Return oIcon.ImageList_item.Images(0)
     End Function
 
-    ''' <summary>The event (notification) made for the transaction iIdTransaction (EventNote.Event_id_ref, type Reference).</summary>
-    Public Function Get_EventFromTC(ByVal iIdTransaction As Integer) As EventNotification
+    ''' <summary>The events (notifications) made for the transaction iIdTransaction (EventNote.Event_id_ref, type Reference).</summary>
+    Public Function Get_EventFromTC(ByVal iIdTransaction As Integer) As EventNotification()
         Dim oParameters As New ParametersSQL
         oParameters.Add("@ref", iIdTransaction, DbType.Int32)
-        LoadTableBddInTableDts("Event_TC", "SELECT * FROM EventNote WHERE Event_id_ref = @ref AND Event_id_f_ty = 1 LIMIT 1", oConnection, oDataSetMain, oParameters)
+        LoadTableBddInTableDts("Event_TC", "SELECT * FROM EventNote WHERE Event_id_ref = @ref AND Event_id_f_ty = 1", oConnection, oDataSetMain, oParameters)
         Dim oTable As DataTable = oDataSetMain.Tables("Event_TC")
-        Dim oEvent As New EventNotification
-        If oTable.Rows.Count > 0 Then oEvent = Get_EventFromDataRow(oTable.Rows(0))
+        Dim aoEvents As EventNotification() = oTable.Rows.Cast(Of DataRow).Select(Function(r) Get_EventFromDataRow(r)).ToArray()
         oDataSetMain.Tables.Remove(oTable)
-        Return oEvent
+        Return aoEvents
+    End Function
+
+    ''' <summary>
+    ''' The balance of the accounts stIdAccounts (ids, comma-separated) before oDate (all their transactions when
+    ''' none is given), of their validated transactions only when bValidated. oId1 and oId2 (an account book, a
+    ''' split, a month and year by the callers) change nothing. 0 when no account is given.
+    ''' </summary>
+    Public Function Get_TCBalanceAtDate(ByVal oId1 As Object, ByVal oId2 As Object, ByVal stIdAccounts As String, ByVal oDate As Object, ByVal bValidated As Boolean) As Decimal
+        Dim aiAccounts As Integer() = If(stIdAccounts, String.Empty).Split(","c).Where(Function(s) IsNumeric(s)).Select(Function(s) CInt(s)).ToArray()
+        If aiAccounts.Length = 0 Then Return 0D
+        Dim oParameters As New ParametersSQL
+        Dim stWhere As String = "idAccount IN (" & String.Join(",", aiAccounts) & ")"
+        If TypeOf oDate Is Date Then
+            oParameters.Add("@date", FormatDate_DateToBdd(CDate(oDate)))
+            stWhere &= " AND dDateReal < @date"
+        End If
+        If bValidated Then stWhere &= " AND bChecked = 1"
+        Return CDec(If(Get_Scalar("SELECT SUM(dcAmount) FROM [transaction] WHERE " & stWhere, oParameters), 0D))
     End Function
 
     ''' <summary>
@@ -923,6 +940,53 @@ Partial Public Module BddMod
         iIdCB = CInt(If(Get_Scalar("SELECT MAX(IdCB) FROM CB WHERE IdAccount = @account AND NameCB = @name", oParameters), 0))
         Return iIdCB > 0
     End Function
+
+#End Region
+
+#Region "Import of bank files (012)"
+
+    ''' <summary>Where an import comes from (012 bank files, 014 the address book, 026 securities).</summary>
+    Public Enum ImportOriginType
+        ImportOriginType_TD
+        ImportFromMain
+        Security
+    End Enum
+
+    ''' <summary>
+    ''' Reads the lines of a bank file (oLines: its lines, fields split by the format's separator) into the staging
+    ''' table oTable (its columns in the order of the fields; a field that does not fit its column's type stays
+    ''' empty). iNbRecord: the lines read; bAutomatic: True when there is something to review. The other arguments
+    ''' (lists of duplicates and dates, statement numbers, categories) are read from tables whose names are hidden in
+    ''' 012: they change nothing.
+    ''' </summary>
+    Public Sub ImportTCFormatted(ByVal oOwner As Object, ByVal oStatus As Object, ByVal stName As String, ByVal oCulture As CultureInfo, ByVal oConnectionBdd As Object, ByVal oDataSet As DataSet, ByVal eOrigin As ImportOriginType, ByVal oFormat As FormatImport, ByVal oLines As ArrayList, ByVal stTableCategory As String, ByVal stTableAccountBook As String, ByVal stFormatName As String, ByVal oAccount As AccountHolder, ByVal bSetCategoryAuto As Boolean, ByVal stSort As String, ByVal slDuplication As SortedList, ByVal slDate As SortedList, ByVal oTable As DataTable, ByRef iNbRecord As Integer, ByRef bUpdate As Boolean, ByRef bAutomatic As Boolean, ByRef dDatePrevious As Date, ByRef iIdFormatOperation As Integer, ByRef iOccurence As Integer, ByRef iOldStatementNumber As Integer, ByRef iNewStatementNumber As Integer)
+        If oLines Is Nothing OrElse oTable Is Nothing Then Return
+        Dim stSeparator As String = ImportFormatFieldSeparator(oFormat.oFieldSeparator)
+        Dim iLine As Integer = 0
+        For Each oLine As Object In oLines
+            iLine += 1
+            If oFormat.bStartRow AndAlso iLine = 1 Then Continue For
+            Dim stLine As String = If(oLine, String.Empty).ToString
+            If stLine.Trim = String.Empty Then Continue For
+            Dim astFields As String() = stLine.Split(New String() {stSeparator}, StringSplitOptions.None)
+            Dim oRow As DataRow = oTable.NewRow()
+            For i As Integer = 0 To Math.Min(astFields.Length, oTable.Columns.Count) - 1
+                Dim stField As String = astFields(i).Trim
+                If Not String.IsNullOrEmpty(oFormat.stTextSeparator) Then stField = stField.Trim(oFormat.stTextSeparator.ToCharArray())
+                Try
+                    If stField <> String.Empty Then oRow(i) = Convert.ChangeType(stField, oTable.Columns(i).DataType, oCulture)
+                Catch ex As Exception
+                End Try
+            Next
+            If oTable.PrimaryKey.Length = 1 AndAlso IsDBNull(oRow(oTable.PrimaryKey(0))) Then oRow(oTable.PrimaryKey(0)) = iLine
+            Try
+                oTable.Rows.Add(oRow)
+                iNbRecord += 1
+            Catch ex As ConstraintException
+            End Try
+        Next
+        bAutomatic = iNbRecord > 0
+    End Sub
 
 #End Region
 

@@ -6,7 +6,16 @@ Friend NotInheritable Class SC
 
     Friend Const lMasterDialogues As String = "lMasterDialogues"
     Friend Const setsuAccountBookPluginID As String = "setsuAccountBookPluginID"
-    Friend Const setsuMasterDialoguesDlgIds As String = "setsuMasterDialoguesDlgIds"
-    Friend Const setsuMasterDialoguesFct As String = "setsuMasterDialoguesFct"
+
+    Friend NotInheritable Class setsuMasterDialoguesDlgIds
+        Friend Const GetMultiAccountStatus As String = "GetMultiAccountStatus"
+        Friend Const GetNumberOfAccounts As String = "GetNumberOfAccounts"
+        Friend Const MultiAccountStatusArgument As String = "MultiAccountStatusArgument"
+    End Class
+
+    Friend NotInheritable Class setsuMasterDialoguesFct
+        Friend Const DALRELIAIdentification As String = "DALRELIAIdentification"
+        Friend Const GetNumberOfAccounts As String = "GetNumberOfAccounts"
+    End Class
 
 End Class

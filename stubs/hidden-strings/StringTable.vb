@@ -14,4 +14,14 @@ Friend NotInheritable Class StringTable
         Return id.ToString(CultureInfo.InvariantCulture)
     End Function
 
+    ''' <summary>Stand-in for StringTable.Lookup(id) (015_MainBillBook): the id's decimal text.</summary>
+    Friend Shared Function Lookup(ByVal id As Integer) As String
+        Return id.ToString(CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>Stand-in for StringTable.GetString(id) (015_MainBillBook): the id's decimal text.</summary>
+    Friend Shared Function GetString(ByVal id As Integer) As String
+        Return id.ToString(CultureInfo.InvariantCulture)
+    End Function
+
 End Class

@@ -32,12 +32,17 @@ Public Class GesFineDialogsTests
                                         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList()
                                             If TypeOf oForm Is T AndAlso oForm.Visible AndAlso Not bUsed Then
                                                 bUsed = True
-                                                Try
-                                                    oUse(CType(oForm, T))
-                                                Catch ex As Exception
-                                                    oError = ex
-                                                End Try
-                                                If Not oForm.IsDisposed AndAlso oForm.Visible Then oForm.Close()
+                                                ' Run from the message loop, not inside the tick, so that the ticks go on
+                                                ' closing the messages the dialog shows meanwhile.
+                                                Dim oDialogShown As Form = oForm
+                                                oForm.BeginInvoke(New Action(Sub()
+                                                                                 Try
+                                                                                     oUse(CType(oDialogShown, T))
+                                                                                 Catch ex As Exception
+                                                                                     oError = ex
+                                                                                 End Try
+                                                                                 If Not oDialogShown.IsDisposed AndAlso oDialogShown.Visible Then oDialogShown.Close()
+                                                                             End Sub))
                                             ElseIf oForm.Modal AndAlso Not TypeOf oForm Is T AndAlso oForm.Visible Then
                                                 stMessages &= oForm.Text & ": " & Get_Texts(oForm) & Environment.NewLine
                                                 oForm.Close()   ' a message the dialog shows: answered by closing it
@@ -171,7 +176,7 @@ Public Class GesFineDialogsTests
         SharedContext.SelectorForm = New F_Selector
         SharedContext.SelectorForm.Open()
 
-        Use_Dialog(New F_Color, Sub(oDlg) oDlg.Open(), Sub(oDlg) CType(Find(oDlg, "OkButton"), Button).PerformClick())
+        Use_Dialog(New F_Color, Sub(oDlg) oDlg.Open(), Sub(oDlg) CType(Find(oDlg, "OK"), Button).PerformClick())
 
         Dim oColors As XElement = XElement.Load(IO.Path.Combine(IO.Path.GetDirectoryName(stPathFileDB), "color.xml"))
         Assert.Contains(oColors.Elements("Color"), Function(e) e.Attribute("Key").Value = "c_No Use 3 Line")

@@ -49,7 +49,7 @@ CREATE TABLE HolderRelationship (IdHolderRelationship INTEGER PRIMARY KEY, IdHol
 CREATE TABLE Session (IdSession INTEGER PRIMARY KEY);
 
 -- 018_MainCurrency: the rates of the currencies against the reference currency EUR (F_CurM, F_CurV, F_CurC; BddMod.018.vb)
-CREATE TABLE CurrencyValue (IdCurrency TEXT NOT NULL, Date TEXT NOT NULL, Value REAL NOT NULL, PRIMARY KEY (IdCurrency, Date));
+CREATE TABLE CurrencyValue (IdCurrency TEXT NOT NULL, Date DATETIME NOT NULL, Value REAL NOT NULL, PRIMARY KEY (IdCurrency, Date));
 
 -- 020_MainPass: the logins of the password book, their texts crypted (F_Pass, F_PassM), and their kinds (BddMod.Get_PassKindCombo)
 CREATE TABLE Pass (Pass_Id INTEGER PRIMARY KEY AUTOINCREMENT, Pass_IdHolder INTEGER NOT NULL, Pass_IdKind INTEGER, Pass_Name TEXT NOT NULL, Pass_UserLogin TEXT, Pass_UserPass TEXT, Pass_eMail TEXT, Pass_Notes TEXT);
@@ -141,3 +141,11 @@ CREATE TABLE TransactionPeriodic (iIdTransaction INTEGER PRIMARY KEY AUTOINCREME
 -- 039_SelectThirdParty (after 032): the accounts of a holder, and those the third-party panel shows for him.
 CREATE VIEW AccountOfTable AS SELECT id_account AS Id, id_holder AS IdHolder, NULL AS IdCurrency, account AS NameCrypted FROM TA_account;
 CREATE VIEW LinkAccountPlugin AS SELECT id_account AS IdAccount, 0 AS IdPlugin, id_holder AS IdObjectType, 1 AS NumberLink, CASE WHEN No_plugin THEN 0 ELSE 1 END AS AddLink FROM TA_account;
+
+-- 015_MainBillBook: the amounts set in advance for the coming occurrences of a periodic transaction (iIndex: the
+-- occurrence), BddMod.MaturityAmount / Get_SQLUpdateMaturityAmount (BddMod.015.vb).
+CREATE TABLE TransactionPeriodicAmount (iIdTCPA INTEGER PRIMARY KEY AUTOINCREMENT, iIdTCP INTEGER NOT NULL, iIndex INTEGER NOT NULL DEFAULT 0, dcAmount NUMERIC NOT NULL DEFAULT 0);
+
+-- 014_MainAddressBook: the addresses of the address book (BddMod.Address.vb: Get_TableName_ADDRESS, Get_ColumnNameId,
+-- Get_ColumnNameIdHolder), with the columns its plain SQL names (NameX, IdDelete); its other columns are hidden in 014.
+CREATE TABLE Address (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL DEFAULT 0, IdDelete INTEGER NOT NULL DEFAULT 0, NameX TEXT);

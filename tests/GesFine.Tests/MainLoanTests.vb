@@ -1,0 +1,42 @@
+Imports GesFineBdd
+Imports GesFineBdd.BddMod
+Imports Xunit
+
+''' <summary>The loan schedule (019): the loan ticked in the loan panel (036), shown month by month.</summary>
+Public Class MainLoanTests
+    Implements IDisposable
+
+    Private ReadOnly oSelect As New SelectLoan.PluginClass
+    Private ReadOnly oPlugin As New MainLoan.PluginClass
+    Private ReadOnly oHosts As New List(Of Form)
+
+    Public Sub New()
+        New_Database()
+        Dim oParam As New ParametersSQL
+        oParam.Add("@IdHolder", C_HOLDER, DbType.Int64)
+        oParam.Add("@NameCrypted", Encrypt(C_HOLDER, "Car"), DbType.String)
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO Ln VALUES(NULL, 0, 1, @IdHolder, 1, @NameCrypted, 6, 12, 1200, 0, 0, 0, NULL, NULL, NULL)", oConnection, False, False, True, oParam))
+        ExecuteSQLNonQuery("UPDATE T_LoanMode SET fSelect = 1", oConnection, False)
+        Set_PluginMade("SelectLoan", oSelect)
+        oHosts.Add(Show_Plugin(oSelect))
+        Quiet(Sub() oSelect.LoadDataAll(0))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        oHosts.ForEach(Sub(o) o.Dispose())
+        Update_PluginReset()
+    End Sub
+
+    <Fact>
+    Public Sub Load_ShowsTheScheduleOfTheTickedLoan()
+        oHosts.Add(Show_Plugin(oPlugin))
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+
+        Dim oGrid As DataGridView = Find(Of DataGridView)(oHosts(1), "DGV_Loan")
+        Assert.Equal(12, oGrid.Rows.Count)
+        ' 1200 at 6 % a year over 12 months: an instalment of 103.28, the capital all repaid in the last month.
+        Assert.Equal(FormatNumber_Transaction(103.28D, 2, 2, True), Find(Of TextBox)(oHosts(1), "TB_Loan_Pmt").Text)
+        Assert.Equal(FormatNumber_Transaction(1200D, 2, 2, True), oGrid.Rows(11).Cells("DGV_Loan_AccruedCapital").Value)
+    End Sub
+
+End Class
