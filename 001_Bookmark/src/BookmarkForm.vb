@@ -164,7 +164,7 @@ Public Class BookmarkForm
             Dim stSQLCmd As String = ""
             stSQLCmd = "SELECT * FROM " & TB_BOOKMARKS & " LEFT JOIN " & TB_PLUGINMAIN & " ON " & TB_BOOKMARKS & "." & PLGNM_KEY & " = " & TB_PLUGINMAIN & "." & PLGNM_KEY & SQL_JOIN_LASTSELECTED & GetXml_KeyInteger(XmlDocReference, XML_LASTSELECTED_ID, String.Empty) & _
                 " WHERE " & TB_BOOKMARKS & "." & PLGNM_HOLDER & " = " & i_holder & " ORDER BY " & _
-                TB_PLUGINMAIN & "." & PLGNM_KEY & ", " & TB_BOOKMARKS & "." & BK_TEXT
+                TB_BOOKMARKS & "." & PLGNM_KEY & ", " & TB_BOOKMARKS & "." & BK_TEXT
 
             LoadTableBddInTableDts(TB_BOOKMARKS, stSQLCmd, oConnection, oDataSetMain)
 

@@ -30,7 +30,7 @@ Public Class BudgetPlanForm
     Sub Add(ByRef strBPHolderSelected As BPHolder)
         Try
 
-            Run_SubStaticFromPlugin(IO.Path.Combine(oPluginData.Info.DirectoryPath, cCFPluginBudgetProv), _
+            Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, cCFPluginBudgetProv), _
                                     cCMF_Shared, _
                                     cCMS_AccountHolderListSetMenuStringProperty, _
                                     New Object() {oRM.GetString(cCRK_TT_AccountHolderListLoad), True})
@@ -39,7 +39,7 @@ Public Class BudgetPlanForm
             oBPHolder = strBPHolderSelected
             ' In Add mode the master id comes from the database plugin; it filters the accounts
             ' and existing plans and keys the plan encryption.
-            iId_m = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPluginData.Info.DirectoryPath, cCFPluginGesFineBdd), cCFVP), cCMF_Shared, "GetIdM", Nothing), Integer)
+            iId_m = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, cCFPluginGesFineBdd), cCFVP), cCMF_Shared, "GetIdM", Nothing), Integer)
             ' Must run before ShowDialog: it wires the handlers only while the window handle does
             ' not yet exist, so calling it again on a shown form does not attach them twice.
             Initialize()
@@ -79,7 +79,7 @@ Public Class BudgetPlanForm
     Sub Modify(ByVal strBPHolderSelected As BPHolder)
         Try
 
-            Run_SubStaticFromPlugin(IO.Path.Combine(oPluginData.Info.DirectoryPath, cCFPluginBudgetProv), _
+            Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, cCFPluginBudgetProv), _
                                     cCMF_Shared, _
                                     cCMS_AccountHolderListSetMenuStringProperty, _
                                     New Object() {oRM.GetString(cCRK_TT_AccountHolderListLoad), True})
@@ -244,7 +244,7 @@ Public Class BudgetPlanForm
             Me.HelpProvider.HelpNamespace = GetXml_KeyString(XmlDocReference, cCXS_Application & cCXSA_HelpFile, String.Empty)
 
 
-            Run_SubStaticFromPlugin(IO.Path.Combine(oPluginData.Info.DirectoryPath, cCFPluginBudgetProv), _
+            Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, cCFPluginBudgetProv), _
                          cCMF_Shared, _
                          cCMS_SetXmlInteract, _
                          New Object() {True})
@@ -499,7 +499,7 @@ Public Class BudgetPlanForm
             End If
 
             'Chiamata Funzioni Plugin 
-            Run_SubStaticFromPlugin(IO.Path.Combine(oPluginData.Info.DirectoryPath, cCFPluginBudgetProv), _
+            Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, cCFPluginBudgetProv), _
                                     cCMF_Shared, _
                                     cCMS_AccountHolderListSetMenuStringProperty, _
                                     New Object() {oRM.GetString(cCRK_TT_AccountHolderListLoad), True})

@@ -830,7 +830,7 @@ Partial Public Class BudgetProvInputForm
               Me.DgvCatValue.Rows(e.RowIndex).Cells(Me.DgvValue.Index).Style.BackColor = Drawing.SystemColors.Window
               ' For a fixed amount the unit shown is the currency held in the parent's graph
               ' button tag.
-              Me.DgvCatValue.Rows(e.RowIndex).Cells(Me.DgvUnit.Index).Value = CType(Me.F_BPLinked.BT_Graph.Tag, GraphTag).stCurrency
+              Me.DgvCatValue.Rows(e.RowIndex).Cells(Me.DgvUnit.Index).Value = CType(Me.F_BPLinked.ChartControl.Tag, GraphTag).stCurrency
           End Select
 
           'Remplissage de la table BudgetProv

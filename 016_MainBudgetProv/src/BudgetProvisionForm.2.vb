@@ -18,7 +18,7 @@ Partial Public Class BudgetProvisionForm
         Try
             With oF_BP
                 .ToggleButtonOne.Text = BddMod.oRM.GetString("tBP")
-                .SynthesisButton.Text = BddMod.oRM.GetString("tBPSynthesis")
+                .ToggleButtonTwo.Text = BddMod.oRM.GetString("tBPSynthesis")
                 .ToolbarComboBoxOne.ToolTipText = BddMod.oRM.GetString("ToolTipBPCombo")
                 .ToolbarButtonOne.Text = BddMod.oRM.GetString("tMore")
                 .ToolbarButtonSeven.Text = BddMod.oRM.GetString("tLess")
@@ -26,7 +26,7 @@ Partial Public Class BudgetProvisionForm
                 .ToolbarButtonTwo.Text = BddMod.oRM.GetString("tAdd")
                 .ToolbarButtonFive.Text = BddMod.oRM.GetString("tCopy")
                 .ToolbarButtonFour.Text = BddMod.oRM.GetString("tDelete")
-                .AddInsertButton.ToolTipText = BddMod.oRM.GetString("ToolTipAddInsert")
+                .ToolbarButtonSix.ToolTipText = BddMod.oRM.GetString("ToolTipAddInsert")
                 .ToolbarLabelFour.Text = BddMod.oRM.GetString("tLoad")
                 .ToolbarLabelOne.Text = BddMod.oRM.GetString("tComment")
                 .ToolbarLabelThree.Text = BddMod.oRM.GetString("tRowFormat")
@@ -65,7 +65,7 @@ Partial Public Class BudgetProvisionForm
                 .ToolbarMenuItemSix.Text = BddMod.oRM.GetString("tLess")
                 .ToolbarMenuItemSeven.Text = BddMod.oRM.GetString("tInsert")
                 .ChartMenuItemFour.Text = BddMod.oRM.GetString("tAdd")
-                .CloseMenuItem.Text = BddMod.oRM.GetString("tClose")
+                .ChartMenuItemFive.Text = BddMod.oRM.GetString("tClose")
                 .OptionsGroupBox.Text = BddMod.oRM.GetString("tComment")
                 .OptionRadioOne.Text = BddMod.oRM.GetString("tGraph")
                 .OptionRadioTwo.Text = BddMod.oRM.GetString("tChart")
@@ -89,7 +89,7 @@ Partial Public Class BudgetProvisionForm
                 ' header text of the synthesis columns
                 .GridTextColumnOne.HeaderText = BddMod.oRM.GetString("tDebit")
                 .GridTextColumnTwo.HeaderText = BddMod.oRM.GetString("tCredit")
-                .GridBalanceColumn.HeaderText = BddMod.oRM.GetString("tBalance")
+                .GridTextColumnThree.HeaderText = BddMod.oRM.GetString("tBalance")
                 .GridTextColumnFour.HeaderText = BddMod.oRM.GetString("tPerf")
             End With
             ' True only when every assignment above ran without an exception.
@@ -146,14 +146,14 @@ Partial Public Class BudgetProvisionForm
                 .DropDownButton.Image = BddMod.oIcon.ImageList_generic.Images("IconPrint")
                 .DropDownButton.DropDownDirection = System.Windows.Forms.ToolStripDropDownDirection.BelowLeft
                 .ToggleButtonOne.Image = BddMod.oIcon.ImageList_generic.Images("IconBudgetProv")
-                .SynthesisButton.Image = BddMod.oIcon.ImageList_generic.Images("IconChart")
+                .ToggleButtonTwo.Image = BddMod.oIcon.ImageList_generic.Images("IconChart")
                 .ToolbarButtonOne.Image = BddMod.oIcon.ImageList_generic.Images("IconMore")
                 .ToolbarButtonSeven.Image = BddMod.oIcon.ImageList_generic.Images("IconLess")
                 .ToolbarButtonEight.Image = BddMod.oIcon.ImageList_generic.Images("IconInsert")
                 .ToolbarButtonTwo.Image = BddMod.oIcon.ImageList_generic.Images("IconAdd")
                 .ToolbarButtonFive.Image = BddMod.oIcon.ImageList_generic.Images("IconCopy")
                 .ToolbarButtonFour.Image = BddMod.oIcon.ImageList_generic.Images("IconDelete")
-                .AddInsertButton.Image = BddMod.oIcon.ImageList_generic.Images("IconApostrophe")
+                .ToolbarButtonSix.Image = BddMod.oIcon.ImageList_generic.Images("IconApostrophe")
                 ' Keeps the main font's name and size so the label differs only in style.
                 .ToolbarLabelTwo.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
                 .ToolbarLabelTwo.ForeColor = GesFineColor.ColorTextAlert
@@ -163,7 +163,7 @@ Partial Public Class BudgetProvisionForm
                 .ToolbarMenuItemSix.Image = BddMod.oIcon.ImageList_generic.Images("IconLess")
                 .ToolbarMenuItemSeven.Image = BddMod.oIcon.ImageList_generic.Images("IconInsert")
                 .ChartMenuItemFour.Image = BddMod.oIcon.ImageList_generic.Images("IconAdd")
-                .CloseMenuItem.Image = BddMod.oIcon.ImageList_generic.Images("IconCancel")
+                .ChartMenuItemFive.Image = BddMod.oIcon.ImageList_generic.Images("IconCancel")
                 .ToolbarLabelOne.ForeColor = GesFineColor.ColorTextControl
                 .ToolbarLabelThree.ForeColor = GesFineColor.ColorTextControl
                 .ToolbarDropDownButton.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconGraph")
@@ -179,7 +179,7 @@ Partial Public Class BudgetProvisionForm
                 .ToolbarLabelFour.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
                 .ToolbarLabelFour.ForeColor = GesFineColor.ColorTextTitle
                 .ToolbarLabelFour.BackColor = GesFineColor.ColorBackFlash
-                .GraphControl.MasterPane.Border.Color = GesFineColor.ColorGraphBack
+                .ChartControl.MasterPane.Border.Color = GesFineColor.ColorGraphBack
                 Presentation_DGVSynthesis(.DataGrid)
                 ' Rows(0) must already exist. The rows are created in Translate_F_BP, so with an
                 ' empty grid this line throws, the catch clears bGlobalInProgress and the function
@@ -204,9 +204,9 @@ Partial Public Class BudgetProvisionForm
                 If .IsHandleCreated Then
                     ' Only a single-pane graph is styled. With zero or several panes nothing is
                     ' restyled here.
-                    If .GraphControl.MasterPane.PaneList.Count = 1 Then
-                        StyleGraphPane(.GraphControl.MasterPane(0))
-                        .GraphControl.Invalidate()
+                    If .ChartControl.MasterPane.PaneList.Count = 1 Then
+                        StyleGraphPane(.ChartControl.MasterPane(0))
+                        .ChartControl.Invalidate()
                     End If
                     If .MainPanel.Controls.Count > 0 Then
                         Dim oTGV As AdvancedDataGridView.TreeGridView = .MainPanel.Controls.Item(0)
@@ -309,7 +309,7 @@ Partial Public Class BudgetProvisionForm
 
                 Dim _iBP As Integer
                 ' CInt turns a Nothing result from the plugin into 0.
-                _iBP = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(Global.AppContext.PluginHost.Info.DirectoryPath, GlobalPluginConst), PluginMainConst), _
+                _iBP = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, GlobalPluginConst), PluginMainConst), _
                                                PluginMainConst, _
                                                "GetVariableI_BP", _
                                                Nothing))

@@ -100,7 +100,7 @@ Partial Public Class BudgetProvisionForm
 
             ' The graph reads its currency from this tag. It is empty when there is no budget or
             ' the currencies differ.
-            ZedGraph_TotalNetWorth.Tag = oGraphTag
+            ChartControl.Tag = oGraphTag
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, TagMessageBox.TAG_ERREUR, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -122,7 +122,7 @@ Partial Public Class BudgetProvisionForm
                     RefreshGridData(BPSetting.bNeedUpdateModBPGrid)
                 End If
 
-                If (ComboBox_BPMod.CheckState = CheckState.Checked) Then
+                If (ToggleButtonTwo.CheckState = CheckState.Checked) Then
                     RefreshBudgetGraph(BPSetting.bNeedUpdateModBPGraph)
                 End If
 
@@ -176,7 +176,7 @@ Partial Public Class BudgetProvisionForm
             ' running a second view switch.
             BRVariable.bGlobalInProgress = True
             If (ToggleButtonOne.CheckState = CheckState.Checked) Then
-                ComboBox_BPMod.CheckState = CheckState.Unchecked
+                ToggleButtonTwo.CheckState = CheckState.Unchecked
 
                 ToolbarDropDownButton.Visible = True
                 ToolbarSeparatorTwo.Visible = True
@@ -202,7 +202,7 @@ Partial Public Class BudgetProvisionForm
                 End If
 
                 MainPanel.Visible = True
-                Button_Update_Graph.Visible = False
+                OptionsGroupBox.Visible = False
             Else
                 ' Calling this with the grid toggle unchecked checks it again, so one of the two
                 ' views always stays selected.
@@ -226,7 +226,7 @@ Partial Public Class BudgetProvisionForm
     Public Sub Btn_BP_Graph_Check(ByVal bUpdateHistory As Boolean)
         Try
             BRVariable.bGlobalInProgress = True
-            If (ComboBox_BPMod.CheckState = CheckState.Checked) Then
+            If (ToggleButtonTwo.CheckState = CheckState.Checked) Then
                 ToggleButtonOne.CheckState = CheckState.Unchecked
 
                 ToolbarDropDownButton.Visible = False
@@ -254,12 +254,12 @@ Partial Public Class BudgetProvisionForm
                     Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, Tags.TAG_BUDGET_PROV_DLL), Tags.TAG_BP_CLASS, Tags.TAG_BP_HISTORIQUE_BP, New Object() {TagMessageBox.TAG_ERREUR, False})
                 End If
 
-                Button_Update_Graph.Visible = True
+                OptionsGroupBox.Visible = True
                 MainPanel.Visible = False
             Else
                 ' Calling this with the graph toggle unchecked checks it again, so one of the two
                 ' views always stays selected.
-                ComboBox_BPMod.CheckState = CheckState.Checked
+                ToggleButtonTwo.CheckState = CheckState.Checked
             End If
             BRVariable.bGlobalInProgress = False
         Catch ex As Exception

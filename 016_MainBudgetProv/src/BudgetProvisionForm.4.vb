@@ -37,7 +37,7 @@ Partial Public Class BudgetProvisionForm
                 End If
                 TGV = TGV_BuildTGVBP()
 
-                TGV.ContextMenuStrip = Me.GridContextMenu
+                TGV.ContextMenuStrip = Me.ChartContextMenu
                 TGV.ShowLines = False
 
                 AddHandler TGV.ColumnWidthChanged, AddressOf Me.SaveColumnWidth

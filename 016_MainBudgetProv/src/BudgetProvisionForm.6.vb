@@ -18,7 +18,7 @@ Partial Public Class BudgetProvisionForm
 
             If _budgetHolder.iIdBudget > 0 Then
 
-                Dim iIdPluginDb As Object = Run_FunctionStaticFromPlugin(Path.Combine(AppContext.lPluginGbl.Info.DirectoryPath,
+                Dim iIdPluginDb As Object = Run_FunctionStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,
                                                                                       A_FileNameBdd),
                                                                                       A_NamespacePluginBdd,
                                                                                       "Get_PluginId_ByName",
@@ -36,7 +36,7 @@ Partial Public Class BudgetProvisionForm
 
                 Else
 
-                    Dim oF_Details As Object = Run_FunctionStaticFromPlugin(Path.Combine(AppContext.lPluginGbl.Info.DirectoryPath,
+                    Dim oF_Details As Object = Run_FunctionStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,
                                                                                               A_FileNameBdd),
                                                                                               A_NamespacePluginBdd,
                                                                                               "FindPluginOpen",
@@ -78,7 +78,7 @@ Partial Public Class BudgetProvisionForm
                     ' thread.
                     Application.DoEvents()
 
-                    Run_SubStaticFromPlugin(Path.Combine(AppContext.lPluginGbl.Info.DirectoryPath,
+                    Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,
                                                          A_FileNameBdd),
                                             A_NamespacePluginBdd,
                                             "Update_PluginTables",
@@ -349,7 +349,7 @@ Partial Public Class BudgetProvisionForm
 
                     ' This runs after every confirmed rebuild, including when the date range or
                     ' forecast rows caused nothing to be written.
-                    Run_SubStaticFromPlugin(Path.Combine(AppContext.lPluginGbl.Info.DirectoryPath,
+                    Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,
                                                          A_FileNameBdd),
                                             A_NamespacePluginBdd,
                                             "Set_PluginBusy",
@@ -414,7 +414,7 @@ Partial Public Class BudgetProvisionForm
             If bGlobalInProgress Then Exit Sub
             ' The selection is stored before SetXmlInMemoryFromAttribute and LoadBudgetData run.
             BPSetting.iBP = ToolbarComboBoxOne.ComboBox.SelectedValue
-            Run_SubStaticFromPlugin(Path.Combine(AppContext.lPluginGbl.Info.DirectoryPath,
+            Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,
                                                  A_FileNameBdd),
                                     A_NamespacePluginBdd,
                                     "SetXmlInMemoryFromAttribute",
@@ -549,7 +549,7 @@ Partial Public Class BudgetProvisionForm
             oListColumn.iColumnBeginIndexAlwaysInvisible = -1
             oListColumns.Add(CInt(1), oListColumn)
 
-            Run_SubStaticFromPlugin(Path.Combine(AppContext.lPluginGbl.Info.DirectoryPath,
+            Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,
                                                  A_FileNameBdd),
                                     A_NamespacePluginBdd,
                                     "Start_FDisplayColumn",

@@ -57,16 +57,16 @@ Partial Public Class BudgetProvisionForm
                 Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, StringLookup.ap(-1076510911)), StringLookup.ap(-1076510893), StringLookup.ap(-1076510970), New Object() {oRM.GetString(StringLookup.ap(-1076510957)), True})
 
                 ' Empty zedgraph
-                zgMain.MasterPane.PaneList.Clear()
+                ChartControl.MasterPane.PaneList.Clear()
 
                 ' Empty graph
                 Dim oGraph As GraphPane = New GraphPane
                 ' After the clear, this is the only pane, so oGraph is the single target for all
                 ' series and settings below.
-                zgMain.MasterPane.PaneList.Add(oGraph)
+                ChartControl.MasterPane.PaneList.Add(oGraph)
 
                 ' set aera
-                oGraph.Rect = New Rectangle(1, 1, zgMain.Width - 2, zgMain.Height - 2)
+                oGraph.Rect = New Rectangle(1, 1, ChartControl.Width - 2, ChartControl.Height - 2)
 
                 ' Load all categories values in zgf if specified
                 Dim asXAxisText As String() = Nothing
@@ -482,7 +482,7 @@ Partial Public Class BudgetProvisionForm
 
 
                 ' init graph
-                zgMain.IsShowPointValues = GetXml_KeyBoolean(XmlDocReference, StringLookup.ap(-1076515293), StringLookup.ap(-1076515236))
+                ChartControl.IsShowPointValues = GetXml_KeyBoolean(XmlDocReference, StringLookup.ap(-1076515293), StringLookup.ap(-1076515236))
                 ' When nothing was found, the pane is purged and the grid total cells are blanked,
                 ' so stale totals from an earlier refresh are not shown.
                 If bFillSeries Then
@@ -612,10 +612,10 @@ Partial Public Class BudgetProvisionForm
                 End If
 
                 ' redraw
-                zgMain.Invalidate()
+                ChartControl.Invalidate()
 
                 ' default controls focus
-                FocusControl.Select()
+                ChartControl.Select()
 
                 ' Any cell selection left after moving focus is cleared.
                 If Not DataGrid.FirstDisplayedCell Is Nothing Then

@@ -61,20 +61,20 @@ Partial Public Class BudgetProvisionForm
         Try
             ' This removes every graph object on the pane, not only bar labels, before the label
             ' setting is flipped.
-            oBP_GraphCtrl.GraphPane.GraphObjList.Clear()
+            ChartControl.GraphPane.GraphObjList.Clear()
             ' CreateBarLabels places each label from the current axis scale, so the scale is
             ' recomputed first.
-            oBP_GraphCtrl.GraphPane.AxisChange()
+            ChartControl.GraphPane.AxisChange()
             ' A True setting means labels are showing, so they are only cleared; a False setting
             ' means they get rebuilt below.
             If GetXml_KeyBoolean(XmlDocReference, sBudget_ShowChart, "") = True Then
                 SetXml_KeyValue(sBudget_ShowChart, False, "")
             Else
                 SetXml_KeyValue(sBudget_ShowChart, True, "")
-                BarItem.CreateBarLabels(oBP_GraphCtrl.GraphPane, False, "%.2f", oFontMain.FontFamily.Name, oFontMain.Height - 2, GesFineColor.ColorText, False, False, False)
+                BarItem.CreateBarLabels(ChartControl.GraphPane, False, "%.2f", oFontMain.FontFamily.Name, oFontMain.Height - 2, GesFineColor.ColorText, False, False, False)
 
             End If
-            oBP_GraphCtrl.Invalidate()
+            ChartControl.Invalidate()
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -109,12 +109,12 @@ Partial Public Class BudgetProvisionForm
     End Function
     Private Sub ResizeGraphPane(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If oBP_GraphCtrl.ParentForm.ParentForm.ParentForm IsNot Nothing Then
-                If oBP_GraphCtrl.MasterPane.PaneList.Count > 0 Then
-                    Dim myPane As GraphPane = oBP_GraphCtrl.MasterPane.PaneList(0)
+            If ChartControl.ParentForm.ParentForm.ParentForm IsNot Nothing Then
+                If ChartControl.MasterPane.PaneList.Count > 0 Then
+                    Dim myPane As GraphPane = ChartControl.MasterPane.PaneList(0)
                     ' This leaves a 1-pixel margin on every side, so a 400 by 300 control gets a
                     ' pane of 398 by 298 at (1, 1).
-                    Dim rect As New Rectangle(1, 1, oBP_GraphCtrl.Width - 2, oBP_GraphCtrl.Height - 2)
+                    Dim rect As New Rectangle(1, 1, ChartControl.Width - 2, ChartControl.Height - 2)
                     myPane.Rect = rect
                 End If
             End If
@@ -129,25 +129,25 @@ Partial Public Class BudgetProvisionForm
                 ' Mouse location in client coordinates
                 Dim mousePt As New PointF(e.X, e.Y)
                 ' Is the mouse over a pane?
-                Dim pane As GraphPane = oBP_GraphCtrl.MasterPane.FindPane(mousePt)
+                Dim pane As GraphPane = ChartControl.MasterPane.FindPane(mousePt)
                 If pane IsNot Nothing Then
                     Dim nearestObject As Object = Nothing
                     Dim iPt As Integer
-                    If pane.FindNearestObject(mousePt, oBP_GraphCtrl.CreateGraphics(), nearestObject, iPt) Then
+                    If pane.FindNearestObject(mousePt, ChartControl.CreateGraphics(), nearestObject, iPt) Then
                         If TypeOf nearestObject Is BarItem Then
                             ' This label test must match the one in HandleGraphClick, so the hand
                             ' cursor only shows over bars that open the account book.
                             If DirectCast(nearestObject, BarItem).Label.Text <> "L_BUDGETNATURE_EXPENSE" _
                                 AndAlso DirectCast(nearestObject, BarItem).Label.Text <> "L_BUDGETNATURE_INCOME" Then
-                                oBP_GraphCtrl.Cursor = Cursors.Hand
+                                ChartControl.Cursor = Cursors.Hand
                             Else
-                                oBP_GraphCtrl.Cursor = Cursors.Cross
+                                ChartControl.Cursor = Cursors.Cross
                             End If
                         Else
-                            oBP_GraphCtrl.Cursor = Cursors.Cross
+                            ChartControl.Cursor = Cursors.Cross
                         End If
                     Else
-                        oBP_GraphCtrl.Cursor = Cursors.Cross
+                        ChartControl.Cursor = Cursors.Cross
                     End If
                 End If
             End If
@@ -165,11 +165,11 @@ Partial Public Class BudgetProvisionForm
                 ' Mouse location in client coordinates
                 Dim mousePt As New PointF(e.X, e.Y)
                 ' Is the mouse over a pane?
-                Dim pane As GraphPane = oBP_GraphCtrl.MasterPane.FindPane(mousePt)
+                Dim pane As GraphPane = ChartControl.MasterPane.FindPane(mousePt)
                 If pane IsNot Nothing Then
                     Dim nearestObject As Object = Nothing
                     Dim iPt As Integer
-                    If pane.FindNearestObject(mousePt, oBP_GraphCtrl.CreateGraphics(), nearestObject, iPt) Then
+                    If pane.FindNearestObject(mousePt, ChartControl.CreateGraphics(), nearestObject, iPt) Then
                         ' If the nearest object is a Graph Bar 
                         If TypeOf nearestObject Is BarItem Then
                             Dim oBarItemRev As BarItem
@@ -181,7 +181,7 @@ Partial Public Class BudgetProvisionForm
                                 Dim oBudgetTag As New BudgetTag()
                                 ' Zooming is turned off before ZedGraph's own handling, so
                                 ' clicking a bar opens the book instead of starting a zoom box.
-                                oBP_GraphCtrl.ZoomButtons = MouseButtons.None
+                                ChartControl.ZoomButtons = MouseButtons.None
 
                                 Dim stListAccount As String
                                 ' Appending ",00" always gives at least two comma-separated parts,
@@ -225,13 +225,13 @@ Partial Public Class BudgetProvisionForm
                             Else
                                 ' Any click that does not open a book turns left-button zooming
                                 ' back on.
-                                oBP_GraphCtrl.ZoomButtons = MouseButtons.Left
+                                ChartControl.ZoomButtons = MouseButtons.Left
                             End If
                         Else
-                            oBP_GraphCtrl.ZoomButtons = MouseButtons.Left
+                            ChartControl.ZoomButtons = MouseButtons.Left
                         End If
                     Else
-                        oBP_GraphCtrl.ZoomButtons = MouseButtons.Left
+                        ChartControl.ZoomButtons = MouseButtons.Left
                     End If
                 End If
 

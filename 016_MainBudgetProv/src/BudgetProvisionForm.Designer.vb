@@ -21,14 +21,14 @@ Partial Public Class BudgetProvisionForm
     Private _isLoading As Boolean = True
 
     '- Déclaration des fonctions de traduction, qui renvoient un string à une chaine etendue, indicée
-    Public Translate_F_BPDelegate As New Translate_F_BPDelegateHandler(AddressOf Me.TranslateForm2)
+    Public Translate_F_BPDelegate As New Translate_F_BPDelegateHandler(AddressOf Me.Translate_F_BP)
 
     '- Déclaration de la procedure de presentation
-    Public Presentation_F_BPDelegate As New Presentation_F_BPDelegateHandler(AddressOf Me.PresentForm2)
+    Public Presentation_F_BPDelegate As New Presentation_F_BPDelegateHandler(AddressOf Me.Presentation_F_BP)
 
     '- Declaration des DELEGATES PARAMETRES
     Private _budgetHolder As GesFineBdd.BddMod.BPHolder
-    Public LoadParameterDelegate As New LoadParameterDelegateHandler(AddressOf Me.LoadParameters)
+    Public LoadParameterDelegate As New LoadParameterDelegateHandler(AddressOf Me.LoadBudgetProvCombo)
 
     '- Declaration des DELEGATES HORSPARAMETRES
     Public LoadMainDelegate As New LoadMainDelegateHandler(AddressOf Me.LoadMain)

@@ -196,7 +196,7 @@ Public Class PluginClass
         BRVariable.bGlobalInProgress = False
 
         'update form first time
-        fform.grBox_BP_Type.Visible = False 'hide this control in plugin
+        fform.OptionsGroupBox.Visible = False 'hide this control in plugin
 
         ' Handler, Translate, then Presentation, all before Show. ReloadUserInterface repeats
         ' Translate before Presentation in the same order.
@@ -590,7 +590,7 @@ Public Class PluginClass
                     fform.Btn_BP_Grid_Check(False)
                 Case 2 'use by subPlugin
                     BRVariable.bGlobalInProgress = True
-                    fform.rBtn_BP_Graph.CheckState = CheckState.Checked
+                    fform.ToggleButtonTwo.CheckState = CheckState.Checked
                     BRVariable.bGlobalInProgress = False
                     fform.Btn_BP_Graph_Check(False)
             End Select

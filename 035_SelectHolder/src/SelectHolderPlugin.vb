@@ -48,9 +48,8 @@ Public Class SelectHolderPlugin
         End If
     End Sub
 
-    ''' <summary>After a change of holder (iIdHolder, 0 for none): the windows that show the former holder's data close, the status bar is cleared.</summary>
+    ''' <summary>After a change of holder (iIdHolder, 0 for none): the status text of ModifySaveAllowed is cleared.</summary>
     Public Shared Sub CheckChange(ByVal iIdHolder As Integer, ByVal oParameter As Object)
-        Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "F_Main_Close_HolderForms")
         Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "F_Main_TSReset", True)
     End Sub
 

@@ -40,7 +40,7 @@ Public Class F_Spl
     ''' </summary>
     Public Overloads Sub Add(ByRef strSecuritySplitUpd As BddMod.SecuritySplitUpd, ByVal oDGV As DataGridView)
         Try
-            Call BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginXmlFile), PluginClassFullName, "SetHandle_LinkedForm", New Object() {BddMod.oRM.GetString("ST_FORM_Edit_Spl"), True})
+            Call BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), "SetHandle_LinkedForm", New Object() {BddMod.oRM.GetString("ST_FORM_Edit_Spl"), True})
 
             mSecuritySplit = strSecuritySplitUpd.strSplit
             mDGV = oDGV
@@ -83,7 +83,7 @@ Public Class F_Spl
     ''' </summary>
     Public Overloads Sub Modify(ByRef strSecuritySplitUpd As BddMod.SecuritySplitUpd, ByVal oDGV As DataGridView, ByVal iIndexSelectedLine As Integer)
         Try
-            Call BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginXmlFile), PluginClassFullName, "SetHandle_LinkedForm", New Object() {BddMod.oRM.GetString("ST_FORM_Edit_Spl"), True})
+            Call BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), "SetHandle_LinkedForm", New Object() {BddMod.oRM.GetString("ST_FORM_Edit_Spl"), True})
 
             mSecuritySplit = strSecuritySplitUpd.strSplit
             mDGV = oDGV
@@ -213,7 +213,7 @@ Public Class F_Spl
             Me.MinimumSize = New Size(Me.msngFormWidth, Me.msngFormHeight)
             Me.HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "Doc", String.Empty)
 
-            Call BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginXmlFile), PluginClassFullName, "SetHandle_BeginInit", New Object() {True})
+            Call BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), "SetHandle_BeginInit", New Object() {True})
         Catch ex As Exception
             Call BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, BddMod.oRM.GetString("ST_MSG_BOX_Error"), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

@@ -263,6 +263,14 @@ Partial Public Module BddMod
     Public Const AccountImage_AccessGreen As String = "icon_flaggreen.ico"
     Public Const AccountImage_AccessUnknown As String = "icon_flaggrey.ico"
 
+    ''' <summary>
+    ''' The accounts whose securities must be loaded (SecurityTSLoad), as a list and in stList ("id, id"). The
+    ''' securities' tables are hidden in 026_MainSecurityTS, so none is known here: an empty list, stList unchanged.
+    ''' </summary>
+    Public Function Get_AccountListSecurityCheck(ByRef stList As String) As ArrayList
+        Return New ArrayList
+    End Function
+
     ''' <summary>The id (TableCurrency.id_cn) of the reference currency; 0 when it is not in the table.</summary>
     Public Function Get_CurrencyRef() As Integer
         Dim oParameters As New ParametersSQL

@@ -1,3 +1,5 @@
+Imports System.Globalization
+
 ' Members of BddMod that 038_SelectSecurity asks for (the security select panel and its dialogs).
 ' The security types the other security parts (021-031) read too are written here, from 038's callers.
 Partial Public Module BddMod
@@ -167,5 +169,87 @@ Partial Public Module BddMod
         End If
         Return New SecurityStock
     End Function
+
+    ''' <summary>A change of the securities of a list (a security put in or taken out of the list), to be saved.</summary>
+    Public Structure SecurityListUpd
+        Public UpdateKind As UpdateType
+        Public stIdList As String
+        Public stIdSecurity As String
+    End Structure
+
+    ''' <summary>
+    ''' The SQL that saves the changes (SecurityListUpd) of the securities of the lists in SecurityListItem: an insert
+    ''' for UpdateType.Insert/Add, a delete for UpdateType.Delete; String.Empty when there is none. The ids are
+    ''' written as integers (CInt), so no text of the user enters the command.
+    ''' </summary>
+    Public Function Get_SQLUpdateSecurityList(ByVal alSecurityListUpd As ArrayList) As String
+        Dim stbSQL As New System.Text.StringBuilder
+        For Each oUpd As SecurityListUpd In alSecurityListUpd
+            Dim iIdList As Integer = CInt(oUpd.stIdList)
+            Dim iIdSecurity As Integer = CInt(oUpd.stIdSecurity)
+            Select Case oUpd.UpdateKind
+                Case UpdateType.Insert, UpdateType.Add
+                    stbSQL.AppendLine(String.Format(CultureInfo.InvariantCulture, "INSERT OR IGNORE INTO SecurityListItem (IdList, IdSecurity) VALUES ({0}, {1});", iIdList, iIdSecurity))
+                Case UpdateType.Delete
+                    stbSQL.AppendLine(String.Format(CultureInfo.InvariantCulture, "DELETE FROM SecurityListItem WHERE IdList = {0} AND IdSecurity = {1};", iIdList, iIdSecurity))
+            End Select
+        Next
+        Return stbSQL.ToString
+    End Function
+
+    ''' <summary>Names of the data set tables that the security dialogs' combos are filled from.</summary>
+    Public NotInheritable Class NameTable
+        Public NotInheritable Class Local
+            Public NotInheritable Class SecurityVersion
+                Public Const sTB As String = "SecuritySplitType_Combo"
+            End Class
+            Public NotInheritable Class Quotation
+                Public Const sTB As String = "RatioType_Combo"
+            End Class
+        End Class
+    End Class
+
+    ''' <summary>The kinds of a security's split (SSplitType: split, reverse split) in oComboBox, oSelected selected.</summary>
+    Public Sub Get_SecuritySplitTypeCombo(ByVal oComboBox As ComboBox, ByVal stTable As String, ByVal oSelected As Object, ByRef bGlobalInProgress As Boolean)
+        Dim oItems As New List(Of KeyValuePair(Of Object, String))
+        For Each eType As SSplitType In {SSplitType.Split, SSplitType.Reverse_Split}
+            oItems.Add(New KeyValuePair(Of Object, String)(CInt(eType), oRM.GetString("SSplitType_" & eType.ToString)))
+        Next
+        Dim iSelected As Integer = If(oSelected Is Nothing, CInt(SSplitType.Split), CInt(oSelected))
+        If iSelected <> SSplitType.Split AndAlso iSelected <> SSplitType.Reverse_Split Then iSelected = SSplitType.Split
+        Set_ComboItems(oComboBox, stTable, oItems, GetType(Integer), iSelected, bGlobalInProgress)
+    End Sub
+
+    ''' <summary>How a security's numbers are shown.</summary>
+    Public Enum SDecimal
+        [Double] = 0
+        Percent
+        Currency
+    End Enum
+
+    ''' <summary>The formats of a security's numbers (SDecimal) in oComboBox (bEmpty: a first empty item), eSelected selected.</summary>
+    Public Sub Get_SecurityDecimalCombo(ByVal oComboBox As ComboBox, ByVal stTable As String, ByVal bEmpty As Boolean, ByVal eSelected As Object, ByRef bGlobalInProgress As Boolean)
+        Dim oItems As New List(Of KeyValuePair(Of Object, String))
+        If bEmpty Then oItems.Add(New KeyValuePair(Of Object, String)(-1, String.Empty))
+        For Each eDecimal As SDecimal In [Enum].GetValues(GetType(SDecimal))
+            oItems.Add(New KeyValuePair(Of Object, String)(CInt(eDecimal), oRM.GetString("SDecimal_" & eDecimal.ToString)))
+        Next
+        Set_ComboItems(oComboBox, stTable, oItems, GetType(Integer), If(eSelected Is Nothing, Nothing, CObj(CInt(eSelected))), bGlobalInProgress)
+    End Sub
+
+    ''' <summary>
+    ''' Every sub-classification of the classifications (034's table) in oComboBox as "classification - sub-classification",
+    ''' value its id (bWithNone: a first empty item, value 0), iSelected selected.
+    ''' </summary>
+    Public Sub Get_ClassAndSubClassFromTVCombo(ByVal oComboBox As ComboBox, ByVal stTable As String, ByVal bWithNone As Boolean, ByVal iSelected As Integer, ByRef bGlobalInProgress As Boolean)
+        LoadTableBddInTableDts(stTable, "SELECT C.strcrypted AS ClassCrypted, S.idSubClassification AS Id, S.strcrypted AS SubClassCrypted FROM " & C_DtsClassification & " S INNER JOIN " & C_DtsClassification &
+                               " C ON C.idClassification = S.iClassication AND C.idSubClassification = 0 WHERE S.idSubClassification <> 0 ORDER BY C.idClassification, S.idSubClassification", oConnection, oDataSetMain, Nothing)
+        Dim oItems As New List(Of KeyValuePair(Of Object, String))
+        If bWithNone Then oItems.Add(New KeyValuePair(Of Object, String)(0, String.Empty))
+        For Each oRow As DataRow In oDataSetMain.Tables(stTable).Rows
+            oItems.Add(New KeyValuePair(Of Object, String)(CInt(oRow("Id")), Get_ClassificationName(oRow("ClassCrypted").ToString) & " - " & Get_ClassificationName(oRow("SubClassCrypted").ToString)))
+        Next
+        Set_ComboItems(oComboBox, stTable, oItems, GetType(Integer), iSelected, bGlobalInProgress)
+    End Sub
 
 End Module

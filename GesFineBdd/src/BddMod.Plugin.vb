@@ -39,7 +39,7 @@ Partial Public Module BddMod
         {"Account", "SelectAccount"}, {"F_Account", "SelectAccount"}, {"PluginAccount", "SelectAccount"}, {"PlugIn_Account_Data", "SelectAccount"}, {"TV_ACCOUNT_ASSOCIATED", "SelectAccount"}, {"AccountList", "SelectAccount"},
         {"Holder", "SelectHolder"},
         {"Category", "SelectCategory"}, {"PlugIn_CatMng", "SelectCategory"}, {"CH", "SelectCategory"},
-        {"LoanPlugin", "SelectLoan"}, {"Marker", "SelectMarker"}, {"ThirdParty", "SelectThirdParty"}, {"316", "MainAddressBook"},
+        {"LoanPlugin", "SelectLoan"}, {"PluginSecurity", "SelectSecurity"}, {"Marker", "SelectMarker"}, {"ThirdParty", "SelectThirdParty"}, {"316", "MainAddressBook"},
         {"MATURITY", "MainBillBook"}
     }
 

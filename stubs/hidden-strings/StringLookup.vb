@@ -20,4 +20,9 @@ Friend NotInheritable Class StringLookup
         Return id.ToString(CultureInfo.InvariantCulture)
     End Function
 
+    ''' <summary>Stand-in for StringLookup.ap(id) (016_MainBudgetProv): the id's decimal text.</summary>
+    Friend Shared Function ap(ByVal id As Integer) As String
+        Return id.ToString(CultureInfo.InvariantCulture)
+    End Function
+
 End Class

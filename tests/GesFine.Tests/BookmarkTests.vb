@@ -58,12 +58,23 @@ Public Class BookmarkTests
     End Sub
 
     <Fact>
+    Public Sub Load_GroupsTheBookmarksByView()
+        ExecuteSQLNonQuery("INSERT INTO Bookmark (IdHolder, PluginKey, Text) VALUES (" & C_HOLDER & ", 'MainCurrency', 'Dollar'), (" & C_HOLDER & ", 'MainLoan', 'House'), (" & C_HOLDER & ", 'MainCurrency', 'Pound'), (" & C_HOLDER + 1 & ", 'MainLoan', 'Car')", oConnection)
+
+        Assert.Empty(Run_WithDialogs(Sub() oPlugin.LoadDataAll(0)))
+
+        Assert.Equal({PLGNMDFRNM, "MainCurrency", "MainLoan"}, Tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToArray)
+        Assert.Equal({"Dollar", "Pound"}, Tree.Nodes("MainCurrency").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
+        Assert.Equal({"House"}, Tree.Nodes("MainLoan").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
+    End Sub
+
+    <Fact>
     Public Sub Click_OpensTheSavedView()
         Dim oView As New TreePanel(New TreeView)
-        Get_PluginTable().Rows.Add(C_PLUGIN, 1, "", "", 0, "", "", oView, 0)
-        ExecuteSQLNonQuery("INSERT INTO Bookmark (IdHolder, PluginKey, Text, Parameters) VALUES (" & C_HOLDER & ", '" & C_PLUGIN & "', 'Dollar', 'MainCurrency|MainCurrency/Currency=USD')", oConnection)
+        Get_PluginTable().Rows.Add("MainTestView", 1, "", "", 0, "", "", oView, 0)
+        ExecuteSQLNonQuery("INSERT INTO Bookmark (IdHolder, PluginKey, Text, Parameters) VALUES (" & C_HOLDER & ", 'MainTestView', 'Dollar', 'MainCurrency|MainCurrency/Currency=USD')", oConnection)
         Assert.Empty(Run_WithDialogs(Sub() oPlugin.LoadDataAll(0)))
-        Dim oNode As TreeNode = Tree.Nodes(C_PLUGIN).Nodes(0)
+        Dim oNode As TreeNode = Tree.Nodes("MainTestView").Nodes(0)
 
         Assert.Empty(Run_WithDialogs(Sub() GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tree, {New TreeNodeMouseClickEventArgs(oNode, MouseButtons.Left, 1, Tree.Indent + 20, oNode.Bounds.Y)})))
 

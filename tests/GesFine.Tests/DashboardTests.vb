@@ -2,7 +2,7 @@ Imports GesFineBdd.BddMod
 Imports Xunit
 
 ''' <summary>
-''' The dashboard tiles (003 to 007), each made as the host makes it (its PluginClass, kept in the plug-in table) and
+''' The dashboard tiles (002 to 007), each made as the host makes it (its PluginClass, kept in the plug-in table) and
 ''' shown in a window: the data they load and the entries they write.
 ''' </summary>
 Public Class DashboardTests
@@ -121,6 +121,31 @@ Public Class DashboardTests
         Assert.Equal("EUR/USD", oRow("Currency"))
         Assert.Equal(dLast.ToShortDateString, oRow(_cFieldDateLast))
         Assert.Equal("+2", oRow(_cFieldPercent))
+    End Sub
+
+    <Fact>
+    Public Sub Account_ShowsTheBalancesInTheReferenceCurrency()
+        Dim oTree As New TreeView With {.CheckBoxes = True}
+        Dim oHolder As TreeNode = oTree.Nodes.Add(C_HOLDER.ToString, "Holder")
+        For Each oAccount As Object() In {New Object() {1, "Current", "EUR"}, New Object() {2, "Dollar", "USD"}}
+            Dim oNode As TreeNode = oHolder.Nodes.Add(oAccount(0).ToString, CStr(oAccount(1)))
+            oNode.Checked = True
+            oNode.Tag = New AccountHolder With {.iIdAccount = CInt(oAccount(0)), .stNameDecrypted = CStr(oAccount(1)), .stCurrency = CStr(oAccount(2)), .Kind = AType.Normal, .iNbDecimalMax = 2, .iNbDecimalDisplay = 2}
+        Next
+        Add_TreePanel(PluginAccountTree, oTree)
+        Add_CurrencyValue(New CurrencyValue With {.stIdCurrency = "USD", .dDate = Date.Today.AddDays(-1), .dbValue = 1.25}, True)
+        For Each oLine As Object() In {New Object() {1, 500}, New Object() {1, -120}, New Object() {2, 100}, New Object() {2, 900, 1}}
+            ExecuteSQLNonQuery("INSERT INTO T_Transaction (F_Holder, F_Account, F_DateOperation, F_Value, F_Archive) VALUES (" & C_HOLDER & ", " & oLine(0) & ", '" & FormatDate_DateToBdd(Date.Today) & "', " & oLine(1) & ", " & If(oLine.Length > 2, 1, 0) & ")", oConnection)
+        Next
+
+        Dim oTile As Form = Show_Tile("DashboardAccount", New DashboardAccount.PluginClass)
+
+        Assert.Equal(4, Find(Of ListView)(oTile, "LV_Account").VirtualListSize)
+        Dim oLines As DataTable = oDataSetMain.Tables(TlRedondance)
+        Assert.Equal(380.0, CDbl(oLines.Rows.Find(1)(KeyDBalance)))
+        Assert.Equal(100.0, CDbl(oLines.Rows.Find(2)(KeyDBalance)))
+        ' The holder's total is in the reference currency (EUR): 380 + 100 / 1.25.
+        Assert.Equal(460.0, CDbl(oLines.Rows.Find(Integer.MaxValue)(KeyDBalance)))
     End Sub
 
     <Fact>

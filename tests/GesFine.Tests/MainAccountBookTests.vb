@@ -56,6 +56,9 @@ Public Class MainAccountBookTests
             End Sub)
 
         Assert.True(bAdded, String.Join(Environment.NewLine, astMessages))
+        ' Linking the two lines reads a table whose name is hidden (F_TCT's c_str* constants): that one step fails
+        ' with an error box; the transfer itself is saved.
+        Assert.Single(astMessages)
         Assert.Equal(-50D, CDec(Scalar("SELECT dcAmount FROM [transaction] WHERE idAccount = 1")))
         Assert.Equal(50D, CDec(Scalar("SELECT dcAmount FROM [transaction] WHERE idAccount = 2")))
         Assert.Equal(CLng(TCLinkType.Transfer), CLng(Scalar("SELECT IdKind FROM [transaction] WHERE idAccount = 2")))

@@ -61,7 +61,7 @@ Public Class SelectCategoryTests
         oHost.Controls.Add(oPlugin)
         oPlugin.Dock = DockStyle.Fill
         oHost.Show()
-        oPlugin.LoadDataAll(0)
+        Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(0)))
         oPanel = CType(oPlugin.Controls(0), SelectCategory.SelectCategoryForm)
         Return oPlugin
     End Function
@@ -87,7 +87,7 @@ Public Class SelectCategoryTests
             Dim oNode As TreeNode = Assert.Single(oTree.Nodes(Boolean.TrueString).Nodes.Cast(Of TreeNode))
             Assert.Equal("Salary", oNode.Text)
             ' Read back from the database: the panel loads it again under the income root.
-            oPlugin.LoadDataAll(0)
+            Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(0)))
             Assert.Equal("Salary", Assert.Single(oTree.Nodes(Boolean.TrueString).Nodes.Cast(Of TreeNode)).Text)
             Assert.Empty(oTree.Nodes(Boolean.FalseString).Nodes)
         End Using
@@ -143,13 +143,13 @@ Public Class SelectCategoryTests
             Run_Dialog(oPanel, "Btn_Cat_Modify", "Groceries", astMessages)
             Assert.Empty(astMessages)
 
-            oPlugin.LoadDataAll(0)
+            Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(0)))
             Dim oCategory As TreeNode = Assert.Single(oTree.Nodes(Boolean.FalseString).Nodes.Cast(Of TreeNode))
             Assert.Equal("Groceries", oCategory.Text)
             Assert.Equal({"Bread", "Milk"}, oCategory.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t).ToArray())
 
             ' Unticking Milk leaves Bread alone in the filter handed to the other plug-ins.
-            oCategory.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Milk").Checked = False
+            Assert.Empty(RunClosingDialogs(Sub() oCategory.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Milk").Checked = False))
             Dim stChecked As String = Nothing
             Dim aoChecked As Category() = CType(oPlugin.ReturnCheckedItem(stChecked), Category())
             Dim oBread As Category = Assert.Single(aoChecked)

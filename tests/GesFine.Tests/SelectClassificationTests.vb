@@ -10,7 +10,7 @@ Public Class SelectClassificationTests
         oHost.Controls.Add(oPlugin)
         oPlugin.Dock = DockStyle.Fill
         oHost.Show()
-        oPlugin.LoadDataAll(0)
+        Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(0)))
         oPanel = CType(oPlugin.Controls(0), SelectClassification.F_ClassM)
         Return oPlugin
     End Function
@@ -37,7 +37,7 @@ Public Class SelectClassificationTests
             Run_Dialog(oPanel, "Btn_Class_SubAdd", "Europe", astMessages)
             Assert.Empty(astMessages)
 
-            oPlugin.LoadDataAll(0)
+            Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(0)))
             Dim oDomain As TreeNode = Assert.Single(oTree.Nodes.Cast(Of TreeNode))
             Assert.Equal("Equities", oDomain.Text)
             ' The core node of the domain comes first, then its sub-domain.

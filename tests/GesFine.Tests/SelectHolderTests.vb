@@ -27,7 +27,7 @@ Public Class SelectHolderTests
         oHost.Controls.Add(oPlugin)
         oPlugin.Dock = DockStyle.Fill
         oHost.Show()
-        oPlugin.LoadDataAll(0)
+        Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(0)))
         Return oPlugin
     End Function
 

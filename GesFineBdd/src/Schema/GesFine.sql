@@ -149,3 +149,7 @@ CREATE TABLE TransactionPeriodicAmount (iIdTCPA INTEGER PRIMARY KEY AUTOINCREMEN
 -- 014_MainAddressBook: the addresses of the address book (BddMod.Address.vb: Get_TableName_ADDRESS, Get_ColumnNameId,
 -- Get_ColumnNameIdHolder), with the columns its plain SQL names (NameX, IdDelete); its other columns are hidden in 014.
 CREATE TABLE Address (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL DEFAULT 0, IdDelete INTEGER NOT NULL DEFAULT 0, NameX TEXT);
+
+-- 038_SelectSecurity: the securities of each security list (F_SM.8 counts them; F_LS and F_SM.8 save them through
+-- BddMod.Get_SQLUpdateSecurityList).
+CREATE TABLE SecurityListItem (IdList INTEGER NOT NULL, IdSecurity INTEGER NOT NULL, PRIMARY KEY (IdList, IdSecurity));
