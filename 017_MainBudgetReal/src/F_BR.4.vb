@@ -83,7 +83,7 @@ Partial Public Class F_BR
         ' so it starts no second plugin refresh on top of it.
         If BPVariable.bGlobalInProgress Then Return
         ' On lance un refresh avec le mode activé
-        Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {Nothing, True})
+        Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {Nothing, True})
         Btn_BR_Grid_Check(True)
     End Sub
 
@@ -110,7 +110,7 @@ Partial Public Class F_BR
                     ' On affiche le graphique
                     Update_BR_Grid(BRSetting.bNeedUpdateModBRGrid)
                     ' We launch refresh command
-                    Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
+                    Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
                 End If
                 ' We available filters
                 SplitContainer_BR_Grid.Visible = True
@@ -132,7 +132,7 @@ Partial Public Class F_BR
     Private Sub Btn_BR_ByPeriod_Click(ByVal sender As Object, ByVal e As EventArgs)
         If BPVariable.bGlobalInProgress Then Return
         ' On lance un refresh avec le mode activé
-        Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {Nothing, True})
+        Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {Nothing, True})
         Btn_BR_ByPeriod_Check(True)
     End Sub
 
@@ -169,7 +169,7 @@ Partial Public Class F_BR
                     ' On affiche le graphique
                     Update_BR_GraphPer(BRSetting.bNeedUpdateModBRGraphPer)
                     ' On lance un refresh avec le mode activé
-                    Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
+                    Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
                 End If
 
                 SplitContainer_BR_Graph.Visible = True
@@ -191,7 +191,7 @@ Partial Public Class F_BR
     Private Sub Btn_BR_ByCategoryPeriod_Click(ByVal sender As Object, ByVal e As EventArgs)
         If BPVariable.bGlobalInProgress Then Return
         ' On lance un refresh avec le mode activé
-        Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {Nothing, True})
+        Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {Nothing, True})
         Btn_BR_ByCategoryPeriod_Check(True)
     End Sub
 
@@ -232,7 +232,7 @@ Partial Public Class F_BR
                     ' On affiche le graphique
                     Update_BR_GraphCatPer(BRSetting.bNeedUpdateModBRGraphCatPer)
                     ' On lance un refresh avec le mode activé
-                    Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
+                    Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
                 End If
 
                 SplitContainer_BR_Graph.Visible = True
@@ -255,7 +255,7 @@ Partial Public Class F_BR
     Private Sub Btn_BR_ByCategory_Click(ByVal sender As Object, ByVal e As EventArgs)
         If BPVariable.bGlobalInProgress Then Return
         ' On lance un refresh avec le mode activé
-        Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {Nothing, True})
+        Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {Nothing, True})
         Btn_BR_ByCategory_Check(True)
     End Sub
 
@@ -292,7 +292,7 @@ Partial Public Class F_BR
                     ' On affiche le graphique
                     Update_BR_GraphCat(BRSetting.bNeedUpdateModBRGraphCat)
                     ' On lance un refresh avec le mode activé
-                    Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
+                    Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
                 End If
 
                 SplitContainer_BR_Graph.Visible = True
@@ -433,7 +433,7 @@ Partial Public Class F_BR
             If bNeedUpdate Then
 
                 ' On met à jour la procedure stockée périodes
-                Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", MOD_PERIOD_NAME, New Object() {oRM.GetString("StoredPeriodName"), True})
+                Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", MOD_PERIOD_NAME, New Object() {oRM.GetString("StoredPeriodName"), True})
 
                 ' By default, we don't allow to display groupby because MULTIACCOUNT mod isn't activated
                 Dim bEnableMultiAccount As Boolean = False
@@ -452,7 +452,7 @@ Partial Public Class F_BR
                     Dim dDateEndByClosingDate As Date = Nothing
                     Get_DateForPeriodDisplay(dDateStartByClosingDate, dDateEndByClosingDate)
                     ' We check date values
-                    Dim iMin As Integer = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(GetInstance().Info.DirectoryPath, FILE_SUBPLUGIN), SUBPLUGIN_GEN), "REPORT_MULTI__DATE_ADMIN", "Get_AdminDateInt", Nothing)) ' BR_Admin by default
+                    Dim iMin As Integer = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(oPlugin.Info.DirectoryPath, FILE_SUBPLUGIN), SUBPLUGIN_GEN), "REPORT_MULTI__DATE_ADMIN", "Get_AdminDateInt", Nothing)) ' BR_Admin by default
                     Dim iMax As Integer = GetXml_KeyInteger(XmlDocReference, "BR_MajKey", String.Empty)
 
                     Dim sCategoryType As String
@@ -534,15 +534,15 @@ Partial Public Class F_BR
                 Dim stDateMaxFormated As String = String.Empty
 
                 ' On met à jour les période utilisées dans la requete SQL
-                Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", MOD_PERIOD_NAME, New Object() {MOD_PERIOD_NAME_RANGE_DATE, stDateMinFormated, stDateMaxFormated})
+                Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", MOD_PERIOD_NAME, New Object() {MOD_PERIOD_NAME_RANGE_DATE, stDateMinFormated, stDateMaxFormated})
 
                 ' On met à jour les périodes correspondant au découpage dans le graphique
-                Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", MOD_PERIOD_NAME, New Object() {True})
+                Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", MOD_PERIOD_NAME, New Object() {True})
 
                 ' Set variables to force treeview reinizialisationif needed
                 BRSetting.bNeedUpdateModBRGrid = False
             Else
-                Run_SubStaticFromPlugin(Path.Combine(GetInstance().Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", MOD_PERIOD_NAME, New Object() {MOD_PERIOD_NAME_RANGE_DATE})
+                Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", MOD_PERIOD_NAME, New Object() {MOD_PERIOD_NAME_RANGE_DATE})
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, TAB_NAME, MessageBoxButtons.OK, MessageBoxIcon.None)

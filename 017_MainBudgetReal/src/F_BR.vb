@@ -125,14 +125,14 @@ Partial Public Class F_BR
     Sub New()
 
         'Indication des méthodes à utiliser lors des délégations
-        Translate_F_BRDelegate = New Translate_F_BRDelegateHandler(AddressOf F_BR_Translate)
-        Presentation_F_BRDelegate = New Presentation_F_BRDelegateHandler(AddressOf F_BR_Presentation)
+        Translate_F_BRDelegate = New Translate_F_BRDelegateHandler(AddressOf Translate_F_BR)
+        Presentation_F_BRDelegate = New Presentation_F_BRDelegateHandler(AddressOf Presentation_F_BR)
         LoadParameterDelegate = New LoadParameterDelegateHandler(AddressOf F_BR_LoadParameter)
         LoadMainDelegate = New LoadMainDelegateHandler(AddressOf LoadMain)
         ' The erase delegate points to LoadMain, the same method as LoadMainDelegate, so erasing
         ' reloads the whole page rather than clearing single controls.
         Btn_BR_Erase_ClickDelegate = New Btn_BR_Erase_ClickDelegateHandler(AddressOf LoadMain)
-        EnableMultiAccountDelegate = New EnableMultiAccountDelegateHandler(AddressOf ActionTSMI_BR_EnableMultiAccount)
+        EnableMultiAccountDelegate = New EnableMultiAccountDelegateHandler(AddressOf Switch_MultiAccount)
         '-----------------------------------
 
         'Chargement de la page principale

@@ -14,6 +14,12 @@ Public Class StateCSetting
     Private Shared iClassif1 As Integer
     Private Shared iClassif2 As Integer
 
+    ''' <summary>The prefix of the report's XML keys (and of its data kind combos), and the keys it joins.</summary>
+    Public Const S_PartStatic As String = "StateC"
+    Public Const S_StateC_DataType1 As String = "DataType1"
+    Public Const S_StateC_DataType2 As String = "DataType2"
+    Public Const S_StateC_Live As String = "Live"
+
 #End Region
 
 #Region "Property"

@@ -354,7 +354,7 @@ Public Class F_StatePF
                         ' The expanded nodes are captured before the old grid is dropped or
                         ' cleared, so they can be restored after the rebuild.
                         If Me.Controls.Count = 2 Then
-                            If stParametersSaved <> String.Empty Then
+                            If StatePFSetting.stParametersSaved <> String.Empty Then
                                 stActualExpand = TreeGridView_GetNodeExpand(CType(Me.Controls(0), AdvancedDataGridView.TreeGridView))
                             End If
                         End If
@@ -385,7 +385,7 @@ Public Class F_StatePF
 
                         oTGV = CType(Me.Controls(0), AdvancedDataGridView.TreeGridView)
 
-                        If stParametersSaved <> String.Empty Then
+                        If StatePFSetting.stParametersSaved <> String.Empty Then
                             stActualExpand = TreeGridView_GetNodeExpand(oTGV)
                         End If
 
@@ -412,7 +412,7 @@ Public Class F_StatePF
                     Next
 
                     'Ajout des noeuds TradeState
-                    If stParametersSaved = String.Empty Then
+                    If StatePFSetting.stParametersSaved = String.Empty Then
                         TGV_BuildTreeTSExpand(oTGV, True, False, False)
                     Else
                         TreeGridView_SetNodeExpand(oTGV, stActualExpand)
@@ -424,7 +424,7 @@ Public Class F_StatePF
                     End If
 
                     ' The saved expansion is used for this one rebuild only.
-                    stParametersSaved = String.Empty
+                    StatePFSetting.stParametersSaved = String.Empty
 
                     Exit Sub
                 End If

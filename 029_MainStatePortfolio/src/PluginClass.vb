@@ -71,7 +71,7 @@ Partial Public Class PluginClass
         m_StatePFForm.Presentation_F_StatePF(m_StatePFForm)
 
         ' Affecte l'aide en ligne
-        m_StatePFForm.GetHelpProvider().HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, ColumnKey.LinkHelp, String.Empty)
+        m_StatePFForm.HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, ColumnKey.LinkHelp, String.Empty)
 
         ' Affiche le formulaire. On agit ainsi pour ne pas avoir de problème d'affichage lorsque l'on change de formulaire
         m_StatePFForm.Show()
@@ -174,7 +174,7 @@ Partial Public Class PluginClass
                                                 ' A value that is not a whole number throws here.
                                                 ' The Catch then shows the message and stops the
                                                 ' remaining entries.
-                                                m_StatePFForm.GetLiveComboBox().SelectedIndex = CType(stParamSplitedByEqual(1).Trim, Integer)
+                                                m_StatePFForm.TSCB_StatePF_Live.SelectedIndex = CType(stParamSplitedByEqual(1).Trim, Integer)
                                             Case GlobalVariablesTitles.TitleDtpDateReference
                                                 ' An empty date value resets the reference date to
                                                 ' today instead of being parsed.
@@ -215,7 +215,7 @@ Partial Public Class PluginClass
             If m_StatePFForm.oDTP_DateReference.Value.Date <> Date.Today Then _
                 stParam += BddMod.FormatDate_DateToBdd(m_StatePFForm.oDTP_DateReference.Value)
 
-            Return GlobalVariablesTitles.TitleListTable + GlobalVariablesStrings.g_OneCharEqual + CType(m_StatePFForm.GetLiveComboBox().SelectedIndex, String) + stParam
+            Return GlobalVariablesTitles.TitleListTable + GlobalVariablesStrings.g_OneCharEqual + CType(m_StatePFForm.TSCB_StatePF_Live.SelectedIndex, String) + stParam
         End If
 
         Return String.Empty

@@ -210,8 +210,8 @@ Partial Public Class F_StateS
             ' elsewhere uses them through StateSSetting.
             If Not (Me.Disposing OrElse Me.IsDisposed OrElse Not Me.Created) Then
                 'Recuperation du nombre de decimales
-                StateSSetting.A_NbDecimalMax = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "Setting"), "Setting.dll"), "Public", "Get_NbDecimalMax", Nothing), Integer)
-                StateSSetting.A_NbDecimalDisplay = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "Setting"), "Setting.dll"), "Public", "Get_NbDecimalDisplay", Nothing), Integer)
+                StateSSetting.A_NbDecimalMax = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, "Setting"), "Setting.dll"), "Public", "Get_NbDecimalMax", Nothing), Integer)
+                StateSSetting.A_NbDecimalDisplay = CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, "Setting"), "Setting.dll"), "Public", "Get_NbDecimalDisplay", Nothing), Integer)
 
             End If
         Catch ex As Exception
@@ -262,18 +262,18 @@ Partial Public Class F_StateS
                 Else
                     ' Without a reload, Calc makes only this call and leaves the chart and the
                     ' arrays as they are.
-                    Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Graph_AccountSecurityListShowOrGraph", New Object() {True})
+                    Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Graph_AccountSecurityListShowOrGraph", New Object() {True})
                 End If
 
                 If bCheckAccountSecurity Then
-                    Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Graph_AccountSecurityListShowOrGraph", New Object() {oRM.GetString("List"), True})
+                    Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Graph_AccountSecurityListShowOrGraph", New Object() {oRM.GetString("List"), True})
 
                     'Paramètres de sélection dans setting
                     Dim m_iAccountSecuritySelect As Integer = GetXml_KeyInteger(XmlDocReference, "A_State_AccountSecuritySelect", String.Empty)
-                    Dim m_iSecurityTickerNbYear As Integer = CType(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "Setting"), "Setting.dll"), "Public", "Get_SecurityTickerNbYear", Nothing), Integer)
+                    Dim m_iSecurityTickerNbYear As Integer = CType(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, "Setting"), "Setting.dll"), "Public", "Get_SecurityTickerNbYear", Nothing), Integer)
                     Dim m_stIdAccountSecuritySelect As String = String.Empty
                     Dim m_oAccountSecurity As ArrayList = Get_AccountListSecurityCheck(m_stIdAccountSecuritySelect)
-                    Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
+                    Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
 
                     'Selectionne le dataset dans les datatables
                     SecurityTSLoad(m_iAccountSecuritySelect, m_iSecurityTickerNbYear, oRefreshType, _
@@ -294,7 +294,7 @@ Partial Public Class F_StateS
                     ' - 25 - 30 - 2) / 45 = 9.84, rounded to 10 by the Integer conversion. A
                     ' result of zero makes every page-count division give infinity, which the
                     ' conversion to Integer rejects with an overflow.
-                    m_iGraph_PageLineCount = CType((CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Get_Panel_Bottom", Nothing), Panel).Height - Tool_StateS.Height - m_TSHeight - 2) / ((oFontMain.Height + 2) * 3), Integer)
+                    m_iGraph_PageLineCount = CType((CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Get_Panel_Bottom", Nothing), Panel).Height - Tool_StateS.Height - m_TSHeight - 2) / ((oFontMain.Height + 2) * 3), Integer)
                     Dim m_Page As Integer = 1
 
                     If Not CalcNameSecurity Is Nothing Then
@@ -378,7 +378,7 @@ Partial Public Class F_StateS
                 ' Only securities with an id above 0 that are not Fund_Of_Funds get a currency
                 ' suffix. A holding in USD shown in EUR is labelled "Name  (USD -> EUR)"; one
                 ' already in EUR reads "Name  (EUR)".
-                If oSecurity.iIdSecurity > 0 AndAlso oSecurity.oKind <> SKind.Fund_Of_Funds Then
+                If oSecurity.iIdSecurity > 0 AndAlso CType(oSecurity.oKind, SKind) <> SKind.Fund_Of_Funds Then
                     m_stParentCurrency = CType(oSecurity.stCurrency, String)
                     If currency <> m_stParentCurrency Then
                         m_stParentCurrency = m_stParentCurrency & SpaceEx(1) & "->" & SpaceEx(1) & currency
@@ -560,7 +560,7 @@ Partial Public Class F_StateS
         Dim sSubTitle As String
 
         Try
-            Call Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Graph_AccountSecurityListShowOrGraph", New Object() {oRM.GetString("List"), True})
+            Call Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Graph_AccountSecurityListShowOrGraph", New Object() {oRM.GetString("List"), True})
 
             ' Panes are rebuilt on every call. Their order (0 balance, 1 value with credit and
             ' debit, 2 title) is what Graph_ZedResize relies on.
@@ -825,8 +825,8 @@ Partial Public Class F_StateS
 
             Dim sText As String = String.Empty
 
-            Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Splash", New Object() {NameSub, sSubTitle, sText})
-            Run_SubStaticFromPlugin(IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Graph_AccountSecurityListShowOrGraph", New Object() {True})
+            Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Splash", New Object() {NameSub, sSubTitle, sText})
+            Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Graph_AccountSecurityListShowOrGraph", New Object() {True})
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, NameSub, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -1299,7 +1299,7 @@ Partial Public Class F_StateS
             End If
             Me.Btn_StateS_Next.Enabled = True
 
-            Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
+            Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
             ' Redraws from the arrays kept by the last Calc without reloading, with the arguments
             ' in the same order as in Calc.
             LoadGraph(Get_AccountListSecurityCheck(String.Empty), m_stCurrency, CalcSecurity, CalcNameSecurity, _
@@ -1331,7 +1331,7 @@ Partial Public Class F_StateS
                 Me.Btn_StateS_Next.Enabled = True
             End If
             Me.Btn_StateS_Previous.Enabled = True
-            Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(PluginHost.GetPlugin().Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
+            Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
             LoadGraph(Get_AccountListSecurityCheck(String.Empty), m_stCurrency, CalcSecurity, CalcNameSecurity, _
                      CalcQtty, CalcValueDate, CalcValueClose, CalcValuePRU, m_iPage)
 

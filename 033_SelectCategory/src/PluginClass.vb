@@ -271,8 +271,8 @@ Public Class PluginClass
                 Dim oFormCategory As New CategorySelectForm
                 oFormCategory.eCategoryType = oOpeningType
                 oFormCategory.oHandleParent = oHandleParent
-                ' Top-level expense and income types open the dialog in add mode, and sub types
-                ' open it in modify mode. Any other type opens nothing.
+                ' The two add modes (category, sub-category) open the dialog in add mode, the two
+                ' rename modes in modify mode. Any other type opens nothing.
                 Select Case oFormCategory.eCategoryType
                     Case GesFineBdd.BddMod.CategoryType.cPlanCategory, GesFineBdd.BddMod.CategoryType.cSubCategoryRawMaterial
                         oFormCategory.Add(Me.fr, Arg(0))

@@ -67,4 +67,28 @@ Partial Public Module BddMod
     Public Const S_CPIndicator_CheckState As String = "1"
     Public Const S_CPIndicator_SubClassifyDrop As String = ""
 
+    ''' <summary>
+    ''' Fills oComboBox with the amounts a classification state report can show (value: StateCDataType, text: stTitle
+    ''' then the amount's name) and selects iSelected.
+    ''' </summary>
+    Public Sub Get_StateCKindDataCombo(ByVal oComboBox As ComboBox, ByVal stTitle As String, ByVal iSelected As Integer, ByRef bGlobalInProgress As Boolean)
+        Dim oTable As New DataTable(stTitle)
+        oTable.Columns.Add("Value", GetType(Integer))
+        oTable.Columns.Add("Name", GetType(String))
+        For Each oType As StateCDataType In [Enum].GetValues(GetType(StateCDataType))
+            If oType = StateCDataType.None Then Continue For
+            oTable.Rows.Add(CInt(oType), String.Concat(stTitle, " ", oRM.GetString("StateCDataType_" & oType.ToString)))
+        Next
+        bGlobalInProgress = True
+        Try
+            oComboBox.DataSource = Nothing
+            oComboBox.DisplayMember = "Name"
+            oComboBox.ValueMember = "Value"
+            oComboBox.DataSource = oTable
+            oComboBox.SelectedValue = iSelected
+        Finally
+            bGlobalInProgress = False
+        End Try
+    End Sub
+
 End Module

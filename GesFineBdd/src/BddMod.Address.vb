@@ -10,6 +10,20 @@ Partial Public Module BddMod
         Public oKind As Object
         Public bNeedUpdateData As Boolean
         Public stNameDecrypted As String
+        ' 014_MainAddressBook: the other fields of a contact (AddressBookForm, F_AdBSet, 012 / 015 callers).
+        Public iIdClassification As Integer
+        Public stAddress1Decrypted As String
+        Public stAddress2Decrypted As String
+        Public stCodeDecrypted As String
+        Public stCityDecrypted As String
+        Public stCodeCountry As String
+        Public stPhone1Decrypted As String
+        Public stPhone2Decrypted As String
+        Public stPhone3Decrypted As String
+        Public stEmailDecrypted As String
+        Public bInMailingList As Boolean
+        Public dDateOfBirth As Date
+        Public stNoteDecrypted As String
     End Structure
 
     ''' <summary>The table of the addresses and its id / holder columns.</summary>

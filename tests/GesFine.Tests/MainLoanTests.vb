@@ -39,4 +39,14 @@ Public Class MainLoanTests
         Assert.Equal(FormatNumber_Transaction(1200D, 2, 2, True), oGrid.Rows(11).Cells("DGV_Loan_AccruedCapital").Value)
     End Sub
 
+    <Fact>
+    Public Sub FromMonth_ShowsTheCapitalAndInterestStillOwed()
+        oHosts.Add(Show_Plugin(oPlugin))
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+
+        Quiet(Sub() Find(Of NumericUpDown)(oHosts(1), "NUD_Loan_FromMonth").Value = 12)
+        Assert.Equal(FormatNumber_Transaction(CDec(PPmt(0.005, 12, 12, -1200)), 2, 2, True), Find(Of TextBox)(oHosts(1), "TB_Loan_RedemptionCost").Text)
+        Assert.Equal(FormatNumber_Transaction(CDec(IPmt(0.005, 12, 12, -1200)), 2, 2, True), Find(Of TextBox)(oHosts(1), "TB_Loan_RemainingInterest").Text)
+    End Sub
+
 End Class

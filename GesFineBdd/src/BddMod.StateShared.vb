@@ -1,0 +1,82 @@
+' Helpers several state and security reports ask for (021, 022, 023, 024, 025, 028, 029, 030, 038): the price
+' choice combo, the sub-classification ids under a classification of a TreeView, and the calculation of a
+' security transaction row.
+Partial Public Module BddMod
+
+    ''' <summary>
+    ''' Fills oComboBox with the prices a report can use (index 0: the stored prices; index 1: the live online
+    ''' prices) and selects iSelected (the first when out of range).
+    ''' </summary>
+    Public Sub Get_PriceOnlineCombo(ByVal oComboBox As ComboBox, ByVal iSelected As Integer, ByRef bGlobalInProgress As Boolean)
+        bGlobalInProgress = True
+        Try
+            oComboBox.DataSource = Nothing
+            oComboBox.Items.Clear()
+            oComboBox.Items.Add(oRM.GetString("PriceOnline_Stored"))
+            oComboBox.Items.Add(oRM.GetString("PriceOnline_Live"))
+            oComboBox.SelectedIndex = If(iSelected >= 0 AndAlso iSelected < oComboBox.Items.Count, iSelected, 0)
+        Finally
+            bGlobalInProgress = False
+        End Try
+    End Sub
+
+    ''' <summary>The ids of the sub-classifications (nodes whose Tag is a Classification) of the classification iClassification in oTreeView, joined by commas.</summary>
+    Public Function Get_ClassificationListIdSubClassFromClass(ByVal oTreeView As TreeView, ByVal iClassification As Integer) As String
+        Dim oList As New List(Of String)
+        If oTreeView IsNot Nothing Then Add_SubClassificationId(oTreeView.Nodes, iClassification, oList)
+        Return String.Join(C_Comma, oList)
+    End Function
+
+    Private Sub Add_SubClassificationId(ByVal oNodes As TreeNodeCollection, ByVal iClassification As Integer, ByVal oList As List(Of String))
+        For Each oNode As TreeNode In oNodes
+            If TypeOf oNode.Tag Is Classification Then
+                Dim oClassification As Classification = CType(oNode.Tag, Classification)
+                If oClassification.iClassification = iClassification AndAlso oClassification.iSubClassification <> 0 AndAlso Not oList.Contains(CStr(oClassification.iSubClassification)) Then
+                    oList.Add(CStr(oClassification.iSubClassification))
+                End If
+            End If
+            Add_SubClassificationId(oNode.Nodes, iClassification, oList)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The amounts of a security transaction row (oRow) at dDate, in the ByRef values; with bMarket the market
+    ''' values come from the table stTableMarket. The transactions' columns are hidden in 026_MainSecurityTS.
+    ''' </summary>
+    Public Sub SecurityTSCalcul(ByVal oRow As Object, ByVal bMarket As Boolean, ByVal stTableMarket As String, ByVal dDate As Date,
+                                ByRef dc1 As Decimal, ByRef dc2 As Decimal, ByRef dc3 As Decimal, ByRef dc4 As Decimal, ByRef dc5 As Decimal,
+                                ByRef dc6 As Decimal, ByRef dc7 As Decimal, ByRef dc8 As Decimal, ByRef dc9 As Decimal, ByRef dc10 As Decimal,
+                                ByRef dc11 As Decimal, ByRef dc12 As Decimal, ByRef dc13 As Decimal, ByRef dc14 As Decimal)
+        Throw New NotSupportedException("SecurityTSCalcul: the security transactions' columns are hidden in 026_MainSecurityTS.")
+    End Sub
+
+End Module
+
+Partial Public Module BddMod
+
+    ''' <summary>
+    ''' The securities (nodes of oTreeView whose Tag is a SecurityStock) whose ids are in stListId (a comma list
+    ''' as Get_SQLWhereFromDataTable gives it), in the order of the tree.
+    ''' </summary>
+    Public Function Get_SecurityStructureFromSecurityId(ByVal oTreeView As TreeView, ByVal stListId As String) As SecurityStock()
+        Dim oIds As New HashSet(Of Integer)
+        For Each stId As String In If(stListId, String.Empty).Split(","c)
+            Dim iId As Integer
+            If Integer.TryParse(stId.Trim.Trim("'"c), iId) Then oIds.Add(iId)
+        Next
+        Dim oList As New List(Of SecurityStock)
+        If oTreeView IsNot Nothing Then Add_SecurityStock(oTreeView.Nodes, oIds, oList)
+        Return oList.ToArray
+    End Function
+
+    Private Sub Add_SecurityStock(ByVal oNodes As TreeNodeCollection, ByVal oIds As HashSet(Of Integer), ByVal oList As List(Of SecurityStock))
+        For Each oNode As TreeNode In oNodes
+            If TypeOf oNode.Tag Is SecurityStock Then
+                Dim oSecurity As SecurityStock = CType(oNode.Tag, SecurityStock)
+                If oIds.Contains(oSecurity.iIdSecurity) AndAlso Not oList.Exists(Function(o) o.iIdSecurity = oSecurity.iIdSecurity) Then oList.Add(oSecurity)
+            End If
+            Add_SecurityStock(oNode.Nodes, oIds, oList)
+        Next
+    End Sub
+
+End Module

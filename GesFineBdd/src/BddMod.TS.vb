@@ -1,0 +1,47 @@
+' The securities' transactions as the grids of the reports hold them (022, 024, 029, 031): the tag of a grid
+' node, the kinds of transaction it names and the tables a report declares it reads. The transactions' own
+' table is hidden in 026_MainSecurityTS; the owner of 026 joins the rest.
+Partial Public Module BddMod
+
+    ''' <summary>The kind (or state) of a security transaction, as the reports name it.</summary>
+    Public Enum TSStatus
+        TNeutre = 0
+        Buy
+        Sell
+        Costs
+        Dividend_Cash
+        Merger
+        Merger_Dividende_In_kind
+        Redenomination
+        Split
+        Created
+        Modified
+        TSStatusIsNewClc
+    End Enum
+
+    ''' <summary>The names of the tables (and the access) a report declares in ReturnTablesBddAssociated.</summary>
+    Public NotInheritable Class TSTable
+        Public Const Number_State As String = "Number_State"
+        Public Const products As String = "products"
+        Public Const transaction As String = "transaction"
+        Public Const Currency As String = "Currency"
+        Public Const Read As String = "Read"
+    End Class
+
+    ''' <summary>The amounts of the transactions under a grid node.</summary>
+    Public Structure TSTransaction
+        Public dcBuyAmount As Decimal
+        Public dcSellAmount As Decimal
+    End Structure
+
+    ''' <summary>The tag of a node of a report's tree grid: its account, security, kind and amounts.</summary>
+    Public Structure TSTag
+        Public oTSStatus As TSStatus
+        Public strAccount As AccountHolder
+        Public strSecurity As SecurityStock
+        Public strTS As TSTransaction
+        Public dcCoupon As Decimal
+        Public dcSumDivisorToAnnualIndicator As Decimal
+    End Structure
+
+End Module
