@@ -236,8 +236,8 @@ Partial Public Class F_BR
 
             ' Existing bar labels are cleared first, so turning the option off removes them and
             ' turning it on does not duplicate them.
-            zgwBR.GraphPane.GraphObjList.Clear()
-            zgwBR.GraphPane.AxisChange()
+            Graph_BR.GraphPane.GraphObjList.Clear()
+            Graph_BR.GraphPane.AxisChange()
 
 
             If GetXml_KeyBoolean(XmlDocReference, Xml_BRGraphCrossRate2, BRTheme.LibError) Then
@@ -246,12 +246,12 @@ Partial Public Class F_BR
                 SetXml_KeyValue(Xml_BRGraphCrossRate2, True, BRTheme.LibError)
                 ' Labels are recreated only when switching on and percent mode is checked.
                 If cb_ShowPercent.CheckState = CheckState.Checked Then
-                    ZedGraph.BarItem.CreateBarLabels(zgwBR.GraphPane, False, "N0", oFontMain.FontFamily.Name, oFontMain.Height - 2, GesFineColor.ColorText, False, False, False)
+                    ZedGraph.BarItem.CreateBarLabels(Graph_BR.GraphPane, False, "N0", oFontMain.FontFamily.Name, oFontMain.Height - 2, GesFineColor.ColorText, False, False, False)
                 End If
 
             End If
             ' Forces a repaint so the cleared or new labels show.
-            zgwBR.Invalidate()
+            Graph_BR.Invalidate()
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, BRTheme.LibError, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -293,9 +293,9 @@ Partial Public Class F_BR
                     Case "L_BR_SummaryManual"
                         sTextText = oRM.GetString("L_BR_SummaryManual") & SpaceEx(1) & ":" & SpaceEx(1)
                 End Select
-                ' The cast requires zgwBR.Tag to be a GraphTag. Otherwise it throws and the
+                ' The cast requires Graph_BR.Tag to be a GraphTag. Otherwise it throws and the
                 ' tooltip is empty.
-                stResult = sTextText & FormatNumber_Transaction(pt.Y, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False) & SpaceEx(1) & CType(zgwBR.Tag, GraphTag).stCurrency & SpaceEx(1) & oRM.GetString("L_BR_Date") & SpaceEx(1) & sTextDate
+                stResult = sTextText & FormatNumber_Transaction(pt.Y, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False) & SpaceEx(1) & CType(Graph_BR.Tag, GraphTag).stCurrency & SpaceEx(1) & oRM.GetString("L_BR_Date") & SpaceEx(1) & sTextDate
             End If
 
             If cb_ShowCommitted.CheckState = CheckState.Checked Then
@@ -311,11 +311,11 @@ Partial Public Class F_BR
                         sTextEndOfMonthText = curve.Label.Text & SpaceEx(1) & ":" & SpaceEx(1)
                 End Select
 
-                stResult = sTextEndOfMonthText & FormatNumber_Transaction(pt.Y, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False) & SpaceEx(1) & CType(zgwBR.Tag, GraphTag).stCurrency & SpaceEx(1) & oRM.GetString("L_BR_Date") & SpaceEx(1) & sTextEndOfMonthDate
+                stResult = sTextEndOfMonthText & FormatNumber_Transaction(pt.Y, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False) & SpaceEx(1) & CType(Graph_BR.Tag, GraphTag).stCurrency & SpaceEx(1) & oRM.GetString("L_BR_Date") & SpaceEx(1) & sTextEndOfMonthDate
             End If
 
             If cb_ShowDetail.CheckState = CheckState.Checked Then
-                stResult = curve.Label.Text & SpaceEx(1) & ":" & SpaceEx(1) & FormatNumber_Transaction(pt.Y, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False) & SpaceEx(1) & CType(zgwBR.Tag, GraphTag).stCurrency
+                stResult = curve.Label.Text & SpaceEx(1) & ":" & SpaceEx(1) & FormatNumber_Transaction(pt.Y, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False) & SpaceEx(1) & CType(Graph_BR.Tag, GraphTag).stCurrency
             End If
 
             Return stResult
@@ -362,32 +362,32 @@ Partial Public Class F_BR
     Private Sub graph_Resize(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
-            If zgwBR.ParentForm IsNot Nothing AndAlso zgwBR.ParentForm.ParentForm IsNot Nothing AndAlso zgwBR.ParentForm.ParentForm.ParentForm IsNot Nothing Then
-                If zgwBR.MasterPane.PaneList.Count = 1 Then
-                    Dim g As ZedGraph.GraphPane = zgwBR.MasterPane.PaneList(0)
+            If Graph_BR.ParentForm IsNot Nothing AndAlso Graph_BR.ParentForm.ParentForm IsNot Nothing AndAlso Graph_BR.ParentForm.ParentForm.ParentForm IsNot Nothing Then
+                If Graph_BR.MasterPane.PaneList.Count = 1 Then
+                    Dim g As ZedGraph.GraphPane = Graph_BR.MasterPane.PaneList(0)
                     ' One pane fills the control with a 1-pixel margin on each side.
-                    g.Rect = New Rectangle(1, 1, zgwBR.Width - 2, zgwBR.Height - 2)
+                    g.Rect = New Rectangle(1, 1, Graph_BR.Width - 2, Graph_BR.Height - 2)
                 End If
 
-                If zgwBR.MasterPane.PaneList.Count = 2 Then
+                If Graph_BR.MasterPane.PaneList.Count = 2 Then
                     ' Panes are found by title, so their titles must be exactly these keys. A
                     ' missing title yields Nothing and the exception is caught. A true setting
                     ' puts BudgetTitle1 on top and the balance pane below; false swaps them.
                     If GetXml_KeyBoolean(XmlDocReference, Xml_BRGraphSimpleLayout, "L_BR_BudgetTitle2") Then
-                        Dim gNormal As ZedGraph.GraphPane = zgwBR.MasterPane.PaneList("L_BR_BudgetTitle1")
+                        Dim gNormal As ZedGraph.GraphPane = Graph_BR.MasterPane.PaneList("L_BR_BudgetTitle1")
                         ' Height 400: half is 200, so the top pane is at y=1 with height 199 and
                         ' the bottom pane at y=200 with height 198. CType rounds an odd half such
                         ' as 200.5 to the even 200.
-                        gNormal.Rect = New Rectangle(1, 1, zgwBR.Width - 2, CType(zgwBR.Height / 2, Integer) - 1)
+                        gNormal.Rect = New Rectangle(1, 1, Graph_BR.Width - 2, CType(Graph_BR.Height / 2, Integer) - 1)
 
-                        Dim gBalance As ZedGraph.GraphPane = zgwBR.MasterPane.PaneList("L_BR_BudgetTitle2")
-                        gBalance.Rect = New Rectangle(1, CType(zgwBR.Height / 2, Integer), zgwBR.Width - 2, CType(zgwBR.Height / 2, Integer) - 2)
+                        Dim gBalance As ZedGraph.GraphPane = Graph_BR.MasterPane.PaneList("L_BR_BudgetTitle2")
+                        gBalance.Rect = New Rectangle(1, CType(Graph_BR.Height / 2, Integer), Graph_BR.Width - 2, CType(Graph_BR.Height / 2, Integer) - 2)
                     Else
-                        Dim gBalance As ZedGraph.GraphPane = zgwBR.MasterPane.PaneList("L_BR_BudgetTitle2")
-                        gBalance.Rect = New Rectangle(1, 1, zgwBR.Width - 2, CType(zgwBR.Height / 2, Integer) - 1)
+                        Dim gBalance As ZedGraph.GraphPane = Graph_BR.MasterPane.PaneList("L_BR_BudgetTitle2")
+                        gBalance.Rect = New Rectangle(1, 1, Graph_BR.Width - 2, CType(Graph_BR.Height / 2, Integer) - 1)
 
-                        Dim gNormal As ZedGraph.GraphPane = zgwBR.MasterPane.PaneList("L_BR_BudgetTitle1")
-                        gNormal.Rect = New Rectangle(1, CType(zgwBR.Height / 2, Integer), zgwBR.Width - 2, CType(zgwBR.Height / 2, Integer) - 2)
+                        Dim gNormal As ZedGraph.GraphPane = Graph_BR.MasterPane.PaneList("L_BR_BudgetTitle1")
+                        gNormal.Rect = New Rectangle(1, CType(Graph_BR.Height / 2, Integer), Graph_BR.Width - 2, CType(Graph_BR.Height / 2, Integer) - 2)
                     End If
                 End If
 
@@ -425,22 +425,22 @@ Partial Public Class F_BR
             If e IsNot Nothing Then
 
                 Dim mousePt As New PointF(e.X, e.Y)
-                Dim pane As ZedGraph.GraphPane = zgwBR.MasterPane.FindPane(mousePt)
+                Dim pane As ZedGraph.GraphPane = Graph_BR.MasterPane.FindPane(mousePt)
 
                 ' Outside every pane the cursor is left unchanged.
                 If pane IsNot Nothing Then
                     ' Point is in a pane
                     Dim nearestObj As Object = Nothing
                     Dim iPt As Integer = 0
-                    If pane.FindNearestObject(mousePt, zgwBR.CreateGraphics, nearestObj, iPt) Then
+                    If pane.FindNearestObject(mousePt, Graph_BR.CreateGraphics, nearestObj, iPt) Then
                         ' Point is near a curve
                         If TypeOf nearestObj Is ZedGraph.BarItem AndAlso DirectCast(nearestObj, ZedGraph.BarItem).Label.Text <> "L_BR_BudgetTitle6" Then
-                            zgwBR.Cursor = Cursors.Hand
+                            Graph_BR.Cursor = Cursors.Hand
                         Else
-                            zgwBR.Cursor = Cursors.Cross
+                            Graph_BR.Cursor = Cursors.Cross
                         End If
                     Else
-                        zgwBR.Cursor = Cursors.Cross
+                        Graph_BR.Cursor = Cursors.Cross
                     End If
                 End If
 

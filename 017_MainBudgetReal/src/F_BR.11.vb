@@ -26,12 +26,12 @@ Partial Public Class F_BR
         Try
             If evt Is Nothing = False Then
                 Dim pt As New PointF(CSng(evt.X), CSng(evt.Y))
-                Dim oPane As GraphPane = CType(Me.GraphTBalance.MasterPane.FindPane(pt), GraphPane)
+                Dim oPane As GraphPane = CType(Me.Graph_BR.MasterPane.FindPane(pt), GraphPane)
 
                 If oPane Is Nothing = False Then
                     Dim val_th As Object = Nothing
                     Dim ptIndex As Integer = 0
-                    If oPane.FindNearestObject(pt, Me.GraphTBalance.CreateGraphics, val_th, ptIndex) = True Then
+                    If oPane.FindNearestObject(pt, Me.Graph_BR.CreateGraphics, val_th, ptIndex) = True Then
                         ' Bars labelled Ecart never open transactions; only the other bars do.
                         If TypeOf val_th Is BarItem AndAlso CType(val_th, BarItem).Label.Text <> My.Resources.Ecart Then
                             Dim oBI As BarItem = CType(val_th, BarItem)
@@ -39,7 +39,7 @@ Partial Public Class F_BR
                             ' Zoom is switched off before opening the transactions so the same
                             ' click does not also begin a zoom selection. Clicks on anything other
                             ' than a qualifying bar turn left-button zoom back on.
-                            Me.GraphTBalance.ZoomButtons = MouseButtons.None
+                            Me.Graph_BR.ZoomButtons = MouseButtons.None
                             Dim stWhere As String = String.Empty
                             CType(Get_Plugin(K_Plugin_Name_BudgetProgramming, True), IPlugin).ReturnCheckedItem(stWhere)
                             Dim stListIdThirdParty As String = String.Empty
@@ -97,10 +97,10 @@ Partial Public Class F_BR
                             End If
                             Budget_GoToAccountBook(oBT, BudgetGroupingBy.NO, Me.CB_Account.SelectedIndex.ToString, False, 0, 0, EnableMultiAccount, stWhere, True, oBT.stListIdThirdParty)
                         Else
-                            Me.GraphTBalance.ZoomButtons = MouseButtons.Left
+                            Me.Graph_BR.ZoomButtons = MouseButtons.Left
                         End If
                     Else
-                        Me.GraphTBalance.ZoomButtons = MouseButtons.Left
+                        Me.Graph_BR.ZoomButtons = MouseButtons.Left
                     End If
                 End If
             End If

@@ -83,25 +83,25 @@ Partial Public Class F_BR
 
 
             'ZedGraph
-            CType(oF_BR.ZGC_BRGraph.MasterPane, MasterPane).Border.Color = GesFineColor.ColorGraphBack
+            CType(oF_BR.Graph_BR.MasterPane, MasterPane).Border.Color = GesFineColor.ColorGraphBack
 
             'DGV
-            BddMod.Presentation_DGVSynthesis(oF_BR.DgvBRSynthesis)
+            BddMod.Presentation_DGVSynthesis(oF_BR.DGV_BR_Synthesis)
             ' Rows(0) throws when the synthesis grid has no rows. The catch then returns False and
             ' skips the row heights, fonts and graph styling that follow.
-            For Each oDcell As DataGridViewCell In oF_BR.DgvBRSynthesis.Rows(0).Cells
+            For Each oDcell As DataGridViewCell In oF_BR.DGV_BR_Synthesis.Rows(0).Cells
                 oDcell.Style.BackColor = SystemColors.Control
             Next
-            For Each oDrow As DataGridViewRow In oF_BR.DgvBRSynthesis.Rows
+            For Each oDrow As DataGridViewRow In oF_BR.DGV_BR_Synthesis.Rows
                 ' Each row takes its height from the reference XML key, so every synthesis row has
                 ' the same height.
                 oDrow.Height = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "Height_DGVSynthesis")
                 oDrow.Cells(0).Style.BackColor = SystemColors.Control
             Next
-            oF_BR.DgvBRSynthesis.Rows(0).Cells(0).Style.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
+            oF_BR.DGV_BR_Synthesis.Rows(0).Cells(0).Style.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
             ' Scrollbars are turned off, so content beyond the grid's bounds cannot be scrolled
             ' into view.
-            oF_BR.DgvBRSynthesis.ScrollBars = ScrollBars.None
+            oF_BR.DGV_BR_Synthesis.ScrollBars = ScrollBars.None
 
             '-------------
             'TGV
@@ -119,10 +119,10 @@ Partial Public Class F_BR
                 'GraphPercent
                 If oF_BR.TsmiModBRGraphPer.CheckState = CheckState.Checked Then
                     'Normally 1 only if GraphStoringDebitAndCredit
-                    If oF_BR.ZGC_BRGraph.MasterPane.PaneList.Count = 1 Then
+                    If oF_BR.Graph_BR.MasterPane.PaneList.Count = 1 Then
                         ' The percent graph is styled only when the master pane holds exactly one
                         ' pane. With more panes it keeps its current look.
-                        Presentation_ZGCBRGraphPer(oF_BR.ZGC_BRGraph.MasterPane(0))
+                        Presentation_ZGCBRGraphPer(oF_BR.Graph_BR.MasterPane(0))
                     End If
                 End If
 
@@ -131,15 +131,15 @@ Partial Public Class F_BR
 
                     ' Every pane gets category styling, so pie and category graphs with several
                     ' panes are all recoloured.
-                    For i As Integer = 0 To oF_BR.ZGC_BRGraph.MasterPane.PaneList.Count - 1
-                        Presentation_ZGCBRGraphCat(oF_BR.ZGC_BRGraph.MasterPane(i))
+                    For i As Integer = 0 To oF_BR.Graph_BR.MasterPane.PaneList.Count - 1
+                        Presentation_ZGCBRGraphCat(oF_BR.Graph_BR.MasterPane(i))
                     Next
 
                 End If
 
                 ' Forces a repaint so the new colours appear without waiting for the next data
                 ' change.
-                oF_BR.ZGC_BRGraph.Invalidate()
+                oF_BR.Graph_BR.Invalidate()
 
             End If
 
@@ -339,7 +339,7 @@ Partial Public Class F_BR
                 End If
 
                 'Graph DISPLAY---------------
-                Me.ZGC_BRGraph.Tag = oG
+                Me.Graph_BR.Tag = oG
 
             End If
 
@@ -375,10 +375,10 @@ Partial Public Class F_BR
 
 
                 'Empty bad displaying ajout 1.34.2.0
-                If Me.DgvBRSynthesis.FirstDisplayedCell IsNot Nothing Then
+                If Me.DGV_BR_Synthesis.FirstDisplayedCell IsNot Nothing Then
                     ' Clears the selection highlight that the grid otherwise shows on its first
                     ' visible cell after a refresh.
-                    Me.DgvBRSynthesis.FirstDisplayedCell.Selected = False
+                    Me.DGV_BR_Synthesis.FirstDisplayedCell.Selected = False
                 End If
 
 

@@ -69,13 +69,13 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                                           True})
                 ' A fresh pane replaces the old one on each refresh, so curves from the previous
                 ' display do not pile up.
-                GraphBudget.MasterPane.PaneList.Clear()
+                Graph_BR.MasterPane.PaneList.Clear()
                 Dim myPane As New GraphPane
-                GraphBudget.MasterPane.PaneList.Add(myPane)
+                Graph_BR.MasterPane.PaneList.Add(myPane)
                 ' The pane sits 1 pixel inside the control on each side.
                 myPane.Rect = New Rectangle(1, 1, _
-                                            GraphBudget.Width() - 2, _
-                                            GraphBudget.Height - 2)
+                                            Graph_BR.Width() - 2, _
+                                            Graph_BR.Height - 2)
                 If bTabPerTCLoaded = True Then
                     'Filter if global-----------------------------------------------------------------------------------------
                     Dim sFilterB As String = Nothing
@@ -395,7 +395,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                         myCurve3.Bar.Fill = New Fill(ColorGraphBarBalance2, ColorGraphBarBalance1, ColorGraphBarBalance2)
                     End If
 
-                    GraphBudget.IsShowPointValues = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, _
+                    Graph_BR.IsShowPointValues = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, _
                                                                                         XmlFilePath_Name.TAG_Config_GraphShowPoint, _
                                                                                         XmlFilePath_Name.TAG_Config_GraphShowPoint_Show)
 
@@ -491,10 +491,10 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                                                 BddMod.oFontMain.Height - 2, _
                                                 ColorText, False, False, False)
                     End If
-                    GraphBudget.Invalidate()
+                    Graph_BR.Invalidate()
                 Else
                     BddMod.Graph_PurgeGraph(myPane)
-                    GraphBudget.Invalidate()
+                    Graph_BR.Invalidate()
                     For Each oRow As DataGridViewRow In DataGridView_PeriodAverage.Rows
                         If oRow.Index > 0 Then
                             oRow.Cells(1).Value = String.Empty

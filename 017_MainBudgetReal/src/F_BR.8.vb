@@ -54,10 +54,10 @@ Partial Public Class F_BR
 
         ' Each refresh starts from a single fresh pane; the rectangle is inset one pixel per side,
         ' so a 400 by 300 control gets a 398 by 298 pane at (1, 1).
-        Me.zgcBR.MasterPane.PaneList.Clear()
+        Me.Graph_BR.MasterPane.PaneList.Clear()
         Dim curve2 As New ZedGraph.GraphPane
-        Me.zgcBR.MasterPane.PaneList.Add(curve2)
-        curve2.Rect = New Rectangle(1, 1, Me.zgcBR.Width - 2, Me.zgcBR.Height - 2)
+        Me.Graph_BR.MasterPane.PaneList.Add(curve2)
+        curve2.Rect = New Rectangle(1, 1, Me.Graph_BR.Width - 2, Me.Graph_BR.Height - 2)
 
         If fj Then
           Dim sWhere_ThirdPartyFilter As String = fo(Nothing)
@@ -358,11 +358,11 @@ Partial Public Class F_BR
 
           fo(curve2, l_sXAxisOfG, False)
 
-          Me.zgcBR.IsShowPointValues = GetXml_KeyBoolean(XmlDocReference, BPC_Config_File_Graph_ShowPointValues, BPC_Config_File_Column_Name)
+          Me.Graph_BR.IsShowPointValues = GetXml_KeyBoolean(XmlDocReference, BPC_Config_File_Graph_ShowPointValues, BPC_Config_File_Column_Name)
           ' AxisChange must follow the last added curve so the scales cover the new data;
           ' Invalidate then repaints.
           curve2.AxisChange()
-          Me.zgcBR.Invalidate()
+          Me.Graph_BR.Invalidate()
 
 
         Else
@@ -370,7 +370,7 @@ Partial Public Class F_BR
 
           Graph_PurgeGraph(curve2)
 
-          Me.zgcBR.Invalidate()
+          Me.Graph_BR.Invalidate()
           ' Row 0 is skipped, matching the filled branch, which only writes rows 1 to 3.
           For Each dgvRowItem As DataGridViewRow In Me.dgvBRGraph.Rows
             If dgvRowItem.Index > 0 Then

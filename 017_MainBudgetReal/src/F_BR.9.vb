@@ -67,7 +67,7 @@ Partial Public Class F_BR
                                                BddMod.oRM.GetString(s_099_Str), True)
                 ' Every refresh rebuilds all panes from an empty list. The plugin purge above must
                 ' run before this.
-                graph_budgetreal.MasterPane.PaneList.Clear()
+                Graph_BR.MasterPane.PaneList.Clear()
 
                 If b_GraphInProgress = True Then
 
@@ -164,7 +164,7 @@ Partial Public Class F_BR
                         buffGP.Title.Text = s_132_Str
 
                         'add the new item to the masterpane
-                        graph_budgetreal.MasterPane.PaneList.Add(buffGP)
+                        Graph_BR.MasterPane.PaneList.Add(buffGP)
 
                         'Graph SubCat
                         BuffGPSubCat = New GraphPane
@@ -172,19 +172,19 @@ Partial Public Class F_BR
                         BuffGPSubCat.Title.Text = s_089_Str
 
                         ' add the new item to the masterpane
-                        graph_budgetreal.MasterPane.PaneList.Add(BuffGPSubCat)
+                        Graph_BR.MasterPane.PaneList.Add(BuffGPSubCat)
 
                         ' An XML setting decides which pane sits on top, and each pane takes half
                         ' the height. For a height of 400, the top pane is y=1, h=199 and the
                         ' bottom pane is y=200, h=198.
                         If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, s_083_Str, TypeTransactionKind.Receive) = True Then
                             'graph x2
-                            buffGP.Rect = New System.Drawing.Rectangle(1, 1, Me.graph_budgetreal.Width - 2, CInt(Me.graph_budgetreal.Height / 2) - 1)
-                            BuffGPSubCat.Rect = New System.Drawing.Rectangle(1, CInt(Me.graph_budgetreal.Height / 2), Me.graph_budgetreal.Width - 2, CInt(Me.graph_budgetreal.Height / 2) - 2)
+                            buffGP.Rect = New System.Drawing.Rectangle(1, 1, Me.Graph_BR.Width - 2, CInt(Me.Graph_BR.Height / 2) - 1)
+                            BuffGPSubCat.Rect = New System.Drawing.Rectangle(1, CInt(Me.Graph_BR.Height / 2), Me.Graph_BR.Width - 2, CInt(Me.Graph_BR.Height / 2) - 2)
                         Else
                             'graph x2
-                            BuffGPSubCat.Rect = New System.Drawing.Rectangle(1, 1, Me.graph_budgetreal.Width - 2, CInt(Me.graph_budgetreal.Height / 2) - 1)
-                            buffGP.Rect = New System.Drawing.Rectangle(1, CInt(Me.graph_budgetreal.Height / 2), Me.graph_budgetreal.Width - 2, CInt(Me.graph_budgetreal.Height / 2) - 2)
+                            BuffGPSubCat.Rect = New System.Drawing.Rectangle(1, 1, Me.Graph_BR.Width - 2, CInt(Me.Graph_BR.Height / 2) - 1)
+                            buffGP.Rect = New System.Drawing.Rectangle(1, CInt(Me.Graph_BR.Height / 2), Me.Graph_BR.Width - 2, CInt(Me.Graph_BR.Height / 2) - 2)
                         End If
 
                         'Added barre , line, and text item of Cat
@@ -225,8 +225,8 @@ Partial Public Class F_BR
                     If dbSubCat Is Nothing AndAlso dbIdcat IsNot Nothing Then
                         buffGP = New GraphPane
                         buffGP.Title.Text = s_089_Str
-                        graph_budgetreal.MasterPane.PaneList.Add(buffGP)
-                        buffGP.Rect = New System.Drawing.Rectangle(1, 1, Me.graph_budgetreal.Width - 2, Me.graph_budgetreal.Height - 2)
+                        Graph_BR.MasterPane.PaneList.Add(buffGP)
+                        buffGP.Rect = New System.Drawing.Rectangle(1, 1, Me.Graph_BR.Width - 2, Me.Graph_BR.Height - 2)
 
                         Render_Graph(oTreeViewI, buffGP, dbIdcat, Boolean.TrueString, dBarAmountRecCat)
 
@@ -245,8 +245,8 @@ Partial Public Class F_BR
                         BuffGPSubCat.Title.Text = s_132_Str
 
                         ' add the new item to the masterpane
-                        graph_budgetreal.MasterPane.PaneList.Add(BuffGPSubCat)
-                        BuffGPSubCat.Rect = New System.Drawing.Rectangle(1, 1, Me.graph_budgetreal.Width - 2, Me.graph_budgetreal.Height - 2)
+                        Graph_BR.MasterPane.PaneList.Add(BuffGPSubCat)
+                        BuffGPSubCat.Rect = New System.Drawing.Rectangle(1, 1, Me.Graph_BR.Width - 2, Me.Graph_BR.Height - 2)
 
                         Render_Graph(oTreeViewI, BuffGPSubCat, dbSubCat, Boolean.FalseString, dBarAmountRecSubCat)
 
@@ -261,8 +261,8 @@ Partial Public Class F_BR
                     If dbSubCat Is Nothing AndAlso dbIdcat Is Nothing Then
                         'Add empty graph
                         buffGP = New GraphPane
-                        graph_budgetreal.MasterPane.PaneList.Add(buffGP)
-                        buffGP.Rect = New System.Drawing.Rectangle(1, 1, Me.graph_budgetreal.Width - 2, Me.graph_budgetreal.Height - 2)
+                        Graph_BR.MasterPane.PaneList.Add(buffGP)
+                        buffGP.Rect = New System.Drawing.Rectangle(1, 1, Me.Graph_BR.Width - 2, Me.Graph_BR.Height - 2)
                         Routine_SubRender_Graph(buffGP, Nothing, False)
                     Else
                         'Link current datagrid to graph
@@ -290,21 +290,21 @@ Partial Public Class F_BR
                     BddMod.oDataSetMain.Tables.Remove(s_Tmp_Budget_1Transaction)
 
                     'Affect parameter
-                    Me.graph_budgetreal.IsShowPointValues = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, s_073_Str, s_137_Str)
+                    Me.Graph_BR.IsShowPointValues = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, s_073_Str, s_137_Str)
                     ' Axis scales are recomputed once, after all panes are built, and then the
                     ' control is repainted.
-                    Me.graph_budgetreal.MasterPane.AxisChange()
-                    Me.graph_budgetreal.Invalidate()
+                    Me.Graph_BR.MasterPane.AxisChange()
+                    Me.Graph_BR.Invalidate()
                 Else
                     'Empty graph
                     ' Add a graph to the masterpane
                     Dim BuffGPSubCat As GraphPane = New GraphPane
-                    graph_budgetreal.MasterPane.PaneList.Add(BuffGPSubCat)
+                    Graph_BR.MasterPane.PaneList.Add(BuffGPSubCat)
                     ' Unlike the data panes, this empty pane fills the whole control with no
                     ' 1-pixel margin.
-                    BuffGPSubCat.Rect = New System.Drawing.Rectangle(0, 0, Me.graph_budgetreal.Width, Me.graph_budgetreal.Height)
+                    BuffGPSubCat.Rect = New System.Drawing.Rectangle(0, 0, Me.Graph_BR.Width, Me.Graph_BR.Height)
                     BddMod.Graph_PurgeGraph(BuffGPSubCat)
-                    Me.graph_budgetreal.Invalidate()
+                    Me.Graph_BR.Invalidate()
 
                     'Clear line datagrid view
                     For Each olig As DataGridViewRow In Me.DGV_BR.Rows
@@ -479,7 +479,7 @@ Partial Public Class F_BR
                             .MajorTic.IsBetweenLabels = True
 
                             'optimize reading scale
-                            If graph_budgetreal.MasterPane.PaneList.Count = 1 Then
+                            If Graph_BR.MasterPane.PaneList.Count = 1 Then
                                 .Scale.FontSpec.Angle = 45
                                 .Scale.IsPreventLabelOverlap = False
                             Else

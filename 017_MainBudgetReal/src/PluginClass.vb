@@ -199,7 +199,7 @@ Public Class PluginClass
         oF_BR.Presentation_F_BR(oF_BR)
 
         'To define the help file if exists
-        oF_BR.Help1.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, KeyXmlConfig_HelpFile, String.Empty)
+        oF_BR.HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, KeyXmlConfig_HelpFile, String.Empty)
 
         'To display form
         oF_BR.Show()

@@ -41,3 +41,17 @@ Public Module ColumnKey
     Public Const SizeFilterPortFolio As String = "SizeFilterPortFolio"
     Public Const LinkHelp As String = "LinkHelp"
 End Module
+
+''' <summary>The names of the portfolio grid's columns that the totals and percentages read, and the plug-ins it opens.</summary>
+Public Module StatePFColumns
+    Public Const Translate_PFGridMktValue As String = "PFGridMktValue"
+    Public Const Translate_PFGridMktValueEval As String = "PFGridMktValueEval"
+    Public Const Translate_PFGridPerfYTD As String = "PFGridPerfYTD"
+    Public Const Translate_PFGridPercentOK As String = "PFGridPercentOK"
+    Public Const Translate_PFGridPercentEval As String = "PFGridPercentEval"
+    Public Const Translate_PFGridWeight As String = "PFGridWeight"
+    ''' <summary>The securities' transactions plug-in a security line opens.</summary>
+    Public Const Translate_TSToolStripPlugin As String = "MainSecurityTS"
+    ''' <summary>The member of the history add-on giving the kind of transactions.</summary>
+    Public Const NameOfFunctionGuId As String = "Get_TypeTS"
+End Module
