@@ -276,7 +276,7 @@ Partial Public Class F_SPerfo
             ' An empty classification list leaves the security list as it is. Otherwise only
             ' securities present in both lists are kept.
             If strIdList <> String.Empty Then
-                SecurityIdListCheck = Get_ListFilter(SecurityIdListCheck, strIdList, FilterType.Intersect)
+                SecurityIdListCheck = Get_ListFilter(SecurityIdListCheck, strIdList, FilterType.OnlyFilterIn)
             End If
 
             ' Le filtre est signale tant qu'un filtre est actif ou que la date n'est pas celle du jour

@@ -83,7 +83,7 @@ Public Class PluginClass
         oF_SPerfo.Handler_F_SPerfo()
         oF_SPerfo.Translate_F_SPerfo(oF_SPerfo)
         oF_SPerfo.Presentation_F_SPerfo(oF_SPerfo)
-        oF_SPerfo.GetHelpProvider().HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, XMLKey.Description, String.Empty)
+        oF_SPerfo.HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, XMLKey.Description, String.Empty)
         oF_SPerfo.Show()
 
         ' The plugin form itself becomes a borderless, non-top-level window so the host can
@@ -211,9 +211,9 @@ Public Class PluginClass
                                             ' out-of-range index also throws. The Catch then
                                             ' shows the message, and the remaining pairs are not
                                             ' applied.
-                                            oF_SPerfo.GetGroupComboBox().SelectedIndex = CInt(oSubSubQuery(1).Trim())
+                                            oF_SPerfo.TSCB_S_PerfoGroup.SelectedIndex = CInt(oSubSubQuery(1).Trim())
                                         Case XMLKey.PerfoTypeDateSelected
-                                            oF_SPerfo.GetLiveComboBox().SelectedIndex = CInt(oSubSubQuery(1).Trim())
+                                            oF_SPerfo.TSCB_S_PerfoLive.SelectedIndex = CInt(oSubSubQuery(1).Trim())
                                         Case XMLKey.PerfoDateReference
                                             If (oSubSubQuery(1).Trim() <> String.Empty) Then
                                                 oF_SPerfo.oDTP_DateReference.Value = BddMod.FormatDate_BddToDate(oSubSubQuery(1).Trim())
@@ -242,14 +242,15 @@ Public Class PluginClass
         Dim stParameters As String
 
         If (Not oF_SPerfo Is Nothing AndAlso oF_SPerfo.IsHandleCreated AndAlso Not oF_SPerfo.Disposing AndAlso Not oF_SPerfo.IsDisposed) Then
-            ' The date is appended after "{Setting}/" without a key, and only when it differs
-            ' from today. For example, with group index 1, live index 2 and today's date the
-            ' result is "{PerfoIndexTypeTS}=1,{PerfoTypeDateSelected}=2,{Setting}/".
-            stParameters = String.Format("{0}/", XMLNode.Setting)
+            ' The date is given under {PerfoDateReference}, and only when it differs from today
+            ' (ApplyParameters reads an empty value as today). For example, with group index 1,
+            ' live index 2 and today's date the result is
+            ' "{Setting}/{PerfoIndexTypeTS}=1,{PerfoTypeDateSelected}=2,{PerfoDateReference}=".
+            stParameters = String.Format("{0}=", XMLKey.PerfoDateReference)
             If (oF_SPerfo.oDTP_DateReference.Value.Date <> Date.Today) Then
                 stParameters &= BddMod.FormatDate_DateToBdd(oF_SPerfo.oDTP_DateReference.Value)
             End If
-            Return String.Format("{0}={1}," & "{2}={3}," & "{4}", XMLKey.PerfoIndexTypeTS, oF_SPerfo.GetGroupComboBox().SelectedIndex, XMLKey.PerfoTypeDateSelected, oF_SPerfo.GetLiveComboBox().SelectedIndex, stParameters)
+            Return String.Format("{5}/{0}={1}," & "{2}={3}," & "{4}", XMLKey.PerfoIndexTypeTS, oF_SPerfo.TSCB_S_PerfoGroup.SelectedIndex, XMLKey.PerfoTypeDateSelected, oF_SPerfo.TSCB_S_PerfoLive.SelectedIndex, stParameters, XMLNode.Setting)
         End If
         ' Returns an empty string when the form is not usable.
         Return String.Empty

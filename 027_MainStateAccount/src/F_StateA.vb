@@ -627,8 +627,8 @@ Public Class F_StateA
             oTGV.Nodes.Item(0).DefaultCellStyle.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             oTGV.Nodes.Item(0).DefaultCellStyle.ForeColor = GesFineColor.ColorTextControl
             oTGV.Nodes.Item(0).DefaultCellStyle.BackColor = GesFineColor.ColorBackReadOnly4
-            oTGV.Nodes.Item(0).Cells.Item("TGVA_Flag1").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("8"))
-            oTGV.Nodes.Item(0).Cells.Item("TGVA_Flag2").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("8"))
+            oTGV.Nodes.Item(0).Cells.Item("TGVA_Flag1").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_blank.ico"))
+            oTGV.Nodes.Item(0).Cells.Item("TGVA_Flag2").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_blank.ico"))
 
             ' SelectedIndex 0 is the narrow display. Any other index gives two-line cells.
             Dim iAccountRowActive As Integer = DisplayComboBox.SelectedIndex
@@ -645,8 +645,8 @@ Public Class F_StateA
             ' Separation line
             oTGV.Nodes.Add(String.Empty, Nothing)
             oTGV.Nodes.Item(1).DefaultCellStyle.BackColor = GesFineColor.ColorBackDark
-            oTGV.Nodes.Item(1).Cells.Item("TGVA_Flag1").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("8"))
-            oTGV.Nodes.Item(1).Cells.Item("TGVA_Flag2").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("8"))
+            oTGV.Nodes.Item(1).Cells.Item("TGVA_Flag1").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_blank.ico"))
+            oTGV.Nodes.Item(1).Cells.Item("TGVA_Flag2").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_blank.ico"))
             oTGV.Nodes.Item(1).Height = 4
             oTGV.Nodes.Item(1).Resizable = DataGridViewTriState.False
             ' Freezing row 1 also freezes row 0 above it, so the grand total stays in view while
@@ -666,8 +666,8 @@ Public Class F_StateA
                     oTGV.Nodes.Item(iLevelPosition).DefaultCellStyle.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
                     oTGV.Nodes.Item(iLevelPosition).DefaultCellStyle.ForeColor = GesFineColor.ColorTextControl
                     oTGV.Nodes.Item(iLevelPosition).DefaultCellStyle.BackColor = GesFineColor.ColorBackReadOnly4
-                    oTGV.Nodes.Item(iLevelPosition).Cells.Item("TGVA_Flag1").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("8"))
-                    oTGV.Nodes.Item(iLevelPosition).Cells.Item("TGVA_Flag2").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("8"))
+                    oTGV.Nodes.Item(iLevelPosition).Cells.Item("TGVA_Flag1").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_blank.ico"))
+                    oTGV.Nodes.Item(iLevelPosition).Cells.Item("TGVA_Flag2").Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_blank.ico"))
                     oTGV.Nodes.Item(iLevelPosition).Height = iControlHeight + 4
                     oTGV.Nodes.Item(iLevelPosition).Resizable = DataGridViewTriState.False
                     oTGV.Nodes.Item(iLevelPosition).Tag = gcLastStateTag
@@ -1046,20 +1046,20 @@ Public Class F_StateA
                             dcAlert = dcSelectBalanceCurrent + dcSelectBalance
                             If dcAlert <> 0 Then
                                 If dcAlert < oAccount.iAlert1 Then
-                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("5"))
+                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_flagred.ico"))
                                     oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).ToolTipText = BddMod.oRM.GetString("State_23") & BddMod.SpaceEx(2) & "; < " & oAccount.iAlert1
                                 ElseIf dcAlert < oAccount.iAlert2 Then
-                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("4"))
+                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_flagyellow.ico"))
                                     oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).ToolTipText = BddMod.oRM.GetString("State_22") & BddMod.SpaceEx(2) & "; < " & oAccount.iAlert2
                                 ElseIf oAccount.iAlert3 <> 0 AndAlso dcAlert >= oAccount.iAlert3 Then
-                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("6"))
+                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_flagviolet.ico"))
                                     oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).ToolTipText = BddMod.oRM.GetString("State_21") & BddMod.SpaceEx(2) & "; >= " & oAccount.iAlert3
                                 Else
-                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("9"))
+                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_flaggreen.ico"))
                                     oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).ToolTipText = BddMod.oRM.GetString("State_24") & BddMod.SpaceEx(2) & "; >= " & oAccount.iAlert2
                                 End If
                             Else
-                                oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("8"))
+                                oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag1").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_blank.ico"))
                             End If
 
                             ' Flag2 tests the blocked-info balance plus the second computed
@@ -1068,20 +1068,20 @@ Public Class F_StateA
                             ' Alert on balance for types - No types: Credit, Liabilities, Loan
                             If dcAlert <> 0 AndAlso oAccount.Kind <> BddMod.AType.Credit AndAlso oAccount.Kind <> BddMod.AType.Liability AndAlso oAccount.Kind <> BddMod.AType.Loan Then
                                 If dcAlert < oAccount.iAlert1 Then
-                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("5"))
+                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_flagred.ico"))
                                     oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).ToolTipText = BddMod.oRM.GetString("State_23") & BddMod.SpaceEx(2) & "; < " & oAccount.iAlert1
                                 ElseIf dcAlert < oAccount.iAlert2 Then
-                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("4"))
+                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_flagyellow.ico"))
                                     oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).ToolTipText = BddMod.oRM.GetString("State_22") & BddMod.SpaceEx(2) & "; < " & oAccount.iAlert2
                                 ElseIf oAccount.iAlert3 <> 0 AndAlso dcAlert >= oAccount.iAlert3 Then
-                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("6"))
+                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_flagviolet.ico"))
                                     oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).ToolTipText = BddMod.oRM.GetString("State_21") & BddMod.SpaceEx(2) & "; >= " & oAccount.iAlert3
                                 Else
-                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("9"))
+                                    oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_flaggreen.ico"))
                                     oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).ToolTipText = BddMod.oRM.GetString("State_24") & BddMod.SpaceEx(2) & "; >= " & oAccount.iAlert2
                                 End If
                             Else
-                                oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("8"))
+                                oTGV.Nodes.Item(iLevelPosition - 1).Nodes.Item(iLevelChildPosition).Cells.Item(oTGV.Columns.Item("TGVA_Flag2").Index).Value = New Bitmap(BddMod.oIcon.ImageList_flag.Images.Item("icon_blank.ico"))
                             End If
 
                             ' Store the account, the balance and the future balance

@@ -11,4 +11,6 @@ Public Module StateAVariable
     ''' including when parsing throws.
     ''' </summary>
     Public bGlobalInProgress As Boolean = False
+    ''' <summary>The plug-in's name: the settings section and the title of its message boxes (the name PluginClass gives it).</summary>
+    Public ReadOnly PluginNameMain As String = Strings.ao(-1013558619)
 End Module

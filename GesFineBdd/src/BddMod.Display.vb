@@ -8,6 +8,7 @@ Partial Public Module BddMod
     Public Enum FilterType
         AND_FILTER
         OR_FILTER
+        OnlyFilterIn
     End Enum
 
     ''' <summary>The colour of an amount: credit when positive, debit when negative, zero otherwise.</summary>
@@ -128,6 +129,7 @@ Partial Public Module BddMod
     Public Function Get_ListFilter(ByVal stCondition1 As String, ByVal stCondition2 As String, ByVal eFilter As FilterType) As String
         If String.IsNullOrEmpty(stCondition1) OrElse stCondition1 = "NULL" Then Return If(stCondition2, String.Empty)
         If String.IsNullOrEmpty(stCondition2) Then Return stCondition1
+        If eFilter = FilterType.OnlyFilterIn Then Return String.Join(",", Array.FindAll(stCondition1.Split(","c), Function(st) Array.IndexOf(stCondition2.Split(","c), st) >= 0))
         Return "(" & stCondition1 & If(eFilter = FilterType.OR_FILTER, " OR ", " AND ") & stCondition2 & ")"
     End Function
 

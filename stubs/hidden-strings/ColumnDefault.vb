@@ -7,5 +7,8 @@ Partial Module ColumnDefault
 
     Friend Const ColumnSetting_AccountBook As String = "ColumnSetting_AccountBook"
     Friend Const ColumnSetting_AccountBookSynthesis As String = "ColumnSetting_AccountBookSynthesis"
+    ' 031_MainStateTS: the default column settings of the cash-flow and paid-gains grids.
+    Friend Const StateTSCashFlow As String = "StateTSCashFlow"
+    Friend Const StateTSPaidGains As String = "StateTSPaidGains"
 
 End Module

@@ -1,0 +1,86 @@
+Imports GesFineBdd.BddMod
+Imports Xunit
+
+''' <summary>
+''' The live list (023): Load_Main, run through the form's own delegate as PluginClass runs it, copies into S_MAIN
+''' the S_LIVE rows of the securities ticked in the watch list (its tree plug-in), newest first, and the grid
+''' shows them; a click on a sortable header orders them again.
+''' </summary>
+Public Class MainSecurityLiveTests
+
+    ''' <summary>S_LIVE with the securities 11, 12 (newest) and 13, the watch list 1 with 11 and 13 ticked; the list shown and loaded.</summary>
+    Private Shared Function Show_LiveList() As MainSecurityLive.F_SLive
+        Dim oLive As New DataTable("S_LIVE")
+        oLive.Columns.Add("SECU_ID", GetType(Integer))
+        oLive.Columns.Add("VALUE_ID", GetType(Integer))
+        oLive.Columns.Add("DATE_GLOBAL_ORDER", GetType(Date))
+        oLive.Columns.Add("SUBCLASS_ID", GetType(Integer))
+        For Each stColumn As String In {"SECU_DESC", "SECU_ISIN", "SECU_CODE"}
+            oLive.Columns.Add(stColumn, GetType(String))
+        Next
+        For Each stColumn As String In {"VALUE_LAST", "VALUE_OPEN", "VALUE_CLOSE", "VALUE_VARIATION", "VALUE_HIGH", "VALUE_LOW", "VALUE_PREVIOUS", "VALUE_VOLUME"}
+            oLive.Columns.Add(stColumn, GetType(Decimal))
+        Next
+        oLive.Columns.Add("VALUE_DATE_LAST", GetType(Date))
+        oLive.Columns.Add("STOCK_IN_P", GetType(Boolean))
+        oLive.Columns.Add("ALERT", GetType(Object))
+        oLive.Columns.Add("DICROUND", GetType(Integer))
+        oLive.Columns.Add("DICCURRENCY", GetType(Integer))
+        oLive.Rows.Add(11, 1, Date.Today.AddDays(-2), 0, "Bonds", "FR0000000011", "BND", 101.5D, 100D, 100D, 1.5D, 102D, 99D, 100D, 1000D, Date.Today, False, DBNull.Value, 2, 2)
+        oLive.Rows.Add(12, 2, Date.Today, 0, "Shares", "FR0000000012", "SHR", 20D, 21D, 21D, -4.76D, 21D, 19D, 21D, 500D, Date.Today, True, DBNull.Value, 2, 2)
+        oLive.Rows.Add(13, 3, Date.Today.AddDays(-1), 0, "Other", "FR0000000013", "OTH", 5D, 5D, 5D, 0D, 5D, 5D, 5D, 10D, Date.Today, DBNull.Value, DBNull.Value, 2, 2)
+        If oDataSetLive.Tables.Contains("S_LIVE") Then oDataSetLive.Tables.Remove("S_LIVE")
+        oDataSetLive.Tables.Add(oLive)
+        If oDataSetMain.Tables.Contains("S_MAIN") Then oDataSetMain.Tables.Remove("S_MAIN")
+
+        Dim oTree As New TreeView
+        Dim oList As TreeNode = oTree.Nodes.Add("1", "Watched")
+        oList.Tag = New SecurityList With {.iIdList = 1}
+        oList.Checked = True
+        For Each iId As Integer In {11, 12, 13}
+            Dim oNode As TreeNode = oList.Nodes.Add(iId.ToString, iId.ToString)
+            oNode.Tag = New SecurityStock With {.iIdSecurity = iId}
+            oNode.Checked = (iId <> 12)
+        Next
+        Dim oRow As DataRow = Get_PluginTable().Rows.Find("Treeview_WatchMarket_GesFine")
+        If oRow Is Nothing Then oRow = Get_PluginTable().Rows.Add("Treeview_WatchMarket_GesFine", 0, "", "", 0, "", "", Nothing, 0)
+        oRow(C_COLUMN_PLUGIN_OBJECT) = New TreePanel(oTree)
+
+        Dim oForm As New MainSecurityLive.F_SLive
+        oForm.Handler_F_SLive()
+        Assert.Empty(RunClosingDialogs(Sub()
+                                           oForm.Show()
+                                           oForm.LoadMainDelegate.Invoke(RefreshType.All)
+                                       End Sub))
+        Return oForm
+    End Function
+
+    Private Shared Function IdsShown() As Integer()
+        Return oDataSetMain.Tables("S_MAIN").Rows.Cast(Of DataRow).Select(Function(r) CInt(r("SECU_ID"))).ToArray
+    End Function
+
+    <Fact>
+    Public Sub LoadMain_ListsOnlyTheTickedSecuritiesOfTheWatchList_NewestFirst()
+        Using oForm As MainSecurityLive.F_SLive = Show_LiveList()
+            Assert.Equal({13, 11}, IdsShown())
+            Dim oGrid As DataGridView = oForm.GetDataGrid()
+            Assert.Equal(2, oGrid.RowCount)
+            Assert.Equal("Other", oGrid.Rows(0).Cells("DGV_S_Live_f_d").Value)
+            Assert.Equal(13, oGrid.Rows(0).Cells("DGV_S_Live_id_s").Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HeaderClick_OnASortableColumn_ReordersTheRows()
+        Using oForm As MainSecurityLive.F_SLive = Show_LiveList()
+            Dim oGrid As DataGridView = oForm.GetDataGrid()
+            Dim iColumn As Integer = oGrid.Columns("DGV_S_Live_f_g").Index
+            Dim oClick As Reflection.MethodInfo = GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.Empty(RunClosingDialogs(Sub() oClick.Invoke(oGrid, New Object() {New DataGridViewCellMouseEventArgs(iColumn, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})))
+            Assert.Equal(SortOrder.Ascending, oGrid.Columns(iColumn).HeaderCell.SortGlyphDirection)
+            Assert.Equal({11, 13}, IdsShown())
+            Assert.Equal(2, oGrid.RowCount)
+        End Using
+    End Sub
+
+End Class
