@@ -7,6 +7,15 @@ Imports Xunit
 ''' shows them; a click on a sortable header orders them again.
 ''' </summary>
 Public Class MainSecurityLiveTests
+    Implements IDisposable
+
+    ' What the tests put in the shared data sets and the plug-in table is taken out again.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim oRow As DataRow = Get_PluginTable().Rows.Find("Treeview_WatchMarket_GesFine")
+        If oRow IsNot Nothing Then Get_PluginTable().Rows.Remove(oRow)
+        If oDataSetMain.Tables.Contains("S_MAIN") Then oDataSetMain.Tables.Remove("S_MAIN")
+        If oDataSetLive.Tables.Contains("S_LIVE") Then oDataSetLive.Tables.Remove("S_LIVE")
+    End Sub
 
     ''' <summary>S_LIVE with the securities 11, 12 (newest) and 13, the watch list 1 with 11 and 13 ticked; the list shown and loaded.</summary>
     Private Shared Function Show_LiveList() As MainSecurityLive.F_SLive
