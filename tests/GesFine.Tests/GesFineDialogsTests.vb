@@ -20,6 +20,9 @@ Public Class GesFineDialogsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         oConnection.Close()
+        ' The main window stays no longer than the test: the other tests run without one.
+        SharedContext.MainForm.Dispose()
+        SharedContext.MainForm = Nothing
     End Sub
 
     ''' <summary>Runs oOpen (which shows a modal dialog of type T); oUse acts on the dialog once shown, then it is closed if still open.</summary>
