@@ -1,167 +1,33 @@
-Imports GesFineBdd
-Imports GesFineBdd.BddMod
-
-''' <summary>
-''' The dashboard plug-in of this tile, built as 005_DashboardEventNote's PluginClass: a borderless,
-''' non-top-level form that holds F_CatM docked and is returned by ReturnPlugin, so the host can put it
-''' in a dashboard column (a FlowLayoutPanel of the main window).
-''' </summary>
+''' <summary>The dashboard plug-in of this tile: a DashboardTilePlugin that holds F_CatM.</summary>
 Public Class PluginClass
-    Inherits System.Windows.Forms.Form
-    Implements PluginUIInterface.IPlugin
-
-    Private oF_CatM As F_CatM
+    Inherits GesFineBdd.DashboardTilePlugin
 
     Sub New()
-        MyBase.New()
-        InitializeComponent()
+        MyBase.New(New F_CatM)
     End Sub
 
-    Private Sub InitializeComponent()
-        oF_CatM = New F_CatM
-        SuspendLayout()
-        oF_CatM.TopLevel = False
-        oF_CatM.FormBorderStyle = FormBorderStyle.None
-        Controls.Add(oF_CatM)
-        oF_CatM.Dock = DockStyle.Fill
-        ResumeLayout(False)
+    Private ReadOnly Property oF_CatM As F_CatM
+        Get
+            Return CType(oTile, F_CatM)
+        End Get
+    End Property
+
+    Protected Overrides Sub PrepareTile()
         oF_CatM.Handler_F_CatM()
         oF_CatM.Translate_F_CatM(oF_CatM)
         oF_CatM.Presentation_F_CatM(oF_CatM)
-        oF_CatM.Show()
-        FormBorderStyle = FormBorderStyle.None
-        ControlBox = False
-        ShowInTaskbar = False
-        TopLevel = False
-        Visible = True
     End Sub
 
-    Public Function ReturnPlugin() As System.Windows.Forms.Form Implements PluginUIInterface.IPlugin.ReturnPlugin
-        Return Me
+    Protected Overrides Function LoadDelegate() As [Delegate]
+        Return oF_CatM.Get_CategoryGraphDelegate
     End Function
 
-    Public Sub LoadDataAll(oRefreshType As Integer) Implements PluginUIInterface.IPlugin.LoadDataAll
-        If Not oF_CatM Is Nothing AndAlso oF_CatM.IsHandleCreated AndAlso Not oF_CatM.Disposing AndAlso Not oF_CatM.IsDisposed Then
-            oF_CatM.Invoke(oF_CatM.Get_CategoryGraphDelegate)
-        End If
-    End Sub
-
-    Public Sub LoadData1(oRefreshType As Integer) Implements PluginUIInterface.IPlugin.LoadData1
-        LoadDataAll(oRefreshType)
-    End Sub
-
-    Public Sub LoadData2(oRefreshType As Integer) Implements PluginUIInterface.IPlugin.LoadData2
-        LoadDataAll(oRefreshType)
-    End Sub
-
-    Public Sub LoadDataNo(oRefreshType As Integer) Implements PluginUIInterface.IPlugin.LoadDataNo
-    End Sub
-
-    Public Sub ReloadUserInterface() Implements PluginUIInterface.IPlugin.ReloadUserInterface
-        If Not oF_CatM Is Nothing AndAlso oF_CatM.IsHandleCreated AndAlso Not oF_CatM.Disposing AndAlso Not oF_CatM.IsDisposed Then
-            oF_CatM.Invoke(oF_CatM.Translate_F_CatMDelegate, {oF_CatM})
-            oF_CatM.Invoke(oF_CatM.Presentation_F_CatMDelegate, {oF_CatM})
-        End If
-    End Sub
-
-    Public Sub ReloadDateToday() Implements PluginUIInterface.IPlugin.ReloadDateToday
-    End Sub
-
-    Public Sub ResetData() Implements PluginUIInterface.IPlugin.ResetData
-    End Sub
-
-    Public Sub ApplyParameters(stParameters As String) Implements PluginUIInterface.IPlugin.ApplyParameters
-    End Sub
-
-    Public Function ReturnParametersSelected() As String Implements PluginUIInterface.IPlugin.ReturnParametersSelected
-        Return String.Empty
+    Protected Overrides Function UserInterfaceDelegates() As [Delegate]()
+        Return {oF_CatM.Translate_F_CatMDelegate, oF_CatM.Presentation_F_CatMDelegate}
     End Function
 
-    Public Function ReturnParametersSaved(iIndexOfSubPlugin As Integer) As String Implements PluginUIInterface.IPlugin.ReturnParametersSaved
-        Return String.Empty
+    Protected Overrides Function HeadPanel() As Control
+        Return oF_CatM.Split_Cat.Panel1
     End Function
 
-    Public Sub DefineParametersSaved(iIndexOfSubPlugin As Integer, stParameters As String) Implements PluginUIInterface.IPlugin.DefineParametersSaved
-    End Sub
-
-    Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
-        Return Nothing
-    End Function
-
-    Public Function ReturnCheckedItem(ByRef stReturnDataInLevelChecked As String) As Object Implements PluginUIInterface.IPlugin.ReturnCheckedItem
-        Return Nothing
-    End Function
-
-    Public Function ReturnAllItems() As Object Implements PluginUIInterface.IPlugin.ReturnAllItems
-        Return Nothing
-    End Function
-
-    Public Function ReturnControlOfItems() As Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
-        Return Nothing
-    End Function
-
-    Public Function ReturnNamesOfFormsDependingHolder() As String Implements PluginUIInterface.IPlugin.ReturnNamesOfFormsDependingHolder
-        Return String.Empty
-    End Function
-
-    Public Function ReturnIndexAndDisplayNamesOfSubPlugin() As String Implements PluginUIInterface.IPlugin.ReturnIndexAndDisplayNamesOfSubPlugin
-        Return String.Empty
-    End Function
-
-    Public Sub SelectSubMainPlugin(iIndexOfSubPlugin As Integer) Implements PluginUIInterface.IPlugin.SelectSubMainPlugin
-    End Sub
-
-    Public Function ReturnRanking() As String Implements PluginUIInterface.IPlugin.ReturnRanking
-        Return String.Empty
-    End Function
-
-    Public Function ReturnPluginSelectToShow() As String Implements PluginUIInterface.IPlugin.ReturnPluginSelectToShow
-        Return String.Empty
-    End Function
-
-    Public Function ReturnMultiModeTicking() As Boolean Implements PluginUIInterface.IPlugin.ReturnMultiModeTicking
-        Return False
-    End Function
-
-    Public Sub ApplyMultiModeTicking(oMultiOrSingleMode As Integer, oParameter As Object) Implements PluginUIInterface.IPlugin.ApplyMultiModeTicking
-    End Sub
-
-    Public Function ReturnTablesBddAssociated() As String Implements PluginUIInterface.IPlugin.ReturnTablesBddAssociated
-        Return String.Empty
-    End Function
-
-    Public Function OpenForm1(oOpeningType As Object, oHandleParent As System.IntPtr, Arg As Object()) As Object Implements PluginUIInterface.IPlugin.OpenForm1
-        Return Nothing
-    End Function
-
-    Public Function OpenForm2(oOpeningType As Object, oHandleParent As System.IntPtr, Arg As Object()) As Object Implements PluginUIInterface.IPlugin.OpenForm2
-        Return Nothing
-    End Function
-
-    Public Function OpenForm3(oOpeningType As Object, oHandleParent As System.IntPtr, Arg As Object()) As Object Implements PluginUIInterface.IPlugin.OpenForm3
-        Return Nothing
-    End Function
-
-    Public Sub ChangeCursor(bExistCursor As Boolean) Implements PluginUIInterface.IPlugin.ChangeCursor
-        If Not oF_CatM Is Nothing AndAlso oF_CatM.IsHandleCreated AndAlso Not oF_CatM.Disposing AndAlso Not oF_CatM.IsDisposed Then
-            ' In the dashboard's edit mode the tile's head shows the move cursor.
-            If bExistCursor = True Then
-                oF_CatM.Split_Cat.Panel1.Cursor = System.Windows.Forms.Cursors.NoMove2D
-            Else
-                oF_CatM.Split_Cat.Panel1.Cursor = System.Windows.Forms.Cursors.Default
-            End If
-        End If
-    End Sub
-
-    Public Function ReturnValue(Optional iCase As Integer = 0, Optional Arg() As Object = Nothing) As Object Implements PluginUIInterface.IPlugin.ReturnValue
-        Return Nothing
-    End Function
-
-    Public Function ReturnControl(Optional iCase As Integer = 0) As Object Implements PluginUIInterface.IPlugin.ReturnControl
-        Return Nothing
-    End Function
-
-    Public Function ReturnIndexOfColumnsCollectionToApply() As Integer() Implements PluginUIInterface.IPlugin.ReturnIndexOfColumnsCollectionToApply
-        Return Nothing
-    End Function
 End Class

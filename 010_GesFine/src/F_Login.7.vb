@@ -423,6 +423,8 @@ Partial Public Class F_Login
                     ' Opening and closing at once only checks that the file accepts this
                     ' connection string. A failure goes to the catch, which reports 4227 and
                     ' cancels.
+                    ' The data layer keeps the connection open after a query: it is closed before its path is set.
+                    oConnection.Close()
                     oConnection.ConnectionString = Get_ConnectionString(stPathFileDB)
                     oConnection.Open()
                     oConnection.Close()

@@ -491,7 +491,7 @@ Partial Public Class F_Main
             For Each Row In rows
 
                 ' Only dashboard plugins are told the new edit mode.
-                DirectCast(Row(sCTProperty), PluginUIInterface.IPlugin).ChangeCursor(bEnable)
+                Get_Plugin(CStr(Row(C_COLUMN_PLUGIN_MENU_0)), True).ChangeCursor(bEnable)
 
             Next
 

@@ -446,5 +446,14 @@ Public Class ForPlugin
 
     End Function
 
+    ''' <summary>The key of the main plug-in shown (029: whose printing profiles and title a print takes).</summary>
+    Public Shared Function Get_SelectedBookmark() As String
+        Return GesFineBdd.BddMod.stPluginMainSelected
+    End Function
+
+    ''' <summary>The reference currency (029: the currency the portfolio is valued in).</summary>
+    Public Shared Function Get_ReferentialCurrencyAccount() As String
+        Return GesFineBdd.BddMod.Get_CurrencyRefIso()
+    End Function
 
 End Class

@@ -140,8 +140,8 @@ Partial Public Module FormCallbacks
     End Function
 
     ''' <summary>
-    ''' An import of one kind: marked running in the import status (and on the status bar) while the plug-ins
-    ''' read their data again, then marked done. One at a time a kind.
+    ''' An import of one kind (BddMod's imports of rates, prices, live prices): marked running in the import status
+    ''' (and on the status bar) while it runs and the plug-ins read their data again, then marked done. One at a time a kind.
     ''' </summary>
     Private Sub Run_Import(ByVal oKind As BddMod.ImportType)
         If SharedContext.MainForm Is Nothing OrElse SharedContext.MainForm.IsDisposed OrElse AppState.NoDatabaseUpdate() Then Return
@@ -151,6 +151,17 @@ Partial Public Module FormCallbacks
         If oKind = BddMod.ImportType.Security Then BddMod.bImportLive = True
         Try
             ForPlugin.F_Main_LogNetONOFF(True, oKind)
+            ' The errors are shown to the user's imports (on the window's thread), logged for the scheduled ones.
+            Dim bShowMessage As Boolean = Not SharedContext.MainForm.InvokeRequired
+            Select Case oKind
+                Case BddMod.ImportType.Currency
+                    BddMod.ImportCurrencyValue(Nothing, Nothing, Nothing, Nothing, SharedContext.MainForm, 0, False, False, True, BddMod.oConnection, BddMod.oDataSetMain, Nothing, bShowMessage)
+                Case BddMod.ImportType.Online
+                    BddMod.ImportPriceValue(Nothing, Nothing, Nothing, Nothing, SharedContext.MainForm, 0, False, False, True, BddMod.oConnection, BddMod.oDataSetMain, True, bShowMessage)
+                Case BddMod.ImportType.Security
+                    Dim bAutoUpdate As Boolean = False
+                    BddMod.ImportPriceLive(Nothing, Nothing, Nothing, Nothing, SharedContext.MainForm, 0, False, False, True, BddMod.oConnection, BddMod.oDataSetMain, BddMod.oDataSetLive, Nothing, bAutoUpdate, False, bShowMessage)
+            End Select
             SharedContext.MainForm.Invoke(New Action(Sub() BddMod.Update_PluginData(BddMod.RefreshType.All, String.Empty)))
         Finally
             ForPlugin.F_Main_LogNetONOFF(False, oKind)

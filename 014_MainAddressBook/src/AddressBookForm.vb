@@ -415,7 +415,7 @@ Public Class AddressBookForm
 
                 'VERIFY IF ADDRESS IS DUPLICATE
                 Dim stQuery As String = "SELECT NameX FROM " & Get_TableName_ADDRESS() & " WHERE IdDelete=0 and (IdHolder=" & strAddress.iIdHolder & ")"
-                LoadTableBddInTableDts(Get_TableName_ADDRESS(), stQuery, oConnection, oDataSetMain, Nothing)
+                LoadTableBddInTableDts(Get_TableName_ADDRESS() & "_Ctrl", stQuery, oConnection, oDataSetMain, Nothing)
 
                 Dim bNameExist As Boolean = False
 
@@ -425,7 +425,7 @@ Public Class AddressBookForm
                 Dim oEncrypt As New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(strAddress.iIdHolder, Integer.MaxValue))
 
 
-                For Each oRow As DataRow In oDataSetMain.Tables(Get_TableName_ADDRESS()).Rows
+                For Each oRow As DataRow In oDataSetMain.Tables(Get_TableName_ADDRESS() & "_Ctrl").Rows
 
                     'STOP IF THE NAME ALREADY EXISTS
                     If String.Compare(oEncrypt.DecryptData(oRow(Get_ColumnNameX()).ToString), TB_Name.Text.Trim, True) = 0 Then
@@ -433,7 +433,7 @@ Public Class AddressBookForm
                         Exit For
                     End If
                 Next
-                oDataSetMain.Tables.Remove(Get_TableName_ADDRESS())
+                oDataSetMain.Tables.Remove(Get_TableName_ADDRESS() & "_Ctrl")
 
                 If bNameExist Then
                     Select Case eFormType
@@ -489,9 +489,9 @@ Public Class AddressBookForm
                         strAddress.iIdClassification = 0
                     End If
                     If CInt(CB_Kind.SelectedValue) > 0 Then
-                        strAddress.oKind = CType(CInt(CB_Kind.SelectedValue), Genre)
+                        strAddress.oKind = CType(CInt(CB_Kind.SelectedValue), GenreLegal)
                     Else
-                        strAddress.oKind = Genre.None
+                        strAddress.oKind = GenreLegal.None
                     End If
                     strAddress.stAddress1Decrypted = TB_Address1.Text.Trim
                     strAddress.stAddress2Decrypted = TB_Address2.Text.Trim
@@ -541,7 +541,7 @@ Public Class AddressBookForm
                                             stQuery = String.Empty
                                             stNameSmall = strAddress.stNameDecrypted
                                             ' With a kind set, the display name is the kind text,
-                                            ' one space, then the name. Genre.None (zero) leaves
+                                            ' one space, then the name. GenreLegal.None (zero) leaves
                                             ' the name alone.
                                             If strAddress.oKind > 0 Then
                                                 stNameSmall = Get_Genre(strAddress.oKind) + SpaceEx(1) + strAddress.stNameDecrypted
@@ -593,12 +593,12 @@ Public Class AddressBookForm
                                         'KEEP TRACK ADDRESS IN DATASET
                                         If oDataSetMain.Tables(Get_TableName_ADDRESS()) IsNot Nothing Then
 
-                                            Dim oAddressDataRowFound As DataRow
+                                            Dim oAddressRowInTable As DataRow
                                             ' Rows.Find needs a primary key on the ADDRESS table
                                             ' and throws MissingPrimaryKeyException without one.
-                                            oAddressDataRowFound = oDataSetMain.Tables(Get_TableName_ADDRESS()).Rows.Find(strAddress.iIdAddress)
+                                            oAddressRowInTable = oDataSetMain.Tables(Get_TableName_ADDRESS()).Rows.Find(strAddress.iIdAddress)
 
-                                            If oAddressDataRowFound IsNot Nothing Then
+                                            If oAddressRowInTable IsNot Nothing Then
 
                                                 Dim oAddressRow As DataRow = Set_AddressToDataRow(strAddress)
 
@@ -607,7 +607,7 @@ Public Class AddressBookForm
                                                 ' columns in the table's order. The row object
                                                 ' itself is kept.
                                                 For iIndex As Integer = 0 To oAddressRow.ItemArray.Length - 1
-                                                    oAddressDataRowFound(iIndex) = oAddressRow.ItemArray(iIndex)
+                                                    oAddressRowInTable(iIndex) = oAddressRow.ItemArray(iIndex)
                                                 Next
 
                                                 oDataSetMain.Tables(Get_TableName_ADDRESS()).AcceptChanges()
@@ -652,7 +652,7 @@ Public Class AddressBookForm
                                         bAddContact = True
 
                                         'GET Id IN BASE DE DONNEE
-                                        strAddress.iIdAddress = Get_IdMaxTableNoInDataset(Get_TableName_ADDRESS(), New Integer() {strAddress.iIdHolder}, New String() {Get_ColumnNameIdHolder()}, Get_ColumnNameId(), oConnection, oDataSetMain)
+                                        strAddress.iIdAddress = Get_IdMaxTableNoInDataset(Get_ColumnNameId(), New Integer() {strAddress.iIdHolder}, New String() {Get_ColumnNameIdHolder()}, Get_TableName_ADDRESS(), oConnection, oDataSetMain)
 
                                         'KEEP TRACK ADDRESS IN DATASET
                                         If oDataSetMain.Tables(Get_TableName_ADDRESS()) IsNot Nothing Then
@@ -745,7 +745,7 @@ Public Class AddressBookForm
             If stError <> String.Empty Then
 
                 Dim oEncrypt As New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(strAddress.iIdHolder, Integer.MaxValue))
-                Dim stQueryAdd As String = "INSERT INTO " & Get_TableName_ADDRESS_CLASSIFICATION() & "(" & Get_ColumnNameIdHolder() & "," & Get_ColumnNameX() & ") VALUES(" & strAddress.iIdHolder & "," & oEncrypt.EncryptData(stError) & ")"
+                Dim stQueryAdd As String = "INSERT INTO " & Get_TableName_ADDRESS_CLASSIFICATION() & "(" & Get_ColumnNameIdHolder() & "," & Get_ColumnNameX() & ") VALUES(" & strAddress.iIdHolder & ",'" & oEncrypt.EncryptData(stError) & "')"
 
                 Dim stErrorSQL As String = String.Empty
 
@@ -788,7 +788,7 @@ Public Class AddressBookForm
                     'UPDATE NAME CLASSIFICATION IN BDD
                     Dim oEncrypt As New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(strAddress.iIdHolder, Integer.MaxValue))
                     Dim iCodeClassifcation As Integer = CInt(CB_Classification.SelectedValue)
-                    Dim stQuery As String = String.Concat("UPDATE " & Get_TableName_ADDRESS_CLASSIFICATION() & " SET " & Get_ColumnNameX() & "=", oEncrypt.EncryptData(stError), " WHERE (" & Get_ColumnNameId() & "=", CStr(iCodeClassifcation), ")")
+                    Dim stQuery As String = String.Concat("UPDATE " & Get_TableName_ADDRESS_CLASSIFICATION() & " SET " & Get_ColumnNameX() & "='", oEncrypt.EncryptData(stError), "' WHERE (" & Get_ColumnNameId() & "=", CStr(iCodeClassifcation), ")")
                     ExecuteSQLNonQuery(stQuery, oConnection, True, True, True, Nothing, String.Empty)
 
                     Get_AddressClassificationCombo(CB_Classification, Get_TableName_ADDRESS_CLASSIFICATION(), strAddress.iIdHolder, True, CInt(CB_Classification.SelectedValue), AddressVariable.bGlobalInProgress)
@@ -814,9 +814,9 @@ Public Class AddressBookForm
 
                 'COUNT ADDRESSES THAT USE THE CLASSIFICATION
                 stQuery = "SELECT " & Get_ColumnNameId() & " FROM " & Get_TableName_ADDRESS() & " WHERE (" & Get_ColumnNameIdHolder() & "=" & CStr(strAddress.iIdHolder) & " and IdClassification=" & CStr(iCodeClassification) & ")"
-                LoadTableBddInTableDts(Get_TableName_ADDRESS(), stQuery, oConnection, oDataSetMain, Nothing)
-                iCount = oDataSetMain.Tables(Get_TableName_ADDRESS()).Rows.Count
-                oDataSetMain.Tables.Remove(Get_TableName_ADDRESS())
+                LoadTableBddInTableDts(Get_TableName_ADDRESS() & "_Ctrl", stQuery, oConnection, oDataSetMain, Nothing)
+                iCount = oDataSetMain.Tables(Get_TableName_ADDRESS() & "_Ctrl").Rows.Count
+                oDataSetMain.Tables.Remove(Get_TableName_ADDRESS() & "_Ctrl")
 
                 If iCount = 0 Then
                     'DELETE CLASSIFICATION IN BDD

@@ -1,6 +1,25 @@
 Partial Public Class AddressBookForm2
     Inherits System.Windows.Forms.Form
 
+    Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
+    Friend WithEvents DataGridView As System.Windows.Forms.DataGridView
+    Friend WithEvents CheckBoxColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents ImageColumn As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents TextBoxColumn1, TextBoxColumn2, TextBoxColumn3, TextBoxColumn4, TextBoxColumn5, TextBoxColumn6, TextBoxColumn7, TextBoxColumn8, TextBoxColumn9, TextBoxColumn10, TextBoxColumn11, TextBoxColumn12, TextBoxColumn13 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Shadows WithEvents ContextMenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem1, ToolStripMenuItem2, ToolStripMenuItem3, ToolStripMenuItem4, ToolStripMenuItem5, ToolStripMenuItem6, ToolStripMenuItem7, ToolStripMenuItem8, ToolStripMenuItem9, ToolStripMenuItem10, ToolStripMenuItem11, ToolStripMenuItem12, ToolStripMenuItem13, ToolStripMenuItem14, ToolStripMenuItem15, ToolStripMenuItem16, ToolStripMenuItem17 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1, ToolStripSeparator2, ToolStripSeparator3, ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton1, ToolStripButton2, ToolStripButton3, ToolStripButton4, ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripDropDownButton1, ToolStripDropDownButton2 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripTextBox As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents SplitContainer As System.Windows.Forms.SplitContainer
+    Friend WithEvents ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents DateTimePicker As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label1, Label2, Label3, Label4, Label5, Label6, Label7 As System.Windows.Forms.Label
+
     <DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me._components = New System.ComponentModel.Container()

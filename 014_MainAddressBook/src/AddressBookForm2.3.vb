@@ -10,68 +10,68 @@ Partial Class AddressBookForm2
             ' this again after the form is shown attaches nothing, so no event fires its handler
             ' twice.
             If Me.Created() = False Then
-                AddHandler GetContextMenuStrip().Opening, AddressOf UpdateContextMenuState
-                AddHandler GetContextMenuStrip().Closed, AddressOf HandleDropDownClosed
+                AddHandler ContextMenuStrip.Opening, AddressOf UpdateContextMenuState
+                AddHandler ContextMenuStrip.Closed, AddressOf HandleDropDownClosed
 
-                AddHandler GetDataGridView().CellValueNeeded, AddressOf OnCellValueNeeded
-                AddHandler GetDataGridView().CellToolTipTextNeeded, AddressOf SetCellToolTipText
-                AddHandler GetDataGridView().CellValuePushed, AddressOf SaveCellCheckValue
+                AddHandler DataGridView.CellValueNeeded, AddressOf OnCellValueNeeded
+                AddHandler DataGridView.CellToolTipTextNeeded, AddressOf SetCellToolTipText
+                AddHandler DataGridView.CellValuePushed, AddressOf SaveCellCheckValue
 
-                AddHandler GetDataGridView().CellMouseUp, AddressOf EndEditOnCellMouseDown
-                AddHandler GetDataGridView().CellDoubleClick, AddressOf HandleCellDoubleClick
+                AddHandler DataGridView.CellMouseUp, AddressOf EndEditOnCellMouseDown
+                AddHandler DataGridView.CellDoubleClick, AddressOf HandleCellDoubleClick
 
-                AddHandler GetDataGridView().ColumnHeaderMouseClick, AddressOf SortColumnOnHeaderClick
-                AddHandler GetDataGridView().LostFocus, AddressOf DeselectRowsOnLostFocus
-                AddHandler GetDataGridView().MouseDown, AddressOf ShowRightClickSelection
+                AddHandler DataGridView.ColumnHeaderMouseClick, AddressOf SortColumnOnHeaderClick
+                AddHandler DataGridView.LostFocus, AddressOf DeselectRowsOnLostFocus
+                AddHandler DataGridView.MouseDown, AddressOf ShowRightClickSelection
 
-                AddHandler GetToolStripButton2().Click, AddressOf ToolStripButton2_Click
-                AddHandler GetToolStripButton3().Click, AddressOf ToolStripButton3_Click
-                AddHandler GetToolStripButton5().Click, AddressOf ToolStripButton5_Click
-                AddHandler GetToolStripButton4().Click, AddressOf ToolStripButton4_Click
-                AddHandler GetToolStripMenuItem1().Click, AddressOf ToolStripMenuItem1_Click
-                AddHandler GetToolStripMenuItem2().Click, AddressOf ToolStripMenuItem2_Click
-                AddHandler GetDataGridView().ColumnWidthChanged, AddressOf DataGridView_ColumnWidthChanged
-                AddHandler GetDataGridView().ColumnDisplayIndexChanged, AddressOf DataGridView_ColumnDisplayIndexChanged
+                AddHandler ToolStripButton2.Click, AddressOf ToolStripButton2_Click
+                AddHandler ToolStripButton3.Click, AddressOf ToolStripButton3_Click
+                AddHandler ToolStripButton5.Click, AddressOf ToolStripButton5_Click
+                AddHandler ToolStripButton4.Click, AddressOf ToolStripButton4_Click
+                AddHandler ToolStripMenuItem1.Click, AddressOf ToolStripMenuItem1_Click
+                AddHandler ToolStripMenuItem2.Click, AddressOf ToolStripMenuItem2_Click
+                AddHandler DataGridView.ColumnWidthChanged, AddressOf DataGridView_ColumnWidthChanged
+                AddHandler DataGridView.ColumnDisplayIndexChanged, AddressOf DataGridView_ColumnDisplayIndexChanged
 
-                AddHandler GetToolStripButton1().Click, AddressOf ToolStripButton1_Click
+                AddHandler ToolStripButton1.Click, AddressOf ToolStripButton1_Click
 
-                AddHandler GetToolStripDropDownButton2().DropDownOpening, AddressOf ToolStripDropDownButton2_DropDownOpening
-                AddHandler GetToolStripMenuItem14().Click, AddressOf ToolStripMenuItem14_Click
-                AddHandler GetToolStripMenuItem15().Click, AddressOf ToolStripMenuItem15_Click
-                AddHandler GetToolStripMenuItem16().Click, AddressOf ToolStripMenuItem16_Click
-                AddHandler GetToolStripMenuItem17().Click, AddressOf ToolStripMenuItem17_Click
+                AddHandler ToolStripDropDownButton2.DropDownOpening, AddressOf ToolStripDropDownButton2_DropDownOpening
+                AddHandler ToolStripMenuItem14.Click, AddressOf ToolStripMenuItem14_Click
+                AddHandler ToolStripMenuItem15.Click, AddressOf ToolStripMenuItem15_Click
+                AddHandler ToolStripMenuItem16.Click, AddressOf ToolStripMenuItem16_Click
+                AddHandler ToolStripMenuItem17.Click, AddressOf ToolStripMenuItem17_Click
 
-                AddHandler GetTextBox().Validated, AddressOf TextBox_Validated
-                AddHandler GetTextBox().KeyPress, AddressOf TextBox_KeyPress
-                AddHandler GetComboBox1().KeyDown, AddressOf ComboBox1_KeyDown
-                AddHandler GetComboBox1().SelectedIndexChanged, AddressOf ComboBox1_SelectedIndexChanged
-                AddHandler GetComboBox5().KeyDown, AddressOf ComboBox5_KeyDown
-                AddHandler GetComboBox5().SelectedIndexChanged, AddressOf ComboBox5_SelectedIndexChanged
-                AddHandler GetComboBox2().KeyDown, AddressOf ComboBox2_KeyDown
-                AddHandler GetComboBox2().SelectedIndexChanged, AddressOf ComboBox2_SelectedIndexChanged
-                AddHandler GetComboBox3().KeyDown, AddressOf ComboBox3_KeyDown
-                AddHandler GetComboBox3().SelectedIndexChanged, AddressOf ComboBox3_SelectedIndexChanged
+                AddHandler TextBox.Validated, AddressOf TextBox_Validated
+                AddHandler TextBox.KeyPress, AddressOf TextBox_KeyPress
+                AddHandler ComboBox1.KeyDown, AddressOf ComboBox1_KeyDown
+                AddHandler ComboBox1.SelectedIndexChanged, AddressOf ComboBox1_SelectedIndexChanged
+                AddHandler ComboBox5.KeyDown, AddressOf ComboBox5_KeyDown
+                AddHandler ComboBox5.SelectedIndexChanged, AddressOf ComboBox5_SelectedIndexChanged
+                AddHandler ComboBox2.KeyDown, AddressOf ComboBox2_KeyDown
+                AddHandler ComboBox2.SelectedIndexChanged, AddressOf ComboBox2_SelectedIndexChanged
+                AddHandler ComboBox3.KeyDown, AddressOf ComboBox3_KeyDown
+                AddHandler ComboBox3.SelectedIndexChanged, AddressOf ComboBox3_SelectedIndexChanged
 
-                AddHandler GetDateTimePicker().KeyPress, AddressOf DateTimePicker_KeyPress
-                AddHandler GetDateTimePicker().Validated, AddressOf DateTimePicker_Validated
-                AddHandler GetDateTimePicker().ValueChanged, AddressOf DateTimePicker_ValueChanged
-                AddHandler GetDateTimePicker().DropDown, AddressOf DateTimePicker_DropDown
-                AddHandler GetDateTimePicker().CloseUp, AddressOf DateTimePicker_CloseUp
+                AddHandler DateTimePicker.KeyPress, AddressOf DateTimePicker_KeyPress
+                AddHandler DateTimePicker.Validated, AddressOf DateTimePicker_Validated
+                AddHandler DateTimePicker.ValueChanged, AddressOf DateTimePicker_ValueChanged
+                AddHandler DateTimePicker.DropDown, AddressOf DateTimePicker_DropDown
+                AddHandler DateTimePicker.CloseUp, AddressOf DateTimePicker_CloseUp
 
-                AddHandler GetComboBox4().KeyDown, AddressOf ComboBox4_KeyDown
-                AddHandler GetComboBox4().SelectedIndexChanged, AddressOf ComboBox4_SelectedIndexChanged
+                AddHandler ComboBox4.KeyDown, AddressOf ComboBox4_KeyDown
+                AddHandler ComboBox4.SelectedIndexChanged, AddressOf ComboBox4_SelectedIndexChanged
 
-                AddHandler GetToolStripMenuItem4().Click, AddressOf ToolStripMenuItem4_Click
-                AddHandler GetToolStripMenuItem3().Click, AddressOf ToolStripMenuItem3_Click
-                AddHandler GetToolStripMenuItem13().Click, AddressOf ToolStripMenuItem13_Click
-                AddHandler GetToolStripMenuItem5().Click, AddressOf ToolStripMenuItem5_Click
-                AddHandler GetToolStripMenuItem12().Click, AddressOf ToolStripMenuItem12_Click
-                AddHandler GetToolStripMenuItem7().Click, AddressOf ToolStripMenuItem7_Click
-                AddHandler GetToolStripMenuItem8().Click, AddressOf ToolStripMenuItem8_Click
-                AddHandler GetToolStripMenuItem11().Click, AddressOf ToolStripMenuItem11_Click
-                AddHandler GetToolStripMenuItem6().Click, AddressOf ToolStripMenuItem6_Click
-                AddHandler GetToolStripMenuItem10().Click, AddressOf ToolStripMenuItem10_Click
-                AddHandler GetToolStripMenuItem9().Click, AddressOf ToolStripMenuItem9_Click
+                AddHandler ToolStripMenuItem4.Click, AddressOf ToolStripMenuItem4_Click
+                AddHandler ToolStripMenuItem3.Click, AddressOf ToolStripMenuItem3_Click
+                AddHandler ToolStripMenuItem13.Click, AddressOf ToolStripMenuItem13_Click
+                AddHandler ToolStripMenuItem5.Click, AddressOf ToolStripMenuItem5_Click
+                AddHandler ToolStripMenuItem12.Click, AddressOf ToolStripMenuItem12_Click
+                AddHandler ToolStripMenuItem7.Click, AddressOf ToolStripMenuItem7_Click
+                AddHandler ToolStripMenuItem8.Click, AddressOf ToolStripMenuItem8_Click
+                AddHandler ToolStripMenuItem11.Click, AddressOf ToolStripMenuItem11_Click
+                AddHandler ToolStripMenuItem6.Click, AddressOf ToolStripMenuItem6_Click
+                AddHandler ToolStripMenuItem10.Click, AddressOf ToolStripMenuItem10_Click
+                AddHandler ToolStripMenuItem9.Click, AddressOf ToolStripMenuItem9_Click
             End If
         Catch ex As Exception
             ' Only failures while attaching handlers reach this box. It shows the message and
@@ -90,69 +90,69 @@ Partial Class AddressBookForm2
             With oF_AdBM
                 ' ResourceManager.GetString gives Nothing for a key it does not find, which leaves
                 ' the caption empty rather than throwing.
-                .GetToolStripButton2().Text = oRM.GetString(TextLookup.ao(-302133493))
-                .GetToolStripButton3().Text = oRM.GetString(TextLookup.ao(-302133443))
-                .GetToolStripDropDownButton1().Text = oRM.GetString(TextLookup.ao(-302133468))
-                .GetToolStripMenuItem1().Text = oRM.GetString(TextLookup.ao(-302133428))
-                .GetToolStripMenuItem2().Text = oRM.GetString(TextLookup.ao(-302133385))
-                .GetToolStripButton1().Text = oRM.GetString(TextLookup.ao(-302133404))
-                .GetToolStripButton5().Text = oRM.GetString(TextLookup.ao(-302133368))
-                .GetToolStripButton4().ToolTipText = oRM.GetString(TextLookup.ao(-302133314))
-                .GetToolStripLabel().Text = oRM.GetString(TextLookup.ao(-302133331))
-                .GetToolStripDropDownButton2().Text = oRM.GetString(TextLookup.ao(-302133293))
-                .GetToolStripMenuItem14().Text = oRM.GetString(TextLookup.ao(-302133310))
-                .GetToolStripMenuItem15().Text = oRM.GetString(TextLookup.ao(-302133271))
-                .GetToolStripMenuItem16().Text = oRM.GetString(TextLookup.ao(-302133741))
-                .GetToolStripMenuItem17().Text = oRM.GetString(TextLookup.ao(-302133702))
-                .GetToolStripTextBox().ToolTipText = oRM.GetString(TextLookup.ao(-302133715))
-                .GetLabel3().Text = oRM.GetString(TextLookup.ao(-302133673))
-                .GetLabel2().Text = oRM.GetString(TextLookup.ao(-302133635))
-                .GetLabel1().Text = oRM.GetString(TextLookup.ao(-302133658))
+                .ToolStripButton2.Text = oRM.GetString(TextLookup.ao(-302133493))
+                .ToolStripButton3.Text = oRM.GetString(TextLookup.ao(-302133443))
+                .ToolStripDropDownButton1.Text = oRM.GetString(TextLookup.ao(-302133468))
+                .ToolStripMenuItem1.Text = oRM.GetString(TextLookup.ao(-302133428))
+                .ToolStripMenuItem2.Text = oRM.GetString(TextLookup.ao(-302133385))
+                .ToolStripButton1.Text = oRM.GetString(TextLookup.ao(-302133404))
+                .ToolStripButton5.Text = oRM.GetString(TextLookup.ao(-302133368))
+                .ToolStripButton4.ToolTipText = oRM.GetString(TextLookup.ao(-302133314))
+                .ToolStripLabel.Text = oRM.GetString(TextLookup.ao(-302133331))
+                .ToolStripDropDownButton2.Text = oRM.GetString(TextLookup.ao(-302133293))
+                .ToolStripMenuItem14.Text = oRM.GetString(TextLookup.ao(-302133310))
+                .ToolStripMenuItem15.Text = oRM.GetString(TextLookup.ao(-302133271))
+                .ToolStripMenuItem16.Text = oRM.GetString(TextLookup.ao(-302133741))
+                .ToolStripMenuItem17.Text = oRM.GetString(TextLookup.ao(-302133702))
+                .ToolStripTextBox.ToolTipText = oRM.GetString(TextLookup.ao(-302133715))
+                .Label3.Text = oRM.GetString(TextLookup.ao(-302133673))
+                .Label2.Text = oRM.GetString(TextLookup.ao(-302133635))
+                .Label1.Text = oRM.GetString(TextLookup.ao(-302133658))
                 ' Label7 and TextBoxColumn2 use the same key, as do Label4 and TextBoxColumn11,
                 ' and Label6 and TextBoxColumn6. Change them together so the filter label and its
                 ' column keep the same wording.
-                .GetLabel7().Text = oRM.GetString(TextLookup.ao(-302131299))
-                .GetLabel4().Text = oRM.GetString(TextLookup.ao(-302131594))
-                .GetLabel5().Text = oRM.GetString(TextLookup.ao(-302133619))
-                .GetLabel6().Text = oRM.GetString(TextLookup.ao(-302131221))
+                .Label7.Text = oRM.GetString(TextLookup.ao(-302131299))
+                .Label4.Text = oRM.GetString(TextLookup.ao(-302131594))
+                .Label5.Text = oRM.GetString(TextLookup.ao(-302133619))
+                .Label6.Text = oRM.GetString(TextLookup.ao(-302131221))
                 ' Each combo's current SelectedIndex is read before the call and passed in,
                 ' together with the shared bGlobalInProgress flag.
-                GesFineBdd.BddMod.Get_YesNoCombo(.GetComboBox1(), True, .GetComboBox1().SelectedIndex, AddressVariable.bGlobalInProgress)
-                GesFineBdd.BddMod.Get_YesNoCombo(.GetComboBox2(), True, .GetComboBox2().SelectedIndex, AddressVariable.bGlobalInProgress)
+                GesFineBdd.BddMod.Get_YesNoCombo(.ComboBox1, True, .ComboBox1.SelectedIndex, AddressVariable.bGlobalInProgress)
+                GesFineBdd.BddMod.Get_YesNoCombo(.ComboBox2, True, .ComboBox2.SelectedIndex, AddressVariable.bGlobalInProgress)
                 ' This combo passes its SelectedValue rather than SelectedIndex, plus an extra
                 ' key.
-                GesFineBdd.BddMod.Get_BirthDayCombo(.GetComboBox3(), TextLookup.ao(-302133590), .GetComboBox3().SelectedValue, True, AddressVariable.bGlobalInProgress)
+                GesFineBdd.BddMod.Get_BirthDayCombo(.ComboBox3, TextLookup.ao(-302133590), .ComboBox3.SelectedValue, True, AddressVariable.bGlobalInProgress)
                 ' MenuItem4 and MenuItem3 reuse the keys of ToolStripButton2 and ToolStripButton3,
                 ' so menu and toolbar show the same wording.
-                .GetToolStripMenuItem4().Text = oRM.GetString(TextLookup.ao(-302133493))
-                .GetToolStripMenuItem3().Text = oRM.GetString(TextLookup.ao(-302133443))
-                .GetToolStripMenuItem13().Text = oRM.GetString(TextLookup.ao(-302133554))
-                .GetToolStripMenuItem5().Text = oRM.GetString(TextLookup.ao(-302133513))
-                .GetToolStripMenuItem12().Text = oRM.GetString(TextLookup.ao(-302124770))
-                .GetToolStripMenuItem7().Text = oRM.GetString(TextLookup.ao(-302124742))
-                .GetToolStripMenuItem8().Text = oRM.GetString(TextLookup.ao(-302124761))
-                .GetToolStripMenuItem11().Text = oRM.GetString(TextLookup.ao(-302124723))
-                .GetToolStripMenuItem6().Text = oRM.GetString(TextLookup.ao(-302124698))
-                .GetToolStripMenuItem10().Text = oRM.GetString(TextLookup.ao(-302124659))
-                .GetToolStripMenuItem9().Text = oRM.GetString(TextLookup.ao(-302124620))
+                .ToolStripMenuItem4.Text = oRM.GetString(TextLookup.ao(-302133493))
+                .ToolStripMenuItem3.Text = oRM.GetString(TextLookup.ao(-302133443))
+                .ToolStripMenuItem13.Text = oRM.GetString(TextLookup.ao(-302133554))
+                .ToolStripMenuItem5.Text = oRM.GetString(TextLookup.ao(-302133513))
+                .ToolStripMenuItem12.Text = oRM.GetString(TextLookup.ao(-302124770))
+                .ToolStripMenuItem7.Text = oRM.GetString(TextLookup.ao(-302124742))
+                .ToolStripMenuItem8.Text = oRM.GetString(TextLookup.ao(-302124761))
+                .ToolStripMenuItem11.Text = oRM.GetString(TextLookup.ao(-302124723))
+                .ToolStripMenuItem6.Text = oRM.GetString(TextLookup.ao(-302124698))
+                .ToolStripMenuItem10.Text = oRM.GetString(TextLookup.ao(-302124659))
+                .ToolStripMenuItem9.Text = oRM.GetString(TextLookup.ao(-302124620))
                 ' The check box and image columns have no header text. Their meaning is given only
                 ' through the tooltip.
-                .GetCheckBoxColumn().HeaderText = String.Empty
-                .GetCheckBoxColumn().ToolTipText = oRM.GetString(TextLookup.ao(-302124595))
-                .GetImageColumn().HeaderText = String.Empty
-                .GetImageColumn().ToolTipText = oRM.GetString(TextLookup.ao(-302131534))
-                .GetTextBoxColumn1().HeaderText = oRM.GetString(TextLookup.ao(-302130333))
-                .GetTextBoxColumn2().HeaderText = oRM.GetString(TextLookup.ao(-302131299))
-                .GetTextBoxColumn3().HeaderText = oRM.GetString(TextLookup.ao(-302131296))
-                .GetTextBoxColumn4().HeaderText = oRM.GetString(TextLookup.ao(-302137330))
-                .GetTextBoxColumn5().HeaderText = oRM.GetString(TextLookup.ao(-302137289))
-                .GetTextBoxColumn6().HeaderText = oRM.GetString(TextLookup.ao(-302131221))
-                .GetTextBoxColumn7().HeaderText = oRM.GetString(TextLookup.ao(-302131695))
-                .GetTextBoxColumn8().HeaderText = oRM.GetString(TextLookup.ao(-302131656))
-                .GetTextBoxColumn9().HeaderText = oRM.GetString(TextLookup.ao(-302131673))
-                .GetTextBoxColumn10().HeaderText = oRM.GetString(TextLookup.ao(-302131634))
-                .GetTextBoxColumn11().HeaderText = oRM.GetString(TextLookup.ao(-302131594))
-                .GetTextBoxColumn12().HeaderText = oRM.GetString(TextLookup.ao(-302131568))
+                .CheckBoxColumn.HeaderText = String.Empty
+                .CheckBoxColumn.ToolTipText = oRM.GetString(TextLookup.ao(-302124595))
+                .ImageColumn.HeaderText = String.Empty
+                .ImageColumn.ToolTipText = oRM.GetString(TextLookup.ao(-302131534))
+                .TextBoxColumn1.HeaderText = oRM.GetString(TextLookup.ao(-302130333))
+                .TextBoxColumn2.HeaderText = oRM.GetString(TextLookup.ao(-302131299))
+                .TextBoxColumn3.HeaderText = oRM.GetString(TextLookup.ao(-302131296))
+                .TextBoxColumn4.HeaderText = oRM.GetString(TextLookup.ao(-302137330))
+                .TextBoxColumn5.HeaderText = oRM.GetString(TextLookup.ao(-302137289))
+                .TextBoxColumn6.HeaderText = oRM.GetString(TextLookup.ao(-302131221))
+                .TextBoxColumn7.HeaderText = oRM.GetString(TextLookup.ao(-302131695))
+                .TextBoxColumn8.HeaderText = oRM.GetString(TextLookup.ao(-302131656))
+                .TextBoxColumn9.HeaderText = oRM.GetString(TextLookup.ao(-302131673))
+                .TextBoxColumn10.HeaderText = oRM.GetString(TextLookup.ao(-302131634))
+                .TextBoxColumn11.HeaderText = oRM.GetString(TextLookup.ao(-302131594))
+                .TextBoxColumn12.HeaderText = oRM.GetString(TextLookup.ao(-302131568))
             End With
             Return True
         Catch
@@ -175,62 +175,62 @@ Partial Class AddressBookForm2
 
                 ' ImageList.Images.Item with a key not in the list returns Nothing, so a missing
                 ' icon leaves the button without an image instead of throwing.
-                .GetToolStripButton2().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
-                .GetToolStripButton3().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
-                .GetToolStripButton5().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124997))
-                .GetToolStripButton4().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125011))
-                .GetToolStripButton1().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124976))
-                .GetToolStripDropDownButton1().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124988))
+                .ToolStripButton2.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
+                .ToolStripButton3.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
+                .ToolStripButton5.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124997))
+                .ToolStripButton4.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125011))
+                .ToolStripButton1.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124976))
+                .ToolStripDropDownButton1.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124988))
                 ' Opens the drop-down below and to the left of the button.
-                .GetToolStripDropDownButton1().DropDownDirection = ToolStripDropDownDirection.BelowLeft
+                .ToolStripDropDownButton1.DropDownDirection = ToolStripDropDownDirection.BelowLeft
 
                 ' MenuItem4 and MenuItem3 reuse the icons of ToolStripButton2 and
                 ' ToolStripButton3, matching their shared captions.
-                .GetToolStripMenuItem4().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
-                .GetToolStripMenuItem3().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
-                .GetToolStripMenuItem5().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124947))
-                .GetToolStripMenuItem6().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124917))
-                .GetToolStripMenuItem10().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124878))
+                .ToolStripMenuItem4.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
+                .ToolStripMenuItem3.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
+                .ToolStripMenuItem5.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124947))
+                .ToolStripMenuItem6.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124917))
+                .ToolStripMenuItem10.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124878))
 
-                .GetSplitContainer().Panel1.ForeColor = GesFineColor.ColorTextControl
+                .SplitContainer.Panel1.ForeColor = GesFineColor.ColorTextControl
 
                 ' A new Font is built on every call from oFontMain's name and size, with the style
                 ' passed through Set_FontStyleAddOnly. It does not reuse oFontMain itself.
-                .GetLabel3().Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, GesFineBdd.BddMod.Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
-                .GetToolStripLabel().Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, GesFineBdd.BddMod.Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-                .GetToolStripLabel().ForeColor = GesFineColor.ColorTextTitle
-                .GetToolStripLabel().BackColor = GesFineColor.ColorBackFlash
+                .Label3.Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, GesFineBdd.BddMod.Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
+                .ToolStripLabel.Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, GesFineBdd.BddMod.Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+                .ToolStripLabel.ForeColor = GesFineColor.ColorTextTitle
+                .ToolStripLabel.BackColor = GesFineColor.ColorBackFlash
 
                 ' The shared read-only grid styling runs before the per-column styles below, so
                 ' those column settings are applied after it.
-                GesFineBdd.BddMod.Presentation_DGVReadOnly(oF_AdBM.GetDataGridView())
-                .GetTextBoxColumn1().DefaultCellStyle.ForeColor = GesFineColor.ColorTextControl
+                GesFineBdd.BddMod.Presentation_DGVReadOnly(oF_AdBM.DataGridView)
+                .TextBoxColumn1.DefaultCellStyle.ForeColor = GesFineColor.ColorTextControl
 
                 ' The same six columns are centred here in the header and again in the cells. Keep
                 ' both lists matching.
-                .GetTextBoxColumn4().HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn7().HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn8().HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn9().HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn12().HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn11().HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn4.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn7.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn8.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn9.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn12.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn11.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
-                .GetTextBoxColumn4().DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn7().DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn8().DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn9().DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn12().DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .GetTextBoxColumn11().DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn4.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn7.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn8.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn9.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn12.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .TextBoxColumn11.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                 ' DropDownButton2 and MenuItem17 use the same graphmenu image key. MenuItem14
                 ' takes its image from the generic list, unlike its siblings.
-                .GetToolStripDropDownButton2().Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
-                .GetToolStripMenuItem14().Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124852))
-                .GetToolStripMenuItem15().Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124811))
-                .GetToolStripMenuItem16().Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124260))
-                .GetToolStripMenuItem17().Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
-                .GetToolStripTextBox().ForeColor = GesFineColor.ColorTextSelect
-                .GetToolStripDropDownButton2().DropDownDirection = ToolStripDropDownDirection.BelowLeft
+                .ToolStripDropDownButton2.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
+                .ToolStripMenuItem14.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124852))
+                .ToolStripMenuItem15.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124811))
+                .ToolStripMenuItem16.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124260))
+                .ToolStripMenuItem17.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
+                .ToolStripTextBox.ForeColor = GesFineColor.ColorTextSelect
+                .ToolStripDropDownButton2.DropDownDirection = ToolStripDropDownDirection.BelowLeft
             End With
             Return True
         Catch

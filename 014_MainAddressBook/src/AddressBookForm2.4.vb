@@ -59,13 +59,13 @@ Partial Public Class AddressBookForm2
                                                     Nothing), Integer)
 
                 ' Construct classification scroll
-                BddMod.Get_AddressClassificationCombo(GetComboBox5(), _
+                BddMod.Get_AddressClassificationCombo(ComboBox5, _
                                                     TextLookup.ao(-302124165), _
                                                     LANGUAGE_ID, True, AddressBookSetting.iClassification, _
                                                     AddressVariable.bGlobalInProgress)
 
                 ' Construct country scroll
-                BddMod.Get_AddressCountryCombo(GetComboBox4(), _
+                BddMod.Get_AddressCountryCombo(ComboBox4, _
                                                     TextLookup.ao(-302136534), _
                                                     LANGUAGE_ID, AddressBookSetting.stCountry, True, _
                                                     AddressVariable.bGlobalInProgress)
@@ -268,34 +268,34 @@ Partial Public Class AddressBookForm2
             If IsAdmin = True Then
                 ' Index 0 of each combo is the unfiltered entry. The label shows as soon as any
                 ' one filter is active.
-                If GetTextBox().Text <> String.Empty _
-                    OrElse GetComboBox1().SelectedIndex > 0 _
-                    OrElse GetComboBox5().SelectedIndex > 0 _
-                    OrElse GetComboBox2().SelectedIndex > 0 _
-                    OrElse GetComboBox3().SelectedIndex > 0 _
-                    OrElse GetComboBox4().SelectedIndex > 0 Then
-                    GetToolStripLabel().Visible = True
+                If TextBox.Text <> String.Empty _
+                    OrElse ComboBox1.SelectedIndex > 0 _
+                    OrElse ComboBox5.SelectedIndex > 0 _
+                    OrElse ComboBox2.SelectedIndex > 0 _
+                    OrElse ComboBox3.SelectedIndex > 0 _
+                    OrElse ComboBox4.SelectedIndex > 0 Then
+                    ToolStripLabel.Visible = True
                 Else
-                    GetToolStripLabel().Visible = False
+                    ToolStripLabel.Visible = False
                 End If
             Else
-                GetToolStripLabel().Visible = False
+                ToolStripLabel.Visible = False
             End If
 
             ' Build the search filter
             Dim SQLWhere As String = String.Empty
             If IsAdmin = True Then
-                Select Case GetComboBox1().SelectedIndex
+                Select Case ComboBox1.SelectedIndex
                     Case 1
                         SQLWhere += TextLookup.ao(-302124441) & Boolean.TrueString
                     Case 2
                         SQLWhere += TextLookup.ao(-302124441) & Boolean.FalseString
                 End Select
-                If GetTextBox().Text <> String.Empty Then
+                If TextBox.Text <> String.Empty Then
                     ' The text is escaped once and the same value is repeated ten times, once for
                     ' each searched fragment.
                     Dim TextValue As String = _
-                      BddMod.SQLQuoteSecure(BddMod.SQLLikeSecure(GetTextBox().Text))
+                      BddMod.SQLQuoteSecure(BddMod.SQLLikeSecure(TextBox.Text))
                     SQLWhere += TextLookup.ao(-302124396) & TextValue & TextLookup.ao(-302124356) & TextValue & _
                                 TextLookup.ao(-302124326) & TextValue & TextLookup.ao(-302124352) & TextValue & _
                                 TextLookup.ao(-302124305) & TextValue & TextLookup.ao(-302123754) & TextValue & _
@@ -303,27 +303,27 @@ Partial Public Class AddressBookForm2
                                 TextLookup.ao(-302123709) & TextValue & TextLookup.ao(-302123670) & TextValue & _
                                 TextLookup.ao(-302123630)
                 End If
-                If GetComboBox5().SelectedIndex > 0 Then
+                If ComboBox5.SelectedIndex > 0 Then
                     ' CInt throws if SelectedValue is not numeric; the error is caught and shown
                     ' below.
-                    SQLWhere += TextLookup.ao(-302130565) & CInt(GetComboBox5().SelectedValue)
+                    SQLWhere += TextLookup.ao(-302130565) & CInt(ComboBox5.SelectedValue)
                 End If
 
-                If GetComboBox2().SelectedIndex > 0 Then
-                    Select Case GetComboBox2().SelectedIndex
+                If ComboBox2.SelectedIndex > 0 Then
+                    Select Case ComboBox2.SelectedIndex
                         Case 1
                             SQLWhere += TextLookup.ao(-302123640) & Boolean.TrueString
                         Case 2
                             SQLWhere += TextLookup.ao(-302123640) & Boolean.FalseString
                     End Select
                 End If
-                If GetComboBox3().SelectedIndex > 0 Then
+                If ComboBox3.SelectedIndex > 0 Then
                     Dim ListId As String = String.Empty
                     ' Only period values 1 to 3 build a query, for day, week and month.
-                    Select Case CInt(GetComboBox3().SelectedValue)
+                    Select Case CInt(ComboBox3.SelectedValue)
                         Case 1
                             ' Date is the day
-                            ListId = TextLookup.ao(-302123587) & GetDateTimePicker().Value.Day.ToString( _
+                            ListId = TextLookup.ao(-302123587) & DateTimePicker.Value.Day.ToString( _
                                 TextLookup.ao(-302123522)) & TextLookup.ao(-302123531)
                         ' The week number follows the current culture's week rule and first day of
                         ' week, so the same date can give different weeks under different regional
@@ -332,13 +332,13 @@ Partial Public Class AddressBookForm2
                             ' Date is the week number
                             ListId = TextLookup.ao(-302123540) & _
                                 System.Globalization.CultureInfo.CurrentCulture.Calendar.GetWeekOfYear( _
-                                GetDateTimePicker().Value.Date, _
+                                DateTimePicker.Value.Date, _
                                 System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.CalendarWeekRule, _
                                 System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek).ToString( _
                                 TextLookup.ao(-302123522)) & TextLookup.ao(-302123531)
                         Case 3
                             ' Date is the month
-                            ListId = TextLookup.ao(-302123987) & GetDateTimePicker().Value.Month.ToString( _
+                            ListId = TextLookup.ao(-302123987) & DateTimePicker.Value.Month.ToString( _
                                 TextLookup.ao(-302123522)) & TextLookup.ao(-302123531)
                     End Select
 
@@ -357,8 +357,8 @@ Partial Public Class AddressBookForm2
                         SQLWhere += TextLookup.ao(-302123855)
                     End If
                 End If
-                If GetComboBox4().SelectedIndex > 0 Then
-                    SQLWhere += TextLookup.ao(-302123813) & GetComboBox4().SelectedValue.ToString() & TextLookup.ao(-302131052)
+                If ComboBox4.SelectedIndex > 0 Then
+                    SQLWhere += TextLookup.ao(-302123813) & ComboBox4.SelectedValue.ToString() & TextLookup.ao(-302131052)
                 End If
             End If
 
@@ -368,39 +368,39 @@ Partial Public Class AddressBookForm2
             ' expression; any other column, or no glyph, falls back to the first column's
             ' ascending order.
             Dim CurrentColumn As DataGridViewColumn = BddMod.DGV_Get_ColumnWithGlyph( _
-                GetDataGridView())
+                DataGridView)
             If CurrentColumn IsNot Nothing Then
                 Select Case CurrentColumn.Name
-                    Case GetTextBoxColumn1().Name
-                        If GetTextBoxColumn1().HeaderCell.SortGlyphDirection = _
+                    Case TextBoxColumn1.Name
+                        If TextBoxColumn1.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123825)
                         Else
                             ColumnSort = TextLookup.ao(-302123783)
                         End If
-                    Case GetTextBoxColumn2().Name
-                        If GetTextBoxColumn2().HeaderCell.SortGlyphDirection = _
+                    Case TextBoxColumn2.Name
+                        If TextBoxColumn2.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123798)
                         Else
                             ColumnSort = TextLookup.ao(-302123237)
                         End If
-                    Case GetTextBoxColumn6().Name
-                        If GetTextBoxColumn6().HeaderCell.SortGlyphDirection = _
+                    Case TextBoxColumn6.Name
+                        If TextBoxColumn6.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123253)
                         Else
                             ColumnSort = TextLookup.ao(-302123260)
                         End If
-                    Case GetTextBoxColumn11().Name
-                        If GetTextBoxColumn11().HeaderCell.SortGlyphDirection = _
+                    Case TextBoxColumn11.Name
+                        If TextBoxColumn11.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123212)
                         Else
                             ColumnSort = TextLookup.ao(-302123227)
                         End If
-                    Case GetTextBoxColumn12().Name
-                        If GetTextBoxColumn12().HeaderCell.SortGlyphDirection = _
+                    Case TextBoxColumn12.Name
+                        If TextBoxColumn12.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123179)
                         Else
@@ -441,23 +441,23 @@ Partial Public Class AddressBookForm2
             If Not AddressBookSetting.bOnlySortData Then
                 ' Cell values come from OnCellValueNeeded. Resetting RowCount to 0 first makes the
                 ' grid drop its existing rows before it takes the new count.
-                GetDataGridView().RowCount = 0
-                GetDataGridView().RowCount = _
+                DataGridView.RowCount = 0
+                DataGridView.RowCount = _
                     BddMod.oDataSetMain.Tables(TextLookup.ao(-302133195)).Rows.Count
-                If GetDataGridView().FirstDisplayedCell IsNot Nothing Then
-                    GetDataGridView().FirstDisplayedCell.Selected = False
+                If DataGridView.FirstDisplayedCell IsNot Nothing Then
+                    DataGridView.FirstDisplayedCell.Selected = False
                 End If
             Else
                 ' When only the sort changed, the rows are not recreated; repainting makes the
                 ' grid request every visible cell again.
-                GetDataGridView().Invalidate()
+                DataGridView.Invalidate()
             End If
             ' The flag is used once; the next call rebuilds the rows unless it is set again.
             AddressBookSetting.bOnlySortData = False
             ' Add the information for the status bar
             Dim stTitle As String = BddMod.SpaceEx(1) & _
                     String.Format(BddMod.oRM.GetString(TextLookup.ao(-302123163)), _
-                    GetDataGridView().RowCount)
+                    DataGridView.RowCount)
             Dim stUserMessage As String = String.Empty
             BddMod.Run_SubStaticFromPlugin(Path.Combine(AppHost.ni().Info.DirectoryPath, TextLookup.ao(-302132175)), _
                                        TextLookup.ao(-302132185), _
@@ -497,35 +497,35 @@ Partial Public Class AddressBookForm2
                     BddMod.oDataSetMain.Tables(TextLookup.ao(-302133195)).Rows(e.RowIndex)
 
                 Select Case e.ColumnIndex
-                    Case GetCheckBoxColumn().Index
+                    Case CheckBoxColumn.Index
                         e.Value = row.Item(TextLookup.ao(-302124475))
-                    Case GetTextBoxColumn2().Index
+                    Case TextBoxColumn2.Index
                         ' This column shows its value only when a second field of the row is also
                         ' non-null.
                         If ((row.Item(TextLookup.ao(-302123094)) IsNot DBNull.Value) AndAlso (row.Item(TextLookup.ao(-302135821)) IsNot DBNull.Value)) Then
                             e.Value = row.Item(TextLookup.ao(-302135821)).ToString()
                         End If
-                    Case GetTextBoxColumn1().Index
+                    Case TextBoxColumn1.Index
                         If (row.Item(TextLookup.ao(-302136733)) IsNot DBNull.Value) Then
-                            ' A non-null value is cast to Genre and its label is put before the
+                            ' A non-null value is cast to GenreLegal and its label is put before the
                             ' name, separated by one space.
-                            e.Value = BddMod.Get_Genre(CType(row.Item(TextLookup.ao(-302136733)), BddMod.Genre)) & BddMod.SpaceEx(1) & row.Item(TextLookup.ao(-302130778)).ToString()
+                            e.Value = BddMod.Get_Genre(CType(row.Item(TextLookup.ao(-302136733)), BddMod.GenreLegal)) & BddMod.SpaceEx(1) & row.Item(TextLookup.ao(-302130778)).ToString()
                         Else
                             e.Value = row.Item(TextLookup.ao(-302130778)).ToString()
                         End If
-                    Case GetTextBoxColumn3().Index
+                    Case TextBoxColumn3.Index
                         If (row.Item(TextLookup.ao(-302136680)) IsNot DBNull.Value) Then
                             e.Value = row.Item(TextLookup.ao(-302136680)).ToString()
                         End If
-                    Case GetTextBoxColumn4().Index
+                    Case TextBoxColumn4.Index
                         If (row.Item(TextLookup.ao(-302136684)) IsNot DBNull.Value) Then
                             e.Value = row.Item(TextLookup.ao(-302136684)).ToString()
                         End If
-                    Case GetTextBoxColumn5().Index
+                    Case TextBoxColumn5.Index
                         If (row.Item(TextLookup.ao(-302136703)) IsNot DBNull.Value) Then
                             e.Value = row.Item(TextLookup.ao(-302136703)).ToString()
                         End If
-                    Case GetTextBoxColumn6().Index
+                    Case TextBoxColumn6.Index
                         ' Get the country label
                         If (row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value) Then
                             ' Rows.Find requires the country table filled for the country combo to
@@ -536,7 +536,7 @@ Partial Public Class AddressBookForm2
 
                             e.Value = selectedRowForSearchCountry.Item(TextLookup.ao(-302131095)).ToString()
                         End If
-                    Case GetTextBoxColumn7().Index
+                    Case TextBoxColumn7.Index
                         If (row.Item(TextLookup.ao(-302136642)) IsNot DBNull.Value) Then
                             ' For one specific country value, the field is read as a Long and
                             ' printed with a fixed pattern. This requires the decrypted text to be
@@ -548,7 +548,7 @@ Partial Public Class AddressBookForm2
                                 e.Value = row.Item(TextLookup.ao(-302136642)).ToString()
                             End If
                         End If
-                    Case GetTextBoxColumn8().Index
+                    Case TextBoxColumn8.Index
                         If (row.Item(TextLookup.ao(-302136661)) IsNot DBNull.Value) Then
                             If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) Then
                                 e.Value = CLng(row.Item(TextLookup.ao(-302136661))).ToString(TextLookup.ao(-302130443))
@@ -556,7 +556,7 @@ Partial Public Class AddressBookForm2
                                 e.Value = row.Item(TextLookup.ao(-302136661)).ToString()
                             End If
                         End If
-                    Case GetTextBoxColumn9().Index
+                    Case TextBoxColumn9.Index
                         If (row.Item(TextLookup.ao(-302136672)) IsNot DBNull.Value) Then
                             If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) Then
                                 e.Value = CLng(row.Item(TextLookup.ao(-302136672))).ToString(TextLookup.ao(-302130443))
@@ -564,27 +564,27 @@ Partial Public Class AddressBookForm2
                                 e.Value = row.Item(TextLookup.ao(-302136672)).ToString()
                             End If
                         End If
-                    Case GetTextBoxColumn10().Index
+                    Case TextBoxColumn10.Index
                         If (row.Item(TextLookup.ao(-302136611)) IsNot DBNull.Value) Then
                             e.Value = row.Item(TextLookup.ao(-302136611)).ToString()
                         End If
-                    Case GetTextBoxColumn11().Index
+                    Case TextBoxColumn11.Index
                         ' There is no DBNull check here, so this column must never hold null for
                         ' the cast to Boolean to succeed.
                         e.Value = BddMod.Get_YesOrNo(CType(row.Item(TextLookup.ao(-302136630)), Boolean))
-                    Case GetTextBoxColumn12().Index
+                    Case TextBoxColumn12.Index
                         If (row.Item(TextLookup.ao(-302136633)) IsNot DBNull.Value) Then
                             ' The short date format follows the current culture.
                             e.Value = CType(row.Item(TextLookup.ao(-302136633)), Date).ToShortDateString()
                         End If
-                    Case GetImageColumn().Index
+                    Case ImageColumn.Index
                         ' The icon depends only on whether the field is null, not on its content.
                         If (row.Item(TextLookup.ao(-302136580)) IsNot DBNull.Value) Then
                             e.Value = BddMod.oIcon.ImageList_item.Images(TextLookup.ao(-302136598))
                         Else
                             e.Value = BddMod.oIcon.ImageList_item.Images(TextLookup.ao(-302136034))
                         End If
-                    Case GetTextBoxColumn13().Index
+                    Case TextBoxColumn13.Index
                         e.Value = _
                              CType(row.Item(TextLookup.ao(-302130359)), Integer)
                 End Select

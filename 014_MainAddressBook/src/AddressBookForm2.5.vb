@@ -24,7 +24,7 @@ Partial Public Class AddressBookForm2
         Try
             ' No tooltips are produced while filters are being reset.
             If AddressVariable.bGlobalInProgress Then Return
-            If e.RowIndex < 0 OrElse (e.ColumnIndex <> GetTextBoxColumn3.Index AndAlso e.ColumnIndex <> GetImageColumn.Index) Then Return
+            If e.RowIndex < 0 OrElse (e.ColumnIndex <> TextBoxColumn3.Index AndAlso e.ColumnIndex <> ImageColumn.Index) Then Return
             ' The grid row index is used directly as the dialog table row index, so the table must
             ' be in the same order as the grid.
             If BddMod.oDataSetMain.Tables(AddressBook.cst_Table_AddressDialog) Is Nothing OrElse e.RowIndex >= BddMod.oDataSetMain.Tables(AddressBook.cst_Table_AddressDialog).Rows.Count Then Return
@@ -32,7 +32,7 @@ Partial Public Class AddressBookForm2
             Dim oRowTmp As DataRow = BddMod.oDataSetMain.Tables(AddressBook.cst_Table_AddressDialog).Rows(e.RowIndex)
 
             Select Case e.ColumnIndex
-                Case GetTextBoxColumn3.Index
+                Case TextBoxColumn3.Index
                     If oRowTmp(AddressBook.cst_Col_Address) IsNot DBNull.Value AndAlso _
                     oRowTmp(AddressBook.cst_Col_Address2) IsNot DBNull.Value Then
                         e.ToolTipText = oRowTmp(AddressBook.cst_Col_Address).ToString & System.Environment.NewLine & _
@@ -44,7 +44,7 @@ Partial Public Class AddressBookForm2
                     Else
                         e.ToolTipText = String.Empty
                     End If
-                Case GetImageColumn.Index
+                Case ImageColumn.Index
                     ' A null note leaves the default tooltip unchanged.
                     If oRowTmp(AddressBook.cst_Col_Note) IsNot DBNull.Value Then e.ToolTipText = oRowTmp(AddressBook.cst_Col_Note).ToString
             End Select
@@ -60,10 +60,10 @@ Partial Public Class AddressBookForm2
     ''' </summary>
     Private Sub SaveCellCheckValue(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs)
         Try
-            If e.RowIndex < 0 OrElse GetDataGridView.Columns(e.ColumnIndex).Name <> M_DGV_Selection.Name Then Return
+            If e.RowIndex < 0 OrElse DataGridView.Columns(e.ColumnIndex).Name <> CheckBoxColumn.Name Then Return
 
             Dim bValueTmp As Boolean = e.Value
-            Dim iIdAddressTmp As Integer = GetDataGridView.Rows(e.RowIndex).Cells(M_DGV_IdAddress.Name).Value
+            Dim iIdAddressTmp As Integer = DataGridView.Rows(e.RowIndex).Cells(TextBoxColumn13.Name).Value
             Dim oRowDialog As DataRow = BddMod.oDataSetMain.Tables(AddressBook.cst_Table_Address).Rows.Find(iIdAddressTmp)
 
             ' Ids missing from the address table are ignored and neither table is touched.
@@ -91,7 +91,7 @@ Partial Public Class AddressBookForm2
     ''' once instead of when the cell loses focus.
     ''' </summary>
     Private Sub EndEditOnCellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
-        If e.RowIndex >= 0 AndAlso e.ColumnIndex = M_DGV_Selection.Index Then GetDataGridView.EndEdit()
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex = CheckBoxColumn.Index Then DataGridView.EndEdit()
     End Sub
 
     Private Sub HandleCellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
@@ -102,7 +102,7 @@ Partial Public Class AddressBookForm2
         Try
             ' Only columns with programmatic sort mode are handled. Clicks on other headers are
             ' ignored.
-            If GetDataGridView.Columns(e.ColumnIndex).SortMode = DataGridViewColumnSortMode.Programmatic Then
+            If DataGridView.Columns(e.ColumnIndex).SortMode = DataGridViewColumnSortMode.Programmatic Then
                 Dim stPluginFullNameTmp As String = System.IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineAdB.dll")
                 Run_SubStaticFromPlugin(stPluginFullNameTmp, AddressBook.cst_ClassNamePlugin, AddressBook.cst_Function_PluginDB_ColumnSort, _
                                                          New Object() {oRM.GetString(AddressBook.cst_Key_SortColumn) _
@@ -110,12 +110,12 @@ Partial Public Class AddressBookForm2
 
                 ' The glyph is set before the saved column data is updated, because that update
                 ' reads the header's SortGlyphDirection.
-                BddMod.DGV_Set_ColumnWithGlyph(GetDataGridView, e.ColumnIndex)
+                BddMod.DGV_Set_ColumnWithGlyph(DataGridView, e.ColumnIndex)
 
                 ' The stored sort settings are read, updated for the clicked column and written
                 ' back, so the sort survives a restart.
                 Dim stColumnData As String = GetXml_KeyString(XmlDocReference, AddressVariable.cst_XmlTitle_ColumnSorted, AddressBook.cst_MediumName)
-                BddMod.DGV_Set_DisplayColumnSort(GetDataGridView.Columns, stColumnData, e.ColumnIndex, GetDataGridView.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection)
+                BddMod.DGV_Set_DisplayColumnSort(DataGridView.Columns, stColumnData, e.ColumnIndex, DataGridView.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection)
                 Call SetXml_KeyValue(AddressVariable.cst_XmlTitle_ColumnSorted, stColumnData, AddressBook.cst_MediumName)
                 ' This flag is set before the refresh so that it only re-sorts.
                 AddressBookSetting.bOnlySortData = True
@@ -132,31 +132,31 @@ Partial Public Class AddressBookForm2
     ''' </summary>
     Private Sub DeselectRowsOnLostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If AddressVariable.bDeSelectOnLostFocusMain = True Then
-            GetDataGridView.MultiSelect = False
-            GetDataGridView.MultiSelect = True
+            DataGridView.MultiSelect = False
+            DataGridView.MultiSelect = True
         End If
     End Sub
 
     Private Sub ShowRightClickSelection(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        Call BddMod.DGV_SelectMouseRight(GetDataGridView, e)
+        Call BddMod.DGV_SelectMouseRight(DataGridView, e)
     End Sub
 
     Private Sub UpdateContextMenuState(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Try
             ' Items 3 and 5 need a selected row. Item 12 only needs the grid to have rows.
-            If GetDataGridView.SelectedRows.Count > 0 Then
-                GetToolStripMenuItem3.Enabled = True
-                GetToolStripMenuItem5.Enabled = True
+            If DataGridView.SelectedRows.Count > 0 Then
+                ToolStripMenuItem3.Enabled = True
+                ToolStripMenuItem5.Enabled = True
             Else
-                GetToolStripMenuItem3.Enabled = False
-                GetToolStripMenuItem5.Enabled = False
+                ToolStripMenuItem3.Enabled = False
+                ToolStripMenuItem5.Enabled = False
             End If
 
 
-            If GetDataGridView.RowCount > 0 Then
-                GetToolStripMenuItem12.Enabled = True
+            If DataGridView.RowCount > 0 Then
+                ToolStripMenuItem12.Enabled = True
             Else
-                GetToolStripMenuItem12.Enabled = False
+                ToolStripMenuItem12.Enabled = False
             End If
 
         Catch ex As Exception
@@ -181,7 +181,7 @@ Partial Public Class AddressBookForm2
                 oAddress.iIdHolder = iIdHolderTmp
 
                 Dim oF_Add As New AddressBookForm
-                oF_Add.eFormType = FormType.Add
+                oF_Add.eFormType = FormType.Insert
                 oF_Add.oHandleParent = Me.Handle
                 oF_Add.Add(oAddress, True)
                 Application.DoEvents()
@@ -203,7 +203,7 @@ Partial Public Class AddressBookForm2
     ''' </summary>
     Private Sub EditSelectedAddress(ByVal pFormType As BddMod.FormType)
         Try
-            Dim oRowDialogTmp As DataRow = BddMod.DGV_Get_DataRowSelected(GetDataGridView, AddressBook.cst_Table_AddressDialog, 0)
+            Dim oRowDialogTmp As DataRow = BddMod.DGV_Get_DataRowSelected(DataGridView, AddressBook.cst_Table_AddressDialog, 0)
 
             If oRowDialogTmp IsNot Nothing Then
                 Dim oAddress As New Address
@@ -249,11 +249,11 @@ Partial Public Class AddressBookForm2
                 If oAddress.bNeedUpdateData Then
                     ' The scroll position is taken before the refresh, then the row whose id is in
                     ' oAddress.iIdAddress is reselected at that position.
-                    Dim iFirstDisplayedScrollingRowTmp As Integer = GetDataGridView.FirstDisplayedScrollingRowIndex
+                    Dim iFirstDisplayedScrollingRowTmp As Integer = DataGridView.FirstDisplayedScrollingRowIndex
 
                     BddMod.Update_PluginData(BddMod.RefreshType.WithDataOnly, String.Empty)
 
-                    BddMod.DGV_SelectLineFromId(oAddress.iIdAddress.ToString, M_DGV_IdAddress.Index, GetDataGridView, iFirstDisplayedScrollingRowTmp)
+                    BddMod.DGV_SelectLineFromId(oAddress.iIdAddress.ToString, TextBoxColumn13.Index, DataGridView, iFirstDisplayedScrollingRowTmp)
                 End If
             End If
 
@@ -269,7 +269,7 @@ Partial Public Class AddressBookForm2
     Private Sub DeleteSelectedAddress()
         Try
             Dim iRowSelected As Integer
-            Dim oRowDialogTmp As DataRow = BddMod.DGV_Get_DataRowSelected(GetDataGridView, AddressBook.cst_Table_AddressDialog, iRowSelected)
+            Dim oRowDialogTmp As DataRow = BddMod.DGV_Get_DataRowSelected(DataGridView, AddressBook.cst_Table_AddressDialog, iRowSelected)
             If oRowDialogTmp IsNot Nothing Then
                 AddressVariable.bDeSelectOnLostFocusMain = False
                 If BddMod.oMsg.ShowDialog(String.Format(oRM.GetString(AddressBook.cst_Msg_GetAreYouSureYouWantToDeleteAddress), oRowDialogTmp(AddressBook.cst_Col_Name).ToString.ToUpper), _
@@ -304,20 +304,20 @@ Partial Public Class AddressBookForm2
                             BddMod.oDataSetMain.Tables(AddressBook.cst_Table_SearchAddress).AcceptChanges()
                         End If
 
-                        Dim iFirstDisplayedScrollingRowTmp As Integer = GetDataGridView.FirstDisplayedScrollingRowIndex
+                        Dim iFirstDisplayedScrollingRowTmp As Integer = DataGridView.FirstDisplayedScrollingRowIndex
 
                         BddMod.Update_PluginData(BddMod.RefreshType.WithDataOnly, String.Empty)
 
                         ' The scroll position is restored only if it was valid before and the
                         ' refreshed grid still has rows.
-                        If iFirstDisplayedScrollingRowTmp > -1 AndAlso GetDataGridView.Rows.Count > 0 Then
-                            GetDataGridView.FirstDisplayedScrollingRowIndex = iFirstDisplayedScrollingRowTmp
+                        If iFirstDisplayedScrollingRowTmp > -1 AndAlso DataGridView.Rows.Count > 0 Then
+                            DataGridView.FirstDisplayedScrollingRowIndex = iFirstDisplayedScrollingRowTmp
                         End If
 
                         ' The same row index is reselected after the refresh. If the last row was
                         ' deleted, the index equals the row count and nothing is selected.
-                        If iRowSelected < GetDataGridView.Rows.Count Then
-                            GetDataGridView.Rows(iRowSelected).Selected = True
+                        If iRowSelected < DataGridView.Rows.Count Then
+                            DataGridView.Rows(iRowSelected).Selected = True
                         End If
                     Else
                         oMsg.ShowDialog(oRM.GetString(AddressBook.cst_Msg_SorryButThisAddressIsUse) _
@@ -443,16 +443,16 @@ Partial Public Class AddressBookForm2
     ''' </summary>
     Private Sub TogglePanelCollapsed(ByVal pbUpdateData As Boolean)
         Try
-            If GetSplitContainer.Panel1Collapsed Then
-                GetSplitContainer.Panel1Collapsed = False
-                GetToolStripButton5.CheckState = CheckState.Checked
+            If SplitContainer.Panel1Collapsed Then
+                SplitContainer.Panel1Collapsed = False
+                ToolStripButton5.CheckState = CheckState.Checked
             Else
-                GetSplitContainer.Panel1Collapsed = True
-                GetToolStripButton5.CheckState = CheckState.Unchecked
+                SplitContainer.Panel1Collapsed = True
+                ToolStripButton5.CheckState = CheckState.Unchecked
             End If
             ' The collapsed state is saved so ResetSearchFilters can read it, and the button check
             ' shows whether the panel is expanded.
-            Call SetXml_KeyValue(AddressVariable.cst_XmlTitle_SearchCollapsed, GetSplitContainer.Panel1Collapsed, AddressBook.cst_MediumName)
+            Call SetXml_KeyValue(AddressVariable.cst_XmlTitle_SearchCollapsed, SplitContainer.Panel1Collapsed, AddressBook.cst_MediumName)
             If pbUpdateData Then ApplyFilterAndSort()
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, AddressBook.cst_MediumName, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -469,13 +469,13 @@ Partial Public Class AddressBookForm2
                 ' control. It is reset in the Catch block so a failure cannot leave it set.
                 AddressVariable.bGlobalInProgress = True
 
-                GetTextBox.Text = String.Empty
-                GetComboBox1.SelectedIndex = -1
-                GetComboBox5.SelectedIndex = -1
+                TextBox.Text = String.Empty
+                ComboBox1.SelectedIndex = -1
+                ComboBox5.SelectedIndex = -1
                 AddressBookSetting.iClassification = 0
-                GetComboBox2.SelectedIndex = -1
-                M_ComboBox_City.SelectedIndex = -1
-                GetComboBox4.SelectedIndex = -1
+                ComboBox2.SelectedIndex = -1
+                ComboBox3.SelectedIndex = -1
+                ComboBox4.SelectedIndex = -1
                 AddressBookSetting.stCountry = String.Empty
 
                 AddressVariable.bGlobalInProgress = False

@@ -161,7 +161,7 @@ Partial Public Class AddressBookForm2
                             End If
                         Case FormatColumn.cst_Int_Columncivility
                             If oDataRowAddress(cst_Table_ExportAddressesEstablishment_iIdCivility) IsNot System.DBNull.Value Then
-                                stValue = ExportFormatText(Get_Genre(CType(CInt(oDataRowAddress(cst_Table_ExportAddressesEstablishment_iIdCivility)), Genre)), oFormat)
+                                stValue = ExportFormatText(Get_Genre(CType(CInt(oDataRowAddress(cst_Table_ExportAddressesEstablishment_iIdCivility)), GenreLegal)), oFormat)
                             Else
                                 stValue = stDefaultValue
                             End If

@@ -16,8 +16,8 @@ Partial Public Class AddressBookForm2
     ''' bound to this instance's methods as soon as New returns. Any caller holding the form can
     ''' also reassign them and replace the target.
     ''' </summary>
-    Public Translate_F_AdBMDelegate As Translate_F_AdBMDelegateHandler = AddressOf InvokeTranslateForm
-    Public Presentation_F_AdBMDelegate As Presentation_F_AdBMDelegateHandler = AddressOf InvokePresentationForm
+    Public Translate_F_AdBMDelegate As Translate_F_AdBMDelegateHandler = AddressOf Translate_F_AdBM
+    Public Presentation_F_AdBMDelegate As Presentation_F_AdBMDelegateHandler = AddressOf Presentation_F_AdBM
     Public LoadMainDelegate As LoadMainDelegateHandler = AddressOf LoadAddressData
     Public AddressSearchDelegate As AddressSearchDelegateHandler = AddressOf TogglePanelCollapsed
     Public AddressSearchEraseDelegate As AddressSearchEraseDelegateHandler = AddressOf ResetSearchFilters

@@ -83,7 +83,7 @@ Public Class AddressImportForm
             End If
 
             'Divers Init Form
-            oParentHelper.GetToolStripMenuItem10.Enabled = False
+            oParentHelper.ToolStripMenuItem10.Enabled = False
             ' Form_Load reuses the same two values as MinimumSize, so the form opens at its
             ' minimum size.
             Me.Size = New System.Drawing.Size(iLastBigX, iLastBigY)
@@ -288,7 +288,7 @@ Public Class AddressImportForm
         Try
             Call BddMod.CloseFormTopMost(sender, oHandleParent, False)
             ' This re-enables the parent item that Open disabled.
-            oParentHelper.GetToolStripMenuItem10.Enabled = True
+            oParentHelper.ToolStripMenuItem10.Enabled = True
             ' Both import tables are removed from the shared oDataSetMain so the next import
             ' builds them fresh. The indexer returns Nothing for a missing name, hence the checks.
             If Not BddMod.oDataSetMain Is Nothing Then
@@ -539,7 +539,7 @@ Public Class AddressImportForm
                             ' before the name. A type of 0 or below shows the name alone.
                             If CInt(oDR_DGVADI(ComInfo.sComConst.sC_Type_Classification)) > 0 Then
                                 e.Value = _
-                                    BddMod.Get_Genre(CType(oDR_DGVADI(ComInfo.sComConst.sC_Type_Classification), BddMod.Genre)) & _
+                                    BddMod.Get_Genre(CType(oDR_DGVADI(ComInfo.sComConst.sC_Type_Classification), BddMod.GenreLegal)) & _
                                     BddMod.SpaceEx(1) & oDR_DGVADI(ComInfo.sComConst.sC_Addr_Classification).ToString
                             Else
                                 e.Value = oDR_DGVADI(ComInfo.sComConst.sC_Addr_Classification).ToString
@@ -866,7 +866,7 @@ Public Class AddressImportForm
                                     Case Me.NameColumn.Index
                                         If oDR_ADC(ComInfo.sComConst.sC_Type_Classification) IsNot System.DBNull.Value Then
                                             arrayV_InsertRowADC(iInRADC) = _
-                                                BddMod.Get_Genre(CType(oDR_ADC(ComInfo.sComConst.sC_Type_Classification), BddMod.Genre)) & _
+                                                BddMod.Get_Genre(CType(oDR_ADC(ComInfo.sComConst.sC_Type_Classification), BddMod.GenreLegal)) & _
                                                 BddMod.SpaceEx(1) & oDR_ADC(ComInfo.sComConst.sC_Addr_Classification).ToString
                                         Else
                                             arrayV_InsertRowADC(iInRADC) = oDR_ADC(ComInfo.sComConst.sC_Addr_Classification).ToString

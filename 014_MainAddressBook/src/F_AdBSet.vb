@@ -512,7 +512,7 @@ Public Class F_AdBSet
                 'Modification de oTmpAddress
                 '============================
                 Dim F_AB_Mod As New AddressBookForm
-                F_AB_Mod.eFormType = GesFineBdd.BddMod.FormType.Modification
+                F_AB_Mod.eFormType = GesFineBdd.BddMod.FormType.Modify
                 F_AB_Mod.oHandleParent = Me.Handle
                 ' While the modify form has focus the grid loses focus too. With this flag False,
                 ' the LostFocus handler keeps the selected row so the modified line stays marked.

@@ -22,7 +22,7 @@ Public Class F_Classif
 
             Dim iContactTypeId As Integer
 
-            iContactTypeId = CInt(BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(FenPrincipale.Info.DirectoryPath, "functions"), "Contact-ContactType.vb"), "get_ContactTypeId_IfContact", , Nothing))
+            iContactTypeId = CInt(BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(FenPrincipale.Info.DirectoryPath, "functions"), "Contact-ContactType.vb"), "get_ContactTypeId_IfContact", String.Empty, Nothing))
             Call BddMod.Get_AddressClassificationCombo(Me.CB_Combo, GLOBAL_AddressClassification, iContactTypeId, True, 0, AddressVariable.bGlobalInProgress)
 
             ' This must follow Initialize_Display, which fills iGlobalFormWidth and

@@ -32,9 +32,9 @@ ByRef stKindReturnSelected As String _
             Me.Set_MyForm(Me)
 
             Dim oCol As ArrayList = DirectCast(m_InputData, ArrayList)
-            ' The first list item selects the mode: 1 creates a category, any other value renames
+            ' The first list item selects the mode: FormType.Insert creates a category, any other value renames
             ' one. In that case the second item holds the current name.
-            If CInt(oCol.Item(0)) = 1 Then       'Création
+            If CType(oCol.Item(0), BddMod.FormType) = BddMod.FormType.Insert Then       'Création
                 Me.Text = BddMod.oRM.GetString("ttkind_Create")
             Else                                 'Modification
                 Me.Text = BddMod.oRM.GetString("ttkind_Modify")
@@ -137,7 +137,7 @@ BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
                 Dim bIsUnque As Boolean = True
                 Dim oRow As DataRowView
 
-                For Each oRow In m_FAdB.GetClassificationCombo.Items
+                For Each oRow In m_FAdB.CB_Classification.Items
                     ' The third argument True makes the comparison ignore case.
                     If String.Compare(oRow("Kind").ToString, GetKindTextBox.Text.Trim, True) = 0 Then
                         ' A match against the category's own current name is allowed, so a rename

@@ -63,19 +63,19 @@ Public Class PluginClass
         Dim bHidePanelGenerality As Boolean = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, AddressVariable.HidePanel_ToInt32(), AddressBDD.Address.ToString())
 
         ' The button state is the inverse of the hide flag: Checked means the panel is shown.
-        F_AdBM.GetSplitContainer().Panel1Collapsed = bHidePanelGenerality
+        F_AdBM.SplitContainer.Panel1Collapsed = bHidePanelGenerality
         If bHidePanelGenerality = True Then
-            F_AdBM.GetToolStripButton5().CheckState = CheckState.Unchecked
+            F_AdBM.ToolStripButton5.CheckState = CheckState.Unchecked
         Else
-            F_AdBM.GetToolStripButton5().CheckState = CheckState.Checked
+            F_AdBM.ToolStripButton5.CheckState = CheckState.Checked
         End If
         'End-------------------------------------------------------------------------------show/hide the panel divider-
 
         '-default column display---------------------------------------------------------------------------
         ' Regarde dans le fichier xml si la variable la variable MaskColumn existe
-        ColumnDefault.Address = GesFineBdd.BddMod.DGV_Reset_DisplayColumn(F_AdBM.GetDataGridView().Columns, F_AdBM.AddressCLArchive.Index)
+        ColumnDefault.Address = GesFineBdd.BddMod.DGV_Reset_DisplayColumn(F_AdBM.DataGridView.Columns, F_AdBM.TextBoxColumn13.Index)
         ' Si MaskColumn existe alors control si le paramètrage est conforme, sinon False
-        If GesFineBdd.BddMod.DGV_Ctrl_DisplayColumn(F_AdBM.GetDataGridView().Columns.Count, _
+        If GesFineBdd.BddMod.DGV_Ctrl_DisplayColumn(F_AdBM.DataGridView.Columns.Count, _
                                                     GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, _
                                                                                        AddressVariable.ColumnHidden_ToInt32(), _
                                                                                        AddressBDD.Address.ToString())) = False Then
@@ -83,7 +83,7 @@ Public Class PluginClass
             GesFineBdd.BddMod.SetXml_KeyValue(AddressVariable.ColumnHidden_ToInt32(), ColumnDefault.Address, AddressBDD.Address.ToString())
         End If
         'Avec MaskColumn existe et conforme ou paramètrage par défaut alors applique le masque d'affichage des colonnes
-        GesFineBdd.BddMod.DGV_Apply_DisplayColumn(F_AdBM.GetDataGridView().Columns, _
+        GesFineBdd.BddMod.DGV_Apply_DisplayColumn(F_AdBM.DataGridView.Columns, _
                                                   GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, _
                                                                                      AddressVariable.ColumnHidden_ToInt32(), _
                                                                                      AddressBDD.Address.ToString()), _
@@ -100,7 +100,7 @@ Public Class PluginClass
         F_AdBM.Presentation_F_AdBM(F_AdBM)
 
         'setup help link
-        F_AdBM.GetHelpProvider().HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, "Help", String.Empty)
+        F_AdBM.HelpProvider.HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, "Help", String.Empty)
 
         'display form
         F_AdBM.Show()
@@ -181,7 +181,7 @@ Public Class PluginClass
         If F_AdBM IsNot Nothing AndAlso F_AdBM.IsHandleCreated AndAlso Not F_AdBM.Disposing AndAlso Not F_AdBM.IsDisposed Then
             ' Unlike the other members, this does not go through Invoke, so it must be called on
             ' the form's own thread.
-            F_AdBM.GetDateTimePicker().Value = Date.Today
+            F_AdBM.DateTimePicker.Value = Date.Today
         End If
     End Sub
 
@@ -270,14 +270,14 @@ Public Class PluginClass
                                                     ' The flag is True only while the control value is
                                                     ' being set.
                                                     AddressVariable.bGlobalInProgress = True
-                                                    F_AdBM.GetTextBox().Text = stData(1).Trim
+                                                    F_AdBM.TextBox.Text = stData(1).Trim
                                                     AddressVariable.bGlobalInProgress = False
-                                                Case AddressVariable.Classification_ToInt32
+                                                Case AddressVariable.SelectCriteri_ToInt32
                                                     AddressVariable.bGlobalInProgress = True
                                                     ' A non-numeric value makes this conversion throw;
                                                     ' the Catch below then shows the message and the
                                                     ' remaining entries are not applied.
-                                                    F_AdBM.GetComboBox1().SelectedIndex = CType(stData(1).Trim, Integer)
+                                                    F_AdBM.ComboBox1.SelectedIndex = CType(stData(1).Trim, Integer)
                                                     AddressVariable.bGlobalInProgress = False
                                                 ' This value is stored in AddressBookSetting without
                                                 ' touching a control, so the flag is not raised.
@@ -287,11 +287,11 @@ Public Class PluginClass
                                                     AddressBookSetting.stCountry = stData(1).Trim
                                                 Case AddressVariable.Language_ToInt32
                                                     AddressVariable.bGlobalInProgress = True
-                                                    F_AdBM.GetComboBox2().SelectedIndex = CType(stData(1).Trim, Integer)
+                                                    F_AdBM.ComboBox2.SelectedIndex = CType(stData(1).Trim, Integer)
                                                     AddressVariable.bGlobalInProgress = False
                                                 Case AddressVariable.ItemGroup_ToInt32
                                                     AddressVariable.bGlobalInProgress = True
-                                                    F_AdBM.ItemGroupCBItemGroup.SelectedValue = CType(stData(1).Trim, Integer)
+                                                    F_AdBM.ComboBox3.SelectedValue = CType(stData(1).Trim, Integer)
                                                     AddressVariable.bGlobalInProgress = False
                                             End Select
                                         End If
@@ -331,15 +331,15 @@ Public Class PluginClass
         'values  : 1
         If F_AdBM IsNot Nothing AndAlso F_AdBM.IsHandleCreated AndAlso Not F_AdBM.Disposing AndAlso Not F_AdBM.IsDisposed Then
             ' The result starts with the structure name and "/", and the key=value pairs are
-            ' joined with "|". If no item group is selected, SelectedValue is Nothing and converts
+            ' joined with ",", as ApplyParameters reads them. If no item group is selected, SelectedValue is Nothing and converts
             ' to 0. With no selection in the combo boxes, SelectedIndex gives -1.
             Return "" & AddressBDD.Address.ToString & "/" & AddressVariable.FirstName_ToInt32 & _
-                          "=" & F_AdBM.GetTextBox().Text & _
-                         "|" & AddressVariable.SelectCriteri_ToInt32 & "=" & F_AdBM.GetComboBox1().SelectedIndex & _
-                         "|" & AddressVariable.iClassification & "=" & AddressBookSetting.iClassification & _
-                         "|" & AddressVariable.Country_ToInt32 & "=" & AddressBookSetting.stCountry & _
-                         "|" & AddressVariable.Language_ToInt32 & "=" & F_AdBM.GetComboBox2().SelectedIndex & _
-                         "|" & AddressVariable.ItemGroup_ToInt32 & "=" & CType(F_AdBM.ItemGroupCBItemGroup.SelectedValue, Integer)
+                          "=" & F_AdBM.TextBox.Text & _
+                         "," & AddressVariable.SelectCriteri_ToInt32 & "=" & F_AdBM.ComboBox1.SelectedIndex & _
+                         "," & AddressVariable.iClassification & "=" & AddressBookSetting.iClassification & _
+                         "," & AddressVariable.Country_ToInt32 & "=" & AddressBookSetting.stCountry & _
+                         "," & AddressVariable.Language_ToInt32 & "=" & F_AdBM.ComboBox2.SelectedIndex & _
+                         "," & AddressVariable.ItemGroup_ToInt32 & "=" & CType(F_AdBM.ComboBox3.SelectedValue, Integer)
 
         End If
         ' An empty string is returned while the form is not created or is disposed.
@@ -361,7 +361,7 @@ Public Class PluginClass
         'test if the window form is created and not disposed
         If F_AdBM IsNot Nothing AndAlso F_AdBM.IsHandleCreated AndAlso Not F_AdBM.Disposing AndAlso Not F_AdBM.IsDisposed Then
             ' Returns Nothing while the form is not created or is disposed.
-            Return GesFineBdd.BddMod.DGV_Get_DataRowSelected(F_AdBM.GetDataGridView(), GesFineBdd.BddMod.oDataSetMain.Tables(AddressBDD.Address.ToString).TableName, Nothing)
+            Return GesFineBdd.BddMod.DGV_Get_DataRowSelected(F_AdBM.DataGridView, GesFineBdd.BddMod.oDataSetMain.Tables(AddressBDD.Address.ToString).TableName, Nothing)
         End If
         Return Nothing
     End Function
@@ -387,7 +387,7 @@ Public Class PluginClass
         'mettre le code dans lequel il y a le datagridview accessible par le form.
         'test if the window form is created and not disposed
         If F_AdBM IsNot Nothing AndAlso F_AdBM.IsHandleCreated AndAlso Not F_AdBM.Disposing AndAlso Not F_AdBM.IsDisposed Then
-            Return F_AdBM.GetDataGridView()
+            Return F_AdBM.DataGridView
         End If
         Return Nothing
     End Function
@@ -435,16 +435,19 @@ Public Class PluginClass
             If Arg.Length = 2 Then
                 Dim F_AdB As New AddressBookForm
                 F_AdB.eFormType = CType(oOpeningType, GesFineBdd.BddMod.FormType)
+                ' 015 names the two openings MAIN_FORM_CREATE / MAIN_FORM_MODIFY: the dialog knows them as Insert / Modify.
+                If F_AdB.eFormType = GesFineBdd.BddMod.FormType.MAIN_FORM_CREATE Then F_AdB.eFormType = GesFineBdd.BddMod.FormType.Insert
+                If F_AdB.eFormType = GesFineBdd.BddMod.FormType.MAIN_FORM_MODIFY Then F_AdB.eFormType = GesFineBdd.BddMod.FormType.Modify
                 F_AdB.oHandleParent = oHandleParent
                 Dim DataV As GesFineBdd.BddMod.Address = CType(Arg(0), GesFineBdd.BddMod.Address)
 
-                ' A form type other than Add, Modify or Copy opens no dialog, but DataV is still
+                ' A form type other than Insert, Modify or Copie opens no dialog, but DataV is still
                 ' returned.
                 Select Case F_AdB.eFormType
-                    Case GesFineBdd.BddMod.FormType.Add
+                    Case GesFineBdd.BddMod.FormType.Insert
                         F_AdB.Add(DataV, CBool(Arg(1)))
 
-                    Case GesFineBdd.BddMod.FormType.Modify, GesFineBdd.BddMod.FormType.Copy
+                    Case GesFineBdd.BddMod.FormType.Modify, GesFineBdd.BddMod.FormType.Copie
                         F_AdB.ModifyCopy(DataV, CBool(Arg(1)))
                 End Select
 

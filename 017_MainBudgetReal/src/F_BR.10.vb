@@ -84,7 +84,7 @@ Partial Public Class F_BR
                 ' Grouping affects both per-period graphs, so both are flagged for update.
                 BRSetting.bNeedUpdateModBRGraphPer = True
                 BRSetting.bNeedUpdateModBRGraphCatPer = True
-                Refresh_PluginData(RefreshType.All)
+                Update_BR(RefreshType.All)
             End If
         End If
     End Sub
@@ -95,7 +95,7 @@ Partial Public Class F_BR
                 SetXml_KeyValue(Xml_BRGraphCriteria, Get_GraphCriteria, BRTheme.LibError)
                 BRSetting.bNeedUpdateModBRGraphPer = True
                 BRSetting.bNeedUpdateModBRGraphCatPer = True
-                Refresh_PluginData(RefreshType.All)
+                Update_BR(RefreshType.All)
             End If
         End If
     End Sub
@@ -106,7 +106,7 @@ Partial Public Class F_BR
                 SetXml_KeyValue(Xml_BRGraphCriteria, Get_GraphCriteria, BRTheme.LibError)
                 BRSetting.bNeedUpdateModBRGraphPer = True
                 BRSetting.bNeedUpdateModBRGraphCatPer = True
-                Refresh_PluginData(RefreshType.All)
+                Update_BR(RefreshType.All)
             End If
         End If
     End Sub
@@ -116,7 +116,7 @@ Partial Public Class F_BR
             ' Balance and end-of-month options flag only the per-period graph.
             SetXml_KeyValue(Xml_BRGraphCriteria, Get_GraphCriteria, BRTheme.LibError)
             BRSetting.bNeedUpdateModBRGraphPer = True
-            Refresh_PluginData(RefreshType.All)
+            Update_BR(RefreshType.All)
         End If
     End Sub
 
@@ -124,7 +124,7 @@ Partial Public Class F_BR
         If Me.IsHandleCreated AndAlso Not BPVariable.bGlobalInProgress Then
             SetXml_KeyValue(Xml_BRGraphCriteria, Get_GraphCriteria, BRTheme.LibError)
             BRSetting.bNeedUpdateModBRGraphPer = True
-            Refresh_PluginData(RefreshType.All)
+            Update_BR(RefreshType.All)
         End If
     End Sub
 
@@ -134,7 +134,7 @@ Partial Public Class F_BR
                 SetXml_KeyValue(Xml_BRGraphCriteria, Get_GraphCriteria, BRTheme.LibError)
                 ' Account/summary choice flags only the category graph.
                 BRSetting.bNeedUpdateModBRGraphCatPer = True
-                Refresh_PluginData(RefreshType.All)
+                Update_BR(RefreshType.All)
             End If
         End If
     End Sub
@@ -144,7 +144,7 @@ Partial Public Class F_BR
             If rb_Summary.Checked Then
                 SetXml_KeyValue(Xml_BRGraphCriteria, Get_GraphCriteria, BRTheme.LibError)
                 BRSetting.bNeedUpdateModBRGraphCatPer = True
-                Refresh_PluginData(RefreshType.All)
+                Update_BR(RefreshType.All)
             End If
         End If
     End Sub
@@ -160,7 +160,7 @@ Partial Public Class F_BR
             Dim obj As ToolStripItem
 
             ' Add required menu item to the Context Menu
-            Graph_ContextMenu(menuStrip, oIcon.ImageList_graphmenu, BRTheme.LibError)
+            BddMod.Graph_ContextMenu(menuStrip, oIcon.ImageList_graphmenu, BRTheme.LibError)
 
             'Add the Account Name as a menu header
             Dim mnu_item_group As New ToolStripMenuItem

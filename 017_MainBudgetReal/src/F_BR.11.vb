@@ -63,16 +63,16 @@ Partial Public Class F_BR
                                 ' only cover the days actually selected. For example, a month bar
                                 ' starting on the 1st with the start picker on the 10th gives the
                                 ' 10th to the end of the month.
-                                If dDateMin < Me.DTP_DateMinPer.Value.Date Then dDateMin = Me.DTP_DateMinPer.Value.Date
-                                If dDateMax > Me.DTP_DateMaxPer.Value.Date Then dDateMax = Me.DTP_DateMaxPer.Value.Date
+                                If dDateMin < Me.Dt_titreDebut.Value.Date Then dDateMin = Me.Dt_titreDebut.Value.Date
+                                If dDateMax > Me.Dt_titreFin.Value.Date Then dDateMax = Me.Dt_titreFin.Value.Date
                                 oBT.dDateMin = dDateMin
                                 oBT.dDateMax = dDateMax
                             End If
                             ' In class mode the bar carries no period, so the whole picker range
                             ' is used.
                             If Me.CHK_Class.CheckState = CheckState.Checked Then
-                                oBT.dDateMin = Me.DTP_DateMinPer.Value.Date
-                                oBT.dDateMax = Me.DTP_DateMaxPer.Value.Date
+                                oBT.dDateMin = Me.Dt_titreDebut.Value.Date
+                                oBT.dDateMax = Me.Dt_titreFin.Value.Date
                             End If
                             If Me.CHK_Nature.CheckState = CheckState.Checked Then
                                 ' Any bar label other than Depense is treated as revenue.
@@ -121,10 +121,10 @@ Partial Public Class F_BR
 
                 ' The selection is saved in the XML settings under the validity key so it can be
                 ' restored later.
-                SetXml_KeyValue(K_XML_BudgetValidity, CInt(Me.CB_BudgetDesignation.SelectedValue), K_MsgBox_Titre)
-                Get_DateMinDTP(Me.DTP_DateMin, CInt(Me.CB_BudgetDesignation.SelectedValue), Me.DTP_DateMax, bGlobalInProgress, True)
+                SetXml_KeyValue(K_XML_BudgetValidity, CInt(Me.Cbx_dimension.SelectedValue), K_MsgBox_Titre)
+                Get_DateMinDTP(Me.Dt_Debut, CInt(Me.Cbx_dimension.SelectedValue), Me.Dt_Fin, bGlobalInProgress, True)
 
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, K_MsgBox_Titre, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -136,10 +136,10 @@ Partial Public Class F_BR
             If bGlobalInProgress = False Then
                 bNeedUpdateModBRGrid = True
 
-                SetXml_KeyValue(K_XML_BudgetPeriod, CInt(Me.CB_BudgetDate.SelectedValue), K_MsgBox_Titre)
-                Get_DateMaxDTP(Me.DTP_DateMin, CInt(Me.CB_BudgetDesignation.SelectedValue), Me.DTP_DateMax, CInt(Me.CB_BudgetDate.SelectedValue), bGlobalInProgress, True)
+                SetXml_KeyValue(K_XML_BudgetPeriod, CInt(Me.Cbx_typeReal.SelectedValue), K_MsgBox_Titre)
+                Get_DateMaxDTP(Me.Dt_Debut, CInt(Me.Cbx_dimension.SelectedValue), Me.Dt_Fin, CInt(Me.Cbx_typeReal.SelectedValue), bGlobalInProgress, True)
 
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, K_MsgBox_Titre, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -157,18 +157,18 @@ Partial Public Class F_BR
                 ' CB_BudgetDesignation_SelectedIndexChanged would recompute the dates just chosen.
                 bGlobalInProgress = True
 
-                'Mise à jour depuis DTP_DateMin
-                If Me.DTP_DateMin.Value.Date > Me.DTP_DateMax.Value.Date Then Me.DTP_DateMin.Value = Me.DTP_DateMax.Value.Date
+                'Mise à jour depuis Dt_Debut
+                If Me.Dt_Debut.Value.Date > Me.Dt_Fin.Value.Date Then Me.Dt_Debut.Value = Me.Dt_Fin.Value.Date
                 ' The manually chosen date no longer matches a budget designation, so the combo is
                 ' moved to its first entry while the guard is on.
-                Me.CB_BudgetDesignation.SelectedIndex = 0
-                Me.CB_BudgetDesignation.Refresh()
+                Me.Cbx_dimension.SelectedIndex = 0
+                Me.Cbx_dimension.Refresh()
 
                 ' The guard is released before the refresh. The catch block also clears it, so an
                 ' exception cannot leave every handler blocked.
                 bGlobalInProgress = False
 
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
                 bNeedRefreshDate = False
             End If
         Catch ex As Exception
@@ -187,16 +187,16 @@ Partial Public Class F_BR
 
                 ' This keeps the end date on or after the start date. The date-min handler applies
                 ' the mirror rule.
-                If Me.DTP_DateMax.Value.Date < Me.DTP_DateMin.Value.Date Then Me.DTP_DateMax.Value = Me.DTP_DateMin.Value.Date
-                Me.CB_BudgetDate.SelectedIndex = 0
-                Me.CB_BudgetDate.Refresh()
+                If Me.Dt_Fin.Value.Date < Me.Dt_Debut.Value.Date Then Me.Dt_Fin.Value = Me.Dt_Debut.Value.Date
+                Me.Cbx_typeReal.SelectedIndex = 0
+                Me.Cbx_typeReal.Refresh()
 
                 bGlobalInProgress = False
                 ' After the end date changes, the start picker is recalculated from the current
                 ' designation and the new end date.
-                Get_DateMinDTP(Me.DTP_DateMin, CInt(Me.CB_BudgetDesignation.SelectedValue), Me.DTP_DateMax, bGlobalInProgress, True)
+                Get_DateMinDTP(Me.Dt_Debut, CInt(Me.Cbx_dimension.SelectedValue), Me.Dt_Fin, bGlobalInProgress, True)
 
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
                 Me.bNeedRefreshDate = False
             End If
         Catch ex As Exception
@@ -217,7 +217,7 @@ Partial Public Class F_BR
     Private Sub DTP_DateMin_DropDownClosed(ByVal Sender As Object, ByVal e As EventArgs)
         ' From now on, value changes typed into the picker also arm the refresh flag through the
         ' drop-down handler. The RemoveHandler subs detach it.
-        AddHandler Me.DTP_DateMin.ValueChanged, AddressOf dTP_DateMin_DropDown
+        AddHandler Me.Dt_Debut.ValueChanged, AddressOf dTP_DateMin_DropDown
         Me.bNeedRefreshDate = True
         ' The handler is called directly once the calendar closes, so picking a date refreshes
         ' once rather than on every intermediate change.
@@ -225,17 +225,17 @@ Partial Public Class F_BR
     End Sub
 
     Private Sub DTP_DateMax_DropDownClosed(ByVal Sender As Object, ByVal e As EventArgs)
-        AddHandler Me.DTP_DateMax.ValueChanged, AddressOf dTP_DateMax_DropDown
+        AddHandler Me.Dt_Fin.ValueChanged, AddressOf dTP_DateMax_DropDown
         Me.bNeedRefreshDate = True
         DTP_DateMax_ValueChanged(Nothing, Nothing)
     End Sub
 
     Private Sub DTP_DateMin_DropDown_RemoveHandler(ByVal Sender As Object, ByVal e As EventArgs)
-        RemoveHandler Me.DTP_DateMin.ValueChanged, AddressOf dTP_DateMin_DropDown
+        RemoveHandler Me.Dt_Debut.ValueChanged, AddressOf dTP_DateMin_DropDown
     End Sub
 
     Private Sub DTP_DateMax_DropDown_RemoveHandler(ByVal Sender As Object, ByVal e As EventArgs)
-        RemoveHandler Me.DTP_DateMax.ValueChanged, AddressOf dTP_DateMax_DropDown
+        RemoveHandler Me.Dt_Fin.ValueChanged, AddressOf dTP_DateMax_DropDown
     End Sub
 
     Private Sub DTP_DateMin_KeyPress(ByVal Sender As Object, ByVal e As KeyPressEventArgs)
@@ -261,10 +261,10 @@ Partial Public Class F_BR
                 bNeedUpdateModBRGraphCatPer = True
                 bNeedUpdateModBRGraphCat = True
 
-                SetXml_KeyValue(K_XML_BudgetValidityPer, CInt(Me.CB_BudgetDesignationPer.SelectedValue), K_MsgBox_Titre)
-                Get_DateMinDTP(Me.DTP_DateMinPer, CInt(Me.CB_BudgetDesignationPer.SelectedValue), Me.DTP_DateMaxPer, bGlobalInProgress, True)
+                SetXml_KeyValue(K_XML_BudgetValidityPer, CInt(Me.Cbx_titreRevision.SelectedValue), K_MsgBox_Titre)
+                Get_DateMinDTP(Me.Dt_titreDebut, CInt(Me.Cbx_titreRevision.SelectedValue), Me.Dt_titreFin, bGlobalInProgress, True)
 
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, K_MsgBox_Titre, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -278,10 +278,10 @@ Partial Public Class F_BR
                 bNeedUpdateModBRGraphCatPer = True
                 bNeedUpdateModBRGraphCat = True
 
-                SetXml_KeyValue(K_XML_BudgetPeriodPer, CInt(Me.CB_BudgetDatePer.SelectedValue), K_MsgBox_Titre)
-                Get_DateMaxDTP(Me.DTP_DateMinPer, CInt(Me.CB_BudgetDesignationPer.SelectedValue), Me.DTP_DateMaxPer, CInt(Me.CB_BudgetDatePer.SelectedValue), bGlobalInProgress, True)
+                SetXml_KeyValue(K_XML_BudgetPeriodPer, CInt(Me.Cbx_titreExercice.SelectedValue), K_MsgBox_Titre)
+                Get_DateMaxDTP(Me.Dt_titreDebut, CInt(Me.Cbx_titreRevision.SelectedValue), Me.Dt_titreFin, CInt(Me.Cbx_titreExercice.SelectedValue), bGlobalInProgress, True)
 
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, K_MsgBox_Titre, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -297,17 +297,17 @@ Partial Public Class F_BR
 
                 bGlobalInProgress = True
 
-                'Mise à jour depuis DTP_DateMin
-                If Me.DTP_DateMinPer.Value.Date > Me.DTP_DateMaxPer.Value.Date Then Me.DTP_DateMinPer.Value = Me.DTP_DateMaxPer.Value.Date
-                Me.CB_BudgetDesignationPer.SelectedIndex = 0
-                Me.CB_BudgetDesignationPer.Refresh()
+                'Mise à jour depuis Dt_Debut
+                If Me.Dt_titreDebut.Value.Date > Me.Dt_titreFin.Value.Date Then Me.Dt_titreDebut.Value = Me.Dt_titreFin.Value.Date
+                Me.Cbx_titreRevision.SelectedIndex = 0
+                Me.Cbx_titreRevision.Refresh()
 
                 bGlobalInProgress = False
                 ' The third-party list depends on the date range, so it is rebuilt after every
                 ' date change.
-                Get_ThirdPartyAllCombo(Me.CB_ThirdPartyPer, K_Profile_PER, Me.DTP_DateMinPer.Value, Me.DTP_DateMaxPer.Value, stThirdparty, bGlobalInProgress)
+                Get_ThirdPartyAllCombo(Me.Cb_BudgetSearch, K_Profile_PER, Me.Dt_titreDebut.Value, Me.Dt_titreFin.Value, stThirdparty, bGlobalInProgress)
 
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
                 bNeedRefreshDatePer = False
             End If
         Catch ex As Exception
@@ -325,16 +325,16 @@ Partial Public Class F_BR
 
                 bGlobalInProgress = True
 
-                If Me.DTP_DateMaxPer.Value.Date < Me.DTP_DateMinPer.Value.Date Then Me.DTP_DateMaxPer.Value = Me.DTP_DateMinPer.Value.Date
-                Me.CB_BudgetDatePer.SelectedIndex = 0
-                Me.CB_BudgetDatePer.Refresh()
+                If Me.Dt_titreFin.Value.Date < Me.Dt_titreDebut.Value.Date Then Me.Dt_titreFin.Value = Me.Dt_titreDebut.Value.Date
+                Me.Cbx_titreExercice.SelectedIndex = 0
+                Me.Cbx_titreExercice.Refresh()
 
                 bGlobalInProgress = False
-                Get_DateMinDTP(Me.DTP_DateMinPer, CInt(Me.CB_BudgetDesignationPer.SelectedValue), Me.DTP_DateMaxPer, bGlobalInProgress, True)
+                Get_DateMinDTP(Me.Dt_titreDebut, CInt(Me.Cbx_titreRevision.SelectedValue), Me.Dt_titreFin, bGlobalInProgress, True)
                 ' This runs after Get_DateMinDTP so the list uses the recalculated start date.
-                Get_ThirdPartyAllCombo(Me.CB_ThirdPartyPer, K_Profile_PER, Me.DTP_DateMinPer.Value, Me.DTP_DateMaxPer.Value, stThirdparty, bGlobalInProgress)
+                Get_ThirdPartyAllCombo(Me.Cb_BudgetSearch, K_Profile_PER, Me.Dt_titreDebut.Value, Me.Dt_titreFin.Value, stThirdparty, bGlobalInProgress)
 
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
                 Me.bNeedRefreshDatePer = False
             End If
         Catch ex As Exception
@@ -352,23 +352,23 @@ Partial Public Class F_BR
     End Sub
 
     Private Sub DTP_DateMinPer_DropDownClosed(ByVal Sender As Object, ByVal e As EventArgs)
-        AddHandler Me.DTP_DateMinPer.ValueChanged, AddressOf dTP_DateMinPer_DropDown
+        AddHandler Me.Dt_titreDebut.ValueChanged, AddressOf dTP_DateMinPer_DropDown
         Me.bNeedRefreshDatePer = True
         DTP_DateMinPer_ValueChanged(Nothing, Nothing)
     End Sub
 
     Private Sub DTP_DateMaxPer_DropDownClosed(ByVal Sender As Object, ByVal e As EventArgs)
-        AddHandler Me.DTP_DateMaxPer.ValueChanged, AddressOf dTP_DateMaxPer_DropDown
+        AddHandler Me.Dt_titreFin.ValueChanged, AddressOf dTP_DateMaxPer_DropDown
         Me.bNeedRefreshDatePer = True
         DTP_DateMaxPer_ValueChanged(Nothing, Nothing)
     End Sub
 
     Private Sub DTP_DateMinPer_DropDown_RemoveHandler(ByVal Sender As Object, ByVal e As EventArgs)
-        RemoveHandler Me.DTP_DateMinPer.ValueChanged, AddressOf dTP_DateMinPer_DropDown
+        RemoveHandler Me.Dt_titreDebut.ValueChanged, AddressOf dTP_DateMinPer_DropDown
     End Sub
 
     Private Sub DTP_DateMaxPer_DropDown_RemoveHandler(ByVal Sender As Object, ByVal e As EventArgs)
-        RemoveHandler Me.DTP_DateMaxPer.ValueChanged, AddressOf dTP_DateMaxPer_DropDown
+        RemoveHandler Me.Dt_titreFin.ValueChanged, AddressOf dTP_DateMaxPer_DropDown
     End Sub
 
     Private Sub DTP_DateMinPer_KeyPress(ByVal Sender As Object, ByVal e As KeyPressEventArgs)
@@ -391,21 +391,21 @@ Partial Public Class F_BR
         If e.KeyCode = Keys.Return Then
             ' On Enter, focus moves to the chart module and then back to the combo.
             ModBRGraphPer.Focus()
-            CB_ThirdPartyPer.Select()
+            Cb_BudgetSearch.Select()
         End If
     End Sub
 
     Private Sub CB_ThirdPartyPer_KeyDownPress(ByVal Sender As Object, ByVal e As KeyPressEventArgs)
-        If Me.CB_ThirdPartyPer.DroppedDown = True Then Me.CB_ThirdPartyPer.DroppedDown = False 'Permet de forcer la fermeture de la liste déroulante
+        If Me.Cb_BudgetSearch.DroppedDown = True Then Me.Cb_BudgetSearch.DroppedDown = False 'Permet de forcer la fermeture de la liste déroulante
     End Sub
 
     Private Sub CB_ThirdPartyPer_SelectedIndexChanged(ByVal Sender As Object, ByVal e As EventArgs)
         If bGlobalInProgress = False Then
-            stThirdparty = Me.CB_ThirdPartyPer.Text 'Permet de récupérer l'information sélectionnée dans la liste déroulante
+            stThirdparty = Me.Cb_BudgetSearch.Text 'Permet de récupérer l'information sélectionnée dans la liste déroulante
             bNeedUpdateModBRGraphPer = True
             bNeedUpdateModBRGraphCatPer = True
             bNeedUpdateModBRGraphCat = True
-            Refresh_BR(RefreshType.Initialise)
+            Update_BR(RefreshType.Initialise)
         End If
     End Sub
 
@@ -414,13 +414,13 @@ Partial Public Class F_BR
             ' The comparison ignores case, so a change only in letter case does not reload the
             ' charts. Text already stored by SelectedIndexChanged does not trigger a second
             ' refresh either.
-            If String.Compare(stThirdparty, Me.CB_ThirdPartyPer.Text, True) <> 0 Then
-                stThirdparty = Me.CB_ThirdPartyPer.Text 'Permet de récupérer l'information saisie dans le combo
-                If Me.CB_ThirdPartyPer.Text = String.Empty Then Me.CB_ThirdPartyPer.SelectedIndex = -1 'Permet de supprimer toute sélection dans le combo
+            If String.Compare(stThirdparty, Me.Cb_BudgetSearch.Text, True) <> 0 Then
+                stThirdparty = Me.Cb_BudgetSearch.Text 'Permet de récupérer l'information saisie dans le combo
+                If Me.Cb_BudgetSearch.Text = String.Empty Then Me.Cb_BudgetSearch.SelectedIndex = -1 'Permet de supprimer toute sélection dans le combo
                 bNeedUpdateModBRGraphPer = True
                 bNeedUpdateModBRGraphCatPer = True
                 bNeedUpdateModBRGraphCat = True
-                Refresh_BR(RefreshType.Initialise)
+                Update_BR(RefreshType.Initialise)
             End If
         End If
     End Sub
@@ -445,12 +445,12 @@ Partial Public Class F_BR
         Try
             ' The grid must be the first control in Panel2; without it a message is shown instead
             ' of the dialog.
-            If Me.SC_ModBRGrid.Panel2.Controls.Count > 0 Then
+            If Me.SplitContName.Panel2.Controls.Count > 0 Then
                 Dim oListBoard As New SortedList
                 Dim oLC As New ListColumns
                 oLC.stPluginName = K_MsgBox_Titre
                 oLC.stBoardName = oRM.GetString(K_RM_ModBRGrid)
-                oLC.oColumns = New DataGridViewColumnCollection() {CType(Me.SC_ModBRGrid.Panel2.Controls(0), TreeGridView).Columns}
+                oLC.oColumns = New DataGridViewColumnCollection() {CType(Me.SplitContName.Panel2.Controls(0), TreeGridView).Columns}
                 oLC.stKeyRegistry = K_XML_ModBRGridTGV
                 oLC.stColumnSetting = GetXml_KeyString(XmlDocReference, K_XML_ModBRGridTGV, K_MsgBox_Titre)
                 ' Columns from index 4 onward always stay invisible in the dialog; the detail grid

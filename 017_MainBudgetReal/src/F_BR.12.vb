@@ -28,9 +28,9 @@ Partial Public Class F_BR
                 ' The tree grid exists only when Panel2 holds a control. The cast assumes that
                 ' first control is a TreeGridView; any other control raises an exception that the
                 ' Catch reports.
-                If Split_BR_InOut.Panel2.Controls.Count > 0 Then
+                If SplitContName.Panel2.Controls.Count > 0 Then
 
-                    DGV_Apply_DisplayColumn(CType(CType(Split_BR_InOut.Panel2.Controls(0), Global.AdvancedDataGridView.TreeGridView).Columns, System.Windows.Forms.DataGridViewColumnCollection), ColumnDefault.BRGrid, bGlobalInProgress)
+                    DGV_Apply_DisplayColumn(CType(CType(SplitContName.Panel2.Controls(0), Global.AdvancedDataGridView.TreeGridView).Columns, System.Windows.Forms.DataGridViewColumnCollection), ColumnDefault.BRGrid, bGlobalInProgress)
 
                 End If
 
@@ -80,7 +80,7 @@ Partial Public Class F_BR
 
             ' If the plugin returns Nothing, ToString throws and the Catch below shows the error
             ' instead.
-            Dim sPrintedItemName As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oF_Context.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(401), XML_ELEMENTLABEL(361), Nothing).ToString()
+            Dim sPrintedItemName As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(401), XML_ELEMENTLABEL(361), Nothing).ToString()
 
             PrintingProfiles_LoadItem(oPrintingProfiles_LoadGrid_BR_Profiles, sPrintedItemName)
 
@@ -95,13 +95,13 @@ Partial Public Class F_BR
         Try
 
             ' verify if on grid or synthesis tab
-            If Split_BR_InOut.Panel2.Controls.Count > 0 Then
+            If SplitContName.Panel2.Controls.Count > 0 Then
 
-                Dim sPrintedItemName As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oF_Context.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(401), XML_ELEMENTLABEL(361), Nothing).ToString()
+                Dim sPrintedItemName As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(401), XML_ELEMENTLABEL(361), Nothing).ToString()
 
                 Dim sPluginName As String = Get_PluginNameDisplay(sPrintedItemName)
 
-                Run_SubStaticFromPlugin(System.IO.Path.Combine(oF_Context.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(402), XML_ELEMENTLABEL(363), New Object() {Handle, sPrintedItemName, sPluginName, CType(Split_BR_InOut.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, PrintingProfiles_GetItemChecked(oPrintingProfiles_LoadGrid_BR_Profiles)})
+                Run_SubStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(402), XML_ELEMENTLABEL(363), New Object() {Handle, sPrintedItemName, sPluginName, CType(SplitContName.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, PrintingProfiles_GetItemChecked(oPrintingProfiles_LoadGrid_BR_Profiles)})
 
             End If
 
@@ -124,9 +124,9 @@ Partial Public Class F_BR
     Private Sub F_BR_Thematic_Print_Preview_Click(ByVal e As Object, ByVal as1 As System.EventArgs) Handles Btn_BR_Thematic_Print_Preview.Click
         Try
 
-            If Split_BR_InOut.Panel2.Controls.Count > 0 Then
+            If SplitContName.Panel2.Controls.Count > 0 Then
 
-                Dim sPrintedItemName As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oF_Context.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(401), XML_ELEMENTLABEL(361), Nothing).ToString()
+                Dim sPrintedItemName As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(401), XML_ELEMENTLABEL(361), Nothing).ToString()
 
                 Dim sPluginName As String = Get_PluginNameDisplay(sPrintedItemName)
 
@@ -134,7 +134,7 @@ Partial Public Class F_BR
                 ' Text of only spaces passes this check and trims to an empty title.
                 If txtBR_BkName.Text <> String.Empty Then sPluginName = txtBR_BkName.Text.Trim()
 
-                oPrintGrid.PrintPreview(sPluginName, New System.Windows.Forms.DataGridView() {CType(Split_BR_InOut.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, DGVType.BookmarkBR, PrintingProfiles_GetItemChecked(oPrintingProfiles_LoadGrid_BR_Profiles), Nothing, Nothing)
+                oPrintGrid.PrintPreview(sPluginName, New System.Windows.Forms.DataGridView() {CType(SplitContName.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, DGVType.BookmarkBR, PrintingProfiles_GetItemChecked(oPrintingProfiles_LoadGrid_BR_Profiles), Nothing, Nothing)
 
             End If
         Catch ex As Exception
@@ -145,9 +145,9 @@ Partial Public Class F_BR
     Private Sub F_BR_Thematic_Run_Print_Click(ByVal e As Object, ByVal as1 As System.EventArgs) Handles Btn_BR_Thematic_Run_Print.Click
         Try
 
-            If Split_BR_InOut.Panel2.Controls.Count > 0 Then
+            If SplitContName.Panel2.Controls.Count > 0 Then
 
-                Dim sPrintedItemName As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oF_Context.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(401), XML_ELEMENTLABEL(361), Nothing).ToString()
+                Dim sPrintedItemName As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, XML_ELEMENTLABEL(400)), XML_ELEMENTLABEL(401), XML_ELEMENTLABEL(361), Nothing).ToString()
 
                 Dim sPluginName As String = Get_PluginNameDisplay(sPrintedItemName)
 
@@ -155,7 +155,7 @@ Partial Public Class F_BR
                 ' the same name.
                 If txtBR_BkName.Text <> String.Empty Then sPluginName = txtBR_BkName.Text.Trim()
 
-                oPrintGrid.PrintRun(sPluginName, New System.Windows.Forms.DataGridView() {CType(Split_BR_InOut.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, DGVType.BookmarkBR, PrintingProfiles_GetItemChecked(oPrintingProfiles_LoadGrid_BR_Profiles), Nothing, Nothing)
+                oPrintGrid.PrintRun(sPluginName, New System.Windows.Forms.DataGridView() {CType(SplitContName.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, DGVType.BookmarkBR, PrintingProfiles_GetItemChecked(oPrintingProfiles_LoadGrid_BR_Profiles), Nothing, Nothing)
 
             End If
         Catch ex As Exception

@@ -32,10 +32,10 @@ Partial Public Class F_BR
             oF_BR.TsmiTools.Image = BddMod.oIcon.ImageList_generic.Images("Tool")
             oF_BR.TsmiTools.DropDownDirection = ToolStripDropDownDirection.BelowLeft
 
-            oF_BR.TsmiModBRRefresh.Image = BddMod.oIcon.ImageList_generic.Images("Refresh")
-            oF_BR.TsmiModBRGraphPer.Image = BddMod.oIcon.ImageList_generic.Images("BudgetGraph")
-            oF_BR.TsmiModBRGraphPie.Image = BddMod.oIcon.ImageList_generic.Images("PieChart")
-            oF_BR.TsmiModBRGraphCat.Image = BddMod.oIcon.ImageList_generic.Images("ChartCat")
+            oF_BR.Tbn_open.Image = BddMod.oIcon.ImageList_generic.Images("Refresh")
+            oF_BR.Tbn_Save.Image = BddMod.oIcon.ImageList_generic.Images("BudgetGraph")
+            oF_BR.Tbn_Calc.Image = BddMod.oIcon.ImageList_generic.Images("PieChart")
+            oF_BR.Tbn_plot.Image = BddMod.oIcon.ImageList_generic.Images("ChartCat")
 
             oF_BR.TsmiModBRSearch.Image = BddMod.oIcon.ImageList_generic.Images("Reconcile")
             oF_BR.TsmiModBRExpandCollapse.Image = BddMod.oIcon.ImageList_generic.Images("Expand")
@@ -68,10 +68,10 @@ Partial Public Class F_BR
 
 
             'SplitContainer
-            oF_BR.SplitContainerBR.Panel1.ForeColor = GesFineColor.ColorTextControl
-            oF_BR.SplitContainerBR.Panel2.BackColor = GesFineColor.ColorBackDark
+            oF_BR.SplitContName.Panel1.ForeColor = GesFineColor.ColorTextControl
+            oF_BR.SplitContName.Panel2.BackColor = GesFineColor.ColorBackDark
 
-            oF_BR.SplitContainerGraph.Panel2.BackColor = GesFineColor.ColorGraphBackChart
+            oF_BR.SplitContainer1.Panel2.BackColor = GesFineColor.ColorGraphBackChart
 
             'Panel
             oF_BR.PnlBRParam.ForeColor = GesFineColor.ColorTextControl
@@ -109,15 +109,15 @@ Partial Public Class F_BR
             If oF_BR.IsHandleCreated = True Then
 
                 'Display
-                If oF_BR.SplitContainerBR.Panel2.Controls.Count > 0 Then
+                If oF_BR.SplitContName.Panel2.Controls.Count > 0 Then
                     ' Panel2 is expected to hold the tree grid as its first control. Any other
                     ' control type makes DirectCast throw, which is caught and returned as False.
-                    Dim oTGV As TreeGridView = DirectCast(oF_BR.SplitContainerBR.Panel2.Controls(0), TreeGridView)
-                    BddMod.Presentation_TGV_BR(oTGV)
+                    Dim oTGV As TreeGridView = DirectCast(oF_BR.SplitContName.Panel2.Controls(0), TreeGridView)
+                    BddMod.Presentation_TGV_BP(oTGV)
                 End If
 
                 'GraphPercent
-                If oF_BR.TsmiModBRGraphPer.CheckState = CheckState.Checked Then
+                If oF_BR.Tbn_Save.CheckState = CheckState.Checked Then
                     'Normally 1 only if GraphStoringDebitAndCredit
                     If oF_BR.Graph_BR.MasterPane.PaneList.Count = 1 Then
                         ' The percent graph is styled only when the master pane holds exactly one
@@ -127,7 +127,7 @@ Partial Public Class F_BR
                 End If
 
                 'CategorySynthesis
-                If oF_BR.TsmiModBRGraphPie.CheckState = CheckState.Checked OrElse oF_BR.TsmiModBRGraphCat.CheckState = CheckState.Checked Then
+                If oF_BR.Tbn_Calc.CheckState = CheckState.Checked OrElse oF_BR.Tbn_plot.CheckState = CheckState.Checked Then
 
                     ' Every pane gets category styling, so pie and category graphs with several
                     ' panes are all recoloured.
@@ -289,8 +289,8 @@ Partial Public Class F_BR
             If Disposing = False AndAlso IsDisposed = False AndAlso Created = True Then
 
                 'Global Variable
-                BRSetting.A_NbDecimalMax = CInt(BddMod.Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(PlugInAccountInfo.Info.DirectoryPath, "CH"), "Display.dll"), "Display.Manage", "A_NbDecimalMax"))
-                BRSetting.A_NbDecimalDisplay = CInt(BddMod.Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(PlugInAccountInfo.Info.DirectoryPath, "CH"), "Display.dll"), "Display.Manage", "A_NbDecimalDisplay"))
+                BRSetting.A_NbDecimalMax = CInt(BddMod.Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(oPlugin.Info.DirectoryPath, "CH"), "Display.dll"), "Display.Manage", "A_NbDecimalMax"))
+                BRSetting.A_NbDecimalDisplay = CInt(BddMod.Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(oPlugin.Info.DirectoryPath, "CH"), "Display.dll"), "Display.Manage", "A_NbDecimalDisplay"))
 
                 'Search Param
                 BddMod.Get_YearTransactionCombo(TsComboYear, "sp_Get_YearTransaction", Nothing, False, BRSetting.iYear, BPVariable.bGlobalInProgress, 0)
@@ -356,21 +356,21 @@ Partial Public Class F_BR
             ' flag is passed through unchanged.
             If Disposing = False AndAlso IsDisposed = False AndAlso Created = True Then
 
-                If Me.TsmiModBRRefresh.CheckState = CheckState.Checked Then
-                    Presentation_DGVBRSynthesis(BRSetting.bNeedUpdateModBRGrid)
+                If Me.Tbn_open.CheckState = CheckState.Checked Then
+                    Update_BR_Grid(BRSetting.bNeedUpdateModBRGrid)
                 End If
 
-                If Me.TsmiModBRGraphPer.CheckState = CheckState.Checked Then
-                    Presentation_ZGCBRGraphPer(BRSetting.bNeedUpdateModBRGraphPer)
+                If Me.Tbn_Save.CheckState = CheckState.Checked Then
+                    Update_BR_GraphPer(BRSetting.bNeedUpdateModBRGraphPer)
                 End If
 
 
-                If Me.TsmiModBRGraphPie.CheckState = CheckState.Checked Then
-                    Presentation_ZGCBRGraphCatPer(BRSetting.bNeedUpdateModBRGraphCatPer)
+                If Me.Tbn_Calc.CheckState = CheckState.Checked Then
+                    Update_BR_GraphCatPer(BRSetting.bNeedUpdateModBRGraphCatPer)
                 End If
 
-                If Me.TsmiModBRGraphCat.CheckState = CheckState.Checked Then
-                    Presentation_ZGCBRGraphCat(BRSetting.bNeedUpdateModBRGraphCat)
+                If Me.Tbn_plot.CheckState = CheckState.Checked Then
+                    Update_BR_GraphCat(BRSetting.bNeedUpdateModBRGraphCat)
                 End If
 
 
@@ -396,7 +396,7 @@ Partial Public Class F_BR
             Me.TslBRSearchYearTo.Visible = fj
             Me.TssAccount.Visible = fj
 
-            If Me.TsmiModBRRefresh.CheckState = CheckState.Checked Then
+            If Me.Tbn_open.CheckState = CheckState.Checked Then
                 Me.TsbHeaderLegendOption.Visible = True
                 Me.TsmiModBRExpandCollapse.Visible = True
                 Me.TsmiModBRSearch.Visible = True

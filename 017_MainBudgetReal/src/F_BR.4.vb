@@ -19,29 +19,29 @@ Partial Public Class F_BR
         Try
             Dim oObjectFromPlugin As Object
             ' IndexOfSubPlugin is 1 for the grid and 2, 3 or 4 for the period, category-period
-            ' and category charts. Values above 1 reset DTP_MIN/DTP_MAX and their combos; 1
-            ' resets the graph pickers. Only this branch clears Txt_BR_1 and stThirdparty.
+            ' and category charts. Values above 1 reset Dt_titreDebut/Dt_titreFin and their combos; 1
+            ' resets the graph pickers. Only this branch clears Cb_BudgetSearch and stThirdparty.
             If BRSetting.IndexOfSubPlugin > 1 Then
                 Dim iMaxDate As Integer
                 Dim iMinDate As Integer = GetXml_KeyInteger(XmlDocReference, "BR_Admin", TAB_NAME)
                 iMaxDate = GetXml_KeyInteger(XmlDocReference, "BR_MajKey", TAB_NAME)
-                Get_DateMaxDTP(DTP_MIN, iMinDate, DTP_MAX, iMaxDate, BPVariable.bGlobalInProgress, True)
-                CBB_Date_Min.SelectedValue = iMinDate
-                CBB_Date_Max.SelectedValue = iMaxDate
-                ' The flag is raised only around clearing Txt_BR_1, so handlers that test it
+                Get_DateMaxDTP(Dt_titreDebut, iMinDate, Dt_titreFin, iMaxDate, BPVariable.bGlobalInProgress, True)
+                Cbx_titreRevision.SelectedValue = iMinDate
+                Cbx_titreExercice.SelectedValue = iMaxDate
+                ' The flag is raised only around clearing Cb_BudgetSearch, so handlers that test it
                 ' ignore this change.
                 BPVariable.bGlobalInProgress = True
-                Txt_BR_1.Text = String.Empty
-                Txt_BR_1.SelectedIndex = -1
+                Cb_BudgetSearch.Text = String.Empty
+                Cb_BudgetSearch.SelectedIndex = -1
                 BPVariable.bGlobalInProgress = False
                 BRSetting.stThirdparty = String.Empty
             Else
                 Dim iMaxDate As Integer
                 Dim iMinDate As Integer = GetXml_KeyInteger(XmlDocReference, "BR_jobmain", TAB_NAME)
                 iMaxDate = GetXml_KeyInteger(XmlDocReference, "BR_jobsupp", TAB_NAME)
-                Get_DateMaxDTP(DTP_Graph_Min, iMinDate, DTP_Graph_Max, iMaxDate, BPVariable.bGlobalInProgress, True)
-                CBB_Graph_Date_Min.SelectedValue = iMinDate
-                CBB_Graph_Date_Min.SelectedValue = iMaxDate
+                Get_DateMaxDTP(Dt_Debut, iMinDate, Dt_Fin, iMaxDate, BPVariable.bGlobalInProgress, True)
+                Cbx_dimension.SelectedValue = iMinDate
+                Cbx_typeReal.SelectedValue = iMaxDate
             End If
 
             ' We update the category selection from treeview
@@ -88,7 +88,7 @@ Partial Public Class F_BR
     End Sub
 
     ''' <summary>
-    ''' Shows the grid view when Chk_BR_Grid is checked. With bUpdateHistory False, only the
+    ''' Shows the grid view when Tbn_open is checked. With bUpdateHistory False, only the
     ''' checkboxes, panels and IndexOfSubPlugin change, and no data reload or plugin refresh
     ''' runs. The flag is held for the whole switch and cleared on both exit paths.
     ''' </summary>
@@ -96,14 +96,14 @@ Partial Public Class F_BR
         Try
             BPVariable.bGlobalInProgress = True
 
-            If Chk_BR_Grid.CheckState = CheckState.Checked Then
-                Chk_BR_Cat.CheckState = CheckState.Unchecked
-                Chk_BR_CatPer.CheckState = CheckState.Unchecked
-                Chk_BR_Per.CheckState = CheckState.Unchecked
+            If Tbn_open.CheckState = CheckState.Checked Then
+                Tbn_plot.CheckState = CheckState.Unchecked
+                Tbn_Calc.CheckState = CheckState.Unchecked
+                Tbn_Save.CheckState = CheckState.Unchecked
                 ' Clear all controls
                 Clear_Controls()
                 ' We update the export button
-                Split_BR.Invalidate()
+                SplitContainer1.Invalidate()
                 ' The reset button reads this value to choose which date pickers to reset.
                 BRSetting.IndexOfSubPlugin = 1
                 If bUpdateHistory Then
@@ -113,13 +113,13 @@ Partial Public Class F_BR
                     Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
                 End If
                 ' We available filters
-                SplitContainer_BR_Grid.Visible = True
+                SplitContName.Visible = True
                 ' On cache le splitcontainer
-                SplitContainer_BR_Graph.Visible = False
+                Graph_BR.Visible = False
             Else
                 ' Clicking the active view would uncheck it. Forcing it back to Checked keeps
                 ' exactly one view checked at all times, and nothing else is redone.
-                Chk_BR_Grid.CheckState = CheckState.Checked
+                Tbn_open.CheckState = CheckState.Checked
             End If
 
             BPVariable.bGlobalInProgress = False
@@ -143,10 +143,10 @@ Partial Public Class F_BR
         Try
             BPVariable.bGlobalInProgress = True
 
-            If Chk_BR_Per.CheckState = CheckState.Checked Then
-                Chk_BR_Grid.CheckState = CheckState.Unchecked
-                Chk_BR_Cat.CheckState = CheckState.Unchecked
-                Chk_BR_CatPer.CheckState = CheckState.Unchecked
+            If Tbn_Save.CheckState = CheckState.Checked Then
+                Tbn_open.CheckState = CheckState.Unchecked
+                Tbn_plot.CheckState = CheckState.Unchecked
+                Tbn_Calc.CheckState = CheckState.Unchecked
                 ' Clear all controls
                 Clear_Controls()
 
@@ -162,7 +162,7 @@ Partial Public Class F_BR
                 PB_BR_PeriodOnly1.Visible = True
                 PB_BR_PeriodOnly2.Visible = True
                 ' We update the export button
-                Split_BR.Invalidate()
+                SplitContainer1.Invalidate()
 
                 BRSetting.IndexOfSubPlugin = 2
                 If bUpdateHistory Then
@@ -172,13 +172,13 @@ Partial Public Class F_BR
                     Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
                 End If
 
-                SplitContainer_BR_Graph.Visible = True
-                SplitContainer_BR_Grid.Visible = False
+                Graph_BR.Visible = True
+                SplitContName.Visible = False
                 ' When we switch from differents tabs, we revert to off those variables to avoid those filters to file
                 BRSetting.bNeedUpdateModBRGraphCatPer = True
                 BRSetting.bNeedUpdateModBRGraphCat = True
             Else
-                Chk_BR_Per.CheckState = CheckState.Checked
+                Tbn_Save.CheckState = CheckState.Checked
             End If
 
             BPVariable.bGlobalInProgress = False
@@ -203,10 +203,10 @@ Partial Public Class F_BR
         Try
             BPVariable.bGlobalInProgress = True
 
-            If Chk_BR_CatPer.CheckState = CheckState.Checked Then
-                Chk_BR_Grid.CheckState = CheckState.Unchecked
-                Chk_BR_Cat.CheckState = CheckState.Unchecked
-                Chk_BR_Per.CheckState = CheckState.Unchecked
+            If Tbn_Calc.CheckState = CheckState.Checked Then
+                Tbn_open.CheckState = CheckState.Unchecked
+                Tbn_plot.CheckState = CheckState.Unchecked
+                Tbn_Save.CheckState = CheckState.Unchecked
                 ' Clear all controls
                 Clear_Controls()
 
@@ -225,7 +225,7 @@ Partial Public Class F_BR
                 PB_BR_Category3.Visible = True
 
                 ' We update the export button
-                Split_BR.Invalidate()
+                SplitContainer1.Invalidate()
 
                 BRSetting.IndexOfSubPlugin = 3
                 If bUpdateHistory Then
@@ -235,14 +235,14 @@ Partial Public Class F_BR
                     Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
                 End If
 
-                SplitContainer_BR_Graph.Visible = True
-                SplitContainer_BR_Grid.Visible = False
+                Graph_BR.Visible = True
+                SplitContName.Visible = False
 
                 ' When we switch from differents tabs, we revert to off those variables to avoid those filters to file
                 BRSetting.bNeedUpdateModBRGraphPer = True
                 BRSetting.bNeedUpdateModBRGraphCat = True
             Else
-                Chk_BR_CatPer.CheckState = CheckState.Checked
+                Tbn_Calc.CheckState = CheckState.Checked
             End If
 
             BPVariable.bGlobalInProgress = False
@@ -266,10 +266,10 @@ Partial Public Class F_BR
         Try
             BPVariable.bGlobalInProgress = True
 
-            If Chk_BR_Cat.CheckState = CheckState.Checked Then
-                Chk_BR_Grid.CheckState = CheckState.Unchecked
-                Chk_BR_Per.CheckState = CheckState.Unchecked
-                Chk_BR_CatPer.CheckState = CheckState.Unchecked
+            If Tbn_plot.CheckState = CheckState.Checked Then
+                Tbn_open.CheckState = CheckState.Unchecked
+                Tbn_Save.CheckState = CheckState.Unchecked
+                Tbn_Calc.CheckState = CheckState.Unchecked
                 ' Clear all controls
                 Clear_Controls()
 
@@ -285,7 +285,7 @@ Partial Public Class F_BR
                 PB_BR_PeriodOnly2.Visible = False
 
                 ' We update the export button 
-                Split_BR.Invalidate()
+                SplitContainer1.Invalidate()
 
                 BRSetting.IndexOfSubPlugin = 4
                 If bUpdateHistory Then
@@ -295,14 +295,14 @@ Partial Public Class F_BR
                     Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, FILE_PLUGIN_GRAPH), "Main", TAB_NAME, New Object() {TAB_NAME, False})
                 End If
 
-                SplitContainer_BR_Graph.Visible = True
-                SplitContainer_BR_Grid.Visible = False
+                Graph_BR.Visible = True
+                SplitContName.Visible = False
 
                 ' When we switch from differents tabs, we revert to off those variables to avoid those filters to file
                 BRSetting.bNeedUpdateModBRGraphPer = True
                 BRSetting.bNeedUpdateModBRGraphCatPer = True
             Else
-                Chk_BR_Cat.CheckState = CheckState.Checked
+                Tbn_plot.CheckState = CheckState.Checked
             End If
 
             BPVariable.bGlobalInProgress = False
@@ -423,9 +423,9 @@ Partial Public Class F_BR
             Dim bResetButtonEnabled As Boolean = Get_BooleanReverse(Get_BooleanOrFalse(Get_BooleanOrFalse(bAllMarkerSelected, bAllCategorySelected), bAllThirdpartySelected))
 
             If bResetButtonEnabled Then
-                Chk_Graph_Date_Reset.Visible = True
+                ToolStripButton1.Visible = True
             Else
-                Chk_Graph_Date_Reset.Visible = False
+                ToolStripButton1.Visible = False
             End If
 
             ' Without a pending update, only the range-date refresh runs and the grid keeps
@@ -524,8 +524,8 @@ Partial Public Class F_BR
                     Fill_BR_Grid(trvCategory, bBR_DateInitialized, BRSetting.iYear, dDateStartByClosingDate, dDateEndByClosingDate)
                 Else
                     ' Because dates period are not available, we clear the container
-                    If SplitContainer_BR_Grid.Panel2.Controls.Count > 0 Then
-                        SplitContainer_BR_Grid.Panel2.Controls.Clear()
+                    If SplitContName.Panel2.Controls.Count > 0 Then
+                        SplitContName.Panel2.Controls.Clear()
                     End If
                 End If
 

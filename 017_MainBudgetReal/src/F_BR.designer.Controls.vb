@@ -13,6 +13,8 @@ Partial Public Class F_BR
     Friend WithEvents Tbn_Transpose As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents Tbn_ColCount As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Tbn_colcalc As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
@@ -48,17 +50,14 @@ Partial Public Class F_BR
     Friend WithEvents Lbl_compte As System.Windows.Forms.Label
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents Label6 As System.Windows.Forms.Label
-    Friend WithEvents Gr_total As System.Windows.Forms.DataGridView
     Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Gr_graphique As ZedGraph.ZedGraphControl
     Friend WithEvents CmS_Menu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents TS_otherMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TS_gr_autocalc As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TS_gr_AllSel As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TS_gr_SousAllSel As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Hlp As System.Windows.Forms.HelpProvider
     Friend WithEvents SplitContName As System.Windows.Forms.SplitContainer
     Friend WithEvents Cbx_Generaliser As System.Windows.Forms.ComboBox
     Friend WithEvents Lbl_Generaliser As System.Windows.Forms.Label

@@ -56,18 +56,18 @@ Partial Class F_BR
         Me.Lbl_compte = New System.Windows.Forms.Label()
         Me.Label7 = New System.Windows.Forms.Label()
         Me.Label6 = New System.Windows.Forms.Label()
-        Me.Gr_total = New System.Windows.Forms.DataGridView()
+        Me.DGV_BR_Synthesis = New System.Windows.Forms.DataGridView()
         Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Gr_graphique = New ZedGraph.ZedGraphControl()
+        Me.Graph_BR = New ZedGraph.ZedGraphControl()
         Me.CmS_Menu = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.TS_otherMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.TS_gr_autocalc = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
         Me.TS_gr_AllSel = New System.Windows.Forms.ToolStripMenuItem()
         Me.TS_gr_SousAllSel = New System.Windows.Forms.ToolStripMenuItem()
-        Me.Hlp = New System.Windows.Forms.HelpProvider()
+        Me.HelpProvider = New System.Windows.Forms.HelpProvider()
         Me.SplitContName = New System.Windows.Forms.SplitContainer()
         Me.Cbx_Generaliser = New System.Windows.Forms.ComboBox()
         Me.Lbl_Generaliser = New System.Windows.Forms.Label()
@@ -90,7 +90,7 @@ Partial Class F_BR
         Me.SplitContainer2.Panel2.SuspendLayout()
         Me.SplitContainer2.SuspendLayout()
         Me.Gbx_Caract.SuspendLayout()
-        CType(Me.Gr_total, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DGV_BR_Synthesis, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.CmS_Menu.SuspendLayout()
         CType(Me.SplitContName, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SplitContName.Panel1.SuspendLayout()
@@ -326,7 +326,7 @@ Partial Class F_BR
         '
         'SplitContainer1.Panel2
         '
-        Me.SplitContainer1.Panel2.Controls.Add(Me.Gr_graphique)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Graph_BR)
         Me.SplitContainer1.Size = New System.Drawing.Size(1034, 537)
         Me.SplitContainer1.SplitterDistance = 93
         Me.SplitContainer1.TabIndex = 0
@@ -359,7 +359,7 @@ Partial Class F_BR
         '
         'SplitContainer2.Panel2
         '
-        Me.SplitContainer2.Panel2.Controls.Add(Me.Gr_total)
+        Me.SplitContainer2.Panel2.Controls.Add(Me.DGV_BR_Synthesis)
         Me.SplitContainer2.Size = New System.Drawing.Size(1034, 93)
         Me.SplitContainer2.SplitterDistance = 600
         Me.SplitContainer2.TabIndex = 0
@@ -566,15 +566,15 @@ Partial Class F_BR
         Me.Label6.Text = "Type"
         Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Gr_total
+        'DGV_BR_Synthesis
         '
-        Me.Gr_total.AllowUserToAddRows = False
-        Me.Gr_total.AllowUserToDeleteRows = False
-        Me.Gr_total.BackgroundColor = System.Drawing.SystemColors.Control
-        Me.Gr_total.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.Gr_total.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.Gr_total.ColumnHeadersVisible = False
-        Me.Gr_total.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1, Me.Column2, Me.Column3})
+        Me.DGV_BR_Synthesis.AllowUserToAddRows = False
+        Me.DGV_BR_Synthesis.AllowUserToDeleteRows = False
+        Me.DGV_BR_Synthesis.BackgroundColor = System.Drawing.SystemColors.Control
+        Me.DGV_BR_Synthesis.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.DGV_BR_Synthesis.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DGV_BR_Synthesis.ColumnHeadersVisible = False
+        Me.DGV_BR_Synthesis.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1, Me.Column2, Me.Column3})
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
         DataGridViewCellStyle1.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -582,15 +582,15 @@ Partial Class F_BR
         DataGridViewCellStyle1.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle1.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.Gr_total.DefaultCellStyle = DataGridViewCellStyle1
-        Me.Gr_total.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Gr_total.Location = New System.Drawing.Point(0, 0)
-        Me.Gr_total.Name = "Gr_total"
-        Me.Gr_total.RowHeadersVisible = False
-        Me.Gr_total.RowHeadersWidth = 21
-        Me.Gr_total.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.Gr_total.Size = New System.Drawing.Size(430, 93)
-        Me.Gr_total.TabIndex = 16
+        Me.DGV_BR_Synthesis.DefaultCellStyle = DataGridViewCellStyle1
+        Me.DGV_BR_Synthesis.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DGV_BR_Synthesis.Location = New System.Drawing.Point(0, 0)
+        Me.DGV_BR_Synthesis.Name = "DGV_BR_Synthesis"
+        Me.DGV_BR_Synthesis.RowHeadersVisible = False
+        Me.DGV_BR_Synthesis.RowHeadersWidth = 21
+        Me.DGV_BR_Synthesis.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DGV_BR_Synthesis.Size = New System.Drawing.Size(430, 93)
+        Me.DGV_BR_Synthesis.TabIndex = 16
         '
         'Column1
         '
@@ -615,23 +615,23 @@ Partial Class F_BR
         Me.Column3.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         Me.Column3.Width = 90
         '
-        'Gr_graphique
+        'Graph_BR
         '
-        Me.Gr_graphique.Cursor = System.Windows.Forms.Cursors.Cross
-        Me.Gr_graphique.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Gr_graphique.Location = New System.Drawing.Point(0, 0)
-        Me.Gr_graphique.Margin = New System.Windows.Forms.Padding(4)
-        Me.Gr_graphique.Name = "Gr_graphique"
-        Me.Gr_graphique.ScrollGrace = 0R
-        Me.Gr_graphique.ScrollMaxX = 0R
-        Me.Gr_graphique.ScrollMaxY = 0R
-        Me.Gr_graphique.ScrollMaxY2 = 0R
-        Me.Gr_graphique.ScrollMinX = 0R
-        Me.Gr_graphique.ScrollMinY = 0R
-        Me.Gr_graphique.ScrollMinY2 = 0R
-        Me.Gr_graphique.Size = New System.Drawing.Size(1034, 440)
-        Me.Gr_graphique.TabIndex = 2
-        Me.Gr_graphique.TabStop = False
+        Me.Graph_BR.Cursor = System.Windows.Forms.Cursors.Cross
+        Me.Graph_BR.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Graph_BR.Location = New System.Drawing.Point(0, 0)
+        Me.Graph_BR.Margin = New System.Windows.Forms.Padding(4)
+        Me.Graph_BR.Name = "Graph_BR"
+        Me.Graph_BR.ScrollGrace = 0R
+        Me.Graph_BR.ScrollMaxX = 0R
+        Me.Graph_BR.ScrollMaxY = 0R
+        Me.Graph_BR.ScrollMaxY2 = 0R
+        Me.Graph_BR.ScrollMinX = 0R
+        Me.Graph_BR.ScrollMinY = 0R
+        Me.Graph_BR.ScrollMinY2 = 0R
+        Me.Graph_BR.Size = New System.Drawing.Size(1034, 440)
+        Me.Graph_BR.TabIndex = 2
+        Me.Graph_BR.TabStop = False
         '
         'CmS_Menu
         '
@@ -668,9 +668,9 @@ Partial Class F_BR
         Me.TS_gr_SousAllSel.Size = New System.Drawing.Size(241, 22)
         Me.TS_gr_SousAllSel.Text = "Courbes des sélections enfants"
         '
-        'Hlp
+        'HelpProvider
         '
-        Me.Hlp.HelpNamespace = String.Empty
+        Me.HelpProvider.HelpNamespace = String.Empty
         '
         'SplitContName
         '
@@ -815,10 +815,10 @@ Partial Class F_BR
         Me.Controls.Add(Me.SplitContainer1)
         Me.Controls.Add(Me.SplitContName)
         Me.Controls.Add(Me.ToolStrip1)
-        Me.Hlp.SetHelpKeyword(Me, "Réalisé")
-        Me.Hlp.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpKeyword(Me, "Réalisé")
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
         Me.Name = "F_BR"
-        Me.Hlp.SetShowHelp(Me, True)
+        Me.HelpProvider.SetShowHelp(Me, True)
         Me.ToolStrip1.ResumeLayout(False)
         Me.ToolStrip1.PerformLayout()
         Me.SplitContainer1.Panel1.ResumeLayout(False)
@@ -832,7 +832,7 @@ Partial Class F_BR
         Me.SplitContainer2.ResumeLayout(False)
         Me.Gbx_Caract.ResumeLayout(False)
         Me.Gbx_Caract.PerformLayout()
-        CType(Me.Gr_total, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DGV_BR_Synthesis, System.ComponentModel.ISupportInitialize).EndInit()
         Me.CmS_Menu.ResumeLayout(False)
         Me.SplitContName.Panel1.ResumeLayout(False)
         Me.SplitContName.Panel1.PerformLayout()

@@ -123,6 +123,7 @@ Partial Public Class F_BR
     ''' load.
     ''' </summary>
     Sub New()
+        InitializeComponent()
 
         'Indication des méthodes à utiliser lors des délégations
         Translate_F_BRDelegate = New Translate_F_BRDelegateHandler(AddressOf Translate_F_BR)

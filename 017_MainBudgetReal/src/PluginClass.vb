@@ -166,10 +166,10 @@ Public Class PluginClass
         End Select
         ' Only checks the box. A false field leaves the designer's unchecked state.
         If stGraphCriteria(1) = BddMod.Get_BoolToSQL(True) Then
-            oF_BR.Check_BR_ByPeriod_Incl.Checked = True
+            oF_BR.Cb_SousSelect.Checked = True
         End If
         If stGraphCriteria(2) = BddMod.Get_BoolToSQL(True) Then
-            oF_BR.Check_BR_ByPeriod_Cum.Checked = True
+            oF_BR.Cb_cumul.Checked = True
         End If
         ' The two options are exclusive, so one is always selected.
         If stGraphCriteria(3) = BddMod.Get_BoolToSQL(True) Then
@@ -313,20 +313,20 @@ Public Class PluginClass
 
             ' Only a preset other than the first entry is relative to today; the first entry
             ' keeps an explicit date.
-            If oF_BR.DTP_BR_ByPeriod_To_Date.SelectedIndex > 0 Then
+            If oF_BR.Cbx_typeReal.SelectedIndex > 0 Then
                 ' The period tab takes its day and month offsets from the AmountLabel and
                 ' AmountCurrency keys.
                 iNbDaysBackward = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, KeyXmlConfig_BR_AmountLabel, KeyXmlConfig_Critere)
                 iNbMonthsBack = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, KeyXmlConfig_BR_AmountCurrency, KeyXmlConfig_Critere)
-                BddMod.Get_DateMaxDTP(oF_BR.DTP_BR_ByPeriod_From_Dtp, CType(iNbMonthsBack, CalendarDateMinFromDateMax), oF_BR.DTP_BR_ByPeriod_To_Dtp, CType(iNbDaysBackward, CalendarDateMaxFromToday), bGlobalInProgress, True)
+                BddMod.Get_DateMaxDTP(oF_BR.Dt_Debut, CType(iNbMonthsBack, CalendarDateMinFromDateMax), oF_BR.Dt_Fin, CType(iNbDaysBackward, CalendarDateMaxFromToday), bGlobalInProgress, True)
             End If
 
-            If oF_BR.DTP_BR_ByCategoryPeriod_To_Date.SelectedIndex > 0 Then
+            If oF_BR.Cbx_titreExercice.SelectedIndex > 0 Then
                 ' The category-period tab takes its offsets from the WithTypeId and IconSize
                 ' keys.
                 iNbDaysBackward = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, KeyXmlConfig_BR_WithTypeId_ComboBox, KeyXmlConfig_Critere)
                 iNbMonthsBack = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, KeyXmlConfig_BR_IconSize_ComboBox, KeyXmlConfig_Critere)
-                BddMod.Get_DateMaxDTP(oF_BR.DTP_BR_ByCategoryPeriod_From_Dtp, CType(iNbMonthsBack, CalendarDateMinFromDateMax), oF_BR.DTP_BR_ByCategoryPeriod_To_Dtp, CType(iNbDaysBackward, CalendarDateMaxFromToday), bGlobalInProgress, True)
+                BddMod.Get_DateMaxDTP(oF_BR.Dt_titreDebut, CType(iNbMonthsBack, CalendarDateMinFromDateMax), oF_BR.Dt_titreFin, CType(iNbDaysBackward, CalendarDateMaxFromToday), bGlobalInProgress, True)
             End If
 
         End If
@@ -401,34 +401,34 @@ Public Class PluginClass
                                         ' so its handler does not react; the picker date is
                                         ' then computed directly from the same preset value.
                                         bGlobalInProgress = True
-                                        oF_BR.DTP_BR_ByPeriod_From_Date.SelectedValue = CType(stVariable(1).Trim(), Integer)
+                                        oF_BR.Cbx_dimension.SelectedValue = CType(stVariable(1).Trim(), Integer)
                                         bGlobalInProgress = False
-                                        Get_DateMinDTP(oF_BR.DTP_BR_ByPeriod_From_Dtp, CType(CType(stVariable(1).Trim(), Integer), CalendarDateMinFromDateMax), oF_BR.DTP_BR_ByPeriod_To_Dtp, bGlobalInProgress, True)
+                                        Get_DateMinDTP(oF_BR.Dt_Debut, CType(CType(stVariable(1).Trim(), Integer), CalendarDateMinFromDateMax), oF_BR.Dt_Fin, bGlobalInProgress, True)
 
                                     Case KeyXmlConfig_PF_pgb_GraphTo
                                         bGlobalInProgress = True
-                                        oF_BR.DTP_BR_ByPeriod_To_Date.SelectedValue = CType(stVariable(1).Trim(), Integer)
+                                        oF_BR.Cbx_typeReal.SelectedValue = CType(stVariable(1).Trim(), Integer)
                                         bGlobalInProgress = False
                                         ' The end date uses the start preset currently
                                         ' selected, so a GraphFrom entry must come before
                                         ' GraphTo in the string for both to take effect
                                         ' together.
-                                        Get_DateMaxDTP(oF_BR.DTP_BR_ByPeriod_From_Dtp, CType(CType(oF_BR.DTP_BR_ByPeriod_From_Date.SelectedValue, Integer), CalendarDateMinFromDateMax), oF_BR.DTP_BR_ByPeriod_To_Dtp, CType(CType(stVariable(1).Trim(), Integer), CalendarDateMaxFromToday), bGlobalInProgress, True)
+                                        Get_DateMaxDTP(oF_BR.Dt_Debut, CType(CType(oF_BR.Cbx_dimension.SelectedValue, Integer), CalendarDateMinFromDateMax), oF_BR.Dt_Fin, CType(CType(stVariable(1).Trim(), Integer), CalendarDateMaxFromToday), bGlobalInProgress, True)
 
                                     Case KeyXmlConfig_PF_pgb_GridFrom
                                         bGlobalInProgress = True
-                                        oF_BR.DTP_BR_ByCategoryPeriod_From_Date.SelectedValue = CType(stVariable(1).Trim(), Integer)
+                                        oF_BR.Cbx_titreRevision.SelectedValue = CType(stVariable(1).Trim(), Integer)
                                         bGlobalInProgress = False
-                                        Get_DateMinDTP(oF_BR.DTP_BR_ByCategoryPeriod_From_Dtp, CType(CType(stVariable(1).Trim(), Integer), CalendarDateMinFromDateMax), oF_BR.DTP_BR_ByCategoryPeriod_To_Dtp, bGlobalInProgress, True)
+                                        Get_DateMinDTP(oF_BR.Dt_titreDebut, CType(CType(stVariable(1).Trim(), Integer), CalendarDateMinFromDateMax), oF_BR.Dt_titreFin, bGlobalInProgress, True)
 
                                     Case KeyXmlConfig_PF_pgb_GridTo
                                         bGlobalInProgress = True
-                                        oF_BR.DTP_BR_ByCategoryPeriod_To_Date.SelectedValue = CType(stVariable(1).Trim(), Integer)
+                                        oF_BR.Cbx_titreExercice.SelectedValue = CType(stVariable(1).Trim(), Integer)
                                         bGlobalInProgress = False
                                         ' As above: GridFrom must precede GridTo in the
                                         ' string, or the end date is computed from the
                                         ' previous start preset.
-                                        Get_DateMaxDTP(oF_BR.DTP_BR_ByCategoryPeriod_From_Dtp, CType(CType(oF_BR.DTP_BR_ByCategoryPeriod_From_Date.SelectedValue, Integer), CalendarDateMinFromDateMax), oF_BR.DTP_BR_ByCategoryPeriod_To_Dtp, CType(CType(stVariable(1).Trim(), Integer), CalendarDateMaxFromToday), bGlobalInProgress, True)
+                                        Get_DateMaxDTP(oF_BR.Dt_titreDebut, CType(CType(oF_BR.Cbx_titreRevision.SelectedValue, Integer), CalendarDateMinFromDateMax), oF_BR.Dt_titreFin, CType(CType(stVariable(1).Trim(), Integer), CalendarDateMaxFromToday), bGlobalInProgress, True)
 
                                     Case Else
                                         ' The flag stays set across the whole group so none of
@@ -455,16 +455,16 @@ Public Class PluginClass
                                                 bNeedRebuildGrid = True
 
                                             Case KeyXmlConfig_PF_dtp_GraphFrom
-                                                CType(oF_BR.DTP_BR_ByPeriod_From_Dtp, DateTimePicker).Value = BddMod.FormatDate_BddToDate(stVariable(1).Trim())
+                                                CType(oF_BR.Dt_Debut, DateTimePicker).Value = BddMod.FormatDate_BddToDate(stVariable(1).Trim())
 
                                             Case KeyXmlConfig_PF_dtp_GraphTo
-                                                CType(oF_BR.DTP_BR_ByPeriod_To_Dtp, DateTimePicker).Value = BddMod.FormatDate_BddToDate(stVariable(1).Trim())
+                                                CType(oF_BR.Dt_Fin, DateTimePicker).Value = BddMod.FormatDate_BddToDate(stVariable(1).Trim())
 
                                             Case KeyXmlConfig_PF_dtp_GridFrom
-                                                CType(oF_BR.DTP_BR_ByCategoryPeriod_From_Dtp, DateTimePicker).Value = BddMod.FormatDate_BddToDate(stVariable(1).Trim())
+                                                CType(oF_BR.Dt_titreDebut, DateTimePicker).Value = BddMod.FormatDate_BddToDate(stVariable(1).Trim())
 
                                             Case KeyXmlConfig_PF_dtp_GridTo
-                                                CType(oF_BR.DTP_BR_ByCategoryPeriod_To_Dtp, DateTimePicker).Value = BddMod.FormatDate_BddToDate(stVariable(1).Trim())
+                                                CType(oF_BR.Dt_titreFin, DateTimePicker).Value = BddMod.FormatDate_BddToDate(stVariable(1).Trim())
 
                                             Case KeyXmlConfig_PF_cb_OnlyWithoutValue
                                                 ' Any nonzero value counts as true, here and in the
@@ -484,10 +484,10 @@ Public Class PluginClass
                                                 End Select
 
                                             Case KeyXmlConfig_BR_DisplayCrossCheck
-                                                oF_BR.Check_BR_ByPeriod_Incl.Checked = If(CType(stVariable(1).Trim(), Integer) = 0, False, True)
+                                                oF_BR.Cb_SousSelect.Checked = If(CType(stVariable(1).Trim(), Integer) = 0, False, True)
 
                                             Case KeyXmlConfig_BR_DisplayCumulative
-                                                oF_BR.Check_BR_ByPeriod_Cum.Checked = If(CType(stVariable(1).Trim(), Integer) = 0, False, True)
+                                                oF_BR.Cb_cumul.Checked = If(CType(stVariable(1).Trim(), Integer) = 0, False, True)
 
                                             Case KeyXmlConfig_BR_DisplayPerCat
                                                 ' Values other than 0 or 1 leave the current choice
@@ -541,28 +541,28 @@ Public Class PluginClass
             If IndexOfSubPlugin > 1 Then
                 ' A preset value of 0 sends the explicit picker date in database format. Any
                 ' other value sends the preset number itself.
-                If CType(oF_BR.DTP_BR_ByCategoryPeriod_From_Date.SelectedValue, Integer) = 0 Then
-                    stQueryStart = KeyXmlConfig_BR_Param_ByCategoryPeriod_From_Dtp & BddMod.FormatDate_DateToBdd(CType(oF_BR.DTP_BR_ByCategoryPeriod_From_Dtp, DateTimePicker).Value.Date)
+                If CType(oF_BR.Cbx_titreRevision.SelectedValue, Integer) = 0 Then
+                    stQueryStart = KeyXmlConfig_BR_Param_ByCategoryPeriod_From_Dtp & BddMod.FormatDate_DateToBdd(CType(oF_BR.Dt_titreDebut, DateTimePicker).Value.Date)
                 Else
-                    stQueryStart = KeyXmlConfig_BR_Param_ByCategoryPeriod_From_Date & CType(oF_BR.DTP_BR_ByCategoryPeriod_From_Date.SelectedValue, Integer)
+                    stQueryStart = KeyXmlConfig_BR_Param_ByCategoryPeriod_From_Date & CType(oF_BR.Cbx_titreRevision.SelectedValue, Integer)
                 End If
-                If CType(oF_BR.DTP_BR_ByCategoryPeriod_To_Date.SelectedValue, Integer) = 0 Then
-                    stQueryEnd = KeyXmlConfig_BR_Param_ByCategoryPeriod_To_Dtp & BddMod.FormatDate_DateToBdd(CType(oF_BR.DTP_BR_ByCategoryPeriod_To_Dtp, DateTimePicker).Value.Date)
+                If CType(oF_BR.Cbx_titreExercice.SelectedValue, Integer) = 0 Then
+                    stQueryEnd = KeyXmlConfig_BR_Param_ByCategoryPeriod_To_Dtp & BddMod.FormatDate_DateToBdd(CType(oF_BR.Dt_titreFin, DateTimePicker).Value.Date)
                 Else
-                    stQueryEnd = KeyXmlConfig_BR_Param_ByCategoryPeriod_To_Date & CType(oF_BR.DTP_BR_ByCategoryPeriod_To_Date.SelectedValue, Integer)
+                    stQueryEnd = KeyXmlConfig_BR_Param_ByCategoryPeriod_To_Date & CType(oF_BR.Cbx_titreExercice.SelectedValue, Integer)
                 End If
                 stCriteria = oF_BR.Get_GraphCriteria()
                 stGraphCriteria = stCriteria.Split(";"c)
             Else
-                If CType(oF_BR.DTP_BR_ByPeriod_From_Date.SelectedValue, Integer) = 0 Then
-                    stQueryStart = KeyXmlConfig_BR_Param_ByPeriod_From_Dtp & BddMod.FormatDate_DateToBdd(CType(oF_BR.DTP_BR_ByPeriod_From_Dtp, DateTimePicker).Value.Date)
+                If CType(oF_BR.Cbx_dimension.SelectedValue, Integer) = 0 Then
+                    stQueryStart = KeyXmlConfig_BR_Param_ByPeriod_From_Dtp & BddMod.FormatDate_DateToBdd(CType(oF_BR.Dt_Debut, DateTimePicker).Value.Date)
                 Else
-                    stQueryStart = KeyXmlConfig_BR_Param_ByPeriod_From_Date & CType(oF_BR.DTP_BR_ByPeriod_From_Date.SelectedValue, Integer)
+                    stQueryStart = KeyXmlConfig_BR_Param_ByPeriod_From_Date & CType(oF_BR.Cbx_dimension.SelectedValue, Integer)
                 End If
-                If CType(oF_BR.DTP_BR_ByPeriod_To_Date.SelectedValue, Integer) = 0 Then
-                    stQueryEnd = KeyXmlConfig_BR_Param_ByPeriod_To_Dtp & BddMod.FormatDate_DateToBdd(CType(oF_BR.DTP_BR_ByPeriod_To_Dtp, DateTimePicker).Value.Date)
+                If CType(oF_BR.Cbx_typeReal.SelectedValue, Integer) = 0 Then
+                    stQueryEnd = KeyXmlConfig_BR_Param_ByPeriod_To_Dtp & BddMod.FormatDate_DateToBdd(CType(oF_BR.Dt_Fin, DateTimePicker).Value.Date)
                 Else
-                    stQueryEnd = KeyXmlConfig_BR_Param_ByPeriod_To_Date & CType(oF_BR.DTP_BR_ByPeriod_To_Date.SelectedValue, Integer)
+                    stQueryEnd = KeyXmlConfig_BR_Param_ByPeriod_To_Date & CType(oF_BR.Cbx_typeReal.SelectedValue, Integer)
                 End If
             End If
 
@@ -689,8 +689,8 @@ Public Class PluginClass
                 oF_BR.IsHandleCreated AndAlso
                 Not oF_BR.Disposing AndAlso
                 Not oF_BR.IsDisposed AndAlso
-                oF_BR.SplitContainer2.Panel2.Controls.Count > 0 Then
-                Return CType(CType(CType(CType(oF_BR.SplitContainer2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView), DataGridView).SelectedRows(0), AdvancedDataGridView.TreeGridNode).Tag, BudgetTag)
+                oF_BR.SplitContName.Panel2.Controls.Count > 0 Then
+                Return CType(CType(CType(CType(oF_BR.SplitContName.Panel2.Controls(0), AdvancedDataGridView.TreeGridView), DataGridView).SelectedRows(0), AdvancedDataGridView.TreeGridNode).Tag, BudgetTag)
             Else
                 Return Nothing
             End If
@@ -710,9 +710,9 @@ Public Class PluginClass
                 oF_BR.IsHandleCreated AndAlso
                 Not oF_BR.Disposing AndAlso
                 Not oF_BR.IsDisposed AndAlso
-                oF_BR.SplitContainer2.Panel2.Controls.Count > 0 Then
+                oF_BR.SplitContName.Panel2.Controls.Count > 0 Then
                 ' Returns the live node collection, not a copy taken at call time.
-                Return (CType(oF_BR.SplitContainer2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)).Nodes
+                Return (CType(oF_BR.SplitContName.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)).Nodes
             Else
                 Return Nothing
             End If
@@ -728,8 +728,8 @@ Public Class PluginClass
                 oF_BR.IsHandleCreated AndAlso
                 Not oF_BR.Disposing AndAlso
                 Not oF_BR.IsDisposed AndAlso
-                oF_BR.SplitContainer2.Panel2.Controls.Count > 0 Then
-                Return CType(oF_BR.SplitContainer2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
+                oF_BR.SplitContName.Panel2.Controls.Count > 0 Then
+                Return CType(oF_BR.SplitContName.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
             Else
                 Return Nothing
             End If

@@ -198,9 +198,9 @@ Partial Public Class F_Pass
             'Icon
             oF_Pass.Icon = oIconLogoGesFine
             'Buttons
-            oF_Pass.Btn_KindAdd.Image = oIcon.ImageList_generic.Images(0)
-            oF_Pass.Btn_KindModify.Image = oIcon.ImageList_generic.Images(1)
-            oF_Pass.Btn_KindDel.Image = oIcon.ImageList_generic.Images(2)
+            oF_Pass.Btn_KindAdd.Image = oIcon.ImageList_generic.Images("icon_kindadd.ico")
+            oF_Pass.Btn_KindModify.Image = oIcon.ImageList_generic.Images("icon_kindmodify.ico")
+            oF_Pass.Btn_KindDel.Image = oIcon.ImageList_generic.Images("icon_kinddel.ico")
             'Scale and Font :
             'Allow the font defined by the user to apply to the form
             oF_Pass.Font = oFontMain

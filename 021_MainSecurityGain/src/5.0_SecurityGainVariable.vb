@@ -5,4 +5,7 @@ Public Module SecurityGainVariable
 	''' </summary>
 	Public bGlobalInProgress As Boolean = False
 
+	''' <summary>The plug-in's key (its DLL's name): its settings section, and its name for the host and its messages.</summary>
+	Public Const STR_PluginNameSecurityGain As String = "MainSecurityGain"
+
 End Module

@@ -29,6 +29,8 @@ Partial Public Class F_SG
     Inherits System.Windows.Forms.Form
 
 #Region " Declarations Windows - SG - declarations de l'UI (User Interface) "
+    ' A third set of names for the designer's controls (F_SG.2.Designer.vb creates them under the names of F_SG.9.vb): kept out of the build.
+#If False Then
 
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
@@ -81,6 +83,7 @@ Partial Public Class F_SG
     Friend WithEvents ZGC_SG As ZedGraph.ZedGraphControl
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
 
+#End If
 #End Region
 
 #Region " F_SG - Load - Modifications de textes (Translate) "
@@ -95,58 +98,58 @@ Partial Public Class F_SG
                 ' The two group buttons use CheckStateChanged rather than Click. Their
                 ' handlers therefore also run when the check state is set from code, not only
                 ' when the user clicks.
-                AddHandler TSB_GroupSecurity.CheckStateChanged, AddressOf TSB_GroupSecurity_CheckStateChanged
-                AddHandler TSB_GroupScrips.CheckStateChanged, AddressOf TSB_GroupScrips_CheckStateChanged
+                AddHandler TS_bt_Delta_Graph.CheckStateChanged, AddressOf SecurityGain_ModGain_CheckBox_CheckedChanged
+                AddHandler TS_bt_Zoom_XAxis_on_Variation.CheckStateChanged, AddressOf SecurityGain_ModGain_Grid_CheckBox_CheckedChanged
                 ' This is GotFocus on the form itself, not on a child control.
-                AddHandler Me.GotFocus, AddressOf F_SG_GotFocus
-                AddHandler TSCB_Price.SelectedIndexChanged, AddressOf TSCB_Price_SelectedIndexChanged
-                AddHandler TSCB_DataGain.SelectedIndexChanged, AddressOf TSCB_DataGain_SelectedIndexChanged
-                AddHandler TSCB_Grouping.SelectedIndexChanged, AddressOf TSCB_Grouping_SelectedIndexChanged
-                AddHandler TSCB_GainGroupingBy.SelectedIndexChanged, AddressOf TSCB_GainGroupingBy_SelectedIndexChanged
-                AddHandler TSB_Open.Click, AddressOf TSB_Open_Click
-                AddHandler TSB_SelectScrips.Click, AddressOf TSB_SelectScrips_Click
-                AddHandler TSDDB_BookmarkView.DropDownOpening, AddressOf TSDDB_BookmarkView_DropDownOpening
-                AddHandler TSMI_Bookmark1.Click, AddressOf TSMI_Bookmark1_Click
-                AddHandler TSMI_Bookmark2.Click, AddressOf TSMI_Bookmark2_Click
-                AddHandler TSMI_Bookmark3.Click, AddressOf TSMI_Bookmark3_Click
-                AddHandler TSMI_Bookmark4.Click, AddressOf TSMI_Bookmark4_Click
-                AddHandler CB_DateMin.SelectedIndexChanged, AddressOf CB_DateMin_SelectedIndexChanged
-                AddHandler CB_DateMax.SelectedIndexChanged, AddressOf CB_DateMax_SelectedIndexChanged
-                AddHandler DTP_Start.KeyPress, AddressOf DTP_Start_KeyPress
-                AddHandler DTP_End.KeyPress, AddressOf DTP_End_KeyPress
-                AddHandler DTP_Start.Validated, AddressOf DTP_Start_Validated
-                AddHandler DTP_End.Validated, AddressOf DTP_End_Validated
-                AddHandler DTP_Start.ValueChanged, AddressOf DTP_Start_ValueChanged
-                AddHandler DTP_End.ValueChanged, AddressOf DTP_End_ValueChanged
-                AddHandler DTP_Start.DropDown, AddressOf DTP_Start_DropDown
-                AddHandler DTP_End.DropDown, AddressOf DTP_End_DropDown
-                AddHandler DTP_Start.CloseUp, AddressOf DTP_Start_CloseUp
-                AddHandler DTP_End.CloseUp, AddressOf DTP_End_CloseUp
-                AddHandler ChB_HighOpenLowClose.CheckedChanged, AddressOf ChB_HighOpenLowClose_CheckedChanged
-                AddHandler ChB_HighOpenLowClose.KeyDown, AddressOf ChB_HighOpenLowClose_KeyDown
-                AddHandler ChB_AdjustedClose.CheckedChanged, AddressOf ChB_AdjustedClose_CheckedChanged
-                AddHandler ChB_AdjustedClose.KeyDown, AddressOf ChB_AdjustedClose_KeyDown
-                AddHandler ChB_Both.CheckedChanged, AddressOf ChB_Both_CheckedChanged
-                AddHandler ChB_Both.KeyDown, AddressOf ChB_Both_KeyDown
+                AddHandler Me.GotFocus, AddressOf StockGraph_Invalidated
+                AddHandler TS_cbList.SelectedIndexChanged, AddressOf cb_FieldPrice_SelectedIndexChanged
+                AddHandler TS_cbExtend.SelectedIndexChanged, AddressOf LineTypeBenchMark
+                AddHandler TS_cb_Min.SelectedIndexChanged, AddressOf CurrenciesBenchMark
+                AddHandler TS_cbInflation.SelectedIndexChanged, AddressOf GainPRGroupingByIndexChanged
+                AddHandler TS_bt_Horizontal_Zoom.Click, AddressOf BddMod_eLanguageChange
+                AddHandler TSS_btMenu.Click, AddressOf RefreshPluginDataInToolStrip
+                AddHandler TSS_btExtend.DropDownOpening, AddressOf PrintProfile_Refresh
+                AddHandler Tssmenu_extend_SGNat.Click, AddressOf PrintSendExcel
+                AddHandler Tssmenu_extend_SGLeak.Click, AddressOf PageSetup_Click
+                AddHandler Tssmenu_extend_SGSettling.Click, AddressOf Btn_Print_Click
+                AddHandler Tssmenu_extend_SGIR104.Click, AddressOf Btn_Excel_Click
+                AddHandler d_Cmb_Month2.SelectedIndexChanged, AddressOf RefreshDTP
+                AddHandler d_Cmb_Month.SelectedIndexChanged, AddressOf RefreshDateTGV
+                AddHandler Tpick2.KeyPress, AddressOf tb_KeyPress
+                AddHandler tpick.KeyPress, AddressOf tb_KeyPress2
+                AddHandler Tpick2.Validated, AddressOf SelectValueDTP
+                AddHandler tpick.Validated, AddressOf dp_Date_GraphMax_Validate
+                AddHandler Tpick2.ValueChanged, AddressOf dp_Date_GraphMin_ValueChanged
+                AddHandler tpick.ValueChanged, AddressOf dp_Date_GraphMax_ValueChanged
+                AddHandler Tpick2.DropDown, AddressOf dp_Date_GraphMin_CalendarOn
+                AddHandler tpick.DropDown, AddressOf dp_Date_GraphMax_CalendarOn
+                AddHandler Tpick2.CloseUp, AddressOf dp_Date_GraphMin_CalendarOff
+                AddHandler tpick.CloseUp, AddressOf dp_Date_GraphMax_CalendarOff
+                AddHandler chkComputeMissing.CheckedChanged, AddressOf cb_byShare_CheckStateChanged
+                AddHandler chkComputeMissing.KeyDown, AddressOf cb_byshare_KeyUp
+                AddHandler chkMigrateLost.CheckedChanged, AddressOf cb_bysecu_CheckStateChanged
+                AddHandler chkMigrateLost.KeyDown, AddressOf cb_bysecu_KeyUp
+                AddHandler chkForceMigration.CheckedChanged, AddressOf cb_secdispo_CheckStateChanged
+                AddHandler chkForceMigration.KeyDown, AddressOf cb_secdispo_KeyUp
                 ' ContextMenuBuilder fires before the chart's right-click menu opens, so the
                 ' form can change the menu items each time.
-                AddHandler ZGC_SG.ContextMenuBuilder, AddressOf ZGC_SG_ContextMenuBuilder
+                AddHandler Chart.ContextMenuBuilder, AddressOf _F_SecurityGain_ZedGraphSetting
                 ' PointValueEvent supplies the tooltip text shown when the mouse is over a
                 ' curve point.
-                AddHandler ZGC_SG.PointValueEvent, AddressOf ZGC_SG_PointValueEvent
-                AddHandler ZGC_SG.MouseMove, AddressOf ZGC_SG_MouseMove
+                AddHandler Chart.PointValueEvent, AddressOf ZGC_SG_PointValueEvent
+                AddHandler Chart.MouseMove, AddressOf StockGraph_MouseMove
                 ' ZedGraph's MouseDownEvent and MouseUpEvent handlers return a Boolean. A True
                 ' result stops the chart's own zoom and pan handling for that click.
-                AddHandler ZGC_SG.MouseDownEvent, AddressOf ZGC_SG_MouseDownEvent
-                AddHandler ZGC_SG.MouseUpEvent, AddressOf ZGC_SG_MouseUpEvent
-                AddHandler ZGC_SG.Resize, AddressOf ZGC_SG_Resize
-                AddHandler ZGC_SG.ZoomEvent, AddressOf ZGC_SG_ZoomEvent
-                AddHandler TSB_SelectAll.Click, AddressOf TSB_SelectAll_Click
-                AddHandler TSB_New.Click, AddressOf TSB_New_Click
-                AddHandler TSMI_SelectAll.Click, AddressOf TSMI_SelectAll_Click
-                AddHandler TSMI_New.Click, AddressOf TSMI_New_Click
-                AddHandler TSMI_LiveDataYes.Click, AddressOf TSMI_LiveDataYes_Click
-                AddHandler TSMI_LiveDataNo.Click, AddressOf TSMI_LiveDataNo_Click
+                AddHandler Chart.MouseDownEvent, AddressOf StockGraph_MouseDownEvent
+                AddHandler Chart.MouseUpEvent, AddressOf StockGraph_MouseUpEvent
+                AddHandler Chart.Resize, AddressOf PanelEx_Resize
+                AddHandler Chart.ZoomEvent, AddressOf StockGraph_ZoomEvent
+                AddHandler TS_bt_Zoom_Max.Click, AddressOf BtCollapse_Click
+                AddHandler TS_Bt_ExtendOff.Click, AddressOf BtExpand_Click
+                AddHandler mrcc_Reset.Click, AddressOf TSMICollapse_Click
+                AddHandler TSSmenu_CloneDelta_Pin.Click, AddressOf TSMIExpand_Click
+                AddHandler TSSmenu_ZoomOUT.Click, AddressOf RefreshColumnList
+                AddHandler TSSmenu_ZoomIN.Click, AddressOf TSMIDefaultColumn_Click
 
             End If
 
@@ -172,53 +175,53 @@ Partial Public Class F_SG
 
 #Region " sGN_Group - Group "
 
-            oF_SG.TSB_GroupSecurity.Text = oRM.GetString(_sQUO_GroupSecurityBy)
+            oF_SG.TS_bt_Delta_Graph.Text = oRM.GetString(_sQUO_GroupSecurityBy)
 
-            oF_SG.TSB_GroupScrips.Text = oRM.GetString(_sQUO_GroupScrips)
+            oF_SG.TS_bt_Zoom_XAxis_on_Variation.Text = oRM.GetString(_sQUO_GroupScrips)
 
 #End Region
 
 #Region " sGN_SecurityGroup - Group "
 
-            oF_SG.TSB_New.Text = oRM.GetString(_sQUO_New)
-            oF_SG.TSB_SelectAll.Text = oRM.GetString(_sQUO_SelectAll)
+            oF_SG.TS_Bt_ExtendOff.Text = oRM.GetString(_sQUO_New)
+            oF_SG.TS_bt_Zoom_Max.Text = oRM.GetString(_sQUO_SelectAll)
 
-            oF_SG.TSMI_New.Text = oRM.GetString(_sQUO_New)
-            oF_SG.TSMI_SelectAll.Text = oRM.GetString(_sQUO_SelectAll)
+            oF_SG.TSSmenu_CloneDelta_Pin.Text = oRM.GetString(_sQUO_New)
+            oF_SG.mrcc_Reset.Text = oRM.GetString(_sQUO_SelectAll)
 
-            oF_SG.TSB_Open.ToolTipText = oRM.GetString(_sQUO_Open)
-            oF_SG.TSL_ListName.Text = oRM.GetString(_sQUO_SelectSecurityGainListName)
+            oF_SG.TS_bt_Horizontal_Zoom.ToolTipText = oRM.GetString(_sQUO_Open)
+            oF_SG.TS_bt_Inflation_Correction.Text = oRM.GetString(_sQUO_SelectSecurityGainListName)
 
-            oF_SG.TSB_SelectScrips.Text = oRM.GetString(_sQUO_SelectScrips)
+            oF_SG.TSS_btMenu.Text = oRM.GetString(_sQUO_SelectScrips)
 
 #End Region
 
 #Region " sGN_Price - Group "
 
-            oF_SG.TSL_Price.Text = oRM.GetString(_sQUO_SGS_NotesPrice)
+            oF_SG.LblBU.Text = oRM.GetString(_sQUO_SGS_NotesPrice)
 
             ' The saved index is read with the _sQUO_Online key. The same key is used for each
             ' combo below, so all of them read from one settings group.
-            Get_PriceOnlineCombo(oF_SG.TSCB_Price.ComboBox, GetXml_KeyInteger(XmlDocReference, _s_WInterdayAdjusted, _sQUO_Online), bGlobalInProgress)
+            Get_PriceOnlineCombo(oF_SG.TS_cbList.ComboBox, GetXml_KeyInteger(XmlDocReference, _s_WInterdayAdjusted, STR_PluginNameSecurityGain), bGlobalInProgress)
 
 #End Region
 
 
 #Region " sGN_DataGain - Group "
 
-            oF_SG.TSL_DataGain.Text = oRM.GetString(_sQUO_SGS_NotesReturns)
+            oF_SG.TS_Lbl_Max.Text = oRM.GetString(_sQUO_SGS_NotesReturns)
 
-            Get_DataGainCombo(oF_SG.TSCB_DataGain.ComboBox, GetXml_KeyInteger(XmlDocReference, _s_WDataGain, _sQUO_Online), bGlobalInProgress)
+            Get_DataGainCombo(oF_SG.TS_cbExtend.ComboBox, GetXml_KeyInteger(XmlDocReference, _s_WDataGain, STR_PluginNameSecurityGain), bGlobalInProgress)
 
 #End Region
 
 #Region " sGN_Grouping - Group "
 
-            oF_SG.TSL_Grouping.Text = oRM.GetString(_sQUO_SGS_NotesFrequency)
+            oF_SG.TS_Lbl_Min.Text = oRM.GetString(_sQUO_SGS_NotesFrequency)
 
             ' TSCB_Grouping and TSCB_GainGroupingBy are filled from separate saved settings.
             ' Changing one does not restore the other.
-            Get_GroupingGraphCombo(oF_SG.TSCB_Grouping.ComboBox, GetXml_KeyInteger(XmlDocReference, _s_WSgis_Grouping, _sQUO_Online), bGlobalInProgress)
+            Get_GroupingGraphCombo(oF_SG.TS_cb_Min.ComboBox, GetXml_KeyInteger(XmlDocReference, _s_WSgis_Grouping, STR_PluginNameSecurityGain), bGlobalInProgress)
 
 #End Region
 
@@ -226,66 +229,66 @@ Partial Public Class F_SG
 
             ' This label takes the same frequency text as TSL_Grouping, so both labels show
             ' identical wording.
-            oF_SG.TSL_GainGroupingBy.Text = oRM.GetString(_sQUO_SGS_NotesFrequency)
+            oF_SG.TS_Lbl_inflation.Text = oRM.GetString(_sQUO_SGS_NotesFrequency)
 
-            Get_GainGroupingByCombo(oF_SG.TSCB_GainGroupingBy.ComboBox, GetXml_KeyInteger(XmlDocReference, _s_WGemis_GrainGroupingBy, _sQUO_Online), bGlobalInProgress)
+            Get_GainGroupingByCombo(oF_SG.TS_cbInflation.ComboBox, GetXml_KeyInteger(XmlDocReference, _s_WGemis_GrainGroupingBy, STR_PluginNameSecurityGain), bGlobalInProgress)
 
 #End Region
 
 #Region " sGN_LiveData - Group "
 
-            oF_SG.TSDDB_LiveData.Text = oRM.GetString(_sQUO_SGS_NotesLiveData)
+            oF_SG.TSS_btZoom.Text = oRM.GetString(_sQUO_SGS_NotesLiveData)
 
-            oF_SG.TSMI_LiveDataYes.Text = oRM.GetString(_sQUO_CB_Yes)
-            oF_SG.TSMI_LiveDataNo.Text = oRM.GetString(_sQUO_CB_No)
+            oF_SG.TSSmenu_ZoomOUT.Text = oRM.GetString(_sQUO_CB_Yes)
+            oF_SG.TSSmenu_ZoomIN.Text = oRM.GetString(_sQUO_CB_No)
 
 #End Region
 
 #Region " sGN_BookmarkView - Group "
 
-            oF_SG.TSDDB_BookmarkView.Text = oRM.GetString(_sQUO_SGS_NotesBookmarkView)
+            oF_SG.TSS_btExtend.Text = oRM.GetString(_sQUO_SGS_NotesBookmarkView)
 
-            oF_SG.TSMI_Bookmark1.Text = oRM.GetString(_sQUO_SGS_BookmarkView1)
-            oF_SG.TSMI_Bookmark2.Text = oRM.GetString(_sQUO_SGS_BookmarkView2)
-            oF_SG.TSMI_Bookmark3.Text = oRM.GetString(_sQUO_SGS_BookmarkView3)
-            oF_SG.TSMI_Bookmark4.Text = oRM.GetString(_sQUO_SGS_BookmarkView4)
+            oF_SG.Tssmenu_extend_SGNat.Text = oRM.GetString(_sQUO_SGS_BookmarkView1)
+            oF_SG.Tssmenu_extend_SGLeak.Text = oRM.GetString(_sQUO_SGS_BookmarkView2)
+            oF_SG.Tssmenu_extend_SGSettling.Text = oRM.GetString(_sQUO_SGS_BookmarkView3)
+            oF_SG.Tssmenu_extend_SGIR104.Text = oRM.GetString(_sQUO_SGS_BookmarkView4)
 
-            oF_SG.TSTB_ListName.ToolTipText = oRM.GetString(_sQUO_SecurityGainListName)
+            oF_SG.TSmenu_extend_Txt.ToolTipText = oRM.GetString(_sQUO_SecurityGainListName)
 
 #End Region
 
 #Region " sGN_Date - Group "
 
-            oF_SG.L_DateMode.Text = oRM.GetString(_sQUO_LongCalendarDateMode)
-            oF_SG.L_DateStart.Text = oRM.GetString(_sQUO_SGS_DateStart)
-            oF_SG.L_DateEnd.Text = oRM.GetString(_sQUO_SGS_DateEnd)
+            oF_SG.Label4.Text = oRM.GetString(_sQUO_LongCalendarDateMode)
+            oF_SG.lblDate2.Text = oRM.GetString(_sQUO_SGS_DateStart)
+            oF_SG.lblperiod.Text = oRM.GetString(_sQUO_SGS_DateEnd)
 
             ' CType to an Enum does not check the value. An out-of-range integer saved in the
             ' settings reaches Get_DateMinCombo, Get_DateMaxCombo and Get_DateMaxDTP
             ' unchanged.
-            Dim iCMX As Integer = GetXml_KeyInteger(XmlDocReference, _s_WDateMaxLong, _sQUO_Online)
+            Dim iCMX As Integer = GetXml_KeyInteger(XmlDocReference, _s_WDateMaxLong, STR_PluginNameSecurityGain)
 
-            Dim iCMN As Integer = GetXml_KeyInteger(XmlDocReference, _s_WDateMinLong, _sQUO_Online)
+            Dim iCMN As Integer = GetXml_KeyInteger(XmlDocReference, _s_WDateMinLong, STR_PluginNameSecurityGain)
 
             ' iCMX is passed as the CalendarDateMinFromDateMax value and iCMN as the
             ' CalendarDateMaxFromToday value. These are the same pairings the picker call
             ' below uses.
-            Get_DateMinCombo(oF_SG.CB_DateMin, _sQUO_MinimumCalendarYear, CType(iCMX, CalendarDateMinFromDateMax), bGlobalInProgress)
+            Get_DateMinCombo(oF_SG.d_Cmb_Month2, _sQUO_MinimumCalendarYear, CType(iCMX, CalendarDateMinFromDateMax), bGlobalInProgress)
 
-            Get_DateMaxCombo(oF_SG.CB_DateMax, _sQUO_MaximumCalendarYearFromToday, CType(iCMN, CalendarDateMaxFromToday), bGlobalInProgress)
+            Get_DateMaxCombo(oF_SG.d_Cmb_Month, _sQUO_MaximumCalendarYearFromToday, CType(iCMN, CalendarDateMaxFromToday), bGlobalInProgress)
 
             ' Both pickers are set from the same two settings as the combos above, so the
             ' combos and the pickers start in step. Changing how either value is read or cast
             ' means changing all three calls together.
-            Get_DateMaxDTP(oF_SG.DTP_Start, CType(iCMX, CalendarDateMinFromDateMax), oF_SG.DTP_End, CType(iCMN, CalendarDateMaxFromToday), bGlobalInProgress, False)
+            Get_DateMaxDTP(oF_SG.Tpick2, CType(iCMX, CalendarDateMinFromDateMax), oF_SG.tpick, CType(iCMN, CalendarDateMaxFromToday), bGlobalInProgress, False)
 
 #End Region
 
 #Region " sGN_DataToImport - Group "
 
-            oF_SG.ChB_HighOpenLowClose.Text = oRM.GetString(_sQUO_HighOpenLowClose)
-            oF_SG.ChB_AdjustedClose.Text = oRM.GetString(_sQUO_AdjustedClose)
-            oF_SG.ChB_Both.Text = oRM.GetString(_sQUO_BothHighLowOpenCloseAdjustedClose)
+            oF_SG.chkComputeMissing.Text = oRM.GetString(_sQUO_HighOpenLowClose)
+            oF_SG.chkMigrateLost.Text = oRM.GetString(_sQUO_AdjustedClose)
+            oF_SG.chkForceMigration.Text = oRM.GetString(_sQUO_BothHighLowOpenCloseAdjustedClose)
 
 #End Region
 

@@ -29,8 +29,8 @@ Partial Public Class F_SG
             BddMod.Set_ScalePanel(oF_SG, oF_SG.Controls, Nothing)
 
             'Icone sur btn Curve
-            oF_SG.BtnCurve.Image = BddMod.oIcon.ImageList_generic.Images(UnitePrincipal)
-            oF_SG.BtnGrid.Image = BddMod.oIcon.ImageList_generic.Images(UniteRessource)
+            oF_SG.TS_bt_Delta_Graph.Image = BddMod.oIcon.ImageList_generic.Images(UnitePrincipal)
+            oF_SG.TS_bt_Zoom_XAxis_on_Variation.Image = BddMod.oIcon.ImageList_generic.Images(UniteRessource)
             oF_SG.RefreshDataInToolStrip.Image = BddMod.oIcon.ImageList_generic.Images(TableActualiser)
             oF_SG.BtnCurveAccumulate.Image = BddMod.oIcon.ImageList_generic.Images(Cumul)
 
@@ -60,20 +60,20 @@ Partial Public Class F_SG
             oF_SG.ListShareHistoryForward.Image = BddMod.oIcon.ImageList_generic.Images(Achat)
             oF_SG.ListShareHistoryBack.Image = BddMod.oIcon.ImageList_generic.Images(Vente)
             oF_SG.Lbl_SG_20180215_Over_Total.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
-            oF_SG.ZedGraphModGain.MasterPane.Border.Color = GesFineColor.ColorGraphBack
+            oF_SG.Chart.MasterPane.Border.Color = GesFineColor.ColorGraphBack
 
-            oF_SG.SplitContainerModGain.Panel1.ForeColor = GesFineColor.ColorTextControl
+            oF_SG.spl.Panel1.ForeColor = GesFineColor.ColorTextControl
 
             ' Plugin tables are refreshed only once the window handle exists and the graph holds
             ' exactly one pane. Otherwise this step is skipped.
-            If oF_SG.IsHandleCreated AndAlso oF_SG.ZedGraphModGain.MasterPane.PaneList.Count = 1 Then
+            If oF_SG.IsHandleCreated AndAlso oF_SG.Chart.MasterPane.PaneList.Count = 1 Then
                 BddMod.Update_PluginTables(STR_PluginNameSecurityGain, False, BddMod.MultiOrSingleMode.Multi)
             End If
 
             ' The single control in the panel is converted to a TreeGridView. If it is some other
             ' control, the conversion throws and the method returns False.
-            If oF_SG.IsHandleCreated AndAlso oF_SG.PanelDV_SecurityGain.Controls.Count = 1 Then
-                Dim oTreeGridView As AdvancedDataGridView.TreeGridView = oF_SG.PanelDV_SecurityGain.Controls(0)
+            If oF_SG.IsHandleCreated AndAlso oF_SG.Panel2.Controls.Count = 1 Then
+                Dim oTreeGridView As AdvancedDataGridView.TreeGridView = oF_SG.Panel2.Controls(0)
                 BddMod.Presentation_TGV_GainPR(oTreeGridView)
 
             End If
@@ -174,7 +174,7 @@ Partial Public Class F_SG
                 bMultiLineLimitedLoadYear = False
                 If ERefreshType = BddMod.RefreshType.LoadXml OrElse ERefreshType = BddMod.RefreshType.csv Then
                     bMultiLineLimitedLoadYear = True
-                ElseIf ERefreshType = BddMod.RefreshType.CurrentEquityFromXml AndAlso CboLineType.SelectedIndex = 1 AndAlso (ComboChangeDeviseGraphGain.SelectedIndex = 0 OrElse ComboChangeDeviseGraphGain.SelectedIndex = 1) Then
+                ElseIf ERefreshType = BddMod.RefreshType.CurrentEquityFromXml AndAlso TS_cbExtend.SelectedIndex = 1 AndAlso (TS_cb_Min.SelectedIndex = 0 OrElse TS_cb_Min.SelectedIndex = 1) Then
                     bMultiLineLimitedLoadYear = True
                 Else
                     BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, PluginFolder_SecurityGainHistory), STR_PluginNameSecurityGainHistory, STR_Sub_UpdateHistory, True)
@@ -184,12 +184,12 @@ Partial Public Class F_SG
                 ' flag is left as it is and is handled when that view is shown.
                 If bMultiLineLimitedLoadYear Then
 
-                    If BtnCurve.CheckState = CheckState.Checked Then
-                        RefreshSecurityGain_ModGain_Graph(SecurityGainSetting.bNeedUpdateModGainGraph, ERefreshType)
+                    If TS_bt_Delta_Graph.CheckState = CheckState.Checked Then
+                        Load_ModGainGraph(SecurityGainSetting.bNeedUpdateModGainGraph, ERefreshType)
                     End If
 
-                    If BtnGrid.CheckState = CheckState.Checked Then
-                        RefreshSecurityGain_ModGain_Grid(SecurityGainSetting.bNeedUpdateModGainGrid, ERefreshType)
+                    If TS_bt_Zoom_XAxis_on_Variation.CheckState = CheckState.Checked Then
+                        Run_Refresh(SecurityGainSetting.bNeedUpdateModGainGrid, ERefreshType)
                     End If
 
                 End If
@@ -224,8 +224,8 @@ Partial Public Class F_SG
         Try
             SecurityGainVariable.bGlobalInProgress = True
 
-            If BtnCurve.CheckState = CheckState.Checked Then
-                BtnGrid.CheckState = CheckState.Unchecked
+            If TS_bt_Delta_Graph.CheckState = CheckState.Checked Then
+                TS_bt_Zoom_XAxis_on_Variation.CheckState = CheckState.Unchecked
                 HistoryBack.Visible = False
                 BtnRefreshGraphAll.Visible = False
                 Lbl_SG_20180215_DateMax_Title.Visible = False
@@ -234,29 +234,29 @@ Partial Public Class F_SG
                 ShowListForBuy.Visible = False
                 HistoryDelete.Visible = False
                 Lbl_SG_20180215_DateMax.Visible = True
-                LabelLineType.Visible = True
+                TS_Lbl_Max.Visible = True
                 Lbl_SG_20180215_DateMin_Title.Visible = True
-                ComboChangeDeviseGraphGain.Visible = True
+                TS_cb_Min.Visible = True
                 Index_Add_Del.Visible = True
                 SG_Date_Add.Visible = True
-                LabelChangeDevise.Visible = True
+                TS_Lbl_Min.Visible = True
                 Lbl_SG_20180215_Total.Invalidate()
 
                 ' 1 marks the curve view and 2 marks the grid view, as set in Btn_SG_Grid_Check.
                 SecurityGainSetting.IndexOfSubPlugin = 1
 
                 If bUpdateHistory Then
-                    RefreshSecurityGain_ModGain_Graph(SecurityGainSetting.bNeedUpdateModGainGraph, BddMod.RefreshType.LoadXml)
+                    Load_ModGainGraph(SecurityGainSetting.bNeedUpdateModGainGraph, BddMod.RefreshType.LoadXml)
                     BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, PluginFolder_SecurityGainHistory), STR_PluginNameSecurityGainHistory, STR_Sub_LoadXml4Load, STR_PluginNameSecurityGain, False)
                 End If
 
                 PnlOption.Visible = True
-                PanelDV_SecurityGain.Visible = False
+                Panel2.Visible = False
             Else
 
                 ' The curve button was unchecked. Checking it again means one of the two views is
                 ' always selected, and the raised flag keeps its handler from reloading.
-                BtnCurve.CheckState = CheckState.Checked
+                TS_bt_Delta_Graph.CheckState = CheckState.Checked
 
             End If
 
@@ -289,8 +289,8 @@ Partial Public Class F_SG
         Try
             SecurityGainVariable.bGlobalInProgress = True
 
-            If BtnGrid.CheckState = CheckState.Checked Then
-                BtnCurve.CheckState = CheckState.Unchecked
+            If TS_bt_Zoom_XAxis_on_Variation.CheckState = CheckState.Checked Then
+                TS_bt_Delta_Graph.CheckState = CheckState.Unchecked
                 HistoryBack.Visible = True
                 BtnRefreshGraphAll.Visible = True
                 Lbl_SG_20180215_DateMax_Title.Visible = True
@@ -299,30 +299,30 @@ Partial Public Class F_SG
                 ShowListForBuy.Visible = True
                 HistoryDelete.Visible = True
                 Lbl_SG_20180215_DateMax.Visible = False
-                LabelLineType.Visible = False
+                TS_Lbl_Max.Visible = False
                 Lbl_SG_20180215_DateMin_Title.Visible = False
-                ComboChangeDeviseGraphGain.Visible = False
+                TS_cb_Min.Visible = False
                 Index_Add_Del.Visible = False
                 SG_Date_Add.Visible = False
-                LabelChangeDevise.Visible = False
+                TS_Lbl_Min.Visible = False
                 Lbl_SG_20180215_Total.Invalidate()
 
                 SecurityGainSetting.IndexOfSubPlugin = 2
 
                 If bUpdateHistory Then
-                    RefreshSecurityGain_ModGain_Grid(SecurityGainSetting.bNeedUpdateModGainGrid, BddMod.RefreshType.LoadXml)
+                    Run_Refresh(SecurityGainSetting.bNeedUpdateModGainGrid, BddMod.RefreshType.LoadXml)
                     BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, PluginFolder_SecurityGainHistory), STR_PluginNameSecurityGainHistory, STR_Sub_LoadXml4Load, STR_PluginNameSecurityGain, False)
 
                 End If
 
-                PanelDV_SecurityGain.Visible = True
+                Panel2.Visible = True
                 PnlOption.Visible = False
 
 
             Else
                 ' Re-checks the grid button when the user tries to uncheck it, so the form never
                 ' has neither view selected.
-                BtnGrid.CheckState = CheckState.Checked
+                TS_bt_Zoom_XAxis_on_Variation.CheckState = CheckState.Checked
             End If
 
             SecurityGainVariable.bGlobalInProgress = False
@@ -347,10 +347,10 @@ Partial Public Class F_SG
             Dim oMinDate As Integer = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, XMLkey_Global_USETimeMinIndex, STR_PluginNameSecurityGain)
             Dim oMaxDate As Integer = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, XMLkey_Global_USETimeMaxIndex, STR_PluginNameSecurityGain)
 
-            Call BddMod.Get_DateMaxDTP(DateTimePickerMinC, oMinDate, DateTimePickerMaxC, oMaxDate, SecurityGainVariable.bGlobalInProgress, False)
+            Call BddMod.Get_DateMaxDTP(Tpick2, oMinDate, tpick, oMaxDate, SecurityGainVariable.bGlobalInProgress, False)
 
-            CboMinDate.SelectedValue = oMinDate
-            CboMaxDate.SelectedValue = oMaxDate
+            d_Cmb_Month2.SelectedValue = oMinDate
+            d_Cmb_Month.SelectedValue = oMaxDate
 
             Dim oPluginHistoryNew As Object = BddMod.Get_Plugin(STR_PluginNameSecurityGainHistory, False)
 
@@ -388,7 +388,7 @@ Partial Public Class F_SG
     Private Sub LineTypeBenchMark(ByVal sender As Object, ByVal e As EventArgs)
         If SecurityGainVariable.bGlobalInProgress = False Then
             ' The index is saved before the reload so the chosen line type is restored next time.
-            BddMod.SetXml_KeyValue(XMLkey_SG_DefaultLineType, CboLineType.SelectedIndex, STR_PluginNameSecurityGain)
+            BddMod.SetXml_KeyValue(XMLkey_SG_DefaultLineType, TS_cbExtend.SelectedIndex, STR_PluginNameSecurityGain)
 
             SecurityGainSetting.bNeedUpdateModGainGraph = True
             SecurityGainSetting.bNeedUpdateModGainGrid = True
@@ -401,7 +401,7 @@ Partial Public Class F_SG
     Private Sub CurrenciesBenchMark(ByVal sender As Object, ByVal e As EventArgs)
         If SecurityGainVariable.bGlobalInProgress = False Then
             ' The index is saved before the reload so the chosen currency is restored next time.
-            BddMod.SetXml_KeyValue(XMLkey_SG_DefaultChangeDevise, ComboChangeDeviseGraphGain.SelectedIndex, STR_PluginNameSecurityGain)
+            BddMod.SetXml_KeyValue(XMLkey_SG_DefaultChangeDevise, TS_cb_Min.SelectedIndex, STR_PluginNameSecurityGain)
 
             SecurityGainSetting.bNeedUpdateModGainGraph = True
             SecurityGainSetting.bNeedUpdateModGainGrid = True
@@ -421,8 +421,8 @@ Partial Public Class F_SG
     Private Sub RefreshDTP(ByVal sender As Object, ByVal e As EventArgs)
         Try
             If SecurityGainVariable.bGlobalInProgress = False Then
-                BddMod.SetXml_KeyValue(XMLkey_Global_USETimeMinIndex, CInt(CboMinDate.SelectedValue), STR_PluginNameSecurityGain)
-                Call BddMod.Get_DateMinDTP(DateTimePickerMinC, CboMinDate.SelectedValue, DateTimePickerMaxC, SecurityGainVariable.bGlobalInProgress, False)
+                BddMod.SetXml_KeyValue(XMLkey_Global_USETimeMinIndex, CInt(d_Cmb_Month2.SelectedValue), STR_PluginNameSecurityGain)
+                Call BddMod.Get_DateMinDTP(Tpick2, d_Cmb_Month2.SelectedValue, tpick, SecurityGainVariable.bGlobalInProgress, False)
 
 
                 SecurityGainSetting.bNeedUpdateModGainGraph = True
@@ -446,8 +446,8 @@ Partial Public Class F_SG
     Private Sub RefreshDateTGV(ByVal sender As Object, ByVal e As EventArgs)
         Try
             If SecurityGainVariable.bGlobalInProgress = False Then
-                BddMod.SetXml_KeyValue(XMLkey_Global_USETimeMaxIndex, CInt(CboMaxDate.SelectedValue), STR_PluginNameSecurityGain)
-                Call BddMod.Get_DateMaxDTP(DateTimePickerMinC, CboMinDate.SelectedValue, DateTimePickerMaxC, CboMaxDate.SelectedValue, SecurityGainVariable.bGlobalInProgress, False)
+                BddMod.SetXml_KeyValue(XMLkey_Global_USETimeMaxIndex, CInt(d_Cmb_Month.SelectedValue), STR_PluginNameSecurityGain)
+                Call BddMod.Get_DateMaxDTP(Tpick2, d_Cmb_Month2.SelectedValue, tpick, d_Cmb_Month.SelectedValue, SecurityGainVariable.bGlobalInProgress, False)
 
                 SecurityGainSetting.bNeedUpdateModGainGraph = True
                 SecurityGainSetting.bNeedUpdateModGainGrid = True
@@ -473,14 +473,14 @@ Partial Public Class F_SG
 
                 ' The date parts are compared without time. If the minimum is 15 March and the
                 ' maximum is 10 March, the minimum becomes 10 March at midnight.
-                If DateTime.Compare(DateTimePickerMinC.Value.Date, DateTimePickerMaxC.Value.Date) > 0 Then
-                    DateTimePickerMinC.Value = DateTimePickerMaxC.Value.Date
+                If DateTime.Compare(Tpick2.Value.Date, tpick.Value.Date) > 0 Then
+                    Tpick2.Value = tpick.Value.Date
                 End If
 
                 ' This change is made while bGlobalInProgress is True, so handlers that check the
                 ' flag do not save or reload because of it.
-                CboMinDate.SelectedIndex = 0
-                CboMinDate.Refresh()
+                d_Cmb_Month2.SelectedIndex = 0
+                d_Cmb_Month2.Refresh()
                 SecurityGainVariable.bGlobalInProgress = False
                 SecurityGainSetting.bNeedUpdateModGainGraph = True
                 SecurityGainSetting.bNeedUpdateModGainGrid = True

@@ -20,9 +20,9 @@ Partial Public Class F_SG
             ' Those changes therefore never set bModifyDate, and only user edits trigger a reload.
             If bGlobalInProgress = False AndAlso bModifyDate = True Then
                 bGlobalInProgress = True
-                If (dp_Date_GraphMax.Value.Date < dp_Date_GraphMin.Value.Date) Then
+                If (tpick.Value.Date < Tpick2.Value.Date) Then
                     ' Clamps the end date so the range is never reversed.
-                    dp_Date_GraphMax.Value = dp_Date_GraphMin.Value.Date
+                    tpick.Value = Tpick2.Value.Date
                 End If
                 'Remet la cal sur la 1ere cal
                 cb_Calendar.SelectedIndex = 0
@@ -31,11 +31,11 @@ Partial Public Class F_SG
                 bGlobalInProgress = False
                 ' The in-progress flag is cleared before this call, so it runs with
                 ' bGlobalInProgress False.
-                Get_DateMinDTP(dp_Date_GraphMin, CType(cb_PeriodPreviousData.SelectedValue, CalendarDateMinFromDateMax), dp_Date_GraphMax, bGlobalInProgress, False)
+                Get_DateMinDTP(Tpick2, CType(cb_PeriodPreviousData.SelectedValue, CalendarDateMinFromDateMax), tpick, bGlobalInProgress, False)
                 'Recalculate
                 bNeedUpdateModGainGraph = True
                 bNeedUpdateModGainGrid = True
-                Call Load_ModGain(RefreshType.GraphAndGrid)
+                Call RefreshSecurityGain(RefreshType.GraphAndGrid)
                 ' bModifyDate is cleared only after a successful reload. After an exception it
                 ' stays True, so the next validation retries.
                 bModifyDate = False
@@ -43,7 +43,7 @@ Partial Public Class F_SG
         Catch ex As Exception
             ' The flag is reset on failure; otherwise every later date change would be ignored.
             bGlobalInProgress = False
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, sTrue, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -64,14 +64,14 @@ Partial Public Class F_SG
     '---------------------------------------------
 
     Private Sub dp_Date_GraphMin_CalendarOn(ByVal sender As Object, ByVal e As System.EventArgs)
-        AddHandler dp_Date_GraphMin.ValueChanged, New System.EventHandler(AddressOf dp_Date_GraphMin_ValueChanged)
+        AddHandler Tpick2.ValueChanged, New System.EventHandler(AddressOf dp_Date_GraphMin_ValueChanged)
         bModifyDate = True
         ' Forces an immediate validation, because the date may have changed while the handler was
         ' detached.
-        dp_Date_GraphMin_Validate(Nothing, Nothing)
+        SelectValueDTP(Nothing, Nothing)
     End Sub
     Private Sub dp_Date_GraphMax_CalendarOn(ByVal sender As Object, ByVal e As System.EventArgs)
-        AddHandler dp_Date_GraphMax.ValueChanged, New System.EventHandler(AddressOf dp_Date_GraphMax_ValueChanged)
+        AddHandler tpick.ValueChanged, New System.EventHandler(AddressOf dp_Date_GraphMax_ValueChanged)
         bModifyDate = True
         dp_Date_GraphMax_Validate(Nothing, Nothing)
     End Sub
@@ -79,10 +79,10 @@ Partial Public Class F_SG
         ' A new delegate on the same method and target compares equal, so this removes the one
         ' added in CalendarOn. Each CalendarOn without a matching CalendarOff would stack another
         ' handler.
-        RemoveHandler dp_Date_GraphMin.ValueChanged, New System.EventHandler(AddressOf dp_Date_GraphMin_ValueChanged)
+        RemoveHandler Tpick2.ValueChanged, New System.EventHandler(AddressOf dp_Date_GraphMin_ValueChanged)
     End Sub
     Private Sub dp_Date_GraphMax_CalendarOff(ByVal sender As Object, ByVal e As System.EventArgs)
-        RemoveHandler dp_Date_GraphMax.ValueChanged, New System.EventHandler(AddressOf dp_Date_GraphMax_ValueChanged)
+        RemoveHandler tpick.ValueChanged, New System.EventHandler(AddressOf dp_Date_GraphMax_ValueChanged)
     End Sub
 
 
@@ -99,29 +99,29 @@ Partial Public Class F_SG
         Try
             '------------------------------------------------
             'Verif si peux le recharger
-            If bLoad = True AndAlso oToolGraph.Ctrl_IfLoadEvenIfExistGraphObject(tgr_ModGain) = True Then
+            If bLoad = True AndAlso oToolGraph.Ctrl_IfLoadEvenIfExistGraphObject(Chart) = True Then
 
                 '----------------------------------
                 'Purge du Zoom graph
-                Run_SubStaticFromPlugin(IO.Path.Combine(Plugin.Info.DirectoryPath, cwGraph), sCalZedGraphCommon, "Purge_ZoomGraphics", New Object() {oRM.GetString("191206"), True})
+                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, cwGraph), sCalZedGraphCommon, "Purge_ZoomGraphics", New Object() {oRM.GetString("191206"), True})
 
                 'Purge de la courbe
-                tgr_ModGain.MasterPane.PaneList.Clear()
+                Chart.MasterPane.PaneList.Clear()
 
                 Dim oGraphPane As GraphPane = New GraphPane()
                 'Add the Pane to the Master Pane List
-                tgr_ModGain.MasterPane.PaneList.Add(oGraphPane)
+                Chart.MasterPane.PaneList.Add(oGraphPane)
                 ' The pane is inset by 1 pixel on every side of the control.
-                oGraphPane.Rect = New System.Drawing.Rectangle(1, 1, tgr_ModGain.Width - 2, tgr_ModGain.Height - 2)
+                oGraphPane.Rect = New System.Drawing.Rectangle(1, 1, Chart.Width - 2, Chart.Height - 2)
 
                 ' The existing tag object is reused and written back once the values are filled
                 ' in.
-                Dim oGraphTag As GraphTag = CType(tgr_ModGain.Tag, GraphTag)
+                Dim oGraphTag As GraphTag = CType(Chart.Tag, GraphTag)
 
                 '----------------------------------
                 ' Paramétrages
-                Dim dtGraph_Date_GraphMin As Date = Me.dp_Date_GraphMin.Value.Date.AddDays(-1)
-                Dim dtGraph_Date_GraphMax As Date = Me.dp_Date_GraphMax.Value.Date
+                Dim dtGraph_Date_GraphMin As Date = Me.Tpick2.Value.Date.AddDays(-1)
+                Dim dtGraph_Date_GraphMax As Date = Me.tpick.Value.Date
 
                 'Déclaration
                 Dim o As Object
@@ -163,7 +163,7 @@ Partial Public Class F_SG
                 If sClassId <> String.Empty Then
                     ' An empty classification list leaves the security filter unchanged. Otherwise
                     ' only ids in both lists are kept.
-                    sIdToExclude = Get_ListFilter(sIdToExclude, sClassId, FilterType.Intersect)
+                    sIdToExclude = Get_ListFilter(sIdToExclude, sClassId, FilterType.OnlyFilterIn)
                 End If
 
                 '------------------------------
@@ -179,8 +179,8 @@ Partial Public Class F_SG
 
                 'Cal Id
                 Dim iCalId As System.Int32 = GetXml_KeyInteger(XmlDocReference, "CalendarId", String.Empty)
-                Dim iArrondis As System.Int32 = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(Plugin.Info.DirectoryPath, cwSettings), "SettingsMain.vb"), cwSecurity, "Get_ModeRoundValue", Nothing))
-                Dim sCurrencySecu As String = Run_FunctionStaticFromPlugin(IO.Path.Combine(Plugin.Info.DirectoryPath, cwGraph), cwSecurity, "Get_ReferenceCurrency", Nothing).ToString()
+                Dim iArrondis As System.Int32 = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, cwSettings), "SettingsMain.vb"), cwSecurity, "Get_ModeRoundValue", Nothing))
+                Dim sCurrencySecu As String = Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, cwGraph), cwSecurity, "Get_ReferenceCurrency", Nothing).ToString()
 
                 'Remplir le DataTable
                 SecurityTSGraph_DataTableOfTSPoint(iArrondis, iCalId, sTableVlMod, dtGraph_Date_GraphMin, dtGraph_Date_GraphMax, False, sIdToExclude, cb_Ratio.SelectedIndex, sCurrencySecu, True, False)
@@ -245,7 +245,7 @@ Partial Public Class F_SG
                 oLineItem.Label.Text = oRM.GetString("211165")
                 oLineItem.Tag = sCalSplitTableVlFromVlGain
 
-                tgr_ModGain.IsShowPointValues = GetXml_KeyBoolean(XmlDocReference, "PointValues", sTrue)
+                Chart.IsShowPointValues = GetXml_KeyBoolean(XmlDocReference, "PointValues", STR_PluginNameSecurityGain)
 
                 'Detail
                 '------------------------------------------
@@ -409,7 +409,7 @@ Partial Public Class F_SG
                     End With
 
                     'Retrace le graph
-                    Call Me.Graph_Refresh(oGraphPane)
+                    Call Me.Graph_PluginSG_GraphPane(oGraphPane)
 
                 Else
                     Graph_PurgeGraph(oGraphPane)
@@ -425,9 +425,9 @@ Partial Public Class F_SG
                 oGraphTag.dbMax = dbGraphVL_ValueMax
                 oGraphTag.dbBegin = dbPerfBegin
                 oGraphTag.dbEnd = dbPerfEnd
-                tgr_ModGain.Tag = oGraphTag
+                Chart.Tag = oGraphTag
 
-                Me.oToolGraph.Graph_ZoomEvent(Me.tgr_ModGain, False)
+                Me.oToolGraph.Graph_ZoomEvent(Me.Chart, False)
 
                 Dim sSep As String = SpaceEx(1)
                 'Popup Min Max
@@ -445,20 +445,20 @@ Partial Public Class F_SG
                 End If
 
                 'Re affiche le text
-                Run_SubStaticFromPlugin(IO.Path.Combine(Plugin.Info.DirectoryPath, cwGraph), sCalZedGraphCommon, "Graph_StatusAndToolTipText", New Object() {"0153854", sTextMinMax, sSep})
+                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, cwGraph), sCalZedGraphCommon, "Graph_StatusAndToolTipText", New Object() {"0153854", sTextMinMax, sSep})
 
-                Run_SubStaticFromPlugin(IO.Path.Combine(Plugin.Info.DirectoryPath, cwGraph), sCalZedGraphCommon, "Graph_CtrlOrSave", New Object() {True})
+                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, cwGraph), sCalZedGraphCommon, "Graph_CtrlOrSave", New Object() {True})
 
                 ' The graph stays marked as needing an update if anything above throws.
                 bNeedUpdateModGainGraph = False
 
             Else
                 ' When the graph is not reloaded, the status text is reset instead.
-                Run_SubStaticFromPlugin(IO.Path.Combine(Plugin.Info.DirectoryPath, cwGraph), sCalZedGraphCommon, "Stats_ReinitText", New Object() {"0153854"})
+                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, cwGraph), sCalZedGraphCommon, "Stats_ReinitText", New Object() {"0153854"})
 
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, sTrue, MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 

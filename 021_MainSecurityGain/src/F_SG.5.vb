@@ -71,18 +71,18 @@ Partial Public Class F_SG
             End If
             ' Index 0 runs both the valuation and price parts, 1 runs valuation only, and 2 runs
             ' price only.
-            If mcb_AfficheTypGain.SelectedIndex = 0 OrElse mcb_AfficheTypGain.SelectedIndex = 1 Then
-                CalculGrapheGainValo(True, Nothing, bSuppOldTS, xtbSymbol, SecurityGainConst.LoopTable, SecurityGainConst.Valo, SecurityGainConst.Valo_sTSTitle, dtDateDebut, dtDateFin, mcb_AfficheTypGain.SelectedIndex)
+            If TS_cbExtend.SelectedIndex = 0 OrElse TS_cbExtend.SelectedIndex = 1 Then
+                CalculGrapheGainValo(True, Nothing, bSuppOldTS, xtbSymbol, SecurityGainConst.LoopTable, SecurityGainConst.Valo, SecurityGainConst.Valo_sTSTitle, dtDateDebut, dtDateFin, TS_cbExtend.SelectedIndex)
             End If
 
-            If mcb_AfficheTypGain.SelectedIndex = 0 OrElse mcb_AfficheTypGain.SelectedIndex = 2 Then
+            If TS_cbExtend.SelectedIndex = 0 OrElse TS_cbExtend.SelectedIndex = 2 Then
 
                 sDateDebut = BddMod.FormatDate_DateToBdd(dtDateDebut)
                 sDateFin = BddMod.FormatDate_DateToBdd(dtDateFin)
 
 
                 ' Index 0, no selection and any index above 4 all use the PR2 field.
-                Select Case mcb_FieldPrice.SelectedIndex
+                Select Case TS_cbList.SelectedIndex
                     Case 1
                         sTSfield = DataTableConst.FieldClose
                         sTKname = TimeSerieKind.Close
@@ -220,7 +220,7 @@ Partial Public Class F_SG
             y1 = 0
             If nbtr > 0 Then
 
-                If mcb_byshare.Checked Then
+                If chkComputeMissing.Checked Then
 
                     sSelection = "prsicovamcode='" & EscapeQuoted(xtbGetPriceFromSymbol) & "' AND sec1_idsecurity='" & EscapeQuoted(xtbSymbol) & "' AND sec2_idsecurity='" & 200 & "' AND kind='" & 200 & "'"
                 Else
@@ -231,7 +231,7 @@ Partial Public Class F_SG
 
                 Dim bByShareNotBySecu As Boolean = False
                 ' This is true for modes 0 and 2 and false for mode 1.
-                If mcb_AfficheTypGain.SelectedIndex = 0 OrElse mcb_AfficheTypGain.SelectedIndex = 2 Then
+                If TS_cbExtend.SelectedIndex = 0 OrElse TS_cbExtend.SelectedIndex = 2 Then
                     bByShareNotBySecu = True
                 End If
 
@@ -240,7 +240,7 @@ Partial Public Class F_SG
                                    dGainPeriode, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
 
                 ' With neither box checked, the period gain is dropped and the curve starts at 0.
-                If mcb_byshare.Checked = False AndAlso mcb_bysecu.Checked = False Then
+                If chkComputeMissing.Checked = False AndAlso chkMigrateLost.Checked = False Then
                     dGainPeriode = 0
                 End If
 
@@ -310,7 +310,7 @@ Partial Public Class F_SG
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, _
-                      GestSecurityGainMsg.MSGBOX_TITLE, Windows.Forms.MessageBoxButtons.OK, _
+                      STR_PluginNameSecurityGain, Windows.Forms.MessageBoxButtons.OK, _
                       Windows.Forms.MessageBoxIcon.None)
         End Try
     End Sub
@@ -475,7 +475,7 @@ Partial Public Class F_SG
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, _
-                      GestSecurityGainMsg.MSGBOX_TITLE, Windows.Forms.MessageBoxButtons.OK, _
+                      STR_PluginNameSecurityGain, Windows.Forms.MessageBoxButtons.OK, _
                       Windows.Forms.MessageBoxIcon.None)
         End Try
 
@@ -500,9 +500,9 @@ Partial Public Class F_SG
     Private Sub cb_FieldPrice_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If SecurityGainVariable.bGlobalInProgress = False Then
-            BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVModeFieldIndex, mcb_FieldPrice.SelectedIndex, GestSecurityGainMsg.MSGBOX_TITLE)
+            BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVModeFieldIndex, TS_cbList.SelectedIndex, STR_PluginNameSecurityGain)
             SecurityGainSetting.bNeedUpdateModGainGraph = True
-            Me.RefreshGraph(BddMod.RefreshType.Info)
+            Me.RefreshSecurityGain(BddMod.RefreshType.Info)
         End If
 
     End Sub
@@ -514,26 +514,26 @@ Partial Public Class F_SG
     Private Sub cb_byShare_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             If SecurityGainVariable.bGlobalInProgress = False Then
-                BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVByShareWanted, mcb_byshare.Checked, GestSecurityGainMsg.MSGBOX_TITLE)
-                If mcb_byshare.Checked AndAlso mcb_bysecu.Checked Then
-                    BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVDistributeByNav, Not mcb_byshare.Checked, GestSecurityGainMsg.MSGBOX_TITLE)
+                BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVByShareWanted, chkComputeMissing.Checked, STR_PluginNameSecurityGain)
+                If chkComputeMissing.Checked AndAlso chkMigrateLost.Checked Then
+                    BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVDistributeByNav, Not chkComputeMissing.Checked, STR_PluginNameSecurityGain)
                     ' Setting Checked raises the other box's handler, and the flag makes that
                     ' handler do nothing.
                     SecurityGainVariable.bGlobalInProgress = True
-                    mcb_bysecu.Checked = False
+                    chkMigrateLost.Checked = False
                     SecurityGainVariable.bGlobalInProgress = False
 
                 End If
 
                 SecurityGainSetting.bNeedUpdateModGainGraph = True
-                Me.RefreshGraph(BddMod.RefreshType.Info)
+                Me.RefreshSecurityGain(BddMod.RefreshType.Info)
 
             End If
         Catch ex As Exception
             ' The flag is reset so a failure does not leave every option handler disabled.
             SecurityGainVariable.bGlobalInProgress = False
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, _
-                      GestSecurityGainMsg.MSGBOX_TITLE, Windows.Forms.MessageBoxButtons.OK, _
+                      STR_PluginNameSecurityGain, Windows.Forms.MessageBoxButtons.OK, _
                       Windows.Forms.MessageBoxIcon.None)
         End Try
     End Sub
@@ -545,22 +545,22 @@ Partial Public Class F_SG
     Private Sub cb_bysecu_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             If SecurityGainVariable.bGlobalInProgress = False Then
-                BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVDistributeByNav, mcb_bysecu.Checked, GestSecurityGainMsg.MSGBOX_TITLE)
-                If mcb_bysecu.Checked AndAlso mcb_byshare.Checked Then
-                    BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVByShareWanted, Not mcb_bysecu.Checked, GestSecurityGainMsg.MSGBOX_TITLE)
+                BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVDistributeByNav, chkMigrateLost.Checked, STR_PluginNameSecurityGain)
+                If chkMigrateLost.Checked AndAlso chkComputeMissing.Checked Then
+                    BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVByShareWanted, Not chkMigrateLost.Checked, STR_PluginNameSecurityGain)
                     SecurityGainVariable.bGlobalInProgress = True
-                    mcb_byshare.Checked = False
+                    chkComputeMissing.Checked = False
                     SecurityGainVariable.bGlobalInProgress = False
 
                 End If
                 SecurityGainSetting.bNeedUpdateModGainGraph = True
-                Me.RefreshGraph(BddMod.RefreshType.Info)
+                Me.RefreshSecurityGain(BddMod.RefreshType.Info)
 
             End If
         Catch ex As Exception
             SecurityGainVariable.bGlobalInProgress = False
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, _
-                      GestSecurityGainMsg.MSGBOX_TITLE, Windows.Forms.MessageBoxButtons.OK, _
+                      STR_PluginNameSecurityGain, Windows.Forms.MessageBoxButtons.OK, _
                       Windows.Forms.MessageBoxIcon.None)
         End Try
     End Sub
@@ -572,13 +572,13 @@ Partial Public Class F_SG
     Private Sub cb_secdispo_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             If SecurityGainVariable.bGlobalInProgress = False Then
-                BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVWithPliquidGiven, mcb_secdispo.Checked, GestSecurityGainMsg.MSGBOX_TITLE)
+                BddMod.SetXml_KeyValue(SecurityGainConst.Xml_NAVWithPliquidGiven, chkForceMigration.Checked, STR_PluginNameSecurityGain)
                 SecurityGainSetting.bNeedUpdateModGainGraph = True
-                Me.RefreshGraph(BddMod.RefreshType.Info)
+                Me.RefreshSecurityGain(BddMod.RefreshType.Info)
             End If
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, _
-                      GestSecurityGainMsg.MSGBOX_TITLE, Windows.Forms.MessageBoxButtons.OK, _
+                      STR_PluginNameSecurityGain, Windows.Forms.MessageBoxButtons.OK, _
                       Windows.Forms.MessageBoxIcon.None)
         End Try
     End Sub
@@ -618,7 +618,7 @@ Partial Public Class F_SG
             mnu2.Image = BddMod.oIcon.ImageList_graphmenu.Images(IconContantItemMenu.ToolStripSetting)
 
             ' ajout d'un niveau de detail permettant de voir plus de texte
-            If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, SecurityGainConst.Xml_Game, GestSecurityGainMsg.MSGBOX_TITLE) Then
+            If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, SecurityGainConst.Xml_Game, STR_PluginNameSecurityGain) Then
                 mnu2.CheckState = CheckState.Checked
             Else
                 mnu2.CheckState = CheckState.Unchecked
@@ -630,20 +630,20 @@ Partial Public Class F_SG
 
             ' Init son toolstripitem pour l'appeler dans les fonctions d'events click
             it = menuStrip.Items(SecurityGainConst.oGSetting)
-            AddHandler it.Click, AddressOf Me.GsetGame
+            AddHandler it.Click, AddressOf Me.ItemPanelRefreshToTrue_Click
 
             ' The lookup is by item Name and returns Nothing when absent. Graph_ContextMenu must
             ' therefore supply this item, or AddHandler fails into the catch.
             it = menuStrip.Items(SecurityGainConst.oGCollMergeTS)
-            AddHandler it.Click, AddressOf Me.GMerge
+            AddHandler it.Click, AddressOf Me.ItemPanelBasePerfToTrue_Click
 
             it = menuStrip.Items(SecurityGainConst.oGCollPrice)
-            AddHandler it.Click, AddressOf Me.GcollPrice
+            AddHandler it.Click, AddressOf Me.CopyDataToClipboard_Click
 
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, _
-                      GestSecurityGainMsg.MSGBOX_TITLE, Windows.Forms.MessageBoxButtons.OK, _
+                      STR_PluginNameSecurityGain, Windows.Forms.MessageBoxButtons.OK, _
                       Windows.Forms.MessageBoxIcon.None)
         End Try
     End Sub

@@ -49,25 +49,25 @@ Partial Public Class F_SG
 
             'Get Max Range of the columns in all the Curve
 
-            For k = 0 To StockGraph.MasterPane.PaneList.Item(0).CurveList.Count - 1
+            For k = 0 To Chart.MasterPane.PaneList.Item(0).CurveList.Count - 1
 
-                If TypeOf (StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k)) Is ZedGraph.CurveItem = True Then
+                If TypeOf (Chart.MasterPane.PaneList.Item(0).CurveList.Item(k)) Is ZedGraph.CurveItem = True Then
 
                     ' Curves with an empty label are skipped here and in the data loop below; both
                     ' loops must use the same filter so the column counter i and iNbRow name the
                     ' same column.
-                    If StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Label.Text <> String.Empty Then
+                    If Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Label.Text <> String.Empty Then
 
                         'Entete Column
                         If stColumn = String.Empty Then
 
                             ' The header starts with a separator, which leaves the first cell
                             ' above the date column empty.
-                            stColumn = g.ap(-508470090) & StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Label.Text
+                            stColumn = g.ap(-508470090) & Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Label.Text
 
                         Else
 
-                            stColumn &= g.ap(-508470090) & StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Label.Text
+                            stColumn &= g.ap(-508470090) & Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Label.Text
 
                         End If
 
@@ -88,18 +88,18 @@ Partial Public Class F_SG
 
             Dim iNbRow As Integer = 0
 
-            For k = 0 To StockGraph.MasterPane.PaneList.Item(0).CurveList.Count - 1
+            For k = 0 To Chart.MasterPane.PaneList.Item(0).CurveList.Count - 1
 
-                If TypeOf (StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k)) Is ZedGraph.CurveItem = True Then
+                If TypeOf (Chart.MasterPane.PaneList.Item(0).CurveList.Item(k)) Is ZedGraph.CurveItem = True Then
 
-                    If StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Label.Text <> String.Empty Then
+                    If Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Label.Text <> String.Empty Then
 
                         'Data left => Right
 
-                        For j = 0 To StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Points.Count - 1
+                        For j = 0 To Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Points.Count - 1
 
                             'Result row
-                            Dim oRowResult As DataRow = GesFineBdd.BddMod.oDataSetMain.Tables(g.ap(-508469412)).Rows.Find(CType(StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Points(j), PointPairBase).X)
+                            Dim oRowResult As DataRow = GesFineBdd.BddMod.oDataSetMain.Tables(g.ap(-508469412)).Rows.Find(CType(Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Points(j), PointPairBase).X)
 
                             ' The first curve to reach a given X creates the row, and later curves
                             ' fill their own column in that row; a date with no point on a curve
@@ -109,18 +109,18 @@ Partial Public Class F_SG
                                 'New_Row
                                 Dim oRow As DataRow = GesFineBdd.BddMod.oDataSetMain.Tables(g.ap(-508469412)).NewRow()
 
-                                oRow.Item(g.ap(-508475873)) = CType(StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Points(j), PointPairBase).X
+                                oRow.Item(g.ap(-508475873)) = CType(Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Points(j), PointPairBase).X
 
                                 ' Y is converted to Decimal; a value outside Decimal range such as
                                 ' NaN or infinity throws OverflowException, the Catch shows it,
                                 ' and nothing reaches the clipboard.
-                                oRow.Item(iNbRow.ToString) = CType(CType(StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Points(j), PointPairBase).Y, Decimal)
+                                oRow.Item(iNbRow.ToString) = CType(CType(Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Points(j), PointPairBase).Y, Decimal)
 
                                 GesFineBdd.BddMod.oDataSetMain.Tables(g.ap(-508469412)).Rows.Add(oRow)
 
                             Else
 
-                                oRowResult.Item(iNbRow.ToString) = CType(CType(StockGraph.MasterPane.PaneList.Item(0).CurveList.Item(k).Points(j), PointPairBase).Y, Decimal)
+                                oRowResult.Item(iNbRow.ToString) = CType(CType(Chart.MasterPane.PaneList.Item(0).CurveList.Item(k).Points(j), PointPairBase).Y, Decimal)
 
                             End If
 
@@ -209,13 +209,13 @@ Partial Public Class F_SG
                 'Désactiver
                 GesFineBdd.BddMod.SetXml_KeyValue(g.ap(-508469378), False, g.ap(-508473503))
 
-                For Each oPaneForeach As GraphPane In StockGraph.MasterPane.PaneList
+                For Each oPaneForeach As GraphPane In Chart.MasterPane.PaneList
 
                     GesFineBdd.BddMod.Graph_Clear(oPaneForeach)
 
                 Next
 
-                StockGraph.Invalidate()
+                Chart.Invalidate()
 
             End If
 
@@ -240,13 +240,13 @@ Partial Public Class F_SG
                 'Désactiver
                 GesFineBdd.BddMod.SetXml_KeyValue(g.ap(-508469378), False, g.ap(-508473503))
 
-                For Each oPaneForeach As GraphPane In StockGraph.MasterPane.PaneList
+                For Each oPaneForeach As GraphPane In Chart.MasterPane.PaneList
 
                     GesFineBdd.BddMod.Graph_Clear(oPaneForeach)
 
                 Next
 
-                StockGraph.Invalidate()
+                Chart.Invalidate()
 
             Else
 
@@ -256,7 +256,7 @@ Partial Public Class F_SG
                 'Désactiver
                 GesFineBdd.BddMod.SetXml_KeyValue(g.ap(-508477109), False, g.ap(-508473503))
 
-                StockGraph.IsShowPointValues = False
+                Chart.IsShowPointValues = False
 
             End If
 
@@ -277,7 +277,7 @@ Partial Public Class F_SG
         Dim oResult As ToolStripStatusLabel = CType(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, g.ap(-508477216)) _
                            , g.ap(-508477194), g.ap(-508470036), Nothing), ToolStripStatusLabel)
 
-        oToolGraph.Graph_MouseMove(CType(StockGraph, ZedGraph.ZedGraphControl), oResult, e, GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, g.ap(-508469378), g.ap(-508473503)), True, False, False)
+        oToolGraph.Graph_MouseMove(CType(Chart, ZedGraph.ZedGraphControl), oResult, e, GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, g.ap(-508469378), g.ap(-508473503)), True, False, False)
 
     End Sub
 
@@ -304,19 +304,19 @@ Partial Public Class F_SG
         Try
 
             ' The handler acts only when the graph sits three form levels deep.
-            If StockGraph.ParentForm.ParentForm.ParentForm Is Nothing = False Then
+            If Chart.ParentForm.ParentForm.ParentForm Is Nothing = False Then
 
                 'on resize control
 
-                If StockGraph.MasterPane.PaneList.Count > 0 Then
+                If Chart.MasterPane.PaneList.Count > 0 Then
 
                     ' The first pane fills the control with a 1-pixel margin; a 400 x 300 control
                     ' gives a rectangle at (1,1) of 398 x 296.
-                    StockGraph.MasterPane.PaneList.Item(0).Rect = New Rectangle(1, 1, StockGraph.Width - 2, StockGraph.Height - 2)
+                    Chart.MasterPane.PaneList.Item(0).Rect = New Rectangle(1, 1, Chart.Width - 2, Chart.Height - 2)
 
                 End If
 
-                oToolGraph.Graph_Resize(CType(StockGraph, ZedGraph.ZedGraphControl))
+                oToolGraph.Graph_Resize(CType(Chart, ZedGraph.ZedGraphControl))
 
             End If
 
@@ -336,9 +336,9 @@ Partial Public Class F_SG
 
     Private Sub StockGraph_Invalidated(ByVal sender As System.Object, ByVal e As EventArgs)
 
-        If StockGraph.ParentForm.ParentForm.ParentForm Is Nothing = False Then
+        If Chart.ParentForm.ParentForm.ParentForm Is Nothing = False Then
 
-            oToolGraph.Graph_ZoomEvent(CType(StockGraph, ZedGraph.ZedGraphControl), False)
+            oToolGraph.Graph_ZoomEvent(CType(Chart, ZedGraph.ZedGraphControl), False)
 
         End If
 
@@ -426,7 +426,7 @@ Partial Public Class F_SG
 
                     'Apply Filter Classification and Security
 
-                    stSecurityId = GesFineBdd.BddMod.Get_ListFilter(stSecurityId, stClassificationIdSecurity, FilterType.toIntersect)
+                    stSecurityId = GesFineBdd.BddMod.Get_ListFilter(stSecurityId, stClassificationIdSecurity, FilterType.OnlyFilterIn)
 
                 End If
 
@@ -449,9 +449,9 @@ Partial Public Class F_SG
                 'Parameters From Panel
                 '------------------------
 
-                Dim dtStartAccount As Date = ADateTimeInput_Start.Value.Date.AddDays(-1)
+                Dim dtStartAccount As Date = Tpick2.Value.Date.AddDays(-1)
 
-                Dim dtEndAccount As Date = ADateTimeInput_End.Value.Date
+                Dim dtEndAccount As Date = tpick.Value.Date
 
                 Dim iIdAccountReportingCurrency As Integer = GesFineBdd.BddMod.GetXml_KeyInteger(GesFineBdd.BddMod.XmlDocReference, g.ap(-508477363), String.Empty)
 
@@ -529,7 +529,7 @@ Partial Public Class F_SG
                 Dim oSecurityStructure() As SecurityStock = GesFineBdd.BddMod.Get_SecurityStructureFromSecurityId(oTreeViewSecurity, stSecurityId)
 
                 'Update 'SecurityStock' MD
-                SecurityMD_Update(stSecurityReportingCurrency, oSecurityStructure, aListIdAccountReportingCurrencyCheck, dtStartAccount, dtEndAccount)
+                RefreshGainPRTGV(stSecurityReportingCurrency, oSecurityStructure, aListIdAccountReportingCurrencyCheck, dtStartAccount, dtEndAccount)
 
                 '-------------------------------
                 'Get All Totals from 'SGTag' MD
@@ -545,11 +545,11 @@ Partial Public Class F_SG
 
                 ' Totals are built only when the grid panel holds exactly one control. Otherwise
                 ' they stay 0 and the status shows a zero total with the fallback percent text.
-                If PanelEx_Grid.Controls.Count = 1 Then
+                If Panel2.Controls.Count = 1 Then
 
                     ' Only top-level nodes are summed, and each one must carry an SGTag in its
                     ' Tag.
-                    For Each oRowMain As AdvancedDataGridView.TreeGridNode In CType(PanelEx_Grid.Controls.Item(0), AdvancedDataGridView.TreeGridView).Nodes
+                    For Each oRowMain As AdvancedDataGridView.TreeGridNode In CType(Panel2.Controls.Item(0), AdvancedDataGridView.TreeGridView).Nodes
 
                         'TotalDecimalMax 'TotalDecimalDisplayMax
                         '-----------------------------------------

@@ -21,12 +21,12 @@ Partial Public Class F_SG
 
             ' An empty panel gets a new grid. Under Mono a new grid is built on every refresh;
             ' otherwise the existing one is cleared and reused.
-            If Me.oPanel.Controls.Count = 0 OrElse GesFineBdd.BddMod.bRunUnderMono = True Then
+            If Me.Panel2.Controls.Count = 0 OrElse GesFineBdd.BddMod.bRunUnderMono = True Then
 
                 ' The expansion state must be read here, before the old grid is removed below.
                 ' Once it is gone there is nothing left to read it from.
-                If Me.oPanel.Controls.Count = 1 AndAlso SecurityGainSetting.stParametersSaved2 <> String.Empty Then
-                    stNodeExpand = GesFineBdd.BddMod.TreeGridView_GetNodeExpand(CType(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView))
+                If Me.Panel2.Controls.Count = 1 AndAlso SecurityGainSetting.stParametersSaved2 <> String.Empty Then
+                    stNodeExpand = GesFineBdd.BddMod.TreeGridView_GetNodeExpand(CType(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView))
                 End If
 
                 _TGV = GesFineBdd.BddMod.TGV_BuildTGVGainPR()
@@ -37,17 +37,17 @@ Partial Public Class F_SG
                 AddHandler _TGV.ColumnWidthChanged, AddressOf ColumnWidthChangedTGV
                 AddHandler _TGV.ColumnDisplayIndexChanged, AddressOf ColumnDisplayIndexChangedTGV
                 AddHandler _TGV.LostFocus, AddressOf TGV_LostFocus
-                _TGV.ContextMenuStrip = Me.oPopupFilter
-                GesFineBdd.BddMod.Translate_TGV_GainPR(_TGV, Me.oCBSecurityGainGroupingBy)
-                GesFineBdd.BddMod.DGV_Apply_DisplayColumn(_TGV.Columns, GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, BddCst.ColumnConst.ColumnsAfterRefresh, General_GainPR), SecurityGainVariable.bGlobalInProgress)
+                _TGV.ContextMenuStrip = Me.CMenu_ChartDate
+                GesFineBdd.BddMod.Translate_TGV_GainPR(_TGV, Me.TS_cbInflation)
+                GesFineBdd.BddMod.DGV_Apply_DisplayColumn(_TGV.Columns, GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, BddCst.ColumnConst.ColumnsAfterRefresh, STR_PluginNameSecurityGain), SecurityGainVariable.bGlobalInProgress)
 
                 ' The panel holds at most one grid, and every other handler reaches it as
                 ' Controls(0), so the old grid is removed before the new one is added.
-                If Me.oPanel.Controls.Count = 1 Then Me.oPanel.Controls.RemoveAt(0)
-                Me.oPanel.Controls.Add(_TGV)
-                Me.oPanel.Controls.SetChildIndex(_TGV, 0)
+                If Me.Panel2.Controls.Count = 1 Then Me.Panel2.Controls.RemoveAt(0)
+                Me.Panel2.Controls.Add(_TGV)
+                Me.Panel2.Controls.SetChildIndex(_TGV, 0)
             Else
-                _TGV = CType(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView)
+                _TGV = CType(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
 
                 If SecurityGainSetting.stParametersSaved2 <> String.Empty Then
                     stNodeExpand = GesFineBdd.BddMod.TreeGridView_GetNodeExpand(_TGV)
@@ -56,12 +56,12 @@ Partial Public Class F_SG
                 _TGV.Nodes.Clear()
                 ' A reused grid keeps its old header, so the first column is renamed to match the
                 ' current grouping.
-                _TGV.Columns(0).HeaderText = Me.oCBSecurityGainGroupingBy.SelectedItem.ToString
+                _TGV.Columns(0).HeaderText = Me.TS_cbInflation.SelectedItem.ToString
             End If
 
             ' The combo's item order must match the GainPRGroupingBy values, because the selected
             ' index is cast directly.
-            oGainPRGroupingBy = CType(Me.oCBSecurityGainGroupingBy.SelectedIndex, GainPRGroupingBy)
+            oGainPRGroupingBy = CType(Me.TS_cbInflation.SelectedIndex, GainPRGroupingBy)
 
             GesFineBdd.BddMod.TGV_BuildTreeGainPR(_TGV, _TGV.Nodes, oGainPRGroupingBy, Title_GainPR, stAccountIsin, astSecurityStock, aiAccountsSelected)
 
@@ -107,7 +107,7 @@ Partial Public Class F_SG
             SecurityGainSetting.stParametersSaved2 = String.Empty
 
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub 'RefreshGainPRTGV
@@ -131,7 +131,7 @@ Partial Public Class F_SG
             Next node
 
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub 'TGV_CalculGainPRRegroup2
@@ -188,7 +188,7 @@ Partial Public Class F_SG
             Next oParentNode
 
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub 'TGV_CalculGainPRRegroup2
@@ -197,7 +197,7 @@ Partial Public Class F_SG
         ' Skipped while bGlobalInProgress is set, so a combo change made by the program itself is
         ' neither saved nor triggers a refresh.
         If SecurityGainVariable.bGlobalInProgress = False Then
-            GesFineBdd.BddMod.SetXml_KeyValue(GainPRGroupingByKey, CType(Me.oCBSecurityGainGroupingBy.SelectedIndex, Object), General_GainPR)
+            GesFineBdd.BddMod.SetXml_KeyValue(GainPRGroupingByKey, CType(Me.TS_cbInflation.SelectedIndex, Object), STR_PluginNameSecurityGain)
             SecurityGainSetting.bNeedUpdateModGainGrid = True
             RefreshSecurityGain(RefreshType.ComboAccount)
         End If
@@ -221,7 +221,7 @@ Partial Public Class F_SG
                 oSGTag = CType(oNode.Tag, SGTag)
 
                 Dim oGainPRGroupingBy As GainPRGroupingBy
-                oGainPRGroupingBy = CType(Me.oCBSecurityGainGroupingBy.SelectedIndex, GainPRGroupingBy)
+                oGainPRGroupingBy = CType(Me.TS_cbInflation.SelectedIndex, GainPRGroupingBy)
                 Dim skipAccount As Boolean = False
                 Dim folderSecurity As Boolean = False
                 ' Node levels depend on the grouping. Level 1 is the account when grouping by
@@ -262,7 +262,7 @@ Partial Public Class F_SG
             End If
 
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub 'CellContentClickTGV
@@ -277,7 +277,7 @@ Partial Public Class F_SG
                 CType(sender, DataGridView).Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = GesFineBdd.GesFineColor.ColorLink
             End If
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'CellMouseEnterTGV
 
@@ -289,7 +289,7 @@ Partial Public Class F_SG
                 CType(sender, DataGridView).Cursor = Cursors.Default
             End If
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'CellMouseLeaveTGV
 
@@ -300,12 +300,12 @@ Partial Public Class F_SG
             ' is saved while bGlobalInProgress is set.
             If SecurityGainVariable.bGlobalInProgress = False Then
                 Dim sParam As String
-                sParam = GesFineBdd.BddMod.GetXml_KeyString(XmlDocReference, BddCst.ColumnConst.ColumnsAfterRefresh, General_GainPR)
+                sParam = GesFineBdd.BddMod.GetXml_KeyString(XmlDocReference, BddCst.ColumnConst.ColumnsAfterRefresh, STR_PluginNameSecurityGain)
                 GesFineBdd.BddMod.DGV_Set_DisplayColumnWidth(sParam, e.Column.Index, e.Column.Width)
-                GesFineBdd.BddMod.SetXml_KeyValue(BddCst.ColumnConst.ColumnsAfterRefresh, sParam, General_GainPR)
+                GesFineBdd.BddMod.SetXml_KeyValue(BddCst.ColumnConst.ColumnsAfterRefresh, sParam, STR_PluginNameSecurityGain)
             End If
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MainSecurityGain.General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'ColumnWidthChangedTGV
 
@@ -314,43 +314,43 @@ Partial Public Class F_SG
         Try
             ' The display order is taken from all columns of the shown grid, not just the moved
             ' one.
-            If SecurityGainVariable.bGlobalInProgress = False AndAlso Me.oPanel.Controls.Count = 1 Then
+            If SecurityGainVariable.bGlobalInProgress = False AndAlso Me.Panel2.Controls.Count = 1 Then
                 Dim sParam As String
-                sParam = GesFineBdd.BddMod.GetXml_KeyString(XmlDocReference, BddCst.ColumnConst.ColumnsAfterRefresh, General_GainPR)
-                GesFineBdd.BddMod.DGV_Set_DisplayColumnIndex(CType(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView).Columns, sParam)
-                GesFineBdd.BddMod.SetXml_KeyValue(BddCst.ColumnConst.ColumnsAfterRefresh, sParam, General_GainPR)
+                sParam = GesFineBdd.BddMod.GetXml_KeyString(XmlDocReference, BddCst.ColumnConst.ColumnsAfterRefresh, STR_PluginNameSecurityGain)
+                GesFineBdd.BddMod.DGV_Set_DisplayColumnIndex(CType(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, sParam)
+                GesFineBdd.BddMod.SetXml_KeyValue(BddCst.ColumnConst.ColumnsAfterRefresh, sParam, STR_PluginNameSecurityGain)
             End If
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'ColumnDisplayIndexChangedTGV
 
     Private Sub TGV_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
         'to avoid multiselect through TGV focused=false under mono and line not select anymore
         Try
-            If Me.oPanel.Controls.Count = 1 Then
-                Dim tgv As AdvancedDataGridView.TreeGridView = CType(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView)
+            If Me.Panel2.Controls.Count = 1 Then
+                Dim tgv As AdvancedDataGridView.TreeGridView = CType(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
                 tgv.MultiSelect = False
                 tgv.MultiSelect = True
             End If
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
     Private Sub CollapseOne()
         Try
-            If Me.oPanel.Controls.Count = 1 Then TreeGridView_Collapse1Level(CType(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView), 1)
+            If Me.Panel2.Controls.Count = 1 Then TreeGridView_Collapse1Level(CType(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView), 1)
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
     Private Sub ExpandOne()
         Try
-            If Me.oPanel.Controls.Count = 1 Then TreeGridView_Expand1Level(CType(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView), 1)
+            If Me.Panel2.Controls.Count = 1 Then TreeGridView_Expand1Level(CType(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView), 1)
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
@@ -377,22 +377,22 @@ Partial Public Class F_SG
         Try
             Dim arrcolumn As New SortedList
             Dim columns As New ListColumns
-            columns.stPluginName = General_GainPR
+            columns.stPluginName = STR_PluginNameSecurityGain
             columns.stBoardName = oRM.GetString(BddCst.BoardNameConst.Undefined)
 
             'load columns
-            If Me.oPanel.Controls.Count = 1 Then RefreshSecurityGain(True, RefreshType.ComboAccount)
-            columns.oColumns = New DataGridViewColumnCollection() {DirectCast(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView).Columns}
+            If Me.Panel2.Controls.Count = 1 Then RefreshSecurityGain(RefreshType.ComboAccount)
+            columns.oColumns = New DataGridViewColumnCollection() {DirectCast(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns}
 
             'columns list to display
             columns.stKeyRegistry = BddCst.ColumnConst.ColumnsAfterRefresh
-            columns.stColumnSetting = GesFineBdd.BddMod.GetXml_KeyString(XmlDocReference, BddCst.ColumnConst.ColumnsAfterRefresh, General_GainPR)
+            columns.stColumnSetting = GesFineBdd.BddMod.GetXml_KeyString(XmlDocReference, BddCst.ColumnConst.ColumnsAfterRefresh, STR_PluginNameSecurityGain)
             columns.iColumnBeginIndexAlwaysInvisible = -1
             arrcolumn.Add(0, columns) 'the index must be the panel Panel1 left:Panel2 right:Panel3
 
             Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, BddCst.FilePluginName), BddCst.NamespacePluginName, CallRefreshViewColumnProc, {Me.Handle, arrcolumn, 0})
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MainSecurityGain.General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'RefreshColumnList
 
@@ -400,13 +400,13 @@ Partial Public Class F_SG
         Try
             ' The default layout is saved first and then applied to the grid if one is shown, so
             ' grids built later also pick it up.
-            GesFineBdd.BddMod.SetXml_KeyValue(BddCst.ColumnConst.ColumnsAfterRefresh, ColumnDefault.GainPeriod, General_GainPR)
+            GesFineBdd.BddMod.SetXml_KeyValue(BddCst.ColumnConst.ColumnsAfterRefresh, ColumnDefault.GainPeriod, STR_PluginNameSecurityGain)
 
             'display this segment on the grid
-            If Me.oPanel.Controls.Count = 1 Then GesFineBdd.BddMod.DGV_Apply_DisplayColumn(DirectCast(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView).Columns, ColumnDefault.GainPeriod, SecurityGainVariable.bGlobalInProgress)
+            If Me.Panel2.Controls.Count = 1 Then GesFineBdd.BddMod.DGV_Apply_DisplayColumn(DirectCast(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, ColumnDefault.GainPeriod, SecurityGainVariable.bGlobalInProgress)
 
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MainSecurityGain.General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'TSMIDefaultColumn_Click
 
@@ -418,16 +418,16 @@ Partial Public Class F_SG
 
             ' The text is replaced only when it does not already start with the bookmark name, so
             ' text that already begins with it is kept as is.
-            If GesFineBdd.BddMod.stNameOfSelectedBookmark <> String.Empty AndAlso Not Me.TSMIBookmarkName.Text.StartsWith(GesFineBdd.BddMod.stNameOfSelectedBookmark) Then
-                Me.TSMIBookmarkName.Text = GesFineBdd.BddMod.stNameOfSelectedBookmark
+            If GesFineBdd.BddMod.stNameOfSelectedBookmark <> String.Empty AndAlso Not Me.TSmenu_extend_Txt.Text.StartsWith(GesFineBdd.BddMod.stNameOfSelectedBookmark) Then
+                Me.TSmenu_extend_Txt.Text = GesFineBdd.BddMod.stNameOfSelectedBookmark
             End If
 
             stPluginData = GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, BddCst.FilePluginName), BddCst.NamespacePluginFunction, BddCst.GetPluginDataSelectedPrg, Nothing).ToString
 
-            GesFineBdd.BddMod.PrintingProfiles_LoadItem(Me.cbPrintProfile, stPluginData)
+            GesFineBdd.BddMod.PrintingProfiles_LoadItem(Me.TSS_btExtend, stPluginData)
 
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'PrintProfile_Refresh
 
@@ -439,17 +439,17 @@ Partial Public Class F_SG
         Try
 
             ' Printing needs a grid in the panel; with none shown nothing happens.
-            If Me.oPanel.Controls.Count = 1 Then
+            If Me.Panel2.Controls.Count = 1 Then
 
                 stPluginData = GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, BddCst.FilePluginName), BddCst.NamespacePluginFunction, BddCst.GetPluginDataSelectedPrg, Nothing).ToString
 
                 stPluginName = GesFineBdd.BddMod.Get_PluginNameDisplay(stPluginData)
 
-                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, BddCst.FilePluginName), BddCst.NamespacePluginName, BddCst.PrintGridProcName, {Me.Handle, stPluginData, stPluginName, DirectCast(Me.oPanel.Controls(0), AdvancedDataGridView.TreeGridView).Columns, PrintingProfiles_GetItemChecked(Me.cbPrintProfile)})
+                Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, BddCst.FilePluginName), BddCst.NamespacePluginName, BddCst.PrintGridProcName, {Me.Handle, stPluginData, stPluginName, DirectCast(Me.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, PrintingProfiles_GetItemChecked(Me.TSS_btExtend)})
             End If
 
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'PrintSendExcel
 
@@ -457,7 +457,7 @@ Partial Public Class F_SG
         Try
             oPrintGrid.PageSetup()
         Catch ex As Exception
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MainSecurityGain.General_GainPR, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub 'PageSetup_Click
 

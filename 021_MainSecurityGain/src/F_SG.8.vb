@@ -26,14 +26,14 @@ Partial Public Class F_SG
             ' Runs only when the panel holds exactly one control. The click does nothing if there
             ' are none or several. A control that is not a TreeGridView throws into the catch
             ' below.
-            If GridPanel.Controls.Count = 1 Then
+            If Panel2.Controls.Count = 1 Then
                 Dim PluginName As String = Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, GetResources(1502)), GetResources(1501), GetResources(1039)).ToString
                 Dim sTitle As String = Get_PluginNameDisplay(PluginName)
-                If TitleLabel.Text <> String.Empty Then
+                If TSmenu_extend_Txt.Text <> String.Empty Then
                     'si TitleLabel.Text a été changé, alors il faut l'utiliser ici
-                    sTitle = TitleLabel.Text.Trim
+                    sTitle = TSmenu_extend_Txt.Text.Trim
                 End If
-                oPrintGrid.PrintPreview(sTitle, New System.Windows.Forms.DataGridView() {CType(GridPanel.Controls(0), AdvancedDataGridView.TreeGridView)}, DGVType.TreeGridView, PrintingProfiles_GetItemChecked(GetCurrentSessionRepByFormKey), Nothing, Nothing)
+                oPrintGrid.PrintPreview(sTitle, New System.Windows.Forms.DataGridView() {CType(Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, DGVType.TreeGridView, PrintingProfiles_GetItemChecked(TSS_btExtend), Nothing, Nothing)
             End If
         Catch ex As Exception
             ' Every failure ends here as a dialog with the stack trace and is not rethrown. This
@@ -46,14 +46,14 @@ Partial Public Class F_SG
     ''' </summary>
     Private Sub Btn_Excel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            If GridPanel.Controls.Count = 1 Then
+            If Panel2.Controls.Count = 1 Then
                 Dim PluginName As String = Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, GetResources(1502)), GetResources(1501), GetResources(1039)).ToString
                 Dim sTitle As String = Get_PluginNameDisplay(PluginName)
-                If TitleLabel.Text <> String.Empty Then
+                If TSmenu_extend_Txt.Text <> String.Empty Then
                     'si TitleLabel.Text a été changé, alors il faut l'utiliser ici
-                    sTitle = TitleLabel.Text.Trim
+                    sTitle = TSmenu_extend_Txt.Text.Trim
                 End If
-                oPrintGrid.PrintRun(sTitle, New System.Windows.Forms.DataGridView() {CType(GridPanel.Controls(0), AdvancedDataGridView.TreeGridView)}, DGVType.TreeGridView, PrintingProfiles_GetItemChecked(GetCurrentSessionRepByFormKey), Nothing, Nothing)
+                oPrintGrid.PrintRun(sTitle, New System.Windows.Forms.DataGridView() {CType(Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, DGVType.TreeGridView, PrintingProfiles_GetItemChecked(TSS_btExtend), Nothing, Nothing)
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, GetResources(1039), MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -16,8 +16,8 @@ Partial Public Class F_SG
     Sub New()
 
         ' Field initializers, including the delegate fields below, run before this call, so
-        ' LoadMain can already use them.
-        LoadMain()
+        ' InitializeComponent can already use them.
+        InitializeComponent()
 
     End Sub
 #End Region
@@ -30,20 +30,15 @@ Partial Public Class F_SG
     ''' Each delegate below is bound to this form instance at construction, so invoking it runs the
     ''' method on this form.
     ''' </summary>
-    Public Delegate Sub Translate_F_SGDelegateHandler()
     Public Translate_F_SGDelegate As New Translate_F_SGDelegateHandler(AddressOf Translate_F_SG)
 
-    Public Delegate Sub Presentation_F_SGDelegateHandler()
     Public Presentation_F_SGDelegate As New Presentation_F_SGDelegateHandler(AddressOf Presentation_F_SG)
 
-    Public Delegate Sub LoadParameterDelegateHandler()
-    Public LoadParameterDelegate As New LoadParameterDelegateHandler(AddressOf LoadParameter)
+    Public LoadParameterDelegate As New LoadParameterDelegateHandler(AddressOf RefreshPluginSG_NbDecimal)
 
-    Public Delegate Sub LoadMainDelegateHandler()
-    Public LoadMainDelegate As New LoadMainDelegateHandler(AddressOf LoadMain)
+    Public LoadMainDelegate As New LoadMainDelegateHandler(AddressOf RefreshSecurityGain)
 
-    Public Delegate Sub Btn_SG_Erase_ClickDelegateHandler()
-    Public Btn_SG_Erase_ClickDelegate As New Btn_SG_Erase_ClickDelegateHandler(AddressOf Btn_SG_Erase_Click)
+    Public Btn_SG_Erase_ClickDelegate As New Btn_SG_Erase_ClickDelegateHandler(AddressOf BddMod_eLanguageChange)
 
 #End Region
 

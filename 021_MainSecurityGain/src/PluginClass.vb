@@ -39,41 +39,41 @@ Public Class PluginClass
         oPath = BddMod.Get_PathXmlSearch()
         ' Writes a default only when the key node is absent. A key that already exists keeps its
         ' stored value, even if it is out of range, until the checks below.
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.stDisplayDataInLevelRanking)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.stDisplayDataInLevelRanking, String.Empty, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.stDisplayDataInLevelRanking)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.stDisplayDataInLevelRanking, String.Empty, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, MainSecurityGain.PluginASMNS.stGraphXValue)) Is Nothing Then
-            BddMod.SetXml_KeyValue(MainSecurityGain.PluginASMNS.stGraphXValue, 170, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, MainSecurityGain.PluginASMNS.stGraphXValue)) Is Nothing Then
+            BddMod.SetXml_KeyValue(MainSecurityGain.PluginASMNS.stGraphXValue, 170, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, MainSecurityGain.PluginASMNS.stGraphYValue)) Is Nothing Then
-            BddMod.SetXml_KeyValue(MainSecurityGain.PluginASMNS.stGraphYValue, 160, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, MainSecurityGain.PluginASMNS.stGraphYValue)) Is Nothing Then
+            BddMod.SetXml_KeyValue(MainSecurityGain.PluginASMNS.stGraphYValue, 160, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.Parameter5Bool)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter5Bool, False, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.Parameter5Bool)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter5Bool, False, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.Parameter7Bool)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter7Bool, True, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.Parameter7Bool)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter7Bool, True, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.IndexOfStrategie)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.IndexOfStrategie, 0, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.IndexOfStrategie)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.IndexOfStrategie, 0, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.Parameter3)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter3, 0, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.Parameter3)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter3, 0, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.Parameter4)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter4, 0, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.Parameter4)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter4, 0, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.Parameter5Integer)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter5Integer, 0, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.Parameter5Integer)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter5Integer, 0, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.Parameter6Bool)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter6Bool, False, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.Parameter6Bool)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter6Bool, False, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.Parameter8Bool)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter8Bool, False, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.Parameter8Bool)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter8Bool, False, STR_PluginNameSecurityGain)
         End If
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, PluginASMNS.stPathRef, SecurityGainSetting.Parameter9Bool)) Is Nothing Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter9Bool, False, PluginASMNS.stPathRef)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(oPath, STR_PluginNameSecurityGain, SecurityGainSetting.Parameter9Bool)) Is Nothing Then
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter9Bool, False, STR_PluginNameSecurityGain)
         End If
 
         oMainForm = New F_SG
@@ -88,56 +88,56 @@ Public Class PluginClass
         ' of 13. For example, an auto-scale height of 26 gives 25 * 26 / 13 = 50, and 16 gives
         ' 30.77, which CInt rounds to 31.
         oMainForm.oToolGraph.Height = CInt(25 * oMainForm.CurrentAutoScaleDimensions.Height / 13)
-        oMainForm.oPanelToolGraph.Controls.Add(oMainForm.oToolGraph)
+        oMainForm.Panel1.Controls.Add(oMainForm.oToolGraph)
         oMainForm.oToolGraph.Dock = DockStyle.Bottom
 
         Me.ResumeLayout(False)
 
-        stLastTimeUsed = BddMod.GetXml_KeyString(BddMod.XmlDocReference, SecurityGainSetting.stDisplayDataInLevelRanking, PluginASMNS.stPathRef)
+        stLastTimeUsed = BddMod.GetXml_KeyString(BddMod.XmlDocReference, SecurityGainSetting.stDisplayDataInLevelRanking, STR_PluginNameSecurityGain)
         ' The stored column list is checked against the number of "|"-separated entries in
         ' ColumnDefault.GainPeriod, so "a|b|c" gives 3. When the check fails, the whole default
         ' list replaces it.
         If BddMod.DGV_Ctrl_DisplayColumn(ColumnDefault.GainPeriod.Split("|"c).Length, stLastTimeUsed) = False Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.stDisplayDataInLevelRanking, ColumnDefault.GainPeriod, PluginASMNS.stPathRef)
+            BddMod.SetXml_KeyValue(SecurityGainSetting.stDisplayDataInLevelRanking, ColumnDefault.GainPeriod, STR_PluginNameSecurityGain)
         End If
-        iParameter1 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, PluginASMNS.stGraphXValue, PluginASMNS.stPathRef)
+        iParameter1 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, PluginASMNS.stGraphXValue, STR_PluginNameSecurityGain)
         ' The accepted X range is 100 to 200 inclusive. Only the stored value is reset to 170; the
         ' local copy is not used again.
         If iParameter1 > 200 OrElse iParameter1 < 100 Then
-            BddMod.SetXml_KeyValue(PluginASMNS.stGraphXValue, 170, PluginASMNS.stPathRef)
+            BddMod.SetXml_KeyValue(PluginASMNS.stGraphXValue, 170, STR_PluginNameSecurityGain)
         End If
-        iParameter2 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, PluginASMNS.stGraphYValue, PluginASMNS.stPathRef)
+        iParameter2 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, PluginASMNS.stGraphYValue, STR_PluginNameSecurityGain)
         If iParameter2 > 200 OrElse iParameter2 < 100 Then
-            BddMod.SetXml_KeyValue(PluginASMNS.stGraphYValue, 160, PluginASMNS.stPathRef)
+            BddMod.SetXml_KeyValue(PluginASMNS.stGraphYValue, 160, STR_PluginNameSecurityGain)
         End If
-        iParameter5 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, SecurityGainSetting.IndexOfStrategie, PluginASMNS.stPathRef)
+        iParameter5 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, SecurityGainSetting.IndexOfStrategie, STR_PluginNameSecurityGain)
         ' Only 0 and 1 are kept; any other value goes back to 0.
         If iParameter5 > 1 OrElse iParameter5 < 0 Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.IndexOfStrategie, 0, PluginASMNS.stPathRef)
+            BddMod.SetXml_KeyValue(SecurityGainSetting.IndexOfStrategie, 0, STR_PluginNameSecurityGain)
         End If
-        iParameter3 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, SecurityGainSetting.Parameter3, PluginASMNS.stPathRef)
+        iParameter3 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, SecurityGainSetting.Parameter3, STR_PluginNameSecurityGain)
         ' Parameter3, Parameter4 and Parameter5Integer each accept 0 to 2.
         If iParameter3 > 2 OrElse iParameter3 < 0 Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter3, 0, PluginASMNS.stPathRef)
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter3, 0, STR_PluginNameSecurityGain)
         End If
-        iParameter4 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, SecurityGainSetting.Parameter4, PluginASMNS.stPathRef)
+        iParameter4 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, SecurityGainSetting.Parameter4, STR_PluginNameSecurityGain)
         If iParameter4 > 2 OrElse iParameter4 < 0 Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter4, 0, PluginASMNS.stPathRef)
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter4, 0, STR_PluginNameSecurityGain)
         End If
         ' The iParameter4 variable is reused here for the Parameter5Integer key.
-        iParameter4 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, SecurityGainSetting.Parameter5Integer, PluginASMNS.stPathRef)
+        iParameter4 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, SecurityGainSetting.Parameter5Integer, STR_PluginNameSecurityGain)
         If iParameter4 > 2 OrElse iParameter4 < 0 Then
-            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter5Integer, 0, PluginASMNS.stPathRef)
+            BddMod.SetXml_KeyValue(SecurityGainSetting.Parameter5Integer, 0, STR_PluginNameSecurityGain)
         End If
 
         ' Parameter5Bool and Parameter7Bool get defaults above but are not read in this method.
-        oMainForm.oCheckSum.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, SecurityGainSetting.Parameter9Bool, PluginASMNS.stPathRef)
-        oMainForm.oRadioMinOrMax.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, SecurityGainSetting.Parameter6Bool, PluginASMNS.stPathRef)
-        oMainForm.oCheckReScale.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, SecurityGainSetting.Parameter8Bool, PluginASMNS.stPathRef)
+        oMainForm.chkForceMigration.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, SecurityGainSetting.Parameter9Bool, STR_PluginNameSecurityGain)
+        oMainForm.chkComputeMissing.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, SecurityGainSetting.Parameter6Bool, STR_PluginNameSecurityGain)
+        oMainForm.chkMigrateLost.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, SecurityGainSetting.Parameter8Bool, STR_PluginNameSecurityGain)
 
         ' The flag is True only while the check state changes, and it is lowered right after.
         SecurityGainVariable.bGlobalInProgress = True
-        oMainForm.oParentLoadGraph.CheckState = CheckState.Checked
+        oMainForm.TS_bt_Delta_Graph.CheckState = CheckState.Checked
         SecurityGainVariable.bGlobalInProgress = False
 
         oMainForm.oTableLayoutPanel1.Visible = False
@@ -152,7 +152,7 @@ Public Class PluginClass
         oMainForm.Handler_F_SG()
         oMainForm.Translate_F_SG(oMainForm)
         oMainForm.Presentation_F_SG(oMainForm)
-        oMainForm.oPicHelp.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, GesFineTrad.PathXmlTrad.stHelp, String.Empty)
+        oMainForm.HelpProvider1.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, GesFineTrad.PathXmlTrad.stHelp, String.Empty)
         oMainForm.Show()
 
         ' The host form becomes a borderless, non-top-level child so the host can place it inside
@@ -288,13 +288,13 @@ Public Class PluginClass
             If oMainForm.Disposing = False AndAlso oMainForm.IsDisposed = False Then
                 ' The date range is recomputed only when the second combo's selection index is
                 ' above 0. Index 0 leaves both pickers as they are.
-                If oMainForm.oCbodValue2.SelectedIndex > 0 Then
+                If oMainForm.d_Cmb_Month.SelectedIndex > 0 Then
                     Dim iParam1 As Integer
                     Dim iParam2 As Integer
 
-                    iParam1 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, PluginASMNS.stGraphXValue, PluginASMNS.stPathRef)
-                    iParam2 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, PluginASMNS.stGraphYValue, PluginASMNS.stPathRef)
-                    BddMod.Get_DateMaxDTP(oMainForm.oDtpDateMin, iParam1, oMainForm.oDtpDateMax, iParam2, SecurityGainVariable.bGlobalInProgress, False)
+                    iParam1 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, PluginASMNS.stGraphXValue, STR_PluginNameSecurityGain)
+                    iParam2 = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, PluginASMNS.stGraphYValue, STR_PluginNameSecurityGain)
+                    BddMod.Get_DateMaxDTP(oMainForm.Tpick2, iParam1, oMainForm.tpick, iParam2, SecurityGainVariable.bGlobalInProgress, False)
                 End If
             End If
         End If
@@ -358,7 +358,7 @@ Public Class PluginClass
                             stVariables = stLine.Split("/"c)
 
                             stProperties = stVariables(0).Trim.Split("|"c)
-                            If stProperties(0).Trim = PluginASMNS.stPathRef AndAlso stVariables.Length > 1 Then
+                            If stProperties(0).Trim = STR_PluginNameSecurityGain AndAlso stVariables.Length > 1 Then
                                 stValues = stVariables(1).Trim.Split(","c)
                                 For Each stProperty In stValues
                                     Dim oSplit As String() = stProperty.Split("="c)
@@ -366,29 +366,29 @@ Public Class PluginClass
                                         Select Case oSplit(0).Trim
                                             Case SecurityGainSetting.Parameter1
                                                 SecurityGainVariable.bGlobalInProgress = True
-                                                oMainForm.oCbodValue1.SelectedValue = CInt(oSplit(1).Trim)
+                                                oMainForm.d_Cmb_Month2.SelectedValue = CInt(oSplit(1).Trim)
                                                 SecurityGainVariable.bGlobalInProgress = False
                                                 ' The date pickers are recomputed only after the
                                                 ' flag is lowered, so the new combo value is already
                                                 ' set when they are derived.
-                                                BddMod.Get_DateMinDTP(oMainForm.oDtpDateMin, CInt(oSplit(1).Trim), oMainForm.oDtpDateMax, SecurityGainVariable.bGlobalInProgress, False)
+                                                BddMod.Get_DateMinDTP(oMainForm.Tpick2, CInt(oSplit(1).Trim), oMainForm.tpick, SecurityGainVariable.bGlobalInProgress, False)
                                             Case SecurityGainSetting.Parameter1Date
                                                 SecurityGainVariable.bGlobalInProgress = True
-                                                oMainForm.oDtpDateMin.Value = BddMod.FormatDate_BddToDate(oSplit(1).Trim)
+                                                oMainForm.Tpick2.Value = BddMod.FormatDate_BddToDate(oSplit(1).Trim)
                                                 SecurityGainVariable.bGlobalInProgress = False
                                             Case SecurityGainSetting.Parameter2
                                                 SecurityGainVariable.bGlobalInProgress = True
-                                                oMainForm.oCbodValue2.SelectedValue = CInt(oSplit(1).Trim)
+                                                oMainForm.d_Cmb_Month.SelectedValue = CInt(oSplit(1).Trim)
                                                 SecurityGainVariable.bGlobalInProgress = False
                                                 ' This reads the current value of the first combo.
                                                 ' Parameter1 must come before Parameter2 in the
                                                 ' string for the pair to use the new start period;
                                                 ' ReturnParametersSelected writes them in that
                                                 ' order.
-                                                BddMod.Get_DateMaxDTP(oMainForm.oDtpDateMin, CInt(oMainForm.oCbodValue1.SelectedValue), oMainForm.oDtpDateMax, CInt(oSplit(1).Trim), SecurityGainVariable.bGlobalInProgress, False)
+                                                BddMod.Get_DateMaxDTP(oMainForm.Tpick2, CInt(oMainForm.d_Cmb_Month2.SelectedValue), oMainForm.tpick, CInt(oSplit(1).Trim), SecurityGainVariable.bGlobalInProgress, False)
                                             Case SecurityGainSetting.Parameter2Date
                                                 SecurityGainVariable.bGlobalInProgress = True
-                                                oMainForm.oDtpDateMax.Value = BddMod.FormatDate_BddToDate(oSplit(1).Trim)
+                                                oMainForm.tpick.Value = BddMod.FormatDate_BddToDate(oSplit(1).Trim)
                                                 SecurityGainVariable.bGlobalInProgress = False
                                             Case SecurityGainSetting.Parameter5Integer
                                                 SecurityGainVariable.bGlobalInProgress = True
@@ -410,15 +410,15 @@ Public Class PluginClass
                                                 SecurityGainVariable.bGlobalInProgress = False
                                             Case SecurityGainSetting.Parameter6Bool
                                                 SecurityGainVariable.bGlobalInProgress = True
-                                                oMainForm.oRadioMinOrMax.Checked = BddMod.Get_SQLToBool(oSplit(1).Trim)
+                                                oMainForm.chkComputeMissing.Checked = BddMod.Get_SQLToBool(oSplit(1).Trim)
                                                 SecurityGainVariable.bGlobalInProgress = False
                                             Case SecurityGainSetting.Parameter8Bool
                                                 SecurityGainVariable.bGlobalInProgress = True
-                                                oMainForm.oCheckReScale.Checked = BddMod.Get_SQLToBool(oSplit(1).Trim)
+                                                oMainForm.chkMigrateLost.Checked = BddMod.Get_SQLToBool(oSplit(1).Trim)
                                                 SecurityGainVariable.bGlobalInProgress = False
                                             Case SecurityGainSetting.Parameter9Bool
                                                 SecurityGainVariable.bGlobalInProgress = True
-                                                oMainForm.oCheckSum.Checked = BddMod.Get_SQLToBool(oSplit(1).Trim)
+                                                oMainForm.chkForceMigration.Checked = BddMod.Get_SQLToBool(oSplit(1).Trim)
                                                 SecurityGainVariable.bGlobalInProgress = False
                                             Case Else
                                         End Select
@@ -435,7 +435,7 @@ Public Class PluginClass
             ' The flag is lowered again in case the failure happened between raising and lowering
             ' it.
             SecurityGainVariable.bGlobalInProgress = False
-            BddMod.oMsg.ShowDialog(String.Concat(ex.Message, Environment.NewLine, ex.StackTrace), PluginASMNS.stPathRef, MessageBoxButtons.OK, MessageBoxIcon.None)
+            BddMod.oMsg.ShowDialog(String.Concat(ex.Message, Environment.NewLine, ex.StackTrace), STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
 
@@ -458,15 +458,15 @@ Public Class PluginClass
 
                 ' A value of 0 saves the picked date; any other value saves the period code.
                 ' ApplyParameters reads back either form.
-                If CInt(oMainForm.oCbodValue1.SelectedValue) = 0 Then
-                    stPeriod1 = SecurityGainSetting.Parameter1Date & "=" & BddMod.FormatDate_DateToBdd(oMainForm.oDtpDateMin.Value)
+                If CInt(oMainForm.d_Cmb_Month2.SelectedValue) = 0 Then
+                    stPeriod1 = SecurityGainSetting.Parameter1Date & "=" & BddMod.FormatDate_DateToBdd(oMainForm.Tpick2.Value)
                 Else
-                    stPeriod1 = SecurityGainSetting.Parameter1 & "=" & CStr(CInt(oMainForm.oCbodValue1.SelectedValue))
+                    stPeriod1 = SecurityGainSetting.Parameter1 & "=" & CStr(CInt(oMainForm.d_Cmb_Month2.SelectedValue))
                 End If
-                If CInt(oMainForm.oCbodValue2.SelectedValue) = 0 Then
-                    stPeriod2 = SecurityGainSetting.Parameter2Date & "=" & BddMod.FormatDate_DateToBdd(oMainForm.oDtpDateMax.Value)
+                If CInt(oMainForm.d_Cmb_Month.SelectedValue) = 0 Then
+                    stPeriod2 = SecurityGainSetting.Parameter2Date & "=" & BddMod.FormatDate_DateToBdd(oMainForm.tpick.Value)
                 Else
-                    stPeriod2 = SecurityGainSetting.Parameter2 & "=" & CStr(CInt(oMainForm.oCbodValue2.SelectedValue))
+                    stPeriod2 = SecurityGainSetting.Parameter2 & "=" & CStr(CInt(oMainForm.d_Cmb_Month.SelectedValue))
                 End If
 
                 ' Sub-plugin 1 writes eight comma-separated key=value entries and sub-plugin 2
@@ -478,9 +478,9 @@ Public Class PluginClass
                                SecurityGainSetting.Parameter5Integer & "=" & CStr(oMainForm.oCbodOperator1.SelectedIndex) & "," &
                                SecurityGainSetting.Parameter3 & "=" & CStr(oMainForm.oCbodOperator2.SelectedIndex) & "," &
                                SecurityGainSetting.Parameter4 & "=" & CStr(oMainForm.oCbodOperator3.SelectedIndex) & "," &
-                               SecurityGainSetting.Parameter6Bool & "=" & BddMod.Get_BoolToSQL(oMainForm.oRadioMinOrMax.Checked) & "," &
-                               SecurityGainSetting.Parameter8Bool & "=" & BddMod.Get_BoolToSQL(oMainForm.oCheckReScale.Checked) & "," &
-                               SecurityGainSetting.Parameter9Bool & "=" & BddMod.Get_BoolToSQL(oMainForm.oCheckSum.Checked)
+                               SecurityGainSetting.Parameter6Bool & "=" & BddMod.Get_BoolToSQL(oMainForm.chkComputeMissing.Checked) & "," &
+                               SecurityGainSetting.Parameter8Bool & "=" & BddMod.Get_BoolToSQL(oMainForm.chkMigrateLost.Checked) & "," &
+                               SecurityGainSetting.Parameter9Bool & "=" & BddMod.Get_BoolToSQL(oMainForm.chkForceMigration.Checked)
                     Case 2
                         Return stPeriod1 & "," &
                                stPeriod2 & "," &
@@ -574,8 +574,8 @@ Public Class PluginClass
                 iIndexOfParent = SecurityGainSetting.IndexOfSubPlugin
                 Select Case iIndexOfParent
                     Case 2
-                        If oMainForm.oPanelGainAmount.Controls.Count = 1 Then
-                            oTreeGridView = CType(oMainForm.oPanelGainAmount.Controls(0), AdvancedDataGridView.TreeGridView)
+                        If oMainForm.Panel2.Controls.Count = 1 Then
+                            oTreeGridView = CType(oMainForm.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
                             Return oTreeGridView.Nodes
                         End If
                         Return Nothing
@@ -600,10 +600,10 @@ Public Class PluginClass
                 ' single-control rule as ReturnAllItems.
                 Select Case SecurityGainSetting.IndexOfSubPlugin
                     Case 1
-                        Return oMainForm.oGridGainRate
+                        Return oMainForm.Chart
                     Case 2
-                        If oMainForm.oPanelGainAmount.Controls.Count = 1 Then
-                            Return CType(oMainForm.oPanelGainAmount.Controls(0), AdvancedDataGridView.TreeGridView)
+                        If oMainForm.Panel2.Controls.Count = 1 Then
+                            Return CType(oMainForm.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
                         End If
                         Return Nothing
                     Case Else
@@ -646,12 +646,12 @@ Public Class PluginClass
             Select Case iIndexOfSubPlugin
                 Case 1
                     SecurityGainVariable.bGlobalInProgress = True
-                    oMainForm.oParentLoadGraph.CheckState = CheckState.Checked
+                    oMainForm.TS_bt_Delta_Graph.CheckState = CheckState.Checked
                     SecurityGainVariable.bGlobalInProgress = False
                     oMainForm.Btn_SG_Graph_Check(False)
                 Case 2
                     SecurityGainVariable.bGlobalInProgress = True
-                    oMainForm.oParentTableLayoutPanelSum.CheckState = CheckState.Checked
+                    oMainForm.TS_bt_Zoom_XAxis_on_Variation.CheckState = CheckState.Checked
                     SecurityGainVariable.bGlobalInProgress = False
                     oMainForm.Btn_SG_Grid_Check(False)
                 Case Else
@@ -660,7 +660,7 @@ Public Class PluginClass
         Catch ex As Exception
             ' The flag is lowered again if the failure happened while it was raised.
             SecurityGainVariable.bGlobalInProgress = False
-            BddMod.oMsg.ShowDialog(String.Concat(ex.Message, Environment.NewLine, ex.StackTrace), PluginASMNS.stPathRef, MessageBoxButtons.OK, MessageBoxIcon.None)
+            BddMod.oMsg.ShowDialog(String.Concat(ex.Message, Environment.NewLine, ex.StackTrace), STR_PluginNameSecurityGain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
 

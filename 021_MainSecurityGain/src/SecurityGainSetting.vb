@@ -91,4 +91,21 @@ Public Class SecurityGainSetting
 			fStParametersSaved2 = value
 		End Set
 	End Property
+	''' <summary>The settings keys of the plug-in (each named after itself) and the names of its view's parameters.</summary>
+	Public Const stDisplayDataInLevelRanking As String = "stDisplayDataInLevelRanking"
+	Public Const Parameter1 As String = "Parameter1"
+	Public Const Parameter1Date As String = "Parameter1Date"
+	Public Const Parameter2 As String = "Parameter2"
+	Public Const Parameter2Date As String = "Parameter2Date"
+	Public Const Parameter3 As String = "Parameter3"
+	Public Const Parameter4 As String = "Parameter4"
+	Public Const Parameter5Bool As String = "Parameter5Bool"
+	Public Const Parameter5Integer As String = "Parameter5Integer"
+	Public Const Parameter6Bool As String = "Parameter6Bool"
+	Public Const Parameter7Bool As String = "Parameter7Bool"
+	Public Const Parameter7Integer As String = "Parameter7Integer"
+	Public Const Parameter8Bool As String = "Parameter8Bool"
+	Public Const Parameter9Bool As String = "Parameter9Bool"
+	Public Const IndexOfStrategie As String = "IndexOfStrategie"
+
 End Class

@@ -73,7 +73,7 @@ Public Class F_SFollow
             'Treeview
             If oF_SFollow.IsHandleCreated = True _
                 AndAlso oF_SFollow.Split_S_Followed2.Panel2.Controls.Count > 0 Then
-                Call Translate_TGV_TS(CType(oF_SFollow.Split_S_Followed2.Panel2.Controls.Item(0), TreeGridView), oF_SFollow.oF_SGraph.CB_S_Followed_1)
+                Call Translate_TGV_TS(CType(oF_SFollow.Split_S_Followed2.Panel2.Controls.Item(0), TreeGridView), oF_SFollow.oF_SGraph.ToolStripGroupe)
                 Call Update_PluginTables(G_STR, False, MultiOrSingleMode.Multi)
             End If
             'menu contextuel treeview :
@@ -111,7 +111,7 @@ Public Class F_SFollow
             oF_SFollow.Split_S_Followed2.Panel1.BackColor = GesFineColor.ColorBackDark
             oF_SFollow.L_S_Followed_TS.ForeColor = GesFineColor.ColorTextTitle
             'Taille minimum de la première ligne du separator
-            oF_SFollow.Split_S_Followed1.Panel1MinSize = oF_SGraph.CustomToolStrip1.Panel1.Height + oF_SGraph.SplitContainer1.Height
+            oF_SFollow.Split_S_Followed1.Panel1MinSize = oF_SGraph.SplitContLabelValeur.Panel1.Height + oF_SGraph.ToolstripPrincipal.Height
 
             If oF_SFollow.IsHandleCreated = True _
                 AndAlso oF_SFollow.Split_S_Followed2.Panel2.Controls.Count > 0 Then
@@ -133,8 +133,8 @@ Public Class F_SFollow
             If Me.Disposing = False AndAlso Me.IsDisposed = False AndAlso Me.Created Then
                 ' Both decimal settings are read from the graph-security settings file under the
                 ' main file's directory.
-                A_NbDecimalMax = Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oFileProperties_Main.Info.DirectoryPath, STR_GraphSecurity), STR_GraphSecurityXml), STR_Setting, "A_NbDecimalMax", Nothing)
-                A_NbDecimalDisplay = Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oFileProperties_Main.Info.DirectoryPath, STR_GraphSecurity), STR_GraphSecurityXml), STR_Setting, "A_NbDecimalDisplay", Nothing)
+                A_NbDecimalMax = Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, STR_GraphSecurity), STR_GraphSecurityXml), STR_Setting, "A_NbDecimalMax", Nothing)
+                A_NbDecimalDisplay = Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, STR_GraphSecurity), STR_GraphSecurityXml), STR_Setting, "A_NbDecimalDisplay", Nothing)
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, G_STR, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -199,7 +199,7 @@ Public Class F_SFollow
                         AddHandler xTGV_TS.MouseDown, AddressOf LF_TGV_TS_MouseDown
                         AddHandler xTGV_TS.LostFocus, AddressOf LF_TGV_TS_Lostfocus
                         xTGV_TS.ContextMenuStrip = Me.ContextMenu_TS
-                        Call Translate_TGV_TS(xTGV_TS, oF_SGraph.CB_S_Followed_1)
+                        Call Translate_TGV_TS(xTGV_TS, oF_SGraph.ToolStripGroupe)
                         Call DGV_Apply_DisplayColumn(xTGV_TS.Columns, GetXml_KeyString(XmlDocReference, SubNode_Columns_TGV_S_Followed_TS, G_STR), bGlobalInProgress)
 
                         ' The new grid must end up as the only control of Panel2, because every
@@ -216,11 +216,11 @@ Public Class F_SFollow
                         xTGV_TS.Nodes.Clear()
                         ' A reused grid keeps its columns, so the first header is set to the
                         ' selected grouping text here.
-                        xTGV_TS.Columns.Item(0).HeaderText = oF_SGraph.CB_S_Followed_1.SelectedItem.ToString
+                        xTGV_TS.Columns.Item(0).HeaderText = oF_SGraph.ToolStripGroupe.SelectedItem.ToString
                     End If
                     '-----------------------------------------------
                     'Ajout des noeud et sous-noeud
-                    oGroup = oF_SGraph.CB_S_Followed_1.SelectedIndex
+                    oGroup = oF_SGraph.ToolStripGroupe.SelectedIndex
                     Dim strAccountCat As String = String.Empty
                     arrAccountList = Get_AccountListSecurityCheck(strAccountCat)
                     Call TGV_BuildTreeTSFollowed(xTGV_TS, xTGV_TS.Nodes, oGroup, Date.Today, strSecurity, STR_PastMonthPerf, arrAccountList)
@@ -262,7 +262,7 @@ Public Class F_SFollow
                 Dim xTGV_TS As TreeGridView
                 xTGV_TS = CType(Me.Split_S_Followed2.Panel2.Controls.Item(0), TreeGridView)
                 Call TGV_CalculTSOp1(xTGV_TS, xTGV_TS.Nodes, True, False, STR_PastMonthPerf, STR_CurrentMonthPerf)
-                Select Case oF_SGraph.CB_S_Followed_1.SelectedIndex
+                Select Case oF_SGraph.ToolStripGroupe.SelectedIndex
                     Case TSGroupingBy.TagAccountCategory, TSGroupingBy.TagSecurityCategory
                         iLevel = 2
                     Case TSGroupingBy.TagAccountDevise
@@ -403,7 +403,7 @@ Public Class F_SFollow
             If e.RowIndex <> -1 AndAlso e.ColumnIndex = CType(sender, DataGridView).Columns.Item(0).Index Then
                 xTGV_TSNode = CType(sender, TreeGridView).GetNodeForRow(e.RowIndex)
                 oTSTag = CType(xTGV_TSNode.Tag, TSTag)
-                oGroup = Me.oF_SGraph.CB_S_Followed_1.SelectedIndex
+                oGroup = Me.oF_SGraph.ToolStripGroupe.SelectedIndex
                 bNodeLeveMatch = False
                 ' Only the leaf account level links to an account view: level 2 when grouped by
                 ' account category and level 1 when grouped by security category. Currency
@@ -443,7 +443,7 @@ Public Class F_SFollow
             If e.RowIndex <> -1 AndAlso e.ColumnIndex = CType(sender, DataGridView).Columns.Item(0).Index Then
                 xTGVCurrent = CType(sender, DataGridView)
                 xTWR_TSNode = CType(xTGVCurrent, TreeGridView).GetNodeForRow(e.RowIndex)
-                oGroup = Me.oF_SGraph.CB_S_Followed_1.SelectedIndex
+                oGroup = Me.oF_SGraph.ToolStripGroupe.SelectedIndex
                 bNodeLeveMatch = False
                 ' This level test must stay the same as in the Enter, Leave and click handlers, or
                 ' a cell could stay underlined or look like a link without acting as one.
@@ -475,7 +475,7 @@ Public Class F_SFollow
             If e.RowIndex <> -1 AndAlso e.ColumnIndex = CType(sender, DataGridView).Columns.Item(0).Index Then
                 xTGVCurrent = CType(sender, DataGridView)
                 xTWR_TSNode = CType(xTGVCurrent, TreeGridView).GetNodeForRow(e.RowIndex)
-                oGroup = Me.oF_SGraph.CB_S_Followed_1.SelectedIndex
+                oGroup = Me.oF_SGraph.ToolStripGroupe.SelectedIndex
                 bNodeLeveMatch = False
                 Select Case oGroup
                     Case TSGroupingBy.TagAccountCategory

@@ -30,7 +30,7 @@ Partial Public Class F_SGraph
             If bShowStartPoint = True Then
                 bShowStartPoint = False
                 If Me.bMainForm = True Then
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowStartPoint, False, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowStartPoint, False, strTextGeneric)
                 End If
                 ' Turning start points off clears every pane. Invalidate is then needed to repaint
                 ' the control.
@@ -47,15 +47,15 @@ Partial Public Class F_SGraph
                 bShowStartPoint = True
                 bShowTips = False
                 If Me.bMainForm = True Then
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowStartPoint, True, Me.strTextGeneric)
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowTips, False, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowStartPoint, True, strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowTips, False, strTextGeneric)
                 End If
                 oGraph.IsShowPointValues = False
             End If
 
         Catch ex As System.Exception
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
 
@@ -68,12 +68,12 @@ Partial Public Class F_SGraph
             If bShowStep = True Then
                 bShowStep = False
                 If bMainForm = True Then
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowStep, False, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowStep, False, strTextGeneric)
                 End If
             Else
                 bShowStep = True
                 If bMainForm = True Then
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowStep, True, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowStep, True, strTextGeneric)
                 End If
             End If
 
@@ -114,7 +114,7 @@ Partial Public Class F_SGraph
 
         Catch ex As System.Exception
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
     End Sub
@@ -124,21 +124,21 @@ Partial Public Class F_SGraph
             If bShowAlert = True Then
                 bShowAlert = False
                 If Me.bMainForm = True Then
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowAlert, False, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowAlert, False, strTextGeneric)
                 End If
             Else
                 bShowAlert = True
                 If Me.bMainForm = True Then
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowAlert, True, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowAlert, True, strTextGeneric)
                 End If
             End If
 
             ' This is called after the flag is flipped, so it receives the new value.
-            hq(oGraph, bShowAlert)
+            Graph_ShowAlert(oGraph, bShowAlert)
 
         Catch ex As System.Exception
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
     End Sub
@@ -148,21 +148,21 @@ Partial Public Class F_SGraph
             If bShowOperation = True Then
                 bShowOperation = False
                 If Me.bMainForm = True Then
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowOperation, False, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowOperation, False, strTextGeneric)
                 End If
             Else
                 bShowOperation = True
                 If Me.bMainForm = True Then
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowOperation, True, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SecurityFollowedShowOperation, True, strTextGeneric)
                 End If
             End If
 
             ' This is called after the flag is flipped, so it receives the new value.
-            hr(oGraph, bShowOperation)
+            Graph_ShowOperation(oGraph, bShowOperation)
 
         Catch ex As System.Exception
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
     End Sub
@@ -198,11 +198,11 @@ Partial Public Class F_SGraph
             Me.Text = Me.strSecurity.stName & strNameNameCurrency
 
             '3) Preload data from XmlKey
-            Me.bSecurityFollowedShowAlert = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowAlert, Me.strTextGeneric)
-            Me.bSecurityFollowedShowOperation = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowOperation, Me.strTextGeneric)
-            Me.hn = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowStartPoint, Me.strTextGeneric)
-            Me.bSecurityFollowedShowStep = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowStep, Me.strTextGeneric)
-            Me.bSecurityFollowedShowTips = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowTips, Me.strTextGeneric)
+            Me.bSecurityFollowedShowAlert = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowAlert, strTextGeneric)
+            Me.bSecurityFollowedShowOperation = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowOperation, strTextGeneric)
+            Me.hn = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowStartPoint, strTextGeneric)
+            Me.bSecurityFollowedShowStep = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowStep, strTextGeneric)
+            Me.bSecurityFollowedShowTips = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowTips, strTextGeneric)
 
             '4) Handler
             Me.Handler_F_SGraph()
@@ -214,43 +214,43 @@ Partial Public Class F_SGraph
             Me.Presentation_F_SGraph(Me, Me.bMainForm)
 
             '-- Masque " Toolbox " --
-            Me.TS_MainToolBox.Visible = False
-            Me.TStrip_SearchTools.Visible = False
-            Me.TStrip_ZoomTools.Visible = False
-            Me.TStrip_PrintTools.Visible = False
-            Me.TStrip_ExportTools.Visible = False
+            Me.ToolstripPrincipal.Visible = False
+            Me.ToolStripSplitButton1.Visible = False
+            Me.ToolStripZoomButton.Visible = False
+            Me.ToolStripButton2.Visible = False
+            Me.TSMI_FermerGraphique.Visible = False
 
             '-- En-tête grille --
-            Me.DGV_Analyse_Buying_Value.ContextMenuStrip = Nothing
+            Me.dgv_Donnees.ContextMenuStrip = Nothing
 
             '-- Masque "Menu time" --
-            Me.TStrip_MenuTime.Visible = False
+            Me.ToolStripDropDownButton1.Visible = False
 
             '-- Masque réglage d'affichage --
-            Me.TStrip_GraphCurve.CheckState = asF_SGraph.TStrip_GraphCurve.CheckState
+            Me.ToolStripSplitButton2.CheckState = asF_SGraph.ToolStripSplitButton2.CheckState
             ' The handler is called directly with Nothing for sender and args, so it must not
             ' depend on either.
-            Me.TSDDB_Point_Value_Click(Nothing, Nothing)
+            Me.ShowHideTips_Click(Nothing, Nothing)
 
             '7) SecurityGraphLoad
             SecurityManageVariable.bGlobalInProgress = True
-            Me.DTP_Graph_DateBegin.Value = asF_SGraph.DTP_Graph_DateBegin.Value
-            Me.DTP_Graph_DateEnd.Value = asF_SGraph.DTP_Graph_DateEnd.Value
-            Me.NUD_Graph_PercentDown.Value = asF_SGraph.NUD_Graph_PercentDown.Value
-            Me.NUD_Graph_PercentUp.Value = asF_SGraph.NUD_Graph_PercentUp.Value
-            Me.NUD_Graph_DayDown.Value = asF_SGraph.NUD_Graph_DayDown.Value
-            Me.NUD_Graph_DayUp.Value = asF_SGraph.NUD_Graph_DayUp.Value
-            Me.NUD_Graph_LineSellBuy.Value = asF_SGraph.NUD_Graph_LineSellBuy.Value
-            Me.NUD_Graph_Trend.Value = asF_SGraph.NUD_Graph_Trend.Value
-            Me.NUD_Graph_CircleDay.Value = asF_SGraph.NUD_Graph_CircleDay.Value
-            Me.NUD_Graph_ToleranceDay.Value = asF_SGraph.NUD_Graph_ToleranceDay.Value
-            Me.NUD_Signal_CoeffVariationDay.Value = asF_SGraph.NUD_Signal_CoeffVariationDay.Value
-            Me.NUD_Graph_CircleArea.Value = asF_SGraph.NUD_Graph_CircleArea.Value
-            Me.NUD_Graph_RocheMaturity.Value = asF_SGraph.NUD_Graph_RocheMaturity.Value
-            Me.NUD_Graph_RocheRevert.Value = asF_SGraph.NUD_Graph_RocheRevert.Value
-            Me.NUD_Graph_RocheTolerance.Value = asF_SGraph.NUD_Graph_RocheTolerance.Value
-            Me.NUD_Signal_CoeffVariationPercent.Value = asF_SGraph.NUD_Signal_CoeffVariationPercent.Value
-            Me.NUD_Graph_SmoothDay.Value = asF_SGraph.NUD_Graph_SmoothDay.Value
+            Me.TxtDate1.Value = asF_SGraph.TxtDate1.Value
+            Me.TxtDate2.Value = asF_SGraph.TxtDate2.Value
+            Me.TxtVariable1.Value = asF_SGraph.TxtVariable1.Value
+            Me.TxtVariable2.Value = asF_SGraph.TxtVariable2.Value
+            Me.TxtVariable3.Value = asF_SGraph.TxtVariable3.Value
+            Me.TxtVariable4.Value = asF_SGraph.TxtVariable4.Value
+            Me.TxtVariable5.Value = asF_SGraph.TxtVariable5.Value
+            Me.TxtVariable6.Value = asF_SGraph.TxtVariable6.Value
+            Me.TxtVariable7.Value = asF_SGraph.TxtVariable7.Value
+            Me.TxtVariable8.Value = asF_SGraph.TxtVariable8.Value
+            Me.TxtVariable9.Value = asF_SGraph.TxtVariable9.Value
+            Me.TxtVariable10.Value = asF_SGraph.TxtVariable10.Value
+            Me.TxtVariable11.Value = asF_SGraph.TxtVariable11.Value
+            Me.TxtVariable12.Value = asF_SGraph.TxtVariable12.Value
+            Me.TxtUserMax1.Value = asF_SGraph.TxtUserMax1.Value
+            Me.TxtUserMax2.Value = asF_SGraph.TxtUserMax2.Value
+            Me.TxtUserMax3.Value = asF_SGraph.TxtUserMax3.Value
             SecurityManageVariable.bGlobalInProgress = False
 
             'Toolbar Option Grapher
@@ -259,7 +259,7 @@ Partial Public Class F_SGraph
             ' The toolbar height scales with the form's font metrics: 25 at a height of 13. For
             ' example, CInt(25 * 16 / 13) = 31 at a height of 16.
             Me.oToolGraph.Height = CInt(25.0F * Me.CurrentAutoScaleDimensions.Height / 13.0F)
-            Me.SC_Grid.Panel1.Controls.Add(Me.oToolGraph)
+            Me.SplitContainerOption.Panel1.Controls.Add(Me.oToolGraph)
             Me.oToolGraph.Dock = DockStyle.Bottom
 
             Dim oToolGraphB As GraphTools = CType(asF_SGraph.oToolGraph.oF_ToolGraph.Tool_Graph.Tag, GraphTools)
@@ -295,7 +295,7 @@ Partial Public Class F_SGraph
                 Me.oToolGraph.oF_ToolGraph.Btn_Graph_RetV.CheckState = CheckState.Unchecked
             End If
 
-            Me.ZGC_Main.Tag = asF_SGraph.ZGC_Main.Tag
+            Me.graphique.Tag = asF_SGraph.graphique.Tag
 
             Dim oDTable_Buffer As DataTable
 
@@ -332,14 +332,14 @@ Partial Public Class F_SGraph
 
             ' The grid is filled from this window's renamed copy. It uses the date range copied
             ' from the parent above.
-            hq(Me.DGV_Analyse_Buying_Value, _
+            TableViewerFill(Me.dgv_Donnees, _
                GesFineBdd.BddMod.ReportName(ReportNameType.ComputeSecurity) & CStr(bystrSecurity.iIdSecurity), _
-               Me.DTP_Graph_DateBegin.Value, _
-               Me.DTP_Graph_DateEnd.Value)
+               Me.TxtDate1.Value, _
+               Me.TxtDate2.Value)
 
             ' The panes are emptied before the graph is rebuilt, so they cannot pile up on
             ' repeated loads.
-            Me.ZGC_Main.MasterPane.PaneList.Clear()
+            Me.graphique.MasterPane.PaneList.Clear()
             hq(Me, _
                bystrSecurity, _
                GesFineBdd.BddMod.ReportName(ReportNameType.ComputeSecurity) & CStr(bystrSecurity.iIdSecurity), _
@@ -353,7 +353,7 @@ Partial Public Class F_SGraph
                Me.bSecurityFollowedShowAlert, _
                Me.bSecurityFollowedShowStep)
 
-            hq(Me, bystrSecurity.iIdSecurity)
+            LiveToolTipUpdate(Me, bystrSecurity.iIdSecurity)
 
             ' The window is shown only after all data and graphs are built. Any exception above
             ' leaves it hidden.
@@ -364,7 +364,7 @@ Partial Public Class F_SGraph
             ' This lowers the shared flag even when the load fails partway.
             SecurityManageVariable.bGlobalInProgress = False
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
 
@@ -380,7 +380,7 @@ Partial Public Class F_SGraph
                 Me.MinimumSize = New Size(830, 460)
             End If
 
-            Me.Tool_Help.HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, GesFineBdd.BddMod.XmlBddDocPlugin.HelpFileName, String.Empty)
+            Me.HelpProvider1.HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, GesFineBdd.BddMod.XmlBddDocPlugin.HelpFileName, String.Empty)
 
             GesFineBdd.BddMod.Run_SubStaticFromPlugin( _
                 System.IO.Path.Combine(My.Application.Info.DirectoryPath, GesFineBdd.BddMod.StrLibSecurityManage), _
@@ -390,7 +390,7 @@ Partial Public Class F_SGraph
 
         Catch ex As System.Exception
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
 
@@ -460,7 +460,7 @@ Partial Public Class F_SGraph
 
         Catch ex As System.Exception
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
 
@@ -477,7 +477,7 @@ Partial Public Class F_SGraph
         End If
 
         hq(Me.strSecurity, _
-           Me.DGV_Analyse_Buying_Value, _
+           Me.dgv_Donnees, _
            e, _
            GesFineBdd.BddMod.ReportName(ReportNameType.ComputeSecurity) & strAppendix, _
            GesFineBdd.BddMod.DGVParameterColumn)
@@ -493,8 +493,8 @@ Partial Public Class F_SGraph
             Exit Sub
         End If
 
-        If e.ColumnIndex = Me.ColumnBuyMax.Index OrElse _
-           e.ColumnIndex = Me.ColumnBuyMin.Index Then
+        If e.ColumnIndex = Me.DataGridViewTextBoxColumn1.Index OrElse _
+           e.ColumnIndex = Me.DataGridViewTextBoxColumn2.Index Then
 
             GesFineBdd.BddMod.DGVFormatting_CellForecolor(e)
 
@@ -566,7 +566,7 @@ Partial Public Class F_SGraph
 
         Catch ex As System.Exception
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
 
@@ -582,7 +582,7 @@ Partial Public Class F_SGraph
                 If Me.bMainForm = True Then
                     ' Only the main window saves the selected tab and reloads all followed
                     ' securities. A detached window reloads just its own security.
-                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SelectedIndex, Me.TC_Main.SelectedIndex, Me.strTextGeneric)
+                    GesFineBdd.BddMod.SetXml_KeyValue(F_SGraph.bXml_SelectedIndex, Me.ComboClasses.SelectedIndex, strTextGeneric)
                     SecurityFollowedLoad(GesFineBdd.BddMod.RefreshType.Month, False)
                 Else
                     SecurityGraphLoad(GesFineBdd.BddMod.RefreshType.Month, Me.strSecurity.iIdSecurity)
@@ -591,7 +591,7 @@ Partial Public Class F_SGraph
 
         Catch ex As System.Exception
 
-            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
 

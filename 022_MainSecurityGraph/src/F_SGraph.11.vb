@@ -20,7 +20,7 @@ Partial Public Class F_SGraph
             ' Skipped while bGlobalInProgress is set, so index changes made during a load neither
             ' save a setting nor rebuild the grid.
             If bMainForm AndAlso Not SecurityManageVariable.bGlobalInProgress Then
-                Call BddMod.SetXml_KeyValue(stFollowupDisplayVariations, rbtFollowUpDisplayVariations.SelectedIndex, stPlugInFollowupName)
+                Call BddMod.SetXml_KeyValue(stFollowupDisplayVariations, CmbCouleur1.SelectedIndex, stPlugInFollowupName)
                 ' This implicit conversion throws when the parent is not an F_SFollow. The Catch
                 ' below then reports it.
                 Dim oForm As F_SFollow = ParentForm
@@ -43,14 +43,14 @@ Partial Public Class F_SGraph
                 Dim oPliConfigPanelV As New BddMod.ListColumns()
                 oPliConfigPanelV.stPluginName = stPlugInFollowupName
                 oPliConfigPanelV.stBoardName = BddMod.oRM.GetString("Market")
-                oPliConfigPanelV.oColumns = {DirectCast(oForm.ConfigPanelV.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns}
+                oPliConfigPanelV.oColumns = {DirectCast(oForm.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns}
                 oPliConfigPanelV.stKeyRegistry = KeyBoardQuoticity
                 oPliConfigPanelV.stColumnSetting = GesFineBdd.BddMod.GetXml_KeyString(XmlDocReference, KeyBoardQuoticity, stPlugInFollowupName)
                 oPliConfigPanelV.iColumnBeginIndexAlwaysInvisible = -1
                 oList.Add(0, oPliConfigPanelV)
 
                 oPliConfigPanelV.stBoardName = BddMod.oRM.GetString("btTask")
-                oPliConfigPanelV.oColumns = {oOptionTasks.Columns}
+                oPliConfigPanelV.oColumns = {dgv_Donnees.Columns}
                 oPliConfigPanelV.stKeyRegistry = KeyTasks
                 oPliConfigPanelV.stColumnSetting = BddMod.GetXml_KeyString(XmlDocReference, KeyTasks, stPlugInFollowupName)
                 oPliConfigPanelV.iColumnBeginIndexAlwaysInvisible = -1
@@ -72,14 +72,14 @@ Partial Public Class F_SGraph
                 ' Each default layout is stored before it is applied, so the grid and the saved
                 ' setting match even if applying fails.
                 Call BddMod.SetXml_KeyValue(KeyTasks, ColumnDefault.SP, stPlugInFollowupName)
-                Call BddMod.DGV_Apply_DisplayColumn(oOptionTasks.Columns, ColumnDefault.SP, SecurityManageVariable.bGlobalInProgress)
+                Call BddMod.DGV_Apply_DisplayColumn(dgv_Donnees.Columns, ColumnDefault.SP, SecurityManageVariable.bGlobalInProgress)
 
                 Dim oForm As F_SFollow = ParentForm
                 Call BddMod.SetXml_KeyValue(KeyBoardQuoticity, ColumnDefault.TS, stPlugInFollowupName)
                 ' The tree grid is only present once Panel2 holds a control. The tasks grid above
                 ' is always reset.
-                If oForm.ConfigPanelV.Panel2.Controls.Count > 0 Then
-                    Call BddMod.DGV_Apply_DisplayColumn(DirectCast(oForm.ConfigPanelV.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, ColumnDefault.TS, SecurityManageVariable.bGlobalInProgress)
+                If oForm.Split_S_Followed2.Panel2.Controls.Count > 0 Then
+                    Call BddMod.DGV_Apply_DisplayColumn(DirectCast(oForm.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, ColumnDefault.TS, SecurityManageVariable.bGlobalInProgress)
                 End If
             End If
         Catch ex As Exception
@@ -97,12 +97,12 @@ Partial Public Class F_SGraph
             If bMainForm Then
                 If BddMod.stNameOfSelectedBookmark <> String.Empty Then
                     'Recup titre menu
-                    If Not tstClosureNameDefault.Text.StartsWith(BddMod.stNameOfSelectedBookmark) Then
-                        tstClosureNameDefault.Text = BddMod.stNameOfSelectedBookmark
+                    If Not ToolStripTextBox6.Text.StartsWith(BddMod.stNameOfSelectedBookmark) Then
+                        ToolStripTextBox6.Text = BddMod.stNameOfSelectedBookmark
                     End If
                 End If
                 Dim SelectionPrinting As String = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, stPlugInOptionName), stGetOptionsLast, stGetPrintProfiles, Nothing).ToString 'rajout .tostring pour résoudre déclaration implicite de Object()
-                Call BddMod.PrintingProfiles_LoadItem(tstPrintingProfiles, SelectionPrinting)
+                Call BddMod.PrintingProfiles_LoadItem(TSMI_FermerGraphique, SelectionPrinting)
             End If
         Catch ex As Exception
             Call BddMod.oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, stPlugInFollowupName, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -113,11 +113,11 @@ Partial Public Class F_SGraph
         Try
             If bMainForm Then
                 Dim oForm As F_SFollow = ParentForm
-                If oForm.ConfigPanelV.Panel2.Controls.Count > 0 Then
+                If oForm.Split_S_Followed2.Panel2.Controls.Count > 0 Then
                     ' A Nothing result makes ToString throw. The Catch below reports that.
                     Dim SelectionPrinting As String = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, stPlugInOptionName), stGetOptionsLast, stGetPrintProfiles, Nothing).ToString 'rajout .tostring pour résoudre déclaration implicite de Object()
                     Dim ostPckName As String = BddMod.Get_PluginNameDisplay(SelectionPrinting)
-                    Call BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, stPlugInOptionName), stGetModuleOption, stPrintGridPageSetupForm, {Me.Handle, SelectionPrinting, ostPckName, DirectCast(oForm.ConfigPanelV.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, BddMod.PrintingProfiles_GetItemChecked(tstPrintingProfiles)})
+                    Call BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, stPlugInOptionName), stGetModuleOption, stPrintGridPageSetupForm, {Me.Handle, SelectionPrinting, ostPckName, DirectCast(oForm.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView).Columns, BddMod.PrintingProfiles_GetItemChecked(TSMI_FermerGraphique)})
                 End If
             End If
         Catch ex As Exception
@@ -139,13 +139,13 @@ Partial Public Class F_SGraph
         Try
             If bMainForm Then
                 Dim oForm As F_SFollow = ParentForm
-                If oForm.ConfigPanelV.Panel2.Controls.Count > 0 Then
+                If oForm.Split_S_Followed2.Panel2.Controls.Count > 0 Then
                     Dim SelectionPrinting As String = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, stPlugInOptionName), stGetOptionsLast, stGetPrintProfiles, Nothing).ToString 'rajout .tostring pour résoudre déclaration implicite de Object()
                     Dim ostPckName As String = BddMod.Get_PluginNameDisplay(SelectionPrinting)
                     ' Trimmed box text replaces the plugin display name as the print title. Text
                     ' made only of spaces passes this check and gives an empty title.
-                    If tstClosureNameDefault.Text <> String.Empty Then ostPckName = tstClosureNameDefault.Text.Trim
-                    BddMod.oPrintGrid.PrintPreview(ostPckName, {DirectCast(oForm.ConfigPanelV.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, BddMod.DGVType.Standard, BddMod.PrintingProfiles_GetItemChecked(tstPrintingProfiles), Nothing, Nothing)
+                    If ToolStripTextBox6.Text <> String.Empty Then ostPckName = ToolStripTextBox6.Text.Trim
+                    BddMod.oPrintGrid.PrintPreview(ostPckName, {DirectCast(oForm.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, BddMod.DGVType.Standard, BddMod.PrintingProfiles_GetItemChecked(TSMI_FermerGraphique), Nothing, Nothing)
                 End If
             End If
         Catch ex As Exception
@@ -157,11 +157,11 @@ Partial Public Class F_SGraph
         Try
             If bMainForm Then
                 Dim oForm As F_SFollow = ParentForm
-                If oForm.ConfigPanelV.Panel2.Controls.Count > 0 Then
+                If oForm.Split_S_Followed2.Panel2.Controls.Count > 0 Then
                     Dim SelectionPrinting As String = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, stPlugInOptionName), stGetOptionsLast, stGetPrintProfiles, Nothing).ToString 'rajout .tostring pour résoudre déclaration implicite de Object()
                     Dim ostPckName As String = BddMod.Get_PluginNameDisplay(SelectionPrinting)
-                    If tstClosureNameDefault.Text <> String.Empty Then ostPckName = tstClosureNameDefault.Text.Trim
-                    BddMod.oPrintGrid.PrintRun(ostPckName, {DirectCast(oForm.ConfigPanelV.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, BddMod.DGVType.Standard, BddMod.PrintingProfiles_GetItemChecked(tstPrintingProfiles), Nothing, Nothing)
+                    If ToolStripTextBox6.Text <> String.Empty Then ostPckName = ToolStripTextBox6.Text.Trim
+                    BddMod.oPrintGrid.PrintRun(ostPckName, {DirectCast(oForm.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)}, BddMod.DGVType.Standard, BddMod.PrintingProfiles_GetItemChecked(TSMI_FermerGraphique), Nothing, Nothing)
                 End If
             End If
         Catch ex As Exception
@@ -217,12 +217,12 @@ Partial Public Class F_SGraph
     Private Sub ContextMenuTab_Popup(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Try
             ' Column settings are offered only while at least one task row is selected.
-            If oOptionTasks.SelectedRows.Count > 0 Then
-                Me.mnuDisplayColumnSetting.Enabled = True
-                Me.DisplayColumnSetting_G.Enabled = True
+            If dgv_Donnees.SelectedRows.Count > 0 Then
+                Me.ToolStripGestionImagesGraphiques.Enabled = True
+                Me.TSMI_SauvegardeImage.Enabled = True
             Else
-                Me.mnuDisplayColumnSetting.Enabled = False
-                Me.DisplayColumnSetting_G.Enabled = False
+                Me.ToolStripGestionImagesGraphiques.Enabled = False
+                Me.TSMI_SauvegardeImage.Enabled = False
             End If
         Catch ex As Exception
             Call BddMod.oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, stPlugInFollowupName, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -290,7 +290,7 @@ Partial Public Class F_SGraph
             End If
             menuStrip.Items.Insert(8, mnuAlert)
             oToolStripItem = menuStrip.Items("mnuAlert")
-            AddHandler oToolStripItem.Click, AddressOf DisplayAlert_Click
+            AddHandler oToolStripItem.Click, AddressOf ShowAlert_Click
 
             Dim mnuDisplayTransac As New ToolStripMenuItem
             mnuDisplayTransac.Name = "mnuDisplayTransac"
@@ -305,7 +305,7 @@ Partial Public Class F_SGraph
             End If
             menuStrip.Items.Insert(9, mnuDisplayTransac)
             oToolStripItem = menuStrip.Items("mnuDisplayTransac")
-            AddHandler oToolStripItem.Click, AddressOf DisplayOperation_Click
+            AddHandler oToolStripItem.Click, AddressOf ShowOperation_Click
 
             'RunModule
             oToolStripItem = menuStrip.Items("RunModule")
@@ -330,7 +330,7 @@ Partial Public Class F_SGraph
         Dim ossld As ToolStripStatusLabel = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, stPlugInOptionName), stGetModuleOption, stGetMainStatusLabel, Nothing)
         ' Always reads the stored zoom focus and transaction settings, even when bMainForm is
         ' False.
-        oToolGraph.Graph_MouseMove(ZedControl_Graph, ossld, e, BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_ZoomFocus, stPlugInFollowupName), True, False, BddMod.GetXml_KeyBoolean(XmlDocReference, stGraphFollowupDisplayTransact, stPlugInFollowupName))
+        oToolGraph.Graph_MouseMove(graphique, ossld, e, BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_ZoomFocus, stPlugInFollowupName), True, False, BddMod.GetXml_KeyBoolean(XmlDocReference, stGraphFollowupDisplayTransact, stPlugInFollowupName))
     End Sub
 
     Private Function ZedControlIndicator_MouseDownEvent(ByVal sender As ZedGraph.ZedGraphControl, ByVal e As System.Windows.Forms.MouseEventArgs) As Boolean
@@ -350,9 +350,9 @@ Partial Public Class F_SGraph
     Private Sub ZedControlIndicator_onZoomEvt(ByVal sender As Object, ByVal e As EventArgs)
         ' In the main form, zoom handling runs only once four nested parent forms exist above the
         ' graph control. Other windows always handle it.
-        If Not bMainForm OrElse (bMainForm AndAlso ZedControl_Graph.ParentForm.ParentForm.ParentForm.ParentForm IsNot Nothing) Then
-            Call Graph_onZoomEvt(ZedControl_Graph, mnuAutoScale, BddMod.GetXml_KeyBoolean(XmlDocReference, stGraphFollowupDisplayTransact, stPlugInFollowupName))
-            Call oToolGraph.Graph_ZoomEvent(ZedControl_Graph, False)
+        If Not bMainForm OrElse (bMainForm AndAlso graphique.ParentForm.ParentForm.ParentForm.ParentForm IsNot Nothing) Then
+            Call Graph_onZoomEvt(graphique, mnuAutoScale, BddMod.GetXml_KeyBoolean(XmlDocReference, stGraphFollowupDisplayTransact, stPlugInFollowupName))
+            Call oToolGraph.Graph_ZoomEvent(graphique, False)
         End If
     End Sub
 
@@ -365,27 +365,27 @@ Partial Public Class F_SGraph
         If Not bMainForm Then
             ' RestaureGraph takes tips first and zoom focus second. ShowHideTips below takes them
             ' in the opposite order.
-            Call RestaureGraph(ZedControl_Graph, bSecurityFollowedShowTips, bSecurityFollowedZoomFocus)
+            Call RestaureGraph(graphique, bSecurityFollowedShowTips, bSecurityFollowedZoomFocus)
         Else
-            Call RestaureGraph(ZedControl_Graph, BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_Follow_Infobulle, stPlugInFollowupName), BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_ZoomFocus, stPlugInFollowupName))
+            Call RestaureGraph(graphique, BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_Follow_Infobulle, stPlugInFollowupName), BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_ZoomFocus, stPlugInFollowupName))
         End If
     End Sub
 
     Private Sub ShowHideTips_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not bMainForm Then
-            Call ShowHideTips(ZedControl_Graph, bSecurityFollowedZoomFocus, bSecurityFollowedShowTips)
+            Call ShowHideTips(graphique, bSecurityFollowedZoomFocus, bSecurityFollowedShowTips)
         Else
-            Call ShowHideTips(ZedControl_Graph, BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_ZoomFocus, stPlugInFollowupName), BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_Follow_Infobulle, stPlugInFollowupName))
+            Call ShowHideTips(graphique, BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_ZoomFocus, stPlugInFollowupName), BddMod.GetXml_KeyBoolean(XmlDocReference, KeyGraph_Options_Follow_Infobulle, stPlugInFollowupName))
         End If
     End Sub
 
     Private Sub DisplayStep_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not bMainForm Then
-            ' The current graph type comes from CmbOptions, so the step display matches the
+            ' The current graph type comes from ComboClasses, so the step display matches the
             ' selected chart.
-            Call DisplayStep_Click(ZedControl_Graph, CType(CmbOptions.SelectedValue, BddMod.PGraphType), bSecurityFollowedShowStep)
+            Call DisplayStep_Click(graphique, CType(ComboClasses.SelectedValue, BddMod.PGraphType), bSecurityFollowedShowStep)
         Else
-            Call DisplayStep_Click(ZedControl_Graph, CType(CmbOptions.SelectedValue, BddMod.PGraphType), BddMod.GetXml_KeyBoolean(XmlDocReference, stGraphFollowupDisplayStep, stPlugInFollowupName))
+            Call DisplayStep_Click(graphique, CType(ComboClasses.SelectedValue, BddMod.PGraphType), BddMod.GetXml_KeyBoolean(XmlDocReference, stGraphFollowupDisplayStep, stPlugInFollowupName))
         End If
     End Sub
 

@@ -18,9 +18,9 @@ Partial Public Class F_SGraph
     Private Sub ShowAlert_Click(ByVal sender As Object, ByVal e As EventArgs)
 
         If bMainForm = False Then
-            Graph_ShowAlert(tbc_Graph, bSecurityFollowedShowAlert)
+            Graph_ShowAlert(graphique, bSecurityFollowedShowAlert)
         Else
-            Graph_ShowAlert(tbc_Graph, GetXml_KeyBoolean(XmlDocReference, f.ao(-2035305021), f.ao(-2035306770)))
+            Graph_ShowAlert(graphique, GetXml_KeyBoolean(XmlDocReference, f.ao(-2035305021), f.ao(-2035306770)))
         End If
 
     End Sub
@@ -28,9 +28,9 @@ Partial Public Class F_SGraph
     Private Sub ShowOperation_Click(ByVal sender As Object, ByVal e As EventArgs)
 
         If bMainForm = False Then
-            Graph_ShowOperation(tbc_Graph, bSecurityFollowedShowOperation)
+            Graph_ShowOperation(graphique, bSecurityFollowedShowOperation)
         Else
-            Graph_ShowOperation(tbc_Graph, GetXml_KeyBoolean(XmlDocReference, f.ao(-2035305000), f.ao(-2035306770)))
+            Graph_ShowOperation(graphique, GetXml_KeyBoolean(XmlDocReference, f.ao(-2035305000), f.ao(-2035306770)))
         End If
 
     End Sub
@@ -42,12 +42,12 @@ Partial Public Class F_SGraph
     Private Sub chk_VisuStreaming_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
-            If chk_VisuStreaming.CheckState = CheckState.Checked Then
+            If ToolStripSplitButton2.CheckState = CheckState.Checked Then
                 SetXml_KeyValue(f.ao(-2035317271), True, f.ao(-2035306770))
-                sc_SplitVisuStreaming.Panel2Collapsed = False
+                SplitContainerOption.Panel2Collapsed = False
             Else
                 SetXml_KeyValue(f.ao(-2035317271), False, f.ao(-2035306770))
-                sc_SplitVisuStreaming.Panel2Collapsed = True
+                SplitContainerOption.Panel2Collapsed = True
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, f.ao(-2035306770), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -63,7 +63,7 @@ Partial Public Class F_SGraph
             If bMainForm = True Then
 
                 'Ici on est forcement forcement avec un MDI parent
-                Dim rowSelected As DataRow = GesFineBdd.BddMod.DGV_Get_DataRowSelected(dgv_Follow, f.ao(-2035317290), iRowIndex)
+                Dim rowSelected As DataRow = GesFineBdd.BddMod.DGV_Get_DataRowSelected(dgv_Donnees, f.ao(-2035317290), iRowIndex)
 
                 If rowSelected IsNot Nothing Then
 
@@ -87,9 +87,9 @@ Partial Public Class F_SGraph
                     If strPrice.bNeedUpdateData = True Then
                         ' The reload resets scrolling. The first visible row is put back only
                         ' if it still exists.
-                        Dim iFirstRow As Integer = dgv_Follow.FirstDisplayedScrollingRowIndex
+                        Dim iFirstRow As Integer = dgv_Donnees.FirstDisplayedScrollingRowIndex
                         Update_PluginData(GesFineBdd.BddMod.RefreshType.AllData, String.Empty)
-                        If iFirstRow < dgv_Follow.Rows.Count AndAlso dgv_Follow.Rows.Count > 0 Then dgv_Follow.FirstDisplayedScrollingRowIndex = iFirstRow
+                        If iFirstRow < dgv_Donnees.Rows.Count AndAlso dgv_Donnees.Rows.Count > 0 Then dgv_Donnees.FirstDisplayedScrollingRowIndex = iFirstRow
                     End If
 
                 End If
@@ -156,7 +156,7 @@ Partial Public Class F_SGraph
 
                 'Ici on est forcement forcement avec un MDI parent
                 Dim frmFollow As F_SFollow = Me.ParentForm
-                Dim rowSelected As DataRow = GesFineBdd.BddMod.DGV_Get_DataRowSelected(dgv_Follow, f.ao(-2035317290), iRowIndex)
+                Dim rowSelected As DataRow = GesFineBdd.BddMod.DGV_Get_DataRowSelected(dgv_Donnees, f.ao(-2035317290), iRowIndex)
 
                 If rowSelected IsNot Nothing Then
 
@@ -176,7 +176,7 @@ Partial Public Class F_SGraph
 
                         ' Captured before the reload, because reloading rebinds the grid and
                         ' resets scrolling.
-                        Dim iFirstRow As Integer = dgv_Follow.FirstDisplayedScrollingRowIndex
+                        Dim iFirstRow As Integer = dgv_Donnees.FirstDisplayedScrollingRowIndex
 
                         'Ici le truc c'est que faire sans recharger toutes les données. Vu la quantité dans le temps cela risque de ramer
                         'En plus si il y a une tendance active alors il faut tout reloader vu que on change la derniere date suivi et la valeur de la derniere contrainte
@@ -191,12 +191,12 @@ Partial Public Class F_SGraph
                         Update_PluginDone(f.ao(-2035306770))
                         ' FirstDisplayedScrollingRowIndex is -1 when no row is shown, and that
                         ' case is not restored.
-                        If iFirstRow > -1 AndAlso dgv_Follow.Rows.Count > 0 Then dgv_Follow.FirstDisplayedScrollingRowIndex = iFirstRow
+                        If iFirstRow > -1 AndAlso dgv_Donnees.Rows.Count > 0 Then dgv_Donnees.FirstDisplayedScrollingRowIndex = iFirstRow
                         ' The same index now points at the row after the deleted one. For
                         ' example, deleting row 5 of 10 selects the former row 6. Deleting the
                         ' last row leaves the index equal to Rows.Count, so nothing is
                         ' selected.
-                        If iRowIndex < dgv_Follow.Rows.Count Then dgv_Follow.Rows(iRowIndex).Selected = True
+                        If iRowIndex < dgv_Donnees.Rows.Count Then dgv_Donnees.Rows(iRowIndex).Selected = True
 
                         Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, f.ao(-2035306929)), f.ao(-2035306947), f.ao(-2035308345), {True})
 
@@ -249,7 +249,7 @@ Partial Public Class F_SGraph
     End Sub
 
     Private Sub dgv_Follow_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
-        GesFineBdd.BddMod.DGV_SelectMouseRight(dgv_Follow, e)
+        GesFineBdd.BddMod.DGV_SelectMouseRight(dgv_Donnees, e)
     End Sub
 
     ''' <summary>
@@ -258,8 +258,8 @@ Partial Public Class F_SGraph
     ''' </summary>
     Private Sub dgv_Follow_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
         If bDeSelectOnLostFocusMain = True Then
-            dgv_Follow.MultiSelect = False
-            dgv_Follow.MultiSelect = True
+            dgv_Donnees.MultiSelect = False
+            dgv_Donnees.MultiSelect = True
         End If
     End Sub
 
@@ -281,7 +281,7 @@ Partial Public Class F_SGraph
 
         If bGlobalInProgress = False Then
             Dim strDisplay As String = GetXml_KeyString(XmlDocReference, f.ao(-2035315743), f.ao(-2035306770))
-            DGV_Set_DisplayColumnIndex(dgv_Follow.Columns, strDisplay)
+            DGV_Set_DisplayColumnIndex(dgv_Donnees.Columns, strDisplay)
             SetXml_KeyValue(f.ao(-2035315743), strDisplay, f.ao(-2035306770))
         End If
 
@@ -293,8 +293,8 @@ Partial Public Class F_SGraph
             If bGlobalInProgress = False Then
                 ' The scale is saved only in main mode. A standalone window does not change
                 ' the shared setting.
-                If bMainForm = True Then SetXml_KeyValue(f.ao(-2035304017), CInt(cbo_SelectScale.SelectedValue), f.ao(-2035306770))
-                Get_DateMinDTP(dtp_GDateMin, cbo_SelectScale.SelectedValue, dtp_GDateMax, bGlobalInProgress, False)
+                If bMainForm = True Then SetXml_KeyValue(f.ao(-2035304017), CInt(ComboDate1.SelectedValue), f.ao(-2035306770))
+                Get_DateMinDTP(TxtDate1, ComboDate1.SelectedValue, TxtDate2, bGlobalInProgress, False)
                 GraphRefresh(PGraphPrice.None, True)
             End If
         Catch ex As Exception
@@ -307,8 +307,8 @@ Partial Public Class F_SGraph
 
         Try
             If bGlobalInProgress = False Then
-                If bMainForm = True Then SetXml_KeyValue(f.ao(-2035304031), CInt(cbo_ScaleMax.SelectedValue), f.ao(-2035306770))
-                Get_DateMaxDTP(dtp_GDateMin, cbo_SelectScale.SelectedValue, dtp_GDateMax, cbo_ScaleMax.SelectedValue, bGlobalInProgress, False)
+                If bMainForm = True Then SetXml_KeyValue(f.ao(-2035304031), CInt(ComboDate2.SelectedValue), f.ao(-2035306770))
+                Get_DateMaxDTP(TxtDate1, ComboDate1.SelectedValue, TxtDate2, ComboDate2.SelectedValue, bGlobalInProgress, False)
                 GraphRefresh(PGraphPrice.None, True)
             End If
         Catch ex As Exception
@@ -329,13 +329,13 @@ Partial Public Class F_SGraph
                 bGlobalInProgress = True
                 ' Start after end is pulled back to the end date. For example, a start of 10
                 ' March with an end of 1 March becomes 1 March.
-                If dtp_GDateMin.Value.Date > dtp_GDateMax.Value.Date Then
-                    dtp_GDateMin.Value = dtp_GDateMax.Value.Date
+                If TxtDate1.Value.Date > TxtDate2.Value.Date Then
+                    TxtDate1.Value = TxtDate2.Value.Date
                 End If
                 ' A start date typed by hand no longer matches a preset scale, so the combo
                 ' goes back to its first entry.
-                cbo_SelectScale.SelectedIndex = 0
-                cbo_SelectScale.Refresh()
+                ComboDate1.SelectedIndex = 0
+                ComboDate1.Refresh()
                 bGlobalInProgress = False
                 GraphRefresh(PGraphPrice.None, True)
                 hm = False
@@ -356,16 +356,16 @@ Partial Public Class F_SGraph
                 bGlobalInProgress = True
                 ' An end date before the start date is moved up to the start date, mirroring
                 ' the clamp on the start picker.
-                If dtp_GDateMax.Value.Date < dtp_GDateMin.Value.Date Then
-                    dtp_GDateMax.Value = dtp_GDateMin.Value.Date
+                If TxtDate2.Value.Date < TxtDate1.Value.Date Then
+                    TxtDate2.Value = TxtDate1.Value.Date
                 End If
-                cbo_ScaleMax.SelectedIndex = 0
-                cbo_ScaleMax.Refresh()
+                ComboDate2.SelectedIndex = 0
+                ComboDate2.Refresh()
                 bGlobalInProgress = False
                 ' Runs after the guard is lowered and with the same arguments the scale
                 ' handler uses, so the range is rebuilt from the current scale before the
                 ' redraw.
-                Get_DateMinDTP(dtp_GDateMin, cbo_SelectScale.SelectedValue, dtp_GDateMax, bGlobalInProgress, False)
+                Get_DateMinDTP(TxtDate1, ComboDate1.SelectedValue, TxtDate2, bGlobalInProgress, False)
                 GraphRefresh(PGraphPrice.None, True)
                 hm = False
             End If
@@ -395,7 +395,7 @@ Partial Public Class F_SGraph
     ''' </summary>
     Private Sub dtp_GDateMin_CloseUp(ByVal sender As Object, ByVal e As EventArgs)
 
-        AddHandler dtp_GDateMin.ValueChanged, AddressOf dtp_GDateMin_ValueChanged
+        AddHandler TxtDate1.ValueChanged, AddressOf dtp_GDateMin_ValueChanged
         hm = True
 
         'Ici on force un update du graphe
@@ -405,7 +405,7 @@ Partial Public Class F_SGraph
 
     Private Sub dtp_GDateMax_CloseUp(ByVal sender As Object, ByVal e As EventArgs)
 
-        AddHandler dtp_GDateMax.ValueChanged, AddressOf dtp_GDateMax_ValueChanged
+        AddHandler TxtDate2.ValueChanged, AddressOf dtp_GDateMax_ValueChanged
         hm = True
 
         'Ici on force un update du graphe
@@ -418,11 +418,11 @@ Partial Public Class F_SGraph
     ''' CloseUp re-attaches it.
     ''' </summary>
     Private Sub dtp_GDateMin_DropDown(ByVal sender As Object, ByVal e As EventArgs)
-        RemoveHandler dtp_GDateMin.ValueChanged, AddressOf dtp_GDateMin_ValueChanged
+        RemoveHandler TxtDate1.ValueChanged, AddressOf dtp_GDateMin_ValueChanged
     End Sub
 
     Private Sub dtp_GDateMax_DropDown(ByVal sender As Object, ByVal e As EventArgs)
-        RemoveHandler dtp_GDateMax.ValueChanged, AddressOf dtp_GDateMax_ValueChanged
+        RemoveHandler TxtDate2.ValueChanged, AddressOf dtp_GDateMax_ValueChanged
     End Sub
 
     Private Sub dtp_GDateMin_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -441,13 +441,13 @@ Partial Public Class F_SGraph
                 SetXml_KeyValue(f.ao(-2035304194), Get_GraphCriteria(Me), f.ao(-2035306770))
                 ' The operations overlay follows the saved setting in main mode and the
                 ' instance field otherwise, matching ShowOperation_Click.
-                Graph_SelectCurve(tbc_Graph, cbo_SelectGraph, GetXml_KeyBoolean(XmlDocReference, f.ao(-2035305000), f.ao(-2035306770)))
+                Graph_SelectCurve(graphique, ComboClasses, GetXml_KeyBoolean(XmlDocReference, f.ao(-2035305000), f.ao(-2035306770)))
             Else
-                Graph_SelectCurve(tbc_Graph, cbo_SelectGraph, bSecurityFollowedShowOperation)
+                Graph_SelectCurve(graphique, ComboClasses, bSecurityFollowedShowOperation)
             End If
 
             'Ici on resize les axes
-            oToolGraph.Graph_ZoomEvent(tbc_Graph, False)
+            oToolGraph.Graph_ZoomEvent(graphique, False)
 
         End If
 

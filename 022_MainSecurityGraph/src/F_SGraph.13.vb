@@ -62,7 +62,7 @@ Partial Public Class F_SGraph
 		
 			' In main-form mode the plugin's event combo is set up first. The list then covers
 			' every enabled event, and the show flags are read from the settings file.
-			Run_SubStaticFromPlugin(Path.Combine(oMainForm.Info.DirectoryPath,sDllName_BlueBudgetGraph), _
+			Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,sDllName_BlueBudgetGraph), _
 			                        sClassName_BlueBudgetGraph, _
 			                        "SetComboEvent", _
 			                        {oRM.GetString("14408"),True})
@@ -111,7 +111,7 @@ Partial Public Class F_SGraph
 	
 	Private Sub Nud_Gratia_Qty_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
 		' Selects the field's content on entry, using the main-form behaviour.
-		NUD_Select(Nud_Gratia_Qty, FormType.MainForm)
+		NUD_Select(TxtVariable1, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Gratia_Rate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -123,7 +123,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Gratia_Rate_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select(Nud_Gratia_Rate, FormType.MainForm)
+		NUD_Select(TxtVariable2, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Gratia_Before_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -135,7 +135,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Gratia_Before_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select(Nud_Gratia_Before, FormType.MainForm)
+		NUD_Select(TxtVariable3, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Inte_Qty_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -147,7 +147,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Inte_Qty_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Inte_Qty, FormType.MainForm)
+		NUD_Select( TxtVariable4, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Inte_Rate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -159,7 +159,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Inte_Rate_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Inte_Rate, FormType.MainForm)
+		NUD_Select( TxtVariable5, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Inte_Before_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -171,7 +171,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Inte_Before_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Inte_Before, FormType.MainForm)
+		NUD_Select( TxtVariable6, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Di_Qty_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -183,7 +183,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Di_Qty_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Di_Qty, FormType.MainForm)
+		NUD_Select( TxtVariable7, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Di_Rate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -195,7 +195,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Di_Rate_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Di_Rate, FormType.MainForm)
+		NUD_Select( TxtVariable8, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Di_Before_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -207,7 +207,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Di_Before_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Di_Before, FormType.MainForm)
+		NUD_Select( TxtVariable9, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Pump_Qty_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -219,7 +219,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Pump_Qty_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Pump_Qty, FormType.MainForm)
+		NUD_Select( TxtVariable10, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Pump_Rate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -231,7 +231,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Pump_Rate_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Pump_Rate, FormType.MainForm)
+		NUD_Select( TxtVariable11, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Pump_Before_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -243,7 +243,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Pump_Before_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Pump_Before, FormType.MainForm)
+		NUD_Select( TxtVariable12, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Convert_Qty_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -255,7 +255,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Convert_Qty_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Convert_Qty, FormType.MainForm)
+		NUD_Select( TxtUserMax1, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Convert_Rate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -267,7 +267,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Convert_Rate_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Convert_Rate, FormType.MainForm)
+		NUD_Select( TxtUserMax2, FormType.MainForm)
 	End Sub
 	
 	Private Sub Nud_Convert_Before_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -279,7 +279,7 @@ Partial Public Class F_SGraph
 	End Sub
 	
 	Private Sub Nud_Convert_Before_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		NUD_Select( Nud_Convert_Before, FormType.MainForm)
+		NUD_Select( TxtUserMax3, FormType.MainForm)
 	End Sub
 	
 	'*******************************************
@@ -291,7 +291,7 @@ Partial Public Class F_SGraph
 		' mode; in main-form mode the buttons do nothing.
 		If bMainForm = False Then
 			
-			Run_SubStaticFromPlugin(Path.Combine(oMainForm.Info.DirectoryPath,sDllName_BlueBudgetGraph), _
+			Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,sDllName_BlueBudgetGraph), _
 			                        sClassName_BlueBudgetGraph, _
 			                        "ReInitSearchLow",nothing)
 			
@@ -305,7 +305,7 @@ Partial Public Class F_SGraph
 	Private Sub Btn_InitSearchHigh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) 
 		If bMainForm = False Then
 			
-			Run_SubStaticFromPlugin(Path.Combine(oMainForm.Info.DirectoryPath,sDllName_BlueBudgetGraph), _
+			Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,sDllName_BlueBudgetGraph), _
 			                        sClassName_BlueBudgetGraph, _
 			                        "ReInitSearchHigh",nothing)
 		
@@ -319,7 +319,7 @@ Partial Public Class F_SGraph
 	Private Sub Btn_InitPeriod_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) 
 		If bMainForm = False Then
 			
-			Run_SubStaticFromPlugin(Path.Combine(oMainForm.Info.DirectoryPath,sDllName_BlueBudgetGraph), _
+			Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,sDllName_BlueBudgetGraph), _
 			                        sClassName_BlueBudgetGraph, _
 			                        "ReInitPeriodDate",nothing)
 		
@@ -340,9 +340,9 @@ Partial Public Class F_SGraph
 			
 			iDistanceSpliter=GetXml_KeyInteger(XmlDocReference,sXmlKey_LastIdDisplaySpliterSGraph,sXmlSubKey_Settings)
 			
-			ParentForm.SplitContainer_Main.Panel1MinSize = Me.SplitContainer_Header.Panel1.Height + Me.Pnl_Bottom.Height - Me.SplitContainer_Header.SplitterWidth
+			ParentForm.Split_S_Followed1.Panel1MinSize = Me.SplitContLabelValeur.Panel1.Height + Me.ToolstripPrincipal.Height - Me.SplitContLabelValeur.SplitterWidth
 			
-			Btn_Zone1_Click(ParentForm.SplitContainer_Main, _
+			Display_Zone12(ParentForm.Split_S_Followed1, _
 			                SecurityManageSetting.bDisplayWithoutGraph, _
 			                SecurityManageSetting.bDisplayWithoutTS, _
 			                iDistanceSpliter, _
@@ -357,13 +357,13 @@ Partial Public Class F_SGraph
 			                SecurityManageSetting.bDisplayWithoutTS, _
 			                sXmlSubKey_Settings)
 
-			' Stores whatever iDistanceSpliter holds once Btn_Zone1_Click has run, together with
+			' Stores whatever iDistanceSpliter holds once Display_Zone12 has run, together with
 			' the two display flags saved above.
 			SetXml_KeyValue(sXmlKey_LastIdDisplaySpliterSGraph, _
 			                iDistanceSpliter, _
 			                sXmlSubKey_Settings)
 			                
-			ParentForm.SplitContainer_Main.Panel1MinSize = Me.SplitContainer_Header.Panel1.Height + Me.Pnl_Bottom.Height
+			ParentForm.Split_S_Followed1.Panel1MinSize = Me.SplitContLabelValeur.Panel1.Height + Me.ToolstripPrincipal.Height
 		 		                
 		End If
 	End Sub
@@ -377,7 +377,7 @@ Partial Public Class F_SGraph
 				If ho AndAlso _
 					bGlobalInProgress = False Then
 					
-					SetXml_KeyValue(sXmlKey_LastIdDisplaySpliter,SplitContainer_Graph.SplitterDistance,sXmlSubKey_Settings)
+					SetXml_KeyValue(sXmlKey_LastIdDisplaySpliter,SplitContainerPrincipal.SplitterDistance,sXmlSubKey_Settings)
 				
 				End If
 			End If
@@ -427,11 +427,11 @@ Partial Public Class F_SGraph
 				' The saved distance is clamped so Panel2 keeps its minimum width. With Width 800
 				' and Panel2MinSize 200, a saved 700 becomes 600, and 600 is written back so the
 				' next start reads a value that fits.
-				If SplitContainer_Graph.Width - SplitContainer_Graph.Panel2MinSize >= iDistanceSpliter Then
-					SplitContainer_Graph.SplitterDistance = iDistanceSpliter
+				If SplitContainerPrincipal.Width - SplitContainerPrincipal.Panel2MinSize >= iDistanceSpliter Then
+					SplitContainerPrincipal.SplitterDistance = iDistanceSpliter
 				Else
-					SplitContainer_Graph.SplitterDistance = SplitContainer_Graph.Width - SplitContainer_Graph.Panel2MinSize
-					SetXml_KeyValue(sXmlKey_LastIdDisplaySpliter,SplitContainer_Graph.Width - SplitContainer_Graph.Panel2MinSize,sXmlSubKey_Settings)
+					SplitContainerPrincipal.SplitterDistance = SplitContainerPrincipal.Width - SplitContainerPrincipal.Panel2MinSize
+					SetXml_KeyValue(sXmlKey_LastIdDisplaySpliter,SplitContainerPrincipal.Width - SplitContainerPrincipal.Panel2MinSize,sXmlSubKey_Settings)
 				End If
 				
 				bGlobalInProgress = False

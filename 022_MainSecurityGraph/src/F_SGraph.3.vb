@@ -42,62 +42,62 @@ Partial Public Class F_SGraph
             ' Only the main form shows the plugin menu as a link, with a hand cursor here and an
             ' underlined font below.
             If bMainForm = True Then
-                oF_SGraph.PlugIn_MainMenu.Cursor = Cursors.Hand
+                oF_SGraph.Label23.Cursor = Cursors.Hand
             End If
 
-            oF_SGraph.Button_SecurityOpen.Image = oIcon.ImageList_generic.Images(4)
-            oF_SGraph.ButtonDown_SecurityMenu.Image = oIcon.ImageList_generic.Images(0)
-            oF_SGraph.ButtonDown_SecurityMenu.DropDownDirection = ToolStripDropDownDirection.BelowLeft
-            oF_SGraph.Button_SecurityUpdate.Image = oIcon.ImageList_generic.Images(1)
-            oF_SGraph.ButtonDown_GraphEvent.Image = oIcon.ImageList_generic.Images(0)
-            oF_SGraph.Button_SecurityRefresh.Image = oIcon.ImageList_generic.Images(26)
-            oF_SGraph.Button_NoGraph.Image = oIcon.ImageList_graphmenu.Images(31)
-            oF_SGraph.Button_Signal.Image = oIcon.ImageList_generic.Images(7)
-            oF_SGraph.Button_VolatilityFilter.Image = oIcon.ImageList_graphmenu.Images(17)
-            oF_SGraph.Button_TSEvent.Image = oIcon.ImageList_graphmenu.Images(20)
-            oF_SGraph.Button_MACD.Image = oIcon.ImageList_graphmenu.Images(31)
+            oF_SGraph.ToolStripSplitButton2.Image = oIcon.ImageList_generic.Images(4)
+            oF_SGraph.ToolStripModifiableGraphButton.Image = oIcon.ImageList_generic.Images(0)
+            oF_SGraph.ToolStripModifiableGraphButton.DropDownDirection = ToolStripDropDownDirection.BelowLeft
+            oF_SGraph.ToolStripSplitButton1.Image = oIcon.ImageList_generic.Images(1)
+            oF_SGraph.ToolStripButton2.Image = oIcon.ImageList_generic.Images(0)
+            oF_SGraph.ToolStripDropDownButton1.Image = oIcon.ImageList_generic.Images(26)
+            oF_SGraph.TSMI_FermerGraphique.Image = oIcon.ImageList_graphmenu.Images(31)
+            oF_SGraph.ToolStripZoomButton.Image = oIcon.ImageList_generic.Images(7)
+            oF_SGraph.TSMI_ChoixDonnees.Image = oIcon.ImageList_graphmenu.Images(17)
+            oF_SGraph.TSMI_UnZoom.Image = oIcon.ImageList_graphmenu.Images(20)
+            oF_SGraph.TSMI_Hachures.Image = oIcon.ImageList_graphmenu.Images(31)
 
-            oF_SGraph.LabelX_GraphSecurityName.ForeColor = GesFineColor.ColorTextSelect
-            oF_SGraph.Button_NoGraph.DropDownDirection = ToolStripDropDownDirection.BelowLeft
-
-
-            oF_SGraph.LabelX_GraphSecurityLoadTSClass.ForeColor = GesFineColor.ColorTextControl
-            oF_SGraph.LabelX_GraphLoadTSClass.ForeColor = GesFineColor.ColorTextControl
-            oF_SGraph.SplitContainer_GraphFollow.Panel1.ForeColor = GesFineColor.ColorTextControl
-            oF_SGraph.LabelX_SecurityFollowedVL.Font = New Font(oFontMain.Name, oFontMain.Size + 1, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            oF_SGraph.LabelX_SecurityFollowedVL.ForeColor = GesFineColor.ColorTextSelect
+            oF_SGraph.Label1.ForeColor = GesFineColor.ColorTextSelect
+            oF_SGraph.TSMI_FermerGraphique.DropDownDirection = ToolStripDropDownDirection.BelowLeft
 
 
-            oF_SGraph.Button_WindowLock.Image = oIcon.ImageList_generic.Images(17)
-            oF_SGraph.PlugIn_MainMenu.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
+            oF_SGraph.Label5.ForeColor = GesFineColor.ColorTextControl
+            oF_SGraph.Label12.ForeColor = GesFineColor.ColorTextControl
+            oF_SGraph.SplitContainerOption.Panel1.ForeColor = GesFineColor.ColorTextControl
+            oF_SGraph.Label14.Font = New Font(oFontMain.Name, oFontMain.Size + 1, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            oF_SGraph.Label14.ForeColor = GesFineColor.ColorTextSelect
 
 
-            oF_SGraph.ZGraphControl_MainStockGraph.MasterPane.Border.Color = GesFineColor.ColorGraphBack
-            oF_SGraph.ZGraphControl_MainStockGraph.MasterPane.Fill.Color = GesFineColor.ColorGraphBack
+            oF_SGraph.TSMI_SupprOxDim.Image = oIcon.ImageList_generic.Images(17)
+            oF_SGraph.Label23.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
 
-            oF_SGraph.DataGridView_SecurityFollowedVL.Columns(oF_SGraph.DataGridView_SecurityFollowedVL.Name + "_Value").DefaultCellStyle.ForeColor = GesFineColor.ColorTextValue
-            oF_SGraph.DataGridView_SecurityFollowedVL.Columns(oF_SGraph.DataGridView_SecurityFollowedVL.Name + "_ValueType").DefaultCellStyle.ForeColor = GesFineColor.ColorTextValueDark
-            oF_SGraph.DataGridView_SecurityFollowedVL.Columns(oF_SGraph.DataGridView_SecurityFollowedVL.Name + "_Entry").DefaultCellStyle.ForeColor = GesFineColor.ColorTextValueDark
-            oF_SGraph.DataGridView_SecurityFollowedVL.Columns(oF_SGraph.DataGridView_SecurityFollowedVL.Name + "_Expose").DefaultCellStyle.ForeColor = GesFineColor.ColorTextValueDark
+
+            oF_SGraph.graphique.MasterPane.Border.Color = GesFineColor.ColorGraphBack
+            oF_SGraph.graphique.MasterPane.Fill.Color = GesFineColor.ColorGraphBack
+
+            oF_SGraph.dgv_Donnees.Columns(oF_SGraph.dgv_Donnees.Name + "_Value").DefaultCellStyle.ForeColor = GesFineColor.ColorTextValue
+            oF_SGraph.dgv_Donnees.Columns(oF_SGraph.dgv_Donnees.Name + "_ValueType").DefaultCellStyle.ForeColor = GesFineColor.ColorTextValueDark
+            oF_SGraph.dgv_Donnees.Columns(oF_SGraph.dgv_Donnees.Name + "_Entry").DefaultCellStyle.ForeColor = GesFineColor.ColorTextValueDark
+            oF_SGraph.dgv_Donnees.Columns(oF_SGraph.dgv_Donnees.Name + "_Expose").DefaultCellStyle.ForeColor = GesFineColor.ColorTextValueDark
             ' The followed grid is read-only. Column colours are set on the default cell style, so
             ' rows added later keep them.
-            Presentation_DGVReadOnly(oF_SGraph.DataGridView_SecurityFollowedVL)
+            Presentation_DGVReadOnly(oF_SGraph.dgv_Donnees)
 
-            oF_SGraph.GraphVolatilityClass.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_SGraph.Column1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
             ' Panes are styled only once the handle exists, and the control is invalidated so the
             ' new colours are drawn.
             If oF_SGraph.IsHandleCreated = True Then
-                For i As Integer = 0 To oF_SGraph.ZGraphControl_MainStockGraph.MasterPane.PaneList.Count - 1
+                For i As Integer = 0 To oF_SGraph.graphique.MasterPane.PaneList.Count - 1
                     ' Only the first pane gets scale fonts and the Y2 axis. Later panes get
                     ' colours only.
                     If i = 0 Then
-                        Presentation_ZGraphControl(oF_SGraph.ZGraphControl_MainStockGraph, oF_SGraph.ZGraphControl_MainStockGraph.MasterPane(0))
+                        Presentation_ZGraphControl(oF_SGraph.graphique, oF_SGraph.graphique.MasterPane(0))
                     Else
-                        Presentation_GraphPane(oF_SGraph.ZGraphControl_MainStockGraph.MasterPane(i))
+                        Presentation_GraphPane(oF_SGraph.graphique.MasterPane(i))
                     End If
                 Next
-                oF_SGraph.ZGraphControl_MainStockGraph.Invalidate()
+                oF_SGraph.graphique.Invalidate()
             End If
 
             Return True
@@ -189,13 +189,13 @@ Partial Public Class F_SGraph
             ' list entry is selected. Any other case only refreshes the presentation.
             If oRefreshType = RefreshType.FirstLoad OrElse oRefreshType = RefreshType.MustRefresh Then
                 bTreatment = True
-            ElseIf oRefreshType = RefreshType.CanRefresh AndAlso ComboBox_ValoGraphList.SelectedIndex = 1 Then
+            ElseIf oRefreshType = RefreshType.CanRefresh AndAlso ComboClasses.SelectedIndex = 1 Then
                 bTreatment = True
             Else
-                Run_SubStaticFromPlugin(System.IO.Path.Combine(oMe.Info.DirectoryPath, MainSG_Name), MainSG_Space, MainSG_SubPresentation_F_GraphSecurityFollowedVL, New Object() {True})
+                Run_SubStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, MainSG_Name), MainSG_Space, MainSG_SubPresentation_F_GraphSecurityFollowedVL, New Object() {True})
             End If
             If bTreatment = True Then
-                Run_SubStaticFromPlugin(System.IO.Path.Combine(oMe.Info.DirectoryPath, MainSG_Name), MainSG_Space, MainSG_SubPresentation_SecurityInConstruction, New Object() {oRM.GetString(ResGMSG.MSG_Computing), True})
+                Run_SubStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, MainSG_Name), MainSG_Space, MainSG_SubPresentation_SecurityInConstruction, New Object() {oRM.GetString(ResGMSG.MSG_Computing), True})
                 ' strSecurity must be set before the grid build, because a build with id 0 reads
                 ' strSecurity.iIdSecurity.
                 strSecurity = Get_SecurityCheckUnique(oTreeView, Get_SecurityListCheck(oTreeView, String.Empty).iIdList)
@@ -223,7 +223,7 @@ Partial Public Class F_SGraph
 
     Public Sub SecurityGraphLoad(oRefreshType As RefreshType, Optional iIdSecurity As Integer = 0)
         Try
-            Dim oSGF As Object = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oMe.Info.DirectoryPath, MainSG_Name), MainSG_Space, MainSG_FunctionGetSGForm, Nothing)
+            Dim oSGF As Object = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, MainSG_Name), MainSG_Space, MainSG_FunctionGetSGForm, Nothing)
             If oSGF Is Nothing Then
                 Exit Sub
             End If
@@ -284,11 +284,11 @@ Partial Public Class F_SGraph
             End If
 
             Dim iIdSecurityFollowedList As Integer = GetXml_KeyInteger(XmlDocReference, MainSG_XmlSecurityFollowedList, String.Empty)
-            Dim iIdTS_Class As Integer = CInt(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(oMe.Info.DirectoryPath, MainSG_Tuto_Name), MainSGT_Name), MainSGT_Space, MainSGT_FunctionGetTuto, Nothing))
+            Dim iIdTS_Class As Integer = CInt(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, MainSG_Tuto_Name), MainSGT_Name), MainSGT_Space, MainSGT_FunctionGetTuto, Nothing))
 
             Dim sWhere As String = String.Empty
             Get_AccountListSecurityCheck(sWhere)
-            SecurityTSLoad(iIdSecurityFollowedList, iIdTS_Class, oRefreshType, MainSG_SplitContainer_GraphFollow & iIdSecurity, MainSG_TableLayoutPanel_GraphInfo & iIdSecurity, ComboBox_ValoGraphList.SelectedIndex, False, sWhere, False, iIdSecurityAcc.ToString, Date.Today, False, String.Empty, False)
+            SecurityTSLoad(iIdSecurityFollowedList, iIdTS_Class, oRefreshType, MainSG_SplitContainer_GraphFollow & iIdSecurity, MainSG_TableLayoutPanel_GraphInfo & iIdSecurity, ComboClasses.SelectedIndex, False, sWhere, False, iIdSecurityAcc.ToString, Date.Today, False, String.Empty, False)
 
             Dim sLoadSL As String = "" & iIdSecurityFollowedList & "" & iIdTS_Class & "" & Get_BoolToSQL(True) & "" & iIdSecurityAcc & "" & 120 & "" & 130 & "" & 270 & "" & 20 & "" & 280 & ""
 

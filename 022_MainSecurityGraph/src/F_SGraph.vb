@@ -151,13 +151,13 @@ Partial Public Class F_SGraph
 
 #Region "Delegate declaration"
     'Traduction
-    Public Translate_F_SGraphDelegate As Translate_F_SGraphDelegateHandler = AddressOf S_Translate_F_SGraph
+    Public Translate_F_SGraphDelegate As Translate_F_SGraphDelegateHandler = AddressOf Translate_F_SGraph
 
     'Presentation
     Public Presentation_F_SGraphDelegate As Presentation_F_SGraphDelegateHandler = AddressOf Presentation_F_SGraph
 
     'SecurityFollowed
-    Public SecurityFollowed_DisplayComboDelegate As SecurityFollowed_DisplayComboDelegateHandler = AddressOf S_SecurityFollowed_DisplayCombo
+    Public SecurityFollowed_DisplayComboDelegate As SecurityFollowed_DisplayComboDelegateHandler = AddressOf SecurityFollowed_DisplayCombo
 
 #End Region
 
@@ -167,7 +167,8 @@ Partial Public Class F_SGraph
     ''' before this body. The delegates are therefore already bound when the combo is filled here.
     ''' </summary>
     Public Sub New()
-        S_SecurityFollowed_DisplayCombo()
+        InitializeComponent()
+        SecurityFollowed_DisplayCombo()
 
     End Sub
 #End Region

@@ -458,7 +458,7 @@ Public Class F_SP
                         strPriceNew.dbVolume = Me.NUD_Volume.Value
 
                         'Date+"security" doesn't exist ?
-                        Dim strSQL As String = "SELECT " & GesFineBdd.BddMod.oRM.GetString("Id") & " FROM " & GesFineBdd.BddMod.oRM.GetString("DBTPrice") & ChrW(32) & "WHERE iIdSecurity=" & strPriceNew.iIdSecurity & " AND dDate=" & GesFineBdd.BddMod.FormatDate_DateToBdd(strPriceNew.dDate) & ";"
+                        Dim strSQL As String = "SELECT " & GesFineBdd.BddMod.oRM.GetString("Id") & " FROM " & GesFineBdd.BddMod.oRM.GetString("DBTPrice") & ChrW(32) & "WHERE iIdSecurity=" & strPriceNew.iIdSecurity & " AND dDate='" & GesFineBdd.BddMod.FormatDate_DateToBdd(strPriceNew.dDate) & "';"
 
 
                         Dim obj_Count As Object = Nothing
@@ -545,7 +545,7 @@ Public Class F_SP
                         End If
 
                         'Build SQL Line
-                        Dim strSQLOferation As String = "UPDATE " & GesFineBdd.BddMod.oRM.GetString("DBTPrice") & " SET " & "dbClose" & ChrW(32) & "=" & ChrW(32) & Me.NUD_Closing.Value.ToString(CultureInfo.InvariantCulture) & strChangeValue & " WHERE iIdSecurity=" & _strPriceSelected.iIdSecurity & " AND dDate=" & GesFineBdd.BddMod.FormatDate_DateToBdd(_strPriceSelected.dDate) & ";"
+                        Dim strSQLOferation As String = "UPDATE " & GesFineBdd.BddMod.oRM.GetString("DBTPrice") & " SET " & "dbClose" & ChrW(32) & "=" & ChrW(32) & Me.NUD_Closing.Value.ToString(CultureInfo.InvariantCulture) & strChangeValue & " WHERE iIdSecurity=" & _strPriceSelected.iIdSecurity & " AND dDate='" & GesFineBdd.BddMod.FormatDate_DateToBdd(_strPriceSelected.dDate) & "';"
 
                         'View sql database
                         Dim strResultSQL As String = String.Empty

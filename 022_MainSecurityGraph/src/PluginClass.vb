@@ -144,7 +144,7 @@ Public Class PluginClass
         oF_SFollow.oF_SGraph = New F_SGraph
         oF_SFollow.oF_SGraph.TopLevel = False
         oF_SFollow.oF_SGraph.FormBorderStyle = FormBorderStyle.None
-        oF_SFollow.SplitContainer1.Panel1.Controls.Add(oF_SFollow.oF_SGraph)
+        oF_SFollow.Split_S_Followed1.Panel1.Controls.Add(oF_SFollow.oF_SGraph)
         oF_SFollow.oF_SGraph.Dock = DockStyle.Fill
 
         ' --- TOOLGRAPH ---
@@ -153,19 +153,19 @@ Public Class PluginClass
         ' against a base of 13. For example, a height of 16 gives 25 * 16 / 13 = 30.77, stored
         ' as 31.
         oF_SFollow.oF_SGraph.oToolGraph.Height = 25.0F * oF_SFollow.oF_SGraph.CurrentAutoScaleDimensions.Height / 13.0F
-        oF_SFollow.oF_SGraph.SplitContainer2.Panel1.Controls.Add(oF_SFollow.oF_SGraph.oToolGraph)
+        oF_SFollow.oF_SGraph.SplitContainerOption.Panel1.Controls.Add(oF_SFollow.oF_SGraph.oToolGraph)
         ' The toolbar sits at the bottom of the upper panel of the graph's SplitContainer2.
         oF_SFollow.oF_SGraph.oToolGraph.Dock = DockStyle.Bottom
 
         Me.ResumeLayout(False)
 
         ' --- Enable double buffering of the grid ---
-        Dim oTypeOfGrid As System.Type = oF_SFollow.oF_SGraph.TreeGridView1.GetType()
+        Dim oTypeOfGrid As System.Type = oF_SFollow.oF_SGraph.dgv_Donnees.GetType()
         ' DoubleBuffered is a protected member of Control, so it can only be reached through
         ' reflection with NonPublic Or Instance. Control declares it, so the lookup finds it
         ' for any grid type.
         Dim oPropertyInfo As System.Reflection.PropertyInfo = oTypeOfGrid.GetProperty("DoubleBuffered", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
-        oPropertyInfo.SetValue(oF_SFollow.oF_SGraph.TreeGridView1, True, Nothing)
+        oPropertyInfo.SetValue(oF_SFollow.oF_SGraph.dgv_Donnees, True, Nothing)
 
         ' --- PARAMETER : Watchlist construction ---
         Dim strColumnsTS As String = BddMod.GetXml_KeyString(BddMod.XmlDocReference, strTagFGNColumnsTS, strTagFGND)
@@ -178,14 +178,14 @@ Public Class PluginClass
         End If
         ' ColumnDefault.SP is filled from the grid's own columns here, before the check below,
         ' because that check uses it as the fallback configuration.
-        ColumnDefault.SP = BddMod.DGV_Reset_DisplayColumn(oF_SFollow.oF_SGraph.TreeGridView1.Columns, -1)
-        If Not BddMod.DGV_Ctrl_DisplayColumn(oF_SFollow.oF_SGraph.TreeGridView1.Columns.Count, BddMod.GetXml_KeyString(BddMod.XmlDocReference, strTagFGNFollowGraphColumns, strTagFGND)) Then
+        ColumnDefault.SP = BddMod.DGV_Reset_DisplayColumn(oF_SFollow.oF_SGraph.dgv_Donnees.Columns, -1)
+        If Not BddMod.DGV_Ctrl_DisplayColumn(oF_SFollow.oF_SGraph.dgv_Donnees.Columns.Count, BddMod.GetXml_KeyString(BddMod.XmlDocReference, strTagFGNFollowGraphColumns, strTagFGND)) Then
             ' --- Invalid configuration => Default Configuration ---
             BddMod.SetXml_KeyValue(strTagFGNFollowGraphColumns, ColumnDefault.SP, strTagFGND)
         End If
 
         ' --- Apply configuration ---
-        BddMod.DGV_Apply_DisplayColumn(oF_SFollow.oF_SGraph.TreeGridView1.Columns, BddMod.GetXml_KeyString(BddMod.XmlDocReference, strTagFGNFollowGraphColumns, strTagFGND), SecurityManageVariable.bGlobalInProgress)
+        BddMod.DGV_Apply_DisplayColumn(oF_SFollow.oF_SGraph.dgv_Donnees.Columns, BddMod.GetXml_KeyString(BddMod.XmlDocReference, strTagFGNFollowGraphColumns, strTagFGND), SecurityManageVariable.bGlobalInProgress)
         ' Both flags are kept in shared settings for use outside this method.
         SecurityManageSetting.bDisplayWithoutGraph = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, strTagFGNDisplayWithoutGraph, strTagFGND)
         SecurityManageSetting.bDisplayWithoutTS = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, strTagFGNDisplayWithoutTS, strTagFGND)
@@ -193,21 +193,21 @@ Public Class PluginClass
         ' --- No modification of horizontal split of container display, if is grid or display without graph is selectioned, because is not the default display ---
         If SecurityManageSetting.bDisplayWithoutGraph OrElse SecurityManageSetting.bDisplayWithoutTS Then
             ' --- Apply display ---
-            BddMod.Display_Zone12(oF_SFollow.SplitContainer1, SecurityManageSetting.bDisplayWithoutGraph, SecurityManageSetting.bDisplayWithoutTS, 0, False, SecurityManageVariable.bGlobalInProgress)
+            BddMod.Display_Zone12(oF_SFollow.Split_S_Followed1, SecurityManageSetting.bDisplayWithoutGraph, SecurityManageSetting.bDisplayWithoutTS, 0, False, SecurityManageVariable.bGlobalInProgress)
         Else
             ' --- Apply display ---
-            BddMod.Display_Zone12(oF_SFollow.SplitContainer1, SecurityManageSetting.bDisplayWithoutGraph, SecurityManageSetting.bDisplayWithoutTS, BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, strTagFGNPercentHeightSplitDisplay1, strTagFGND), True, SecurityManageVariable.bGlobalInProgress)
+            BddMod.Display_Zone12(oF_SFollow.Split_S_Followed1, SecurityManageSetting.bDisplayWithoutGraph, SecurityManageSetting.bDisplayWithoutTS, BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, strTagFGNPercentHeightSplitDisplay1, strTagFGND), True, SecurityManageVariable.bGlobalInProgress)
 
         End If
 
         ' --- Display Cross Hair ---
         If BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, strTagFGNGraphWithCrossHair, strTagFGND) Then
             ' The checkbox and the collapsed state of the lower panel are always set together.
-            oF_SFollow.oF_SGraph.chkbCrossHair.CheckState = CheckState.Checked
-            oF_SFollow.oF_SGraph.SplitContainer2.Panel2Collapsed = False
+            oF_SFollow.oF_SGraph.ToolStripSplitButton2.CheckState = CheckState.Checked
+            oF_SFollow.oF_SGraph.SplitContainerOption.Panel2Collapsed = False
         Else
-            oF_SFollow.oF_SGraph.chkbCrossHair.CheckState = CheckState.Unchecked
-            oF_SFollow.oF_SGraph.SplitContainer2.Panel2Collapsed = True
+            oF_SFollow.oF_SGraph.ToolStripSplitButton2.CheckState = CheckState.Unchecked
+            oF_SFollow.oF_SGraph.SplitContainerOption.Panel2Collapsed = True
         End If
 
         ' --- Correction HD ---
@@ -256,7 +256,7 @@ Public Class PluginClass
         oF_SFollow.Presentation_F_SFollow(oF_SFollow)
 
         ' --- Display ---
-        oF_SFollow.HelpProvider1.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, strTagHelpNamespace_MainSecurityManage, String.Empty)
+        oF_SFollow.HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, strTagHelpNamespace_MainSecurityManage, String.Empty)
         SecurityManageVariable.bGlobalInProgress = True
         oF_SFollow.Show()
         ' The host itself is made borderless and not top-level so the container can embed it.
@@ -366,7 +366,7 @@ Public Class PluginClass
 
             ' The other plugin's result must be a Form array or Nothing; any other type makes
             ' the cast below throw.
-            Dim oResult As System.Object = BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(Cls_SecurityManage.oPluginParent.Info.DirectoryPath, CstInterface_ModificationOccured), CstClassCls_Global, CstFunctionRefreshFormsPluginUsed, Nothing)
+            Dim oResult As System.Object = BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(BddMod.oPlugin.Info.DirectoryPath, CstInterface_ModificationOccured), CstClassCls_Global, CstFunctionRefreshFormsPluginUsed, Nothing)
             If oResult IsNot Nothing Then
                 ' --- Check result ---
                 Dim oArray() As System.Windows.Forms.Form = CType(oResult, System.Windows.Forms.Form())
@@ -410,13 +410,13 @@ Public Class PluginClass
             ' The dates are recomputed only when a preset max range is chosen, that is, when
             ' the index is above 0; index 0 or no selection leaves the explicit dates
             ' untouched.
-            If oF_SFollow.oF_SGraph.cboDateMax.SelectedIndex > 0 Then
+            If oF_SFollow.oF_SGraph.ComboDate2.SelectedIndex > 0 Then
                 Dim iDateMinDefault As Integer = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, strTagFGNDateMinDefault, strTagFGND)
                 Dim iDateMaxDefault As Integer = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, strTagFGNDateMaxDefault, strTagFGND)
 
-                BddMod.Get_DateMaxDTP(oF_SFollow.oF_SGraph.dtpDateMin, iDateMinDefault, oF_SFollow.oF_SGraph.dtpDateMax, iDateMaxDefault, SecurityManageVariable.bGlobalInProgress, False)
+                BddMod.Get_DateMaxDTP(oF_SFollow.oF_SGraph.TxtDate1, iDateMinDefault, oF_SFollow.oF_SGraph.TxtDate2, iDateMaxDefault, SecurityManageVariable.bGlobalInProgress, False)
 
-                Dim oResult As System.Object = BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(Cls_SecurityManage.oPluginParent.Info.DirectoryPath, CstInterface_ModificationOccured), CstClassCls_Global, CstFunctionRefreshFormsPluginUsed, Nothing)
+                Dim oResult As System.Object = BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(BddMod.oPlugin.Info.DirectoryPath, CstInterface_ModificationOccured), CstClassCls_Global, CstFunctionRefreshFormsPluginUsed, Nothing)
                 If oResult IsNot Nothing Then
                     ' --- Check result ---
                     Dim oArray() As System.Windows.Forms.Form = CType(oResult, System.Windows.Forms.Form())
@@ -427,7 +427,7 @@ Public Class PluginClass
 
                                 ' Each extra graph form keeps its own combobox choices rather
                                 ' than the stored defaults.
-                                BddMod.Get_DateMaxDTP(_oF_SGraph.dtpDateMin, _oF_SGraph.cboDateMin.SelectedValue, _oF_SGraph.dtpDateMax, _oF_SGraph.cboDateMax.SelectedValue, SecurityManageVariable.bGlobalInProgress, False)
+                                BddMod.Get_DateMaxDTP(_oF_SGraph.TxtDate1, _oF_SGraph.ComboDate1.SelectedValue, _oF_SGraph.TxtDate2, _oF_SGraph.ComboDate2.SelectedValue, SecurityManageVariable.bGlobalInProgress, False)
 
                             End If
 
@@ -495,101 +495,101 @@ Public Class PluginClass
                                     ' The combobox is changed with the flag raised. The date
                                     ' pickers are then recomputed explicitly from the same
                                     ' value once the flag is lowered.
-                                    oF_SFollow.oF_SGraph.cboDateMin.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                    oF_SFollow.oF_SGraph.ComboDate1.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
                                     SecurityManageVariable.bGlobalInProgress = False
-                                    BddMod.Get_DateMinDTP(oF_SFollow.oF_SGraph.dtpDateMin, CInt(stCoupleSplit(iValueTagIndex).Trim()), oF_SFollow.oF_SGraph.dtpDateMax, SecurityManageVariable.bGlobalInProgress, False)
+                                    BddMod.Get_DateMinDTP(oF_SFollow.oF_SGraph.TxtDate1, CInt(stCoupleSplit(iValueTagIndex).Trim()), oF_SFollow.oF_SGraph.TxtDate2, SecurityManageVariable.bGlobalInProgress, False)
                                 ElseIf sTag = strTagSelectedDateMax Then
                                     SecurityManageVariable.bGlobalInProgress = True
-                                    oF_SFollow.oF_SGraph.cboDateMax.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                    oF_SFollow.oF_SGraph.ComboDate2.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
                                     SecurityManageVariable.bGlobalInProgress = False
-                                    ' The maximum date is computed from the current cboDateMin
+                                    ' The maximum date is computed from the current ComboDate1
                                     ' value, so a min-date couple must come before the
                                     ' max-date couple in the string for both to take effect
                                     ' together; ReturnParametersSelected writes them in that
                                     ' order.
-                                    BddMod.Get_DateMaxDTP(oF_SFollow.oF_SGraph.dtpDateMin, oF_SFollow.oF_SGraph.cboDateMin.SelectedValue, oF_SFollow.oF_SGraph.dtpDateMax, CInt(stCoupleSplit(iValueTagIndex).Trim()), SecurityManageVariable.bGlobalInProgress, False)
+                                    BddMod.Get_DateMaxDTP(oF_SFollow.oF_SGraph.TxtDate1, oF_SFollow.oF_SGraph.ComboDate1.SelectedValue, oF_SFollow.oF_SGraph.TxtDate2, CInt(stCoupleSplit(iValueTagIndex).Trim()), SecurityManageVariable.bGlobalInProgress, False)
                                 Else
                                     SecurityManageVariable.bGlobalInProgress = True
                                     ' Tags that match no case are ignored. The flag stays
                                     ' raised for the whole assignment and is lowered after it.
                                     Select Case stCoupleSplit(iTagIndex).Trim()
                                         Case strTagSelectedCombobox
-                                            oF_SFollow.oF_SGraph.cboCalc.SelectedIndex = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.ToolStripGestionImagesGraphiques.SelectedIndex = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case strTagSelectedCombo
-                                            oF_SFollow.oF_SGraph.cboSlope.SelectedIndex = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.ToolStripGroupe.SelectedIndex = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case strTagSelectedDatePicker1
-                                            oF_SFollow.oF_SGraph.dtpDateMin.Value = BddMod.FormatDate_BddToDate(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtDate1.Value = BddMod.FormatDate_BddToDate(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case strTagSelectedDatePicker2
-                                            oF_SFollow.oF_SGraph.dtpDateMax.Value = BddMod.FormatDate_BddToDate(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtDate2.Value = BddMod.FormatDate_BddToDate(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case strTagSelectedStop
-                                            oF_SFollow.oF_SGraph.cboStop.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.ComboClasses.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case strTagSelectedTarget
-                                            oF_SFollow.oF_SGraph.cboTarget.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.CmbCouleur1.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_PRICE
-                                            oF_SFollow.oF_SGraph.cboPrice.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.CmbCouleur2.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_MMC
-                                            oF_SFollow.oF_SGraph.cboMMC.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.CmbCouleur3.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_MML
-                                            oF_SFollow.oF_SGraph.cboMML.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.CmbCouleur4.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_MMS
-                                            oF_SFollow.oF_SGraph.cboMMS.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.CmbCouleur5.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_GAP
-                                            oF_SFollow.oF_SGraph.cboGap.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.CmbCouleur6.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_STOP
-                                            oF_SFollow.oF_SGraph.NumericUpDown1.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable1.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_TARGET
-                                            oF_SFollow.oF_SGraph.NumericUpDown2.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable2.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_FILMOY
-                                            oF_SFollow.oF_SGraph.NumericUpDown3.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable3.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_MAREL
-                                            oF_SFollow.oF_SGraph.NumericUpDown4.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable4.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_DUREE
-                                            oF_SFollow.oF_SGraph.NumericUpDown5.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable5.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_PER
-                                            oF_SFollow.oF_SGraph.NumericUpDown6.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable6.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_PmP
-                                            oF_SFollow.oF_SGraph.NumericUpDown7.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable7.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_VOLMOYPER
-                                            oF_SFollow.oF_SGraph.NumericUpDown8.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable8.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_IDPROG
-                                            oF_SFollow.oF_SGraph.NumericUpDown9.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable9.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_IDNAT
-                                            oF_SFollow.oF_SGraph.NumericUpDown10.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable10.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_VOLMOY
-                                            oF_SFollow.oF_SGraph.NumericUpDown11.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable11.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_RSI
-                                            oF_SFollow.oF_SGraph.NumericUpDown12.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtVariable12.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_MACD
-                                            oF_SFollow.oF_SGraph.NumericUpDown13.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtUserMax1.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_BOLL
-                                            oF_SFollow.oF_SGraph.NumericUpDown14.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtUserMax2.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_STOCH
-                                            oF_SFollow.oF_SGraph.NumericUpDown15.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
+                                            oF_SFollow.oF_SGraph.TxtUserMax3.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                     End Select
                                     SecurityManageVariable.bGlobalInProgress = False
@@ -631,18 +631,18 @@ Public Class PluginClass
             ' CInt of an empty SelectedValue gives 0. A value of 0 means no preset range is
             ' selected, so the explicit date-picker date is written instead, in Bdd format
             ' under the date-picker tag.
-            If CInt(oF_SFollow.oF_SGraph.cboDateMin.SelectedValue) = 0 Then
-                strGraphDateMin = strTagSelectedDatePicker1 & "=" & BddMod.FormatDate_DateToBdd(oF_SFollow.oF_SGraph.dtpDateMin.Value)
+            If CInt(oF_SFollow.oF_SGraph.ComboDate1.SelectedValue) = 0 Then
+                strGraphDateMin = strTagSelectedDatePicker1 & "=" & BddMod.FormatDate_DateToBdd(oF_SFollow.oF_SGraph.TxtDate1.Value)
 
             Else
-                strGraphDateMin = strTagSelectedDateMin & "=" & CStr(CInt(oF_SFollow.oF_SGraph.cboDateMin.SelectedValue))
+                strGraphDateMin = strTagSelectedDateMin & "=" & CStr(CInt(oF_SFollow.oF_SGraph.ComboDate1.SelectedValue))
 
             End If
-            If CInt(oF_SFollow.oF_SGraph.cboDateMax.SelectedValue) = 0 Then
-                strGraphDateMax = strTagSelectedDatePicker2 & "=" & BddMod.FormatDate_DateToBdd(oF_SFollow.oF_SGraph.dtpDateMax.Value)
+            If CInt(oF_SFollow.oF_SGraph.ComboDate2.SelectedValue) = 0 Then
+                strGraphDateMax = strTagSelectedDatePicker2 & "=" & BddMod.FormatDate_DateToBdd(oF_SFollow.oF_SGraph.TxtDate2.Value)
 
             Else
-                strGraphDateMax = strTagSelectedDateMax & "=" & CStr(CInt(oF_SFollow.oF_SGraph.cboDateMax.SelectedValue))
+                strGraphDateMax = strTagSelectedDateMax & "=" & CStr(CInt(oF_SFollow.oF_SGraph.ComboDate2.SelectedValue))
 
             End If
 
@@ -657,8 +657,8 @@ Public Class PluginClass
                 Dim strParameters(50) As String
                 strParameters(0) = strGraphDateMin
                 strParameters(1) = ";" & strGraphDateMax
-                strParameters(2) = ";" & strTagSelectedCombobox & "=" & oF_SFollow.oF_SGraph.cboCalc.SelectedIndex
-                strParameters(3) = ";" & strTagSelectedCombo & "=" & oF_SFollow.oF_SGraph.cboSlope.SelectedIndex
+                strParameters(2) = ";" & strTagSelectedCombobox & "=" & oF_SFollow.oF_SGraph.ToolStripGestionImagesGraphiques.SelectedIndex
+                strParameters(3) = ";" & strTagSelectedCombo & "=" & oF_SFollow.oF_SGraph.ToolStripGroupe.SelectedIndex
                 strParameters(4) = ";" & strTagSelectedStop & "=" & strTsTab(1)
                 strParameters(5) = ";" & strTagSelectedTarget & "=" & strTsTab(2)
                 strParameters(6) = ";" & CstTSIndicatorDefault_PRICE & "=" & strTsTab(3)
@@ -669,21 +669,21 @@ Public Class PluginClass
                 strParameters(10) = ";" & CstTSIndicatorDefault_GAP & "=" & strTsTab(0)
                 ' CInt rounds each NumericUpDown value to an integer, so any decimal part is
                 ' lost; for example, 2.5 becomes 2.
-                strParameters(11) = ";" & CstTSIndicatorDefault_STOP & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown1.Value)
-                strParameters(12) = ";" & CstTSIndicatorDefault_TARGET & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown2.Value)
-                strParameters(13) = ";" & CstTSIndicatorDefault_FILMOY & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown3.Value)
-                strParameters(14) = ";" & CstTSIndicatorDefault_MAREL & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown4.Value)
-                strParameters(15) = ";" & CstTSIndicatorDefault_DUREE & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown5.Value)
-                strParameters(16) = ";" & CstTSIndicatorDefault_PER & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown6.Value)
-                strParameters(17) = ";" & CstTSIndicatorDefault_PmP & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown7.Value)
-                strParameters(18) = ";" & CstTSIndicatorDefault_VOLMOYPER & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown8.Value)
-                strParameters(19) = ";" & CstTSIndicatorDefault_IDPROG & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown9.Value)
-                strParameters(20) = ";" & CstTSIndicatorDefault_IDNAT & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown10.Value)
-                strParameters(21) = ";" & CstTSIndicatorDefault_VOLMOY & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown11.Value)
-                strParameters(22) = ";" & CstTSIndicatorDefault_RSI & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown12.Value)
-                strParameters(23) = ";" & CstTSIndicatorDefault_MACD & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown13.Value)
-                strParameters(24) = ";" & CstTSIndicatorDefault_BOLL & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown14.Value)
-                strParameters(25) = ";" & CstTSIndicatorDefault_STOCH & "=" & CInt(oF_SFollow.oF_SGraph.NumericUpDown15.Value)
+                strParameters(11) = ";" & CstTSIndicatorDefault_STOP & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable1.Value)
+                strParameters(12) = ";" & CstTSIndicatorDefault_TARGET & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable2.Value)
+                strParameters(13) = ";" & CstTSIndicatorDefault_FILMOY & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable3.Value)
+                strParameters(14) = ";" & CstTSIndicatorDefault_MAREL & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable4.Value)
+                strParameters(15) = ";" & CstTSIndicatorDefault_DUREE & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable5.Value)
+                strParameters(16) = ";" & CstTSIndicatorDefault_PER & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable6.Value)
+                strParameters(17) = ";" & CstTSIndicatorDefault_PmP & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable7.Value)
+                strParameters(18) = ";" & CstTSIndicatorDefault_VOLMOYPER & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable8.Value)
+                strParameters(19) = ";" & CstTSIndicatorDefault_IDPROG & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable9.Value)
+                strParameters(20) = ";" & CstTSIndicatorDefault_IDNAT & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable10.Value)
+                strParameters(21) = ";" & CstTSIndicatorDefault_VOLMOY & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable11.Value)
+                strParameters(22) = ";" & CstTSIndicatorDefault_RSI & "=" & CInt(oF_SFollow.oF_SGraph.TxtVariable12.Value)
+                strParameters(23) = ";" & CstTSIndicatorDefault_MACD & "=" & CInt(oF_SFollow.oF_SGraph.TxtUserMax1.Value)
+                strParameters(24) = ";" & CstTSIndicatorDefault_BOLL & "=" & CInt(oF_SFollow.oF_SGraph.TxtUserMax2.Value)
+                strParameters(25) = ";" & CstTSIndicatorDefault_STOCH & "=" & CInt(oF_SFollow.oF_SGraph.TxtUserMax3.Value)
 
                 ' Each piece after the first carries its own leading ';', so they are joined
                 ' with no separator. Slots 26..50 are never set and contribute nothing.
@@ -734,8 +734,8 @@ Public Class PluginClass
 
         ' The list is expected as the first control of F_SFollow's SplitContainer2.Panel2, and
         ' it must be a TreeGridView with at least one selected row.
-        If oF_SFollow IsNot Nothing AndAlso oF_SFollow.IsHandleCreated AndAlso Not oF_SFollow.Disposing AndAlso Not oF_SFollow.IsDisposed AndAlso oF_SFollow.SplitContainer2.Panel2.Controls.Count > 0 Then
-            Dim oTreeGridView As AdvancedDataGridView.TreeGridView = CType(oF_SFollow.SplitContainer2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
+        If oF_SFollow IsNot Nothing AndAlso oF_SFollow.IsHandleCreated AndAlso Not oF_SFollow.Disposing AndAlso Not oF_SFollow.IsDisposed AndAlso oF_SFollow.Split_S_Followed2.Panel2.Controls.Count > 0 Then
+            Dim oTreeGridView As AdvancedDataGridView.TreeGridView = CType(oF_SFollow.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
             Dim node As AdvancedDataGridView.TreeGridNode = CType(oTreeGridView.SelectedRows(0), AdvancedDataGridView.TreeGridNode)
 
             ' The node's Tag must hold a BddMod.TSTag.
@@ -764,8 +764,8 @@ Public Class PluginClass
 
     Function ReturnAllItems() As Object Implements PluginUIInterface.IPlugin.ReturnAllItems
 
-        If oF_SFollow IsNot Nothing AndAlso oF_SFollow.IsHandleCreated AndAlso Not oF_SFollow.Disposing AndAlso Not oF_SFollow.IsDisposed AndAlso oF_SFollow.SplitContainer2.Panel2.Controls.Count > 0 Then
-            Dim oTreeGridView As AdvancedDataGridView.TreeGridView = CType(oF_SFollow.SplitContainer2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
+        If oF_SFollow IsNot Nothing AndAlso oF_SFollow.IsHandleCreated AndAlso Not oF_SFollow.Disposing AndAlso Not oF_SFollow.IsDisposed AndAlso oF_SFollow.Split_S_Followed2.Panel2.Controls.Count > 0 Then
+            Dim oTreeGridView As AdvancedDataGridView.TreeGridView = CType(oF_SFollow.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
 
             Return oTreeGridView.Nodes
 
@@ -781,8 +781,8 @@ Public Class PluginClass
 
     Function ReturnControlOfItems() As Object Implements IPlugin.ReturnControlOfItems
 
-        If oF_SFollow IsNot Nothing AndAlso oF_SFollow.IsHandleCreated AndAlso Not oF_SFollow.Disposing AndAlso Not oF_SFollow.IsDisposed AndAlso oF_SFollow.SplitContainer2.Panel2.Controls.Count > 0 Then
-            Dim oTreeGridView As AdvancedDataGridView.TreeGridView = CType(oF_SFollow.SplitContainer2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
+        If oF_SFollow IsNot Nothing AndAlso oF_SFollow.IsHandleCreated AndAlso Not oF_SFollow.Disposing AndAlso Not oF_SFollow.IsDisposed AndAlso oF_SFollow.Split_S_Followed2.Panel2.Controls.Count > 0 Then
+            Dim oTreeGridView As AdvancedDataGridView.TreeGridView = CType(oF_SFollow.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
 
             Return oTreeGridView
 
@@ -889,7 +889,7 @@ Public Class PluginClass
             Dim iDemande As F_CG
             Dim oResult As System.Object
 
-            oResult = BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(Cls_SecurityManage.oPluginParent.Info.DirectoryPath, CstInterface_ModificationOccured), CstClassCls_Global, CstFunction_GetF_CG, New Object() {CstF_CG})
+            oResult = BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(BddMod.oPlugin.Info.DirectoryPath, CstInterface_ModificationOccured), CstClassCls_Global, CstFunction_GetF_CG, New Object() {CstF_CG})
             ' A null result converts to IntPtr.Zero, so both "no result" and a zero handle
             ' open a new F_CG.
             If CType(oResult, IntPtr) = IntPtr.Zero Then
@@ -901,7 +901,7 @@ Public Class PluginClass
 
             Else
                 ' --- Calc Form F_CG_ModifyFollowedInList has already been opened. ---
-                oResult = BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(Cls_SecurityManage.oPluginParent.Info.DirectoryPath, CstInterface_ModificationOccured), CstClassCls_Global, CstFunction_SetF_CG, New Object() {CType(oResult, IntPtr)})
+                oResult = BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(BddMod.oPlugin.Info.DirectoryPath, CstInterface_ModificationOccured), CstClassCls_Global, CstFunction_SetF_CG, New Object() {CType(oResult, IntPtr)})
                 ' When a handle is found, the form returned for it is brought to the front
                 ' instead of a second one being opened.
                 If oResult IsNot Nothing Then

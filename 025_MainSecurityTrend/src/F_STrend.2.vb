@@ -12,7 +12,7 @@ Partial Public Class F_STrend
     Friend WithEvents TitleLabel As System.Windows.Forms.Label
     Friend WithEvents FromLabel As System.Windows.Forms.Label
     Friend WithEvents ToLabel As System.Windows.Forms.Label
-    Friend WithEvents AnalysisPeriodLabel As System.Windows.Forms.Label
+    Friend WithEvents SecurityLabel As System.Windows.Forms.Label
     Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
     Friend WithEvents ExportButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents MoreButton As System.Windows.Forms.ToolStripDropDownButton
@@ -38,7 +38,7 @@ Partial Public Class F_STrend
     Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CopyMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrintPreviewMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PrintRunMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SearchBox As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents AlertIconColumn As System.Windows.Forms.DataGridViewImageColumn
     Friend WithEvents TrendIconColumn As System.Windows.Forms.DataGridViewImageColumn
@@ -48,7 +48,7 @@ Partial Public Class F_STrend
     Friend WithEvents ValueColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ChangeColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ShareColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents VariationColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents RankColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents AverageColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents MinColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents MaxColumn As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -129,7 +129,7 @@ Partial Public Class F_STrend
                 AddHandler SaveMenuItem.Click, AddressOf PrintGridWithProfile
                 AddHandler CopyMenuItem.Click, AddressOf ShowPageSetup
                 AddHandler PrintPreviewMenuItem.Click, AddressOf ShowPrintPreview
-                AddHandler PrintRunMenuItem.Click, AddressOf PrintTrendGrid
+                AddHandler OptionsMenuItem.Click, AddressOf PrintTrendGrid
             End If
         Catch ex As Exception
             ' If one AddHandler throws, the handlers attached before it stay in place and the rest

@@ -28,10 +28,10 @@ Partial Public Class F_STrend
             'PrevItemData
             oF_STrend.RefreshButton.ToolTipText = oRM.GetString("PrevItemData")
 
-            oF_STrend.OptionTitleLabel.Text = oRM.GetString("GeneralOption")
+            oF_STrend.SecurityLabel.Text = oRM.GetString("GeneralOption")
 
             'priceonlinecombo
-            Get_PriceOnlineCombo(oF_STrend.PriceOnlineCombo.ComboBox, _
+            Get_PriceOnlineCombo(oF_STrend.ToolbarProductCombo.ComboBox, _
             GetXml_KeyInteger(XmlDocReference, _
             "PriceOnlineCombo", _
             sMainDefTitle), _
@@ -54,15 +54,15 @@ Partial Public Class F_STrend
             'Translate_Title2GraphMode
             oF_STrend.PrintPreviewMenuItem.Text = oRM.GetString("Translate_Title2GraphMode")
             'ToolGraphSetting
-            oF_STrend.GraphSettingMenuItem.Text = oRM.GetString("ToolGraphSetting")
+            oF_STrend.ExportMenuItem.Text = oRM.GetString("ToolGraphSetting")
             'La comboClassification
-            oF_STrend.ClassificationCombo.ToolTipText = oRM.GetString("PlaceholderClassification")
+            oF_STrend.ToolbarPeriodCombo.ToolTipText = oRM.GetString("PlaceholderClassification")
             'GetSecurityData
             oF_STrend.ShowPointsButton.Text = oRM.GetString("GetSecurityData")
             'TitleComparison
             oF_STrend.ShowLinesButton.Text = oRM.GetString("TitleComparison")
             'Information_ChartSecurity
-            oF_STrend.ChartInfoLabel.Text = oRM.GetString("Information_ChartSecurity")
+            oF_STrend.ToolbarUnitLabel.Text = oRM.GetString("Information_ChartSecurity")
             'PrevZoomGraph
             oF_STrend.ToLabel.Text = oRM.GetString("PrevZoomGraph")
             'NextZoomGraph
@@ -106,8 +106,8 @@ Partial Public Class F_STrend
             oF_STrend.TrendIconColumn.HeaderText = String.Empty 'CheckColumn
             oF_STrend.TrendIconColumn.ToolTipText = oRM.GetString("ToolTip_equity")
 
-            oF_STrend.AddToDirectoryColumn.HeaderText = String.Empty 'AddFileColumn
-            oF_STrend.AddToDirectoryColumn.ToolTipText = oRM.GetString("JoinTickerToDirectory")
+            oF_STrend.AlertIconColumn.HeaderText = String.Empty 'AddFileColumn
+            oF_STrend.AlertIconColumn.ToolTipText = oRM.GetString("JoinTickerToDirectory")
 
             ' Each header takes its text from the resource key named here, not from the column
             ' field. The trailing comments give each column's role in the grid.
@@ -123,7 +123,7 @@ Partial Public Class F_STrend
             oF_STrend.AverageColumn.HeaderText = oRM.GetString("Maximum")       'IndexHighColumn
             oF_STrend.MinColumn.HeaderText = oRM.GetString("Minimum")        'IndexLowColumn
             ' DispersionColumn shows the "Average" text.
-            oF_STrend.DispersionColumn.HeaderText = oRM.GetString("Average")        'DispersionColumn
+            oF_STrend.RankColumn.HeaderText = oRM.GetString("Average")        'DispersionColumn
 
             Return True
 
@@ -154,13 +154,13 @@ Partial Public Class F_STrend
             Nothing)
 
             ' Keeps the main font family and size and adds bold through Set_FontStyleAddOnly.
-            oF_STrend.OptionTitleLabel.Font = New Drawing.Font(oFontMain.Name, _
+            oF_STrend.SecurityLabel.Font = New Drawing.Font(oFontMain.Name, _
             oFontMain.Size, _
             Set_FontStyleAddOnly(oFontMain.Style, _
             FontStyle.Bold))
 
-            oF_STrend.OptionTitleLabel.ForeColor = ColorTextTitle
-            oF_STrend.OptionTitleLabel.BackColor = ColorBackFlash
+            oF_STrend.SecurityLabel.ForeColor = ColorTextTitle
+            oF_STrend.SecurityLabel.BackColor = ColorBackFlash
 
             'Choix Précédent
             oF_STrend.RefreshButton.Image = oIcon.ImageList_generic.Images("PrevItem")
@@ -168,7 +168,7 @@ Partial Public Class F_STrend
             oF_STrend.ExportButton.Image = oIcon.ImageList_generic.Images("Time")
 
             'Les DateMax et DateMin
-            oF_STrend.MoreButton.Image = oIcon.ImageList_generic.Images("Calendar")
+            oF_STrend.MoreButton.Image = oIcon.ImageList_generic.Images("icon_calendar.ico")
             oF_STrend.MoreButton.DropDownDirection = ToolStripDropDownDirection.BelowLeft
 
             oF_STrend.ShowPointsButton.Image = oIcon.ImageList_generic.Images("DataToObject")
@@ -185,10 +185,10 @@ Partial Public Class F_STrend
             oF_STrend.PrintPreviewMenuItem.Image = oIcon.ImageList_graphmenu.Images("Settings")
 
             'ToolGraphSetting
-            oF_STrend.GraphSettingMenuItem.Image = oIcon.ImageList_graphmenu.Images("GraphPane")
+            oF_STrend.ExportMenuItem.Image = oIcon.ImageList_graphmenu.Images("GraphPane")
 
             'The Combo Classification
-            oF_STrend.ClassificationCombo.ForeColor = ColorTextSelect
+            oF_STrend.ToolbarPeriodCombo.ForeColor = ColorTextSelect
 
             'ComparisonPane
             oF_STrend.ReportDropDown.DropDownDirection = ToolStripDropDownDirection.BelowLeft
@@ -197,7 +197,7 @@ Partial Public Class F_STrend
             oF_STrend.TrendChart.MasterPane.Border.Color = ColorGraphBack
 
             'Information_ChartSecurity
-            oF_STrend.ChartInfoLabel.Font = New Drawing.Font(oFontMain.Name, _
+            oF_STrend.ToolbarUnitLabel.Font = New Drawing.Font(oFontMain.Name, _
             oFontMain.Size, _
             Set_FontStyleAddOnly(oFontMain.Style, _
             System.Drawing.FontStyle.Underline))
@@ -231,7 +231,7 @@ Partial Public Class F_STrend
             oF_STrend.ValueColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             'DateFirstValueColumn
             oF_STrend.ShareColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            oF_STrend.DispersionColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            oF_STrend.RankColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             oF_STrend.AverageColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             oF_STrend.MinColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
@@ -381,13 +381,13 @@ Partial Public Class F_STrend
                 Dim bContinue As Boolean = False
 
                 ' Forced and refresh-button calls always continue. A user action continues only
-                ' when PriceOnlineCombo is at index 1.
+                ' when ToolbarProductCombo is at index 1.
                 If e = RefreshType.Called_By_ForceDB OrElse _
                 e = RefreshType.Called_By_RefreshButtonDB Then
 
                     bContinue = True
 
-                ElseIf e = RefreshType.Called_By_UserAction AndAlso PriceOnlineCombo.SelectedIndex = 1 Then
+                ElseIf e = RefreshType.Called_By_UserAction AndAlso ToolbarProductCombo.SelectedIndex = 1 Then
 
                     bContinue = True
 
@@ -395,8 +395,8 @@ Partial Public Class F_STrend
                     'run sub from Plugin
                     Run_SubStaticFromPlugin( _
                     Path.Combine(My.Application.Info.DirectoryPath, _
-                    MainDllName), _
-                    MainDefClass, _
+                    GFExeName), _
+                    GFForPluginClass, _
                     "Refresh", _
                     New Object() {True})
 
@@ -441,9 +441,9 @@ Partial Public Class F_STrend
         If Not SecurityTrendVariable.bGlobalInProgress Then
             Run_SubStaticFromPlugin( _
             Path.Combine(My.Application.Info.DirectoryPath, _
-            MainDllName), _
-            MainDefClass, _
-            "UpdateHistory", _
+            GFExeName), _
+            GFForPluginClass, _
+            "F_Main_HistoryUpdate", _
             New Object() {Nothing, True})
             Btn_S_Growth_Check(True)
         End If
@@ -479,9 +479,9 @@ Partial Public Class F_STrend
                     ' True, and this one passes the title and False.
                     Run_SubStaticFromPlugin( _
                     Path.Combine(My.Application.Info.DirectoryPath, _
-                    MainDllName), _
-                    MainDefClass, _
-                    "UpdateHistory", _
+                    GFExeName), _
+                    GFForPluginClass, _
+                    "F_Main_HistoryUpdate", _
                     New Object() {sMainDefTitle, False})
                 End If
 
@@ -510,9 +510,9 @@ Partial Public Class F_STrend
         If Not SecurityTrendVariable.bGlobalInProgress Then
             Run_SubStaticFromPlugin( _
             Path.Combine(My.Application.Info.DirectoryPath, _
-            MainDllName), _
-            MainDefClass, _
-            "UpdateHistory", _
+            GFExeName), _
+            GFForPluginClass, _
+            "F_Main_HistoryUpdate", _
             New Object() {Nothing, True})
             Btn_S_Comparison_Check(True)
         End If
@@ -539,9 +539,9 @@ Partial Public Class F_STrend
                     RefreshType.Called_By_ForceDB)
                     Run_SubStaticFromPlugin( _
                     Path.Combine(My.Application.Info.DirectoryPath, _
-                    MainDllName), _
-                    MainDefClass, _
-                    "UpdateHistory", _
+                    GFExeName), _
+                    GFForPluginClass, _
+                    "F_Main_HistoryUpdate", _
                     New Object() {sMainDefTitle, False})
                 End If
 

@@ -142,7 +142,7 @@ Partial Public Class F_STrend
     End Sub
     Private Sub OnDisplayModeChanged(ByVal e As Object, ByVal as1 As System.EventArgs)
         If Not bGlobalInProgress Then
-            BddMod.SetXml_KeyValue(oSTrendMsg.GetString("str_AppKeyCalendarTrendValue"), CType(CmbList_TrendValue.SelectedIndex, Integer), oSTrendMsg.GetString("str_AppName")) 'Xml Value
+            BddMod.SetXml_KeyValue(oSTrendMsg.GetString("str_AppKeyCalendarTrendValue"), CType(ToolbarProductCombo.SelectedIndex, Integer), oSTrendMsg.GetString("str_AppName")) 'Xml Value
 
             bNeedUpdateModTrendGrid = True
             bNeedUpdateModTrendGraph = True
@@ -244,14 +244,14 @@ Partial Public Class F_STrend
                 ' An empty class result leaves the selection unfiltered.
                 sSelectionSecurityClass = BddMod.Get_ClassificationListIdSecurity(_classificationTree, sSelectionSecurity)
                 If sSelectionSecurityClass <> String.Empty Then
-                    sSelectionSecurity = BddMod.Get_ListFilter(sSelectionSecurity, sSelectionSecurityClass, BddMod.FilterType.Intersection)
+                    sSelectionSecurity = BddMod.Get_ListFilter(sSelectionSecurity, sSelectionSecurityClass, BddMod.FilterType.OnlyFilterIn)
                 End If
 
                 ' The link button is shown when either tree is not fully checked.
                 If bChkAllStatus = False OrElse bChkStatus = False Then
-                    btnLnkLnTrend.Visible = True
+                    ToolbarUnitLabel.Visible = True
                 Else
-                    btnLnkLnTrend.Visible = False
+                    ToolbarUnitLabel.Visible = False
                 End If
 
                 'Verify if we need to add SecurityId PortFolio
@@ -334,7 +334,7 @@ Partial Public Class F_STrend
 
                     ' Index 1 selects live values; OnDisplayModeChanged saves this index to the
                     ' settings.
-                    If CmbList_TrendValue.SelectedIndex = 1 Then
+                    If ToolbarProductCombo.SelectedIndex = 1 Then
                         'Update Change for Live
                         For Each dr2 In BddMod.oDataSetMain.Tables(oSTrendMsg.GetString("str_TableTrendMainName")).Rows
                             If Not BddMod.oDataSetLive.Tables(oSTrendMsg.GetString("str_TableTrendLiveName")) Is Nothing Then

@@ -37,7 +37,7 @@ Partial Public Class F_STrend
                         rowDatasetTrend = GesFineBdd.BddMod.oDataSetMain.Tables(Messages.ap(1433800492)).Rows(e.RowIndex)
 
                         Select Case e.ColumnIndex
-                            Case m_dgv_Trendreview_imgSecurityList.Index
+                            Case AlertIconColumn.Index
                                 ' ArrayList.Contains compares with Equals, so ids in _pendingItems
                                 ' must be boxed Integer values. A Long or Decimal with the same
                                 ' number never matches, and the row gets the other icon.
@@ -141,7 +141,7 @@ Partial Public Class F_STrend
                                     e.Value = String.Empty
                                 End If
 
-                            Case m_dgv_Trendreview_Growth.Index
+                            Case RankColumn.Index
                                 If rowDatasetTrend(Messages.ap(1433800583)) IsNot DBNull.Value AndAlso rowDatasetTrend(Messages.ap(1433800667)) IsNot DBNull.Value Then
                                     ' Math.Round on Decimal uses banker's rounding, so with 2
                                     ' decimals 2.125 becomes 2.12 and 2.135 becomes 2.14. The
@@ -183,7 +183,7 @@ Partial Public Class F_STrend
         If SecurityTrendVariable.bGlobalInProgress = False Then
             If e.ColumnIndex = AverageColumn.Index _
             OrElse e.ColumnIndex = MinColumn.Index _
-            OrElse e.ColumnIndex = m_dgv_Trendreview_Growth.Index _
+            OrElse e.ColumnIndex = RankColumn.Index _
             OrElse e.ColumnIndex = DateColumn.Index Then
                 If e.ColumnIndex = DateColumn.Index Then
                     ' Date text matching the chart-type combo is drawn bold in the selection
@@ -376,7 +376,7 @@ Partial Public Class F_STrend
         Try
             ' The bookmark name replaces the label only when the label does not already start with
             ' it, so text after the name is kept.
-            If GesFineBdd.BddMod.stNameOfSelectedBookmark <> String.Empty AndAlso Not m_btn_PrintingProfilesName.Text.StartsWith(GesFineBdd.BddMod.stNameOfSelectedBookmark) Then m_btn_PrintingProfilesName.Text = GesFineBdd.BddMod.stNameOfSelectedBookmark
+            If GesFineBdd.BddMod.stNameOfSelectedBookmark <> String.Empty AndAlso Not SearchBox.Text.StartsWith(GesFineBdd.BddMod.stNameOfSelectedBookmark) Then SearchBox.Text = GesFineBdd.BddMod.stNameOfSelectedBookmark
             Dim stPrintingProfilesName As String = GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, Messages.ap(1433799527)), Messages.ap(1433800978), Messages.ap(1433800861), CType(Nothing, Object())).ToString
             GesFineBdd.BddMod.PrintingProfiles_LoadItem(ReportDropDown, stPrintingProfilesName)
         Catch ex As Exception
@@ -419,7 +419,7 @@ Partial Public Class F_STrend
             'get plugin name from mode search or from bookmark done
             stPluginName = GesFineBdd.BddMod.Get_PluginNameDisplay(stModeSearch)
             'check name
-            If m_btn_PrintingProfilesName.Text <> String.Empty Then stPluginName = m_btn_PrintingProfilesName.Text.Trim
+            If SearchBox.Text <> String.Empty Then stPluginName = SearchBox.Text.Trim
 
             'define not resize column
             shValueColumnNotResize = New SortedList
@@ -428,7 +428,7 @@ Partial Public Class F_STrend
             ' one grid, so each index is added once.
             shValueColumnNotResize.Add(AverageColumn.Index, False)
             shValueColumnNotResize.Add(MinColumn.Index, False)
-            shValueColumnNotResize.Add(m_dgv_Trendreview_Growth.Index, False)
+            shValueColumnNotResize.Add(RankColumn.Index, False)
 
             'call print drid for preview
             GesFineBdd.BddMod.oPrintGrid.PrintPreview(stPluginName, New DataGridView() {TrendGrid}, BddMod.DGVType.GesFine, GesFineBdd.BddMod.PrintingProfiles_GetItemChecked(ReportDropDown), CType(Nothing, System.Drawing.Bitmap), shValueColumnNotResize)

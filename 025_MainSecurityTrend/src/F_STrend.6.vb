@@ -37,8 +37,8 @@ Partial Public Class F_STrend
 
             ' The check uses the untrimmed text, so a title of spaces only prints as an empty
             ' title.
-            If TitleTextBox.Text <> String.Empty Then
-                stCurrentPluginName = TitleTextBox.Text.Trim()
+            If SearchBox.Text <> String.Empty Then
+                stCurrentPluginName = SearchBox.Text.Trim()
             End If
 
             '----- on imprime
@@ -164,14 +164,14 @@ Partial Public Class F_STrend
 
                 ' An empty classification result leaves the list unfiltered.
                 If stSecurityUsedForFilter <> String.Empty Then
-                    stListSecurity = Get_ListFilter(stListSecurity, stSecurityUsedForFilter, FilterType.Include)
+                    stListSecurity = Get_ListFilter(stListSecurity, stSecurityUsedForFilter, FilterType.OnlyFilterIn)
                 End If
 
                 ' The warning shows when either tree is not fully checked.
                 If bAllClassifSelected = False OrElse bAllSecuritySelected = False Then
-                    FilterWarningLabel.Visible = True
+                    ToolbarUnitLabel.Visible = True
                 Else
-                    FilterWarningLabel.Visible = False
+                    ToolbarUnitLabel.Visible = False
                 End If
 
                 ' on recharge dans tous les cas si la table Security n'existe pas
@@ -215,7 +215,7 @@ Partial Public Class F_STrend
                 End If
 
                 ' cableage ratable si vide et mode de trend sélectionné
-                If astIdListSecuritySelected(0) <> String.Empty AndAlso TrendModeCombo.SelectedIndex = 1 Then
+                If astIdListSecuritySelected(0) <> String.Empty AndAlso ToolbarProductCombo.SelectedIndex = 1 Then
                     If oDataSetLive.Tables(XTSL) IsNot Nothing Then
                         ' recup table Security
                         Dim oDRSecurty As DataRow

@@ -30,6 +30,8 @@ Partial Public Class F_STrend
     'Requise par le Concepteur Windows Form
     Private _components As System.ComponentModel.IContainer
 
+    ' A second copy of the designer's controls under other names that nothing creates: kept out of the build (F_STrend.2.vb declares the designer's set).
+#If False Then
     Friend WithEvents _splitSecurityTrend As SplitContainer
     Friend WithEvents _dateMaxComboBox As ComboBox
     Friend WithEvents _dateMinComboBox As ComboBox
@@ -79,6 +81,7 @@ Partial Public Class F_STrend
     Friend WithEvents _growthClsColumn As DataGridViewTextBoxColumn
     Friend WithEvents _growthIdIsColumn As DataGridViewTextBoxColumn
     Friend WithEvents _growthIdSColumn As DataGridViewTextBoxColumn
+#End If
 #End Region
 
 #Region "Variables"
@@ -117,16 +120,13 @@ Partial Public Class F_STrend
     ''' Each delegate is bound once, when the form is constructed, and always targets this form's
     ''' own method.
     ''' </summary>
-    Public Translate_F_STrendDelegate As Translate_F_STrendDelegateHandler = New Translate_F_STrendDelegateHandler(AddressOf RunTranslate)
+    Public Translate_F_STrendDelegate As Translate_F_STrendDelegateHandler = New Translate_F_STrendDelegateHandler(AddressOf Translate_F_STrend)
 
-    Public Presentation_F_STrendDelegate As Presentation_F_STrendDelegateHandler = New Presentation_F_STrendDelegateHandler(AddressOf RunPresentation)
+    Public Presentation_F_STrendDelegate As Presentation_F_STrendDelegateHandler = New Presentation_F_STrendDelegateHandler(AddressOf Presentation_F_STrend)
 
     Public LoadParameterDelegate As LoadParameterDelegateHandler = New LoadParameterDelegateHandler(AddressOf LoadCombos)
 
-    ''' <summary>
-    ''' Invoking this runs InitializeComponent again on the same instance.
-    ''' </summary>
-    Public LoadMainDelegate As LoadMainDelegateHandler = New LoadMainDelegateHandler(AddressOf InitializeComponent)
+    Public LoadMainDelegate As LoadMainDelegateHandler = New LoadMainDelegateHandler(AddressOf RefreshData)
 
     ''' <summary>
     ''' Invoking this runs OnPluginUpdated, not a handler of _eraseButton.

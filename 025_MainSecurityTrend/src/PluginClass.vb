@@ -272,7 +272,7 @@ Public Class PluginClass
                                                 Case Messages.ap(1433802118)
                                                     oF_STrend.EndDatePicker.Value = FormatDate_BddToDate(stCtrlAndValue(1).Trim())
                                                 Case Messages.ap(1433802121)
-                                                    oF_STrend.CB_S_Trend_Pos.SelectedIndex = CType(stCtrlAndValue(1).Trim(), Integer)
+                                                    oF_STrend.ToolbarProductCombo.SelectedIndex = CType(stCtrlAndValue(1).Trim(), Integer)
                                                 Case Messages.ap(1433802086)
                                                     oF_STrend.ThresholdSpin.Value = CType(stCtrlAndValue(1).Trim(), Decimal)
                                                 Case Messages.ap(1433802091)
@@ -320,9 +320,9 @@ Public Class PluginClass
             ' index gives an empty string.
             Select Case SecurityTrendSetting.IndexOfSubPlugin
                 Case 1 'Security Trend
-                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.CB_S_Trend_Pos.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801936) & SecurityTrendSetting.iIdClassification
+                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarProductCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801936) & SecurityTrendSetting.iIdClassification
                 Case 2 'Security Compare
-                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.CB_S_Trend_Pos.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801910) & oF_STrend.ThresholdSpin.Value
+                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarProductCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801910) & oF_STrend.ThresholdSpin.Value
                 Case Else
                     Return String.Empty
             End Select
@@ -437,7 +437,7 @@ Public Class PluginClass
            Implements PluginUIInterface.IPlugin.ApplyMultiModeTicking
     End Sub
 
-    Public Function ReturnTablesBddAssociated() As String
+    Public Function ReturnTablesBddAssociated() As String Implements PluginUIInterface.IPlugin.ReturnTablesBddAssociated
         Return Messages.ap(1433802735)
     End Function
 

@@ -249,12 +249,12 @@ Public Class F_TSOAddCoupon
     Private Function Initialization_Des(ByVal sender As F_TSOAddCoupon) As Boolean
         Try
             Select Case sender.eFormType
-                Case FormType.Add, FormType.AddMulti
+                Case FormType.FTAdd, FormType.AddMulti
                     sender.Text = RM_Word_Add_TSO
                     sender.OK.Text = " " & RM_Word_AddExecute
                     sender.Cancel.Text = " " & RM_Word_Exit
                     sender.L_Last.Text = RM_Word_DelayedLive
-                Case FormType.Modify
+                Case FormType.FTModify
                     sender.Text = RM_Word_Modify_TSO
                     sender.OK.Text = " " & RM_Word_Save
                     sender.Cancel.Text = " " & RM_Word_Cancel
@@ -309,7 +309,7 @@ Public Class F_TSOAddCoupon
     ''' </summary>
     Private Sub Me_Load(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If eFormType = FormType.Modify Then
+            If eFormType = FormType.FTModify Then
                 MinimumSize = New Size(intWidth, intHeight)
             Else
                 MinimumSize = New Size(intWidth, intHeight + LastDataSplitScale)
@@ -354,7 +354,7 @@ Public Class F_TSOAddCoupon
 
             ' Only Add sets the refresh flag here, from whether at least one insert succeeded
             ' during the dialog. Modify sets it directly after a successful update.
-            If eFormType = FormType.Add Then
+            If eFormType = FormType.FTAdd Then
                 If bChangeSomeThing Then
                     strTSOOrigin.bNeedUpdateData = True
                 Else
@@ -436,7 +436,7 @@ Public Class F_TSOAddCoupon
                             Dim stNbQuantity As String = FormatNumber_Transaction(NUD_NbSecurity.Value, sSecurity.iDecimalMaxSecurity, 0, True, False)
 
                             Select Case eFormType
-                                Case FormType.Add
+                                Case FormType.FTAdd
                                     'Type différents
                                     strTSOOrigin.iIdSecurity = CInt(CB_Security.SelectedValue)
                                     strTSOOrigin.iIdAccount = CInt(CB_Account.SelectedValue)
@@ -462,7 +462,7 @@ Public Class F_TSOAddCoupon
                                             ' The new Id is read back as the highest Id for this
                                             ' security and account pair, so it relies on the
                                             ' inserted row being the latest one for that pair.
-                                            strTSOOrigin.iIdTSO = Get_IdMaxTableNoInDataset(cTBLTransactionSecurityOrigin, New Integer() {strTSOOrigin.iIdSecurity, strTSOOrigin.iIdAccount}, New String() {cColumnIdSecurityStock, cColumnIdAccount}, cColumnId, oConnection, oDataSetMain)
+                                            strTSOOrigin.iIdTSO = Get_IdMaxTableNoInDataset(cColumnId, New Integer() {strTSOOrigin.iIdSecurity, strTSOOrigin.iIdAccount}, New String() {cColumnIdSecurityStock, cColumnIdAccount}, cTBLTransactionSecurityOrigin, oConnection, oDataSetMain)
                                             If strTSOOrigin.stNoteDecrypted <> String.Empty Then
                                                 ' The comment row is only added when the trimmed
                                                 ' note is not empty. AcceptChanges keeps the row
@@ -485,7 +485,7 @@ Public Class F_TSOAddCoupon
                                             oMsg.ShowDialog(RM_Err_ActionAddImpossible & Environment.NewLine & Environment.NewLine & stError, RM_Word_InformationDataUnavailable, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                         End If
                                     End If
-                                Case FormType.Modify
+                                Case FormType.FTModify
                                     'Type différents
                                     strTSOOrigin.iIdSecurity = CInt(CB_Security.SelectedValue)
                                     Dim objkeyNote As Object = DBNull.Value
@@ -572,7 +572,7 @@ Public Class F_TSOAddCoupon
                             ' Modify ends the dialog after a save. Add keeps security, account,
                             ' dates and count so another entry can follow, and clears only the
                             ' amount and the note.
-                            If eFormType = FormType.Modify Then
+                            If eFormType = FormType.FTModify Then
                                 Close()
                             Else
                                 'Effacer les bases
@@ -760,7 +760,7 @@ Public Class F_TSOAddCoupon
     End Sub
 
     Private Sub NUD_NbSecurity_Enter(ByVal sender As Object, ByVal e As EventArgs)
-        NUD_Select(NUD_NbSecurity, FormType.Add)
+        NUD_Select(NUD_NbSecurity, FormType.FTAdd)
     End Sub
 
     'Montant
@@ -782,7 +782,7 @@ Public Class F_TSOAddCoupon
     End Sub
 
     Private Sub NUD_Amount_Enter(ByVal sender As Object, ByVal e As EventArgs)
-        NUD_Select(NUD_Amount, FormType.Add)
+        NUD_Select(NUD_Amount, FormType.FTAdd)
     End Sub
 #End Region
 

@@ -29,7 +29,7 @@ Partial Public Class F_TSOBuySell
                 ' throws, and the Catch below reports it.
                 Dim tvwSecurities As System.Windows.Forms.TreeView = CType(CType(Get_Plugin(String.Concat("Add", "SecurityStock"), True), PluginUIInterface.IPlugin).ReturnControlOfItems(), System.Windows.Forms.TreeView)
                 recSecuritySelected = Get_SecurityData(tvwSecurities, recTSOSelected.iIdSecurity)
-                L_Currency.Text = recSecuritySelected.stCurrency
+                Label18.Text = recSecuritySelected.stCurrency
             End If
 
             If recTSOSelected.iIdAccount > 0 Then
@@ -42,7 +42,7 @@ Partial Public Class F_TSOBuySell
                 Dim tvwAccountHolder As System.Windows.Forms.TreeView = CType(CType(Get_Plugin(String.Concat("Add", "AccountHolder", "MainAccount"), True), PluginUIInterface.IPlugin).ReturnControlOfItems(), System.Windows.Forms.TreeView)
                 recAccountAssociate = Get_AccountAssociate(tvwAccountHolder, recAccountSelected)
             Else
-                CB_AccountAssociated.Enabled = False
+                cbx_tiftype.Enabled = False
             End If
             Fill_RegionLangage()
             Dim frmParent As Form = Me 'Possibilité d'ajouter des composants avant de recentrer la fenêtre.
@@ -54,33 +54,33 @@ Partial Public Class F_TSOBuySell
             ' The flag is True only while the radio button is set. It is back to False before the
             ' combo fills below receive it.
             bGlobalInProgress = True
-            RB_Buy.Checked = True
+            RadioBuy.Checked = True
             bGlobalInProgress = False
 
             'ComboBox
-            Get_SecurityAllCombo(CB_Security, String.Concat("Add", "Security"), True, recTSOSelected.iIdSecurity, bGlobalInProgress)
-            Get_AccountCombo(CB_Account, String.Concat("Add", "AccountHolder", "MainAccount"), True, recTSOSelected.iIdAccount, True, True, False, bGlobalInProgress, False)
-            Get_AccountCombo(CB_AccountAssociated, String.Concat("AccountHolder", "Associate"), True, recAccountAssociate.iIdAccount, True, False, False, bGlobalInProgress, False)
+            Get_SecurityAllCombo(cbx_ItemType, String.Concat("Add", "Security"), True, recTSOSelected.iIdSecurity, bGlobalInProgress)
+            Get_AccountCombo(cbx_Operator, String.Concat("Add", "AccountHolder", "MainAccount"), True, recTSOSelected.iIdAccount, True, True, False, bGlobalInProgress, False)
+            Get_AccountCombo(cbx_tiftype, String.Concat("AccountHolder", "Associate"), True, recAccountAssociate.iIdAccount, True, False, False, bGlobalInProgress, False)
 
             ' The default kind is derived from the security id, which may still be 0 here.
-            Get_TSKindCombo(CB_Kind, "KindOption", Get_TSOKindDefault(recTSOSelected.iIdSecurity), False, bGlobalInProgress)
+            Get_TSKindCombo(cbx_OrderType, "KindOption", Get_TSOKindDefault(recTSOSelected.iIdSecurity), False, bGlobalInProgress)
 
             SetFields_Kind(TSStatus.Buy)
 
             ' Keeps today's date with the time fixed at noon, e.g. a run at 15:42 gives today at
             ' 12:00:00.
-            DTP_Date.Value = New DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, 12, 0, 0)
-            Get_TSPaymentOptionCombo(CB_PaymentOption, "TransactionPaymentMethod", TSPayment.Cash, bGlobalInProgress)
-            Get_TSSellOptionCombo(CB_SellOption, "SellOptionCombo", GetXml_KeyBoolean(XmlDocReference, "TSOFurtherSell", String.Empty), bGlobalInProgress)
+            dtp_expiration.Value = New DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, 12, 0, 0)
+            Get_TSPaymentOptionCombo(cbx_secexch, "TransactionPaymentMethod", TSPayment.Cash, bGlobalInProgress)
+            Get_TSSellOptionCombo(cbx_tifexpiration, "SellOptionCombo", GetXml_KeyBoolean(XmlDocReference, "TSOFurtherSell", String.Empty), bGlobalInProgress)
 
             ' Focus goes to the first field still missing: the security, then the account,
             ' otherwise the kind.
             If recTSOSelected.iIdSecurity = 0 Then
-                CB_Security.Select()
+                cbx_ItemType.Select()
             ElseIf recTSOSelected.iIdAccount = 0 Then
-                CB_Account.Select()
+                cbx_Operator.Select()
             Else
-                CB_Kind.Select()
+                cbx_OrderType.Select()
             End If
 
             Unlock_SellOnlyFields()
@@ -88,9 +88,9 @@ Partial Public Class F_TSOBuySell
             ' after filling. The handler must accept a Nothing sender.
             CB_PaymentOption_SelectedIndexChanged(Nothing, Nothing)
             'Je désactive l'affichage de la prochaine date de paiement
-            L_LastData.Height = LastDataHeightScale
-            L_LastData.Location = New Point(L_LastData.Location.X, LastDataLocationScale)
-            L_LastData.Text = oRM.GetString("NoPayment")
+            Label3.Height = LastDataHeightScale
+            Label3.Location = New Point(Label3.Location.X, LastDataLocationScale)
+            Label3.Text = oRM.GetString("NoPayment")
             Me.TopMost = True
             Me.ShowDialog()
             strTSOSelected = recTSOSelected
@@ -110,7 +110,7 @@ Partial Public Class F_TSOBuySell
             'Récupère les datas du Security
             Dim tvwSecurities As System.Windows.Forms.TreeView = CType(CType(Get_Plugin(String.Concat("Add", "SecurityStock"), True), PluginUIInterface.IPlugin).ReturnControlOfItems(), System.Windows.Forms.TreeView)
             recSecuritySelected = Get_SecurityData(tvwSecurities, recTSOSelected.iIdSecurity)
-            L_Currency.Text = recSecuritySelected.stCurrency
+            Label18.Text = recSecuritySelected.stCurrency
 
             'Récupère les datas de l'AccountHolder
             recAccountSelected = Get_AccountData(recTSOSelected.iIdAccount)
@@ -124,7 +124,7 @@ Partial Public Class F_TSOBuySell
                     recAccountAssociate = Get_AccountAssociate(tvwAccountHolder, Get_AccountFromIdTransaction(recTSOSelected.iIdLinkTransaction, TCorTCPorTSO.TSO, False))
                 End If
             Else
-                CB_AccountAssociated.Enabled = False
+                cbx_tiftype.Enabled = False
             End If
 
             'Fill the forms
@@ -140,30 +140,30 @@ Partial Public Class F_TSOBuySell
             ' fixed.
             Select Case recTSOSelected.oStatus
                 Case TSStatus.Buy
-                    RB_Buy.Checked = True
-                    RB_Sell.Enabled = False
+                    RadioBuy.Checked = True
+                    RadioSell.Enabled = False
                 Case TSStatus.Sell
-                    RB_Sell.Checked = True
-                    RB_Buy.Enabled = False
+                    RadioSell.Checked = True
+                    RadioBuy.Enabled = False
             End Select
             bGlobalInProgress = False
 
-            Get_SecurityAllCombo(CB_Security, String.Concat("Add", "Security"), True, recTSOSelected.iIdSecurity, bGlobalInProgress)
-            Get_AccountCombo(CB_Account, String.Concat("Add", "AccountHolder", "MainAccount"), True, recTSOSelected.iIdAccount, True, True, False, bGlobalInProgress, False)
-            Get_AccountCombo(CB_AccountAssociated, String.Concat("AccountHolder", "Associate"), True, recAccountAssociate.iIdAccount, True, False, False, bGlobalInProgress, False)
+            Get_SecurityAllCombo(cbx_ItemType, String.Concat("Add", "Security"), True, recTSOSelected.iIdSecurity, bGlobalInProgress)
+            Get_AccountCombo(cbx_Operator, String.Concat("Add", "AccountHolder", "MainAccount"), True, recTSOSelected.iIdAccount, True, True, False, bGlobalInProgress, False)
+            Get_AccountCombo(cbx_tiftype, String.Concat("AccountHolder", "Associate"), True, recAccountAssociate.iIdAccount, True, False, False, bGlobalInProgress, False)
 
-            Get_TSKindCombo(CB_Kind, "KindOption", recTSOSelected.oKind, True, bGlobalInProgress)
+            Get_TSKindCombo(cbx_OrderType, "KindOption", recTSOSelected.oKind, True, bGlobalInProgress)
 
             SetFields_Kind(recTSOSelected.oStatus)
 
-            NUD_NbSecurity.Value = recTSOSelected.dcNb
-            DTP_Date.Value = recTSOSelected.dDate
+            udc_totalqty.Value = recTSOSelected.dcNb
+            dtp_expiration.Value = recTSOSelected.dDate
             ' A receipt date equal to Nothing means none was stored, so the value date falls back
             ' to the trade date.
             If recTSOSelected.dDateReceipt <> Nothing Then
-                DTP_DateValue.Value = recTSOSelected.dDateReceipt
+                DateStop.Value = recTSOSelected.dDateReceipt
             Else
-                DTP_DateValue.Value = recTSOSelected.dDate
+                DateStop.Value = recTSOSelected.dDate
             End If
 
             bGlobalInProgress = True
@@ -172,59 +172,59 @@ Partial Public Class F_TSOBuySell
                 ' e.g. a trade on day D received on D+2. Any other payment method is always
                 ' deferred.
                 If recTSOSelected.dDate.Date = recTSOSelected.dDateReceipt.Date OrElse recTSOSelected.dDateReceipt = Nothing Then
-                    CB_Deferred.Checked = False
+                    checkStop.Checked = False
                 Else
-                    CB_Deferred.Checked = True
+                    checkStop.Checked = True
                 End If
             Else
-                CB_Deferred.Checked = True
+                checkStop.Checked = True
             End If
 
             bGlobalInProgress = False
 
-            Get_TSPaymentOptionCombo(CB_PaymentOption, "TransactionPaymentMethod", recTSOSelected.oTSPayment, bGlobalInProgress)
+            Get_TSPaymentOptionCombo(cbx_secexch, "TransactionPaymentMethod", recTSOSelected.oTSPayment, bGlobalInProgress)
 
             ' Assigning a NumericUpDown value outside its Minimum/Maximum throws, and the Catch
             ' reports it. Bond loads only the quotation, so NUD_Amount keeps its current value.
             Select Case recTSOSelected.oKind
                 Case TSKind.Stock
-                    NUD_Quotation.Value = recTSOSelected.dcValue
-                    NUD_Amount.Value = recTSOSelected.dcAmount
+                    udc_iceberg.Value = recTSOSelected.dcValue
+                    nud_stpprice.Value = recTSOSelected.dcAmount
                 Case TSKind.[Option]
-                    NUD_Quotation.Value = recTSOSelected.dcValue
-                    NUD_Amount.Value = recTSOSelected.dcAmount
-                    NUD_Pair.Value = recTSOSelected.dcOption
-                    NUD_AccruedInterest.Value = recTSOSelected.dcAccruedInterest
+                    udc_iceberg.Value = recTSOSelected.dcValue
+                    nud_stpprice.Value = recTSOSelected.dcAmount
+                    udc_displayqty.Value = recTSOSelected.dcOption
+                    udc_price.Value = recTSOSelected.dcAccruedInterest
                 Case TSKind.Bond
-                    NUD_Quotation.Value = recTSOSelected.dcValue
+                    udc_iceberg.Value = recTSOSelected.dcValue
             End Select
             ' For a buy, the availability picker holds the availability date, or the expiry date
             ' for a bond. It is checked only when that date is stored.
             If recTSOSelected.oStatus = TSStatus.Buy Then
                 If recTSOSelected.oKind <> TSKind.Bond Then
                     If recTSOSelected.dDateAvailable <> Nothing Then
-                        DTP_DateAvailable.Checked = True
-                        DTP_DateAvailable.Value = recTSOSelected.dDateAvailable
+                        dtp_GoodTil.Checked = True
+                        dtp_GoodTil.Value = recTSOSelected.dDateAvailable
                     End If
                 Else
                     If recTSOSelected.dDateExpiry <> Nothing Then
-                        DTP_DateAvailable.Checked = True
-                        DTP_DateAvailable.Value = recTSOSelected.dDateExpiry
+                        dtp_GoodTil.Checked = True
+                        dtp_GoodTil.Value = recTSOSelected.dDateExpiry
                     End If
                 End If
-                RB_Sell.Enabled = False
+                RadioSell.Enabled = False
             Else
-                Get_TSSellOptionCombo(CB_SellOption, "SellOptionCombo", recTSOSelected.bSellOption, bGlobalInProgress)
-                RB_Buy.Enabled = False
+                Get_TSSellOptionCombo(cbx_tifexpiration, "SellOptionCombo", recTSOSelected.bSellOption, bGlobalInProgress)
+                RadioBuy.Enabled = False
             End If
 
-            TB_Notes.Text = recTSOSelected.stNoteDecrypted
+            tbx_ref.Text = recTSOSelected.stNoteDecrypted
             CB_PaymentOption_SelectedIndexChanged(Nothing, Nothing)
 
             ' Disabled after filling so the kind-dependent fields set above stay consistent.
-            CB_Kind.Enabled = False
-            L_LastData.Visible = False
-            Cancel.Select()
+            cbx_OrderType.Enabled = False
+            Label3.Visible = False
+            btrn_cancel.Select()
             Me.TopMost = True
             Me.ShowDialog()
             strTSOSelected = recTSOSelected

@@ -10,8 +10,8 @@ Partial Public Class F_TSOBuySell
 #Region "Ok_Click"
 
     ''' <summary>
-    ''' Validates the entry, then saves it and books the linked cash movement. In FormType.Current
-    ''' the transaction is added as a new row. In FormType.New the existing row hs.iIdTSO is
+    ''' Validates the entry, then saves it and books the linked cash movement. In FormType.FTAdd
+    ''' the transaction is added as a new row. In FormType.FTModify the existing row recTSOSelected.iIdTSO is
     ''' updated. Every failed check jumps to EndProcess, so the closing plugin call still runs.
     ''' </summary>
     Public Sub Ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -23,11 +23,11 @@ Partial Public Class F_TSOBuySell
             Dim iNb_Payment_Ok As Integer = 0
             ' Gives the payment mode expected for the selected account. iNb_Payment_Ok receives a
             ' count that decides below whether a differing mode may still be accepted.
-            Dim oTSPayment_Ok As TSPayment = Get_TSOPaymentDefault(CInt(s_QCy_Account.SelectedValue).ToString, iNb_Payment_Ok)
+            Dim oTSPayment_Ok As TSPayment = Get_TSOPaymentDefault(CInt(cbx_Operator.SelectedValue).ToString, iNb_Payment_Ok)
             Dim oTSPayment_Take As TSPayment
             ' Without the cash-type box, the entry is always taken as a Cash payment.
-            If c_TypeCash.Checked Then
-                oTSPayment_Take = CType(s_QCy_TypeCash.SelectedValue, TSPayment)
+            If checkStop.Checked Then
+                oTSPayment_Take = CType(cbx_secexch.SelectedValue, TSPayment)
             Else
                 oTSPayment_Take = TSPayment.Cash
             End If
@@ -35,7 +35,7 @@ Partial Public Class F_TSOBuySell
             ' A None default means no mode is established yet, so any mode passes. When adding,
             ' any other mismatch is refused. When editing, a mismatch is refused only if the count
             ' is above 1.
-            If eFormType = FormType.Current Then
+            If eFormType = FormType.FTAdd Then
                 If oTSPayment_Take <> oTSPayment_Ok Then
                     If oTSPayment_Ok <> TSPayment.None Then
                         bCheck_Ok = False
@@ -62,8 +62,8 @@ Partial Public Class F_TSOBuySell
                 GoTo EndProcess
             End If
 
-            Dim oTSKind_Ok As TSKind = Get_TSOKindDefault(CInt(s_QCy_Security.SelectedValue))
-            Dim oTSKind_Buy As TSKind = CType(s_QCy_TypeRef.SelectedValue, TSKind)
+            Dim oTSKind_Ok As TSKind = Get_TSOKindDefault(CInt(cbx_ItemType.SelectedValue))
+            Dim oTSKind_Buy As TSKind = CType(cbx_OrderType.SelectedValue, TSKind)
             ' CashSpent is compared as Cash, so a security whose established kind is Cash also
             ' accepts CashSpent entries.
             If oTSKind_Buy = TSKind.CashSpent Then
@@ -77,18 +77,18 @@ Partial Public Class F_TSOBuySell
 
             'Construction du mouvement
             '-----------------------------------------------
-            Dim oTSKind_Info As TSKind = CType(s_QCy_TypeRef.SelectedValue, TSKind)
+            Dim oTSKind_Info As TSKind = CType(cbx_OrderType.SelectedValue, TSKind)
             Dim oTSStatus_Info As TSStatus
             Dim dc_Amount_Info As Decimal
             ' Sign convention: sells are stored positive and buys negative, and the sign typed by
             ' the user is ignored. An entered amount of 1500 or -1500 becomes -1500 for a buy and
             ' 1500 for a sale.
-            If c_Sell.Checked Then
+            If RadioSell.Checked Then
                 oTSStatus_Info = TSStatus.Sell
-                dc_Amount_Info = Math.Abs(s_Dc_Amount.Value)
+                dc_Amount_Info = Math.Abs(nud_stpprice.Value)
             Else
                 oTSStatus_Info = TSStatus.Buy
-                dc_Amount_Info = Math.Abs(s_Dc_Amount.Value) * -1
+                dc_Amount_Info = Math.Abs(nud_stpprice.Value) * -1
             End If
 
             'Check
@@ -100,13 +100,13 @@ Partial Public Class F_TSOBuySell
                     If oTSStatus_Info = TSStatus.Buy Then
                         ' A sale also needs a sell option chosen. The buy branch does not check
                         ' it.
-                        If s_QCy_Account.SelectedIndex >= 0 AndAlso s_Dc_Nb.Value > 0 AndAlso s_Dc_Value.Value > 0 Then
+                        If cbx_Operator.SelectedIndex >= 0 AndAlso udc_totalqty.Value > 0 AndAlso udc_iceberg.Value > 0 Then
                             bControl_Ok = True
                         Else
                             oMsg.ShowDialog(oRM.GetString(ap(1302228397)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                         End If
                     Else
-                        If s_QCy_Account.SelectedIndex >= 0 AndAlso s_Dc_Nb.Value > 0 AndAlso s_Dc_Value.Value > 0 AndAlso s_QCy_SellOption.SelectedIndex >= 0 Then
+                        If cbx_Operator.SelectedIndex >= 0 AndAlso udc_totalqty.Value > 0 AndAlso udc_iceberg.Value > 0 AndAlso cbx_tifexpiration.SelectedIndex >= 0 Then
                             bControl_Ok = True
                         Else
                             oMsg.ShowDialog(oRM.GetString(ap(1302228364)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
@@ -117,15 +117,15 @@ Partial Public Class F_TSOBuySell
                     ' the nominal lookup. dc_Option is the nominal already recorded for the
                     ' security.
                     iNb_Payment_Ok = 0
-                    dc_Option = Get_TSONominalDefault(ht.iIdSecurity, iNb_Payment_Ok)
+                    dc_Option = Get_TSONominalDefault(recSecuritySelected.iIdSecurity, iNb_Payment_Ok)
                     If oTSStatus_Info = TSStatus.Buy Then
-                        If s_QCy_Account.SelectedIndex >= 0 AndAlso s_Dc_Nb.Value > 0 AndAlso s_Dc_Value.Value > 0 AndAlso s_Dc_Option.Value > 0 Then
+                        If cbx_Operator.SelectedIndex >= 0 AndAlso udc_totalqty.Value > 0 AndAlso udc_iceberg.Value > 0 AndAlso udc_displayqty.Value > 0 Then
                             bControl_Ok = True
                         Else
                             oMsg.ShowDialog(oRM.GetString(ap(1302228459)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                         End If
                     Else
-                        If s_QCy_Account.SelectedIndex >= 0 AndAlso s_Dc_Nb.Value > 0 AndAlso s_Dc_Value.Value > 0 AndAlso s_QCy_SellOption.SelectedIndex >= 0 Then
+                        If cbx_Operator.SelectedIndex >= 0 AndAlso udc_totalqty.Value > 0 AndAlso udc_iceberg.Value > 0 AndAlso cbx_tifexpiration.SelectedIndex >= 0 Then
                             bControl_Ok = True
                         Else
                             oMsg.ShowDialog(oRM.GetString(ap(1302228426)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
@@ -137,9 +137,9 @@ Partial Public Class F_TSOBuySell
                         ' value. Otherwise a differing value is refused when adding and at least
                         ' one entry exists, or when editing and more than one exists.
                         If oTSStatus_Info = TSStatus.Buy Then
-                            If dc_Option <> s_Dc_Option.Value Then
+                            If dc_Option <> udc_displayqty.Value Then
                                 If dc_Option <> 0 Then
-                                    If (iNb_Payment_Ok > 0 AndAlso eFormType = FormType.Current) OrElse (iNb_Payment_Ok > 1 AndAlso eFormType = FormType.New) Then
+                                    If (iNb_Payment_Ok > 0 AndAlso eFormType = FormType.FTAdd) OrElse (iNb_Payment_Ok > 1 AndAlso eFormType = FormType.FTModify) Then
                                         bControl_Ok = False
                                         Dim sMessageSpecific As String = oRM.GetString(ap(1302228265))
                                         oMsg.ShowDialog(sMessageSpecific, oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
@@ -149,7 +149,7 @@ Partial Public Class F_TSOBuySell
                         End If
                     End If
                 Case TSKind.CashSpent
-                    If s_QCy_Account.SelectedIndex >= 0 AndAlso s_Dc_Nb.Value > 0 AndAlso s_Dc_Value.Value > 0 Then
+                    If cbx_Operator.SelectedIndex >= 0 AndAlso udc_totalqty.Value > 0 AndAlso udc_iceberg.Value > 0 Then
                         bControl_Ok = True
                     Else
                         oMsg.ShowDialog(oRM.GetString(ap(1302228232)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
@@ -161,8 +161,8 @@ Partial Public Class F_TSOBuySell
 
             ' The value date may equal the trade date but not come before it. This applies only
             ' when a cash type is chosen and the kind is not CashSpent.
-            If oTSKind_Info <> TSKind.CashSpent AndAlso c_TypeCash.Checked Then
-                If s_Dt_Value.Value.Date < s_Dt_Buy.Value.Date Then
+            If oTSKind_Info <> TSKind.CashSpent AndAlso checkStop.Checked Then
+                If DateStop.Value.Date < dtp_expiration.Value.Date Then
                     oMsg.ShowDialog(oRM.GetString(ap(1302228311)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     GoTo EndProcess
                 End If
@@ -170,8 +170,8 @@ Partial Public Class F_TSOBuySell
 
             ' The optional date must be strictly after the trade date, so the same day is refused.
             ' For CashSpent this date is the expiry date, which gets its own message.
-            If s_Dt_Av.Checked Then
-                If s_Dt_Av.Value.Date <= s_Dt_Buy.Value.Date Then
+            If dtp_GoodTil.Checked Then
+                If dtp_GoodTil.Value.Date <= dtp_expiration.Value.Date Then
                     Select Case oTSKind_Info
                         Case TSKind.Cash, TSKind.Option
                             oMsg.ShowDialog(oRM.GetString(ap(1302228302)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
@@ -188,9 +188,9 @@ Partial Public Class F_TSOBuySell
             If oTSStatus_Info = TSStatus.Buy Then
                 bControl_Available_Ok = True
             Else
-                Dim iId_Security As Integer = CInt(s_QCy_Security.SelectedValue)
-                Dim iId_Account As Integer = CInt(s_QCy_Account.SelectedValue)
-                Dim dtDate As Date = s_Dt_Buy.Value
+                Dim iId_Security As Integer = CInt(cbx_ItemType.SelectedValue)
+                Dim iId_Account As Integer = CInt(cbx_Operator.SelectedValue)
+                Dim dtDate As Date = dtp_expiration.Value
                 Dim dc_Value_Total As Decimal = 0
                 Dim dc_Amount_Total As Decimal = 0
                 Dim dc_Price_Total As Decimal = 0
@@ -199,15 +199,15 @@ Partial Public Class F_TSOBuySell
                 ' of the trade date into dc_OptionAvailable.
                 Get_TSOCalculValueTotal(iId_Security, iId_Account, dtDate, True, False, dc_Value_Total, dc_OptionAvailable, dc_Amount_Total, dc_Price_Total, dic_Values)
 
-                If eFormType = FormType.Current Then
-                    If dc_OptionAvailable - s_Dc_Nb.Value >= 0 Then
+                If eFormType = FormType.FTAdd Then
+                    If dc_OptionAvailable - udc_totalqty.Value >= 0 Then
                         bControl_Available_Ok = True
                     End If
                 Else
-                    ' When editing, hs.dcNb, the quantity stored on the row being edited, is added
+                    ' When editing, recTSOSelected.dcNb, the quantity stored on the row being edited, is added
                     ' back. With 6 available, 4 on the edited row and 10 entered, 6 + 4 - 10 = 0
                     ' passes, while 11 is refused.
-                    If dc_OptionAvailable + hs.dcNb - s_Dc_Nb.Value >= 0 Then
+                    If dc_OptionAvailable + recTSOSelected.dcNb - udc_totalqty.Value >= 0 Then
                         bControl_Available_Ok = True
                     End If
                 End If
@@ -219,12 +219,12 @@ Partial Public Class F_TSOBuySell
                 End If
             End If
             If bControl_Available_Ok = False Then
-                If eFormType = FormType.Current Then
+                If eFormType = FormType.FTAdd Then
                     ' The message shows the same available figure the test used, including the
                     ' added-back quantity when editing.
-                    oMsg.ShowDialog(String.Format(oRM.GetString(ap(1302228108)), s_Dt_Buy.Value.ToString(s_Dt_Buy.CustomFormat), dc_OptionAvailable), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                    oMsg.ShowDialog(String.Format(oRM.GetString(ap(1302228108)), dtp_expiration.Value.ToString(dtp_expiration.CustomFormat), dc_OptionAvailable), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Else
-                    oMsg.ShowDialog(String.Format(oRM.GetString(ap(1302228108)), s_Dt_Buy.Value.ToString(s_Dt_Buy.CustomFormat), (dc_OptionAvailable + hs.dcNb)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                    oMsg.ShowDialog(String.Format(oRM.GetString(ap(1302228108)), dtp_expiration.Value.ToString(dtp_expiration.CustomFormat), (dc_OptionAvailable + recTSOSelected.dcNb)), oRM.GetString(ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 End If
                 GoTo EndProcess
             End If
@@ -235,24 +235,24 @@ Partial Public Class F_TSOBuySell
             '-----------------------------------------------
             Dim accountHolderCurrent As New AccountHolder
 
-            ' Picks the cash account that receives the movement: hv when hu is of kind
-            ' CurrentSecurity, otherwise hu.
-            If hu.Kind = AType.CurrentSecurity Then
-                accountHolderCurrent = hv
+            ' Picks the cash account that receives the movement: recAccountAssociate when recAccountSelected is of kind
+            ' CurrentSecurity, otherwise recAccountSelected.
+            If recAccountSelected.Kind = AType.CurrentSecurity Then
+                accountHolderCurrent = recAccountAssociate
             Else
-                accountHolderCurrent = hu
+                accountHolderCurrent = recAccountSelected
             End If
             ' The pivot date is the value date when a cash type is chosen, otherwise the trade
             ' date. It becomes the receipt date and the cash movement date.
             Dim dDate_Pivot As Date
-            If c_TypeCash.Checked Then
-                dDate_Pivot = s_Dt_Value.Value.Date
+            If checkStop.Checked Then
+                dDate_Pivot = DateStop.Value.Date
             Else
-                dDate_Pivot = s_Dt_Buy.Value.Date
+                dDate_Pivot = dtp_expiration.Value.Date
             End If
             Dim enumUpdateType As UpdateType = Nothing
             ' Also sets enumUpdateType. If it stays 0, no cash movement is booked further down.
-            If CtrlDate_SecurityTransactionCurrentAssociated(eFormType, enumUpdateType, hs, accountHolderCurrent, dDate_Pivot, s_Dc_Amount.Value) = False Then
+            If CtrlDate_SecurityTransactionCurrentAssociated(eFormType, enumUpdateType, recTSOSelected, accountHolderCurrent, dDate_Pivot, nud_stpprice.Value) = False Then
                 GoTo EndProcess
             End If
 
@@ -262,109 +262,109 @@ Partial Public Class F_TSOBuySell
             '---------------------------------------------
             '------------ PRICE MANAGEMENT ---------------
             '---------------------------------------------
-            Add_PriceAndCurrencyToTS(ht, oTSStatus_Info, CType(s_QCy_TypeRef.SelectedValue, TSKind), s_Dt_Buy.Value.Date, s_Dc_Value.Value, True, True)
+            Add_PriceAndCurrencyToTS(recSecuritySelected, oTSStatus_Info, CType(cbx_OrderType.SelectedValue, TSKind), dtp_expiration.Value.Date, udc_iceberg.Value, True, True)
 
             Dim sAmount As String
             ' The amount uses the cash account's decimals when its currency matches the
-            ' security's, otherwise hu's decimals.
-            If accountHolderCurrent.stCurrency = ht.stCurrency Then
-                sAmount = FormatNumber_Transaction(s_Dc_Amount.Value, accountHolderCurrent.iNbDecimalMax, accountHolderCurrent.iNbDecimalDisplay, True, False)
+            ' security's, otherwise recAccountSelected's decimals.
+            If accountHolderCurrent.stCurrency = recSecuritySelected.stCurrency Then
+                sAmount = FormatNumber_Transaction(nud_stpprice.Value, accountHolderCurrent.iNbDecimalMax, accountHolderCurrent.iNbDecimalDisplay, True, False)
             Else
-                sAmount = FormatNumber_Transaction(s_Dc_Amount.Value, hu.iNbDecimalMax, hu.iNbDecimalDisplay, True, False)
+                sAmount = FormatNumber_Transaction(nud_stpprice.Value, recAccountSelected.iNbDecimalMax, recAccountSelected.iNbDecimalDisplay, True, False)
             End If
             Dim sNb As String
             Dim sPrice As String
 
             ' The quantity is kept to the security's maximum decimals but has no fixed display
             ' decimals.
-            sNb = FormatNumber_Transaction(s_Dc_Nb.Value, ht.iDecimalMaxSecurity, 0, True, False)
-            sPrice = FormatNumber_Transaction(s_Dc_Value.Value, ht.iDecimalMaxPrice, ht.iDecimalDisplayPrice, True, False)
+            sNb = FormatNumber_Transaction(udc_totalqty.Value, recSecuritySelected.iDecimalMaxSecurity, 0, True, False)
+            sPrice = FormatNumber_Transaction(udc_iceberg.Value, recSecuritySelected.iDecimalMaxPrice, recSecuritySelected.iDecimalDisplayPrice, True, False)
 
             '---------------------------------------------
             '------------ FORMTYPE MANAGEMENT ------------
             '---------------------------------------------
             Select Case eFormType
-                Case FormType.Current
-                    hs.iIdSecurity = CInt(s_QCy_Security.SelectedValue)
-                    hs.iIdAccount = CInt(s_QCy_Account.SelectedValue)
-                    hs.oStatus = oTSStatus_Info
-                    hs.oKind = CType(s_QCy_TypeRef.SelectedValue, TSKind)
-                    hs.dDate = s_Dt_Buy.Value
-                    hs.oTSPayment = oTSPayment_Take
-                    hs.dcNb = s_Dc_Nb.Value
+                Case FormType.FTAdd
+                    recTSOSelected.iIdSecurity = CInt(cbx_ItemType.SelectedValue)
+                    recTSOSelected.iIdAccount = CInt(cbx_Operator.SelectedValue)
+                    recTSOSelected.oStatus = oTSStatus_Info
+                    recTSOSelected.oKind = CType(cbx_OrderType.SelectedValue, TSKind)
+                    recTSOSelected.dDate = dtp_expiration.Value
+                    recTSOSelected.oTSPayment = oTSPayment_Take
+                    recTSOSelected.dcNb = udc_totalqty.Value
 
                     Select Case oTSKind_Info
                         Case TSKind.Cash
                             ' Only Option entries carry a nominal and accrued interest. Cash
                             ' entries reset both to 0.
-                            hs.dDateReceipt = dDate_Pivot
-                            hs.dcValue = s_Dc_Value.Value
-                            hs.dcAmount = dc_Amount_Info
-                            hs.dcOption = 0
-                            hs.dcAccruedInterest = 0
+                            recTSOSelected.dDateReceipt = dDate_Pivot
+                            recTSOSelected.dcValue = udc_iceberg.Value
+                            recTSOSelected.dcAmount = dc_Amount_Info
+                            recTSOSelected.dcOption = 0
+                            recTSOSelected.dcAccruedInterest = 0
                         Case TSKind.Option
-                            hs.dDateReceipt = dDate_Pivot
-                            hs.dcValue = s_Dc_Value.Value
-                            hs.dcAmount = dc_Amount_Info
+                            recTSOSelected.dDateReceipt = dDate_Pivot
+                            recTSOSelected.dcValue = udc_iceberg.Value
+                            recTSOSelected.dcAmount = dc_Amount_Info
                             If oTSStatus_Info = TSStatus.Buy Then
-                                hs.dcOption = s_Dc_Option.Value
+                                recTSOSelected.dcOption = udc_displayqty.Value
                             Else
                                 ' A sale reuses the recorded nominal, never the field value.
-                                hs.dcOption = dc_Option
+                                recTSOSelected.dcOption = dc_Option
                             End If
-                            hs.dcAccruedInterest = s_Dc_Th_AccruedInterest.Value
+                            recTSOSelected.dcAccruedInterest = udc_price.Value
                         Case TSKind.CashSpent
                             ' CashSpent has no receipt date and no amount. Its value is also
                             ' stored as the nominal.
-                            hs.dDateReceipt = Nothing
-                            hs.dcValue = s_Dc_Value.Value
-                            hs.dcAmount = 0
-                            hs.dcOption = s_Dc_Value.Value
-                            hs.dcAccruedInterest = 0
+                            recTSOSelected.dDateReceipt = Nothing
+                            recTSOSelected.dcValue = udc_iceberg.Value
+                            recTSOSelected.dcAmount = 0
+                            recTSOSelected.dcOption = udc_iceberg.Value
+                            recTSOSelected.dcAccruedInterest = 0
                     End Select
 
                     ' A buy of kind other than CashSpent keeps the optional date as its available
                     ' date. A CashSpent buy keeps it as the expiry date. Sales clear both and
                     ' store the sell option instead.
                     If oTSStatus_Info = TSStatus.Buy Then
-                        If hs.oKind <> TSKind.CashSpent Then
-                            If s_Dt_Av.Checked Then
-                                hs.dDateAvailable = s_Dt_Av.Value.Date
+                        If recTSOSelected.oKind <> TSKind.CashSpent Then
+                            If dtp_GoodTil.Checked Then
+                                recTSOSelected.dDateAvailable = dtp_GoodTil.Value.Date
                             Else
-                                hs.dDateAvailable = Nothing
+                                recTSOSelected.dDateAvailable = Nothing
                             End If
-                            hs.dDateExpiry = Nothing
+                            recTSOSelected.dDateExpiry = Nothing
                         Else
-                            If s_Dt_Av.Checked Then
-                                hs.dDateExpiry = s_Dt_Av.Value.Date
+                            If dtp_GoodTil.Checked Then
+                                recTSOSelected.dDateExpiry = dtp_GoodTil.Value.Date
                             Else
-                                hs.dDateExpiry = Nothing
+                                recTSOSelected.dDateExpiry = Nothing
                             End If
-                            hs.dDateAvailable = Nothing
+                            recTSOSelected.dDateAvailable = Nothing
                         End If
-                        hs.bSellOption = False
+                        recTSOSelected.bSellOption = False
                     Else
-                        hs.dDateAvailable = Nothing
-                        hs.dDateExpiry = Nothing
-                        hs.bSellOption = CBool(s_QCy_SellOption.SelectedValue)
+                        recTSOSelected.dDateAvailable = Nothing
+                        recTSOSelected.dDateExpiry = Nothing
+                        recTSOSelected.bSellOption = CBool(cbx_tifexpiration.SelectedValue)
                     End If
-                    hs.stNoteDecrypted = s_Txt_Note.Text.Trim
-                    Dim sQuery As String = Add_SecurityTransactionOrigin(hs, False)
+                    recTSOSelected.stNoteDecrypted = tbx_ref.Text.Trim
+                    Dim sQuery As String = Add_SecurityTransactionOrigin(recTSOSelected, False)
                     Dim sMsgError As String = String.Empty
 
                     ' With an empty query nothing is written and no message is shown.
                     If sQuery <> String.Empty Then
                         Dim bExecuteRequest_Ok As Boolean = ExecuteSQLNonQuery(sQuery, oConnection, True, False, True, Nothing, sMsgError)
                         If bExecuteRequest_Ok Then
-                            hw = True
+                            recTSOSelected.bNeedUpdateData = True
                             ' The new id is read back as the highest id for this security and
                             ' account pair. This assumes the row just inserted has that highest
                             ' id.
-                            hs.iIdTSO = Get_IdMaxTableNoInDataset(ap(1302231824), New Integer() {hs.iIdSecurity, hs.iIdAccount}, New String() {ap(1302231811), ap(1302231816)}, ap(1302231933), oConnection, oDataSetMain)
+                            recTSOSelected.iIdTSO = Get_IdMaxTableNoInDataset(ap(1302231824), New Integer() {recTSOSelected.iIdSecurity, recTSOSelected.iIdAccount}, New String() {ap(1302231811), ap(1302231816)}, ap(1302231933), oConnection, oDataSetMain)
                             ' The plain note is cached in the dataset. AcceptChanges stops it
                             ' being treated as a pending change.
-                            If hs.stNoteDecrypted <> String.Empty Then
-                                oDataSetMain.Tables(ap(1302231919)).Rows.Add(hs.iIdTSO, hs.iIdAccount, hs.stNoteDecrypted)
+                            If recTSOSelected.stNoteDecrypted <> String.Empty Then
+                                oDataSetMain.Tables(ap(1302231919)).Rows.Add(recTSOSelected.iIdTSO, recTSOSelected.iIdAccount, recTSOSelected.stNoteDecrypted)
                                 oDataSetMain.Tables(ap(1302231919)).AcceptChanges()
                             End If
 
@@ -397,50 +397,50 @@ Partial Public Class F_TSOBuySell
 
                             Select Case oTSKind_Info
                                 Case TSKind.Cash
-                                    s_QCy_LastAdd.Text = sSpace + SpaceEx(2) + s_QCy_Account.Text + SpaceEx(2) + oRM.GetString(ap(1302228797)) + SpaceEx(1) + sAmount + SpaceEx(1) + ht.stCurrency + SpaceEx(2) + oRM.GetString(ap(1302228783)) + SpaceEx(1) + s_Dt_Buy.Value.ToShortDateString + Environment.NewLine + oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + SpaceEx(2) + ht.stName + Environment.NewLine + sSpace2 + ap(1302231719) + sPrice
+                                    Label3.Text = sSpace + SpaceEx(2) + cbx_Operator.Text + SpaceEx(2) + oRM.GetString(ap(1302228797)) + SpaceEx(1) + sAmount + SpaceEx(1) + recSecuritySelected.stCurrency + SpaceEx(2) + oRM.GetString(ap(1302228783)) + SpaceEx(1) + dtp_expiration.Value.ToShortDateString + Environment.NewLine + oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + SpaceEx(2) + recSecuritySelected.stName + Environment.NewLine + sSpace2 + ap(1302231719) + sPrice
                                 Case TSKind.Option
-                                    s_QCy_LastAdd.Text = sSpace + SpaceEx(2) + s_QCy_Account.Text + SpaceEx(2) + oRM.GetString(ap(1302228797)) + SpaceEx(1) + sAmount + SpaceEx(1) + ht.stCurrency + SpaceEx(2) + oRM.GetString(ap(1302228783)) + SpaceEx(1) + s_Dt_Buy.Value.ToShortDateString + Environment.NewLine + oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + SpaceEx(2) + ht.stName + Environment.NewLine + sSpace2 + ap(1302231719) + sPrice
+                                    Label3.Text = sSpace + SpaceEx(2) + cbx_Operator.Text + SpaceEx(2) + oRM.GetString(ap(1302228797)) + SpaceEx(1) + sAmount + SpaceEx(1) + recSecuritySelected.stCurrency + SpaceEx(2) + oRM.GetString(ap(1302228783)) + SpaceEx(1) + dtp_expiration.Value.ToShortDateString + Environment.NewLine + oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + SpaceEx(2) + recSecuritySelected.stName + Environment.NewLine + sSpace2 + ap(1302231719) + sPrice
                                 Case TSKind.CashSpent
-                                    s_QCy_LastAdd.Text = sSpace + SpaceEx(2) + s_QCy_Account.Text + SpaceEx(2) + oRM.GetString(ap(1302228783)) + SpaceEx(1) + s_Dt_Buy.Value.ToShortDateString + Environment.NewLine + oRM.GetString(ap(1302228753)) + ap(1302231719) + sNb + SpaceEx(2) + ht.stName + Environment.NewLine + sSpace2 + ap(1302231719) + sPrice
+                                    Label3.Text = sSpace + SpaceEx(2) + cbx_Operator.Text + SpaceEx(2) + oRM.GetString(ap(1302228783)) + SpaceEx(1) + dtp_expiration.Value.ToShortDateString + Environment.NewLine + oRM.GetString(ap(1302228753)) + ap(1302231719) + sNb + SpaceEx(2) + recSecuritySelected.stName + Environment.NewLine + sSpace2 + ap(1302231719) + sPrice
                             End Select
 
-                            Presentation_LastDataAdd(s_QCy_LastAdd)
+                            Presentation_LastDataAdd(Label3)
                         Else
                             ' Id 0 marks that the entry was not saved.
-                            hs.iIdTSO = 0
+                            recTSOSelected.iIdTSO = 0
                             oMsg.ShowDialog(oRM.GetString(ap(1302231724)) + Environment.NewLine + Environment.NewLine + sMsgError, ap(1302231704), MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
                     End If
-                Case FormType.New
-                    hs.iIdSecurity = CInt(s_QCy_Security.SelectedValue)
+                Case FormType.FTModify
+                    recTSOSelected.iIdSecurity = CInt(cbx_ItemType.SelectedValue)
                     Dim bAllowDeleteMessage As Boolean = False
                     ' Dates left unset send the same default token as an empty note.
                     Dim sParamDateAvailableUpdate As String = ap(1302231794)
                     Dim sParamDateExpiryUpdate As String = ap(1302231794)
                     If oTSStatus_Info = TSStatus.Buy Then
-                        If hs.oKind <> TSKind.CashSpent Then
-                            If s_Dt_Av.Checked Then
-                                sParamDateAvailableUpdate = ap(1302231690) + FormatDate_DateToBdd(s_Dt_Av.Value) + ap(1302231690)
+                        If recTSOSelected.oKind <> TSKind.CashSpent Then
+                            If dtp_GoodTil.Checked Then
+                                sParamDateAvailableUpdate = ap(1302231690) + FormatDate_DateToBdd(dtp_GoodTil.Value) + ap(1302231690)
                             End If
                         Else
-                            If s_Dt_Av.Checked Then
-                                sParamDateExpiryUpdate = ap(1302231690) + FormatDate_DateToBdd(s_Dt_Av.Value) + ap(1302231690)
+                            If dtp_GoodTil.Checked Then
+                                sParamDateExpiryUpdate = ap(1302231690) + FormatDate_DateToBdd(dtp_GoodTil.Value) + ap(1302231690)
                             End If
                         End If
                     Else
                         ' For sales, the sell option choice is sent as bAllowDeleteMessage.
-                        bAllowDeleteMessage = CBool(s_QCy_SellOption.SelectedValue)
+                        bAllowDeleteMessage = CBool(cbx_tifexpiration.SelectedValue)
                     End If
                     Dim sNoteMSG_UpdateTSMessage As Object = System.DBNull.Value
                     Dim sParamNoteMSG_UPdate As String
-                    If s_Txt_Note.Text.Trim <> String.Empty Then
+                    If tbx_ref.Text.Trim <> String.Empty Then
                         ' The encryption key depends on the selected account. Because the note is
                         ' re-encrypted on every save, moving an entry to another account keeps its
                         ' note readable.
-                        Dim Sys_ctrlencrypt As New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(CInt(s_QCy_Account.SelectedValue), Integer.MaxValue))
-                        sParamNoteMSG_UPdate = ap(1302231690) + Sys_ctrlencrypt.EncryptData(s_Txt_Note.Text.Trim) + ap(1302231690)
+                        Dim Sys_ctrlencrypt As New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(CInt(cbx_Operator.SelectedValue), Integer.MaxValue))
+                        sParamNoteMSG_UPdate = ap(1302231690) + Sys_ctrlencrypt.EncryptData(tbx_ref.Text.Trim) + ap(1302231690)
                         ' The cache keeps the plain text, and DBNull when the note is empty.
-                        sNoteMSG_UpdateTSMessage = s_Txt_Note.Text.Trim
+                        sNoteMSG_UpdateTSMessage = tbx_ref.Text.Trim
                     Else
                         sParamNoteMSG_UPdate = ap(1302231794)
                     End If
@@ -449,28 +449,28 @@ Partial Public Class F_TSOBuySell
                         Case TSKind.Cash
                             ' InvariantCulture keeps a dot as the decimal separator whatever the
                             ' user's locale. The Cash query sends the signed amount.
-                            sQuery = ap(1302231783) + CInt(s_QCy_Security.SelectedValue).ToString + ap(1302231750) + CInt(s_QCy_Account.SelectedValue).ToString + ap(1302231606) + CInt(oTSStatus_Info).ToString + ap(1302231591) + CInt(oTSPayment_Take).ToString + ap(1302228862) + FormatDate_TimeToBdd(s_Dt_Buy.Value) + ap(1302228832) + FormatDate_DateToBdd(dDate_Pivot) + ap(1302231562) + s_Dc_Nb.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228831) + s_Dc_Value.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302231673) + dc_Amount_Info.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302231657) + CInt(TSKind.Cash).ToString + ap(1302231642) + sParamNoteMSG_UPdate + ap(1302228815) + sParamDateAvailableUpdate + ap(1302228631) + Get_BoolToSQL(bAllowDeleteMessage) + ap(1302230524) + hs.iIdTSO.ToString + ap(1302230471)
+                            sQuery = ap(1302231783) + CInt(cbx_ItemType.SelectedValue).ToString + ap(1302231750) + CInt(cbx_Operator.SelectedValue).ToString + ap(1302231606) + CInt(oTSStatus_Info).ToString + ap(1302231591) + CInt(oTSPayment_Take).ToString + ap(1302228862) + FormatDate_TimeToBdd(dtp_expiration.Value) + ap(1302228832) + FormatDate_DateToBdd(dDate_Pivot) + ap(1302231562) + udc_totalqty.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228831) + udc_iceberg.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302231673) + dc_Amount_Info.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302231657) + CInt(TSKind.Cash).ToString + ap(1302231642) + sParamNoteMSG_UPdate + ap(1302228815) + sParamDateAvailableUpdate + ap(1302228631) + Get_BoolToSQL(bAllowDeleteMessage) + ap(1302230524) + recTSOSelected.iIdTSO.ToString + ap(1302230471)
                         Case TSKind.Option
                             Dim dcOption As Decimal
                             If oTSStatus_Info = TSStatus.Buy Then
-                                dcOption = s_Dc_Option.Value
+                                dcOption = udc_displayqty.Value
                             Else
                                 dcOption = dc_Option
                             End If
                             Dim sParamTh_Accrued As String
                             ' Accrued interest is sent only when positive. Zero or less sends the
                             ' default token.
-                            If s_Dc_Th_AccruedInterest.Value > 0 Then
-                                Dim dc_Th_AccruedInterest As Decimal = s_Dc_Th_AccruedInterest.Value
+                            If udc_price.Value > 0 Then
+                                Dim dc_Th_AccruedInterest As Decimal = udc_price.Value
                                 sParamTh_Accrued = dc_Th_AccruedInterest.ToString(System.Globalization.CultureInfo.InvariantCulture)
                             Else
                                 sParamTh_Accrued = ap(1302231794)
                             End If
-                            sQuery = ap(1302231783) + CInt(s_QCy_Security.SelectedValue).ToString + ap(1302231750) + CInt(s_QCy_Account.SelectedValue).ToString + ap(1302231606) + CInt(oTSStatus_Info).ToString + ap(1302231591) + CInt(oTSPayment_Take).ToString + ap(1302228862) + FormatDate_TimeToBdd(s_Dt_Buy.Value) + ap(1302228832) + FormatDate_DateToBdd(dDate_Pivot) + ap(1302231562) + s_Dc_Nb.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228831) + s_Dc_Value.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302231673) + s_Dc_Amount.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302231657) + CInt(TSKind.Option).ToString + ap(1302228618) + dcOption.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228731) + sParamTh_Accrued + ap(1302231642) + sParamNoteMSG_UPdate + ap(1302228715) + sParamDateAvailableUpdate + ap(1302228631) + Get_BoolToSQL(bAllowDeleteMessage) + ap(1302230524) + hs.iIdTSO.ToString + ap(1302230471)
+                            sQuery = ap(1302231783) + CInt(cbx_ItemType.SelectedValue).ToString + ap(1302231750) + CInt(cbx_Operator.SelectedValue).ToString + ap(1302231606) + CInt(oTSStatus_Info).ToString + ap(1302231591) + CInt(oTSPayment_Take).ToString + ap(1302228862) + FormatDate_TimeToBdd(dtp_expiration.Value) + ap(1302228832) + FormatDate_DateToBdd(dDate_Pivot) + ap(1302231562) + udc_totalqty.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228831) + udc_iceberg.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302231673) + nud_stpprice.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302231657) + CInt(TSKind.Option).ToString + ap(1302228618) + dcOption.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228731) + sParamTh_Accrued + ap(1302231642) + sParamNoteMSG_UPdate + ap(1302228715) + sParamDateAvailableUpdate + ap(1302228631) + Get_BoolToSQL(bAllowDeleteMessage) + ap(1302230524) + recTSOSelected.iIdTSO.ToString + ap(1302230471)
                         Case TSKind.CashSpent
                             ' CashSpent is always saved as a Cash-paid Buy with no value date, and
                             ' the sell option is forced to False.
-                            sQuery = ap(1302231783) + CInt(s_QCy_Security.SelectedValue).ToString + ap(1302231750) + CInt(s_QCy_Account.SelectedValue).ToString + ap(1302231606) + CInt(TSStatus.Buy).ToString + ap(1302231591) + CInt(TSPayment.Cash).ToString + ap(1302228862) + FormatDate_TimeToBdd(s_Dt_Buy.Value) + ap(1302230908) + s_Dc_Nb.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228831) + s_Dc_Value.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228700) + CInt(TSKind.CashSpent).ToString + ap(1302231642) + sParamNoteMSG_UPdate + ap(1302228618) + s_Dc_Value.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228528) + sParamDateExpiryUpdate + ap(1302228504) + Get_BoolToSQL(False) + ap(1302230524) + hs.iIdTSO.ToString + ap(1302230471)
+                            sQuery = ap(1302231783) + CInt(cbx_ItemType.SelectedValue).ToString + ap(1302231750) + CInt(cbx_Operator.SelectedValue).ToString + ap(1302231606) + CInt(TSStatus.Buy).ToString + ap(1302231591) + CInt(TSPayment.Cash).ToString + ap(1302228862) + FormatDate_TimeToBdd(dtp_expiration.Value) + ap(1302230908) + udc_totalqty.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228831) + udc_iceberg.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228700) + CInt(TSKind.CashSpent).ToString + ap(1302231642) + sParamNoteMSG_UPdate + ap(1302228618) + udc_iceberg.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + ap(1302228528) + sParamDateExpiryUpdate + ap(1302228504) + Get_BoolToSQL(False) + ap(1302230524) + recTSOSelected.iIdTSO.ToString + ap(1302230471)
                     End Select
                     Dim sMsgError As String = String.Empty
                     Dim bExecuteRequest_Ok As Boolean = ExecuteSQLNonQuery(sQuery, oConnection, True, False, True, Nothing, sMsgError)
@@ -478,30 +478,30 @@ Partial Public Class F_TSOBuySell
                         ' Keeps the cached note in step with the saved one. A note that was empty
                         ' is added, a note cleared to empty is deleted, and any other change is
                         ' updated in place.
-                        If s_Txt_Note.Text.Trim <> hs.stNoteDecrypted Then
-                            If hs.stNoteDecrypted = String.Empty Then
-                                oDataSetMain.Tables(ap(1302231919)).Rows.Add(hs.iIdTSO, CInt(s_QCy_Account.SelectedValue), s_Txt_Note.Text.Trim)
+                        If tbx_ref.Text.Trim <> recTSOSelected.stNoteDecrypted Then
+                            If recTSOSelected.stNoteDecrypted = String.Empty Then
+                                oDataSetMain.Tables(ap(1302231919)).Rows.Add(recTSOSelected.iIdTSO, CInt(cbx_Operator.SelectedValue), tbx_ref.Text.Trim)
                                 oDataSetMain.Tables(ap(1302231919)).AcceptChanges()
                             Else
-                                If s_Txt_Note.Text.Trim <> String.Empty Then
+                                If tbx_ref.Text.Trim <> String.Empty Then
                                     ' Rows.Find looks the row up by the table's primary key, here
                                     ' the transaction id.
-                                    Dim drMain As DataRow = oDataSetMain.Tables(ap(1302231919)).Rows.Find(hs.iIdTSO)
+                                    Dim drMain As DataRow = oDataSetMain.Tables(ap(1302231919)).Rows.Find(recTSOSelected.iIdTSO)
                                     drMain.BeginEdit()
-                                    drMain.Item(ap(1302231816)) = CInt(s_QCy_Account.SelectedValue)
+                                    drMain.Item(ap(1302231816)) = CInt(cbx_Operator.SelectedValue)
                                     drMain.Item(ap(1302230479)) = sNoteMSG_UpdateTSMessage
                                     drMain.EndEdit()
                                     drMain.AcceptChanges()
                                 Else
-                                    oDataSetMain.Tables(ap(1302231919)).Rows.Find(hs.iIdTSO).Delete()
+                                    oDataSetMain.Tables(ap(1302231919)).Rows.Find(recTSOSelected.iIdTSO).Delete()
                                     oDataSetMain.Tables(ap(1302231919)).AcceptChanges()
                                 End If
                             End If
                         End If
                         ' Marks the edited entry so its data gets refreshed.
-                        hs.bNeedUpdateData = True
+                        recTSOSelected.bNeedUpdateData = True
                     Else
-                        hs.iIdTSO = 0
+                        recTSOSelected.iIdTSO = 0
                         oMsg.ShowDialog(oRM.GetString(ap(1302231724)) + Environment.NewLine + Environment.NewLine + sMsgError, ap(1302231704), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
             End Select
@@ -521,7 +521,7 @@ Partial Public Class F_TSOBuySell
                     iSubCategory_Find = Get_IdSubCategoryFromG(1)
                     Select Case oTSKind_Info
                         Case TSKind.Cash
-                            sMessageInfo = oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + Environment.NewLine + oRM.GetString(ap(1302228168)) + ap(1302231719) + sPrice + SpaceEx(1) + ht.stCurrency
+                            sMessageInfo = oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + Environment.NewLine + oRM.GetString(ap(1302228168)) + ap(1302231719) + sPrice + SpaceEx(1) + recSecuritySelected.stCurrency
                         Case TSKind.Option
                             sMessageInfo = oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + Environment.NewLine + oRM.GetString(ap(1302227985)) + ap(1302231719) + sPrice + ap(1302228599)
                         Case TSKind.CashSpent
@@ -533,7 +533,7 @@ Partial Public Class F_TSOBuySell
                     iSubCategory_Find = Get_IdSubCategoryFromG(2)
                     Select Case oTSKind_Info
                         Case TSKind.Cash
-                            sMessageInfo = oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + Environment.NewLine + oRM.GetString(ap(1302228878)) + ap(1302231719) + sPrice + SpaceEx(1) + ht.stCurrency
+                            sMessageInfo = oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + Environment.NewLine + oRM.GetString(ap(1302228878)) + ap(1302231719) + sPrice + SpaceEx(1) + recSecuritySelected.stCurrency
                         Case TSKind.Option
                             sMessageInfo = oRM.GetString(ap(1302231360)) + ap(1302231719) + sNb + Environment.NewLine + oRM.GetString(ap(1302228950)) + ap(1302231719) + sPrice + ap(1302228599)
                     End Select
@@ -545,24 +545,24 @@ Partial Public Class F_TSOBuySell
                 If bCurrent_Ok Then
                     ' Books the movement at the trade date, with the pivot date and the signed
                     ' amount.
-                    AddModify_SecurityTransactionCurrentAssociated(enumUpdateType, hs, accountHolderCurrent, ht, oTCType_Find, s_Dt_Buy.Value.Date, dDate_Pivot, dc_Amount_Info, iSubCategory_Find, TCLinkType.Security, sMessageInfo)
+                    AddModify_SecurityTransactionCurrentAssociated(enumUpdateType, recTSOSelected, accountHolderCurrent, recSecuritySelected, oTCType_Find, dtp_expiration.Value.Date, dDate_Pivot, dc_Amount_Info, iSubCategory_Find, TCLinkType.Security, sMessageInfo)
                 End If
             End If
 
             'Préparation de la saisie suivante
-            If eFormType = FormType.New Then
+            If eFormType = FormType.FTModify Then
                 ' Editing closes the window. Adding keeps it open, keeps the chosen security and
                 ' account, and clears the figures for the next entry.
                 Close()
             Else
-                s_Dt_Av.Checked = False
-                s_Dc_Nb.Value = 0
-                s_Dc_Value.Value = 0
-                s_Dc_Option.Value = 0
-                s_Dc_Th_AccruedInterest.Value = 0
-                s_Dc_Amount.Value = 0
-                s_Txt_Note.Text = String.Empty
-                s_Dt_Buy.Select()
+                dtp_GoodTil.Checked = False
+                udc_totalqty.Value = 0
+                udc_iceberg.Value = 0
+                udc_displayqty.Value = 0
+                udc_price.Value = 0
+                nud_stpprice.Value = 0
+                tbx_ref.Text = String.Empty
+                dtp_expiration.Select()
             End If
 
 EndProcess:

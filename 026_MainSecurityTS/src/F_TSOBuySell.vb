@@ -31,49 +31,10 @@ Partial Public Class F_TSOBuySell
     Private components As System.ComponentModel.IContainer
 
     ''' <summary>
-    ''' WithEvents lets Handles clauses bind to these controls. Assigning a new control to one of
-    ''' these fields moves its handlers to that control.
+    ''' WithEvents lets Handles clauses bind to these controls. The form's controls are declared in
+    ''' F_TSOBuySell.Controls.vb under the names the designer creates.
     ''' </summary>
-    Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
-    Friend WithEvents Cancel As System.Windows.Forms.Button
-    Friend WithEvents OK As System.Windows.Forms.Button
-    Friend WithEvents L_LastData As System.Windows.Forms.Label
-    Friend WithEvents L_Last As System.Windows.Forms.Label
-    Friend WithEvents FLP_Kind As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents RB_Buy As System.Windows.Forms.RadioButton
-    Friend WithEvents RB_Sell As System.Windows.Forms.RadioButton
-    Friend WithEvents Btn_Calendar As System.Windows.Forms.Button
-    Friend WithEvents CB_PaymentOption As System.Windows.Forms.ComboBox
-    Friend WithEvents CB_Deferred As System.Windows.Forms.CheckBox
-    Friend WithEvents DTP_DateValue As System.Windows.Forms.DateTimePicker
-    Friend WithEvents L_Notes As System.Windows.Forms.Label
-    Friend WithEvents TB_Notes As System.Windows.Forms.TextBox
-    Friend WithEvents NUD_Amount As System.Windows.Forms.NumericUpDown
-    Friend WithEvents L_Amount As System.Windows.Forms.Label
-    Friend WithEvents NUD_NbSecurity As System.Windows.Forms.NumericUpDown
-    Friend WithEvents L_NbSecurity As System.Windows.Forms.Label
-    Friend WithEvents CB_AccountAssociated As System.Windows.Forms.ComboBox
-    Friend WithEvents L_AccountAssociated As System.Windows.Forms.Label
-    Friend WithEvents CB_Security As System.Windows.Forms.ComboBox
-    Friend WithEvents L_Security As System.Windows.Forms.Label
-    Friend WithEvents CB_Kind As System.Windows.Forms.ComboBox
-    Friend WithEvents L_Kind As System.Windows.Forms.Label
-    Friend WithEvents CB_Account As System.Windows.Forms.ComboBox
-    Friend WithEvents L_Account As System.Windows.Forms.Label
-    Friend WithEvents L_Date As System.Windows.Forms.Label
-    Friend WithEvents DTP_Date As System.Windows.Forms.DateTimePicker
-    Friend WithEvents L_SellOption As System.Windows.Forms.Label
-    Friend WithEvents CB_SellOption As System.Windows.Forms.ComboBox
-    Friend WithEvents NUD_Pair As System.Windows.Forms.NumericUpDown
-    Friend WithEvents L_Pair As System.Windows.Forms.Label
-    Friend WithEvents NUD_AccruedInterest As System.Windows.Forms.NumericUpDown
-    Friend WithEvents L_AccruedInterest As System.Windows.Forms.Label
-    Friend WithEvents DTP_DateAvailable As System.Windows.Forms.DateTimePicker
-    Friend WithEvents L_DateAvailable As System.Windows.Forms.Label
-    Friend WithEvents NUD_Quotation As System.Windows.Forms.NumericUpDown
-    Friend WithEvents L_Quotation As System.Windows.Forms.Label
-    Friend WithEvents L_Currency As System.Windows.Forms.Label
 
 #Region "Variable"
     ''' <summary>
@@ -132,6 +93,7 @@ Partial Public Class F_TSOBuySell
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        AddHandler btn_buy.Click, AddressOf Ok_Click
     End Sub
 
 End Class

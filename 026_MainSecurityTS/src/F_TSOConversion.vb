@@ -235,7 +235,7 @@ Public Class F_TSOConversion
 
             ' Only accounts whose default payment is unset or Undefined can take a conversion. The
             ' two other payment kinds show a message and save nothing.
-            Select Case Get_TSOPaymentDefault(strIdentifier)
+            Select Case Get_TSOPaymentDefault(strIdentifier, 0)
                 Case Nothing, TSPayment.Undefined
                     Dim iIdTSOSecuritySource As Integer = CB_SecuritySource.SelectedValue
                     Dim iIdTSOSecurityTarget As Integer = CB_SecurityTarget.SelectedValue

@@ -35,7 +35,7 @@ Partial Public Class F_TSOM
             Dim eTSStatus As TSStatus
 
             'Recherche DataRow Selectionné
-            oDr = DGV_Get_DataRowSelected(Me.DGV_MAIN, STRUC_TSO_COL_ID_TSO, 0)
+            oDr = DGV_Get_DataRowSelected(Me.DataGrid_TypeDuree, STRUC_TSO_COL_ID_TSO, 0)
 
             If oDr IsNot Nothing Then
                 oTSO = Nothing
@@ -95,7 +95,7 @@ Partial Public Class F_TSOM
                         oSecurityData = Get_SecurityData(oTv, CInt(oDr.Item(STRUC_TSO_COL_ID_SECURITY)))
                         ' The form gets the absolute value of the entry id, so a negative id
                         ' stored in the row still reaches it as a positive one.
-                        Get_Plugin(UI_SECURITY_DAILY, True).OpenForm1(FormType.eFormTypeLinkToPresenter, Me.Handle, oSecurityData, SItem.eSecurityStock, Math.Abs(CInt(oDr.Item(STRUC_PFO_COL_ID_ENTRY))))
+                        Get_Plugin(UI_SECURITY_DAILY, True).OpenForm1(FormType.eFormTypeLinkToPresenter, Me.Handle, New Object() {oSecurityData, SItem.eSecurityStock, Math.Abs(CInt(oDr.Item(STRUC_PFO_COL_ID_ENTRY)))})
                         oTSO.bNeedUpdateData = True
 
                     Case TSStatus.eTSStatusPlacementInvest, TSStatus.eTSStatusDesinvest
@@ -135,13 +135,13 @@ Partial Public Class F_TSOM
                     ' The top visible row is read after the rebuild and before the plugin refresh,
                     ' and it is passed on so the scroll position can be restored with the
                     ' selection.
-                    Dim iSelectedRowIndex As Integer = DGV_MAIN.FirstDisplayedScrollingRowIndex
+                    Dim iSelectedRowIndex As Integer = DataGrid_TypeDuree.FirstDisplayedScrollingRowIndex
 
                     Update_PluginData(RefreshType.eRefreshAllData, String.Empty)
 
                     'Si formulaire vient d'être créer
                     'Selection 'élément créé
-                    DGV_SelectLineFromId(oTSO.iIdTSO.ToString, DT_TSO.Index, DGV_MAIN, iSelectedRowIndex)
+                    DGV_SelectLineFromId(oTSO.iIdTSO.ToString, Cl_generatrice.Index, DataGrid_TypeDuree, iSelectedRowIndex)
 
                 End If
 
@@ -166,7 +166,7 @@ Partial Public Class F_TSOM
 
 
             'Recherche DataRow Selectionné
-            oDr = DGV_Get_DataRowSelected(DGV_MAIN, STRUC_TSO_COL_ID_TSO, 0)
+            oDr = DGV_Get_DataRowSelected(DataGrid_TypeDuree, STRUC_TSO_COL_ID_TSO, 0)
 
             If oDr IsNot Nothing Then
                 If oDr.Item(STRUC_TSO_COL_TCP_PLACEMENT_TC) IsNot System.DBNull.Value Then
@@ -192,7 +192,7 @@ Partial Public Class F_TSOM
                                 'Modification
                                 SecurityTSVariable.bDeSelectOnLostFocusMain = False
 
-                                Get_Plugin(UI_TC_MAIN, True).OpenForm1(FormType.eFormTypeLinkToPresenter, Me.Handle, oTC, False, True, 0, True)
+                                Get_Plugin(UI_TC_MAIN, True).OpenForm1(FormType.eFormTypeLinkToPresenter, Me.Handle, New Object() {oTC, False, True, 0, True})
 
                                 SecurityTSVariable.bDeSelectOnLostFocusMain = True
 
@@ -205,13 +205,13 @@ Partial Public Class F_TSOM
 
                                 SecurityTSBuild(iIdSecurityMain, iIdPlugIn, "GRID_SECURITY_TS_MAIN", "GRID_SECURITY_TS_MAIN_COL_DATE", Date.Today.AddDays(1).AddMinutes(-1), True, False, True, Nothing, True, Nothing, True)
 
-                                iSelectedRowIndex = DGV_MAIN.FirstDisplayedScrollingRowIndex
+                                iSelectedRowIndex = DataGrid_TypeDuree.FirstDisplayedScrollingRowIndex
 
                                 Update_PluginData(RefreshType.eRefreshAllData, String.Empty)
 
                                 'Si formulaire vient d'être créer
                                 'Selection 'élément créé
-                                DGV_SelectLineFromId(iIdTransaction.ToString, DT_TSO.Index, DGV_MAIN, iSelectedRowIndex)
+                                DGV_SelectLineFromId(iIdTransaction.ToString, Cl_generatrice.Index, DataGrid_TypeDuree, iSelectedRowIndex)
 
                             End If
 
@@ -251,7 +251,7 @@ Partial Public Class F_TSOM
             Dim oDrLinkTC As DataRow
 
             'Recherche DataRow Selectionné
-            oDr = DGV_Get_DataRowSelected(DGV_MAIN, STRUC_TSO_COL_ID_TSO, iSelectedRowIndex)
+            oDr = DGV_Get_DataRowSelected(DataGrid_TypeDuree, STRUC_TSO_COL_ID_TSO, iSelectedRowIndex)
 
             If oDr IsNot Nothing Then
 
@@ -388,15 +388,15 @@ Partial Public Class F_TSOM
 
                         ' The scroll position is read after the rebuild and before the plugin
                         ' refresh, then restored just below.
-                        iNewSelectedRowIndex = DGV_MAIN.FirstDisplayedScrollingRowIndex
+                        iNewSelectedRowIndex = DataGrid_TypeDuree.FirstDisplayedScrollingRowIndex
 
                         Update_PluginData(RefreshType.eRefreshAllData, String.Empty)
 
                         'Reselection de la ligne
-                        If iNewSelectedRowIndex > -1 AndAlso DGV_MAIN.Rows.Count > 0 Then DGV_MAIN.FirstDisplayedScrollingRowIndex = iNewSelectedRowIndex
+                        If iNewSelectedRowIndex > -1 AndAlso DataGrid_TypeDuree.Rows.Count > 0 Then DataGrid_TypeDuree.FirstDisplayedScrollingRowIndex = iNewSelectedRowIndex
                         ' The old index now points to the row that followed the deleted one. The
                         ' bound check covers the case where the last row was removed.
-                        If iSelectedRowIndex < DGV_MAIN.Rows.Count Then DGV_MAIN.Rows(iSelectedRowIndex).Selected = True
+                        If iSelectedRowIndex < DataGrid_TypeDuree.Rows.Count Then DataGrid_TypeDuree.Rows(iSelectedRowIndex).Selected = True
 
                     End If
                 End If

@@ -7,31 +7,25 @@ Partial Public Class F_TSOM
     Dim AddUpdate_F_TSOM As Boolean = False
 
     'Déclaration des Multithreading
-    Public Delegate Sub Translate_F_TSOMDelegateHandler()
     ''' <summary>
     ''' Field initializers run before the constructor body, so every delegate below already exists
-    ''' when LoadMain_F_TSOM is called from New. They take no arguments, so they can be passed
-    ''' directly to Control.Invoke or BeginInvoke to run the target on the form's thread.
+    ''' when LoadMain_F_TSOM is called from New. Their types, with the arguments PluginClass passes
+    ''' to Control.Invoke, are declared in F_TSOM.11.
     ''' </summary>
     Public Translate_F_TSOMDelegate As New Translate_F_TSOMDelegateHandler(AddressOf Translate_F_TSOM)
 
-    Public Delegate Sub Presentation_F_TSOMDelegateHandler()
     Public Presentation_F_TSOMDelegate As New Presentation_F_TSOMDelegateHandler(AddressOf Presentation_F_TSOM)
 
-    Public Delegate Sub LoadParameterDelegateHandler()
     Public LoadParameterDelegate As New LoadParameterDelegateHandler(AddressOf LoadParameter_F_TSOM)
 
-    Public Delegate Sub LoadMainDelegateHandler()
     Public LoadMainDelegate As New LoadMainDelegateHandler(AddressOf LoadMain_F_TSOM)
 
-    Public Delegate Sub SecurityTSSearchDelegateHandler()
     ''' <summary>
     ''' This delegate runs LoadParameter_F_TSOM, the same target as LoadParameterDelegate, so
     ''' changing that method changes what both delegates do.
     ''' </summary>
     Public SecurityTSSearchDelegate As New SecurityTSSearchDelegateHandler(AddressOf LoadParameter_F_TSOM)
 
-    Public Delegate Sub SecurityTSSearchEraseDelegateHandler()
     ''' <summary>
     ''' This delegate runs LoadMain_F_TSOM, the same target as LoadMainDelegate and the constructor,
     ''' so that method runs again every time either delegate is invoked and must tolerate repeated
@@ -39,12 +33,12 @@ Partial Public Class F_TSOM
     ''' </summary>
     Public SecurityTSSearchEraseDelegate As New SecurityTSSearchEraseDelegateHandler(AddressOf LoadMain_F_TSOM)
 
-    Public Delegate Sub EnableMultiSecurityDelegateHandler()
     Public EnableMultiSecurityDelegate As New EnableMultiSecurityDelegateHandler(AddressOf EnableMultiSecurity_F_TSOM)
 
     Public Sub New()
-        ' The constructor does nothing else, so all of the form's setup depends on
+        ' The controls come from the designer; the rest of the form's setup depends on
         ' LoadMain_F_TSOM.
+        InitializeComponent()
         LoadMain_F_TSOM()
     End Sub
 

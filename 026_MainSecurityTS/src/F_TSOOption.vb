@@ -254,11 +254,11 @@ Public Class F_TSOOption
     Private Function Translate_Form(ByVal F As F_TSOOption) As Boolean
         Try
             Select Case eFormType
-                Case FormType.Adding
+                Case FormType.FTAdd
 
                     F.Text = oRM.GetString("add")
 
-                Case FormType.Modif
+                Case FormType.FTModify
 
                     Select Case strTSOData.oStatus
                         Case TSStatus.Sell
@@ -326,7 +326,7 @@ Public Class F_TSOOption
             MinimumSize = New Size(iWidth, iHeight)
             HelpProvider.HelpNamespace = GetXml_KeyString(XmlDocReference, "HelpFile", String.Empty)
 
-            Run_SubStaticFromPlugin(Path.Combine(oAssemblyPluginMain.Info.DirectoryPath, "launcher"), "Launcher", "WaitUntilFormRunning", New Object() {True})
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "launcher"), "Launcher", "WaitUntilFormRunning", New Object() {True})
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Processing", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -364,10 +364,10 @@ Public Class F_TSOOption
             Dim arrLauncher(1) As Object
             arrLauncher(0) = oRM.GetString("launching_soft")
             arrLauncher(1) = True
-            Run_SubStaticFromPlugin(Path.Combine(oAssemblyPluginMain.Info.DirectoryPath, "launcher"), "Launcher", "SetTextAccountant", arrLauncher)
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "launcher"), "Launcher", "SetTextAccountant", arrLauncher)
 
             Dim IdAccountTSO As Integer
-            If eFormType = FormType.Adding Then
+            If eFormType = FormType.FTAdd Then
                 IdAccountTSO = strTSOStockOptionData.iIdAccount
             Else
                 IdAccountTSO = strTSOData.iIdAccount
@@ -433,7 +433,7 @@ Public Class F_TSOOption
                         ' 100, history 60 including this record's 20, new request 30 gives 100 +
                         ' 20 - 60 - 30 = 30, which is accepted. In modify mode the check is
                         ' skipped when the parent has no id.
-                        If (eFormType = FormType.Adding AndAlso (strTSOStockOptionData.dcNb - dcNb - NUD_NbOption.Value) < 0) OrElse (eFormType = FormType.Modif AndAlso strTSOStockOptionData.iIdTSO > 0 AndAlso (strTSOStockOptionData.dcNb + strTSOData.dcNb - dcNb - NUD_NbOption.Value) < 0) Then
+                        If (eFormType = FormType.FTAdd AndAlso (strTSOStockOptionData.dcNb - dcNb - NUD_NbOption.Value) < 0) OrElse (eFormType = FormType.FTModify AndAlso strTSOStockOptionData.iIdTSO > 0 AndAlso (strTSOStockOptionData.dcNb + strTSOData.dcNb - dcNb - NUD_NbOption.Value) < 0) Then
                             oMsg.ShowDialog(String.Format(oRM.GetString("transaction_limited_maxauthorized"), strTSOStockOptionData.dcNb - dcNb), oRM.GetString("transaction"), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                         Else
                             Dim accountAssociated As AccountHolder = Nothing
@@ -461,7 +461,7 @@ Public Class F_TSOOption
                                 Dim dcAmount As Decimal
 
                                 'Actualization of Currency / Quotation if need
-                                Add_PriceAndCurrencyToTS(strSecurityData, strTSStatus, TSKind.Sell, DTP_Date.Value.Date, NUD_Quotation.Value, True, True)
+                                Add_PriceAndCurrencyToTS(strSecurityData, strTSStatus, TSKind.Option, DTP_Date.Value.Date, NUD_Quotation.Value, True, True)
 
                                 ' Sign convention: a buy is stored as a positive amount and a sell
                                 ' as a negative one, whatever sign was typed.
@@ -474,11 +474,11 @@ Public Class F_TSOOption
                                 End If
 
                                 Select Case eFormType
-                                    Case FormType.Adding
+                                    Case FormType.FTAdd
                                         strTSOData.iIdSecurity = strTSOStockOptionData.iIdSecurity
                                         strTSOData.iIdAccount = strTSOStockOptionData.iIdAccount
                                         strTSOData.oStatus = strTSStatus
-                                        strTSOData.oKind = TSKind.Sell
+                                        strTSOData.oKind = TSKind.Option
                                         strTSOData.oTSPayment = TSPayment.Cash
 
                                         ' A buy stores the exercise price typed in the form. A
@@ -522,7 +522,7 @@ Public Class F_TSOOption
                                             End If
                                         End If
 
-                                    Case FormType.Modif
+                                    Case FormType.FTModify
 
                                         Dim oDataNotes As Object = DBNull.Value
                                         Dim strSQLNotes As String = String.Empty
@@ -617,7 +617,7 @@ Public Class F_TSOOption
             ' ReDim without Preserve leaves a single fresh element.
             ReDim arrLauncher(0)
             arrLauncher(0) = True
-            Run_SubStaticFromPlugin(Path.Combine(oAssemblyPluginMain.Info.DirectoryPath, "launcher"), "Launcher", "WaitUntilFormRunning", arrLauncher)
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "launcher"), "Launcher", "WaitUntilFormRunning", arrLauncher)
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Processing", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -665,7 +665,7 @@ Public Class F_TSOOption
                     NUD_Quotation.Enabled = True
                     ' The price is reset only when adding, so a modified buy keeps the loaded
                     ' exercise price.
-                    If eFormType = FormType.Adding Then
+                    If eFormType = FormType.FTAdd Then
                         NUD_Quotation.Value = 0
                     End If
                     L_Amount.Text = oRM.GetString("withoutfees")
@@ -715,7 +715,7 @@ Public Class F_TSOOption
     End Sub
 
     Private Sub NUD_EnterEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(NUD_NbOption, FormType.Adding)
+        NUD_Select(NUD_NbOption, FormType.FTAdd)
     End Sub
 
     ''' <summary>
@@ -831,7 +831,7 @@ Public Class F_TSOOption
     End Sub
 
     Private Sub NUDQuotation_EnterEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(NUD_Quotation, FormType.Adding)
+        NUD_Select(NUD_Quotation, FormType.FTAdd)
     End Sub
 
     ''' <summary>
@@ -855,6 +855,6 @@ Public Class F_TSOOption
     End Sub
 
     Private Sub NUDAmount_EnterEventHandler(ByVal sender As Object, ByVal e As EventArgs)
-        NUD_Select(NUD_Amount, FormType.Adding)
+        NUD_Select(NUD_Amount, FormType.FTAdd)
     End Sub
 End Class

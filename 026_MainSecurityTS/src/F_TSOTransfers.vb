@@ -69,7 +69,7 @@ Public Class F_TSOTransfers
 
             ' A waiting-transfer record is the outgoing side, so its own account fills the out
             ' combo and the linked account fills the in combo. Otherwise the two are swapped.
-            If Me.strTSOSelected.oStatus = TSStatus.AccountWaitingTransfers Then
+            If CInt(Me.strTSOSelected.oStatus) = TSStatus.AccountWaitingTransfers Then
                 Get_AccountCombo(CB_AccountOut, TB_AccountOut, False, Me.strTSOSelected.iIdAccount, True, True, False, bGlobalInProgress, False)
                 Get_AccountCombo(CB_AccountIn, TB_AccountIn, False, Me.oAccountHolderOut.iIdAccount, True, True, False, bGlobalInProgress, False)
             Else
@@ -286,7 +286,7 @@ Public Class F_TSOTransfers
                                     ' and the out row is taken to be that id minus one. For
                                     ' example, in = 42 gives out = 41. Reordering the inserts
                                     ' breaks this pairing.
-                                    iIdTSOOUT = Get_IdMaxTableNoInDataset(TB_TSO, New Integer() {strTSOSelected.iIdSecurity, iIdAccountIn}, New String() {TB_TSO_fk_IdSecurity, TB_TSO_fk_IdAccount}, AllField, oConnection, oDataSetMain)
+                                    iIdTSOOUT = Get_IdMaxTableNoInDataset(TB_TSO_id, New Integer() {strTSOSelected.iIdSecurity, iIdAccountIn}, New String() {TB_TSO_fk_IdSecurity, TB_TSO_fk_IdAccount}, TB_TSO, oConnection, oDataSetMain)
                                     ' Each row is pointed at its partner, 41 to 42 and 42 to 41.
                                     ' The link-type condition limits the update to account-link
                                     ' rows.
@@ -318,7 +318,7 @@ Public Class F_TSOTransfers
                             ' The opened record may be either side of the transfer. Its status
                             ' decides whether its own id is the out or the in id, and the link
                             ' gives the other side.
-                            If Me.strTSOSelected.oStatus = TSStatus.AccountWaitingTransfers Then
+                            If CInt(Me.strTSOSelected.oStatus) = TSStatus.AccountWaitingTransfers Then
                                 _IdTSOOUT = strTSOSelected.iIdTSO
                                 ' If the linked record cannot be found, the missing side is
                                 ' recreated. Its returned SQL is unused here, so this call must
@@ -329,7 +329,7 @@ Public Class F_TSOTransfers
                                     strTSOSelected.oStatus = TSStatus.AccountShare
                                     strTSOSelected.iIdLinkTransaction = 0
                                     Add_SecurityTransactionOrigin(strTSOSelected, True)
-                                    _IdTSOIN = Get_IdMaxTableNoInDataset(TB_TSO, New Integer() {strTSOSelected.iIdSecurity, iIdAccountIn}, New String() {TB_TSO_fk_IdSecurity, TB_TSO_fk_IdAccount}, AllField, oConnection, oDataSetMain)
+                                    _IdTSOIN = Get_IdMaxTableNoInDataset(TB_TSO_id, New Integer() {strTSOSelected.iIdSecurity, iIdAccountIn}, New String() {TB_TSO_fk_IdSecurity, TB_TSO_fk_IdAccount}, TB_TSO, oConnection, oDataSetMain)
                                 Else
                                     _IdTSOIN = strTSOSelected.iIdLinkTransaction
                                 End If
@@ -340,7 +340,7 @@ Public Class F_TSOTransfers
                                     strTSOSelected.oStatus = TSStatus.AccountWaitingTransfers
                                     strTSOSelected.iIdLinkTransaction = 0
                                     Add_SecurityTransactionOrigin(strTSOSelected, True)
-                                    _IdTSOOUT = Get_IdMaxTableNoInDataset(TB_TSO, New Integer() {strTSOSelected.iIdSecurity, iIdAcountOut}, New String() {TB_TSO_fk_IdSecurity, TB_TSO_fk_IdAccount}, AllField, oConnection, oDataSetMain)
+                                    _IdTSOOUT = Get_IdMaxTableNoInDataset(TB_TSO_id, New Integer() {strTSOSelected.iIdSecurity, iIdAcountOut}, New String() {TB_TSO_fk_IdSecurity, TB_TSO_fk_IdAccount}, TB_TSO, oConnection, oDataSetMain)
                                 Else
                                     _IdTSOOUT = strTSOSelected.iIdLinkTransaction
                                 End If

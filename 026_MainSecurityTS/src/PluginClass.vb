@@ -70,12 +70,12 @@ Public Class PluginClass
         ResumeLayout(False)
 
         'Parametre de la fenetre
-        Dim o_Type As Type = oHolder.F_TSO_MainManagement.GetType()
+        Dim o_Type As Type = oHolder.DataGrid_TypeDuree.GetType()
         ' DoubleBuffered is a protected member of Control, so it can only be set from here through
         ' reflection with BindingFlags.NonPublic. If GetProperty finds nothing, SetValue on
         ' Nothing throws and construction stops.
         Dim o_Prop As PropertyInfo = o_Type.GetProperty("DoubleBuffered", BindingFlags.Instance Or BindingFlags.NonPublic)
-        o_Prop.SetValue(oHolder.F_TSO_MainManagement, True, Nothing)
+        o_Prop.SetValue(oHolder.DataGrid_TypeDuree, True, Nothing)
 
         'Gere les colonnes affiches de la securite/obligation
         Dim iDefaultWidth1 As Integer = GesFineBdd.BddMod.GetXml_KeyInteger(GesFineBdd.BddMod.XmlDocReference, stNodeInterval1, c_stSectionXml)
@@ -95,16 +95,16 @@ Public Class PluginClass
         ' The default layout is rebuilt from the grid on every construction. It replaces the saved
         ' layout whenever DGV_Ctrl_DisplayColumn rejects that layout against the grid's current
         ' column count.
-        ColumnDefault.TSO = GesFineBdd.BddMod.DGV_Reset_DisplayColumn(oHolder.F_TSO_MainManagement.Columns(), oHolder.oColId2.Index)
+        ColumnDefault.TSO = GesFineBdd.BddMod.DGV_Reset_DisplayColumn(oHolder.DataGrid_TypeDuree.Columns(), oHolder.Cl_generatrice.Index)
 
-        If Not GesFineBdd.BddMod.DGV_Ctrl_DisplayColumn(oHolder.F_TSO_MainManagement.Columns.Count, GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, stNodeColumnDisplayed, c_stSectionXml)) Then
+        If Not GesFineBdd.BddMod.DGV_Ctrl_DisplayColumn(oHolder.DataGrid_TypeDuree.Columns.Count, GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, stNodeColumnDisplayed, c_stSectionXml)) Then
             GesFineBdd.BddMod.SetXml_KeyValue(stNodeColumnDisplayed, ColumnDefault.TSO, c_stSectionXml)
         End If
 
         ' The synthesis grid passes -1 where the main grid passes the oColId2 index.
-        ColumnDefault.TSOSynthesis = GesFineBdd.BddMod.DGV_Reset_DisplayColumn(oHolder.F_TSO_SynthesisManagement.Columns(), -1)
+        ColumnDefault.TSOSynthesis = GesFineBdd.BddMod.DGV_Reset_DisplayColumn(oHolder.DataGrid_Filter.Columns(), -1)
 
-        If Not GesFineBdd.BddMod.DGV_Ctrl_DisplayColumn(oHolder.F_TSO_SynthesisManagement.Columns.Count, GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, stNodeColumnDisplayedSynthesis, c_stSectionXml)) Then
+        If Not GesFineBdd.BddMod.DGV_Ctrl_DisplayColumn(oHolder.DataGrid_Filter.Columns.Count, GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, stNodeColumnDisplayedSynthesis, c_stSectionXml)) Then
             GesFineBdd.BddMod.SetXml_KeyValue(stNodeColumnDisplayedSynthesis, ColumnDefault.TSOSynthesis, c_stSectionXml)
         End If
 
@@ -114,30 +114,30 @@ Public Class PluginClass
 
         ' The filter tab follows the display-filter flag. A True filter-holder flag collapses
         ' Panel1 of the holder splitter.
-        oHolder.F_TSO_TabControl.Visible = bDisplayFilter
-        oHolder.SplitContainerHolder.Panel1Collapsed = bFilterHolder
+        oHolder.Panel1.Visible = bDisplayFilter
+        oHolder.Split_conteneur.Panel1Collapsed = bFilterHolder
 
         '060411 Gere le menu
         If bFilterHolder AndAlso Not bDisplayFilter Then
             ' The search panel collapses only in one case: the holder is collapsed and the filter
             ' is hidden. Any other combination leaves it open.
-            oHolder.F_TSO_SplitContainerSearch.Panel1Collapsed = True
+            oHolder.SplitContainer1.Panel1Collapsed = True
         Else
-            oHolder.F_TSO_SplitContainerSearch.Panel1Collapsed = False
+            oHolder.SplitContainer1.Panel1Collapsed = False
         End If
 
         If bFilterHolder Then
             ' The data menu check is the inverse of bFilterHolder, while the display-filter menu
             ' check follows bDisplayFilter directly.
-            oHolder.F_TSO_ManagementDataToolStripMenuItem.CheckState = CheckState.Unchecked
+            oHolder.ToolStripButton_Param_aff.CheckState = CheckState.Unchecked
         Else
-            oHolder.F_TSO_ManagementDataToolStripMenuItem.CheckState = CheckState.Checked
+            oHolder.ToolStripButton_Param_aff.CheckState = CheckState.Checked
         End If
 
         If bDisplayFilter Then
-            oHolder.F_TSO_DisplayFilterToolStripMenuItem.CheckState = CheckState.Checked
+            oHolder.ToolStripButton_Filter.CheckState = CheckState.Checked
         Else
-            oHolder.F_TSO_DisplayFilterToolStripMenuItem.CheckState = CheckState.Unchecked
+            oHolder.ToolStripButton_Filter.CheckState = CheckState.Unchecked
         End If
 
         '090411 Refresh les tailles de colonnes en cohérence avec les données
@@ -145,15 +145,15 @@ Public Class PluginClass
 
         ' The layout strings are read back after the checks above, so any default that was written
         ' is the one applied.
-        GesFineBdd.BddMod.DGV_Apply_DisplayColumn(oHolder.F_TSO_MainManagement.Columns, stColumn, False)
+        GesFineBdd.BddMod.DGV_Apply_DisplayColumn(oHolder.DataGrid_TypeDuree.Columns, stColumn, False)
 
         '090411
         Dim stColumnBond As String = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, stNodeColumnDisplayedSynthesis, c_stSectionXml)
 
-        GesFineBdd.BddMod.DGV_Apply_DisplayColumn(oHolder.F_TSO_SynthesisManagement.Columns, stColumnBond, False)
+        GesFineBdd.BddMod.DGV_Apply_DisplayColumn(oHolder.DataGrid_Filter.Columns, stColumnBond, False)
 
         '090411 Masque facture
-        oHolder.F_TSO_BillingGrid.Visible = False
+        oHolder.Label21.Visible = False
 
         'Objectif gere les "evenements" pour le plugin en dehors de l'affichage general
         oHolder.Handler_F_TSOM()
@@ -166,7 +166,7 @@ Public Class PluginClass
 
         ' The help key is read with an empty section, unlike the other keys, which use
         ' c_stSectionXml.
-        oHolder.F_TSO_CtrlSort.HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, stNodeHelp, String.Empty)
+        oHolder.HelpProvider1.HelpNamespace = GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, stNodeHelp, String.Empty)
 
         'Objectif affiche le holder
         SecurityTSVariable.bGlobalInProgress = True
@@ -272,15 +272,15 @@ Public Class PluginClass
             If oHolder.IsHandleCreated AndAlso Not oHolder.Disposing AndAlso Not oHolder.IsDisposed Then
 
                 'Refresh la date aujourd'hui si l'utilisateur a choisi de garder une date en reference
-                If oHolder.F_TSO_DateMaxTo.SelectedIndex > 0 Then
+                If oHolder.Combo_Type_Filter.SelectedIndex > 0 Then
 
                     'Gere les cours
                     Dim iDateMaxFromToday As Integer = GesFineBdd.BddMod.GetXml_KeyInteger(GesFineBdd.BddMod.XmlDocReference, stNodeInterval1, c_stSectionXml)
                     Dim iDateMinToToday As Integer = GesFineBdd.BddMod.GetXml_KeyInteger(GesFineBdd.BddMod.XmlDocReference, stNodeInterval2, c_stSectionXml)
 
                     'Gere les variables
-                    Dim oControlDateMax As Control = DirectCast(oHolder.F_TSO_DateMaxFrom, Control)
-                    Dim oControlDateMin As Control = DirectCast(oHolder.F_TSO_DateMinTo, Control)
+                    Dim oControlDateMax As Control = DirectCast(oHolder.DTp_DateMin, Control)
+                    Dim oControlDateMin As Control = DirectCast(oHolder.DTp_DateMax, Control)
 
                     GesFineBdd.BddMod.Get_DateMaxDTP(oControlDateMax, iDateMaxFromToday, oControlDateMin, iDateMinToToday, SecurityTSVariable.bGlobalInProgress, False)
 
@@ -387,19 +387,19 @@ Public Class PluginClass
                                                 ' code, and it is cleared before the date helper is
                                                 ' called, so the helper always receives False.
                                                 SecurityTSVariable.bGlobalInProgress = True
-                                                oHolder.F_TSO_DateMinFrom.SelectedValue = CInt(stItemFilterTmp(1).Trim())
-                                                CType(oHolder.F_TSO_DateMaxFrom, DateTimePicker).Checked = False
+                                                oHolder.Combo_Inter_Filter.SelectedValue = CInt(stItemFilterTmp(1).Trim())
+                                                CType(oHolder.DTp_DateMin, DateTimePicker).Checked = False
                                                 SecurityTSVariable.bGlobalInProgress = False
-                                                GesFineBdd.BddMod.Get_DateMinDTP(oHolder.F_TSO_DateMaxFrom, CInt(stItemFilterTmp(1).Trim()), oHolder.F_TSO_DateMinTo, SecurityTSVariable.bGlobalInProgress, False)
+                                                GesFineBdd.BddMod.Get_DateMinDTP(oHolder.DTp_DateMin, CInt(stItemFilterTmp(1).Trim()), oHolder.DTp_DateMax, SecurityTSVariable.bGlobalInProgress, False)
                                             Case "CALIDMN"
                                                 SecurityTSVariable.bGlobalInProgress = True
-                                                oHolder.F_TSO_DateMaxTo.SelectedValue = CInt(stItemFilterTmp(1).Trim())
-                                                CType(oHolder.F_TSO_DateMinTo, DateTimePicker).Checked = False
+                                                oHolder.Combo_Type_Filter.SelectedValue = CInt(stItemFilterTmp(1).Trim())
+                                                CType(oHolder.DTp_DateMax, DateTimePicker).Checked = False
                                                 SecurityTSVariable.bGlobalInProgress = False
                                                 ' CALIDMN reads the current F_TSO_DateMinFrom value,
                                                 ' so CALIDMX must appear earlier in the string for
                                                 ' its value to be used here.
-                                                GesFineBdd.BddMod.Get_DateMaxDTP(oHolder.F_TSO_DateMaxFrom, CInt(oHolder.F_TSO_DateMinFrom.SelectedValue), oHolder.F_TSO_DateMinTo, CInt(stItemFilterTmp(1).Trim()), SecurityTSVariable.bGlobalInProgress, False)
+                                                GesFineBdd.BddMod.Get_DateMaxDTP(oHolder.DTp_DateMin, CInt(oHolder.Combo_Inter_Filter.SelectedValue), oHolder.DTp_DateMax, CInt(stItemFilterTmp(1).Trim()), SecurityTSVariable.bGlobalInProgress, False)
                                             Case Else
                                                 ' Every other key is set with bGlobalInProgress
                                                 ' raised. Unknown keys only raise and clear the
@@ -410,29 +410,29 @@ Public Class PluginClass
                                                         ' Explicit dates also set Checked to True, which
                                                         ' makes the picker value count instead of the
                                                         ' relative choice.
-                                                        CType(oHolder.F_TSO_DateMaxFrom, DateTimePicker).Value = GesFineBdd.BddMod.FormatDate_BddToDate(stItemFilterTmp(1).Trim())
-                                                        CType(oHolder.F_TSO_DateMaxFrom, DateTimePicker).Checked = True
+                                                        CType(oHolder.DTp_DateMin, DateTimePicker).Value = GesFineBdd.BddMod.FormatDate_BddToDate(stItemFilterTmp(1).Trim())
+                                                        CType(oHolder.DTp_DateMin, DateTimePicker).Checked = True
                                                     Case "CALDTN"
-                                                        CType(oHolder.F_TSO_DateMinTo, DateTimePicker).Value = GesFineBdd.BddMod.FormatDate_BddToDate(stItemFilterTmp(1).Trim())
-                                                        CType(oHolder.F_TSO_DateMinTo, DateTimePicker).Checked = True
+                                                        CType(oHolder.DTp_DateMax, DateTimePicker).Value = GesFineBdd.BddMod.FormatDate_BddToDate(stItemFilterTmp(1).Trim())
+                                                        CType(oHolder.DTp_DateMax, DateTimePicker).Checked = True
                                                     Case "ENTITY"
-                                                        oHolder.F_TSO_EntityFilter.SelectedIndex = CInt(stItemFilterTmp(1).Trim())
+                                                        oHolder.Combo_Famille.SelectedIndex = CInt(stItemFilterTmp(1).Trim())
                                                     Case "ENTITYID"
-                                                        oHolder.F_TSO_EntityID.SelectedIndex = CInt(stItemFilterTmp(1).Trim())
+                                                        oHolder.Combo_SousFamille.SelectedIndex = CInt(stItemFilterTmp(1).Trim())
                                                     Case "DEVICE"
-                                                        oHolder.F_TSO_CcyFilter.SelectedIndex = CInt(stItemFilterTmp(1).Trim())
+                                                        oHolder.Combo_TypeEcheance.SelectedIndex = CInt(stItemFilterTmp(1).Trim())
                                                     Case "COMPANYID"
-                                                        oHolder.F_TSO_CompanyID.Value = CDec(stItemFilterTmp(1).Trim())
+                                                        oHolder.Dc_Taux_Min.Value = CDec(stItemFilterTmp(1).Trim())
                                                     Case "COMPANY"
-                                                        oHolder.F_TSO_CompanyFilter.SelectedIndex = CInt(stItemFilterTmp(1).Trim())
+                                                        oHolder.Combo_Nature_Op.SelectedIndex = CInt(stItemFilterTmp(1).Trim())
                                                     Case "CURRENCY"
-                                                        oHolder.F_TSO_NominalCurrency.Value = CDec(stItemFilterTmp(1).Trim())
+                                                        oHolder.Dc_Taux_Max.Value = CDec(stItemFilterTmp(1).Trim())
                                                     Case "SECURITY_CODE"
-                                                        oHolder.F_TSO_CodeFilter.Text = stItemFilterTmp(1).Trim
+                                                        oHolder.Txt_Isin.Text = stItemFilterTmp(1).Trim
                                                     Case "LEGALID"
-                                                        oHolder.F_TSO_LegalFilter.SelectedValue = CInt(stItemFilterTmp(1).Trim())
+                                                        oHolder.Combo_NatureOP_filter.SelectedValue = CInt(stItemFilterTmp(1).Trim())
                                                     Case "TSCLASSID"
-                                                        oHolder.F_TSO_TSClassFilter.SelectedValue = CInt(stItemFilterTmp(1).Trim())
+                                                        oHolder.Combo_Amortissement.SelectedValue = CInt(stItemFilterTmp(1).Trim())
                                                 End Select
                                                 SecurityTSVariable.bGlobalInProgress = False
                                         End Select
@@ -471,31 +471,31 @@ Public Class PluginClass
                 ' the formatted date.
                 Dim stCalDTValX As String
                 'Gere le stockage de la date
-                If CInt(oHolder.F_TSO_DateMinFrom.SelectedValue) = 0 AndAlso CType(oHolder.F_TSO_DateMaxFrom, DateTimePicker).Checked Then
-                    stCalDTValX = c_stCalendarDateMax & GesFineBdd.BddMod.FormatDate_DateToBdd(CType(oHolder.F_TSO_DateMaxFrom, DateTimePicker).Value)
+                If CInt(oHolder.Combo_Inter_Filter.SelectedValue) = 0 AndAlso CType(oHolder.DTp_DateMin, DateTimePicker).Checked Then
+                    stCalDTValX = c_stCalendarDateMax & GesFineBdd.BddMod.FormatDate_DateToBdd(CType(oHolder.DTp_DateMin, DateTimePicker).Value)
                 Else
-                    stCalDTValX = c_stCalendarStartDateMin & CInt(oHolder.F_TSO_DateMinFrom.SelectedValue)
+                    stCalDTValX = c_stCalendarStartDateMin & CInt(oHolder.Combo_Inter_Filter.SelectedValue)
                 End If
 
                 Dim stCalDTValY As String
                 'Gere le stockage de la date
-                If CInt(oHolder.F_TSO_DateMaxTo.SelectedValue) = 0 AndAlso CType(oHolder.F_TSO_DateMinTo, DateTimePicker).Checked Then
-                    stCalDTValY = c_stCalendarDateMin & GesFineBdd.BddMod.FormatDate_DateToBdd(CType(oHolder.F_TSO_DateMinTo, DateTimePicker).Value)
+                If CInt(oHolder.Combo_Type_Filter.SelectedValue) = 0 AndAlso CType(oHolder.DTp_DateMax, DateTimePicker).Checked Then
+                    stCalDTValY = c_stCalendarDateMin & GesFineBdd.BddMod.FormatDate_DateToBdd(CType(oHolder.DTp_DateMax, DateTimePicker).Value)
                 Else
-                    stCalDTValY = c_stCalendarEndDateMin & CInt(oHolder.F_TSO_DateMaxTo.SelectedValue)
+                    stCalDTValY = c_stCalendarEndDateMin & CInt(oHolder.Combo_Type_Filter.SelectedValue)
                 End If
 
                 'Retourne les parametres d'enregistrement
                 Return stCalDTValX & ";" & stCalDTValY & ";" &
-                    c_stEntityFilter & oHolder.F_TSO_EntityFilter.SelectedIndex & ";" &
-                    c_stEntityID & oHolder.F_TSO_EntityID.SelectedIndex & ";" &
-                    c_stCcyFilter & oHolder.F_TSO_CcyFilter.SelectedIndex & ";" &
-                    c_stCompanyID & oHolder.F_TSO_CompanyID.Value & ";" &
-                    c_stCompanyFilter & oHolder.F_TSO_CompanyFilter.SelectedIndex & ";" &
-                    c_stNominalCurrency & oHolder.F_TSO_NominalCurrency.Value & ";" &
-                    c_stCodeFilter & oHolder.F_TSO_CodeFilter.Text & ";" &
-                    c_stLegalFilter & CInt(oHolder.F_TSO_LegalFilter.SelectedValue) & ";" &
-                    c_stTSClassFilter & CInt(oHolder.F_TSO_TSClassFilter.SelectedValue)
+                    c_stEntityFilter & oHolder.Combo_Famille.SelectedIndex & ";" &
+                    c_stEntityID & oHolder.Combo_SousFamille.SelectedIndex & ";" &
+                    c_stCcyFilter & oHolder.Combo_TypeEcheance.SelectedIndex & ";" &
+                    c_stCompanyID & oHolder.Dc_Taux_Min.Value & ";" &
+                    c_stCompanyFilter & oHolder.Combo_Nature_Op.SelectedIndex & ";" &
+                    c_stNominalCurrency & oHolder.Dc_Taux_Max.Value & ";" &
+                    c_stCodeFilter & oHolder.Txt_Isin.Text & ";" &
+                    c_stLegalFilter & CInt(oHolder.Combo_NatureOP_filter.SelectedValue) & ";" &
+                    c_stTSClassFilter & CInt(oHolder.Combo_Amortissement.SelectedValue)
             End If
         End If
 
@@ -528,7 +528,7 @@ Public Class PluginClass
             If oHolder.IsHandleCreated AndAlso Not oHolder.Disposing AndAlso Not oHolder.IsDisposed Then
 
                 'Get all Selected event
-                Return BddMod.DGV_Get_DataRowSelected(oHolder.F_TSO_MainManagement, c_stTableSecurityTS, 0)
+                Return BddMod.DGV_Get_DataRowSelected(oHolder.DataGrid_TypeDuree, c_stTableSecurityTS, 0)
 
             End If
         End If
@@ -564,7 +564,7 @@ Public Class PluginClass
         'Retourne le controleur
         If Not oHolder Is Nothing Then
             If oHolder.IsHandleCreated AndAlso Not oHolder.Disposing AndAlso Not oHolder.IsDisposed Then
-                Return oHolder.F_TSO_MainManagement
+                Return oHolder.DataGrid_TypeDuree
             End If
         End If
 

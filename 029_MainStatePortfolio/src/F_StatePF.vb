@@ -236,7 +236,7 @@ Public Class F_StatePF
     Private Sub ControlLoadMain(ByVal oRefreshType As BddMod.RefreshType, ByVal bDataGridOptionSpecific As Boolean)
         Try
 
-            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFToolStrip, "ControlLoadMainStart", New Object() {oRM.GetString("msg_loadinprogress"), True})
+            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFToolStrip, "F_Main_TSEnter", New Object() {oRM.GetString("msg_loadinprogress"), True})
 
             'Load TradeState
             Dim iActionTS As Integer = GetXml_KeyInteger(XmlDocReference, "tsaction", String.Empty)
@@ -315,7 +315,7 @@ Public Class F_StatePF
             Dim stHintClosing As String = String.Empty
 
             ' stHintClosing is always empty here.
-            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFToolStrip, "ClosingUpdate", New Object() {NameOfAssembly, stHint, stHintClosing})
+            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFToolStrip, "F_Main_TSStatusUpdate", New Object() {NameOfAssembly, stHint, stHintClosing})
             Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFToolStrip, NameSubControlLoadMain, New Object() {True})
 
 
@@ -722,7 +722,7 @@ Public Class F_StatePF
                 Dim oPF_Name As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFToolStrip, "Get_SelectedBookmark", Nothing).ToString
                 Dim stPluginNameDisplay As String = Get_PluginNameDisplay(oPF_Name)
 
-                Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFToolStrip, "PrintProfiles", New Object() {Me.Handle, oPF_Name, stPluginNameDisplay, CType(Me.Controls(0), AdvancedDataGridView.TreeGridView).Columns, PrintingProfiles_GetItemChecked(TSMI_Print)})
+                Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFToolStrip, "F_Prt_ShowDialog", New Object() {Me.Handle, oPF_Name, stPluginNameDisplay, CType(Me.Controls(0), AdvancedDataGridView.TreeGridView).Columns, PrintingProfiles_GetItemChecked(TSMI_Print)})
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, NameOfAssembly, MessageBoxButtons.OK, MessageBoxIcon.None)

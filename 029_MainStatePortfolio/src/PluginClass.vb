@@ -202,20 +202,20 @@ Partial Public Class PluginClass
     End Sub
 
     ''' <summary>
-    ''' Returns the table key and combo index followed by the portfolio title and "/". The
-    ''' reference date is appended only when it differs from today, so a date equal to today is
-    ''' not saved. Returns an empty string when the form is not usable.
+    ''' Returns the portfolio title and "/", then the live key and combo index, in the form
+    ''' ApplyParameters reads. The reference date is appended only when it differs from today, so
+    ''' a date equal to today is not saved. Returns an empty string when the form is not usable.
     ''' </summary>
     Public Function ReturnParametersSelected() As String Implements PluginUIInterface.IPlugin.ReturnParametersSelected
         Dim stParam As String
 
         If Not m_StatePFForm Is Nothing AndAlso m_StatePFForm.IsHandleCreated AndAlso Not m_StatePFForm.Disposing AndAlso Not m_StatePFForm.IsDisposed Then
-            stParam = GlobalVariablesTitles.TitleStatePortFolio + GlobalVariablesStrings.g_OneCharSlash
+            stParam = GlobalVariablesTitles.TitleStatePortFolio + GlobalVariablesStrings.g_OneCharSlash + GlobalVariablesTitles.TitleListTable + GlobalVariablesStrings.g_OneCharEqual + CType(m_StatePFForm.TSCB_StatePF_Live.SelectedIndex, String)
 
             If m_StatePFForm.oDTP_DateReference.Value.Date <> Date.Today Then _
-                stParam += BddMod.FormatDate_DateToBdd(m_StatePFForm.oDTP_DateReference.Value)
+                stParam += GlobalVariablesStrings.g_OneCharComma + GlobalVariablesTitles.TitleDtpDateReference + GlobalVariablesStrings.g_OneCharEqual + BddMod.FormatDate_DateToBdd(m_StatePFForm.oDTP_DateReference.Value)
 
-            Return GlobalVariablesTitles.TitleListTable + GlobalVariablesStrings.g_OneCharEqual + CType(m_StatePFForm.TSCB_StatePF_Live.SelectedIndex, String) + stParam
+            Return stParam
         End If
 
         Return String.Empty

@@ -1,19 +1,20 @@
 ' The names the portfolio state report (F_StatePF, PluginClass) uses unqualified: its XML section, the
-' separators and keys of its parameters and settings, and the names of the add-ons it calls by reflection
-' (not part of this program: Run_SubStaticFromPlugin / Run_FunctionStaticFromPlugin then make no call).
+' separators and keys of its parameters and settings, and the names of what it calls by reflection: the main
+' program's class ForPlugin (status bar, column and printing-profile dialogs, the shown plug-in, the reference
+' currency); a member it does not have (the history's Get_TypeTS) is not called.
 
-''' <summary>The report's name: its XML section and the title of its messages.</summary>
+''' <summary>The report's name: its XML section (the one PluginClass.CreateForm fills) and the title of its messages.</summary>
 Public Module StatePFNames
-    Public Const NameOfAssembly As String = "MainStatePortfolio"
-    Public Const PluginDir As String = ""
+    Public Const NameOfAssembly As String = GlobalVariablesTitles.TitleStatePortFolio
+    Public Const PluginDir As String = GFExeName
     Public Const PluginFolderHistoPF As String = "HistoPF"
-    Public Const NameOfDllPFToolStrip As String = "PFToolStrip"
-    Public Const NameOfDllPFColumn As String = "PFColumn"
+    Public Const NameOfDllPFToolStrip As String = GFForPluginClass
+    Public Const NameOfDllPFColumn As String = GFForPluginClass
     Public Const NameOfDllTSToolStrip As String = "MainSecurityTS"
     Public Const NameOfDllPFSecuritySearch As String = "SelectSecurity"
-    Public Const NameSubControlBase As String = "ControlBase"
-    Public Const NameSubControlLoadMain As String = "ControlLoadMain"
-    Public Const NameSubControlOptionColumn As String = "ControlOptionColumn"
+    Public Const NameSubControlBase As String = "F_Main_TSReset"
+    Public Const NameSubControlLoadMain As String = "F_Main_TSReset"
+    Public Const NameSubControlOptionColumn As String = "F_Col_ShowDialog"
     Public Const NameSelectionCriteriaEnd As String = ";"
     ''' <summary>The format of the percentages of the grid (two decimals).</summary>
     Public Const f2NbDecimal As String = "F2"

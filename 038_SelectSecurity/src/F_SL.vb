@@ -30,7 +30,7 @@ Partial Public Class F_SL
                      , ByRef strSecurityListReturn As SecurityList)
 
         Try
-            Run_SubStaticFromPlugin(IO.Path.Combine(Plugin.Info.DirectoryPath, FileDLL.GesFineInter), GetType(GesFineInter).Name, "SetBeforeLoadForm_bool_RMPath_ByVal args0 As String", oRM.GetString(GFCl.Msg(GFCl.MsgID.Err_RMNoExist)), True)
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, FileDLL.GesFineInter), GetType(GesFineInter).Name, "SetBeforeLoadForm_bool_RMPath_ByVal args0 As String", oRM.GetString(GFCl.Msg(GFCl.MsgID.Err_RMNoExist)), True)
 
             '---------------------------------------------
             'Main Code
@@ -164,7 +164,7 @@ Partial Public Class F_SL
             Me.MinimumSize = New Size(nWidth, nHeight)
             Me.HelpProvider.HelpNamespace = GetXml_KeyString(XmlDocReference, F_Help.List.ClassNameKey, String.Empty)
 
-            Run_SubStaticFromPlugin(IO.Path.Combine(Plugin.Info.DirectoryPath, FileDLL.GesFineInter), GetType(GesFineInter).Name, "SetOnLoadForm_bool_RMPath_ByVal args0 As String", True)
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, FileDLL.GesFineInter), GetType(GesFineInter).Name, "SetOnLoadForm_bool_RMPath_ByVal args0 As String", True)
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, GFCl.Msg(GFCl.MsgID.ErrorTitle1), MessageBoxButtons.OK, MessageBoxIcon.None)

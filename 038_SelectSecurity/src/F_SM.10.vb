@@ -1,4 +1,4 @@
-Imports GesFineBdd.BddMod
+﻿Imports GesFineBdd.BddMod
 
 ' Members of the security panel F_SM that its other files call and none holds (written from their callers).
 Partial Public Class F_SM
@@ -6,12 +6,12 @@ Partial Public Class F_SM
 
     ''' <summary>Reloads the tree resetting (or keeping) the ticks of the portfolio lists.</summary>
     Public Sub LoadSelectPortfolio(ByVal bResetCheckedDefaut As Boolean)
-        LoadSelectSecurity(False, bResetCheckedDefaut, TV_S.SelectedNode, False)
+        LoadSelectSecurity(False, bResetCheckedDefaut, CtrlTreeView1.SelectedNode, False)
     End Sub
 
     ''' <summary>Reloads the tree (alerts shown on the securities), resetting (or keeping) the ticks of the securities.</summary>
     Public Sub LoadSelectSecurityAlert(ByVal bResetCheckedDefaut As Boolean)
-        LoadSelectSecurity(bResetCheckedDefaut, False, TV_S.SelectedNode, False)
+        LoadSelectSecurity(bResetCheckedDefaut, False, CtrlTreeView1.SelectedNode, False)
     End Sub
 
     ''' <summary>Sets the ticking mode (one security or several) and applies the saved ticks of that mode to the tree.</summary>
@@ -30,24 +30,24 @@ Partial Public Class F_SM
 
     ''' <summary>The tree of the panel.</summary>
     Private Function Get_TreeView() As GesFineClass.BufferedTreeView
-        Return TV_S
+        Return CtrlTreeView1
     End Function
 
     ''' <summary>Resets the saved ticks of the portfolio lists (-1, -2: kept in their own node) to "all ticked".</summary>
     Private Sub SearchAllLockedList(ByVal bResetCheckedPortfolioDefaut As Boolean)
         If Not bResetCheckedPortfolioDefaut Then Return
-        For Each oNode As TreeNode In TV_S.Nodes
+        For Each oNode As TreeNode In CtrlTreeView1.Nodes
             If CInt(oNode.Name) = SList.AllPortfolio OrElse CInt(oNode.Name) = SList.UnsortedPortfolio Then
-                TVSecuritySetCheckedDefault(TV_S, DirectCast(oNode.Tag, SecurityList), True, True, True)
+                TVSecuritySetCheckedDefault(CtrlTreeView1, DirectCast(oNode.Tag, SecurityList), True, True, True)
             End If
         Next
         TVSecurity_Update(SecuritySetting.oMultiOrSingleMode, True, False)
     End Sub
 
-    ''' <summary>Resets the saved ticks of the other lists (kept in the source tree, TV_S.Tag) to "all ticked".</summary>
+    ''' <summary>Resets the saved ticks of the other lists (kept in the source tree, CtrlTreeView1.Tag) to "all ticked".</summary>
     Private Sub SearchLockedSecurity(ByVal bResetCheckedDefaut As Boolean)
         If Not bResetCheckedDefaut Then Return
-        Dim oTVRef As GesFineClass.BufferedTreeView = TryCast(TV_S.Tag, GesFineClass.BufferedTreeView)
+        Dim oTVRef As GesFineClass.BufferedTreeView = TryCast(CtrlTreeView1.Tag, GesFineClass.BufferedTreeView)
         If oTVRef Is Nothing Then Return
         For Each oNode As TreeNode In oTVRef.Nodes
             TVSecuritySetCheckedDefault(oTVRef, DirectCast(oNode.Tag, SecurityList), True, True, True)
@@ -57,15 +57,15 @@ Partial Public Class F_SM
 
     ''' <summary>Shows the ticked list in bold and the selection text of the panel.</summary>
     Private Sub DisplayActivePortfolio()
-        For Each oNode As TreeNode In TV_S.Nodes
-            If oNode.Checked Then oNode.NodeFont = New Font(TV_S.Font, FontStyle.Bold)
+        For Each oNode As TreeNode In CtrlTreeView1.Nodes
+            If oNode.Checked Then oNode.NodeFont = New Font(CtrlTreeView1.Font, FontStyle.Bold)
         Next
         TVSecurityDispTextSelection()
     End Sub
 
     ''' <summary>Redraws the tree and the selection text after a tick.</summary>
     Private Sub Refresh_Display()
-        TV_S.Refresh()
+        CtrlTreeView1.Refresh()
         TVSecurityDispTextSelection()
     End Sub
 
@@ -129,7 +129,7 @@ Partial Public Class F_SM
 
     ''' <summary>The search box takes the width the search bar's buttons leave.</summary>
     Private Sub Tool_S_Search_Resize(ByVal sender As Object, ByVal e As EventArgs)
-        TSTB_S_Search.Width = Math.Max(20, Tool_S_Search.Width - Btn_S_Refresh.Width - Btn_S_Erase.Width - 12)
+        ToolStripTextBox1.Width = Math.Max(20, ToolStrip3.Width - TsbInverserselection.Width - TsbRecherche.Width - 12)
     End Sub
 
     ''' <summary>The picture of the ticking mode and its tooltip (one security or several).</summary>
@@ -147,5 +147,102 @@ Partial Public Class F_SM
     Friend Button_SizeUp As Button
     Friend Button_SizeDown As Button
     Friend TLPSinglePluginBottom As TableLayoutPanel
+
+#Region "Written from the callers of F_SM.5, F_SM.7 and F_SM.8"
+
+    ''' <summary>The search box of the panel.</summary>
+    Private Function Get_SearchTextBox() As ToolStripTextBox
+        Return ToolStripTextBox1
+    End Function
+
+    ' Image keys (008 ImageList_s) of a security by its price sources (closing S, live L, both SL, none) and of the lists.
+    Private Const stCoolIcon As String = "icon_securitySL.ico"
+    Private Const stClockIcon As String = "icon_securityS.ico"
+    Private Const stLiveClockIcon As String = "icon_securityL.ico"
+    Private Const stLiveEyeIcon As String = "icon_securitynosource.ico"
+    Private Const stStockIcon As String = "icon_securitygroupall.ico"
+    Private Const stLiveIcon As String = "icon_securitygroupportfolio.ico"
+
+    ' SQL pieces, table and column names of AddSecurityClosing / AddSecurityThreadLive (F_SM.5), whose texts are in
+    ' no file: as in the hidden holders' stand-ins, each holds its own name.
+    Private Const swr As String = "swr"
+    Private Const srd As String = "srd"
+    Private Const swrEmpty As String = "swrEmpty"
+    Private Const swrEnd As String = "swrEnd"
+    Private Const swrAffSecurity As String = "swrAffSecurity"
+    Private Const srComma As String = ","
+    Private Const sblTextSearch1 As String = "sblTextSearch1"
+    Private Const sblTextSearch2 As String = "sblTextSearch2"
+    Private Const sblTextSearch3 As String = "sblTextSearch3"
+    Private Const sblTextSearch4 As String = "sblTextSearch4"
+    Private Const sblTextSearch5 As String = "sblTextSearch5"
+    Private Const sblTextSearch6 As String = "sblTextSearch6"
+    Private Const sblTextSearch7 As String = "sblTextSearch7"
+    Private Const stTableSecuritiesCurrenciesFee As String = "stTableSecuritiesCurrenciesFee"
+    Private Const stTableSecurityCheck As String = "stTableSecurityCheck"
+    Private Const stTableLivePortfolio As String = "stTableLivePortfolio"
+    Private Const stColumn_IdSecurity As String = "stColumn_IdSecurity"
+    Private Const stColumn_SecurityName As String = "stColumn_SecurityName"
+    Private Const stColumn_SQLReload As String = "stColumn_SQLReload"
+    ' The settings keys of the ticked list of each mode (the keys SetDisplay, F_SM.7, reads).
+    Private Const stIdSecurityTracker As String = "SSelectLastList"
+    Private Const stIdMultiSelectSecurity As String = "SSelectMultiList"
+
+    ''' <summary>The caption of the panel's messages and the settings section of its keys.</summary>
+    Private Const cG_MsgBox_Caption As String = stCatRoot_SecuritySetting
+
+    ' Display items of the multi-list mode named by SetDisplay (F_SM.7); the layout of this form does not create them.
+    Friend GUI_ISINToolStripMenuItem As New ToolStripMenuItem
+    Friend DisplayLocal_SubMenuNameToolStripMenuItem As New ToolStripMenuItem
+    Friend DisplayOnGestockToolStripMenuItem As New ToolStripMenuItem
+    Friend DisplayLocal_SubListToolStripMenuItem As New ToolStripMenuItem
+
+    ''' <summary>Applies the ticks of the mode to the securities of the lists (SetDisplay, F_SM.7).</summary>
+    Private Sub SetDisplay_ItemChecked(ByVal eMode As MultiOrSingleMode, ByVal bUniqueCheckBox As Boolean, ByVal bExceptNoCheckBox As Boolean)
+        TVSecurity_Update(eMode, bUniqueCheckBox, bExceptNoCheckBox)
+    End Sub
+
+    ''' <summary>Saves the ticked list of the mode (keys SSelectLastList / SSelectMultiList, read back by SetDisplay).</summary>
+    Private Sub Save_SelectSecurityModel_List()
+        For Each oNode As TreeNode In CtrlTreeView1.Nodes
+            If oNode.Checked Then
+                SetXml_KeyValue(If(SecuritySetting.oMultiOrSingleMode = MultiOrSingleMode.Single, stIdSecurityTracker, stIdMultiSelectSecurity), CInt(oNode.Name), cG_MsgBox_Caption)
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Redraws the panel's tree from the source tree oTreeView (kept in CtrlTreeView1.Tag) after a change.</summary>
+    Private Sub Refresh_TreeViewModel(ByVal oTreeView As TreeView)
+        CtrlTreeView1.Tag = oTreeView
+        LoadSelectSecurity_Security(False, False, CtrlTreeView1.SelectedNode, False)
+    End Sub
+
+    ''' <summary>Unticks every security of the panel (context menu "remove").</summary>
+    Private Sub TVSecurityRemoveCheck()
+        SelectSecurityNoCheck()
+    End Sub
+
+    ''' <summary>Imports the closing prices of the securities that have a source.</summary>
+    Private Sub TVSecurityImportPrice()
+        ImportPriceValue(Nothing, Nothing, Nothing, Nothing, Me, 0, False, True, False, oConnection, oDataSetMain, True, True)
+    End Sub
+
+    ''' <summary>Imports the live prices of the securities that have a source.</summary>
+    Private Sub TVSecurityImportRealtime()
+        ImportPriceLive(Nothing, Nothing, Nothing, Nothing, Me, 0, False, True, True, oConnection, oDataSetMain, oDataSetLive, Nothing, False, False, True)
+    End Sub
+
+    ''' <summary>Imports the prices of the indices (securities of kind Index have a price source as the others).</summary>
+    Private Sub TVSecurityImportIndice()
+        TVSecurityImportPrice()
+    End Sub
+
+    ''' <summary>Reloads the tree from the database and tells the plug-ins.</summary>
+    Private Sub TVSecurityRefresh()
+        mnContext_TvNew2_Click(Me, EventArgs.Empty)
+    End Sub
+
+#End Region
 
 End Class

@@ -16,331 +16,331 @@ Partial Public Class F_SM
     'Ne la modifiez pas à l'aide de l'éditeur de code.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Me.Split_S = New System.Windows.Forms.SplitContainer
-        Me.L_S = New System.Windows.Forms.Label
-        Me.L_Check = New System.Windows.Forms.Label
-        Me.Tool_S = New System.Windows.Forms.ToolStrip
-        Me.Btn_S_Modify = New System.Windows.Forms.ToolStripButton
-        Me.Btn_S_ModifyBoard = New System.Windows.Forms.ToolStripButton
-        Me.Btn_S_Expand = New System.Windows.Forms.ToolStripButton
-        Me.Btn_S_AllCheck = New System.Windows.Forms.ToolStripButton
-        Me.Btn_S_NoCheck = New System.Windows.Forms.ToolStripButton
-        Me.Btn_S_Collapse = New System.Windows.Forms.ToolStripButton
-        Me.Btn_S_SubAdd = New System.Windows.Forms.ToolStripButton
-        Me.Btn_S_Add = New System.Windows.Forms.ToolStripButton
-        Me.TV_S = New GesFineClass.BufferedTreeView
-        Me.ContextMenu_S = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.TSMI_S_Modify = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_ModifyBoard = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_Separator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.TSMI_S_NoCheck = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_AllCheck = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_Separator2 = New System.Windows.Forms.ToolStripSeparator
-        Me.TSMI_S_Collapse = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_Expand = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_Separator3 = New System.Windows.Forms.ToolStripSeparator
-        Me.TSMI_S_Add = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_SubAdd = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_Copy = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_Associate = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_Delete = New System.Windows.Forms.ToolStripMenuItem
-        Me.TSMI_S_DeleteWithoutList = New System.Windows.Forms.ToolStripMenuItem
-        Me.Tool_S_Search = New System.Windows.Forms.ToolStrip
-        Me.Btn_S_Refresh = New System.Windows.Forms.ToolStripButton
-        Me.Btn_S_Erase = New System.Windows.Forms.ToolStripButton
-        Me.TSTB_S_Search = New System.Windows.Forms.ToolStripTextBox
-        Me.HelpProvider = New System.Windows.Forms.HelpProvider
-        CType(Me.Split_S, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.Split_S.Panel1.SuspendLayout()
-        Me.Split_S.Panel2.SuspendLayout()
-        Me.Split_S.SuspendLayout()
-        Me.Tool_S.SuspendLayout()
-        Me.ContextMenu_S.SuspendLayout()
-        Me.Tool_S_Search.SuspendLayout()
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
+        Me.LblIcon = New System.Windows.Forms.Label
+        Me.LblTitreSelect = New System.Windows.Forms.Label
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
+        Me.tlbEditerSelect = New System.Windows.Forms.ToolStripButton
+        Me.tlbSauvegarderSelect = New System.Windows.Forms.ToolStripButton
+        Me.tlbInvertSelect = New System.Windows.Forms.ToolStripButton
+        Me.tlbSelectionnerTous = New System.Windows.Forms.ToolStripButton
+        Me.tlbDeselectionnerTous = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
+        Me.tlbSupprimerSelect = New System.Windows.Forms.ToolStripButton
+        Me.CtrlTreeView1 = New GesFineClass.BufferedTreeView
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.mnuDécocher = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuNomModule = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuSéparateur3 = New System.Windows.Forms.ToolStripSeparator
+        Me.mnuCacher = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuSelectionnerTous = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
+        Me.mnuDeselectionnerTous = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuInverserSélection = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
+        Me.AnnulerInversionToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
+        Me.SupprimerLaPermissionToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.RechercherToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStrip3 = New System.Windows.Forms.ToolStrip
+        Me.TsbInverserselection = New System.Windows.Forms.ToolStripButton
+        Me.TsbRecherche = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripTextBox1 = New System.Windows.Forms.ToolStripTextBox
+        Me.HelpProvider1 = New System.Windows.Forms.HelpProvider
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        Me.ToolStrip1.SuspendLayout()
+        Me.ContextMenuStrip1.SuspendLayout()
+        Me.ToolStrip3.SuspendLayout()
         Me.SuspendLayout()
         '
-        'Split_S
-        '
-        Me.Split_S.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Split_S.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
-        Me.Split_S.IsSplitterFixed = True
-        Me.Split_S.Location = New System.Drawing.Point(0, 0)
-        Me.Split_S.Name = "Split_S"
-        Me.Split_S.Orientation = System.Windows.Forms.Orientation.Horizontal
-        '
-        'Split_S.Panel1
-        '
-        Me.Split_S.Panel1.Controls.Add(Me.L_S)
-        Me.Split_S.Panel1.Controls.Add(Me.L_Check)
-        Me.Split_S.Panel1.Controls.Add(Me.Tool_S)
-        '
-        'Split_S.Panel2
-        '
-        Me.Split_S.Panel2.Controls.Add(Me.TV_S)
-        Me.Split_S.Panel2.Controls.Add(Me.Tool_S_Search)
-        Me.Split_S.Size = New System.Drawing.Size(214, 262)
-        Me.Split_S.SplitterDistance = 51
-        Me.Split_S.SplitterWidth = 1
-        Me.Split_S.TabIndex = 1
-        '
-        'L_S
-        '
-        Me.L_S.AutoSize = True
-        Me.L_S.BackColor = System.Drawing.Color.Transparent
-        Me.L_S.Location = New System.Drawing.Point(3, 6)
-        Me.L_S.Name = "L_S"
-        Me.L_S.Size = New System.Drawing.Size(53, 13)
-        Me.L_S.TabIndex = 1
-        Me.L_S.Text = "BibliothèqueNom"
-        '
-        'L_Check
-        '
-        Me.L_Check.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.L_Check.AutoEllipsis = True
-        Me.L_Check.BackColor = System.Drawing.Color.Transparent
-        Me.L_Check.Location = New System.Drawing.Point(174, 6)
-        Me.L_Check.Name = "L_Check"
-        Me.L_Check.Size = New System.Drawing.Size(38, 13)
-        Me.L_Check.TabIndex = 2
-        Me.L_Check.Text = "Label3"
-        Me.L_Check.TextAlign = System.Drawing.ContentAlignment.TopRight
-        '
-        'Tool_S
-        '
-        Me.Tool_S.AutoSize = False
-        Me.Tool_S.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.Tool_S.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.Tool_S.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_S_Modify, Me.Btn_S_ModifyBoard, Me.Btn_S_Expand, Me.Btn_S_AllCheck, Me.Btn_S_NoCheck, Me.Btn_S_Collapse, Me.Btn_S_SubAdd, Me.Btn_S_Add})
-        Me.Tool_S.Location = New System.Drawing.Point(0, 26)
-        Me.Tool_S.Name = "Tool_S"
-        Me.Tool_S.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
-        Me.Tool_S.Size = New System.Drawing.Size(214, 25)
-        Me.Tool_S.TabIndex = 3
-        '
-        'Btn_S_Modify
+        'SplitContainer1
+        '
+        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer1.IsSplitterFixed = True
+        Me.SplitContainer1.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.Controls.Add(Me.LblIcon)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.LblTitreSelect)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.ToolStrip1)
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.Controls.Add(Me.CtrlTreeView1)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.ToolStrip3)
+        Me.SplitContainer1.Size = New System.Drawing.Size(214, 262)
+        Me.SplitContainer1.SplitterDistance = 51
+        Me.SplitContainer1.SplitterWidth = 1
+        Me.SplitContainer1.TabIndex = 1
+        '
+        'LblIcon
+        '
+        Me.LblIcon.AutoSize = True
+        Me.LblIcon.BackColor = System.Drawing.Color.Transparent
+        Me.LblIcon.Location = New System.Drawing.Point(3, 6)
+        Me.LblIcon.Name = "LblIcon"
+        Me.LblIcon.Size = New System.Drawing.Size(53, 13)
+        Me.LblIcon.TabIndex = 1
+        Me.LblIcon.Text = "BibliothèqueNom"
+        '
+        'LblTitreSelect
+        '
+        Me.LblTitreSelect.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LblTitreSelect.AutoEllipsis = True
+        Me.LblTitreSelect.BackColor = System.Drawing.Color.Transparent
+        Me.LblTitreSelect.Location = New System.Drawing.Point(174, 6)
+        Me.LblTitreSelect.Name = "LblTitreSelect"
+        Me.LblTitreSelect.Size = New System.Drawing.Size(38, 13)
+        Me.LblTitreSelect.TabIndex = 2
+        Me.LblTitreSelect.Text = "Label3"
+        Me.LblTitreSelect.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.AutoSize = False
+        Me.ToolStrip1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tlbEditerSelect, Me.tlbSauvegarderSelect, Me.tlbInvertSelect, Me.tlbSelectionnerTous, Me.tlbDeselectionnerTous, Me.ToolStripButton1, Me.ToolStripButton2, Me.tlbSupprimerSelect})
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 26)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.ToolStrip1.Size = New System.Drawing.Size(214, 25)
+        Me.ToolStrip1.TabIndex = 3
+        '
+        'tlbEditerSelect
         '
-        Me.Btn_S_Modify.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.Btn_S_Modify.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_Modify.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_Modify.Name = "Btn_S_Modify"
-        Me.Btn_S_Modify.Size = New System.Drawing.Size(23, 22)
+        Me.tlbEditerSelect.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.tlbEditerSelect.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbEditerSelect.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbEditerSelect.Name = "tlbEditerSelect"
+        Me.tlbEditerSelect.Size = New System.Drawing.Size(23, 22)
         '
-        'Btn_S_ModifyBoard
+        'tlbSauvegarderSelect
         '
-        Me.Btn_S_ModifyBoard.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.Btn_S_ModifyBoard.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_ModifyBoard.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_ModifyBoard.Name = "Btn_S_ModifyBoard"
-        Me.Btn_S_ModifyBoard.Size = New System.Drawing.Size(23, 22)
+        Me.tlbSauvegarderSelect.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.tlbSauvegarderSelect.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbSauvegarderSelect.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbSauvegarderSelect.Name = "tlbSauvegarderSelect"
+        Me.tlbSauvegarderSelect.Size = New System.Drawing.Size(23, 22)
         '
-        'Btn_S_Expand
+        'tlbInvertSelect
         '
-        Me.Btn_S_Expand.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_Expand.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_Expand.Name = "Btn_S_Expand"
-        Me.Btn_S_Expand.Size = New System.Drawing.Size(23, 22)
+        Me.tlbInvertSelect.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbInvertSelect.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbInvertSelect.Name = "tlbInvertSelect"
+        Me.tlbInvertSelect.Size = New System.Drawing.Size(23, 22)
         '
-        'Btn_S_AllCheck
+        'tlbSelectionnerTous
         '
-        Me.Btn_S_AllCheck.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_AllCheck.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_AllCheck.Name = "Btn_S_AllCheck"
-        Me.Btn_S_AllCheck.Size = New System.Drawing.Size(23, 22)
+        Me.tlbSelectionnerTous.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbSelectionnerTous.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbSelectionnerTous.Name = "tlbSelectionnerTous"
+        Me.tlbSelectionnerTous.Size = New System.Drawing.Size(23, 22)
         '
-        'Btn_S_NoCheck
+        'tlbDeselectionnerTous
         '
-        Me.Btn_S_NoCheck.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_NoCheck.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_NoCheck.Name = "Btn_S_NoCheck"
-        Me.Btn_S_NoCheck.Size = New System.Drawing.Size(23, 22)
+        Me.tlbDeselectionnerTous.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbDeselectionnerTous.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbDeselectionnerTous.Name = "tlbDeselectionnerTous"
+        Me.tlbDeselectionnerTous.Size = New System.Drawing.Size(23, 22)
         '
-        'Btn_S_Collapse
+        'ToolStripButton1
         '
-        Me.Btn_S_Collapse.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_Collapse.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_Collapse.Name = "Btn_S_Collapse"
-        Me.Btn_S_Collapse.Size = New System.Drawing.Size(23, 22)
+        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton1.Name = "ToolStripButton1"
+        Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
         '
-        'Btn_S_SubAdd
+        'ToolStripButton2
         '
-        Me.Btn_S_SubAdd.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.Btn_S_SubAdd.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_SubAdd.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_SubAdd.Name = "Btn_S_SubAdd"
-        Me.Btn_S_SubAdd.Size = New System.Drawing.Size(23, 22)
+        Me.ToolStripButton2.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton2.Name = "ToolStripButton2"
+        Me.ToolStripButton2.Size = New System.Drawing.Size(23, 22)
         '
-        'Btn_S_Add
+        'tlbSupprimerSelect
         '
-        Me.Btn_S_Add.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.Btn_S_Add.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_Add.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_Add.Name = "Btn_S_Add"
-        Me.Btn_S_Add.Size = New System.Drawing.Size(23, 22)
+        Me.tlbSupprimerSelect.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.tlbSupprimerSelect.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbSupprimerSelect.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbSupprimerSelect.Name = "tlbSupprimerSelect"
+        Me.tlbSupprimerSelect.Size = New System.Drawing.Size(23, 22)
         '
-        'TV_S
+        'CtrlTreeView1
         '
-        Me.TV_S.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TV_S.CheckBoxes = True
-        Me.TV_S.ContextMenuStrip = Me.ContextMenu_S
-        Me.TV_S.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TV_S.Location = New System.Drawing.Point(0, 0)
-        Me.TV_S.Name = "TV_S"
-        Me.TV_S.ShowLines = False
-        Me.TV_S.Size = New System.Drawing.Size(214, 185)
-        Me.TV_S.TabIndex = 0
+        Me.CtrlTreeView1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.CtrlTreeView1.CheckBoxes = True
+        Me.CtrlTreeView1.ContextMenuStrip = Me.ContextMenuStrip1
+        Me.CtrlTreeView1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CtrlTreeView1.Location = New System.Drawing.Point(0, 0)
+        Me.CtrlTreeView1.Name = "CtrlTreeView1"
+        Me.CtrlTreeView1.ShowLines = False
+        Me.CtrlTreeView1.Size = New System.Drawing.Size(214, 185)
+        Me.CtrlTreeView1.TabIndex = 0
         '
-        'ContextMenu_S
+        'ContextMenuStrip1
         '
-        Me.ContextMenu_S.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TSMI_S_Modify, Me.TSMI_S_ModifyBoard, Me.TSMI_S_Separator1, Me.TSMI_S_NoCheck, Me.TSMI_S_AllCheck, Me.TSMI_S_Separator2, Me.TSMI_S_Collapse, Me.TSMI_S_Expand, Me.TSMI_S_Separator3, Me.TSMI_S_Add, Me.TSMI_S_SubAdd, Me.TSMI_S_Copy, Me.TSMI_S_Associate, Me.TSMI_S_Delete, Me.TSMI_S_DeleteWithoutList})
-        Me.ContextMenu_S.Name = "ContextMenuStrip"
-        Me.ContextMenu_S.Size = New System.Drawing.Size(400, 286)
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuDécocher, Me.mnuNomModule, Me.mnuSéparateur3, Me.mnuCacher, Me.mnuSelectionnerTous, Me.ToolStripSeparator3, Me.mnuDeselectionnerTous, Me.mnuInverserSélection, Me.ToolStripSeparator4, Me.AnnulerInversionToolStripMenuItem, Me.ToolStripMenuItem2, Me.SupprimerLaPermissionToolStripMenuItem, Me.RechercherToolStripMenuItem, Me.ToolStripMenuItem4, Me.ToolStripMenuItem3})
+        Me.ContextMenuStrip1.Name = "ContextMenuStrip"
+        Me.ContextMenuStrip1.Size = New System.Drawing.Size(400, 286)
         '
-        'TSMI_S_Modify
+        'mnuDécocher
         '
-        Me.TSMI_S_Modify.Name = "TSMI_S_Modify"
-        Me.TSMI_S_Modify.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_Modify.Text = "&Décocher"
+        Me.mnuDécocher.Name = "mnuDécocher"
+        Me.mnuDécocher.Size = New System.Drawing.Size(399, 22)
+        Me.mnuDécocher.Text = "&Décocher"
         '
-        'TSMI_S_ModifyBoard
+        'mnuNomModule
         '
-        Me.TSMI_S_ModifyBoard.Name = "TSMI_S_ModifyBoard"
-        Me.TSMI_S_ModifyBoard.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_ModifyBoard.Text = "Afficher les noms dans le module"
+        Me.mnuNomModule.Name = "mnuNomModule"
+        Me.mnuNomModule.Size = New System.Drawing.Size(399, 22)
+        Me.mnuNomModule.Text = "Afficher les noms dans le module"
         '
-        'TSMI_S_Separator1
+        'mnuSéparateur3
         '
-        Me.TSMI_S_Separator1.Name = "TSMI_S_Separator1"
-        Me.TSMI_S_Separator1.Size = New System.Drawing.Size(396, 6)
+        Me.mnuSéparateur3.Name = "mnuSéparateur3"
+        Me.mnuSéparateur3.Size = New System.Drawing.Size(396, 6)
         '
-        'TSMI_S_NoCheck
+        'mnuCacher
         '
-        Me.TSMI_S_NoCheck.Name = "TSMI_S_NoCheck"
-        Me.TSMI_S_NoCheck.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_NoCheck.Text = "Montrer que les modules sélectionnés"
+        Me.mnuCacher.Name = "mnuCacher"
+        Me.mnuCacher.Size = New System.Drawing.Size(399, 22)
+        Me.mnuCacher.Text = "Montrer que les modules sélectionnés"
         '
-        'TSMI_S_AllCheck
+        'mnuSelectionnerTous
         '
-        Me.TSMI_S_AllCheck.Name = "TSMI_S_AllCheck"
-        Me.TSMI_S_AllCheck.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_AllCheck.Text = "Sélectionner tous les modules"
+        Me.mnuSelectionnerTous.Name = "mnuSelectionnerTous"
+        Me.mnuSelectionnerTous.Size = New System.Drawing.Size(399, 22)
+        Me.mnuSelectionnerTous.Text = "Sélectionner tous les modules"
         '
-        'TSMI_S_Separator2
+        'ToolStripSeparator3
         '
-        Me.TSMI_S_Separator2.Name = "TSMI_S_Separator2"
-        Me.TSMI_S_Separator2.Size = New System.Drawing.Size(396, 6)
+        Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
+        Me.ToolStripSeparator3.Size = New System.Drawing.Size(396, 6)
         '
-        'TSMI_S_Collapse
+        'mnuDeselectionnerTous
         '
-        Me.TSMI_S_Collapse.Name = "TSMI_S_Collapse"
-        Me.TSMI_S_Collapse.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_Collapse.Text = "Désélectionner tout"
+        Me.mnuDeselectionnerTous.Name = "mnuDeselectionnerTous"
+        Me.mnuDeselectionnerTous.Size = New System.Drawing.Size(399, 22)
+        Me.mnuDeselectionnerTous.Text = "Désélectionner tout"
         '
-        'TSMI_S_Expand
+        'mnuInverserSélection
         '
-        Me.TSMI_S_Expand.Name = "TSMI_S_Expand"
-        Me.TSMI_S_Expand.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_Expand.Text = "Inverser la sélection"
+        Me.mnuInverserSélection.Name = "mnuInverserSélection"
+        Me.mnuInverserSélection.Size = New System.Drawing.Size(399, 22)
+        Me.mnuInverserSélection.Text = "Inverser la sélection"
         '
-        'TSMI_S_Separator3
+        'ToolStripSeparator4
         '
-        Me.TSMI_S_Separator3.Name = "TSMI_S_Separator3"
-        Me.TSMI_S_Separator3.Size = New System.Drawing.Size(396, 6)
+        Me.ToolStripSeparator4.Name = "ToolStripSeparator4"
+        Me.ToolStripSeparator4.Size = New System.Drawing.Size(396, 6)
         '
-        'TSMI_S_Add
+        'AnnulerInversionToolStripMenuItem
         '
-        Me.TSMI_S_Add.Name = "TSMI_S_Add"
-        Me.TSMI_S_Add.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_Add.Text = "Annuler inversion"
+        Me.AnnulerInversionToolStripMenuItem.Name = "AnnulerInversionToolStripMenuItem"
+        Me.AnnulerInversionToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.AnnulerInversionToolStripMenuItem.Text = "Annuler inversion"
         '
-        'TSMI_S_SubAdd
+        'ToolStripMenuItem2
         '
-        Me.TSMI_S_SubAdd.Name = "TSMI_S_SubAdd"
-        Me.TSMI_S_SubAdd.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_SubAdd.Text = "Montrer les permissions sélectionnées"
+        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
+        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(399, 22)
+        Me.ToolStripMenuItem2.Text = "Montrer les permissions sélectionnées"
         '
-        'TSMI_S_Copy
+        'SupprimerLaPermissionToolStripMenuItem
         '
-        Me.TSMI_S_Copy.Name = "TSMI_S_Copy"
-        Me.TSMI_S_Copy.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_Copy.Text = "Supprimer la permission"
+        Me.SupprimerLaPermissionToolStripMenuItem.Name = "SupprimerLaPermissionToolStripMenuItem"
+        Me.SupprimerLaPermissionToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.SupprimerLaPermissionToolStripMenuItem.Text = "Supprimer la permission"
         '
-        'TSMI_S_Associate
+        'RechercherToolStripMenuItem
         '
-        Me.TSMI_S_Associate.Name = "TSMI_S_Associate"
-        Me.TSMI_S_Associate.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_Associate.Text = "Rechercher..."
+        Me.RechercherToolStripMenuItem.Name = "RechercherToolStripMenuItem"
+        Me.RechercherToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.RechercherToolStripMenuItem.Text = "Rechercher..."
         '
-        'TSMI_S_Delete
+        'ToolStripMenuItem4
         '
-        Me.TSMI_S_Delete.Name = "TSMI_S_Delete"
-        Me.TSMI_S_Delete.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_Delete.Text = "Réinitialiser la mise en forme"
+        Me.ToolStripMenuItem4.Name = "ToolStripMenuItem4"
+        Me.ToolStripMenuItem4.Size = New System.Drawing.Size(399, 22)
+        Me.ToolStripMenuItem4.Text = "Réinitialiser la mise en forme"
         '
-        'TSMI_S_DeleteWithoutList
+        'ToolStripMenuItem3
         '
-        Me.TSMI_S_DeleteWithoutList.Name = "TSMI_S_DeleteWithoutList"
-        Me.TSMI_S_DeleteWithoutList.Size = New System.Drawing.Size(399, 22)
-        Me.TSMI_S_DeleteWithoutList.Text = "Editer le blocage automatique par défaut des permissions"
+        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
+        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(399, 22)
+        Me.ToolStripMenuItem3.Text = "Editer le blocage automatique par défaut des permissions"
         '
-        'Tool_S_Search
+        'ToolStrip3
         '
-        Me.Tool_S_Search.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.Tool_S_Search.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.Tool_S_Search.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_S_Refresh, Me.Btn_S_Erase, Me.TSTB_S_Search})
-        Me.Tool_S_Search.Location = New System.Drawing.Point(0, 185)
-        Me.Tool_S_Search.Name = "Tool_S_Search"
-        Me.Tool_S_Search.Padding = New System.Windows.Forms.Padding(3, 0, 1, 0)
-        Me.Tool_S_Search.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
-        Me.Tool_S_Search.Size = New System.Drawing.Size(214, 25)
-        Me.Tool_S_Search.TabIndex = 8
+        Me.ToolStrip3.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.ToolStrip3.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip3.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TsbInverserselection, Me.TsbRecherche, Me.ToolStripTextBox1})
+        Me.ToolStrip3.Location = New System.Drawing.Point(0, 185)
+        Me.ToolStrip3.Name = "ToolStrip3"
+        Me.ToolStrip3.Padding = New System.Windows.Forms.Padding(3, 0, 1, 0)
+        Me.ToolStrip3.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.ToolStrip3.Size = New System.Drawing.Size(214, 25)
+        Me.ToolStrip3.TabIndex = 8
         '
-        'Btn_S_Refresh
+        'TsbInverserselection
         '
-        Me.Btn_S_Refresh.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.Btn_S_Refresh.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_Refresh.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_Refresh.Name = "Btn_S_Refresh"
-        Me.Btn_S_Refresh.Size = New System.Drawing.Size(23, 22)
+        Me.TsbInverserselection.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.TsbInverserselection.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TsbInverserselection.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.TsbInverserselection.Name = "TsbInverserselection"
+        Me.TsbInverserselection.Size = New System.Drawing.Size(23, 22)
         '
-        'Btn_S_Erase
+        'TsbRecherche
         '
-        Me.Btn_S_Erase.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.Btn_S_Erase.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_S_Erase.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.Btn_S_Erase.Name = "Btn_S_Erase"
-        Me.Btn_S_Erase.Size = New System.Drawing.Size(23, 22)
+        Me.TsbRecherche.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.TsbRecherche.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TsbRecherche.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.TsbRecherche.Name = "TsbRecherche"
+        Me.TsbRecherche.Size = New System.Drawing.Size(23, 22)
         '
-        'TSTB_S_Search
+        'ToolStripTextBox1
         '
-        Me.TSTB_S_Search.AutoSize = False
-        Me.TSTB_S_Search.Name = "TSTB_S_Search"
-        Me.TSTB_S_Search.Size = New System.Drawing.Size(150, 23)
+        Me.ToolStripTextBox1.AutoSize = False
+        Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
+        Me.ToolStripTextBox1.Size = New System.Drawing.Size(150, 23)
         '
-        'HelpProvider
+        'HelpProvider1
         '
-        Me.HelpProvider.HelpNamespace = ""
+        Me.HelpProvider1.HelpNamespace = ""
         '
         'F_SM
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(214, 262)
-        Me.Controls.Add(Me.Split_S)
-        Me.HelpProvider.SetHelpKeyword(Me, "5300_sécurités.chm::/sécurités_/sceSélectionsécurité.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.Controls.Add(Me.SplitContainer1)
+        Me.HelpProvider1.SetHelpKeyword(Me, "5300_sécurités.chm::/sécurités_/sceSélectionsécurité.htm")
+        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
         Me.Name = "F_SM"
-        Me.HelpProvider.SetShowHelp(Me, True)
-        Me.Split_S.Panel1.ResumeLayout(False)
-        Me.Split_S.Panel1.PerformLayout()
-        Me.Split_S.Panel2.ResumeLayout(False)
-        Me.Split_S.Panel2.PerformLayout()
-        CType(Me.Split_S, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.Split_S.ResumeLayout(False)
-        Me.Tool_S.ResumeLayout(False)
-        Me.Tool_S.PerformLayout()
-        Me.ContextMenu_S.ResumeLayout(False)
-        Me.Tool_S_Search.ResumeLayout(False)
-        Me.Tool_S_Search.PerformLayout()
+        Me.HelpProvider1.SetShowHelp(Me, True)
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel1.PerformLayout()
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        Me.SplitContainer1.Panel2.PerformLayout()
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer1.ResumeLayout(False)
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        Me.ContextMenuStrip1.ResumeLayout(False)
+        Me.ToolStrip3.ResumeLayout(False)
+        Me.ToolStrip3.PerformLayout()
         Me.ResumeLayout(False)
 
     End Sub
@@ -348,10 +348,23 @@ Partial Public Class F_SM
     ''' Panel1 is fixed and its splitter locked at 51 pixels, so resizing the form only grows the
     ''' tree panel.
     ''' </summary>
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents LblIcon As System.Windows.Forms.Label
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     ''' <summary>
     ''' Because this is WithEvents, assigning a new button moves any Handles-clause handlers to it.
     ''' </summary>
+    Friend WithEvents tlbEditerSelect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbSauvegarderSelect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbInvertSelect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbSelectionnerTous As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbDeselectionnerTous As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbSupprimerSelect As System.Windows.Forms.ToolStripButton
     ''' <summary>
-    ''' This is set as TV_S's context menu, so it opens on right-click over the tree only.
+    ''' This is set as CtrlTreeView1's context menu, so it opens on right-click over the tree only.
     ''' </summary>
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuDécocher As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSéparateur3 As System.Windows.Forms.ToolStripSeparator
 End Class

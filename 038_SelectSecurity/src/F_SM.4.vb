@@ -33,7 +33,7 @@ Partial Public Class F_SM
             Dim oNodeListOfSecurity As TreeNode
             Dim oSecurityListSrc As SecurityList
 
-            ' The full tree is built off screen in a new tree, so the visible TV_S is
+            ' The full tree is built off screen in a new tree, so the visible CtrlTreeView1 is
             ' untouched until LoadSelectSecurity_Security rebuilds it from this tree.
             Dim oTVNew As New BufferedTreeView
             Dim oSecurityList As New SecurityList
@@ -240,8 +240,8 @@ Partial Public Class F_SM
                 If bResetCheckedDefaut Then
                     TVSecuritySetCheckedDefault(oTVNew, oSecurityList, True, True, True, 0)
                 Else
-                    If TV_S.Nodes(oSecurityList.iIdList.ToString) IsNot Nothing Then
-                        oSecurityListSrc = CType(TV_S.Nodes(oSecurityList.iIdList.ToString).Tag, SecurityList)
+                    If CtrlTreeView1.Nodes(oSecurityList.iIdList.ToString) IsNot Nothing Then
+                        oSecurityListSrc = CType(CtrlTreeView1.Nodes(oSecurityList.iIdList.ToString).Tag, SecurityList)
                         Dim iIdSecurityCheckedSingleMode As Integer = oSecurityListSrc.iIdSecurityCheckedSingleMode
                         ' Parcours de toutes les securities de la liste
                         Dim htIdSecurityCheckedMultiMode As New Hashtable
@@ -271,14 +271,14 @@ Partial Public Class F_SM
             Next
             ' The complete, unfiltered tree is kept in the Tag as the source for every rebuild.
             ' The visible tree only ever holds filtered copies of its nodes.
-            TV_S.Tag = oTVNew
+            CtrlTreeView1.Tag = oTVNew
             ' The filter is cleared so that the rebuild shows every security.
-            TSTB_S_Search.Text = String.Empty
+            ToolStripTextBox1.Text = String.Empty
             ' Remplissage de la treeview
             LoadSelectSecurity_Security(bResetCheckedDefaut, bResetCheckedPortfolioDefaut, oSelectedNode, bTSReset)
 
         Catch ex As Exception
-            ' Any failure before TV_S.Tag is assigned leaves the previous source tree
+            ' Any failure before CtrlTreeView1.Tag is assigned leaves the previous source tree
             ' in place, and the visible tree is not rebuilt. The error is shown with its stack
             ' trace and the method returns normally.
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, f.ao(-1176782480), MessageBoxButtons.OK, _
@@ -286,7 +286,7 @@ Partial Public Class F_SM
         End Try
     End Sub
     ''' <summary>
-    ''' Redraws the visible tree from the tree stored in TV_S.Tag. It applies the text
+    ''' Redraws the visible tree from the tree stored in CtrlTreeView1.Tag. It applies the text
     ''' filter, keeps the portfolio All and Unsorted nodes, and restores expansion, the checked list
     ''' and the selection.
     ''' </summary>
@@ -298,11 +298,11 @@ Partial Public Class F_SM
             bFilter = True
             ' With a filter, the ids of the matching securities are read from the database. The
             ' same quoted filter text goes into every condition of the query.
-            If TSTB_S_Search.Text <> String.Empty Then
+            If ToolStripTextBox1.Text <> String.Empty Then
                 ' There is a filter
 
                 ' Initialisation de la commande
-                stFilter = SQLQuoteSecure(TSTB_S_Search.Text)
+                stFilter = SQLQuoteSecure(ToolStripTextBox1.Text)
                 stCommand = f.ao(-1176766802) & stFilter & f.ao(-1176766593) & stFilter & f.ao(-1176765967) & _
                             stFilter & f.ao(-1176766060) & stFilter & f.ao(-1176766069) & stFilter & _
                             f.ao(-1176766697) & stFilter & f.ao(-1176766705) & stFilter & f.ao(-1176766681)
@@ -330,7 +330,7 @@ Partial Public Class F_SM
             ' Expansion is recorded by list id before the nodes are cleared. The existing
             ' portfolio All and Unsorted nodes are not part of the source tree and are reinserted
             ' as they are.
-            For Each oNodeSrc In TV_S.Nodes
+            For Each oNodeSrc In CtrlTreeView1.Nodes
                 If oNodeSrc.IsExpanded Then
                     arliExpandedNode.Add(CInt(oNodeSrc.Name))
                 End If
@@ -344,23 +344,23 @@ Partial Public Class F_SM
 
             ' Layout and painting are held for the whole rebuild. EndUpdate comes before the
             ' selection is restored, and ResumeLayout comes after it.
-            TV_S.SuspendLayout()
-            TV_S.BeginUpdate()
-            TV_S.Nodes.Clear()
+            CtrlTreeView1.SuspendLayout()
+            CtrlTreeView1.BeginUpdate()
+            CtrlTreeView1.Nodes.Clear()
             ' Portfolio All always comes first. Portfolio Unsorted takes index 1, or index 0 when
             ' there is no All node.
             If oNodeAll IsNot Nothing Then
-                TV_S.Nodes.Insert(0, oNodeAll)
+                CtrlTreeView1.Nodes.Insert(0, oNodeAll)
             End If
             If oNodeUnsorted IsNot Nothing Then
                 If oNodeAll IsNot Nothing Then
-                    TV_S.Nodes.Insert(1, oNodeUnsorted)
+                    CtrlTreeView1.Nodes.Insert(1, oNodeUnsorted)
                 Else
-                    TV_S.Nodes.Insert(0, oNodeUnsorted)
+                    CtrlTreeView1.Nodes.Insert(0, oNodeUnsorted)
                 End If
             End If
             Dim oTvMainControl As TreeView
-            oTvMainControl = CType(TV_S.Tag, TreeView)
+            oTvMainControl = CType(CtrlTreeView1.Tag, TreeView)
 
             Dim oNodeCollection As TreeNodeCollection
             oNodeCollection = oTvMainControl.Nodes
@@ -402,12 +402,12 @@ Partial Public Class F_SM
                 ' Parcours des securities de chaque list
                 GetSecurity(oNodeSrc, oNodeNew, bFilter, arlSecurityPortfolioAutomatic)
                 ' Add Node de security list
-                TV_S.Nodes.Add(oNodeNew)
+                CtrlTreeView1.Nodes.Add(oNodeNew)
             Next
 
             ' Le mode d'affichage change ?
             TVSecurity_Update(SecuritySetting.oMultiOrSingleMode, False, False)
-            TV_S.EndUpdate()
+            CtrlTreeView1.EndUpdate()
             ' Recherche de tous les Lists désverrouillés par le selectSecurity
             SearchAllLockedList(bResetCheckedPortfolioDefaut)
             ' Search locked security
@@ -420,31 +420,31 @@ Partial Public Class F_SM
             If Not oSelectedNode Is Nothing Then
                 Select Case oSelectedNode.Level
                     Case 0
-                        If TV_S.Nodes(oSelectedNode.Name) IsNot Nothing Then
-                            TV_S.SelectedNode = TV_S.Nodes(oSelectedNode.Name)
+                        If CtrlTreeView1.Nodes(oSelectedNode.Name) IsNot Nothing Then
+                            CtrlTreeView1.SelectedNode = CtrlTreeView1.Nodes(oSelectedNode.Name)
                         End If
                     Case 1
-                        If TV_S.Nodes(oSelectedNode.Parent.Name) IsNot Nothing Then
-                            TV_S.Nodes(oSelectedNode.Parent.Name).Expand()
-                            If TV_S.Nodes(oSelectedNode.Parent.Name).Nodes(oSelectedNode.Name) IsNot Nothing Then
-                                TV_S.SelectedNode = TV_S.Nodes(oSelectedNode.Parent.Name).Nodes(oSelectedNode.Name)
+                        If CtrlTreeView1.Nodes(oSelectedNode.Parent.Name) IsNot Nothing Then
+                            CtrlTreeView1.Nodes(oSelectedNode.Parent.Name).Expand()
+                            If CtrlTreeView1.Nodes(oSelectedNode.Parent.Name).Nodes(oSelectedNode.Name) IsNot Nothing Then
+                                CtrlTreeView1.SelectedNode = CtrlTreeView1.Nodes(oSelectedNode.Parent.Name).Nodes(oSelectedNode.Name)
                             End If
                         End If
                 End Select
 
             End If
 
-            If Not (TV_S.SelectedNode Is Nothing) Then
-                TV_S.SelectedNode.EnsureVisible()
+            If Not (CtrlTreeView1.SelectedNode Is Nothing) Then
+                CtrlTreeView1.SelectedNode.EnsureVisible()
             Else
                 ' Recherche du premier noeud fonctionnel en cas de problème
-                If TV_S.Nodes.Count > 0 Then
+                If CtrlTreeView1.Nodes.Count > 0 Then
                     ' If nothing could be selected, the first node is selected. An empty tree is
                     ' left with no selection.
-                    TV_S.SelectedNode = CType(TV_S.Nodes(0), TreeNode)
+                    CtrlTreeView1.SelectedNode = CType(CtrlTreeView1.Nodes(0), TreeNode)
                 End If
             End If
-            TV_S.ResumeLayout()
+            CtrlTreeView1.ResumeLayout()
             ' Plugins are notified only when the caller asks for a reset.
             If (bTSReset) Then
                 ' Mise à  jour des données de simulation pour les plugins

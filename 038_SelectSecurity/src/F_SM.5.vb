@@ -85,7 +85,7 @@ Partial Public Class F_SM
                 If Not stFilter = String.Empty Then
                     ' The search id list is only merged in when a search text produced one. An
                     ' empty search leaves the account-filtered list as is.
-                    stSQLAllFilter = GF.Get_ListFilter(stSQLAllFilter, stFilter, GF.FilterType.Any)
+                    stSQLAllFilter = GF.Get_ListFilter(stSQLAllFilter, stFilter, GF.FilterType.OR_FILTER)
                 End If
 
                 'Current SecurityList structure
@@ -219,10 +219,10 @@ Partial Public Class F_SM
                 'We start childScreen change
                 bGlobalInProgress = True
 
-                If oMultiOrSingleMode = GF.MultiOrSingleMode.Single Then
+                If SecuritySetting.oMultiOrSingleMode = GF.MultiOrSingleMode.Single Then
 
                     'Get  From XML 
-                    iId_SecurityVariable = GF.GetXml_KeyInteger(GF.XmlDocReference, stIdSecurityTracker, GF.stApplicationName)
+                    iId_SecurityVariable = GF.GetXml_KeyInteger(GF.XmlDocReference, stIdSecurityTracker, cG_MsgBox_Caption)
 
                     'Search The node and check it
                     For Each nodFolder In CType(Get_TreeView(), TreeView).Nodes(GF.iUndefined.ToString).Nodes
@@ -240,7 +240,7 @@ Partial Public Class F_SM
                 Else
 
                     'Get  From XML 
-                    iId_SecurityVariable = GF.GetXml_KeyInteger(GF.XmlDocReference, stIdMultiSelectSecurity, GF.stApplicationName)
+                    iId_SecurityVariable = GF.GetXml_KeyInteger(GF.XmlDocReference, stIdMultiSelectSecurity, cG_MsgBox_Caption)
 
                     'Search The node and check it
                     For Each nodFolder In CType(Get_TreeView(), TreeView).Nodes(GF.iUndefined.ToString).Nodes
@@ -269,7 +269,7 @@ Partial Public Class F_SM
                             nodFolder.Checked = True
                             nodFolder.ForeColor = GesFineColor.ColorTextSelect
                             'node Expand
-                            If oMultiOrSingleMode = GF.MultiOrSingleMode.Single Then
+                            If SecuritySetting.oMultiOrSingleMode = GF.MultiOrSingleMode.Single Then
                                 nodFolder.Expand()
                             End If
                         Else
@@ -293,7 +293,7 @@ Partial Public Class F_SM
         Catch ex
             ' The flag is cleared here too, so an exception cannot leave it set.
             bGlobalInProgress = False
-            GF.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, GF.stApplicationName, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GF.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, cG_MsgBox_Caption, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub
@@ -367,7 +367,7 @@ Partial Public Class F_SM
                         GF.oDataSetMain, True)
 
                     'Filter Portfolio with Search Text
-                    stSecurityAll = GF.Get_ListFilter(stSecurityAll, stFilter, GF.FilterType.Any)
+                    stSecurityAll = GF.Get_ListFilter(stSecurityAll, stFilter, GF.FilterType.OR_FILTER)
 
                 End If
 
@@ -502,10 +502,10 @@ Partial Public Class F_SM
                 'We start childScreen change
                 bThreadLiveInProgress = True
 
-                If oMultiOrSingleMode = GF.MultiOrSingleMode.Single Then
+                If SecuritySetting.oMultiOrSingleMode = GF.MultiOrSingleMode.Single Then
 
                     'Get  From XML 
-                    iId_SecurityVariable = GF.GetXml_KeyInteger(GF.XmlDocReference, stIdSecurityTracker, GF.stApplicationName)
+                    iId_SecurityVariable = GF.GetXml_KeyInteger(GF.XmlDocReference, stIdSecurityTracker, cG_MsgBox_Caption)
 
                     'Search The node and check it
                     For Each nodFolder In CType(Get_TreeView(), TreeView).Nodes(GF.iLivePortfolio.ToString).Nodes
@@ -521,7 +521,7 @@ Partial Public Class F_SM
                 Else
 
                     'Get  From Xml
-                    iId_SecurityVariable = GF.GetXml_KeyInteger(GF.XmlDocReference, stIdMultiSelectSecurity, GF.stApplicationName)
+                    iId_SecurityVariable = GF.GetXml_KeyInteger(GF.XmlDocReference, stIdMultiSelectSecurity, cG_MsgBox_Caption)
 
                     'Search The node and check it
                     For Each nodFolder In CType(Get_TreeView(), TreeView).Nodes(GF.iLivePortfolio.ToString).Nodes
@@ -549,7 +549,7 @@ Partial Public Class F_SM
                             nodFolder.Checked = True
                             nodFolder.ForeColor = GesFineColor.ColorTextSelect
                             'node Expand
-                            If oMultiOrSingleMode = GF.MultiOrSingleMode.Single Then
+                            If SecuritySetting.oMultiOrSingleMode = GF.MultiOrSingleMode.Single Then
                                 nodFolder.Expand()
                             End If
                         Else
@@ -573,7 +573,7 @@ Partial Public Class F_SM
         Catch ex
             ' This clears the in-progress flag so a failed rebuild does not leave it set.
             bThreadLiveInProgress = False
-            GF.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, GF.stApplicationName, MessageBoxButtons.OK, MessageBoxIcon.None)
+            GF.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, cG_MsgBox_Caption, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
     End Sub

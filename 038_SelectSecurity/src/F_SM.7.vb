@@ -31,7 +31,7 @@ Partial Public Class F_SM
                         DisplayOnGestockToolStripMenuItem.Enabled = False
                         DisplayLocal_SubListToolStripMenuItem.Enabled = False
 
-                        Me.TV_S.SuspendLayout()
+                        Me.CtrlTreeView1.SuspendLayout()
 
                         If bInternalUsage = False Then
                             ' The flag is raised only while the loop sets Checked on nodes. The
@@ -41,7 +41,7 @@ Partial Public Class F_SM
 
                             ' Only root nodes, which are lists, are visited. CInt throws on a node
                             ' whose Name is not numeric, and the catch then reports it.
-                            For Each oNode In TV_S.Nodes
+                            For Each oNode In CtrlTreeView1.Nodes
                                 ' In single mode only the last selected list is checked and
                                 ' expanded; every other list is unchecked and collapsed.
                                 If CInt(oNode.Name) = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "SSelectLastList", cG_MsgBox_Caption) Then
@@ -62,7 +62,7 @@ Partial Public Class F_SM
 
                         Call SetDisplay_ItemChecked(SecuritySetting.oMultiOrSingleMode, True, bInternalUsage)
 
-                        Me.TV_S.ResumeLayout()
+                        Me.CtrlTreeView1.ResumeLayout()
 
                         If bInternalUsage = False Then
                             Call Save_SelectSecurityModel_List()
@@ -77,12 +77,12 @@ Partial Public Class F_SM
                         DisplayOnGestockToolStripMenuItem.Enabled = True
                         DisplayLocal_SubListToolStripMenuItem.Enabled = True
 
-                        Me.TV_S.SuspendLayout()
+                        Me.CtrlTreeView1.SuspendLayout()
 
                         If bInternalUsage = False Then
                             SecurityVariable.bGlobalInProgress = True
 
-                            For Each oNode In TV_S.Nodes
+                            For Each oNode In CtrlTreeView1.Nodes
                                 ' In multi mode the stored multi list is checked but, unlike
                                 ' single mode, stays collapsed.
                                 If CInt(oNode.Name) = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "SSelectMultiList", cG_MsgBox_Caption) Then
@@ -101,7 +101,7 @@ Partial Public Class F_SM
 
                         Call SetDisplay_ItemChecked(SecuritySetting.oMultiOrSingleMode, True, bInternalUsage)
 
-                        Me.TV_S.ResumeLayout()
+                        Me.CtrlTreeView1.ResumeLayout()
 
                         If bInternalUsage = False Then
                             Call Save_SelectSecurityModel_List()
@@ -120,7 +120,7 @@ Partial Public Class F_SM
     Private Sub Add_SecurityList()
         Try
             Dim oF_LS As New F_LS
-            oF_LS.eFormType = BddMod.FormType.Add
+            oF_LS.eFormType = BddMod.FormType.RequestAdd
             oF_LS.oHandleParent = Me.Handle
             oF_LS.Add(Me)
         Catch ex As Exception
@@ -130,10 +130,12 @@ Partial Public Class F_SM
 
     Private Sub Add_Security()
         Try
+#If F_S_IN_BUILD Then ' F_S and F_SBoard are left out of the build (README, "Parts and files not in the build")
             Dim oF_S As New F_S
             oF_S.eFormType = BddMod.FormType.Add
             oF_S.oHandleParent = Me.Handle
             oF_S.Add(Me)
+#End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, cG_MsgBox_Caption)
         End Try
@@ -144,13 +146,13 @@ Partial Public Class F_SM
     ''' </summary>
     Private Sub Modify_SelectedItem()
         Try
-            If TV_S.SelectedNode IsNot Nothing Then
+            If CtrlTreeView1.SelectedNode IsNot Nothing Then
                 ' Keeps the selection visible while the edit form holds the focus.
-                TV_S.HideSelection = False
+                CtrlTreeView1.HideSelection = False
 
-                If TV_S.SelectedNode.Level = 0 Then
+                If CtrlTreeView1.SelectedNode.Level = 0 Then
                     Dim oList As BddMod.SecurityList
-                    oList = CType(TV_S.SelectedNode.Tag, BddMod.SecurityList)
+                    oList = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityList)
 
                     ' Only user lists can be edited. Index and other list kinds only get a
                     ' message.
@@ -158,80 +160,88 @@ Partial Public Class F_SM
                         Case BddMod.SList.User
                             Dim oF_LS As F_LS
                             oF_LS = New F_LS
-                            oF_LS.eFormType = BddMod.FormType.Modify
+                            oF_LS.eFormType = BddMod.FormType.ModifyName
                             oF_LS.oHandleParent = Me.Handle
                             oF_LS.Modify(Me)
                         Case BddMod.SList.Indice
-                            oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                            oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                         Case Else
-                            oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                            oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                     End Select
                 Else
                     Dim oStock As BddMod.SecurityStock
+#If F_S_IN_BUILD Then ' F_S and F_SBoard are left out of the build (README, "Parts and files not in the build")
                     Dim oF_S As F_S
-                    oStock = CType(TV_S.SelectedNode.Tag, BddMod.SecurityStock)
+                    oStock = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityStock)
                     oF_S = New F_S
                     oF_S.eFormType = BddMod.FormType.Modify
                     oF_S.oHandleParent = Me.Handle
                     oF_S.ModifyCopy(Me, oStock, BddMod.SItem.None, 0)
+#End If
                 End If
 
-                TV_S.HideSelection = True
+                CtrlTreeView1.HideSelection = True
                 ' Focus goes back to the parent form after the edit form returns.
                 Me.ParentForm.Select()
                 Me.ParentForm.Focus()
             End If
         Catch ex As Exception
-            TV_S.HideSelection = True
+            CtrlTreeView1.HideSelection = True
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
 
     Private Sub Open_SecurityBoard()
+#If F_S_IN_BUILD Then ' F_S and F_SBoard are left out of the build (README, "Parts and files not in the build")
         Dim oF_SBoard As F_SBoard
+#End If
         Dim oNode As System.Windows.Forms.TreeNode
         Dim oList As BddMod.SecurityList
         Dim oEx As Exception
 
         Try
-            If TV_S.SelectedNode IsNot Nothing Then
-                TV_S.HideSelection = False
+            If CtrlTreeView1.SelectedNode IsNot Nothing Then
+                CtrlTreeView1.HideSelection = False
 
                 ' On a security node the board opens for its parent list, so a board always gets a
                 ' list.
-                If TV_S.SelectedNode.Level = 0 Then
-                    oNode = TV_S.SelectedNode
+                If CtrlTreeView1.SelectedNode.Level = 0 Then
+                    oNode = CtrlTreeView1.SelectedNode
                 Else
-                    oNode = TV_S.SelectedNode.Parent
+                    oNode = CtrlTreeView1.SelectedNode.Parent
                 End If
 
                 oList = CType(oNode.Tag, BddMod.SecurityList)
 
+#If F_S_IN_BUILD Then ' F_S and F_SBoard are left out of the build (README, "Parts and files not in the build")
                 oF_SBoard = New F_SBoard
                 oF_SBoard.oHandleParent = Me.Handle
                 oF_SBoard.Open(Me, oList)
+#End If
 
-                TV_S.HideSelection = True
+                CtrlTreeView1.HideSelection = True
             End If
         Catch oEx
-            TV_S.HideSelection = True
+            CtrlTreeView1.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
 
     Private Sub Copy_Security()
+#If F_S_IN_BUILD Then ' F_S and F_SBoard are left out of the build (README, "Parts and files not in the build")
         Dim oF_S As F_S
+#End If
         Dim oStock As BddMod.SecurityStock
         Dim oEx As Exception
 
         Try
-            If TV_S.SelectedNode IsNot Nothing Then
-                TV_S.HideSelection = False
+            If CtrlTreeView1.SelectedNode IsNot Nothing Then
+                CtrlTreeView1.HideSelection = False
 
                 ' Only security nodes can be copied; on a list node nothing happens apart from the
                 ' selection toggling.
-                If TV_S.SelectedNode.Level = 1 Then
-                    oStock = CType(TV_S.SelectedNode.Tag, BddMod.SecurityStock)
+                If CtrlTreeView1.SelectedNode.Level = 1 Then
+                    oStock = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityStock)
 
                     ' Clears the identifying fields and the index link so the copy form starts
                     ' without the source's ISIN, name or source codes.
@@ -242,16 +252,18 @@ Partial Public Class F_SM
                     oStock.stISIN = String.Empty
                     oStock.stName = String.Empty
 
+#If F_S_IN_BUILD Then ' F_S and F_SBoard are left out of the build (README, "Parts and files not in the build")
                     oF_S = New F_S
                     oF_S.eFormType = BddMod.FormType.Copy
                     oF_S.oHandleParent = Me.Handle
                     oF_S.ModifyCopy(Me, oStock, BddMod.SItem.None, 0)
+#End If
                 End If
 
-                TV_S.HideSelection = True
+                CtrlTreeView1.HideSelection = True
             End If
         Catch oEx
-            TV_S.HideSelection = True
+            CtrlTreeView1.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
@@ -278,16 +290,16 @@ Partial Public Class F_SM
             ' No delete of any kind runs while a data, price or index import is in progress. The
             ' user only gets the message in the Else branch.
             If Not oStatutImport.bImportData AndAlso Not oStatutImport.bImportPrice AndAlso Not oStatutImport.bImportIndice Then
-                If TV_S.SelectedNode IsNot Nothing Then
-                    TV_S.HideSelection = False
+                If CtrlTreeView1.SelectedNode IsNot Nothing Then
+                    CtrlTreeView1.HideSelection = False
 
-                    If TV_S.SelectedNode.Level = 0 Then
-                        oList = CType(TV_S.SelectedNode.Tag, BddMod.SecurityList)
+                    If CtrlTreeView1.SelectedNode.Level = 0 Then
+                        oList = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityList)
 
                         Select Case oList.eSList
                             Case BddMod.SList.User
                                 ' Button2 makes No the default, so pressing Enter does not delete.
-                                If oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+                                If oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                                     ' The plugin is called before the SQL delete runs.
                                     BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, ""), "", "", New Object() {oRM.GetString(""), True})
 
@@ -296,13 +308,13 @@ Partial Public Class F_SM
 
                                     ' Captured before the model tree changes and is refreshed, so
                                     ' it reflects the checked state the user saw.
-                                    bChecked = TV_S.SelectedNode.Checked
+                                    bChecked = CtrlTreeView1.SelectedNode.Checked
 
                                     ' The model tree is the TreeView kept in
-                                    ' TV_S.Tag. Its root nodes are keyed by the
+                                    ' CtrlTreeView1.Tag. Its root nodes are keyed by the
                                     ' list id as a string. If no node has that key, Remove fails
                                     ' and the catch handles it.
-                                    oTreeView = CType(TV_S.Tag, System.Windows.Forms.TreeView)
+                                    oTreeView = CType(CtrlTreeView1.Tag, System.Windows.Forms.TreeView)
                                     oTreeView.Nodes(oList.iIdList.ToString()).Remove()
                                     Call Refresh_TreeViewModel(oTreeView)
 
@@ -316,15 +328,15 @@ Partial Public Class F_SM
                                     End If
                                 End If
                             Case BddMod.SList.Indice
-                                oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                                oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                             Case Else
-                                oMsg.ShowDialog(String.Format(oRM.GetString(""), TV_S.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                                oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                         End Select
                     Else
                         ' The parent's list kind, not the security, decides whether this removes a
                         ' link or deletes the security.
-                        oStock = CType(TV_S.SelectedNode.Tag, BddMod.SecurityStock)
-                        oParentList = CType(TV_S.SelectedNode.Parent.Tag, BddMod.SecurityList)
+                        oStock = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityStock)
+                        oParentList = CType(CtrlTreeView1.SelectedNode.Parent.Tag, BddMod.SecurityList)
 
                         Select Case oParentList.eSList
                             Case BddMod.SList.User
@@ -339,11 +351,11 @@ Partial Public Class F_SM
                                     bRefresh = False
                                     ' A full refresh is needed only when both the list and the
                                     ' security were checked.
-                                    If TV_S.SelectedNode.Parent.Checked AndAlso TV_S.SelectedNode.Checked Then
+                                    If CtrlTreeView1.SelectedNode.Parent.Checked AndAlso CtrlTreeView1.SelectedNode.Checked Then
                                         bRefresh = True
                                     End If
 
-                                    oTreeViewModel = CType(TV_S.Tag, System.Windows.Forms.TreeView)
+                                    oTreeViewModel = CType(CtrlTreeView1.Tag, System.Windows.Forms.TreeView)
                                     ' Security nodes sit under their list node and are keyed by
                                     ' the security id as a string.
                                     oTreeViewModel.Nodes(oParentList.iIdList.ToString()).Nodes(oStock.iIdSecurity.ToString()).Remove()
@@ -395,7 +407,7 @@ Partial Public Class F_SM
                                         ' Read before LoadSelectSecurity reloads the tree, so the
                                         ' test uses the node the user picked.
                                         bRefreshAll = False
-                                        If TV_S.SelectedNode.Parent.Checked AndAlso TV_S.SelectedNode.Checked Then
+                                        If CtrlTreeView1.SelectedNode.Parent.Checked AndAlso CtrlTreeView1.SelectedNode.Checked Then
                                             bRefreshAll = True
                                         End If
 
@@ -417,13 +429,13 @@ Partial Public Class F_SM
                         End Select
                     End If
 
-                    TV_S.HideSelection = True
+                    CtrlTreeView1.HideSelection = True
                 End If
             Else
                 oMsg.ShowDialog(oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End If
         Catch oEx
-            TV_S.HideSelection = True
+            CtrlTreeView1.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub

@@ -38,40 +38,27 @@ Partial Public Class F_SM
     ''' These controls are Nothing until InitializeComponent runs. Because they are WithEvents,
     ''' assigning a new instance moves any Handles subscriptions to it.
     ''' </summary>
-    Friend WithEvents Split_S As System.Windows.Forms.SplitContainer
-    Friend WithEvents L_S As System.Windows.Forms.Label
-    Friend WithEvents Tool_S As System.Windows.Forms.ToolStrip
-    Friend WithEvents Btn_S_Expand As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_S_Collapse As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_S_Add As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_S_SubAdd As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_S_Modify As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_S_AllCheck As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_S_NoCheck As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ContextMenu_S As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TSMI_S_Modify As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_Separator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents TSMI_S_NoCheck As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_AllCheck As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_Separator2 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents TSMI_S_Collapse As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_Expand As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_Separator3 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents TSMI_S_Add As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_SubAdd As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_Copy As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_Associate As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_Delete As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_S_DeleteWithoutList As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
-    Friend WithEvents TV_S As GesFineClass.BufferedTreeView
-    Friend WithEvents L_Check As System.Windows.Forms.Label
-    Friend WithEvents Tool_S_Search As System.Windows.Forms.ToolStrip
-    Friend WithEvents Btn_S_Refresh As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_S_Erase As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TSTB_S_Search As System.Windows.Forms.ToolStripTextBox
-    Friend WithEvents Btn_S_ModifyBoard As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TSMI_S_ModifyBoard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuCacher As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSelectionnerTous As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuDeselectionnerTous As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuInverserSélection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AnnulerInversionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SupprimerLaPermissionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RechercherToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents CtrlTreeView1 As GesFineClass.BufferedTreeView
+    Friend WithEvents LblTitreSelect As System.Windows.Forms.Label
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents TsbInverserselection As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TsbRecherche As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents mnuNomModule As System.Windows.Forms.ToolStripMenuItem
 
     Private m_SelectedNode As TreeNode
     Private m_ToolTip As New ToolTip

@@ -49,7 +49,7 @@ Public Class F_Sa
         Try
 
             'Executer le Shared (static) Sub Set_IconToXmlFile qui ajoute l'icon du form (.ico) dans le fichier xml (depuis le PluginFolder) du form
-            Call Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, cPluginUtil_FileNameDll), cPluginUtil_ClassName, cPluginUtil_FuncSet_IconToXmlFile, New Object() {oRM.GetString(cXml_Icon16_KeyFileName), True})
+            Call Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), cPluginUtil_FuncSet_IconToXmlFile, New Object() {oRM.GetString(cXml_Icon16_KeyFileName), True})
 
             moSecurityAlert = strSecurityAlertUpd.strAlert
             moDataGridView = oDGV
@@ -114,7 +114,7 @@ Public Class F_Sa
         Try
 
             'Executer le Shared (static) Sub Set_IconToXmlFile qui ajoute l'icon du form (.ico) dans le fichier xml (depuis le PluginFolder) du form
-            Call Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, cPluginUtil_FileNameDll), cPluginUtil_ClassName, cPluginUtil_FuncSet_IconToXmlFile, New Object() {oRM.GetString(cXml_Icon16_KeyFileName), True})
+            Call Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), cPluginUtil_FuncSet_IconToXmlFile, New Object() {oRM.GetString(cXml_Icon16_KeyFileName), True})
 
             moSecurityAlert = strSecurityAlertUpd.strAlert
             moDataGridView = oDGV
@@ -313,7 +313,7 @@ Public Class F_Sa
             'Charger le Help Provider
             Me.HelpProvider.HelpNamespace = GetXml_KeyString(XmlDocReference, cXml_HelpName, String.Empty)
 
-            Call Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, cPluginUtil_FileNameDll), cPluginUtil_ClassName, cPluginUtil_FuncSet_HelpProvider, New Object() {True})
+            Call Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), cPluginUtil_FuncSet_HelpProvider, New Object() {True})
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, cMsgBox_Error, MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -60,7 +60,7 @@ Partial Class PluginClass
 
         xFormContent.Translate_F_SM(xFormContent)
         xFormContent.Presentation_F_SM(xFormContent)
-        xFormContent.HelpProvider.HelpNamespace = GetXml_KeyString(XmlDocReference, stCatRoot_HelpNamespace, String.Empty)
+        xFormContent.HelpProvider1.HelpNamespace = GetXml_KeyString(XmlDocReference, stCatRoot_HelpNamespace, String.Empty)
 
         xFormContent.Show()
 

@@ -144,7 +144,7 @@ Public Class PluginClass
 
                                 ' Each root node's Tag must be a SecurityList and each child's Tag
                                 ' a SecurityStock, or DirectCast throws.
-                                For Each tnFound As TreeNode In DirectCast(xFormContent.TV_S, TreeView).Nodes
+                                For Each tnFound As TreeNode In DirectCast(xFormContent.CtrlTreeView1, TreeView).Nodes
 
                                     'Récupération de la structure
                                     oSecurityList = DirectCast(tnFound.Tag, SecurityList)
@@ -182,7 +182,7 @@ Public Class PluginClass
                                                     ' Each matching stock overwrites the previous one,
                                                     ' so the last matching stock ends up as the selected
                                                     ' node.
-                                                    DirectCast(xFormContent.TV_S, TreeView).SelectedNode = tnFoundStock
+                                                    DirectCast(xFormContent.CtrlTreeView1, TreeView).SelectedNode = tnFoundStock
                                                 End If
                                             Else
                                                 If tnFoundStock.Checked = True Then tnFoundStock.Checked = False
@@ -207,7 +207,7 @@ Public Class PluginClass
                                 xFormContent.Invoke(xFormContent.SelectSecurityUpdateLabelDelegate)
 
                                 'On sauv le résultat
-                                Dim oSecurityListCheck As SecurityList = Get_SecurityListCheck(DirectCast(xFormContent.TV_S, TreeView), String.Empty)
+                                Dim oSecurityListCheck As SecurityList = Get_SecurityListCheck(DirectCast(xFormContent.CtrlTreeView1, TreeView), String.Empty)
 
                                 ' Branches on the shared SecuritySetting mode, not on the
                                 ' oMultiOrSingleMode parsed from the parameters. In Multi mode the
@@ -218,11 +218,11 @@ Public Class PluginClass
 
                                     ' Multi mode passes the id returned by Get_SecurityCheckUnique
                                     ' for the checked lists. Single mode passes 0.
-                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.TV_S, oSecurityListCheck, False, False, True, Get_SecurityCheckUnique(DirectCast(xFormContent.TV_S, TreeView), oSecurityListCheck.iIdList).iIdSecurity})
+                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.CtrlTreeView1, oSecurityListCheck, False, False, True, Get_SecurityCheckUnique(DirectCast(xFormContent.CtrlTreeView1, TreeView), oSecurityListCheck.iIdList).iIdSecurity})
                                 Else
                                     SetXml_KeyValue(stMultiOrSingleTicking, oSecurityListCheck.iIdList, stCatRoot_SecuritySetting)
 
-                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.TV_S, oSecurityListCheck, False, True, False, 0})
+                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.CtrlTreeView1, oSecurityListCheck, False, True, False, 0})
                                 End If
 
                                 ' Runs after the checked state has been written to XML and applied
@@ -256,7 +256,7 @@ Public Class PluginClass
     Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
-                Return DirectCast(DirectCast(xFormContent.TV_S, TreeView).SelectedNode.Tag, SecurityStock)
+                Return DirectCast(DirectCast(xFormContent.CtrlTreeView1, TreeView).SelectedNode.Tag, SecurityStock)
             End If
         End If
 
@@ -280,7 +280,7 @@ Public Class PluginClass
                 Dim stRootToShow As String = stKeyCheckStatusNone
 
 
-                For Each tnFound As TreeNode In DirectCast(xFormContent.TV_S, TreeView).Nodes
+                For Each tnFound As TreeNode In DirectCast(xFormContent.CtrlTreeView1, TreeView).Nodes
                     If tnFound.Checked = True Then
                         ' Holds the name of the last checked list node. Only children of checked
                         ' lists are counted.
@@ -343,7 +343,7 @@ Public Class PluginClass
     Public Function ReturnAllItems() As Object Implements PluginUIInterface.IPlugin.ReturnAllItems
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
-                Return DirectCast(xFormContent.TV_S, TreeView).Nodes
+                Return DirectCast(xFormContent.CtrlTreeView1, TreeView).Nodes
             End If
         End If
 
@@ -353,7 +353,7 @@ Public Class PluginClass
     Public Function ReturnControlOfItems() As Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
-                Return DirectCast(xFormContent.TV_S, GesFineClass.BufferedTreeView)
+                Return DirectCast(xFormContent.CtrlTreeView1, GesFineClass.BufferedTreeView)
             End If
         End If
 
@@ -399,6 +399,7 @@ Public Class PluginClass
     Public Function OpenForm1(ByVal oOpeningType As Object, ByVal oHandleParent As IntPtr, ByVal Arg() As Object) As Object Implements PluginUIInterface.IPlugin.OpenForm1
         Try
 
+#If F_S_IN_BUILD Then ' F_S is left out of the build (README, "Parts and files not in the build")
             Dim oF_S As New F_S
 
             oF_S.eFormType = CType(oOpeningType, FormType)
@@ -417,6 +418,7 @@ Public Class PluginClass
                         oF_S.ModifyCopy(xFormContent, DirectCast(Arg(0), SecurityStock), CType(Arg(1), SItem), CInt(Arg(2)))
                     End If
             End Select
+#End If
 
             Return Nothing
 
@@ -443,13 +445,13 @@ Public Class PluginClass
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
                 If bExistCursor = True Then
-                    xFormContent.L_S.Cursor = Cursors.Hand
-                    xFormContent.L_Check.Cursor = Cursors.Hand
-                    xFormContent.Split_S.Panel1.Cursor = Cursors.Hand
+                    xFormContent.LblIcon.Cursor = Cursors.Hand
+                    xFormContent.LblTitreSelect.Cursor = Cursors.Hand
+                    xFormContent.SplitContainer1.Panel1.Cursor = Cursors.Hand
                 Else
-                    xFormContent.L_S.Cursor = Cursors.Default
-                    xFormContent.L_Check.Cursor = Cursors.Default
-                    xFormContent.Split_S.Panel1.Cursor = Cursors.Default
+                    xFormContent.LblIcon.Cursor = Cursors.Default
+                    xFormContent.LblTitreSelect.Cursor = Cursors.Default
+                    xFormContent.SplitContainer1.Panel1.Cursor = Cursors.Default
                 End If
             End If
         End If
@@ -465,7 +467,7 @@ Public Class PluginClass
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
                 'On traite la position et la taille des boutons
-                Set_SizeControlFromText(xFormContent.L_Check, xFormContent.L_Check.Text, True, True, (xFormContent.Split_S.Panel1.Width - xFormContent.L_S.Width) - xFormContent.L_S.Location.X)
+                Set_SizeControlFromText(xFormContent.LblTitreSelect, xFormContent.LblTitreSelect.Text, True, True, (xFormContent.SplitContainer1.Panel1.Width - xFormContent.LblIcon.Width) - xFormContent.LblIcon.Location.X)
             End If
         End If
 

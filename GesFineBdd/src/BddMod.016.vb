@@ -452,26 +452,70 @@ Partial Public Module BddMod
         Return (dDate.DayOfYear - 1 - iMondayOffset + 7) \ 7
     End Function
 
-    ''' <summary>The budget provision of a row of the budget table (016). Its table and column names are hidden in 016,
-    ''' so the row cannot be read: not supported.</summary>
+    ''' <summary>The budget provisions (table BudgetProv, one a holder and a year, its name and note crypted with the holder's key) and their month amounts (BudgetProvAmount).</summary>
+    Private Function New_BudgetProvCrypt(ByVal iIdHolder As Integer) As GesFineClass.EncryptData
+        Return New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(iIdHolder, Integer.MaxValue))
+    End Function
+
+    ''' <summary>The budget provision of a row of the table BudgetProv (016), its name and note decrypted.</summary>
     Public Function Get_BudgetProvisionalStructureFromDataRow(ByVal oRow As DataRow) As BPHolder
-        Throw New NotSupportedException("Get_BudgetProvisionalStructureFromDataRow: the budget provision table's columns are hidden in 016_MainBudgetProv.")
+        Dim oBP As New BPHolder With {.iIdBudget = CInt(oRow("iIdBudget")), .iIdHolder = CInt(oRow("iIdHolder")), .iYear = CInt(oRow("iYear")), .stListAccount = oRow("stListAccount").ToString}
+        Dim oCrypt As GesFineClass.EncryptData = New_BudgetProvCrypt(oBP.iIdHolder)
+        oBP.stDesignationDecrypted = If(IsDBNull(oRow("stDesignationCrypted")), String.Empty, oCrypt.DecryptData(oRow("stDesignationCrypted").ToString))
+        oBP.stNoteDecrypted = If(IsDBNull(oRow("stNoteCrypted")), String.Empty, oCrypt.DecryptData(oRow("stNoteCrypted").ToString))
+        Return oBP
     End Function
 
-    ''' <summary>The INSERT of a budget provision amount (016). Its table is hidden in 016: not supported.</summary>
+    ''' <summary>
+    ''' The INSERT of a month amount of a budget provision (016), its note crypted with the holder's key; bExecute: it
+    ''' is run at once, and String.Empty returned when it failed. The callers gather the statements of a batch.
+    ''' </summary>
     Public Function Add_TransactionBudgetProv(ByVal oBPTransaction As BPTransaction, ByVal bExecute As Boolean) As String
-        Throw New NotSupportedException("Add_TransactionBudgetProv: the budget provision amount table is hidden in 016_MainBudgetProv.")
+        With oBPTransaction
+            Dim stNote As String = If(String.IsNullOrEmpty(.stNoteDecrypted), "NULL", "'" & SQLQuoteSecure(New_BudgetProvCrypt(.iIdHolder).EncryptData(.stNoteDecrypted)) & "'")
+            Dim stSQL As String = "INSERT INTO BudgetProvAmount (iIdBudget, iMonth, iIdCategory, bSubCategory, dcAmount, stNoteCrypted) VALUES (" &
+                .iIdBudget & ", " & .iMonth & ", " & .iIdCat & ", " & Get_BoolToSQL(.bSubCat) & ", " & .dcAmount.ToString(CultureInfo.InvariantCulture) & ", " & stNote & ");"
+            If bExecute AndAlso Not ExecuteSQLNonQuery(stSQL, oConnection) Then Return String.Empty
+            Return stSQL
+        End With
     End Function
 
-    ''' <summary>The budget provisions of a holder in a combo (016). Their table is hidden in 016: not supported.</summary>
+    ''' <summary>The budget provisions of the holder iIdHolder (table stTable of oDataSetMain: iIdBudget, the name and year as text) in oComboBox, iSelected selected (else the first).</summary>
     Public Sub Get_BudgetProvCombo(ByVal oComboBox As ComboBox, ByVal iIdHolder As Integer, ByVal stTable As String, ByVal iSelected As Integer, ByRef bGlobalInProgress As Boolean)
-        Throw New NotSupportedException("Get_BudgetProvCombo: the budget provision table is hidden in 016_MainBudgetProv.")
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@Holder", iIdHolder, DbType.Int32)
+        LoadTableBddInTableDts(stTable, "SELECT iIdBudget, iIdHolder, iYear, stListAccount, stDesignationCrypted, stNoteCrypted, '' AS stText FROM BudgetProv WHERE iIdHolder = @Holder ORDER BY iYear DESC, iIdBudget", oConnection, oDataSetMain, oParameters)
+        Dim oTable As DataTable = oDataSetMain.Tables(stTable)
+        oTable.Columns("stText").ReadOnly = False
+        For Each oRow As DataRow In oTable.Rows
+            Dim oBP As BPHolder = Get_BudgetProvisionalStructureFromDataRow(oRow)
+            oRow("stText") = oBP.stDesignationDecrypted & " (" & oBP.iYear & ")"
+        Next
+        oTable.AcceptChanges()
+        bGlobalInProgress = True
+        Try
+            oComboBox.DataSource = Nothing
+            oComboBox.DisplayMember = "stText"
+            oComboBox.ValueMember = "iIdBudget"
+            oComboBox.DataSource = oTable
+            oComboBox.SelectedIndex = If(oTable.Rows.Count > 0, 0, -1)
+            For i As Integer = 0 To oTable.Rows.Count - 1
+                If CInt(oTable.Rows(i)("iIdBudget")) = iSelected Then oComboBox.SelectedIndex = i : Exit For
+            Next
+        Finally
+            bGlobalInProgress = False
+        End Try
     End Sub
 
-    ''' <summary>The value kinds of the provision wizard (016 F_BPI) as a data-set table stTable. Its column names are
-    ''' hidden in 016 (CST_SQLVAR_*): not supported.</summary>
+    ''' <summary>The value kinds of the provision wizard (016 F_BPI) as the table stTable of oDataSetMain: Id (the kind's value as text, as the wizard's cells hold it) and Label.</summary>
     Public Sub Get_BudgetProvValueCombo(ByVal stTable As String)
-        Throw New NotSupportedException("Get_BudgetProvValueCombo: the column names of the value table are hidden in 016_MainBudgetProv.")
+        If oDataSetMain.Tables.Contains(stTable) Then oDataSetMain.Tables.Remove(stTable)
+        Dim oTable As DataTable = oDataSetMain.Tables.Add(stTable)
+        oTable.Columns.Add("Id", GetType(String))
+        oTable.Columns.Add("Label", GetType(String))
+        For Each eKind As BPValueType In [Enum].GetValues(GetType(BPValueType))
+            oTable.Rows.Add(CInt(eKind).ToString, If(oRM.GetString("BPValueType_" & eKind.ToString), eKind.ToString))
+        Next
     End Sub
 
 End Module

@@ -64,6 +64,7 @@ Partial Public Module BddMod
         If bWithNone Then
             Dim oRowNone As DataRow = oTable.NewRow()
             oRowNone.Item(stValue) = 0
+            oRowNone.Item("strcrypted") = String.Empty
             oRowNone.Item("Name") = String.Empty
             oTable.Rows.InsertAt(oRowNone, 0)
         End If

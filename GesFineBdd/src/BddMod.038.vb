@@ -1,4 +1,4 @@
-Imports System.Globalization
+﻿Imports System.Globalization
 
 ' Members of BddMod that 038_SelectSecurity asks for (the security select panel and its dialogs).
 ' The security types the other security parts (021-031) read too are written here, from 038's callers.
@@ -250,6 +250,50 @@ Partial Public Module BddMod
             oItems.Add(New KeyValuePair(Of Object, String)(CInt(oRow("Id")), Get_ClassificationName(oRow("ClassCrypted").ToString) & " - " & Get_ClassificationName(oRow("SubClassCrypted").ToString)))
         Next
         Set_ComboItems(oComboBox, stTable, oItems, GetType(Integer), iSelected, bGlobalInProgress)
+    End Sub
+
+    ''' <summary>The key of the node and the id of "no list / no security" (the panel's undefined list, SList.Undefined).</summary>
+    Public Const iUndefined As Integer = SList.Undefined
+    ''' <summary>The key of the node of the live portfolio list (SList.Live).</summary>
+    Public Const iLivePortfolio As Integer = SList.Live
+
+    ''' <summary>The number of transactions of the security iIdSecurity: the security transactions' table is hidden in 026.</summary>
+    Public Function Ctrl_IfExistTSO(ByVal iIdSecurity As Integer) As Integer
+        Throw New NotSupportedException("Ctrl_IfExistTSO: the security transactions' table is hidden in 026_MainSecurityTS.")
+    End Function
+
+    ''' <summary>The number of index lists holding the security iIdSecurity: the security lists' table is hidden (038 F_SM.4).</summary>
+    Public Function Ctrl_IfSecurityIsInIndice(ByVal iIdSecurity As Integer) As Integer
+        Throw New NotSupportedException("Ctrl_IfSecurityIsInIndice: the security lists' table is hidden in 038_SelectSecurity (F_SM.4).")
+    End Function
+
+    ''' <summary>The id of the security list named stName: the security lists' table is hidden (038 F_SM.4).</summary>
+    Public Function Get_SecurityIdListFromBdd(ByVal stName As String) As Integer
+        Throw New NotSupportedException("Get_SecurityIdListFromBdd: the security lists' table is hidden in 038_SelectSecurity (F_SM.4).")
+    End Function
+
+    ''' <summary>How the value of a security's alert is given (the index of the kind in the alert dialog's combo).</summary>
+    Public Enum SAType
+        Value = 0
+        Percent
+    End Enum
+
+    ''' <summary>The signals of a security's alert (rise above, fall below) in oComboBox, oSelected selected.</summary>
+    Public Sub Get_SignalTypeCombo(ByVal oComboBox As ComboBox, ByVal stTable As String, ByVal oSelected As Object, ByRef bGlobalInProgress As Boolean)
+        Dim oItems As New List(Of KeyValuePair(Of Object, String))
+        For Each eSignal As SASignal In {SASignal.Up, SASignal.Down}
+            oItems.Add(New KeyValuePair(Of Object, String)(CInt(eSignal), oRM.GetString("SASignal_" & eSignal.ToString)))
+        Next
+        Set_ComboItems(oComboBox, stTable, oItems, GetType(Integer), If(oSelected Is Nothing, Nothing, CObj(CInt(oSelected))), bGlobalInProgress)
+    End Sub
+
+    ''' <summary>The kinds of a security alert's value (SAType: value, percentage) in oComboBox, oSelected selected.</summary>
+    Public Sub Get_ValueTypeCombo(ByVal oComboBox As ComboBox, ByVal stTable As String, ByVal oSelected As Object, ByRef bGlobalInProgress As Boolean)
+        Dim oItems As New List(Of KeyValuePair(Of Object, String))
+        For Each eType As SAType In [Enum].GetValues(GetType(SAType))
+            oItems.Add(New KeyValuePair(Of Object, String)(CInt(eType), oRM.GetString("SAType_" & eType.ToString)))
+        Next
+        Set_ComboItems(oComboBox, stTable, oItems, GetType(Integer), If(oSelected Is Nothing, Nothing, CObj(CInt(oSelected))), bGlobalInProgress)
     End Sub
 
 End Module

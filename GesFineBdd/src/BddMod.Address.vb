@@ -49,6 +49,7 @@ Partial Public Module BddMod
             Dim oValue As Object = oCommand.ExecuteScalar()
             If oValue IsNot Nothing AndAlso Not IsDBNull(oValue) Then oAddress.iIdHolder = Convert.ToInt32(oValue, CultureInfo.InvariantCulture)
         End Using
+        Get_AddressDetails(oAddress)
         Return oAddress
     End Function
 

@@ -85,7 +85,8 @@ Partial Public Module BddMod
         [New]
         FTAdd
         FTModify
-        eFormTypeLinkToPresenter
+        ' 026_MainSecurityTS: a dialog opened from the screen on its selected transaction modifies it.
+        eFormTypeLinkToPresenter = FTModify
         AddMulti
         AddFromDropDown
         InputForm
@@ -503,6 +504,22 @@ Partial Public Module BddMod
     Public Enum PGraphPrice
         NoObject = 0
         ClosePrice = 1
+        ' 022_MainSecurityGraph: the day-event lists, the price-format menu and the price graph.
+        None
+        Price
+        Adjusted_Close
+        Linear
+        Gratia
+        Interet
+        Div
+        Pump
+        Convert
+        Format_Monetaire_0Decimal
+        Format_Monetaire_1Decimal
+        Format_Monetaire_2Decimal
+        Format_Monetaire_3Decimal
+        Format_Monetaire_FourDecimal
+        Format_Monetaire_Adaptative
     End Enum
 
     ''' <summary>The item of a security that a form opens on (the trading-system form from a graph object, ...).</summary>
@@ -534,6 +551,8 @@ Partial Public Module BddMod
         TCP
         TSO
         TC = TCor
+        eTC = TCor
+        eTSO = TSO
         Transaction = TCor
         M_SQL_T_CASH = TCor
         TCPType = TCP

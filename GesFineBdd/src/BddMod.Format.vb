@@ -61,6 +61,8 @@ Partial Public Module BddMod
         cst_Int_ColumnIdeNoNote
         cst_Int_ColumnActive
         cst_Int_ColumnDateCreation
+        ''' <summary>A rate or a price (the imports of BddMod.011).</summary>
+        cst_Int_ColumnValue
     End Enum
 
     ''' <summary>The field separators of a format's files.</summary>

@@ -39,8 +39,9 @@ Partial Public Module BddMod
         {"Account", "SelectAccount"}, {"F_Account", "SelectAccount"}, {"PluginAccount", "SelectAccount"}, {"PlugIn_Account_Data", "SelectAccount"}, {"TV_ACCOUNT_ASSOCIATED", "SelectAccount"}, {"AccountList", "SelectAccount"},
         {"Holder", "SelectHolder"},
         {"Category", "SelectCategory"}, {"PlugIn_CatMng", "SelectCategory"}, {"CH", "SelectCategory"},
-        {"LoanPlugin", "SelectLoan"}, {"PluginSecurity", "SelectSecurity"}, {"Marker", "SelectMarker"}, {"ThirdParty", "SelectThirdParty"}, {"316", "MainAddressBook"},
-        {"MATURITY", "MainBillBook"}
+        {"LoanPlugin", "SelectLoan"}, {"PluginSecurity", "SelectSecurity"}, {"PlugIn_SecuritySelect_Name", "SelectSecurity"}, {"Marker", "SelectMarker"}, {"ThirdParty", "SelectThirdParty"}, {"316", "MainAddressBook"}, {"NM_FORM_ADDRESS", "MainAddressBook"}, {"c_ModName_PluginIdentity", "MainAddressBook"},
+        {"MATURITY", "MainBillBook"}, {"BR_1", "SelectAccount"},
+        {"AddSecurityStock", "SelectSecurity"}, {"categorization", "SelectSecurity"}, {"AddAccountHolderMainAccount", "SelectAccount"}, {"portfolio", "SelectAccount"}
     }
 
     ''' <summary>The key of the plug-in shown in the main window.</summary>

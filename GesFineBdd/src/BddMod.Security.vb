@@ -1,6 +1,6 @@
 ' The securities' transactions as several parts ask them (011, 021, 022, 024, 026, 027, 029, 030, 031).
-' Their tables are hidden in 026_MainSecurityTS, so only what the callers show can be written here: the
-' payment kinds they name, and the result tables SecurityTSLoad hands them. The owner of 026 joins the rest.
+' Their table is TransactionSecurityOrigin (026_MainSecurityTS, BddMod.026.vb): the payment kinds, the result tables
+' SecurityTSLoad hands the callers, the balance or gain of a row and the default payment of accounts.
 Partial Public Module BddMod
 
     ''' <summary>How a security transaction is paid or settled (the names its callers use).</summary>
@@ -38,14 +38,48 @@ Partial Public Module BddMod
         Next
     End Sub
 
-    ''' <summary>The balance (or gain, bGain) of a security transaction row at a date: its columns are hidden in 026.</summary>
+    ''' <summary>
+    ''' The balance (or, bGain, the gain) at dDate of a row of security transactions (TransactionSecurityOrigin, or a
+    ''' position SecurityTSBuild makes): the quantity (negative for a sale) times the last price of the security on
+    ''' or before dDate (SecurityPrice; none: the row's price) at the rate dcRate; the gain takes off the amount paid at
+    ''' the rate of its day dcRateCreate. Rounded to iNbDecimal; 0 for a row dated after dDate.
+    ''' </summary>
     Public Function Get_TSBalanceOrGain(ByVal bGain As Boolean, ByVal oRow As DataRow, ByVal dDate As Date, ByVal dcRate As Decimal, ByVal dcRateCreate As Decimal, ByVal iNbDecimal As Integer) As Decimal
-        Throw New NotSupportedException("Get_TSBalanceOrGain: the security transactions' columns are hidden in 026_MainSecurityTS.")
+        If FormatDate_BddToDate(oRow("DateDetachment").ToString).Date > dDate.Date Then Return 0D
+        Dim dcSign As Decimal = If(CInt(oRow("Status")) = TSStatus.Sell, -1D, 1D)
+        Dim dcNb As Decimal = dcSign * CDec(If(IsDBNull(oRow("NbSecurity")), 0D, oRow("NbSecurity")))
+        Dim dcPrice As Decimal = Get_SecurityPriceAt(CInt(oRow("IdSecurityStock")), dDate, CDec(If(IsDBNull(oRow("Value")), 0D, oRow("Value"))))
+        Dim dcBalance As Decimal = dcNb * dcPrice * dcRate
+        If bGain Then dcBalance -= dcSign * CDec(If(IsDBNull(oRow("Amount")), 0D, oRow("Amount"))) * dcRateCreate
+        Return Math.Round(dcBalance, iNbDecimal)
     End Function
 
-    ''' <summary>The default payment of the security transactions of the accounts stAccounts: their table is hidden in 026.</summary>
-    Public Function Get_TSOPaymentDefault(ByVal stAccounts As String, ByRef iNb As Integer) As TSPayment
-        Throw New NotSupportedException("Get_TSOPaymentDefault: the security transactions' table is hidden in 026_MainSecurityTS.")
+    ''' <summary>The last price of the security on or before dDate (SecurityPrice), dcDefault when it has none.</summary>
+    Private Function Get_SecurityPriceAt(ByVal iIdSecurity As Integer, ByVal dDate As Date, ByVal dcDefault As Decimal) As Decimal
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@id", iIdSecurity, DbType.Int32)
+        oParameters.Add("@date", FormatDate_DateToBdd(dDate.Date))
+        Dim oPrice As Object = Nothing
+        ExecuteSQLScalar("SELECT Value FROM SecurityPrice WHERE IdSecurity = @id AND Date <= @date ORDER BY Date DESC LIMIT 1", oConnection, oPrice, False, oParameters)
+        Return If(oPrice Is Nothing OrElse IsDBNull(oPrice), dcDefault, CDec(oPrice))
+    End Function
+
+    ''' <summary>
+    ''' The payment the security transactions of the accounts stAccounts (ids joined by commas) use most (None when
+    ''' they have none), and in iNb the number of their transactions that use it.
+    ''' </summary>
+    Public Function Get_TSOPaymentDefault(ByVal stAccounts As String, Optional ByRef iNb As Integer = 0) As TSPayment
+        Dim oIds As New List(Of String)
+        For Each stId As String In If(stAccounts, String.Empty).Split(","c)
+            If IsIntegerEx(stId.Trim) Then oIds.Add(CInt(stId.Trim).ToString(Globalization.CultureInfo.InvariantCulture))
+        Next
+        iNb = 0
+        If oIds.Count = 0 Then Return TSPayment.None
+        Dim oDts As New DataSet
+        LoadTableBddInTableDts("TSO_Payment", "SELECT TSPayment, COUNT(*) AS Nb FROM TransactionSecurityOrigin WHERE IdAccount IN (" & String.Join(",", oIds) & ") GROUP BY TSPayment ORDER BY Nb DESC LIMIT 1", oConnection, oDts)
+        If oDts.Tables("TSO_Payment").Rows.Count = 0 Then Return TSPayment.None
+        iNb = CInt(oDts.Tables("TSO_Payment").Rows(0)("Nb"))
+        Return CType(CInt(oDts.Tables("TSO_Payment").Rows(0)("TSPayment")), TSPayment)
     End Function
 
 End Module

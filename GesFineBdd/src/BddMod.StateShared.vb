@@ -40,14 +40,31 @@ Partial Public Module BddMod
     End Sub
 
     ''' <summary>
-    ''' The amounts of a security transaction row (oRow) at dDate, in the ByRef values; with bMarket the market
-    ''' values come from the table stTableMarket. The transactions' columns are hidden in 026_MainSecurityTS.
+    ''' The amounts at dDate of security transaction rows oRow (a DataRow or an array of them, with the columns of
+    ''' TransactionSecurityOrigin or of the positions SecurityTSBuild makes), in the slots its callers read (030): dc2 the
+    ''' quantity held, dc4 its value, dc6 the average price paid, dc8 the price, dc10 the change of the value over a day
+    ''' and dc12 since the end of last year. Prices: SecurityPrice on or before the day (none: the rows' last price).
     ''' </summary>
     Public Sub SecurityTSCalcul(ByVal oRow As Object, ByVal bMarket As Boolean, ByVal stTableMarket As String, ByVal dDate As Date,
                                 ByRef dc1 As Decimal, ByRef dc2 As Decimal, ByRef dc3 As Decimal, ByRef dc4 As Decimal, ByRef dc5 As Decimal,
                                 ByRef dc6 As Decimal, ByRef dc7 As Decimal, ByRef dc8 As Decimal, ByRef dc9 As Decimal, ByRef dc10 As Decimal,
                                 ByRef dc11 As Decimal, ByRef dc12 As Decimal, ByRef dc13 As Decimal, ByRef dc14 As Decimal)
-        Throw New NotSupportedException("SecurityTSCalcul: the security transactions' columns are hidden in 026_MainSecurityTS.")
+        Dim aoRows As DataRow() = If(TypeOf oRow Is DataRow, {CType(oRow, DataRow)}, CType(oRow, DataRow()))
+        Dim dcNb As Decimal = 0D, dcAmount As Decimal = 0D, dcLastPrice As Decimal = 0D, iIdSecurity As Integer = 0
+        For Each oTS As DataRow In aoRows
+            If FormatDate_BddToDate(oTS("DateDetachment").ToString).Date > dDate.Date Then Continue For
+            Dim dcSign As Decimal = If(CInt(oTS("Status")) = TSStatus.Sell, -1D, 1D)
+            dcNb += dcSign * CDec(oTS("NbSecurity"))
+            dcAmount += dcSign * CDec(oTS("Amount"))
+            dcLastPrice = CDec(oTS("Value"))
+            iIdSecurity = CInt(oTS("IdSecurityStock"))
+        Next
+        dc8 = Get_SecurityPriceAt(iIdSecurity, dDate, dcLastPrice)
+        dc2 = dcNb
+        dc4 = dcNb * dc8
+        dc6 = If(dcNb = 0D, 0D, dcAmount / dcNb)
+        dc10 = dc4 - dcNb * Get_SecurityPriceAt(iIdSecurity, dDate.AddDays(-1), dcLastPrice)
+        dc12 = dc4 - dcNb * Get_SecurityPriceAt(iIdSecurity, New Date(dDate.Year - 1, 12, 31), dcLastPrice)
     End Sub
 
 End Module

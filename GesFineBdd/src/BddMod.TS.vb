@@ -17,6 +17,57 @@ Partial Public Module BddMod
         Created
         Modified
         TSStatusIsNewClc
+        ' 026_MainSecurityTS: the states of a security transaction.
+        Sign
+        Complete
+        Open
+        SalePending
+        PendingValidation
+        Sale
+        Close
+        NonComplete
+        Canceled
+        Delayed
+        RecoveredActive
+        SaleCancelStockActive
+        Credit
+        Debit
+        AuthorizedDirectMovement
+        AuthorizedIndirectMovement
+        AccountShare
+        AccountWaitingTransfers
+        iStatusCancelled
+        iStatusDone
+        Init
+        Delivery
+        Withdrawal
+        Settlement
+        Redeem
+        Dividend
+        SubRedeem
+        Receipt
+        Interests
+        Water
+        PartOrDividend
+        None = TNeutre
+        OptionCall
+        OptionPut
+        Conversion
+        ' The names F_TSOM.7 gives to the states the dialogs save.
+        eTSStatusBuy = Buy
+        eTSStatusSell = Sell
+        eTSStatusCoupon = Delayed
+        eTSStatusBuyDeliveryShare = Credit
+        eTSStatusSellDeliveryShare = Debit
+        eTSStatusDividend = RecoveredActive
+        eTSStatusReduceCapital = SaleCancelStockActive
+        eTSStatusOptionCall = OptionCall
+        eTSStatusOptionPut = OptionPut
+        eTSStatusConversion = Conversion
+        eTSStatusPlacementInvest = iStatusDone
+        eTSStatusDesinvest = iStatusCancelled
+        eTSStatusTransferIn = AccountShare
+        eTSStatusTransferOut = AccountWaitingTransfers
     End Enum
 
     ''' <summary>The names of the tables (and the access) a report declares in ReturnTablesBddAssociated.</summary>

@@ -521,21 +521,37 @@ Partial Public Module BddMod
     End Sub
 
     ''' <summary>
-    ''' The notes of the security transactions (026_MainSecurityTS) of a holder. Their table and the key of their
-    ''' texts are hidden in 026: nothing is read here.
+    ''' The notes of the security transactions (026_MainSecurityTS, TransactionSecurityOrigin) of the holder iIdHolder's
+    ''' accounts (data set table TSO_NoteList: IdAccount, Note), as Get_TCP_NoteList gives those of the periodic ones.
     ''' </summary>
     Public Sub Get_TSO_NoteList(ByVal bRefresh As Boolean, ByVal iIdHolder As Integer)
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@holder", iIdHolder, DbType.Int32)
+        LoadTableBddInTableDts("TSO_NoteList", "SELECT DISTINCT IdAccount, Note FROM TransactionSecurityOrigin WHERE IdAccount IN (SELECT id_account FROM TA_account WHERE id_holder = @holder) AND Note <> '' ORDER BY IdAccount, Note", oConnection, oDataSetMain, oParameters)
     End Sub
 
-    ''' <summary>The splits of the securities (022/025/038): their table is hidden in those parts; nothing is read here.</summary>
+    ''' <summary>The splits of the securities (T_SecuritySplit, as 038 writes them) read again into the data set table SecuritySplit, by security and date.</summary>
     Public Sub Get_Split()
+        LoadTableBddInTableDts(SecuritySplit.Name, "SELECT * FROM T_SecuritySplit ORDER BY ID_Security, SecuritySplit_CreateDate", oConnection, oDataSetMain)
     End Sub
 
     ''' <summary>
-    ''' Builds the security transactions of a holder up to dDateEnd (026/038). What it reads and writes is hidden in
-    ''' those parts (its callers pass hidden names): nothing is done here.
+    ''' Builds the security transactions of the holder iIdHolder's accounts up to dDateEnd in the data set: stName2 the
+    ''' transactions (TransactionSecurityOrigin) by date, stName1 the position of each account and security (quantity
+    ''' held, net amount paid, last price, last date; Status Buy), whose balance or gain Get_TSBalanceOrGain gives.
     ''' </summary>
     Public Sub SecurityTSBuild(ByVal oIdSession As Object, ByVal iIdHolder As Object, ByVal stName1 As String, ByVal stName2 As String, ByVal dDateEnd As Date, ByVal bOption1 As Boolean, ByVal bOption2 As Boolean, ByVal bOption3 As Boolean, ByVal oOption4 As Object, ByVal bOption5 As Boolean, ByVal oOption6 As Object, ByVal bOption7 As Boolean)
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@holder", CInt(If(iIdHolder, 0)), DbType.Int32)
+        oParameters.Add("@end", FormatDate_TimeToBdd(dDateEnd))
+        Const stWhere As String = " FROM TransactionSecurityOrigin t WHERE t.IdAccount IN (SELECT id_account FROM TA_account WHERE id_holder = @holder) AND t.DateDetachment <= @end"
+        If Not String.IsNullOrEmpty(stName2) Then LoadTableBddInTableDts(stName2, "SELECT t.*" & stWhere & " ORDER BY t.DateDetachment, t.Id", oConnection, oDataSetMain, oParameters)
+        If String.IsNullOrEmpty(stName1) Then Return
+        LoadTableBddInTableDts(stName1, "SELECT t.IdAccount, t.IdSecurityStock, " & CInt(TSStatus.Buy) & " AS Status, MAX(t.DateDetachment) AS DateDetachment, " &
+                               "SUM(CASE t.Status WHEN " & CInt(TSStatus.Buy) & " THEN t.NbSecurity WHEN " & CInt(TSStatus.Sell) & " THEN -t.NbSecurity ELSE 0 END) AS NbSecurity, " &
+                               "SUM(CASE t.Status WHEN " & CInt(TSStatus.Buy) & " THEN t.Amount WHEN " & CInt(TSStatus.Sell) & " THEN -t.Amount ELSE 0 END) AS Amount, " &
+                               "(SELECT l.Value FROM TransactionSecurityOrigin l WHERE l.IdAccount = t.IdAccount AND l.IdSecurityStock = t.IdSecurityStock AND l.DateDetachment <= @end ORDER BY l.DateDetachment DESC, l.Id DESC LIMIT 1) AS Value" &
+                               stWhere & " GROUP BY t.IdAccount, t.IdSecurityStock", oConnection, oDataSetMain, oParameters)
     End Sub
 
 #Region "Transactions: accounts, dates, kinds (012, 015, 026)"

@@ -185,6 +185,7 @@ Friend Module BudgetRealConst
     Friend Const TableNameBRVal As String = "TableNameBRVal"
     Friend Const THIRDPARTY_PLUGIN_NAME As String = "THIRDPARTY_PLUGIN_NAME"
     Friend Const TXT_GESFINE_NUMERIC_LEFT As String = "TXT_GESFINE_NUMERIC_LEFT"
+    Friend Const UserControl_Multi As String = "UserControl_Multi"
     Friend Const Xml_BRGraphCriteria As String = "Xml_BRGraphCriteria"
     Friend Const Xml_BRGraphCrossRate2 As String = "Xml_BRGraphCrossRate2"
     Friend Const Xml_BRGraphMultiAccount As String = "Xml_BRGraphMultiAccount"

@@ -69,6 +69,20 @@ Public Class BookmarkTests
     End Sub
 
     <Fact>
+    Public Sub Click_OpensTheSavedView()
+        Dim oView As New TreePanel(New TreeView)
+        Get_PluginTable().Rows.Add("MainTestView", 1, "", "", 0, "", "", oView, 0)
+        ExecuteSQLNonQuery("INSERT INTO Bookmark (IdHolder, PluginKey, Text, Parameters) VALUES (" & C_HOLDER & ", 'MainTestView', 'Dollar', 'MainCurrency|MainCurrency/Currency=USD')", oConnection)
+        Assert.Empty(Run_WithDialogs(Sub() oPlugin.LoadDataAll(0)))
+        Dim oNode As TreeNode = Tree.Nodes("MainTestView").Nodes(0)
+
+        Assert.Empty(Run_WithDialogs(Sub() GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tree, {New TreeNodeMouseClickEventArgs(oNode, MouseButtons.Left, 1, Tree.Indent + 20, oNode.Bounds.Y)})))
+
+        Assert.Equal("MainCurrency|MainCurrency/Currency=USD", oView.stParameters)
+        Assert.Equal("Dollar", stNameOfSelectedBookmark)
+    End Sub
+
+    <Fact>
     Public Sub Modify_RenamesTheBookmark()
         Add_Bookmark("Rates", String.Empty)
         Tree.SelectedNode = Tree.Nodes(C_PLUGIN).Nodes(0)
@@ -96,7 +110,6 @@ Public Class BookmarkTests
 
     <Fact>
     Public Sub HolderDefault_IsReadBackAsTheHoldersView()
-        ExecuteSQLNonQuery("INSERT INTO Holder (IdHolder) VALUES (" & C_HOLDER & ")", oConnection)
         Add_Bookmark("Rates", String.Empty)
         Tree.SelectedNode = Tree.Nodes(C_PLUGIN).Nodes(0)
 

@@ -12,7 +12,6 @@ Public Class DashboardTests
 
     Public Sub New()
         New_Database()
-        ExecuteSQLNonQuery("INSERT INTO Holder (IdHolder) VALUES (" & C_HOLDER & ")", oConnection)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -13,7 +13,7 @@ Public Class MainAccountGraphTests
     Public Sub New()
         New_Database()
         Dim stHolder As String = New GesFineClass.EncryptData(Get_StringId(), String.Empty).EncryptData("Alice")
-        ExecuteSQLNonQuery("INSERT INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (" & C_HOLDER & ", '" & stHolder & "', '')", oConnection, False)
+        ExecuteSQLNonQuery("INSERT OR REPLACE INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (" & C_HOLDER & ", '" & stHolder & "', '')", oConnection, False)
         Dim stName As String = New GesFineClass.EncryptData(Get_StringId(), Get_StringId()).EncryptData("Current")
         Dim oParam As New ParametersSQL
         oParam.Add("@account", stName)

@@ -82,10 +82,11 @@ Public Class MainCurrencyTests
     <Fact>
     Public Sub Converter_ConvertsWithTheLastRatesKnownOnTheDate()
         New_RateDatabase({1.25, 1.1})
-        Dim oConverter As New MainCurrency.F_CurC
+        Dim oConverter As MainCurrency.F_CurC = Nothing
         Try
             Assert.Empty(RunClosingDialogs(Sub()
-                                               oConverter.Open()
+                                               Call New MainCurrency.PluginClass().OpenForm2(Nothing, IntPtr.Zero, Nothing)
+                                               oConverter = Application.OpenForms.OfType(Of MainCurrency.F_CurC).Single
                                                SelectFixture.Find(Of ComboBox)(oConverter, "CB_CurSource").SelectedItem = "USD"
                                                SelectFixture.Find(Of ComboBox)(oConverter, "CB_CurTarget").SelectedItem = "EUR"
                                                SelectFixture.Find(Of NumericUpDown)(oConverter, "NUD_AmountSource").Value = 100
@@ -96,8 +97,50 @@ Public Class MainCurrencyTests
             Assert.Equal("80", SelectFixture.Find(Of TextBox)(oConverter, "TB_AmountTarget").Text)
             Assert.Equal(Date.Today.AddDays(-1), SelectFixture.Find(Of DateTimePicker)(oConverter, "DTP_Date").Value.Date)
         Finally
-            oConverter.Close()
+            If oConverter IsNot Nothing Then oConverter.Close()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAllRates_RemovesEveryRateOfTheCurrency_AfterTheUserConfirms()
+        New_RateDatabase({1.25, 1.1, 1.0})
+        Using oHost As New Form
+            Dim oRates As MainCurrency.F_CurM = Show_Rates(oHost, "USD", "EUR")
+            Dim oGrid As DataGridView = SelectFixture.Find(Of DataGridView)(oRates, "CurrencyGrid")
+
+            Assert.Empty(SelectFixture.Run_WithDialogs(Sub() oGrid.ContextMenuStrip.Items("DeleteAllItem").PerformClick(), SelectFixture.Answer(DialogResult.Yes)))
+
+            Assert.Equal(0L, SelectFixture.Scalar("SELECT COUNT(*) FROM CurrencyValue WHERE IdCurrency = 'USD'"))
+            Assert.NotEqual(0L, SelectFixture.Scalar("SELECT COUNT(*) FROM CurrencyValue WHERE IdCurrency = 'EUR'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BoardButton_HidesAndShowsTheBoard_AndKeepsTheChoice()
+        New_RateDatabase({1.25})
+        Using oHost As New Form
+            Dim oRates As MainCurrency.F_CurM = Show_Rates(oHost, "USD", "EUR")
+            Dim oButton As ToolStripItem = SelectFixture.Find(Of ToolStrip)(oRates, "CurrencyToolStrip").Items("DisplayBoardButton")
+            Dim bShown As Boolean = Not SelectFixture.Find(Of SplitContainer)(oRates, "BoardSplit").Panel2Collapsed
+
+            SelectFixture.Quiet(Sub() oButton.PerformClick())
+
+            Assert.Equal(bShown, SelectFixture.Find(Of SplitContainer)(oRates, "BoardSplit").Panel2Collapsed)
+            Assert.Equal(Not bShown, GetXml_KeyBoolean(XmlDocReference, "IsCurrencyBoardVisible", "MainCurrency"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddRate_WithoutValue_GetsTheProgramsMessage_AndSavesNothing()
+        New_RateDatabase({1.25})
+        Dim oUnexpected = SelectFixture.Run_WithDialogs(
+            Sub() Call New MainCurrency.PluginClass().OpenForm1(FormType.Add, IntPtr.Zero, New Object() {New CurrencyValue With {.stIdCurrency = "USD"}}),
+            Sub(oDialog) oDialog.BeginInvoke(New Action(Sub() SelectFixture.Find(Of Button)(oDialog, "OkButton").PerformClick())),
+            SelectFixture.Answer(DialogResult.OK),
+            Sub(oDialog) SelectFixture.Find(Of Button)(oDialog, "CancelButton").PerformClick())
+
+        Assert.Empty(oUnexpected)
+        Assert.Equal(1L, SelectFixture.Scalar("SELECT COUNT(*) FROM CurrencyValue WHERE IdCurrency = 'USD'"))
     End Sub
 
 End Class

@@ -11,6 +11,15 @@ Public Class MainPassTests
         Return CInt(SelectFixture.Scalar("SELECT MAX(Kind_Id) FROM LoginPass"))
     End Function
 
+    Private Shared Sub Add_Login(ByVal iIdKind As Integer, ByVal stName As String)
+        Dim oParameters As New GesFineBdd.ParametersSQL
+        oParameters.Add("@Holder", SelectFixture.C_HOLDER, DbType.Int32)
+        oParameters.Add("@Kind", iIdKind, DbType.Int32)
+        oParameters.Add("@Name", SelectFixture.Encrypt(SelectFixture.C_HOLDER, stName))
+        oParameters.Add("@Login", SelectFixture.Encrypt(SelectFixture.C_HOLDER, "jdoe"))
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO Pass (Pass_IdHolder, Pass_IdKind, Pass_Name, Pass_UserLogin) VALUES (@Holder, @Kind, @Name, @Login)", oConnection, False, False, False, oParameters))
+    End Sub
+
     <Fact>
     Public Sub NewLogin_IsSavedCrypted_AndTheModifyDialogShowsItsPasswordBack()
         SelectFixture.New_Database()
@@ -73,14 +82,8 @@ Public Class MainPassTests
     Public Sub PasswordBook_ListsTheHoldersLoginsDecrypted_AndTheSearchKeepsTheMatchingOnes()
         SelectFixture.New_Database()
         Dim iIdKind As Integer = Add_Kind("Web")
-        For Each stName As String In New String() {"Bank", "Forum"}
-            Dim oParameters As New GesFineBdd.ParametersSQL
-            oParameters.Add("@Holder", SelectFixture.C_HOLDER, DbType.Int32)
-            oParameters.Add("@Kind", iIdKind, DbType.Int32)
-            oParameters.Add("@Name", SelectFixture.Encrypt(SelectFixture.C_HOLDER, stName))
-            oParameters.Add("@Login", SelectFixture.Encrypt(SelectFixture.C_HOLDER, "jdoe"))
-            Assert.True(ExecuteSQLNonQuery("INSERT INTO Pass (Pass_IdHolder, Pass_IdKind, Pass_Name, Pass_UserLogin) VALUES (@Holder, @Kind, @Name, @Login)", oConnection, False, False, False, oParameters))
-        Next
+        Add_Login(iIdKind, "Bank")
+        Add_Login(iIdKind, "Forum")
         Dim oPlugin As New MainPass.PluginClass
         Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
             Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(RefreshType.All)))
@@ -114,6 +117,44 @@ Public Class MainPassTests
             Assert.Empty(oUnexpected)
             Assert.Equal("Games", stKindShown)
             Assert.Equal("Games", SelectFixture.Scalar("SELECT Kind_Name FROM LoginPass WHERE Kind_IdHolder = " & SelectFixture.C_HOLDER))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PasswordBook_KindFilterKeepsTheLoginsOfTheKind_AndEraseShowsThemAll()
+        SelectFixture.New_Database()
+        Dim iIdWeb As Integer = Add_Kind("Web")
+        Dim iIdBank As Integer = Add_Kind("Bank")
+        Add_Login(iIdWeb, "Forum")
+        Add_Login(iIdBank, "Account")
+        Dim oPlugin As New MainPass.PluginClass
+        Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
+            SelectFixture.Quiet(Sub() oPlugin.LoadDataAll(RefreshType.All))
+            Dim oGrid As DataGridView = CType(oPlugin.ReturnControlOfItems(), DataGridView)
+            Dim oTools As ToolStrip = SelectFixture.Find(Of ToolStrip)(oHost, "Tool_Pass")
+            Dim Names = Function() oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("TxtBx_Name").Value.ToString).ToArray
+
+            SelectFixture.Quiet(Sub() CType(oTools.Items("Cb_Pass_Kind"), ToolStripComboBox).ComboBox.SelectedValue = iIdBank)
+            Assert.Equal({"Account"}, Names())
+
+            SelectFixture.Quiet(Sub() oTools.Items("Btn_Pass_Erase").PerformClick())
+            Assert.Equal({"Forum", "Account"}, Names())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub KindDeletedFromTheLoginDialog_IsRemovedAfterTheQuestion()
+        SelectFixture.New_Database()
+        Add_Kind("Games")
+        Dim oPlugin As New MainPass.PluginClass
+        Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
+            Dim oUnexpected = SelectFixture.Run_WithDialogs(
+                Sub() SelectFixture.Find(Of ToolStrip)(oHost, "Tool_Pass").Items("Btn_Pass_Add").PerformClick(),
+                Sub(oDialog) oDialog.BeginInvoke(New Action(Sub() SelectFixture.Find(Of Button)(oDialog, "Btn_KindDel").PerformClick())),
+                SelectFixture.Answer(DialogResult.Yes),
+                Sub(oDialog) SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick())
+            Assert.Empty(oUnexpected)
+            Assert.Equal(0L, SelectFixture.Scalar("SELECT COUNT(*) FROM LoginPass"))
         End Using
     End Sub
 

@@ -17,7 +17,7 @@ Public Class SelectAccountTests
         SelectAccount.AccountSetting.oMultiOrSingleMode = MultiOrSingleMode.Multi
         SelectAccount.AccountSetting.DisplayArchivedAccount = False
         Dim stHolder As String = New GesFineClass.EncryptData(Get_StringId(), String.Empty).EncryptData("Alice")
-        ExecuteSQLNonQuery("INSERT INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (" & C_HOLDER & ", '" & stHolder & "', '')", oConnection, False)
+        ExecuteSQLNonQuery("INSERT OR REPLACE INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (" & C_HOLDER & ", '" & stHolder & "', '')", oConnection, False)
         Add_Account(stHolder, 1, "Current", 1)
         Add_Account(stHolder, 2, "Savings", 2)
         Add_Account(stHolder, 3, "Card", 3)

@@ -4,7 +4,7 @@ Imports Xunit
 Public Class SelectHolderTests
 
     ''' <summary>Adds a holder row as the holder dialog saves it: the name crypted with the password's secure form.</summary>
-    Private Shared Sub Add_Holder(ByVal iId As Integer, ByVal stName As String, ByVal stPassword As String)
+    Friend Shared Sub Add_Holder(ByVal iId As Integer, ByVal stName As String, ByVal stPassword As String)
         Dim stPassCrypted As String = Get_EncryptPassword(stPassword)
         Dim oParameters As New GesFineBdd.ParametersSQL
         oParameters.Add("@Id", iId, DbType.Int32)

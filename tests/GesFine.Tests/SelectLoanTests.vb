@@ -21,8 +21,22 @@ Friend Module SelectFixture
         oConnection = New SQLiteConnection(Get_ConnectionString(stFile))
         Assert.True(ExecuteBuildDataBase(String.Empty, oConnection))
         Load_PluginTable()
-        Set_PluginMade(C_PLUGIN_HOLDER, New HolderPanel)
+        Set_PluginMade(C_PLUGIN_HOLDER, New_HolderPanel())
     End Sub
+
+    Private oHolderHost As Form
+
+    ''' <summary>The holder panel (035) as the main window shows it, with the holder C_HOLDER (no password) ticked.</summary>
+    Private Function New_HolderPanel() As SelectHolder.PluginClass
+        If oHolderHost IsNot Nothing Then oHolderHost.Dispose()
+        SelectHolderTests.Add_Holder(C_HOLDER, "Holder", String.Empty)
+        Dim oPanel As New SelectHolder.PluginClass
+        oHolderHost = Show_Plugin(oPanel)
+        Quiet(Sub() oPanel.LoadDataAll(0))
+        Dim oTree As TreeView = CType(oPanel.ReturnControlOfItems(), TreeView)
+        Quiet(Sub() oTree.Nodes.Cast(Of TreeNode).First(Function(n) CType(n.Tag, Holder).iIdHolder = C_HOLDER).Checked = True)
+        Return oPanel
+    End Function
 
     ''' <summary>The plug-in object of the key in the plug-in table, as Get_Plugin keeps it once made.</summary>
     Friend Sub Set_PluginMade(ByVal stKey As String, ByVal oPlugin As PluginUIInterface.IPlugin)
@@ -118,92 +132,6 @@ Friend Module SelectFixture
         Return oControl.Controls.OfType(Of Button).Concat(oControl.Controls.Cast(Of Control).SelectMany(Function(c) Get_Buttons(c)))
     End Function
 
-    ''' <summary>The holder panel (035) as the select panels ask it: the ticked holder.</summary>
-    Private Class HolderPanel
-        Implements PluginUIInterface.IPlugin
-        Public Function ReturnCheckedItem(ByRef stReturnDataInLevelChecked As String) As Object Implements PluginUIInterface.IPlugin.ReturnCheckedItem
-            stReturnDataInLevelChecked = C_HOLDER & vbTab
-            Return New Holder With {.iIdHolder = C_HOLDER}
-        End Function
-        Public Function ReturnPlugin() As Form Implements PluginUIInterface.IPlugin.ReturnPlugin
-            Return Nothing
-        End Function
-        Public Sub LoadDataAll(ByVal i As Integer) Implements PluginUIInterface.IPlugin.LoadDataAll
-        End Sub
-        Public Sub LoadData1(ByVal i As Integer) Implements PluginUIInterface.IPlugin.LoadData1
-        End Sub
-        Public Sub LoadData2(ByVal i As Integer) Implements PluginUIInterface.IPlugin.LoadData2
-        End Sub
-        Public Sub LoadDataNo(ByVal i As Integer) Implements PluginUIInterface.IPlugin.LoadDataNo
-        End Sub
-        Public Sub ReloadUserInterface() Implements PluginUIInterface.IPlugin.ReloadUserInterface
-        End Sub
-        Public Sub ReloadDateToday() Implements PluginUIInterface.IPlugin.ReloadDateToday
-        End Sub
-        Public Sub ResetData() Implements PluginUIInterface.IPlugin.ResetData
-        End Sub
-        Public Sub ApplyParameters(ByVal s As String) Implements PluginUIInterface.IPlugin.ApplyParameters
-        End Sub
-        Public Function ReturnParametersSelected() As String Implements PluginUIInterface.IPlugin.ReturnParametersSelected
-            Return ""
-        End Function
-        Public Function ReturnParametersSaved(ByVal i As Integer) As String Implements PluginUIInterface.IPlugin.ReturnParametersSaved
-            Return ""
-        End Function
-        Public Sub DefineParametersSaved(ByVal i As Integer, ByVal s As String) Implements PluginUIInterface.IPlugin.DefineParametersSaved
-        End Sub
-        Public Function ReturnRanking() As String Implements PluginUIInterface.IPlugin.ReturnRanking
-            Return ""
-        End Function
-        Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
-            Return Nothing
-        End Function
-        Public Function ReturnAllItems() As Object Implements PluginUIInterface.IPlugin.ReturnAllItems
-            Return Nothing
-        End Function
-        Public Function ReturnControlOfItems() As Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
-            Return Nothing
-        End Function
-        Public Function ReturnNamesOfFormsDependingHolder() As String Implements PluginUIInterface.IPlugin.ReturnNamesOfFormsDependingHolder
-            Return ""
-        End Function
-        Public Function ReturnIndexAndDisplayNamesOfSubPlugin() As String Implements PluginUIInterface.IPlugin.ReturnIndexAndDisplayNamesOfSubPlugin
-            Return ""
-        End Function
-        Public Sub SelectSubMainPlugin(ByVal i As Integer) Implements PluginUIInterface.IPlugin.SelectSubMainPlugin
-        End Sub
-        Public Function ReturnTablesBddAssociated() As String Implements PluginUIInterface.IPlugin.ReturnTablesBddAssociated
-            Return ""
-        End Function
-        Public Function ReturnPluginSelectToShow() As String Implements PluginUIInterface.IPlugin.ReturnPluginSelectToShow
-            Return ""
-        End Function
-        Public Function ReturnMultiModeTicking() As Boolean Implements PluginUIInterface.IPlugin.ReturnMultiModeTicking
-            Return False
-        End Function
-        Public Sub ApplyMultiModeTicking(ByVal i As Integer, ByVal o As Object) Implements PluginUIInterface.IPlugin.ApplyMultiModeTicking
-        End Sub
-        Public Function OpenForm1(ByVal o As Object, ByVal h As IntPtr, ByVal a As Object()) As Object Implements PluginUIInterface.IPlugin.OpenForm1
-            Return Nothing
-        End Function
-        Public Function OpenForm2(ByVal o As Object, ByVal h As IntPtr, ByVal a As Object()) As Object Implements PluginUIInterface.IPlugin.OpenForm2
-            Return Nothing
-        End Function
-        Public Function OpenForm3(ByVal o As Object, ByVal h As IntPtr, ByVal a As Object()) As Object Implements PluginUIInterface.IPlugin.OpenForm3
-            Return Nothing
-        End Function
-        Public Sub ChangeCursor(ByVal b As Boolean) Implements PluginUIInterface.IPlugin.ChangeCursor
-        End Sub
-        Public Function ReturnValue(Optional ByVal iCase As Integer = 0, Optional ByVal Arg As Object() = Nothing) As Object Implements PluginUIInterface.IPlugin.ReturnValue
-            Return Nothing
-        End Function
-        Public Function ReturnControl(Optional ByVal iCase As Integer = 0) As Object Implements PluginUIInterface.IPlugin.ReturnControl
-            Return Nothing
-        End Function
-        Public Function ReturnIndexOfColumnsCollectionToApply() As Integer() Implements PluginUIInterface.IPlugin.ReturnIndexOfColumnsCollectionToApply
-            Return Nothing
-        End Function
-    End Class
 
 End Module
 

@@ -101,6 +101,14 @@ CREATE TABLE tblPriceImport (SecurityID INTEGER NOT NULL, PriceDateNext DATETIME
 
 -- 007_DashboardMyList: the prices of the securities, one a day (the change since the reference date).
 CREATE TABLE SecurityPrice (IdSecurity INTEGER NOT NULL, Date TEXT NOT NULL, Value REAL NOT NULL, PRIMARY KEY (IdSecurity, Date));
+-- 022_MainSecurityGraph: the day events of a security (gratia, interest, dividend, pump, convert) shown under its chart,
+-- and the daily prices entered by hand (F_SP; the table is named by the text DBTPrice).
+CREATE TABLE t_dayevent (i_DayLinkEvent INTEGER PRIMARY KEY AUTOINCREMENT, i_IdSecurity INTEGER NOT NULL, i_EventType INTEGER NOT NULL DEFAULT 0, d_Event_Date TEXT, s_Event_Desc TEXT, s_Value TEXT, i_Enable INTEGER NOT NULL DEFAULT 1);
+CREATE TABLE T_Price (Id INTEGER PRIMARY KEY AUTOINCREMENT, iIdSecurity INTEGER NOT NULL, dDate TEXT NOT NULL, dbOpen NUMERIC NOT NULL DEFAULT 0, dbHigh NUMERIC NOT NULL DEFAULT 0, dbLow NUMERIC NOT NULL DEFAULT 0, dbClose NUMERIC NOT NULL DEFAULT 0, dbVolume NUMERIC NOT NULL DEFAULT 0);
+-- 026_MainSecurityTS: the security transactions (buy, sell, coupon...): the security, the account, the status, the
+-- payment, the kind, the dates, the quantity, the price (Value), the cash amount, the option's nominal and accrued
+-- interest, the link to the cash movement in [transaction] (IdLinkType, IdLinkTransaction) and the note.
+CREATE TABLE TransactionSecurityOrigin (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdSecurityStock INTEGER NOT NULL, IdAccount INTEGER NOT NULL, Status INTEGER NOT NULL DEFAULT 0, TSPayment INTEGER NOT NULL DEFAULT 0, Kind INTEGER NOT NULL DEFAULT 0, DateDetachment TEXT, DateReceipt TEXT, NbSecurity NUMERIC NOT NULL DEFAULT 0, Value NUMERIC NOT NULL DEFAULT 0, Amount NUMERIC NOT NULL DEFAULT 0, OptionValue NUMERIC NOT NULL DEFAULT 0, AccruedInterest NUMERIC NOT NULL DEFAULT 0, DateAvailable TEXT, DateExpiry TEXT, SellOption BOOLEAN NOT NULL DEFAULT 0, IdLinkType INTEGER NOT NULL DEFAULT 0, IdLinkTransaction INTEGER NOT NULL DEFAULT 0, Note TEXT, IsLocked BOOLEAN NOT NULL DEFAULT 0);
 -- 032_SelectAccount: the account panel reads the holders (TA_holder, a view of Holder) and each holder's links to
 -- the accounts (TA_account: the account's crypted name, its place Affichage, the ticks Checked for the multi mode
 -- and SingleChecked for the single mode, Auth the crypted mark that the link was made by the program); deleting
@@ -147,9 +155,19 @@ CREATE VIEW LinkAccountPlugin AS SELECT id_account AS IdAccount, 0 AS IdPlugin, 
 CREATE TABLE TransactionPeriodicAmount (iIdTCPA INTEGER PRIMARY KEY AUTOINCREMENT, iIdTCP INTEGER NOT NULL, iIndex INTEGER NOT NULL DEFAULT 0, dcAmount NUMERIC NOT NULL DEFAULT 0);
 
 -- 014_MainAddressBook: the addresses of the address book (BddMod.Address.vb: Get_TableName_ADDRESS, Get_ColumnNameId,
--- Get_ColumnNameIdHolder), with the columns its plain SQL names (NameX, IdDelete); its other columns are hidden in 014.
-CREATE TABLE Address (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL DEFAULT 0, IdDelete INTEGER NOT NULL DEFAULT 0, NameX TEXT);
+-- Get_ColumnNameIdHolder), with the columns its plain SQL names (NameX, IdDelete, IdClassification) and those that
+-- Add_Address / Update_Address write (BddMod.014.vb, texts crypted); the list's own SQL is hidden in 014. The
+-- classifications of a holder's contacts (AddressBookForm, F_Kind: IdHolder, NameX crypted).
+CREATE TABLE Address (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL DEFAULT 0, IdDelete INTEGER NOT NULL DEFAULT 0, NameX TEXT, IdClassification INTEGER NOT NULL DEFAULT 0, Kind INTEGER NOT NULL DEFAULT 0, Address1X TEXT, Address2X TEXT, CodeX TEXT, CityX TEXT, CodeCountry TEXT, Phone1X TEXT, Phone2X TEXT, Phone3X TEXT, MailX TEXT, InMailingList BOOLEAN NOT NULL DEFAULT 0, DateOfBirth DATETIME, NoteX TEXT);
+CREATE TABLE AddressClassification (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL DEFAULT 0, NameX TEXT);
 
 -- 038_SelectSecurity: the securities of each security list (F_SM.8 counts them; F_LS and F_SM.8 save them through
 -- BddMod.Get_SQLUpdateSecurityList).
 CREATE TABLE SecurityListItem (IdList INTEGER NOT NULL, IdSecurity INTEGER NOT NULL, PRIMARY KEY (IdList, IdSecurity));
+
+-- 016_MainBudgetProv: the budget provisions of a holder (name and note crypted with the holder's key) and their month
+-- amounts by category or sub-category (BddMod.016.vb: Get_BudgetProvCombo, Add_TransactionBudgetProv).
+CREATE TABLE BudgetProv (iIdBudget INTEGER PRIMARY KEY AUTOINCREMENT, iIdHolder INTEGER NOT NULL, iYear INTEGER NOT NULL, stListAccount TEXT, stDesignationCrypted TEXT, stNoteCrypted TEXT);
+CREATE TABLE BudgetProvAmount (iIdBudgetAmount INTEGER PRIMARY KEY AUTOINCREMENT, iIdBudget INTEGER NOT NULL, iMonth INTEGER NOT NULL, iIdCategory INTEGER NOT NULL, bSubCategory BOOLEAN NOT NULL DEFAULT 0, dcAmount NUMERIC NOT NULL DEFAULT 0, stNoteCrypted TEXT);
+-- 038_SelectSecurity: the splits of a security (its own INSERT in F_S.7), read again by BddMod.Get_Split.
+CREATE TABLE T_SecuritySplit (Id INTEGER PRIMARY KEY AUTOINCREMENT, ID_Security INTEGER NOT NULL, SecuritySplit_CreateDate TEXT, SecuritySplit_CreateUser INTEGER, SecuritySplit_Type INTEGER NOT NULL DEFAULT 0, SecuritySplit_Rate TEXT);

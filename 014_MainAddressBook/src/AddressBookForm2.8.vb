@@ -1,0 +1,254 @@
+Imports GesFineBdd
+Imports GesFineBdd.BddMod
+
+''' <summary>
+''' The handlers that Handler_F_AdBM (AddressBookForm2.3) attaches to the controls of InitializeComponent, joined to
+''' the list's own methods. Toolbar: ToolStripButton2 add, ToolStripButton3 modify (the context menu's
+''' ToolStripMenuItem4 and ToolStripMenuItem3 share their captions and icons), ToolStripButton5 the search panel,
+''' ToolStripButton4 erase the filters, ToolStripButton1 the calculator, ToolStripDropDownButton1 the columns,
+''' ToolStripDropDownButton2 the printing. Context menu: 3 modify, 4 add, 13 copy, 5 delete, 12 delete the listed
+''' contacts, 7 / 8 tick / untick all, 11 export, 6 copy the e-mails, 10 import, 9 change the classification.
+''' </summary>
+Partial Public Class AddressBookForm2
+
+#Region "Toolbar"
+
+    Private Sub ToolStripButton2_Click(ByVal sender As Object, ByVal e As EventArgs)
+        AddNewAddress()
+    End Sub
+
+    Private Sub ToolStripButton3_Click(ByVal sender As Object, ByVal e As EventArgs)
+        EditSelectedAddress(FormType.Modify)
+    End Sub
+
+    Private Sub ToolStripButton5_Click(ByVal sender As Object, ByVal e As EventArgs)
+        TogglePanelCollapsed(True)
+    End Sub
+
+    Private Sub ToolStripButton4_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ResetSearchFilters(True, False)
+    End Sub
+
+    Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Run_Calc()
+    End Sub
+
+    ''' <summary>The saved column layout applied again.</summary>
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs)
+        DGV_Apply_DisplayColumn(DataGridView.Columns, GetXml_KeyString(XmlDocReference, AddressVariable.ColumnHidden_ToInt32(), AddressBDD.Address.ToString()), AddressVariable.bGlobalInProgress)
+    End Sub
+
+    ''' <summary>The default column layout applied and saved.</summary>
+    Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SetXml_KeyValue(AddressVariable.ColumnHidden_ToInt32(), ColumnDefault.Address, AddressBDD.Address.ToString())
+        ToolStripMenuItem1_Click(sender, e)
+    End Sub
+
+    Private Sub DataGridView_ColumnWidthChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs)
+        If AddressVariable.bGlobalInProgress Then Return
+        Dim stSetting As String = GetXml_KeyString(XmlDocReference, AddressVariable.ColumnHidden_ToInt32(), AddressBDD.Address.ToString())
+        DGV_Set_DisplayColumnWidth(stSetting, e.Column.Index, e.Column.Width)
+        SetXml_KeyValue(AddressVariable.ColumnHidden_ToInt32(), stSetting, AddressBDD.Address.ToString())
+    End Sub
+
+    Private Sub DataGridView_ColumnDisplayIndexChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs)
+        If AddressVariable.bGlobalInProgress Then Return
+        Dim stSetting As String = GetXml_KeyString(XmlDocReference, AddressVariable.ColumnHidden_ToInt32(), AddressBDD.Address.ToString())
+        DGV_Set_DisplayColumnIndex(DataGridView.Columns, stSetting)
+        SetXml_KeyValue(AddressVariable.ColumnHidden_ToInt32(), stSetting, AddressBDD.Address.ToString())
+    End Sub
+
+#End Region
+
+#Region "Printing"
+
+    Private Sub ToolStripDropDownButton2_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs)
+        PrintingProfiles_LoadItem(ToolStripDropDownButton2, AddressBDD.Address.ToString())
+    End Sub
+
+    Private Sub ToolStripMenuItem14_Click(ByVal sender As Object, ByVal e As EventArgs)
+        PrintingProfiles_LoadItem(ToolStripDropDownButton2, AddressBDD.Address.ToString())
+    End Sub
+
+    Private Sub ToolStripMenuItem15_Click(ByVal sender As Object, ByVal e As EventArgs)
+        oPrintGrid.PageSetup()
+    End Sub
+
+    Private Sub ToolStripMenuItem16_Click(ByVal sender As Object, ByVal e As EventArgs)
+        oPrintGrid.PrintPreview(Get_PrintTitle(), New DataGridView() {DataGridView}, DGVType.DGV, PrintingProfiles_GetItemChecked(ToolStripDropDownButton2), Nothing, Nothing)
+    End Sub
+
+    Private Sub ToolStripMenuItem17_Click(ByVal sender As Object, ByVal e As EventArgs)
+        oPrintGrid.PrintRun(Get_PrintTitle(), New DataGridView() {DataGridView}, DGVType.DGV, PrintingProfiles_GetItemChecked(ToolStripDropDownButton2), Nothing, Nothing)
+    End Sub
+
+    ''' <summary>The title printed: the text typed in the print menu, else the plug-in's name.</summary>
+    Private Function Get_PrintTitle() As String
+        If ToolStripTextBox.Text.Trim <> String.Empty Then Return ToolStripTextBox.Text.Trim
+        Return AddressBDD.Address.ToString()
+    End Function
+
+#End Region
+
+#Region "Filters"
+
+    Private Sub TextBox_Validated(ByVal sender As Object, ByVal e As EventArgs)
+        If Not AddressVariable.bGlobalInProgress Then ApplyFilterAndSort()
+    End Sub
+
+    Private Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        If e.KeyChar = ChrW(Keys.Enter) AndAlso Not AddressVariable.bGlobalInProgress Then
+            e.Handled = True
+            ApplyFilterAndSort()
+        End If
+    End Sub
+
+    Private Sub ComboBox1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        CB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub ComboBox2_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        CB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub ComboBox3_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        CB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub ComboBox4_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        CB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub ComboBox5_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        CB_KeyEnterToTab(e)
+    End Sub
+
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Not AddressVariable.bGlobalInProgress Then ApplyFilterAndSort()
+    End Sub
+
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Not AddressVariable.bGlobalInProgress Then ApplyFilterAndSort()
+    End Sub
+
+    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Not AddressVariable.bGlobalInProgress Then ApplyFilterAndSort()
+    End Sub
+
+    ''' <summary>The country chosen is kept (AddressBookSetting.stCountry) for the next load and the saved parameters.</summary>
+    Private Sub ComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If AddressVariable.bGlobalInProgress Then Return
+        AddressBookSetting.stCountry = If(ComboBox4.SelectedValue, String.Empty).ToString
+        ApplyFilterAndSort()
+    End Sub
+
+    ''' <summary>The classification chosen is kept (AddressBookSetting.iClassification) for the next load and the saved parameters.</summary>
+    Private Sub ComboBox5_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If AddressVariable.bGlobalInProgress Then Return
+        AddressBookSetting.iClassification = If(IsNumeric(ComboBox5.SelectedValue), CInt(ComboBox5.SelectedValue), 0)
+        ApplyFilterAndSort()
+    End Sub
+
+    ''' <summary>True while the calendar is open: the birthday filter is applied once it closes.</summary>
+    Private bDateTimePickerDropped As Boolean
+
+    Private Sub DateTimePicker_DropDown(ByVal sender As Object, ByVal e As EventArgs)
+        bDateTimePickerDropped = True
+    End Sub
+
+    Private Sub DateTimePicker_CloseUp(ByVal sender As Object, ByVal e As EventArgs)
+        bDateTimePickerDropped = False
+        DateTimePicker_ValueChanged(sender, e)
+    End Sub
+
+    Private Sub DateTimePicker_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Not bDateTimePickerDropped AndAlso Not AddressVariable.bGlobalInProgress AndAlso ComboBox3.SelectedIndex > 0 Then ApplyFilterAndSort()
+    End Sub
+
+    Private Sub DateTimePicker_Validated(ByVal sender As Object, ByVal e As EventArgs)
+        DateTimePicker_ValueChanged(sender, e)
+    End Sub
+
+    Private Sub DateTimePicker_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        TB_KeyEnterToTab(e)
+    End Sub
+
+#End Region
+
+#Region "Context menu"
+
+    Private Sub ToolStripMenuItem3_Click(ByVal sender As Object, ByVal e As EventArgs)
+        EditSelectedAddress(FormType.Modify)
+    End Sub
+
+    Private Sub ToolStripMenuItem4_Click(ByVal sender As Object, ByVal e As EventArgs)
+        AddNewAddress()
+    End Sub
+
+    Private Sub ToolStripMenuItem13_Click(ByVal sender As Object, ByVal e As EventArgs)
+        EditSelectedAddress(FormType.Copie)
+    End Sub
+
+    Private Sub ToolStripMenuItem5_Click(ByVal sender As Object, ByVal e As EventArgs)
+        DeleteSelectedAddress()
+    End Sub
+
+    Private Sub ToolStripMenuItem12_Click(ByVal sender As Object, ByVal e As EventArgs)
+        DeleteMultipleAddresses()
+    End Sub
+
+    Private Sub ToolStripMenuItem7_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SetAllTicks(True)
+    End Sub
+
+    Private Sub ToolStripMenuItem8_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SetAllTicks(False)
+    End Sub
+
+    ''' <summary>Ticks (or unticks) every contact listed, as a click in the tick column does (SaveCellCheckValue).</summary>
+    Private Sub SetAllTicks(ByVal bValue As Boolean)
+        For iRow As Integer = 0 To DataGridView.RowCount - 1
+            SaveCellCheckValue(DataGridView, New DataGridViewCellValueEventArgs(CheckBoxColumn.Index, iRow) With {.Value = bValue})
+        Next
+        DataGridView.Invalidate()
+    End Sub
+
+    Private Sub ToolStripMenuItem11_Click(ByVal sender As Object, ByVal e As EventArgs)
+        RunFormatExportDialog()
+    End Sub
+
+    ''' <summary>The e-mail addresses of the contacts listed, one a line, put on the clipboard.</summary>
+    Private Sub ToolStripMenuItem6_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim oTable As DataTable = oDataSetMain.Tables(AddressBook.cst_Table_AddressDialog)
+        If oTable Is Nothing Then Return
+        Dim astMail As New List(Of String)
+        For Each oRow As DataRow In oTable.Rows
+            If oRow(AddressBook.cst_Col_Email).ToString <> String.Empty Then astMail.Add(oRow(AddressBook.cst_Col_Email).ToString)
+        Next
+        If astMail.Count > 0 Then Clipboard.SetText(String.Join(Environment.NewLine, astMail))
+    End Sub
+
+    ''' <summary>The import of an address file (AddressBookForm2.6) is not in this build (see the project file).</summary>
+    Private Sub ToolStripMenuItem10_Click(ByVal sender As Object, ByVal e As EventArgs)
+    End Sub
+
+    ''' <summary>The classification chosen in F_Classif given to the contacts ticked.</summary>
+    Private Sub ToolStripMenuItem9_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim oTable As DataTable = oDataSetMain.Tables(AddressBook.cst_Table_Address)
+        If oTable Is Nothing Then Return
+        Dim iIdClassification As Integer = -1
+        Dim oF_Classif As New F_Classif With {.oHandleParent = Me.Handle}
+        oF_Classif.Open(iIdClassification)
+        If iIdClassification < 0 Then Return
+        For Each oRow As DataRow In oTable.Select(AddressBook.cst_Col_Selection & " = True")
+            Dim oParameters As New ParametersSQL
+            oParameters.Add("@c", iIdClassification, DbType.Int32)
+            oParameters.Add("@id", CInt(oRow(AddressBook.cst_Col_IdAddress)), DbType.Int32)
+            ExecuteSQLNonQuery("UPDATE " & Get_TableName_ADDRESS() & " SET IdClassification = @c WHERE " & Get_ColumnNameId() & " = @id", oConnection, True, True, False, oParameters)
+        Next
+        Update_PluginData(RefreshType.WithDataOnly, String.Empty)
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,146 @@
+Imports ZedGraph
+
+' Members of F_SGraph that its files call and no file holds, written from their callers.
+Partial Public Class F_SGraph
+
+    ''' <summary>Settings keys of the chart options (hidden names: each holds its own name).</summary>
+    Public Const bXml_SecurityFollowedShowAlert As String = "bXml_SecurityFollowedShowAlert"
+    Public Const bXml_SecurityFollowedShowOperation As String = "bXml_SecurityFollowedShowOperation"
+    Public Const bXml_SecurityFollowedShowStartPoint As String = "bXml_SecurityFollowedShowStartPoint"
+    Public Const bXml_SecurityFollowedShowStep As String = "bXml_SecurityFollowedShowStep"
+    Public Const bXml_SecurityFollowedShowTips As String = "bXml_SecurityFollowedShowTips"
+    Public Const bXml_SelectedIndex As String = "bXml_SelectedIndex"
+
+    ''' <summary>The chart menu's items that the zoom handler updates (the context menu builder makes its own).</summary>
+    Private mnuAutoScale, mnuTips, mnuDisplayStep, mnuDisplayTransac, mnuAlert, mnuPaneTransacInterval, mnuDisplayMAmm As New ToolStripMenuItem
+
+    ''' <summary>The delegate's target and the constructor's call: shows the day-event lists of oF_SGraph (this form by default).</summary>
+    Public Sub SecurityFollowed_DisplayCombo(Optional ByVal oF_SGraph As F_SGraph = Nothing, Optional ByVal oPGraphPrice As BddMod.PGraphPrice = BddMod.PGraphPrice.None)
+        Dim oForm As F_SGraph = If(oF_SGraph, Me)
+        oForm.DisplayCombo(oPGraphPrice, False)
+    End Sub
+
+    ''' <summary>Loads the five day-event lists (gratia, interest, dividend, pump, convert) of oF_SGraph's security into oDataSetMain.</summary>
+    Private Sub SecurityFollowed_DisplayCombo(ByVal oF_SGraph As F_SGraph, ByVal stGratia As String, ByVal stInte As String, ByVal stDi As String, ByVal stPump As String, ByVal stConvert As String, ByVal oRefreshType As RefreshType, ByVal oPGraphPrice As BddMod.PGraphPrice, ByVal bDaily As Boolean, ByVal bTips As Boolean, ByVal bOperation As Boolean, ByVal bAlert As Boolean, ByVal bStep As Boolean)
+        Dim astSQL As String() = {stGratia, stInte, stDi, stPump, stConvert}
+        Dim aoKind As BddMod.PGraphPrice() = {BddMod.PGraphPrice.Gratia, BddMod.PGraphPrice.Interet, BddMod.PGraphPrice.Div, BddMod.PGraphPrice.Pump, BddMod.PGraphPrice.Convert}
+        For i As Integer = 0 To 4
+            If oPGraphPrice = BddMod.PGraphPrice.None OrElse oPGraphPrice = aoKind(i) Then LoadTableBddInTableDts("DayEvent_" & aoKind(i).ToString() & "_" & oF_SGraph.strSecurity.iIdSecurity, astSQL(i), oConnection, oDataSetMain)
+        Next
+    End Sub
+
+    ''' <summary>The indicator choices of the seven combos, joined with ";" as ReturnParametersSelected and the settings read them.</summary>
+    Public Function Get_GraphCriteria(ByVal oF_SGraph As F_SGraph) As String
+        Dim aoCombo As ComboBox() = {oF_SGraph.CmbCouleur6, oF_SGraph.ComboClasses, oF_SGraph.CmbCouleur1, oF_SGraph.CmbCouleur2, oF_SGraph.CmbCouleur3, oF_SGraph.CmbCouleur4, oF_SGraph.CmbCouleur5}
+        Return String.Join(";", aoCombo.Select(Function(o) CStr(CInt(o.SelectedValue))))
+    End Function
+
+    ''' <summary>The step display of the chart menu, for a graph and pane layout.</summary>
+    Private Sub DisplayStep_Click(ByVal oGraph As ZedGraphControl, ByVal oType As BddMod.PGraphType, ByVal bShowStep As Boolean)
+        bSecurityFollowedShowStep = bShowStep
+        oGraph.Invalidate()
+    End Sub
+
+    ''' <summary>Redraws this form's chart after a change of dates or price format.</summary>
+    Private Sub GraphRefresh(ByVal oPGraphPrice As BddMod.PGraphPrice, ByVal bZoomOut As Boolean)
+        If bZoomOut Then graphique.ZoomOutAll(graphique.GraphPane)
+        graphique.AxisChange()
+        graphique.Invalidate()
+    End Sub
+
+    ''' <summary>Checks the display after the day-event lists are loaded: the chart is shown unless the setting hides it.</summary>
+    Private Sub ValidateDisplay()
+        SplitContainerOption.Panel1Collapsed = SecurityManageSetting.bDisplayWithoutGraph
+    End Sub
+
+    ''' <summary>Headers of the price grid for a price kind.</summary>
+    Private Sub Translate_F_grid_PriceGraph(ByVal oF_SGraph As F_SGraph, ByVal oPGraphPrice As BddMod.PGraphPrice)
+        For Each oColumn As DataGridViewColumn In oF_SGraph.dgv_Donnees.Columns
+            oColumn.HeaderText = oRM.GetString(oColumn.Name)
+        Next
+    End Sub
+
+    ''' <summary>Asks the host to reload the plug-ins that show this data.</summary>
+    Private Sub MainPluginRefresh()
+        Update_PluginData(RefreshType.AllData, String.Empty)
+    End Sub
+
+    ''' <summary>Shows the total of the rows selected in the price grid in its title label.</summary>
+    Private Sub SecurityFollowedShowMultiSelectionValue()
+        Label14.Text = CStr(dgv_Donnees.SelectedRows.Count)
+    End Sub
+
+    ''' <summary>Loads the followed security's tables (stTable..) and shows its chart: the name in the title, the chart redrawn.</summary>
+    Private Sub SecurityFollowedLoadBuild(ByVal oF_SGraph As F_SGraph, ByVal oTreeView As TreeView, ByVal stTable As String, ByVal stTable2 As String, ByVal stTable3 As String, ByVal stTable4 As String, ByVal stTable5 As String, ByVal oRefreshType As RefreshType, ByVal bTips As Boolean, ByVal bOperation As Boolean, ByVal bAlert As Boolean, ByVal bStep As Boolean)
+        oF_SGraph.Label1.Text = oF_SGraph.strSecurity.stName
+        oF_SGraph.bSecurityFollowedShowTips = bTips
+        oF_SGraph.bSecurityFollowedShowOperation = bOperation
+        oF_SGraph.bSecurityFollowedShowAlert = bAlert
+        oF_SGraph.bSecurityFollowedShowStep = bStep
+        oF_SGraph.GraphRefresh(BddMod.PGraphPrice.None, True)
+    End Sub
+
+    ''' <summary>Reloads the followed security after a price change, as SecurityFollowedLoadBuild.</summary>
+    Private Sub SecurityFollowedReload(ByVal oF_SGraph As F_SGraph, ByVal oTreeView As TreeView, ByVal stTable As String, ByVal stTable2 As String, ByVal stTable3 As String, ByVal stTable4 As String, ByVal stTable5 As String, ByVal oRefreshType As RefreshType, ByVal bTips As Boolean, ByVal bOperation As Boolean, ByVal bAlert As Boolean, ByVal bStep As Boolean)
+        SecurityFollowedLoadBuild(oF_SGraph, oTreeView, stTable, stTable2, stTable3, stTable4, stTable5, oRefreshType, bTips, bOperation, bAlert, bStep)
+    End Sub
+
+    ''' <summary>Reloads the price chart with another price format, as SecurityFollowedLoadBuild.</summary>
+    Private Sub GraphPriceLoad(ByVal oF_SGraph As F_SGraph, ByVal stTable As String, ByVal stTable2 As String, ByVal stTable3 As String, ByVal stTable4 As String, ByVal stTable5 As String, ByVal oRefreshType As RefreshType, ByVal oPGraphPrice As BddMod.PGraphPrice, ByVal bTips As Boolean, ByVal bOperation As Boolean, ByVal bAlert As Boolean, ByVal bStep As Boolean)
+        SecurityFollowedLoadBuild(oF_SGraph, Nothing, stTable, stTable2, stTable3, stTable4, stTable5, oRefreshType, bTips, bOperation, bAlert, bStep)
+    End Sub
+
+    ''' <summary>Shows or hides the chart's objects tagged sTag (alerts, transactions).</summary>
+    Private Shared Sub Graph_ShowTagged(ByVal oGraph As ZedGraphControl, ByVal sTag As String, ByVal bShow As Boolean)
+        For Each oPane As GraphPane In oGraph.MasterPane.PaneList
+            For Each oObj As GraphObj In oPane.GraphObjList
+                If sTag.Equals(oObj.Tag) Then oObj.IsVisible = bShow
+            Next
+        Next
+        oGraph.Invalidate()
+    End Sub
+    Private Sub Graph_ShowAlert(ByVal oGraph As ZedGraphControl, ByVal bShow As Boolean)
+        Graph_ShowTagged(oGraph, "Alert", bShow)
+    End Sub
+    Private Sub Graph_ShowOperation(ByVal oGraph As ZedGraphControl, ByVal bShow As Boolean)
+        Graph_ShowTagged(oGraph, "Operation", bShow)
+    End Sub
+
+    ''' <summary>Shows only the curve chosen in oCombo (all when its index is 0), with the transactions when bOperation.</summary>
+    Private Sub Graph_SelectCurve(ByVal oGraph As ZedGraphControl, ByVal oCombo As ComboBox, ByVal bOperation As Boolean)
+        For Each oPane As GraphPane In oGraph.MasterPane.PaneList
+            For i As Integer = 0 To oPane.CurveList.Count - 1
+                oPane.CurveList(i).IsVisible = oCombo.SelectedIndex <= 0 OrElse i = oCombo.SelectedIndex - 1
+            Next
+        Next
+        Graph_ShowOperation(oGraph, bOperation)
+    End Sub
+
+    ''' <summary>Restores the full scale of the chart and its tips setting.</summary>
+    Private Sub RestaureGraph(ByVal oGraph As ZedGraphControl, ByVal bTips As Boolean, ByVal bZoomFocus As Boolean)
+        oGraph.IsShowPointValues = bTips
+        oGraph.ZoomOutAll(oGraph.GraphPane)
+        oGraph.Invalidate()
+    End Sub
+
+    ''' <summary>Switches the point-value tips of the chart.</summary>
+    Private Sub ShowHideTips(ByVal oGraph As ZedGraphControl, ByVal bZoomFocus As Boolean, ByVal bTips As Boolean)
+        oGraph.IsShowPointValues = Not bTips
+        bSecurityFollowedShowTips = oGraph.IsShowPointValues
+    End Sub
+
+    ''' <summary>After a zoom, the auto-scale item is checked only when the chart is at full scale.</summary>
+    Private Sub Graph_onZoomEvt(ByVal oGraph As Object, ByVal oAutoScale As ToolStripMenuItem, ByVal bTransact As Boolean)
+        oAutoScale.Checked = CType(oGraph, ZedGraphControl).GraphPane.ZoomStack.IsEmpty
+    End Sub
+    Private Sub Graph_onZoomEvt(ByVal oGraph As Object, ByVal oAutoScale As ToolStripMenuItem, ByVal oTips As ToolStripMenuItem, ByVal oStep As ToolStripMenuItem, ByVal oTransac As ToolStripMenuItem, ByVal oAlert As ToolStripMenuItem, ByVal oInterval As ToolStripMenuItem, ByVal oMAmm As ToolStripMenuItem, ByVal bTransact As Boolean)
+        Graph_onZoomEvt(oGraph, oAutoScale, bTransact)
+    End Sub
+
+    ''' <summary>The tip of a chart point: the curve's label, the date and the value in the security's number format.</summary>
+    Private Function Graph_BuildTooltip(ByVal oSecurity As SecurityStock, ByVal stFormat As String, ByVal oGraph As ZedGraphControl, ByVal oPane As GraphPane, ByVal oCurve As CurveItem, ByVal iPt As Integer) As String
+        Dim oPt As PointPair = oCurve.Points(iPt)
+        Return oCurve.Label.Text & " " & XDate.ToString(oPt.X, "d") & " " & oPt.Y.ToString("N" & oSecurity.iDecimalDisplayPrice)
+    End Function
+
+End Class

@@ -1,0 +1,30 @@
+' Stand-in for the hidden-string holder myNameSpace of 022_MainSecurityGraph (plug-in, form, routine and settings
+' names that F_SGraph.11.vb reads). It decodes nothing: these members have no number, so each returns its own name
+' as the id's text. Parts add only the members they call.
+Friend NotInheritable Class myNameSpace
+    Friend Const stFollowupDisplayVariations As String = "stFollowupDisplayVariations"
+    Friend Const stGetMainStatusLabel As String = "stGetMainStatusLabel"
+    Friend Const stGetModuleOption As String = "stGetModuleOption"
+    Friend Const stGetOptionsLast As String = "stGetOptionsLast"
+    Friend Const stGetPrintProfiles As String = "stGetPrintProfiles"
+    Friend Const stGraphFollowupDisplayAlert As String = "stGraphFollowupDisplayAlert"
+    Friend Const stGraphFollowupDisplayStep As String = "stGraphFollowupDisplayStep"
+    Friend Const stGraphFollowupDisplayTransact As String = "stGraphFollowupDisplayTransact"
+    Friend Const stIdMainForm As String = "stIdMainForm"
+    Friend Const stMSZedControlIndicator As String = "stMSZedControlIndicator"
+    Friend Const stPSCShares As String = "stPSCShares"
+    Friend Const stPlugInFollowupName As String = "stPlugInFollowupName"
+    Friend Const stPlugInOptionName As String = "stPlugInOptionName"
+    Friend Const stPlugInSecurityAlertName As String = "stPlugInSecurityAlertName"
+    Friend Const stPrintGridPageSetupForm As String = "stPrintGridPageSetupForm"
+    Friend Const stSCINumberFormat As String = "stSCINumberFormat"
+    Friend Const stSelectItemForm As String = "stSelectItemForm"
+    Friend Const stSetOptionColumnForm As String = "stSetOptionColumnForm"
+    Friend Const stWhereClauseTransac As String = "stWhereClauseTransac"
+    Friend Const KeyBoardQuoticity As String = "KeyBoardQuoticity"
+    Friend Const KeyGraph_Options_Follow_Infobulle As String = "KeyGraph_Options_Follow_Infobulle"
+    Friend Const KeyGraph_Options_ZoomFocus As String = "KeyGraph_Options_ZoomFocus"
+    Friend Const KeyTasks As String = "KeyTasks"
+    Friend Const cdGraphDisplayTransact As String = "cdGraphDisplayTransact"
+    Friend Const sdGraphAlert As String = "sdGraphAlert"
+End Class

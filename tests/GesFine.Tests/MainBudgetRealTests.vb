@@ -1,0 +1,65 @@
+Imports GesFineBdd
+Imports GesFineBdd.BddMod
+Imports Xunit
+
+''' <summary>Budget against real (017): the plug-in as the host opens it from the registry, and its view buttons.</summary>
+Public Class MainBudgetRealTests
+    Implements IDisposable
+
+    Private ReadOnly oHosts As New List(Of Form)
+    Private ReadOnly oPlugin As PluginUIInterface.IPlugin
+
+    Public Sub New()
+        New_Database()
+        oPlugin = Get_Plugin("MainBudgetReal", True)
+        Assert.NotNull(oPlugin)
+        Quiet(Sub() oHosts.Add(Show_Plugin(oPlugin)))
+        Quiet(Sub() oPlugin.LoadDataAll(RefreshType.All))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        oHosts.ForEach(Sub(o) o.Dispose())
+        Update_PluginReset()
+    End Sub
+
+    <Fact>
+    Public Sub Open_ShowsTheDesignersFormWithItsGraphAndSynthesisGrid()
+        Assert.IsType(Of ZedGraph.ZedGraphControl)(Find(Of Control)(oHosts(0), "Graph_BR"))
+        Assert.IsType(Of DataGridView)(Find(Of Control)(oHosts(0), "DGV_BR_Synthesis"))
+        Assert.Equal("MainBudgetReal", Get_PluginRow("MainBudgetReal")(0).ToString)
+    End Sub
+
+    <Fact>
+    Public Sub ViewButtons_ShowTheGraphByPeriodThenTheGridAgain()
+        Dim oBar As ToolStrip = Find(Of ToolStrip)(oHosts(0), "ToolStrip1")
+        Dim oGridView As ToolStripButton = CType(oBar.Items("Tbn_open"), ToolStripButton)
+        Dim oPeriodView As ToolStripButton = CType(oBar.Items("Tbn_Save"), ToolStripButton)
+
+        Quiet(Sub() oPeriodView.PerformClick())
+        Assert.True(oPeriodView.Checked)
+        Assert.True(Find(Of Control)(oHosts(0), "Graph_BR").Visible)
+        Assert.False(Find(Of SplitContainer)(oHosts(0), "SplitContName").Visible)
+        Assert.StartsWith("2", oPlugin.ReturnIndexAndDisplayNamesOfSubPlugin())
+
+        Quiet(Sub() oGridView.PerformClick())
+        Assert.True(oGridView.Checked)
+        Assert.False(oPeriodView.Checked)
+        Assert.True(Find(Of SplitContainer)(oHosts(0), "SplitContName").Visible)
+        Assert.False(Find(Of Control)(oHosts(0), "Graph_BR").Visible)
+        Assert.StartsWith("1", oPlugin.ReturnIndexAndDisplayNamesOfSubPlugin())
+    End Sub
+
+    <Fact>
+    Public Sub PeriodPreset_MovesTheStartPickerAYearBeforeTheEndPicker()
+        Dim oPreset As ComboBox = Find(Of ComboBox)(oHosts(0), "Cbx_dimension")
+        Dim oFrom As DateTimePicker = Find(Of DateTimePicker)(oHosts(0), "Dt_Debut")
+        Dim oTo As DateTimePicker = Find(Of DateTimePicker)(oHosts(0), "Dt_Fin")
+        Assert.Equal([Enum].GetValues(GetType(CalendarDateMinFromDateMax)).Length, oPreset.Items.Count)
+
+        Quiet(Sub() oPreset.SelectedValue = CInt(CalendarDateMinFromDateMax.OneYear))
+
+        Dim dStart As Date = oTo.Value.Date.AddYears(-1)
+        Assert.Equal(New Date(dStart.Year, dStart.Month, 1), oFrom.Value.Date)
+    End Sub
+
+End Class

@@ -1,0 +1,41 @@
+Imports GesFineBdd.BddMod
+Imports Xunit
+
+''' <summary>The statement by classification (028) as the host shows it: its form and its chart in a host window.</summary>
+Public Class MainStateClassifTests
+    Implements IDisposable
+
+    Private ReadOnly oHost As New Form With {.Size = New Size(900, 600)}
+    Private ReadOnly oPlugin As PluginUIInterface.IPlugin
+    Private ReadOnly oChart As Control
+
+    Public Sub New()
+        SelectFixture.New_Database()
+        oPlugin = Get_Plugin("MainStateClassif")
+        Assert.NotNull(oPlugin)
+        SelectFixture.Quiet(Sub()
+                                oHost.Controls.Add(oPlugin.ReturnPlugin())
+                                oPlugin.ReturnPlugin().Dock = DockStyle.Fill
+                                oHost.Show()
+                                Application.DoEvents()
+                            End Sub)
+        oChart = CType(oPlugin.ReturnControlOfItems(), Control)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        oHost.Dispose()
+        Update_PluginReset()
+    End Sub
+
+    <Fact>
+    Public Sub Copy_CopiesTheChartAndSaysSo()
+        Dim stMessage As String = Nothing
+        Dim oCopy As ToolStripItem = oChart.ContextMenuStrip.Items("CopyMenuItem")
+        Assert.Empty(SelectFixture.Run_WithDialogs(Sub() oCopy.PerformClick(), Sub(oForm)
+                                                                                 stMessage = oForm.Text
+                                                                                 SelectFixture.Answer(DialogResult.OK)(oForm)
+                                                                             End Sub))
+        Assert.Equal(oRM.GetString("A_SMSCMenu_Copy"), stMessage)
+    End Sub
+
+End Class
