@@ -121,12 +121,12 @@ Public Class MainCurrencyTests
         Using oHost As New Form
             Dim oRates As MainCurrency.F_CurM = Show_Rates(oHost, "USD", "EUR")
             Dim oButton As ToolStripItem = SelectFixture.Find(Of ToolStrip)(oRates, "CurrencyToolStrip").Items("DisplayBoardButton")
-            Dim bShown As Boolean = Not SelectFixture.Find(Of SplitContainer)(oRates, "BoardSplit").Panel2Collapsed
+            For Each bShown As Boolean In New Boolean() {True, False}
+                SelectFixture.Quiet(Sub() oButton.PerformClick())
 
-            SelectFixture.Quiet(Sub() oButton.PerformClick())
-
-            Assert.Equal(bShown, SelectFixture.Find(Of SplitContainer)(oRates, "BoardSplit").Panel2Collapsed)
-            Assert.Equal(Not bShown, GetXml_KeyBoolean(XmlDocReference, "IsCurrencyBoardVisible", "MainCurrency"))
+                Assert.Equal(Not bShown, SelectFixture.Find(Of SplitContainer)(oRates, "BoardSplit").Panel2Collapsed)
+                Assert.Equal(bShown, GetXml_KeyBoolean(XmlDocReference, "IsCurrencyBoardVisible", "MainCurrency"))
+            Next
         End Using
     End Sub
 
@@ -135,9 +135,9 @@ Public Class MainCurrencyTests
         New_RateDatabase({1.25})
         Dim oUnexpected = SelectFixture.Run_WithDialogs(
             Sub() Call New MainCurrency.PluginClass().OpenForm1(FormType.Add, IntPtr.Zero, New Object() {New CurrencyValue With {.stIdCurrency = "USD"}}),
-            Sub(oDialog) oDialog.BeginInvoke(New Action(Sub() SelectFixture.Find(Of Button)(oDialog, "OkButton").PerformClick())),
+            Sub(oDialog) oDialog.BeginInvoke(New Action(Sub() SelectFixture.Find(Of Button)(oDialog, "OK").PerformClick())),
             SelectFixture.Answer(DialogResult.OK),
-            Sub(oDialog) SelectFixture.Find(Of Button)(oDialog, "CancelButton").PerformClick())
+            Sub(oDialog) SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick())
 
         Assert.Empty(oUnexpected)
         Assert.Equal(1L, SelectFixture.Scalar("SELECT COUNT(*) FROM CurrencyValue WHERE IdCurrency = 'USD'"))

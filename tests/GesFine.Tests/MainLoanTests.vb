@@ -53,22 +53,24 @@ Public Class MainLoanTests
     Public Sub Calculator_FromTheSearchButton_GivesTheAmountTheMonthsAndTheRate()
         oHosts.Add(Show_Plugin(oPlugin))
         Quiet(Sub() oPlugin.LoadDataAll(0))
+        ' The calculator's controls carry the names its designer gives them (rate _1Z28, months _1Z2A, instalment
+        ' _1Z2D, amount borrowed _1Z3B; results: amount __4C, months _62K, rate _2E2).
         Dim oCalculator As MainLoan.LoanForm = Nothing
         Try
             Quiet(Sub()
                       Find(Of ToolStrip)(oHosts(1), "Tool_Loan").Items("Btn_Loan_Search").PerformClick()
                       oCalculator = Application.OpenForms.OfType(Of MainLoan.LoanForm).Single
-                      Find(Of NumericUpDown)(oCalculator, "AnnualRateInput").Value = 12
-                      Find(Of NumericUpDown)(oCalculator, "NbMonthInput").Value = 12
-                      Find(Of NumericUpDown)(oCalculator, "AmountMonthInput").Value = 100
+                      Find(Of NumericUpDown)(oCalculator, "_1Z28").Value = 12
+                      Find(Of NumericUpDown)(oCalculator, "_1Z2A").Value = 12
+                      Find(Of NumericUpDown)(oCalculator, "_1Z2D").Value = 100
                   End Sub)
             ' 12 payments of 100 at 1 % a month, due at the end of the month: 100 x (1 - 1.01^-12) / 0.01.
-            Assert.Equal(FormatNumber_Transaction(1125.51D, 2, 2, True, False), Find(Of TextBox)(oCalculator, "AmountSearchedBox").Text)
+            Assert.Equal(FormatNumber_Transaction(1125.51D, 2, 2, True, False), Find(Of TextBox)(oCalculator, "__4C").Text)
 
             ' The amount borrowed known, the rate comes back: 12 % a year.
-            Quiet(Sub() Find(Of NumericUpDown)(oCalculator, "AmountBorrowedInput").Value = 1125.51D)
-            Assert.Equal(FormatNumber_Transaction(12D, 2, 2, True, False) & "%", Find(Of TextBox)(oCalculator, "RateSearchedBox").Text)
-            Assert.Equal("12", Find(Of TextBox)(oCalculator, "NbMonthSearchedBox").Text)
+            Quiet(Sub() Find(Of NumericUpDown)(oCalculator, "_1Z3B").Value = 1125.51D)
+            Assert.Equal(FormatNumber_Transaction(12D, 2, 2, True, False) & "%", Find(Of TextBox)(oCalculator, "_2E2").Text)
+            Assert.Equal("12", Find(Of TextBox)(oCalculator, "_62K").Text)
         Finally
             If oCalculator IsNot Nothing Then oCalculator.Close()
         End Try

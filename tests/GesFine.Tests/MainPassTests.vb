@@ -124,9 +124,8 @@ Public Class MainPassTests
     Public Sub PasswordBook_KindFilterKeepsTheLoginsOfTheKind_AndEraseShowsThemAll()
         SelectFixture.New_Database()
         Dim iIdWeb As Integer = Add_Kind("Web")
-        Dim iIdBank As Integer = Add_Kind("Bank")
         Add_Login(iIdWeb, "Forum")
-        Add_Login(iIdBank, "Account")
+        Add_Login(Add_Kind("Bank"), "Account")
         Dim oPlugin As New MainPass.PluginClass
         Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
             SelectFixture.Quiet(Sub() oPlugin.LoadDataAll(RefreshType.All))
@@ -134,7 +133,7 @@ Public Class MainPassTests
             Dim oTools As ToolStrip = SelectFixture.Find(Of ToolStrip)(oHost, "Tool_Pass")
             Dim Names = Function() oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("TxtBx_Name").Value.ToString).ToArray
 
-            SelectFixture.Quiet(Sub() CType(oTools.Items("Cb_Pass_Kind"), ToolStripComboBox).ComboBox.SelectedValue = iIdBank)
+            SelectFixture.Quiet(Sub() CType(oTools.Items("Cb_Pass_Kind"), ToolStripComboBox).SelectedIndex = CType(oTools.Items("Cb_Pass_Kind"), ToolStripComboBox).FindStringExact("Bank"))
             Assert.Equal({"Account"}, Names())
 
             SelectFixture.Quiet(Sub() oTools.Items("Btn_Pass_Erase").PerformClick())
