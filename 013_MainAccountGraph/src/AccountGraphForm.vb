@@ -122,7 +122,22 @@ Public Class AccountGraphForm
                                                         End Sub
         AddHandler Btn_TC_Erase.Click, AddressOf Btn_TC_Erase_Click
         AddHandler Zed_Graph.Resize, Sub() If oToolGraph IsNot Nothing Then oToolGraph.Graph_Resize(Zed_Graph)
+        AddHandler Zed_Graph.MouseMove, Sub(sender As Object, e As MouseEventArgs) If oToolGraph IsNot Nothing Then oToolGraph.Graph_MouseMove(Zed_Graph, Nothing, e, False, True, False, False)
+        AddHandler Zed_Graph.MouseDownEvent, AddressOf Zed_Graph_MouseDownEvent
+        AddHandler Zed_Graph.MouseUpEvent, AddressOf Zed_Graph_MouseUpEvent
+        AddHandler Zed_Graph.ZoomEvent, Sub(sender As ZedGraph.ZedGraphControl, oOld As ZedGraph.ZoomState, oNew As ZedGraph.ZoomState) If oToolGraph IsNot Nothing Then oToolGraph.Graph_ZoomEvent(sender, False)
     End Sub
+
+    ''' <summary>The chart's clicks go to the 040 toolbar (its drawing tools); False lets ZedGraph carry on.</summary>
+    Private Function Zed_Graph_MouseDownEvent(ByVal sender As ZedGraph.ZedGraphControl, ByVal e As MouseEventArgs) As Boolean
+        If oToolGraph IsNot Nothing Then oToolGraph.Graph_MouseDownEvent(sender, e, False)
+        Return False
+    End Function
+
+    Private Function Zed_Graph_MouseUpEvent(ByVal sender As ZedGraph.ZedGraphControl, ByVal e As MouseEventArgs) As Boolean
+        If oToolGraph IsNot Nothing Then oToolGraph.Graph_MouseUpEvent(sender, e)
+        Return False
+    End Function
 
     Private Sub Criteria_Changed(ByVal sender As Object, ByVal e As EventArgs)
         If AccountGraphVariable.bGlobalInProgress Then Exit Sub

@@ -177,8 +177,8 @@ Public Class PluginClass
         If oF_AGM.GetGraphDateMaxCombo().SelectedIndex <= 0 Then Exit Sub
 
         Dim iDateDbMax As Integer
-        Dim iTypeOfDateToday As Integer = GetXml_KeyInteger(XmlDocReference, "AccountGraphWidth", "")
-        iDateDbMax = GetXml_KeyInteger(XmlDocReference, "AccountGraphHeight", "")
+        Dim iTypeOfDateToday As Integer = GetXml_KeyInteger(XmlDocReference, "AccountGraphTypeOfDateToday", "")
+        iDateDbMax = GetXml_KeyInteger(XmlDocReference, "AccountGraphDateDbMax", "")
 
         Get_DateMaxDTP(oF_AGM.GetGraphDateMinPicker(), iTypeOfDateToday, oF_AGM.GetGraphDateMaxPicker(), iDateDbMax, AccountGraphVariable.bGlobalInProgress, False)
     End Sub
@@ -325,22 +325,21 @@ Public Class PluginClass
         ' Type 0 carries an explicit date, so the picker value is appended. Any other type is
         ' written alone.
         If CInt(oF_AGM.GetGraphDateMinCombo().SelectedValue) = 0 Then
-            stDateMinimumFrenchFormat = "TypeOfDateDbMin=0|DateDbMin=" & FormatDate_DateToBdd(CType(oF_AGM.GetGraphDateMinPicker(), DateTimePicker).Value)
+            stDateMinimumFrenchFormat = "TypeOfDateDbMin=0,DateDbMin=" & FormatDate_DateToBdd(CType(oF_AGM.GetGraphDateMinPicker(), DateTimePicker).Value)
         Else
             stDateMinimumFrenchFormat = "TypeOfDateDbMin=" & CStr(CInt(oF_AGM.GetGraphDateMinCombo().SelectedValue))
         End If
 
         If CInt(oF_AGM.GetGraphDateMaxCombo().SelectedValue) = 0 Then
-            stDateMaximumFrenchFormat = "TypeOfDateDbMax=0|DateDbMax=" & FormatDate_DateToBdd(CType(oF_AGM.GetGraphDateMaxPicker(), DateTimePicker).Value)
+            stDateMaximumFrenchFormat = "TypeOfDateDbMax=0,DateDbMax=" & FormatDate_DateToBdd(CType(oF_AGM.GetGraphDateMaxPicker(), DateTimePicker).Value)
         Else
             stDateMaximumFrenchFormat = "TypeOfDateDbMax=" & CStr(CInt(oF_AGM.GetGraphDateMaxCombo().SelectedValue))
         End If
 
-        ' Pairs are joined with ",". Within the date entries, "|" separates the type from the
-        ' explicit date.
-        Return stDateMinimumFrenchFormat & ",TypeOfDateDbMax=" & stDateMaximumFrenchFormat & _
-               ",AxisModeJ=" & CStr(oF_AGM.GetGroupingCombo().SelectedIndex) & _
-               ",AxisModeC=" & CStr(oF_AGM.GetDataCombo().SelectedIndex) & _
+        ' Pairs are joined with "," after a "/" with a blank name part, as ApplyParameters reads them.
+        Return "/" & stDateMinimumFrenchFormat & "," & stDateMaximumFrenchFormat & _
+               ",AxisModeJ=" & CStr(oF_AGM.GetDataCombo().SelectedIndex) & _
+               ",AxisModeC=" & CStr(oF_AGM.GetGroupingCombo().SelectedIndex) & _
                ",AxisModeM=" & CStr(oF_AGM.GetLiveCombo().SelectedIndex) & _
                ",ThirdParty=" & AccountGraphSetting.stThirdparty & _
                ",SynchronizeCurves=" & Get_BoolToSQL(oF_AGM.GetGlobalCurveOnlyCheckBox().Checked)

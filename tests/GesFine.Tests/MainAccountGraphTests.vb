@@ -45,4 +45,51 @@ Public Class MainAccountGraphTests
         Assert.Equal({500.0, 300.0, 350.0}, {oPoints(0).Y, oPoints(9).Y, oPoints(30).Y})
     End Sub
 
+    <Fact>
+    Public Sub ParametersSelected_AreReadBackByApplyParameters()
+        oHosts.Add(Show_Plugin(oPlugin))
+        Quiet(Sub() oPlugin.ApplyParameters("AccountGraph|Single;/TypeOfDateDbMin=0,DateDbMin=2026-01-01 00:00:00,TypeOfDateDbMax=0,DateDbMax=2026-01-31 00:00:00,AxisModeJ=1,AxisModeC=2"))
+        Dim stSelected As String = oPlugin.ReturnParametersSelected()
+
+        Dim oOther As New MainAccountGraph.PluginClass
+        oHosts.Add(Show_Plugin(oOther))
+        Quiet(Sub() oOther.ApplyParameters(stSelected))
+        Assert.Equal(stSelected, oOther.ReturnParametersSelected())
+        Assert.Contains("AxisModeJ=1,AxisModeC=2", stSelected)
+    End Sub
+
+    <Fact>
+    Public Sub LineTool_DrawsOnTheAccountGraph_ThroughItsMouseEvents()
+        oHosts.Add(Show_Plugin(oPlugin))
+        Quiet(Sub() oPlugin.ApplyParameters("AccountGraph|Single;/DateDbMin=2026-01-01 00:00:00,DateDbMax=2026-01-31 00:00:00"))
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+        Dim oGraph As ZedGraph.ZedGraphControl = CType(oPlugin.ReturnControlOfItems(), ZedGraph.ZedGraphControl)
+        Dim oTool As ToolGraph.ToolGraphEx = Find_Tool(oHosts(1))
+        Dim oScale As ZedGraph.Scale = oGraph.GraphPane.XAxis.Scale
+        Dim oRange As New List(Of MouseEventArgs)
+        For Each dbPart As Double In {0.25, 0.75}
+            Dim oPixel As PointF = oGraph.GraphPane.GeneralTransform(oScale.Min + (oScale.Max - oScale.Min) * dbPart, 400, ZedGraph.CoordType.AxisXYScale)
+            oRange.Add(New MouseEventArgs(MouseButtons.Left, 1, CInt(oPixel.X), CInt(oPixel.Y), 0))
+        Next
+        Dim Raise = Sub(stMethod As String, e As MouseEventArgs) GetType(Control).GetMethod(stMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oGraph, {e})
+
+        Quiet(Sub()
+                  oTool.oF_ToolGraph.Tool_Graph.Items("Btn_Graph_LineO").PerformClick()
+                  Raise("OnMouseDown", oRange(0))
+                  Raise("OnMouseMove", oRange(1))
+                  Raise("OnMouseUp", oRange(1))
+              End Sub)
+
+        Assert.IsType(Of ZedGraph.LineObj)(Assert.Single(oGraph.GraphPane.GraphObjList))
+    End Sub
+
+    Private Shared Function Find_Tool(ByVal oParent As Control) As ToolGraph.ToolGraphEx
+        For Each oChild As Control In oParent.Controls
+            If TypeOf oChild Is ToolGraph.ToolGraphEx Then Return CType(oChild, ToolGraph.ToolGraphEx)
+            Dim oFound As ToolGraph.ToolGraphEx = Find_Tool(oChild)
+            If oFound IsNot Nothing Then Return oFound
+        Next
+        Return Nothing
+    End Function
+
 End Class
