@@ -1195,7 +1195,8 @@ Public Class F_Color
             ' Each Plugin row holds an IPlugin in RowPlugin. One failing reload stops this loop
             ' and every later step.
             For Each oRow As DataRow In oRows
-                CType(oRow.Item("RowPlugin"), PluginUIInterface.IPlugin).ReloadUserInterface()
+                ' The plug-in table holds the object of a plug-in once made; one not made yet takes the colours when made.
+                If TypeOf oRow.Item("RowPlugin") Is PluginUIInterface.IPlugin Then CType(oRow.Item("RowPlugin"), PluginUIInterface.IPlugin).ReloadUserInterface()
             Next
 
             'Reload Selector Form

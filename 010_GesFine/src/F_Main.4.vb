@@ -491,7 +491,8 @@ Partial Public Class F_Main
             For Each Row In rows
 
                 ' Only dashboard plugins are told the new edit mode.
-                Get_Plugin(CStr(Row(C_COLUMN_PLUGIN_MENU_0)), True).ChangeCursor(bEnable)
+                ' The plug-in table holds the object of a tile once made; one not made yet is not shown.
+                If TypeOf Row(sCTProperty) Is PluginUIInterface.IPlugin Then DirectCast(Row(sCTProperty), PluginUIInterface.IPlugin).ChangeCursor(bEnable)
 
             Next
 

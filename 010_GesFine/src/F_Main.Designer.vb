@@ -12,6 +12,7 @@ Partial Public Class F_Main
         Me.HelpSupport = New System.Windows.Forms.HelpProvider()
         Me.LayoutPanelOne = New System.Windows.Forms.TableLayoutPanel()
         Me.LayoutPanelTwo = New System.Windows.Forms.TableLayoutPanel()
+        Me.DashboardColumn = New System.Windows.Forms.FlowLayoutPanel()
         Me.MainMenu = New System.Windows.Forms.MenuStrip()
         Me.MenuEntry37 = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuEntry38 = New System.Windows.Forms.ToolStripMenuItem()
@@ -119,6 +120,12 @@ Partial Public Class F_Main
         Me.HelpSupport.SetShowHelp(Me.LayoutPanelTwo, True)
         Me.LayoutPanelTwo.Size = New System.Drawing.Size(798, 572)
         Me.LayoutPanelTwo.TabIndex = 1
+        Me.LayoutPanelTwo.Controls.Add(Me.DashboardColumn, 0, 0)
+        '
+        'DashboardColumn: the first column of the dashboard (AddDashboardColumn adds the next ones alike)
+        '
+        Me.DashboardColumn.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DashboardColumn.Margin = New System.Windows.Forms.Padding(0)
         '
         'MainMenu
         '
@@ -579,6 +586,7 @@ Partial Public Class F_Main
     Friend WithEvents HelpSupport As System.Windows.Forms.HelpProvider
     Friend WithEvents LayoutPanelOne As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents LayoutPanelTwo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents DashboardColumn As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents MainMenu As System.Windows.Forms.MenuStrip
     Friend WithEvents MenuEntry37 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuEntry38 As System.Windows.Forms.ToolStripMenuItem

@@ -162,7 +162,7 @@ Partial Public Class F_ABM
             ' formatted with them.
             A_NbDecimalMax = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(oPluginNumber.Info.DirectoryPath, "AccountBookSetting"), "AccountBookSetting.dll"), "AccountBookSetting", "GetDecimalMax", Nothing))
             A_NbDecimalDisplay = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(oPluginNumber.Info.DirectoryPath, "AccountBookSetting"), "AccountBookSetting.dll"), "AccountBookSetting", "GetDecimalDisplay", Nothing))
-            NUD_Format_Transaction(nud_AmountCredit, A_NbDecimalMax, A_NbDecimalDisplay, bGlobalInProgress)
+            NUD_Format_Transaction(NUDFiltreMontantMin, A_NbDecimalMax, A_NbDecimalDisplay, bGlobalInProgress)
 
             Dim oTreeView As TreeView = CType(CType(Get_Plugin(SubNameN2, True), IPlugin).ReturnControlOfItems, TreeView)
 
@@ -241,7 +241,7 @@ Partial Public Class F_ABM
             Dim sOrder As String = " ORDER BY " & stSortData & " "
             '-----------------------
 
-            If Not btn_RefreshWhere.Checked Then
+            If Not CBVestigesEntete.Checked Then
                 ' When the button is not checked, only unchecked transactions are loaded, and the
                 ' running balance covers only those rows.
                 sWhere = sWhere & " AND Transaction_Checked = " & Get_BoolToSQL(False)
@@ -337,9 +337,9 @@ Partial Public Class F_ABM
                     UcLabelInfo_IInfo_Account_Status.Text = String.Empty
                 End If
 
-                ' The statement choices follow btn_RefreshWhere, the same flag that filters
+                ' The statement choices follow CBVestigesEntete, the same flag that filters
                 ' checked transactions.
-                Get_BankStatementCombo(CboBox_status_rp, "f_parametreFacture", btn_RefreshWhere.Checked, dBankStatement, bGlobalInProgress)
+                Get_BankStatementCombo(CboBox_status_rp, "f_parametreFacture", CBVestigesEntete.Checked, dBankStatement, bGlobalInProgress)
                 '-----------------------------
                 If CInt(tc_cb.SelectedValue) = 1 Then
                     Get_CheckBookCombo(cbo_chequier, "CBChequier", CurrentAccount.iIdAccount, iIdCheckBook, True, iAccountBookTCMonth, iAccountBookTCYear, True, bGlobalInProgress)

@@ -25,7 +25,6 @@ Partial Public Class F_ABM
     Friend WithEvents AccountIdentificationMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AllRowsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents B_OpenMultiModeAccount As System.Windows.Forms.Button
-    Friend WithEvents btn_RefreshWhere As System.Windows.Forms.CheckBox
     Friend WithEvents ButtonParamAccountFilterRAZView As System.Windows.Forms.ToolStripButton
     Friend WithEvents C_CB_CheckCompare As System.Windows.Forms.ComboBox
     Friend WithEvents C_CB_FilterValidated As System.Windows.Forms.ComboBox
@@ -130,7 +129,6 @@ Partial Public Class F_ABM
     Friend WithEvents ColumnSelectTCType As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ColumnSelectTransactionStatusCode As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ColumnSelectValue As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ColumnTC As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ComboBox_Filter_AmountTypeOperator As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox_Filter_DateTypeOperator1 As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox_Filter_DateTypeOperator2 As System.Windows.Forms.ComboBox
@@ -180,14 +178,9 @@ Partial Public Class F_ABM
     Friend WithEvents DGV_D As System.Windows.Forms.DataGridView
     Friend WithEvents dgv_Futur As System.Windows.Forms.DataGridView
     Friend WithEvents DGV_Future As System.Windows.Forms.DataGridView
-    Friend WithEvents DGV_Result1 As System.Windows.Forms.DataGridView
-    Friend WithEvents DGV_Result2 As System.Windows.Forms.DataGridView
-    Friend WithEvents DGV_Result3 As System.Windows.Forms.DataGridView
     Friend WithEvents DGV_TC As System.Windows.Forms.DataGridView
-    Friend WithEvents DGV_TC_DGV_COST As System.Windows.Forms.DataGridView
     Friend WithEvents DGV_TCM As System.Windows.Forms.DataGridView
     Friend WithEvents DGV_TCP As System.Windows.Forms.DataGridView
-    Friend WithEvents DGV_TCP_StandingOrders As System.Windows.Forms.DataGridView
     Friend WithEvents dgv_Total As System.Windows.Forms.DataGridView
     Friend WithEvents dgv_Transaction As System.Windows.Forms.DataGridView
     Friend WithEvents dgvResultsHistory As System.Windows.Forms.DataGridView
@@ -212,7 +205,6 @@ Partial Public Class F_ABM
     Friend WithEvents GBFilterSelected As System.Windows.Forms.GroupBox
     Friend WithEvents GC_New As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GridInfoList As System.Windows.Forms.DataGridView
-    Friend WithEvents HlpEventProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents HSC_DGV_D As System.Windows.Forms.SplitContainer
     Friend WithEvents HSC_DGV_TC As System.Windows.Forms.SplitContainer
     Friend WithEvents InfoPanel As System.Windows.Forms.Panel
@@ -283,7 +275,6 @@ Partial Public Class F_ABM
     Friend WithEvents NTXT_Id As System.Windows.Forms.NumericUpDown
     Friend WithEvents NTXT_NetAmount As System.Windows.Forms.NumericUpDown
     Friend WithEvents NUD_AccountHolder As System.Windows.Forms.NumericUpDown
-    Friend WithEvents nud_AmountCredit As System.Windows.Forms.NumericUpDown
     Friend WithEvents NUD_CreditValue As System.Windows.Forms.NumericUpDown
     Friend WithEvents NUD_DebitValue As System.Windows.Forms.NumericUpDown
     Friend WithEvents NUD_SolderValue As System.Windows.Forms.NumericUpDown
@@ -315,10 +306,6 @@ Partial Public Class F_ABM
     Friend WithEvents TextBox_Conclusion_SynthesisWeb As System.Windows.Forms.Label
     Friend WithEvents TextBox_Filter_Remarks As System.Windows.Forms.TextBox
     Friend WithEvents ToolStripButtonInfo As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ts_All_QuantityOperation As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ts_All_QuantitySynthesis As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ts_All_QuantityTC As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ts_All_Search As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsb_Add As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsb_Delete As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsb_Filter As System.Windows.Forms.ToolStripButton
@@ -326,7 +313,6 @@ Partial Public Class F_ABM
     Friend WithEvents tsb_Print As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsb_Refresh As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsb_Setting As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TSL_Zone12 As System.Windows.Forms.SplitContainer
     Friend WithEvents tsmi_Account As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmi_Add As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmi_Balance As System.Windows.Forms.ToolStripMenuItem

@@ -207,6 +207,7 @@ Partial Public Class F_ABM
     ''' </summary>
     Public Sub New()
 
+        InitializeComponent()
         LoadMain()
 
     End Sub

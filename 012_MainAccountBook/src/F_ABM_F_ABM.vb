@@ -245,9 +245,9 @@ Partial Public Class F_ABM
                                 ' balance column. A later one changes the standing orders amount
                                 ' column.
                                 If CDate(DataRowCategory(GesFineBdd.BddMod.Get_EnumDesign(130))) <= Date.Today Then
-                                    DGV_TC_DGV_COST.InvalidateColumn(costSolde.Index)
+                                    DVGDétail.InvalidateColumn(costSolde.Index)
                                 Else
-                                    DGV_TCP_StandingOrders.InvalidateColumn(stoAmount.Index)
+                                    DVGEcriture.InvalidateColumn(stoAmount.Index)
                                 End If
                             End If
                         End If
@@ -343,10 +343,10 @@ Partial Public Class F_ABM
 
                     Dim stName As String
                     If iGrid = 0 Then
-                        dgv = DGV_TCP_StandingOrders
+                        dgv = DVGEcriture
                         stName = GesFineBdd.BddMod.Get_EnumDesign(670)
                     Else
-                        dgv = DGV_TC_DGV_COST
+                        dgv = DVGDétail
                         stName = GesFineBdd.BddMod.Get_EnumDesign(671)
                     End If
 
@@ -453,8 +453,8 @@ Partial Public Class F_ABM
                 GesFineBdd.BddMod.ExecuteSQLNonQuery(stSQLQuery, GesFineBdd.BddMod.oConnection, True, True, True, Nothing, stError)
 
                 ' Both grids are invalidated, because rows in either one may have changed.
-                DGV_TC_DGV_COST.InvalidateColumn(costSolde.Index)
-                DGV_TCP_StandingOrders.InvalidateColumn(stoAmount.Index)
+                DVGDétail.InvalidateColumn(costSolde.Index)
+                DVGEcriture.InvalidateColumn(stoAmount.Index)
 
                 ib(oAccountData, dtAccountHoldersPerformedOld, dtAccountHoldersPerformedNew)
                 hy(2) = dtAccountHoldersPerformedOld
@@ -475,9 +475,9 @@ Partial Public Class F_ABM
     ''' </summary>
     Public Sub DGV_TC_DisplayHorizontalScrollBar()
         If Not GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, GesFineBdd.BddMod.Get_EnumDesign(668), GesFineBdd.BddMod.Get_EnumDesign(6)) AndAlso Not GesFineBdd.BddMod.bRunUnderMono Then
-            DGV_TCP_StandingOrders.ScrollBars = ScrollBars.Vertical
+            DVGEcriture.ScrollBars = ScrollBars.Vertical
         Else
-            DGV_TCP_StandingOrders.ScrollBars = ScrollBars.Both
+            DVGEcriture.ScrollBars = ScrollBars.Both
         End If
     End Sub
 

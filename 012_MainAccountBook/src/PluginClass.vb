@@ -53,16 +53,16 @@ Partial Public Class PluginClass
         ' applied on the next layout.
         Me.ResumeLayout(False)
 
-        oTypeControl = F_ABMReference.DGV_Result1.GetType()
+        oTypeControl = F_ABMReference.DVGDétail.GetType()
         ' The grid type exposes this property only as a non-public instance member, so it is set
         ' by reflection. GetProperty returns Nothing when no such member exists, and SetValue
         ' would then throw.
         ieControlItemIndex = oTypeControl.GetProperty(g.ap(2123067285), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        ieControlItemIndex.SetValue(F_ABMReference.DGV_Result1, True, Nothing)
-        oTypeControl = F_ABMReference.DGV_Result2.GetType()
-        ' The PropertyInfo taken from DGV_Result1's type is reused here, so DGV_Result2 must be of
+        ieControlItemIndex.SetValue(F_ABMReference.DVGDétail, True, Nothing)
+        oTypeControl = F_ABMReference.DVGEcriture.GetType()
+        ' The PropertyInfo taken from DVGDétail's type is reused here, so DVGEcriture must be of
         ' that same type or a type derived from it.
-        ieControlItemIndex.SetValue(F_ABMReference.DGV_Result2, True, Nothing)
+        ieControlItemIndex.SetValue(F_ABMReference.DVGEcriture, True, Nothing)
         'Niveau maximum de fils pour récupérer les données pour la synthèse
         iLevelMaxEvolution = GetXml_KeyInteger(XmlDocReference, g.ap(2123067080), g.ap(2123067042))
         ' Only 0 and 1 are accepted. Other values are rewritten as 0 in the stored settings; the
@@ -78,65 +78,65 @@ Partial Public Class PluginClass
         ' Same rule as the previous key: values from 100 to 200 are kept, anything else is stored
         ' as 0.
         If (iParam2 > 200) OrElse (iParam2 < 100) Then SetXml_KeyValue(g.ap(2123067114), 0, g.ap(2123067042))
-        ColumnDefault.TC = DGV_Reset_DisplayColumn(F_ABMReference.DGV_Result1.Columns, F_ABMReference.ColumnTC.Index)
-        ' The saved column list is checked against the current column count of DGV_Result1. When
+        ColumnDefault.TC = DGV_Reset_DisplayColumn(F_ABMReference.DVGDétail.Columns, F_ABMReference.DataGridViewTextBoxColumn25.Index)
+        ' The saved column list is checked against the current column count of DVGDétail. When
         ' the check fails, the saved list is replaced with the default, so the list read again
         ' below always comes from a passed check or the default.
-        If (DGV_Ctrl_DisplayColumn(F_ABMReference.DGV_Result1.Columns.Count, GetXml_KeyString(XmlDocReference, g.ap(2123067237), g.ap(2123067042))) = False) Then SetXml_KeyValue(g.ap(2123067237), ColumnDefault.TC, g.ap(2123067042))
-        ColumnDefault.TCSynthesis = DGV_Reset_DisplayColumn(F_ABMReference.DGV_Result3.Columns, -1)
+        If (DGV_Ctrl_DisplayColumn(F_ABMReference.DVGDétail.Columns.Count, GetXml_KeyString(XmlDocReference, g.ap(2123067237), g.ap(2123067042))) = False) Then SetXml_KeyValue(g.ap(2123067237), ColumnDefault.TC, g.ap(2123067042))
+        ColumnDefault.TCSynthesis = DGV_Reset_DisplayColumn(F_ABMReference.DVGEntête.Columns, -1)
         ' Same check for the synthesis grid. Its default is built with -1 instead of a column
         ' index.
-        If (DGV_Ctrl_DisplayColumn(F_ABMReference.DGV_Result3.Columns.Count, GetXml_KeyString(XmlDocReference, g.ap(2123067251), g.ap(2123067042))) = False) Then SetXml_KeyValue(g.ap(2123067251), ColumnDefault.TCSynthesis, g.ap(2123067042))
+        If (DGV_Ctrl_DisplayColumn(F_ABMReference.DVGEntête.Columns.Count, GetXml_KeyString(XmlDocReference, g.ap(2123067251), g.ap(2123067042))) = False) Then SetXml_KeyValue(g.ap(2123067251), ColumnDefault.TCSynthesis, g.ap(2123067042))
         'Init value with lastest show SaveXml
         bDisplayWithoutTCOld = GetXml_KeyBoolean(XmlDocReference, g.ap(2123067178), g.ap(2123067042))
         bDisplayWithoutTCFutur = GetXml_KeyBoolean(XmlDocReference, g.ap(2123067188), g.ap(2123067042))
         ' When either "without TC" flag is set, 0 and False are passed. Otherwise the stored
         ' number (default 35) and True are passed.
         If (bDisplayWithoutTCOld = True) OrElse (bDisplayWithoutTCFutur = True) Then
-            Display_Zone12(F_ABMReference.TSL_Zone12, bDisplayWithoutTCFutur, bDisplayWithoutTCOld, 0, False, bGlobalInProgress)
+            Display_Zone12(F_ABMReference.SplitContainer5, bDisplayWithoutTCFutur, bDisplayWithoutTCOld, 0, False, bGlobalInProgress)
         Else
-            Display_Zone12(F_ABMReference.TSL_Zone12, bDisplayWithoutTCFutur, bDisplayWithoutTCOld, GetXml_KeyInteger(XmlDocReference, g.ap(2123067216), g.ap(2123067042)), True, bGlobalInProgress)
+            Display_Zone12(F_ABMReference.SplitContainer5, bDisplayWithoutTCFutur, bDisplayWithoutTCOld, GetXml_KeyInteger(XmlDocReference, g.ap(2123067216), g.ap(2123067042)), True, bGlobalInProgress)
         End If
         'Apply parameters below to display or not zone of search
         bHideSearch = GetXml_KeyBoolean(XmlDocReference, g.ap(2123067128), g.ap(2123067042))
         bConsultToAddNew = GetXml_KeyBoolean(XmlDocReference, g.ap(2123067137), g.ap(2123067042))
         'Apply to form
-        F_ABMReference.DGV_Result3.Visible = bHideSearch
+        F_ABMReference.DVGEntête.Visible = bHideSearch
         F_ABMReference.SplitContainer1.Panel1Collapsed = bConsultToAddNew
-        ' Panel1 of SplitContainer2 is collapsed only when bConsultToAddNew is True and
+        ' Panel1 of SplitContainer4 is collapsed only when bConsultToAddNew is True and
         ' bHideSearch is False; every other combination shows it.
         If (bConsultToAddNew = True) AndAlso (bHideSearch = False) Then
-            F_ABMReference.SplitContainer2.Panel1Collapsed = True
+            F_ABMReference.SplitContainer4.Panel1Collapsed = True
         Else
-            F_ABMReference.SplitContainer2.Panel1Collapsed = False
+            F_ABMReference.SplitContainer4.Panel1Collapsed = False
         End If
-        ' ts_All_Search shows the inverse of bConsultToAddNew, matching
+        ' ListeFiltresToolStripSplitButton shows the inverse of bConsultToAddNew, matching
         ' SplitContainer1.Panel1Collapsed set above.
         If (bConsultToAddNew = True) Then
-            F_ABMReference.ts_All_Search.CheckState = CheckState.Unchecked
+            F_ABMReference.ListeFiltresToolStripSplitButton.CheckState = CheckState.Unchecked
         Else
-            F_ABMReference.ts_All_Search.CheckState = CheckState.Checked
+            F_ABMReference.ListeFiltresToolStripSplitButton.CheckState = CheckState.Checked
         End If
-        'Synchronized 'ts_All_QuantitySynthesis' button with 'bHideSearch' value
+        'Synchronized 'BVoirFiltresSauvegarde' button with 'bHideSearch' value
         If (bHideSearch = True) Then
-            F_ABMReference.ts_All_QuantitySynthesis.CheckState = CheckState.Checked
+            F_ABMReference.BVoirFiltresSauvegarde.CheckState = CheckState.Checked
         Else
-            F_ABMReference.ts_All_QuantitySynthesis.CheckState = CheckState.Unchecked
+            F_ABMReference.BVoirFiltresSauvegarde.CheckState = CheckState.Unchecked
         End If
         'Check size of the first DataGridView will to set visibility of HScrollBar
         F_ABMReference.DGV_TC_DisplayHorizontalScrollBar()
         'Automatic Configuration
         stColumnsToApply = GetXml_KeyString(XmlDocReference, g.ap(2123067237), g.ap(2123067042))
         stColumnToHideInSynthesis = GetXml_KeyString(XmlDocReference, g.ap(2123067251), g.ap(2123067042))
-        DGV_Apply_DisplayColumn(F_ABMReference.DGV_Result1.Columns, stColumnsToApply, False)
-        DGV_Apply_DisplayColumn(F_ABMReference.DGV_Result2.Columns, stColumnsToApply, False)
-        DGV_Apply_DisplayColumn(F_ABMReference.DGV_Result3.Columns, stColumnToHideInSynthesis, False)
-        F_ABMReference.ts_All_QuantityTC.Visible = False
-        F_ABMReference.ts_All_QuantityOperation.Visible = False
+        DGV_Apply_DisplayColumn(F_ABMReference.DVGDétail.Columns, stColumnsToApply, False)
+        DGV_Apply_DisplayColumn(F_ABMReference.DVGEcriture.Columns, stColumnsToApply, False)
+        DGV_Apply_DisplayColumn(F_ABMReference.DVGEntête.Columns, stColumnToHideInSynthesis, False)
+        F_ABMReference.LaNombreEntetes.Visible = False
+        F_ABMReference.LaNombreTotalEntete.Visible = False
         F_ABMReference.Handler_F_ABM()
         F_ABMReference.Translate_F_ABM(F_ABMReference)
         F_ABMReference.Presentation_F_ABM(F_ABMReference)
-        F_ABMReference.HlpEventProvider1.HelpNamespace = GetXml_KeyString(XmlDocReference, g.ap(2123067320), String.Empty)
+        F_ABMReference.HelpProvider1.HelpNamespace = GetXml_KeyString(XmlDocReference, g.ap(2123067320), String.Empty)
         'Load main form
         bGlobalInProgress = True
         F_ABMReference.Show()
@@ -470,8 +470,8 @@ Partial Public Class PluginClass
         If (F_ABMReference IsNot Nothing) AndAlso (F_ABMReference.IsHandleCreated) AndAlso (F_ABMReference.Disposing = False) AndAlso (F_ABMReference.IsDisposed = False) Then
 
             ' The focused grid decides both which grid is read and which column key is used.
-            ' DGV_Result1 is the fallback when DGV_Result2 has no focus.
-            Return DGV_Get_DataRowSelected(If(F_ABMReference.DGV_Result2.Focused, F_ABMReference.DGV_Result2, F_ABMReference.DGV_Result1), If(F_ABMReference.DGV_Result2.Focused, g.ap(2123065946), g.ap(2123065965)), 0)
+            ' DVGDétail is the fallback when DVGEcriture has no focus.
+            Return DGV_Get_DataRowSelected(If(F_ABMReference.DVGEcriture.Focused, F_ABMReference.DVGEcriture, F_ABMReference.DVGDétail), If(F_ABMReference.DVGEcriture.Focused, g.ap(2123065946), g.ap(2123065965)), 0)
         Else
             Return Nothing
         End If
@@ -501,7 +501,7 @@ Partial Public Class PluginClass
         If (F_ABMReference IsNot Nothing) AndAlso (F_ABMReference.IsHandleCreated) AndAlso (F_ABMReference.Disposing = False) AndAlso (F_ABMReference.IsDisposed = False) Then
 
             ' Same focus rule as ReturnSelectedItem.
-            Return If(F_ABMReference.DGV_Result2.Focused, F_ABMReference.DGV_Result2, F_ABMReference.DGV_Result1)
+            Return If(F_ABMReference.DVGEcriture.Focused, F_ABMReference.DVGEcriture, F_ABMReference.DVGDétail)
         Else
             Return Nothing
         End If

@@ -336,7 +336,7 @@ Partial Public Class BillBookForm
                     oTransP = New TransactionPeriodic
                     oTransP.iIdAccount = oAccountH.iIdAccount
                     oFormTCP = New F_TCP
-                    oFormTCP.eFormType = FormType.TCP
+                    oFormTCP.eFormType = FormType.Add
                     oFormTCP.oHandleParent = Me.Handle
                     oFormTCP.Add(oTransP)
                     Application.DoEvents()

@@ -215,7 +215,7 @@ Partial Public Class F_TCP
             ' On copy, each row gets a new id of -1, -2, -3 … in order and is queued as an
             ' addition with parent id 0. For example, three rows become -1, -2 and -3, so the
             ' saved copy gets its own rows and the source rows are left alone.
-            If eFormType = FormType.Modify_Copy Then
+            If eFormType = FormType.Duplicate Then
                 Dim nR As Integer = 0
                 Dim oMaturityAmount As MaturityAmount
                 For Each rTmpMaturityAmount As DataRow In oDataSetMain.Tables("Periodic_CategoryRepart").Rows
@@ -248,7 +248,7 @@ Partial Public Class F_TCP
                     BufferedTreeView2.Nodes(rTmp("IdMarker").ToString).Checked = True
                     ' On copy, source markers are checked but not recorded as already associated,
                     ' so they are saved as new links for the copy.
-                    If eFormType <> FormType.Modify_Copy Then
+                    If eFormType <> FormType.Duplicate Then
                         _checkedNodeIds.Add(CInt(rTmp("IdMarker")))
                     End If
                     UpdateMarkerChecks(BufferedTreeView2.Nodes(rTmp("IdMarker").ToString))
@@ -258,7 +258,7 @@ Partial Public Class F_TCP
             LoadCategoryRows(_periodicTransaction.iIdTransaction, TSMI_CategoryInput.Checked)
 
             ' Same renumbering as above for these rows. A null note becomes an empty string.
-            If eFormType = FormType.Modify_Copy Then
+            If eFormType = FormType.Duplicate Then
                 Dim nR As Integer = 0
                 Dim oCategoryRepart As CategoryRepart
                 For Each rTmpCategory As DataRow In oDataSetMain.Tables("Periodic_Marker").Rows
@@ -325,7 +325,7 @@ Partial Public Class F_TCP
             ' transaction id is left as loaded.
             If bCopyFromTC = False Then
 
-                If eFormType = FormType.Modify_Copy Then
+                If eFormType = FormType.Duplicate Then
                     ' On copy, the source reminder is cloned with id 0 and queued as an addition.
                     ' The transaction id is reset to 0 so saving creates a new transaction.
                     Dim oEvtGC As EventNotification = Get_EventFromTCP(_periodicTransaction.iIdTransaction, _periodicTransaction.iIdAccount)
@@ -379,7 +379,7 @@ Partial Public Class F_TCP
             End If
             ' Only copy mode restores the last saved height. Other modes hide Label16 and use the
             ' base size.
-            If eFormType = FormType.Modify_Copy Then
+            If eFormType = FormType.Duplicate Then
                 Dim lnHeight As Integer = SplitContainer1.SplitterDistance
                 Me.Size = New Size(_baseWidth, _baseHeight + LastDataSplitScale)
                 SplitContainer1.SplitterDistance = lnHeight

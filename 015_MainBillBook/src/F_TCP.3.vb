@@ -142,7 +142,7 @@ Partial Public Class F_TCP
             ' after the Select is the same for all types.
             Select Case target.eFormType
                 ' Creating and modifying an entry share one set of captions.
-                Case FormType.CREATION, FormType.MODIFICATION
+                Case FormType.Add, FormType.Modification
                     target.Text = oRM.GetString(StringTable.Lookup(-1841024288))
 
 
@@ -151,7 +151,7 @@ Partial Public Class F_TCP
                     target.ValidateButton.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024499))
                     target.Button8.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024486))
                     target.Label17.Text = oRM.GetString(StringTable.Lookup(-1841024467))
-                Case FormType.DUPLICATION
+                Case FormType.Duplicate
                     ' When duplicating, alternate only chooses between two window titles. The
                     ' buttons and Label17 do not depend on it.
                     If Not alternate Then

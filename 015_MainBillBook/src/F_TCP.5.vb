@@ -112,11 +112,11 @@ Partial Public Class F_TCP
                         ' The associated account is checked in two cases: when updating a row
                         ' already linked by check crossing or transfer, or when a new Titre entry
                         ' is mirrored on its associated account through CheckBox2.
-                        If (eFormType = FormType.Update _
+                        If (eFormType = FormType.Modification _
                                 AndAlso ((_periodicTransaction.IdKind = TCLinkType.CheckCrossing _
                                     OrElse _periodicTransaction.IdKind = TCLinkType.VirementLink) _
                                     AndAlso _periodicTransaction.iIdLinkTransaction > 0)) _
-                        OrElse (eFormType <> FormType.Update _
+                        OrElse (eFormType <> FormType.Modification _
                                 AndAlso CheckBox2.Checked _
                                 AndAlso _accountHolder.Kind = AType.Titre _
                                 AndAlso _accountHolder.iIdCurrentAssociated > 0) Then
@@ -124,7 +124,7 @@ Partial Public Class F_TCP
 
                             ' On update the linked row is loaded. On a new mirrored entry, only
                             ' its kind and CB are taken from this form.
-                            If eFormType = FormType.Update AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
+                            If eFormType = FormType.Modification AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
                                 oTPAssociated = Get_TCPData(_periodicTransaction.iIdLinkTransaction)
                             ElseIf Not ComboBox1.Text = String.Empty Then
                                 oTPAssociated.KindTC = CInt(ComboBox2.SelectedValue)
@@ -298,14 +298,14 @@ Partial Public Class F_TCP
                                 If Not strThirdParty = String.Empty Then
                                     'Si tiers - Ajout si necessaire
                                     If CtrlAdd_ThirdParty(_accountHolder.iIdAccount, strThirdParty, chkCredit.Checked, iIdThirdPartyNew) _
-                                            AndAlso eFormType <> FormType.Update Then
+                                            AndAlso eFormType <> FormType.Modification Then
                                         'Remplissage de la combo via cette fonction qui gere egalement les filles
                                         Get_ThirdPartyCombo(ComboBox3, strSQLTableTreeViewTiersID, _accountHolder.iIdAccount, chkCredit.Checked, False, iIdThirdPartyNew, bGlobalInProgress)
                                         ComboBox3.AutoCompleteSource = AutoCompleteSource.ListItems
                                     End If
 
                                     'Ajout Tiers dans le compte recipro
-                                    If eFormType <> FormType.Update _
+                                    If eFormType <> FormType.Modification _
                                     AndAlso CheckBox2.Checked _
                                     AndAlso _accountHolder.Kind = AType.Titre _
                                     AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
@@ -316,7 +316,7 @@ Partial Public Class F_TCP
                                     End If
 
                                     'Ajout Tiers dans le compte recipro si saisie tiers modifiee
-                                    If eFormType = FormType.Update _
+                                    If eFormType = FormType.Modification _
                                     AndAlso _periodicTransaction.IdKind = TCLinkType.CheckCrossing _
                                     AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
                                         ' Updating a check crossing adds the holder account's name
@@ -334,7 +334,7 @@ Partial Public Class F_TCP
                                     'Enregistrement des adresses
                                     'Mise a jour avec les informations necessaires pour lancer les requetes SQL
                                     Dim i As Integer
-                                    ' Add rows get the holder-side third-party id. An Update row
+                                    ' Add rows get the holder-side third-party id. A Modification row
                                     ' keeps its third-party id only when _address has an empty
                                     ' name and the id already equals the new one; otherwise it is
                                     ' reset to 0.
@@ -359,7 +359,7 @@ Partial Public Class F_TCP
                                     strSQL = Get_SQLUpdateAddressTP(_addressUpdates)
 
                                     'TCP auto a associer
-                                    If eFormType <> FormType.Update _
+                                    If eFormType <> FormType.Modification _
                                     AndAlso CheckBox2.Checked _
                                     AndAlso _accountHolder.Kind = AType.Titre _
                                     AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
@@ -420,9 +420,9 @@ Partial Public Class F_TCP
                                      "GESFP_Automatic", "GESF_GetIDType", Nothing))
 
                                 Select Case eFormType
-                                    ' New and Duplicate both insert. Update rewrites the existing
+                                    ' Add and Duplicate both insert. Modification rewrites the existing
                                     ' row further down.
-                                    Case FormType.New_Struct, FormType.Duplicate
+                                    Case FormType.Add, FormType.Duplicate
 
                                         _periodicTransaction.iIdAccount = _accountHolder.iIdAccount
                                         _periodicTransaction.Kind = CInt(ComboBox4.SelectedValue)
@@ -809,11 +809,11 @@ Partial Public Class F_TCP
 
                                                 CheckBox1.Checked = False
 
-                                                ' A Duplicate form becomes New after its first save,
+                                                ' A Duplicate form becomes Add after its first save,
                                                 ' so later saves go through as plain new entries,
                                                 ' and the credit/debit choice is unlocked.
                                                 If eFormType = FormType.Duplicate Then
-                                                    eFormType = FormType.New_Struct
+                                                    eFormType = FormType.Add
                                                     chkCredit.Enabled = True
                                                     chkDebit.Enabled = True
                                                 End If
@@ -859,7 +859,7 @@ Partial Public Class F_TCP
 
                                         End If
 
-                                    Case FormType.Update
+                                    Case FormType.Modification
 
                                         Dim strDateEnd As String
                                         If DateTimePicker1.Checked Then
@@ -1020,7 +1020,7 @@ Partial Public Class F_TCP
                                                     ' For check crossing, the counterpart row gets the
                                                     ' third party created in its account under the
                                                     ' holder account's name.
-                                                    If eFormType = FormType.Update _
+                                                    If eFormType = FormType.Modification _
                                                     AndAlso _periodicTransaction.IdKind = TCLinkType.CheckCrossing _
                                                     AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
                                                         strFromCompte = strSQLChampThirdParty & CStr(iIdThirdPartySaveRecipro)
@@ -1084,7 +1084,7 @@ Partial Public Class F_TCP
                                                             Dim FTCPDuplicate As New F_TCP
 
                                                             With FTCPDuplicate
-                                                                .eFormType = FormType.Update
+                                                                .eFormType = FormType.Modification
                                                                 .oHandleParent = Me.Handle
                                                                 oTPAssociated.dcAmount = decValueTCPAssociated
                                                                 .ModifyCopy(oTPAssociated, True, False, True, 0, False)

@@ -115,7 +115,7 @@ Partial Public Class F_TCP
                 CheckBox2.Visible = False
                 ' With no account selected, a transaction being modified still keeps the account
                 ' of its linked transaction. Otherwise there is none.
-                If eFormType = FormType.Modify AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
+                If eFormType = FormType.Modification AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
                     _associatedAccount = BddMod.Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TCorTCPorTSO.TCP, False)
                 Else
                     _associatedAccount = Nothing
@@ -134,7 +134,7 @@ Partial Public Class F_TCP
             ' A linking box is offered only when adding or duplicating a card entry whose card has
             ' a linked current account. In Modify mode the link comes from the stored transaction
             ' instead.
-            If eFormType <> FormType.Modify AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
+            If eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                 Dim accountTree As TreeView = CType(CType(BddMod.Get_Plugin(StringTable.Lookup(-1841035193), True), PluginUIInterface.IPlugin).ReturnControlOfItems(), TreeView)
                 _associatedAccount = BddMod.Get_AccountAssociate(accountTree, _accountHolder)
                 If isCredit Then
@@ -153,7 +153,7 @@ Partial Public Class F_TCP
             CheckBox2.Checked = False
             BillBookVariable.bGlobalInProgress = False
             CheckBox2.Visible = False
-            If eFormType = FormType.Modify AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
+            If eFormType = FormType.Modification AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
                 _associatedAccount = BddMod.Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TCorTCPorTSO.TCP, False)
             Else
                 _associatedAccount = Nothing
@@ -167,7 +167,7 @@ Partial Public Class F_TCP
     Private Sub UpdateAssociatedCheckState()
         Try
             ' Applies only to the same card case that shows CheckBox2.
-            If eFormType <> FormType.Modify AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
+            If eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                 BillBookVariable.bGlobalInProgress = True
                 Select Case CInt(ComboBox2.SelectedValue)
                     ' The kind codes listed first tick the link box and disable the
@@ -198,7 +198,7 @@ Partial Public Class F_TCP
                 ComboBox3.Select()
                 ' Outside Modify mode, the maturity-amount button follows the link box for card
                 ' accounts with a linked current account.
-                If eFormType <> FormType.Modify AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
+                If eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                     If CheckBox2.Checked Then
                         GetMaturityAmountButton.Enabled = False
                     Else
@@ -325,7 +325,7 @@ Partial Public Class F_TCP
             Select Case eFormType
                 Case FormType.Add
                     BddMod.Get_CBCombo(ComboBox1, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, False, BillBookVariable.bGlobalInProgress)
-                Case FormType.Modify, FormType.Duplicate
+                Case FormType.Modification, FormType.Duplicate
                     BddMod.Get_CBCombo(ComboBox1, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, True, BillBookVariable.bGlobalInProgress)
             End Select
         Catch ex As Exception
@@ -364,7 +364,7 @@ Partial Public Class F_TCP
                 End If
                 ' The maturity-amount button is disabled for modified transfers and card debits,
                 ' and for new card entries linked to the current account.
-                If (eFormType = FormType.Modify AndAlso (_periodicTransaction.IdKind = TCLinkType.Transfer OrElse _periodicTransaction.IdKind = TCLinkType.CardDebit)) OrElse (eFormType <> FormType.Modify AndAlso _accountHolder.Kind = AType.CreditCard AndAlso CheckBox2.Checked) Then
+                If (eFormType = FormType.Modification AndAlso (_periodicTransaction.IdKind = TCLinkType.Transfer OrElse _periodicTransaction.IdKind = TCLinkType.CardDebit)) OrElse (eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso CheckBox2.Checked) Then
                     GetMaturityAmountButton.Enabled = False
                 Else
                     GetMaturityAmountButton.Enabled = True

@@ -454,7 +454,7 @@ Public Class PluginClass
                     'get graph criteria
                     stGraphCriteria = fform.Get_GraphCriteria
                     tabstConstPara = stGraphCriteria.Split("|"c)
-                    ' Get_GraphCriteria must split into exactly three '|' parts. "a;b;c" is
+                    ' Get_GraphCriteria must split into exactly three '|' parts. "a|b|c" is
                     ' emitted field by field; any other count returns an empty string.
                     If tabstConstPara.Length = 3 Then
                         Return StringLookup.GetString(-1076514946) & BPSetting.iBP & StringLookup.GetString(-1076515043) & fform.ToolbarComboBoxThree.SelectedIndex & StringLookup.GetString(-1076515036) & tabstConstPara(0) & StringLookup.GetString(-1076515020) & tabstConstPara(1) & StringLookup.GetString(-1076515637) & tabstConstPara(2)

@@ -35,8 +35,8 @@ Partial Public Class F_SGraph
                 AddHandler ToolStripMenuItem2.Click, AddressOf Format1Decimal_Click
                 AddHandler dgv_Donnees.ColumnWidthChanged, AddressOf dgv_Follow_ColumnWidthChanged
                 AddHandler dgv_Donnees.ColumnDisplayIndexChanged, AddressOf dgv_Follow_ColumnDisplayIndexChanged
-                AddHandler ToolStripGestionImagesGraphiques.SelectedIndexChanged, AddressOf mnuDisplayColumnSetting_SelectedIndexChanged
-                ' (F_SGraph.10.vb, out of the build) AddHandler ToolStripGroupe.SelectedIndexChanged, AddressOf TC_Main_SelectedIndexChanged
+                AddHandler ToolStripGestionImagesGraphiques.SelectedIndexChanged, AddressOf ShowOperation_Click
+                AddHandler ToolStripGroupe.SelectedIndexChanged, AddressOf rbtFollowUpDisplayVariations_CheckedChanged
                 AddHandler ToolStripMenuItem3.Click, AddressOf Format2Decimal_Click
                 AddHandler ToolStripModifiableGraphButton.DropDownOpening, AddressOf PrintMenu_DropDownOpening
                 AddHandler TSMI_EchangeXY.Click, AddressOf PageSetup_Click
@@ -62,18 +62,18 @@ Partial Public Class F_SGraph
                 ' (F_SGraph.10.vb, out of the build) AddHandler Label24.Click, AddressOf M_Graph_SecurityOpen_Click
                 AddHandler SplitContainerPrincipal.SplitterMoved, AddressOf Splitter_MouseUP
                 AddHandler ToolStripButton2.Click, AddressOf Control_print
-                AddHandler TSMI_CVAutomatique.Click, AddressOf DisplayColumnSetting_Click
-                AddHandler TSMI_SauvegardeImage.Click, AddressOf ShowAlert_Click
-                AddHandler TSMI_ChoixDonnees.Click, AddressOf ShowOperation_Click
+                AddHandler TSMI_CVAutomatique.Click, AddressOf mnuDisplayColumnSetting_SelectedIndexChanged
+                AddHandler TSMI_SauvegardeImage.Click, AddressOf Graph_Create
+                AddHandler TSMI_ChoixDonnees.Click, AddressOf DisplayColumnSetting_Click
                 AddHandler ComboClasses.SelectedIndexChanged, AddressOf cbo_SelectGraph_SelectedIndexChanged
                 AddHandler ComboClasses.KeyDown, AddressOf EnterToTab1_KeyDown
-                AddHandler CmbCouleur1.SelectedIndexChanged, AddressOf rbtFollowUpDisplayVariations_CheckedChanged
+                AddHandler CmbCouleur1.SelectedIndexChanged, AddressOf chk_VisuStreaming_CheckStateChanged
                 AddHandler CmbCouleur1.KeyDown, AddressOf EnterToTab2_KeyDown
-                AddHandler CmbCouleur2.SelectedIndexChanged, AddressOf chk_VisuStreaming_CheckStateChanged
+                AddHandler CmbCouleur2.SelectedIndexChanged, AddressOf cbo_SelectGraph_SelectedIndexChanged
                 AddHandler CmbCouleur2.KeyDown, AddressOf EnterToTab3_KeyDown
                 AddHandler CmbCouleur3.SelectedIndexChanged, AddressOf F_SGraph_VisibleChanged
                 AddHandler CmbCouleur3.KeyDown, AddressOf EnterToTab4_KeyDown
-                AddHandler CmbCouleur4.SelectedIndexChanged, AddressOf Graph_Create
+                AddHandler CmbCouleur4.SelectedIndexChanged, AddressOf ShowAlert_Click
                 AddHandler CmbCouleur4.KeyDown, AddressOf EnterToTab5_KeyDown
                 AddHandler CmbCouleur5.SelectedIndexChanged, AddressOf Format4Decimal_Click
                 AddHandler CmbCouleur5.KeyDown, AddressOf EnterToTab6_KeyDown

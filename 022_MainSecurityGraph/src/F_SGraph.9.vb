@@ -14,49 +14,49 @@ Partial Public Class F_SGraph
             ' The second indicator combo is hidden only when both indicator combos are None, and
             ' hiding it also hides its three boxes. The first combo is never hidden here. The Else
             ' branch shows only the combo and leaves its boxes to the default setters.
-            If CType(oForm.__nd598abf721cb9585d387ca25.SelectedValue, BddMod.PGraphIndicator) = BddMod.PGraphIndicator.None AndAlso CType(oForm.__n3a1c4447ec4ed79df3d28676.SelectedValue, BddMod.PGraphIndicator) = BddMod.PGraphIndicator.None Then
-                oForm.__n3a1c4447ec4ed79df3d28676.Visible = False
-                oForm.__na1cbc636e1634ae0cf892dbe.Visible = False
-                oForm.__n08736fe09433213fe2eea429.Visible = False
-                oForm.__n4d7270f0ae6b07304241244b.Visible = False
+            If CType(oForm.CmbCouleur2.SelectedValue, BddMod.PGraphIndicator) = BddMod.PGraphIndicator.None AndAlso CType(oForm.CmbCouleur3.SelectedValue, BddMod.PGraphIndicator) = BddMod.PGraphIndicator.None Then
+                oForm.CmbCouleur3.Visible = False
+                oForm.TxtVariable4.Visible = False
+                oForm.TxtVariable5.Visible = False
+                oForm.TxtVariable6.Visible = False
             Else
-                oForm.__n3a1c4447ec4ed79df3d28676.Visible = True
+                oForm.CmbCouleur3.Visible = True
             End If
             ' The third other combo and its boxes stay hidden until the second or third other
             ' combo has a selection.
-            If CType(oForm.__n843137d8643c0c579f3b7027.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None AndAlso CType(oForm.__n19efb09bc0a32387ff0aa6b1.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None Then
-                oForm.__n19efb09bc0a32387ff0aa6b1.Visible = False
-                oForm.__nb2ae99b317553c6a9a1d8f9f.Visible = False
-                oForm.__ne598c4217806da72497eb64f.Visible = False
-                oForm.__n2b7f29ecc7f25f8fb6b62fec.Visible = False
+            If CType(oForm.CmbCouleur5.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None AndAlso CType(oForm.CmbCouleur6.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None Then
+                oForm.CmbCouleur6.Visible = False
+                oForm.TxtUserMax1.Visible = False
+                oForm.TxtUserMax2.Visible = False
+                oForm.TxtUserMax3.Visible = False
             Else
-                oForm.__n19efb09bc0a32387ff0aa6b1.Visible = True
+                oForm.CmbCouleur6.Visible = True
             End If
             ' The second other combo is hidden only when all three other combos are None. Together
             ' with the check above, this makes each combo appear once the one before it is in use.
-            If CType(oForm.__nca028a6e96c9c562ffc25583.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None AndAlso CType(oForm.__n843137d8643c0c579f3b7027.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None AndAlso CType(oForm.__n19efb09bc0a32387ff0aa6b1.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None Then
-                oForm.__n843137d8643c0c579f3b7027.Visible = False
-                oForm.__nf6dc7d9d5acae6ade1524404.Visible = False
-                oForm.__n1b4bc560ce6657a9bd8f1490.Visible = False
-                oForm.__n9955e0d496bdfaea6290b237.Visible = False
+            If CType(oForm.CmbCouleur4.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None AndAlso CType(oForm.CmbCouleur5.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None AndAlso CType(oForm.CmbCouleur6.SelectedValue, BddMod.PGraphOther) = BddMod.PGraphOther.None Then
+                oForm.CmbCouleur5.Visible = False
+                oForm.TxtVariable10.Visible = False
+                oForm.TxtVariable11.Visible = False
+                oForm.TxtVariable12.Visible = False
             Else
-                oForm.__n843137d8643c0c579f3b7027.Visible = True
+                oForm.CmbCouleur5.Visible = True
             End If
             ' Clears every tip held by hp before the five groups are set again. Any control whose
             ' new selection sets no tip is left without one.
             oForm.hp.RemoveAll()
-            Me.Graph_SetIndicatorToolTip(oForm.hp, oForm.__nd598abf721cb9585d387ca25, oForm.__ndc89146ec842fe8d65b75e00, oForm.__nd3c0184b621fccb458357a73, oForm.__nbd16446253c5bb71c7224354)
-            Me.Graph_SetIndicatorToolTip(oForm.hp, oForm.__n3a1c4447ec4ed79df3d28676, oForm.__na1cbc636e1634ae0cf892dbe, oForm.__n08736fe09433213fe2eea429, oForm.__n4d7270f0ae6b07304241244b)
-            Me.Graph_SetOtherToolTip(oForm.hp, oForm.__nca028a6e96c9c562ffc25583, oForm.__n7eb7b92ce5e9194f2076465e, oForm.__n1578c28bc453807898f1556d, oForm.__n90947881daa3f28eee5ce8fd)
-            Me.Graph_SetOtherToolTip(oForm.hp, oForm.__n843137d8643c0c579f3b7027, oForm.__nf6dc7d9d5acae6ade1524404, oForm.__n1b4bc560ce6657a9bd8f1490, oForm.__n9955e0d496bdfaea6290b237)
-            Me.Graph_SetOtherToolTip(oForm.hp, oForm.__n19efb09bc0a32387ff0aa6b1, oForm.__nb2ae99b317553c6a9a1d8f9f, oForm.__ne598c4217806da72497eb64f, oForm.__n2b7f29ecc7f25f8fb6b62fec)
+            Me.Graph_SetIndicatorToolTip(oForm.hp, oForm.CmbCouleur2, oForm.TxtVariable1, oForm.TxtVariable2, oForm.TxtVariable3)
+            Me.Graph_SetIndicatorToolTip(oForm.hp, oForm.CmbCouleur3, oForm.TxtVariable4, oForm.TxtVariable5, oForm.TxtVariable6)
+            Me.Graph_SetOtherToolTip(oForm.hp, oForm.CmbCouleur4, oForm.TxtVariable7, oForm.TxtVariable8, oForm.TxtVariable9)
+            Me.Graph_SetOtherToolTip(oForm.hp, oForm.CmbCouleur5, oForm.TxtVariable10, oForm.TxtVariable11, oForm.TxtVariable12)
+            Me.Graph_SetOtherToolTip(oForm.hp, oForm.CmbCouleur6, oForm.TxtUserMax1, oForm.TxtUserMax2, oForm.TxtUserMax3)
             ' ePrice picks which group is reset to its defaults, overwriting values the user
             ' typed. None resets all five groups. Any other value resets only the matching group.
-            If ePrice = BddMod.PGraphPrice.Global OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetIndicatorDefault(oForm.__nd598abf721cb9585d387ca25, oForm.__ndc89146ec842fe8d65b75e00, oForm.__nd3c0184b621fccb458357a73, oForm.__nbd16446253c5bb71c7224354, SecurityManageVariable.bGlobalInProgress)
-            If ePrice = BddMod.PGraphPrice.TickPrice OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetIndicatorDefault(oForm.__n3a1c4447ec4ed79df3d28676, oForm.__na1cbc636e1634ae0cf892dbe, oForm.__n08736fe09433213fe2eea429, oForm.__n4d7270f0ae6b07304241244b, SecurityManageVariable.bGlobalInProgress)
-            If ePrice = BddMod.PGraphPrice.VolumeSac OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetOtherDefault(oForm.__nca028a6e96c9c562ffc25583, oForm.__n7eb7b92ce5e9194f2076465e, oForm.__n1578c28bc453807898f1556d, oForm.__n90947881daa3f28eee5ce8fd, SecurityManageVariable.bGlobalInProgress)
-            If ePrice = BddMod.PGraphPrice.Atr OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetOtherDefault(oForm.__n843137d8643c0c579f3b7027, oForm.__nf6dc7d9d5acae6ade1524404, oForm.__n1b4bc560ce6657a9bd8f1490, oForm.__n9955e0d496bdfaea6290b237, SecurityManageVariable.bGlobalInProgress)
-            If ePrice = BddMod.PGraphPrice.VolatilHV OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetOtherDefault(oForm.__n19efb09bc0a32387ff0aa6b1, oForm.__nb2ae99b317553c6a9a1d8f9f, oForm.__ne598c4217806da72497eb64f, oForm.__n2b7f29ecc7f25f8fb6b62fec, SecurityManageVariable.bGlobalInProgress)
+            If ePrice = BddMod.PGraphPrice.Global OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetIndicatorDefault(oForm.CmbCouleur2, oForm.TxtVariable1, oForm.TxtVariable2, oForm.TxtVariable3, SecurityManageVariable.bGlobalInProgress)
+            If ePrice = BddMod.PGraphPrice.TickPrice OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetIndicatorDefault(oForm.CmbCouleur3, oForm.TxtVariable4, oForm.TxtVariable5, oForm.TxtVariable6, SecurityManageVariable.bGlobalInProgress)
+            If ePrice = BddMod.PGraphPrice.VolumeSac OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetOtherDefault(oForm.CmbCouleur4, oForm.TxtVariable7, oForm.TxtVariable8, oForm.TxtVariable9, SecurityManageVariable.bGlobalInProgress)
+            If ePrice = BddMod.PGraphPrice.Atr OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetOtherDefault(oForm.CmbCouleur5, oForm.TxtVariable10, oForm.TxtVariable11, oForm.TxtVariable12, SecurityManageVariable.bGlobalInProgress)
+            If ePrice = BddMod.PGraphPrice.VolatilHV OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetOtherDefault(oForm.CmbCouleur6, oForm.TxtUserMax1, oForm.TxtUserMax2, oForm.TxtUserMax3, SecurityManageVariable.bGlobalInProgress)
         Catch ex As Exception
             ' Errors are shown with the stack trace and the method returns normally, so callers
             ' never see the exception.
@@ -67,11 +67,11 @@ Partial Public Class F_SGraph
     Public Function Get_GraphCriteria(ByVal oF_SGraph As F_SGraph) As String
         Dim sCriteria As String
         Try
-            ' The key is the seven selected values joined by "_" in a fixed order: the two leading
+            ' The key is the seven selected values joined by ";" (as ReturnParametersSelected splits them) in a fixed order: the two leading
             ' combos, the two indicator combos, then the three other combos. For example, values
-            ' 1,0,2,0,3,0,0 give "1_0_2_0_3_0_0". Changing the order or the separator changes
+            ' 1,0,2,0,3,0,0 give "1;0;2;0;3;0;0". Changing the order or the separator changes
             ' every key produced.
-            sCriteria = CStr(CInt(oF_SGraph.__nc4a5cbcfcc0720f980cc3e42.SelectedValue)) & "_" & CStr(CInt(oF_SGraph.__nbad94d2ad10014b5944198d4.SelectedValue)) & "_" & CStr(CInt(oF_SGraph.__nd598abf721cb9585d387ca25.SelectedValue)) & "_" & CStr(CInt(oF_SGraph.__n3a1c4447ec4ed79df3d28676.SelectedValue)) & "_" & CStr(CInt(oF_SGraph.__nca028a6e96c9c562ffc25583.SelectedValue)) & "_" & CStr(CInt(oF_SGraph.__n843137d8643c0c579f3b7027.SelectedValue)) & "_" & CStr(CInt(oF_SGraph.__n19efb09bc0a32387ff0aa6b1.SelectedValue))
+            sCriteria = CStr(CInt(oF_SGraph.CmbCouleur1.SelectedValue)) & ";" & CStr(CInt(oF_SGraph.ComboClasses.SelectedValue)) & ";" & CStr(CInt(oF_SGraph.CmbCouleur2.SelectedValue)) & ";" & CStr(CInt(oF_SGraph.CmbCouleur3.SelectedValue)) & ";" & CStr(CInt(oF_SGraph.CmbCouleur4.SelectedValue)) & ";" & CStr(CInt(oF_SGraph.CmbCouleur5.SelectedValue)) & ";" & CStr(CInt(oF_SGraph.CmbCouleur6.SelectedValue))
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, MyResources.MsgXML_TitleError, MessageBoxButtons.OK, MessageBoxIcon.None)
             ' On any failure the caller receives an empty string rather than a partial key.

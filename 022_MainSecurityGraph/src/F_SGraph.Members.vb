@@ -29,11 +29,6 @@ Partial Public Class F_SGraph
         Next
     End Sub
 
-    ''' <summary>The indicator choices of the seven combos, joined with ";" as ReturnParametersSelected and the settings read them.</summary>
-    Public Function Get_GraphCriteria(ByVal oF_SGraph As F_SGraph) As String
-        Dim aoCombo As ComboBox() = {oF_SGraph.CmbCouleur6, oF_SGraph.ComboClasses, oF_SGraph.CmbCouleur1, oF_SGraph.CmbCouleur2, oF_SGraph.CmbCouleur3, oF_SGraph.CmbCouleur4, oF_SGraph.CmbCouleur5}
-        Return String.Join(";", aoCombo.Select(Function(o) CStr(CInt(o.SelectedValue))))
-    End Function
 
     ''' <summary>The step display of the chart menu, for a graph and pane layout.</summary>
     Private Sub DisplayStep_Click(ByVal oGraph As ZedGraphControl, ByVal oType As BddMod.PGraphType, ByVal bShowStep As Boolean)
@@ -142,5 +137,20 @@ Partial Public Class F_SGraph
         Dim oPt As PointPair = oCurve.Points(iPt)
         Return oCurve.Label.Text & " " & XDate.ToString(oPt.X, "d") & " " & oPt.Y.ToString("N" & oSecurity.iDecimalDisplayPrice)
     End Function
+
+    ''' <summary>The two threshold lines of an oscillator pane (RSI 30/70, stochastic 20/80, SMA -10/10).</summary>
+    Private Sub hq(ByVal oPane As GraphPane, ByVal iLow As Integer, ByVal iHigh As Integer)
+        For Each iY As Integer In {iLow, iHigh}
+            Dim oLine As New LineObj(GesFineColor.ColorGraphGrid, 0, iY, 1, iY)
+            oLine.Location.CoordinateFrame = CoordType.XChartFractionYScale
+            oPane.GraphObjList.Add(oLine)
+        Next
+    End Sub
+
+    ''' <summary>Rescales the chart once its panes are set.</summary>
+    Private Sub hq(ByVal oGraph As ZedGraphControl, ByVal oCombo As ComboBox, ByVal bOption As Boolean)
+        oGraph.AxisChange()
+        oGraph.Invalidate()
+    End Sub
 
 End Class

@@ -529,22 +529,22 @@ Public Class PluginClass
                                             oF_SFollow.oF_SGraph.ComboClasses.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case strTagSelectedTarget
-                                            oF_SFollow.oF_SGraph.CmbCouleur1.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
-
-                                        Case CstTSIndicatorDefault_PRICE
                                             oF_SFollow.oF_SGraph.CmbCouleur2.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
-                                        Case CstTSIndicatorDefault_MMC
+                                        Case CstTSIndicatorDefault_PRICE
                                             oF_SFollow.oF_SGraph.CmbCouleur3.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
-                                        Case CstTSIndicatorDefault_MML
+                                        Case CstTSIndicatorDefault_MMC
                                             oF_SFollow.oF_SGraph.CmbCouleur4.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
-                                        Case CstTSIndicatorDefault_MMS
+                                        Case CstTSIndicatorDefault_MML
                                             oF_SFollow.oF_SGraph.CmbCouleur5.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
-                                        Case CstTSIndicatorDefault_GAP
+                                        Case CstTSIndicatorDefault_MMS
                                             oF_SFollow.oF_SGraph.CmbCouleur6.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
+
+                                        Case CstTSIndicatorDefault_GAP
+                                            oF_SFollow.oF_SGraph.CmbCouleur1.SelectedValue = CInt(stCoupleSplit(iValueTagIndex).Trim())
 
                                         Case CstTSIndicatorDefault_STOP
                                             oF_SFollow.oF_SGraph.TxtVariable1.Value = CInt(stCoupleSplit(iValueTagIndex).Trim())

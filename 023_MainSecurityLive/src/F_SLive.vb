@@ -150,13 +150,13 @@ Public Class F_SLive
             oF_SLive.TSL_S_Live_Filter.BackColor = ColorBackFlash
             oF_SLive.TSL_S_LiveClass.ForeColor = ColorTextControl
 
-            oF_SLive.Btn_S_Live_Erase.Image = oIcon.ImageList_generic.Images("Ticket_add.png.png")
-            oF_SLive.TSMI_Print.Image = oIcon.ImageList_graphmenu.Images("PrintRunPrintGrid.ico")
+            oF_SLive.Btn_S_Live_Erase.Image = oIcon.ImageList_generic.Images("icon_erase.ico")
+            oF_SLive.TSMI_Print.Image = oIcon.ImageList_graphmenu.Images("icon_print.ico")
 
-            oF_SLive.TSMI_PrintProfile.Image = oIcon.ImageList_generic.Images("PrintProfile.ico")
-            oF_SLive.TSMI_PageSetup.Image = oIcon.ImageList_graphmenu.Images("PageSetup.ico")
-            oF_SLive.TSMI_PrintPreview.Image = oIcon.ImageList_graphmenu.Images("PrintPreview.ico")
-            oF_SLive.TSMI_PrintRun.Image = oIcon.ImageList_graphmenu.Images("PrintRunPrintGrid.ico")
+            oF_SLive.TSMI_PrintProfile.Image = oIcon.ImageList_generic.Images("icon_profile.ico")
+            oF_SLive.TSMI_PageSetup.Image = oIcon.ImageList_graphmenu.Images("icon_pagesetup.ico")
+            oF_SLive.TSMI_PrintPreview.Image = oIcon.ImageList_graphmenu.Images("icon_printpreview.ico")
+            oF_SLive.TSMI_PrintRun.Image = oIcon.ImageList_graphmenu.Images("icon_print.ico")
 
             oF_SLive.TSMI_PrintName.ForeColor = ColorTextSelect
 
@@ -181,9 +181,9 @@ Public Class F_SLive
 
             Presentation_DGVReadOnly(oF_SLive.DGV_S_Live)
 
-            oF_SLive.Btn_S_LiveCalc.Image = oIcon.ImageList_generic.Images("Calculator.png.png")
+            oF_SLive.Btn_S_LiveCalc.Image = oIcon.ImageList_generic.Images("icon_calc.ico")
 
-            oF_SLive.TSMI_S_LiveColumn.Image = oIcon.ImageList_generic.Images("ArrowDown.ico")
+            oF_SLive.TSMI_S_LiveColumn.Image = oIcon.ImageList_generic.Images("icon_columns.ico")
             oF_SLive.TSMI_S_LiveColumn.DropDownDirection = ToolStripDropDownDirection.BelowLeft
 
             Return True
@@ -388,7 +388,7 @@ Public Class F_SLive
 
                 Dim stCurrencyCodePF As String = String.Empty
 
-                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPlugins", "Load_CurrencyCodePF", New Object() {"Livestock_List_GesFine.DLL", stTextLbl, stCurrencyCodePF})
+                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "F_Main_TSStatusUpdate", New Object() {"Livestock_List_GesFine.DLL", stTextLbl, stCurrencyCodePF})
 
                 Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPlugins", "ShowReadOnlyView", New Object() {True})
 
@@ -478,40 +478,40 @@ Public Class F_SLive
                             ' VALUE_OPEN, falling back to VALUE_VARIATION, else 0. dc_LiveVar is
                             ' VALUE_LAST minus VALUE_CLOSE and stays 0 when either is null. For
                             ' example, last 10.50, open 10.20 and close 10.80 give +0.30 and
-                            ' -0.30, which shows Darkholddownicons4.ico.
+                            ' -0.30, which shows icon_increaseD.ico.
                             Select Case dc_LiveVarDay
 
                                 Case Is > 0
 
                                     Select Case dc_LiveVar
                                         Case Is > 0
-                                            e.Value = oIcon.ImageList_growth.Images("Darkholdicons4.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_increaseI.ico")
                                         Case Is < 0
-                                            e.Value = oIcon.ImageList_growth.Images("Darkholddownicons4.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_increaseD.ico")
                                         Case Else
-                                            e.Value = oIcon.ImageList_growth.Images("Darkholddowndownicons4.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_increase.ico")
                                     End Select
 
                                 Case Is < 0
 
                                     Select Case dc_LiveVar
                                         Case Is > 0
-                                            e.Value = oIcon.ImageList_growth.Images("Downholdicons1.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_decreaseI.ico")
                                         Case Is < 0
-                                            e.Value = oIcon.ImageList_growth.Images("Downholdicons4.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_decreaseD.ico")
                                         Case Else
-                                            e.Value = oIcon.ImageList_growth.Images("Downholddowndownicons4.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_decrease.ico")
                                     End Select
 
                                 Case 0
 
                                     Select Case dc_LiveVar
                                         Case Is > 0
-                                            e.Value = oIcon.ImageList_growth.Images("Noneholdicons1.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_egalI.ico")
                                         Case Is < 0
-                                            e.Value = oIcon.ImageList_growth.Images("Noneholddownicons4.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_egalD.ico")
                                         Case Else
-                                            e.Value = oIcon.ImageList_growth.Images("Noneholddowndownicons4.ico")
+                                            e.Value = oIcon.ImageList_growth.Images("icon_egal.ico")
                                     End Select
 
                             End Select
@@ -522,9 +522,9 @@ Public Class F_SLive
                             ' list is filled by Load_Main, so this column depends on Load_Main
                             ' having run first.
                             If oListInvest.Contains(CInt(oDataRow("SECU_ID"))) Then
-                                e.Value = oIcon.ImageList_s.Images("ValueInP.ico")
+                                e.Value = oIcon.ImageList_s.Images("icon_securitygroupportfolio.ico")
                             Else
-                                e.Value = oIcon.ImageList_growthalert.Images("ValueNotInP.ico")
+                                e.Value = oIcon.ImageList_growthalert.Images("icon_blank.ico")
                             End If
 
                         Case DGV_S_Live_f_d.Index
@@ -539,7 +539,7 @@ Public Class F_SLive
                             ' signal and growth. A signal or growth not listed leaves the cell
                             ' without a value.
                             If Not oDataRow("ALERT") Is DBNull.Value AndAlso CType(oDataRow("ALERT"), ArrayList).Count - 1 > 0 Then
-                                e.Value = oIcon.ImageList_growthalert.Images("maybe.ico")
+                                e.Value = oIcon.ImageList_growthalert.Images("icon_flagmultialert.ico")
                             ElseIf Not oDataRow("ALERT") Is DBNull.Value Then
                                 oSecurityLiveAlert = CType(CType(oDataRow("ALERT"), ArrayList).Item(0), SecurityLiveAlert)
 
@@ -548,26 +548,26 @@ Public Class F_SLive
                                     Case SASignal.SignalPurchase
                                         Select Case oSecurityLiveAlert.oPGrowth
                                             Case PGrowth.None
-                                                e.Value = oIcon.ImageList_growthalert.Images("SignalPurchase.ico")
+                                                e.Value = oIcon.ImageList_growthalert.Images("icon_flagbuyindeterminate.ico")
                                             Case PGrowth.Up
-                                                e.Value = oIcon.ImageList_growthalert.Images("SignalPurchaseUp.ico")
+                                                e.Value = oIcon.ImageList_growthalert.Images("icon_flagbuyincrease.ico")
                                             Case PGrowth.Down
-                                                e.Value = oIcon.ImageList_growthalert.Images("SignalPurchaseDown.ico")
+                                                e.Value = oIcon.ImageList_growthalert.Images("icon_flagbuydecrease.ico")
                                         End Select
 
                                     Case SASignal.SignalSelling
                                         Select Case oSecurityLiveAlert.oPGrowth
                                             Case PGrowth.None
-                                                e.Value = oIcon.ImageList_growthalert.Images("SignalSelling.ico")
+                                                e.Value = oIcon.ImageList_growthalert.Images("icon_flagsaleindeterminate.ico")
                                             Case PGrowth.Up
-                                                e.Value = oIcon.ImageList_growthalert.Images("SignalSellingUp.ico")
+                                                e.Value = oIcon.ImageList_growthalert.Images("icon_flagsaleincrease.ico")
                                             Case PGrowth.Down
-                                                e.Value = oIcon.ImageList_growthalert.Images("SignalSellingDown.ico")
+                                                e.Value = oIcon.ImageList_growthalert.Images("icon_flagsaledecrease.ico")
                                         End Select
                                 End Select
 
                             Else
-                                e.Value = oIcon.ImageList_growthalert.Images("ValueNotInP.ico")
+                                e.Value = oIcon.ImageList_growthalert.Images("icon_blank.ico")
                             End If
 
                         Case DGV_S_Live_id_is.Index
@@ -597,12 +597,12 @@ Public Class F_SLive
                         Case DGV_S_Live_s.Index
                             If Not oDataRow("STOCK_IN_P") Is DBNull.Value Then
                                 If CBool(oDataRow("STOCK_IN_P")) Then
-                                    e.Value = oIcon.ImageList_item.Images("StockInP.ico")
+                                    e.Value = oIcon.ImageList_item.Images("icon_activeon.ico")
                                 Else
-                                    e.Value = oIcon.ImageList_item.Images("StockNotInP.ico")
+                                    e.Value = oIcon.ImageList_item.Images("icon_activeoff.ico")
                                 End If
                             Else
-                                e.Value = oIcon.ImageList_item.Images("StockUnknown.ico")
+                                e.Value = oIcon.ImageList_item.Images("icon_blank.ico")
                             End If
 
                         Case DGV_S_Live_f_e.Index
@@ -809,7 +809,7 @@ Public Class F_SLive
 
             oColumnsBdd.Add(0, oListColumns)
 
-            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPlugins", "handler_DGV_Column_SettingButton", New Object() {Me.Handle, oColumnsBdd, 0})
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "F_Col_ShowDialog", New Object() {Me.Handle, oColumnsBdd, 0})
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Livestock_List_GesFine.DLL", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -899,7 +899,7 @@ Public Class F_SLive
             ' the user added after that name is kept.
             If stNameOfSelectedBookmark <> String.Empty AndAlso Not TSMI_PrintName.Text.StartsWith(stNameOfSelectedBookmark) Then TSMI_PrintName.Text = stNameOfSelectedBookmark
 
-            Dim stPluginFilePathActive As String = Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPluginsFunction", "Get_PFActive", Nothing).ToString()
+            Dim stPluginFilePathActive As String = Get_PluginMainSelected()
             PrintingProfiles_LoadItem(TSMI_Print, stPluginFilePathActive)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Livestock_List_GesFine.DLL", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -909,13 +909,13 @@ Public Class F_SLive
 
     Private Sub Btn_Grid_Print_PrintProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Dim stPluginFilePathActive As String = Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPluginsFunction", "Get_PFActive", Nothing).ToString()
+            Dim stPluginFilePathActive As String = Get_PluginMainSelected()
 
             Dim stPluginName As String
 
             stPluginName = Get_PluginNameDisplay(stPluginFilePathActive)
 
-            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPlugins", "handler_DGV_PrintProfile_FTicket", New Object() {Me.Handle, stPluginFilePathActive, stPluginName, DGV_S_Live.Columns, PrintingProfiles_GetItemChecked(TSMI_Print)})
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, GFExeName), GFForPluginClass, "F_Prt_ShowDialog", New Object() {Me.Handle, stPluginFilePathActive, stPluginName, DGV_S_Live.Columns, PrintingProfiles_GetItemChecked(TSMI_Print)})
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Livestock_List_GesFine.DLL", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -935,7 +935,7 @@ Public Class F_SLive
     Private Sub Btn_Grid_Print_Preview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Try
-            Dim stPluginFilePathActive As String = Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPluginsFunction", "Get_PFActive", Nothing).ToString()
+            Dim stPluginFilePathActive As String = Get_PluginMainSelected()
 
             Dim stPluginName As String
 
@@ -962,7 +962,7 @@ Public Class F_SLive
 
     Private Sub Btn_Grid_Print_Print_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Dim stPluginFilePathActive As String = Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPluginsFunction", "Get_PFActive", Nothing).ToString()
+            Dim stPluginFilePathActive As String = Get_PluginMainSelected()
 
             Dim stPluginName As String
 

@@ -27,8 +27,8 @@ Public Class PluginClass
 
         ' Makes sure the column-display key exists under this plugin before the column settings
         ' below read or overwrite it.
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(stPathXmlSearch, GesFineMsg.Sql_PerformanceMonitorPlugin._T, GesFineMsg.Sql_ColumnDisplayPlugin._T)) Is Nothing Then
-            BddMod.SetXml_KeyValue(GesFineMsg.Sql_ColumnDisplayPlugin._T, String.Empty, GesFineMsg.Sql_PerformanceMonitorPlugin._T)
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(stPathXmlSearch, "Livestock_List_GesFine.DLL", "SLiveStock_List")) Is Nothing Then
+            BddMod.SetXml_KeyValue("SLiveStock_List", String.Empty, "Livestock_List_GesFine.DLL")
         End If
 
         oLiveForm = New F_SLive()
@@ -57,13 +57,13 @@ Public Class PluginClass
 
         ' When the saved column string does not pass the check against the grid's column count, it
         ' is replaced by the default.
-        If BddMod.DGV_Ctrl_DisplayColumn(oLiveForm.GetDataGrid().Columns.Count(), BddMod.GetXml_KeyString(BddMod.XmlDocReference, GesFineMsg.Sql_ColumnDisplayPlugin._T, GesFineMsg.Sql_PerformanceMonitorPlugin._T)) = False Then
-            BddMod.SetXml_KeyValue(GesFineMsg.Sql_ColumnDisplayPlugin._T, ColumnDefault.SLive, GesFineMsg.Sql_PerformanceMonitorPlugin._T)
+        If BddMod.DGV_Ctrl_DisplayColumn(oLiveForm.GetDataGrid().Columns.Count(), BddMod.GetXml_KeyString(BddMod.XmlDocReference, "SLiveStock_List", "Livestock_List_GesFine.DLL")) = False Then
+            BddMod.SetXml_KeyValue("SLiveStock_List", ColumnDefault.SLive, "Livestock_List_GesFine.DLL")
         End If
 
         ' Applies whichever string is now stored, either the saved one or the default written just
         ' above.
-        BddMod.DGV_Apply_DisplayColumn(oLiveForm.GetDataGrid().Columns(), BddMod.GetXml_KeyString(BddMod.XmlDocReference, GesFineMsg.Sql_ColumnDisplayPlugin._T, GesFineMsg.Sql_PerformanceMonitorPlugin._T), False)
+        BddMod.DGV_Apply_DisplayColumn(oLiveForm.GetDataGrid().Columns(), BddMod.GetXml_KeyString(BddMod.XmlDocReference, "SLiveStock_List", "Livestock_List_GesFine.DLL"), False)
 
 
         ' Handlers, translation and presentation are set up before Show so the form never appears
@@ -240,10 +240,8 @@ Public Class PluginClass
             If oLiveForm.IsHandleCreated = True AndAlso _
             oLiveForm.Disposing = False AndAlso _
             oLiveForm.IsDisposed = False Then
-                ' Produces only the "name=value" pair in the same form that ApplyParameters reads
-                ' after the "/". For example, classification 3 gives the classification name
-                ' followed by "=3".
-                stParameter = GesFineMsg.Sql_Classification._T & "=" & SecurityLiveSetting.iIdClassification
+                ' Written in the form ApplyParameters reads: "<plugin>/<classification>=<id>".
+                stParameter = GesFineMsg.Sql_PerformanceMonitorPlugin._T & "/" & GesFineMsg.Sql_Classification._T & "=" & SecurityLiveSetting.iIdClassification
             End If
         End If
 

@@ -150,21 +150,21 @@ Partial Public Class F_SPerfo
             oF_SPerfo.TSL_S_Perfo_Filter.ForeColor = GesFineColor.ColorTextTitle
             oF_SPerfo.TSL_S_Perfo_Filter.BackColor = GesFineColor.ColorBackFlash
 
-            oF_SPerfo.Btn_S_Perfo_Erase.Image = oIcon.ImageList_generic.Images("reset")
-            oF_SPerfo.Btn_S_PerfoCalc.Image = oIcon.ImageList_generic.Images("calculator")
-            oF_SPerfo.TSMI_S_PerfoColumn.Image = oIcon.ImageList_generic.Images("printer_dialog")
+            oF_SPerfo.Btn_S_Perfo_Erase.Image = oIcon.ImageList_generic.Images("icon_reset.ico")
+            oF_SPerfo.Btn_S_PerfoCalc.Image = oIcon.ImageList_generic.Images("icon_calc.ico")
+            oF_SPerfo.TSMI_S_PerfoColumn.Image = oIcon.ImageList_generic.Images("icon_columns.ico")
             oF_SPerfo.TSMI_S_PerfoColumn.DropDownDirection = ToolStripDropDownDirection.BelowLeft
-            oF_SPerfo.TSMI_Print.Image = oIcon.ImageList_graphmenu.Images("graph_column_toolbar")
-            oF_SPerfo.TSMI_PrintProfile.Image = oIcon.ImageList_generic.Images("print")
-            oF_SPerfo.TSMI_PageSetup.Image = oIcon.ImageList_graphmenu.Images("graph_column_toolbar")
-            oF_SPerfo.TSMI_PrintPreview.Image = oIcon.ImageList_graphmenu.Images("graph_column_toolbar")
-            oF_SPerfo.TSMI_PrintRun.Image = oIcon.ImageList_graphmenu.Images("graph_column_toolbar")
+            oF_SPerfo.TSMI_Print.Image = oIcon.ImageList_graphmenu.Images("icon_print.ico")
+            oF_SPerfo.TSMI_PrintProfile.Image = oIcon.ImageList_generic.Images("icon_profile.ico")
+            oF_SPerfo.TSMI_PageSetup.Image = oIcon.ImageList_graphmenu.Images("icon_pagesetup.ico")
+            oF_SPerfo.TSMI_PrintPreview.Image = oIcon.ImageList_graphmenu.Images("icon_printpreview.ico")
+            oF_SPerfo.TSMI_PrintRun.Image = oIcon.ImageList_graphmenu.Images("icon_print.ico")
             oF_SPerfo.TSMI_PrintName.ForeColor = GesFineColor.ColorTextSelect
             oF_SPerfo.TSMI_Print.DropDownDirection = ToolStripDropDownDirection.BelowLeft
-            oF_SPerfo.Btn_S_Perfo_Expand.Image = oIcon.ImageList_generic.Images("expand")
-            oF_SPerfo.Btn_S_Perfo_Collapse.Image = oIcon.ImageList_generic.Images("collapse")
-            oF_SPerfo.TSMI_S_Perfo_Expand.Image = oIcon.ImageList_generic.Images("expand")
-            oF_SPerfo.TSMI_S_Perfo_Collapse.Image = oIcon.ImageList_generic.Images("collapse")
+            oF_SPerfo.Btn_S_Perfo_Expand.Image = oIcon.ImageList_generic.Images("icon_decomp.ico")
+            oF_SPerfo.Btn_S_Perfo_Collapse.Image = oIcon.ImageList_generic.Images("icon_comp.ico")
+            oF_SPerfo.TSMI_S_Perfo_Expand.Image = oIcon.ImageList_generic.Images("icon_decomp.ico")
+            oF_SPerfo.TSMI_S_Perfo_Collapse.Image = oIcon.ImageList_generic.Images("icon_comp.ico")
 
             oF_SPerfo.TSL_DateReference.ForeColor = GesFineColor.ColorTextControl
             oF_SPerfo.TSL_S_PerfoGroup.ForeColor = GesFineColor.ColorTextControl

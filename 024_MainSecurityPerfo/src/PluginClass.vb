@@ -33,20 +33,20 @@ Public Class PluginClass
         stPATH_XML_SEARCH = BddMod.Get_PathXmlSearch()
 
         'Correct File Tag : Fill ColumnStructure empty
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(stPATH_XML_SEARCH, XMLNode.Setting, XMLKey.PerfoTS)) Is Nothing Then
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(stPATH_XML_SEARCH, ConstStockPerfo, ConstSetting_SPerfoTGVTSColumn)) Is Nothing Then
             ' An empty column structure is written here on purpose. The column check below
             ' then rejects it and writes the default.
-            BddMod.SetXml_KeyValue(XMLKey.PerfoTS, String.Empty, XMLNode.Setting)
+            BddMod.SetXml_KeyValue(ConstSetting_SPerfoTGVTSColumn, String.Empty, ConstStockPerfo)
         End If
 
-        'Correct File Tag : Fill Date Type
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(stPATH_XML_SEARCH, XMLNode.Setting, XMLKey.PerfoTypeDateSelected)) Is Nothing Then
-            BddMod.SetXml_KeyValue(XMLKey.PerfoTypeDateSelected, 0, XMLNode.Setting)
+        'Correct File Tag : Fill Grouping
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(stPATH_XML_SEARCH, ConstStockPerfo, ConstSetting_SPerfoGroupingBy)) Is Nothing Then
+            BddMod.SetXml_KeyValue(ConstSetting_SPerfoGroupingBy, 0, ConstStockPerfo)
         End If
 
-        'Correct File Tag : Fill IndexTypeTS empty 
-        If BddMod.XmlDocReference.SelectSingleNode(String.Format(stPATH_XML_SEARCH, XMLNode.Setting, XMLKey.PerfoIndexTypeTS)) Is Nothing Then
-            BddMod.SetXml_KeyValue(XMLKey.PerfoIndexTypeTS, 0, XMLNode.Setting)
+        'Correct File Tag : Fill Price mode
+        If BddMod.XmlDocReference.SelectSingleNode(String.Format(stPATH_XML_SEARCH, ConstStockPerfo, ConstSetting_SPerfoPriceOnline)) Is Nothing Then
+            BddMod.SetXml_KeyValue(ConstSetting_SPerfoPriceOnline, 0, ConstStockPerfo)
         End If
 
         oF_SPerfo = New F_SPerfo
@@ -57,26 +57,26 @@ Public Class PluginClass
         oF_SPerfo.Dock = DockStyle.Fill
         Me.ResumeLayout(False)
 
-        stColumnStructure = BddMod.GetXml_KeyString(BddMod.XmlDocReference, XMLKey.PerfoTS, XMLNode.Setting)
+        stColumnStructure = BddMod.GetXml_KeyString(BddMod.XmlDocReference, ConstSetting_SPerfoTGVTSColumn, ConstStockPerfo)
 
         ' The expected column count is the number of "|"-separated entries in the default. For
         ' example, a default of "a|b|c" gives 3. A saved structure that fails the check is
         ' replaced by the whole default.
         If (BddMod.DGV_Ctrl_DisplayColumn(ColumnDefault.PerfoTS.Split("|").Length, stColumnStructure) = False) Then
-            BddMod.SetXml_KeyValue(XMLKey.PerfoTS, ColumnDefault.PerfoTS, XMLNode.Setting)
+            BddMod.SetXml_KeyValue(ConstSetting_SPerfoTGVTSColumn, ColumnDefault.PerfoTS, ConstStockPerfo)
         End If
 
-        'Type Date
-        iTypeOfDateSelected = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, XMLKey.PerfoTypeDateSelected, XMLNode.Setting)
-        ' Valid date types are 0 to 4; anything else is reset to 0.
+        'Grouping
+        iTypeOfDateSelected = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, ConstSetting_SPerfoGroupingBy, ConstStockPerfo)
+        ' Valid groupings are 0 to 4 (PerfoTSGroupingBy); anything else is reset to 0.
         If iTypeOfDateSelected > 4 OrElse iTypeOfDateSelected < 0 Then
-            BddMod.SetXml_KeyValue(XMLKey.PerfoTypeDateSelected, 0, XMLNode.Setting)
+            BddMod.SetXml_KeyValue(ConstSetting_SPerfoGroupingBy, 0, ConstStockPerfo)
         End If
 
-        iMaxScreenColumns = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, XMLKey.PerfoIndexTypeTS, XMLNode.Setting)
-        ' This key only accepts 0 or 1; other values are reset to 0.
+        iMaxScreenColumns = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, ConstSetting_SPerfoPriceOnline, ConstStockPerfo)
+        ' The price mode only accepts 0 (stored) or 1 (live); other values are reset to 0.
         If iMaxScreenColumns > 1 OrElse iMaxScreenColumns < 0 Then
-            BddMod.SetXml_KeyValue(XMLKey.PerfoIndexTypeTS, 0, XMLNode.Setting)
+            BddMod.SetXml_KeyValue(ConstSetting_SPerfoPriceOnline, 0, ConstStockPerfo)
         End If
         ' Runs after all XML repairs and after the form is docked, so handlers, translation
         ' and presentation all see the corrected settings.

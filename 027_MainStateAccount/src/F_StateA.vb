@@ -210,9 +210,10 @@ Public Class F_StateA
     Private Sub Initialize_CurrencyDefault()
         Try
             If Me.Disposing = False AndAlso Me.IsDisposed = False AndAlso Me.Created = True Then
-                If StateASetting.CurrencyDefault = String.Empty Then StateASetting.CurrencyDefault = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin", "GetMainCurrency", Nothing).ToString
+                If StateASetting.CurrencyDefault = String.Empty Then StateASetting.CurrencyDefault = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass, "Get_ReferentialCurrencyAccount", Nothing).ToString
                 BddMod.Get_CurrencyCombo(CurrencyComboBox.ComboBox, False, StateASetting.CurrencyDefault, StateAVariable.bGlobalInProgress)
-                StateASetting.CurrencyDefault = CurrencyComboBox.SelectedItem.ToString
+                ' With no managed currency the list is empty and the host's reference currency stays.
+                If CurrencyComboBox.SelectedItem IsNot Nothing Then StateASetting.CurrencyDefault = CurrencyComboBox.SelectedItem.ToString
             End If
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, PluginNameMain, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -233,8 +234,8 @@ Public Class F_StateA
             If Me.Disposing = False AndAlso Me.IsDisposed = False AndAlso Me.Created = True Then
 
                 ' Build data grid view container databinded
-                BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin" _
-                , "LoadTableBdd", New Object() {BddMod.oRM.GetString("MsgBoxLoad"), True})
+                BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass _
+                , "F_Main_TSEnter", New Object() {BddMod.oRM.GetString("MsgBoxLoad"), True})
 
                 sTreeGridState = String.Empty
 
@@ -590,7 +591,7 @@ Public Class F_StateA
             dsQuery = "SELECT IdAccount, SUM(Balance) AS Balance, MAX(DateBlock) AS DateBlock FROM ListRevisionAccounts WHERE IdAccount <> " & iIdAccountXSource _
             & " AND IdAccountLink <> " & iNbDecimalDisplay _
             & " AND IdDateRevision = " & BddMod.Get_BoolToSQL(True) _
-            & " AND Transaction = " & BddMod.Get_BoolToSQL(True) _
+            & " AND [Transaction] = " & BddMod.Get_BoolToSQL(True) _
             & " GROUP BY IdAccount"
 
             BddMod.LoadTableBddInTableDts("DateLastValuesAccountCurrentBlocked", dsQuery, BddMod.oConnection, BddMod.oDataSetMain, Nothing)
@@ -654,7 +655,7 @@ Public Class F_StateA
             oTGV.Nodes.Item(1).Frozen = True
 
             ' Account holder types and accounts of the main plugin
-            oNodeCollectionAccountHolderTypes = CType(CType(BddMod.Get_Plugin("PluginMain.dll", True), PluginUIInterface.IPlugin).ReturnAllItems(), TreeNodeCollection)
+            oNodeCollectionAccountHolderTypes = CType(CType(BddMod.Get_Plugin("SelectAccount", True), PluginUIInterface.IPlugin).ReturnAllItems(), TreeNodeCollection)
             ' Starts at 2 because nodes 0 and 1 are taken. It is incremented right after a type
             ' node is added, so iLevelPosition - 1 always points at the type node being filled.
             Dim iLevelPosition As Integer = 2
@@ -1355,7 +1356,7 @@ Public Class F_StateA
         Dim oNodeParent, oNodeChild, oNode As AdvancedDataGridView.TreeGridNode
 
         Try
-            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin", "LoadTableBdd" _
+            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass, "F_Main_TSEnter" _
                                  , New Object() {BddMod.oRM.GetString("MsgBoxLoad"), True})
 
             ' The grid needs at least one type node after the total and separator rows, and both
@@ -1497,7 +1498,7 @@ Public Class F_StateA
             End If
 
             ' Number of checked accounts
-            Dim oPlugin As PluginUIInterface.IPlugin = CType(BddMod.Get_Plugin("PluginMain.dll", True), PluginUIInterface.IPlugin)
+            Dim oPlugin As PluginUIInterface.IPlugin = CType(BddMod.Get_Plugin("SelectAccount", True), PluginUIInterface.IPlugin)
             ' The status bar shows how many accounts the main plugin reports as checked. It is
             ' updated even when no conversion took place.
             Dim stCheckedFilter As String = Nothing
@@ -1506,13 +1507,13 @@ Public Class F_StateA
             If oNodeHolder IsNot Nothing Then iNbAccountChecked = CType(oNodeHolder, BddMod.AccountHolder()).Length
             stContentClear = BddMod.SpaceEx(1) & String.Format(BddMod.oRM.GetString("State_92"), iNbAccountChecked)
             stContentZoom = String.Empty
-            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll") _
-            , "Plugin" _
-            , "SetStatusCurrencyZoom", New Object() {PluginNameMain, stContentClear, stContentZoom} _
+            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName) _
+            , BddMod.GFForPluginClass _
+            , "F_Main_TSStatusUpdate", New Object() {PluginNameMain, stContentClear, stContentZoom} _
             )
 
-            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll") _
-            , "Plugin" _
+            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName) _
+            , BddMod.GFForPluginClass _
             , "UpDateRateBalance", New Object() {True} _
             )
         Catch ex As Exception
@@ -1681,9 +1682,9 @@ Public Class F_StateA
             sortedlistColumn.Add(1, columnsettingvalue)
 
             If BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "Account", PluginNameMain) = 0 Then iShowOption = 0 Else iShowOption = 1
-            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll") _
-            , "Plugin" _
-            , "DGVColumnDisPlay" _
+            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName) _
+            , BddMod.GFForPluginClass _
+            , "F_Col_ShowDialog" _
             , New Object() {Handle, sortedlistColumn, iShowOption} _
             )
 
@@ -1716,7 +1717,7 @@ Public Class F_StateA
             ' The bookmark name is copied into the print title unless the title already starts
             ' with it, so text typed after the name is kept.
             If BddMod.stNameOfSelectedBookmark <> String.Empty AndAlso Not PrintNameTextBox.Text.StartsWith(BddMod.stNameOfSelectedBookmark) Then PrintNameTextBox.Text = BddMod.stNameOfSelectedBookmark
-            Dim stPluginName As String = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin", "GetPluginUIName", Nothing).ToString
+            Dim stPluginName As String = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass, "Get_SelectedBookmark", Nothing).ToString
             BddMod.PrintingProfiles_LoadItem(PrintDropDown, stPluginName)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, PluginNameMain, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -1729,11 +1730,11 @@ Public Class F_StateA
 
         Try
             If Me.Controls.Count = 2 Then
-                stBoardName = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin", "GetPluginUIName", Nothing).ToString
+                stBoardName = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass, "Get_SelectedBookmark", Nothing).ToString
                 stPluginName = BddMod.Get_PluginNameDisplay(stBoardName)
-                BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll") _
-                                , "Plugin" _
-                                , "PrintingProfile_Execute" _
+                BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName) _
+                                , BddMod.GFForPluginClass _
+                                , "F_Prt_ShowDialog" _
                                 , New Object() {Handle, stBoardName, stPluginName, CType(Me.Controls.Item(0), AdvancedDataGridView.TreeGridView).Columns, BddMod.PrintingProfiles_GetItemChecked(PrintDropDown)} _
                               )
             End If
@@ -1756,7 +1757,7 @@ Public Class F_StateA
 
         Try
             If Me.Controls.Count = 2 Then
-                stBoardName = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin", "GetPluginUIName", Nothing).ToString
+                stBoardName = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass, "Get_SelectedBookmark", Nothing).ToString
                 stPluginName = BddMod.Get_PluginNameDisplay(stBoardName)
                 ' A non-empty print title replaces the plugin name as the printed title.
                 If PrintNameTextBox.Text <> String.Empty Then stPluginName = PrintNameTextBox.Text.Trim
@@ -1780,7 +1781,7 @@ Public Class F_StateA
 
         Try
             If Me.Controls.Count = 2 Then
-                stBoardName = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin", "GetPluginUIName", Nothing).ToString
+                stBoardName = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass, "Get_SelectedBookmark", Nothing).ToString
                 stPluginName = BddMod.Get_PluginNameDisplay(stBoardName)
                 If PrintNameTextBox.Text <> String.Empty Then stPluginName = PrintNameTextBox.Text.Trim
 
@@ -1872,7 +1873,7 @@ Public Class F_StateA
                         ' currency, unless the two match when case is ignored.
                         Case CType(sender, DataGridView).Columns.Item(1).Index
                             stContentClear = dgv.Rows.Item(e.RowIndex).Cells.Item(e.ColumnIndex).Value.ToString
-                            stCurrencyDefault = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin", "GetMainCurrency", Nothing).ToString
+                            stCurrencyDefault = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass, "Get_ReferentialCurrencyAccount", Nothing).ToString
                             If String.Compare(stContentClear, stCurrencyDefault, True) <> 0 Then
                                 BddMod.Select_PluginMain("Currencies", True, "Currency: " & stContentClear & " -> " & stCurrencyDefault)
                             End If
@@ -1904,7 +1905,7 @@ Public Class F_StateA
                                 dgv.Cursor = Cursors.Hand
                             Case dgv.Columns.Item(1).Index
                                 stContentClear = dgv.Rows.Item(e.RowIndex).Cells.Item(e.ColumnIndex).Value.ToString
-                                stCurrencyDefault = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "PluginMain.dll"), "Plugin", "GetMainCurrency", Nothing).ToString
+                                stCurrencyDefault = BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BddMod.GFExeName), BddMod.GFForPluginClass, "Get_ReferentialCurrencyAccount", Nothing).ToString
                                 If String.Compare(stContentClear, stCurrencyDefault, True) <> 0 Then
                                     dgv.Cursor = Cursors.Hand
                                 Else

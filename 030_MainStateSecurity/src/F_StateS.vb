@@ -94,9 +94,9 @@ Partial Public Class F_StateS
             oF_StateS.TSL_StateS_Page.ForeColor = ColorTextControl
             oF_StateS.TSL_Title.ForeColor = ColorTextSelect
             oF_StateS.TSL_Title.Font = New Font(oFontMain.Name, oFontMain.Size + 1, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            oF_StateS.Btn_StateS_Calc.Image = oIcon.ImageList_generic.Images("Refresh.ico")
-            oF_StateS.Btn_StateS_Previous.Image = oIcon.ImageList_nav.Images("Go left3.ico")
-            oF_StateS.Btn_StateS_Next.Image = oIcon.ImageList_nav.Images("Go right3.ico")
+            oF_StateS.Btn_StateS_Calc.Image = oIcon.ImageList_generic.Images("icon_refresh.ico")
+            oF_StateS.Btn_StateS_Previous.Image = oIcon.ImageList_nav.Images("icon_left.ico")
+            oF_StateS.Btn_StateS_Next.Image = oIcon.ImageList_nav.Images("icon_right.ico")
             oF_StateS.Graph_StateS.MasterPane.Border.Color = ColorGraphBack
             oF_StateS.Graph_StateS.BackColor = ColorGraphBack
             If oF_StateS.IsHandleCreated Then
@@ -273,7 +273,7 @@ Partial Public Class F_StateS
                     Dim m_iSecurityTickerNbYear As Integer = CType(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, "Setting"), "Setting.dll"), "Public", "Get_SecurityTickerNbYear", Nothing), Integer)
                     Dim m_stIdAccountSecuritySelect As String = String.Empty
                     Dim m_oAccountSecurity As ArrayList = Get_AccountListSecurityCheck(m_stIdAccountSecuritySelect)
-                    Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
+                    Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, GFExeName), GFForPluginClass, "Get_ReferentialCurrencyAccount", Nothing).ToString
 
                     'Selectionne le dataset dans les datatables
                     SecurityTSLoad(m_iAccountSecuritySelect, m_iSecurityTickerNbYear, oRefreshType, _
@@ -294,7 +294,7 @@ Partial Public Class F_StateS
                     ' - 25 - 30 - 2) / 45 = 9.84, rounded to 10 by the Integer conversion. A
                     ' result of zero makes every page-count division give infinity, which the
                     ' conversion to Integer rejects with an overflow.
-                    m_iGraph_PageLineCount = CType((CType(Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Get_Panel_Bottom", Nothing), Panel).Height - Tool_StateS.Height - m_TSHeight - 2) / ((oFontMain.Height + 2) * 3), Integer)
+                    m_iGraph_PageLineCount = CType((Me.Parent.Height - Tool_StateS.Height - m_TSHeight - 2) / ((oFontMain.Height + 2) * 3), Integer)
                     Dim m_Page As Integer = 1
 
                     If Not CalcNameSecurity Is Nothing Then
@@ -1299,7 +1299,7 @@ Partial Public Class F_StateS
             End If
             Me.Btn_StateS_Next.Enabled = True
 
-            Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
+            Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, GFExeName), GFForPluginClass, "Get_ReferentialCurrencyAccount", Nothing).ToString
             ' Redraws from the arrays kept by the last Calc without reloading, with the arguments
             ' in the same order as in Calc.
             LoadGraph(Get_AccountListSecurityCheck(String.Empty), m_stCurrency, CalcSecurity, CalcNameSecurity, _
@@ -1331,7 +1331,7 @@ Partial Public Class F_StateS
                 Me.Btn_StateS_Next.Enabled = True
             End If
             Me.Btn_StateS_Previous.Enabled = True
-            Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, "BaseModelMain"), "Public", "Get_BaseCurrency", Nothing).ToString
+            Dim m_stCurrency As String = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(oPlugin.Info.DirectoryPath, GFExeName), GFForPluginClass, "Get_ReferentialCurrencyAccount", Nothing).ToString
             LoadGraph(Get_AccountListSecurityCheck(String.Empty), m_stCurrency, CalcSecurity, CalcNameSecurity, _
                      CalcQtty, CalcValueDate, CalcValueClose, CalcValuePRU, m_iPage)
 

@@ -550,9 +550,9 @@ Public Class LoanForm
 							oLnNew.iKindInstalment = CType(KindCombo.SelectedValue, BddMod.LnInstalmentType)
 							oLnNew.iRedemptionFrom = Convert.ToInt32(RedemptionFromInput.Value)
 
-							' The node is keyed by the new id, with image key "1". It is checked
+							' The node is keyed by the new id, with the loan image. It is checked
 							' and coloured as selected so that it joins the computed data.
-							oF_LnM.TV_Loan.Nodes.Add(oLnNew.iIdLoan.ToString, LoanNameBox.Text.Trim, "1")
+							oF_LnM.TV_Loan.Nodes.Add(oLnNew.iIdLoan.ToString, LoanNameBox.Text.Trim, "icon_loan.ico")
 							oF_LnM.TV_Loan.Nodes.Item(oLnNew.iIdLoan.ToString).Tag = oLnNew
 							oF_LnM.TV_Loan.Nodes.Item(oLnNew.iIdLoan.ToString).Checked = True
 							oF_LnM.TV_Loan.Nodes.Item(oLnNew.iIdLoan.ToString).ForeColor = GesFineColor.ColorTextSelect

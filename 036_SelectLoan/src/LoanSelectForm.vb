@@ -138,20 +138,20 @@ Public Class LoanSelectForm
             oF_LnM.TV_Loan.ImageList = oIcon.ImageList_ln
             oF_LnM.TV_Loan.StateImageList = oIcon.ImageList_status
 
-            oF_LnM.Btn_Ln_Add.Image = oIcon.ImageList_generic.Images("ico_NavAdd16")
-            oF_LnM.Btn_Ln_Modify.Image = oIcon.ImageList_generic.Images("ico_NavModify16")
+            oF_LnM.Btn_Ln_Add.Image = oIcon.ImageList_generic.Images("icon_loanadd.ico")
+            oF_LnM.Btn_Ln_Modify.Image = oIcon.ImageList_generic.Images("icon_loanmodify.ico")
 
-            oF_LnM.Btn_Ln_Up.Image = oIcon.ImageList_nav.Images("ico_arrowup")
-            oF_LnM.Btn_Ln_Down.Image = oIcon.ImageList_nav.Images("ico_arrowdown")
+            oF_LnM.Btn_Ln_Up.Image = oIcon.ImageList_nav.Images("icon_up.ico")
+            oF_LnM.Btn_Ln_Down.Image = oIcon.ImageList_nav.Images("icon_down.ico")
 
-            oF_LnM.TSMI_Ln_First.Image = oIcon.ImageList_nav.Images("ico_arrow")
-            oF_LnM.TSMI_Ln_Up.Image = oIcon.ImageList_nav.Images("ico_arrowup")
-            oF_LnM.TSMI_Ln_Down.Image = oIcon.ImageList_nav.Images("ico_arrowdown")
-            oF_LnM.TSMI_Ln_Last.Image = oIcon.ImageList_nav.Images("ico_arrowdown")
+            oF_LnM.TSMI_Ln_First.Image = oIcon.ImageList_nav.Images("icon_first.ico")
+            oF_LnM.TSMI_Ln_Up.Image = oIcon.ImageList_nav.Images("icon_up.ico")
+            oF_LnM.TSMI_Ln_Down.Image = oIcon.ImageList_nav.Images("icon_down.ico")
+            oF_LnM.TSMI_Ln_Last.Image = oIcon.ImageList_nav.Images("icon_down.ico")
 
-            oF_LnM.TSMI_Ln_Add.Image = oIcon.ImageList_generic.Images("ico_NavAdd16")
-            oF_LnM.TSMI_Ln_Delete.Image = oIcon.ImageList_generic.Images("ico_NavDelete16")
-            oF_LnM.TSMI_Ln_Modify.Image = oIcon.ImageList_generic.Images("ico_NavModify16")
+            oF_LnM.TSMI_Ln_Add.Image = oIcon.ImageList_generic.Images("icon_loanadd.ico")
+            oF_LnM.TSMI_Ln_Delete.Image = oIcon.ImageList_generic.Images("icon_loandelete.ico")
+            oF_LnM.TSMI_Ln_Modify.Image = oIcon.ImageList_generic.Images("icon_loanmodify.ico")
 
             ' ==============================================================
             '                       COULEURS
@@ -258,7 +258,7 @@ Public Class LoanSelectForm
                     If fCanParse Then
                         ' The node key is the loan id as text. Later lookups by key and by Name
                         ' depend on this.
-                        TV_Loan.Nodes.Add(oLoan.iIdLoan.ToString, oLoan.stNameDecrypted, "ico_Simulation")
+                        TV_Loan.Nodes.Add(oLoan.iIdLoan.ToString, oLoan.stNameDecrypted, "icon_loan.ico")
                         ' Every node's Tag holds a Loan. The move, delete and check handlers read
                         ' it back without any check.
                         TV_Loan.Nodes(oLoan.iIdLoan.ToString).Tag = oLoan
@@ -358,7 +358,7 @@ Public Class LoanSelectForm
         Try
             ' This keeps the selected node on the same icon it uses when not selected, instead of
             ' the image list's default selected image.
-            e.Node.SelectedImageKey = "ico_Simulation"
+            e.Node.SelectedImageKey = "icon_loan.ico"
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, ModuleName, MessageBoxButtons.OK, MessageBoxIcon.None)
 

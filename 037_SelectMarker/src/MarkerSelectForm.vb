@@ -147,7 +147,7 @@ Public Partial Class MarkerSelectForm
                                           BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, _
                                                                       FontStyle.Bold))
 
-                .Btn_ColorReset.Image = BddMod.oIcon.ImageList_generic.Images.Item("8")
+                .Btn_ColorReset.Image = BddMod.oIcon.ImageList_generic.Images.Item("icon_reset.ico")
             End With
 
             Return True

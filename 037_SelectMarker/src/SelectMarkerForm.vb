@@ -100,15 +100,15 @@ Public Class SelectMarkerForm
             oF_MrkM.TreeViewMarker.ImageList = oIcon.ImageList_mrk
             oF_MrkM.TreeViewMarker.StateImageList = oIcon.ImageList_status
 
-            oF_MrkM.ButtonAdd.Image = oIcon.ImageList_generic.Images.Item("$Add_Marker$")
-            oF_MrkM.ButtonModify.Image = oIcon.ImageList_generic.Images.Item("$Modify_Marker$")
-            oF_MrkM.ButtonAllCheck.Image = oIcon.ImageList_generic.Images.Item("$AllCheck$")
-            oF_MrkM.ButtonNoCheck.Image = oIcon.ImageList_generic.Images.Item("$NoCheck$")
-            oF_MrkM.MenuAdd.Image = oIcon.ImageList_generic.Images.Item("$Add_Marker$")
+            oF_MrkM.ButtonAdd.Image = oIcon.ImageList_generic.Images.Item("icon_markeradd.ico")
+            oF_MrkM.ButtonModify.Image = oIcon.ImageList_generic.Images.Item("icon_markermodify.ico")
+            oF_MrkM.ButtonAllCheck.Image = oIcon.ImageList_generic.Images.Item("icon_casechecked.ico")
+            oF_MrkM.ButtonNoCheck.Image = oIcon.ImageList_generic.Images.Item("icon_casenochecked.ico")
+            oF_MrkM.MenuAdd.Image = oIcon.ImageList_generic.Images.Item("icon_markeradd.ico")
             oF_MrkM.MenuDelete.Image = oIcon.ImageList_generic.Images.Item(StringResolver.ao(-902361199))
-            oF_MrkM.MenuModify.Image = oIcon.ImageList_generic.Images.Item("$Modify_Marker$")
-            oF_MrkM.MenuAllCheck.Image = oIcon.ImageList_generic.Images.Item("$AllCheck$")
-            oF_MrkM.MenuNoCheck.Image = oIcon.ImageList_generic.Images.Item("$NoCheck$")
+            oF_MrkM.MenuModify.Image = oIcon.ImageList_generic.Images.Item("icon_markermodify.ico")
+            oF_MrkM.MenuAllCheck.Image = oIcon.ImageList_generic.Images.Item("icon_casechecked.ico")
+            oF_MrkM.MenuNoCheck.Image = oIcon.ImageList_generic.Images.Item("icon_casenochecked.ico")
 
             ' #COULEUR
             Color_PluginSelect(oF_MrkM.SplitMain, ColorBackMarker)
@@ -214,7 +214,7 @@ Public Class SelectMarkerForm
             Dim oColor As Color : Call TVMarkerColor(oIcon.ImageList_mrk, oColor)
             Me.TreeViewMarker.Nodes.Add(oTVMarkerNode.iIdMarker.ToString,
                                         oRM.GetString("T_AllMarkers"),
-                                        "IMG_Generic_TheMarkerOfCurrentElement")
+                                        oColor.ToArgb().ToString)
 
             Me.TreeViewMarker.Nodes.Item(oTVMarkerNode.iIdMarker.ToString).Tag = oTVMarkerNode
 

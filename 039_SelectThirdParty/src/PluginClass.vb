@@ -189,7 +189,7 @@ Public Class PluginClass
                         oSelectThirdpartyPlugin.Invoke(oSelectThirdpartyPlugin.SelectThirdPartyUpdateLabelDelegate)
 
                         'Broadcast the parameter to others plugins
-                        Update_PluginTables("TPM", True, MultiOrSingleMode.SingleMode)
+                        Update_PluginTables(oSelectThirdpartyPlugin.Name, True, MultiOrSingleMode.SingleMode)
 
                     End If
                 End If

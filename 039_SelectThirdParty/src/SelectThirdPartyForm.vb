@@ -116,17 +116,17 @@ Partial Public Class SelectThirdPartyForm
             oF_TPM.ThirdPartyTree.ImageList = oIcon.ImageList_tp
             oF_TPM.ThirdPartyTree.StateImageList = oIcon.ImageList_status
 
-            oF_TPM.ExpandButton.Image = oIcon.ImageList_generic.Images("Btn_TP_Expand")
-            oF_TPM.AllCheckButton.Image = oIcon.ImageList_generic.Images("Btn_TP_AllCheck")
-            oF_TPM.NoCheckButton.Image = oIcon.ImageList_generic.Images("Btn_TP_NoCheck")
-            oF_TPM.CollapseButton.Image = oIcon.ImageList_generic.Images("Btn_TP_Collapse")
-            oF_TPM.ModifyButton.Image = oIcon.ImageList_generic.Images("Btn_TP_Modify")
+            oF_TPM.ExpandButton.Image = oIcon.ImageList_generic.Images("icon_2zone.ico")
+            oF_TPM.AllCheckButton.Image = oIcon.ImageList_generic.Images("icon_casechecked.ico")
+            oF_TPM.NoCheckButton.Image = oIcon.ImageList_generic.Images("icon_casenochecked.ico")
+            oF_TPM.CollapseButton.Image = oIcon.ImageList_generic.Images("icon_1zone.ico")
+            oF_TPM.ModifyButton.Image = oIcon.ImageList_generic.Images("icon_thirdpartymodify.ico")
 
-            oF_TPM.ExpandMenuItem.Image = oIcon.ImageList_generic.Images("Btn_TP_Expand")
-            oF_TPM.AllCheckMenuItem.Image = oIcon.ImageList_generic.Images("Btn_TP_AllCheck")
-            oF_TPM.NoCheckMenuItem.Image = oIcon.ImageList_generic.Images("Btn_TP_NoCheck")
-            oF_TPM.CollapseMenuItem.Image = oIcon.ImageList_generic.Images("Btn_TP_Collapse")
-            oF_TPM.ModifyMenuItem.Image = oIcon.ImageList_generic.Images("Btn_TP_Modify")
+            oF_TPM.ExpandMenuItem.Image = oIcon.ImageList_generic.Images("icon_2zone.ico")
+            oF_TPM.AllCheckMenuItem.Image = oIcon.ImageList_generic.Images("icon_casechecked.ico")
+            oF_TPM.NoCheckMenuItem.Image = oIcon.ImageList_generic.Images("icon_casenochecked.ico")
+            oF_TPM.CollapseMenuItem.Image = oIcon.ImageList_generic.Images("icon_1zone.ico")
+            oF_TPM.ModifyMenuItem.Image = oIcon.ImageList_generic.Images("icon_thirdpartymodify.ico")
 
             Color_PluginSelect(oF_TPM.SplitMain, ColorBackThirdParty)
 
@@ -237,8 +237,8 @@ Partial Public Class SelectThirdPartyForm
                 ReDim .iIdAccount(0)
                 .iIdAddress = 0
                 .iLevel = 0
-                ThirdPartyTree.Nodes.Add(CStr(False), oRM.GetString("RootDebt_Text"), "Root")
-                ThirdPartyTree.Nodes.Add(CStr(True), oRM.GetString("RootCredit_Text"), "Root")
+                ThirdPartyTree.Nodes.Add(CStr(False), oRM.GetString("RootDebt_Text"), "icon_thirdpartylevel0.ico")
+                ThirdPartyTree.Nodes.Add(CStr(True), oRM.GetString("RootCredit_Text"), "icon_thirdpartylevel0.ico")
                 .stNameDecrypted = CStr(False)
                 ThirdPartyTree.Nodes(CStr(False)).Tag = oThirdParty
                 .bCredit = True
@@ -259,12 +259,12 @@ Partial Public Class SelectThirdPartyForm
                 .iIdAddress = 0
                 .iLevel = 1
                 .stNameDecrypted = oRM.GetString("Empty_Text")
-                ThirdPartyTree.Nodes(CStr(False)).Nodes.Add("-1|0|0", oRM.GetString("Empty_Text"), "ThirdPartyOther")
+                ThirdPartyTree.Nodes(CStr(False)).Nodes.Add("-1|0|0", oRM.GetString("Empty_Text"), "icon_thirdpartylevel1.ico")
                 ThirdPartyTree.Nodes(CStr(False)).Nodes("-1|0|0").Tag = oThirdParty
                 .bCredit = True
                 ReDim .iIdThirdParty(0)
                 .iIdThirdParty(0) = -2
-                ThirdPartyTree.Nodes(CStr(True)).Nodes.Add("-2|0|0", oRM.GetString("Empty_Text"), "ThirdPartyOther")
+                ThirdPartyTree.Nodes(CStr(True)).Nodes.Add("-2|0|0", oRM.GetString("Empty_Text"), "icon_thirdpartylevel1.ico")
                 ThirdPartyTree.Nodes(CStr(True)).Nodes("-2|0|0").Tag = oThirdParty
                 If ThirdPartySetting.bKeepUnTicked = False OrElse alCheckThirdParty.Contains("-1|0|0") = False Then
                     ' bGlobalInProgress makes ThirdPartyTree_AfterCheck ignore this programmatic
@@ -283,6 +283,7 @@ Partial Public Class SelectThirdPartyForm
 
             'Account of GesFine
             iIdObjectType = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineMoney_Files"), "LinkThirdPartyMoneyCount.vb"), "LinkThirdPartyMoneyCount", "Get_AccountCount", Nothing))
+            Get_ThirdPartyList(True, iIdObjectType)
             iIdPlugin = GetXml_KeyInteger(XmlDocReference, "316", String.Empty)
             stFilter = "Select AccountOfTable.Id As IdAccount," & vbCrLf & _
                         "    CurrencyOfTable.Sign," & vbCrLf & _
@@ -343,9 +344,9 @@ Partial Public Class SelectThirdPartyForm
                                     ' iIdAddress holds the value from the last row added to the
                                     ' group, so that row decides the icon.
                                     If .iIdAddress > 0 Then
-                                        stImageKey = "ThirdPartyMoney"
+                                        stImageKey = "icon_addresslevel1.ico"
                                     Else
-                                        stImageKey = "ThirdPartyOther"
+                                        stImageKey = "icon_thirdpartylevel1.ico"
                                     End If
                                     ThirdPartyTree.Nodes(stRoot).Nodes.Add(stKey, .stNameDecrypted, stImageKey)
                                     ThirdPartyTree.Nodes(stRoot).Nodes(stKey).Tag = oThirdParty
@@ -469,12 +470,12 @@ Partial Public Class SelectThirdPartyForm
             With CType(e.Node.Tag, ThirdParty)
                 Select Case .iLevel
                     Case 0
-                        e.Node.SelectedImageKey = "Root"
+                        e.Node.SelectedImageKey = "icon_thirdpartylevel0.ico"
                     Case 1
                         If .iIdAddress > 0 Then
-                            e.Node.SelectedImageKey = "ThirdPartyMoney"
+                            e.Node.SelectedImageKey = "icon_addresslevel1.ico"
                         Else
-                            e.Node.SelectedImageKey = "ThirdPartyOther"
+                            e.Node.SelectedImageKey = "icon_thirdpartylevel1.ico"
                         End If
                 End Select
             End With
@@ -567,7 +568,7 @@ Partial Public Class SelectThirdPartyForm
             End With
 
             SelectThirdPartyUpdateLabel()
-            Update_PluginTables("F_TP", True, MultiOrSingleMode.Multi)
+            Update_PluginTables(Me.Name, True, MultiOrSingleMode.Multi)
 
             If e.Action <> TreeViewAction.Unknown Then
                 Call Update_PluginData(RefreshType.PluginInfo, String.Empty)
@@ -763,7 +764,7 @@ Partial Public Class SelectThirdPartyForm
 
             SelectThirdPartyUpdateLabel()
 
-            Update_PluginTables("F_TP", True, MultiOrSingleMode.Multi)
+            Update_PluginTables(Me.Name, True, MultiOrSingleMode.Multi)
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.Name, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -784,7 +785,7 @@ Partial Public Class SelectThirdPartyForm
 
             SelectThirdPartyUpdateLabel()
 
-            Update_PluginTables("F_TP", True, MultiOrSingleMode.Multi)
+            Update_PluginTables(Me.Name, True, MultiOrSingleMode.Multi)
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.Name, MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -232,7 +232,7 @@ Partial Public Module BddMod
     Public Const KeyLastDate As String = "DateLast"
     Public Const KeyLastDateTS As String = "DateLastTS"
     Public Const KeyIdAType As String = "IdKind"
-    Public Const KeyDBalance As String = "Value"
+    Public Const KeyDBalance As String = "Balance"
     Public Const KeyDayOpeBalance As String = "DayOpeBalance"
     Public Const KeyDayOpeBalanceDate As String = "DayOpeBalanceDate"
     ''' <summary>The settings key of the session (user) whose securities are loaded.</summary>
@@ -292,14 +292,14 @@ Partial Public Module BddMod
     End Function
 
     ''' <summary>
-    ''' Loads in oDataSetMain.Tables(stTable) the last rate (column Value, against the reference currency) of each
+    ''' Loads in oDataSetMain.Tables(stTable) the last rate (column Balance, KeyDBalance, against the reference currency) of each
     ''' currency on or before dDate, its key the currency (IdCurrency); the reference currency is 1.
     ''' </summary>
     Public Sub Get_CurrencyLast(ByVal stTable As String, ByVal dDate As Date)
         Dim oParameters As New ParametersSQL
         oParameters.Add("@Date", FormatDate_DateToBdd(dDate.Date.AddDays(1)))
         oParameters.Add("@Ref", Get_CurrencyRefIso())
-        LoadTableBddInTableDts(stTable, "SELECT c.IdCurrency AS IdCurrency, c.Value AS Value FROM CurrencyValue c WHERE c.IdCurrency <> @Ref AND c.Date = " &
+        LoadTableBddInTableDts(stTable, "SELECT c.IdCurrency AS IdCurrency, c.Value AS " & KeyDBalance & " FROM CurrencyValue c WHERE c.IdCurrency <> @Ref AND c.Date = " &
                                "(SELECT MAX(d.Date) FROM CurrencyValue d WHERE d.IdCurrency = c.IdCurrency AND d.Date < @Date) UNION SELECT @Ref, 1", oConnection, oDataSetMain, oParameters)
         oDataSetMain.Tables(stTable).PrimaryKey = New DataColumn() {oDataSetMain.Tables(stTable).Columns("IdCurrency")}
     End Sub

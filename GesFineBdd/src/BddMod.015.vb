@@ -219,9 +219,13 @@ Partial Public Module BddMod
         stSetting = iColumnIndex.ToString(CultureInfo.InvariantCulture) & ";" & CInt(eOrder).ToString(CultureInfo.InvariantCulture)
     End Sub
 
-    ''' <summary>Loads into the table C_TABLE_TCP of oDataSetMain the periodic transactions whose ids are listed in stIds ("NULL": none).</summary>
+    ''' <summary>Loads into the table C_TABLE_TCP of oDataSetMain the periodic transactions whose ids are listed in stIds ("NULL": none),
+    ''' and into the table "Marker" (IdTC, IdMarker) their markers of the ticked holder, which F_TCP (015) reads.</summary>
     Public Sub Load_DataTableForTCP(ByVal stIds As String)
         LoadTableBddInTableDts(C_TABLE_TCP, "SELECT * FROM TransactionPeriodic WHERE iIdTransaction IN (" & If(String.IsNullOrEmpty(stIds), "NULL", stIds) & ")", oConnection, oDataSetMain, Nothing)
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@channel", Get_IdHolderChecked(), DbType.Int32)
+        LoadTableBddInTableDts("Marker", "SELECT idele AS IdTC, idmrk AS IdMarker FROM r_" & C_PLUGIN_MARKER & " WHERE idchannel = @channel AND idele IN (" & If(String.IsNullOrEmpty(stIds), "NULL", stIds) & ")", oConnection, oDataSetMain, oParameters)
     End Sub
 
     ''' <summary>An amount as FormatNumber_Transaction, its decimals kept to iNbDecimalDisplay (bEndZero) or only the significant ones, HTML-encoded when bHTML; with the group separator when bGroup.</summary>

@@ -301,9 +301,19 @@ Partial Public Module BddMod
         Get_EnumCombo026(oComboBox, stTable, "Direction", New Object() {True, False}, bSelected, bInProgress)
     End Sub
 
-    ''' <summary>The security transaction of a row of TransactionSecurityOrigin (as Get_TSOData reads it).</summary>
+    ''' <summary>The security transaction of a row of TransactionSecurityOrigin: Get_TSOData, with the columns it does not read.</summary>
     Public Function Get_TSOStructureFromDataRow(ByVal oRow As DataRow) As TransactionSecurityOrigin
-        Return Get_TSOData(CInt(oRow("Id")))
+        Dim oTSO As TransactionSecurityOrigin = Get_TSOData(CInt(oRow("Id")))
+        Dim dcOf As Func(Of String, Decimal) = Function(st) If(IsDBNull(oRow(st)), 0D, CDec(oRow(st)))
+        Dim dOf As Func(Of String, Date) = Function(st) If(IsDBNull(oRow(st)), Nothing, FormatDate_BddToDate(oRow(st).ToString))
+        oTSO.oKind = CType(CInt(oRow("Kind")), TSKind)
+        oTSO.oTSPayment = CType(CInt(oRow("TSPayment")), TSPayment)
+        oTSO.oKindLink = CType(CInt(oRow("IdLinkType")), TSOLinkType)
+        oTSO.iIdLinkTransaction = CInt(oRow("IdLinkTransaction"))
+        oTSO.dcValue = dcOf("Value") : oTSO.dcAmount = dcOf("Amount") : oTSO.dcOption = dcOf("OptionValue") : oTSO.dcAccruedInterest = dcOf("AccruedInterest")
+        oTSO.dDateAvailable = dOf("DateAvailable") : oTSO.dDateExpiry = dOf("DateExpiry")
+        oTSO.bSellOption = CBool(oRow("SellOption"))
+        Return oTSO
     End Function
 
     ''' <summary>The security of the securities' tree oTreeView whose ISIN is stISIN, else whose name is stName (id 0 when none).</summary>

@@ -520,6 +520,11 @@ Partial Public Module BddMod
         Format_Monetaire_3Decimal
         Format_Monetaire_FourDecimal
         Format_Monetaire_Adaptative
+        [Global]
+        TickPrice
+        VolumeSac
+        Atr
+        VolatilHV
     End Enum
 
     ''' <summary>The item of a security that a form opens on (the trading-system form from a graph object, ...).</summary>

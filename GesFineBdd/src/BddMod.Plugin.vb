@@ -41,7 +41,7 @@ Partial Public Module BddMod
         {"Category", "SelectCategory"}, {"PlugIn_CatMng", "SelectCategory"}, {"CH", "SelectCategory"},
         {"LoanPlugin", "SelectLoan"}, {"PluginSecurity", "SelectSecurity"}, {"PlugIn_SecuritySelect_Name", "SelectSecurity"}, {"Marker", "SelectMarker"}, {"ThirdParty", "SelectThirdParty"}, {"316", "MainAddressBook"}, {"NM_FORM_ADDRESS", "MainAddressBook"}, {"c_ModName_PluginIdentity", "MainAddressBook"},
         {"MATURITY", "MainBillBook"}, {"BR_1", "SelectAccount"},
-        {"AddSecurityStock", "SelectSecurity"}, {"categorization", "SelectSecurity"}, {"AddAccountHolderMainAccount", "SelectAccount"}, {"portfolio", "SelectAccount"}
+        {"Livestock_List_GesFine", "MainSecurityLive"}, {"Treeview_WatchMarket_GesFine", "SelectSecurity"}, {"Treeview_SubClassToDisplayAll_GesFine", "SelectClassification"}, {"AddSecurityStock", "SelectSecurity"}, {"categorization", "SelectSecurity"}, {"AddAccountHolderMainAccount", "SelectAccount"}, {"portfolio", "SelectAccount"}
     }
 
     ''' <summary>The key of the plug-in shown in the main window.</summary>

@@ -24,10 +24,12 @@ Partial Public Module BddMod
 
     ''' <summary>
     ''' Pads the texts to the width of the widest (numbers, bNumeric, on the left so that they line up on the
-    ''' right; texts on the right) and returns that width. The second flag changes nothing here.
+    ''' right; texts on the right) and returns that width. The second flag changes nothing here. No texts
+    ''' (Nothing, as 030 hands when no security is held): 0.
     ''' </summary>
     Public Function PadnTextOrNumeric(ByRef astTexts As String(), ByVal bNumeric As Boolean, ByVal bOption As Boolean) As Integer
         Dim iWidth As Integer = 0
+        If astTexts Is Nothing Then Return 0
         For Each stText As String In astTexts
             iWidth = Math.Max(iWidth, If(stText, String.Empty).Length)
         Next

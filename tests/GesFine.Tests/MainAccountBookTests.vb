@@ -69,6 +69,24 @@ Public Class MainAccountBookTests
     End Sub
 
     <Fact>
+    Public Sub Transfer_WithoutAmount_GetsTheMandatoryFieldsMessage_AndSavesNothing()
+        Dim oDialog As New MainAccountBook.F_TCT
+        Dim bAdded As Boolean
+        Dim astMessages As List(Of String) = Run_WithDialogs(
+            Sub() oDialog.Open(Get_AccountData(1), bAdded),
+            Sub(oForm)
+                Find(Of ComboBox)(oForm, "CB_AccountTarget").SelectedValue = 2
+                Find(Of Button)(oForm, "OK").PerformClick()
+                oForm.Close()
+            End Sub)
+
+        ' One information box whose text and title are hidden (F_TCT's c_strIdText13750 / 13564): only its OK shows.
+        Assert.False(bAdded)
+        Assert.Equal("OK", Assert.Single(astMessages).Trim())
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM [transaction]")))
+    End Sub
+
+    <Fact>
     Public Sub PeriodicTransaction_DueSinceItsLastOccurrence_IsMadeOnceAMonthUpToToday()
         Dim oParam As New ParametersSQL
         oParam.Add("@begin", FormatDate_DateToBdd(Date.Today.AddMonths(-2)))

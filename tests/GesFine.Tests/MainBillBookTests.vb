@@ -1,7 +1,13 @@
+Imports GesFineBdd
 Imports GesFineBdd.BddMod
 Imports Xunit
 
 Public Class MainBillBookTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Update_PluginReset()
+    End Sub
 
     ''' <summary>
     ''' Runs oAction while the periodic-transaction dialog it opens is validated once (OK) and then cancelled; every
@@ -38,6 +44,28 @@ Public Class MainBillBookTests
         Return oMessages
     End Function
 
+    ''' <summary>Runs oAction; oAnswer gets the periodic-transaction dialog once it shows, which is then closed; every
+    ''' other modal form (a message) is closed.</summary>
+    Private Shared Sub Run_WithTCP(ByVal oAction As Action, ByVal oAnswer As Action(Of Form))
+        Dim bDone As Boolean = False
+        Using oTimer As New Timer With {.Interval = 100}
+            AddHandler oTimer.Tick,
+                Sub()
+                    For Each oForm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToArray()
+                        Dim oDialog As Form = oForm
+                        If TypeOf oDialog Is MainBillBook.F_TCP AndAlso Not bDone Then
+                            bDone = True
+                            oAnswer(oDialog)
+                        End If
+                        oDialog.BeginInvoke(Sub() oDialog.Close())
+                    Next
+                End Sub
+            oTimer.Start()
+            oAction()
+            oTimer.Stop()
+        End Using
+    End Sub
+
     Private Shared Function Get_Texts(ByVal oControl As Control) As String
         Return String.Join(" ", {oControl.Text}.Concat(oControl.Controls.Cast(Of Control).Select(Function(c) Get_Texts(c))))
     End Function
@@ -52,6 +80,71 @@ Public Class MainBillBookTests
 
         Assert.Contains(oMessages, Function(m) m.Contains(oRM.GetString("msgNoCompleteData")))
         Assert.Equal(0L, CLng(SelectFixture.Scalar("SELECT COUNT(*) FROM TransactionPeriodic")))
+    End Sub
+
+    ''' <summary>The account book (012) opens a split periodic transaction with a new amount as it does when a maturity
+    ''' changes: Get_Plugin(MATURITY).OpenForm1(Modification, ...) shows F_TCP on that transaction with the new
+    ''' amount.</summary>
+    <Fact>
+    Public Sub AccountBooksMaturityCall_OpensThePeriodicTransactionWithTheNewAmount()
+        SelectFixture.New_Database()
+        Dim oParam As New ParametersSQL
+        oParam.Add("@name", SelectFixture.Encrypt(0, "Bank"))
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage) VALUES (1, " & SelectFixture.C_HOLDER & ", @name, 1)", oConnection, False, False, False, oParam))
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TransactionPeriodic (iIdTransaction, iIdAccount, dcAmount, dDateBegin) VALUES (5, 1, -10, '2026-01-01')", oConnection, False, False, False, Nothing))
+        Dim oTCP As New TransactionPeriodic With {.iIdTransaction = 5, .iIdAccount = 1, .dcAmount = -10D, .dDateBegin = New Date(2026, 1, 1)}
+        ' As 012 does before the call (F_TC.4.vb).
+        Load_DataTableForTCP("5")
+        Dim oPlugin As PluginUIInterface.IPlugin = CType(Get_Plugin("MATURITY", True), PluginUIInterface.IPlugin)
+        Dim dcShown As Decimal
+        Dim stAccount As String = Nothing
+
+        Run_WithTCP(Sub() oPlugin.OpenForm1(FormType.Modification, IntPtr.Zero, New Object() {oTCP, True, False, False, 42.5D, False}),
+                    Sub(oForm)
+                        dcShown = SelectFixture.Find(Of NumericUpDown)(oForm, "NUD_Amount").Value
+                        stAccount = SelectFixture.Find(Of ComboBox)(oForm, "CB_Account").Text
+                    End Sub)
+
+        Assert.Equal(42.5D, dcShown)
+        Assert.Equal("Bank", stAccount)
+    End Sub
+
+    ''' <summary>A periodic transfer between two accounts (PeriodicTransactionForm, the bill book's transfer button): the
+    ''' target account, the period kind, the amount and both default categories, then OK, save a debit of the source
+    ''' and a credit of the target in TransactionPeriodic.</summary>
+    <Fact>
+    Public Sub PeriodicTransfer_SavesADebitOfTheSourceAndACreditOfTheTarget()
+        SelectFixture.New_Database()
+        Dim oParam As New ParametersSQL
+        For Each stName As String In {"Current", "Savings", "Transfer Out", "Transfer In"}
+            oParam.Add("@" & stName.Replace(" ", ""), SelectFixture.Encrypt(0, stName))
+        Next
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage) VALUES (1, " & SelectFixture.C_HOLDER & ", @Current, 1), (2, " & SelectFixture.C_HOLDER & ", @Savings, 2);" &
+                                       "INSERT INTO Category (iCategory, Kind, Type_Credit_Debit, Category) VALUES (1, 0, 0, @TransferOut), (2, 1, 1, @TransferIn);" &
+                                       "INSERT INTO SubCategory (iSubCategory, iCategory, Kind, Type_Credit_Debit, Category, SubCategory, iGesFine2) VALUES (11, 1, 0, 0, @TransferOut, @TransferOut, 3), (21, 2, 1, 1, @TransferIn, @TransferIn, 4);", oConnection, False, False, False, oParam))
+        Dim bAdded As Boolean
+        Dim astMessages As List(Of String) = SelectFixture.Run_WithDialogs(
+            Sub() Call New MainBillBook.PeriodicTransactionForm().Open(Get_AccountData(1), bAdded),
+            Sub(oForm)
+                SelectFixture.Find(Of ComboBox)(oForm, "CB_AccountTarget").SelectedValue = 2
+                SelectFixture.Find(Of ComboBox)(oForm, "CB_Kind").SelectedIndex = 0
+                SelectFixture.Find(Of NumericUpDown)(oForm, "NUD_Amount").Value = 50D
+                SelectFixture.Find(Of TextBox)(oForm, "TB_SelectedCategorySource").Focus()
+                Application.DoEvents()
+                SelectFixture.Find(Of TextBox)(oForm, "TB_SelectedCategoryTarget").Focus()
+                Application.DoEvents()
+                SelectFixture.Find(Of Button)(oForm, "OK").PerformClick()
+                oForm.Close()
+            End Sub)
+
+        Assert.True(bAdded, String.Join(Environment.NewLine, astMessages))
+        ' Linking the two rows reads a table and columns whose names are hidden (PeriodicTransactionForm.vb,
+        ' NameTableTransactionPeriodic / NameFieldTransactionPeriodic*): that one step fails with an error box.
+        Assert.Single(astMessages)
+        Assert.Equal(-50D, CDec(SelectFixture.Scalar("SELECT dcAmount FROM TransactionPeriodic WHERE iIdAccount = 1")))
+        Assert.Equal(50D, CDec(SelectFixture.Scalar("SELECT dcAmount FROM TransactionPeriodic WHERE iIdAccount = 2")))
+        Assert.Equal(11L, CLng(SelectFixture.Scalar("SELECT iIdCategory FROM TransactionPeriodic WHERE iIdAccount = 1")))
+        Assert.Equal(21L, CLng(SelectFixture.Scalar("SELECT iIdCategory FROM TransactionPeriodic WHERE iIdAccount = 2")))
     End Sub
 
 End Class

@@ -3,6 +3,11 @@ Imports AdvancedDataGridView
 Imports Xunit
 
 Public Class MainBudgetProvTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GesFineBdd.BddMod.Update_PluginReset()
+    End Sub
 
     ''' <summary>A control of the form (its WithEvents members are Friend).</summary>
     Private Shared Function Member(ByVal oForm As Object, ByVal stName As String) As Object
@@ -26,6 +31,35 @@ Public Class MainBudgetProvTests
 
             CType(Member(oForm, "ChartMenuItemOne"), ToolStripMenuItem).PerformClick()
             Assert.False(oTop.IsExpanded)
+        End Using
+    End Sub
+
+    ''' <summary>The host opens the plug-in as the main window does (Get_Plugin, ReturnPlugin, LoadDataAll) on a new
+    ''' database with the holder ticked: no message, and the budget tree grid is what it hands to the other parts.</summary>
+    <Fact>
+    Public Sub Host_OpensItOnANewDatabase_WithItsBudgetTreeGrid()
+        SelectFixture.New_Database()
+        Dim oPlugin As PluginUIInterface.IPlugin = CType(GesFineBdd.BddMod.Get_Plugin("MainBudgetProv", True), PluginUIInterface.IPlugin)
+        Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
+            SelectFixture.Quiet(Sub() oPlugin.LoadDataAll(0))
+            Assert.IsType(Of TreeGridView)(oPlugin.ReturnControlOfItems())
+        End Using
+    End Sub
+
+    ''' <summary>The graph toggle (ToggleButtonTwo) shows the chart, and the host then reads the graph's criteria
+    ''' (ReturnParametersSelected splits Get_GraphCriteria on its own separator).</summary>
+    <Fact>
+    Public Sub GraphButton_ShowsTheChart_AndTheHostReadsItsCriteria()
+        SelectFixture.New_Database()
+        Dim oPlugin As PluginUIInterface.IPlugin = CType(GesFineBdd.BddMod.Get_Plugin("MainBudgetProv", True), PluginUIInterface.IPlugin)
+        Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
+            SelectFixture.Quiet(Sub() oPlugin.LoadDataAll(0))
+            Dim oForm As Control = oPlugin.ReturnPlugin().Controls(0)
+
+            SelectFixture.Quiet(Sub() CType(Member(oForm, "ToggleButtonTwo"), ToolStripButton).PerformClick())
+
+            Assert.True(CType(Member(oForm, "ChartControl"), Control).Visible)
+            Assert.NotEmpty(oPlugin.ReturnParametersSelected())
         End Using
     End Sub
 

@@ -29,8 +29,11 @@ Public Class MainLoanTests
 
     <Fact>
     Public Sub Load_ShowsTheScheduleOfTheTickedLoan()
-        oHosts.Add(Show_Plugin(oPlugin))
-        Quiet(Sub() oPlugin.LoadDataAll(0))
+        ' The plug-in the registry makes under its key, in a shown window (the main window's Shown stops at a hidden name).
+        Dim oHosted As PluginUIInterface.IPlugin = Get_Plugin("MainLoan", True)
+        Assert.IsType(Of MainLoan.PluginClass)(oHosted)
+        oHosts.Add(Show_Plugin(oHosted))
+        Quiet(Sub() oHosted.LoadDataAll(0))
 
         Dim oGrid As DataGridView = Find(Of DataGridView)(oHosts(1), "DGV_Loan")
         Assert.Equal(12, oGrid.Rows.Count)
@@ -54,7 +57,7 @@ Public Class MainLoanTests
         oHosts.Add(Show_Plugin(oPlugin))
         Quiet(Sub() oPlugin.LoadDataAll(0))
         ' The calculator's controls carry the names its designer gives them (rate _1Z28, months _1Z2A, instalment
-        ' _1Z2D, amount borrowed _1Z3B; results: amount __4C, months _62K, rate _2E2).
+        ' _1Z2D, amount borrowed _1Z3B, kind _6T3; results: amount __4C, months _62K, rate _2E2).
         Dim oCalculator As MainLoan.LoanForm = Nothing
         Try
             Quiet(Sub()
@@ -64,7 +67,10 @@ Public Class MainLoanTests
                       Find(Of NumericUpDown)(oCalculator, "_1Z2A").Value = 12
                       Find(Of NumericUpDown)(oCalculator, "_1Z2D").Value = 100
                   End Sub)
-            ' 12 payments of 100 at 1 % a month, due at the end of the month: 100 x (1 - 1.01^-12) / 0.01.
+            ' 12 payments of 100 at 1 % a month, due at the beginning of the month (the calculator's first kind): 1136.76;
+            ' due at the end of the month: 100 x (1 - 1.01^-12) / 0.01 = 1125.51.
+            Assert.Equal(FormatNumber_Transaction(1136.76D, 2, 2, True, False), Find(Of TextBox)(oCalculator, "__4C").Text)
+            Quiet(Sub() Find(Of ComboBox)(oCalculator, "_6T3").SelectedValue = CInt(LnInstalmentType.Ordinary_due_Annuity))
             Assert.Equal(FormatNumber_Transaction(1125.51D, 2, 2, True, False), Find(Of TextBox)(oCalculator, "__4C").Text)
 
             ' The amount borrowed known, the rate comes back: 12 % a year.
@@ -74,6 +80,22 @@ Public Class MainLoanTests
         Finally
             If oCalculator IsNot Nothing Then oCalculator.Close()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ColumnReset_PutsTheMovedColumnBack()
+        oHosts.Add(Show_Plugin(oPlugin))
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+        Dim oGrid As DataGridView = Find(Of DataGridView)(oHosts(1), "DGV_Loan")
+        Dim Order = Function() String.Join(",", oGrid.Columns.Cast(Of DataGridViewColumn).OrderBy(Function(c) c.DisplayIndex).Select(Function(c) c.Name))
+        Dim stDefault As String = Order()
+
+        Quiet(Sub() oGrid.Columns(0).DisplayIndex = 2)
+        Assert.NotEqual(stDefault, Order())
+
+        Dim oColumnMenu As ToolStripDropDownItem = CType(Find(Of ToolStrip)(oHosts(1), "Tool_Loan").Items("TSMI_Loan_Column"), ToolStripDropDownItem)
+        Quiet(Sub() oColumnMenu.DropDownItems("TSMI_Loan_ColumnReset").PerformClick())
+        Assert.Equal(stDefault, Order())
     End Sub
 
 End Class

@@ -79,22 +79,31 @@ Public Class MainPassTests
     End Sub
 
     <Fact>
-    Public Sub PasswordBook_ListsTheHoldersLoginsDecrypted_AndTheSearchKeepsTheMatchingOnes()
+    Public Sub PasswordBook_InTheMainWindow_ListsTheHoldersLoginsDecrypted_AndTheSearchKeepsTheMatchingOnes()
         SelectFixture.New_Database()
         Dim iIdKind As Integer = Add_Kind("Web")
         Add_Login(iIdKind, "Bank")
         Add_Login(iIdKind, "Forum")
-        Dim oPlugin As New MainPass.PluginClass
-        Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
-            Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(RefreshType.All)))
+        Dim oMain As New GesFine.F_Main
+        oMain.CreateControl()
+        GesFine.SharedContext.MainForm = oMain
+        Try
+            SelectFixture.Quiet(Sub() Select_PluginMain("MainPass", True, Nothing))
+            Dim oPlugin As PluginUIInterface.IPlugin = Get_Plugin("MainPass", False)
+            Assert.Same(GesFine.ForPlugin.F_Main_Panel_MainPlugin_Return(), oPlugin.ReturnPlugin().Parent)
+            SelectFixture.Quiet(Sub() oPlugin.LoadDataAll(RefreshType.All))
             Dim oGrid As DataGridView = CType(oPlugin.ReturnControlOfItems(), DataGridView)
             Assert.Equal({"Bank", "Forum"}, oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("TxtBx_Name").Value.ToString))
             Assert.Equal("Web", oGrid.Rows(0).Cells("TxtBx_Kind").Value.ToString)
 
-            Assert.Empty(RunClosingDialogs(Sub() SelectFixture.Find(Of ToolStrip)(oHost, "Tool_Pass").Items("TxtBx_GlobalSearch").Text = "for"))
+            SelectFixture.Quiet(Sub() SelectFixture.Find(Of ToolStrip)(oPlugin.ReturnPlugin(), "Tool_Pass").Items("TxtBx_GlobalSearch").Text = "for")
 
             Assert.Equal({"Forum"}, oGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("TxtBx_Name").Value.ToString))
-        End Using
+        Finally
+            Update_PluginReset()
+            GesFine.SharedContext.MainForm = Nothing
+            oMain.Dispose()
+        End Try
     End Sub
 
     <Fact>
@@ -135,6 +144,8 @@ Public Class MainPassTests
 
             SelectFixture.Quiet(Sub() CType(oTools.Items("Cb_Pass_Kind"), ToolStripComboBox).SelectedIndex = CType(oTools.Items("Cb_Pass_Kind"), ToolStripComboBox).FindStringExact("Bank"))
             Assert.Equal({"Account"}, Names())
+            ' The host reads the selected login.
+            Assert.Equal("Account", CType(oPlugin.ReturnSelectedItem(), DataRow)("Pass_Name").ToString)
 
             SelectFixture.Quiet(Sub() oTools.Items("Btn_Pass_Erase").PerformClick())
             Assert.Equal({"Forum", "Account"}, Names())
@@ -155,6 +166,28 @@ Public Class MainPassTests
             Assert.Empty(oUnexpected)
             Assert.Equal(0L, SelectFixture.Scalar("SELECT COUNT(*) FROM LoginPass"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewLogin_UnderANameTheHolderHas_IsRefusedWithTheProgramsMessage()
+        SelectFixture.New_Database()
+        Add_Login(Add_Kind("Web"), "Bank")
+        Dim oPlugin As New MainPass.PluginClass
+        Dim stNameLeft As String = Nothing
+        Dim oUnexpected = SelectFixture.Run_WithDialogs(
+            Sub() oPlugin.OpenForm1(FormType.Add, IntPtr.Zero, New Object() {New LoginPass With {.iIdHolder = SelectFixture.C_HOLDER}}),
+            Sub(oDialog)
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Designation").Text = "bank"
+                ' Leaving the name box checks it; the message box it opens is the next dialog.
+                oDialog.BeginInvoke(New Action(Sub() SelectFixture.Find(Of TextBox)(oDialog, "TB_Login").Select()))
+            End Sub,
+            SelectFixture.Answer(DialogResult.OK),
+            Sub(oDialog)
+                stNameLeft = SelectFixture.Find(Of TextBox)(oDialog, "TB_Designation").Text
+                SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick()
+            End Sub)
+        Assert.Empty(oUnexpected)
+        Assert.Equal(String.Empty, stNameLeft)
     End Sub
 
 End Class

@@ -36,46 +36,89 @@ Public Class MainProgramTests
     ''' <summary>Runs the handler of a menu entry as the entry's Click does; the dialogs it opens are answered in turn.</summary>
     Private Function Run_Entry(ByVal stHandler As String, ParamArray aoAnswers() As Action(Of Form)) As List(Of String)
         Dim oHandler As Reflection.MethodInfo = GetType(F_Main).GetMethod(stHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Return Run_WithDialogs(Sub() oHandler.Invoke(oMain, {oMain, EventArgs.Empty}), aoAnswers)
+        Dim oMessages As List(Of String) = Run_WithDialogs(Sub() oHandler.Invoke(oMain, {oMain, EventArgs.Empty}), aoAnswers)
+        If oAnswerError IsNot Nothing Then Throw New Exception("While the dialog was shown", oAnswerError)
+        Return oMessages
+    End Function
+
+    ''' <summary>The control (or menu entry) of a form under its designer's name (the forms' controls are Friend).</summary>
+    Private Shared Function Member(Of T)(ByVal oForm As Object, ByVal stName As String) As T
+        Const iFlags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim oProperty As Reflection.PropertyInfo = oForm.GetType().GetProperty(stName, iFlags)
+        Return CType(If(oProperty IsNot Nothing, oProperty.GetValue(oForm), oForm.GetType().GetField(stName, iFlags).GetValue(oForm)), T)
+    End Function
+
+    ''' <summary>The number of tables of a database file (0 when there is no such file).</summary>
+    Private Shared Function Count_Tables(ByVal stFile As String) As Integer
+        If Not IO.File.Exists(stFile) Then Return 0
+        Using oDatabase As New SQLiteConnection(Get_ConnectionString(stFile))
+            oDatabase.Open()
+            Using oCommand As New SQLiteCommand("SELECT COUNT(*) FROM sqlite_master WHERE type='table'", oDatabase)
+                Return CInt(oCommand.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+    Private Shared Function All_Controls(ByVal oControl As Control) As IEnumerable(Of Control)
+        Return oControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(All_Controls(c)))
     End Function
 
     Private Function Entry(ByVal stName As String) As ToolStripMenuItem
-        Return CType(Find(Of MenuStrip)(oMain, "MainMenu").Items.Find(stName, True)(0), ToolStripMenuItem)
+        Return Member(Of ToolStripMenuItem)(oMain, stName)
     End Function
 
-    Private Shared Function Close_Dialog(ByVal oAction As Action(Of Form)) As Action(Of Form)
+    Private oAnswerError As Exception
+
+    ''' <summary>An answer acting on the dialog, which is then closed if still open (a failure of it is thrown by Run_Entry).</summary>
+    Private Function Close_Dialog(ByVal oAction As Action(Of Form)) As Action(Of Form)
         Return Sub(oForm)
-                   oAction(oForm)
+                   Try
+                       oAction(oForm)
+                   Catch ex As Exception
+                       oAnswerError = ex
+                   End Try
                    If Not oForm.IsDisposed AndAlso oForm.Visible Then oForm.Close()
                End Sub
     End Function
 
 #Region "Start (issue 12)"
 
-    <Fact>
-    Public Sub F_Login_Load_AtTheFirstStart_LeavesTheLoginOpenWithItsPicture()
+    ''' <summary>
+    ''' The login as the start shows it (the program's Startup), on a first start (no database path in the registry):
+    ''' shown until its background work has proposed a folder; the test's database and settings are kept.
+    ''' </summary>
+    Private Function Show_Login() As F_Login
         Dim stSavedPath As String = GetReg_KeyString(KeyNameDb, String.Empty)
-        SetReg_KeyString(KeyNameDb, String.Empty)   ' no database yet
+        Dim stSavedDB As String = stPathFileDB
+        Dim stSavedSetting As String = stPathSetting
+        SetReg_KeyString(KeyNameDb, String.Empty)
         bLoadingGesFine = True
         Dim oLogin As New F_Login
         Try
             Quiet(Sub()
                       oLogin.Show()
-                      ' The login's background work ends by proposing a folder for the new database.
                       Dim dEnd As Date = Date.Now.AddSeconds(20)
-                      While Find(Of TextBox)(oLogin, "TextBoxDirectory").Text = String.Empty AndAlso Date.Now < dEnd
+                      While Member(Of TextBox)(oLogin, "TextBoxDirectory").Text = String.Empty AndAlso Date.Now < dEnd
                           Application.DoEvents()
                       End While
                   End Sub)
-            Assert.False(oLogin.IsDisposed)
-            Assert.True(oLogin.Visible)
-            Assert.NotNull(Find(Of PictureBox)(oLogin, "PictureBack").Image)
-            Assert.Equal(IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "-1934141200"), Find(Of TextBox)(oLogin, "TextBoxDirectory").Text)
         Finally
             bLoadingGesFine = False
-            oLogin.Dispose()
             SetReg_KeyString(KeyNameDb, stSavedPath)
+            stPathFileDB = stSavedDB
+            stPathSetting = stSavedSetting
         End Try
+        Return oLogin
+    End Function
+
+    <Fact>
+    Public Sub F_Login_Load_AtTheFirstStart_LeavesTheLoginOpenWithItsPicture()
+        Using oLogin As F_Login = Show_Login()
+            Assert.False(oLogin.IsDisposed)
+            Assert.True(oLogin.Visible)
+            Assert.NotNull(Member(Of PictureBox)(oLogin, "PictureBack").Image)
+            Assert.Equal(IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "-1934141200"), Member(Of TextBox)(oLogin, "TextBoxDirectory").Text)
+        End Using
     End Sub
 
     <Fact>
@@ -88,7 +131,7 @@ Public Class MainProgramTests
     <Fact>
     Public Sub Donate_OpensWithItsPictures()
         Dim aoPictures As New List(Of Image)
-        Assert.Empty(Run_Entry("OpenDonateForm", Close_Dialog(Sub(f) aoPictures.AddRange({"VisaPicture", "MasterCardPicture", "PaypalPicture"}.Select(Function(n) Find(Of PictureBox)(f, n).Image)))))
+        Assert.Empty(Run_Entry("OpenDonateForm", Close_Dialog(Sub(f) aoPictures.AddRange({"VisaPicture", "MasterCardPicture", "PaypalPicture"}.Select(Function(n) Member(Of PictureBox)(f, n).Image)))))
         Assert.Equal(3, aoPictures.Count)
         Assert.DoesNotContain(Nothing, aoPictures)
     End Sub
@@ -101,7 +144,7 @@ Public Class MainProgramTests
     Public Sub MenuPanel_HidesTheSideMenu_AndKeepsTheChoice()
         SetXml_KeyValue(ksMenuMaximized, True)
         Quiet(Sub() Run_Entry("ToggleMenuPanel"))
-        Assert.True(Find(Of SplitContainer)(oMain, "MainSplitContainer").Panel1Collapsed)
+        Assert.True(Member(Of SplitContainer)(oMain, "MainSplitContainer").Panel1Collapsed)
         Assert.False(GetXml_KeyBoolean(XmlDocReference, ksMenuMaximized))
     End Sub
 
@@ -109,7 +152,7 @@ Public Class MainProgramTests
     Public Sub HeaderRow_HidesTheHeaderRow_AndKeepsTheChoice()
         SetXml_KeyValue(ksList, True, "-1934101785")
         Quiet(Sub() Run_Entry("ToggleHeaderRow"))
-        Assert.Equal(0, Find(Of TableLayoutPanel)(oMain, "LayoutPanelOne").RowStyles(0).Height)
+        Assert.Equal(0, Member(Of TableLayoutPanel)(oMain, "LayoutPanelOne").RowStyles(0).Height)
         Assert.False(GetXml_KeyBoolean(XmlDocReference, ksList, "-1934101785"))
     End Sub
 
@@ -129,14 +172,21 @@ Public Class MainProgramTests
 
     <Fact>
     Public Sub DashboardColumns_AddAndRemove_KeepTheLayout()
-        Dim oDashboard As TableLayoutPanel = Find(Of TableLayoutPanel)(oMain, "LayoutPanelTwo")
-        Dim iColumns As Integer = oDashboard.ColumnCount
+        Dim oDashboard As TableLayoutPanel = Member(Of TableLayoutPanel)(oMain, "LayoutPanelTwo")
         Quiet(Sub() Run_Entry("AddDashboardColumn"))
-        Assert.Equal(iColumns + 2, oDashboard.ColumnCount)
-        Dim stLayout As String = GetXml_KeyString(XmlDocReference, ksDashboardPercentXml)
-        Assert.NotEqual(String.Empty, stLayout)
+        Assert.Equal(3, oDashboard.ColumnCount)
+        Assert.IsType(Of FlowLayoutPanel)(oDashboard.GetControlFromPosition(2, 0))
+        Assert.Equal("25|75", GetXml_KeyString(XmlDocReference, ksDashboardPercentXml))
         Quiet(Sub() Run_Entry("ResetColumnLayout"))
-        Assert.Equal(iColumns, oDashboard.ColumnCount)
+        Assert.Equal(1, oDashboard.ColumnCount)
+        Assert.Equal(100, oDashboard.ColumnStyles(0).Width)
+    End Sub
+
+    <Fact>
+    Public Sub RefreshInterval_OfTenMinutes_IsKept()
+        Quiet(Sub() Run_Entry("SelectInterval10"))
+        Assert.Equal(10, GetXml_KeyInteger(XmlDocReference, "-1934104413"))
+        Assert.Equal(600000, Member(Of Timer)(oMain, "PollTimer").Interval)
     End Sub
 
 #End Region
@@ -149,13 +199,27 @@ Public Class MainProgramTests
         Dim oMessages As List(Of String) = Run_Entry("ImportDatabaseFile", Answer(DialogResult.OK))
         Assert.Empty(oMessages)
         Dim stCopy As String = IO.Path.Combine(stFolder, "-1934158961")
-        Assert.True(IO.File.Exists(stCopy))
-        Using oCopy As New SQLiteConnection(Get_ConnectionString(stCopy))
-            oCopy.Open()
-            Using oCommand As New SQLiteCommand("SELECT COUNT(*) FROM sqlite_master WHERE type='table'", oCopy)
-                Assert.True(CInt(oCommand.ExecuteScalar()) > 50)
-            End Using
-        End Using
+        Assert.True(Count_Tables(stCopy) > 50)
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseCopy_IsRestored()
+        Show_Login()   ' the start's login attaches the restore to the program's worker
+        SetXml_KeyValue("-1934161013", stFolder)
+        Run_Entry("ImportDatabaseFile", Answer(DialogResult.OK))
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TableCurrency (id_cn, id_cy, nm_en) VALUES (41, 'CHF', 'Switzerland');", oConnection, False))
+        Dim stCopy As String = IO.Path.Combine(stFolder, "-1934158961")
+        Assert.Empty(Run_Entry("ChooseImportFile", Answer(DialogResult.Yes), Sub(f)
+                                                                              ' The file dialog: the copy's path typed as its file name, then Open.
+                                                                              All_Controls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = stCopy
+                                                                              All_Controls(f).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+                                                                          End Sub))
+        Dim dEnd As Date = Date.Now.AddSeconds(20)
+        While SharedContext.Worker.IsBusy AndAlso Date.Now < dEnd
+            Application.DoEvents()
+        End While
+        Open_Connection(oConnection)
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM TableCurrency"))
     End Sub
 
 #End Region
@@ -164,31 +228,90 @@ Public Class MainProgramTests
 
     <Fact>
     Public Sub Currencies_AnAddedCurrencyIsListedWhenOpenedAgain()
-        ExecuteSQLNonQuery("INSERT INTO TableCurrency (id_cn, id_cy, nm_en) VALUES ('CH', 'CHF', 'Switzerland');", oConnection)
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TableCurrency (id_cn, id_cy, nm_en) VALUES (41, 'CHF', 'Switzerland');", oConnection, False))
         Assert.Empty(Run_Entry("OpenCurrencyForm", Close_Dialog(Sub(f)
-                                                                     Dim oList As DataGridView = Find(Of DataGridView)(f, "DGV_CurrencyList")
+                                                                     Dim oList As DataGridView = Member(Of DataGridView)(f, "DGV_CurrencyList")
                                                                      oList.Rows(0).Selected = True
-                                                                     Find(Of Button)(f, "Btn_CurrencySelect").PerformClick()
-                                                                     Find(Of ComboBox)(f, "CB_Currency").SelectedItem = "CHF"
-                                                                     Find(Of Button)(f, "OK").PerformClick()
+                                                                     Member(Of Button)(f, "Btn_CurrencySelect").PerformClick()
+                                                                     Member(Of ComboBox)(f, "CB_Currency").SelectedItem = "CHF"
+                                                                     Member(Of Button)(f, "OK").PerformClick()
                                                                  End Sub)))
         Dim aoManaged As New List(Of Object)
         Assert.Empty(Run_Entry("OpenCurrencyForm", Close_Dialog(Sub(f)
-                                                                     Dim oManaged As DataGridView = Find(Of DataGridView)(f, "DGV_CurrencyManaged")
+                                                                     Dim oManaged As DataGridView = Member(Of DataGridView)(f, "DGV_CurrencyManaged")
                                                                      aoManaged.AddRange(oManaged.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("DGV_CurrencyManaged_id_cn").Value))
                                                                  End Sub)))
         Assert.Contains("CHF", aoManaged)
     End Sub
 
     <Fact>
+    Public Sub Colours_AChosenColourIsKept()
+        Dim oTextColour As Color = GesFineColor.ColorText
+        SharedContext.SelectorForm = New F_Selector
+        SharedContext.SelectorForm.Open()
+        Try
+            Dim oChosen As Color = Color.FromArgb(255, 10, 120, 200)
+            ' The colour picked for the text of the lines, as the grid's colour picker leaves it in its cell. The OK
+            ' ends by rebuilding the selector bar, which reads the plug-in table under a hidden name (README): that
+            ' message is closed.
+            Run_Entry("OpenColorForm", Close_Dialog(Sub(f)
+                                                        Color_Cell(f, "c_No Use 3 Line").Style.ForeColor = oChosen
+                                                        Member(Of Button)(f, "OkButton").PerformClick()
+                                                    End Sub))
+            Dim oShown As Color
+            Assert.Empty(Run_Entry("OpenColorForm", Close_Dialog(Sub(f) oShown = Color_Cell(f, "c_No Use 3 Line").Style.ForeColor)))
+            Assert.Equal(oChosen.ToArgb(), oShown.ToArgb())
+        Finally
+            GesFineColor.ColorText = oTextColour   ' the colours are the program's: the other tests keep theirs
+            SharedContext.SelectorForm.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Function Color_Cell(ByVal oForm As Form, ByVal stKey As String) As DataGridViewCell
+        Dim oGrid As DataGridView = Member(Of DataGridView)(oForm, "ColorGrid")
+        Dim oRow As DataGridViewRow = oGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Tag IsNot Nothing AndAlso CType(r.Tag, ColorItem).stKey = stKey)
+        Return oRow.Cells(Member(Of DataGridViewColumn)(oForm, "DisplayColumn").Index)
+    End Function
+
+    <Fact>
     Public Sub Licence_WithAnEmptyField_GetsTheProgramsMessage()
         Dim oMessages As New List(Of String)
         oMessages = Run_Entry("OpenListForm", Close_Dialog(Sub(f)
-                                                               Find(Of TextBox)(f, "TB_Mail").Text = "me@example.org"
-                                                               Find(Of Button)(f, "OK").PerformClick()
+                                                               Member(Of TextBox)(f, "TB_Mail").Text = "me@example.org"
+                                                               Member(Of Button)(f, "OK").PerformClick()
                                                            End Sub))
         Assert.Equal(1, oMessages.Count)
         Assert.Contains(oRM.GetString("Form_Empty_Data"), oMessages(0))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateCheck_OffersTheNewerVersionOfTheUpdateAddress()
+        Dim stVersion As String = IO.Path.Combine(stFolder, "version.txt")
+        IO.File.WriteAllLines(stVersion, {"99.0.0.0", "file://" & stFolder & "/GesFine-99.zip"})
+        SetXml_KeyValue("UpdateUrl", New Uri(stVersion).AbsoluteUri)
+        Dim stAsked As String = Nothing
+        Assert.Empty(Run_Entry("CheckForUpdates", Sub(f)
+                                                      stAsked = f.Text
+                                                      Answer(DialogResult.No)(f)
+                                                  End Sub))
+        Assert.Equal("-1934141200", stAsked)
+    End Sub
+
+    <Fact>
+    Public Sub NewDatabase_IsCreatedInTheChosenFolder_WithItsTables()
+        Dim stNew As String = IO.Path.Combine(stFolder, "New")
+        IO.Directory.CreateDirectory(stNew)
+        Dim stSavedPath As String = GetReg_KeyString(KeyNameDb, String.Empty)
+        Try
+            Assert.Empty(Run_Entry("LoginAndInitialize", Close_Dialog(Sub(f)
+                                                                          Member(Of TextBox)(f, "TextBoxDirectory").Text = stNew
+                                                                          Member(Of Button)(f, "ButtonOk").PerformClick()
+                                                                      End Sub)))
+        Finally
+            SetReg_KeyString(KeyNameDb, stSavedPath)
+        End Try
+        ' The new database's file name is hidden: its stand-in gives the id's text.
+        Assert.True(Count_Tables(IO.Path.Combine(stNew, "-1934158868")) > 50)
     End Sub
 
 #End Region

@@ -40,12 +40,22 @@ Public Class MainSecurityGraphTests
     End Function
 
     <Fact>
-    Public Sub ReturnPlugin_HostsTheChartFormWithItsGraphAndToolbarInTheFollowedPanel()
-        Dim oGraph As MainSecurityGraph.F_SGraph = Follow.oF_SGraph
-        Assert.Same(M(Of SplitContainer)(Follow, "Split_S_Followed1").Panel1, oGraph.Parent)
-        Assert.IsType(Of ZedGraph.ZedGraphControl)(M(Of Object)(oGraph, "graphique"))
-        Assert.Same(M(Of SplitContainer)(oGraph, "SplitContainerOption").Panel1, oGraph.oToolGraph.Parent)
-        Assert.Equal(1, Get_PluginTable().Select("PluginKey = 'MainSecurityGraph'").Length)
+    Public Sub Select_PluginMain_ShowsTheFollowedPanelWithTheChartFormInTheMainWindow()
+        Dim oMain As New GesFine.F_Main
+        oMain.CreateControl()
+        GesFine.SharedContext.MainForm = oMain
+        Try
+            Quiet(Sub() Select_PluginMain("MainSecurityGraph", True, Nothing))
+
+            Assert.Same(oPlugin.ReturnPlugin(), GesFine.ForPlugin.F_Main_Panel_MainPlugin_Return().Controls(0))
+            Dim oGraph As MainSecurityGraph.F_SGraph = Follow.oF_SGraph
+            Assert.Same(M(Of SplitContainer)(Follow, "Split_S_Followed1").Panel1, oGraph.Parent)
+            Assert.IsType(Of ZedGraph.ZedGraphControl)(M(Of Object)(oGraph, "graphique"))
+            Assert.Same(M(Of SplitContainer)(oGraph, "SplitContainerOption").Panel1, oGraph.oToolGraph.Parent)
+        Finally
+            GesFine.SharedContext.MainForm = Nothing
+            oMain.Dispose()
+        End Try
     End Sub
 
     <Fact>
@@ -60,7 +70,7 @@ Public Class MainSecurityGraphTests
     End Sub
 
     <Fact>
-    Public Sub FollowedTreeMenu_PerfoSoldBought_OpensTheGainCalculatorOnce()
+    Public Sub FollowedTreeMenu_PerfoSoldBought_OpensTheGainCalculator()
         Quiet(Sub() M(Of ToolStripMenuItem)(Follow, "TSMI_TS_PerfoSoldBought").PerformClick())
         Assert.NotNull(Open_GainCalculator())
     End Sub
@@ -98,13 +108,46 @@ Public Class MainSecurityGraphTests
     End Sub
 
     <Fact>
-    Public Sub ReturnParametersSelected_GivesTheIndicatorChosenInTheCombo()
-        Dim oGraph As MainSecurityGraph.F_SGraph = Follow.oF_SGraph
-        M(Of ComboBox)(oGraph, "CmbCouleur2").SelectedValue = CInt(PGraphIndicator.BollingerBand)
+    Public Sub ApplyParameters_SetsTheStopPeriod_AndReturnParametersSelectedGivesItBackWithTheIndicatorChoices()
+        Quiet(Sub() oPlugin.ApplyParameters(strTagFGND & "|Graph/" & CstTSIndicatorDefault_STOP & "=7," & CstTSIndicatorDefault_RSI & "=14"))
 
-        Dim stParameters As String = oPlugin.ReturnParametersSelected()
+        Dim astCouples As String() = oPlugin.ReturnParametersSelected().Split(";"c)
 
-        Assert.Contains(";" & CstTSIndicatorDefault_PRICE & "=" & CInt(PGraphIndicator.BollingerBand) & ";", stParameters)
+        Assert.Equal(26, astCouples.Length)
+        Assert.Contains(CstTSIndicatorDefault_STOP & "=7", astCouples)
+        Assert.Contains(CstTSIndicatorDefault_RSI & "=14", astCouples)
+        Assert.Contains(strTagSelectedStop & "=0", astCouples)
+    End Sub
+
+    <Fact>
+    Public Sub GroupingCombo_BuildsTheFollowedTree_WhichTheHostReadsAsTheItemsControl()
+        Dim oGrouping As ToolStripComboBox = M(Of ToolStripComboBox)(Follow.oF_SGraph, "ToolStripGroupe")
+        Assert.Null(oPlugin.ReturnControlOfItems())
+
+        Quiet(Sub() oGrouping.SelectedIndex = 2)
+
+        Dim oTree As AdvancedDataGridView.TreeGridView = Assert.IsType(Of AdvancedDataGridView.TreeGridView)(oPlugin.ReturnControlOfItems())
+        Assert.Equal(oGrouping.SelectedItem.ToString(), oTree.Columns(0).HeaderText)
+        Assert.Same(oTree.Nodes, oPlugin.ReturnAllItems())
+    End Sub
+
+    <Fact>
+    Public Sub ReloadUserInterface_TranslatesTheFollowedPanelAndItsMenu()
+        Quiet(Sub() oPlugin.ReloadUserInterface())
+
+        Assert.Equal("Expand", M(Of ToolStripMenuItem)(Follow, "TSMI_TS_Expand").Text)
+        Assert.Equal("Followed securities", M(Of Label)(Follow, "L_S_Followed_TS").Text)
+    End Sub
+
+    <Fact>
+    Public Sub FollowedTitleClick_HidesTheChartZone_AndKeepsTheChoiceInTheSettings()
+        Dim oSplit As SplitContainer = M(Of SplitContainer)(Follow, "Split_S_Followed1")
+        Dim bHidden As Boolean = oSplit.Panel1Collapsed
+
+        Quiet(Sub() M(Of Label)(Follow, "L_S_Followed_TS").GetType().GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(M(Of Label)(Follow, "L_S_Followed_TS"), {EventArgs.Empty}))
+
+        Assert.Equal(Not bHidden, oSplit.Panel1Collapsed)
+        Assert.Equal(Not bHidden, GetXml_KeyBoolean(XmlDocReference, SubNode_Splitter1_DisplayGraphInHideKey, G_STR))
     End Sub
 
 End Class

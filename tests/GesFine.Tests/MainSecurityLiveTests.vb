@@ -3,22 +3,28 @@ Imports Xunit
 
 ''' <summary>
 ''' The live list (023): Load_Main, run through the form's own delegate as PluginClass runs it, copies into S_MAIN
-''' the S_LIVE rows of the securities ticked in the watch list (its tree plug-in), newest first, and the grid
-''' shows them; a click on a sortable header orders them again.
+''' the S_LIVE rows of the securities ticked in the watch list (the securities panel 038, which it asks as
+''' "Treeview_WatchMarket_GesFine.DLL"), newest first, and the grid shows them; a click on a sortable header orders
+''' them again. (PluginClass.ReturnPlugin stops at the hidden property name GesFineMsg.Sql_DoubleBuffered.)
 ''' </summary>
 Public Class MainSecurityLiveTests
     Implements IDisposable
 
+    Private ReadOnly oHosts As New List(Of Form)
+
     ' What the tests put in the shared data sets and the plug-in table is taken out again.
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim oRow As DataRow = Get_PluginTable().Rows.Find("Treeview_WatchMarket_GesFine")
-        If oRow IsNot Nothing Then Get_PluginTable().Rows.Remove(oRow)
+        For Each oHost As Form In oHosts
+            oHost.Dispose()
+        Next
+        Update_PluginReset()
         If oDataSetMain.Tables.Contains("S_MAIN") Then oDataSetMain.Tables.Remove("S_MAIN")
         If oDataSetLive.Tables.Contains("S_LIVE") Then oDataSetLive.Tables.Remove("S_LIVE")
     End Sub
 
     ''' <summary>S_LIVE with the securities 11, 12 (newest) and 13, the watch list 1 with 11 and 13 ticked; the list shown and loaded.</summary>
-    Private Shared Function Show_LiveList() As MainSecurityLive.F_SLive
+    Private Function Show_LiveList() As MainSecurityLive.F_SLive
+        New_Database()
         Dim oLive As New DataTable("S_LIVE")
         oLive.Columns.Add("SECU_ID", GetType(Integer))
         oLive.Columns.Add("VALUE_ID", GetType(Integer))
@@ -42,18 +48,18 @@ Public Class MainSecurityLiveTests
         oDataSetLive.Tables.Add(oLive)
         If oDataSetMain.Tables.Contains("S_MAIN") Then oDataSetMain.Tables.Remove("S_MAIN")
 
-        Dim oTree As New TreeView
-        Dim oList As TreeNode = oTree.Nodes.Add("1", "Watched")
-        oList.Tag = New SecurityList With {.iIdList = 1}
-        oList.Checked = True
+        ' The panels the list asks for, as the main window shows them: the classification panel loaded, the securities
+        ' panel given its watch list (its own load reads the lists with hidden SQL, see SelectSecurityTests).
+        Dim oClass As PluginUIInterface.IPlugin = Get_Plugin("Treeview_SubClassToDisplayAll_GesFine.dll", True)
+        oHosts.Add(Show_Plugin(oClass))
+        Quiet(Sub() oClass.LoadDataAll(0))
+        Dim oWatch As PluginUIInterface.IPlugin = Get_Plugin("Treeview_WatchMarket_GesFine.DLL", True)
+        oHosts.Add(Show_Plugin(oWatch))
+        Dim oList As New TreeNode("Watched") With {.Name = "1", .Tag = New SecurityList With {.iIdList = 1}, .Checked = True}
         For Each iId As Integer In {11, 12, 13}
-            Dim oNode As TreeNode = oList.Nodes.Add(iId.ToString, iId.ToString)
-            oNode.Tag = New SecurityStock With {.iIdSecurity = iId}
-            oNode.Checked = (iId <> 12)
+            oList.Nodes.Add(New TreeNode(iId.ToString) With {.Name = iId.ToString, .Tag = New SecurityStock With {.iIdSecurity = iId}, .Checked = (iId <> 12)})
         Next
-        Dim oRow As DataRow = Get_PluginTable().Rows.Find("Treeview_WatchMarket_GesFine")
-        If oRow Is Nothing Then oRow = Get_PluginTable().Rows.Add("Treeview_WatchMarket_GesFine", 0, "", "", 0, "", "", Nothing, 0)
-        oRow(C_COLUMN_PLUGIN_OBJECT) = New TreePanel(oTree)
+        CType(oWatch.ReturnControlOfItems(), TreeView).Nodes.Add(oList)
 
         Dim oForm As New MainSecurityLive.F_SLive
         oForm.Handler_F_SLive()
@@ -90,6 +96,49 @@ Public Class MainSecurityLiveTests
             Assert.Equal({11, 13}, IdsShown())
             Assert.Equal(2, oGrid.RowCount)
         End Using
+    End Sub
+
+    ''' <summary>The reset button has the panels tick everything again (038: all the list's securities) and lists them all.</summary>
+    <Fact>
+    Public Sub ResetButton_TicksTheWholeWatchListAgain_AndListsItAll()
+        Using oForm As MainSecurityLive.F_SLive = Show_LiveList()
+            Quiet(Sub() Find(Of ToolStrip)(oForm, "Tool_S_Live").Items("Btn_S_Live_Erase").PerformClick())
+            Assert.Equal({12, 13, 11}, IdsShown())
+            Assert.Equal(3, oForm.GetDataGrid().RowCount)
+        End Using
+    End Sub
+
+    ''' <summary>The column menu opens the main program's column dialog (F_Col); a column taken out there is saved in the list's setting and hidden.</summary>
+    <Fact>
+    Public Sub ColumnMenu_TakesAColumnOutInTheColumnDialog_SavedAndHidden()
+        Dim oMain As New GesFine.F_Main
+        Try
+            Using oForm As MainSecurityLive.F_SLive = Show_LiveList()
+                ' The main window the dialog belongs to (made after the list's load: its status bar has no window yet).
+                oMain.CreateControl()
+                GesFine.SharedContext.MainForm = oMain
+                Dim oGrid As DataGridView = oForm.GetDataGrid()
+                ' The layout PluginClass.OpenForm writes when the saved one does not fit the grid.
+                SetXml_KeyValue("SLiveStock_List", DGV_Reset_DisplayColumn(oGrid.Columns, oForm.GetHiddenIndexColumn().Index), "Livestock_List_GesFine.DLL")
+                Dim oMenu As ToolStripMenuItem = CType(CType(Find(Of ToolStrip)(oForm, "Tool_S_Live").Items("TSMI_S_LiveColumn"), ToolStripDropDownItem).DropDownItems("TSMI_S_LiveColumnDisplay"), ToolStripMenuItem)
+                Dim stFirst As String = Nothing
+                Assert.Empty(Run_WithDialogs(Sub() oMenu.PerformClick(),
+                                             Sub(oDialog As Form)
+                                                 Dim oList As DataGridView = Find(Of DataGridView)(oDialog, "DGV_Column")
+                                                 stFirst = oList.Rows(0).Cells("DGV_Column_f_d").Value.ToString
+                                                 oList.ClearSelection()
+                                                 oList.Rows(0).Selected = True
+                                                 Find(Of Button)(oDialog, "Btn_ColumnDeselect").PerformClick()
+                                                 Find(Of Button)(oDialog, "OK").PerformClick()
+                                             End Sub))
+                Dim oHidden As DataGridViewColumn = oGrid.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.HeaderText = stFirst)
+                Assert.False(oHidden.Visible)
+                Assert.StartsWith(Boolean.FalseString & ";", GetXml_KeyString(XmlDocReference, "SLiveStock_List", "Livestock_List_GesFine.DLL").Split("|"c)(oHidden.Index))
+            End Using
+        Finally
+            oMain.Dispose()
+            GesFine.SharedContext.MainForm = Nothing
+        End Try
     End Sub
 
 End Class

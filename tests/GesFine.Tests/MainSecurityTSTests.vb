@@ -3,8 +3,10 @@ Imports GesFineBdd.BddMod
 Imports Xunit
 
 ''' <summary>
-''' The security transactions (026): the plug-in as the registry gives it shows the transactions of the database in
-''' its grid; a buy entered in its buy/sell dialog (OpenForm1) is saved to TransactionSecurityOrigin.
+''' The security transactions (026): the plug-in as the registry gives it shows the transactions of the holder's
+''' accounts in its grid; a buy, a sell (OpenForm1) or a coupon (OpenForm3) entered in its dialogs is saved to
+''' TransactionSecurityOrigin; its toolbar modifies (the buy/sell dialog) and deletes the selected transaction;
+''' OpenForm2 opens the option dialog.
 ''' </summary>
 Public Class MainSecurityTSTests
     Implements IDisposable
@@ -41,27 +43,14 @@ Public Class MainSecurityTSTests
     <Fact>
     Public Sub Buy_EnteredInTheDialog_IsSaved()
         Dim stMessage As String = Nothing
-        ' The dialog: the security, the quantity, the price and the amount, then the buy button; the message that follows
-        ' is the stop at the hidden table name of the id read-back (ids 1302231824, 1302231933); then the dialog is closed.
-        Dim astLeft As List(Of String) = Run_WithDialogs(
-            Sub() Get_TSOPlugin().OpenForm1(FormType.FTAdd, IntPtr.Zero, New Object() {New TransactionSecurityOrigin With {.iIdAccount = 1}}),
-            Sub(oForm)
-                Dim oSecurity As ComboBox = Find(Of ComboBox)(oForm, "cbx_ItemType")
-                oSecurity.SelectedIndex = oSecurity.FindStringExact("ACME")
-                Find(Of NumericUpDown)(oForm, "udc_totalqty").Value = 10
-                Find(Of NumericUpDown)(oForm, "udc_iceberg").Value = 25
-                Find(Of NumericUpDown)(oForm, "nud_stpprice").Value = 250
-                Find(Of Button)(oForm, "btn_buy").PerformClick()
-            End Sub,
-            Sub(oForm)
-                stMessage = String.Join(" ", oForm.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).Select(Function(c) c.Text))
-                oForm.Close()
-            End Sub,
-            Sub(oForm) oForm.Close())
-        Assert.Empty(astLeft)
+        ' After the save, the one message is the stop at the hidden table name of the id read-back (ids 1302231824,
+        ' 1302231933); then the dialog is closed.
+        Assert.Empty(Enter_BuySell(False, 10, 25, 250, Sub(oForm)
+                                                           stMessage = String.Join(" ", oForm.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).Select(Function(c) c.Text))
+                                                           oForm.Close()
+                                                       End Sub, Sub(oForm) oForm.Close()))
         Assert.Contains("1302231933", stMessage)
-        LoadTableBddInTableDts("TSO_Test", "SELECT * FROM TransactionSecurityOrigin", oConnection, oDataSetMain, Nothing)
-        Dim oRow As DataRow = oDataSetMain.Tables("TSO_Test").Rows.Cast(Of DataRow).Single()
+        Dim oRow As DataRow = Get_Rows().Single()
         Assert.Equal({5, 1, CInt(TSStatus.Buy), CInt(TSKind.Cash)}, {CInt(oRow("IdSecurityStock")), CInt(oRow("IdAccount")), CInt(oRow("Status")), CInt(oRow("Kind"))})
         Assert.Equal({10D, 25D, -250D}, {CDec(oRow("NbSecurity")), CDec(oRow("Value")), CDec(oRow("Amount"))})
     End Sub
@@ -153,27 +142,27 @@ Public Class MainSecurityTSTests
         Dim oHost As Form = Nothing
         Quiet(Sub() oHost = Show_Plugin(Get_TSOPlugin()))
         Using oHost
-            Dim dcShown As Decimal
+            Dim adcShown() As Decimal = Nothing
             Dim oToolStrip As ToolStrip = Find(Of ToolStrip)(oHost, "ToolStrip")
             Assert.Empty(Run_WithDialogs(Sub() oToolStrip.Items("ToolStripButton_Modifier").PerformClick(),
                                          Sub(oForm)
-                                             dcShown = Find(Of NumericUpDown)(oForm, "udc_totalqty").Value
+                                             adcShown = {Find(Of NumericUpDown)(oForm, "udc_totalqty").Value, Find(Of NumericUpDown)(oForm, "udc_iceberg").Value}
                                              Find(Of Button)(oForm, "btrn_cancel").PerformClick()
                                          End Sub))
-            Assert.Equal(10D, dcShown)
+            Assert.Equal({10D, 25D}, adcShown)
         End Using
     End Sub
 
     <Fact>
     Public Sub OpenForm2_OpensTheOptionDialogOnTheTransaction()
-        Assert.True(ExecuteSQLNonQuery("INSERT INTO TransactionSecurityOrigin (IdSecurityStock, IdAccount, Status, Kind, DateDetachment, NbSecurity, Value, Amount) VALUES (5, 1, 1, 2, '2026-01-02 12:00:00', 10, 25, -250)", oConnection, False, False, False))
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TransactionSecurityOrigin (IdSecurityStock, IdAccount, Status, Kind, DateDetachment, NbSecurity, Value, Amount) VALUES (5, 1, 1, 2, '2026-01-02 12:00:00', 10, 25, 250)", oConnection, False, False, False))
         Dim oShown As Form = Nothing
         Assert.Empty(Run_WithDialogs(Sub() Get_TSOPlugin().OpenForm2(FormType.FTModify, IntPtr.Zero, New Object() {Get_TSOData(1)}),
                                      Sub(oForm)
                                          oShown = oForm
                                          oForm.Close()
                                      End Sub))
-        Assert.True(TypeOf oShown Is MainSecurityTS.F_TSOOption, String.Join("|", oShown.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).Select(Function(c) c.Text)))
+        Assert.IsType(Of MainSecurityTS.F_TSOOption)(oShown)
     End Sub
 
 End Class

@@ -40,4 +40,26 @@ Public Class MainStateTSTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PageSetup_OpensThePageSetupDialog()
+        SelectCategoryTests.New_Database()
+        Using oHost As New Form
+            Dim oPlugin As New MainStateTS.PluginClass
+            RunClosingDialogs(Sub()
+                                  oHost.Controls.Add(oPlugin.ReturnPlugin())
+                                  oHost.Show()
+                              End Sub)
+            Dim oPrint As ToolStripDropDownButton = CType(Find(Of ToolStrip)(oHost, "Tool_StateTS").Items("TSMI_Print"), ToolStripDropDownButton)
+            Dim oShown As New List(Of Form)
+
+            Assert.Empty(Run_WithDialogs(Sub() oPrint.DropDownItems("TSMI_PageSetup").PerformClick(), Sub(oForm)
+                                                                                                        oShown.Add(oForm)
+                                                                                                        oForm.Close()
+                                                                                                    End Sub))
+
+            ' Mono's page setup dialog, which on a machine with no printer is Mono's own error box.
+            Assert.Single(oShown)
+        End Using
+    End Sub
+
 End Class

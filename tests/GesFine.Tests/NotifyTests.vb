@@ -80,6 +80,114 @@ Public Class NotifyTests
         Assert.Empty(shown)
     End Sub
 
+    ''' <summary>The popup menu's settings item opens F_Setup; OK writes the values chosen to the settings file beside the database.</summary>
+    <Fact>
+    Public Sub SetupMenu_OK_SavesTheChosenTimingsToTheSettingsFile()
+        Dim stDir As String = UseNewDatabase()
+        BddMod.stPathSetting = Path.Combine(stDir, BddMod.NomFicSetting)
+        Dim oCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim oUICulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+        Dim oDefaults() As Globalization.CultureInfo = {Globalization.CultureInfo.DefaultThreadCurrentCulture, Globalization.CultureInfo.DefaultThreadCurrentUICulture}
+        Try
+            Using oForm As New GesFineNotify.F_Main
+                ' As ModMain.Main starts it: the popup is the notifier's main form.
+                GetType(GesFineNotify.F_Main).Assembly.GetType("GesFineNotify.ModMain").GetField("oFormMain", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, oForm)
+                Dim oItem As ToolStripMenuItem = CType(GetType(GesFineNotify.F_Main).GetProperty("ThemeMonitoring", Hidden).GetValue(oForm), ToolStripMenuItem)
+                Dim shown As List(Of String) = Run_WithDialogs(
+                    Sub() oItem.PerformClick(),
+                    Sub(oSetup As Form)
+                        CType(oSetup.Controls.Find("NUD_TimerShowHistory", True)(0), NumericUpDown).Value = 40
+                        CType(oSetup.Controls.Find("NUD_LiquidationPeriod", True)(0), NumericUpDown).Value = 7
+                        CType(oSetup.Controls.Find("CB_EnableSecurity", True)(0), CheckBox).Checked = True
+                        CType(oSetup.Controls.Find("OK", True)(0), Button).PerformClick()
+                    End Sub)
+                Assert.Empty(shown)
+            End Using
+            Dim oSaved As New Xml.XmlDocument
+            oSaved.Load(BddMod.stPathSetting)
+            Assert.Equal(40, BddMod.GetXml_KeyInteger(oSaved, "LiquidationInterval", String.Empty))
+            Assert.Equal(7, BddMod.GetXml_KeyInteger(oSaved, "TimerMainInterval", String.Empty))
+            Assert.True(BddMod.GetXml_KeyBoolean(oSaved, "EnableGrowth", String.Empty))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+            Threading.Thread.CurrentThread.CurrentUICulture = oUICulture
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = oDefaults(0)
+            Globalization.CultureInfo.DefaultThreadCurrentUICulture = oDefaults(1)
+            BddMod.stPathSetting = String.Empty
+            SQLiteConnection.ClearAllPools()
+            Directory.Delete(stDir, True)
+        End Try
+    End Sub
+
+    Private Shared Function MenuItem(ByVal oForm As GesFineNotify.F_Main, ByVal stName As String) As ToolStripMenuItem
+        Return CType(GetType(GesFineNotify.F_Main).GetProperty(stName, Hidden).GetValue(oForm), ToolStripMenuItem)
+    End Function
+
+    ''' <summary>The menu's "disable" item suspends the checks (setting and timer) and a second click resumes them.</summary>
+    <Fact>
+    Public Sub DisableMenu_SuspendsTheChecks_AndASecondClickResumesThem()
+        Dim stDir As String = UseNewDatabase()
+        Dim shown As List(Of String) = RunClosingDialogs(
+            Sub()
+                Using oForm As New GesFineNotify.F_Main
+                    Dim oTimer As Timer = CType(GetType(GesFineNotify.F_Main).GetProperty("TimClear", Hidden).GetValue(oForm), Timer)
+                    MenuItem(oForm, "PauseMonitoring").PerformClick()
+                    Assert.True(BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, "IsArchived", String.Empty))
+                    Assert.False(oTimer.Enabled)
+                    MenuItem(oForm, "PauseMonitoring").PerformClick()
+                    Assert.False(BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, "IsArchived", String.Empty))
+                    Assert.True(oTimer.Enabled)
+                    Assert.Equal(3 * 60 * 1000, oTimer.Interval)
+                End Using
+            End Sub)
+        Assert.Empty(shown)
+        SQLiteConnection.ClearAllPools()
+        Directory.Delete(stDir, True)
+    End Sub
+
+    ''' <summary>The menu's "position" item shows the popup to be moved; dragging it saves its new place.</summary>
+    <Fact>
+    Public Sub PositionMenu_ThenDrag_SavesThePopupsNewPosition()
+        Dim stDir As String = UseNewDatabase()
+        Dim shown As List(Of String) = RunClosingDialogs(
+            Sub()
+                Using oForm As New GesFineNotify.F_Main
+                    MenuItem(oForm, "TsmRefresh").PerformClick()
+                    Assert.True(oForm.Visible)
+                    Dim oStart As Point = oForm.Location
+                    Dim oMouse As Type = GetType(Control)
+                    oMouse.GetMethod("OnMouseDown", Hidden).Invoke(oForm, {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
+                    oMouse.GetMethod("OnMouseMove", Hidden).Invoke(oForm, {New MouseEventArgs(MouseButtons.Left, 0, 30, 5, 0)})
+                    oMouse.GetMethod("OnMouseUp", Hidden).Invoke(oForm, {New MouseEventArgs(MouseButtons.Left, 1, 30, 5, 0)})
+                    Assert.Equal(oStart.X + 20, BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "PositionX", String.Empty))
+                    Assert.Equal(oStart.Y - 5, BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "PositionY", String.Empty))
+                End Using
+            End Sub)
+        Assert.Empty(shown)
+        SQLiteConnection.ClearAllPools()
+        Directory.Delete(stDir, True)
+    End Sub
+
+    ''' <summary>The menu's refresh item computes the notifications again (Load_Notifications) and shows the popup.</summary>
+    <Fact>
+    Public Sub RefreshMenu_ComputesTheNotificationsAndShowsThePopup()
+        Dim stDir As String = UseNewDatabase()
+        Dim shown As List(Of String) = RunClosingDialogs(
+            Sub()
+                Using oForm As New GesFineNotify.F_Main
+                    MenuItem(oForm, "Actualiser").PerformClick()
+                    Assert.True(oForm.Visible)
+                    Assert.Equal(BddMod.oRM.GetString("msgNoHolderSelected"), CType(GetType(GesFineNotify.F_Main).GetProperty("LblSecteur", Hidden).GetValue(oForm), Label).Text)
+                End Using
+            End Sub)
+        Assert.Empty(shown)
+        For Each stTable As String In {"Notifications", "NotificationsHolder"}
+            If BddMod.oDataSetMain.Tables.Contains(stTable) Then BddMod.oDataSetMain.Tables.Remove(stTable)
+        Next
+        SQLiteConnection.ClearAllPools()
+        Directory.Delete(stDir, True)
+    End Sub
+
     <Fact>
     Public Sub AddNotificationGeneric_StoresTheNotificationAndReturnsItsId()
         Dim stDir As String = UseNewDatabase()

@@ -61,6 +61,20 @@ Public Class SelectMarkerTests
         Assert.True(Tree.ImageList.Images.ContainsKey(Color.Red.ToArgb().ToString))
     End Sub
 
+    ''' <summary>As 012 and 017 ask through the key "Marker": all ticked or not; 017's ResetData ticks all.</summary>
+    <Fact>
+    Public Sub HostAsksUnderItsKey_WhetherAllAreTicked_AndResetDataTicksAll()
+        Dim oAsked As PluginUIInterface.IPlugin = Get_Plugin("Marker", False)
+        Dim oTree As TreeView = CType(oAsked.ReturnControlOfItems(), TreeView)
+        Assert.True(Treeview_CtrlAllCheckUnCheck(True, oTree.Nodes, 0))
+
+        Quiet(Sub() Node("Work").Checked = False)
+        Assert.False(Treeview_CtrlAllCheckUnCheck(True, oTree.Nodes, 0))
+
+        Quiet(Sub() oAsked.ResetData())
+        Assert.True(Treeview_CtrlAllCheckUnCheck(True, oTree.Nodes, 0))
+    End Sub
+
     <Fact>
     Public Sub Untick_StaysUnticked_AndNoCheckAllCheckTickEveryMarker()
         Quiet(Sub() Node("Work").Checked = False)

@@ -16,7 +16,6 @@ Public Class SelectThirdPartyTests
         Add_ThirdParty(1, True, "Employer")
         Add_ThirdParty(1, False, "Bakery")
         Add_ThirdParty(3, False, "Elsewhere")
-        Get_ThirdPartyList(True, C_HOLDER)
         oHost = Show_Plugin(oPlugin)
         Quiet(Sub() oPlugin.LoadDataAll(0))
     End Sub
@@ -101,6 +100,47 @@ Public Class SelectThirdPartyTests
 
         Assert.Equal(Encrypt(1, "Baker"), Scalar("SELECT NameCrypted FROM ThirdPartyMoneyTable WHERE Id = 4"))
         Assert.Equal("Baker", Tree.Nodes("False").Nodes(1).Text)
+    End Sub
+
+    <Fact>
+    Public Sub Modify_AnEntryWithAnAddress_OpensTheAddressBooksContactDialog()
+        Add_Address(New Address With {.iIdHolder = C_HOLDER, .stNameDecrypted = "Martin"}, True)
+        ExecuteSQLNonQuery("UPDATE ThirdPartyMoneyTable SET IdAddress = (SELECT MAX(Id) FROM Address) WHERE Id = 4", oConnection, False)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+        Tree.SelectedNode = Leaf("Bakery")
+        Dim stShown As String = Nothing
+
+        Assert.Empty(Run_WithDialogs(Sub() Find(Of ToolStrip)(oHost, "Tool_TP").Items("Btn_TP_Modify").PerformClick(),
+                                     Sub(oForm)
+                                         stShown = Find(Of TextBox)(oForm, "TB_Name").Text
+                                         Find(Of Button)(oForm, "Cancel").PerformClick()
+                                     End Sub))
+
+        Assert.Equal("Martin", stShown)
+    End Sub
+
+    ''' <summary>As 012 and 017 ask through the key "ThirdParty": all ticked or not; 017's ResetData ticks all.</summary>
+    <Fact>
+    Public Sub HostAsksUnderItsKey_WhetherAllAreTicked_AndResetDataTicksAll()
+        Set_PluginMade("SelectThirdParty", oPlugin)
+        Dim oAsked As PluginUIInterface.IPlugin = Get_Plugin("ThirdParty", False)
+        Dim oTree As TreeView = CType(oAsked.ReturnControlOfItems(), TreeView)
+        Assert.True(Treeview_CtrlAllCheckUnCheck(True, oTree.Nodes, 1))
+
+        Quiet(Sub() Leaf("Shop").Checked = False)
+        Assert.False(Treeview_CtrlAllCheckUnCheck(True, oTree.Nodes, 1))
+
+        Quiet(Sub() oAsked.ResetData())
+        Assert.True(Treeview_CtrlAllCheckUnCheck(True, oTree.Nodes, 1))
+    End Sub
+
+    <Fact>
+    Public Sub Expand_OpensTheDebitAndCreditLists_AndCollapseClosesThem()
+        Click("Btn_TP_Expand")
+        Assert.True(Tree.Nodes.Cast(Of TreeNode).All(Function(n) n.IsExpanded))
+
+        Click("Btn_TP_Collapse")
+        Assert.True(Tree.Nodes.Cast(Of TreeNode).All(Function(n) Not n.IsExpanded))
     End Sub
 
     <Fact>
