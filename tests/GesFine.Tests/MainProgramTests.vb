@@ -164,7 +164,7 @@ Public Class MainProgramTests
     End Sub
 
     <Fact>
-    Public Sub DashboardUnlock_EnablesTheColumnEntries_AndTellsTheTiles()
+    Public Sub DashboardUnlock_EnablesTheColumnEntries()
         Quiet(Sub() Run_Entry("ToggleCursorMode"))
         Assert.True(Entry("MenuEntry34").Enabled)
         Assert.True(Entry("MenuEntry35").Enabled)
@@ -195,16 +195,16 @@ Public Class MainProgramTests
 
     <Fact>
     Public Sub DatabaseCopy_IsWrittenToTheBackupFolder()
+        ' The backup folder's settings key and the copy's file name are hidden: their stand-ins give the ids' text.
         SetXml_KeyValue("-1934161013", stFolder)
-        Dim oMessages As List(Of String) = Run_Entry("ImportDatabaseFile", Answer(DialogResult.OK))
-        Assert.Empty(oMessages)
+        Assert.Empty(Run_Entry("ImportDatabaseFile", Answer(DialogResult.OK)))   ' the message telling where the copy is
         Dim stCopy As String = IO.Path.Combine(stFolder, "-1934158961")
         Assert.True(Count_Tables(stCopy) > 50)
     End Sub
 
     <Fact>
     Public Sub DatabaseCopy_IsRestored()
-        Show_Login()   ' the start's login attaches the restore to the program's worker
+        Show_Login().Dispose()   ' the start's login attaches the restore to the program's worker
         SetXml_KeyValue("-1934161013", stFolder)
         Run_Entry("ImportDatabaseFile", Answer(DialogResult.OK))
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TableCurrency (id_cn, id_cy, nm_en) VALUES (41, 'CHF', 'Switzerland');", oConnection, False))
@@ -275,13 +275,25 @@ Public Class MainProgramTests
 
     <Fact>
     Public Sub Licence_WithAnEmptyField_GetsTheProgramsMessage()
-        Dim oMessages As New List(Of String)
-        oMessages = Run_Entry("OpenListForm", Close_Dialog(Sub(f)
-                                                               Member(Of TextBox)(f, "TB_Mail").Text = "me@example.org"
-                                                               Member(Of Button)(f, "OK").PerformClick()
-                                                           End Sub))
+        Dim oMessages As List(Of String) = Run_Entry("OpenListForm", Close_Dialog(Sub(f)
+                                                                                      Member(Of TextBox)(f, "TB_Mail").Text = "me@example.org"
+                                                                                      Member(Of Button)(f, "OK").PerformClick()
+                                                                                  End Sub))
         Assert.Equal(1, oMessages.Count)
         Assert.Contains(oRM.GetString("Form_Empty_Data"), oMessages(0))
+    End Sub
+
+    <Fact>
+    Public Sub Licence_IsStoredEncrypted()
+        Assert.Empty(Run_Entry("OpenListForm", Close_Dialog(Sub(f)
+                                                                Member(Of TextBox)(f, "TB_Mail").Text = "me@example.org"
+                                                                Member(Of TextBox)(f, "TB_License").Text = "ABCD-1234"
+                                                                Member(Of Button)(f, "OK").PerformClick()
+                                                            End Sub)))
+        Dim stMail As String = CStr(Scalar("SELECT " & NAME_COLUMN_PASS & " FROM " & NAME_TABLE_ADMIN))
+        Dim stLicence As String = CStr(Scalar("SELECT " & NAME_COLUMN_USER & " FROM " & NAME_TABLE_ADMIN))
+        Assert.Equal("me@example.org", New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(0, Integer.MaxValue)).DecryptData(stMail))
+        Assert.DoesNotContain("ABCD", stLicence)
     End Sub
 
     <Fact>
@@ -289,6 +301,7 @@ Public Class MainProgramTests
         Dim stVersion As String = IO.Path.Combine(stFolder, "version.txt")
         IO.File.WriteAllLines(stVersion, {"99.0.0.0", "file://" & stFolder & "/GesFine-99.zip"})
         SetXml_KeyValue("UpdateUrl", New Uri(stVersion).AbsoluteUri)
+        ' The question whether to download it (its texts and title are hidden) is answered No.
         Dim stAsked As String = Nothing
         Assert.Empty(Run_Entry("CheckForUpdates", Sub(f)
                                                       stAsked = f.Text
