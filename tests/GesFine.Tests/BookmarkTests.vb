@@ -9,8 +9,13 @@ Public Class BookmarkTests
     Private oPlugin As Bookmark.PluginClass
     Private oHost As Form
 
+    Private ReadOnly oMain As New GesFine.F_Main
+
     Public Sub New()
         New_Database()
+        ' The main window, as the program has it after its start: the bookmark's click shows its view there.
+        oMain.CreateControl()
+        GesFine.SharedContext.MainForm = oMain
         stPluginMainSelected = C_PLUGIN
         Dim oMessages As List(Of String) = Run_WithDialogs(Sub()
                                                               oPlugin = New Bookmark.PluginClass
@@ -23,6 +28,8 @@ Public Class BookmarkTests
     Public Sub Dispose() Implements IDisposable.Dispose
         oHost.Dispose()
         stPluginMainSelected = String.Empty
+        GesFine.SharedContext.MainForm = Nothing
+        oMain.Dispose()
     End Sub
 
     Private ReadOnly Property Tree As TreeView
