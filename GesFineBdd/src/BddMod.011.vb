@@ -1,5 +1,6 @@
-' Members of BddMod that only 011_GesFineNotify (the tray notifier) uses: its notification record, the
-' enumerations of a notification and the names of the in-memory notification table and its columns.
+' Members of BddMod that 011_GesFineNotify (the tray notifier) uses: its notification record, the
+' enumerations of a notification, the names of the in-memory notification table and its columns, and the
+' imports of rates and prices (also run by 010's FormCallbacks).
 Imports System.Globalization
 
 Partial Public Module BddMod

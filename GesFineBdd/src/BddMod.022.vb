@@ -292,10 +292,17 @@ Partial Public Module BddMod
     End Sub
 
     ''' <summary>
-    ''' Adds the quantity moved by a transaction row to the running total dcCumul. The row's columns are hidden (the
-    ''' column names of F_SGraph.3.vb are empty): the total is left as it is.
+    ''' Adds to the running quantity dcCumul the quantity a security transaction row (the columns of
+    ''' TransactionSecurityOrigin: Status, NbSecurity, DateDetachment) moves: bought plus, sold minus, times
+    ''' iRatio1 / iRatio2 (a split); with bUntilDate only a row dated on or before dDate counts.
     ''' </summary>
     Public Sub Get_TSOCalculValueCumul(ByVal dDate As Date, ByVal bUntilDate As Boolean, ByVal oRow As DataRow, ByRef dcCumul As Decimal, ByVal dc1 As Decimal, ByVal dc2 As Decimal, ByVal dc3 As Decimal, ByVal oOption As Object, ByVal iRatio1 As Integer, ByVal iRatio2 As Integer)
+        If bUntilDate AndAlso FormatDate_BddToDate(oRow("DateDetachment").ToString).Date > dDate.Date Then Return
+        Dim dcNb As Decimal = If(IsDBNull(oRow("NbSecurity")), 0D, CDec(oRow("NbSecurity"))) * iRatio1 / iRatio2
+        Select Case CInt(oRow("Status"))
+            Case TSStatus.Buy : dcCumul += dcNb
+            Case TSStatus.Sell : dcCumul -= dcNb
+        End Select
     End Sub
 
 End Module

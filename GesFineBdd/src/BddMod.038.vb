@@ -257,19 +257,31 @@ Partial Public Module BddMod
     ''' <summary>The key of the node of the live portfolio list (SList.Live).</summary>
     Public Const iLivePortfolio As Integer = SList.Live
 
-    ''' <summary>The number of transactions of the security iIdSecurity: the security transactions' table is hidden in 026.</summary>
+    ''' <summary>The number of security transactions (TransactionSecurityOrigin, 026) of the security iIdSecurity.</summary>
     Public Function Ctrl_IfExistTSO(ByVal iIdSecurity As Integer) As Integer
-        Throw New NotSupportedException("Ctrl_IfExistTSO: the security transactions' table is hidden in 026_MainSecurityTS.")
+        Return Get_Count038("SELECT COUNT(*) FROM TransactionSecurityOrigin WHERE IdSecurityStock = @id", iIdSecurity)
     End Function
 
-    ''' <summary>The number of index lists holding the security iIdSecurity: the security lists' table is hidden (038 F_SM.4).</summary>
+    ''' <summary>The number of index lists (T_Security_List rows that F_S.7 writes active, for a master fund) that hold the security iIdSecurity (SecurityListItem).</summary>
     Public Function Ctrl_IfSecurityIsInIndice(ByVal iIdSecurity As Integer) As Integer
-        Throw New NotSupportedException("Ctrl_IfSecurityIsInIndice: the security lists' table is hidden in 038_SelectSecurity (F_SM.4).")
+        Return Get_Count038("SELECT COUNT(*) FROM SecurityListItem i JOIN T_Security_List l ON l.Security_Id = i.IdList WHERE i.IdSecurity = @id AND l.Security_List_Active = 1", iIdSecurity)
     End Function
 
-    ''' <summary>The id of the security list named stName: the security lists' table is hidden (038 F_SM.4).</summary>
+    ''' <summary>The id of the security list named stName (T_Security_List, as F_LS and F_S.7 add them); 0 when there is none.</summary>
     Public Function Get_SecurityIdListFromBdd(ByVal stName As String) As Integer
-        Throw New NotSupportedException("Get_SecurityIdListFromBdd: the security lists' table is hidden in 038_SelectSecurity (F_SM.4).")
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@name", If(stName, String.Empty))
+        Dim oId As Object = Nothing
+        ExecuteSQLScalar("SELECT MAX(Security_Id) FROM T_Security_List WHERE Currency_Name = @name", oConnection, oId, False, oParameters)
+        Return If(oId Is Nothing OrElse IsDBNull(oId), 0, CInt(oId))
+    End Function
+
+    Private Function Get_Count038(ByVal stSQL As String, ByVal iIdSecurity As Integer) As Integer
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@id", iIdSecurity, DbType.Int32)
+        Dim oCount As Object = Nothing
+        ExecuteSQLScalar(stSQL, oConnection, oCount, False, oParameters)
+        Return If(oCount Is Nothing OrElse IsDBNull(oCount), 0, CInt(oCount))
     End Function
 
     ''' <summary>How the value of a security's alert is given (the index of the kind in the alert dialog's combo).</summary>

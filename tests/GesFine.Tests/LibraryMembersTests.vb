@@ -162,7 +162,7 @@ Public Class LibraryMembersTests
         ExecuteSQLNonQuery("INSERT INTO SecurityPrice (IdSecurity, Date, Value) VALUES (5, '" & FormatDate_DateToBdd(Date.Today.AddDays(-1)) & "', 28), (5, '" & FormatDate_DateToBdd(Date.Today) & "', 30)", oConnection)
     End Sub
 
-    ''' <summary>The holder's transactions built as the parts build them after a change: the position held today (6 left), its balance at today's price and its gain over the net amount paid; the report slots of the position.</summary>
+    ''' <summary>The holder's transactions built as the parts build them after a change: the position held today (6 left), its balance at today's price and its gain over the net amount paid; the report slots of the position; the quantity held at a date.</summary>
     <Fact>
     Public Sub SecurityTSBuild_BuildsThePositions_WhoseBalanceAndGainAreComputed()
         Add_SecurityTransactions()
@@ -178,6 +178,11 @@ Public Class LibraryMembersTests
         Dim dcNb, dcValue, dcPrice, dcDay As Decimal
         SecurityTSCalcul(oDataSetMain.Tables("TS_Transaction").Select(), True, "SecurityView", Date.Today, Nothing, dcNb, Nothing, dcValue, Nothing, Nothing, Nothing, dcPrice, Nothing, dcDay, Nothing, Nothing, Nothing, Nothing)
         Assert.Equal({6D, 180D, 30D, 12D}, {dcNb, dcValue, dcPrice, dcDay})
+        Dim dcCumul As Decimal = 0D
+        For Each oTS As DataRow In oDataSetMain.Tables("TS_Transaction").Rows
+            Get_TSOCalculValueCumul(Date.Today.AddDays(-6), True, oTS, dcCumul, 0D, 0D, 0D, Nothing, 1, 1)
+        Next
+        Assert.Equal(10D, dcCumul)
         oDataSetMain.Tables.Remove("TS_Position")
         oDataSetMain.Tables.Remove("TS_Transaction")
     End Sub
@@ -196,15 +201,29 @@ Public Class LibraryMembersTests
         Assert.Equal(1, oDataSetMain.Tables("TSO_NoteList").Rows.Count)
     End Sub
 
-    ''' <summary>A split written as the security dialog (038) writes it is read again by Get_Split.</summary>
+    ''' <summary>A split in the columns the security dialog (038) writes is read again by Get_Split.</summary>
     <Fact>
     Public Sub GetSplit_ReadsTheSplitsOfTheSecurities()
-        ExecuteSQLNonQuery(String.Concat("INSERT INTO T_SecuritySplit (ID_Security, SecuritySplit_CreateDate, SecuritySplit_CreateUser, SecuritySplit_Type, SecuritySplit_Rate) VALUES (", 5, ",", FormatDate_DateToBdd(Date.Today.AddYears(-3)), ",", 5, ",", CStr(2), ",", FormatDate_DateToBdd(Date.Today.AddYears(-3)), ")"), oConnection)
+        ExecuteSQLNonQuery("INSERT INTO T_SecuritySplit (ID_Security, SecuritySplit_CreateDate, SecuritySplit_CreateUser, SecuritySplit_Type, SecuritySplit_Rate) VALUES (5, '" & FormatDate_DateToBdd(Date.Today.AddYears(-3)) & "', 5, 2, '2')", oConnection)
 
         Get_Split()
 
         Assert.Equal(5, CInt(oDataSetMain.Tables(SecuritySplit.Name).Rows(0)("ID_Security")))
         oDataSetMain.Tables.Remove(SecuritySplit.Name)
+    End Sub
+
+    ''' <summary>Before a security is deleted (038): its transactions and the index lists holding it are counted; a list added by name is found by its name.</summary>
+    <Fact>
+    Public Sub SecurityDeleteChecks_CountItsTransactionsAndIndexLists()
+        Add_SecurityTransactions()
+        ExecuteSQLNonQuery(String.Concat("INSERT INTO T_Security_List (Currency_Name, Security_List_Active) VALUES ('", SQLQuoteSecure("Master"), "',", Get_BoolToSQL(True), ")"), oConnection)
+        Dim iIdList As Integer = Get_SecurityIdListFromBdd("Master")
+        ExecuteSQLNonQuery("INSERT INTO SecurityListItem (IdList, IdSecurity) VALUES (" & iIdList & ", 5)", oConnection)
+
+        Assert.True(iIdList > 0)
+        Assert.Equal(2, Ctrl_IfExistTSO(5))
+        Assert.Equal(1, Ctrl_IfSecurityIsInIndice(5))
+        Assert.Equal(0, Ctrl_IfSecurityIsInIndice(6))
     End Sub
 
 End Class

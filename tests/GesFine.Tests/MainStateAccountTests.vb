@@ -134,4 +134,46 @@ Public Class MainStateAccountTests
         Assert.Equal("My accounts", oPreview.Document.DocumentName)
     End Sub
 
+    <Fact>
+    Public Sub ColumnDisplay_OpensTheMainProgramsColumnDialogOnTheActiveLayout()
+        Open()
+        ' The main window, whose status bar the dialog uses (its handle made, as when it is on screen).
+        GesFine.SharedContext.MainForm = New GesFine.F_Main
+        Assert.NotEqual(IntPtr.Zero, GesFine.SharedContext.MainForm.Handle)
+        Try
+            Dim oColumn As ToolStripDropDownButton = CType(Tool().Items("TSMI_State_Column"), ToolStripDropDownButton)
+            ' The layouts' defaults that the plug-in writes on its first start are under hidden keys: the reset writes them.
+            Quiet(Sub() oColumn.DropDownItems("TSMI_State_ColumnReset").PerformClick())
+            Dim oBoards As ComboBox = Nothing
+
+            Assert.Empty(Run_WithDialogs(Sub() oColumn.DropDownItems("TSMI_State_ColumnDisplay").PerformClick(), Sub(oForm)
+                                                                                                                   oBoards = Find(Of ComboBox)(Assert.IsType(Of GesFine.F_Col)(oForm), "CB_Board")
+                                                                                                                   oForm.Close()
+                                                                                                               End Sub))
+
+            Assert.Equal(2, oBoards.Items.Count)
+            Assert.Equal(0, oBoards.SelectedIndex)
+        Finally
+            GesFine.SharedContext.MainForm.Dispose()
+            GesFine.SharedContext.MainForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReferenceDate_ChosenShowsTheBalanceOfThatDay()
+        Open()
+        Dim oDate As DateTimePicker = Tool().Items.OfType(Of ToolStripControlHost).Select(Function(h) h.Control).OfType(Of DateTimePicker).Single
+
+        Quiet(Sub()
+                  oDate.Focus()
+                  oDate.Value = Date.Today.AddDays(-7)
+                  Grid.Focus()
+                  Application.DoEvents()
+              End Sub)
+
+        Dim oAccount As TreeGridNode = Grid.Nodes(2).Nodes(0)
+        Assert.Contains(FormatNumber_Transaction(100D, 2, 2, True, False), Cell(oAccount, "TGVA_Balance"))
+        Assert.Contains(FormatNumber_Transaction(-30D, 2, 2, True, False), Cell(oAccount, "TGVA_Debit"))
+    End Sub
+
 End Class
