@@ -31,6 +31,8 @@ Public Class MainStateAccountTests
         Add_Transaction(1, 50D, 5)
         Add_Transaction(2, 999D, -5)
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TableCurrencyManaged (id_cy) VALUES ('" & Get_CurrencyRefIso() & "')", oConnection, False))
+        ' The report opens on the narrow layout (the settings outlive a test).
+        SetXml_KeyValue("Account", 0, MainStateAccount.StateAVariable.PluginNameMain)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
