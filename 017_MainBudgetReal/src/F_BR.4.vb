@@ -521,7 +521,7 @@ Partial Public Class F_BR
                     LoadTableBddInTableDts(TABLE_GRAPH_MODBR_1_CAT_N0, sQuery, oConnection, oDataSetMain, Nothing)
 
                     ' We fill the grid with the last DataTable instanciated
-                    Fill_BR_Grid(trvCategory, bBR_DateInitialized, BRSetting.iYear, dDateStartByClosingDate, dDateEndByClosingDate)
+                    f_BR_BuildGridMain(trvCategory, bBR_DateInitialized, BRSetting.iYear, dDateStartByClosingDate, dDateEndByClosingDate)
                 Else
                     ' Because dates period are not available, we clear the container
                     If SplitContName.Panel2.Controls.Count > 0 Then

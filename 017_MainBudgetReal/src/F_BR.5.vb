@@ -16,7 +16,7 @@ Partial Public Class F_BR
                                           ByVal BR_dtBegin As Date, ByVal BR_dtBegin_End As Date)
         Try
             ' Getion du type de Budget Initial / Réelle
-            Dim BR_IdTypeBudget As Integer = CInt(cb_BR_Type_Budget.SelectedItem)
+            Dim BR_IdTypeBudget As Integer = CInt(cb_revision.SelectedItem)
 
             ' Création d'un boolean pour savoir si l'année est la dernière.
             Dim bDisplayLastYear As Boolean = True
@@ -26,7 +26,7 @@ Partial Public Class F_BR
             Dim BR_TreeGridView As AdvancedDataGridView.TreeGridView
 
             ' Gestion des dates de filtre sur l'historique
-            If cb_BR_Display_Year.SelectedIndex > 0 Then
+            If Cbx_Generaliser.SelectedIndex > 0 Then
                 ' Picking a period in the year list sets the budget type to 0, and that value is
                 ' also the comparison-column count, so no comparison columns are computed. Amounts
                 ' then come from each node's own year instead of counting back from BR_ListYear.
@@ -49,46 +49,46 @@ Partial Public Class F_BR
             ' PANEL 
             '-------------------
             ' Si le pannel ne contient rien ou que les paramètres Grille sont modifiés, reconstruction du tgv
-            If Panel_BR.Panel2.Controls.Count = 0 OrElse BddMod.bRunUnderMono OrElse BRSetting.bNeedRebuildGrid Then
+            If SplitContName.Panel2.Controls.Count = 0 OrElse BddMod.bRunUnderMono OrElse BRSetting.bNeedRebuildGrid Then
                 ' Sauvegarde des états des nodes du TGV
-                If Panel_BR.Panel2.Controls.Count = 1 Then
+                If SplitContName.Panel2.Controls.Count = 1 Then
                     ' The expand state is read only when stParametersSaved1 is set. It must be
                     ' read before the old grid is cleared below, because it comes from
                     ' Controls(0).
                     If BRSetting.stParametersSaved1 <> String.Empty Then
-                        stParametersExpanded = BddMod.TreeGridView_GetNodeExpand(CType(Panel_BR.Panel2.Controls(0), AdvancedDataGridView.TreeGridView))
+                        stParametersExpanded = BddMod.TreeGridView_GetNodeExpand(CType(SplitContName.Panel2.Controls(0), AdvancedDataGridView.TreeGridView))
                     End If
                 End If
                 ' Gestion du TGV BR
                 BR_TreeGridView = BddMod.TGV_BuildTGVBR(BR_IdTypeBudget)
-                BR_TreeGridView.ContextMenuStrip = ContextMenuStrip_BR
+                BR_TreeGridView.ContextMenuStrip = CmS_Menu
 
                 ''''' EVENEMENTS '''''
                 ' Gestion des évèvements du TGV
-                AddHandler BR_TreeGridView.ColumnWidthChanged, AddressOf Me.F_BR_ColumnWidthChanged
+                AddHandler BR_TreeGridView.ColumnWidthChanged, AddressOf Me.TGV_BR_ColumnResize
                 AddHandler BR_TreeGridView.LostFocus, AddressOf BR_TreeGridView_LostFocus
 
                 ' Gestion des clic dans la grille
-                AddHandler BR_TreeGridView.CellContentClick, AddressOf Me.F_BR_DataGridView_Temp
+                AddHandler BR_TreeGridView.CellContentClick, AddressOf Me.F_BR_DGV_CellMouseClick
                 ' Evènement CellMouse Over
-                AddHandler BR_TreeGridView.CellMouseEnter, AddressOf BR_TreeGridView_CellMouseEnter
-                AddHandler BR_TreeGridView.CellMouseLeave, AddressOf BR_TreeGridView_CellMouseLeave
+                AddHandler BR_TreeGridView.CellMouseEnter, AddressOf F_BR_DGV_CellMouseEnter
+                AddHandler BR_TreeGridView.CellMouseLeave, AddressOf F_BR_DGV_CellMouseLeave
 
                 ' Apply DisplayIndex
                 f_BR_BuildCalendarBR(Me, BR_TreeGridView)
                 BddMod.DGV_Apply_DisplayColumn(BR_TreeGridView.Columns, BddMod.GetXml_KeyString(BddMod.XmlDocReference, msgStr_NodeMainDisplayIndex, msgStr_GridSetting), BPVariable.bGlobalInProgress)
 
                 ' Ajout de la grille dans le panel
-                If Panel_BR.Panel2.Controls.Count > 0 Then
+                If SplitContName.Panel2.Controls.Count > 0 Then
                     ' Panel2 holds at most one grid, and the reuse branch reads it as Controls(0).
-                    Panel_BR.Panel2.Controls.Clear()
+                    SplitContName.Panel2.Controls.Clear()
                 End If
                 ' Setting Parent adds the grid to Panel2.Controls.
-                BR_TreeGridView.Parent = Panel_BR.Panel2
+                BR_TreeGridView.Parent = SplitContName.Panel2
             Else
 
                 ' Récupération de la TGV et suppression des Nodes
-                BR_TreeGridView = CType(Panel_BR.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
+                BR_TreeGridView = CType(SplitContName.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
                 ' Sauvegarde des états des nodes du TGV
                 If BRSetting.stParametersSaved1 <> String.Empty Then
                     stParametersExpanded = BddMod.TreeGridView_GetNodeExpand(BR_TreeGridView)
@@ -98,7 +98,7 @@ Partial Public Class F_BR
                 ' header follows the current grouping.
                 BR_TreeGridView.Nodes.Clear()
                 ' récupération de la première colonne qui permet de grouper les données
-                BR_TreeGridView.Columns(0).HeaderText = cb_TypeAffiche.SelectedItem.ToString
+                BR_TreeGridView.Columns(0).HeaderText = Cbx_Axe1.SelectedItem.ToString
                 f_BR_BuildCalendarBR(Me, BR_TreeGridView)
             End If
 
@@ -110,10 +110,10 @@ Partial Public Class F_BR
                 Dim iLevel As Integer
 
                 ' Création des catégories
-                BddMod.TGV_BuildTreeCat(BR_TreeView, BR_TreeGridView.Nodes, CType(cb_TypeAffiche.SelectedIndex, BudgetGroupingBy), True, BudgetType.Realise, BR_dtBegin, BR_dtBegin_End)
+                BddMod.TGV_BuildTreeCat(BR_TreeView, BR_TreeGridView.Nodes, CType(Cbx_Axe1.SelectedIndex, BudgetGroupingBy), True, BudgetType.Realise, BR_dtBegin, BR_dtBegin_End)
 
                 ' Construction des montants
-                f_BR_Build_Amount(BR_TreeGridView.Nodes, ColumnIndex, CType(cb_TypeAffiche.SelectedIndex, BudgetGroupingBy), bDisplayLastYear, BR_ListYear, BR_IdTypeBudget,
+                f_BR_Build_Amount(BR_TreeGridView.Nodes, ColumnIndex, CType(Cbx_Axe1.SelectedIndex, BudgetGroupingBy), bDisplayLastYear, BR_ListYear, BR_IdTypeBudget,
                                         BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, msgStr_ParaNodeBR_MainListYearNumber, String.Empty))
 
                 ' Boucle sur les colonnes
@@ -121,13 +121,13 @@ Partial Public Class F_BR
                     ' Levels are summed from 4 down to 1, and each pass reads the subtotals the
                     ' deeper pass has just written. Running them in another order would add up
                     ' cells that are still empty.
-                    f_BR_Build_SubTotal_Tree(BR_TreeGridView, BR_TreeGridView.Nodes, CType(cb_TypeAffiche.SelectedIndex, BudgetGroupingBy), R_col, BR_ListYear, BR_IdTypeBudget)
+                    f_BR_Build_SubTotal_Tree(BR_TreeGridView, BR_TreeGridView.Nodes, CType(Cbx_Axe1.SelectedIndex, BudgetGroupingBy), R_col, BR_ListYear, BR_IdTypeBudget)
                 Next
 
                 '----------------------------------------------------------
                 ' Configuration de l'état initial du TreeView
                 '----------------------------------------------------------
-                Select Case cb_TypeAffiche.SelectedIndex
+                Select Case Cbx_Axe1.SelectedIndex
                     ' A SelectedIndex outside 0 to 2 leaves iLevel at 0.
                     Case 0 : iLevel = 2
                     Case 1 : iLevel = 3
@@ -137,7 +137,7 @@ Partial Public Class F_BR
                 ' Without a saved state, groupings 0 and 1 open to level 4, and grouping 2 keeps
                 ' the state the builders left.
                 If BRSetting.stParametersSaved1 = String.Empty OrElse stParametersExpanded = String.Empty Then
-                    If cb_TypeAffiche.SelectedIndex = 0 OrElse cb_TypeAffiche.SelectedIndex = 1 Then
+                    If Cbx_Axe1.SelectedIndex = 0 OrElse Cbx_Axe1.SelectedIndex = 1 Then
                         BddMod.TreeGridView_Expand1Level(BR_TreeGridView, 4)
                     End If
                 Else
@@ -147,7 +147,7 @@ Partial Public Class F_BR
                 ' Construction des sous catégories sans montants
                 If Not BRSetting.DisplayCatWithoutValue Then
                     ' This runs only when empty categories are hidden, and then passes False.
-                    BddMod.TGV_BuildCatWithoutValue(BR_TreeGridView.Nodes, CType(cb_TypeAffiche.SelectedIndex, BudgetGroupingBy), iLevel, 1, BRSetting.DisplayCatWithoutValue)
+                    BddMod.TGV_BuildCatWithoutValue(BR_TreeGridView.Nodes, CType(Cbx_Axe1.SelectedIndex, BudgetGroupingBy), iLevel, 1, BRSetting.DisplayCatWithoutValue)
                 End If
 
             End If 'If BR_bDisplayAllCategory Then
@@ -251,7 +251,7 @@ Partial Public Class F_BR
                     Else
                         ' Here every column reads the node's own year and month, so all of them
                         ' hold the same sum.
-                        iYear = node_BudgetTag.iYear
+                        iYear = node_BudgetTag.dDateMin.Year
                     End If
 
                     ' Montant nmois

@@ -48,13 +48,13 @@ Partial Public Class F_BR
     ''' </summary>
     Private Sub Fct_BR_TimeFrame_GetDateRange(ByRef dDateMin As Date, ByRef dDateMax As Date)
         Try
-            Select Case cbo_BR_GridOption_BudgetView.SelectedIndex
+            Select Case Cbx_Generaliser.SelectedIndex
                 Case 0
                     If BRSetting.iYear > 0 Then
                         ' The range starts on 1 January of iYear, minus the number of extra years
-                        ' picked in ssModBRSection_Choice. With 2 picked, it starts on 1 January
+                        ' picked in cb_revision. With 2 picked, it starts on 1 January
                         ' of iYear - 2.
-                        dDateMin = New Date(BRSetting.iYear, 1, 1).AddYears(-CInt(ssModBRSection_Choice.SelectedItem))
+                        dDateMin = New Date(BRSetting.iYear, 1, 1).AddYears(-CInt(cb_revision.SelectedItem))
                         Dim iCurrentYear As Integer = Date.Today.Year
                         ' A past year ends on 31 December of that year. The current or a later
                         ' year ends on the last day of the current month, so months not yet
@@ -73,8 +73,8 @@ Partial Public Class F_BR
                 ' Range view takes the two pickers as they are. Any other index leaves both ByRef
                 ' dates untouched.
                 Case 1
-                    dDateMin = CType(dtp_BR_DateStart, DateTimePicker).Value.Date
-                    dDateMax = CType(dtp_BR_DateEnd, DateTimePicker).Value.Date
+                    dDateMin = CType(Dt_titreDebut, DateTimePicker).Value.Date
+                    dDateMax = CType(Dt_titreFin, DateTimePicker).Value.Date
             End Select
         Catch ex As Exception
             Call oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MsgTitle, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -86,8 +86,8 @@ Partial Public Class F_BR
             If bGlobalInProgress = False Then
                 ' The tree choice is saved even when no grid is shown. Only the other-items list
                 ' is refreshed here, not the budget grid.
-                Call SetXml_KeyValue(DGV_BR_CatTree, cbo_BR_GridOption_CatTree.SelectedIndex, MsgTitle)
-                If TreeGridView1.Panel2.Controls.Count > 0 Then
+                Call SetXml_KeyValue(DGV_BR_CatTree, Cbx_Axe1.SelectedIndex, MsgTitle)
+                If SplitContName.Panel2.Controls.Count > 0 Then
                     Dim dDateMin As Date
                     Dim dDateMax As Date
                     ' The other-list plugin may be absent. In that case Nothing is passed on as
@@ -108,12 +108,12 @@ Partial Public Class F_BR
 
     Private Sub F_BR_TimeFrameDateTimePicker_Apply(sender As Object, e As EventArgs)
         Try
-            If bGlobalInProgress = False AndAlso TreeGridView1.Panel2.Controls.Count > 0 Then
+            If bGlobalInProgress = False AndAlso SplitContName.Panel2.Controls.Count > 0 Then
                 ' The year comes from the range selector, unlike the year-count selector used in
                 ' F_BR_SummaryYear_Apply.
-                BRSetting.iYear = CInt(ssModBRSectionRange_Choice.SelectedItem)
+                BRSetting.iYear = CInt(Tnc_ex.SelectedItem)
                 BRSetting.bNeedUpdateModBRGrid = True
-                Call Fct_BR_BudgetValue_RefreshGrid(BRSetting.bNeedUpdateModBRGrid)
+                Call Update_BR_Grid(BRSetting.bNeedUpdateModBRGrid)
             End If
         Catch ex As Exception
             Call oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MsgTitle, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -125,10 +125,10 @@ Partial Public Class F_BR
             If bGlobalInProgress = False Then
                 ' Changing the year count sets both flags, so the grid is rebuilt rather than only
                 ' updated.
-                Call SetXml_KeyValue(DGV_BR_Section, CInt(ssModBRSection_Choice.SelectedItem), MsgTitle)
+                Call SetXml_KeyValue(DGV_BR_Section, CInt(cb_revision.SelectedItem), MsgTitle)
                 BRSetting.bNeedUpdateModBRGrid = True
                 BRSetting.bNeedRebuildGrid = True
-                Call Fct_BR_BudgetValue_RefreshGrid(BRSetting.bNeedUpdateModBRGrid)
+                Call Update_BR_Grid(BRSetting.bNeedUpdateModBRGrid)
             End If
         Catch ex As Exception
             Call oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MsgTitle, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -137,14 +137,14 @@ Partial Public Class F_BR
 
 
     Private Sub Fct_BR_TGV_CollapseAll()
-        If TreeGridView1.Panel2.Controls.Count > 0 Then
-            Call TreeGridView_Collapse1Level(CType(TreeGridView1.Panel2.Controls(0), TreeGridView), 5)
+        If SplitContName.Panel2.Controls.Count > 0 Then
+            Call TreeGridView_Collapse1Level(CType(SplitContName.Panel2.Controls(0), TreeGridView), 5)
         End If
     End Sub
 
     Private Sub Fct_BR_TGV_ExpandAll()
-        If TreeGridView1.Panel2.Controls.Count > 0 Then
-            Call TreeGridView_Expand1Level(CType(TreeGridView1.Panel2.Controls(0), TreeGridView), 5)
+        If SplitContName.Panel2.Controls.Count > 0 Then
+            Call TreeGridView_Expand1Level(CType(SplitContName.Panel2.Controls(0), TreeGridView), 5)
         End If
     End Sub
 
@@ -161,8 +161,8 @@ Partial Public Class F_BR
 
     'Resize of Grid
     Private Sub F_BR_GridBR_Resize(sender As Object, e As EventArgs)
-        If TreeGridView1.Panel2.Controls.Count > 0 Then
-            Dim dgv As TreeGridView = TreeGridView1.Panel2.Controls(0)
+        If SplitContName.Panel2.Controls.Count > 0 Then
+            Dim dgv As TreeGridView = SplitContName.Panel2.Controls(0)
             ' Switching MultiSelect off and back on always leaves it True. The round trip is there
             ' only for what the setter does to the grid's state.
             dgv.MultiSelect = False
@@ -176,8 +176,8 @@ Partial Public Class F_BR
                 ' Clickable columns are column 1 and the even columns from 6 up. For columns below
                 ' 5, (c - 5) Mod 2 is negative in VB, so they never match.
                 If e.ColumnIndex = 1 OrElse (e.ColumnIndex - 5) Mod 2 = 1 Then
-                    If TreeGridView1.Panel2.Controls.Count > 0 Then
-                        Dim dgv As TreeGridView = TreeGridView1.Panel2.Controls(0)
+                    If SplitContName.Panel2.Controls.Count > 0 Then
+                        Dim dgv As TreeGridView = SplitContName.Panel2.Controls(0)
                         ' The text is compared with "0", so cells holding zero are not treated as
                         ' links.
                         If dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot Nothing AndAlso dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString <> CInt(0).ToString Then
@@ -190,7 +190,7 @@ Partial Public Class F_BR
                             CType(Get_Plugin(XmlFileOption.BudgetPrevisionnel, True), IPlugin).ReturnCheckedItem(tpPluginName)
                             Dim UserCheck As Boolean = True
                             ' UserCheck stays True only in the by-year view.
-                            If cbo_BR_GridOption_BudgetView.SelectedIndex > 0 Then
+                            If Cbx_Generaliser.SelectedIndex > 0 Then
                                 UserCheck = False
                             End If
                             Dim iYear As Integer = oTag.dDateMin.Year
@@ -200,7 +200,7 @@ Partial Public Class F_BR
                             If e.ColumnIndex > 5 Then
                                 iYear = iYear - CInt((e.ColumnIndex - 6) / 2 + 1)
                             End If
-                            Call Budget_GoToAccountBook(oTag, cbo_BR_GridOption_CatTree.SelectedIndex, cbo_BR_GridOption_TimeFrame.SelectedIndex.ToString, UserCheck, BRSetting.iYear, iYear, BRSetting.EnableMultiAccount, tpPluginName, True, oTag.stListIdThirdParty)
+                            Call Budget_GoToAccountBook(oTag, Cbx_Axe1.SelectedIndex, Tnc_entite.SelectedIndex.ToString, UserCheck, BRSetting.iYear, iYear, BRSetting.EnableMultiAccount, tpPluginName, True, oTag.stListIdThirdParty)
                         End If
                     End If
                 End If
@@ -214,8 +214,8 @@ Partial Public Class F_BR
         Try
             If e.RowIndex <> -1 Then
                 If e.ColumnIndex = 1 OrElse (e.ColumnIndex - 5) Mod 2 = 1 Then
-                    If TreeGridView1.Panel2.Controls.Count > 0 Then
-                        Dim dgv As TreeGridView = TreeGridView1.Panel2.Controls(0)
+                    If SplitContName.Panel2.Controls.Count > 0 Then
+                        Dim dgv As TreeGridView = SplitContName.Panel2.Controls(0)
                         ' Same rule as the click handler, so only cells that can be clicked are
                         ' styled as links.
                         If dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot Nothing AndAlso dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString <> CInt(0).ToString Then
@@ -235,8 +235,8 @@ Partial Public Class F_BR
         Try
             If e.RowIndex <> -1 Then
                 If e.ColumnIndex = 1 OrElse (e.ColumnIndex - 5) Mod 2 = 1 Then
-                    If TreeGridView1.Panel2.Controls.Count > 0 Then
-                        Dim dgv As TreeGridView = TreeGridView1.Panel2.Controls(0)
+                    If SplitContName.Panel2.Controls.Count > 0 Then
+                        Dim dgv As TreeGridView = SplitContName.Panel2.Controls(0)
                         ' Leaving resets the style whatever the value, so zero cells in these
                         ' columns are also set to ColorText.
                         dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Regular))
@@ -261,13 +261,13 @@ Partial Public Class F_BR
     Private Sub F_BR_GridOption_BudgetView_Changed(sender As Object, e As EventArgs)
         Try
             If bGlobalInProgress = False Then
-                Call SetXml_KeyValue(DGV_BR_GridOption, cbo_BR_GridOption_BudgetView.SelectedIndex, MsgTitle)
+                Call SetXml_KeyValue(DGV_BR_GridOption, Cbx_Generaliser.SelectedIndex, MsgTitle)
                 Call Fct_BR_GridOption_BudgetView_Changed()
                 ' A view change alters the layout, so the grid is fully rebuilt rather than only
                 ' refreshed.
                 BRSetting.bNeedUpdateModBRGrid = True
                 BRSetting.bNeedRebuildGrid = True
-                Call Fct_BR_BudgetValue_RefreshGrid(BRSetting.bNeedUpdateModBRGrid)
+                Call Update_BR_Grid(BRSetting.bNeedUpdateModBRGrid)
             End If
         Catch ex As Exception
             Call oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MsgTitle, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -276,7 +276,7 @@ Partial Public Class F_BR
 
     Private Sub F_BR_GridOption_ShowCatWithoutVal(sender As Object, e As EventArgs)
         Try
-            If TreeGridView1.Panel2.Controls.Count > 0 Then
+            If SplitContName.Panel2.Controls.Count > 0 Then
                 ' Each call flips the setting, then reapplies it to the shown tree.
                 If BRSetting.DisplayCatWithoutValue Then
                     BRSetting.DisplayCatWithoutValue = False
@@ -286,7 +286,7 @@ Partial Public Class F_BR
                 Dim iStartColumn As Integer
                 ' The first value column depends on the tree mode. Index 0 starts at 2; indexes 1
                 ' and 2 start at 3. Any other index leaves it at 0.
-                Select Case cbo_BR_GridOption_CatTree.SelectedIndex
+                Select Case Cbx_Axe1.SelectedIndex
                     Case 0
                         iStartColumn = 2
                     Case 1
@@ -294,7 +294,7 @@ Partial Public Class F_BR
                     Case 2
                         iStartColumn = 3
                 End Select
-                Call TGV_BuildCatWithoutValue(CType(TreeGridView1.Panel2.Controls(0), TreeGridView).Nodes, cbo_BR_GridOption_CatTree.SelectedIndex, iStartColumn, 1, BRSetting.DisplayCatWithoutValue)
+                Call TGV_BuildCatWithoutValue(CType(SplitContName.Panel2.Controls(0), TreeGridView).Nodes, Cbx_Axe1.SelectedIndex, iStartColumn, 1, BRSetting.DisplayCatWithoutValue)
             End If
         Catch ex As Exception
             Call oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MsgTitle, MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -32,7 +32,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                 oTreeListCateg = CType(oPGeneral, PluginUIInterface.IPlugin).ReturnControlOfItems
                 bTreeListCategAllChecked = GesFineBdd.BddMod.Treeview_CtrlAllCheckUnCheck(True, _
                                                               oTreeListCateg.Nodes, _
-                                                              TreeView_ControlType.Control_Category) 'only the parent
+                                                              SubPluginMode.ROOTCATEGORY_MODE) 'only the parent
             End If
             'Compute filter for marker-----------------------------------------------------------------------------------
             Dim oTreeListMarker As System.Windows.Forms.TreeView = Nothing
@@ -42,7 +42,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                 oTreeListMarker = CType(oPGeneral, PluginUIInterface.IPlugin).ReturnControlOfItems
                 bMarker_AllChecked = GesFineBdd.BddMod.Treeview_CtrlAllCheckUnCheck(True, _
                                                   oTreeListMarker.Nodes, _
-                                                  TreeView_ControlType.Control_Marker) 'only the parent
+                                                  SubPluginMode.ROOTMARKER_MODE) 'only the parent
             End If
             Dim oTreeListThirdParty As System.Windows.Forms.TreeView = Nothing
             Dim bThirdParty As Boolean = True
@@ -51,7 +51,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                 oTreeListThirdParty = CType(oPGeneral, PluginUIInterface.IPlugin).ReturnControlOfItems
                 bThirdParty = GesFineBdd.BddMod.Treeview_CtrlAllCheckUnCheck(True, _
                                                   oTreeListThirdParty.Nodes, _
-                                                  TreeView_ControlType.Control_ThirdParty) 'only the parent
+                                                  SubPluginMode.ROOTTHIRDPARTY_MODE) 'only the parent
             End If
 
             'Check and Update treelist if needed
@@ -62,7 +62,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
             If bPrepareData = True Then
                 ' The plugin configuration is reloaded before any query, so filters and settings
                 ' read below use its current state.
-                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(oMe.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), _
+                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), _
                             CLASS_Name.CLASS_SubLoadXmlPlugin, _
                             CLASS_Name.CLASS_INFO_Name.TAG_SubLauch_CLASS_SUBLoadplugin, _
                             New Object() {GesFineBdd.BddMod.oRM.GetString("CONFIGPLUGINBDD"), _
@@ -98,10 +98,10 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                         sListCategSum = " AND IdCateg IN " & sCategEnabled & " " 'List of categ for sum
                     End If
                     'Definition of period filter
-                    Dim dDateStart As Date = CDate(dtpDatebegin.Value).Date
-                    Dim dDateEnd As Date = CDate(dtpDateEnd.Value).Date
+                    Dim dDateStart As Date = CDate(Dt_Debut.Value).Date
+                    Dim dDateEnd As Date = CDate(Dt_Fin.Value).Date
                     Dim iIdJournalID As Integer = CType(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin _
-                                                                (Path.Combine(Path.Combine(oMe.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), CLASS_Name.CLASS_DirAppMod), _
+                                                                (Path.Combine(Path.Combine(oPlugin.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), CLASS_Name.CLASS_DirAppMod), _
                                                                  CLASS_Name.CLASS_SubGetDefaultJournalFromBdd, _
                                                                  String.Empty, _
                                                                  Nothing), Int32)
@@ -262,7 +262,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                     Dim dOperation As Double = 0
 
                     ' dOperation stays zero unless the cumulative curve is shown.
-                    If CheckBoxDisplayExist.Checked = True Then
+                    If Cb_cumul.Checked = True Then
                         If bTreeListCategAllChecked = True Then 'all categ selected
                             ' The opening balance is only added when no category, marker,
                             ' third-party or _TransactionsWhere filter applies. With any filter,
@@ -336,7 +336,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                     oDataSetMain.Tables.Remove("TableDebitCreditallWhere")
 
                     'show results----------------------------------------------------------------------------
-                    BddMod.DGV_Apply_DisplayColumn(DataGridView_PeriodAverage.Columns, _
+                    BddMod.DGV_Apply_DisplayColumn(DGV_BR_Synthesis.Columns, _
                                                    GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, _
                                                                                       XmlFilePath_Name.TAG_Config_FormatColForConsult, _
                                                                                       XmlFilePath_Name.TAG_Config_FormatColForConsult_Name), _
@@ -344,34 +344,34 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
 
                     ' Grid rows 1 to 3 hold debit, credit and their sum. Column 1 is the
                     ' per-period average and column 2 the total. Row 0 is never written here.
-                    BddMod.DGV_CellForecolor(DataGridView_PeriodAverage, 1, 1, dBudgetDebitMoyenne, BRSetting.A_NbDecimalMax)
-                    DataGridView_PeriodAverage.Rows(1).Cells(1).Value = _
+                    BddMod.DGV_CellForecolor(DGV_BR_Synthesis, 1, 1, dBudgetDebitMoyenne, BRSetting.A_NbDecimalMax)
+                    DGV_BR_Synthesis.Rows(1).Cells(1).Value = _
                         GesFineBdd.BddMod.FormatNumber_Transaction(dBudgetDebitMoyenne, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
-                    BddMod.DGV_CellForecolor(DataGridView_PeriodAverage, 2, 1, dBudgetCreditMoyenne, BRSetting.A_NbDecimalMax)
-                    DataGridView_PeriodAverage.Rows(2).Cells(1).Value = _
+                    BddMod.DGV_CellForecolor(DGV_BR_Synthesis, 2, 1, dBudgetCreditMoyenne, BRSetting.A_NbDecimalMax)
+                    DGV_BR_Synthesis.Rows(2).Cells(1).Value = _
                         GesFineBdd.BddMod.FormatNumber_Transaction(dBudgetCreditMoyenne, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
-                    BddMod.DGV_CellForecolor(DataGridView_PeriodAverage, 3, 1, dBudgetDebitMoyenne + dBudgetCreditMoyenne, BRSetting.A_NbDecimalMax)
-                    DataGridView_PeriodAverage.Rows(3).Cells(1).Value = _
+                    BddMod.DGV_CellForecolor(DGV_BR_Synthesis, 3, 1, dBudgetDebitMoyenne + dBudgetCreditMoyenne, BRSetting.A_NbDecimalMax)
+                    DGV_BR_Synthesis.Rows(3).Cells(1).Value = _
                         GesFineBdd.BddMod.FormatNumber_Transaction(dBudgetDebitMoyenne + dBudgetCreditMoyenne, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
-                    BddMod.DGV_CellForecolor(DataGridView_PeriodAverage, 1, 2, dCurrentTotDebitAccounting, BRSetting.A_NbDecimalMax)
-                    DataGridView_PeriodAverage.Rows(1).Cells(2).Value = _
+                    BddMod.DGV_CellForecolor(DGV_BR_Synthesis, 1, 2, dCurrentTotDebitAccounting, BRSetting.A_NbDecimalMax)
+                    DGV_BR_Synthesis.Rows(1).Cells(2).Value = _
                         GesFineBdd.BddMod.FormatNumber_Transaction(dCurrentTotDebitAccounting, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
-                    BddMod.DGV_CellForecolor(DataGridView_PeriodAverage, 2, 2, dCurrentTotCreditAccounting, BRSetting.A_NbDecimalMax)
-                    DataGridView_PeriodAverage.Rows(2).Cells(2).Value = _
+                    BddMod.DGV_CellForecolor(DGV_BR_Synthesis, 2, 2, dCurrentTotCreditAccounting, BRSetting.A_NbDecimalMax)
+                    DGV_BR_Synthesis.Rows(2).Cells(2).Value = _
                         GesFineBdd.BddMod.FormatNumber_Transaction(dCurrentTotCreditAccounting, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
-                    BddMod.DGV_CellForecolor(DataGridView_PeriodAverage, 3, 2, dCurrentTotDebitAccounting + dCurrentTotCreditAccounting, BRSetting.A_NbDecimalMax)
-                    DataGridView_PeriodAverage.Rows(3).Cells(2).Value = _
+                    BddMod.DGV_CellForecolor(DGV_BR_Synthesis, 3, 2, dCurrentTotDebitAccounting + dCurrentTotCreditAccounting, BRSetting.A_NbDecimalMax)
+                    DGV_BR_Synthesis.Rows(3).Cells(2).Value = _
                         GesFineBdd.BddMod.FormatNumber_Transaction(dCurrentTotDebitAccounting + dCurrentTotCreditAccounting, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
 
                     '------------------------------
 
-                    If CheckBoxDisplayExist.Checked = True Then
+                    If Cb_cumul.Checked = True Then
                         ' The cumulative curve goes on Y2, so its scale is independent of the bar
                         ' amounts.
                         Dim myNewCurve1 As LineItem = myPane.AddCurve(DisplayLanguage.THE_LANG_LOADING, x, dCumul, ColorGraphLineSelect, SymbolType.Square)
@@ -390,7 +390,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                     Dim myCurve3 As BarItem
 
                     ' Balance bars are drawn only when the daily option is checked.
-                    If CheckBoxDisplayDaily.Checked = True Then
+                    If Cb_SousSelect.Checked = True Then
                         myCurve3 = myPane.AddBar(DisplayLanguage.THE_LANG_Balance, x, dBalance, Nothing)
                         myCurve3.Bar.Fill = New Fill(ColorGraphBarBalance2, ColorGraphBarBalance1, ColorGraphBarBalance2)
                     End If
@@ -433,7 +433,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                             With .YAxis
                                 ' When Y2 is hidden, Y tics are mirrored on the right side so the
                                 ' chart is not left without them.
-                                If CheckBoxDisplayExist.Checked = True Then
+                                If Cb_cumul.Checked = True Then
                                     .MinorTic.IsOpposite = False
                                     .MajorTic.IsOpposite = False
                                 Else
@@ -452,7 +452,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                                 .Scale.Mag = 0
                             End With
                             With .Y2Axis
-                                If CheckBoxDisplayExist.Checked = True Then
+                                If Cb_cumul.Checked = True Then
                                     .IsVisible = True
                                     .MinorTic.IsOpposite = False
                                     .MajorTic.IsOpposite = False
@@ -472,7 +472,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                         Form_AdjustAxisOptionAndDisplay(myPane)
                     Else
                         BddMod.Graph_PurgeGraph(myPane)
-                        For Each oRow As DataGridViewRow In DataGridView_PeriodAverage.Rows
+                        For Each oRow As DataGridViewRow In DGV_BR_Synthesis.Rows
                             If oRow.Index > 0 Then
                                 oRow.Cells(1).Value = String.Empty
                                 oRow.Cells(2).Value = String.Empty
@@ -495,7 +495,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
                 Else
                     BddMod.Graph_PurgeGraph(myPane)
                     Graph_BR.Invalidate()
-                    For Each oRow As DataGridViewRow In DataGridView_PeriodAverage.Rows
+                    For Each oRow As DataGridViewRow In DGV_BR_Synthesis.Rows
                         If oRow.Index > 0 Then
                             oRow.Cells(1).Value = String.Empty
                             oRow.Cells(2).Value = String.Empty
@@ -509,13 +509,13 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
 
                 ' The budget submenu is launched with empty master-data and third-party
                 ' selections.
-                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(oMe.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), _
+                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), _
                                 CLASS_Name.CLASS_SubLoadXmlPlugin, _
                                 FORECAST_Name.TAG_SubLauch_CLASS_SubBudgetSubMenuLauncher, New Object() {CHOICE_NAME_BudgetPer, _
                                                                                                     sMySelectedMasterData, _
                                                                                                      sMySelectedThirdParty})
 
-                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(oMe.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), _
+                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), _
                                 CLASS_Name.CLASS_SubLoadXmlPlugin, _
                                 FORECAST_Name.TAG_SubLauch_CLASS_SubBudgetUpdateSplitMenuCheck, New Object() {True})
 
@@ -525,7 +525,7 @@ Partial Public Class F_BR ' Budget Forcasting Daily Real
             Else
                 ' Without bPrepareData the plugin's prepare step is requested for this screen
                 ' instead.
-                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(oMe.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), _
+                GesFineBdd.BddMod.Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath, CLASS_Name.CLASS_DirApp), _
                                 CLASS_Name.CLASS_SubLoadXmlPlugin, _
                                 FORECAST_Name.TAG_SubLauch_CLASS_SubBudgetPrepareData, New Object() {CHOICE_NAME_BudgetPer})
             End If

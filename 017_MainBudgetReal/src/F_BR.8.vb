@@ -43,10 +43,10 @@ Partial Public Class F_BR
         tv_ThirdParty = CType(CType(Plugin_ThirdParty, PluginUIInterface.IPlugin).ReturnControlOfItems(), TreeView)
         bTreeviewThirdPartyInCtrlAllCheckUnCheck = Treeview_CtrlAllCheckUnCheck(True, tv_ThirdParty.Nodes, 1)
       End If
-      fo(bTreeviewCategoryInCtrlAllCheckUnCheck, bTreeviewRubriqueMarkerCtrlAllCheckUnCheck, bTreeviewThirdPartyInCtrlAllCheckUnCheck)
+      _CtrlCriteriaApplyAvailableFilter(bTreeviewCategoryInCtrlAllCheckUnCheck, bTreeviewRubriqueMarkerCtrlAllCheckUnCheck, bTreeviewThirdPartyInCtrlAllCheckUnCheck)
 
       If e Then
-        Run_SubStaticFromPlugin(IO.Path.Combine(gCurrentSession.Info.DirectoryPath, BPC_PluginMainDossier), _
+        Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, BPC_PluginMainDossier), _
                                 BPC_PluginMainClassGraph, _
                                 BPC_Plugin_Graph_RubriqueMarker_PrepareClear, _
                                 New Object() {oRM.GetString("InterfaceMenu_Rubrique"), True})
@@ -60,7 +60,7 @@ Partial Public Class F_BR
         curve2.Rect = New Rectangle(1, 1, Me.Graph_BR.Width - 2, Me.Graph_BR.Height - 2)
 
         If fj Then
-          Dim sWhere_ThirdPartyFilter As String = fo(Nothing)
+          Dim sWhere_ThirdPartyFilter As String = _TransactionsWhere(Nothing)
 
           If bTreeviewThirdPartyInCtrlAllCheckUnCheck = False Then
             sWhere_ThirdPartyFilter &= Get_ThirdParty_StringWhere(tv_ThirdParty, bTreeviewThirdPartyInCtrlAllCheckUnCheck).Replace(" AND (", " AND MoneyTransferTrs.MTRS_CUR_ID ") 'bug ExpandableGridView
@@ -76,10 +76,10 @@ Partial Public Class F_BR
           End If
 
           ' Only the date parts are used; the time of day on the pickers is dropped.
-          Dim declareBdd As Date = Me.dtpBRStartPeriod.Value.Date
-          Dim firstBdd As Date = Me.dtpBREndPeriod.Value.Date
+          Dim declareBdd As Date = Me.Dt_Debut.Value.Date
+          Dim firstBdd As Date = Me.Dt_Fin.Value.Date
 
-          Dim currencyID As Integer = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(gCurrentSession.Info.DirectoryPath, BPC_PluginMainDossier), BPC_PluginSub02Dossier), _
+          Dim currencyID As Integer = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, BPC_PluginMainDossier), BPC_PluginSub02Dossier), _
                                                                          BPC_PluginLocalCurrencyClass, _
                                                                          BPC_Plugin_GetSettingsLocalCurrencyId, _
                                                                          Nothing))
@@ -87,7 +87,7 @@ Partial Public Class F_BR
           Dim currencyMINOR As Integer = GetXml_KeyInteger(XmlDocReference, "CMIN_Minor", String.Empty)
 
           Dim sDateType As String
-          If Me.cmbBRDateType.SelectedIndex = 0 Then
+          If Me.ComboBoxDateFilter.SelectedIndex = 0 Then
             sDateType = "0"
           Else
             sDateType = ""
@@ -103,15 +103,15 @@ Partial Public Class F_BR
 
           ' If none of the three buttons is checked, eBudgetGroup keeps the enum's default value.
           Dim eBudgetGroup As BudgetGroupType
-          If Me.rbBRGraph_ByMonth.Checked = True Then eBudgetGroup = BudgetGroupType.BGT_MONTH
-          If Me.rbBRGraph_ByQuarter.Checked = True Then eBudgetGroup = BudgetGroupType.BGT_QUARTER
-          If Me.rbBRGraph_ByYear.Checked = True Then eBudgetGroup = BudgetGroupType.BGT_YEAR
+          If Me.RB_Month.Checked = True Then eBudgetGroup = BudgetGroupType.BGT_MONTH
+          If Me.RB_Quarter.Checked = True Then eBudgetGroup = BudgetGroupType.BGT_QUARTER
+          If Me.RB_Year.Checked = True Then eBudgetGroup = BudgetGroupType.BGT_YEAR
 
           Dim dPeriodStart As Date
           Budget_ByPeriodGetStringByGroup(declareBdd, firstBdd, sDateType, eBudgetGroup, sBgt_StringCommun_pr_Month, sBgt_StringCommun_pr_Periode, iNbPeriodDisplayed, dPeriodStart)
 
           Dim sSELECT As String
-          If Me.rbBRGraph_Category.Checked = True Then
+          If Me.RB_BR_ByPeriod_PerCat.Checked = True Then
             sSELECT = "" & sBgt_StringCommun_pr_Periode & _
                       "" & sDateType & _
                       "" & currencyMINOR & _
@@ -169,7 +169,7 @@ Partial Public Class F_BR
           Budget_ByPeriodGetXAxis(iNbPeriodDisplayed, eBudgetGroup, dPeriodStart, l_dXAxisOfG, l_sXAxisOfG, l_sColName_Of_dt0)
 
           Dim sJoin_PR As String
-          If Me.rbBRGraph_Category.Checked = True Then
+          If Me.RB_BR_ByPeriod_PerCat.Checked = True Then
             sJoin_PR = "" & sIdCategory & ""
           Else
             sJoin_PR = "" & sIdCategory & ""
@@ -246,13 +246,13 @@ Partial Public Class F_BR
                 l_oCategory.Kind = False
               End If
 
-              If Me.rbBRGraph_Category.Checked = True Then
+              If Me.RB_BR_ByPeriod_PerCat.Checked = True Then
 
                 ' Colors are cached per LEAF_GROUP so a group keeps the same color on every
                 ' redraw; slColorSubCat serves subcategory mode and fl category mode, because
                 ' LEAF_GROUP holds a subcategory id in one and a category id in the other.
-                If slColorSubCat.ContainsKey(CType(drRow.Item("LEAF_GROUP").ToString, Object)) Then
-                  l_oColor = CType(slColorSubCat.Item(CType(drRow.Item("LEAF_GROUP").ToString, Object)), Color)
+                If slColorSubCat.ContainsKey(drRow.Item("LEAF_GROUP").ToString) Then
+                  l_oColor = CType(slColorSubCat.Item(drRow.Item("LEAF_GROUP").ToString), Color)
                 Else
                   ' Next(200) yields 0 to 199 per component, so the tint below always adds 50
                   ' rather than capping at 255.
@@ -261,7 +261,7 @@ Partial Public Class F_BR
                   randomColorV = oRandomColorCat.Next(200)
                   l_oColor = System.Drawing.Color.FromArgb(randomColorR, randomColorB, randomColorV)
 
-                  slColorSubCat.Add(CType(drRow.Item("LEAF_GROUP").ToString, Object), l_oColor)
+                  slColorSubCat.Add(drRow.Item("LEAF_GROUP").ToString, l_oColor)
                 End If
 
                 l_oCategory.iSubCategory = CType(drRow.Item("LEAF_GROUP"), Integer)
@@ -333,30 +333,30 @@ Partial Public Class F_BR
             l_dMntByMonthVenue = l_dPeriodSumPrime / iNbPeriodDisplayed
           End If
 
-          DGV_Apply_DisplayColumn(dgvBRGraph.Columns, GetXml_KeyString(XmlDocReference, BPC_Config_File_Graph_Column, BPC_Config_File_Column_Name), BPVariable.bGlobalInProgress)
+          DGV_Apply_DisplayColumn(DGV_BR_Synthesis.Columns, GetXml_KeyString(XmlDocReference, BPC_Config_File_Graph_Column, BPC_Config_File_Column_Name), BPVariable.bGlobalInProgress)
 
           ' Grid rows 1 to 3 hold Depense, Prime and their sum; column 1 takes per-period
           ' averages, column 2 totals. Row 0 is never written here.
-          DGV_CellForecolor(dgvBRGraph, 1, 1, l_dMntByMonthDepense, BRSetting.A_NbDecimalMax)
-          dgvBRGraph.Rows(1).Cells(1).Value = FormatNumber_Transaction(l_dMntByMonthDepense, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
-          DGV_CellForecolor(dgvBRGraph, 2, 1, l_dMntByMonthVenue, BRSetting.A_NbDecimalMax)
-          dgvBRGraph.Rows(2).Cells(1).Value = FormatNumber_Transaction(l_dMntByMonthVenue, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
-          DGV_CellForecolor(dgvBRGraph, 3, 1, l_dMntByMonthDepense + l_dMntByMonthVenue, BRSetting.A_NbDecimalMax)
-          dgvBRGraph.Rows(3).Cells(1).Value = FormatNumber_Transaction(l_dMntByMonthDepense + l_dMntByMonthVenue, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+          DGV_CellForecolor(DGV_BR_Synthesis, 1, 1, l_dMntByMonthDepense, BRSetting.A_NbDecimalMax)
+          DGV_BR_Synthesis.Rows(1).Cells(1).Value = FormatNumber_Transaction(l_dMntByMonthDepense, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+          DGV_CellForecolor(DGV_BR_Synthesis, 2, 1, l_dMntByMonthVenue, BRSetting.A_NbDecimalMax)
+          DGV_BR_Synthesis.Rows(2).Cells(1).Value = FormatNumber_Transaction(l_dMntByMonthVenue, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+          DGV_CellForecolor(DGV_BR_Synthesis, 3, 1, l_dMntByMonthDepense + l_dMntByMonthVenue, BRSetting.A_NbDecimalMax)
+          DGV_BR_Synthesis.Rows(3).Cells(1).Value = FormatNumber_Transaction(l_dMntByMonthDepense + l_dMntByMonthVenue, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
-          DGV_CellForecolor(dgvBRGraph, 1, 2, l_dPeriodSumDepense, BRSetting.A_NbDecimalMax)
-          dgvBRGraph.Rows(1).Cells(2).Value = FormatNumber_Transaction(l_dPeriodSumDepense, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
-          DGV_CellForecolor(dgvBRGraph, 2, 2, l_dPeriodSumPrime, BRSetting.A_NbDecimalMax)
-          dgvBRGraph.Rows(2).Cells(2).Value = FormatNumber_Transaction(l_dPeriodSumPrime, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
-          DGV_CellForecolor(dgvBRGraph, 3, 2, l_dPeriodSumDepense + l_dPeriodSumPrime, BRSetting.A_NbDecimalMax)
-          dgvBRGraph.Rows(3).Cells(2).Value = FormatNumber_Transaction(l_dPeriodSumDepense + l_dPeriodSumPrime, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+          DGV_CellForecolor(DGV_BR_Synthesis, 1, 2, l_dPeriodSumDepense, BRSetting.A_NbDecimalMax)
+          DGV_BR_Synthesis.Rows(1).Cells(2).Value = FormatNumber_Transaction(l_dPeriodSumDepense, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+          DGV_CellForecolor(DGV_BR_Synthesis, 2, 2, l_dPeriodSumPrime, BRSetting.A_NbDecimalMax)
+          DGV_BR_Synthesis.Rows(2).Cells(2).Value = FormatNumber_Transaction(l_dPeriodSumPrime, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+          DGV_CellForecolor(DGV_BR_Synthesis, 3, 2, l_dPeriodSumDepense + l_dPeriodSumPrime, BRSetting.A_NbDecimalMax)
+          DGV_BR_Synthesis.Rows(3).Cells(2).Value = FormatNumber_Transaction(l_dPeriodSumDepense + l_dPeriodSumPrime, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
           ' With no row of either kind, Nothing is passed instead of the axis labels.
           If l_bAtLeastOneRowFromEveryGroupComputationForExpenseExist = False AndAlso l_bAtLeastOneRowFromEveryGroupComputationForPrimeExist = False Then
             l_sXAxisOfG = Nothing
           End If
 
-          fo(curve2, l_sXAxisOfG, False)
+          Form_AdjustAxisOptionAndDisplay(curve2, l_sXAxisOfG, False)
 
           Me.Graph_BR.IsShowPointValues = GetXml_KeyBoolean(XmlDocReference, BPC_Config_File_Graph_ShowPointValues, BPC_Config_File_Column_Name)
           ' AxisChange must follow the last added curve so the scales cover the new data;
@@ -372,7 +372,7 @@ Partial Public Class F_BR
 
           Me.Graph_BR.Invalidate()
           ' Row 0 is skipped, matching the filled branch, which only writes rows 1 to 3.
-          For Each dgvRowItem As DataGridViewRow In Me.dgvBRGraph.Rows
+          For Each dgvRowItem As DataGridViewRow In Me.DGV_BR_Synthesis.Rows
             If dgvRowItem.Index > 0 Then
               dgvRowItem.Cells(1).Value = String.Empty
               dgvRowItem.Cells(2).Value = String.Empty
@@ -384,8 +384,8 @@ Partial Public Class F_BR
         Dim moduleName As String = String.Empty
         Dim classeName As String = String.Empty
 
-        Run_SubStaticFromPlugin(IO.Path.Combine(gCurrentSession.Info.DirectoryPath, BPC_PluginMainDossier), BPC_PluginMainClassGraph, BPC_Plugin_Graph_SetColumnName, New Object() {BPC_Plugin_Graph_RubriqueMarker_Category, moduleName, classeName})
-        Run_SubStaticFromPlugin(IO.Path.Combine(gCurrentSession.Info.DirectoryPath, BPC_PluginMainDossier), BPC_PluginMainClassGraph, BPC_Plugin_Graph_Fill, New Object() {True})
+        Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, BPC_PluginMainDossier), BPC_PluginMainClassGraph, BPC_Plugin_Graph_SetColumnName, New Object() {BPC_Plugin_Graph_RubriqueMarker_Category, moduleName, classeName})
+        Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, BPC_PluginMainDossier), BPC_PluginMainClassGraph, BPC_Plugin_Graph_Fill, New Object() {True})
 
         ' Cleared only after a complete refresh; if anything above throws, the flag stays set.
         BRSetting.bNeedUpdateModBRGraphCatPer = False
@@ -393,7 +393,7 @@ Partial Public Class F_BR
       Else
         ' With e False the graph and grid are left as they are; only the plugin's column name is
         ' set.
-        Run_SubStaticFromPlugin(IO.Path.Combine(gCurrentSession.Info.DirectoryPath, BPC_PluginMainDossier), BPC_PluginMainClassGraph, BPC_Plugin_Graph_SetColumnName, New Object() {BPC_Plugin_Graph_RubriqueMarker_Category})
+        Run_SubStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, BPC_PluginMainDossier), BPC_PluginMainClassGraph, BPC_Plugin_Graph_SetColumnName, New Object() {BPC_Plugin_Graph_RubriqueMarker_Category})
       End If
 
     Catch ex As Exception

@@ -54,7 +54,7 @@ Partial Public Class F_BR
             End If
 
             'Configure last enabled button
-            EnableBtn(b_IncomeEnabledAll, b_MarkerEnabledAll, b_ExpenseEnabledAll)
+            _CtrlCriteriaApplyAvailableFilter(b_IncomeEnabledAll, b_MarkerEnabledAll, b_ExpenseEnabledAll)
 
             '_____________________________________________________________
 
@@ -76,7 +76,7 @@ Partial Public Class F_BR
                     Dim sWhere As String
 
                     'Get where request for ThirdParty
-                    sWhere = GetFilterWhere_ThirdParty(Nothing)
+                    sWhere = _TransactionsWhere(Nothing)
                     ' The third-party clause comes from the expense tree and is added only when
                     ' not every expense item is checked.
                     If b_ExpenseEnabledAll = False Then
@@ -103,8 +103,8 @@ Partial Public Class F_BR
                     End If
 
                     ' The time part is dropped, so the range is compared by whole days.
-                    Dim dTStartDateRef As Date = CDate(ctrlStartDate.Value).Date
-                    Dim dTEndDateRef As Date = CDate(ctrlEndDate.Value).Date
+                    Dim dTStartDateRef As Date = CDate(Dt_Debut.Value).Date
+                    Dim dTEndDateRef As Date = CDate(Dt_Fin.Value).Date
 
                     'Get Start month
                     Dim c_StartMonth As Integer = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, s_139_Str), s_131_Str), s_140_Str, s_141_Str, Nothing)
@@ -114,7 +114,7 @@ Partial Public Class F_BR
 
                     Dim sPeriod As String
                     ' Index 0 selects one period token, and every other index selects the other.
-                    If ComboBoxOption.SelectedIndex = 0 Then
+                    If ComboBoxDateFilter.SelectedIndex = 0 Then
                         sPeriod = s_142_Str
                     Else
                         sPeriod = s_109_Str
@@ -266,24 +266,24 @@ Partial Public Class F_BR
                         Routine_SubRender_Graph(buffGP, Nothing, False)
                     Else
                         'Link current datagrid to graph
-                        BddMod.DGV_Apply_DisplayColumn(Me.DGV_BR.Columns, BddMod.GetXml_KeyString(BddMod.XmlDocReference, s_076_Str, s_137_Str), BPVariable.bGlobalInProgress)
+                        BddMod.DGV_Apply_DisplayColumn(Me.DGV_BR_Synthesis.Columns, BddMod.GetXml_KeyString(BddMod.XmlDocReference, s_076_Str, s_137_Str), BPVariable.bGlobalInProgress)
 
                         'Hide Column GraphId
-                        Me.DGV_BR.Columns(GraphId.Name).Visible = False
+                        Me.DGV_BR_Synthesis.Columns(GraphId.Name).Visible = False
 
                         ' The grid must be written after every Routine_SubRender_Graph call,
                         ' because a purged pane blanks these cells. Row 1 holds the FalseString
                         ' side total, which Render_Graph has already negated. Row 2 holds the
                         ' TrueString side, and row 3 holds their sum. For side sums of 1500 and
                         ' 1200, the rows show -1500, 1200 and -300.
-                        BddMod.DGV_CellForecolor(Me.DGV_BR, 1, 2, dBarAmountRecSubCat, BRSetting.A_NbDecimalMax)
-                        Me.DGV_BR.Rows(1).Cells(2).Value = BddMod.FormatNumber_Transaction(dBarAmountRecSubCat, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+                        BddMod.DGV_CellForecolor(Me.DGV_BR_Synthesis, 1, 2, dBarAmountRecSubCat, BRSetting.A_NbDecimalMax)
+                        Me.DGV_BR_Synthesis.Rows(1).Cells(2).Value = BddMod.FormatNumber_Transaction(dBarAmountRecSubCat, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
-                        BddMod.DGV_CellForecolor(Me.DGV_BR, 2, 2, dBarAmountRecCat, BRSetting.A_NbDecimalMax)
-                        Me.DGV_BR.Rows(2).Cells(2).Value = BddMod.FormatNumber_Transaction(dBarAmountRecCat, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+                        BddMod.DGV_CellForecolor(Me.DGV_BR_Synthesis, 2, 2, dBarAmountRecCat, BRSetting.A_NbDecimalMax)
+                        Me.DGV_BR_Synthesis.Rows(2).Cells(2).Value = BddMod.FormatNumber_Transaction(dBarAmountRecCat, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
 
-                        BddMod.DGV_CellForecolor(Me.DGV_BR, 3, 2, dBarAmountRecSubCat + dBarAmountRecCat, BRSetting.A_NbDecimalMax)
-                        Me.DGV_BR.Rows(3).Cells(2).Value = BddMod.FormatNumber_Transaction(dBarAmountRecSubCat + dBarAmountRecCat, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
+                        BddMod.DGV_CellForecolor(Me.DGV_BR_Synthesis, 3, 2, dBarAmountRecSubCat + dBarAmountRecCat, BRSetting.A_NbDecimalMax)
+                        Me.DGV_BR_Synthesis.Rows(3).Cells(2).Value = BddMod.FormatNumber_Transaction(dBarAmountRecSubCat + dBarAmountRecCat, BRSetting.A_NbDecimalMax, BRSetting.A_NbDecimalDisplay, True, False)
                     End If
 
                     'Delete table
@@ -307,7 +307,7 @@ Partial Public Class F_BR
                     Me.Graph_BR.Invalidate()
 
                     'Clear line datagrid view
-                    For Each olig As DataGridViewRow In Me.DGV_BR.Rows
+                    For Each olig As DataGridViewRow In Me.DGV_BR_Synthesis.Rows
                         If olig.Index > 0 Then
                             olig.Cells(1).Value = String.Empty
                             olig.Cells(2).Value = String.Empty
@@ -545,7 +545,7 @@ Partial Public Class F_BR
                 BddMod.Graph_PurgeGraph(GP)
 
                 'Clear line datagrid view
-                For Each olig As DataGridViewRow In Me.DGV_BR.Rows
+                For Each olig As DataGridViewRow In Me.DGV_BR_Synthesis.Rows
                     ' Row 0 is kept, and only columns 1 and 2 of the later rows are blanked.
                     If olig.Index > 0 Then
                         olig.Cells(1).Value = String.Empty

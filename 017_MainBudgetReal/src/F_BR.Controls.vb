@@ -46,6 +46,10 @@ Partial Public Class F_BR
     ' F_BR.11.vb
     Friend CHK_Nature, CHK_Category, CHK_Class As CheckBox
     Friend RB_Month, RB_Quarter, RB_Year As RadioButton
+    ' F_BR.7.vb (no control of the designer's sets the week grouping or the date the period graph reads)
+    Friend RB_Week As RadioButton, ComboBoxDateFilter As ComboBox
+    ' F_BR.9.vb (the synthesis grid's hidden graph-id column and two label options of the graph by category)
+    Friend GraphId As DataGridViewColumn, CheckBoxSubBDCat As CheckBox, CheckBoxSubCat As CheckBox
     Friend CB_Account As ComboBox
     Friend ModBRGraphPer As Control
     Friend TreeGridViewDetailPer As AdvancedDataGridView.TreeGridView

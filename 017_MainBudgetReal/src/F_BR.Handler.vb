@@ -13,6 +13,9 @@ Partial Public Class F_BR
         AddHandler Tbn_Save.Click, AddressOf Btn_BR_ByPeriod_Click
         AddHandler Tbn_Calc.Click, AddressOf Btn_BR_ByCategoryPeriod_Click
         AddHandler Tbn_plot.Click, AddressOf Btn_BR_ByCategory_Click
+        ' Expand and collapse the grid (F_BR.6.vb).
+        AddHandler Tbn_ExpandAll.Click, AddressOf F_BR_GridViewExpandAll
+        AddHandler Tbn_ReduceAll.Click, AddressOf F_BR_GridViewCollapseAll
         ' The graph: its layout, cursor and point tooltips (F_BR.10.vb).
         AddHandler Graph_BR.Resize, AddressOf graph_Resize
         AddHandler Graph_BR.MouseMove, AddressOf zgwBR_MouseMove

@@ -27,20 +27,39 @@ Partial Public Class F_BR
         End Select
     End Sub
 
-    ''' <summary>Not known (the graph by period; its builders F_BR.7/.8/.9 work on controls no file holds): nothing.</summary>
+    ''' <summary>The graph by period and its synthesis grid (F_BR.7).</summary>
     Private Sub Update_BR_GraphPer(ByVal bNeedUpdate As Boolean)
+        FormDisplayPer(bNeedUpdate)
     End Sub
 
-    ''' <summary>Not known (the graph by category and period): nothing.</summary>
+    ''' <summary>The graph by category and period and its synthesis grid (F_BR.8).</summary>
     Private Sub Update_BR_GraphCatPer(ByVal bNeedUpdate As Boolean)
+        fq(bNeedUpdate)
     End Sub
 
-    ''' <summary>Not known (the graph by category): nothing.</summary>
+    ''' <summary>The graph by category and its synthesis grid (F_BR.9).</summary>
     Private Sub Update_BR_GraphCat(ByVal bNeedUpdate As Boolean)
+        DrawRefresh(bNeedUpdate)
     End Sub
 
-    ''' <summary>Not known (fills the grid from the table Update_BR_Grid loads; its builder F_BR.5 is left out): nothing.</summary>
-    Private Sub Fill_BR_Grid(ByVal trvCategory As TreeView, ByVal bDateInitialized As Boolean, ByVal iYear As Integer, ByVal dDateStart As Date, ByVal dDateEnd As Date)
+    ''' <summary>Not known (the calendar columns of the grid, f_BR_BuildGridMain): nothing.</summary>
+    Private Sub f_BR_BuildCalendarBR(ByVal oForm As Form, ByVal oTGV As AdvancedDataGridView.TreeGridView)
+    End Sub
+
+    ''' <summary>Not known (the grid's lost focus, f_BR_BuildGridMain): nothing.</summary>
+    Private Sub BR_TreeGridView_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
+    End Sub
+
+    ''' <summary>Not known (the other list's date range, F_BR.6): nothing.</summary>
+    Private Sub Fct_OtherList_DateRangeChanged(ByVal oList As TreeView, ByVal bOtherListMode As Boolean, ByVal iYear As Integer, ByVal dDateMin As Date, ByVal dDateMax As Date)
+    End Sub
+
+    ''' <summary>Not known (what the grid's print prepares, F_BR.6): nothing.</summary>
+    Private Sub Fct_BR_PrintPrepare()
+    End Sub
+
+    ''' <summary>Not known (the grid's budget view changed, F_BR.6): nothing.</summary>
+    Private Sub Fct_BR_GridOption_BudgetView_Changed()
     End Sub
 
     ''' <summary>Empties the graph before another view is shown.</summary>
@@ -54,6 +73,28 @@ Partial Public Class F_BR
         For Each oPane As ZedGraph.GraphPane In Graph_BR.MasterPane.PaneList
             Graph_BR.RestoreScale(oPane)
         Next
+    End Sub
+
+    ''' <summary>Shows the reset button while a category, marker or third-party filter is on (as Update_BR_Grid does).</summary>
+    Private Sub _CtrlCriteriaApplyAvailableFilter(ByVal bAllCategory As Boolean, ByVal bAllMarker As Boolean, ByVal bAllThirdParty As Boolean)
+        ToolStripButton1.Visible = Not (bAllCategory AndAlso bAllMarker AndAlso bAllThirdParty)
+    End Sub
+
+    ''' <summary>Not known (the extra filter of the graph by period's query, F_BR.7): none.</summary>
+    Private Function _TransactionsWhere(ByRef sFilter As String) As String
+        Return String.Empty
+    End Function
+
+    ''' <summary>Not known (the axis options of the graph by period, F_BR.7): nothing.</summary>
+    Private Sub Form_AdjustAxisOptionAndDisplay(ByVal oPane As ZedGraph.GraphPane, Optional ByVal asXAxis As String() = Nothing, Optional ByVal bOption As Boolean = False)
+    End Sub
+
+    ''' <summary>Not known (the ids and names of the enabled categories, F_BR.9): none.</summary>
+    Private Sub Get_IdAndTextCategoryEnable(ByVal oTreeView As TreeView, ByRef adId As Double(), ByRef asName As String(), ByVal bCategory As Boolean, ByVal stTable As String)
+    End Sub
+
+    ''' <summary>Not known (the sub-category pane of the graph by category, F_BR.9): nothing.</summary>
+    Private Sub RoutineSubRenderGraph_ForSubCat(ByVal oPane As ZedGraph.GraphPane)
     End Sub
 
 End Class

@@ -340,7 +340,7 @@ Partial Public Class F_SGraph
             ' The panes are emptied before the graph is rebuilt, so they cannot pile up on
             ' repeated loads.
             Me.graphique.MasterPane.PaneList.Clear()
-            hq(Me, _
+            GraphFill(Me, _
                bystrSecurity, _
                GesFineBdd.BddMod.ReportName(ReportNameType.ComputeSecurity) & CStr(bystrSecurity.iIdSecurity), _
                GesFineBdd.BddMod.ReportName(ReportNameType.System) & CStr(bystrSecurity.iIdSecurity), _
@@ -476,7 +476,7 @@ Partial Public Class F_SGraph
             strAppendix = CStr(strSecurity.iIdSecurity) & GesFineBdd.BddMod.ReportCopy
         End If
 
-        hq(Me.strSecurity, _
+        PositionSelectionChanged(Me.strSecurity, _
            Me.dgv_Donnees, _
            e, _
            GesFineBdd.BddMod.ReportName(ReportNameType.ComputeSecurity) & strAppendix, _
@@ -504,7 +504,7 @@ Partial Public Class F_SGraph
 
     Private Sub DGV_Analyse_Value_CellClick(ByVal sender As Object, _
                                             ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
-        SelectionDuration_DGV()
+        SecurityFollowedShowMultiSelectionValue()
 
     End Sub
 

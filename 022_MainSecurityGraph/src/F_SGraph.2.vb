@@ -19,16 +19,16 @@ Partial Public Class F_SGraph
 
                 ' Load is wired here, so this method has to run before the form is shown, or
                 ' F_SGraph_Load never runs.
-                ' (F_SGraph.10.vb, out of the build) AddHandler Me.Load, AddressOf F_SGraph_Load
-                ' (F_SGraph.10.vb, out of the build) AddHandler Me.FormClosing, AddressOf F_SGraph_FormClosing
-                ' (F_SGraph.10.vb, out of the build) AddHandler Me.FormClosed, AddressOf F_SGraph_FormClosed
+                AddHandler Me.Load, AddressOf F_SGraph_Load
+                AddHandler Me.FormClosing, AddressOf F_SGraph_FormClosing
+                AddHandler Me.FormClosed, AddressOf F_SGraph_FormClosed
                 AddHandler Me.Resize, AddressOf PartBottomEvent
 
                 AddHandler ContextMenuStrip.Opening, AddressOf ContextMenuTab_Popup
                 AddHandler ContextMenuStrip.Closed, AddressOf ContextMenuTab_Closed
-                ' (F_SGraph.10.vb, out of the build) AddHandler dgv_Donnees.CellValueNeeded, AddressOf DGV_Analyse_Value_CellValueNeeded
-                ' (F_SGraph.10.vb, out of the build) AddHandler dgv_Donnees.CellFormatting, AddressOf DGV_Analyse_Value_CellFormatting
-                ' (F_SGraph.10.vb, out of the build) AddHandler dgv_Donnees.CellDoubleClick, AddressOf DGV_Analyse_Value_CellClick
+                AddHandler dgv_Donnees.CellValueNeeded, AddressOf DGV_Analyse_Value_CellValueNeeded
+                AddHandler dgv_Donnees.CellFormatting, AddressOf DGV_Analyse_Value_CellFormatting
+                AddHandler dgv_Donnees.CellDoubleClick, AddressOf DGV_Analyse_Value_CellClick
                 AddHandler dgv_Donnees.MouseDown, AddressOf dgv_Follow_MouseDown
                 AddHandler dgv_Donnees.LostFocus, AddressOf dgv_Follow_LostFocus
                 AddHandler ToolStripMenuItem1.Click, AddressOf Format0Decimal_Click
@@ -59,7 +59,7 @@ Partial Public Class F_SGraph
                 AddHandler TxtDate1.KeyPress, AddressOf dtp_GDateMin_KeyPress
                 AddHandler TxtDate2.KeyPress, AddressOf dtp_GDateMax_KeyPress
                 AddHandler TSMI_SupprOxDim.Click, AddressOf DeletePrice_Click
-                ' (F_SGraph.10.vb, out of the build) AddHandler Label24.Click, AddressOf M_Graph_SecurityOpen_Click
+                AddHandler Label24.Click, AddressOf M_Graph_SecurityOpen_Click
                 AddHandler SplitContainerPrincipal.SplitterMoved, AddressOf Splitter_MouseUP
                 AddHandler ToolStripButton2.Click, AddressOf Control_print
                 AddHandler TSMI_CVAutomatique.Click, AddressOf mnuDisplayColumnSetting_SelectedIndexChanged

@@ -19,7 +19,7 @@ Partial Public Class F_SGraph
 
 #Region "LAYOUT : COMMON"
 
-    Private Sub SecurityGraphLoad(ByVal oForm As F_SGraph, ByVal tvList As Windows.Forms.TreeView, ByVal stTable As String, ByVal stGraphParam1 As String, ByVal stGraphParam2 As String, ByVal stGraphParam3 As String, ByVal stGraphParam4 As String, ByVal oRefreshType As BddMod.RefreshType, ByVal bShowPointValues As Boolean, ByVal bControlOption As Boolean, ByVal bPriceOption1 As Boolean, ByVal bPriceOption2 As Boolean)
+    Private Sub SecurityFollowedLoadBuild(ByVal oForm As F_SGraph, ByVal tvList As Windows.Forms.TreeView, ByVal stTable As String, ByVal stGraphParam1 As String, ByVal stGraphParam2 As String, ByVal stGraphParam3 As String, ByVal stGraphParam4 As String, ByVal oRefreshType As BddMod.RefreshType, ByVal bShowPointValues As Boolean, ByVal bControlOption As Boolean, ByVal bPriceOption1 As Boolean, ByVal bPriceOption2 As Boolean)
         Try
             If bGoBackInProgress = True Then
                 Exit Sub
@@ -28,17 +28,17 @@ Partial Public Class F_SGraph
             ' When the graph is not to be loaded, the main form instead re-checks the tree node of
             ' the security stored in the graph tag, first in the checked list and then under node
             ' "-3".
-            If oToolGraph.Ctrl_IfLoadEvenIfExistGraphObject(oForm.SGraphPe) = False Then
+            If oToolGraph.Ctrl_IfLoadEvenIfExistGraphObject(oForm.graphique) = False Then
 
                 If oForm.bMainForm = True Then
-                    Dim oGraphTag As BddMod.GraphTag = CType(oForm.SGraphPe.Tag, BddMod.GraphTag)
-                    If BddMod.Get_SecurityCheckUnique(tvList, BddMod.Get_SecurityListCheck(tvList).iIdList).iIdSecurity <> oGraphTag.iID Then
-                        If tvList.Nodes(BddMod.Get_SecurityListCheck(tvList).iIdList.ToString).Nodes(oGraphTag.iID.ToString) IsNot Nothing Then
+                    Dim oGraphTag As BddMod.GraphTag = CType(oForm.graphique.Tag, BddMod.GraphTag)
+                    If BddMod.Get_SecurityCheckUnique(tvList, BddMod.Get_SecurityListCheck(tvList, Nothing).iIdList).iIdSecurity <> oGraphTag.iID Then
+                        If tvList.Nodes(BddMod.Get_SecurityListCheck(tvList, Nothing).iIdList.ToString).Nodes(oGraphTag.iID.ToString) IsNot Nothing Then
                             ' Setting Checked raises the TreeView check events. The flag stays set
                             ' until SecurityFollowedLoad returns, so any nested call of this
                             ' method leaves at its first test.
                             bGoBackInProgress = True
-                            tvList.Nodes(BddMod.Get_SecurityListCheck(tvList).iIdList.ToString).Nodes(oGraphTag.iID.ToString).Checked = True
+                            tvList.Nodes(BddMod.Get_SecurityListCheck(tvList, Nothing).iIdList.ToString).Nodes(oGraphTag.iID.ToString).Checked = True
                             Dim blIsOnlyFillTvTab As Boolean = True
                             ' Only a refresh of this type asks SecurityFollowedLoad for more than
                             ' the tree and table fill.
@@ -64,7 +64,7 @@ Partial Public Class F_SGraph
                     stTitle2 = BddMod.SpaceEx(2) & MsgGF_Get(186) & security.stCurrency & MsgGF_Get(187)
                 End If
                 If oForm.bMainForm = True Then
-                    oForm.lblTitle.Text = security.stName & stTitle2
+                    oForm.Label1.Text = security.stName & stTitle2
                 Else
                     oForm.Text = security.stName & stTitle2
                 End If
@@ -74,9 +74,9 @@ Partial Public Class F_SGraph
                     'Load data
                     Dim oGraphTag As BddMod.GraphTag = New BddMod.GraphTag
                     oGraphTag.oGraphType = BddMod.GraphType.HISTO
-                    oGraphTag.dMin = hq(oForm)
-                    oGraphTag.dMax = oForm.dtpDateMax.Value.Date
-                    oForm.SGraphPe.Tag = oGraphTag
+                    oGraphTag.dMin = UpdateDateRange(oForm)
+                    oGraphTag.dMax = oForm.TxtDate2.Value.Date
+                    oForm.graphique.Tag = oGraphTag
                     Dim stDateMin As String = BddMod.FormatDate_DateToBdd(oGraphTag.dMin)
                     Dim stDateMax As String = BddMod.FormatDate_DateToBdd(oGraphTag.dMax)
                     Dim stRequest As String = "SELECT * " & _
@@ -90,15 +90,17 @@ Partial Public Class F_SGraph
                         ' carries True, which marks it as safe to overwrite on a later refresh.
                         .ColumnName = "isSplited" : .ReadOnly = False : .DataType = GetType(System.Boolean) : .AllowDBNull = False : .DefaultValue = False
                     End With
-                    BddMod.oDataSetMain.Tables(stTable).Columns.Add(colIsSplited)
+                    ' The loader refills a table already loaded in place, so the column stays from the first load.
+                    If Not BddMod.oDataSetMain.Tables(stTable).Columns.Contains(colIsSplited.ColumnName) Then BddMod.oDataSetMain.Tables(stTable).Columns.Add(colIsSplited)
                     ' The key on dDate is what lets Rows.Find(dDateLiveDate) look up the live day
                     ' below. Loaded rows with duplicate dates would make this assignment throw.
                     BddMod.oDataSetMain.Tables(stTable).PrimaryKey = New DataColumn() {BddMod.oDataSetMain.Tables(stTable).Columns("dDate")}
 
                     'Manage new split. In order to not reload all historical (not good for load perf) I do it manually here
+                    If BddMod.oDataSetMain.Tables("SELECT_SPLIT_FOR_GRAPH") Is Nothing Then BddMod.LoadTableBddInTableDts("SELECT_SPLIT_FOR_GRAPH", String.Empty)
                     Dim dtAllSplit As DataTable = BddMod.oDataSetMain.Tables("SELECT_SPLIT_FOR_GRAPH")
-                    ' The split table is already cached, and only splits inside the loaded date
-                    ' window are applied, matching the rows just read.
+                    ' The split table is read once and then cached, and only splits inside the loaded
+                    ' date window are applied, matching the rows just read.
                     Dim stSqlFilter As String = "idsecurity=" & security.iIdSecurity & " AND dDate >= '" & stDateMin & "' AND dDate <= '" & stDateMax & "'"
                     Dim drSplit() As DataRow = dtAllSplit.Select(stSqlFilter, "ddate ASC")
                     If drSplit.Length > 0 Then
@@ -140,14 +142,14 @@ Partial Public Class F_SGraph
 
                 ' The live quote is merged only when SGraphB is on index 1, the same test
                 ' LiveToolTipUpdate uses to show or clear the quote text.
-                If oForm.SGraphB.SelectedIndex = 1 AndAlso BddMod.oDataSetLive.Tables("SELECT_SECURITY_LIVE") IsNot Nothing AndAlso security.iIdSecurity > 0 Then
+                If oForm.ToolStripGestionImagesGraphiques.SelectedIndex = 1 AndAlso BddMod.oDataSetLive.Tables("SELECT_SECURITY_LIVE") IsNot Nothing AndAlso security.iIdSecurity > 0 Then
                     Dim drLiveSecurity As DataRow = BddMod.oDataSetLive.Tables("SELECT_SECURITY_LIVE").Rows.Find(security.iIdSecurity)
                     If drLiveSecurity IsNot Nothing AndAlso drLiveSecurity("dDate") IsNot DBNull.Value Then
                         Dim dDateLiveDate As Date = CType(drLiveSecurity("dDate"), Date).Date
                         ' A quote dated outside the chosen window, or with no current value, is
                         ' ignored.
-                        If dDateLiveDate <= oForm.dtpDateMax.Value.Date Then
-                            If dDateLiveDate >= oForm.dtpDateMin.Value.Date AndAlso drLiveSecurity("fCurrentValue") IsNot DBNull.Value Then
+                        If dDateLiveDate <= oForm.TxtDate2.Value.Date Then
+                            If dDateLiveDate >= oForm.TxtDate1.Value.Date AndAlso drLiveSecurity("fCurrentValue") IsNot DBNull.Value Then
                                 'data always refresh
                                 Dim drRowHisto As DataRow = BddMod.oDataSetMain.Tables(stTable).Rows.Find(dDateLiveDate)
                                 If drRowHisto Is Nothing Then
@@ -177,10 +179,10 @@ Partial Public Class F_SGraph
                 End If
 
                 'fill treeview table
-                TableViewerFill(oForm.dgvTable, stTable, oForm.dtpDateMin.Value, oForm.dtpDateMax.Value)
+                TableViewerFill(oForm.dgv_Donnees, stTable, oForm.TxtDate1.Value, oForm.TxtDate2.Value)
 
                 'fill graph
-                oForm.SGraphPe.MasterPane.PaneList.Clear()
+                oForm.graphique.MasterPane.PaneList.Clear()
                 ' The pane list was just cleared, so the zoom-out loop in GraphFill finds nothing,
                 ' and PANE_EMPTY rebuilds the price, index, market-cap and volume panes.
                 GraphFill(oForm, security, stTable, stGraphParam1, stGraphParam2, stGraphParam3, stGraphParam4, BddMod.PGraphPrice.PANE_EMPTY, bShowPointValues, bControlOption, bPriceOption1, bPriceOption2)
@@ -232,31 +234,31 @@ Partial Public Class F_SGraph
             ' instead, with a HISTO tag that has no dates set.
             If BddMod.oDataSetMain.Tables(stTable) IsNot Nothing AndAlso BddMod.oDataSetMain.Tables(stTable).Rows.Count > 1 Then
                 'zoom and recalculate all scale for all pane
-                For Each oGraphPane As ZedGraph.GraphPane In oForm.SGraphPe.MasterPane.PaneList
-                    oForm.SGraphPe.ZoomOutAll(oGraphPane)
+                For Each oGraphPane As ZedGraph.GraphPane In oForm.graphique.MasterPane.PaneList
+                    oForm.graphique.ZoomOutAll(oGraphPane)
                 Next
 
                 'Fill graph
-                If oPaneType = BddMod.PGraphPrice.PANE_PRICE OrElse oPaneType = BddMod.PGraphPrice.PANE_DIVIDEND OrElse oPaneType = BddMod.PGraphPrice.PANE_SPLIT OrElse oPaneType = BddMod.PGraphPrice.PANE_EMPTY Then hq(oForm, oSecurity, stTable, stGraphParam1, stGraphParam2, stGraphParam3, stGraphParam4, bPriceOption1, bPriceOption2)
-                If oPaneType = BddMod.PGraphPrice.PANE_INDEX OrElse oPaneType = BddMod.PGraphPrice.PANE_EMPTY Then hq(oForm, stTable, BddMod.PGraphPrice.PANE_INDEX, CType(oForm.cbPaneIndex.SelectedValue, BddMod.PGraphOther))
-                If oPaneType = BddMod.PGraphPrice.PANE_MMCAP OrElse oPaneType = BddMod.PGraphPrice.PANE_EMPTY Then hq(oForm, stTable, BddMod.PGraphPrice.PANE_MMCAP, CType(oForm.cbPaneMMCap.SelectedValue, BddMod.PGraphOther))
-                If oPaneType = BddMod.PGraphPrice.PANE_VOLUME OrElse oPaneType = BddMod.PGraphPrice.PANE_EMPTY Then hq(oForm, stTable, BddMod.PGraphPrice.PANE_VOLUME, CType(oForm.cbPaneVolume.SelectedValue, BddMod.PGraphOther))
+                If oPaneType = BddMod.PGraphPrice.PANE_PRICE OrElse oPaneType = BddMod.PGraphPrice.PANE_DIVIDEND OrElse oPaneType = BddMod.PGraphPrice.PANE_SPLIT OrElse oPaneType = BddMod.PGraphPrice.PANE_EMPTY Then RefreshGraph(oForm, oSecurity, stTable, stGraphParam1, stGraphParam2, stGraphParam3, stGraphParam4, bPriceOption1, bPriceOption2)
+                If oPaneType = BddMod.PGraphPrice.PANE_INDEX OrElse oPaneType = BddMod.PGraphPrice.PANE_EMPTY Then SecAff_Graph(oForm, stTable, BddMod.PGraphPrice.PANE_INDEX, CType(oForm.CmbCouleur4.SelectedValue, BddMod.PGraphOther))
+                If oPaneType = BddMod.PGraphPrice.PANE_MMCAP OrElse oPaneType = BddMod.PGraphPrice.PANE_EMPTY Then SecAff_Graph(oForm, stTable, BddMod.PGraphPrice.PANE_MMCAP, CType(oForm.CmbCouleur5.SelectedValue, BddMod.PGraphOther))
+                If oPaneType = BddMod.PGraphPrice.PANE_VOLUME OrElse oPaneType = BddMod.PGraphPrice.PANE_EMPTY Then SecAff_Graph(oForm, stTable, BddMod.PGraphPrice.PANE_VOLUME, CType(oForm.CmbCouleur6.SelectedValue, BddMod.PGraphOther))
 
-                oForm.SGraphPe.IsShowPointValues = bShowPointValues
-                oForm.SGraphPe.IsSynchronizeXAxes = True
+                oForm.graphique.IsShowPointValues = bShowPointValues
+                oForm.graphique.IsSynchronizeXAxes = True
             Else
-                oForm.SGraphPe.MasterPane.PaneList.Clear()
+                oForm.graphique.MasterPane.PaneList.Clear()
                 Dim oPaneUniqueEmpty As ZedGraph.GraphPane = New ZedGraph.GraphPane
                 oPaneUniqueEmpty.Tag = BddMod.PGraphPrice.PANE_PRICE
-                oForm.SGraphPe.MasterPane.PaneList.Add(oPaneUniqueEmpty)
+                oForm.graphique.MasterPane.PaneList.Add(oPaneUniqueEmpty)
                 Dim oGraphTag As BddMod.GraphTag = New BddMod.GraphTag
                 oGraphTag.oGraphType = BddMod.GraphType.HISTO
-                oForm.SGraphPe.Tag = oGraphTag
+                oForm.graphique.Tag = oGraphTag
                 BddMod.Graph_PurgeGraph(oPaneUniqueEmpty)
             End If
-            oToolGraph.Graph_ZoomEvent(oForm.SGraphPe, False)
+            oToolGraph.Graph_ZoomEvent(oForm.graphique, False)
 
-            hq(oForm.SGraphPe, oForm.SGraphDg, oForm.cbPaneIndex, oForm.cbPaneMMCap, oForm.cbPaneVolume, oForm.ctlGraphOptionA, oForm.ctlGraphOptionB, oForm.ctlGraphOptionC, bControlOption)
+            Graph_SetScale(oForm.graphique, oForm.CmbCouleur1, oForm.CmbCouleur4, oForm.CmbCouleur5, oForm.CmbCouleur6, oForm.TxtVariable7, oForm.TxtVariable10, oForm.TxtUserMax1, bControlOption)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, MsgGF_Get(1134), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -264,7 +266,7 @@ Partial Public Class F_SGraph
 
     Private Sub LiveToolTipUpdate(ByVal oForm As F_SGraph, ByVal iIdSecurity As Integer)
         Try
-            If oForm.SGraphB.SelectedIndex = 1 Then
+            If oForm.ToolStripGestionImagesGraphiques.SelectedIndex = 1 Then
                 If BddMod.oDataSetLive.Tables("SELECT_SECURITY_LIVE") IsNot Nothing AndAlso iIdSecurity > 0 Then
                     Dim drLiveSecurity As DataRow = BddMod.oDataSetLive.Tables("SELECT_SECURITY_LIVE").Rows.Find(iIdSecurity)
                     If drLiveSecurity IsNot Nothing AndAlso drLiveSecurity("fCurrentValue") IsNot DBNull.Value Then
@@ -289,7 +291,7 @@ Partial Public Class F_SGraph
                             stToolTip = stToolTip & BddMod.SpaceEx(1) & MsgGF_Get(470) & BddMod.SpaceEx(1) & CType(drLiveSecurity("dDateLastValue"), Date).ToShortDateString
                         End If
                         If oForm.bMainForm = True Then
-                            hp.SetToolTip(oForm.lblTitle, stToolTip)
+                            hp.SetToolTip(oForm.Label1, stToolTip)
                         Else
                             ' Only the text before the first "|" is kept as the base title.
                             ' TrimEnd with an empty array strips the trailing white space before
@@ -301,7 +303,7 @@ Partial Public Class F_SGraph
                 End If
             Else
                 If oForm.bMainForm = True Then
-                    hp.SetToolTip(oForm.lblTitle, String.Empty)
+                    hp.SetToolTip(oForm.Label1, String.Empty)
                 Else
                     ' With no live quote shown, the title is cut back to its base part.
                     Dim otString As String() = oForm.Text.Split(CType("|", Char))

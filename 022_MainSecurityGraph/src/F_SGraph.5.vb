@@ -9,7 +9,7 @@ Partial Public Class F_SGraph
         Try
             ' The main pane's Tag must hold a GraphTag. Anything else fails the conversion and
             ' ends in the Catch.
-            Dim rGraphTag As GesFineBdd.BddMod.GraphTag = uZgPMain.Tag
+            Dim rGraphTag As GesFineBdd.BddMod.GraphTag = graphique.Tag
             Dim strSpace As String = GesFineBdd.BddMod.SpaceEx(1)
 
             Dim strGraphTagChanged As String
@@ -122,7 +122,7 @@ Partial Public Class F_SGraph
     ''' <remarks></remarks>
     Private Function UpdateDateRange(ByVal CurrentForm As F_SGraph) As Date
         ' The time part is dropped so every later offset counts whole days from midnight.
-        Dim defaultDateFrom As Date = CurrentForm.uDpDateFrom.Value.Date
+        Dim defaultDateFrom As Date = CurrentForm.TxtDate1.Value.Date
         Dim d As Date = defaultDateFrom
 
         Try
@@ -130,19 +130,19 @@ Partial Public Class F_SGraph
             Dim dNewDateFrom As Date
 
             'MA
-            dNewDateFrom = UpdateDateRange_Ind(CType(CurrentForm.uCbMA1.SelectedValue, GesFineBdd.BddMod.PGraphIndicator), defaultDateFrom, CurrentForm.uCnMA1.Value, CurrentForm.uCnMA1Lag.Value, CurrentForm.uCnMA1Offset.Value)
+            dNewDateFrom = UpdateDateRange_Ind(CType(CurrentForm.CmbCouleur2.SelectedValue, GesFineBdd.BddMod.PGraphIndicator), defaultDateFrom, CurrentForm.TxtVariable1.Value, CurrentForm.TxtVariable2.Value, CurrentForm.TxtVariable3.Value)
             ' The earliest candidate wins. Each helper returns defaultDateFrom when its setting
             ' needs no history, so the result is never later than the picker date.
             If dNewDateFrom < d Then d = dNewDateFrom
-            dNewDateFrom = UpdateDateRange_Ind(CType(CurrentForm.uCbMA2.SelectedValue, GesFineBdd.BddMod.PGraphIndicator), defaultDateFrom, CurrentForm.uCnMA2.Value, CurrentForm.uCnMA2Lag.Value, CurrentForm.uCnMA2Offset.Value)
+            dNewDateFrom = UpdateDateRange_Ind(CType(CurrentForm.CmbCouleur3.SelectedValue, GesFineBdd.BddMod.PGraphIndicator), defaultDateFrom, CurrentForm.TxtVariable4.Value, CurrentForm.TxtVariable5.Value, CurrentForm.TxtVariable6.Value)
             If dNewDateFrom < d Then d = dNewDateFrom
 
             'Global
-            dNewDateFrom = UpdateDateRange_Other(CType(CurrentForm.uCbGS.SelectedValue, GesFineBdd.BddMod.PGraphOther), defaultDateFrom, CurrentForm.uCnGS.Value, CurrentForm.uCnGSInput1.Value, CurrentForm.uCnGSInput2.Value)
+            dNewDateFrom = UpdateDateRange_Other(CType(CurrentForm.CmbCouleur4.SelectedValue, GesFineBdd.BddMod.PGraphOther), defaultDateFrom, CurrentForm.TxtVariable7.Value, CurrentForm.TxtVariable8.Value, CurrentForm.TxtVariable9.Value)
             If dNewDateFrom < d Then d = dNewDateFrom
-            dNewDateFrom = UpdateDateRange_Other(CType(CurrentForm.uCbGS2.SelectedValue, GesFineBdd.BddMod.PGraphOther), defaultDateFrom, CurrentForm.uCnGS2.Value, CurrentForm.uCnGS2Input1.Value, CurrentForm.uCnGS2Input2.Value)
+            dNewDateFrom = UpdateDateRange_Other(CType(CurrentForm.CmbCouleur5.SelectedValue, GesFineBdd.BddMod.PGraphOther), defaultDateFrom, CurrentForm.TxtVariable10.Value, CurrentForm.TxtVariable11.Value, CurrentForm.TxtVariable12.Value)
             If dNewDateFrom < d Then d = dNewDateFrom
-            dNewDateFrom = UpdateDateRange_Other(CType(CurrentForm.uCbGS3.SelectedValue, GesFineBdd.BddMod.PGraphOther), defaultDateFrom, CurrentForm.uCnGS3.Value, CurrentForm.uCnGS3Input1.Value, CurrentForm.uCnGS3Input2.Value)
+            dNewDateFrom = UpdateDateRange_Other(CType(CurrentForm.CmbCouleur6.SelectedValue, GesFineBdd.BddMod.PGraphOther), defaultDateFrom, CurrentForm.TxtUserMax1.Value, CurrentForm.TxtUserMax2.Value, CurrentForm.TxtUserMax3.Value)
             If dNewDateFrom < d Then d = dNewDateFrom
 
             UpdateDateRange = d

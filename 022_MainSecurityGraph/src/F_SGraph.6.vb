@@ -18,9 +18,9 @@ Partial Public Class F_SGraph
             ' Exit For is required. PaneList is modified inside the For Each, and moving to the
             ' next item would make the enumerator throw. Only the first pane with this tag is
             ' removed.
-            For Each oPane In oForm.zgcGraph.MasterPane.PaneList
+            For Each oPane In oForm.graphique.MasterPane.PaneList
                 If CInt(oPane.Tag) = BddMod.PGraphPrice.PGraphPriceStock Then
-                    oForm.zgcGraph.MasterPane.PaneList.Remove(oPane)
+                    oForm.graphique.MasterPane.PaneList.Remove(oPane)
                     Exit For
                 End If
             Next
@@ -30,10 +30,10 @@ Partial Public Class F_SGraph
             ZgPane.Tag = BddMod.PGraphPrice.PGraphPriceStock
             ' Index 0 puts the new price pane ahead of every other pane already in the master
             ' pane.
-            oForm.zgcGraph.MasterPane.PaneList.Insert(0, ZgPane)
+            oForm.graphique.MasterPane.PaneList.Insert(0, ZgPane)
 
-            Dim x1 As Date = oForm.dtpBegin.Value.Date
-            Dim x2 As Date = oForm.dtpEnd.Value.Date
+            Dim x1 As Date = oForm.TxtDate1.Value.Date
+            Dim x2 As Date = oForm.TxtDate2.Value.Date
 
             ' These sentinels are replaced by the first charted point. If no point falls in the
             ' period they are never used, because the empty branch below purges the pane.
@@ -46,12 +46,12 @@ Partial Public Class F_SGraph
             Dim arDate() As Date = Nothing
             Dim arPrecedentPrice() As Double = Nothing
             Dim iIndexEvol As Integer = -1
-            Select Case CInt(oForm.cbPriceGraph.SelectedValue)
+            Select Case CInt(oForm.CmbCouleur1.SelectedValue)
                 '---------------------------------------------------------------------------------------------------------
                 'Market 0 = Line price | 2 = Bar price | 1 = Candle price 
                 '---------------------------------------------------------------------------------------------------------
                 Case BddMod.StockPriceGraph.Market
-                    For Each DR As DataRow In BddMod.oDataSetMain.Tables(stTablePrice).Rows
+                    For Each DR As DataRow In BddMod.oDataSetMain.Tables(stTablePrice).Select(String.Empty, "dDate ASC")
                         If CDate(DR(BddMod.DataStockPricePeriod.ci_DateQuote)) >= x1 Then
                             If CDate(DR(BddMod.DataStockPricePeriod.ci_DateQuote)) <= x2 Then
                                 Dim point As New PointPair
@@ -89,7 +89,7 @@ Partial Public Class F_SGraph
                     '2 = Bar and 1 = Candle
                     '----------------------------------------------------------------------------------------------
                 Case BddMod.StockPriceGraph.Bar, BddMod.StockPriceGraph.Candle
-                    For Each DR As DataRow In BddMod.oDataSetMain.Tables(stTablePrice).Rows
+                    For Each DR As DataRow In BddMod.oDataSetMain.Tables(stTablePrice).Select(String.Empty, "dDate ASC")
                         If CDate(DR(BddMod.DataStockPricePeriod.ci_DateQuote)) >= x1 Then
                             If CDate(DR(BddMod.DataStockPricePeriod.ci_DateQuote)) <= x2 Then
                                 Dim point As New StockPt
@@ -132,7 +132,7 @@ Partial Public Class F_SGraph
                     Next
 
                     ' Both cases build the same StockPt list; only the curve type differs.
-                    If CInt(oForm.cbPriceGraph.SelectedValue) = BddMod.StockPriceGraph.Candle Then
+                    If CInt(oForm.CmbCouleur1.SelectedValue) = BddMod.StockPriceGraph.Candle Then
                         Dim MyCurveCandle As JapaneseCandleStickItem
                         MyCurveCandle = ZgPane.AddJapaneseCandleStick(BddMod.oRM.GetString("psmoney1"), PointList_Stock)
                         ' Candle width follows the spacing between points.
@@ -419,35 +419,35 @@ Partial Public Class F_SGraph
                 oGraphTag.dicListTS = dcListTS
                 oGraphTag.dicListAlert = dcListAlert
 
-                oForm.zgcGraph.Tag = oGraphTag
+                oForm.graphique.Tag = oGraphTag
 
                 'Multiline 
-                RefreshMultiLine(oForm.zgcGraph, bMultiLine)
+                RefreshMultiLine(oForm.graphique, bMultiLine)
 
                 ' Each indicator receives the full date and price history, not just x1..x2, along
                 ' with its three parameters and their colours.
-                Dim currentIndicator As BddMod.PGraphIndicator = CType(oForm.cbIndicator1.SelectedValue, BddMod.PGraphIndicator)
-                If currentIndicator <> BddMod.PGraphIndicator.PGraphIndicatorNone Then
-                    RefreshIndicators(ZgPane,
+                Dim currentIndicator As BddMod.PGraphIndicator = CType(oForm.CmbCouleur2.SelectedValue, BddMod.PGraphIndicator)
+                If currentIndicator <> BddMod.PGraphIndicator.None Then
+                    SecAff_GraphIndicator(ZgPane,
                                       currentIndicator,
                                       x1,
                                       x2,
                                       arDate,
                                       arPrecedentPrice,
-                                      oForm.nudIndicator1Param1.Value, oForm.nudIndicator1Param2.Value, oForm.nudIndicator1Param3.Value,
-                                      oForm.nudIndicator1Param1.ForeColor, oForm.nudIndicator1Param2.ForeColor, oForm.nudIndicator1Param3.ForeColor)
+                                      oForm.TxtVariable1.Value, oForm.TxtVariable2.Value, oForm.TxtVariable3.Value,
+                                      oForm.TxtVariable1.ForeColor, oForm.TxtVariable2.ForeColor, oForm.TxtVariable3.ForeColor)
                 End If
 
-                currentIndicator = CType(oForm.cbIndicator2.SelectedValue, BddMod.PGraphIndicator)
-                If currentIndicator <> BddMod.PGraphIndicator.PGraphIndicatorNone Then
-                    RefreshIndicators(ZgPane,
+                currentIndicator = CType(oForm.CmbCouleur3.SelectedValue, BddMod.PGraphIndicator)
+                If currentIndicator <> BddMod.PGraphIndicator.None Then
+                    SecAff_GraphIndicator(ZgPane,
                                       currentIndicator,
                                       x1,
                                       x2,
                                       arDate,
                                       arPrecedentPrice,
-                                      oForm.nudIndicator2Param1.Value, oForm.nudIndicator2Param2.Value, oForm.nudIndicator2Param3.Value,
-                                      oForm.nudIndicator2Param1.ForeColor, oForm.nudIndicator2Param2.ForeColor, oForm.nudIndicator2Param3.ForeColor)
+                                      oForm.TxtVariable4.Value, oForm.TxtVariable5.Value, oForm.TxtVariable6.Value,
+                                      oForm.TxtVariable4.ForeColor, oForm.TxtVariable5.ForeColor, oForm.TxtVariable6.ForeColor)
                 End If
 
                 '--------------------------------------------------------------------------------------------
@@ -527,7 +527,7 @@ Partial Public Class F_SGraph
                     End With
                 End With
 
-                RefreshGraph(oForm.zgcGraph, ZgPane)
+                RefreshGraph(oForm.graphique, ZgPane)
             Else
                 ' No quote in the period: the pane is purged, and no markers, alerts, tag or
                 ' indicators are built.

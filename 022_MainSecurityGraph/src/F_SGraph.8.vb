@@ -64,12 +64,12 @@ Partial Public Class F_SGraph
             For LigneCtr = 0 To LigneFin - 1
 
                 'Pour chaque ligne, appel methode classe objet, transfert des valeurs dans les differentes colonnes
-                colData(LigneCtr) = CDate(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(GesFineEnum.eSQLEodStockMarketTradingDate))
+                colData(LigneCtr) = CDate(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(DataStockPricePeriod.ci_DateQuote))
 
                 ' colValues holds the change from the previous row's close. Row 0 has no previous
                 ' row and stays 0. Rows are taken to be in ascending date order.
                 If LigneCtr > 0 Then 'Sauf pour la 1ère ligne
-                    colValues(LigneCtr) = CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(GesFineEnum.eSQLEodStockMarketClosePrice)) - CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr - 1).Item(GesFineEnum.eSQLEodStockMarketClosePrice))
+                    colValues(LigneCtr) = CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(DataStockPricePeriod.ci_Price)) - CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr - 1).Item(DataStockPricePeriod.ci_Price))
                 End If
 
                 ' Rows before DateDeb are still read above, so the window of changes can reach
@@ -241,7 +241,7 @@ Partial Public Class F_SGraph
 
                 'Tracé du BandBorder
                 Call GraphiqueLigneZero(RsiGraphPane)
-                Call GraphiqueSurachat(RsiGraphPane, iSeuil, 100 - iSeuil)
+                Call hq(RsiGraphPane, iSeuil, 100 - iSeuil)
 
             Else
                 'Pas de courbe à afficher ==> Suppression de tous les graphes
@@ -314,9 +314,9 @@ Partial Public Class F_SGraph
             For LigneCtr = 0 To LigneFin - 1
 
                 'Pour chaque ligne, appel methode classe objet, transfert des valeurs dans les differentes colonnes
-                colData(LigneCtr) = CDate(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(GesFineEnum.eSQLEodStockMarketTradingDate))
+                colData(LigneCtr) = CDate(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(DataStockPricePeriod.ci_DateQuote))
                 ' These are raw closes, not the day-to-day changes used in Rsi.
-                colValues(LigneCtr) = CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(GesFineEnum.eSQLEodStockMarketClosePrice))
+                colValues(LigneCtr) = CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(DataStockPricePeriod.ci_Price))
 
                 If colData(LigneCtr) >= DateDebCalcul AndAlso colData(LigneCtr) <= DateFin Then
 
@@ -475,7 +475,7 @@ Partial Public Class F_SGraph
 
                 'Tracé du BandBorder
                 Call GraphiqueLigneZero(StochGraphPane)
-                Call GraphiqueSurachat(StochGraphPane, iSeuil, 100 - iSeuil)
+                Call hq(StochGraphPane, iSeuil, 100 - iSeuil)
 
             Else
                 'Pas de courbe à afficher ==> Suppression de tous les graphes
@@ -531,8 +531,8 @@ Partial Public Class F_SGraph
             For LigneCtr = 0 To LigneFin - 1
 
                 'Pour chaque ligne, appel methode classe objet, transfert des valeurs dans les differentes colonnes
-                colData(LigneCtr) = CDate(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(GesFineEnum.eSQLEodStockMarketTradingDate))
-                colValues(LigneCtr) = CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(GesFineEnum.eSQLEodStockMarketClosePrice))
+                colData(LigneCtr) = CDate(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(DataStockPricePeriod.ci_DateQuote))
+                colValues(LigneCtr) = CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(DataStockPricePeriod.ci_Price))
 
                 If colData(LigneCtr) >= DateDeb AndAlso colData(LigneCtr) <= DateFin Then
 
@@ -629,7 +629,7 @@ Partial Public Class F_SGraph
                 'Tracé du BandBorder
                 Call GraphiqueLigneZero(RocGraphPane)
                 ' A Latitude of 5 draws the band from −5 to 5.
-                Call GraphiqueSurachat(RocGraphPane, -iLatitude, iLatitude)
+                Call hq(RocGraphPane, -iLatitude, iLatitude)
 
             Else
                 'Pas de courbe à afficher ==> Suppression de tous les graphes
@@ -682,8 +682,8 @@ Partial Public Class F_SGraph
             For LigneCtr = 0 To LigneFin - 1
 
                 'Pour chaque ligne, appel methode classe objet, transfert des valeurs dans les differentes colonnes
-                colData(LigneCtr) = CDate(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(GesFineEnum.eSQLEodStockMarketTradingDate))
-                colValues(LigneCtr) = CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(GesFineEnum.eSQLEodStockMarketClosePrice))
+                colData(LigneCtr) = CDate(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(DataStockPricePeriod.ci_DateQuote))
+                colValues(LigneCtr) = CDbl(oDataSetMain.Tables(TableName).Rows(LigneCtr).Item(DataStockPricePeriod.ci_Price))
 
                 If colData(LigneCtr) >= DateDeb AndAlso colData(LigneCtr) <= DateFin Then
 

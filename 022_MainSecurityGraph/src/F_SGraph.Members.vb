@@ -65,16 +65,6 @@ Partial Public Class F_SGraph
         Label14.Text = CStr(dgv_Donnees.SelectedRows.Count)
     End Sub
 
-    ''' <summary>Loads the followed security's tables (stTable..) and shows its chart: the name in the title, the chart redrawn.</summary>
-    Private Sub SecurityFollowedLoadBuild(ByVal oF_SGraph As F_SGraph, ByVal oTreeView As TreeView, ByVal stTable As String, ByVal stTable2 As String, ByVal stTable3 As String, ByVal stTable4 As String, ByVal stTable5 As String, ByVal oRefreshType As RefreshType, ByVal bTips As Boolean, ByVal bOperation As Boolean, ByVal bAlert As Boolean, ByVal bStep As Boolean)
-        oF_SGraph.Label1.Text = oF_SGraph.strSecurity.stName
-        oF_SGraph.bSecurityFollowedShowTips = bTips
-        oF_SGraph.bSecurityFollowedShowOperation = bOperation
-        oF_SGraph.bSecurityFollowedShowAlert = bAlert
-        oF_SGraph.bSecurityFollowedShowStep = bStep
-        oF_SGraph.GraphRefresh(BddMod.PGraphPrice.None, True)
-    End Sub
-
     ''' <summary>Reloads the followed security after a price change, as SecurityFollowedLoadBuild.</summary>
     Private Sub SecurityFollowedReload(ByVal oF_SGraph As F_SGraph, ByVal oTreeView As TreeView, ByVal stTable As String, ByVal stTable2 As String, ByVal stTable3 As String, ByVal stTable4 As String, ByVal stTable5 As String, ByVal oRefreshType As RefreshType, ByVal bTips As Boolean, ByVal bOperation As Boolean, ByVal bAlert As Boolean, ByVal bStep As Boolean)
         SecurityFollowedLoadBuild(oF_SGraph, oTreeView, stTable, stTable2, stTable3, stTable4, stTable5, oRefreshType, bTips, bOperation, bAlert, bStep)
@@ -152,5 +142,76 @@ Partial Public Class F_SGraph
         oGraph.AxisChange()
         oGraph.Invalidate()
     End Sub
+
+
+    ''' <summary>Set while SecurityFollowedLoadBuild re-checks the graph's security in the tree (F_SGraph.4).</summary>
+    Private bGoBackInProgress As Boolean
+
+    ''' <summary>Rescales and redraws the chart once its price pane is built (F_SGraph.6).</summary>
+    Private Sub RefreshGraph(ByVal oGraph As ZedGraphControl, ByVal oPane As GraphPane)
+        oGraph.AxisChange()
+        oGraph.Invalidate()
+    End Sub
+
+    ''' <summary>Lays the chart's panes out one under the other (bMultiLine) or side by side.</summary>
+    Private Sub RefreshMultiLine(ByVal oGraph As ZedGraphControl, ByVal bMultiLine As Boolean)
+        Using g As Graphics = oGraph.CreateGraphics()
+            oGraph.MasterPane.SetLayout(g, If(bMultiLine, PaneLayout.SingleColumn, PaneLayout.SingleRow))
+        End Using
+    End Sub
+
+    ''' <summary>Moving averages of aValue over nPeriod values (exponential when bExp), kept for the dates dFrom..dTo into aDateOut/aValueOut, drawn on oPane when bDraw.</summary>
+    Private Function IndicatorMM(ByVal bExp As Boolean, ByVal nPeriod As Decimal, ByVal dFrom As Date, ByVal dTo As Date, ByVal aDate As Date(), ByVal aValue As Double(), ByRef aDateOut As Date(), ByRef aValueOut As Double(), ByVal bDraw As Boolean, ByVal oPane As GraphPane, ByVal oColor As Color) As LineItem
+        Dim iPeriod As Integer = CInt(nPeriod)
+        Dim lDate As New List(Of Date), lValue As New List(Of Double)
+        If aDate IsNot Nothing AndAlso aValue IsNot Nothing AndAlso iPeriod > 0 Then
+            Dim dbAvg As Double = 0
+            For i As Integer = 0 To Math.Min(aDate.Length, aValue.Length) - 1
+                If Not bExp OrElse i < iPeriod Then
+                    dbAvg = 0
+                    For j As Integer = Math.Max(0, i - iPeriod + 1) To i : dbAvg += aValue(j) : Next
+                    dbAvg /= Math.Min(i + 1, iPeriod)
+                Else
+                    dbAvg += (aValue(i) - dbAvg) * 2 / (iPeriod + 1)
+                End If
+                If i >= iPeriod - 1 AndAlso aDate(i).Date >= dFrom.Date AndAlso aDate(i).Date <= dTo.Date Then lDate.Add(aDate(i)) : lValue.Add(dbAvg)
+            Next
+        End If
+        aDateOut = lDate.ToArray() : aValueOut = lValue.ToArray()
+        If Not bDraw OrElse oPane Is Nothing Then Return Nothing
+        Return oPane.AddCurve((If(bExp, "MME ", "MMA ")) & iPeriod, lDate.Select(Function(d) d.ToOADate()).ToArray(), aValueOut, oColor, SymbolType.None)
+    End Function
+    Private Function IndicatorMMA(ByVal nPeriod As Decimal, ByVal dFrom As Date, ByVal dTo As Date, ByVal aDate As Date(), ByVal aValue As Double(), ByRef aDateOut As Date(), ByRef aValueOut As Double(), ByVal bDraw As Boolean, ByVal oPane As GraphPane, ByVal oColor As Color) As LineItem
+        Return IndicatorMM(False, nPeriod, dFrom, dTo, aDate, aValue, aDateOut, aValueOut, bDraw, oPane, oColor)
+    End Function
+    Private Function IndicatorMME(ByVal nPeriod As Decimal, ByVal dFrom As Date, ByVal dTo As Date, ByVal aDate As Date(), ByVal aValue As Double(), ByRef aDateOut As Date(), ByRef aValueOut As Double(), ByVal bDraw As Boolean, ByVal oPane As GraphPane, ByVal oColor As Color) As LineItem
+        Return IndicatorMM(True, nPeriod, dFrom, dTo, aDate, aValue, aDateOut, aValueOut, bDraw, oPane, oColor)
+    End Function
+
+    ''' <summary>The zero line of an oscillator pane.</summary>
+    Private Sub GraphiqueLigneZero(ByVal oPane As GraphPane)
+        Dim oLine As New LineObj(GesFineColor.ColorGraphAxis, 0, 0, 1, 0)
+        oLine.Location.CoordinateFrame = CoordType.XChartFractionYScale
+        oPane.GraphObjList.Add(oLine)
+    End Sub
+
+    ''' <summary>Shows the dates on the X axis of an indicator pane.</summary>
+    Private Sub SecAff_GraphDatesLeft(ByVal oPane As GraphPane)
+        oPane.XAxis.Type = AxisType.Date
+        oPane.XAxis.Scale.Format = "d"
+    End Sub
+
+    ''' <summary>On-balance volume: it needs the daily volumes, which the price table read by the chart does not hold, so the pane is left empty.</summary>
+    Private Sub SecAff_GraphOSC_OBV(ByVal sTable As String, ByVal oDateFrom As Date, ByVal oDateTo As Date, ByVal oPane As GraphPane, ByVal nP1 As Decimal, ByVal nP2 As Decimal, ByVal nP3 As Decimal)
+        BddMod.Graph_PurgeGraph(oPane)
+    End Sub
+
+
+    ''' <summary>The label of the price curve of the price pane (F_SGraph.6 names it so).</summary>
+    Friend Shared ReadOnly Property aszgVariableLabel As String
+        Get
+            Return BddMod.oRM.GetString("psmoney1")
+        End Get
+    End Property
 
 End Class

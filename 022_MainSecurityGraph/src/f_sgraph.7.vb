@@ -23,7 +23,7 @@ Partial Public Class F_SGraph
     Try
 
       Select Case oInd
-        Case PGraphIndicator.MMA
+        Case PGraphIndicator.SMA
           ' Each of the three averages is drawn only when its period is above zero. The Nothing
           ' outputs with True mean the curve goes straight onto oPane.
           If nP1 > 0 Then
@@ -36,7 +36,7 @@ Partial Public Class F_SGraph
             Call IndicatorMMA(nP3, oDateFrom, oDateTo, oaDate, aValue, Nothing, Nothing, True, oPane, nC3)
           End If
 
-        Case PGraphIndicator.MME
+        Case PGraphIndicator.EMA
           If nP1 > 0 Then
             Call IndicatorMME(nP1, oDateFrom, oDateTo, oaDate, aValue, Nothing, Nothing, True, oPane, nC1)
           End If
@@ -47,7 +47,7 @@ Partial Public Class F_SGraph
             Call IndicatorMME(nP3, oDateFrom, oDateTo, oaDate, aValue, Nothing, Nothing, True, oPane, nC3)
           End If
 
-        Case PGraphIndicator.BBS
+        Case PGraphIndicator.BollingerBand
           ' For the bands nP1 is the period and nP2 the number of standard deviations, and both
           ' must be above zero.
           If nP1 > 0 AndAlso nP2 > 0 Then
@@ -179,11 +179,11 @@ Partial Public Class F_SGraph
     Try
 
       '------- Purge du chart s'il reste quelquechose à l'endroit où l'on doit le créer
-      For Each oThisPane In oSGraph.f_GetMasterPane.MasterPane.PaneList
+      For Each oThisPane In oSGraph.graphique.MasterPane.PaneList
         ' The removal changes the list being enumerated, so the loop must stop right after it.
         ' Only the first pane with this tag is removed.
         If CInt(oThisPane.Tag) = CInt(oGraphPrice) Then
-          oSGraph.f_GetMasterPane.MasterPane.PaneList.Remove(oThisPane)
+          oSGraph.graphique.MasterPane.PaneList.Remove(oThisPane)
           Exit For
         End If
       Next oThisPane
@@ -201,15 +201,15 @@ Partial Public Class F_SGraph
         Case PGraphPrice.Volume
           nPaneToAdd = 1
         Case PGraphPrice.OSC
-          oGraphOther1 = CType(oSGraph.f_getCmb_OSC.SelectedValue, PGraphOther)
+          oGraphOther1 = CType(oSGraph.CmbCouleur4.SelectedValue, PGraphOther)
           If oGraphOther1 <> 0 Then
             nPaneToAdd = 2
           Else
             nPaneToAdd = 1
           End If
         Case PGraphPrice.OSC2
-          oGraphOther2 = CType(oSGraph.f_getCmb_OSC.SelectedValue, PGraphOther)
-          oGraphOther3 = CType(oSGraph.f_getCmb_OtherOSC.SelectedValue, PGraphOther)
+          oGraphOther2 = CType(oSGraph.CmbCouleur4.SelectedValue, PGraphOther)
+          oGraphOther3 = CType(oSGraph.CmbCouleur5.SelectedValue, PGraphOther)
           If oGraphOther2 <> 0 AndAlso oGraphOther3 <> 0 Then
             nPaneToAdd = 3
           ElseIf oGraphOther2 = 0 AndAlso oGraphOther3 = 0 Then
@@ -221,8 +221,8 @@ Partial Public Class F_SGraph
 
       '--- Définition des dates
       '------------------------
-      oDateFrom = oSGraph.f_GetDateGraphFrom.Value.Date
-      oDateTo = oSGraph.f_GetDateGraphTo.Value.Date
+      oDateFrom = oSGraph.TxtDate1.Value.Date
+      oDateTo = oSGraph.TxtDate2.Value.Date
 
       '------- Collecte des valeurs des controles
       nC1 = Nothing
@@ -232,25 +232,25 @@ Partial Public Class F_SGraph
       ' Value, so only these three cases can draw an oscillator.
       Select Case oGraphPrice
         Case PGraphPrice.Volume
-          nC1 = oSGraph.f_GetCmbVolIndP1
-          nC2 = oSGraph.f_GetCmbVolIndP2
-          nC3 = oSGraph.f_GetCmbVolIndP3
+          nC1 = oSGraph.TxtVariable7
+          nC2 = oSGraph.TxtVariable8
+          nC3 = oSGraph.TxtVariable9
 
         Case PGraphPrice.OSC
-          nC1 = oSGraph.f_GetCmbOSCIndP1
-          nC2 = oSGraph.f_GetCmbOSCIndP2
-          nC3 = oSGraph.f_GetCmbOSCIndP3
+          nC1 = oSGraph.TxtVariable10
+          nC2 = oSGraph.TxtVariable11
+          nC3 = oSGraph.TxtVariable12
 
         Case PGraphPrice.OSC2
-          nC1 = oSGraph.f_GetCmbOtherOSCIndP1
-          nC2 = oSGraph.f_GetCmbOtherOSCIndP2
-          nC3 = oSGraph.f_GetCmbOtherOSCIndP3
+          nC1 = oSGraph.TxtUserMax1
+          nC2 = oSGraph.TxtUserMax2
+          nC3 = oSGraph.TxtUserMax3
 
       End Select
 
       '--- Ajout du pane dans le master chart (au bon endroit)
       If oGraphOther > 0 Then
-        oSGraph.f_GetMasterPane.MasterPane.PaneList.Insert(nPaneToAdd, oPane)
+        oSGraph.graphique.MasterPane.PaneList.Insert(nPaneToAdd, oPane)
       End If
 
       '------- Créer l'élément sur la GraphPane
@@ -261,17 +261,17 @@ Partial Public Class F_SGraph
         Case PGraphOther.MACD
           Call SecAff_GraphOSC_MACD(nIDActif, oDateFrom, oDateTo, oPane, nC1.Value, nC2.Value, nC3.Value)
 
-        Case PGraphOther.Stoch
-          Call SecAff_GraphOSC_Stoch(nIDActif, oDateFrom, oDateTo, oPane, nC1.Value, nC2.Value)
+        Case PGraphOther.Stochastic
+          Call Stochastique_Fast_Oscillator(nIDActif, oDateFrom, oDateTo, oPane, nC1.Value, nC2.Value, nC3.Value)
 
         Case PGraphOther.OBV
           Call SecAff_GraphOSC_OBV(nIDActif, oDateFrom, oDateTo, oPane, nC1.Value, nC2.Value, nC3.Value)
 
         Case PGraphOther.Momentum
-          Call SecAff_GraphOSC_Momentum(nIDActif, oDateFrom, oDateTo, oPane, nC1.Value, nC2.Value)
+          Call Momentum(nIDActif, oDateFrom, oDateTo, oPane, nC1.Value)
 
         Case PGraphOther.RSI
-          Call SecAff_GraphOSC_RSI(nIDActif, oDateFrom, oDateTo, oPane, nC1.Value)
+          Call Rsi(nIDActif, oDateFrom, oDateTo, oPane, nC1.Value, nC2.Value)
 
       End Select
     Catch ex As Exception
@@ -359,7 +359,7 @@ Partial Public Class F_SGraph
 
         With oGrPane
           ' Propriétés des barres
-          .BarSettings.Type = BarType.ClusterHiLow
+          .BarSettings.Type = BarType.Cluster
           .BarSettings.MinClusterGap = 0
 
           .Legend.IsVisible = False                   ' Légende non visible

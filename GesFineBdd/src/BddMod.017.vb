@@ -60,4 +60,36 @@ Partial Public Module BddMod
         stListIdThirdParty = String.Empty
     End Sub
 
+    ''' <summary>The ids 017 stores as the third party of rows that have none (expense, income; hidden in the first
+    ''' commit: each holds its own name).</summary>
+    Public ReadOnly Jalsazo_App13 As String = "Jalsazo_App13"
+    Public ReadOnly Jalsazo_App14 As String = "Jalsazo_App14"
+
+    ''' <summary>The tree grid of budget against real (017): the tree column, the amount, its share, the number of
+    ''' transactions, the gap to the year before and its rate, then an amount and a rate for each year compared.</summary>
+    Public Function TGV_BuildTGVBR(ByVal iNbYearCompared As Integer) As AdvancedDataGridView.TreeGridView
+        Dim oTGV As New AdvancedDataGridView.TreeGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .RowHeadersVisible = False, .ReadOnly = True}
+        oTGV.Columns.Add(New AdvancedDataGridView.TreeGridColumn With {.Name = "Category"})
+        For iCol As Integer = 1 To 5 + 2 * Math.Max(iNbYearCompared, 0)
+            oTGV.Columns.Add(New DataGridViewTextBoxColumn With {.Name = "BR" & iCol})
+        Next
+        Return oTGV
+    End Function
+
+    ''' <summary>A node showing stText, to be added to a tree grid's nodes (iLevel: not known).</summary>
+    Public Function TGV_AddNodeText(ByVal stText As String, ByVal iLevel As Integer) As AdvancedDataGridView.TreeGridNode
+        Return New AdvancedDataGridView.TreeGridNode().Nodes.Add(stText)
+    End Function
+
+    ''' <summary>Unless bDisplay, removes the nodes from level iLevel down whose column iColumn holds no value and
+    ''' that keep no child (the categories without amounts).</summary>
+    Public Sub TGV_BuildCatWithoutValue(ByVal oNodes As AdvancedDataGridView.TreeGridNodeCollection, ByVal eGroupingBy As BudgetGroupingBy, ByVal iLevel As Integer, ByVal iColumn As Integer, ByVal bDisplay As Boolean)
+        If bDisplay Then Return
+        For i As Integer = oNodes.Count - 1 To 0 Step -1
+            Dim oNode As AdvancedDataGridView.TreeGridNode = oNodes(i)
+            TGV_BuildCatWithoutValue(oNode.Nodes, eGroupingBy, iLevel, iColumn, bDisplay)
+            If oNode.Level >= iLevel AndAlso Not oNode.HasChildren AndAlso String.IsNullOrEmpty(Convert.ToString(oNode.Cells(iColumn).Value)) Then oNodes.RemoveAt(i)
+        Next
+    End Sub
+
 End Module

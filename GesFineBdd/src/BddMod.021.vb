@@ -89,11 +89,28 @@ Partial Public Module BddMod
     End Sub
 
     ''' <summary>
-    ''' Builds the nodes of the gain tree (account or security, then the other) from the securities' transactions.
-    ''' The transactions' columns are hidden in 026_MainSecurityTS (SecurityTSLoad loads no row): it adds no node.
+    ''' Builds the nodes of the gain tree (account then security, or security then account) from the transactions
+    ''' (TransactionSecurityOrigin) of the accounts alAccounts (all when it lists none) in the securities oSecurityStock
+    ''' (all when none): a security node's tag holds its gain today (sold, plus the value still held, plus coupons, less
+    ''' bought), shown in LastDayGain; TGV_CalculGainPRRegroup1 sums the groups.
     ''' </summary>
     Public Sub TGV_BuildTreeGainPR(ByVal oTGV As AdvancedDataGridView.TreeGridView, ByVal oNodes As AdvancedDataGridView.TreeGridNodeCollection, ByVal eGroupingBy As GainPRGroupingBy,
                                    ByVal stTitle As String, ByVal stAccountIsin As String, ByVal oSecurityStock() As SecurityStock, ByVal alAccounts As ArrayList)
+        Dim oGroups As New Dictionary(Of String, AdvancedDataGridView.TreeGridNode)
+        Dim stIds As String = String.Join(",", If(oSecurityStock, New SecurityStock() {}).Select(Function(s) s.iIdSecurity))
+        For Each aoRows As DataRow() In Get_TSTreeRows(Nothing, alAccounts, stIds, Date.Today)
+            Dim oTS As TSTag = Get_TSTagOfRows(aoRows, Date.Today, oSecurityStock)
+            Dim oTag As New SGTag With {.strAccount = oTS.strAccount, .strSecurity = oTS.strSecurity, .dcCoupon = oTS.dcCoupon,
+                                        .dcGain = oTS.strTS.dcSellAmount - oTS.strTS.dcBuyAmount + oTS.dcCoupon}
+            Dim oLeaf As AdvancedDataGridView.TreeGridNode
+            If eGroupingBy = GainPRGroupingBy.Account Then
+                oLeaf = Get_TSNode(oNodes, oGroups, Get_TSAccountLabel(oTag.strAccount), New SGTag With {.strAccount = oTag.strAccount}).Nodes.Add(oTag.strSecurity.stName)
+            Else
+                oLeaf = Get_TSNode(oNodes, oGroups, oTag.strSecurity.stName, New SGTag With {.strSecurity = oTag.strSecurity}).Nodes.Add(Get_TSAccountLabel(oTag.strAccount))
+            End If
+            oLeaf.Tag = oTag
+            oLeaf.Cells(oTGV.Columns("LastDayGain").Index).Value = oTag.dcGain
+        Next
     End Sub
 
     ''' <summary>

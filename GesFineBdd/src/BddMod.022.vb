@@ -33,6 +33,9 @@ Partial Public Module BddMod
         SP
         ST
         TM
+        ' f_sgraph.7: on-balance volume and the transactions pane.
+        OBV
+        Trans
     End Enum
 
     ''' <summary>How the followed-securities tree is grouped (the order of the grouping combo).</summary>
@@ -284,12 +287,86 @@ Partial Public Module BddMod
     End Function
 
     ''' <summary>
-    ''' Builds the nodes of the followed-securities tree (grouped by eGroupingBy) from the security transactions at dDate.
-    ''' The transactions' columns are hidden in 026_MainSecurityTS (SecurityTSLoad loads no row): it adds no node.
+    ''' Builds the nodes of the followed-securities tree of oSecurity from its transactions (the rows of stTable, else
+    ''' TransactionSecurityOrigin) at dDate: one node an account (TagAccount), under its currency (TagAccountDevise) or
+    ''' under the security (the categories, which no table holds). Their TSTag carries the amounts TGV_CalculTSOp1 shows.
     ''' </summary>
     Public Sub TGV_BuildTreeTSFollowed(ByVal oTGV As AdvancedDataGridView.TreeGridView, ByVal oNodes As AdvancedDataGridView.TreeGridNodeCollection, ByVal eGroupingBy As TSGroupingBy,
                                        ByVal dDate As Date, ByVal oSecurity As SecurityStock, ByVal stTable As String, ByVal alAccounts As ArrayList)
+        Dim oGroups As New Dictionary(Of String, AdvancedDataGridView.TreeGridNode)
+        For Each aoRows As DataRow() In Get_TSTreeRows(stTable, alAccounts, CStr(oSecurity.iIdSecurity), dDate)
+            Dim oTag As TSTag = Get_TSTagOfRows(aoRows, dDate, {oSecurity})
+            If oTag.strSecurity.iIdSecurity <> oSecurity.iIdSecurity Then Continue For
+            Dim oParentNodes As AdvancedDataGridView.TreeGridNodeCollection = oNodes
+            If eGroupingBy = TSGroupingBy.TagAccountDevise Then
+                oParentNodes = Get_TSNode(oNodes, oGroups, oTag.strAccount.stCurrency, New TSTag With {.strAccount = New AccountHolder With {.stCurrency = oTag.strAccount.stCurrency}}).Nodes
+            ElseIf eGroupingBy <> TSGroupingBy.TagAccount Then
+                oParentNodes = Get_TSNode(oNodes, oGroups, oSecurity.stName, New TSTag With {.strSecurity = oSecurity}).Nodes
+            End If
+            oParentNodes.Add(Get_TSAccountLabel(oTag.strAccount)).Tag = oTag
+        Next
     End Sub
+
+    ''' <summary>
+    ''' The transactions a tree is built from, one array an account and security: the rows of stTable in oDataSetMain, else
+    ''' (no such table) those of TransactionSecurityOrigin of the securities stSecurities up to dDate; only the accounts of
+    ''' alAccounts when it lists some.
+    ''' </summary>
+    Private Function Get_TSTreeRows(ByVal stTable As String, ByVal alAccounts As ArrayList, ByVal stSecurities As String, ByVal dDate As Date) As List(Of DataRow())
+        Dim oTable As DataTable
+        If Not String.IsNullOrEmpty(stTable) AndAlso oDataSetMain.Tables.Contains(stTable) Then
+            oTable = oDataSetMain.Tables(stTable)
+        Else
+            Dim oDts As New DataSet
+            Load_TSORows(oDts, "TSTree", Nothing, stSecurities, dDate)
+            oTable = oDts.Tables("TSTree")
+        End If
+        If Not oTable.Columns.Contains("IdAccount") OrElse Not oTable.Columns.Contains("IdSecurityStock") Then Return New List(Of DataRow())
+        Return oTable.Rows.Cast(Of DataRow).Where(Function(r) alAccounts Is Nothing OrElse alAccounts.Count = 0 OrElse alAccounts.Contains(CInt(r("IdAccount")))) _
+            .GroupBy(Function(r) CInt(r("IdAccount")) & "|" & CInt(r("IdSecurityStock"))).Select(Function(g) g.ToArray).ToList
+    End Function
+
+    ''' <summary>
+    ''' The TSTag of the transactions aoRows (one account, one security) at dDate: bought (and costs), sold plus the value at
+    ''' dDate of what is still held (SecurityPrice, else the last price paid), coupons (cash dividends); its account
+    ''' (Get_AccountData) and its security (from oSecurityStock, else its id as name).
+    ''' </summary>
+    Private Function Get_TSTagOfRows(ByVal aoRows As DataRow(), ByVal dDate As Date, ByVal oSecurityStock() As SecurityStock) As TSTag
+        Dim iIdAccount As Integer = CInt(aoRows(0)("IdAccount")), iIdSecurity As Integer = CInt(aoRows(0)("IdSecurityStock"))
+        Dim oTag As New TSTag With {.strAccount = Get_AccountData(iIdAccount), .strSecurity = New SecurityStock With {.iIdSecurity = iIdSecurity, .stName = CStr(iIdSecurity)}}
+        oTag.strAccount.iIdAccount = iIdAccount
+        For Each oSecurity As SecurityStock In If(oSecurityStock, New SecurityStock() {})
+            If oSecurity.iIdSecurity = iIdSecurity Then oTag.strSecurity = oSecurity
+        Next
+        Dim dcNb As Decimal = 0D, dcLastPrice As Decimal = 0D
+        For Each oRow As DataRow In aoRows
+            If FormatDate_BddToDate(oRow("DateDetachment").ToString).Date > dDate.Date Then Continue For
+            Get_TSOCalculValueCumul(dDate, True, oRow, dcNb, 0D, 0D, 0D, Nothing, 1, 1)
+            Select Case CInt(oRow("Status"))
+                Case TSStatus.Buy, TSStatus.Costs : oTag.strTS.dcBuyAmount += CDec(oRow("Amount"))
+                Case TSStatus.Sell : oTag.strTS.dcSellAmount += CDec(oRow("Amount"))
+                Case TSStatus.Dividend_Cash : oTag.dcCoupon += CDec(oRow("Amount"))
+            End Select
+            If CDec(oRow("Value")) <> 0D Then dcLastPrice = CDec(oRow("Value"))
+        Next
+        If dcNb <> 0D Then oTag.strTS.dcSellAmount += dcNb * Get_SecurityPriceAt(iIdSecurity, dDate, dcLastPrice)
+        Return oTag
+    End Function
+
+    ''' <summary>The group node stLabel of oNodes (oGroups keeps them by label), added with the tag oTag when new.</summary>
+    Private Function Get_TSNode(ByVal oNodes As AdvancedDataGridView.TreeGridNodeCollection, ByVal oGroups As Dictionary(Of String, AdvancedDataGridView.TreeGridNode), ByVal stLabel As String, ByVal oTag As Object) As AdvancedDataGridView.TreeGridNode
+        Dim stKey As String = oNodes.GetHashCode & "|" & stLabel
+        If Not oGroups.ContainsKey(stKey) Then
+            oGroups(stKey) = oNodes.Add(stLabel)
+            oGroups(stKey).Tag = oTag
+        End If
+        Return oGroups(stKey)
+    End Function
+
+    ''' <summary>The name of an account in a tree (its id when it has none).</summary>
+    Private Function Get_TSAccountLabel(ByVal oAccount As AccountHolder) As String
+        Return If(String.IsNullOrEmpty(oAccount.stNameDecrypted), CStr(oAccount.iIdAccount), oAccount.stNameDecrypted)
+    End Function
 
     ''' <summary>
     ''' Adds to the running quantity dcCumul the quantity a security transaction row (the columns of
@@ -304,5 +381,98 @@ Partial Public Module BddMod
             Case TSStatus.Sell : dcCumul -= dcNb
         End Select
     End Sub
+
+
+    ''' <summary>Suffix of the copy of a price table that the price grid of the chart shows (hidden name: holds its own name).</summary>
+    Public Const TABLE_SUFFIX_TABLEVIEWER As String = "TABLE_SUFFIX_TABLEVIEWER"
+
+    ''' <summary>Column indexes of a price table read by the chart (SELECT * of the prices: id, date, price, high, open, close, low; F_SGraph.4 adds its live row in this order).</summary>
+    Public Enum DataStockPricePeriod
+        ci_IdSecurity
+        ci_DateQuote
+        ci_Price
+        ci_PriceHigh
+        ci_PriceOpen
+        ci_PriceClose
+        ci_PriceLow
+    End Enum
+
+    ''' <summary>How the price pane draws the prices (the price display combo: 0 line, 1 candles, 2 bars).</summary>
+    Public Enum StockPriceGraph
+        Market
+        Candle
+        Bar
+    End Enum
+
+    ''' <summary>Column indexes of the security transactions table the chart marks on the price pane.</summary>
+    Public Enum TableTS
+        ci_TSTransacId
+        ci_TSTimeTransac
+        ci_TSStatus
+        ci_TSKind
+        ci_TSCountOutstanding
+        ci_TSCountOutstandingCumul
+        ci_TSCountOutstandingCumulPrevious
+        ci_TSPrice
+        ci_TSAmount
+        ci_TSNbDecimalProfit
+        ci_TSNbDecimalCal
+    End Enum
+
+    ''' <summary>Column indexes of the security alerts table the chart draws on the price pane.</summary>
+    Public Enum TableSAlert
+        ci_SAId
+        ci_SASignal
+        ci_SATypeY
+        ci_SAPrice
+        ci_SAPriceBegin
+        ci_SADateBegin
+        ci_SADateStopAlert
+    End Enum
+
+    ''' <summary>The separator of a split-table filter (F_SGraph.6).</summary>
+    Public Enum TypeQuote
+        NODIV
+    End Enum
+
+    ''' <summary>An alert drawn on a price graph (GraphTag.dicListAlert): its id, signal, X bounds (point indexes) and price.</summary>
+    Public Structure GraphAlert
+        Public iIdSA As Integer
+        Public oSASignal As Integer
+        Public dbX1 As Double
+        Public dbX2 As Double
+        Public dbY As Double
+    End Structure
+
+    ''' <summary>Names of the split table's columns read by the chart (hidden names: each holds its own name; the ci_ ones are column names too).</summary>
+    Public NotInheritable Class BDDsqlite
+        Public Const QuoteSymbol As String = "QuoteSymbol"
+        Public Const ctNbSplitH As String = "ctNbSplitH"
+        Public Const ctNbSplitB As String = "ctNbSplitB"
+        Public Const ctMigrationDateOut As String = "ctMigrationDateOut"
+        Public Const ciNbSplitB As String = "ciNbSplitB"
+        Public Const ciOtherAjNewNbSplit As String = "ciOtherAjNewNbSplit"
+        Public Const ciOtherAjOldNbSplit As String = "ciOtherAjOldNbSplit"
+    End Class
+
+
+    ' Texts and column names f_sgraph.7 (022) reads (hidden names: each holds its own name); its date and balance
+    ' columns are those of the price table.
+    Public Const C_MSG As String = "C_MSG"
+    Public Const C_LAB17 As String = "C_LAB17"
+    Public Const C_LAB18 As String = "C_LAB18"
+    Public Const C_LAB35 As String = "C_LAB35"
+    Public Const C_LAB36 As String = "C_LAB36"
+    Public Const C_LAB38 As String = "C_LAB38"
+    Public Const CS_DSECAFF_DATE As Integer = DataStockPricePeriod.ci_DateQuote
+    Public Const CS_DSECAFF_SOLDEACTUEL As Integer = DataStockPricePeriod.ci_Price
+    Public Const CS_DSECAFF_MONTANTCREDIT As String = "CS_DSECAFF_MONTANTCREDIT"
+
+
+    ''' <summary>How a security alert gives its level (TableSAlert.ci_SATypeY): a price, or a percentage of its begin price.</summary>
+    Public Enum TypeAlert
+        Price
+        Percent
+    End Enum
 
 End Module

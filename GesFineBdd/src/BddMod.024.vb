@@ -60,12 +60,17 @@ Partial Public Module BddMod
     End Sub
 
     ''' <summary>
-    ''' Builds the nodes of the performance tree (market, sector, security) from the security transactions of
-    ''' stTable at dDate. The transactions' columns and the securities' market and sector are hidden in
-    ''' 026_MainSecurityTS (SecurityTSLoad loads no row): it adds no node.
+    ''' Builds the nodes of the performance tree from the security transactions of stTable at dDate: one node an account,
+    ''' under it one node a security (the securities' market and sector, by which the groupings are named, are held by no
+    ''' table). Their TSTag carries the amounts that TGV_CalculTSOp1 shows and TGV_CalculTSRegroup1 sums.
     ''' </summary>
     Public Sub TGV_BuildTreeTSPerfo(ByVal oTGV As AdvancedDataGridView.TreeGridView, ByVal oNodes As AdvancedDataGridView.TreeGridNodeCollection, ByVal eGroupingBy As PerfoTSGroupingBy,
                                     ByVal dDate As Date, ByVal stTable As String, ByVal stAccountModuleSelected As String, ByVal oSecurityStock() As SecurityStock, ByVal alAccounts As ArrayList)
+        Dim oGroups As New Dictionary(Of String, AdvancedDataGridView.TreeGridNode)
+        For Each aoRows As DataRow() In Get_TSTreeRows(stTable, alAccounts, Nothing, dDate)
+            Dim oTag As TSTag = Get_TSTagOfRows(aoRows, dDate, oSecurityStock)
+            Get_TSNode(oNodes, oGroups, Get_TSAccountLabel(oTag.strAccount), New TSTag With {.strAccount = oTag.strAccount}).Nodes.Add(oTag.strSecurity.stName).Tag = oTag
+        Next
     End Sub
 
     ''' <summary>

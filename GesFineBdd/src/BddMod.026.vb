@@ -22,6 +22,9 @@ Partial Public Module BddMod
         Stock = Cash
         Bond = CashSpent
         iKindNone = None
+        ''' <summary>The names F_SGraph.6 (022) gives to a kind counted in securities and to a cost entry.</summary>
+        TSNumber = Stock
+        TSCosts
     End Enum
 
     ''' <summary>The link of a security transaction: AT (F_TSOAddCoupon) and Transaction (F_TSOOption) name the associated cash movement.</summary>

@@ -525,6 +525,19 @@ Partial Public Module BddMod
         VolumeSac
         Atr
         VolatilHV
+        ' The price pane of the chart, and the names F_SGraph.4 and f_sgraph.7 give to the panes: price (empty: all
+        ' panes), and the three other panes, whose combos and scales F_SGraph.9 reads under VolumeSac/Atr/VolatilHV.
+        PGraphPriceStock
+        PANE_PRICE = PGraphPriceStock
+        PANE_DIVIDEND = Div
+        PANE_SPLIT = Convert
+        PANE_EMPTY = None
+        PANE_INDEX = VolumeSac
+        PANE_MMCAP = Atr
+        PANE_VOLUME = VolatilHV
+        Volume = VolumeSac
+        OSC = Atr
+        OSC2 = VolatilHV
     End Enum
 
     ''' <summary>The item of a security that a form opens on (the trading-system form from a graph object, ...).</summary>

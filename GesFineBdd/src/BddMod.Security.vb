@@ -25,18 +25,42 @@ Partial Public Module BddMod
     End Enum
 
     ''' <summary>
-    ''' Loads the securities' transactions into the table stTable of oDataSetMain (and stTable2 when given),
-    ''' which the callers read and then remove. The transaction tables it reads are hidden in 026: it makes the
-    ''' two tables (empty) and loads nothing.
+    ''' Loads into the table stTable of oDataSetMain (which the callers read and then remove) the securities' transactions
+    ''' (TransactionSecurityOrigin) of the accounts stList1 and the securities stList2 (ids joined by commas; empty: all)
+    ''' dated on or before dDate; stTable2 is made (empty).
     ''' </summary>
     Public Sub SecurityTSLoad(ByVal oId1 As Object, ByVal oId2 As Object, ByVal oRefreshType As RefreshType, ByVal stTable As String, ByVal stTable2 As String,
                               ByVal iLive As Integer, ByVal bOption1 As Boolean, ByVal stList1 As String, ByVal bOption2 As Boolean, ByVal stList2 As String,
                               ByVal dDate As Date, ByVal bOption3 As Boolean, ByVal stList3 As String, ByVal bOption4 As Boolean)
-        For Each stName As String In {stTable, stTable2}
-            If String.IsNullOrEmpty(stName) Then Continue For
-            If oDataSetMain.Tables.Contains(stName) Then oDataSetMain.Tables(stName).Clear() Else oDataSetMain.Tables.Add(stName)
-        Next
+        If Not String.IsNullOrEmpty(stTable) Then Load_TSORows(oDataSetMain, stTable, stList1, stList2, dDate)
+        If String.IsNullOrEmpty(stTable2) Then Return
+        If oDataSetMain.Tables.Contains(stTable2) Then oDataSetMain.Tables(stTable2).Clear() Else oDataSetMain.Tables.Add(stTable2)
     End Sub
+
+    ''' <summary>
+    ''' Loads into stTable of oDts the rows of TransactionSecurityOrigin of the accounts stAccounts and the securities
+    ''' stSecurities (ids joined by commas; empty: all) dated on or before dDate, with the security again under the names
+    ''' its readers use (securityid, idsecurity, iIdSecurity, SECURITYVIEW) and the date as iDateRef.
+    ''' </summary>
+    Private Sub Load_TSORows(ByVal oDts As DataSet, ByVal stTable As String, ByVal stAccounts As String, ByVal stSecurities As String, ByVal dDate As Date)
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@end", FormatDate_TimeToBdd(dDate.Date.AddDays(1).AddSeconds(-1)))
+        LoadTableBddInTableDts(stTable, "SELECT t.*, t.IdSecurityStock AS securityid, t.IdSecurityStock AS idsecurity, t.IdSecurityStock AS iIdSecurity, t.IdSecurityStock AS SECURITYVIEW, " &
+                               "t.DateDetachment AS iDateRef FROM TransactionSecurityOrigin t WHERE t.DateDetachment <= @end" & Get_TSOFilter("t.IdAccount", "@a", stAccounts, oParameters) &
+                               Get_TSOFilter("t.IdSecurityStock", "@s", stSecurities, oParameters) & " ORDER BY t.IdAccount, t.IdSecurityStock, t.DateDetachment, t.Id", oConnection, oDts, oParameters)
+    End Sub
+
+    ''' <summary>" AND stColumn IN (...)" with the ids of stIds (joined by commas) as parameters stPrefix0, stPrefix1...; empty when it holds none.</summary>
+    Private Function Get_TSOFilter(ByVal stColumn As String, ByVal stPrefix As String, ByVal stIds As String, ByVal oParameters As ParametersSQL) As String
+        Dim oNames As New List(Of String)
+        For Each stId As String In If(stIds, String.Empty).Split(","c)
+            Dim iId As Integer
+            If Not Integer.TryParse(stId.Trim.Trim("'"c), iId) Then Continue For
+            oNames.Add(stPrefix & oNames.Count)
+            oParameters.Add(oNames(oNames.Count - 1), iId, DbType.Int32)
+        Next
+        Return If(oNames.Count = 0, String.Empty, " AND " & stColumn & " IN (" & String.Join(",", oNames) & ")")
+    End Function
 
     ''' <summary>
     ''' The balance (or, bGain, the gain) at dDate of a row of security transactions (TransactionSecurityOrigin, or a

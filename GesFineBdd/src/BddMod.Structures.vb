@@ -170,6 +170,17 @@ Partial Public Module BddMod
     ''' <summary>A trading-system transaction drawn on a price graph (GraphTag.dicListTS).</summary>
     Public Structure GraphTS
         Public stTooltip As String
+        ' 022 F_SGraph.6: the transaction, its point on the price pane and its quantities.
+        Public iIdTSO As Integer
+        Public oTSStatus As TSStatus
+        Public oTSKind As TSKind
+        Public dDate As Date
+        Public iIndexX As Integer
+        Public dcPrice As Decimal
+        Public dcNb As Decimal
+        Public dcNbCumul As Decimal
+        Public dcNbCumulPrevious As Decimal
+        Public dcPerfo As Decimal
     End Structure
 
     ''' <summary>A support/action line drawn on a price graph.</summary>

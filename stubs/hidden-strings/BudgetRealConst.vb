@@ -190,14 +190,24 @@ Friend Module BudgetRealConst
     Friend Const Xml_BRGraphCrossRate2 As String = "Xml_BRGraphCrossRate2"
     Friend Const Xml_BRGraphMultiAccount As String = "Xml_BRGraphMultiAccount"
     Friend Const Xml_BRGraphSimpleLayout As String = "Xml_BRGraphSimpleLayout"
-    Friend Const XmlFileOption As String = "XmlFileOption"
+    Friend Const DGV_BR_CatTree As String = "DGV_BR_CatTree"
+    Friend Const DGV_BR_GridOption As String = "DGV_BR_GridOption"
+    Friend Const DGV_BR_Section As String = "DGV_BR_Section"
+    Friend Const DGV_TGV_ColumnWidth As String = "DGV_TGV_ColumnWidth"
 
 End Module
+
+Friend NotInheritable Class XmlFileOption
+    Friend Const BudgetPrevisionnel As String = "BudgetPrevisionnel"
+    Friend Const OtherList As String = "OtherList"
+End Class
 
 Friend NotInheritable Class CLASS_Name
     Friend Const CLASS_DirApp As String = "CLASS_DirApp"
     Friend Const CLASS_DirAppMod As String = "CLASS_DirAppMod"
-    Friend Const CLASS_INFO_Name As String = "CLASS_INFO_Name"
+    Friend NotInheritable Class CLASS_INFO_Name
+        Friend Const TAG_SubLauch_CLASS_SUBLoadplugin As String = "TAG_SubLauch_CLASS_SUBLoadplugin"
+    End Class
     Friend Const CLASS_PLUGIN As String = "CLASS_PLUGIN"
     Friend Const CLASS_PLUGIN_ACCOUNT As String = "CLASS_PLUGIN_ACCOUNT"
     Friend Const CLASS_PLUGIN_THIRDPARTY As String = "CLASS_PLUGIN_THIRDPARTY"
@@ -221,8 +231,17 @@ Friend NotInheritable Class XmlFilePath_Name
     Friend Const TAG_Config_Marker_Default As String = "TAG_Config_Marker_Default"
 End Class
 
-Friend NotInheritable Class CLASS_INFO_Name
-    Friend Const TAG_SubLauch_CLASS_SUBLoadplugin As String = "TAG_SubLauch_CLASS_SUBLoadplugin"
+Friend NotInheritable Class TypeTransactionKind
+    Friend Const Expense As String = "Expense"
+    Friend Const Marker As String = "Marker"
+    Friend Const Receive As String = "Receive"
+End Class
+
+Friend NotInheritable Class DisplayLanguage
+    Friend Const THE_LANG_Balance As String = "THE_LANG_Balance"
+    Friend Const THE_LANG_Credit3P As String = "THE_LANG_Credit3P"
+    Friend Const THE_LANG_Debit3P As String = "THE_LANG_Debit3P"
+    Friend Const THE_LANG_LOADING As String = "THE_LANG_LOADING"
 End Class
 
 Friend NotInheritable Class BRTheme

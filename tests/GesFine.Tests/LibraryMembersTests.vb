@@ -226,4 +226,70 @@ Public Class LibraryMembersTests
         Assert.Equal(0, Ctrl_IfSecurityIsInIndice(6))
     End Sub
 
+    ''' <summary>The portfolio statement (029) loads the holder's security transactions (SecurityTSLoad) and shows the account and its security, valued at today's price (6 held at 30).</summary>
+    <Fact>
+    Public Sub SecurityTSLoad_FillsThePortfolioGridOf029()
+        Add_SecurityTransactions()
+        Dim oPlugin As PluginUIInterface.IPlugin = Get_Plugin("MainStatePortfolio")
+        Using oHost As New Form
+            Quiet(Sub()
+                      oHost.Controls.Add(oPlugin.ReturnPlugin())
+                      oHost.Show()
+                      oPlugin.LoadDataAll(CInt(RefreshType.All))
+                  End Sub)
+            Dim oGrid As AdvancedDataGridView.TreeGridView = CType(oPlugin.ReturnControlOfItems(), AdvancedDataGridView.TreeGridView)
+            Dim oAccount As AdvancedDataGridView.TreeGridNode = oGrid.Nodes(0).Nodes.Single()
+            Assert.Equal(4, CType(oAccount.Tag, TSTag).strAccount.iIdAccount)
+            Assert.Equal(5, CType(oAccount.Nodes.Single().Tag, TSTag).strSecurity.iIdSecurity)
+            Assert.Equal(180D, CDec(oAccount.Nodes(0).Cells(oGrid.Columns("PFGridMktValueEval").Index).Value))
+        End Using
+    End Sub
+
+    ''' <summary>The performance tree (024) of the loaded transactions: the account, its security bought 200, sold 100 plus 6 held at 30, and the account's sums.</summary>
+    <Fact>
+    Public Sub TGV_BuildTreeTSPerfo_BuildsTheAccountAndItsSecurityWithTheirAmounts()
+        Add_SecurityTransactions()
+        SecurityTSLoad(Nothing, Nothing, RefreshType.All, "TD", "TSStock", 0, False, String.Empty, False, String.Empty, Date.Today, True, Nothing, False)
+        Dim oTGV As AdvancedDataGridView.TreeGridView = TGV_BuildTGVTS()
+        Using oHost As New Form
+            oHost.Controls.Add(oTGV)
+            TGV_BuildTreeTSPerfo(oTGV, oTGV.Nodes, PerfoTSGroupingBy.ByMarket, Date.Today, "TD", String.Empty, Nothing, New ArrayList)
+            TGV_CalculTSOp1(oTGV, oTGV.Nodes, True, True, "TD", "TSStock")
+            TGV_CalculTSRegroup1(oTGV, oTGV.Nodes, 1, Date.Today, True, True)
+            Dim oTag As TSTag = CType(oTGV.Nodes.Single().Tag, TSTag)
+            Assert.Equal({200D, 280D}, {oTag.strTS.dcBuyAmount, oTag.strTS.dcSellAmount})
+            Assert.Equal(5, CType(oTGV.Nodes(0).Nodes.Single().Tag, TSTag).strSecurity.iIdSecurity)
+        End Using
+        oDataSetMain.Tables.Remove("TD")
+        oDataSetMain.Tables.Remove("TSStock")
+    End Sub
+
+    ''' <summary>The followed-securities tree (022) of the security 5 grouped by currency: one group, the account under it with its amounts.</summary>
+    <Fact>
+    Public Sub TGV_BuildTreeTSFollowed_PutsTheAccountsOfTheSecurityUnderTheirGroup()
+        Add_SecurityTransactions()
+        Dim oTGV As AdvancedDataGridView.TreeGridView = TGV_BuildTGVTS()
+        Using oHost As New Form
+            oHost.Controls.Add(oTGV)
+            TGV_BuildTreeTSFollowed(oTGV, oTGV.Nodes, TSGroupingBy.TagAccountDevise, Date.Today, New SecurityStock With {.iIdSecurity = 5, .stName = "ABC"}, STR_PastMonthPerf, New ArrayList)
+            Dim oTag As TSTag = CType(oTGV.Nodes.Single().Nodes.Single().Tag, TSTag)
+            Assert.Equal({4, 5}, {oTag.strAccount.iIdAccount, oTag.strSecurity.iIdSecurity})
+            Assert.Equal({200D, 280D}, {oTag.strTS.dcBuyAmount, oTag.strTS.dcSellAmount})
+        End Using
+    End Sub
+
+    ''' <summary>The gain tree (021) by security: the security, its account under it with the gain of today (280 - 200), summed into the security's node.</summary>
+    <Fact>
+    Public Sub TGV_BuildTreeGainPR_ShowsTheGainOfEachAccountAndSecurity()
+        Add_SecurityTransactions()
+        Dim oTGV As AdvancedDataGridView.TreeGridView = TGV_BuildTGVGainPR()
+        Using oHost As New Form
+            oHost.Controls.Add(oTGV)
+            TGV_BuildTreeGainPR(oTGV, oTGV.Nodes, GainPRGroupingBy.Security, "Title_GainPR", "EUR", {New SecurityStock With {.iIdSecurity = 5, .stName = "ABC"}}, New ArrayList)
+            TGV_CalculGainPRRegroup1(oTGV, oTGV.Nodes, 1, "Title_GainPR", Date.Today, Date.Today)
+            Assert.Equal(4, CType(oTGV.Nodes.Single().Nodes.Single().Tag, SGTag).strAccount.iIdAccount)
+            Assert.Equal(80D, CDec(oTGV.Nodes(0).Cells(oTGV.Columns("LastDayGain").Index).Value))
+        End Using
+    End Sub
+
 End Class

@@ -62,4 +62,28 @@ Public Class MainBudgetRealTests
         Assert.Equal(New Date(dStart.Year, dStart.Month, 1), oFrom.Value.Date)
     End Sub
 
+    <Fact>
+    Public Sub ByCategoryView_DrawsTheGraphsEmptyPaneOverTheWholeGraph()
+        Dim oGraph As ZedGraph.ZedGraphControl = Find(Of ZedGraph.ZedGraphControl)(oHosts(0), "Graph_BR")
+        Dim oBar As ToolStrip = Find(Of ToolStrip)(oHosts(0), "ToolStrip1")
+
+        Quiet(Sub() CType(oBar.Items("Tbn_plot"), ToolStripButton).PerformClick())
+
+        Assert.Equal(1, oGraph.MasterPane.PaneList.Count)
+        Assert.Equal(New RectangleF(0, 0, oGraph.Width, oGraph.Height), oGraph.MasterPane.PaneList(0).Rect)
+    End Sub
+
+    <Fact>
+    Public Sub ByCategoryPeriodView_DrawsOneFreshPaneInsideTheGraph()
+        Dim oGraph As ZedGraph.ZedGraphControl = Find(Of ZedGraph.ZedGraphControl)(oHosts(0), "Graph_BR")
+        Dim oBar As ToolStrip = Find(Of ToolStrip)(oHosts(0), "ToolStrip1")
+        Dim oPaneBefore As ZedGraph.GraphPane = oGraph.GraphPane
+
+        Quiet(Sub() CType(oBar.Items("Tbn_Calc"), ToolStripButton).PerformClick())
+
+        Assert.Equal(1, oGraph.MasterPane.PaneList.Count)
+        Assert.NotSame(oPaneBefore, oGraph.MasterPane.PaneList(0))
+        Assert.Equal(New RectangleF(1, 1, oGraph.Width - 2, oGraph.Height - 2), oGraph.MasterPane.PaneList(0).Rect)
+    End Sub
+
 End Class

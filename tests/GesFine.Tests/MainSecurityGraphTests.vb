@@ -150,4 +150,46 @@ Public Class MainSecurityGraphTests
         Assert.Equal(Not bHidden, GetXml_KeyBoolean(XmlDocReference, SubNode_Splitter1_DisplayGraphInHideKey, G_STR))
     End Sub
 
+    <Fact>
+    Public Sub PriceFormatMenu_DrawsTheSecurityPricesOfTheChosenPeriodOnTheChart()
+        Dim oGraph As MainSecurityGraph.F_SGraph = Follow.oF_SGraph
+        oGraph.strSecurity = New SecurityStock With {.iIdSecurity = 5, .stName = "ACME", .iDecimalMaxPrice = 2, .iDecimalDisplayPrice = 2}
+        For Each oRow In {({"2026-03-02 00:00:00", "12.5"}), ({"2026-03-03 00:00:00", "13"}), ({"2026-04-01 00:00:00", "20"})}
+            ExecuteSQLNonQuery("INSERT INTO T_Price (iIdSecurity, dDate, dbOpen, dbHigh, dbLow, dbClose) VALUES (5, '" & oRow(0) & "', 1, 1, 1, " & oRow(1) & ")", oConnection)
+        Next
+        M(Of DateTimePicker)(oGraph, "TxtDate2").Value = New Date(2026, 3, 31)
+        M(Of DateTimePicker)(oGraph, "TxtDate1").Value = New Date(2026, 3, 1)
+
+        ' The transactions, splits and alerts tables the chart reads next have hidden names (f.ao) that nothing loads.
+        Run_WithDialogs(Sub() M(Of ToolStripMenuItem)(oGraph, "ToolStripMenuItem3").PerformClick())
+
+        Dim oPane As ZedGraph.GraphPane = M(Of ZedGraph.ZedGraphControl)(oGraph, "graphique").MasterPane.PaneList(0)
+        Assert.Equal({12.5, 13.0}, Enumerable.Range(0, oPane.CurveList(0).Points.Count).Select(Function(i) oPane.CurveList(0).Points(i).Y).ToArray())
+        Assert.Equal(2, M(Of DataGridView)(oGraph, "dgv_Donnees").RowCount)
+    End Sub
+
+    <Fact>
+    Public Sub OtherPaneCombo_RSI_DrawsTheIndicatorPaneUnderThePrices()
+        Dim oGraph As MainSecurityGraph.F_SGraph = Follow.oF_SGraph
+        oGraph.strSecurity = New SecurityStock With {.iIdSecurity = 5, .stName = "ACME", .iDecimalMaxPrice = 2, .iDecimalDisplayPrice = 2}
+        For i As Integer = 1 To 20
+            ExecuteSQLNonQuery("INSERT INTO T_Price (iIdSecurity, dDate, dbOpen, dbHigh, dbLow, dbClose) VALUES (5, '" & FormatDate_DateToBdd(New Date(2026, 3, i)) & "', 1, 1, 1, " & (10 + (i Mod 3)) & ")", oConnection)
+        Next
+        M(Of DateTimePicker)(oGraph, "TxtDate2").Value = New Date(2026, 3, 31)
+        M(Of DateTimePicker)(oGraph, "TxtDate1").Value = New Date(2026, 3, 1)
+        ' The chart combos are filled from the saved choices (none are saved on a new database).
+        SetXml_KeyValue("sPriceGraphDisplay", "0;0;0;0;0;0;0", "SGraph")
+        Quiet(Sub() oPlugin.ReloadUserInterface())
+        M(Of NumericUpDown)(oGraph, "TxtVariable7").Value = 5
+        M(Of NumericUpDown)(oGraph, "TxtVariable8").Value = 30
+
+        Run_WithDialogs(Sub() M(Of ComboBox)(oGraph, "CmbCouleur4").SelectedValue = CInt(PGraphOther.RSI))
+        Run_WithDialogs(Sub() M(Of ToolStripMenuItem)(oGraph, "ToolStripMenuItem3").PerformClick())
+
+        Dim oPanes = M(Of ZedGraph.ZedGraphControl)(oGraph, "graphique").MasterPane.PaneList
+        Dim oRsi As ZedGraph.GraphPane = oPanes.Single(Function(p) CInt(p.Tag) = CInt(PGraphPrice.PANE_INDEX))
+        Assert.Equal(1, oPanes.IndexOf(oRsi))
+        Assert.NotEmpty(oRsi.CurveList)
+    End Sub
+
 End Class

@@ -105,6 +105,10 @@ CREATE TABLE SecurityPrice (IdSecurity INTEGER NOT NULL, Date TEXT NOT NULL, Val
 -- and the daily prices entered by hand (F_SP; the table is named by the text DBTPrice).
 CREATE TABLE t_dayevent (i_DayLinkEvent INTEGER PRIMARY KEY AUTOINCREMENT, i_IdSecurity INTEGER NOT NULL, i_EventType INTEGER NOT NULL DEFAULT 0, d_Event_Date TEXT, s_Event_Desc TEXT, s_Value TEXT, i_Enable INTEGER NOT NULL DEFAULT 1);
 CREATE TABLE T_Price (Id INTEGER PRIMARY KEY AUTOINCREMENT, iIdSecurity INTEGER NOT NULL, dDate TEXT NOT NULL, dbOpen NUMERIC NOT NULL DEFAULT 0, dbHigh NUMERIC NOT NULL DEFAULT 0, dbLow NUMERIC NOT NULL DEFAULT 0, dbClose NUMERIC NOT NULL DEFAULT 0, dbVolume NUMERIC NOT NULL DEFAULT 0);
+-- 022_MainSecurityGraph: the chart (F_SGraph.4) reads these prices as SECURITY_HISTORIC (price = close) and the splits
+-- to apply to them from SELECT_SPLIT_FOR_GRAPH (a reverse split divides by dquotient, a split multiplies by it).
+CREATE VIEW SECURITY_HISTORIC AS SELECT iIdSecurity AS idsecurity, dDate, dbClose AS fCurrentValue, dbHigh AS fMaxPriceD, dbOpen AS fOpen, dbClose AS fClose, dbLow AS fMinPriceD FROM T_Price;
+CREATE TABLE SELECT_SPLIT_FOR_GRAPH (idsecurity INTEGER NOT NULL, dDate TEXT NOT NULL, bisrevsplit BOOLEAN NOT NULL DEFAULT 0, dquotient NUMERIC NOT NULL DEFAULT 1);
 -- 026_MainSecurityTS: the security transactions (buy, sell, coupon...): the security, the account, the status, the
 -- payment, the kind, the dates, the quantity, the price (Value), the cash amount, the option's nominal and accrued
 -- interest, the link to the cash movement in [transaction] (IdLinkType, IdLinkTransaction) and the note.
