@@ -97,8 +97,8 @@ Friend Module StatePFGrid
 
     ''' <summary>
     ''' Values the nodes of level iLevel. A security (level 3, with bCalculSecurity) from its transactions of stTable
-    ''' at dDate through SecurityTSCalcul (buy, sell, coupon, value in the reference currency, market value, YTD
-    ''' performance, annual divisor); an account or the portfolio from the sums of its sub-nodes.
+    ''' at dDate: the amounts bought, sold and received as coupons from its rows, the market value and the change since
+    ''' the end of last year through SecurityTSCalcul; an account or the portfolio from the sums of its sub-nodes.
     ''' </summary>
     Friend Sub TGV_CalculPortFolioRegroup1(ByVal oTGV As AdvancedDataGridView.TreeGridView, ByVal oNodes As AdvancedDataGridView.TreeGridNodeCollection, ByVal iLevel As Integer, ByVal dDate As Date,
                                            ByVal stTable As String, ByVal stTableSplit As String, ByVal bCalculSecurity As Boolean, ByVal bNew As Boolean)
@@ -131,8 +131,19 @@ Friend Module StatePFGrid
                 Next
             ElseIf iLevel = 3 AndAlso bCalculSecurity AndAlso oDataSetMain.Tables.Contains(stTable) Then
                 Dim oRows() As DataRow = oDataSetMain.Tables(stTable).Select("idaccount = " & oTag.strAccount.iIdAccount & " AND securityid = " & oTag.strSecurity.iIdSecurity)
-                Dim dcBuy, dcSell, dcCoupon, dcValueRef, dcMarket, dcSale, dcPerfYTD, dcDivisor, dc9, dc10, dc11, dc12, dc13, dc14 As Decimal
-                SecurityTSCalcul(oRows, False, stTableSplit, dDate, dcBuy, dcSell, dcCoupon, dcValueRef, dcMarket, dcSale, dcPerfYTD, dcDivisor, dc9, dc10, dc11, dc12, dc13, dc14)
+                Dim dcBuy, dcSell, dcCoupon, dcNb, dcValue, dcAverage, dcPrice, dcDay, dcPerfYTD, dcUnused As Decimal
+                ' SecurityTSCalcul's slots: dc2 the quantity held, dc4 its value, dc6 the average price, dc8 the price,
+                ' dc10 the change over a day, dc12 the change since the end of last year.
+                SecurityTSCalcul(oRows, False, stTableSplit, dDate, dcUnused, dcNb, dcUnused, dcValue, dcUnused, dcAverage, dcUnused, dcPrice, dcUnused, dcDay, dcUnused, dcPerfYTD, dcUnused, dcUnused)
+                For Each oRow As DataRow In oRows
+                    Select Case CInt(oRow("Status"))
+                        Case TSStatus.Buy, TSStatus.Costs : dcBuy += CDec(oRow("Amount"))
+                        Case TSStatus.Sell : dcSell += CDec(oRow("Amount"))
+                        Case TSStatus.Dividend_Cash : dcCoupon += CDec(oRow("Amount"))
+                    End Select
+                Next
+                Dim dcDivisor As Decimal = 0
+                Dim dcMarket As Decimal = dcValue, dcValueRef As Decimal = dcValue
                 oTag.strTS.dcBuyAmount = dcBuy
                 oTag.strTS.dcSellAmount = dcSell
                 oTag.dcCoupon = dcCoupon

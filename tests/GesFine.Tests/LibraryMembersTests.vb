@@ -242,6 +242,7 @@ Public Class LibraryMembersTests
             Assert.Equal(4, CType(oAccount.Tag, TSTag).strAccount.iIdAccount)
             Assert.Equal(5, CType(oAccount.Nodes.Single().Tag, TSTag).strSecurity.iIdSecurity)
             Assert.Equal(180D, CDec(oAccount.Nodes(0).Cells(oGrid.Columns("PFGridMktValueEval").Index).Value))
+            Assert.Equal({200D, 100D}, {CDec(oAccount.Nodes(0).Cells(oGrid.Columns("PFGridBuyAmount").Index).Value), CDec(oAccount.Nodes(0).Cells(oGrid.Columns("PFGridSellAmount").Index).Value)})
         End Using
     End Sub
 
