@@ -43,9 +43,9 @@ Public Class F_Code
         Dim oSecurityCodeImportText As SecurityCodeImportText
 
         Try
-            Run_SubStaticFromPlugin(System.IO.Path.Combine(g_oPluginMain.Info.DirectoryPath, c_sDirectory_Plugins), _
-                                        c_sPlugin_GesFineService_FileName, _
-                                        c_sPlugin_GesFineService_Namespace, _
+            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), _
+                                        f.ao(-1176782710), _
+                                        "SetHandle_LinkedForm", _
                                         New Object() {oRM.GetString("F_Code_Wait"), True})
 
             iFrmWidth = iFrmWidthBuildInput
@@ -198,12 +198,12 @@ Public Class F_Code
 
             HelpProvider.HelpNamespace = _
                 GetXml_KeyString(XmlDocReference, _
-                                 c_sXmlCfg_Section_Application, _
+                                 stCatRoot_HelpNamespace, _
                                  String.Empty)
 
-            Run_SubStaticFromPlugin(System.IO.Path.Combine(g_oPluginMain.Info.DirectoryPath, c_sDirectory_Plugins), _
-                                        c_sPlugin_GesFineService_FileName, _
-                                        c_sPlugin_GesFineService_Class, _
+            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), _
+                                        f.ao(-1176782710), _
+                                        "SetHandle_BeginInit", _
                                         New Object() {True})
 
         Catch ex As Exception
@@ -242,11 +242,11 @@ Public Class F_Code
                         ' For any other source value nothing is written back, but the
                         ' highlight below still moves.
                         Select Case oSourceImportedData
-                            Case SourceImportedData.clipBoard
-                                oF_S.ClipBoardTxt.Text = oDGV.Rows(e.RowIndex).Cells(DGV_Code_Code.Index).Value.ToString
+                            Case SourceImportedData.Code
+                                oF_S.GroupsCodeTextBox.Text = oDGV.Rows(e.RowIndex).Cells(DGV_Code_Code.Index).Value.ToString
 
-                            Case SourceImportedData.File
-                                oF_S.FileTxt.Text = oDGV.Rows(e.RowIndex).Cells(DGV_Code_Code.Index).Value.ToString
+                            Case SourceImportedData.ISIN
+                                oF_S.GroupsNameContainsMaskedTextBox.Text = oDGV.Rows(e.RowIndex).Cells(DGV_Code_Code.Index).Value.ToString
 
                         End Select
 

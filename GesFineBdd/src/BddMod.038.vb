@@ -308,4 +308,11 @@ Partial Public Module BddMod
         Set_ComboItems(oComboBox, stTable, oItems, GetType(Integer), If(oSelected Is Nothing, Nothing, CObj(CInt(oSelected))), bGlobalInProgress)
     End Sub
 
+    ''' <summary>One hit of a code look-up on the net (F_S.9 ImportDataNet, listed in F_Code): name, code and exchange.</summary>
+    Public Structure SecurityCodeImportText
+        Public stName As String
+        Public stCode As String
+        Public stExchange As String
+    End Structure
+
 End Module
