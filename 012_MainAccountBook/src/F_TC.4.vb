@@ -5,7 +5,7 @@ Partial Public Class F_TC
     Inherits Form
 
     'Manage Update TC
-    Private Sub cDataTC_Save(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cDataTC_Save(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ok.Click
         Try
 
             ' Opens the transaction session in the SQL plugin. Every validation failure below
@@ -14,11 +14,11 @@ Partial Public Class F_TC
             Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, FILENAME_PG_SQL), SQL_GLOBAL_METHOD, SQL_SUB_TCOPEN, New Object() {oRM.GetString("TCTYPE"), True})
 
             'Check the control before executing the update.
-            If oTC.Kind <> TCType.Vide OrElse eFormType <> FormType.Modification Then
+            If oTC.Kind <> TCType.Vide OrElse eFormType <> FormType.MODIF Then
                 ' These checks, like the later ones with the same condition, are skipped only when
                 ' an entry of kind Vide is being modified.
-                If cbWording.SelectedIndex < 0 OrElse cbKind.SelectedIndex < 0 _
-                    OrElse dtpDate.Value = Date.MinValue OrElse dtpDateValue.Value = Date.MinValue Then
+                If cmb_code_expense.SelectedIndex < 0 OrElse cmb_operation_type.SelectedIndex < 0 _
+                    OrElse cal_transaction_to.Value = Date.MinValue OrElse dtp_date_budget.Value = Date.MinValue Then
                     oMsg.ShowDialog(oRM.GetString("EMPTYFIELD"), oRM.GetString("MSGBOXINFORMATION"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     GoTo EndProcess
                 End If
@@ -26,7 +26,7 @@ Partial Public Class F_TC
 
             Dim iCountTCSource As Integer = oDataSetMain.Tables(TABLE_DTS_TC_REPARTITION).Rows.Count
             'A split transaction needs existing category repartition lines
-            If eFormType <> FormType.Modification OrElse oTC.Kind <> TCType.Vide Then
+            If eFormType <> FormType.MODIF OrElse oTC.Kind <> TCType.Vide Then
                 ' oTC.iIdCategory = Nothing means 0, which means no single category: the
                 ' transaction is split. A split transaction is refused until at least one
                 ' repartition line exists.
@@ -46,11 +46,11 @@ Partial Public Class F_TC
                 decTotalCatAmountExisting += CDec(rowTCCur(FIELD_DTS_TC_REPART_AMOUNT))
             Next
 
-            If eFormType <> FormType.Modification OrElse oTC.Kind <> TCType.Vide Then
+            If eFormType <> FormType.MODIF OrElse oTC.Kind <> TCType.Vide Then
                 ' Absolute values are compared, so the sign of the split lines does not matter. An
                 ' entry of 100 passes with lines that add up to -100 as well as +100.
                 If oTC.iIdCategory = Nothing AndAlso iCountTCSource > 0 _
-                    AndAlso Math.Abs(numAmount.Value) <> Math.Abs(decTotalCatAmountExisting) Then
+                    AndAlso Math.Abs(nud_frequency.Value) <> Math.Abs(decTotalCatAmountExisting) Then
                     oMsg.ShowDialog(oRM.GetString("THIRDPARTYTRANSCATWRONG"), oRM.GetString("MSGBOXINFORMATION"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     GoTo EndProcess
                 End If
@@ -58,28 +58,28 @@ Partial Public Class F_TC
 
             ' An unchecked value date is taken to be the real date. The picker is then put back to
             ' unchecked so later tests of Checked still see that no value date was chosen.
-            If dtpDateValue.Checked = False Then
-                dtpDateValue.Value = dtpDate.Value.Date
-                dtpDateValue.Checked = False
+            If dtp_date_budget.Checked = False Then
+                dtp_date_budget.Value = cal_transaction_to.Value.Date
+                dtp_date_budget.Checked = False
             End If
 
             'For maturity of off-balance sheet accounts, the value date = real date
             If oAccount1.Kind = AType.Maturity Then
-                dtpDateValue.Value = dtpDate.Value.Date
+                dtp_date_budget.Value = cal_transaction_to.Value.Date
             End If
 
-            If eFormType <> FormType.Modification OrElse oTC.Kind <> TCType.Vide Then
-                If eFormType = FormType.Modification _
+            If eFormType <> FormType.MODIF OrElse oTC.Kind <> TCType.Vide Then
+                If eFormType = FormType.MODIF _
                     OrElse eFormType = FormType.SplitTransaction _
                     OrElse chkValueDate.Checked = True Then
-                    If dtpDateValue.Value < dtpDate.Value Then
+                    If dtp_date_budget.Value < cal_transaction_to.Value Then
                         oMsg.ShowDialog(oRM.GetString("COMPAREDDATEWRONG"), oRM.GetString("MSGBOXINFORMATION"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                         GoTo EndProcess
                     End If
                 End If
             End If
 
-            Dim kindTC As TCType = CType(cbKind.SelectedValue, TCType)
+            Dim kindTC As TCType = CType(cmb_operation_type.SelectedValue, TCType)
 
             If kindTC = TCType.CB OrElse kindTC = TCType.Cash_Withdrawal Then
                 ' A card payment or cash withdrawal needs a payment mode, except on a maturity
@@ -102,10 +102,10 @@ Partial Public Class F_TC
             ' rather than an empty string.
             Dim oIdCheck As Object = System.DBNull.Value
 
-            If txtNoCheck.Text.Trim <> String.Empty Then
+            If txt_amount_to.Text.Trim <> String.Empty Then
                 Dim stChequeMask As String = String.Empty
                 ' The mask is chosen from oTC.Kind, the kind held before this save, not from the
-                ' kind selected in cbKind.
+                ' kind selected in cmb_operation_type.
                 If oTC.Kind = TCType.Cheque OrElse oTC.Kind = TCType.EGV Then
                     stChequeMask = oAccount1.stChequeMask
                 End If
@@ -113,7 +113,7 @@ Partial Public Class F_TC
                 ' The number is kept in three forms: plain in stChequeDecrypted for the duplicate
                 ' search and the in-memory table, and encrypted once for each account for the
                 ' database.
-                stChequeDecrypted = FormatCheque_MaskToBdd(txtNoCheck.Text, stChequeMask)
+                stChequeDecrypted = FormatCheque_MaskToBdd(txt_amount_to.Text, stChequeMask)
                 oIdCheck = stChequeDecrypted
                 stChequeEncrypted = stEncrypt.EncryptData(stChequeDecrypted)
                 stChequeEncryptedAcc2 = stEncryptAcc2.EncryptData(stChequeDecrypted)
@@ -125,9 +125,9 @@ Partial Public Class F_TC
             If kindTC = TCType.Cheque AndAlso stChequeDecrypted <> String.Empty Then
                 ' In modification, the search only runs when the number changed, so an entry never
                 ' matches itself.
-                If eFormType = FormType.Creation _
+                If eFormType = FormType.ADD_NEW _
                     OrElse eFormType = FormType.SplitTransaction _
-                    OrElse (eFormType = FormType.Modification AndAlso stChequeDecrypted <> oTC.stChequeDecrypted) Then
+                    OrElse (eFormType = FormType.MODIF AndAlso stChequeDecrypted <> oTC.stChequeDecrypted) Then
                     ' The search runs on the in-memory table, which holds only transactions that
                     ' have a cheque or a note. SQLQuoteSecure is applied because the value sits
                     ' inside a quoted filter literal.
@@ -138,7 +138,7 @@ Partial Public Class F_TC
                             Application.DoEvents()
                         Else
                             bCheckOK = False
-                            txtNoCheck.Select()
+                            txt_amount_to.Select()
                         End If
                     End If
                 End If
@@ -149,12 +149,12 @@ Partial Public Class F_TC
                 'Collect form data
                 'The amount gets a negative sign when the transaction is an expense.
 
-                If radIncome.Checked = False Then
-                    ' Math.Abs discards any sign typed in numAmount, so the direction comes only
+                If rb_income.Checked = False Then
+                    ' Math.Abs discards any sign typed in nud_frequency, so the direction comes only
                     ' from the radio buttons. 25.50 entered as an expense is stored as -25.50.
-                    decTCAmount = -Math.Abs(numAmount.Value)
+                    decTCAmount = -Math.Abs(nud_frequency.Value)
                 Else
-                    decTCAmount = Math.Abs(numAmount.Value)
+                    decTCAmount = Math.Abs(nud_frequency.Value)
                 End If
 
                 'Date control : must be in the good period.
@@ -163,16 +163,16 @@ Partial Public Class F_TC
                 ' In creation, the value date is used only when the user ticked it. Otherwise the
                 ' real date is used, and it may still be moved below by the card delay.
                 Select Case eFormType
-                    Case FormType.Creation
+                    Case FormType.ADD_NEW
                         If chkValueDate.Checked = True Then
-                            dDateValid = dtpDateValue.Value.Date
+                            dDateValid = dtp_date_budget.Value.Date
                         Else
-                            dDateValid = dtpDate.Value.Date
+                            dDateValid = cal_transaction_to.Value.Date
                         End If
-                    Case FormType.Modification, FormType.SplitTransaction
+                    Case FormType.MODIF, FormType.SplitTransaction
                         ' In modification and split, the value date picker already holds the real
                         ' date when it was unchecked.
-                        dDateValid = dtpDateValue.Value.Date
+                        dDateValid = dtp_date_budget.Value.Date
                 End Select
 
                 Dim dDateValid2 As Date = dDateValid
@@ -183,21 +183,21 @@ Partial Public Class F_TC
                 ' bAccount2ToCreate is also True in modification when a TCCurrent or
                 ' CopyTCCurrentMemo link already exists. In that case the linked row is loaded
                 ' instead of created.
-                If (eFormType = FormType.Modification _
+                If (eFormType = FormType.MODIF _
                     AndAlso (oTC.IdKind = TCLinkType.TCCurrent OrElse oTC.IdKind = TCLinkType.CopyTCCurrentMemo) _
                     AndAlso oTC.iIdLinkTransaction > 0) _
-                    OrElse (eFormType <> FormType.Modification _
+                    OrElse (eFormType <> FormType.MODIF _
                     AndAlso chkCreateOtherTC.Checked = True _
                     AndAlso oAccount1.Kind = AType.Maturity _
                     AndAlso oAccount1.iIdCurrentAssociated > 0) Then
                     bAccount2ToCreate = True
-                    If eFormType = FormType.Modification AndAlso oTC.iIdLinkTransaction > 0 Then
+                    If eFormType = FormType.MODIF AndAlso oTC.iIdLinkTransaction > 0 Then
                         transAccount2 = Get_TCData(oTC.iIdLinkTransaction)
                         dDateValid2 = transAccount2.dDateValue
 
                         ' The counterpart may not be dated before the real date, and a maturity
                         ' account always uses the real date.
-                        If dDateValid2 < dtpDate.Value.Date OrElse oAccount2.Kind = AType.Maturity Then dDateValid2 = dtpDate.Value.Date
+                        If dDateValid2 < cal_transaction_to.Value.Date OrElse oAccount2.Kind = AType.Maturity Then dDateValid2 = cal_transaction_to.Value.Date
                     ElseIf kindTC = TCType.CB OrElse kindTC = TCType.CBDeferred Then
                         If cbPaymentMode.Text <> String.Empty Then
                             transAccount2.Kind = kindTC
@@ -208,7 +208,7 @@ Partial Public Class F_TC
 
                 ' The card delay only applies to new entries where the user set no value date. It
                 ' never applies to a maturity account, which has no card date gap.
-                If eFormType = FormType.Creation OrElse eFormType = FormType.SplitTransaction Then
+                If eFormType = FormType.ADD_NEW OrElse eFormType = FormType.SplitTransaction Then
                     If chkValueDate.Checked = False Then
 
                         'For a maturity account, there is no CB date gap
@@ -229,12 +229,12 @@ Partial Public Class F_TC
                 Dim bDateOK As Boolean = True
 
                 'Verif si la ligne en cours de creation ou modif (ACCOUNT 1) n'est pas dans une periode archivee
-                If oTC.Kind <> TCType.Vide OrElse eFormType <> FormType.Modification Then
+                If oTC.Kind <> TCType.Vide OrElse eFormType <> FormType.MODIF Then
 
                     Dim bValidDate_ModifAccount1 As Boolean = True
                     Dim bValidDate_ModifAccount2 As Boolean = True
 
-                    If eFormType <> FormType.Modification Then
+                    If eFormType <> FormType.MODIF Then
                         bValidDate_ModifAccount1 = Ctrl_DateTCInfDateCompare(oAccount1, dDateValid)
                         If bAccount2ToCreate = True Then
                             bValidDate_ModifAccount2 = Ctrl_DateTCInfDateCompare(oAccount2, dDateValid2)
@@ -242,8 +242,8 @@ Partial Public Class F_TC
                     Else
                         'In modification mode
                         If oTC.dcAmount = decTCAmount Then
-                            If oTC.dDateValue = dtpDateValue.Value.Date _
-                                AndAlso (oTC.dDateReal = dtpDate.Value.Date OrElse oAccount1.Kind <> AType.Maturity) _
+                            If oTC.dDateValue = dtp_date_budget.Value.Date _
+                                AndAlso (oTC.dDateReal = cal_transaction_to.Value.Date OrElse oAccount1.Kind <> AType.Maturity) _
                                 AndAlso oTC.iIdAccount = oAccount1.iIdAccount Then
                                 GoTo SuiteControleDate
                             End If
@@ -357,8 +357,8 @@ SuiteControleDate:
                     'Check the links with the other transactions
                     Dim bLinkOK As Boolean = True
 
-                    If eFormType = FormType.Modification Then
-                        If oTC.Kind <> TCType.Vide OrElse eFormType <> FormType.Modification Then
+                    If eFormType = FormType.MODIF Then
+                        If oTC.Kind <> TCType.Vide OrElse eFormType <> FormType.MODIF Then
                             Dim bLinkedTransaction As Boolean = Get_BooleanOrTrue(oTC.bCompared, transAccount2.bCompared)
                             Dim bLinkedTransactionValidated As Boolean = Get_BooleanOrTrue(oTC.bValidated, transAccount2.bValidated)
 
@@ -395,8 +395,8 @@ SuiteControleDate:
                         ' differ. Zero is the value that means no conversion further down.
                         If bAccount2ToCreate = True AndAlso oAccount1.stCurrency <> oAccount2.stCurrency Then
 
-                            decRatCurrency1 = Get_CurrencyDateValueData(oAccount1.stCurrency, dtpDate.Value)
-                            decRatCurrency2 = Get_CurrencyDateValueData(oAccount2.stCurrency, dtpDate.Value)
+                            decRatCurrency1 = Get_CurrencyDateValueData(oAccount1.stCurrency, cal_transaction_to.Value)
+                            decRatCurrency2 = Get_CurrencyDateValueData(oAccount2.stCurrency, cal_transaction_to.Value)
 
                             ' A missing rate can be accepted. Both rates then stay or become zero,
                             ' so the condition below does not convert, and account 2 receives the
@@ -465,8 +465,8 @@ SuiteControleDate:
 
                             If stIdTP <> String.Empty Then
                                 Dim bAddFirstLetterCapital As Boolean
-                                If oTC.Kind <> TCType.Vide OrElse eFormType <> FormType.Modification Then
-                                    bAddFirstLetterCapital = radIncome.Checked
+                                If oTC.Kind <> TCType.Vide OrElse eFormType <> FormType.MODIF Then
+                                    bAddFirstLetterCapital = rb_income.Checked
                                 Else
                                     bAddFirstLetterCapital = True
                                 End If
@@ -474,7 +474,7 @@ SuiteControleDate:
                                 ' iAccount1ThirdPartyId is the id written below as the
                                 ' transaction's third party and attached to new addresses.
                                 If CtrlAdd_ThirdParty(oAccount1.iIdAccount, stIdTP, bAddFirstLetterCapital, iAccount1ThirdPartyId) = True Then
-                                    If eFormType <> FormType.Modification Then
+                                    If eFormType <> FormType.MODIF Then
                                         ' The list is reloaded only in creation. There the form
                                         ' stays open, so a newly added name appears for the next
                                         ' entry, while a modification closes the form.
@@ -483,16 +483,16 @@ SuiteControleDate:
                                     End If
                                 End If
 
-                                If eFormType <> FormType.Modification AndAlso chkCreateOtherTC.Checked = True AndAlso oAccount1.Kind = AType.Maturity AndAlso oAccount1.iIdCurrentAssociated > 0 Then
-                                    CtrlAdd_ThirdParty(oAccount1.iIdCurrentAssociated, stIdTP, radIncome.Checked, iAccount2ThirdPartyId)
+                                If eFormType <> FormType.MODIF AndAlso chkCreateOtherTC.Checked = True AndAlso oAccount1.Kind = AType.Maturity AndAlso oAccount1.iIdCurrentAssociated > 0 Then
+                                    CtrlAdd_ThirdParty(oAccount1.iIdCurrentAssociated, stIdTP, rb_income.Checked, iAccount2ThirdPartyId)
                                 End If
 
-                                If eFormType = FormType.Modification AndAlso oTC.IdKind = TCLinkType.TCCurrent AndAlso oTC.iIdLinkTransaction > 0 Then
+                                If eFormType = FormType.MODIF AndAlso oTC.IdKind = TCLinkType.TCCurrent AndAlso oTC.iIdLinkTransaction > 0 Then
                                     Dim account2TransactionLink As AccountHolder = Get_AccountFromIdTransaction(oTC.iIdLinkTransaction, TCorTCPorTSO.Transaction, True)
 
                                     ' The linked transaction on the other account gets account 1's
                                     ' name as its third party, with the opposite direction.
-                                    CtrlAdd_ThirdParty(account2TransactionLink.iIdAccount, oAccount1.stNameDecrypted, Not radIncome.Checked, iLinkTransactionAccount2ThirdPartyId)
+                                    CtrlAdd_ThirdParty(account2TransactionLink.iIdAccount, oAccount1.stNameDecrypted, Not rb_income.Checked, iLinkTransactionAccount2ThirdPartyId)
                                 End If
 
                             End If
@@ -523,7 +523,7 @@ SuiteControleDate:
                                 stSQLCommand = Get_SQLUpdateAddressTP(aAddressUpd)
 
                                 'In the case of a counterpart: the addresses are also added to the third party of account 2
-                                If eFormType <> FormType.Modification AndAlso chkCreateOtherTC.Checked = True AndAlso oAccount1.Kind = AType.Maturity AndAlso oAccount1.iIdCurrentAssociated > 0 Then
+                                If eFormType <> FormType.MODIF AndAlso chkCreateOtherTC.Checked = True AndAlso oAccount1.Kind = AType.Maturity AndAlso oAccount1.iIdCurrentAssociated > 0 Then
                                     ' After this pass, aAddressUpd holds only Add_New items, now
                                     ' pointing to account 2's third party. An address without an
                                     ' id is looked up by its name and holder first.
@@ -569,7 +569,7 @@ SuiteControleDate:
                             iCurrentYear = CInt(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(My.Application.Info.DirectoryPath, FOLDER_PLUGIN), FILENAME_PG_GLOBAL), GLOBAL_CLASS_NAME, SQL_GLOBAL_CURRENTYEAR, Nothing))
                             Dim stSQLTC As String = String.Empty
                             Select Case eFormType
-                                Case FormType.Creation, FormType.SplitTransaction
+                                Case FormType.ADD_NEW, FormType.SplitTransaction
 
                                     'set the archive flag of the transaction
                                     Dim bTCArchived As Boolean = False
@@ -599,7 +599,7 @@ SuiteControleDate:
                                         oTC.dDateCompared = Nothing
                                     End If
                                     oTC.Kind = kindTC
-                                    oTC.dDateReal = dtpDate.Value.Date
+                                    oTC.dDateReal = cal_transaction_to.Value.Date
                                     oTC.stChequeDecrypted = stChequeDecrypted
                                     oTC.dcAmount = decTCAmount
                                     oTC.iIdThirdParty = iAccount1ThirdPartyId
@@ -622,7 +622,7 @@ SuiteControleDate:
 
                                     'The value date is the real date for a maturity account
                                     If oAccount1.Kind = AType.Maturity Then
-                                        oTC.dDateValue = dtpDate.Value.Date
+                                        oTC.dDateValue = cal_transaction_to.Value.Date
                                         oTC.iIdCB = Nothing
                                         oTC.iIdCH = Nothing
                                     Else
@@ -661,7 +661,7 @@ SuiteControleDate:
 
                                             ' For the counterpart, the archive year is compared
                                             ' with the real date, not with dDateValid2.
-                                            If dtpDate.Value.Year <= iYearLastArchivTC Then
+                                            If cal_transaction_to.Value.Year <= iYearLastArchivTC Then
                                                 Select Case iYearLastArchivTC
                                                     Case Is < Date.Today.Year
                                                         bTCArchived = True
@@ -724,11 +724,11 @@ SuiteControleDate:
                                             ' account, kind, real date, cheque, note.
                                             ' AcceptChanges keeps the new rows from being seen as
                                             ' pending additions.
-                                            oDataSetMain.Tables(TABLE_DTS_TRANSACTION_CURRENT).Rows.Add(iIdFirstTC, oAccount1.iIdAccount, CInt(cbKind.SelectedValue), dtpDate.Value.Date, oIdCheck, oNote2)
+                                            oDataSetMain.Tables(TABLE_DTS_TRANSACTION_CURRENT).Rows.Add(iIdFirstTC, oAccount1.iIdAccount, CInt(cmb_operation_type.SelectedValue), cal_transaction_to.Value.Date, oIdCheck, oNote2)
                                             If chkCreateOtherTC.Checked = True _
                                                 AndAlso oAccount1.Kind = AType.Maturity _
                                                 AndAlso oAccount1.iIdCurrentAssociated > 0 Then
-                                                oDataSetMain.Tables(TABLE_DTS_TRANSACTION_CURRENT).Rows.Add(iIdFirstTC + 1, oAccount2.iIdAccount, CInt(cbKind.SelectedValue), dtpDate.Value.Date, oIdCheck, oNote2)
+                                                oDataSetMain.Tables(TABLE_DTS_TRANSACTION_CURRENT).Rows.Add(iIdFirstTC + 1, oAccount2.iIdAccount, CInt(cmb_operation_type.SelectedValue), cal_transaction_to.Value.Date, oIdCheck, oNote2)
                                             End If
                                             oDataSetMain.Tables(TABLE_DTS_TRANSACTION_CURRENT).AcceptChanges()
                                         End If
@@ -752,7 +752,7 @@ SuiteControleDate:
                                                 For iCmpt = 0 To aEventUpd.Count - 1
                                                     Dim EventCur As EventNotificationUpd = aEventUpd.Item(iCmpt)
                                                     EventCur.strEvent.iIdReference = iIdFirstTC + iCmptTCTo
-                                                    EventCur.strEvent.dDeadline = dtpDate.Value.Date
+                                                    EventCur.strEvent.dDeadline = cal_transaction_to.Value.Date
                                                     aEventUpd.Item(iCmpt) = EventCur
                                                 Next iCmpt
 
@@ -898,7 +898,7 @@ SuiteControleDate:
 
                                         Dim stInfo As String
 
-                                        If radIncome.Checked = False Then
+                                        If rb_income.Checked = False Then
                                             stInfo = oRM.GetString("VALIDATEDLASTTRANSACTION")
                                         Else
                                             stInfo = oRM.GetString("SUCCESSFULOPERATION")
@@ -911,16 +911,16 @@ SuiteControleDate:
                                             stCategoryFullName = Get_CatNodeFromID(trvCategories, False, iCurCat, 0).Text & SeparatorSub & Get_CatNodeFromID(trvCategories, True, iCurCat, oTC.iIdCategory).Text
                                         End If
 
-                                        lblLastAdd.Text = stInfo & SpaceEx(2) & cbWording.Text & SpaceEx(2) & oRM.GetString("AMOUNT") & SpaceEx(1) & FormatNumber_Transaction(If(radIncome.Checked = False, Math.Abs(numAmount.Value), -Math.Abs(numAmount.Value)), oAccount1.iNbDecimalMax, oAccount1.iNbDecimalDisplay, True, False) & SpaceEx(1) & oAccount1.stCurrency & SpaceEx(2) & oRM.GetString("DATE") & SpaceEx(1) & oTC.dDateReal.ToShortDateString & Environment.NewLine & oRM.GetString("THIRDPARTY") & ":" & SeparatorSub & stIdTP & Environment.NewLine & oRM.GetString("CATEGORY") & ":" & SeparatorSub & stCategoryFullName
+                                        lblLastAdd.Text = stInfo & SpaceEx(2) & cmb_code_expense.Text & SpaceEx(2) & oRM.GetString("AMOUNT") & SpaceEx(1) & FormatNumber_Transaction(If(rb_income.Checked = False, Math.Abs(nud_frequency.Value), -Math.Abs(nud_frequency.Value)), oAccount1.iNbDecimalMax, oAccount1.iNbDecimalDisplay, True, False) & SpaceEx(1) & oAccount1.stCurrency & SpaceEx(2) & oRM.GetString("DATE") & SpaceEx(1) & oTC.dDateReal.ToShortDateString & Environment.NewLine & oRM.GetString("THIRDPARTY") & ":" & SeparatorSub & stIdTP & Environment.NewLine & oRM.GetString("CATEGORY") & ":" & SeparatorSub & stCategoryFullName
 
                                         Presentation_LastDataAdd(lblLastAdd)
 
                                         'Clear the form and return to it
-                                        txtNoCheck.Text = String.Empty
+                                        txt_amount_to.Text = String.Empty
                                         chkValueDate.Checked = False
                                         lblDateValue.Visible = False
-                                        dtpDateValue.Visible = False
-                                        dtpDateValue.Checked = False
+                                        dtp_date_budget.Visible = False
+                                        dtp_date_budget.Checked = False
 
                                         ' After a split, the form returns to plain creation mode
                                         ' with both directions enabled again.
@@ -928,12 +928,12 @@ SuiteControleDate:
                                             If oAccount1.Kind <> AType.Maturity Then
                                                 chkValueDate.Visible = True
                                             End If
-                                            eFormType = FormType.Creation
-                                            radIncome.Enabled = True
+                                            eFormType = FormType.ADD_NEW
+                                            rb_income.Enabled = True
                                             radExpense.Enabled = True
                                         End If
 
-                                        numAmount.Value = 0
+                                        nud_frequency.Value = 0
                                         cbThirdParty.Text = String.Empty
                                         AccountBookVariable.bGlobalInProgress = True
                                         cbThirdParty.SelectedIndex = -1
@@ -957,7 +957,7 @@ SuiteControleDate:
 
                                         ' pnlDirection.Tag holds the default direction, which is
                                         ' restored for the next entry.
-                                        If radIncome.Checked <> CBool(pnlDirection.Tag) Then
+                                        If rb_income.Checked <> CBool(pnlDirection.Tag) Then
                                             cDataTC_RadioChanged(Nothing, Nothing)
                                         End If
 
@@ -967,14 +967,14 @@ SuiteControleDate:
                                         ' For a cheque, the next number is filled in for the next
                                         ' entry.
                                         If kindTC = TCType.Cheque Then
-                                            txtNoCheck.Text = GetNumeroCheque()
+                                            txt_amount_to.Text = GetNumeroCheque()
                                         End If
                                         If kindTC = TCType.EGV Then
                                             'Select the cheque number for the next transaction creation.
-                                            txtNoCheck.Select()
+                                            txt_amount_to.Select()
                                         Else
                                             'Select the date control
-                                            dtpDate.Select()
+                                            cal_transaction_to.Select()
                                         End If
 
                                     Else
@@ -982,7 +982,7 @@ SuiteControleDate:
                                         oMsg.ShowDialog(oRM.GetString("MSGBOXERROR12") & Environment.NewLine & Environment.NewLine & stError, "MSGBOXERRORTITLE12", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                     End If
 
-                                Case FormType.Modification
+                                Case FormType.MODIF
 
                                     'If the compared transaction is changed, it is no longer compared.
                                     If oTC.bCompared = True Then
@@ -1000,7 +1000,7 @@ SuiteControleDate:
                                     If oTC.IdKind = TCLinkType.PaidAccount _
                                         AndAlso oTC.iIdLinkTransaction > 0 Then
                                         If oTC.dcAmount <> decTCAmount _
-                                            OrElse oTC.dDateValue <> dtpDateValue.Value Then chkTickMark.Checked = True
+                                            OrElse oTC.dDateValue <> dtp_date_budget.Value Then chkTickMark.Checked = True
                                     ElseIf oTC.bValidated = True _
                                         AndAlso oTC.dcAmount <> decTCAmount Then
                                         chkTickMark.Checked = False
@@ -1019,7 +1019,7 @@ SuiteControleDate:
                                     If dDateLastArchiveAccount1 <> Nothing Then
                                         Dim iYearLastArchivTC As Integer = dDateLastArchiveAccount1.Year
 
-                                        If dtpDateValue.Value.Year <= iYearLastArchivTC Then
+                                        If dtp_date_budget.Value.Year <= iYearLastArchivTC Then
                                             Select Case iYearLastArchivTC
                                                 Case Is < Date.Today.Year
                                                     oTC.bArchived = True
@@ -1040,10 +1040,10 @@ SuiteControleDate:
                                         "," & FIELD_NAME_Validated & "=" & Get_BoolToSQL(chkTickMark.Checked) & _
                                         "," & FIELD_DTS_TC_COMPARED & "=" & Get_BoolToSQL(oTC.bCompared) & _
                                         "," & FIELD_DTS_IDACCOUNT & "=" & oAccount1.iIdAccount & _
-                                        "," & FIELD_DTS_REALDATE & "='" & FormatDate_DateToBdd(dtpDate.Value) & _
-                                        "'," & FIELD_DTS_VALUEDATE & "='" & FormatDate_DateToBdd(dtpDateValue.Value) & _
+                                        "," & FIELD_DTS_REALDATE & "='" & FormatDate_DateToBdd(cal_transaction_to.Value) & _
+                                        "'," & FIELD_DTS_VALUEDATE & "='" & FormatDate_DateToBdd(dtp_date_budget.Value) & _
                                         "'" & stDateCompared & _
-                                        "," & FIELD_DTS_KIND & "=" & CInt(cbKind.SelectedValue) & _
+                                        "," & FIELD_DTS_KIND & "=" & CInt(cmb_operation_type.SelectedValue) & _
                                         "," & FIELD_DTS_AMOUNT & "=" & decTCAmount.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
                                         "," & FIELD_DTS_TC_CATEGORY & "=" & oTC.iIdCategory
 
@@ -1108,7 +1108,7 @@ SuiteControleDate:
                                         For iCmptEvent = 0 To aEventUpd.Count - 1
                                             Dim EventCur As EventNotificationUpd = aEventUpd.Item(iCmptEvent)
                                             EventCur.strEvent.iIdReference = oTC.iIdTransaction
-                                            EventCur.strEvent.dDeadline = dtpDate.Value.Date
+                                            EventCur.strEvent.dDeadline = cal_transaction_to.Value.Date
                                             aEventUpd.Item(iCmptEvent) = EventCur
                                         Next iCmptEvent
                                         stSQLTC &= Environment.NewLine & Get_SQLUpdateEvent(aEventUpd)
@@ -1133,7 +1133,7 @@ SuiteControleDate:
                                             ' searched for.
                                             If oTC.stChequeDecrypted = String.Empty _
                                                 AndAlso oTC.stNoteDecrypted = String.Empty Then
-                                                oDataSetMain.Tables(TABLE_DTS_TRANSACTION_CURRENT).Rows.Add(oTC.iIdTransaction, oAccount1.iIdAccount, CInt(cbKind.SelectedValue), dtpDate.Value.Date, oIdCheck, oNote2)
+                                                oDataSetMain.Tables(TABLE_DTS_TRANSACTION_CURRENT).Rows.Add(oTC.iIdTransaction, oAccount1.iIdAccount, CInt(cmb_operation_type.SelectedValue), cal_transaction_to.Value.Date, oIdCheck, oNote2)
                                                 oDataSetMain.Tables(TABLE_DTS_TRANSACTION_CURRENT).AcceptChanges()
                                             Else
                                                 'Modify the data table.
@@ -1142,8 +1142,8 @@ SuiteControleDate:
                                                     If stChequeDecrypted <> String.Empty OrElse txtNote.Text.Trim <> String.Empty Then
                                                         rowFound.BeginEdit()
                                                         rowFound.Item(FIELD_NAME_IDACCOUNT) = oAccount1.iIdAccount
-                                                        rowFound.Item(FIELD_DTS_IDPAYMENTMODE) = CInt(cbKind.SelectedValue).ToString
-                                                        rowFound.Item(FIELD_DTS_REALDATE) = dtpDate.Value
+                                                        rowFound.Item(FIELD_DTS_IDPAYMENTMODE) = CInt(cmb_operation_type.SelectedValue).ToString
+                                                        rowFound.Item(FIELD_DTS_REALDATE) = cal_transaction_to.Value
                                                         rowFound.Item(FIELD_DTS_CHECK) = oIdCheck
                                                         rowFound.Item(FIELD_DTS_NOTE) = oNote2
                                                         rowFound.EndEdit()
@@ -1176,10 +1176,10 @@ SuiteControleDate:
                                                     ' when one of the two values changed.
                                                     If oAccount1.KindPaid = APaidType.PaidManual AndAlso oTC.iIdLinkTransaction = -1 Then
                                                         If oTC.dcAmount <> decTCAmount _
-                                                            OrElse oTC.dDateValue <> dtpDateValue.Value Then
-                                                            stSQLTC = "UPDATE " & TABLE_NAME_SQL_ACCOUNT & " SET " & FIELD_DTS_INITIALBAL & "=" & decTCAmount.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & FIELD_DTS_INITIALBAL2 & "='" & FormatDate_DateToBdd(dtpDateValue.Value) & "' WHERE " & FIELD_NAME_IDACCOUNT & "=" & oAccount1.iIdAccount & ";"
+                                                            OrElse oTC.dDateValue <> dtp_date_budget.Value Then
+                                                            stSQLTC = "UPDATE " & TABLE_NAME_SQL_ACCOUNT & " SET " & FIELD_DTS_INITIALBAL & "=" & decTCAmount.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & FIELD_DTS_INITIALBAL2 & "='" & FormatDate_DateToBdd(dtp_date_budget.Value) & "' WHERE " & FIELD_NAME_IDACCOUNT & "=" & oAccount1.iIdAccount & ";"
                                                             ExecuteSQLNonQuery(stSQLTC, oConnection, True, True, True)
-                                                            oAccount1.dDateBeginToTerm = dtpDateValue.Value.Date
+                                                            oAccount1.dDateBeginToTerm = dtp_date_budget.Value.Date
                                                             oAccount1.dcInitialBalance = decTCAmount
 
                                                             Dim tvAccount As TreeView = CType(CType(Get_Plugin(ACCOUNTMANAGEMENT, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
@@ -1213,7 +1213,7 @@ SuiteControleDate:
                                                     If dDateLastArchiveAccount2 <> Nothing Then
                                                         Dim iYearLastArchivTC As Integer = dDateLastArchiveAccount2.Year
 
-                                                        If dtpDateValue.Value.Year <= iYearLastArchivTC Then
+                                                        If dtp_date_budget.Value.Year <= iYearLastArchivTC Then
                                                             Select Case iYearLastArchivTC
                                                                 Case Is < Date.Today.Year
                                                                     transAccount2.bArchived = True
@@ -1237,7 +1237,7 @@ SuiteControleDate:
 
                                                     Dim stThirdPartyAccount2Transaction As String = String.Empty
 
-                                                    If eFormType = FormType.Modification _
+                                                    If eFormType = FormType.MODIF _
                                                         AndAlso oTC.IdKind = TCLinkType.TCCurrent _
                                                         AndAlso oTC.iIdLinkTransaction > 0 Then
                                                         stThirdPartyAccount2Transaction = "," & FIELD_DTS_TC_THIRDPARTY & "=" & iLinkTransactionAccount2ThirdPartyId
@@ -1260,15 +1260,15 @@ SuiteControleDate:
                                                     ' The same rule as for dDateValid2: never before the
                                                     ' real date, and always the real date on a maturity
                                                     ' account.
-                                                    If transAccount2.dDateValue < dtpDate.Value.Date OrElse oAccount2.Kind = AType.Maturity Then
-                                                        stDateTransactionAccount2 = "," & FIELD_DTS_DATE & "='" & FormatDate_DateToBdd(dtpDate.Value) & "'"
+                                                    If transAccount2.dDateValue < cal_transaction_to.Value.Date OrElse oAccount2.Kind = AType.Maturity Then
+                                                        stDateTransactionAccount2 = "," & FIELD_DTS_DATE & "='" & FormatDate_DateToBdd(cal_transaction_to.Value) & "'"
                                                     End If
 
                                                     stSQLTC = "UPDATE " & TABLE_NAME_SQL_TRANSACTIONCURRENT & " SET " & FIELD_NAME_Archived & "=" & Get_BoolToSQL(transAccount2.bArchived) & _
                                                         "," & FIELD_NAME_Validated & "=" & Get_BoolToSQL(transAccount2.bValidated) & _
                                                         "," & FIELD_DTS_TC_COMPARED & "=" & Get_BoolToSQL(transAccount2.bCompared) & _
                                                         stDateCompared & _
-                                                        "," & FIELD_DTS_REALDATE & "='" & FormatDate_DateToBdd(dtpDate.Value) & "'" & _
+                                                        "," & FIELD_DTS_REALDATE & "='" & FormatDate_DateToBdd(cal_transaction_to.Value) & "'" & _
                                                         stDateTransactionAccount2 & _
                                                         stAmountLinkedTransactionAccount2 & _
                                                         stThirdPartyAccount2Transaction & _
@@ -1302,7 +1302,7 @@ SuiteControleDate:
                                                             ' already set to the target value, so the user can
                                                             ' spread it over the categories.
                                                             Dim fTCCopy As New F_TC
-                                                            fTCCopy.eFormType = FormType.Modification
+                                                            fTCCopy.eFormType = FormType.MODIF
                                                             fTCCopy.oHandleParent = Me.Handle
 
                                                             transAccount2.dcAmount = decTCAmountAccount2
@@ -1332,8 +1332,8 @@ SuiteControleDate:
                                                     ' The securities transaction is only touched when
                                                     ' the amount or one of the dates changed.
                                                     If oTC.dcAmount = decTCAmount _
-                                                        AndAlso oTC.dDateReal = dtpDate.Value _
-                                                        AndAlso oTC.dDateValue = dtpDateValue.Value Then
+                                                        AndAlso oTC.dDateReal = cal_transaction_to.Value _
+                                                        AndAlso oTC.dDateValue = dtp_date_budget.Value Then
                                                         'Nothing to do.
                                                     Else
                                                         ' Yes is the default button here, unlike the
@@ -1345,19 +1345,19 @@ SuiteControleDate:
                                                             If oTC.IdKind = TCLinkType.StockTitles _
                                                                 OrElse oTC.IdKind = TCLinkType.SuppliesStockTitles _
                                                                 OrElse oTC.IdKind = TCLinkType.CopyInvestStock Then
-                                                                If oTC.dDateReal <> dtpDate.Value _
-                                                                    OrElse oTC.dDateValue <> dtpDateValue.Value Then
+                                                                If oTC.dDateReal <> cal_transaction_to.Value _
+                                                                    OrElse oTC.dDateValue <> dtp_date_budget.Value Then
                                                                     'The securities transaction keeps its time of day
-                                                                    Dim dTempDateSecurityTS As Date = New Date(dtpDate.Value.Year, dtpDate.Value.Month, dtpDate.Value.Day, oTSOData.dDate.Hour, oTSOData.dDate.Minute, 0)
-                                                                    stSQLTC = "UPDATE " & TABLE_NAME_SQL_TRANSACTION_SECURITY & " SET " & FIELD_DTS_DATE & "='" & FormatDate_TimeToBdd(dTempDateSecurityTS) & "'," & FIELD_DTS_VALUEDATE & "='" & FormatDate_DateToBdd(dtpDateValue.Value) & "' WHERE " & FIELD_NAME_IDTS & "=" & oTSOData.iIdTSO & ";"
+                                                                    Dim dTempDateSecurityTS As Date = New Date(cal_transaction_to.Value.Year, cal_transaction_to.Value.Month, cal_transaction_to.Value.Day, oTSOData.dDate.Hour, oTSOData.dDate.Minute, 0)
+                                                                    stSQLTC = "UPDATE " & TABLE_NAME_SQL_TRANSACTION_SECURITY & " SET " & FIELD_DTS_DATE & "='" & FormatDate_TimeToBdd(dTempDateSecurityTS) & "'," & FIELD_DTS_VALUEDATE & "='" & FormatDate_DateToBdd(dtp_date_budget.Value) & "' WHERE " & FIELD_NAME_IDTS & "=" & oTSOData.iIdTSO & ";"
                                                                 End If
                                                             End If
                                                             If oTC.IdKind = TCLinkType.StockTitlesDepositWithdrawal Then
-                                                                If oTC.dDateReal <> dtpDate.Value _
-                                                                    OrElse oTC.dDateValue <> dtpDateValue.Value Then
+                                                                If oTC.dDateReal <> cal_transaction_to.Value _
+                                                                    OrElse oTC.dDateValue <> dtp_date_budget.Value Then
                                                                     ' Deposit and withdrawal lines are stored with a
                                                                     ' date only, without the time of day kept above.
-                                                                    stSQLTC = "UPDATE " & TABLE_NAME_SQL_TRANSACTION_SECURITY & " SET " & FIELD_DTS_DATE & "='" & FormatDate_DateToBdd(dtpDate.Value) & "'," & FIELD_DTS_VALUEDATE & "='" & FormatDate_DateToBdd(dtpDateValue.Value) & "' WHERE " & FIELD_NAME_IDTS & "=" & oTSOData.iIdTSO & ";"
+                                                                    stSQLTC = "UPDATE " & TABLE_NAME_SQL_TRANSACTION_SECURITY & " SET " & FIELD_DTS_DATE & "='" & FormatDate_DateToBdd(cal_transaction_to.Value) & "'," & FIELD_DTS_VALUEDATE & "='" & FormatDate_DateToBdd(dtp_date_budget.Value) & "' WHERE " & FIELD_NAME_IDTS & "=" & oTSOData.iIdTSO & ";"
                                                                 End If
                                                             End If
                                                             'Modify the amount line of the securities transaction if there is only one line.
@@ -1384,8 +1384,8 @@ SuiteControleDate:
                                                                         'No currency conversion
                                                                         decAmountCurrAccount2 = decTCAmount
                                                                     Else
-                                                                        decRatCurrencyTS1 = Get_CurrencyDateValueData(oAccount1.stCurrency, dtpDate.Value)
-                                                                        decRatCurrencyTS2 = Get_CurrencyDateValueData(stCurrencySecurity, dtpDate.Value)
+                                                                        decRatCurrencyTS1 = Get_CurrencyDateValueData(oAccount1.stCurrency, cal_transaction_to.Value)
+                                                                        decRatCurrencyTS2 = Get_CurrencyDateValueData(stCurrencySecurity, cal_transaction_to.Value)
 
                                                                         If decRatCurrencyTS1 > 0 AndAlso decRatCurrencyTS2 > 0 Then
                                                                             ' The conversion goes into the security's currency,
@@ -1438,7 +1438,7 @@ SuiteControleDate:
                                                 End If
                                             End If
 
-                                            Dim iDaysNumberOfDiffInMonth As Integer = Get_TCPNbFromDateRefToDateEnd(tcpMat.dDateBegin, tcpMat.dDateEnd, dtpDate.Value.Date, tcpMat.Kind)
+                                            Dim iDaysNumberOfDiffInMonth As Integer = Get_TCPNbFromDateRefToDateEnd(tcpMat.dDateBegin, tcpMat.dDateEnd, cal_transaction_to.Value.Date, tcpMat.Kind)
                                             ' The user is asked only when the periodic transaction
                                             ' has no end date, or still has occurrences after the
                                             ' real date.
@@ -1476,7 +1476,7 @@ SuiteControleDate:
                                                     ' stops the linked one from being updated here.
                                                     If tcpMat.iIdCategory = Nothing Then
                                                         Dim oPluginContainer As PluginUIInterface.IPlugin = CType(Get_Plugin(MATURITY, True), PluginUIInterface.IPlugin)
-                                                        oPluginContainer.OpenForm1(FormType.Modification, Me.Handle, New Object() {tcpMat, True, False, False, decTCAmount, False})
+                                                        oPluginContainer.OpenForm1(FormType.MODIF, Me.Handle, New Object() {tcpMat, True, False, False, decTCAmount, False})
                                                         Application.DoEvents()
                                                         bLineDone = True
                                                     Else
@@ -1488,7 +1488,7 @@ SuiteControleDate:
                                                         AndAlso tcpLinked.iIdTransaction > 0 Then
                                                         If tcpLinked.iIdCategory = Nothing Then
                                                             Dim oPluginContainer As PluginUIInterface.IPlugin = CType(Get_Plugin(MATURITY, True), PluginUIInterface.IPlugin)
-                                                            oPluginContainer.OpenForm1(FormType.Modification, Me.Handle, New Object() {tcpLinked, True, False, True, decTCAmountAccount2, False})
+                                                            oPluginContainer.OpenForm1(FormType.MODIF, Me.Handle, New Object() {tcpLinked, True, False, True, decTCAmountAccount2, False})
                                                             Application.DoEvents()
                                                         Else
                                                             stSQLTC = "UPDATE " & TABLE_NAME_SQL_TRANSACTION_PLANNED & " SET " & FIELD_AMOUNT & "=" & decTCAmountAccount2.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE " & FIELD_NAME_IDTP & "=" & tcpLinked.iIdTransaction & ";"
@@ -1498,14 +1498,14 @@ SuiteControleDate:
 
                                                     ' The scheduled occurrences are updated from the
                                                     ' real date with the new amount.
-                                                    UpdateTransactionMaturity(Me.Handle, oTC.iIdLinkTCP, dtpDate.Value.Date, decTCAmount)
+                                                    UpdateTransactionMaturity(Me.Handle, oTC.iIdLinkTCP, cal_transaction_to.Value.Date, decTCAmount)
 
                                                 End If
                                             End If
                                         End If
 
                                         'Update a last time the date in order to have a date without time
-                                        oTC.dDateValue = dtpDateValue.Value.Date
+                                        oTC.dDateValue = dtp_date_budget.Value.Date
 
                                         ' A modification closes the form, while a creation keeps
                                         ' it open for the next entry.

@@ -1,6 +1,6 @@
-' The controls and fields the code of F_TC uses that no file of the first commit declares. Each part of F_TC
-' names its controls its own way and none of these controls is created (F_TC.New runs InitializeComponent,
-' which creates other controls): they are declared here so that the code compiles, and they stay Nothing.
+' The controls and fields of F_TC that no file of the first commit declares, used by the parts of F_TC that still name
+' controls their own way: these are not created (InitializeComponent of F_TC.Designer.vb creates the form) and stay
+' Nothing. Add, ModifyCopy and the start of cDataTC_Save use the designer's controls.
 Partial Public Class F_TC
     Inherits System.Windows.Forms.Form
 

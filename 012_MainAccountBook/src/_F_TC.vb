@@ -6,7 +6,6 @@ Partial Public Class F_TC
 
     Dim iFormWidth As Integer         'Form adjustment (initial)
     Dim iFormHeight As Integer        ''
-    Dim TC_Data As Transaction        'Storage for transaction
     Dim stFileOrFolderToOpen As String
 
     Dim EventToLink() As EventNotification
@@ -20,7 +19,6 @@ Partial Public Class F_TC
     Dim bIsCurrentHolder As Boolean
     Dim bUpdateOtherTCSelected As Boolean
 
-    Private ToolTip1 As System.Windows.Forms.ToolTip
 
     Sub Add(ByRef strTransactionSelected As Transaction)
 
@@ -30,14 +28,14 @@ Partial Public Class F_TC
             ' every step up to ShowDialog.
             Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, MainAccountBookDLLName), MainAccountBookClassName, MainAccountBookLoadingProgress, New Object() {oRM.GetString("Str_Loading"), True})
 
-            TC_Data = strTransactionSelected
+            oTC = strTransactionSelected
 
             Add_LoadForm()
 
             Add_LoadFormControls(Me, False)
             Add_GetJournal(Me)
 
-            AccountHolder = Get_AccountData(TC_Data.iIdAccount)
+            AccountHolder = Get_AccountData(oTC.iIdAccount)
 
             ' Raised only while the direction radio buttons are set from code, and dropped before
             ' Add_CheckKind runs.
@@ -46,75 +44,75 @@ Partial Public Class F_TC
             ' A new entry on a journal account starts as Debit; on any other account it starts as
             ' Credit.
             If Not AccountHolder.Kind = AType.JournalAccount Then
-                RB_Credit.Checked = True
+                rb_expense.Checked = True
             Else
-                RB_Debit.Checked = True
+                rb_income.Checked = True
             End If
 
             bGlobalInProgress = False
 
             ' Passes the Debit state for both the direction and the category kind, with TSO as the
             ' transaction kind.
-            Add_CheckKind(RB_Debit.Checked, RB_Debit.Checked, TCType.TSO)
+            Add_CheckKind(rb_income.Checked, rb_income.Checked, TCType.TSO)
 
-            Treeview_Expand1Level(TV_Category, 1)
+            Treeview_Expand1Level(tv_category, 1)
 
-            Get_AccountCombo(CMB_Account, System.IO.Path.Combine(My.Application.Info.DirectoryPath, MainAccountBookDLLName), False, TC_Data.iIdAccount, False, False, True, bGlobalInProgress, False)
+            Get_AccountCombo(cmb_account, System.IO.Path.Combine(My.Application.Info.DirectoryPath, MainAccountBookDLLName), False, oTC.iIdAccount, False, False, True, bGlobalInProgress, False)
 
-            Add_LoadCombo(RB_Debit.Checked, 0)
+            Add_LoadCombo(rb_income.Checked, 0)
 
-            Add_LoadComboLook(RB_Debit.Checked, False, True, True, 0, 0)
+            Add_LoadComboLook(rb_income.Checked, False, True, True, 0, 0)
 
-            TVMarkerLoad(TVM_Marker)
+            TVMarkerLoad(tv_tc)
 
-            Add_GetValues(TC_Data.iIdTransaction, RB_Debit.Checked)
+            Add_GetValues(oTC.iIdTransaction, rb_income.Checked)
 
             Add_LoadFormOptionComplete()
 
             'Blank date 
-            DTP_Date.Value = [Date].Today
-            DTP_DateValue.Value = [Date].Today
+            cal_transaction_to.Value = [Date].Today
+            dtp_date_budget.Value = [Date].Today
 
             If AccountHolder.Kind = AType.JournalAccount Then
-                LBL_ClosedCheck.Visible = False
+                lbl_id_basic.Visible = False
             End If
 
-            LBL_DateValue.Visible = False
+            chk_date_budget.Visible = False
 
-            DTP_DateValue.Visible = False
-            B_Open.Visible = False
-            LBL_LinkTo.Visible = False
+            dtp_date_budget.Visible = False
+            btn_income_add.Visible = False
+            lbl_id_informations.Visible = False
 
-            PB_File.Image = oIcon.ImageList_generic.Images("FILE")       'No attached file
-            ToolTip1.SetToolTip(Me.PB_File, oRM.GetString("Tooltip_NoFileAttached"))
+            btn_note_add.Image = oIcon.ImageList_generic.Images("FILE")       'No attached file
+            mvToolTip.SetToolTip(Me.btn_note_add, oRM.GetString("Tooltip_NoFileAttached"))
 
-            'File to open based on TC_Data.strLink if set
+            'File to open based on oTC.strLink if set
             stFileOrFolderToOpen = String.Empty
 
             Add_LoadFormSingle()
 
             ' Resizing the form can move the splitter, so its distance is read first and put back
             ' after the resize.
-            Dim dcWidthSplitterDistance As Integer = Me.CTV1.SplitterDistance
+            Dim dcWidthSplitterDistance As Integer = Me.SplitContainer1.SplitterDistance
 
             Me.Size = New System.Drawing.Size(iFormWidth, iFormHeight + LastDataSplitScale)
 
-            CTV1.SplitterDistance = dcWidthSplitterDistance
+            SplitContainer1.SplitterDistance = dcWidthSplitterDistance
 
-            LBL_ScriptChild.Height = LastDataHeightScale
-            LBL_ScriptChild.Location = New Point(LBL_ScriptChild.Location.X, LastDataLocationScale)
-            LBL_ScriptChild.Text = oRM.GetString("Unstock_Transaction_ListStockingToValidating")
+            lbl_help.Height = LastDataHeightScale
+            lbl_help.Location = New Point(lbl_help.Location.X, LastDataLocationScale)
+            lbl_help.Text = oRM.GetString("Unstock_Transaction_ListStockingToValidating")
 
             Add_LoadFormClear(Nothing, Nothing)
 
-            CMB_Account.Select()
+            cmb_account.Select()
 
             TopMost = True
             Me.ShowDialog()
 
             ' The caller's transaction is replaced only after the dialog closes normally; on an
             ' exception it is left as passed in.
-            strTransactionSelected = TC_Data
+            strTransactionSelected = oTC
 
         Catch myException As Exception
             oMsg.ShowDialog(myException.Message + Environment.NewLine + myException.StackTrace, "Error", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -129,7 +127,7 @@ Partial Public Class F_TC
 
             Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, MainAccountBookDLLName), MainAccountBookClassName, MainAccountBookLoadingProgress, New Object() {oRM.GetString("Str_Loading"), True})
 
-            TC_Data = strTransactionSelected
+            oTC = strTransactionSelected
 
             Me.bUpdateOtherTCSelected = bUpdateOtherTCSelected
 
@@ -138,7 +136,7 @@ Partial Public Class F_TC
             If bLoadAssociated Then
 
                 'Only associated to current holder account can be updated
-                If Ctrl_IfAccountAssociedToCurrentHolder(TC_Data.iIdAccount) Then
+                If Ctrl_IfAccountAssociedToCurrentHolder(oTC.iIdAccount) Then
                     bIsCurrentHolder = False
                 Else
                     bIsCurrentHolder = True
@@ -157,13 +155,13 @@ Partial Public Class F_TC
 
             ' Without a category, kinds ordered before Budget and negative amounts count as False.
             ' Example: a Budget transaction of 50 with no category gives True.
-            If TC_Data.iIdCategory > 0 Then
+            If oTC.iIdCategory > 0 Then
                 Dim TV As TreeView = CType(CType(Get_Plugin(ApplicationCategoryDLLName, True), IPlugin).ReturnControlOfItems(), TreeView)
 
-                CatData = Get_SubCategoryData(TV, TC_Data.iIdCategory)
+                CatData = Get_SubCategoryData(TV, oTC.iIdCategory)
                 bCategoryKind = CatData.Kind
             Else
-                If TC_Data.Kind < TCType.Budget OrElse TC_Data.dcAmount < 0 Then
+                If oTC.Kind < TCType.Budget OrElse oTC.dcAmount < 0 Then
                     bCategoryKind = False
                 Else
                     bCategoryKind = True
@@ -175,41 +173,41 @@ Partial Public Class F_TC
             ' The amount's sign fixes the direction and disables the other radio button. At zero
             ' the kind decides, and Budget uses the category kind. Any other kind at zero leaves
             ' both buttons enabled.
-            Select Case TC_Data.dcAmount
+            Select Case oTC.dcAmount
                 Case Is < 0
-                    RB_Credit.Checked = True
-                    RB_Debit.Enabled = False
+                    rb_expense.Checked = True
+                    rb_income.Enabled = False
                 Case Is > 0
-                    RB_Debit.Checked = True
-                    RB_Credit.Enabled = False
+                    rb_income.Checked = True
+                    rb_expense.Enabled = False
                 Case Else
-                    Select Case TC_Data.Kind
+                    Select Case oTC.Kind
                         Case TCType.DebitTenvi, TCType.DebitCheck, TCType.DebitCard, TCType.DebitTransfer, TCType.DebitRecurrent
-                            RB_Credit.Checked = True
-                            RB_Debit.Enabled = False
+                            rb_expense.Checked = True
+                            rb_income.Enabled = False
                         Case TCType.CreditTenvi, TCType.CreditCheck, TCType.CreditTransfer, TCType.CreditRecurrent
-                            RB_Debit.Checked = True
-                            RB_Credit.Enabled = False
+                            rb_income.Checked = True
+                            rb_expense.Enabled = False
                         Case TCType.Budget
                             If bCategoryKind Then
-                                RB_Debit.Checked = True
-                                RB_Credit.Enabled = False
+                                rb_income.Checked = True
+                                rb_expense.Enabled = False
                             Else
-                                RB_Credit.Checked = True
-                                RB_Debit.Enabled = False
+                                rb_expense.Checked = True
+                                rb_income.Enabled = False
                             End If
                     End Select
             End Select
 
             bGlobalInProgress = False
 
-            Add_CheckKind(RB_Debit.Checked, bCategoryKind, TC_Data.Kind)
+            Add_CheckKind(rb_income.Checked, bCategoryKind, oTC.Kind)
 
-            Get_AccountCombo(CMB_Account, System.IO.Path.Combine(My.Application.Info.DirectoryPath, MainAccountBookDLLName), False, TC_Data.iIdAccount, Get_AccountData(TC_Data.iIdAccount).bArchived, False, True, bGlobalInProgress, bIsCurrentHolder) 'Load accounts - if already selected limit accounts proposed
+            Get_AccountCombo(cmb_account, System.IO.Path.Combine(My.Application.Info.DirectoryPath, MainAccountBookDLLName), False, oTC.iIdAccount, Get_AccountData(oTC.iIdAccount).bArchived, False, True, bGlobalInProgress, bIsCurrentHolder) 'Load accounts - if already selected limit accounts proposed
 
-            Add_LoadCombo(RB_Debit.Checked, TC_Data.iIdThirdParty)   'Load from payee combo list
+            Add_LoadCombo(rb_income.Checked, oTC.iIdThirdParty)   'Load from payee combo list
 
-            Add_LoadComboLook(RB_Debit.Checked, False, False, False, TC_Data.iIdCB, TC_Data.iIdCH)
+            Add_LoadComboLook(rb_income.Checked, False, False, False, oTC.iIdCB, oTC.iIdCH)
 
             Dim ChequeMask As String
 
@@ -217,41 +215,41 @@ Partial Public Class F_TC
 
             ' Only cheque kinds use the holder's cheque mask; every other kind is formatted with
             ' an empty mask.
-            If TC_Data.Kind = TCType.DebitCheck OrElse TC_Data.Kind = TCType.CreditCheck Then
+            If oTC.Kind = TCType.DebitCheck OrElse oTC.Kind = TCType.CreditCheck Then
                 ChequeMask = AccountHolder.stChequeMask
             End If
-            MTB_Reference.Text = FormatCheque_BddToMask(TC_Data.stChequeDecrypted, ChequeMask)
+            txt_amount_to.Text = FormatCheque_BddToMask(oTC.stChequeDecrypted, ChequeMask)
 
             If AccountHolder.Kind = AType.JournalAccount Then
-                LBL_DateValue.Visible = False
-                DTP_DateValue.Visible = False
+                chk_date_budget.Visible = False
+                dtp_date_budget.Visible = False
             End If
 
-            LBL_ClosedCheck.Visible = False
+            lbl_id_basic.Visible = False
 
-            DTP_Date.Value = TC_Data.dDateReal
-            DTP_DateValue.Value = TC_Data.dDateValue
+            cal_transaction_to.Value = oTC.dDateReal
+            dtp_date_budget.Value = oTC.dDateValue
             ' Zero means "keep the stored amount", so an override to exactly 0 is never applied.
             If dcNewAmount <> 0 Then
-                NUD_Amount.Value = dcNewAmount
+                nud_frequency.Value = dcNewAmount
             Else
-                NUD_Amount.Value = TC_Data.dcAmount
+                nud_frequency.Value = oTC.dcAmount
             End If
 
             ' Applied after the value is set so the decimals follow the account's limits.
-            NUD_Format_Transaction(NUD_Amount, AccountHolder.iNbDecimalMax, AccountHolder.iNbDecimalDisplay, bGlobalInProgress)    'Affichage du nombre de décimales en fonction du compte
+            NUD_Format_Transaction(nud_frequency, AccountHolder.iNbDecimalMax, AccountHolder.iNbDecimalDisplay, bGlobalInProgress)    'Affichage du nombre de décimales en fonction du compte
 
             'Not best solution, but we load category after time change
-            TVMarkerLoad(TVM_Marker)
+            TVMarkerLoad(tv_tc)
 
             ' Needs the original transaction ID; in Copy mode the ID is reset only further down.
-            Dim TCSelectedRow() As DataRow = oDataSetMain.Tables("tr_Transaction").Select("ID_Transaction = " & TC_Data.iIdTransaction)
+            Dim TCSelectedRow() As DataRow = oDataSetMain.Tables("tr_Transaction").Select("ID_Transaction = " & oTC.iIdTransaction)
 
             bGlobalInProgress = True
             For Each Row As DataRow In TCSelectedRow
                 ' Looked up by node key; marker rows with no matching node are skipped.
-                If TVM_Marker.Nodes.Item(Row("ID_Category").ToString) IsNot Nothing Then
-                    TVM_Marker.Nodes.Item(Row("ID_Category").ToString).Checked = True
+                If tv_tc.Nodes.Item(Row("ID_Category").ToString) IsNot Nothing Then
+                    tv_tc.Nodes.Item(Row("ID_Category").ToString).Checked = True
 
                     ' In Copy mode markers are not recorded as saved, so they are treated as new
                     ' links on the copy.
@@ -260,12 +258,12 @@ Partial Public Class F_TC
                     End If
 
                     ' Called directly for each marker restored here.
-                    Tvm_AfterCheck(TVM_Marker.Nodes.Item(Row("ID_Category").ToString))
+                    Tvm_AfterCheck(tv_tc.Nodes.Item(Row("ID_Category").ToString))
                 End If
             Next
             bGlobalInProgress = False
 
-            Add_GetValues(TC_Data.iIdTransaction, RB_Debit.Checked)
+            Add_GetValues(oTC.iIdTransaction, rb_income.Checked)
 
             If eFormType = FormType.Copy Then
                 Dim iIdRepart As Integer = 0
@@ -309,35 +307,35 @@ Partial Public Class F_TC
 
             ' An empty link means no attachment. Otherwise the link is tried first as a full path,
             ' then relative to the holder's document folder if one is set.
-            If TC_Data.stLinkDecrypted = String.Empty Then
-                B_Open.Visible = False
-                LBL_LinkTo.Visible = False
-                PB_File.Image = oIcon.ImageList_generic.Images("FILE") 'No file
-                ToolTip1.SetToolTip(Me.PB_File, oRM.GetString("Tooltip_NoFileAttached")) 'No file
+            If oTC.stLinkDecrypted = String.Empty Then
+                btn_income_add.Visible = False
+                lbl_id_informations.Visible = False
+                btn_note_add.Image = oIcon.ImageList_generic.Images("FILE") 'No file
+                mvToolTip.SetToolTip(Me.btn_note_add, oRM.GetString("Tooltip_NoFileAttached")) 'No file
                 stFileOrFolderToOpen = String.Empty
             Else
-                B_Open.Visible = True
-                LBL_LinkTo.Visible = True
-                PB_File.Image = oIcon.ImageList_generic.Images("FILE_TIED")
-                ToolTip1.SetToolTip(Me.PB_File, oRM.GetString("Str_ReconciliationTooltipFileExist"))
+                btn_income_add.Visible = True
+                lbl_id_informations.Visible = True
+                btn_note_add.Image = oIcon.ImageList_generic.Images("FILE_TIED")
+                mvToolTip.SetToolTip(Me.btn_note_add, oRM.GetString("Str_ReconciliationTooltipFileExist"))
 
                 'Cas où on a un lien
-                If oFileFolder.FileExists(TC_Data.stLinkDecrypted) Then
-                    stFileOrFolderToOpen = TC_Data.stLinkDecrypted
-                    B_Open.Image = oIcon.ImageList_generic.Images("FILE_TIED")      'Attached file
+                If oFileFolder.FileExists(oTC.stLinkDecrypted) Then
+                    stFileOrFolderToOpen = oTC.stLinkDecrypted
+                    btn_income_add.Image = oIcon.ImageList_generic.Images("FILE_TIED")      'Attached file
                 Else
 
                     If Not AccountHolder.stDocDirectoryDecrypted = String.Empty Then
-                        stFileOrFolderToOpen = System.IO.Path.Combine(AccountHolder.stDocDirectoryDecrypted, TC_Data.stLinkDecrypted)
+                        stFileOrFolderToOpen = System.IO.Path.Combine(AccountHolder.stDocDirectoryDecrypted, oTC.stLinkDecrypted)
                     End If
 
                     If oFileFolder.FileExists(stFileOrFolderToOpen) Then
-                        B_Open.Image = oIcon.ImageList_generic.Images("FILE_TIED")      'Attached file
+                        btn_income_add.Image = oIcon.ImageList_generic.Images("FILE_TIED")      'Attached file
                     Else
                         ' An unresolved link keeps the "attached" icon on the picture box, but the
                         ' open button shows "not found" and has no target.
                         stFileOrFolderToOpen = String.Empty
-                        B_Open.Image = oIcon.ImageList_generic.Images("FILE_UNKNOWN")      'Attached file not found
+                        btn_income_add.Image = oIcon.ImageList_generic.Images("FILE_UNKNOWN")      'Attached file not found
                     End If
                 End If
             End If
@@ -345,15 +343,15 @@ Partial Public Class F_TC
             ' The open button's tooltip follows whether a file path was resolved, not whether a
             ' link is stored.
             If Not stFileOrFolderToOpen = String.Empty Then
-                ToolTip1.SetToolTip(Me.B_Open, oRM.GetString("Str_Tooltip_OpenFile"))
+                mvToolTip.SetToolTip(Me.btn_income_add, oRM.GetString("Str_Tooltip_OpenFile"))
             Else
-                ToolTip1.SetToolTip(Me.B_Open, oRM.GetString("Tooltip_NoFileAttached"))
+                mvToolTip.SetToolTip(Me.btn_income_add, oRM.GetString("Tooltip_NoFileAttached"))
             End If
 
             If eFormType = FormType.Copy Then
                 Dim LinkEventSelected() As EventNotification
 
-                LinkEventSelected = Get_EventFromTC(TC_Data.iIdTransaction)
+                LinkEventSelected = Get_EventFromTC(oTC.iIdTransaction)
 
                 If Not LinkEventSelected Is Nothing Then
                     For iCpt = 0 To LinkEventSelected.Length - 1
@@ -375,11 +373,11 @@ Partial Public Class F_TC
                 End If
 
                 'Force reset to insert a new transaction
-                TC_Data.iIdTransaction = 0
+                oTC.iIdTransaction = 0
             Else
                 ' In Copy mode EventToLink stays Nothing, so the batch layout depends only on
                 ' queued event copies.
-                EventToLink = Get_EventFromTC(TC_Data.iIdTransaction)
+                EventToLink = Get_EventFromTC(oTC.iIdTransaction)
 
                 If Not EventToLink Is Nothing Then
                     EventLink = EventToLink(0)
@@ -394,28 +392,28 @@ Partial Public Class F_TC
                 Add_LoadFormSingle()
             End If
 
-            TB_Note.Text = TC_Data.stNoteDecrypted
-            Chk_Validated.Checked = TC_Data.bValidated
+            txt_reference.Text = oTC.stNoteDecrypted
+            chk_db_active.Checked = oTC.bValidated
 
             ' Transfer-linked transactions keep their account and date.
-            If TC_Data.IdKind = TCLinkType.Tenvi Then
-                CMB_Account.Enabled = False
-                DTP_Date.Enabled = False
+            If oTC.IdKind = TCLinkType.Tenvi Then
+                cmb_account.Enabled = False
+                cal_transaction_to.Enabled = False
             End If
 
             ' These origins lock the account and payee side, including the budget-payee and
             ' category-swap buttons.
-            If TC_Data.IdKind = TCLinkType.Budget_Copy_BudgetPayee OrElse TC_Data.IdKind = TCLinkType.Budget_Move_BudgetPayee OrElse TC_Data.IdKind = TCLinkType.Currency OrElse TC_Data.IdKind = TCLinkType.StockChangeOrImportAddition Then
-                CMB_Account.Enabled = False
-                CMB_ThirdParty.Enabled = False
+            If oTC.IdKind = TCLinkType.Budget_Copy_BudgetPayee OrElse oTC.IdKind = TCLinkType.Budget_Move_BudgetPayee OrElse oTC.IdKind = TCLinkType.Currency OrElse oTC.IdKind = TCLinkType.StockChangeOrImportAddition Then
+                cmb_account.Enabled = False
+                cmb_code_income.Enabled = False
                 CMB_CB.Enabled = False
                 Btn_NewBudgetPayee.Enabled = False
                 Btn_CatSwap.Enabled = False
             End If
 
             ' This origin keeps the account editable but locks the payee side.
-            If TC_Data.IdKind = TCLinkType.Budget_Copy_Account_ReconcTenvi_Budget Then       'For change origin and dest
-                CMB_ThirdParty.Enabled = False
+            If oTC.IdKind = TCLinkType.Budget_Copy_Account_ReconcTenvi_Budget Then       'For change origin and dest
+                cmb_code_income.Enabled = False
                 CMB_CB.Enabled = False
                 Btn_NewBudgetPayee.Enabled = False
                 Btn_CatSwap.Enabled = False
@@ -423,28 +421,28 @@ Partial Public Class F_TC
 
             ' Separator and balance lines keep only the note, validation and markers editable.
             ' Amount, payee and value date are hidden.
-            If TC_Data.Kind = TCType.TSO Then
+            If oTC.Kind = TCType.TSO Then
                 'TC Separator/open/closed balance to lock
                 Btn_NewTHP.Enabled = False
-                CMB_Account.Enabled = False
+                cmb_account.Enabled = False
                 TBar_Symbol1.Enabled = False
                 CMB_Currency.Enabled = False
-                MTB_Reference.Enabled = False
-                DTP_Date.Enabled = False
-                LBL_ClosedCheck.Enabled = False
+                txt_amount_to.Enabled = False
+                cal_transaction_to.Enabled = False
+                lbl_id_basic.Enabled = False
 
-                LBL_DateValue.Visible = False
-                DTP_DateValue.Visible = False
-                LBL_Amount.Visible = False
-                NUD_Amount.Visible = False
-                CMB_ThirdParty.Visible = False
+                chk_date_budget.Visible = False
+                dtp_date_budget.Visible = False
+                lbl_sign_income.Visible = False
+                nud_frequency.Visible = False
+                cmb_code_income.Visible = False
 
                 CMB_CB.Enabled = False
                 Btn_NewBudgetPayee.Enabled = False
                 Btn_CatSwap.Enabled = False
                 TB_LinkTo.Enabled = False
 
-                TV_Category.Enabled = False
+                tv_category.Enabled = False
                 GB_Repart.Enabled = False
                 DTP_Child.Enabled = False
             End If
@@ -453,28 +451,28 @@ Partial Public Class F_TC
             ' locked.
             If bIsCurrentHolder Then
                 'Disabled control if not current account (note, validation and repartition will be updated in current transaction)
-                CMB_ThirdParty.Enabled = False
+                cmb_code_income.Enabled = False
                 CMB_CB.Enabled = False
                 Btn_NewBudgetPayee.Enabled = False
                 Btn_CatSwap.Enabled = False
-                TVM_Marker.Enabled = False
+                tv_tc.Enabled = False
                 Btn_NewMarker.Enabled = False
             End If
 
             ' Copy mode enlarges the form by LastDataSplitScale to show the stocking label. Other
             ' modes hide it and use the base size.
             If eFormType = FormType.Copy Then
-                Dim iWidthSplitterDistance As Integer = Me.CTV1.SplitterDistance
+                Dim iWidthSplitterDistance As Integer = Me.SplitContainer1.SplitterDistance
 
                 Me.Size = New System.Drawing.Size(iFormWidth, iFormHeight + LastDataSplitScale)
 
-                CTV1.SplitterDistance = iWidthSplitterDistance
+                SplitContainer1.SplitterDistance = iWidthSplitterDistance
 
-                LBL_ScriptChild.Height = LastDataHeightScale
-                LBL_ScriptChild.Location = New Point(LBL_ScriptChild.Location.X, LastDataLocationScale)
-                LBL_ScriptChild.Text = oRM.GetString("Unstock_Transaction_ListStockingToValidating")
+                lbl_help.Height = LastDataHeightScale
+                lbl_help.Location = New Point(lbl_help.Location.X, LastDataLocationScale)
+                lbl_help.Text = oRM.GetString("Unstock_Transaction_ListStockingToValidating")
             Else
-                LBL_ScriptChild.Visible = False
+                lbl_help.Visible = False
                 Me.Size = New System.Drawing.Size(iFormWidth, iFormHeight)     'Load form with presenter to hide event to link
             End If
 
@@ -482,18 +480,18 @@ Partial Public Class F_TC
             ' When validation is forced, the window's close box is removed and Apply disabled, and
             ' focus starts on OK.
             If bForceValidation = False Then
-                B_Apply.Select()
+                btn_ok.Select()
             Else
                 ControlBox = False
-                B_Apply.Enabled = False
+                btn_ok.Enabled = False
 
-                B_OK.Select()
+                btn_ok.Select()
             End If
 
             TopMost = True
             Me.ShowDialog()
 
-            strTransactionSelected = TC_Data
+            strTransactionSelected = oTC
 
         Catch myException As Exception
             ' Cleared here so an exception while the flag was raised does not leave it set.

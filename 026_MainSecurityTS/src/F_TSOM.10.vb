@@ -58,13 +58,13 @@ Partial Public Class F_TSOM
                 Dim iCount As Integer = 0
                 Dim bShowError As Boolean = True
 
-                Dim statusStrip1 As StatusStrip = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302211810), Nothing)
+                Dim statusStrip1 As StatusStrip = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302211810), Nothing)
 
                 ' Called with 0 and then 100 out of 100 around the import, with the same other
                 ' arguments.
-                BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302223847), 1, 0, 100, oRM.GetString(g.ap(1302231044)), False, String.Empty, True)
+                BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302223847), 1, 0, 100, oRM.GetString(g.ap(1302231044)), False, String.Empty, True)
                 BddMod.ImportTSOFormatted(Me, statusStrip1, g.ap(1302211776), System.Globalization.CultureInfo.CurrentCulture, oConnection, oDataSetMain, BddMod.ImportOriginType.Security, oFormatImport, oListLines, stProgress, iSortedListError, iCount, bShowError, bClearAllTable)
-                BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302223847), 1, 100, 100, oRM.GetString(g.ap(1302231044)), False, String.Empty, True)
+                BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302223847), 1, 100, 100, oRM.GetString(g.ap(1302231044)), False, String.Empty, True)
 
                 ' Removes the four working tables whose names start with stProgress, the prefix
                 ' given to Get_FormatImportFromId. Each removal is guarded, so a table that was
@@ -110,9 +110,9 @@ Partial Public Class F_TSOM
             ' Resets the status first, so a failed import does not block later imports and
             ' exports. It then makes the same closing calls that follow a normal import.
             Set_StatusImport(False, BddMod.ImportType.Security, oConnection)
-            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302223847), 1, 100, 100, String.Empty, True, String.Empty, True)
+            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302223847), 1, 100, 100, String.Empty, True, String.Empty, True)
 
-            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231102), True)
+            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231102), True)
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, g.ap(1302232829), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
@@ -124,23 +124,23 @@ Partial Public Class F_TSOM
     Private Sub mnuSec_Import_TSO_Click(ByVal e As IntPtr)
         Try
             'Controle si la ligne trésorerie est l'objet de la fiche
-            Dim iOnglet As Integer = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302223671)), g.ap(1302223649)), g.ap(1302223642), g.ap(1302223734), Nothing)
+            Dim iOnglet As Integer = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302223671)), g.ap(1302223649)), g.ap(1302223642), g.ap(1302223734), Nothing)
 
             If iOnglet > 0 Then
-                Dim oFormatFile1 As Object = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302211974), g.ap(1302225096))
+                Dim oFormatFile1 As Object = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302211974), g.ap(1302225096))
                 ' IntPtr.Zero means no window is open yet, so a new format selection is started.
                 If CType(oFormatFile1, IntPtr) = IntPtr.Zero Then
                     If BddMod.Get_StatusImport(oConnection, oDataSetMain).bImportData = False Then
-                        Dim oFormatFileForm = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302211682), New Object() {BddMod.FormatType.Security, New Integer() {BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, g.ap(1302211675), String.Empty), 4}, Me.Handle})
+                        Dim oFormatFileForm = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302211682), New Object() {BddMod.FormatType.Security, New Integer() {BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, g.ap(1302211675), String.Empty), 4}, Me.Handle})
                         If oFormatFileForm IsNot Nothing Then
                             ' Processes pending messages so the area behind the closed dialog
                             ' repaints before the import blocks the UI thread.
                             Application.DoEvents()
-                            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231081), BddMod.oRM.GetString(g.ap(1302231044)), True)
+                            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231081), BddMod.oRM.GetString(g.ap(1302231044)), True)
                             Dim oFormatFile As BddMod.FormatFile = CType(oFormatFileForm, BddMod.FormatFile)
                             Import(e, oFormatFile)
 
-                            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231102), True)
+                            BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231102), True)
 
                         End If
 
@@ -148,7 +148,7 @@ Partial Public Class F_TSOM
                         oMsg.ShowDialog(BddMod.oRM.GetString(g.ap(1302212513)), BddMod.oRM.GetString(g.ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                 Else
-                    Dim oFrmOpen = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302212089), New Object() {CType(oFormatFile1, IntPtr)})
+                    Dim oFrmOpen = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302212089), New Object() {CType(oFormatFile1, IntPtr)})
                     If oFrmOpen IsNot Nothing Then
                         DirectCast(oFrmOpen, Form).Select()
                     End If
@@ -282,7 +282,7 @@ Partial Public Class F_TSOM
                                 oSBuilder.AppendLine()
                             End If
 
-                            qq(myTable, g.ap(1302212296), oFormatFile2, stSeparateur, oSBuilder)
+                            ExportSecurityTS(myTable, g.ap(1302212296), oFormatFile2, stSeparateur, oSBuilder)
                     End Select
 
                     ' Nothing is written when the builder is empty, so an existing file stays as
@@ -324,14 +324,14 @@ Partial Public Class F_TSOM
     Private Sub mnuSec_Export_TSO_Click()
         Try
             'Controle si la ligne trésorerie est l'objet de la fiche
-            Dim iOnglet As Integer = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302223671)), g.ap(1302223649)), g.ap(1302223642), g.ap(1302223734), Nothing)
+            Dim iOnglet As Integer = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302223671)), g.ap(1302223649)), g.ap(1302223642), g.ap(1302223734), Nothing)
 
             If iOnglet > 0 Then
                 If BddMod.Get_StatusImport(oConnection, oDataSetMain).bImportData = False Then
-                    Dim oFormatFileForm = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302211682), New Object() {BddMod.FormatType.SecurityExport, New Integer() {BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, g.ap(1302211675), String.Empty), 4}, Me.Handle})
+                    Dim oFormatFileForm = BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302211682), New Object() {BddMod.FormatType.SecurityExport, New Integer() {BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, g.ap(1302211675), String.Empty), 4}, Me.Handle})
                     If oFormatFileForm IsNot Nothing Then
                         Application.DoEvents()
-                        BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231081), BddMod.oRM.GetString(g.ap(1302231044)), True)
+                        BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231081), BddMod.oRM.GetString(g.ap(1302231044)), True)
                         Dim oFormatFile As BddMod.FormatFile = CType(oFormatFileForm, BddMod.FormatFile)
                         Dim iResult As Long = Export(oFormatFile)
                         ' Only results 1 and above, 0, -1 and -2 show a message. A -3 from a
@@ -346,7 +346,7 @@ Partial Public Class F_TSOM
                             oMsg.ShowDialog(BddMod.oRM.GetString(g.ap(1302211058)), BddMod.oRM.GetString(g.ap(1302231135)), MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
 
-                        BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(c.zz().Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231102), True)
+                        BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, g.ap(1302231248)), g.ap(1302231246), g.ap(1302231102), True)
                     End If
 
                 Else

@@ -60,33 +60,33 @@ Partial Public Class F_TSOM
             If bEnableDateFunc = True Then
                 ' When no criterion is set, the indicator depends only on whether the tree
                 ' reported every node checked.
-                If Me.DTP_DateStart.Checked = False AndAlso _
-                   Me.DTP_DateEnd.Checked = False AndAlso _
-                   Me.Cbx_Operator1.SelectedItem.ToString = String.Empty AndAlso _
-                   Me.Txt_SearchText.Text = String.Empty AndAlso _
-                   Me.Cbx_Enabled.SelectedIndex <= 0 AndAlso _
-                   CInt(Me.Cbx_User.SelectedValue) <= 0 AndAlso _
-                   CInt(Me.Cbx_TS.SelectedValue) <= 0 Then
+                If Me.DTp_DateMin.Checked = False AndAlso _
+                   Me.DTp_DateMax.Checked = False AndAlso _
+                   Me.Combo_SousFamille.SelectedItem.ToString = String.Empty AndAlso _
+                   Me.Txt_Isin.Text = String.Empty AndAlso _
+                   Me.Combo_NatureOP_filter.SelectedIndex <= 0 AndAlso _
+                   CInt(Me.Combo_Amortissement.SelectedValue) <= 0 AndAlso _
+                   CInt(Me.Combo_Type_Filter.SelectedValue) <= 0 Then
 
                     If bDisplayAllData Then
 
-                        Me.Lbl_FilterIndicator.Visible = False
+                        Me.Label10.Visible = False
                     Else
 
-                        Me.Lbl_FilterIndicator.Visible = True
+                        Me.Label10.Visible = True
 
                     End If
                 Else
-                    Me.Lbl_FilterIndicator.Visible = True
+                    Me.Label10.Visible = True
 
                 End If
             Else
                 If bDisplayAllData Then
 
-                    Me.Lbl_FilterIndicator.Visible = False
+                    Me.Label10.Visible = False
                 Else
 
-                    Me.Lbl_FilterIndicator.Visible = True
+                    Me.Label10.Visible = True
 
                 End If
             End If
@@ -98,34 +98,34 @@ Partial Public Class F_TSOM
 
             If bEnableDateFunc = True Then
 
-                If Me.Cbx_Enabled.SelectedIndex = 1 Then
+                If Me.Combo_NatureOP_filter.SelectedIndex = 1 Then
                     psWhere = psWhere & " AND ENABLEDTS= " & CStr(True)
-                ElseIf Me.Cbx_Enabled.SelectedIndex = 2 Then
+                ElseIf Me.Combo_NatureOP_filter.SelectedIndex = 2 Then
                     psWhere = psWhere & " AND ENABLEDTS= " & CStr(False)
                 End If
 
                 '-----------------------
 
-                If Me.DTP_DateStart.Checked = True Then
-                    psWhere = psWhere & " AND CREATEDTIMETS>=  " & GesFineBdd.BddMod.FormatDate_DateToBdd(Me.DTP_DateStart.Value) & " "
+                If Me.DTp_DateMin.Checked = True Then
+                    psWhere = psWhere & " AND CREATEDTIMETS>=  " & GesFineBdd.BddMod.FormatDate_DateToBdd(Me.DTp_DateMin.Value) & " "
                 End If
 
 
-                If Me.DTP_DateEnd.Checked = True Then
+                If Me.DTp_DateMax.Checked = True Then
                     ' The end day is made inclusive: day D becomes D + 1 day at 00:00 minus one
                     ' minute, which is 23:59 on D.
-                    psWhere = psWhere & " AND CREATEDTIMETS<= " & GesFineBdd.BddMod.FormatDate_TimeToBdd(Me.DTP_DateEnd.Value.Date.AddDays(1).AddMinutes(-1)) & " "
+                    psWhere = psWhere & " AND CREATEDTIMETS<= " & GesFineBdd.BddMod.FormatDate_TimeToBdd(Me.DTp_DateMax.Value.Date.AddDays(1).AddMinutes(-1)) & " "
                 End If
 
                 '-----------------------
-                If Me.Cbx_Operator1.SelectedItem.ToString <> String.Empty Then
+                If Me.Combo_SousFamille.SelectedItem.ToString <> String.Empty Then
 
                     Dim pstmessageerr As String = "VALUEQUANTITYTS"
                     Dim pconditionsuccess As Boolean = True
 
                     ' Index 0, or any index not listed, keeps VALUEQUANTITYTS with
                     ' pconditionsuccess True.
-                    Select Case Me.Cbx_ConditionType.SelectedIndex
+                    Select Case Me.Combo_Famille.SelectedIndex
                         Case 1
                             pstmessageerr = "CRPRICING_NEGOCIED"
                             pconditionsuccess = False
@@ -138,29 +138,29 @@ Partial Public Class F_TSOM
                     End Select
 
 
-                    psWhere = psWhere & " AND " & Get_OperatorCondition(Me.Cbx_Operator1.SelectedItem.ToString, Me.Nud_Value1.Value, Me.Cbx_Operator2.SelectedItem.ToString, Me.Nud_Value2.Value, pstmessageerr, pconditionsuccess)
+                    psWhere = psWhere & " AND " & Get_OperatorCondition(Me.Combo_SousFamille.SelectedItem.ToString, Me.Dc_Taux_Min.Value, Me.Combo_Inter_Filter.SelectedItem.ToString, Me.Dc_Taux_Max.Value, pstmessageerr, pconditionsuccess)
 
 
                 End If
                 '-----------------------
 
-                If Me.Cbx_User.SelectedIndex > 0 Then
-                    psWhere = psWhere & " AND UID= " & CStr(CInt(Me.Cbx_User.SelectedValue))
+                If Me.Combo_Amortissement.SelectedIndex > 0 Then
+                    psWhere = psWhere & " AND UID= " & CStr(CInt(Me.Combo_Amortissement.SelectedValue))
                 End If
 
-                If Me.Cbx_TS.SelectedIndex > 0 Then
-                    psWhere = psWhere & " AND TSID= " & CStr(CInt(Me.Cbx_TS.SelectedValue))
+                If Me.Combo_Type_Filter.SelectedIndex > 0 Then
+                    psWhere = psWhere & " AND TSID= " & CStr(CInt(Me.Combo_Type_Filter.SelectedValue))
                 End If
 
-                If Me.Cbx_PositionGlobal.SelectedIndex > 0 Then
-                    psWhere = psWhere & " AND PGID= " & CStr(CInt(Me.Cbx_PositionGlobal.SelectedValue))
+                If Me.Combo_Nature_Op.SelectedIndex > 0 Then
+                    psWhere = psWhere & " AND PGID= " & CStr(CInt(Me.Combo_Nature_Op.SelectedValue))
                 End If
 
-                Dim psFilter As String = Me.Txt_SearchText.Text
+                Dim psFilter As String = Me.Txt_Isin.Text
                 If psFilter <> String.Empty Then
                     ' The text search runs against LINEMESSAGETS in memory and is turned into an
                     ' IN list of matching IDTSOS.
-                    Dim oDrFilterArray() As DataRow = oDataSetMain.Tables("TSO_Data").Select("LINEMESSAGETS Like " & GesFineBdd.BddMod.SQLQuoteSecure(GesFineBdd.BddMod.SQLLikeSecure(Me.Txt_SearchText.Text)) & " ")
+                    Dim oDrFilterArray() As DataRow = oDataSetMain.Tables("TSO_Data").Select("LINEMESSAGETS Like " & GesFineBdd.BddMod.SQLQuoteSecure(GesFineBdd.BddMod.SQLLikeSecure(Me.Txt_Isin.Text)) & " ")
                     Dim Requete As String = GesFineBdd.BddMod.Get_SQLWhereFromDataRow("IDTSOS", oDrFilterArray, False)
 
                     If Requete <> String.Empty Then
@@ -182,24 +182,24 @@ Partial Public Class F_TSOM
             Dim psSortColumn As String
             Dim pobject As DataGridViewColumn
 
-            pobject = DGV_Get_ColumnWithGlyph(Me.DGV_Main)
+            pobject = DGV_Get_ColumnWithGlyph(Me.DataGrid_TypeDuree)
 
             If pobject IsNot Nothing Then
                 Select Case pobject.Name
-                    Case Me.Col_DisplayCode.Name
-                        If Me.Col_DisplayCode.HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
+                    Case Me.cl_isin.Name
+                        If Me.cl_isin.HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
                             psSortColumn = "DISPLAYCODETS ASC"
                         Else
                             psSortColumn = "DISPLAYCODETS DESC"
                         End If
-                    Case Me.Col_DisplayWording.Name
-                        If Me.Col_DisplayWording.HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
+                    Case Me.cl_fam_prog.Name
+                        If Me.cl_fam_prog.HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
                             psSortColumn = "DISPLAYWORDINGTS ASC"
                         Else
                             psSortColumn = "DISPLAYWORDINGTS DESC"
                         End If
-                    Case Me.Col_Status.Name
-                        If Me.Col_Status.HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
+                    Case Me.cl_etat.Name
+                        If Me.cl_etat.HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
                             psSortColumn = "STATUSTS ASC"
                         Else
                             ' A descending glyph on the status column sorts by DATETIMETS
@@ -452,16 +452,16 @@ Partial Public Class F_TSOM
 
                 ' The grid is reset to zero before being sized to the filtered row count. If that
                 ' assignment throws, the refresh goes on with the count left in the grid.
-                Me.DGV_Main.RowCount = 0
+                Me.DataGrid_TypeDuree.RowCount = 0
 
                 'Dimensionner le nombre de ligne au nombre de row retournés par la requete sql
                 Try
-                    Me.DGV_Main.RowCount = oDataSetMain.Tables("TSO_DataToDisplay_Tempo").Rows.Count
+                    Me.DataGrid_TypeDuree.RowCount = oDataSetMain.Tables("TSO_DataToDisplay_Tempo").Rows.Count
                 Catch ex As Exception
                 End Try
 
                 'Récupérer la première Cellule visible
-                If Me.DGV_Main.FirstDisplayedCell IsNot Nothing Then Me.DGV_Main.FirstDisplayedCell.Selected = False
+                If Me.DataGrid_TypeDuree.FirstDisplayedCell IsNot Nothing Then Me.DataGrid_TypeDuree.FirstDisplayedCell.Selected = False
                 'Enlève le Selected de la cellule après sort car automatiquement positionné sur la premiere cellule
 
                 If pbSourceDiff = False Then '= On n'affiche les cumul que si un filtre vient d'être appliqué et retirer +
@@ -469,63 +469,63 @@ Partial Public Class F_TSOM
                     ' zero. With security -1000 and fees -10, the result is -10 / (1000 + 10) *
                     ' 100 = about -0.99%.
                     If gValueCumulTotalSecurity + gValueCumulTotalConfirmFees <> 0 Then
-                        Me.DGV_Cumul.Rows(1).Cells(1).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirmFees, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False) & GesFineBdd.BddMod.SpaceEx(1) & "(" & _
+                        Me.DataGrid_Filter.Rows(1).Cells(1).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirmFees, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False) & GesFineBdd.BddMod.SpaceEx(1) & "(" & _
                                                                            GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirmFees / (-gValueCumulTotalSecurity - gValueCumulTotalConfirmFees) * 100, 2, 2, True, False) & "%)"
 
                     Else
-                        Me.DGV_Cumul.Rows(1).Cells(1).Value = "0" & " " & GesFineBdd.BddMod.SpaceEx(1) & "(" & "0" & "%)"
+                        Me.DataGrid_Filter.Rows(1).Cells(1).Value = "0" & " " & GesFineBdd.BddMod.SpaceEx(1) & "(" & "0" & "%)"
                     End If
 
 
-                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DGV_Cumul, 1, 2, gValueCumulTotalConfirm, SecurityTSSetting.A_NbDecimalMax)
-                    Me.DGV_Cumul.Rows(1).Cells(2).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirm, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False)
+                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DataGrid_Filter, 1, 2, gValueCumulTotalConfirm, SecurityTSSetting.A_NbDecimalMax)
+                    Me.DataGrid_Filter.Rows(1).Cells(2).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirm, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False)
 
                     ' The guard equals the denominator. With rejected 500 and rejected fees 5, the
                     ' result is 5 / 505 * 100 = about 0.99%.
                     If gValueCumulTotalRejected + gValueCumulTotalRejectedFees <> 0 Then
-                        Me.DGV_Cumul.Rows(2).Cells(1).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalRejectedFees, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False) & GesFineBdd.BddMod.SpaceEx(1) & "(" & _
+                        Me.DataGrid_Filter.Rows(2).Cells(1).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalRejectedFees, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False) & GesFineBdd.BddMod.SpaceEx(1) & "(" & _
                                                                            GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalRejectedFees / (gValueCumulTotalRejected + gValueCumulTotalRejectedFees) * 100, 2, 2, True, False) & "%)"
 
                     Else
-                        Me.DGV_Cumul.Rows(2).Cells(1).Value = "0" & " " & GesFineBdd.BddMod.SpaceEx(1) & "(" & "0" & "%)"
+                        Me.DataGrid_Filter.Rows(2).Cells(1).Value = "0" & " " & GesFineBdd.BddMod.SpaceEx(1) & "(" & "0" & "%)"
                     End If
 
-                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DGV_Cumul, 2, 2, gValueCumulTotalUnSecurity, SecurityTSSetting.A_NbDecimalMax)
-                    Me.DGV_Cumul.Rows(2).Cells(2).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalUnSecurity, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False)
+                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DataGrid_Filter, 2, 2, gValueCumulTotalUnSecurity, SecurityTSSetting.A_NbDecimalMax)
+                    Me.DataGrid_Filter.Rows(2).Cells(2).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalUnSecurity, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False)
 
                     ' The guard equals the denominator of the combined fee percentage below.
                     If -gValueCumulTotalSecurity + gValueCumulTotalRejected - gValueCumulTotalConfirmFees + gValueCumulTotalRejectedFees <> 0 Then
-                        Me.DGV_Cumul.Rows(3).Cells(1).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirmFees + gValueCumulTotalRejectedFees, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False) & GesFineBdd.BddMod.SpaceEx(1) & "(" & _
+                        Me.DataGrid_Filter.Rows(3).Cells(1).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirmFees + gValueCumulTotalRejectedFees, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False) & GesFineBdd.BddMod.SpaceEx(1) & "(" & _
                                                                            GesFineBdd.BddMod.FormatNumber_Transaction((gValueCumulTotalConfirmFees + gValueCumulTotalRejectedFees) / (-gValueCumulTotalSecurity + gValueCumulTotalRejected - gValueCumulTotalConfirmFees + gValueCumulTotalRejectedFees) * 100, 2, 2, True, False) & "%)"
 
                     Else
-                        Me.DGV_Cumul.Rows(3).Cells(1).Value = "0" & " " & GesFineBdd.BddMod.SpaceEx(1) & "(" & "0" & "%)"
+                        Me.DataGrid_Filter.Rows(3).Cells(1).Value = "0" & " " & GesFineBdd.BddMod.SpaceEx(1) & "(" & "0" & "%)"
                     End If
 
-                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DGV_Cumul, 3, 2, gValueCumulTotalConfirm + gValueCumulTotalUnSecurity, SecurityTSSetting.A_NbDecimalMax)
-                    Me.DGV_Cumul.Rows(3).Cells(2).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirm + gValueCumulTotalUnSecurity, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False)
+                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DataGrid_Filter, 3, 2, gValueCumulTotalConfirm + gValueCumulTotalUnSecurity, SecurityTSSetting.A_NbDecimalMax)
+                    Me.DataGrid_Filter.Rows(3).Cells(2).Value = GesFineBdd.BddMod.FormatNumber_Transaction(gValueCumulTotalConfirm + gValueCumulTotalUnSecurity, SecurityTSSetting.A_NbDecimalMax, SecurityTSSetting.A_NbDecimalDisplay, True, False)
                     '-------------------------------
                 Else
                     ' When more than one display code passed the filters, every summary cell shows
                     ' the same localized text with neutral coloring.
-                    Me.DGV_Cumul.Rows(1).Cells(1).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
-                    Me.DGV_Cumul.Rows(1).Cells(2).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
-                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DGV_Cumul, 1, 2, 0, SecurityTSSetting.A_NbDecimalMax)
-                    Me.DGV_Cumul.Rows(2).Cells(1).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
-                    Me.DGV_Cumul.Rows(2).Cells(2).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
-                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DGV_Cumul, 2, 2, 0, SecurityTSSetting.A_NbDecimalMax)
-                    Me.DGV_Cumul.Rows(3).Cells(1).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
-                    Me.DGV_Cumul.Rows(3).Cells(2).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
-                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DGV_Cumul, 3, 2, 0, SecurityTSSetting.A_NbDecimalMax)
+                    Me.DataGrid_Filter.Rows(1).Cells(1).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
+                    Me.DataGrid_Filter.Rows(1).Cells(2).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
+                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DataGrid_Filter, 1, 2, 0, SecurityTSSetting.A_NbDecimalMax)
+                    Me.DataGrid_Filter.Rows(2).Cells(1).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
+                    Me.DataGrid_Filter.Rows(2).Cells(2).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
+                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DataGrid_Filter, 2, 2, 0, SecurityTSSetting.A_NbDecimalMax)
+                    Me.DataGrid_Filter.Rows(3).Cells(1).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
+                    Me.DataGrid_Filter.Rows(3).Cells(2).Value = GesFineBdd.BddMod.oRM.GetString("TS_Console_Assettools_AllSecurity")
+                    GesFineBdd.BddMod.DGV_CellForecolor(Me.DataGrid_Filter, 3, 2, 0, SecurityTSSetting.A_NbDecimalMax)
                 End If
 
                 'Récupérer la première Cellule visible
-                If Me.DGV_Cumul.FirstDisplayedCell IsNot Nothing Then Me.DGV_Cumul.FirstDisplayedCell.Selected = False
+                If Me.DataGrid_Filter.FirstDisplayedCell IsNot Nothing Then Me.DataGrid_Filter.FirstDisplayedCell.Selected = False
                 'Enlève le Selected de la cellule après sort car automatiquement positionné sur la premiere cellule
 
             Else
                 'Juste sortir les colonnes 
-                Me.DGV_Main.Invalidate()
+                Me.DataGrid_TypeDuree.Invalidate()
             End If
 
 
@@ -535,7 +535,7 @@ Partial Public Class F_TSOM
 
 
             'Ajout du nombre de ligne affichés à coté des lignes affichés dans le tableau
-            Dim pstotalrowcount As String = GesFineBdd.BddMod.SpaceEx(1) & String.Format(GesFineBdd.BddMod.oRM.GetString("TS_Console_NumberOfLineCount"), Me.DGV_Main.RowCount)
+            Dim pstotalrowcount As String = GesFineBdd.BddMod.SpaceEx(1) & String.Format(GesFineBdd.BddMod.oRM.GetString("TS_Console_NumberOfLineCount"), Me.DataGrid_TypeDuree.RowCount)
 
             'Ajout du nombre de line total au tableau
             Dim pstotalrowTotalcount As String = String.Empty

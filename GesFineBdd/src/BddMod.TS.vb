@@ -49,10 +49,18 @@ Partial Public Module BddMod
         Interests
         Water
         PartOrDividend
-        None = TNeutre
+        ' The states of an order that F_TSOM.4's Refresh_spAO adds up.
+        Operated
+        OperatedFromUnconfirmedPositionAccount
+        OperationRejected
+        OperationRejectedFromUnconfirmedPositionAccount
+        ValidatedAndNotTreated
+        ValidatedAndNotTreatedFromUnconfirmedPositionAccount
+        Deleted_ValidatedequalOperated
         OptionCall
         OptionPut
         Conversion
+        None = TNeutre
         ' The names F_TSOM.7 gives to the states the dialogs save.
         eTSStatusBuy = Buy
         eTSStatusSell = Sell

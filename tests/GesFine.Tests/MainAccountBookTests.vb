@@ -103,4 +103,35 @@ Public Class MainAccountBookTests
         Assert.Equal(3L, CLng(Scalar("SELECT COUNT(*) FROM [transaction] WHERE idAccount = 1")))
     End Sub
 
+    <Fact>
+    Public Sub TransactionDialog_OpenedThroughOpenForm1_ShowsTheAccountGiven()
+        Dim iIdAccount As Object = Nothing
+        Dim stAccount As String = Nothing
+        Dim astMessages As List(Of String) = Run_WithDialogs(
+            Sub() Call New MainAccountBook.PluginClass().OpenForm1(FormType.ADD_NEW, IntPtr.Zero, New Object() {New Transaction With {.iIdAccount = 2}, False, False, 0D, False}),
+            Sub(oForm)
+                iIdAccount = Find(Of ComboBox)(oForm, "cmb_account").SelectedValue
+                stAccount = Find(Of ComboBox)(oForm, "cmb_account").Text
+                oForm.Close()
+            End Sub)
+
+        Assert.Empty(astMessages)
+        Assert.Equal(2, CInt(iIdAccount))
+        Assert.Equal("Savings", stAccount)
+    End Sub
+
+    <Fact>
+    Public Sub TransactionDialog_WithoutKind_GetsTheEmptyFieldMessage_AndSavesNothing()
+        Dim astMessages As List(Of String) = Run_WithDialogs(
+            Sub() Call New MainAccountBook.PluginClass().OpenForm1(FormType.ADD_NEW, IntPtr.Zero, New Object() {New Transaction With {.iIdAccount = 1}, False, False, 0D, False}),
+            Sub(oForm)
+                Find(Of NumericUpDown)(oForm, "nud_frequency").Value = 20D
+                Find(Of Button)(oForm, "btn_ok").PerformClick()
+                oForm.Close()
+            End Sub)
+
+        Assert.Contains("A mandatory field is empty.", Assert.Single(astMessages))
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM [transaction]")))
+    End Sub
+
 End Class
