@@ -9,6 +9,7 @@ Public Class DashboardTests
     Implements IDisposable
 
     Private oHost As Form
+    Private oAccountHost As Form
 
     Public Sub New()
         New_Database()
@@ -16,6 +17,8 @@ Public Class DashboardTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If oHost IsNot Nothing Then oHost.Dispose()
+        If oAccountHost IsNot Nothing Then oAccountHost.Dispose()
+        SelectAccount.AccountSetting.oMultiOrSingleMode = MultiOrSingleMode.Multi
     End Sub
 
     ''' <summary>The tile made, registered under its key, shown and loaded (no message on the way).</summary>
@@ -28,9 +31,37 @@ Public Class DashboardTests
         Return CType(oTile.ReturnPlugin().Controls(0), Form)
     End Function
 
-    ''' <summary>A plug-in that hands out a tree (the account or security-list panels as the tiles read them).</summary>
+    ''' <summary>A plug-in that hands out a tree (the security-list panel as the MyList tile reads it).</summary>
     Private Sub Add_TreePanel(ByVal stKey As String, ByVal oTree As TreeView)
         Set_Plugin(stKey, New TreePanel(oTree))
+    End Sub
+
+    ''' <summary>The account panel (032) as the main window shows it: the accounts (id, name, currency) of the holder C_HOLDER, ticked in its tree.</summary>
+    Private Sub Show_AccountPanel(ParamArray aoAccounts As Object()())
+        SelectAccount.AccountSetting.oMultiOrSingleMode = MultiOrSingleMode.Multi
+        SelectAccount.AccountSetting.DisplayArchivedAccount = False
+        Dim stHolder As String = New GesFineClass.EncryptData(Get_StringId(), String.Empty).EncryptData("Holder")
+        ExecuteSQLNonQuery("INSERT OR REPLACE INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (" & C_HOLDER & ", '" & stHolder & "', '')", oConnection, False)
+        For Each oAccount As Object() In aoAccounts
+            Dim stName As String = New GesFineClass.EncryptData(Get_StringId(), Get_StringId()).EncryptData(CStr(oAccount(1)))
+            Dim oParam As New GesFineBdd.ParametersSQL
+            oParam.Add("@account", stName)
+            oParam.Add("@auth", New GesFineClass.EncryptData(Get_StringId(), C_HOLDER & stHolder.Substring(0, 9) & oAccount(0).ToString & stName.Substring(0, 9)).EncryptData("bAuth"))
+            oParam.Add("@currency", CStr(oAccount(2)))
+            Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage, Auth) VALUES (" & oAccount(0).ToString & ", " & C_HOLDER & ", @account, " & oAccount(0).ToString & ", @auth)", oConnection, False, False, False, oParam))
+            Assert.True(ExecuteSQLNonQuery("INSERT INTO Account (IdAccount, DesHolderCrypted, Sit) VALUES (" & oAccount(0).ToString & ", @account, @currency)", oConnection, False, False, False, oParam))
+        Next
+        Dim oPanel As New SelectAccount.PluginClass
+        Set_PluginMade("SelectAccount", oPanel)
+        oAccountHost = Show_Plugin(oPanel)
+        Quiet(Sub() oPanel.LoadDataAll(0))
+        ' In single mode a tick adds the account to the ticked ones (in multi mode a tick unticks the others).
+        Quiet(Sub() oPanel.ApplyMultiModeTicking(MultiOrSingleMode.Single, Nothing))
+        Dim oTree As TreeView = CType(oPanel.ReturnControlOfItems(), TreeView)
+        For iAccount As Integer = 0 To aoAccounts.Length - 1
+            Dim i As Integer = iAccount
+            Quiet(Sub() oTree.Nodes(0).Nodes(i).Checked = True)
+        Next
     End Sub
 
     ''' <summary>The plug-in object of a key in the plug-in table (its row added when missing).</summary>
@@ -124,14 +155,7 @@ Public Class DashboardTests
 
     <Fact>
     Public Sub Account_ShowsTheBalancesInTheReferenceCurrency()
-        Dim oTree As New TreeView With {.CheckBoxes = True}
-        Dim oHolder As TreeNode = oTree.Nodes.Add(C_HOLDER.ToString, "Holder")
-        For Each oAccount As Object() In {New Object() {1, "Current", "EUR"}, New Object() {2, "Dollar", "USD"}}
-            Dim oNode As TreeNode = oHolder.Nodes.Add(oAccount(0).ToString, CStr(oAccount(1)))
-            oNode.Checked = True
-            oNode.Tag = New AccountHolder With {.iIdAccount = CInt(oAccount(0)), .stNameDecrypted = CStr(oAccount(1)), .stCurrency = CStr(oAccount(2)), .Kind = AType.Normal, .iNbDecimalMax = 2, .iNbDecimalDisplay = 2}
-        Next
-        Add_TreePanel(PluginAccountTree, oTree)
+        Show_AccountPanel(New Object() {1, "Current", "EUR"}, New Object() {2, "Dollar", "USD"})
         Add_CurrencyValue(New CurrencyValue With {.stIdCurrency = "USD", .dDate = Date.Today.AddDays(-1), .dbValue = 1.25}, True)
         For Each oLine As Object() In {New Object() {1, 500}, New Object() {1, -120}, New Object() {2, 100}, New Object() {2, 900, 1}}
             ExecuteSQLNonQuery("INSERT INTO T_Transaction (F_Holder, F_Account, F_DateOperation, F_Value, F_Archive) VALUES (" & C_HOLDER & ", " & oLine(0) & ", '" & FormatDate_DateToBdd(Date.Today) & "', " & oLine(1) & ", " & If(oLine.Length > 2, 1, 0) & ")", oConnection)
@@ -149,9 +173,7 @@ Public Class DashboardTests
 
     <Fact>
     Public Sub Category_DrawsTheLargestExpensesOfTheCategory()
-        Dim oTree As New TreeView With {.CheckBoxes = True}
-        oTree.Nodes.Add(C_HOLDER.ToString, "Holder")
-        Add_TreePanel("SelectAccount", oTree)
+        Show_AccountPanel(New Object() {1, "Current", "EUR"})
         SetXml_KeyValue("AccountHolderActive", C_HOLDER & ";-1", "CategoryGraph")
         SetXml_KeyValue("0", 5)
         Dim stCategory As String = Encrypt(0, "Home")
