@@ -91,32 +91,7 @@ Partial Public Module BddMod
             Dim oTCP As TransactionPeriodic = Get_TCPFromDataRow(oRow)
             Dim dNext As Date
             UpdateTransactionPeriodicCalculDate(oTCP.Kind, oTCP.dDateBegin, oTCP.dDateLast, dNext)
-            Dim dLast As Date = oTCP.dDateLast
-            While dNext <= Date.Today AndAlso (oTCP.dDateEnd = Date.MinValue OrElse dNext <= oTCP.dDateEnd.Date)
-                Dim oTC As New Transaction
-                oTC.iIdAccount = oTCP.iIdAccount
-                oTC.iIdCB = oTCP.iIdCB
-                oTC.iIdCategory = oTCP.iIdCategory
-                oTC.iIdThirdParty = oTCP.iIdThirdParty
-                oTC.iIdLinkTCP = oTCP.iIdTransaction
-                oTC.Kind = oTCP.KindTC
-                oTC.IdKind = TCLinkType.TCP
-                oTC.dcAmount = oTCP.dcAmount
-                oTC.dDateReal = dNext
-                oTC.dDateValue = dNext
-                If oTCP.bWorkingDay Then
-                    If dNext.DayOfWeek = DayOfWeek.Saturday Then oTC.dDateValue = dNext.AddDays(2)
-                    If dNext.DayOfWeek = DayOfWeek.Sunday Then oTC.dDateValue = dNext.AddDays(1)
-                End If
-                oTC.stLinkDecrypted = oTCP.stLinkDecrypted
-                oTC.stNoteDecrypted = oTCP.stNoteDecrypted
-                oSQL.AppendLine(Add_TransactionCurrent(oTC, False))
-                dLast = dNext
-                dNext = Get_TCPDateNext(oTCP.Kind, dNext)
-            End While
-            If dLast <> oTCP.dDateLast Then
-                oSQL.AppendLine("UPDATE TransactionPeriodic SET dDateLast = " & Get_TransactionSQLDate(dLast) & " WHERE iIdTransaction = " & oTCP.iIdTransaction.ToString(CultureInfo.InvariantCulture) & ";")
-            End If
+            Add_TCPDueTransactions(oTCP, dNext, oSQL)
         Next
         oDataSetMain.Tables.Remove("TransactionPeriodic_Account")
         If oSQL.Length > 0 Then ExecuteSQLNonQuery(oSQL.ToString, oConnection, True, True, True)

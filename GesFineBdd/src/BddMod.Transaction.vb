@@ -371,35 +371,43 @@ Partial Public Module BddMod
         For Each oRow As DataRow In oDataSetMain.Tables("TransactionPeriodic_Update").Rows
             Dim oTCP As TransactionPeriodic = Get_TCPFromDataRow(oRow)
             Dim dNext As Date = If(oTCP.dDateLast = Date.MinValue, oTCP.dDateBegin.Date, Get_TCPDateNext(oTCP.Kind, oTCP.dDateLast.Date))
-            Dim dLast As Date = oTCP.dDateLast
-            While dNext <= Date.Today AndAlso (oTCP.dDateEnd = Date.MinValue OrElse dNext <= oTCP.dDateEnd.Date)
-                Dim oTC As New Transaction
-                oTC.iIdAccount = oTCP.iIdAccount
-                oTC.iIdCB = oTCP.iIdCB
-                oTC.iIdCategory = oTCP.iIdCategory
-                oTC.iIdThirdParty = oTCP.iIdThirdParty
-                oTC.iIdLinkTCP = oTCP.iIdTransaction
-                oTC.Kind = oTCP.KindTC
-                oTC.IdKind = TCLinkType.TCP
-                oTC.dcAmount = oTCP.dcAmount
-                oTC.dDateReal = dNext
-                oTC.dDateValue = dNext
-                If oTCP.bWorkingDay Then
-                    If dNext.DayOfWeek = DayOfWeek.Saturday Then oTC.dDateValue = dNext.AddDays(2)
-                    If dNext.DayOfWeek = DayOfWeek.Sunday Then oTC.dDateValue = dNext.AddDays(1)
-                End If
-                oTC.stLinkDecrypted = oTCP.stLinkDecrypted
-                oTC.stNoteDecrypted = oTCP.stNoteDecrypted
-                oSQL.AppendLine(Add_TransactionCurrent(oTC, False))
-                dLast = dNext
-                dNext = Get_TCPDateNext(oTCP.Kind, dNext)
-            End While
-            If dLast <> oTCP.dDateLast Then
-                oSQL.AppendLine("UPDATE TransactionPeriodic SET dDateLast = " & Get_TransactionSQLDate(dLast) & " WHERE iIdTransaction = " & oTCP.iIdTransaction.ToString(CultureInfo.InvariantCulture) & ";")
-            End If
+            Add_TCPDueTransactions(oTCP, dNext, oSQL)
         Next
         oDataSetMain.Tables.Remove("TransactionPeriodic_Update")
         If oSQL.Length > 0 Then ExecuteSQLNonQuery(oSQL.ToString, oConnection, True, True, True)
+    End Sub
+
+    ''' <summary>
+    ''' Appends to oSQL the transactions of the periodic transaction oTCP that fall due from dNext up to today (and its
+    ''' end date), value date moved to the Monday for a working-day one, and the UPDATE of its last date.
+    ''' </summary>
+    Private Sub Add_TCPDueTransactions(ByVal oTCP As TransactionPeriodic, ByVal dNext As Date, ByVal oSQL As Text.StringBuilder)
+        Dim dLast As Date = oTCP.dDateLast
+        While dNext <= Date.Today AndAlso (oTCP.dDateEnd = Date.MinValue OrElse dNext <= oTCP.dDateEnd.Date)
+            Dim oTC As New Transaction
+            oTC.iIdAccount = oTCP.iIdAccount
+            oTC.iIdCB = oTCP.iIdCB
+            oTC.iIdCategory = oTCP.iIdCategory
+            oTC.iIdThirdParty = oTCP.iIdThirdParty
+            oTC.iIdLinkTCP = oTCP.iIdTransaction
+            oTC.Kind = oTCP.KindTC
+            oTC.IdKind = TCLinkType.TCP
+            oTC.dcAmount = oTCP.dcAmount
+            oTC.dDateReal = dNext
+            oTC.dDateValue = dNext
+            If oTCP.bWorkingDay Then
+                If dNext.DayOfWeek = DayOfWeek.Saturday Then oTC.dDateValue = dNext.AddDays(2)
+                If dNext.DayOfWeek = DayOfWeek.Sunday Then oTC.dDateValue = dNext.AddDays(1)
+            End If
+            oTC.stLinkDecrypted = oTCP.stLinkDecrypted
+            oTC.stNoteDecrypted = oTCP.stNoteDecrypted
+            oSQL.AppendLine(Add_TransactionCurrent(oTC, False))
+            dLast = dNext
+            dNext = Get_TCPDateNext(oTCP.Kind, dNext)
+        End While
+        If dLast <> oTCP.dDateLast Then
+            oSQL.AppendLine("UPDATE TransactionPeriodic SET dDateLast = " & Get_TransactionSQLDate(dLast) & " WHERE iIdTransaction = " & oTCP.iIdTransaction.ToString(CultureInfo.InvariantCulture) & ";")
+        End If
     End Sub
 
     ''' <summary>
