@@ -165,6 +165,8 @@ Partial Public Class F_BR
                 SplitContainer1.Invalidate()
 
                 BRSetting.IndexOfSubPlugin = 2
+                ' The period view's tab is loaded: its refresh (FormDisplayPer) now queries.
+                bTabPerTCLoaded = True
                 If bUpdateHistory Then
                     ' On affiche le graphique
                     Update_BR_GraphPer(BRSetting.bNeedUpdateModBRGraphPer)
@@ -288,6 +290,8 @@ Partial Public Class F_BR
                 SplitContainer1.Invalidate()
 
                 BRSetting.IndexOfSubPlugin = 4
+                ' The category graph is the view shown: its refresh (DrawRefresh) now queries.
+                b_GraphInProgress = True
                 If bUpdateHistory Then
                     ' On affiche le graphique
                     Update_BR_GraphCat(BRSetting.bNeedUpdateModBRGraphCat)

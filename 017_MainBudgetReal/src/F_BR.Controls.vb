@@ -29,8 +29,8 @@ Partial Public Class F_BR
     Friend TsComboYear, TsComboThirdParty As ComboBox
     Friend TsDtpDateStart, TsDtpDateEnd As DateTimePicker
     Friend PnlBRParam, PnlBRParamYear As Panel
-    ' F_BR.4.vb
-    Friend Cbb_BR_TimeLapse As ComboBox
+    ' F_BR.4.vb (the grid's refresh reads it: off the form)
+    Friend Cbb_BR_TimeLapse As New ComboBox
     ' The filter boxes each view shows or hides (Btn_BR_*_Check): off the form.
     Friend PB_BR_Category1 As New Panel, PB_BR_Category2 As New Panel, PB_BR_Category3 As New Panel
     Friend PB_BR_Period1 As New Panel, PB_BR_Period2 As New Panel, PB_BR_Period3 As New Panel, PB_BR_Period4 As New Panel
@@ -45,9 +45,10 @@ Partial Public Class F_BR
     Friend txt_FilterPartyName As TextBox
     ' F_BR.11.vb
     Friend CHK_Nature, CHK_Category, CHK_Class As CheckBox
-    Friend RB_Month, RB_Quarter, RB_Year As RadioButton
+    Friend RB_Month As New RadioButton, RB_Quarter As New RadioButton, RB_Year As New RadioButton
     ' F_BR.7.vb (no control of the designer's sets the week grouping or the date the period graph reads)
-    Friend RB_Week As RadioButton, ComboBoxDateFilter As ComboBox
+    ' (the graph by period's refresh reads them: off the form)
+    Friend RB_Week As New RadioButton, ComboBoxDateFilter As New ComboBox
     ' F_BR.9.vb (the synthesis grid's hidden graph-id column and two label options of the graph by category)
     Friend GraphId As DataGridViewColumn, CheckBoxSubBDCat As CheckBox, CheckBoxSubCat As CheckBox
     Friend CB_Account As ComboBox

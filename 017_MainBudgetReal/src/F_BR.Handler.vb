@@ -59,6 +59,8 @@ Partial Public Class F_BR
             With oF_BR
                 Set_DatePresets(.Cbx_dimension, .Dt_Debut, KeyXmlConfig_BR_AmountCurrency, .Cbx_typeReal, .Dt_Fin, KeyXmlConfig_BR_AmountLabel)
                 Set_DatePresets(.Cbx_titreRevision, .Dt_titreDebut, KeyXmlConfig_BR_IconSize_ComboBox, .Cbx_titreExercice, .Dt_titreFin, KeyXmlConfig_BR_WithTypeId_ComboBox)
+                ' The dates are set: the grid's refresh (Update_BR_Grid) now queries.
+                .bBR_DateInitialized = True
             End With
             Return True
         Catch ex As Exception

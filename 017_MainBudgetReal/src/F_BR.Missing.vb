@@ -62,9 +62,11 @@ Partial Public Class F_BR
     Private Sub Fct_BR_GridOption_BudgetView_Changed()
     End Sub
 
-    ''' <summary>Empties the graph before another view is shown.</summary>
+    ''' <summary>Empties the graph's panes (none left when a view stopped after clearing them) before another view is shown.</summary>
     Private Sub Clear_Controls()
-        Graph_BR.GraphPane.CurveList.Clear()
+        For Each oPane As ZedGraph.GraphPane In Graph_BR.MasterPane.PaneList
+            oPane.CurveList.Clear()
+        Next
         Graph_BR.Invalidate()
     End Sub
 

@@ -93,9 +93,14 @@ Public Class PluginClass
         Return Nothing
     End Function
 
+    ''' <summary>The ticked markers (the root "all markers" left out), Nothing when none is; stReturnDataInLevelChecked: their ids, comma-separated.</summary>
     Public Function ReturnCheckedItem(ByRef stReturnDataInLevelChecked As String) As Object Implements PluginUIInterface.IPlugin.ReturnCheckedItem
         stReturnDataInLevelChecked = String.Empty
-        Return Nothing
+        If Not IsPanelLive() Then Return Nothing
+        Dim aoMarkers As Marker() = oSelectMarker.TreeViewMarker.Nodes.Cast(Of TreeNode).Where(Function(n) n.Checked AndAlso Not CType(n.Tag, Marker).bGesFine).Select(Function(n) CType(n.Tag, Marker)).ToArray
+        If aoMarkers.Length = 0 Then Return Nothing
+        stReturnDataInLevelChecked = String.Join(",", aoMarkers.Select(Function(m) m.iIdMarker.ToString))
+        Return aoMarkers
     End Function
 
     Public Function ReturnAllItems() As Object Implements PluginUIInterface.IPlugin.ReturnAllItems

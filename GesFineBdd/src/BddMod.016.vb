@@ -382,8 +382,9 @@ Partial Public Module BddMod
     End Sub
 
     ''' <summary>The SQL pieces of a budget graph by period (016, 017) between dDateBegin and dDateEnd over the date column
-    ''' stDateColumn: stGetID groups the rows by period (its text is the period key), stGetAccount selects that key
-    ''' as Period; iNbPeriod is the number of periods and dFirst the first day of the first one.</summary>
+    ''' stDateColumn: stGetID groups the rows by period (its text is the period key), stGetAccount is the key the
+    ''' caller selects (017's F_BR.7 names it "AS Period" itself); iNbPeriod is the number of periods and dFirst the
+    ''' first day of the first one.</summary>
     Public Sub Budget_ByPeriodGetStringByGroup(ByVal dDateBegin As Date, ByVal dDateEnd As Date, ByVal stDateColumn As String, ByVal eGroupType As BudgetGroupType, ByRef stGetID As String, ByRef stGetAccount As String, ByRef iNbPeriod As Integer, ByRef dFirst As Date)
         Select Case eGroupType
             Case BudgetGroupType.Day
@@ -408,7 +409,7 @@ Partial Public Module BddMod
                 iNbPeriod = (dDateEnd.Year - dFirst.Year) * 12 + dDateEnd.Month - dFirst.Month + 1
         End Select
         If iNbPeriod < 1 Then iNbPeriod = 1
-        stGetAccount = stGetID & " AS Period"
+        stGetAccount = stGetID
     End Sub
 
     ''' <summary>The x axis of a budget graph by period: for each of the iNbPeriod periods from dFirst, its date

@@ -155,11 +155,13 @@ Partial Public Module BddMod
                 If stFields.Length > 4 AndAlso Boolean.TryParse(stFields(4), bValue) Then oColumn.Frozen = bValue
                 If stFields.Length > 1 AndAlso Integer.TryParse(stFields(1), iValue) AndAlso Not oOrder.ContainsKey(iValue) Then oOrder.Add(iValue, oColumn)
             Next
-            ' Display indexes are given in display order, so that each one lands where the setting says.
-            Dim iDisplay As Integer = 0
-            For Each oPair As KeyValuePair(Of Integer, DataGridViewColumn) In oOrder
-                If iDisplay < oColumns.Count Then oPair.Value.DisplayIndex = iDisplay
-                iDisplay += 1
+            ' Each column in turn, in the setting's order (then the columns it does not order), goes to the last
+            ' place. Mono does not shift the other columns for a new display index: it sorts them again, a column
+            ' given the index of another landing before or after it by chance; only past the last index (which
+            ' Mono takes and .NET refuses) is there no other column.
+            For Each oColumn As DataGridViewColumn In oOrder.Values.Concat(oColumns.Cast(Of DataGridViewColumn).Where(Function(c) Not oOrder.ContainsValue(c)).OrderBy(Function(c) c.DisplayIndex).ToList())
+                oColumn.DisplayIndex = oColumns.Count - 1
+                If oColumn.DisplayIndex < oColumns.Count - 1 Then oColumn.DisplayIndex = oColumns.Count
             Next
         Finally
             bInProgress = bBefore

@@ -35,7 +35,8 @@ Public Class MainBudgetRealTests
         Dim oGridView As ToolStripButton = CType(oBar.Items("Tbn_open"), ToolStripButton)
         Dim oPeriodView As ToolStripButton = CType(oBar.Items("Tbn_Save"), ToolStripButton)
 
-        Quiet(Sub() oPeriodView.PerformClick())
+        ' The period view's query stops with its message (Views_SendTheirQueries).
+        Run_WithDialogs(Sub() oPeriodView.PerformClick())
         Assert.True(oPeriodView.Checked)
         Assert.True(Find(Of Control)(oHosts(0), "Graph_BR").Visible)
         Assert.False(Find(Of SplitContainer)(oHosts(0), "SplitContName").Visible)
@@ -62,15 +63,38 @@ Public Class MainBudgetRealTests
         Assert.Equal(New Date(dStart.Year, dStart.Month, 1), oFrom.Value.Date)
     End Sub
 
+    ''' <summary>
+    ''' Each view shown sends its query when the host reloads it, and stops at the database's error: the graph by
+    ''' period's reads the tables Transactions/TransactionsSplit of another schema; the graph by category's SQL is
+    ''' hidden; with an account ticked in the account panel (its multi-account mode) the grid's, written for another
+    ''' database (Transactions/Compte, IIf, dates unquoted), stops at its syntax (README).
+    ''' </summary>
     <Fact>
-    Public Sub ByCategoryView_DrawsTheGraphsEmptyPaneOverTheWholeGraph()
-        Dim oGraph As ZedGraph.ZedGraphControl = Find(Of ZedGraph.ZedGraphControl)(oHosts(0), "Graph_BR")
+    Public Sub Views_SendTheirQueries()
         Dim oBar As ToolStrip = Find(Of ToolStrip)(oHosts(0), "ToolStrip1")
+        Dim Show_View As Action(Of String, String) = Sub(stButton, stError)
+                                                         Run_WithDialogs(Sub() oBar.Items(stButton).PerformClick())
+                                                         Dim astMessages As List(Of String) = Run_WithDialogs(Sub() oPlugin.LoadDataAll(RefreshType.All))
+                                                         Assert.NotEmpty(astMessages)
+                                                         Assert.All(astMessages, Sub(stMessage) Assert.Contains(stError, stMessage))
+                                                     End Sub
+        Show_View("Tbn_Save", "no such table: TransactionsSplit")
+        Show_View("Tbn_plot", "SQL logic error")
 
-        Quiet(Sub() CType(oBar.Items("Tbn_plot"), ToolStripButton).PerformClick())
+        ' The holder's account, ticked (the account panel's own rows: no screen of this part makes them).
+        Dim stHolder As String = New GesFineClass.EncryptData(Get_StringId(), String.Empty).EncryptData("Alice")
+        ExecuteSQLNonQuery("INSERT OR REPLACE INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (" & C_HOLDER & ", '" & stHolder & "', '')", oConnection, False)
+        Dim stName As String = New GesFineClass.EncryptData(Get_StringId(), Get_StringId()).EncryptData("Current")
+        Dim oParam As New ParametersSQL
+        oParam.Add("@account", stName)
+        oParam.Add("@auth", New GesFineClass.EncryptData(Get_StringId(), C_HOLDER & stHolder.Substring(0, 9) & 1 & stName.Substring(0, 9)).EncryptData("bAuth"))
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage, Auth, Checked) VALUES (1, " & C_HOLDER & ", @account, 1, @auth, 1)", oConnection, False, False, False, oParam))
+        Dim oAccounts As New SelectAccount.PluginClass
+        Set_PluginMade("SelectAccount", oAccounts)
+        oHosts.Add(Show_Plugin(oAccounts))
+        Quiet(Sub() oAccounts.LoadDataAll(0))
 
-        Assert.Equal(1, oGraph.MasterPane.PaneList.Count)
-        Assert.Equal(New RectangleF(0, 0, oGraph.Width, oGraph.Height), oGraph.MasterPane.PaneList(0).Rect)
+        Show_View("Tbn_open", "SQL logic error")
     End Sub
 
     <Fact>

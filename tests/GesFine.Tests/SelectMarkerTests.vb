@@ -75,6 +75,19 @@ Public Class SelectMarkerTests
         Assert.True(Treeview_CtrlAllCheckUnCheck(True, oTree.Nodes, 0))
     End Sub
 
+    ''' <summary>As the other parts ask through the key "Marker": the ticked markers (not the root) and their ids.</summary>
+    <Fact>
+    Public Sub CheckedItems_AreTheTickedMarkers_AndTheirIds()
+        Add_Marker("Car", Color.Green, C_HOLDER)
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+        Quiet(Sub() Node("Holidays").Checked = False)
+
+        Dim stChecked As String = Nothing
+        Dim aoMarkers As Marker() = CType(Get_Plugin("Marker", False).ReturnCheckedItem(stChecked), Marker())
+        Assert.Equal({"Car", "Work"}, aoMarkers.Select(Function(m) m.stNameDecrypted).ToArray)
+        Assert.Equal(CType(Node("Car").Tag, Marker).iIdMarker & "," & CType(Node("Work").Tag, Marker).iIdMarker, stChecked)
+    End Sub
+
     <Fact>
     Public Sub Untick_StaysUnticked_AndNoCheckAllCheckTickEveryMarker()
         Quiet(Sub() Node("Work").Checked = False)
