@@ -106,16 +106,33 @@ Partial Public Class F_SG
 
 
     ''' <summary>
-    ''' The values of the gain curve between dDateMin and dDateMax (the total when bTotal, else the security stSecurity):
-    ''' their range, first and last gains, the dates (arValues) and gains (arPerf) of its points and the average cost. The
-    ''' gains come from the securities' time series, which are hidden in 026_MainSecurityTS: no point.
+    ''' The values of the gain curve between dDateMin and dDateMax (the total of the securities stSecurity when bTotal, else
+    ''' the security stSecurity; ids joined by commas, empty: all) of the accounts stAccountIds (empty: all): a point
+    ''' (arValues, OLE dates) at dDateMin, at each day in between with a transaction or a price, and at dDateMax; its gain
+    ''' (arPerf) the sum of the gains (Get_TSBalanceOrGain) of the security transactions made by then, at their prices of
+    ''' that day, rounded to iRound; their range, first and last gains, and the net amount paid at dDateMax.
     ''' </summary>
     Private Sub LoadValueModGainDefaut(ByVal eRefreshType As BddMod.RefreshType, ByVal iRound As Integer, ByVal iCalId As Integer, ByVal stAccountIds As String, ByVal bTotal As Boolean,
                                        ByVal stSecurity As String, ByVal stCurrency As String, ByVal dDateMin As Date, ByVal dDateMax As Date, ByRef dbPerfMin As Double, ByRef dbPerfMax As Double,
                                        ByRef dbPerfBegin As Double, ByRef dbPerfEnd As Double, ByRef arValues As Double(), ByRef arPerf As Double(), ByRef dcTotalCostAvgStock As Decimal)
-        dbPerfMin = 0 : dbPerfMax = 0 : dbPerfBegin = 0 : dbPerfEnd = 0 : dcTotalCostAvgStock = 0
-        arValues = New Double() {}
-        arPerf = New Double() {}
+        Const stTable As String = "SG_GainTransactions"
+        BddMod.SecurityTSLoad(iCalId, iRound, eRefreshType, stTable, Nothing, 0, False, stAccountIds, False, stSecurity, dDateMax, True, stCurrency, False)
+        Dim aoRows() As DataRow = BddMod.oDataSetMain.Tables(stTable).Select()
+        BddMod.oDataSetMain.Tables.Remove(stTable)
+        Dim oDays As New List(Of String)(aoRows.Select(Function(oRow) oRow("DateDetachment").ToString))
+        For Each iIdSecurity As Integer In aoRows.Select(Function(oRow) CInt(oRow("IdSecurityStock"))).Distinct
+            Dim oParameters As New ParametersSQL
+            oParameters.Add("@id", iIdSecurity, DbType.Int32)
+            oParameters.Add("@max", BddMod.FormatDate_DateToBdd(dDateMax.Date))
+            BddMod.LoadTableBddInTableDts(stTable, "SELECT Date FROM SecurityPrice WHERE IdSecurity = @id AND Date <= @max", BddMod.oConnection, BddMod.oDataSetMain, oParameters)
+            oDays.AddRange(BddMod.oDataSetMain.Tables(stTable).Rows.Cast(Of DataRow).Select(Function(oRow) oRow("Date").ToString))
+            BddMod.oDataSetMain.Tables.Remove(stTable)
+        Next
+        Dim oDates As New SortedSet(Of Date)(oDays.Select(Function(stDay) BddMod.FormatDate_BddToDate(stDay).Date).Where(Function(dDay) dDay > dDateMin.Date)) From {dDateMin.Date, dDateMax.Date}
+        arValues = oDates.Select(Function(dDay) dDay.ToOADate).ToArray
+        arPerf = oDates.Select(Function(dDay) CDbl(aoRows.Sum(Function(oRow) BddMod.Get_TSBalanceOrGain(True, oRow, dDay, 1D, 1D, iRound)))).ToArray
+        dbPerfMin = arPerf.Min : dbPerfMax = arPerf.Max : dbPerfBegin = arPerf(0) : dbPerfEnd = arPerf(arPerf.Length - 1)
+        dcTotalCostAvgStock = -aoRows.Sum(Function(oRow) CDec(oRow("Amount")))
     End Sub
 
 End Class

@@ -6,6 +6,7 @@ Partial Public Class F_TSOBuySell
         Text = If(oRM.GetString("RM_Word_Add_TSO"), Text)
         AddHandler btrn_cancel.Click, Sub() Close()
         AddHandler checkStop.CheckedChanged, AddressOf CB_PaymentOption_SelectedIndexChanged
+        AddHandler cbx_ItemType.SelectedIndexChanged, AddressOf Security_SelectedIndexChanged
         AddHandler RadioSell.CheckedChanged, Sub()
                                                  If Not bGlobalInProgress Then SetFields_Kind(If(RadioSell.Checked, TSStatus.Sell, TSStatus.Buy))
                                              End Sub
@@ -28,6 +29,14 @@ Partial Public Class F_TSOBuySell
 
     Private Sub Unlock_SellOnlyFields()
         cbx_tifexpiration.Enabled = RadioSell.Checked
+    End Sub
+
+    ''' <summary>The security chosen becomes the one the entry prices and stores, as Add and Modify load it.</summary>
+    Private Sub Security_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If bGlobalInProgress Then Exit Sub
+        Dim tvwSecurities As TreeView = CType(Get_Plugin(String.Concat("Add", "SecurityStock"), True).ReturnControlOfItems(), TreeView)
+        recSecuritySelected = Get_SecurityData(tvwSecurities, CInt(cbx_ItemType.SelectedValue))
+        Label18.Text = recSecuritySelected.stCurrency
     End Sub
 
     ''' <summary>A deferred payment has its own payment mode and value date.</summary>

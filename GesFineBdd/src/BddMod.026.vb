@@ -109,15 +109,7 @@ Partial Public Module BddMod
 
     ''' <summary>The security iIdSecurity: its node in the securities' tree oTreeView, else its code in tblSecurity.</summary>
     Public Function Get_SecurityData(ByVal oTreeView As TreeView, ByVal iIdSecurity As Integer) As SecurityStock
-        Dim aoFound() As SecurityStock = Get_SecurityStructureFromSecurityId(oTreeView, iIdSecurity.ToString(CultureInfo.InvariantCulture))
-        If aoFound.Length > 0 Then Return aoFound(0)
-        Dim oSecurity As New SecurityStock With {.iIdSecurity = iIdSecurity, .stName = String.Empty, .stCurrency = String.Empty, .iDecimalMaxSecurity = 4, .iDecimalMaxPrice = 4, .iDecimalDisplayPrice = 2}
-        Dim oParameters As New ParametersSQL
-        oParameters.Add("@id", iIdSecurity, DbType.Int32)
-        Dim oCode As Object = Nothing
-        ExecuteSQLScalar("SELECT Code FROM tblSecurity WHERE SecurityID = @id", oConnection, oCode, False, oParameters)
-        If oCode IsNot Nothing AndAlso Not IsDBNull(oCode) Then oSecurity.stName = oCode.ToString
-        Return oSecurity
+        Return Get_SecurityStructureFromSecurityId(oTreeView, iIdSecurity.ToString(CultureInfo.InvariantCulture))(0)
     End Function
 
     ''' <summary>Loads into the table TC of oDataSetMain the transactions of the account book whose ids are listed in stIds.</summary>

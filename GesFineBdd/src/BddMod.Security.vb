@@ -40,13 +40,16 @@ Partial Public Module BddMod
     ''' <summary>
     ''' Loads into stTable of oDts the rows of TransactionSecurityOrigin of the accounts stAccounts and the securities
     ''' stSecurities (ids joined by commas; empty: all) dated on or before dDate, with the security again under the names
-    ''' its readers use (securityid, idsecurity, iIdSecurity, SECURITYVIEW) and the date as iDateRef.
+    ''' its readers use (securityid, idsecurity, iIdSecurity, SECURITYVIEW), the date as iDateRef, and for the account
+    ''' state (027) the date as DateRevision and DateOperation, the value date as DateEffect, the security as
+    ''' PositionInView and the account's currency as TGVA_Currency.
     ''' </summary>
     Private Sub Load_TSORows(ByVal oDts As DataSet, ByVal stTable As String, ByVal stAccounts As String, ByVal stSecurities As String, ByVal dDate As Date)
         Dim oParameters As New ParametersSQL
         oParameters.Add("@end", FormatDate_TimeToBdd(dDate.Date.AddDays(1).AddSeconds(-1)))
         LoadTableBddInTableDts(stTable, "SELECT t.*, t.IdSecurityStock AS securityid, t.IdSecurityStock AS idsecurity, t.IdSecurityStock AS iIdSecurity, t.IdSecurityStock AS SECURITYVIEW, " &
-                               "t.DateDetachment AS iDateRef FROM TransactionSecurityOrigin t WHERE t.DateDetachment <= @end" & Get_TSOFilter("t.IdAccount", "@a", stAccounts, oParameters) &
+                               "t.DateDetachment AS iDateRef, t.DateDetachment AS DateRevision, t.IdSecurityStock AS PositionInView, a.Sit AS TGVA_Currency, t.DateDetachment AS DateOperation, " &
+                               "t.DateReceipt AS DateEffect FROM TransactionSecurityOrigin t LEFT JOIN Account a ON a.IdAccount = t.IdAccount WHERE t.DateDetachment <= @end" & Get_TSOFilter("t.IdAccount", "@a", stAccounts, oParameters) &
                                Get_TSOFilter("t.IdSecurityStock", "@s", stSecurities, oParameters) & " ORDER BY t.IdAccount, t.IdSecurityStock, t.DateDetachment, t.Id", oConnection, oDts, oParameters)
     End Sub
 
@@ -65,8 +68,9 @@ Partial Public Module BddMod
     ''' <summary>
     ''' The balance (or, bGain, the gain) at dDate of a row of security transactions (TransactionSecurityOrigin, or a
     ''' position SecurityTSBuild makes): the quantity (negative for a sale) times the last price of the security on
-    ''' or before dDate (SecurityPrice; none: the row's price) at the rate dcRate; the gain takes off the amount paid at
-    ''' the rate of its day dcRateCreate. Rounded to iNbDecimal; 0 for a row dated after dDate.
+    ''' or before dDate (SecurityPrice; none: the row's price) at the rate dcRate; the gain takes off the amount paid (026
+    ''' writes a buy's amount negative) at the rate of its day dcRateCreate. Rounded to iNbDecimal; 0 for a row dated
+    ''' after dDate.
     ''' </summary>
     Public Function Get_TSBalanceOrGain(ByVal bGain As Boolean, ByVal oRow As DataRow, ByVal dDate As Date, ByVal dcRate As Decimal, ByVal dcRateCreate As Decimal, ByVal iNbDecimal As Integer) As Decimal
         If FormatDate_BddToDate(oRow("DateDetachment").ToString).Date > dDate.Date Then Return 0D
@@ -74,7 +78,7 @@ Partial Public Module BddMod
         Dim dcNb As Decimal = dcSign * CDec(If(IsDBNull(oRow("NbSecurity")), 0D, oRow("NbSecurity")))
         Dim dcPrice As Decimal = Get_SecurityPriceAt(CInt(oRow("IdSecurityStock")), dDate, CDec(If(IsDBNull(oRow("Value")), 0D, oRow("Value"))))
         Dim dcBalance As Decimal = dcNb * dcPrice * dcRate
-        If bGain Then dcBalance -= dcSign * CDec(If(IsDBNull(oRow("Amount")), 0D, oRow("Amount"))) * dcRateCreate
+        If bGain Then dcBalance -= dcSign * Math.Abs(CDec(If(IsDBNull(oRow("Amount")), 0D, oRow("Amount")))) * dcRateCreate
         Return Math.Round(dcBalance, iNbDecimal)
     End Function
 

@@ -72,8 +72,8 @@ End Module
 Partial Public Module BddMod
 
     ''' <summary>
-    ''' The securities (nodes of oTreeView whose Tag is a SecurityStock) whose ids are in stListId (a comma list
-    ''' as Get_SQLWhereFromDataTable gives it), in the order of the tree.
+    ''' The securities whose ids are in stListId (a comma list as Get_SQLWhereFromDataTable gives it): those of the
+    ''' nodes of oTreeView whose Tag is a SecurityStock, in the order of the tree, then the others from tblSecurity.
     ''' </summary>
     Public Function Get_SecurityStructureFromSecurityId(ByVal oTreeView As TreeView, ByVal stListId As String) As SecurityStock()
         Dim oIds As New HashSet(Of Integer)
@@ -83,7 +83,21 @@ Partial Public Module BddMod
         Next
         Dim oList As New List(Of SecurityStock)
         If oTreeView IsNot Nothing Then Add_SecurityStock(oTreeView.Nodes, oIds, oList)
+        For Each iId As Integer In oIds
+            If Not oList.Exists(Function(o) o.iIdSecurity = iId) Then oList.Add(Get_SecurityOfTable(iId))
+        Next
         Return oList.ToArray
+    End Function
+
+    ''' <summary>The security iIdSecurity as tblSecurity holds it: its code as its name (empty when it is not there).</summary>
+    Private Function Get_SecurityOfTable(ByVal iIdSecurity As Integer) As SecurityStock
+        Dim oSecurity As New SecurityStock With {.iIdSecurity = iIdSecurity, .stName = String.Empty, .stCurrency = String.Empty, .iDecimalMaxSecurity = 4, .iDecimalMaxPrice = 4, .iDecimalDisplayPrice = 2}
+        Dim oParameters As New ParametersSQL
+        oParameters.Add("@id", iIdSecurity, DbType.Int32)
+        Dim oCode As Object = Nothing
+        ExecuteSQLScalar("SELECT Code FROM tblSecurity WHERE SecurityID = @id", oConnection, oCode, False, oParameters)
+        If oCode IsNot Nothing AndAlso Not IsDBNull(oCode) Then oSecurity.stName = oCode.ToString
+        Return oSecurity
     End Function
 
     Private Sub Add_SecurityStock(ByVal oNodes As TreeNodeCollection, ByVal oIds As HashSet(Of Integer), ByVal oList As List(Of SecurityStock))

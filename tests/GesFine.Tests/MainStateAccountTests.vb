@@ -41,14 +41,15 @@ Public Class MainStateAccountTests
         Update_PluginReset()
     End Sub
 
-    ''' <summary>An account in the reference currency with 2 decimals (Account) and a holder's link to it as the account panel writes it (crypted name, place, Auth mark).</summary>
-    Private Shared Sub Add_Account(ByVal stHolderCrypted As String, ByVal iIdAccount As Integer, ByVal stName As String)
+    ''' <summary>An account of the kind eKind in the reference currency with 2 decimals (Account) and a holder's link to it as the account panel writes it (crypted name, place, Auth mark).</summary>
+    Friend Shared Sub Add_Account(ByVal stHolderCrypted As String, ByVal iIdAccount As Integer, ByVal stName As String, Optional ByVal eKind As AType = AType.Compte_courant)
         Dim stName_ As String = New GesFineClass.EncryptData(Get_StringId(), Get_StringId()).EncryptData(stName)
         Dim oParam As New ParametersSQL
         oParam.Add("@account", stName_)
         oParam.Add("@auth", New GesFineClass.EncryptData(Get_StringId(), C_HOLDER & stHolderCrypted.Substring(0, 9) & iIdAccount & stName_.Substring(0, 9)).EncryptData("bAuth"))
         oParam.Add("@currency", Get_CurrencyRefIso())
-        Assert.True(ExecuteSQLNonQuery("INSERT INTO Account (IdAccount, DesHolderCrypted, IdCurrent, AlertLow, Sit) VALUES (" & iIdAccount & ", @account, 2, 2, @currency)", oConnection, False, False, False, oParam))
+        oParam.Add("@kind", CInt(eKind), DbType.Int32)
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO Account (IdAccount, DesHolderCrypted, IdCurrent, AlertLow, Sit, IdKind) VALUES (" & iIdAccount & ", @account, 2, 2, @currency, @kind)", oConnection, False, False, False, oParam))
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage, Auth) VALUES (" & iIdAccount & ", " & C_HOLDER & ", @account, " & iIdAccount & ", @auth)", oConnection, False, False, False, oParam))
     End Sub
 
