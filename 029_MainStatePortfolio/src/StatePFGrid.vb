@@ -66,7 +66,7 @@ Friend Module StatePFGrid
         oRoot.Tag = New TSTag
         For Each oRow As DataRow In oTable.Select(String.Empty, "idaccount, securityid")
             Dim iAccount As Integer = CInt(oRow("idaccount")), iSecurity As Integer = CInt(oRow("securityid"))
-            If oFilter IsNot Nothing AndAlso oFilter.Count > 0 AndAlso Not oFilter.Contains(iAccount) Then Continue For
+            If oFilter IsNot Nothing AndAlso oFilter.Count > 0 AndAlso Not oFilter.Cast(Of Object()).Any(Function(o) CInt(o(0)) = iAccount) Then Continue For
             Dim oAccountNode As AdvancedDataGridView.TreeGridNode = Get_ChildNode(oRoot.Nodes, iAccount, False)
             If oAccountNode Is Nothing Then
                 Dim oTag As New TSTag With {.strAccount = Get_AccountData(iAccount)}

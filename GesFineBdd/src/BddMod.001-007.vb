@@ -264,11 +264,21 @@ Partial Public Module BddMod
     Public Const AccountImage_AccessUnknown As String = "icon_flaggrey.ico"
 
     ''' <summary>
-    ''' The accounts whose securities must be loaded (SecurityTSLoad), as a list and in stList ("id, id"). The
-    ''' securities' tables are hidden in 026_MainSecurityTS, so none is known here: an empty list, stList unchanged.
+    ''' The accounts whose securities must be loaded (SecurityTSLoad): those ticked in the account panel (032), one item
+    ''' an account {its id, its name}, and their ids in stList ("id, id"); none ticked or no panel: an empty list and
+    ''' stList empty (every account).
     ''' </summary>
     Public Function Get_AccountListSecurityCheck(ByRef stList As String) As ArrayList
-        Return New ArrayList
+        Dim alAccounts As New ArrayList
+        Dim oPlugin As PluginUIInterface.IPlugin = Get_Plugin("SelectAccount", False)
+        Dim oAccounts As Object = If(oPlugin Is Nothing, Nothing, oPlugin.ReturnCheckedItem(String.Empty))
+        If TypeOf oAccounts Is AccountHolder() Then
+            For Each oAccount As AccountHolder In CType(oAccounts, AccountHolder())
+                alAccounts.Add(New Object() {oAccount.iIdAccount, oAccount.stNameDecrypted})
+            Next
+        End If
+        stList = String.Join(", ", alAccounts.Cast(Of Object()).Select(Function(o) o(0).ToString))
+        Return alAccounts
     End Function
 
     ''' <summary>The id (TableCurrency.id_cn) of the reference currency; 0 when it is not in the table.</summary>

@@ -322,7 +322,7 @@ Partial Public Module BddMod
             oTable = oDts.Tables("TSTree")
         End If
         If Not oTable.Columns.Contains("IdAccount") OrElse Not oTable.Columns.Contains("IdSecurityStock") Then Return New List(Of DataRow())
-        Return oTable.Rows.Cast(Of DataRow).Where(Function(r) alAccounts Is Nothing OrElse alAccounts.Count = 0 OrElse alAccounts.Contains(CInt(r("IdAccount")))) _
+        Return oTable.Rows.Cast(Of DataRow).Where(Function(r) alAccounts Is Nothing OrElse alAccounts.Count = 0 OrElse alAccounts.Cast(Of Object()).Any(Function(o) CInt(o(0)) = CInt(r("IdAccount")))) _
             .GroupBy(Function(r) CInt(r("IdAccount")) & "|" & CInt(r("IdSecurityStock"))).Select(Function(g) g.ToArray).ToList
     End Function
 

@@ -50,11 +50,11 @@ Public Class SecurityStateTests
     End Function
 
     ''' <summary>
-    ''' A buy (or a sale) of Broker entered in 026's dialog as its toolbar opens it; after the save, the read-back of its
-    ''' id stops at a hidden string with a message, then the dialog is closed.
+    ''' A buy (or a sale) of Broker (or the account iAccount) entered in 026's dialog as its toolbar opens it; after the
+    ''' save, the read-back of its id stops at a hidden string with a message, then the dialog is closed.
     ''' </summary>
-    Private Shared Sub Trade(ByVal bSell As Boolean, ByVal stSecurity As String, ByVal dcNb As Decimal, ByVal dcPrice As Decimal, ByVal iDays As Integer)
-        Run_WithDialogs(Sub() Get_Plugin("MainSecurityTS", True).OpenForm1(FormType.FTAdd, IntPtr.Zero, New Object() {New TransactionSecurityOrigin With {.iIdAccount = 1}}),
+    Private Shared Sub Trade(ByVal bSell As Boolean, ByVal stSecurity As String, ByVal dcNb As Decimal, ByVal dcPrice As Decimal, ByVal iDays As Integer, Optional ByVal iAccount As Integer = 1)
+        Run_WithDialogs(Sub() Get_Plugin("MainSecurityTS", True).OpenForm1(FormType.FTAdd, IntPtr.Zero, New Object() {New TransactionSecurityOrigin With {.iIdAccount = iAccount}}),
                         Sub(oForm)
                             Find(Of RadioButton)(oForm, If(bSell, "RadioSell", "RadioBuy")).Checked = True
                             Dim oSecurity As ComboBox = Find(Of ComboBox)(oForm, "cbx_ItemType")
@@ -88,18 +88,24 @@ Public Class SecurityStateTests
                      oDataSetMain.Tables("Price_Test").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString & " " & r(1).ToString & " " & CDec(r(2)).ToString(Globalization.CultureInfo.InvariantCulture)).ToArray)
     End Sub
 
+    ''' <summary>Bank, not ticked, also holds BETA: left out.</summary>
     <Fact>
     Public Sub Portfolio029_ShowsEachSecurityByNameWithItsPurchasesSalesAndValue()
+        Trade(False, "BETA", 3, 40, -2, 2)
         Dim oGrid As TreeGridView = CType(Open("MainStatePortfolio").ReturnControlOfItems(), TreeGridView)
         Dim oCell As Func(Of TreeGridNode, String, String) = Function(n, stColumn) CDec(n.Cells(oGrid.Columns(stColumn).Index).Value).ToString(Globalization.CultureInfo.InvariantCulture)
         Assert.Equal({"ACME -200 100 180", "BETA -200 0 225"},
                      Get_Nodes(oGrid.Nodes).Where(Function(n) n.Level = 3).Select(Function(n) n.Cells(0).Value.ToString & " " & oCell(n, "PFGridBuyAmount") & " " & oCell(n, "PFGridSellAmount") & " " & oCell(n, "PFGridMktValue")).ToArray)
     End Sub
 
+    ''' <summary>Bank, not ticked, also holds BETA: left out, the chart's title names Broker only.</summary>
     <Fact>
-    Public Sub StateSecurity030_ChartShowsTheSecuritiesOfTheAccountWithTheirValues()
+    Public Sub StateSecurity030_ChartShowsTheSecuritiesOfTheTickedAccountWithTheirValues()
+        Trade(False, "BETA", 3, 40, -2, 2)
         Open("MainStateSecurity")
-        Dim oPane As ZedGraph.GraphPane = Find(Of ZedGraph.ZedGraphControl)(oHost, "Graph_StateS").MasterPane.PaneList(0)
+        Dim oPanes As ZedGraph.PaneList = Find(Of ZedGraph.ZedGraphControl)(oHost, "Graph_StateS").MasterPane.PaneList
+        Assert.Equal("Broker", oPanes(2).Title.Text)
+        Dim oPane As ZedGraph.GraphPane = oPanes(0)
         Dim oBalance As ZedGraph.CurveItem = oPane.CurveList("Balance")
         Dim astShown As String() = Enumerable.Range(0, oBalance.Points.Count).Where(Function(i) oPane.YAxis.Scale.TextLabels(i) IsNot Nothing).Select(Function(i) oPane.YAxis.Scale.TextLabels(i) & " " & oBalance.Points(i).X).ToArray
         Assert.Equal({"ACME 180", "BETA 225"}, astShown.Select(Function(st) st.Split(" "c)(0) & " " & st.Split(" "c).Last).OrderBy(Function(st) st).ToArray)
