@@ -73,6 +73,14 @@ Public Class F_Cur
             'Load table country in the dataset
             LoadTableBddInTableDts("TableCountry", sSQL, oConnection, oDataSetMain, Nothing)
 
+            'The quote sources of the source editor (T_Source, Quotations) are offered beside them
+            Dim oParameters As New ParametersSQL
+            oParameters.Add("@Data", CInt(SourceImportedData.Quotation), DbType.Int32)
+            LoadTableBddInTableDts("TableCurrencyQuoteSource", "SELECT iIdSource AS id_s, stName AS nm_s FROM T_Source WHERE iSourceImportedData=@Data ORDER BY stName;", oConnection, oDataSetMain, oParameters)
+            For Each oDataRow As DataRow In oDataSetMain.Tables("TableCurrencyQuoteSource").Rows
+                oDataSetMain.Tables("TableCountry").ImportRow(oDataRow)
+            Next
+
             'Extend row name
             For Each oDataRow As DataRow In oDataSetMain.Tables("TableCountry").Rows
                 If oDataRow("id_s") IsNot DBNull.Value Then
@@ -146,6 +154,7 @@ Public Class F_Cur
             AddHandler DGV_CurrencyManaged.DragEnter, AddressOf DGV_CurrencyManaged_DragEnter
             AddHandler DGV_CurrencyManaged.DragDrop, AddressOf DGV_CurrencyManaged_DragDrop
             AddHandler DGV_CurrencyManaged.MouseMove, AddressOf DGV_CurrencyManaged_MouseMove
+            DGV_ComboCellConvert(DGV_CurrencyManaged)
             AddHandler DGV_CurrencyManaged.CellValuePushed, AddressOf DGV_CurrencyManaged_CellValuePushed
             AddHandler DGV_CurrencyManaged.CellClick, AddressOf DGV_CurrencyManaged_CellClick
             AddHandler DGV_CurrencyManaged.UserDeletingRow, AddressOf DGV_CurrencyManaged_UserDeletingRow
@@ -228,6 +237,8 @@ Public Class F_Cur
             'DataGridview
             Presentation_DGVReadOnly(Frm.DGV_CurrencyList)
             Presentation_DGVReadOnly(Frm.DGV_CurrencyManaged)
+            ' The managed currencies' source column stays editable (their designer makes only the other columns read-only).
+            Frm.DGV_CurrencyManaged.ReadOnly = False
 
             Return True
 
@@ -417,10 +428,11 @@ Public Class F_Cur
 
             If e.RowIndex >= 0 AndAlso e.ColumnIndex = DGV_CurrencyManaged_id_sd.Index AndAlso Not SharedContext.IsCancelled Then
 
-                Dim newSource As Integer = CInt(e.Value)
+                ' The empty line's value "StarNone" (Open) reads as 0: no source.
+                Dim newSource As Integer = CInt(Val(e.Value))
                 Dim RowChanged As DataRow
 
-                ' Acts as a re-entry guard. The row is edited and its cell replaced below, and any
+                ' Acts as a re-entry guard. The row is edited below, and any
                 ' push that arrives meanwhile is ignored. The flag must be reset on every exit,
                 ' including the Catch; otherwise every later source change is dropped.
                 SharedContext.IsCancelled = True
@@ -459,8 +471,7 @@ Public Class F_Cur
                     ' goes through arPendingCurrencyUpdate, not DataSet change tracking.
                     RowChanged.AcceptChanges()
 
-                    'Change the combobox when client click on one    
-                    DGV_CurrencyManaged_ChangeCellType(e.RowIndex)
+                    ' The cell being set is not replaced here: Mono's grid goes on with it after this event.
 
                     'Add the currency to the array
                     oCurrency.UpdateKind = UpdateType.Update

@@ -126,6 +126,7 @@ Partial Public Class SourceEditorForm
                 ' A DataError in either grid is routed to its reset handler instead of the default
                 ' grid error dialog.
                 AddHandler DataGridView1.CellClick, AddressOf OnNavigationCellClick
+                DGV_ComboCellConvert(DataGridView1)
                 AddHandler DataGridView1.CellValueChanged, AddressOf OnCellEditRequested
                 AddHandler DataGridView1.DataError, AddressOf ResetParameterCell
                 AddHandler DataGridView1.UserDeletingRow, AddressOf OnUserDeletingRowRefresh

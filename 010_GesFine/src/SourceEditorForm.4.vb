@@ -131,7 +131,7 @@ Partial Public Class SourceEditorForm
 
             Select Case oIt
 
-                Case BddMod.SourceImportedData.Lexique, BddMod.SourceImportedData.Nomenclature
+                Case BddMod.SourceImportedData.Lexique, BddMod.SourceImportedData.Nomenclature, BddMod.SourceImportedData.Edition, BddMod.SourceImportedData.Result
 
                     ComboBox6.Enabled = e
 
@@ -255,6 +255,11 @@ Partial Public Class SourceEditorForm
 
             'charger tables parametres
             Select Case e
+
+                ' The kinds of the sources tree take the formats that the format editor makes (menu: Data).
+                Case BddMod.SourceImportedData.General To BddMod.SourceImportedData.BalanceSheet
+
+                    Get_FormatListCombo(ComboBox3, "dbo_FORMAT", c, BddMod.FormatDataType.Data, SharedContext.IsRunning)
 
                 Case BddMod.SourceImportedData.Lecture, _
                      BddMod.SourceImportedData.Lexique, _

@@ -343,6 +343,8 @@ Partial Public Class SourceEditorForm
                 ' The import type decides which column layout the format dialog shows. CSV, XLS
                 ' and ODS all share TEXT_NUM.
                 Select Case stcImpData
+                    Case SourceImportedData.General To SourceImportedData.BalanceSheet
+                        oDataType = FormatDataType.Data
                     Case SourceImportedData.CSV, SourceImportedData.XLS, SourceImportedData.ODS
                         oDataType = FormatDataType.TEXT_NUM
                     Case SourceImportedData.Mail_Bassin

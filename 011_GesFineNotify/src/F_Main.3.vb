@@ -421,6 +421,8 @@ Partial Public Class F_Main
                 oXmlDocumentDb.Load(Path.Combine(Path.GetDirectoryName(stPathFileDB), NomFicSetting))
             End If
 
+            ' The connection string can only change on a closed connection (an import leaves it open).
+            oConnection.Close()
             If bPropertyFileDb = True Then 'Exists DB
                 'load new value
                 IdHolderConnected = GetXml_KeyInteger(oXmlDocumentDb, C_XN.Holder_IdHolder, String.Empty)

@@ -119,6 +119,57 @@ Public Class NotifyTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The daily import (on: its settings key, hidden: 1473716583) stores the rate that the quote server gives and leaves
+    ''' the connection open; the tray menu's Setup then opens and its OK saves the settings.
+    ''' </summary>
+    <Fact>
+    Public Sub SetupMenu_AfterTheDailyImport_OpensAndSaves()
+        Dim stDir As String = UseNewDatabase()
+        BddMod.stPathSetting = Path.Combine(stDir, BddMod.NomFicSetting)
+        BddMod.SetXml_KeyValue("1473716583", True)
+        Dim oPort As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        oPort.Start()
+        Dim iPort As Integer = CType(oPort.LocalEndpoint, Net.IPEndPoint).Port
+        oPort.Stop()
+        Dim oServer As Net.HttpListener = QuoteServer.QuoteServer.Start(iPort)
+        Dim oCultures() As Globalization.CultureInfo = {Threading.Thread.CurrentThread.CurrentCulture, Threading.Thread.CurrentThread.CurrentUICulture,
+                                                         Globalization.CultureInfo.DefaultThreadCurrentCulture, Globalization.CultureInfo.DefaultThreadCurrentUICulture}
+        ' The source, its format and the managed currency as the main program's editors store them (the notifier has no screen for them).
+        BddMod.ExecuteSQLNonQuery("INSERT INTO T_Format (iIdFormat, stName, iKind, bStartRow, iFieldSeparator) VALUES (1, 'Quotes', 1, 1, 0); " &
+            "INSERT INTO T_FormatColumn (iIdFormat, iIndex, iColumn) VALUES (1, 0, 1), (1, 1, 17), (1, 2, 18); " &
+            "INSERT INTO T_Source (iIdSource, stName, iSourceImportedData, stURL, stParametersString, iSourceMethod, iIdFormat) VALUES (1, 'Quote server', 5, 'http://127.0.0.1:" & iPort & "/', 'code={0}&from={1}&to={2}', 1, 1); " &
+            "INSERT INTO T_SourceParameter (iIdSource, iIndex, iParameter) VALUES (1, 0, 1), (1, 1, 3), (1, 2, 4); " &
+            "INSERT INTO TableCurrencyManaged (id_cy, id_cn, id_sd) VALUES ('USD', 840, '1');", BddMod.oConnection)
+        Try
+            Using oForm As New GesFineNotify.F_Main
+                GetType(GesFineNotify.F_Main).Assembly.GetType("GesFineNotify.ModMain").GetField("oFormMain", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, oForm)
+                RunClosingDialogs(Sub() GetType(GesFineNotify.F_Main).GetMethod("Load_Notifications", Hidden).Invoke(oForm, {False}))
+                Assert.Equal(1 + 42 / 100 + Date.Today.Day / 10000, CDbl(Scalar("SELECT Value FROM CurrencyValue WHERE IdCurrency = 'USD'")), 6)
+
+                Dim shown As List(Of String) = Run_WithDialogs(Sub() MenuItem(oForm, "ThemeMonitoring").PerformClick(),
+                                                               Sub(oSetup As Form)
+                                                                   CType(oSetup.Controls.Find("NUD_LiquidationPeriod", True)(0), NumericUpDown).Value = 6
+                                                                   CType(oSetup.Controls.Find("OK", True)(0), Button).PerformClick()
+                                                               End Sub)
+                Assert.Empty(shown)
+            End Using
+            Dim oSaved As New Xml.XmlDocument
+            oSaved.Load(BddMod.stPathSetting)
+            Assert.Equal(6, BddMod.GetXml_KeyInteger(oSaved, "TimerMainInterval", String.Empty))
+        Finally
+            oServer.Stop()
+            Threading.Thread.CurrentThread.CurrentCulture = oCultures(0)
+            Threading.Thread.CurrentThread.CurrentUICulture = oCultures(1)
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = oCultures(2)
+            Globalization.CultureInfo.DefaultThreadCurrentUICulture = oCultures(3)
+            BddMod.stPathSetting = String.Empty
+            BddMod.oConnection.Close()
+            SQLiteConnection.ClearAllPools()
+            Directory.Delete(stDir, True)
+        End Try
+    End Sub
+
     Private Shared Function MenuItem(ByVal oForm As GesFineNotify.F_Main, ByVal stName As String) As ToolStripMenuItem
         Return CType(GetType(GesFineNotify.F_Main).GetProperty(stName, Hidden).GetValue(oForm), ToolStripMenuItem)
     End Function
