@@ -282,6 +282,10 @@ Partial Public Class F_Login
             If oNodeSelect Is Nothing = True Then
                 Call SetXml_KeyValue(StringDecoder.DecodeString(-1934147648), 0, String.Empty)
             End If
+            'PrecisionValue (the significant digits of the rates of 004 and 018)
+            If GetXml_KeyString(XmlDocReference, _cKeyValue, String.Empty) = String.Empty Then
+                Call SetXml_KeyValue(_cKeyValue, 5, String.Empty)
+            End If
             'Last Backup
             oNodeSelect = XmlDocReference.SelectSingleNode(String.Format(stPathXMLKey, StringDecoder.DecodeString(-1934141200), StringDecoder.DecodeString(-1934103676)))
             ' Created empty here and filled in just below, so it must stay before that check.

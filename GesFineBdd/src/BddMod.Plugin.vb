@@ -115,14 +115,14 @@ Partial Public Module BddMod
         Return stGroup & "|PluginGroup_" & stGroup & ";" & stName & "|" & stName
     End Function
 
-    ''' <summary>The assembly of a DLL when it is a plug-in's (it references PluginUIInterface), otherwise Nothing.</summary>
+    ''' <summary>The assembly of a DLL when it is a plug-in's (it references PluginUIInterface, or GesFineBdd, whose DashboardTilePlugin the tiles' classes inherit), otherwise Nothing.</summary>
     Private Function Get_PluginAssembly(ByVal stFile As String) As Assembly
         Try
             Dim oName As AssemblyName = AssemblyName.GetAssemblyName(stFile)
             Dim oAssembly As Assembly = Get_AssemblyLoaded(oName.Name)
             If oAssembly Is Nothing Then oAssembly = Assembly.LoadFrom(stFile)
             For Each oReference As AssemblyName In oAssembly.GetReferencedAssemblies()
-                If oReference.Name = "PluginUIInterface" Then Return oAssembly
+                If oReference.Name = "PluginUIInterface" OrElse oReference.Name = GetType(BddMod).Assembly.GetName.Name Then Return oAssembly
             Next
         Catch ex As Exception
             ' Not a .NET assembly, or one that cannot load here: not a plug-in.
@@ -145,13 +145,14 @@ Partial Public Module BddMod
         Return Nothing
     End Function
 
-    ''' <summary>The row of a plug-in from its key or one of its other names (PluginKeyAliases, its class); Nothing when none.</summary>
+    ''' <summary>The row of a plug-in from its key, its DLL (a name or a path, with or without .dll) or one of its other names (PluginKeyAliases, its class); Nothing when none.</summary>
     Public Function Get_PluginRow(ByVal stKey As String) As DataRow
         If String.IsNullOrEmpty(stKey) Then Return Nothing
         SyncLock oLock_T_Plugin
             Dim oTable As DataTable = Get_PluginTable()
             If oTable.Rows.Count = 0 Then Load_PluginTable()
             stKey = stKey.Split("|"c)(0)
+            stKey = stKey.Substring(stKey.LastIndexOfAny(New Char() {"/"c, "\"c}) + 1)
             If stKey.EndsWith(".dll", StringComparison.OrdinalIgnoreCase) Then stKey = Path.GetFileNameWithoutExtension(stKey)
             Dim stAlias As String = Nothing
             If PluginKeyAliases.TryGetValue(stKey, stAlias) Then stKey = stAlias

@@ -2,8 +2,8 @@ Imports GesFineBdd.BddMod
 Imports Xunit
 
 ''' <summary>
-''' The dashboard tiles (002 to 007), each made as the host makes it (its PluginClass, kept in the plug-in table) and
-''' shown in a window: the data they load and the entries they write.
+''' The dashboard tiles (002 to 007), each asked from the plug-in table of the run folder as the main window asks it
+''' (Get_Plugin) and shown in a window: the data they load and the entries they write.
 ''' </summary>
 Public Class DashboardTests
     Implements IDisposable
@@ -19,11 +19,12 @@ Public Class DashboardTests
         If oHost IsNot Nothing Then oHost.Dispose()
         If oAccountHost IsNot Nothing Then oAccountHost.Dispose()
         SelectAccount.AccountSetting.oMultiOrSingleMode = MultiOrSingleMode.Multi
+        Update_PluginReset()
     End Sub
 
-    ''' <summary>The tile made, registered under its key, shown and loaded (no message on the way).</summary>
-    Private Function Show_Tile(ByVal stKey As String, ByVal oTile As PluginUIInterface.IPlugin) As Form
-        Set_Plugin(stKey, oTile)
+    ''' <summary>The tile of the key in the plug-in table, made, shown and loaded (no message on the way).</summary>
+    Private Function Show_Tile(ByVal stKey As String) As Form
+        Dim oTile As PluginUIInterface.IPlugin = Get_Plugin(stKey)
         Assert.Empty(Run_WithDialogs(Sub()
                                          oHost = Show_Plugin(oTile)
                                          oTile.LoadDataAll(CInt(RefreshType.All))
@@ -33,7 +34,7 @@ Public Class DashboardTests
 
     ''' <summary>A plug-in that hands out a tree (the security-list panel as the MyList tile reads it).</summary>
     Private Sub Add_TreePanel(ByVal stKey As String, ByVal oTree As TreeView)
-        Set_Plugin(stKey, New TreePanel(oTree))
+        Set_PluginMade(stKey, New TreePanel(oTree))
     End Sub
 
     ''' <summary>The account panel (032) as the main window shows it: the accounts (id, name, currency) of the holder C_HOLDER, ticked in its tree.</summary>
@@ -64,19 +65,9 @@ Public Class DashboardTests
         Next
     End Sub
 
-    ''' <summary>The plug-in object of a key in the plug-in table (its row added when missing).</summary>
-    Private Sub Set_Plugin(ByVal stKey As String, ByVal oPlugin As PluginUIInterface.IPlugin)
-        Dim oRow As DataRow = Get_PluginTable().Rows.Find(stKey)
-        If oRow Is Nothing Then
-            Get_PluginTable().Rows.Add(stKey, 0, "", "", 0, "", "", oPlugin, 0)
-        Else
-            oRow(C_COLUMN_PLUGIN_OBJECT) = oPlugin
-        End If
-    End Sub
-
     <Fact>
     Public Sub EventNote_AddedEventIsSavedAndListed()
-        Dim oTile As Form = Show_Tile("DashboardEventNote", New DashboardEventNote.PluginClass)
+        Dim oTile As Form = Show_Tile("DashboardEventNote")
 
         Assert.Empty(Run_WithDialogs(Sub() Find(Of ToolStrip)(oTile, "Tool_EventNote").Items("Btn_EV_Add").PerformClick(),
                                      Sub(oDialog)
@@ -96,7 +87,7 @@ Public Class DashboardTests
 
     <Fact>
     Public Sub EventNote_EventWithoutWordingGetsTheMessage()
-        Dim oTile As Form = Show_Tile("DashboardEventNote", New DashboardEventNote.PluginClass)
+        Dim oTile As Form = Show_Tile("DashboardEventNote")
         Dim stMessage As String = String.Empty
 
         Assert.Empty(Run_WithDialogs(Sub() Find(Of ToolStrip)(oTile, "Tool_EventNote").Items("Btn_EV_Add").PerformClick(),
@@ -113,14 +104,13 @@ Public Class DashboardTests
 
     <Fact>
     Public Sub EventNote_NoteIsSavedAndReadBack()
-        Dim oPlugin As New DashboardEventNote.PluginClass
-        Dim oTile As Form = Show_Tile("DashboardEventNote", oPlugin)
+        Dim oTile As Form = Show_Tile("DashboardEventNote")
         Dim oNote As RichTextBox = Find(Of RichTextBox)(oTile, "RTB_NotePad")
 
         oNote.Text = "Call the bank on Monday"
         Assert.Empty(Run_WithDialogs(Sub() oTile.ValidateChildren()))
         oNote.Text = String.Empty
-        Assert.Empty(Run_WithDialogs(Sub() oPlugin.LoadData1(0)))
+        Assert.Empty(Run_WithDialogs(Sub() Get_Plugin("DashboardEventNote").LoadData1(0)))
 
         Assert.Equal("Call the bank on Monday", oNote.Text.Trim)
     End Sub
@@ -130,7 +120,7 @@ Public Class DashboardTests
         ExecuteSQLNonQuery("INSERT INTO tblSecurity (SecurityID, Code, SourceID, Type) VALUES (1, 'ABC', 1, 0), (2, 'CASH', 1, " & SecurityTypeCash & ");" &
                            "INSERT INTO tblPriceImport (SecurityID, PriceDateNext) VALUES (1, '2024-05-01 00:00:00'), (2, '2024-06-01 00:00:00');", oConnection)
 
-        Dim oTile As Form = Show_Tile("DashboardInfo", New DashboardInfo.PluginClass)
+        Dim oTile As Form = Show_Tile("DashboardInfo")
 
         Assert.Equal(String.Format(oRM.GetString("L_Import"), New Date(2024, 5, 2).ToShortDateString), Find(Of Label)(oTile, "L_DateImport").Text)
         Assert.Equal(String.Format(oRM.GetString("L_Today"), Date.Today.ToLongDateString), Find(Of Label)(oTile, "L_DateToday").Text)
@@ -144,7 +134,7 @@ Public Class DashboardTests
             Add_CurrencyValue(New CurrencyValue With {.stIdCurrency = CStr(oRate(0)), .dDate = CDate(oRate(1)), .dbValue = CDbl(oRate(2))}, True)
         Next
 
-        Dim oTile As Form = Show_Tile("DashboardCurrency", New DashboardCurrency.PluginClass)
+        Dim oTile As Form = Show_Tile("DashboardCurrency")
 
         Assert.Equal(1, Find(Of ListView)(oTile, "LV_Currency").VirtualListSize)
         Dim oRow As DataRow = oDataSetMain.Tables(_cTableCurrencyVirtual).Rows(0)
@@ -161,7 +151,7 @@ Public Class DashboardTests
             ExecuteSQLNonQuery("INSERT INTO T_Transaction (F_Holder, F_Account, F_DateOperation, F_Value, F_Archive) VALUES (" & C_HOLDER & ", " & oLine(0) & ", '" & FormatDate_DateToBdd(Date.Today) & "', " & oLine(1) & ", " & If(oLine.Length > 2, 1, 0) & ")", oConnection)
         Next
 
-        Dim oTile As Form = Show_Tile("DashboardAccount", New DashboardAccount.PluginClass)
+        Dim oTile As Form = Show_Tile("DashboardAccount")
 
         Assert.Equal(4, Find(Of ListView)(oTile, "LV_Account").VirtualListSize)
         Dim oLines As DataTable = oDataSetMain.Tables(TlRedondance)
@@ -182,7 +172,7 @@ Public Class DashboardTests
                                C_HOLDER & ", 1, '" & FormatDate_DateToBdd(Date.Today) & "', " & CDbl(oLine(0)).ToString(Globalization.CultureInfo.InvariantCulture) & ", 5, 9, '" & stCategory & "', '" & Encrypt(0, CStr(oLine(1))) & "')", oConnection)
         Next
 
-        Dim oTile As Form = Show_Tile("DashboardCategory", New DashboardCategory.PluginClass)
+        Dim oTile As Form = Show_Tile("DashboardCategory")
 
         Dim oPane As ZedGraph.GraphPane = Find(Of ZedGraph.ZedGraphControl)(oTile, "Graph_Cat").MasterPane.PaneList(0)
         Assert.Equal(3, oPane.CurveList.Count)
@@ -216,7 +206,7 @@ Public Class DashboardTests
         If oDataSetLive.Tables.Contains(oLive.TableName) Then oDataSetLive.Tables.Remove(oLive.TableName)
         oDataSetLive.Tables.Add(oLive)
 
-        Dim oTile As Form = Show_Tile("DashboardMyList", New DashboardMyList.PluginClass)
+        Dim oTile As Form = Show_Tile("DashboardMyList")
 
         Assert.Equal("Watched", Find(Of ToolStrip)(oTile, "ToolStrip_MyList").Items.OfType(Of ToolStripComboBox)().First(Function(c) c.Name = "TSC_MyList").Text)
         Assert.Equal(2, Find(Of ListView)(oTile, "LV_MyList").VirtualListSize)

@@ -121,6 +121,26 @@ Public Class MainProgramTests
         End Using
     End Sub
 
+    ''' <summary>The currency tile (004), asked from the plug-in table, on the settings that the login makes at the first start.</summary>
+    <Fact>
+    Public Sub CurrencyTile_OnTheSettingsOfTheFirstStart_ShowsTheRatesWithTheirDecimals()
+        Show_Login().Dispose()
+        Dim dLast As Date = Get_DateLastWorkingDay(Date.Today.AddDays(-1), Globalization.CultureInfo.CurrentCulture, WorkingDayType.BankOpen)
+        Dim dBefore As Date = Get_DateLastWorkingDay(dLast.AddDays(-1), Globalization.CultureInfo.CurrentCulture, WorkingDayType.BankOpen)
+        For Each oRate As Object() In {New Object() {"EUR", 1.0, 1.0}, New Object() {"USD", 1.08, 1.1}, New Object() {"GBP", 0.85, 0.84}}
+            Add_CurrencyValue(New CurrencyValue With {.stIdCurrency = CStr(oRate(0)), .dDate = dBefore, .dbValue = CDbl(oRate(1))}, True)
+            Add_CurrencyValue(New CurrencyValue With {.stIdCurrency = CStr(oRate(0)), .dDate = dLast, .dbValue = CDbl(oRate(2))}, True)
+        Next
+        Dim oTile As PluginUIInterface.IPlugin = Get_Plugin("DashboardCurrency")
+        Using oHost As Form = Show_Plugin(oTile)
+            Quiet(Sub() oTile.LoadDataAll(CInt(RefreshType.All)))
+        End Using
+
+        Dim oRates As Dictionary(Of String, String) = oDataSetMain.Tables(_cTableCurrencyVirtual).Rows.Cast(Of DataRow).ToDictionary(Function(r) r("Currency").ToString, Function(r) r(_cFieldReferenceSymbol).ToString)
+        Assert.Equal(1.1D.ToString("N4"), oRates("EUR/USD"))
+        Assert.Equal(0.84D.ToString("N5"), oRates("EUR/GBP"))
+    End Sub
+
     <Fact>
     Public Sub About_OpensWithItsPicture()
         Dim oPicture As Image = Nothing

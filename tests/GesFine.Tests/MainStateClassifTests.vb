@@ -38,4 +38,10 @@ Public Class MainStateClassifTests
         Assert.Equal(oRM.GetString("A_SMSCMenu_Copy"), stMessage)
     End Sub
 
+    <Fact>
+    Public Sub Load_FindsTheSecurityPanelUnderTheFolderPathItAsks()
+        ' LoadMain asks the panel of the classifications (038) as the run folder joined with its name.
+        Assert.IsType(Of SelectSecurity.PluginClass)(Get_Plugin(IO.Path.Combine(GesFineBdd.BddMod.oPlugin.Info.DirectoryPath, S_PluginNameStateC), True))
+    End Sub
+
 End Class
