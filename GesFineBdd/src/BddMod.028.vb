@@ -30,8 +30,8 @@ Partial Public Module BddMod
     Public Const S_PluginNameControlStaticClass As String = "SetGetSetting"
     ''' <summary>The member of the account plug-in's settings class giving the reference price index.</summary>
     Public Const BtnRefPrice As String = "BtnRefPrice"
-    ''' <summary>The securities plug-in (its TreeView holds the classifications) and its class of shared members.</summary>
-    Public Const S_PluginNameStateC As String = "SelectSecurity"
+    ''' <summary>The classification plug-in (034: its TreeView holds each classification keyed by its id, its sub-classifications keyed by theirs, as Create_Chart reads them) and a class of shared members.</summary>
+    Public Const S_PluginNameStateC As String = "SelectClassification"
     Public Const S_PluginNameStateCStaticClass As String = "SecuritySetting"
     ''' <summary>The main plug-in the chart drills down to.</summary>
     Public Const S_PortfolioIndicatorMainPlugin As String = "MainStatePortfolio"

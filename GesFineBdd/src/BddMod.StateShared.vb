@@ -20,7 +20,7 @@ Partial Public Module BddMod
         End Try
     End Sub
 
-    ''' <summary>The ids of the sub-classifications (nodes whose Tag is a Classification) of the classification iClassification in oTreeView, joined by commas.</summary>
+    ''' <summary>The ids of the sub-classifications (nodes whose Tag is a Classification, not the core node of the not-classified, keyed by the negative id) of the classification iClassification in oTreeView, joined by commas.</summary>
     Public Function Get_ClassificationListIdSubClassFromClass(ByVal oTreeView As TreeView, ByVal iClassification As Integer) As String
         Dim oList As New List(Of String)
         If oTreeView IsNot Nothing Then Add_SubClassificationId(oTreeView.Nodes, iClassification, oList)
@@ -31,7 +31,7 @@ Partial Public Module BddMod
         For Each oNode As TreeNode In oNodes
             If TypeOf oNode.Tag Is Classification Then
                 Dim oClassification As Classification = CType(oNode.Tag, Classification)
-                If oClassification.iClassification = iClassification AndAlso oClassification.iSubClassification <> 0 AndAlso Not oList.Contains(CStr(oClassification.iSubClassification)) Then
+                If oClassification.iClassification = iClassification AndAlso oClassification.iSubClassification > 0 AndAlso Not oList.Contains(CStr(oClassification.iSubClassification)) Then
                     oList.Add(CStr(oClassification.iSubClassification))
                 End If
             End If

@@ -39,9 +39,9 @@ Public Class MainStateClassifTests
     End Sub
 
     <Fact>
-    Public Sub Load_FindsTheSecurityPanelUnderTheFolderPathItAsks()
-        ' LoadMain asks the panel of the classifications (038) as the run folder joined with its name.
-        Assert.IsType(Of SelectSecurity.PluginClass)(Get_Plugin(IO.Path.Combine(GesFineBdd.BddMod.oPlugin.Info.DirectoryPath, S_PluginNameStateC), True))
+    Public Sub Load_FindsTheClassificationPanelUnderTheFolderPathItAsks()
+        ' LoadMain asks the panel of the classifications (034) as the run folder joined with its name.
+        Assert.IsType(Of SelectClassification.PluginClass)(Get_Plugin(IO.Path.Combine(GesFineBdd.BddMod.oPlugin.Info.DirectoryPath, S_PluginNameStateC), True))
     End Sub
 
 End Class
