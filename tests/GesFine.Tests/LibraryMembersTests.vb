@@ -17,11 +17,8 @@ Public Class LibraryMembersTests
     Public Sub New()
         New_Database()
         stPathFileDB = oConnection.FileName
-        Dim oPort As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        oPort.Start()
-        Dim iPort As Integer = CType(oPort.LocalEndpoint, Net.IPEndPoint).Port
-        oPort.Stop()
-        oServer = QuoteServer.QuoteServer.Start(iPort)
+        Dim iPort As Integer
+        oServer = Start_QuoteServer(iPort)
         ' The source and its format as the source and format editors save them.
         Dim oFormat As New FormatImport With {.stName = "Quotes", .oKind = FormatDataType.Price, .stExtension = "csv", .bStartRow = True,
             .oFieldSeparator = FormatFieldSeparator.Semicolon, .stTextSeparator = String.Empty,

@@ -128,11 +128,8 @@ Public Class NotifyTests
         Dim stDir As String = UseNewDatabase()
         BddMod.stPathSetting = Path.Combine(stDir, BddMod.NomFicSetting)
         BddMod.SetXml_KeyValue("1473716583", True)
-        Dim oPort As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        oPort.Start()
-        Dim iPort As Integer = CType(oPort.LocalEndpoint, Net.IPEndPoint).Port
-        oPort.Stop()
-        Dim oServer As Net.HttpListener = QuoteServer.QuoteServer.Start(iPort)
+        Dim iPort As Integer
+        Dim oServer As Net.HttpListener = Start_QuoteServer(iPort)
         Dim oCultures() As Globalization.CultureInfo = {Threading.Thread.CurrentThread.CurrentCulture, Threading.Thread.CurrentThread.CurrentUICulture,
                                                          Globalization.CultureInfo.DefaultThreadCurrentCulture, Globalization.CultureInfo.DefaultThreadCurrentUICulture}
         ' The source, its format and the managed currency as the main program's editors store them (the notifier has no screen for them).

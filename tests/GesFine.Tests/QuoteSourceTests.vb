@@ -20,11 +20,7 @@ Public Class QuoteSourceTests
         New_Database()
         stPathFileDB = Get_FileBddFromConnectionString(oConnection)
         XmlDocReference.LoadXml(LineEnde)
-        Dim oPort As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        oPort.Start()
-        iPort = CType(oPort.LocalEndpoint, Net.IPEndPoint).Port
-        oPort.Stop()
-        oServer = QuoteServer.QuoteServer.Start(iPort)
+        oServer = Start_QuoteServer(iPort)
         oMain = New F_Main
         SharedContext.MainForm = oMain
         Dim oHandle As IntPtr = oMain.Handle

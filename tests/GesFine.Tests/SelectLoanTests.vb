@@ -74,6 +74,15 @@ Friend Module SelectFixture
         Return CType(oParent.Controls.Find(stName, True)(0), T)
     End Function
 
+    ''' <summary>The quote server of stubs/quote-server started on a free loopback port, which iPort is given.</summary>
+    Friend Function Start_QuoteServer(ByRef iPort As Integer) As Net.HttpListener
+        Dim oPort As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        oPort.Start()
+        iPort = CType(oPort.LocalEndpoint, Net.IPEndPoint).Port
+        oPort.Stop()
+        Return QuoteServer.QuoteServer.Start(iPort)
+    End Function
+
     ''' <summary>
     ''' Runs oAction while the dialogs it opens are answered in turn by aoAnswers (each gets the dialog form); a
     ''' dialog left over, or any other message, is closed and its text returned.
