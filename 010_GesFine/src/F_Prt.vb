@@ -114,6 +114,7 @@ Public Class F_Prt
                 AddHandler PrintedColumnsGrid.DragDrop, AddressOf Me.DGV_ColumnPrinted_DragDrop
                 AddHandler PrintedColumnsGrid.MouseMove, AddressOf Me.DGV_ColumnPrinted_MouseMove
 
+                BddMod.DGV_ComboCellConvert(PrintedColumnsGrid)
                 AddHandler PrintedColumnsGrid.CellValueChanged, AddressOf Me.DGV_ColumnPrinted_CellChanged
                 AddHandler PrintedColumnsGrid.EditingControlShowing, AddressOf Me.DGV_ColumnPrinted_EditingControlShowing
                 AddHandler PrintedColumnsGrid.CellClick, AddressOf Me.DGV_ColumnPrinted_CellClick

@@ -63,6 +63,7 @@ Public Class FormatDetailForm
             DGV_Columns_Column.ValueMember = "Value"
             DGV_Columns_Column.DataSource = oColumns
             DGV_Columns_Column.DropDownWidth = Get_ComboWidthFromColumn(C_TABLE_COLUMNS, "Name")
+            DGV_ComboCellConvert(DGV_Columns)
 
             AddHandler CB_Format.SelectedIndexChanged, AddressOf CB_Format_SelectedIndexChanged
             AddHandler B_New.Click, AddressOf B_New_Click

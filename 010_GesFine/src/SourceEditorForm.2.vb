@@ -137,6 +137,7 @@ Partial Public Class SourceEditorForm
                 AddHandler ToolStripButton10.Click, AddressOf MoveRowDown
 
                 AddHandler DataGridView2.CellClick, AddressOf OnComboCellClick
+                DGV_ComboCellConvert(DataGridView2)
                 AddHandler DataGridView2.CellValueChanged, AddressOf OnSourceCellClick
                 AddHandler DataGridView2.DataError, AddressOf ResetElementCell
                 AddHandler DataGridView2.UserDeletingRow, AddressOf OnUserDeletingRowRemove

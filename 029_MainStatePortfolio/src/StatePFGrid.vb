@@ -132,9 +132,9 @@ Friend Module StatePFGrid
             ElseIf iLevel = 3 AndAlso bCalculSecurity AndAlso oDataSetMain.Tables.Contains(stTable) Then
                 Dim oRows() As DataRow = oDataSetMain.Tables(stTable).Select("idaccount = " & oTag.strAccount.iIdAccount & " AND securityid = " & oTag.strSecurity.iIdSecurity)
                 Dim dcBuy As Decimal = 0, dcSell As Decimal = 0, dcCoupon As Decimal = 0, dcNb, dcValue, dcAverage, dcPrice, dcDay, dcPerfYTD, dcUnused As Decimal
-                ' SecurityTSCalcul's slots: dc2 the quantity held, dc4 its value, dc6 the average price, dc8 the price,
-                ' dc10 the change over a day, dc12 the change since the end of last year.
-                SecurityTSCalcul(oRows, False, stTableSplit, dDate, dcUnused, dcNb, dcUnused, dcValue, dcUnused, dcAverage, dcUnused, dcPrice, dcUnused, dcDay, dcUnused, dcPerfYTD, dcUnused, dcUnused)
+                ' SecurityTSCalcul's slots: dc2 the quantity held, dc4 its value, dc6 the unit cost, dc8 the price,
+                ' dc11 the change of the value over a day, dc13 since the end of last year (amounts: F_StatePF sums them).
+                SecurityTSCalcul(oRows, False, stTableSplit, dDate, dcUnused, dcNb, dcUnused, dcValue, dcUnused, dcAverage, dcUnused, dcPrice, dcUnused, dcUnused, dcDay, dcUnused, dcPerfYTD, dcUnused)
                 For Each oRow As DataRow In oRows
                     Select Case CInt(oRow("Status"))
                         Case TSStatus.Buy, TSStatus.Costs : dcBuy += CDec(oRow("Amount"))

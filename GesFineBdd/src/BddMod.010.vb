@@ -272,8 +272,9 @@ Partial Public Module BddMod
         Return oCulture IsNot Nothing AndAlso Not oCulture.Equals(CultureInfo.InvariantCulture) AndAlso oRM.GetResourceSet(oCulture, True, True) IsNot Nothing
     End Function
 
-    ''' <summary>Sets the culture of the program (formats and texts) from its LCID.</summary>
+    ''' <summary>Sets the culture of the program (formats and texts) from its LCID; 0 (no language saved) keeps the current one.</summary>
     Public Sub Set_LCID(ByVal iLCID As Integer)
+        If iLCID = 0 Then Exit Sub
         Dim oCulture As CultureInfo = CultureInfo.GetCultureInfo(iLCID)
         Threading.Thread.CurrentThread.CurrentCulture = oCulture
         Threading.Thread.CurrentThread.CurrentUICulture = oCulture

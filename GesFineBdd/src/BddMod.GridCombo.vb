@@ -10,14 +10,18 @@ Partial Public Module BddMod
         AddHandler oDGV.EditingControlShowing, AddressOf DGV_ComboCellEditing
         AddHandler oDGV.CellValuePushed, AddressOf DGV_ComboCellPushed
         AddHandler oDGV.CellValueChanged, AddressOf DGV_ComboCellChanged
+        AddHandler oDGV.UserAddedRow, AddressOf DGV_ComboCellRowAdded
     End Sub
 
     ' In the list of the combo cell, the value (bValue) or the text of the line whose text (bValue) or value is oValue.
     Private Function Get_ComboCellItem(ByVal oDGV As DataGridView, ByVal iRow As Integer, ByVal iColumn As Integer, ByVal oValue As Object, ByVal bValue As Boolean) As Object
         If iRow < 0 OrElse iColumn < 0 OrElse oValue Is Nothing Then Return Nothing
         Dim oCell As DataGridViewComboBoxCell = TryCast(oDGV.Rows(iRow).Cells(iColumn), DataGridViewComboBoxCell)
-        If oCell Is Nothing OrElse TypeOf oCell.DataSource IsNot DataTable Then Return Nothing
-        For Each oRow As DataRow In CType(oCell.DataSource, DataTable).Rows
+        If oCell Is Nothing Then Return Nothing
+        ' A row that Mono adds from the grid's new row has cells without the list: the column's list.
+        Dim oTable As DataTable = TryCast(If(oCell.DataSource, CType(oDGV.Columns(iColumn), DataGridViewComboBoxColumn).DataSource), DataTable)
+        If oTable Is Nothing Then Return Nothing
+        For Each oRow As DataRow In oTable.Rows
             If oRow(If(bValue, oCell.DisplayMember, oCell.ValueMember)).ToString() = oValue.ToString() Then Return oRow(If(bValue, oCell.ValueMember, oCell.DisplayMember))
         Next
         Return Nothing
@@ -57,6 +61,15 @@ Partial Public Module BddMod
         Dim oCell As DataGridViewCell = oDGV.Rows(e.RowIndex).Cells(e.ColumnIndex)
         Dim oValue As Object = Get_ComboCellValue(oDGV, e.RowIndex, e.ColumnIndex, oCell.Value)
         If Not Object.Equals(oValue, oCell.Value) Then oCell.Value = oValue
+    End Sub
+
+    ' Mono: a value chosen in the new row reads as Nothing until the row is added (then the next new row is): the
+    ' cells of the row added are converted then.
+    Private Sub DGV_ComboCellRowAdded(ByVal sender As Object, ByVal e As DataGridViewRowEventArgs)
+        If e.Row.Index < 1 Then Exit Sub
+        For Each oCell As DataGridViewCell In CType(sender, DataGridView).Rows(e.Row.Index - 1).Cells
+            DGV_ComboCellChanged(sender, New DataGridViewCellEventArgs(oCell.ColumnIndex, e.Row.Index - 1))
+        Next
     End Sub
 
 End Module

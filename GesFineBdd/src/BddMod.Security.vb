@@ -82,13 +82,13 @@ Partial Public Module BddMod
         Return Math.Round(dcBalance, iNbDecimal)
     End Function
 
-    ''' <summary>The last price of the security on or before dDate (SecurityPrice), dcDefault when it has none.</summary>
-    Private Function Get_SecurityPriceAt(ByVal iIdSecurity As Integer, ByVal dDate As Date, ByVal dcDefault As Decimal) As Decimal
+    ''' <summary>The last (bFirst: the first) price of the security on or before dDate (SecurityPrice), dcDefault when it has none.</summary>
+    Private Function Get_SecurityPriceAt(ByVal iIdSecurity As Integer, ByVal dDate As Date, ByVal dcDefault As Decimal, Optional ByVal bFirst As Boolean = False) As Decimal
         Dim oParameters As New ParametersSQL
         oParameters.Add("@id", iIdSecurity, DbType.Int32)
         oParameters.Add("@date", FormatDate_DateToBdd(dDate.Date))
         Dim oPrice As Object = Nothing
-        ExecuteSQLScalar("SELECT Value FROM SecurityPrice WHERE IdSecurity = @id AND Date <= @date ORDER BY Date DESC LIMIT 1", oConnection, oPrice, False, oParameters)
+        ExecuteSQLScalar("SELECT Value FROM SecurityPrice WHERE IdSecurity = @id AND Date <= @date ORDER BY Date" & If(bFirst, String.Empty, " DESC") & " LIMIT 1", oConnection, oPrice, False, oParameters)
         Return If(oPrice Is Nothing OrElse IsDBNull(oPrice), dcDefault, CDec(oPrice))
     End Function
 

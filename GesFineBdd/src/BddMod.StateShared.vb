@@ -41,30 +41,40 @@ Partial Public Module BddMod
 
     ''' <summary>
     ''' The amounts at dDate of security transaction rows oRow (a DataRow or an array of them, with the columns of
-    ''' TransactionSecurityOrigin or of the positions SecurityTSBuild makes), in the slots its callers read (030): dc2 the
-    ''' quantity held, dc4 its value, dc6 the average price paid, dc8 the price, dc10 the change of the value over a day
-    ''' and dc12 since the end of last year. Prices: SecurityPrice on or before the day (none: the rows' last price).
+    ''' TransactionSecurityOrigin or of the positions SecurityTSBuild makes), in the slots its callers read (030, 029): dc2
+    ''' the quantity held, dc4 its value, dc6 the unit cost (amount paid for the purchases over their quantity), dc8 the
+    ''' price, dc10 the change of the price over a day and dc12 since the end of last year (else since the first price),
+    ''' as fractions (0: no earlier price), dc11 and dc13 the same changes of the value held as amounts. Prices:
+    ''' SecurityPrice on or before the day (none: the rows' last price).
     ''' </summary>
     Public Sub SecurityTSCalcul(ByVal oRow As Object, ByVal bMarket As Boolean, ByVal stTableMarket As String, ByVal dDate As Date,
                                 ByRef dc1 As Decimal, ByRef dc2 As Decimal, ByRef dc3 As Decimal, ByRef dc4 As Decimal, ByRef dc5 As Decimal,
                                 ByRef dc6 As Decimal, ByRef dc7 As Decimal, ByRef dc8 As Decimal, ByRef dc9 As Decimal, ByRef dc10 As Decimal,
                                 ByRef dc11 As Decimal, ByRef dc12 As Decimal, ByRef dc13 As Decimal, ByRef dc14 As Decimal)
         Dim aoRows As DataRow() = If(TypeOf oRow Is DataRow, {CType(oRow, DataRow)}, CType(oRow, DataRow()))
-        Dim dcNb As Decimal = 0D, dcAmount As Decimal = 0D, dcLastPrice As Decimal = 0D, iIdSecurity As Integer = 0
+        Dim dcNb As Decimal = 0D, dcBought As Decimal = 0D, dcCost As Decimal = 0D, dcLastPrice As Decimal = 0D, iIdSecurity As Integer = 0
         For Each oTS As DataRow In aoRows
             If FormatDate_BddToDate(oTS("DateDetachment").ToString).Date > dDate.Date Then Continue For
             Dim dcSign As Decimal = If(CInt(oTS("Status")) = TSStatus.Sell, -1D, 1D)
             dcNb += dcSign * CDec(oTS("NbSecurity"))
-            dcAmount += dcSign * CDec(oTS("Amount"))
+            ' A purchase's amount is stored negative (paid).
+            If CInt(oTS("Status")) = TSStatus.Buy Then
+                dcBought += CDec(oTS("NbSecurity"))
+                dcCost += Math.Abs(CDec(oTS("Amount")))
+            End If
             dcLastPrice = CDec(oTS("Value"))
             iIdSecurity = CInt(oTS("IdSecurityStock"))
         Next
         dc8 = Get_SecurityPriceAt(iIdSecurity, dDate, dcLastPrice)
         dc2 = dcNb
         dc4 = dcNb * dc8
-        dc6 = If(dcNb = 0D, 0D, dcAmount / dcNb)
-        dc10 = dc4 - dcNb * Get_SecurityPriceAt(iIdSecurity, dDate.AddDays(-1), dcLastPrice)
-        dc12 = dc4 - dcNb * Get_SecurityPriceAt(iIdSecurity, New Date(dDate.Year - 1, 12, 31), dcLastPrice)
+        dc6 = If(dcBought = 0D, 0D, dcCost / dcBought)
+        Dim dcPriceDay As Decimal = Get_SecurityPriceAt(iIdSecurity, dDate.AddDays(-1), 0D)
+        Dim dcPriceYear As Decimal = Get_SecurityPriceAt(iIdSecurity, New Date(dDate.Year - 1, 12, 31), Get_SecurityPriceAt(iIdSecurity, Date.MaxValue, 0D, True))
+        dc10 = If(dcPriceDay = 0D, 0D, dc8 / dcPriceDay - 1D)
+        dc11 = If(dcPriceDay = 0D, 0D, dc4 - dcNb * dcPriceDay)
+        dc12 = If(dcPriceYear = 0D, 0D, dc8 / dcPriceYear - 1D)
+        dc13 = If(dcPriceYear = 0D, 0D, dc4 - dcNb * dcPriceYear)
     End Sub
 
 End Module

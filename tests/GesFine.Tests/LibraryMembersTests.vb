@@ -174,7 +174,7 @@ Public Class LibraryMembersTests
         Assert.Equal(-120D, Get_TSBalanceOrGain(False, oDataSetMain.Tables("TS_Transaction").Rows(1), Date.Today, 1D, 1D, 2))
         Dim dcNb, dcValue, dcPrice, dcDay As Decimal
         SecurityTSCalcul(oDataSetMain.Tables("TS_Transaction").Select(), True, "SecurityView", Date.Today, Nothing, dcNb, Nothing, dcValue, Nothing, Nothing, Nothing, dcPrice, Nothing, dcDay, Nothing, Nothing, Nothing, Nothing)
-        Assert.Equal({6D, 180D, 30D, 12D}, {dcNb, dcValue, dcPrice, dcDay})
+        Assert.Equal({6D, 180D, 30D, 0.0714D}, {dcNb, dcValue, dcPrice, Math.Round(dcDay, 4)})
         Dim dcCumul As Decimal = 0D
         For Each oTS As DataRow In oDataSetMain.Tables("TS_Transaction").Rows
             Get_TSOCalculValueCumul(Date.Today.AddDays(-6), True, oTS, dcCumul, 0D, 0D, 0D, Nothing, 1, 1)

@@ -121,6 +121,25 @@ Public Class MainProgramTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The login's settings step as its existing-database path runs it (its worker idle; the path itself stops at the
+    ''' hidden version, README), on settings that hold no language: the language stays and the defaults are written.
+    ''' </summary>
+    <Fact>
+    Public Sub Login_SettingsStep_OnSettingsWithoutALanguage_KeepsTheLanguageAndWritesTheDefaults()
+        Dim oCulture As Globalization.CultureInfo
+        Using oLogin As F_Login = Show_Login()
+            While Member(Of ComponentModel.BackgroundWorker)(oLogin, "_loginWorker").IsBusy
+                Application.DoEvents()
+            End While
+            oCulture = Threading.Thread.CurrentThread.CurrentUICulture
+            XmlDocReference.LoadXml(LineEnde)
+            Quiet(Sub() GetType(F_Login).GetMethod("ApplyStartupSettings", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oLogin, Nothing))
+        End Using
+        Assert.Equal(oCulture, Threading.Thread.CurrentThread.CurrentUICulture)
+        Assert.Equal(5, GetXml_KeyInteger(XmlDocReference, _cKeyValue, String.Empty))
+    End Sub
+
     ''' <summary>The currency tile (004), asked from the plug-in table, on the settings that the login makes at the first start.</summary>
     <Fact>
     Public Sub CurrencyTile_OnTheSettingsOfTheFirstStart_ShowsTheRatesWithTheirDecimals()

@@ -63,6 +63,25 @@ Public Class PrintColumnTests
         Assert.Equal({"Monthly"}, astListed)
     End Sub
 
+    ''' <summary>A column chosen for a new profile, its content picked in the list as a user picks it: the profile takes it.</summary>
+    <Fact>
+    Public Sub PrintProfile_ContentPickedInTheList_IsTheColumnsContent()
+        Dim oContent As Object = Nothing
+        Run_WithDialogs(Sub() Run_ForPlugin("F_Prt_ShowDialog", oMain.Handle, "Livestock_List_GesFine.DLL", "Live", New_Grid().Columns, PrintingProfiles_GetItemChecked(Nothing)),
+                        Sub(oDialog As Form)
+                            Find(Of ToolStrip)(oDialog, "ProfileToolStrip").Items("AddProfileButton").PerformClick()
+                            Find(Of TreeView)(oDialog, "ProfileTree").SelectedNode.EndEdit(True)
+                            Find(Of DataGridView)(oDialog, "AvailableColumnsGrid").Rows(0).Selected = True
+                            Find(Of Button)(oDialog, "SelectColumnButton").PerformClick()
+                            Dim oPrinted As DataGridView = Find(Of DataGridView)(oDialog, "PrintedColumnsGrid")
+                            QuoteSourceTests.Choose(oPrinted.Rows(0).Cells("PrintContentColumn"), Sub(c) c.SelectedValue = CInt(PrintContent.Duration))
+                            oContent = CType(oPrinted.Rows(0).Tag, PrintingColumnParameters).oPrintcontent
+                            oDialog.Close()
+                        End Sub, Sub(oDialog As Form) oDialog.Close())
+
+        Assert.Equal(PrintContent.Duration, oContent)
+    End Sub
+
     ''' <summary>Note taken out and Category moved up in the chooser: after OK the grid shows Date, Category, Amount.</summary>
     <Fact>
     Public Sub ColumnChooser_OK_ShowsTheColumnsInTheChosenOrder()

@@ -53,9 +53,12 @@ Public Class QuoteSourceTests
         Return CType(oForm.GetType().GetProperty(stName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(oForm), T)
     End Function
 
-    ''' <summary>A choice in a grid's combo cell as a user makes it: its editor opened, a line chosen, the cell left.</summary>
-    Private Shared Sub Choose(ByVal oCell As DataGridViewCell, ByVal oChoice As Action(Of ComboBox))
+    ''' <summary>A choice in a grid's combo cell as a user makes it: the cell clicked, its editor opened, a line chosen, the cell left.</summary>
+    Friend Shared Sub Choose(ByVal oCell As DataGridViewCell, ByVal oChoice As Action(Of ComboBox))
+        oCell.DataGridView.Focus()
         oCell.DataGridView.CurrentCell = oCell
+        ' Under Mono a grid that has just got the focus goes back to its first cell: the cell is made current again.
+        If oCell.DataGridView.CurrentCell.ColumnIndex <> oCell.ColumnIndex Then oCell.DataGridView.CurrentCell = oCell
         oCell.DataGridView.BeginEdit(False)
         oChoice(CType(oCell.DataGridView.EditingControl, ComboBox))
         Assert.True(oCell.DataGridView.EndEdit())
@@ -70,8 +73,9 @@ Public Class QuoteSourceTests
         Assert.Empty(Run_Entry("OpenFiForm", Sub(f)
                                                  Member(Of TextBox)(f, "TB_Name").Text = "Quotes"
                                                  Member(Of CheckBox)(f, "CB_StartRow").Checked = True
+                                                 Dim oColumns As DataGridView = Member(Of DataGridView)(f, "DGV_Columns")
                                                  For Each oColumn As FormatColumn In {FormatColumn.cst_Int_ColumnReference, FormatColumn.cst_Int_ColumnDateCreation, FormatColumn.cst_Int_ColumnValue}
-                                                     Member(Of DataGridView)(f, "DGV_Columns").Rows.Add(New Object() {CInt(oColumn)})
+                                                     Choose(oColumns.Rows(oColumns.NewRowIndex).Cells(0), Sub(c) c.SelectedValue = CInt(oColumn))
                                                  Next
                                                  Member(Of Button)(f, "OK").PerformClick()
                                              End Sub))
@@ -108,6 +112,7 @@ Public Class QuoteSourceTests
         Dim oSource As Source = Get_SourceFromId(CInt(Scalar("SELECT iIdSource FROM T_Source WHERE stName = 'Quote server'")), oConnection, Nothing)
         Assert.Equal(SourceImportedData.Quotation, oSource.oSourceImportedData)
         Assert.Equal(Get_FormatIdFromName(FormatDataType.Data, "Quotes"), oSource.iIdFormat)
+        Assert.Equal({FormatColumn.cst_Int_ColumnReference, FormatColumn.cst_Int_ColumnDateCreation, FormatColumn.cst_Int_ColumnValue}, Get_FormatImportFromId(oConnection, Nothing, oSource.iIdFormat, True, False, String.Empty, True).oListOfColumns)
         Assert.Equal({1, 3, 4}, oSource.strListOfParameters.Select(Function(p) CInt(p.oParameter)))
     End Sub
 

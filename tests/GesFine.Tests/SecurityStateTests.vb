@@ -111,6 +111,16 @@ Public Class SecurityStateTests
         Assert.Equal({"ACME 180", "BETA 225"}, astShown.Select(Function(st) st.Split(" "c)(0) & " " & st.Split(" "c).Last).OrderBy(Function(st) st).ToArray)
     End Sub
 
+    ''' <summary>The right pane: ACME's unit cost (10 bought at 20) and its change over a day (28 to 30: 7.14 %).</summary>
+    <Fact>
+    Public Sub StateSecurity030_RightPaneShowsTheUnitCostAndTheChangeOverADay()
+        Open("MainStateSecurity")
+        Dim oPanes As ZedGraph.PaneList = Find(Of ZedGraph.ZedGraphControl)(oHost, "Graph_StateS").MasterPane.PaneList
+        Dim i As Integer = Array.FindIndex(oPanes(0).YAxis.Scale.TextLabels, Function(st) st IsNot Nothing AndAlso st.StartsWith("ACME"))
+        Assert.Equal(20.0, oPanes(1).CurveList("Credit").Points(i).X)
+        Assert.Contains(Environment.NewLine & 7.14.ToString("#,##0.00") & " ", oPanes(1).Y2Axis.Scale.TextLabels(i))
+    End Sub
+
     <Fact>
     Public Sub StateAccount027_BrokerRowShowsTheSecuritiesBalance()
         Dim oGrid As TreeGridView = CType(Open("MainStateAccount").ReturnControlOfItems(), TreeGridView)
