@@ -118,7 +118,7 @@ Public Class SecurityStateTests
         Dim oPanes As ZedGraph.PaneList = Find(Of ZedGraph.ZedGraphControl)(oHost, "Graph_StateS").MasterPane.PaneList
         Dim i As Integer = Array.FindIndex(oPanes(0).YAxis.Scale.TextLabels, Function(st) st IsNot Nothing AndAlso st.StartsWith("ACME"))
         Assert.Equal(20.0, oPanes(1).CurveList("Credit").Points(i).X)
-        Assert.Contains(Environment.NewLine & 7.14.ToString("#,##0.00") & " ", oPanes(1).Y2Axis.Scale.TextLabels(i))
+        Assert.Contains(Environment.NewLine & 7.14.ToString("#,##0.00") & " %", oPanes(1).Y2Axis.Scale.TextLabels(i))
     End Sub
 
     <Fact>
