@@ -13,13 +13,16 @@ Public Class MainStateClassifTests
         SelectFixture.New_Database()
         oPlugin = Get_Plugin("MainStateClassif")
         Assert.NotNull(oPlugin)
-        ' Showing it loads it when no load is in progress (its combos' events): the load then stops with its own
-        ' message at the member written in no file (README, 028); no other message is shown.
+        ' Showing it loads it when no load is in progress (its combos' events, which may come a moment later): the load
+        ' then stops with its own message at the member written in no file (README, 028); no other message is shown.
         Assert.All(SelectFixture.Run_WithDialogs(Sub()
                                                      oHost.Controls.Add(oPlugin.ReturnPlugin())
                                                      oPlugin.ReturnPlugin().Dock = DockStyle.Fill
                                                      oHost.Show()
-                                                     Application.DoEvents()
+                                                     Dim dEnd As Date = Date.Now.AddSeconds(1)
+                                                     While Date.Now < dEnd
+                                                         Application.DoEvents()
+                                                     End While
                                                  End Sub), Sub(stMessage) Assert.StartsWith(S_PluginName & "  Object reference not set", stMessage))
         oChart = CType(oPlugin.ReturnControlOfItems(), Control)
     End Sub

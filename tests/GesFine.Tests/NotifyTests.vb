@@ -18,6 +18,8 @@ Public Class NotifyTests
         Assert.True(BddMod.ExecuteBuildDataBase(String.Empty, BddMod.oConnection))
         BddMod.oConnection.Close()
         File.WriteAllText(Path.Combine(stDir, BddMod.NomFicSetting), BddMod.LineEnde)
+        ' The settings in memory are those of the file (another test's keys, such as the daily import's, don't remain).
+        BddMod.XmlDocReference.LoadXml(BddMod.LineEnde)
         BddMod.SetXml_KeyValue("TimerMainInterval", 3)
         BddMod.SetXml_KeyValue("LiquidationInterval", 25)
         Return stDir
