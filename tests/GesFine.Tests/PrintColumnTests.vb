@@ -74,7 +74,7 @@ Public Class PrintColumnTests
                             Find(Of DataGridView)(oDialog, "AvailableColumnsGrid").Rows(0).Selected = True
                             Find(Of Button)(oDialog, "SelectColumnButton").PerformClick()
                             Dim oPrinted As DataGridView = Find(Of DataGridView)(oDialog, "PrintedColumnsGrid")
-                            QuoteSourceTests.Choose(oPrinted.Rows(0).Cells("PrintContentColumn"), Sub(c) c.SelectedValue = CInt(PrintContent.Duration))
+                            SelectFixture.Choose(oPrinted.Rows(0).Cells("PrintContentColumn"), Sub(c) c.SelectedValue = CInt(PrintContent.Duration))
                             oContent = CType(oPrinted.Rows(0).Tag, PrintingColumnParameters).oPrintcontent
                             oDialog.Close()
                         End Sub, Sub(oDialog As Form) oDialog.Close())

@@ -53,17 +53,6 @@ Public Class QuoteSourceTests
         Return CType(oForm.GetType().GetProperty(stName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(oForm), T)
     End Function
 
-    ''' <summary>A choice in a grid's combo cell as a user makes it: the cell clicked, its editor opened, a line chosen, the cell left.</summary>
-    Friend Shared Sub Choose(ByVal oCell As DataGridViewCell, ByVal oChoice As Action(Of ComboBox))
-        oCell.DataGridView.Focus()
-        oCell.DataGridView.CurrentCell = oCell
-        ' Under Mono a grid that has just got the focus goes back to its first cell: the cell is made current again.
-        If oCell.DataGridView.CurrentCell.ColumnIndex <> oCell.ColumnIndex Then oCell.DataGridView.CurrentCell = oCell
-        oCell.DataGridView.BeginEdit(False)
-        oChoice(CType(oCell.DataGridView.EditingControl, ComboBox))
-        Assert.True(oCell.DataGridView.EndEdit())
-    End Sub
-
     ''' <summary>
     ''' The format (names row, ";", Reference, Date creation, Value) made in the format editor, then the source of
     ''' the kind Quotations made in the source editor with it; its save is pressed first without a format (the
@@ -75,7 +64,7 @@ Public Class QuoteSourceTests
                                                  Member(Of CheckBox)(f, "CB_StartRow").Checked = True
                                                  Dim oColumns As DataGridView = Member(Of DataGridView)(f, "DGV_Columns")
                                                  For Each oColumn As FormatColumn In {FormatColumn.cst_Int_ColumnReference, FormatColumn.cst_Int_ColumnDateCreation, FormatColumn.cst_Int_ColumnValue}
-                                                     Choose(oColumns.Rows(oColumns.NewRowIndex).Cells(0), Sub(c) c.SelectedValue = CInt(oColumn))
+                                                     SelectFixture.Choose(oColumns.Rows(oColumns.NewRowIndex).Cells(0), Sub(c) c.SelectedValue = CInt(oColumn))
                                                  Next
                                                  Member(Of Button)(f, "OK").PerformClick()
                                              End Sub))
@@ -95,7 +84,7 @@ Public Class QuoteSourceTests
                                            Dim oParameters As DataGridView = Member(Of DataGridView)(f, "DataGridView1")
                                            For Each oParameter As SourceParameterType In {SourceParameterType.Code, SourceParameterType.DateBegin, SourceParameterType.DateEnd}
                                                Member(Of ToolStripButton)(f, "ToolStripButton3").PerformClick()
-                                               Choose(oParameters.Rows(oParameters.RowCount - 1).Cells(1), Sub(c) c.SelectedValue = CInt(oParameter).ToString())
+                                               SelectFixture.Choose(oParameters.Rows(oParameters.RowCount - 1).Cells(1), Sub(c) c.SelectedValue = CInt(oParameter).ToString())
                                            Next
                                            Member(Of ComboBox)(f, "ComboBox3").SelectedIndex = -1
                                            Member(Of Button)(f, "Button1").PerformClick()
@@ -128,7 +117,7 @@ Public Class QuoteSourceTests
                                                        Member(Of Button)(f, "Btn_CurrencySelect").PerformClick()
                                                        Dim oManaged As DataGridView = Member(Of DataGridView)(f, "DGV_CurrencyManaged")
                                                        For Each oRow As DataGridViewRow In oManaged.Rows
-                                                           Choose(oRow.Cells("DGV_CurrencyManaged_id_sd"), Sub(c) c.Text = "Quote server")
+                                                           SelectFixture.Choose(oRow.Cells("DGV_CurrencyManaged_id_sd"), Sub(c) c.Text = "Quote server")
                                                        Next
                                                        Member(Of ComboBox)(f, "CB_Currency").SelectedItem = "CHF"
                                                        Member(Of Button)(f, "OK").PerformClick()

@@ -128,6 +128,17 @@ Friend Module SelectFixture
         Return oUnexpected
     End Function
 
+    ''' <summary>A choice in a grid's combo cell as a user makes it: the cell clicked, its editor opened, a line chosen, the cell left.</summary>
+    Friend Sub Choose(ByVal oCell As DataGridViewCell, ByVal oChoice As Action(Of ComboBox))
+        oCell.DataGridView.Focus()
+        oCell.DataGridView.CurrentCell = oCell
+        ' Under Mono a grid that has just got the focus goes back to its first cell: the cell is made current again.
+        If oCell.DataGridView.CurrentCell.ColumnIndex <> oCell.ColumnIndex Then oCell.DataGridView.CurrentCell = oCell
+        oCell.DataGridView.BeginEdit(False)
+        oChoice(CType(oCell.DataGridView.EditingControl, ComboBox))
+        Assert.True(oCell.DataGridView.EndEdit())
+    End Sub
+
     Private Function Get_Texts(ByVal oControl As Control) As IEnumerable(Of String)
         Return {oControl.Text}.Concat(oControl.Controls.Cast(Of Control).SelectMany(Function(c) Get_Texts(c)))
     End Function
