@@ -11,6 +11,9 @@ Partial Public Module BddMod
         AddHandler oDGV.CellValuePushed, AddressOf DGV_ComboCellPushed
         AddHandler oDGV.CellValueChanged, AddressOf DGV_ComboCellChanged
         AddHandler oDGV.UserAddedRow, AddressOf DGV_ComboCellRowAdded
+        ' Mono: the form (container) makes its BindingContext when a control first asks for it, and its grids then bind
+        ' again, which ends the edit in which the first combo editor asks for it: the grid asks for it now.
+        Dim oContext As BindingContext = oDGV.BindingContext
     End Sub
 
     ' In the list of the combo cell, the value (bValue) or the text of the line whose text (bValue) or value is oValue.

@@ -63,21 +63,29 @@ Public Class PrintColumnTests
         Assert.Equal({"Monthly"}, astListed)
     End Sub
 
-    ''' <summary>A column chosen for a new profile, its content picked in the list as a user picks it: the profile takes it.</summary>
+    ''' <summary>
+    ''' A column chosen for a new profile, its content picked in the list as a user picks it, first edit after opening (it
+    ''' showed two messages under Mono): the profile saved keeps it, read when the dialog is opened again.
+    ''' </summary>
     <Fact>
     Public Sub PrintProfile_ContentPickedInTheList_IsTheColumnsContent()
+        If oDataSetMain.Tables.Contains(C_PrtProfile) Then oDataSetMain.Tables.Remove(C_PrtProfile)
+        Dim oOpen As Action = Sub() Run_ForPlugin("F_Prt_ShowDialog", oMain.Handle, "Livestock_List_GesFine.DLL", "Live", New_Grid().Columns, PrintingProfiles_GetItemChecked(Nothing))
+        Assert.Empty(Run_WithDialogs(oOpen, Sub(oDialog As Form)
+                                                Find(Of ToolStrip)(oDialog, "ProfileToolStrip").Items("AddProfileButton").PerformClick()
+                                                Find(Of TreeView)(oDialog, "ProfileTree").SelectedNode.EndEdit(True)
+                                                Find(Of DataGridView)(oDialog, "AvailableColumnsGrid").Rows(0).Selected = True
+                                                Find(Of Button)(oDialog, "SelectColumnButton").PerformClick()
+                                                SelectFixture.Choose(Find(Of DataGridView)(oDialog, "PrintedColumnsGrid").Rows(0).Cells("PrintContentColumn"), Sub(c) c.SelectedValue = CInt(PrintContent.Duration))
+                                                Find(Of Button)(oDialog, "SaveButton").PerformClick()
+                                                oDialog.Close()
+                                            End Sub))
+        If oDataSetMain.Tables.Contains(C_PrtProfile) Then oDataSetMain.Tables.Remove(C_PrtProfile)
         Dim oContent As Object = Nothing
-        Run_WithDialogs(Sub() Run_ForPlugin("F_Prt_ShowDialog", oMain.Handle, "Livestock_List_GesFine.DLL", "Live", New_Grid().Columns, PrintingProfiles_GetItemChecked(Nothing)),
-                        Sub(oDialog As Form)
-                            Find(Of ToolStrip)(oDialog, "ProfileToolStrip").Items("AddProfileButton").PerformClick()
-                            Find(Of TreeView)(oDialog, "ProfileTree").SelectedNode.EndEdit(True)
-                            Find(Of DataGridView)(oDialog, "AvailableColumnsGrid").Rows(0).Selected = True
-                            Find(Of Button)(oDialog, "SelectColumnButton").PerformClick()
-                            Dim oPrinted As DataGridView = Find(Of DataGridView)(oDialog, "PrintedColumnsGrid")
-                            SelectFixture.Choose(oPrinted.Rows(0).Cells("PrintContentColumn"), Sub(c) c.SelectedValue = CInt(PrintContent.Duration))
-                            oContent = CType(oPrinted.Rows(0).Tag, PrintingColumnParameters).oPrintcontent
-                            oDialog.Close()
-                        End Sub, Sub(oDialog As Form) oDialog.Close())
+        Assert.Empty(Run_WithDialogs(oOpen, Sub(oDialog As Form)
+                                                oContent = CType(Find(Of DataGridView)(oDialog, "PrintedColumnsGrid").Rows(0).Tag, PrintingColumnParameters).oPrintcontent
+                                                oDialog.Close()
+                                            End Sub))
 
         Assert.Equal(PrintContent.Duration, oContent)
     End Sub
