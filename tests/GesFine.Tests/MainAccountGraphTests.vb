@@ -12,6 +12,17 @@ Public Class MainAccountGraphTests
 
     Public Sub New()
         New_Database()
+        Add_TickedAccount()
+        For Each stTC As String In {"'2025-12-20 00:00:00', 500", "'2026-01-10 00:00:00', -200", "'2026-01-20 00:00:00', 50", "'2026-02-02 00:00:00', 1000"}
+            Assert.True(ExecuteSQLNonQuery("INSERT INTO [transaction] (idAccount, dDateReal, dcAmount) VALUES (1, " & stTC & ")", oConnection, False))
+        Next
+        Set_PluginMade("SelectAccount", oSelect)
+        oHosts.Add(Show_Plugin(oSelect))
+        Assert.Empty(RunClosingDialogs(Sub() oSelect.LoadDataAll(0)))
+    End Sub
+
+    ''' <summary>The holder Alice and her account 1 "Current", ticked (the account panel's own rows: no screen of this part makes them).</summary>
+    Friend Shared Sub Add_TickedAccount()
         Dim stHolder As String = New GesFineClass.EncryptData(Get_StringId(), String.Empty).EncryptData("Alice")
         ExecuteSQLNonQuery("INSERT OR REPLACE INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (" & C_HOLDER & ", '" & stHolder & "', '')", oConnection, False)
         Dim stName As String = New GesFineClass.EncryptData(Get_StringId(), Get_StringId()).EncryptData("Current")
@@ -19,12 +30,6 @@ Public Class MainAccountGraphTests
         oParam.Add("@account", stName)
         oParam.Add("@auth", New GesFineClass.EncryptData(Get_StringId(), C_HOLDER & stHolder.Substring(0, 9) & 1 & stName.Substring(0, 9)).EncryptData("bAuth"))
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage, Auth, Checked) VALUES (1, " & C_HOLDER & ", @account, 1, @auth, 1)", oConnection, False, False, False, oParam))
-        For Each stTC As String In {"'2025-12-20 00:00:00', 500", "'2026-01-10 00:00:00', -200", "'2026-01-20 00:00:00', 50", "'2026-02-02 00:00:00', 1000"}
-            Assert.True(ExecuteSQLNonQuery("INSERT INTO [transaction] (idAccount, dDateReal, dcAmount) VALUES (1, " & stTC & ")", oConnection, False))
-        Next
-        Set_PluginMade("SelectAccount", oSelect)
-        oHosts.Add(Show_Plugin(oSelect))
-        Assert.Empty(RunClosingDialogs(Sub() oSelect.LoadDataAll(0)))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -82,13 +82,7 @@ Public Class MainBudgetRealTests
         Show_View("Tbn_plot", "SQL logic error")
 
         ' The holder's account, ticked (the account panel's own rows: no screen of this part makes them).
-        Dim stHolder As String = New GesFineClass.EncryptData(Get_StringId(), String.Empty).EncryptData("Alice")
-        ExecuteSQLNonQuery("INSERT OR REPLACE INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (" & C_HOLDER & ", '" & stHolder & "', '')", oConnection, False)
-        Dim stName As String = New GesFineClass.EncryptData(Get_StringId(), Get_StringId()).EncryptData("Current")
-        Dim oParam As New ParametersSQL
-        oParam.Add("@account", stName)
-        oParam.Add("@auth", New GesFineClass.EncryptData(Get_StringId(), C_HOLDER & stHolder.Substring(0, 9) & 1 & stName.Substring(0, 9)).EncryptData("bAuth"))
-        Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage, Auth, Checked) VALUES (1, " & C_HOLDER & ", @account, 1, @auth, 1)", oConnection, False, False, False, oParam))
+        MainAccountGraphTests.Add_TickedAccount()
         Dim oAccounts As New SelectAccount.PluginClass
         Set_PluginMade("SelectAccount", oAccounts)
         oHosts.Add(Show_Plugin(oAccounts))

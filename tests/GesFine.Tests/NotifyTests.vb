@@ -94,9 +94,8 @@ Public Class NotifyTests
             Using oForm As New GesFineNotify.F_Main
                 ' As ModMain.Main starts it: the popup is the notifier's main form.
                 GetType(GesFineNotify.F_Main).Assembly.GetType("GesFineNotify.ModMain").GetField("oFormMain", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, oForm)
-                Dim oItem As ToolStripMenuItem = CType(GetType(GesFineNotify.F_Main).GetProperty("ThemeMonitoring", Hidden).GetValue(oForm), ToolStripMenuItem)
                 Dim shown As List(Of String) = Run_WithDialogs(
-                    Sub() oItem.PerformClick(),
+                    Sub() MenuItem(oForm, "ThemeMonitoring").PerformClick(),
                     Sub(oSetup As Form)
                         CType(oSetup.Controls.Find("NUD_TimerShowHistory", True)(0), NumericUpDown).Value = 40
                         CType(oSetup.Controls.Find("NUD_LiquidationPeriod", True)(0), NumericUpDown).Value = 7
