@@ -233,7 +233,7 @@ Partial Class BookmarkForm
         Me.ClientSize = New System.Drawing.Size(284, 262)
         Me.Controls.Add(Me.Split_Bookmark)
         Me.HelpProvider.SetHelpKeyword(Me, "link_F_Default.html#BMP")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_BM"
         Me.HelpProvider.SetShowHelp(Me, True)
         Me.Split_Bookmark.Panel1.ResumeLayout(False)
