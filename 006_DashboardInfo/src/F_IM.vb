@@ -142,7 +142,9 @@ Public Class F_IM
                 ' Saved before loading, so the next presentation moves on even if loading fails.
                 SetXml_KeyValue("Filename", stgFilenameSelected, "HomeLORRIRIAInfoImage")
                 ' Image.FromFile keeps the file locked while the image is in use.
+                Dim oImageOld As Image = oF_IM.PB_Info.Image
                 oF_IM.PB_Info.Image = Image.FromFile(stgFilenameSelected)
+                If oImageOld IsNot Nothing Then oImageOld.Dispose()
             End If
 
             Return True
