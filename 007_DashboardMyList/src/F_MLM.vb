@@ -121,9 +121,9 @@ Partial Public Class F_MLM
                   oItem.Tag = CInt(oRow(_Extend.Col_Id))
                   If oRow(_Extend.Col_Date) IsNot DBNull.Value Then
                      If oRow(_Extend.Col_DateTimeFound) IsNot DBNull.Value Then
-                        ' The time is shown only when hour and minute are both nonzero. A 10:00 or
-                        ' 00:30 quote shows the date alone.
-                        If CBool(oRow(_Extend.Col_DateTimeFound)) AndAlso CDate(oRow(_Extend.Col_Date)).Minute <> 0 AndAlso CDate(oRow(_Extend.Col_Date)).Hour <> 0 Then
+                        ' The time is shown when the hour or the minute is nonzero. A 00:00 quote
+                        ' shows the date alone.
+                        If CBool(oRow(_Extend.Col_DateTimeFound)) AndAlso (CDate(oRow(_Extend.Col_Date)).Minute <> 0 OrElse CDate(oRow(_Extend.Col_Date)).Hour <> 0) Then
                            oItem.SubItems.Add(CDate(oRow(_Extend.Col_Date)).ToShortDateString() & BddMod.SpaceEx(2) & CDate(oRow(_Extend.Col_Date)).ToShortTimeString())
                         Else
                            oItem.SubItems.Add(CDate(oRow(_Extend.Col_Date)).ToShortDateString())
@@ -340,8 +340,8 @@ Partial Public Class F_MLM
                   ' Rows are sorted by security name, which becomes the display order.
                   dr = oDataSetLive.Tables(Define.sTblLiveDetail).Select(_Extend.Col_Id & " IN (" & sSelect & ")", _Extend.Col_Security)
                End If
-               ' This counts the first import and becomes VirtualListSize even after the filtering
-               ' below. Retrieve draws blank items past the table's end.
+               ' This counts the first import and becomes VirtualListSize. The filtering below
+               ' recounts it. Retrieve draws blank items past the table's end.
                Dim iIndex As Integer = 0
                For Each oRow As DataRow In dr
                   oDataSetMain.Tables(Define.sTblMyList).ImportRow(oRow)
@@ -367,6 +367,7 @@ Partial Public Class F_MLM
                   For Each oRow As DataRow In dr
                      oDataSetMain.Tables(Define.sTblMyList).ImportRow(oRow)
                   Next
+                  iIndex = dr.Length
                End If
                ' This marks the imported rows Unchanged.
                oDataSetMain.Tables(Define.sTblMyList).AcceptChanges()

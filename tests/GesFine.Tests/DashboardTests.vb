@@ -213,6 +213,43 @@ Public Class DashboardTests
         Assert.Equal({"Bonds", "Shares"}, oDataSetMain.Tables(Define.sTblMyList).Rows.Cast(Of DataRow).Select(Function(r) r(_Extend.Col_Security).ToString).ToArray)
     End Sub
 
+    ''' <summary>Against the day of last use (the reference's second choice), a security with no price on that day is left out.</summary>
+    <Fact>
+    Public Sub MyList_AgainstTheLastUse_ListsTheSecuritiesWithAPrice_WithTheTimeOfTheirQuote()
+        Dim oTree As New TreeView
+        Dim oList As TreeNode = oTree.Nodes.Add("4", "Watched")
+        oList.Tag = New SecurityList With {.iIdList = 4, .stList = "Watched", .eSList = SList.MyList}
+        For Each iIdSecurity As Integer In {11, 12}
+            oList.Nodes.Add(iIdSecurity.ToString).Tag = New SecurityStock With {.iIdSecurity = iIdSecurity}
+        Next
+        Add_TreePanel(PluginName.TreeListName, oTree)
+        SetXml_KeyValue(Define.sIdLastList, 4, Define.sMsgTitle)
+        SetXml_KeyValue(Define.sDateLastReference, 1, Define.sMsgTitle)
+        ExecuteSQLNonQuery("INSERT INTO SecurityPrice (IdSecurity, Date, Value) VALUES (11, '" & FormatDate_DateToBdd(Date.Today.AddDays(-1)) & "', 100)", oConnection)
+        Dim oLive As New DataTable(Define.sTblLiveDetail)
+        oLive.Columns.Add(_Extend.Col_Id, GetType(Integer))
+        oLive.Columns.Add(_Extend.Col_Security, GetType(String))
+        For Each stColumn As String In {_Extend.Col_Value, _Extend.Col_ValuePrevious, _Extend.Col_ValueAccess}
+            oLive.Columns.Add(stColumn, GetType(Decimal))
+        Next
+        oLive.Columns.Add(_Extend.Col_NumberOfDecimal, GetType(Integer))
+        oLive.Columns.Add(_Extend.Col_IdCurrency, GetType(Integer))
+        oLive.Columns.Add(_Extend.Col_Date, GetType(Date))
+        oLive.Columns.Add(_Extend.Col_DateTimeFound, GetType(Boolean))
+        Dim dQuote As Date = Date.Today.AddHours(10)
+        oLive.Rows.Add(11, "Bonds", 101.5, DBNull.Value, DBNull.Value, 2, 2, dQuote, True)
+        oLive.Rows.Add(12, "Shares", 20, DBNull.Value, DBNull.Value, 2, 2, dQuote, True)
+        If oDataSetLive.Tables.Contains(oLive.TableName) Then oDataSetLive.Tables.Remove(oLive.TableName)
+        oDataSetLive.Tables.Add(oLive)
+
+        Dim oTile As Form = Show_Tile("DashboardMyList")
+
+        Dim oView As ListView = Find(Of ListView)(oTile, "LV_MyList")
+        Assert.Equal(1, oView.VirtualListSize)
+        Assert.Equal("Bonds", oView.Items(0).Text)
+        Assert.Equal(dQuote.ToShortDateString() & SpaceEx(2) & dQuote.ToShortTimeString(), oView.Items(0).SubItems(1).Text)
+    End Sub
+
 End Class
 
 ''' <summary>A plug-in as the tiles and the bookmarks ask it: its tree (ReturnControlOfItems), its nodes (ReturnAllItems), the parameters it was given (ApplyParameters).</summary>
