@@ -157,7 +157,9 @@ Public Class DownloadForm
             PercentLabel.Text = CStr(e.ProgressPercentage) & " % " & oRM.GetString("FDL_Percent") & SpaceEx(1) & Math.Floor(CDbl(e.TotalBytesToReceive) / 1024) & " KB"
 
             stpFile.Stop()
-            QuantityLabel.Text = Math.Round(e.BytesReceived / (stpFile.ElapsedMilliseconds), 2) & " KB/s - " & FormatSToHMS(CInt(Math.Floor((e.TotalBytesToReceive - e.BytesReceived) / e.BytesReceived * stpFile.ElapsedMilliseconds / 1024)))
+            If e.BytesReceived > 0 AndAlso stpFile.ElapsedMilliseconds > 0 Then
+                QuantityLabel.Text = Math.Round(e.BytesReceived / (stpFile.ElapsedMilliseconds), 2) & " KB/s - " & FormatSToHMS(CInt(Math.Floor((e.TotalBytesToReceive - e.BytesReceived) / e.BytesReceived * stpFile.ElapsedMilliseconds / 1024)))
+            End If
             stpFile.Start()
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, "FMain_Mode_Error", MessageBoxButtons.OK, MessageBoxIcon.None)
