@@ -142,6 +142,7 @@ Public Class F_About
                 ' covers Width-18 by Height-26.
                 Dim oLGB1 As New Drawing2D.LinearGradientBrush(New Rectangle(iMarginX, iMarginY, [oF].Width - 2 * (iMarginX - 1), [oF].Height - 2 * (iMarginY + 3)), Color.FromArgb(241, 115, 50), Color.Orange, Drawing2D.LinearGradientMode.ForwardDiagonal)
                 .FillRectangle(oLGB1, New Rectangle(iMarginX, iMarginY, [oF].Width - 2 * (iMarginX - 1), [oF].Height - 2 * (iMarginY + 3)))
+                oLGB1.Dispose()
             End With
 
             'Layer Apply LinearGradient 2eme level
@@ -149,6 +150,7 @@ Public Class F_About
             With oGraph
                 Dim oLGB2 As New Drawing2D.LinearGradientBrush(New Rectangle(iMarginX, iMarginY + iMarginY2, [oF].Width - 2 * (iMarginX - 1), [oF].Height - 2 * (iMarginY + iMarginY2 + 3)), Color.FromArgb(40, 40, 40), Color.FromArgb(40, 40, 40), Drawing2D.LinearGradientMode.ForwardDiagonal)
                 .FillRectangle(oLGB2, New Rectangle(iMarginX, iMarginY + iMarginY2, [oF].Width - 2 * (iMarginX - 1), [oF].Height - 2 * (iMarginY + iMarginY2 + 3)))
+                oLGB2.Dispose()
 
                 'Logo gesfine
                 .DrawImage(ResourceAccessor.GetBitmapResource1(), New Rectangle(CType(22 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(45 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer), CType(170 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(82 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer)))
