@@ -136,6 +136,7 @@ Partial Public Class F_Login
                                     DirectoryCreated = True
                                 Else
                                     DirectoryCreated = False
+                                    LoginStatusChanged(BddMod.LoginStatus.Failed)
                                 End If
                             Else
                                 WriteLog(cslg_CheckData, cslg_Directory_NoExist)
