@@ -215,6 +215,7 @@ Partial Public Class F_Login
 
                             Case DialogResult.Yes ' Nouveau dossier
 
+                                oFileFolder.DirectoryCreate(GetXml_KeyString(XmlDocReference, Constants.XML_KEY_BACKUPDIRECTORY, String.Empty))
                                 ' Loop
 
                             Case DialogResult.No
