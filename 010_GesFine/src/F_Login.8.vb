@@ -232,8 +232,8 @@ Partial Public Class F_Login
                         ' This shrinks the window to the password-only layout, scaled like the
                         ' startup height. At a font height of 16 this gives 240 * 16 / 13 = 295.4,
                         ' stored as 295.
-                        Me.Height = 240 * Me.CurrentAutoScaleDimensions.Height / 13
                         Me.MinimumSize = New Size(535, 240)
+                        Me.Height = 240 * Me.CurrentAutoScaleDimensions.Height / 13
 
                         Me.TextBoxPassword.Select()
 
