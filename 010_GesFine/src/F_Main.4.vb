@@ -332,9 +332,11 @@ Partial Public Class F_Main
 
     Private Sub ToggleAutoStart(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
+        Dim oRegKey As RegistryKey = Nothing
+
         Try
 
-            Dim oRegKey As RegistryKey = Registry.CurrentUser.OpenSubKey(ksKeyRegWindows, RegistryKeyPermissionCheck.ReadWriteSubTree)
+            oRegKey = Registry.CurrentUser.OpenSubKey(ksKeyRegWindows, RegistryKeyPermissionCheck.ReadWriteSubTree)
             Dim oComSys As New ComSystem
 
             '-----
@@ -373,10 +375,13 @@ Partial Public Class F_Main
 
             '-----
 
+            If oRegKey IsNot Nothing Then oRegKey.Close()
             oRegKey = Nothing
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, sName_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
+        Finally
+            If oRegKey IsNot Nothing Then oRegKey.Close()
         End Try
 
     End Sub
