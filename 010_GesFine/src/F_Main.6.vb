@@ -37,7 +37,7 @@ Partial Public Class F_Main
 
             If ToolBarComboBox.SelectedIndex > 0 Then
                 ToolBarComboBox.SelectedIndex = ToolBarComboBox.SelectedIndex - 1
-            Else
+            ElseIf ToolBarComboBox.Items.Count > 0 Then
                 ToolBarComboBox.SelectedIndex = 0
             End If
 
@@ -366,6 +366,8 @@ Partial Public Class F_Main
         Dim oGrph_OverFlow As System.Drawing.Graphics
         Dim oRCT_StepOverFlow As System.Drawing.Rectangle
 
+        Dim oOldImage As System.Drawing.Image
+
         Try
 
             If bGrouping Then
@@ -403,11 +405,15 @@ Partial Public Class F_Main
 
                 oRCT_Step1 = New Drawing.Rectangle(3, 3, oToolStripItem.Width - 6, oToolStripItem.Height - 6)
 
-                oGrph.FillRectangle(New Drawing.Drawing2D.LinearGradientBrush(oRCT_Step1, oBackColor1, oBackColor2, Drawing.Drawing2D.LinearGradientMode.Horizontal), oRCT_Step1)
+                Using oBrushGradient As New Drawing.Drawing2D.LinearGradientBrush(oRCT_Step1, oBackColor1, oBackColor2, Drawing.Drawing2D.LinearGradientMode.Horizontal)
+                    oGrph.FillRectangle(oBrushGradient, oRCT_Step1)
+                End Using
 
                 oGrph.Dispose()
 
+                oOldImage = oToolStripItem.BackgroundImage
                 oToolStripItem.BackgroundImage = oBMp
+                If oOldImage IsNot Nothing AndAlso oOldImage IsNot oBMp Then oOldImage.Dispose()
 
             Else
                 ' Overflow entries get a fixed 20x20 gradient with no border layers, so the
@@ -417,13 +423,20 @@ Partial Public Class F_Main
 
                 oRCT_StepOverFlow = New Drawing.Rectangle(0, 0, 20, 20)
 
-                oGrph_OverFlow.FillRectangle(New Drawing.Drawing2D.LinearGradientBrush(oRCT_StepOverFlow, oBackColor1, oBackColor2, Drawing.Drawing2D.LinearGradientMode.Horizontal), oRCT_StepOverFlow)
+                Using oBrushGradientOverFlow As New Drawing.Drawing2D.LinearGradientBrush(oRCT_StepOverFlow, oBackColor1, oBackColor2, Drawing.Drawing2D.LinearGradientMode.Horizontal)
+                    oGrph_OverFlow.FillRectangle(oBrushGradientOverFlow, oRCT_StepOverFlow)
+                End Using
 
                 oGrph_OverFlow.Dispose()
 
+                oOldImage = oToolStripItem.BackgroundImage
                 oToolStripItem.BackgroundImage = oBMP_OverFlow
+                If oOldImage IsNot Nothing AndAlso oOldImage IsNot oBMP_OverFlow Then oOldImage.Dispose()
 
             End If
+
+            oBrushDefault.Dispose()
+            If oBrushCurrent IsNot System.Drawing.Brushes.Silver Then oBrushCurrent.Dispose()
 
             oToolStripItem.ForeColor = oColorTxT
 

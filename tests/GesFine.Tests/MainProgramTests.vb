@@ -222,6 +222,12 @@ Public Class MainProgramTests
     End Sub
 
     <Fact>
+    Public Sub Previous_WithAnEmptyHistory_ShowsNoError()
+        Assert.Equal(0, Member(Of ToolStripComboBox)(oMain, "ToolBarComboBox").Items.Count)
+        Assert.Empty(Run_Entry("SelectPreviousItem"))
+    End Sub
+
+    <Fact>
     Public Sub RefreshInterval_OfTenMinutes_IsKept()
         Quiet(Sub() Run_Entry("SelectInterval10"))
         Assert.Equal(10, GetXml_KeyInteger(XmlDocReference, "-1934104413"))
