@@ -382,8 +382,10 @@ Partial Public Class F_Main
           'Set the LastState
           Dim aoHistoryCurrent() As String = oHistoryItem(0).Split("|")
           If Not aoHistoryCurrent(0) = StringDecoder.DecodeString(-1934140304) Then
-            ' Tab id 0 is always passed here, whereas HistoryUpdate parses it from the key.
-            CType(BddMod.Get_Plugin(aoHistoryCurrent(0), True), PluginUIInterface.IPlugin).DefineParametersSaved(0, String.Empty)
+            ' The tab id is parsed from the key, as in HistoryUpdate.
+            Dim iTabID As Integer = 0
+            If aoHistoryCurrent.Length > 1 Then iTabID = CInt(aoHistoryCurrent(1))
+            CType(BddMod.Get_Plugin(aoHistoryCurrent(0), True), PluginUIInterface.IPlugin).DefineParametersSaved(iTabID, String.Empty)
           End If
         Next
         'Clear history
