@@ -224,12 +224,12 @@ Public Class F_Selector
             For Each control1 As Control In Me.MenuPanel.Controls
                 ' Widths are set after every entry has been measured, so all entries line up at
                 ' the widest.
-                control1.Width = max_width - control1.Padding.Left - control1.Padding.Right
+                control1.Width = max_width - control1.Margin.Left - control1.Padding.Left - control1.Padding.Right
                 control1.Height = control1.Height + 1 ' For Hide the last line of buttom margin
             Next
 
             For Each control1 As Control In Me.ActionsPanel.Controls
-                control1.Width = max_width - control1.Padding.Left - control1.Padding.Right
+                control1.Width = max_width - control1.Margin.Left - control1.Padding.Left - control1.Padding.Right
                 control1.Height = control1.Height + 1 ' For Hide the last line of buttom margin
             Next
 
