@@ -93,7 +93,7 @@ Partial Public Class F_Setup
                 'end -------------------------------------------------------------------------------------
                 oMsg.ShowDialog(oRM.GetString("Msg_ExportData") & Environment.NewLine & _
                                 Environment.NewLine & oRM.GetString("Msg_SeeFileExport") & SpaceEx(1) & AC_EXPORTFANDCfile, _
-                                oRM.GetString("Msg_Title_Information"), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+                                oRM.GetString("Msg_Title_Information"), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
             End If
             'delete dtset
             oDataSetMain.Tables.Remove(C_TABLE_THIRDPARTY)
