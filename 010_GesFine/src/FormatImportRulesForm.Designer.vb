@@ -259,7 +259,7 @@ Partial Class FormatImportRulesForm
         Me.ClientSize = New System.Drawing.Size(584, 411)
         Me.Controls.Add(Me.MainSplitContainer)
         Me.HelpProvider.SetHelpKeyword(Me, "GesFine.chm/GesFine/html/4a7fa875-0989-43ab-8a70-cf9d8a04c108.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "F_FIR"
