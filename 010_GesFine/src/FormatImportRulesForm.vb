@@ -229,6 +229,22 @@ Partial Public Class FormatImportRulesForm
         Me.TopMost = False
     End Sub
     Private Sub Form_Closing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+        Try
+            ' Any close other than OK rebuilds the working tables from the committed copies, as
+            ' Cancel does.
+            If Me.m_pDialogResult <> Windows.Forms.DialogResult.OK Then
+                oDataSetMain.Tables(Variable.TableAff_Select_Rule).Clear()
+                oDataSetMain.Tables(Variable.TableAff_Select_Rule).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule))
+
+                oDataSetMain.Tables(Variable.TableAff_Select_Rule_Type).Clear()
+                oDataSetMain.Tables(Variable.TableAff_Select_Rule_Type).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule_Type))
+
+                oDataSetMain.Tables(Variable.TableAff_Select_Rule_CompTypes).Clear()
+                oDataSetMain.Tables(Variable.TableAff_Select_Rule_CompTypes).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule_CompTypes))
+            End If
+        Catch ex As Exception
+            [oMsg].ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Variable.MsgCaption_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
+        End Try
         CloseFormTopMost(sender, Me.oHandleParent, True)
     End Sub
     Private Sub Form_Closed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
@@ -483,6 +499,7 @@ Partial Public Class FormatImportRulesForm
                 End If
 
                 myForm.Open(m_pFormatImportSelected, iIdCol, strNameCol)
+                myForm.Dispose()
 
             End If
         Catch ex As Exception
