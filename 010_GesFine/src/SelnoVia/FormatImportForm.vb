@@ -381,7 +381,7 @@ Public Class FormatImportForm
 
             objForm.DGV_Action.BackgroundColor = ColorBackDark
             objForm.DGV_Action.ForeColor = ColorText
-            objForm.DGV_Condition.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
+            objForm.DGV_Action.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
             objForm.DGV_Action.RowTemplate.Height = GetXml_KeyInteger(XmlDocReference, OM_height_msg, String.Empty)
             objForm.DGV_Action_s.DefaultCellStyle.BackColor = SystemColors.Control
             objForm.DGV_Action_s.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -851,7 +851,6 @@ Public Class FormatImportForm
                         ValueA_3 = CInt(Columns.Value)
                     End If
 
-                    ValueA_Ch = Columns.Value.ToString
                     ValueA_1 = CInt(DGV_Condition.Rows(Columns.RowIndex).Cells(DGV_Cond_ck.Index).Value)
                     ValueA_2 = CInt(DGV_Condition.Rows(Columns.RowIndex).Cells(DGV_Cond_co.Index).Value)
                     ValueSet = True
