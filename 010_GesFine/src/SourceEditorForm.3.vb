@@ -145,6 +145,8 @@ Partial Public Class SourceEditorForm
             End If
             BufferedTreeView1.ResumeLayout()
         Catch ex As Exception
+            BufferedTreeView1.EndUpdate()
+            BufferedTreeView1.ResumeLayout()
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace)
         End Try
     End Sub
@@ -290,7 +292,8 @@ Partial Public Class SourceEditorForm
             End If
         Catch ex As Exception
             ' An exception reports failure, so callers treat the source as not saved. The progress
-            ' indicator is not reset on this path.
+            ' indicator is reset on this path as well.
+            BddMod.TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace)
             Return False
         End Try
