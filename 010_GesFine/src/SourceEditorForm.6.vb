@@ -149,7 +149,7 @@ Partial Public Class SourceEditorForm
 
     Private Sub OnSourceCellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
         Try
-            If Not SharedContext.IsRunning Then
+            If Not SharedContext.IsRunning AndAlso e.RowIndex >= 0 Then
                 If e.ColumnIndex = DataGridViewComboBoxColumn2.Index OrElse e.ColumnIndex = DataGridViewComboBoxColumn3.Index OrElse e.ColumnIndex = DataGridViewTextBoxColumn5.Index OrElse e.ColumnIndex = DataGridViewComboBoxColumn4.Index Then
                     If e.ColumnIndex = DataGridViewComboBoxColumn2.Index Then
                         ' The row is reconfigured from its navigation and method pair. The clicked
@@ -230,6 +230,7 @@ Partial Public Class SourceEditorForm
                         ' over the existing id keeps the source pointing at that format rather
                         ' than at a second copy.
                         If iIdFormatImport > 0 Then
+                            oSourceRead.iIdFormat = iIdFormatImport
                             If oMsg.ShowDialog(oRM.GetString("k_Sd_SourceImportImportFormatAlreadyExist") & Environment.NewLine & Environment.NewLine & oRM.GetString("k_msgBoxContinue"), oRM.GetString(StringDecoder.DecodeString(-1934155751)), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                                 Application.DoEvents()
                                 bModify = True

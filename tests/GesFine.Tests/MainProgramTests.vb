@@ -289,6 +289,56 @@ Public Class MainProgramTests
         Assert.Contains("CHF", aoManaged)
     End Sub
 
+    ''' <summary>
+    ''' A source file of another database imported in the source editor over the source of the same name: its format
+    ''' of a name that is here too is not replaced (No), so the source takes the format of that name here.
+    ''' </summary>
+    <Fact>
+    Public Sub SourceImport_KeepingTheFormatOfTheSameName_PointsTheSourceAtIt()
+        Dim oFormat As New FormatImport With {.stName = "Quotes", .oKind = FormatDataType.Data}
+        AddModify_FormatImport(oFormat, False)
+        Dim oOther As New FormatImport With {.stName = "Other", .oKind = FormatDataType.Data}
+        AddModify_FormatImport(oOther, False)
+        Dim oSource As New Source With {.stName = "Quote site", .oSourceImportedData = SourceImportedData.Quotation, .iIdFormat = oFormat.iIdFormat}
+        AddModify_Source(oSource)
+        ' The same source in the other database, whose format "Quotes" has the id that "Other" has here.
+        Dim stFile As String = IO.Path.Combine(stFolder, "Source.xml")
+        Using oWriter As New IO.StreamWriter(stFile)
+            oSource.iIdFormat = oOther.iIdFormat
+            oSource.strFormatImport = New FormatImport With {.iIdFormat = oOther.iIdFormat, .stName = "Quotes", .oKind = FormatDataType.Data}
+            Dim oSerializer As New Xml.Serialization.XmlSerializer(GetType(Source))
+            oSerializer.Serialize(oWriter, oSource)
+        End Using
+
+        ' The editor is asked again while the import lets the messages through: its import is clicked once.
+        Dim bImported As Boolean = False
+        Dim astOther As New List(Of String)
+        Dim oAnswer As Action(Of Form) = Sub(f)
+                                             Dim stText As String = String.Join(" ", All_Controls(f).Select(Function(c) c.Text))
+                                             If TypeOf f Is SourceEditorForm Then
+                                                 If bImported Then Exit Sub
+                                                 bImported = True
+                                                 Member(Of ToolStripButton)(f, "ToolStripButton11").PerformClick()
+                                                 f.Close()
+                                             ElseIf stText.Contains(oRM.GetString("k_Sd_SourceImportImportFormatAlreadyExist")) Then
+                                                 Answer(DialogResult.No)(f)
+                                             ElseIf stText.Contains(oRM.GetString("k_Sd_SourceImportAlreadyExist")) Then
+                                                 Answer(DialogResult.Yes)(f)
+                                             ElseIf All_Controls(f).OfType(Of Button).Any(Function(o) o.Text = "Open") Then
+                                                 ' The file dialog: the file's path typed as its file name, then Open.
+                                                 All_Controls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = stFile
+                                                 All_Controls(f).OfType(Of Button).First(Function(o) o.Text = "Open").PerformClick()
+                                             Else
+                                                 astOther.Add(stText)
+                                                 f.Close()
+                                             End If
+                                         End Sub
+        Assert.Empty(Run_Entry("OpenSdForm", Enumerable.Repeat(oAnswer, 8).ToArray()))
+        Assert.Empty(astOther)
+
+        Assert.Equal(CLng(oFormat.iIdFormat), CLng(Scalar("SELECT iIdFormat FROM T_Source WHERE stName = 'Quote site'")))
+    End Sub
+
     <Fact>
     Public Sub Colours_AChosenColourIsKept()
         Dim oTextColour As Color = GesFineColor.ColorText
