@@ -98,7 +98,7 @@ Partial Public Class F_Main
                     Dim stHolderSelected As String
 
                     If Me.oSelectedHolder.iIdHolder > 0 Then
-                        stHolderSelected = "(" & CStr(Me.oSelectedHolder.iIdHolder) & ")"
+                        stHolderSelected = "(Holder=" & CStr(Me.oSelectedHolder.iIdHolder) & ")"
                     Else
                         ' This condition is always false, so Select returns no rows and the grid
                         ' is emptied when no holder is selected.

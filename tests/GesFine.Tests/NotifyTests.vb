@@ -237,6 +237,37 @@ Public Class NotifyTests
         Directory.Delete(stDir, True)
     End Sub
 
+    ''' <summary>With a holder connected (the settings beside the database), the refresh lists that holder's notifications.</summary>
+    <Fact>
+    Public Sub RefreshMenu_WithAHolderConnected_ListsThatHoldersNotifications()
+        Dim stDir As String = UseNewDatabase()
+        BddMod.SetXml_KeyValue("Holder_IdHolder", 1)
+        BddMod.XmlDocReference.Save(Path.Combine(stDir, BddMod.NomFicSetting))
+        Dim oParam As New ParametersSQL
+        oParam.Add("@name", New GesFineClass.EncryptData(BddMod.Get_StringId(0, Integer.MaxValue), "pw").EncryptData("Alice"))
+        Assert.True(BddMod.ExecuteSQLNonQuery("INSERT INTO Holder (IdHolder, NameCrypted, PasswordCrypted) VALUES (1, @name, 'pw'); " &
+            "INSERT INTO Notifications (Id_Data, Holder, dtDateNotification) VALUES (10, 1, '2024-05-01'), (11, 2, '2024-05-02'), (12, 1, '2024-05-03');", BddMod.oConnection, False, False, False, oParam))
+        Dim stHolder As String = Nothing
+        Dim iRows As Integer = -1
+        Dim shown As List(Of String) = RunClosingDialogs(
+            Sub()
+                Using oForm As New GesFineNotify.F_Main
+                    MenuItem(oForm, "Actualiser").PerformClick()
+                    stHolder = CType(GetType(GesFineNotify.F_Main).GetProperty("LblSecteur", Hidden).GetValue(oForm), Label).Text
+                    iRows = CType(GetType(GesFineNotify.F_Main).GetProperty("DgvWait", Hidden).GetValue(oForm), DataGridView).RowCount
+                End Using
+            End Sub)
+        Assert.Empty(shown)
+        Assert.Equal(BddMod.oRM.GetString("msgHolderSelected") & " Alice", stHolder)
+        Assert.Equal(2, iRows)
+        For Each stTable As String In {"Notifications", "NotificationsHolder", "HolderData"}
+            If BddMod.oDataSetMain.Tables.Contains(stTable) Then BddMod.oDataSetMain.Tables.Remove(stTable)
+        Next
+        BddMod.oConnection.Close()
+        SQLiteConnection.ClearAllPools()
+        Directory.Delete(stDir, True)
+    End Sub
+
     <Fact>
     Public Sub AddNotificationGeneric_StoresTheNotificationAndReturnsItsId()
         Dim stDir As String = UseNewDatabase()
