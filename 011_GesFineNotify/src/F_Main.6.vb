@@ -75,12 +75,12 @@ Partial Public Class F_Main
                 stWhere = "id_holder = " & stIdHolder & " AND id_reference = " & e.iIdReference.ToString
             End If
 
-            ' Every matching row has the same id_reference, so this ordering does not single out
-            ' the new row. The id of whichever row comes first is returned.
+            ' Matching rows are ordered by id, newest first, so the row just inserted comes first
+            ' and its id is returned.
             stSQL = "SELECT * " & _
                     "FROM Tnotification " & _
                     "WHERE " & stWhere & _
-                    " ORDER BY id_reference ASC"
+                    " ORDER BY id DESC"
 
             LoadTableBddInTableDts(Constants.cTnotification, stSQL, oConnection, oDataSetMain, Nothing)
 
