@@ -24,7 +24,7 @@ Partial Public Class F_Main
             If e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PriceDate) IsNot DBNull.Value AndAlso e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_SecurityPrice) IsNot DBNull.Value Then
 
                 'Create Reassurance notification
-                Dim dataRowNotification() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idHolder & "=" & 7 & " AND " &
+                Dim dataRowNotification() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idHolder & " IS NULL AND " &
                                                                                                                                       GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idReference & "=" & oSLA.iIdAlert & " AND " &
                                                                                                                                       GesFineBdd.BddMod.sDataSetMainTableAlert_Field_dateLastNotification & "=#" & FormatDate_DateToBdd(CDate(e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PriceDate))) & "#")
 
