@@ -169,6 +169,10 @@ Public Class F_Setup
             ' not stay above other windows.
             Me.TopMost = True
             Me.ShowDialog()
+            ' Closed from the title bar: the dialog is only hidden, so revert as Cancel does.
+            If Me.IsDisposed = False Then
+                Btn_Cancel_Click(Me, EventArgs.Empty)
+            End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Bdd init parameters", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, FormStartPosition.CenterScreen)
         End Try
@@ -293,13 +297,13 @@ Public Class F_Setup
             Set_ScaleVariableForm(frm, 630, 460, iWidth, iHeight)
 
             ' Font
-            frm.L_Language.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            Set_HeaderFontBold(frm.L_Language)
             ' Each header label keeps the main font's name, size and style with Bold added.
-            frm.L_Font.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            frm.L_Timer.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            frm.L_EnableNotification.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            frm.L_Proxy.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-            frm.L_Database.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            Set_HeaderFontBold(frm.L_Font)
+            Set_HeaderFontBold(frm.L_Timer)
+            Set_HeaderFontBold(frm.L_EnableNotification)
+            Set_HeaderFontBold(frm.L_Proxy)
+            Set_HeaderFontBold(frm.L_Database)
 
 
             ' Menu
@@ -359,6 +363,14 @@ Public Class F_Setup
             Return False
         End Try
     End Function
+
+    Private Sub Set_HeaderFontBold(ctl As Control)
+        Dim oOldFont As Font = ctl.Font
+        ctl.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+        If ctl.Parent IsNot Nothing AndAlso oOldFont IsNot ctl.Parent.Font AndAlso oOldFont IsNot Control.DefaultFont AndAlso oOldFont IsNot oFontMain Then
+            oOldFont.Dispose()
+        End If
+    End Sub
 
 
     Private Sub XEvents_TV_Setup(sender As Object, e As TreeViewEventArgs)
@@ -552,7 +564,7 @@ Public Class F_Setup
     End Sub
 
     Private Sub NUD_AccountAnalysisPeriod_Enter(sender As Object, e As EventArgs)
-        NUD_Select(Me.NUD_TimerMainFirst, FormType.Dialog)
+        NUD_Select(DirectCast(sender, NumericUpDown), FormType.Dialog)
     End Sub
 
     Private Sub CB_EnableEvent_KeyDown(sender As Object, e As KeyEventArgs)
