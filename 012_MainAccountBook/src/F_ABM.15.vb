@@ -31,9 +31,9 @@ Partial Public Class F_ABM
                     If oMsg.ShowDialog(String.Format(oRM.GetString("IDS__132"), oAccountHolderSelected.stNameDecrypted.ToUpper), oRM.GetString("AC_Application"), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                         Application.DoEvents()
 
-                        ' Every row of the selected holder gets the SQL form of False written into
+                        ' Every row of the selected holder gets the SQL form of True written into
                         ' the delete-row field; other holders' rows are not touched.
-                        Dim stQuery As String = "UPDATE '" + stTable_AccountBook + "' SET " + stField_DeleteRow + "=" + Get_BoolToSQL(False) + " WHERE " + stField_Account + "=" + CStr(oAccountHolderSelected.iIdAccount) + ";"
+                        Dim stQuery As String = "UPDATE '" + stTable_AccountBook + "' SET " + stField_DeleteRow + "=" + Get_BoolToSQL(True) + " WHERE " + stField_Account + "=" + CStr(oAccountHolderSelected.iIdAccount) + ";"
                         stMessage = String.Empty
                         ExecuteSQLNonQuery(stQuery, oConnection, True, True, True, Nothing, stMessage)
 
@@ -341,7 +341,7 @@ Partial Public Class F_ABM
                                     ' A failed update shows the returned message, but the data is
                                     ' still refreshed and the plugin still marked done.
                                     If ExecuteSQLNonQuery(stQuery, oConnection, True, False, True, Nothing, stexecuteQuery) = False Then
-                                        oMsg.ShowDialog(oRM.GetString("IDS__52001") + Environment.NewLine + Environment.NewLine + stexecuteQuery, "IDS__52002", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                        oMsg.ShowDialog(oRM.GetString("IDS__52001") + Environment.NewLine + Environment.NewLine + stexecuteQuery, oRM.GetString("IDS__52002"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                                     End If
 
                                     RefreshData(RefreshType.All)
