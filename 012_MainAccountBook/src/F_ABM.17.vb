@@ -24,7 +24,7 @@ Partial Class F_ABM
                         Application.DoEvents()
                         ' The default button is No (Button2), so pressing Enter does not confirm
                         ' the transfer.
-                        If BddMod.oMsg.ShowDialog(BddMod.oRM.GetString("General_Add") & Environment.NewLine & BddMod.oRM.GetString("Transfer_ConfirmAdd") & Environment.NewLine & vbTab & vbTab & "- " & BddMod.oRM.GetString("Menu_tsmi_payment") & vbTab & vbTab & BddMod.vbTabEx(1) & DtrsF.Length & Environment.NewLine & vbTab & vbTab & "- " & BddMod.oRM.GetString("Menu_tsmi_futur") & vbTab & vbTab & BddMod.vbTabEx(1) & DtrsP.Length, BddMod.oRM.GetString("Menu_Transfer"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+                        If BddMod.oMsg.ShowDialog(BddMod.oRM.GetString("General_Add") & Environment.NewLine & BddMod.oRM.GetString("Transfer_ConfirmAdd") & Environment.NewLine & vbTab & vbTab & "- " & BddMod.oRM.GetString("Menu_tsmi_payment") & vbTab & vbTab & BddMod.vbTabEx(1) & DtrsP.Length & Environment.NewLine & vbTab & vbTab & "- " & BddMod.oRM.GetString("Menu_tsmi_futur") & vbTab & vbTab & BddMod.vbTabEx(1) & DtrsF.Length, BddMod.oRM.GetString("Menu_Transfer"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                             Application.DoEvents()
                             BddMod.Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "PluginAccountBook_Transfer.dll"), "Transfer_Modules.Transfer", "SetInProgress", New Object() {BddMod.oRM.GetString("Msg_Add_In_Progress"), True})
                             Dim DtrA() As DataRow
@@ -75,7 +75,7 @@ Partial Class F_ABM
                             ' empty, sQuery stays empty and the else branch at SetInProgress runs.
                             If (iRet > 0) Then
                                 For i As Integer = 0 To udDtrAList.Count - 1
-                                    sQuery &= Environment.NewLine & "UPDATE PaymentFutur Set Id=" & udDtrAList.Item(i).ToString & "," & CStr(iRet) & "); "
+                                    sQuery &= Environment.NewLine & "UPDATE PaymentFutur Set Id=" & CStr(iRet) & " WHERE UID=" & udDtrAList.Item(i).ToString & "; "
                                 Next
                             Else
                                 ' All UIDs are joined into one IN list. For example, UIDs 5 and 8
@@ -88,7 +88,9 @@ Partial Class F_ABM
                                         uids &= "," & udDtrAList.Item(i).ToString
                                     End If
                                 Next
-                                sQuery = "UPDATE PaymentFutur Set Id=0 WHERE UID IN (" & uids & "); "
+                                If uids <> String.Empty Then
+                                    sQuery = "UPDATE PaymentFutur Set Id=0 WHERE UID IN (" & uids & "); "
+                                End If
                             End If
 
                             Dim sRes As String = String.Empty
