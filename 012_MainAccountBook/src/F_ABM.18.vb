@@ -259,8 +259,8 @@ Partial Public Class F_ABM
 
             For _i = _Start To _Max Step _Step
                 ' Find needs a primary key on the transaction table. Any exception in the loop
-                ' ends the whole body after one message. The lines appended so far stay in the
-                ' builder and are still written by the caller.
+                ' ends the whole body after one message and is passed on to the caller, which
+                ' then writes no file.
                 _oDataRowTransaction = oDataSetMain.Tables(_stTransactionTableName).Rows.Find(CType(oDataSetMain.Tables(stTableName).Rows(_i)(_stIdTransactionCol), Integer))
                 _amTransactionNumber = CType(_oDataRowTransaction(_stAmountCol), Decimal)
                 Select Case _amTransactionNumber
@@ -410,6 +410,7 @@ Partial Public Class F_ABM
             Next ' transaction row
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "ds_error2", MessageBoxButtons.OK, MessageBoxIcon.None)
+            Throw
         End Try
 
     End Sub ' _appendBodyFromDgv()
