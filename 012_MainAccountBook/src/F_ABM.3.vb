@@ -10,6 +10,8 @@ Imports GesFineIcon.ClassImageList
 Partial Public Class F_ABM
     Inherits System.Windows.Forms.Form
 
+    Private oTTParamTranslate As ToolTip
+
 #Region "   Translate_F_ABM"
     ''' <summary>
     ''' Fills every caption, tooltip and list on the form in the current language. Returns True only
@@ -51,7 +53,11 @@ Partial Public Class F_ABM
             oF_ABM.LabelCategory.Text = oRM.GetString("F_ABM_LabelCategory")
             ' A new ToolTip is created on every call. AutoPopDelay is in milliseconds, so 10000
             ' keeps a tip visible for 10 seconds.
+            If oF_ABM.oTTParamTranslate IsNot Nothing Then
+                oF_ABM.oTTParamTranslate.Dispose()
+            End If
             oTTParam = New ToolTip
+            oF_ABM.oTTParamTranslate = oTTParam
             oTTParam.AutoPopDelay = 10000
             ' The label and the numeric box get the same text, so hovering over either shows the
             ' same help.
