@@ -277,7 +277,7 @@ Partial Public Class F_ABM
             'pour TC Again : recupère id TC used 
             sIdTCUsed = Get_SQLWhereFromDataTable(ColAccountBookTransaction_Id, TableAccountBookTransaction, oDataSetMain, False)
 
-            Dim aDataRowTCNext() As DataRow = oDataSetMain.Tables(TableAccountBookTransaction).Select(ColAccountBookTransaction_Id_Account & " = " & 2 & " OR " & 5 & " ")
+            Dim aDataRowTCNext() As DataRow = oDataSetMain.Tables(TableAccountBookTransaction).Select(ColAccountBookTransaction_Id_Account & " = " & 2 & " OR " & ColAccountBookTransaction_Id_Account & " = " & 5 & " ")
             Dim sDataRow_Where_AfterCurrentMonth As String = Get_SQLWhereFromDataRow(ColAccountBookTransaction_Id_Transaction, aDataRowTCNext, False)
 
             ' The two id lists are joined with " OR " only when both are non-empty, so the
