@@ -172,7 +172,7 @@ Partial Public Class F_ABM
                     strWhere &= " AND " & AccountBookDB.C_DB_T_CURRENCY & "." & AccountBookDB.C_DB_F_CURRENCY_N_ID_CURRENCY & "=" & CInt(cboCurrency.SelectedValue)
                 End If
                 If cboPtMethod.SelectedIndex > 0 Then
-                    strWhere &= " AND (" & AccountBookDB.C_DB_T_PAYMENT_METHOD & "." & AccountBookDB.C_DB_F_PAYMENT_METHOD_N_ID_PAYMENT_METHOD & "=" & FormatDate_DateToBdd(CDate(cboPtMethod.SelectedValue)) & ")"
+                    strWhere &= " AND (" & AccountBookDB.C_DB_T_PAYMENT_METHOD & "." & AccountBookDB.C_DB_F_PAYMENT_METHOD_N_ID_PAYMENT_METHOD & "=" & CInt(cboPtMethod.SelectedValue) & ")"
                 End If
                 If cboTypePaymentDate.SelectedIndex > 0 Then
                     If CInt(cboPtMethodType.SelectedValue) = 1 Then
@@ -204,10 +204,10 @@ Partial Public Class F_ABM
                     End If
 
                     'Si la valeur recherché est un nom de dept et on la recherche comme un mot compléte
-                    Dim ListRowFindSearchId_Debt() As DataRow = oDataSetMain.Tables(AccountBookDB.C_DB_T_DEBT).Select(AccountBookDB.C_DB_F_DEBT_N_ID_ACCOUNT & "=" & txbSearchId_Accounts & " AND " & AccountBookDB.C_DB_T_DEBT & "." & AccountBookDB.C_DB_F_DEBT_T_L_NAME & " LIKE " & SQLQuoteSecure(SQLLikeSecure(txt)) & AccountBookDB.C_DB_F_FIELD_ORDERBY_NAME)
+                    Dim ListRowFindSearchId_Debt() As DataRow = oDataSetMain.Tables(AccountBookDB.C_DB_T_DEBT).Select(AccountBookDB.C_DB_F_DEBT_N_ID_ACCOUNT & " IN (" & txbSearchId_Accounts & ") AND " & AccountBookDB.C_DB_T_DEBT & "." & AccountBookDB.C_DB_F_DEBT_T_L_NAME & " LIKE " & SQLQuoteSecure(SQLLikeSecure(txt)) & AccountBookDB.C_DB_F_FIELD_ORDERBY_NAME)
                     Dim strSearchId_Debt As String = Get_SQLWhereFromDataRow(AccountBookDB.C_DB_F_DEBT_N_ID_DEBT, ListRowFindSearchId_Debt, False)
 
-                    Dim ListRowFindSearchId_Category As DataRow() = oDataSetMain.Tables(AccountBookDB.C_DB_T_VIEW_BUDGET_DEBT).Select(AccountBookDB.C_DB_F_DEBT_N_ID_ACCOUNT & "=" & txbSearchId_Accounts & " AND " & AccountBookDB.C_DB_F_VIEW_DEBT_BUDGET_T_L_NAME & " LIKE " & SQLQuoteSecure(SQLLikeSecure(txt)) & " OR " & AccountBookDB.C_DB_F_VIEW_DEBT_BUDGET_T_L_NAME_BUDGET & " LIKE " & SQLQuoteSecure(SQLLikeSecure(txt)) & AccountBookDB.C_DB_F_FIELD_ORDERBY_NAME)
+                    Dim ListRowFindSearchId_Category As DataRow() = oDataSetMain.Tables(AccountBookDB.C_DB_T_VIEW_BUDGET_DEBT).Select(AccountBookDB.C_DB_F_DEBT_N_ID_ACCOUNT & " IN (" & txbSearchId_Accounts & ") AND " & AccountBookDB.C_DB_F_VIEW_DEBT_BUDGET_T_L_NAME & " LIKE " & SQLQuoteSecure(SQLLikeSecure(txt)) & " OR " & AccountBookDB.C_DB_F_VIEW_DEBT_BUDGET_T_L_NAME_BUDGET & " LIKE " & SQLQuoteSecure(SQLLikeSecure(txt)) & AccountBookDB.C_DB_F_FIELD_ORDERBY_NAME)
                     Dim strSearchId_Category As String = Get_SQLWhereFromDataRow(AccountBookDB.C_DB_F_BUDGET_N_ID_BUDGET, ListRowFindSearchId_Category, False)
 
                     Dim ListRowFindSearchId_Budget() As DataRow = oDataSetMain.Tables(AccountBookDB.C_DB_T_BUDGET).Select(AccountBookDB.C_DB_F_DEBT_T_L_NAME & " LIKE " & SQLQuoteSecure(SQLLikeSecure(txt)) & AccountBookDB.C_DB_F_FIELD_ORDERBY_NAME)
@@ -242,7 +242,7 @@ Partial Public Class F_ABM
                         ' Nothing matched the search. The whole filter is replaced by a condition
                         ' that matches no row, since any earlier clauses would not change an empty
                         ' result.
-                        strWhere = " AND (1=0/*search*/)"
+                        strWhere = " AND (1=0)"
                     End If
                 End If
             End If
