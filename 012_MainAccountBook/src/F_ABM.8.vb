@@ -75,6 +75,8 @@ Partial Public Class F_ABM
 				'Filtre multi-account
 				If CType(BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, SC.lMasterDialogues), SC.setsuMasterDialoguesDlgIds.GetMultiAccountStatus, SC.setsuMasterDialoguesFct.DALRELIAIdentification, New Object() {SC.setsuMasterDialoguesDlgIds.MultiAccountStatusArgument}), IntPtr) = IntPtr.Zero Then
 					AccountIdentificationMenuItem.Enabled = True
+				Else
+					AccountIdentificationMenuItem.Enabled = False
 				End If
 
 			End If
