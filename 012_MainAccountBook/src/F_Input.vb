@@ -248,7 +248,7 @@ Public Class F_Input
 						Me.oF_ABMSelected.AccountBookSearch(False)
 					End If
 
-					If Not GetXml_KeyBoolean(XmlDocReference, XMLNODE_IsDisplaySynthesisAuto, MSG_DialogGesFineTitle) Then
+					If GetXml_KeyBoolean(XmlDocReference, XMLNODE_IsDisplaySynthesisAuto, MSG_DialogGesFineTitle) Then
 						Me.oF_ABMSelected.AccountBookSynthesis()
 					End If
 
