@@ -127,8 +127,8 @@ Partial Public Class F_TC
             Select Case oForm.eFormType
                 Case GesFineBdd.BddMod.FormType.Display, GesFineBdd.BddMod.FormType.DisplayTransfer
                     oForm.Text = oRM.GetString("QUESTION_DISPLAY")
-                    oForm.btn_Validate.Text = "LOANGAGE_BTNDETAIL" & oRM.GetString("DISPLAY")
-                    oForm.btn_Cancel.Text = "LOANGAGE_BTNDETAIL" & oRM.GetString("ANNULER")
+                    oForm.btn_Validate.Text = oRM.GetString("DISPLAY")
+                    oForm.btn_Cancel.Text = oRM.GetString("ANNULER")
                     oForm.btn_Delete.Text = oRM.GetString("SUPPRIMER")
                 Case GesFineBdd.BddMod.FormType.Edit
                     ' bChangeCol affects only the title, and only in Edit mode. The display modes
@@ -138,8 +138,8 @@ Partial Public Class F_TC
                     Else
                         oForm.Text = oRM.GetString("QUESTION_CHANGECOL")
                     End If
-                    oForm.btn_Validate.Text = "LOANGAGE_BTNDETAIL" & oRM.GetString("VALIDATE")
-                    oForm.btn_Cancel.Text = "LOANGAGE_BTNDETAIL" & oRM.GetString("CANCEL")
+                    oForm.btn_Validate.Text = oRM.GetString("VALIDATE")
+                    oForm.btn_Cancel.Text = oRM.GetString("CANCEL")
                     ' In Edit mode the Delete button keeps no caption text.
                     oForm.btn_Delete.Text = String.Empty
             End Select
