@@ -69,7 +69,7 @@ Partial Public Class F_TC
                     ' Verify if available address is identical to the text being typed
                     If m_oAddress_Actual.stNameDecrypted <> String.Empty Then
                         If arrAdr(icpt).oKind > 0 Then
-                            stAdrName = GFBdd.Get_Genre(m_oAddress_Actual.oKind) & GFBdd.SpaceEx(1) & arrAdr(icpt).stNameDecrypted
+                            stAdrName = GFBdd.Get_Genre(arrAdr(icpt).oKind) & GFBdd.SpaceEx(1) & arrAdr(icpt).stNameDecrypted
                         Else
                             stAdrName = arrAdr(icpt).stNameDecrypted
                         End If
@@ -510,8 +510,9 @@ Partial Public Class F_TC
 
 
 
-            ' Only subcategory rows whose Id_Category equals the given id are copied in.
-            arrData = GFBdd.oDataSetMain.Tables("SubCategory_Data").Select("Id_Category = " & i_idCategory, "Deleted " & stTypeProcessing)
+            ' Only subcategory rows whose Id_Category equals the given id and whose Deleted state
+            ' matches the mode are copied in.
+            arrData = GFBdd.oDataSetMain.Tables("SubCategory_Data").Select("Id_Category = " & i_idCategory & " AND Deleted " & stTypeProcessing)
             For Each DataRowTemp In arrData
                 GFBdd.oDataSetMain.Tables("Category_Data").ImportRow(DataRowTemp)
             Next
