@@ -539,7 +539,6 @@ Partial Public Class F_TC
     Private Sub Mark_KeyPress(ByVal e As Object, ByVal a As KeyPressEventArgs)
         ' passer au suivant si touche enter 
         BddMod.TB_KeyEnterToTab(a)
-        BddMod.TB_KeyEnterToTab(a)
     End Sub
 
     '  UPD
@@ -611,7 +610,7 @@ Partial Public Class F_TC
     Private Sub MarkMerge_Click(ByVal e As Object, ByVal a As EventArgs)
         Try
             ' Validation 
-            If BddMod.oMsg.ShowDialog(String.Format(BddMod.oRM.GetString(AccountBookString.MarkDeleteQuestion2), tv_Mark.SelectedNode.Text.ToUpper) & Environment.NewLine & Environment.NewLine & BddMod.oRM.GetString(AccountBookString.MarkDeleteQuestion3), BddMod.oRM.GetString(AccountBookString.MainTitle), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+            If tv_Mark.SelectedNode IsNot Nothing AndAlso BddMod.oMsg.ShowDialog(String.Format(BddMod.oRM.GetString(AccountBookString.MarkDeleteQuestion2), tv_Mark.SelectedNode.Text.ToUpper) & Environment.NewLine & Environment.NewLine & BddMod.oRM.GetString(AccountBookString.MarkDeleteQuestion3), BddMod.oRM.GetString(AccountBookString.MainTitle), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
                 ' d'abord on supprime l'eventuel mouvement cree 
                 Z_DeleteMarkerUpd()
