@@ -562,7 +562,7 @@ Partial Class F_TCI
     Me.ClientSize = New System.Drawing.Size(984, 611)
     Me.Controls.Add(Me.SplitContainer1)
     Me.HelpProvider.SetHelpKeyword(Me, "TC_Import.htm#Container")
-    Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+    Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
     Me.Name = "F_TCI"
     Me.Padding = New System.Windows.Forms.Padding(10)
     Me.HelpProvider.SetShowHelp(Me, True)
