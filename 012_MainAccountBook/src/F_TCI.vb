@@ -568,6 +568,8 @@ Public Class F_TCI
                     ' All marker and split rows of one transaction go in one call. A failure
                     ' clears the success flag, but the transaction itself stays saved.
                     If ExecuteSQLNonQuery(stMarkerContent, oConnection, True, True, True, Nothing, String.Empty) = False Then bTransactionImportInsert = False
+                  Else
+                    bTransactionImportInsert = False
                   End If
                   i += 1
                   Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, _DllUtilities), _C_Utilities, _AppInitialize, New Object() {1, i, Max, oRM.GetString(_TImport), False, String.Empty, True})
@@ -1008,6 +1010,7 @@ Public Class F_TCI
           For Each row As DataRow In drForComparison
             stName_Rec = String.Empty : Thirdparty = String.Empty : MarkerRes = String.Empty
             For i = 0 To DGV_TCC.ColumnCount - 1
+              o(i) = Nothing
               Select Case i
                 Case DGV_TCC_Status.Index
                   o(i) = oIcon.ImageList_item.Images(_GFCyr_compared)
