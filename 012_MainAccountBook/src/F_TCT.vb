@@ -1005,7 +1005,7 @@ Public Class F_TCT
         CType(Get_Plugin(c_strPlugInCategory, False), IPlugin).OpenForm3(Nothing, oHandle, Nothing)
 
         'Reload the categories of the current side
-        If True.ToString = TV_Category.Nodes(0).Name Then
+        If TV_Category.Nodes.Count > 0 AndAlso True.ToString = TV_Category.Nodes(0).Name Then
             bTarget = True
         Else
             bTarget = False
