@@ -710,7 +710,7 @@ Public Class F_TCV
                     SQLRepart.iIdRepart = liIdRepart
                     SQLRepart.iIdTC = iIdTC
                     SQLRepart.iIdSubCat = oCategoryReference.iSubCategory
-                    SQLRepart.dcAmount = 0
+                    SQLRepart.dcAmount = CDec(drr.Item(DB_TC_Amount))
                     SQLRepart.stNote = String.Empty
                     SQLRepart.UpdateKind = UpdateType.AddNew
                     aSQLCategoryRepartOrigin.Add(SQLRepart)
