@@ -359,7 +359,7 @@ Partial Public Class PluginClass
                                                     F_ABMReference.CB_Isassociate.SelectedIndex = CInt(tabstQueryKeyValue(1).Trim)
 
                                                 Case g.ap(2123066487)
-                                                    F_ABMReference.NTXT_NetAmount.Value = CDec(tabstQueryKeyValue(1).Trim)
+                                                    F_ABMReference.NTXT_NetAmount.Value = Decimal.Parse(tabstQueryKeyValue(1).Trim, InvariantCulture)
 
                                                 Case g.ap(2123066500)
                                                     F_ABMReference.CB_IsDebit.SelectedIndex = CInt(tabstQueryKeyValue(1).Trim)
@@ -442,7 +442,7 @@ Partial Public Class PluginClass
             Return stParameterItemDateMin & g.ap(2123066719) & stParameterItemDateMax _
                    & g.ap(2123066711) & CStr(F_ABMReference.CB_ViewOrder.SelectedIndex) _
                    & g.ap(2123066748) & CStr(F_ABMReference.CB_Isassociate.SelectedIndex) _
-                   & g.ap(2123066766) & CStr(F_ABMReference.NTXT_NetAmount.Value) _
+                   & g.ap(2123066766) & CDec(F_ABMReference.NTXT_NetAmount.Value).ToString(InvariantCulture) _
                    & g.ap(2123066769) & CStr(F_ABMReference.CB_IsDebit.SelectedIndex) _
                    & g.ap(2123066786) & CStr(F_ABMReference.NTXT_Id.Value) _
                    & g.ap(2123066804) & stDateBankStatement _
