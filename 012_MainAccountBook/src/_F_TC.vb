@@ -150,6 +150,8 @@ Partial Public Class F_TC
             Add_LoadFormControls(Me, bLoadAssociated)
             Add_GetJournal(Me)
 
+            AccountHolder = Get_AccountData(oTC.iIdAccount)
+
             Dim CatData As Category
             Dim bCategoryKind As Boolean
 
