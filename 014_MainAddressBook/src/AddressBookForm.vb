@@ -369,11 +369,11 @@ Public Class AddressBookForm
 
             End If
 
-            ' These flags tell the caller whether to reload its data. FormType.Copie has no case
-            ' here, so its flag keeps whatever value it already had.
+            ' These flags tell the caller whether to reload its data. FormType.Copie is handled
+            ' the same way as FormType.Insert.
             Select Case eFormType
 
-                Case FormType.Insert
+                Case FormType.Insert, FormType.Copie
                     If bAddContact Then
                         strAddress.bNeedUpdateData = True
                     Else
@@ -439,7 +439,7 @@ Public Class AddressBookForm
                     Select Case eFormType
                         Case FormType.Modify
                             TB_Name.Text = strAddress.stNameDecrypted
-                        Case FormType.Insert
+                        Case FormType.Insert, FormType.Copie
                             TB_Name.Text = String.Empty
                     End Select
 
@@ -672,6 +672,7 @@ Public Class AddressBookForm
 
                                         'CLEAR FOR NEW ADD ADDRESS
                                         TB_Name.Text = String.Empty
+                                        strAddress.stNameDecrypted = String.Empty
                                         TB_Address1.Text = String.Empty
                                         TB_Address2.Text = String.Empty
                                         TB_Code.Text = String.Empty

@@ -108,6 +108,47 @@ Public Class MainAddressBookTests
     End Sub
 
     <Fact>
+    Public Sub NewContact_TypedAgainAfterItsSaveInTheSameDialog_IsRefusedAsADuplicate()
+        SelectFixture.New_Database()
+        Dim oPlugin As New MainAddressBook.PluginClass
+        Dim stMessage As String = Nothing
+        Dim stNameLeft As String = Nothing
+        ' The session's address table (Get_AddressList) takes each saved contact: none is kept from another test.
+        Dim oSession As DataTable = oDataSetMain.Tables(Get_TableName_ADDRESS())
+        If oSession IsNot Nothing Then oSession.Clear()
+        Try
+            Using oHost As Form = SelectFixture.Show_Plugin(oPlugin)
+                ' The toolbar's dialog stays open after each save, for the next contact.
+                Dim oUnexpected = SelectFixture.Run_WithDialogs(
+                    Sub() SelectFixture.Find(Of ToolStrip)(oHost, "TS_AdBM").Items("PS_Sauver").PerformClick(),
+                    Sub(oDialog)
+                        Dim oName As TextBox = SelectFixture.Find(Of TextBox)(oDialog, "TB_Name")
+                        oName.Text = "Dupont"
+                        SelectFixture.Find(Of Button)(oDialog, "OK").PerformClick()
+                        oName.Focus()
+                        oName.Text = "Dupont"
+                        oDialog.BeginInvoke(New Action(Sub() SelectFixture.Find(Of TextBox)(oDialog, "TB_City").Focus()))
+                    End Sub,
+                    Sub(oMessage)
+                        stMessage = Texts(oMessage)
+                        SelectFixture.Answer(DialogResult.OK)(oMessage)
+                    End Sub,
+                    Sub(oDialog)
+                        stNameLeft = SelectFixture.Find(Of TextBox)(oDialog, "TB_Name").Text
+                        SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick()
+                    End Sub)
+                Assert.Empty(oUnexpected)
+            End Using
+        Finally
+            oSession = oDataSetMain.Tables(Get_TableName_ADDRESS())
+            If oSession IsNot Nothing Then oSession.Clear()
+        End Try
+        Assert.Contains(oRM.GetString("ERROR_DUPLICATE_NAME_ADDRESS"), stMessage)
+        Assert.Equal(String.Empty, stNameLeft)
+        Assert.Equal(1, CInt(SelectFixture.Scalar("SELECT COUNT(*) FROM Address")))
+    End Sub
+
+    <Fact>
     Public Sub ModifyContact_ThroughOpenForm1_ShowsTheSavedContact_AndWritesTheChangeBack()
         SelectFixture.New_Database()
         Dim oPlugin As New MainAddressBook.PluginClass
