@@ -534,15 +534,16 @@ Partial Public Class AddressBookForm2
                             Dim selectedRowForSearchCountry As DataRow = _
                                 BddMod.oDataSetMain.Tables(TextLookup.ao(-302136534)).Rows.Find(row.Item(TextLookup.ao(-302135832)).ToString())
 
-                            e.Value = selectedRowForSearchCountry.Item(TextLookup.ao(-302131095)).ToString()
+                            If selectedRowForSearchCountry IsNot Nothing Then
+                                e.Value = selectedRowForSearchCountry.Item(TextLookup.ao(-302131095)).ToString()
+                            End If
                         End If
                     Case TextBoxColumn7.Index
                         If (row.Item(TextLookup.ao(-302136642)) IsNot DBNull.Value) Then
                             ' For one specific country value, the field is read as a Long and
-                            ' printed with a fixed pattern. This requires the decrypted text to be
-                            ' numeric, which the placeholder written on a decryption failure is
-                            ' not; CLng throws on it and the error is shown.
-                            If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) Then
+                            ' printed with a fixed pattern. Text that is not numeric, such as the
+                            ' placeholder written on a decryption failure, is shown as it is.
+                            If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) AndAlso IsNumeric(row.Item(TextLookup.ao(-302136642))) Then
                                 e.Value = CLng(row.Item(TextLookup.ao(-302136642))).ToString(TextLookup.ao(-302130443))
                             Else
                                 e.Value = row.Item(TextLookup.ao(-302136642)).ToString()
@@ -550,7 +551,7 @@ Partial Public Class AddressBookForm2
                         End If
                     Case TextBoxColumn8.Index
                         If (row.Item(TextLookup.ao(-302136661)) IsNot DBNull.Value) Then
-                            If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) Then
+                            If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) AndAlso IsNumeric(row.Item(TextLookup.ao(-302136661))) Then
                                 e.Value = CLng(row.Item(TextLookup.ao(-302136661))).ToString(TextLookup.ao(-302130443))
                             Else
                                 e.Value = row.Item(TextLookup.ao(-302136661)).ToString()
@@ -558,7 +559,7 @@ Partial Public Class AddressBookForm2
                         End If
                     Case TextBoxColumn9.Index
                         If (row.Item(TextLookup.ao(-302136672)) IsNot DBNull.Value) Then
-                            If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) Then
+                            If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) AndAlso IsNumeric(row.Item(TextLookup.ao(-302136672))) Then
                                 e.Value = CLng(row.Item(TextLookup.ao(-302136672))).ToString(TextLookup.ao(-302130443))
                             Else
                                 e.Value = row.Item(TextLookup.ao(-302136672)).ToString()
