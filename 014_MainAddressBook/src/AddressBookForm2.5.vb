@@ -214,7 +214,7 @@ Partial Public Class AddressBookForm2
                 Else
                     ' A copy leaves iIdAddress unset and appends the copy marker to the name, so
                     ' the dialog treats it as a new address.
-                    oAddress.stNameDecrypted = oRowDialogTmp(AddressBook.cst_Col_Name).ToString & BddMod.SpaceEx(1) & AddressBook.cst_Msg_Copy
+                    oAddress.stNameDecrypted = oRowDialogTmp(AddressBook.cst_Col_Name).ToString & BddMod.SpaceEx(1) & oRM.GetString(AddressBook.cst_Msg_Copy)
                 End If
                 oAddress.iIdHolder = oRowDialogTmp(AddressBook.cst_Col_IdHolder)
 
