@@ -45,7 +45,7 @@ Partial Public Class AddressBookForm2
                 oDataSetMain.Tables.Add(stTableAdress)
                 ' The names are joined with commas and split again below, so no constant here may
                 ' contain a comma.
-                Dim stColumnName As String = C_ADDRESS + "," + C_CONTACT + "," + C_ISWORK + "," + C_COUNTRY + "," + C_STATE + "," + C_ZIPCODE + "," + C_COMMENTARY + "," + C_IDFORMAT + "," + C_MAINADDRESS + "," + C_REFIDADDRESS + "," + C_DATECREATE + "," + C_DATEUPDATE + "," + C_VISIBLE + "," + C_COORDINATE + "," + NAME_TABLECITY + "_" + C_NAME
+                Dim stColumnName As String = C_ID + "," + C_ADDRESS + "," + C_CONTACT + "," + C_ISWORK + "," + C_COUNTRY + "," + C_STATE + "," + C_ZIPCODE + "," + C_COMMENTARY + "," + C_IDFORMAT + "," + C_MAINADDRESS + "," + C_REFIDADDRESS + "," + C_DATECREATE + "," + C_DATEUPDATE + "," + C_VISIBLE + "," + C_COORDINATE + "," + NAME_TABLECITY + "_" + C_NAME
                 Dim iIndex As Integer
                 Dim stColumn As String() = stColumnName.Split(","c)
                 For iIndex = 0 To stColumn.Length - 1
