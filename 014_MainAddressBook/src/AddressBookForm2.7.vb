@@ -96,6 +96,8 @@ Partial Public Class AddressBookForm2
                                     stValue = ExportFormatText(oRM.GetString("stColleCountry"), oFormat)
                                 Case FormatColumn.cst_Int_ColumnNote
                                     stValue = ExportFormatText(oRM.GetString("stColleNote"), oFormat)
+                                Case Else
+                                    stValue = ExportFormatText(String.Empty, oFormat)
                             End Select
                             oBuilderFormat.Append(stValue)
                             oBuilderFormat.Append(stSeparator)
@@ -132,13 +134,12 @@ Partial Public Class AddressBookForm2
             End If
             Return iStatus
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "stTitleError", MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, oRM.GetString("stTitleError"), MessageBoxButtons.OK, MessageBoxIcon.None)
             Return -2
         End Try
     End Function
     ''' <summary>
-    ''' Errors are shown here and not passed on. The caller still writes whatever was appended
-    ''' before the failure and reports the full row count.
+    ''' Errors are passed on to the caller, which shows them, writes no file and returns -2.
     ''' </summary>
     Private Sub AppendExportRows(stTableData As String, stTableColumn As String, oFormat As FormatImport, stSeparator As String, ByRef oBuilderFormat As StringBuilder)
         Try
@@ -198,10 +199,14 @@ Partial Public Class AddressBookForm2
                         Case FormatColumn.cst_Int_ColumnPostAddress
                             If oDataRowAddress(cst_Table_ExportAddressesEstablishment_iIdAddressType) IsNot System.DBNull.Value Then
                                 ' Rows.Find needs a primary key on the address type table. An
-                                ' id with no matching row leaves oDataRowType as Nothing, so
-                                ' the next line throws and the remaining rows are skipped.
+                                ' id with no matching row leaves oDataRowType as Nothing, and
+                                ' the cell then gets the default value.
                                 Dim oDataRowType As DataRow = oDataSetMain.Tables(cst_Table_ExportAddressType).Rows.Find(oDataRowAddress(cst_Table_ExportAddressesEstablishment_iIdAddressType).ToString)
-                                stValue = ExportFormatText(oDataRowType(cst_Table_ExportAddressType_stAddressType).ToString, oFormat)
+                                If oDataRowType IsNot Nothing Then
+                                    stValue = ExportFormatText(oDataRowType(cst_Table_ExportAddressType_stAddressType).ToString, oFormat)
+                                Else
+                                    stValue = stDefaultValue
+                                End If
                             Else
                                 stValue = stDefaultValue
                             End If
@@ -267,7 +272,7 @@ Partial Public Class AddressBookForm2
                 oBuilderFormat.AppendLine()
             Next
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "stTitleError", MessageBoxButtons.OK, MessageBoxIcon.None)
+            Throw
         End Try
     End Sub
 
