@@ -853,6 +853,7 @@ Public Class AddressImportForm
                             ' complement does not carry over to the next row.
                             stUserNoteContent = String.Empty
                             stStatusContent = String.Empty
+                            ReDim arrayV_InsertRowADC(Me.ComparisonGrid.ColumnCount - 1)
                             For iInRADC As Integer = 0 To Me.ComparisonGrid.ColumnCount - 1
                                 Select Case iInRADC
                                     Case Me.CompStatusColumn.Index
