@@ -239,8 +239,8 @@ Public Class F_AdBSet
             End If
             ' stListIdOfAddress is spliced into IN (...) as it stands, so it must be a
             ' comma-separated list of numeric ids.
-            SQL = "Select AD.id,f_author_insert,f_dh_insert,f_author_update,f_dh_update,f_set,f_name,classification,f_address,f_code,f_city," & _
-              "f_country,f_phone1,f_phone2,f_phone3,f_mail,f_mailinglist,f_dateofbirth,f_comment From AD Where id IN (" & stListIdOfAddress & ")"
+            SQL = "Select AD.id,f_author_insert,f_dh_insert,f_author_update,f_dh_update,f_set,f_name,classification,Kind,id_holder,Link,f_address,f_address_bis,f_code,f_city," & _
+              "id_country,f_country,f_phone1,f_phone2,f_phone3,f_mail,f_mailinglist,f_dateofbirth,f_comment From AD Where id IN (" & stListIdOfAddress & ")"
             LoadTableBddInTableDts("AdB", SQL, oConnection, oDataSetMain, Nothing)
             Dim lngIdUserEncrypt As Integer = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginMainAddressBookFolderPath), MainAddrBookPluginName), _
                                                                               MainAddrBookPluginClass, _
@@ -569,6 +569,7 @@ Public Class F_AdBSet
         Dim oDRSel As DataRow
         Dim oEncryptData As GesFineClass.EncryptData
         Dim oDRTmp As DataRow
+        Dim lngPhone As Long
         Try
             'Need of the lock this moment the time to update the cell
             If AddressVariable.bGlobalInProgress = False Then
@@ -600,10 +601,10 @@ Public Class F_AdBSet
                             Case DGV_AD_f_phone1.Index
                                 If oDRSel("f_phone1") IsNot System.DBNull.Value Then
                                     ' For en-GB rows the phone is read as a whole number and
-                                    ' formatted with XMLFormat. A value that does not parse throws
-                                    ' and ends in the catch below.
-                                    If Not (oDRSel("id_country") Is System.DBNull.Value) AndAlso oDRSel("id_country").ToString = "en-GB" Then
-                                        e.Value = CLng(oDRSel("f_phone1")).ToString(XMLFormat)
+                                    ' formatted with XMLFormat. A value that does not parse is
+                                    ' shown as it is stored.
+                                    If Not (oDRSel("id_country") Is System.DBNull.Value) AndAlso oDRSel("id_country").ToString = "en-GB" AndAlso Long.TryParse(oDRSel("f_phone1").ToString, lngPhone) Then
+                                        e.Value = lngPhone.ToString(XMLFormat)
 
                                     Else
                                         e.Value = oDRSel("f_phone1").ToString
@@ -611,8 +612,8 @@ Public Class F_AdBSet
                                 End If
                             Case DGV_AD_f_phone2.Index
                                 If oDRSel("f_phone2") IsNot System.DBNull.Value Then
-                                    If Not (oDRSel("id_country") Is System.DBNull.Value) AndAlso oDRSel("id_country").ToString = "en-GB" Then
-                                        e.Value = CLng(oDRSel("f_phone2")).ToString(XMLFormat)
+                                    If Not (oDRSel("id_country") Is System.DBNull.Value) AndAlso oDRSel("id_country").ToString = "en-GB" AndAlso Long.TryParse(oDRSel("f_phone2").ToString, lngPhone) Then
+                                        e.Value = lngPhone.ToString(XMLFormat)
 
                                     Else
                                         e.Value = oDRSel("f_phone2").ToString
@@ -620,8 +621,8 @@ Public Class F_AdBSet
                                 End If
                             Case DGV_AD_f_phone3.Index
                                 If oDRSel("f_phone3") IsNot System.DBNull.Value Then
-                                    If Not (oDRSel("id_country") Is System.DBNull.Value) AndAlso oDRSel("id_country").ToString = "en-GB" Then
-                                        e.Value = CLng(oDRSel("f_phone3")).ToString(XMLFormat)
+                                    If Not (oDRSel("id_country") Is System.DBNull.Value) AndAlso oDRSel("id_country").ToString = "en-GB" AndAlso Long.TryParse(oDRSel("f_phone3").ToString, lngPhone) Then
+                                        e.Value = lngPhone.ToString(XMLFormat)
 
                                     Else
                                         e.Value = oDRSel("f_phone3").ToString
