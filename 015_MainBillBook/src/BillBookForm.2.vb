@@ -6,6 +6,7 @@ Partial Public Class BillBookForm
     Friend WithEvents PrintPreviewMenuItem As ToolStripMenuItem
     Friend WithEvents PrintRunMenuItem As ToolStripMenuItem
     Friend WithEvents PrintNameTextBox As ToolStripTextBox
+    Private oAmountToolTip As ToolTip
 
 #Region "Form signals handler"
     ''' <summary>
@@ -141,9 +142,10 @@ Partial Public Class BillBookForm
             Get_TransactionKindComboSearch(oF_BBM.GetComboBox3, KeyCombo.BB_M_SearchTransactionKind.ToString, CType(oF_BBM.GetComboBox3.SelectedValue, TCType), BillBookVariable.bGlobalInProgress)
 
             oF_BBM.GetLabel9.Text = oRM.GetString("M_TSL_Amount.Text")
-            ' A new ToolTip component is created on every call. AutoPopDelay is in milliseconds,
+            ' One ToolTip component is created on the first call and reused afterwards. AutoPopDelay is in milliseconds,
             ' so 10000 keeps the hint visible for 10 seconds.
-            Dim oToolTip As New ToolTip
+            If oF_BBM.oAmountToolTip Is Nothing Then oF_BBM.oAmountToolTip = New ToolTip
+            Dim oToolTip As ToolTip = oF_BBM.oAmountToolTip
             oToolTip.AutoPopDelay = 10000
             ' Both amount boxes share one tooltip text.
             oToolTip.SetToolTip(oF_BBM.GetNumericUpDown2, oRM.GetString("M_TSNUD_Amount.Tooltip"))
