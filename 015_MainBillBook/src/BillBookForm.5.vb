@@ -135,7 +135,7 @@ Partial Public Class BillBookForm
                         End If
 
                     Case GetDataGridViewImageColumn5().Index    'budget planning
-                        Dim rowcat As DataRow = oDataSetMain.Tables(TABLE_CAT).Rows.Find(CInt(vrRowView.Item(FIELD_TC_ID)))
+                        Dim rowcat As DataRow = oDataSetMain.Tables(TABLE_CAT).Rows.Find(CInt(vrRowView.Item(FIELD_TC_CategoryID)))
                         If rowcat IsNot Nothing Then
                             e.Value = oIcon.ImageList_item.Images(GC_IMG_BUD)
                         Else
