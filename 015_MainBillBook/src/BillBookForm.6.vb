@@ -185,7 +185,11 @@ Partial Public Class BillBookForm
                                     AddVStr = String.Empty
                                     If rowAdd.Item(sC_mailAd) IsNot DBNull.Value Then
                                         EncryptValue = New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(CInt(rowAdd.Item(StringLookup.ao(-1841037228))), Integer.MaxValue))
-                                        AddVStr = EncryptValue.DecryptData(rowAdd.Item(sC_mailAd).ToString)
+                                        Try
+                                            AddVStr = EncryptValue.DecryptData(rowAdd.Item(sC_mailAd).ToString)
+                                        Catch ex As Exception
+                                            AddVStr = oRM.GetString(sL_Plugin_crypted)
+                                        End Try
                                     End If
                                     e.ToolTipText = Get_AddressTooltip(AddVAth, AddVStr)
                                 End If
