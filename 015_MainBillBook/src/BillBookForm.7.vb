@@ -222,7 +222,7 @@ Partial Public Class BillBookForm
                     End If
 
                     Dim sqlQueryAll As String = "DELETE FROM Ta" _
-                        & " WHERE Id_Transaction = " & Id_Types & stClauseSupp & ";"
+                        & " WHERE Id_Transaction IN (" & Id_Types & stClauseSupp.Replace("-", ",") & ");"
 
                     ExecuteSQLNonQuery(sqlQueryAll, oConnection, True, True, True, Nothing, String.Empty)
 
