@@ -264,7 +264,7 @@ Partial Public Class BillBookForm
             oActiveAccount = oAccountList(0)
         End If
 
-        NUD_Format_Transaction(GetNumericUpDown2(), oActiveAccount.iNbDecimalMax, oActiveAccount.iNbDecimalDisplay, bGlobalInProgress)
+        NUD_Format_Transaction(GetNumericUpDown1(), oActiveAccount.iNbDecimalMax, oActiveAccount.iNbDecimalDisplay, bGlobalInProgress)
 
         RefreshTransactionGrid(oActiveAccount)
 
