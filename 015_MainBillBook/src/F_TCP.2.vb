@@ -218,7 +218,7 @@ Partial Public Class F_TCP
             If eFormType = FormType.Duplicate Then
                 Dim nR As Integer = 0
                 Dim oMaturityAmount As MaturityAmount
-                For Each rTmpMaturityAmount As DataRow In oDataSetMain.Tables("Periodic_CategoryRepart").Rows
+                For Each rTmpMaturityAmount As DataRow In oDataSetMain.Tables("Periodic_MaturityAmount").Rows
                     rTmpMaturityAmount("ID") = nR - 1
                     oMaturityAmount.iIdTCPA = nR - 1
                     oMaturityAmount.iIdTCP = 0
@@ -261,7 +261,7 @@ Partial Public Class F_TCP
             If eFormType = FormType.Duplicate Then
                 Dim nR As Integer = 0
                 Dim oCategoryRepart As CategoryRepart
-                For Each rTmpCategory As DataRow In oDataSetMain.Tables("Periodic_Marker").Rows
+                For Each rTmpCategory As DataRow In oDataSetMain.Tables("Periodic_CategoryRepart").Rows
                     rTmpCategory("ID") = nR - 1
                     oCategoryRepart.iIdRepart = nR - 1
                     oCategoryRepart.iIdTC = 0
