@@ -1200,6 +1200,7 @@ Partial Public Class F_TCP
             ' bGlobalInProgress is cleared so an exception thrown while it was True does not leave
             ' it set.
             bGlobalInProgress = False
+            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "WinOffice.dll"), "GESF_Office", "FormClosing_KO", New Object() {True})
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, MsgCode(202), _
                             MessageBoxButtons.OK, MessageBoxIcon.None)
 
