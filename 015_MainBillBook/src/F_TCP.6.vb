@@ -372,6 +372,7 @@ Partial Public Class F_TCP
                 BillBookVariable.bGlobalInProgress = False
             End If
         Catch ex As Exception
+            BillBookVariable.bGlobalInProgress = False
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.Lookup(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
