@@ -48,7 +48,7 @@ Partial Public Class F_TCP
                         ' linked address iMatchingAddress stays 0, so any match at all shows
                         ' Button4.
                         If lAllAddressFound(iLink).oKind > 0 Then
-                            stAddress = GesFineBdd.BddMod.Get_Genre(_address.oKind) & GesFineBdd.BddMod.SpaceEx(1) & lAllAddressFound(iLink).stNameDecrypted
+                            stAddress = GesFineBdd.BddMod.Get_Genre(lAllAddressFound(iLink).oKind) & GesFineBdd.BddMod.SpaceEx(1) & lAllAddressFound(iLink).stNameDecrypted
                         Else
                             stAddress = lAllAddressFound(iLink).stNameDecrypted
                         End If
@@ -414,7 +414,7 @@ Partial Public Class F_TCP
 
             End If
 
-            lSelectedRows = oDataSetMain.Tables(TableMoveArchive_CatAccumulation_name).Select("iIdCategory = " & piIdCategory, "iTypeOfDetail " & sExpressCondition)
+            lSelectedRows = oDataSetMain.Tables(TableMoveArchive_CatAccumulation_name).Select("iIdCategory = " & piIdCategory & " AND " & sExpressCondition, "iTypeOfDetail")
 
 
             '"import ligne par ligne des datarows trouvés dans le Datatable
@@ -523,7 +523,7 @@ Partial Public Class F_TCP
                         End If
 
                         tree_CAT = CType(CType(Get_Plugin("TCL", True), PluginUIInterface.IPlugin).ReturnControlOfItems(), Windows.Forms.TreeView)
-                        _toolTip.SetToolTip(GetSelectedCategoryLabel, Get_stCatRepartToolTipFromTCLabel(tree_CAT, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail ", stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
+                        _toolTip.SetToolTip(GetSelectedCategoryLabel, Get_stCatRepartToolTipFromTCLabel(tree_CAT, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail " & stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
                     End If
 
                 Case Is > 1
@@ -540,7 +540,7 @@ Partial Public Class F_TCP
                     End If
 
                     tree_TCLabel = CType(CType(Get_Plugin("TCL", True), PluginUIInterface.IPlugin).ReturnControlOfItems(), Windows.Forms.TreeView)
-                    _toolTip.SetToolTip(GetSelectedCategoryLabel, Get_stCatRepartToolTipFromTCLabel(tree_TCLabel, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail ", stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
+                    _toolTip.SetToolTip(GetSelectedCategoryLabel, Get_stCatRepartToolTipFromTCLabel(tree_TCLabel, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail " & stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
 
             End Select
 
