@@ -189,7 +189,7 @@
         Me.ClientSize = New System.Drawing.Size(334, 262)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider.SetHelpKeyword(Me, "Tool/tool_tcpa.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "F_TCPA"
