@@ -224,6 +224,11 @@ Public Class MaturityAmountForm
     End Sub
 
     Private Sub Form_Closing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+        ' Any close other than OK restores the table from the snapshot, as Cancel does.
+        If Me.oDialogResult <> DialogResult.OK Then
+            oDataSetMain.Tables(sTableTCPA).Clear()
+            oDataSetMain.Tables(sTableTCPA).Merge(oDataSetMain.Tables(sTableTCPATemp))
+        End If
         CloseFormTopMost(sender, Me.oHandleParent, True)
     End Sub
 
