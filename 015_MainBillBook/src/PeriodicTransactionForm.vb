@@ -618,8 +618,8 @@ NextStep:
                                 oDataSetMain.Tables(NameTableTransactionPeriodicCategory).AcceptChanges()
 
                                 'Adds the connection between the 2 TC
-                                stCmd = NameSqlActionUpdate & " " & NameTableTransactionPeriodic & " " & NameSqlActionSet & " " & NameFieldTransactionPeriodicIdTC & NameSqlOpEqual & iIdTransactionPeriodic & NameSqlOpValuesSeparator & " " & NameFieldTransactionPeriodicIdLinkTC & NameSqlOpEqual & (iIdTransactionPeriodic - 1) & " " & NameSqlActionWhere & " " & NameFieldTransactionPeriodicTypeLink & NameSqlOpEqual & TCLinkType.Transfer & NameSqlOpEnd
-                                stCmd &= Environment.NewLine & NameSqlActionUpdate & " " & NameTableTransactionPeriodic & " " & NameSqlActionSet & " " & NameFieldTransactionPeriodicIdTC & NameSqlOpEqual & (iIdTransactionPeriodic - 1) & NameSqlOpValuesSeparator & " " & NameFieldTransactionPeriodicIdLinkTC & NameSqlOpEqual & iIdTransactionPeriodic & " " & NameSqlActionWhere & " " & NameFieldTransactionPeriodicTypeLink & NameSqlOpEqual & TCLinkType.Transfer & NameSqlOpEnd
+                                stCmd = NameSqlActionUpdate & " " & NameTableTransactionPeriodic & " " & NameSqlActionSet & " " & NameFieldTransactionPeriodicIdTC & NameSqlOpEqual & iIdTransactionPeriodic & NameSqlOpValuesSeparator & " " & NameFieldTransactionPeriodicIdLinkTC & NameSqlOpEqual & (iIdTransactionPeriodic - 1) & " " & NameSqlActionWhere & " " & NameFieldTransactionPeriodicId & NameSqlOpEqual & iIdTransactionPeriodic & " AND " & NameFieldTransactionPeriodicTypeLink & NameSqlOpEqual & TCLinkType.Transfer & NameSqlOpEnd
+                                stCmd &= Environment.NewLine & NameSqlActionUpdate & " " & NameTableTransactionPeriodic & " " & NameSqlActionSet & " " & NameFieldTransactionPeriodicIdTC & NameSqlOpEqual & (iIdTransactionPeriodic - 1) & NameSqlOpValuesSeparator & " " & NameFieldTransactionPeriodicIdLinkTC & NameSqlOpEqual & iIdTransactionPeriodic & " " & NameSqlActionWhere & " " & NameFieldTransactionPeriodicId & NameSqlOpEqual & (iIdTransactionPeriodic - 1) & " AND " & NameFieldTransactionPeriodicTypeLink & NameSqlOpEqual & TCLinkType.Transfer & NameSqlOpEnd
 
                                 'Executing
                                 ExecuteSQLNonQuery(stCmd, oConnection, True, True, False, Nothing, String.Empty)
@@ -973,6 +973,7 @@ FinalStep:
             End If
 
         Catch Ex As Exception
+            BillBookVariable.bGlobalInProgress = False
             oMsg.ShowDialog(Ex.Message & Environment.NewLine & Ex.StackTrace, StringKeyApplicationName, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End Try
