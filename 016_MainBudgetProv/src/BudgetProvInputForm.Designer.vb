@@ -552,7 +552,7 @@ Partial Class BudgetProvInputForm
     Me.ClientSize = New System.Drawing.Size(754, 487)
     Me.Controls.Add(Me.SplitContainer1)
     Me.HelpProvider.SetHelpKeyword(Me, "BPInit.htm")
-    Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+    Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
     Me.Name = "F_BPI"
     Me.Padding = New System.Windows.Forms.Padding(10)
     Me.HelpProvider.SetShowHelp(Me, True)
