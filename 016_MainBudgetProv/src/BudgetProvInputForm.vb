@@ -631,7 +631,7 @@ Partial Public Class BudgetProvInputForm
             stKindValue = CInt(BPValueType.Average1Year).ToString + CST_SQL_BPI_KIND_NOVALUE
           End If
           If Me.RbAverage1Yearpc.Checked Then
-            stKindValue = CInt(BPValueType.AveragePcI).ToString + CST_SQL_BPI_KIND_VALUE + CStr(Me.NudAverage1Yearpc.Value) + CST_SQL_BPI_KIND_VALUE_END
+            stKindValue = CInt(BPValueType.AveragePcI).ToString + CST_SQL_BPI_KIND_VALUE + Me.NudAverage1Yearpc.Value.ToString(System.Globalization.CultureInfo.InvariantCulture) + CST_SQL_BPI_KIND_VALUE_END
           End If
           If Me.RbAverageNYear.Checked Then
             stKindValue = CInt(BPValueType.AverageNYears).ToString + CST_SQL_BPI_KIND_VALUE + CStr(Convert.ToInt32(Me.NudAverageNYear.Value)) + CST_SQL_BPI_KIND_VALUE_END
@@ -985,6 +985,7 @@ Partial Public Class BudgetProvInputForm
   Private Sub FORM_EcritureTable(ByVal sender As Object, ByVal e As System.EventArgs)
     Dim bNeedToAddMoreTransaction As Boolean
     Dim stsql As String
+    Dim iPluginOpened As Integer = 0
 
     Try
       'verification
@@ -1003,6 +1004,7 @@ Partial Public Class BudgetProvInputForm
       Dim stMethodName As String = CST_PLUGIN_OPEN
       Dim arg() As Object = {oRM.GetString(CST_MODULE_CATEGORY), True}
       Run_SubStaticFromPlugin(strRepertoire, strClass, stMethodName, arg)
+      iPluginOpened += 1
 
       'raz the variable
       bNeedToAddMoreTransaction = False
@@ -1032,6 +1034,7 @@ Partial Public Class BudgetProvInputForm
           Dim stMethodNameHolder As String = CST_PLUGIN_OPEN
           Dim argHolder() As Object = {oRM.GetString(CST_MODULE_CATEGORY), True}
           Run_SubStaticFromPlugin(strRepertoireHolder, strClassHolder, stMethodNameHolder, argHolder)
+          iPluginOpened += 1
         End If
       Else
         bNeedToAddMoreTransaction = True
@@ -1044,9 +1047,11 @@ Partial Public Class BudgetProvInputForm
         'Suprime tous les BP du budget
         stsql = CST_SQL_DELETE_BUDGETPROV + CStr(mBPHolderSelected.iIdBudget) + CST_SQL_END
 
-        ' The deletion runs before the mode is looked at, so every mode, cloning included, starts
-        ' from an empty budget.
-        ExecuteSQLNonQuery(stsql, oConnection, True, True, True, Nothing, String.Empty)
+        ' This deletion serves cloning; the other modes delete inside their write, once the
+        ' values have been checked.
+        If Me.RbValueAll.Checked AndAlso Me.RbClone.Checked Then
+          ExecuteSQLNonQuery(stsql, oConnection, True, True, True, Nothing, String.Empty)
+        End If
 
         ' Cloning does not use the reference year, rounding or level. It copies the month,
         ' category, subcategory flag, amount and note of each line of the chosen budget.
@@ -1349,6 +1354,7 @@ Partial Public Class BudgetProvInputForm
       ' Runs on every path that reaches it, including when the user declined to replace the
       ' existing lines. It pairs with the open at the start of this method.
       Run_SubStaticFromPlugin(strRepertoireQ, strClassQ, stMethodNameQ, argQ)
+      iPluginOpened -= 1
 
     Catch ex As Exception
       oMsg.ShowDialog(ex.Message _
@@ -1357,6 +1363,12 @@ Partial Public Class BudgetProvInputForm
                   CST_MESSAGE_TITLE_ERROR, _
                   MessageBoxButtons.OK, _
                   MessageBoxIcon.None)
+    Finally
+      ' Closes each opening of the plugin in this method not yet closed above.
+      Do While iPluginOpened > 0
+        iPluginOpened -= 1
+        Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, CST_FILE_PLUGINS), CST_PLUGIN_CLASS, CST_PLUGIN_CLOSE, New Object() {True})
+      Loop
     End Try
   End Sub
 #End Region
