@@ -27,7 +27,7 @@ Partial Public Class BudgetProvisionForm
                 oDataSetMain.Tables.Remove(Tags.TAG_BUDGET_PROV)
 
                 'Currency
-                sSQL = "select " & Tags.TAG_ID_CURRENCY & " from " & Tags.TAG_ACCOUNT & " where " & Tags.TAG_REF_ACCOUNT & " in (" & _budgetHolder.stListAccount & ");"
+                sSQL = "select c." & Tags.TAG_ID_CURRENCY & ", c." & Tags.TAG_NB_DECIMAL_MAX & ", c." & Tags.TAG_NB_DECIMAL_DISPLAY & " from " & Tags.TAG_ACCOUNT & " a INNER JOIN " & Tags.TAG_CURRENCY & " c ON a." & Tags.TAG_ID_CURRENCY & " = c." & Tags.TAG_ID_CURRENCY & " where a." & Tags.TAG_REF_ACCOUNT & " in (" & _budgetHolder.stListAccount & ");"
                 LoadTableBddInTableDts(Tags.TAG_CURRENCY, sSQL, oConnection, oDataSetMain, Nothing)
 
                 'check currency to load
@@ -411,7 +411,7 @@ Partial Public Class BudgetProvisionForm
 
                         LoadTableBddInTableDts(Tags.TAG_BP_HOLDER_HISTORIQUE, sSQL, oConnection, oDataSetMain, Nothing)
 
-                        oDataSetMain.Tables(Tags.TAG_BP_HOLDER_HISTORIQUE).PrimaryKey = {oDataSetMain.Tables(Tags.TAG_BP_HOLDER_HISTORIQUE).Columns(Tags.TAG_BP_STEP_HOLDER_HISTORIQUE_Year), oDataSetMain.Tables(Tags.TAG_BP_HOLDER_HISTORIQUE).Columns(Tags.TAG_REF_BUDGET_PROV_AMOUNT_DATE)}
+                        oDataSetMain.Tables(Tags.TAG_BP_HOLDER_HISTORIQUE).PrimaryKey = {oDataSetMain.Tables(Tags.TAG_BP_HOLDER_HISTORIQUE).Columns(Tags.TAG_BP_STEP_HOLDER_HISTORIQUE_Year), oDataSetMain.Tables(Tags.TAG_BP_HOLDER_HISTORIQUE).Columns(Tags.TAG_BP_STEP_HOLDER_HISTORIQUE_Month)}
 
                     End If
                     'CHECK DATA
