@@ -101,10 +101,11 @@ Partial Public Class BudgetProvisionForm
                             st_DataClause_Note = c_DB_Note_FieldName_Case & cDB_Clause_Value_Null
                             st_Note_Decrypted = String.Empty : obj_Value_Note = DBNull.Value
                         Else
-                            st_DataClause_Note = c_DB_Note_FieldName & oEncrypt.EncryptData(oTGV(9, e.RowIndex).Value.ToString.Trim) & c_DB_Note_FieldName
-                            ' The cached row gets the same encrypted clause that goes into the
+                            obj_Value_Note = oEncrypt.EncryptData(oTGV(9, e.RowIndex).Value.ToString.Trim)
+                            st_DataClause_Note = c_DB_Note_FieldName & CStr(obj_Value_Note) & c_DB_Note_FieldName
+                            ' The cached row gets the same encrypted note that goes into the
                             ' query, not the plain note.
-                            st_Note_Decrypted = oTGV(9, e.RowIndex).Value.ToString.Trim : obj_Value_Note = st_DataClause_Note
+                            st_Note_Decrypted = oTGV(9, e.RowIndex).Value.ToString.Trim
                         End If
                         ' An existing row only changes the edited column, in both the database and
                         ' the cached DataRow. The cached row for this month and id is expected to
