@@ -95,7 +95,7 @@ Partial Public Class BudgetProvisionForm
                     Select Case dDateToday.Year
 
                         ' The budget year is over, so the whole year is rebuilt. The end bound is
-                        ' January 1 of the following year.
+                        ' January 1 of the following year, and the month range runs to December.
                         Case Is > _budgetHolder.iYear
                             'Budget réalisé, prolongation imposée par l'utilisateur
                             dDateBegin = New Date(_budgetHolder.iYear, 1, 1)
@@ -120,7 +120,7 @@ Partial Public Class BudgetProvisionForm
 
                         Dim stSQL As String = "SELECT * FROM " & TN_BPTransaction &
                                               " WHERE " & FN_BPHolerId & "=" & _budgetHolder.iIdBudget &
-                                              " AND " & FN_Month & " BETWEEN " & dDateBegin.Month & " AND " & dDateEnd.Month & A_ExecSQLGrp
+                                              " AND " & FN_Month & " BETWEEN " & dDateBegin.Month & " AND " & If(dDateEnd.Year > _budgetHolder.iYear, 12, dDateEnd.Month) & A_ExecSQLGrp
                         ' The budget's existing forecast rows are loaded into a dataset table
                         ' named TN_BPHolder. That table is removed again at the end of this
                         ' branch.
@@ -169,7 +169,7 @@ Partial Public Class BudgetProvisionForm
                                         "." & FN_AccCatId & " AS " & FN_AccCatId & ", SUM(" & TN_Transaction & "." & FN_Amount & ") AS " & FN_Amount &
                                         " FROM " & TN_Transaction &
                                         " INNER JOIN " & TN_AccountSub & " ON " & TN_AccountSub & "." & FN_AccSubId & " = " & TN_Transaction & "." & FN_AccSubId &
-                                        " INNER JOIN " & stTN_Cat &
+                                        " INNER JOIN " & TN_AccountCat &
                                         " ON " & TN_AccountCat & "." & FN_AccCatId & " = " & TN_AccountSub & "." & FN_AccCatId &
                                         " WHERE " & TN_AccountSub & "." & FN_BPType & " = " & iIdBP &
                                         " AND " & TN_AccountSub & "." & FN_HolderId & " = " & _budgetHolder.iIdHolder &
@@ -183,7 +183,7 @@ Partial Public Class BudgetProvisionForm
                                         " UNION ALL SELECT strftime('%Y-%m-01', " & TN_Transaction & "." & FN_DateTransaction & ") AS " & FN_Date & ", " & TN_AccountCat & "." & FN_AccCatId & " AS " & FN_AccCatId & ", SUM(" & TN_Transaction & "." & FN_Amount & ") AS " & FN_Amount &
                                         " FROM " & TN_Transaction &
                                         " INNER JOIN " & TN_AccountSub & " ON " & TN_AccountSub & "." & FN_AccSubId & " = " & TN_Transaction & "." & FN_AccSubId &
-                                        " INNER JOIN " & stTN_Cat &
+                                        " INNER JOIN " & TN_AccountCat &
                                         " ON " & TN_AccountCat & "." & FN_AccCatId & " = " & TN_AccountSub & "." & FN_AccCatId &
                                         " WHERE " & TN_AccountSub & "." & FN_BPType & " <> " & iIdBP &
                                         " AND " & TN_AccountSub & "." & FN_HolderId & " = " & _budgetHolder.iIdHolder &
@@ -353,7 +353,7 @@ Partial Public Class BudgetProvisionForm
                                                          A_FileNameBdd),
                                             A_NamespacePluginBdd,
                                             "Set_PluginBusy",
-                                            New Object() {True})
+                                            New Object() {False})
 
                 End If
 
