@@ -278,9 +278,9 @@ Partial Class F_BR
                     ' columns 6, 8 and 10 show iy-1, iy-2 and iy-3, and gap columns 7 and 9 show
                     ' iy-2 and iy-3. The last year gets no gap column, so there are iYB-1 of them.
                     oDgv_DD1Table.Columns.Item(cColGroupNewYear & (5 + ((il * 2) + 1))).HeaderText = oRM.GetString("dYearn") & SpaceEx(1) & iy - il - 1
-                    ' The budgeted tooltip needs both iy at or after the current year and group
-                    ' index 0. Every other case says book reality.
-                    If iy >= Date.Today.Year AndAlso Cmb_DD1Group.SelectedIndex = 0 Then
+                    ' The budgeted tooltip needs both the column's year at or after the current
+                    ' year and group index 0. Every other case says book reality.
+                    If iy - il - 1 >= Date.Today.Year AndAlso Cmb_DD1Group.SelectedIndex = 0 Then
                         oDgv_DD1Table.Columns.Item(cColGroupNewYear & (5 + ((il * 2) + 1))).ToolTipText = oDgv_DD1Table.Columns.Item(cColGroupNewYear & (5 + ((il * 2) + 1))).HeaderText & SpaceEx(1) & oRM.GetString("dDataBudgeted")
                     Else
                         oDgv_DD1Table.Columns.Item(cColGroupNewYear & (5 + ((il * 2) + 1))).ToolTipText = oDgv_DD1Table.Columns.Item(cColGroupNewYear & (5 + ((il * 2) + 1))).HeaderText & SpaceEx(1) & oRM.GetString("dRealityFromBook")
