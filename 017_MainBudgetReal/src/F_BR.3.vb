@@ -46,7 +46,7 @@ Partial Public Class F_BR
             oF_BR.TsbHeaderLegendOption.Image = BddMod.oIcon.ImageList_graphmenu.Images("BarOption")
             oF_BR.TsbHeaderAxisOption.Image = BddMod.oIcon.ImageList_generic.Images("CalculatorToolbar")
             oF_BR.TsbHeaderGraphCatOption.Image = BddMod.oIcon.ImageList_graphmenu.Images("Option")
-            oF_BR.TsbHeaderGraphPieOption.Image = BddMod.oIcon.ImageList_graphmenu.Images("")
+            oF_BR.TsbHeaderGraphPieOption.Image = BddMod.oIcon.ImageList_graphmenu.Images("Option")
             oF_BR.TsbHeaderGraphPerOption.Image = BddMod.oIcon.ImageList_graphmenu.Images("BarOption")
 
             'Label
