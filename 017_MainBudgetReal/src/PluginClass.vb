@@ -384,8 +384,7 @@ Public Class PluginClass
                                     End If
                             End Select
                         Else
-                            EnableMultiAccount = True
-                            oF_BR.Invoke(oF_BR.EnableMultiAccountDelegate)
+                            If Not EnableMultiAccount Then oF_BR.Invoke(oF_BR.EnableMultiAccountDelegate)
                         End If
                     End If
                     If stParamParam(0).Trim() = KeyXmlConfig_Critere AndAlso
