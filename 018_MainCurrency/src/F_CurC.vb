@@ -242,7 +242,9 @@ Public Class F_CurC
 				' other rate is read again there.
 				Select Case oTimeSpan.Days
 					Case 0
-						Me.DTP_Date.Value = dDateSource
+						If Not dDateSource = Nothing Then
+							Me.DTP_Date.Value = dDateSource
+						End If
 					Case Is < 0
 						If Not dDateSource = Nothing Then
 							Me.DTP_Date.Value = dDateSource

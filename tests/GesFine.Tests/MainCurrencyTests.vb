@@ -101,6 +101,22 @@ Public Class MainCurrencyTests
         End Try
     End Sub
 
+    ''' <summary>A new database manages no currency: the converter opens with both lists empty and a blank result.</summary>
+    <Fact>
+    Public Sub Converter_WithoutManagedCurrencies_OpensWithABlankResult()
+        SelectFixture.New_Database()
+        Dim oConverter As MainCurrency.F_CurC = Nothing
+        Try
+            Assert.Empty(RunClosingDialogs(Sub() Call New MainCurrency.PluginClass().OpenForm2(Nothing, IntPtr.Zero, Nothing)))
+            oConverter = Application.OpenForms.OfType(Of MainCurrency.F_CurC).Single
+
+            Assert.Equal(-1, SelectFixture.Find(Of ComboBox)(oConverter, "CB_CurSource").SelectedIndex)
+            Assert.Equal(String.Empty, SelectFixture.Find(Of TextBox)(oConverter, "TB_AmountTarget").Text)
+        Finally
+            If oConverter IsNot Nothing Then oConverter.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub DeleteAllRates_RemovesEveryRateOfTheCurrency_AfterTheUserConfirms()
         New_RateDatabase({1.25, 1.1, 1.0})
