@@ -158,7 +158,7 @@ Partial Class F_CurV
         Me.ClientSize = New System.Drawing.Size(447, 130)
         Me.Controls.Add(Me.SplitContainer)
         Me.HelpProvider.SetHelpKeyword(Me, "CurV.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "F_CurV"
