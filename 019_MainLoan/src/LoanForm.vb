@@ -338,6 +338,7 @@ Partial Public Class LoanForm
 
                 'Calcul du nombre de mois du prét
                 If AnnualRateInput.Value > 0 AndAlso AmountMonthInput.Value > 0 AndAlso AmountBorrowedInput.Value > 0 Then
+                    Try
 
                     ' The annual percentage becomes a monthly rate before use, e.g. 12 / 100 / 12
                     ' = 0.01. The borrowed amount is negated so that it and the positive payment
@@ -352,6 +353,9 @@ Partial Public Class LoanForm
                     Else
                         NbMonthSearchedBox.Text = Math.Round(nbamount, 0).ToString & SpaceEx(2) & Result_And & Math.Round(nbamount, 2).ToString & BddMod_Month
                     End If
+                    Catch ex
+                        NbMonthSearchedBox.Text = String.Empty
+                    End Try
 
                 End If
 

@@ -83,6 +83,34 @@ Public Class MainLoanTests
     End Sub
 
     <Fact>
+    Public Sub Calculator_WhileThePaymentIsTypedBelowTheMonthlyInterest_LeavesTheMonthsBlank_ThenGivesThem()
+        oHosts.Add(Show_Plugin(oPlugin))
+        Quiet(Sub() oPlugin.LoadDataAll(0))
+        Dim oCalculator As MainLoan.LoanForm = Nothing
+        Try
+            Quiet(Sub()
+                      Find(Of ToolStrip)(oHosts(1), "Tool_Loan").Items("Btn_Loan_Search").PerformClick()
+                      oCalculator = Application.OpenForms.OfType(Of MainLoan.LoanForm).Single
+                      Find(Of ComboBox)(oCalculator, "_6T3").SelectedValue = CInt(LnInstalmentType.Ordinary_due_Annuity)
+                      Find(Of NumericUpDown)(oCalculator, "_1Z28").Value = 12
+                      Find(Of NumericUpDown)(oCalculator, "_1Z2A").Value = 12
+                      Find(Of NumericUpDown)(oCalculator, "_1Z3B").Value = 1125.51D
+                      ' Typed 1, 10: below the 11.26 of interest a month on 1125.51 at 12 % a year, no count of months.
+                      Find(Of NumericUpDown)(oCalculator, "_1Z2D").Value = 1
+                      Find(Of NumericUpDown)(oCalculator, "_1Z2D").Value = 10
+                  End Sub)
+            Assert.Equal(String.Empty, Find(Of TextBox)(oCalculator, "_62K").Text)
+
+            ' Typed 100: 12 months, at 12 % a year.
+            Quiet(Sub() Find(Of NumericUpDown)(oCalculator, "_1Z2D").Value = 100)
+            Assert.Equal("12", Find(Of TextBox)(oCalculator, "_62K").Text)
+            Assert.Equal(FormatNumber_Transaction(12D, 2, 2, True, False) & "%", Find(Of TextBox)(oCalculator, "_2E2").Text)
+        Finally
+            If oCalculator IsNot Nothing Then oCalculator.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ColumnReset_PutsTheMovedColumnBack()
         oHosts.Add(Show_Plugin(oPlugin))
         Quiet(Sub() oPlugin.LoadDataAll(0))
