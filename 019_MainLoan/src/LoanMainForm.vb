@@ -79,7 +79,7 @@ Public Class LoanMainForm
                 .L_Loan_AmountTotal.Text = oRM.GetString("L_Loan_AmountTotal")
                 .L_Loan_BorrowingCost.Text = oRM.GetString("L_Loan_BorrowingCost")
                 .L_Loan_RateAnnualAverage.Text = oRM.GetString("L_Loan_RateAnnualAverage")
-                Dim oTTLoan_AmountTotal As New ToolTip
+                Static oTTLoan_AmountTotal As New ToolTip
                 ' AutoPopDelay is in milliseconds, so the tip stays for 10 seconds. The tip is
                 ' attached to the average-rate box.
                 oTTLoan_AmountTotal.AutoPopDelay = 10000
@@ -334,14 +334,16 @@ Public Class LoanMainForm
                                 Me.TB_Loan_RemainingCharges.Visible = True
                                 Me.TB_Loan_RemainingInterest.Visible = True
                                 ' With a redemption month already stored, the selector is pinned
-                                ' to that single month. The flag is not raised here, so the
-                                ' redemption boxes are filled by NUD_ValueChanged when these
-                                ' assignments change the value; no direct call follows in this
-                                ' branch.
+                                ' to that single month. The flag is raised around these
+                                ' assignments so NUD_ValueChanged does not recompute; the
+                                ' explicit call below fills the redemption boxes.
                                 If .iRedemptionFrom > 0 Then
+                                    LoanVariable.bGlobalInProgress = True
                                     Me.NUD_Loan_FromMonth.Maximum = CDec(.iRedemptionFrom)
                                     Me.NUD_Loan_FromMonth.Minimum = CDec(.iRedemptionFrom)
                                     Me.NUD_Loan_FromMonth.Value = CDec(.iRedemptionFrom)
+                                    LoanVariable.bGlobalInProgress = False
+                                    LoadMain(oLoanSelected, .iRedemptionFrom)
                                     Me.NUD_Loan_FromMonth.ReadOnly = True
                                     Me.L_Loan_RemainingCharges.Text = oRM.GetString("L_Loan_RedemptionCost2")
                                     Me.L_Loan_RemainingInterest.Text = oRM.GetString("L_Loan_RemainingCharges2")

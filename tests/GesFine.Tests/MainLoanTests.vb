@@ -111,6 +111,28 @@ Public Class MainLoanTests
     End Sub
 
     <Fact>
+    Public Sub LoanWithAStoredRedemptionMonth_ShowsItsOwnFigures_AfterALoanWithTheSameMonth()
+        ' A second loan of 2400, both with the redemption month 6 stored.
+        Dim oParam As New ParametersSQL
+        oParam.Add("@IdHolder", C_HOLDER, DbType.Int64)
+        oParam.Add("@NameCrypted", Encrypt(C_HOLDER, "House"), DbType.String)
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO Ln VALUES(NULL, 0, 1, @IdHolder, 2, @NameCrypted, 6, 12, 2400, 0, 0, 0, NULL, NULL, NULL)", oConnection, False, False, True, oParam))
+        ExecuteSQLNonQuery("UPDATE T_Loan SET iRedemptionFrom = 6", oConnection, False)
+        Dim Tick = Sub(dcPV As Decimal)
+                       ExecuteSQLNonQuery("UPDATE T_LoanMode SET fSelect = (iIdLoan = (SELECT iIdLoan FROM T_Loan WHERE dcPV = " & CInt(dcPV) & "))", oConnection, False)
+                       Quiet(Sub() oSelect.LoadDataAll(0))
+                       Quiet(Sub() oPlugin.LoadDataAll(0))
+                   End Sub
+        Dim Owed = Function(dcPV As Decimal) FormatNumber_Transaction(Enumerable.Range(6, 7).Sum(Function(m) CDec(PPmt(0.005, m, 12, -dcPV))), 2, 2, True)
+        oHosts.Add(Show_Plugin(oPlugin))
+
+        Tick(1200D)
+        Assert.Equal(Owed(1200D), Find(Of TextBox)(oHosts(1), "TB_Loan_RedemptionCost").Text)
+        Tick(2400D)
+        Assert.Equal(Owed(2400D), Find(Of TextBox)(oHosts(1), "TB_Loan_RedemptionCost").Text)
+    End Sub
+
+    <Fact>
     Public Sub ColumnReset_PutsTheMovedColumnBack()
         oHosts.Add(Show_Plugin(oPlugin))
         Quiet(Sub() oPlugin.LoadDataAll(0))
