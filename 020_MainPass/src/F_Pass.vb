@@ -371,8 +371,8 @@ Partial Public Class F_Pass
 
                     Dim stNotesCrypted, stMailCrypted As String
                     'If Me.TB_Password.Text = String.Empty Then, the action "." stop the variable "stPasswordCrypted" !
-                    If Not Me.TB_Password.Text.Trim = String.Empty Then
-                        stPasswordCrypted = "'" & oEncryptData.EncryptData(Me.TB_Password.Text.Trim) & "'"
+                    If Not Me.TB_Password.Text = String.Empty Then
+                        stPasswordCrypted = "'" & oEncryptData.EncryptData(Me.TB_Password.Text) & "'"
                     Else
                         stPasswordCrypted = "NULL"
                     End If

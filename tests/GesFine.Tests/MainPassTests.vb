@@ -60,6 +60,24 @@ Public Class MainPassTests
         Assert.Equal("s3cret!", stPasswordShown)
     End Sub
 
+    ''' <summary>A password is saved as typed, its leading and trailing spaces included.</summary>
+    <Fact>
+    Public Sub NewLogin_KeepsTheSpacesOfItsPassword()
+        SelectFixture.New_Database()
+        Add_Kind("Bank")
+        Dim oUnexpected = SelectFixture.Run_WithDialogs(
+            Sub() Call New MainPass.PluginClass().OpenForm1(FormType.Add, IntPtr.Zero, New Object() {New LoginPass With {.iIdHolder = SelectFixture.C_HOLDER}}),
+            Sub(oDialog)
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Designation").Text = "My bank"
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Login").Text = "jdoe"
+                SelectFixture.Find(Of TextBox)(oDialog, "TB_Password").Text = " open sesame "
+                SelectFixture.Find(Of Button)(oDialog, "OK").PerformClick()
+                SelectFixture.Find(Of Button)(oDialog, "Cancel").PerformClick()
+            End Sub)
+        Assert.Empty(oUnexpected)
+        Assert.Equal(SelectFixture.Encrypt(SelectFixture.C_HOLDER, " open sesame "), SelectFixture.Scalar("SELECT Pass_UserPass FROM Pass").ToString)
+    End Sub
+
     <Fact>
     Public Sub NewLogin_WithoutKind_IsRefusedWithTheProgramsMessage()
         SelectFixture.New_Database()
