@@ -379,12 +379,16 @@ Partial Public Class F_SG
                                     ' -270 to 900.
                                     .Scale.Max = dbGraphVL_Max + ((dbGraphVL_Max - dbGraphVL_Min) * 0.1)
                                     .Scale.Min = dbGraphVL_Min - ((dbGraphVL_Max - dbGraphVL_Min) * 0.07)
+                                ElseIf dbGraphVL_Max = 0 Then
+                                    ' A flat zero range leaves the scale automatic.
+                                    .Scale.MaxAuto = True
+                                    .Scale.MinAuto = True
                                 Else
                                     ' With a flat range there is no span to scale from, so the
-                                    ' value itself is scaled instead. For example, 500 gives 465
-                                    ' to 550.
-                                    .Scale.Max = dbGraphVL_Max * 1.1
-                                    .Scale.Min = dbGraphVL_Min * 0.93
+                                    ' size of the value itself is used instead. For example, 500
+                                    ' gives 465 to 550, and -500 gives -535 to -450.
+                                    .Scale.Max = dbGraphVL_Max + (Math.Abs(dbGraphVL_Max) * 0.1)
+                                    .Scale.Min = dbGraphVL_Min - (Math.Abs(dbGraphVL_Min) * 0.07)
                                 End If
                             End If
                             ' Setting Mag turns off ZedGraph's automatic magnitude, so labels show
