@@ -145,7 +145,7 @@ Partial Public Class F_SG
                         ' Rows that began before the range, admitted by the spanning clauses, are
                         ' moved to the start date so they merge into the first point.
                         If CDate(nawSymbol(SecurityGainConst.DailyPrice_FieldPrDate)) < dtDateDebut Then
-                            nawSymbol(SecurityGainConst.DailyPrice_FieldPrDate) = BddMod.FormatDate_DateToBdd(dtDateDebut)
+                            nawSymbol(SecurityGainConst.DailyPrice_FieldPrDate) = dtDateDebut
                         End If
                         dtDifferenceDate = CDate(nawSymbol(SecurityGainConst.DailyPrice_FieldPrDate)) - x
                         ' This is a merge cursor that only moves forward, so both the price rows
