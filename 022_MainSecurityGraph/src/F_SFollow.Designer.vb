@@ -129,7 +129,7 @@ Partial Class F_SFollow
         Me.ClientSize = New System.Drawing.Size(784, 562)
         Me.Controls.Add(Me.Split_S_Followed1)
         Me.HelpProvider.SetHelpKeyword(Me, "TimeSeries_followed.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_SFollow"
         Me.HelpProvider.SetShowHelp(Me, True)
         Me.ContextMenu_TS.ResumeLayout(False)
