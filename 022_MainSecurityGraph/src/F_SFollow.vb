@@ -205,7 +205,12 @@ Public Class F_SFollow
                         ' The new grid must end up as the only control of Panel2, because every
                         ' handler here takes Controls.Item(0) as the grid.
                         If Me.Split_S_Followed2.Panel2.Controls.Count > 0 Then
+                            Dim arrOldControls(Me.Split_S_Followed2.Panel2.Controls.Count - 1) As Control
+                            Me.Split_S_Followed2.Panel2.Controls.CopyTo(arrOldControls, 0)
                             Me.Split_S_Followed2.Panel2.Controls.Clear()
+                            For Each oOldControl As Control In arrOldControls
+                                oOldControl.Dispose()
+                            Next
                         End If
                         xTGV_TS.Parent = Me.Split_S_Followed2.Panel2
                     Else
