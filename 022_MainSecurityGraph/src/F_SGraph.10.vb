@@ -93,12 +93,12 @@ Partial Public Class F_SGraph
 
                         Dim lineprice As LineItem = CType(graph.CurveList(F_SGraph.aszgVariableLabel), LineItem)
 
-                        ' ForwardStep is used when steps are on, and RearwardStep when they are
+                        ' ForwardStep is used when steps are on, and NonStep when they are
                         ' off.
                         If bShowStep = True Then
                             lineprice.Line.StepType = ZedGraph.StepType.ForwardStep
                         Else ' bShowStep = False
-                            lineprice.Line.StepType = ZedGraph.StepType.RearwardStep
+                            lineprice.Line.StepType = ZedGraph.StepType.NonStep
                         End If
 
                         oGraph.Invalidate()
@@ -175,6 +175,8 @@ Partial Public Class F_SGraph
 
     Private Sub SecurityOpen(ByVal asF_SGraph As F_SGraph, _
                              ByVal bystrSecurity As GesFineBdd.BddMod.SecurityStock)
+
+        Dim lstAddedTables As New List(Of DataTable)
 
         Try
             Me.strSecurity = bystrSecurity
@@ -309,26 +311,31 @@ Partial Public Class F_SGraph
             ' time. M_Graph_SecurityOpen_Click checks for that before it opens a window.
             oDTable_Buffer.TableName = GesFineBdd.BddMod.ReportName(ReportNameType.ComputeSecurity) & CStr(bystrSecurity.iIdSecurity)
             GesFineBdd.BddMod.oDataSetMain.Tables.Add(oDTable_Buffer)
+            lstAddedTables.Add(oDTable_Buffer)
 
             oDTable_Buffer = GesFineBdd.BddMod.oDataSetMain.Tables(GesFineBdd.BddMod.ReportName(ReportNameType.System) & GesFineBdd.BddMod.strTextGeneric)
             oDTable_Buffer = oDTable_Buffer.Copy
             oDTable_Buffer.TableName = GesFineBdd.BddMod.ReportName(ReportNameType.System) & CStr(bystrSecurity.iIdSecurity)
             GesFineBdd.BddMod.oDataSetMain.Tables.Add(oDTable_Buffer)
+            lstAddedTables.Add(oDTable_Buffer)
 
             oDTable_Buffer = GesFineBdd.BddMod.oDataSetMain.Tables(GesFineBdd.BddMod.ReportName(ReportNameType.Stock) & GesFineBdd.BddMod.strTextGeneric)
             oDTable_Buffer = oDTable_Buffer.Copy
             oDTable_Buffer.TableName = GesFineBdd.BddMod.ReportName(ReportNameType.Stock) & CStr(bystrSecurity.iIdSecurity)
             GesFineBdd.BddMod.oDataSetMain.Tables.Add(oDTable_Buffer)
+            lstAddedTables.Add(oDTable_Buffer)
 
             oDTable_Buffer = GesFineBdd.BddMod.oDataSetMain.Tables(GesFineBdd.BddMod.ReportName(ReportNameType.AnalyseIndicatorMedium) & GesFineBdd.BddMod.strTextGeneric)
             oDTable_Buffer = oDTable_Buffer.Copy
             oDTable_Buffer.TableName = GesFineBdd.BddMod.ReportName(ReportNameType.AnalyseIndicatorMedium) & CStr(bystrSecurity.iIdSecurity)
             GesFineBdd.BddMod.oDataSetMain.Tables.Add(oDTable_Buffer)
+            lstAddedTables.Add(oDTable_Buffer)
 
             oDTable_Buffer = GesFineBdd.BddMod.oDataSetMain.Tables(GesFineBdd.BddMod.ReportName(ReportNameType.Operation) & GesFineBdd.BddMod.strTextGeneric)
             oDTable_Buffer = oDTable_Buffer.Copy
             oDTable_Buffer.TableName = GesFineBdd.BddMod.ReportName(ReportNameType.Operation) & CStr(bystrSecurity.iIdSecurity)
             GesFineBdd.BddMod.oDataSetMain.Tables.Add(oDTable_Buffer)
+            lstAddedTables.Add(oDTable_Buffer)
 
             ' The grid is filled from this window's renamed copy. It uses the date range copied
             ' from the parent above.
@@ -363,6 +370,10 @@ Partial Public Class F_SGraph
 
             ' This lowers the shared flag even when the load fails partway.
             SecurityManageVariable.bGlobalInProgress = False
+
+            For Each oAddedTable As DataTable In lstAddedTables
+                GesFineBdd.BddMod.oDataSetMain.Tables.Remove(oAddedTable)
+            Next
 
             GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, strTextGeneric, MessageBoxButtons.OK, MessageBoxIcon.None)
 
