@@ -51,7 +51,7 @@ Partial Public Class F_SGraph
 			" WHERE i_Enable=1 " & _
 			" AND i_IdSecurity=" & strSecurity.iIdSecurity, _
 			RefreshType.FollowedSecurity, _
-			BddMod.PGraphPrice.Gratia, _
+			oPGraphPrice, _
 			False, _
 			bSecurityFollowedShowTips, _
 			bSecurityFollowedShowOperation, _
