@@ -102,17 +102,17 @@ Partial Public Class F_SGraph
                     ' The split table is read once and then cached, and only splits inside the loaded
                     ' date window are applied, matching the rows just read.
                     Dim stSqlFilter As String = "idsecurity=" & security.iIdSecurity & " AND dDate >= '" & stDateMin & "' AND dDate <= '" & stDateMax & "'"
-                    Dim drSplit() As DataRow = dtAllSplit.Select(stSqlFilter, "ddate ASC")
+                    Dim drSplit() As DataRow = dtAllSplit.Select(stSqlFilter, "ddate DESC")
                     If drSplit.Length > 0 Then
                         Dim iIndexSplit As Integer = 0
                         Dim dCoef As Double = 1
                         Dim i As Integer
-                        ' The table is sorted newest first, so walking the indexes downward visits
-                        ' rows oldest first, in step with drSplit, which is sorted ascending. Each
+                        ' The table is sorted newest first, so walking the indexes upward visits
+                        ' rows newest first, in step with drSplit, which is sorted descending. Each
                         ' split is consumed at most once, when the first row dated before it is
-                        ' reached. Its factor then stays in dCoef for that row and every row
+                        ' reached. Its factor then stays in dCoef for that row and every older row
                         ' visited after it.
-                        For i = BddMod.oDataSetMain.Tables(stTable).Rows.Count - 1 To 0 Step -1
+                        For i = 0 To BddMod.oDataSetMain.Tables(stTable).Rows.Count - 1
                             Dim drRowHisto As DataRow = BddMod.oDataSetMain.Tables(stTable).Rows(i)
                             If iIndexSplit < drSplit.Length Then
                                 If CType(drRowHisto("dDate"), Date) < CType(drSplit(iIndexSplit)("dDate"), Date) Then

@@ -20,6 +20,8 @@ Public Class MainSecurityGraphTests
         Next
         oHost.Dispose()
         Update_PluginReset()
+        ' The splits the chart read once and kept.
+        If oDataSetMain.Tables.Contains("SELECT_SPLIT_FOR_GRAPH") Then oDataSetMain.Tables.Remove("SELECT_SPLIT_FOR_GRAPH")
     End Sub
 
     ''' <summary>A field or control of a form by its name (the designer's Friend fields).</summary>
@@ -166,6 +168,24 @@ Public Class MainSecurityGraphTests
         Dim oPane As ZedGraph.GraphPane = M(Of ZedGraph.ZedGraphControl)(oGraph, "graphique").MasterPane.PaneList(0)
         Assert.Equal({12.5, 13.0}, Enumerable.Range(0, oPane.CurveList(0).Points.Count).Select(Function(i) oPane.CurveList(0).Points(i).Y).ToArray())
         Assert.Equal(2, M(Of DataGridView)(oGraph, "dgv_Donnees").RowCount)
+    End Sub
+
+    <Fact>
+    Public Sub PriceFormatMenu_ScalesOnlyThePricesBeforeASplit()
+        Dim oGraph As MainSecurityGraph.F_SGraph = Follow.oF_SGraph
+        oGraph.strSecurity = New SecurityStock With {.iIdSecurity = 5, .stName = "ACME", .iDecimalMaxPrice = 2, .iDecimalDisplayPrice = 2}
+        For Each oRow In {({"2026-03-02 00:00:00", "12.5"}), ({"2026-03-03 00:00:00", "13"})}
+            ExecuteSQLNonQuery("INSERT INTO T_Price (iIdSecurity, dDate, dbOpen, dbHigh, dbLow, dbClose) VALUES (5, '" & oRow(0) & "', 1, 1, 1, " & oRow(1) & ")", oConnection)
+        Next
+        ExecuteSQLNonQuery("INSERT INTO SELECT_SPLIT_FOR_GRAPH (idsecurity, dDate, bisrevsplit, dquotient) VALUES (5, '2026-03-03 00:00:00', 0, 2)", oConnection)
+        M(Of DateTimePicker)(oGraph, "TxtDate2").Value = New Date(2026, 3, 31)
+        M(Of DateTimePicker)(oGraph, "TxtDate1").Value = New Date(2026, 3, 1)
+
+        Run_WithDialogs(Sub() M(Of ToolStripMenuItem)(oGraph, "ToolStripMenuItem3").PerformClick())
+
+        ' The closing prices that the price grid (dgv_Donnees, virtual) shows, oldest first.
+        Dim oShown As DataTable = oDataSetMain.Tables.Cast(Of DataTable).Single(Function(t) t.TableName.EndsWith(TABLE_SUFFIX_TABLEVIEWER) AndAlso t.Columns.Contains("isSplited"))
+        Assert.Equal({25.0, 13.0}, oShown.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("fClose"))).ToArray())
     End Sub
 
     <Fact>
