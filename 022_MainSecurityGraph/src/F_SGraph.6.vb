@@ -167,8 +167,9 @@ Partial Public Class F_SGraph
                     Dim Timedtransac = CDate(DR(BddMod.TableTS.ci_TSTimeTransac)).Date '#### Convert date and time to date only bdatetime is datetime of transaction
                     If Timedtransac >= x1 Then
                         Dim endDateTS = Timedtransac.Date.AddDays(1)
-                        If endDateTS.AddMinutes(-1) <= x2 Then
+                        If endDateTS <= x2.AddDays(1) Then
                             Dim oTSStatus As BddMod.TSStatus = DR(BddMod.TableTS.ci_TSStatus)
+                            oListTS = New BddMod.GraphTS
 
                             oListTS.iIdTSO = DR(BddMod.TableTS.ci_TSTransacId)
                             oListTS.oTSStatus = oTSStatus
@@ -366,7 +367,7 @@ Partial Public Class F_SGraph
                                     End If
                                     iIndexDate2 += 1
                                 Else
-                                    iIndexDate1 = arDate.Length - 1 - jj
+                                    iIndexDate1 = arDate.Length - jj
                                 End If
                             Next
 
