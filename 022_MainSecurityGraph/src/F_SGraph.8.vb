@@ -105,6 +105,8 @@ Partial Public Class F_SGraph
                     If Sum_D(Position) <> 0 Then
                         ' With Sum_U 6 and Sum_D 2 this gives 100 − 100 / (1 + 3) = 75.
                         ValeurRsi = 100 - 100 / (1 + Sum_U(Position) / Sum_D(Position))
+                    ElseIf Sum_U(Position) <> 0 Then
+                        ValeurRsi = 100
                     Else
                         ValeurRsi = 0
                     End If
