@@ -136,7 +136,7 @@ Partial Public Class F_SGraph
                     oToolTip.SetToolTip(cboOther, BddMod.oRM.GetString("MsgGraph_ToolTipStoch"))
                     oToolTip.SetToolTip(nudValue1, BddMod.oRM.GetString("MsgGraph_ToolTipPeriod"))
                     oToolTip.SetToolTip(nudValue2, BddMod.oRM.GetString("MsgGraph_ToolTipSignal"))
-                    oToolTip.SetToolTip(nudValue3, BddMod.oRM.GetString("MsgGraph_ToolTipPeriod") & BddMod.SpaceEx(1) & "MsgGraph_ToolTipSmooth")
+                    oToolTip.SetToolTip(nudValue3, BddMod.oRM.GetString("MsgGraph_ToolTipPeriod") & BddMod.SpaceEx(1) & BddMod.oRM.GetString("MsgGraph_ToolTipSmooth"))
                 Case BddMod.PGraphOther.SMA
                     oToolTip.SetToolTip(cboOther, BddMod.oRM.GetString("MsgGraph_ToolTipSMA"))
                     oToolTip.SetToolTip(nudValue1, BddMod.oRM.GetString("MsgGraph_ToolTipPeriod"))
