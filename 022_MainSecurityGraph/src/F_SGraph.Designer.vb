@@ -858,7 +858,7 @@ Partial Class F_SGraph
         Me.Controls.Add(Me.SplitContainerPrincipal)
         Me.Controls.Add(Me.ToolstripPrincipal)
         Me.HelpProvider1.SetHelpKeyword(Me, "quest.htm#Questionnaires_")
-        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_Graphique"
         Me.HelpProvider1.SetShowHelp(Me, True)
         Me.ContextMenuStrip.ResumeLayout(False)
