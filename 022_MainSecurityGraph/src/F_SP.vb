@@ -425,13 +425,12 @@ Public Class F_SP
                 oMsg.ShowDialog(oRM.GetString("ErrorAddDateClosingManu"), oRM.GetString("TitleErrorAddDateClosingManu"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             'Simple price logic
-            ElseIf (Decimal.Compare(Me.NUD_Higher.Value, Me.NUD_Closing.Value) < 0 AndAlso CBool(Decimal.Compare(Me.NUD_Higher.Value, 0D)) AndAlso Decimal.Compare(Me.NUD_Lower.Value, Me.NUD_Closing.Value) <= 0) _
-                AndAlso (Decimal.Compare(Me.NUD_Higher.Value, Me.NUD_Opening.Value) >= 0 OrElse Not CBool(Decimal.Compare(Me.NUD_Higher.Value, 0D))) _
-                AndAlso (Decimal.Compare(Me.NUD_Lower.Value, Me.NUD_Opening.Value) <= 0 OrElse Not CBool(Decimal.Compare(Me.NUD_Opening.Value, 0D))) Then
-                ' Reached when the high is non-zero and below the close, the high is at least the
-                ' open, the low is at most the close, and the low is at most the open or the open
-                ' is 0. Example: open 10, high 11, low 9, close 12 is refused; nothing is saved
-                ' and the form stays open.
+            ElseIf (Decimal.Compare(Me.NUD_Higher.Value, Me.NUD_Closing.Value) < 0 AndAlso CBool(Decimal.Compare(Me.NUD_Higher.Value, 0D))) OrElse Decimal.Compare(Me.NUD_Lower.Value, Me.NUD_Closing.Value) > 0 _
+                OrElse (Decimal.Compare(Me.NUD_Higher.Value, Me.NUD_Opening.Value) < 0 AndAlso CBool(Decimal.Compare(Me.NUD_Higher.Value, 0D))) _
+                OrElse (Decimal.Compare(Me.NUD_Lower.Value, Me.NUD_Opening.Value) > 0 AndAlso CBool(Decimal.Compare(Me.NUD_Opening.Value, 0D))) Then
+                ' Reached when the high is non-zero and below the close or the open, the low is
+                ' above the close, or the low is above a non-zero open. Example: open 10, high 11,
+                ' low 9, close 12 is refused; nothing is saved and the form stays open.
                 oMsg.ShowDialog(oRM.GetString("ErrorAddPriceLogicManu"), oRM.GetString("TitleErrorAddDateClosingManu"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             Else

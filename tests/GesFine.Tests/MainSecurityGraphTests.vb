@@ -110,6 +110,24 @@ Public Class MainSecurityGraphTests
     End Sub
 
     <Fact>
+    Public Sub PriceDialog_RefusesAHighBelowTheOpening_AndSavesNothing()
+        Dim oGraph As MainSecurityGraph.F_SGraph = Follow.oF_SGraph
+        oGraph.strSecurity = New SecurityStock With {.iIdSecurity = 5, .stName = "ACME", .iDecimalMaxPrice = 2, .iDecimalDisplayPrice = 2}
+        Dim oType As Action(Of Form) = Sub(oDialog)
+                                           Find(Of DateTimePicker)(oDialog, "DTP_Date").Value = New Date(2026, 3, 2)
+                                           Find(Of NumericUpDown)(oDialog, "NUD_Opening").Value = 12
+                                           Find(Of NumericUpDown)(oDialog, "NUD_Higher").Value = 11
+                                           Find(Of NumericUpDown)(oDialog, "NUD_Lower").Value = 10
+                                           Find(Of NumericUpDown)(oDialog, "NUD_Closing").Value = 11
+                                           Find(Of Button)(oDialog, "OK").PerformClick()
+                                       End Sub
+        Dim oMessages As List(Of String) = Run_WithDialogs(Sub() M(Of ToolStripMenuItem)(oGraph, "TSMI_UnZoom").PerformClick(), oType, Answer(DialogResult.OK), Sub(oDialog) Find(Of Button)(oDialog, "Cancel").PerformClick())
+
+        Assert.Empty(oMessages)
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM T_Price"))
+    End Sub
+
+    <Fact>
     Public Sub ApplyParameters_SetsTheStopPeriod_AndReturnParametersSelectedGivesItBackWithTheIndicatorChoices()
         Quiet(Sub() oPlugin.ApplyParameters(strTagFGND & "|Graph/" & CstTSIndicatorDefault_STOP & "=7," & CstTSIndicatorDefault_RSI & "=14"))
 
