@@ -686,8 +686,10 @@ Public Class PluginClass
                 strParameters(25) = ";" & CstTSIndicatorDefault_STOCH & "=" & CInt(oF_SFollow.oF_SGraph.TxtUserMax3.Value)
 
                 ' Each piece after the first carries its own leading ';', so they are joined
-                ' with no separator. Slots 26..50 are never set and contribute nothing.
-                Return Join(strParameters, String.Empty)
+                ' with no separator. Slots 26..50 are never set and contribute nothing. The ';'
+                ' are then turned into ',' and the section tag is prefixed, as ApplyParameters
+                ' expects.
+                Return strTagFGND & "/" & Join(strParameters, String.Empty).Replace(";"c, ","c)
 
             End If
 
@@ -736,6 +738,7 @@ Public Class PluginClass
         ' it must be a TreeGridView with at least one selected row.
         If oF_SFollow IsNot Nothing AndAlso oF_SFollow.IsHandleCreated AndAlso Not oF_SFollow.Disposing AndAlso Not oF_SFollow.IsDisposed AndAlso oF_SFollow.Split_S_Followed2.Panel2.Controls.Count > 0 Then
             Dim oTreeGridView As AdvancedDataGridView.TreeGridView = CType(oF_SFollow.Split_S_Followed2.Panel2.Controls(0), AdvancedDataGridView.TreeGridView)
+            If oTreeGridView.SelectedRows.Count = 0 Then Return Nothing
             Dim node As AdvancedDataGridView.TreeGridNode = CType(oTreeGridView.SelectedRows(0), AdvancedDataGridView.TreeGridNode)
 
             ' The node's Tag must hold a BddMod.TSTag.

@@ -131,12 +131,19 @@ Public Class MainSecurityGraphTests
     Public Sub ApplyParameters_SetsTheStopPeriod_AndReturnParametersSelectedGivesItBackWithTheIndicatorChoices()
         Quiet(Sub() oPlugin.ApplyParameters(strTagFGND & "|Graph/" & CstTSIndicatorDefault_STOP & "=7," & CstTSIndicatorDefault_RSI & "=14"))
 
-        Dim astCouples As String() = oPlugin.ReturnParametersSelected().Split(";"c)
+        Dim stSelected As String = oPlugin.ReturnParametersSelected()
+        Dim astCouples As String() = stSelected.Substring(stSelected.IndexOf("/"c) + 1).Split(","c)
 
+        Assert.StartsWith(strTagFGND & "/", stSelected)
         Assert.Equal(26, astCouples.Length)
         Assert.Contains(CstTSIndicatorDefault_STOP & "=7", astCouples)
         Assert.Contains(CstTSIndicatorDefault_RSI & "=14", astCouples)
         Assert.Contains(strTagSelectedStop & "=0", astCouples)
+
+        ' What the history kept is given back to ApplyParameters when the user comes back.
+        M(Of NumericUpDown)(Follow.oF_SGraph, "TxtVariable1").Value = 3
+        Quiet(Sub() oPlugin.ApplyParameters(stSelected))
+        Assert.Equal(7D, M(Of NumericUpDown)(Follow.oF_SGraph, "TxtVariable1").Value)
     End Sub
 
     <Fact>
