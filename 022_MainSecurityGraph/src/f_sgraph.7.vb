@@ -127,8 +127,8 @@ Partial Public Class F_SGraph
           For j = nStart To i
             dEcartType += Math.Pow(aValue(j) - dResultBBS(lItems), 2)
           Next j
-          ' This is the square root of the summed squared deviations divided by nPeriodP1.
-          dEcartTypeBBS = Math.Sqrt((dEcartType / (nPeriodP1)))
+          ' This is the square root of the summed squared deviations divided by the number of values in the window.
+          dEcartTypeBBS = Math.Sqrt((dEcartType / (i - nStart + 1)))
 
           ' Mémorisation des valeurs
           ReDim Preserve dUpperBBS(lItems)
@@ -310,8 +310,8 @@ Partial Public Class F_SGraph
       For lRowsCpt = 0 To lRows - 1
         olDrDatas = oDataSetMain.Tables(sTable).Rows(lRowsCpt)
 
-        ' Rows are kept from oDateFrom onward; oDateTo is not tested in this loop.
-        If CDate(olDrDatas(CS_DSECAFF_DATE)) >= oDateFrom Then
+        ' Rows are kept from oDateFrom up to oDateTo.
+        If CDate(olDrDatas(CS_DSECAFF_DATE)) >= oDateFrom AndAlso CDate(olDrDatas(CS_DSECAFF_DATE)) <= oDateTo Then
 
           olPtCredit = New PointPair            ' Point pour le crédit
           olPtDebit = New PointPair            ' Point pour le débit
@@ -327,12 +327,12 @@ Partial Public Class F_SGraph
             olPtCredit.Y = 0
           End If
 
-          ' A rise over the previous balance puts the credit point in both series. Otherwise the
+          ' A rise over the previous balance puts the credit point in the credit series only. Otherwise the
           ' credit series gets olPtDebit, whose Y is never set here, so only the debit colour
           ' shows for that date.
           If (lRowCount < CDec(olDrDatas(CS_DSECAFF_SOLDEACTUEL))) Then
             olPtPairCredit.Add(olPtCredit)
-            olPtPairDebit.Add(olPtCredit)
+            olPtPairDebit.Add(olPtDebit)
           Else
             olPtPairCredit.Add(olPtDebit)
             olPtPairDebit.Add(olPtCredit)
