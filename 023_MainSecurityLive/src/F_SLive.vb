@@ -253,15 +253,15 @@ Public Class F_SLive
                                 End If
                             Case DGV_S_Live_f_g.Name
                                 If DGV_S_Live_f_g.HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
-                                    stSortInDict = "SECU_ID ASC"
+                                    stSortInDict = "VALUE_VARIATION ASC"
                                 Else
-                                    stSortInDict = "SECU_ID DESC"
+                                    stSortInDict = "VALUE_VARIATION DESC"
                                 End If
                             Case DGV_S_Live_f_v.Name
                                 If DGV_S_Live_f_v.HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
-                                    stSortInDict = "SUBCLASS_ID DESC"
+                                    stSortInDict = "VALUE_VOLUME DESC"
                                 Else
-                                    stSortInDict = "SUBCLASS_ID ASC"
+                                    stSortInDict = "VALUE_VOLUME ASC"
                                 End If
                             Case Else
                                 stSortInDict = "DATE_GLOBAL_ORDER DESC, VALUE_ID ASC"
@@ -579,10 +579,10 @@ Public Class F_SLive
                         Case DGV_S_Live_d.Index
                             If Not oDataRow("VALUE_DATE_LAST") Is DBNull.Value Then
                                 If Not oDataRow("STOCK_IN_P") Is DBNull.Value Then
-                                    ' The time is appended only when STOCK_IN_P is set and both
-                                    ' the hour and the minute are non-zero. For example, 09:30
-                                    ' shows a time, but 14:00 and 00:30 show only the date.
-                                    If CDate(oDataRow("VALUE_DATE_LAST")).Minute <> 0 AndAlso CDate(oDataRow("VALUE_DATE_LAST")).Hour <> 0 Then
+                                    ' The time is appended only when STOCK_IN_P is set and the
+                                    ' time is not midnight. For example, 09:30 and 14:00 show a
+                                    ' time, but 00:00 shows only the date.
+                                    If CDate(oDataRow("VALUE_DATE_LAST")).Minute <> 0 OrElse CDate(oDataRow("VALUE_DATE_LAST")).Hour <> 0 Then
                                         e.Value = CDate(oDataRow("VALUE_DATE_LAST")).ToShortDateString & SpaceEx(2) & CDate(oDataRow("VALUE_DATE_LAST")).ToShortTimeString
                                     Else
                                         e.Value = CDate(oDataRow("VALUE_DATE_LAST")).ToShortDateString
@@ -865,7 +865,6 @@ Public Class F_SLive
             ' other headers do nothing here.
             If DGV_S_Live.Columns(e.ColumnIndex).SortMode = DataGridViewColumnSortMode.Programmatic Then
 
-                Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPlugins", "handler_Question", New Object() {oRM.GetString("TextSettingReset"), True})
                 ' The glyph must be set before saving and before Load_Main, because both read the
                 ' glyph direction to choose the stored sort and the row order.
                 DGV_Set_ColumnWithGlyph(DGV_S_Live, e.ColumnIndex)

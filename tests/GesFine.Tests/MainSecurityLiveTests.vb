@@ -93,6 +93,10 @@ Public Class MainSecurityLiveTests
             Dim oClick As Reflection.MethodInfo = GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             Assert.Empty(RunClosingDialogs(Sub() oClick.Invoke(oGrid, New Object() {New DataGridViewCellMouseEventArgs(iColumn, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})))
             Assert.Equal(SortOrder.Ascending, oGrid.Columns(iColumn).HeaderCell.SortGlyphDirection)
+            ' By the variation: 13 (0 %) before 11 (1.5 %), then the other way round.
+            Assert.Equal({13, 11}, IdsShown())
+            Assert.Empty(RunClosingDialogs(Sub() oClick.Invoke(oGrid, New Object() {New DataGridViewCellMouseEventArgs(iColumn, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})))
+            Assert.Equal(SortOrder.Descending, oGrid.Columns(iColumn).HeaderCell.SortGlyphDirection)
             Assert.Equal({11, 13}, IdsShown())
             Assert.Equal(2, oGrid.RowCount)
         End Using
