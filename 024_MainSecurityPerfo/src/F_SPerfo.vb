@@ -968,7 +968,7 @@ Partial Public Class F_SPerfo
             stListColumnsInit.stBoardName = BddMod.oRM.GetString("stExecSheet01")
             ' The grid is rebuilt first, so the column dialog works on fresh columns that already
             ' have the saved settings applied.
-            If Controls.Count = 2 Then LoadMain(RefreshType.UserDefined_Market, True)
+            If Controls.Count > 0 Then LoadMain(RefreshType.UserDefined_Market, True)
             stListColumnsInit.oColumns = {CType(Controls.Item(0), TreeGridView).Columns}
             stListColumnsInit.stKeyRegistry = ConstSetting_SPerfoTGVTSColumn
             stListColumnsInit.stColumnSetting = GetXml_KeyString(XmlDocReference, ConstSetting_SPerfoTGVTSColumn, ConstStockPerfo)
