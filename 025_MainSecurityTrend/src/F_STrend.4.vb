@@ -269,7 +269,11 @@ Partial Public Class F_STrend
                         Dim dateEnd As String = BddMod.FormatDate_DateToBdd(EndDatePicker.Value)
                         Dim iIndexSec1 As Integer
                         iIndexSec1 = 0
-                        aSecurityId = sSelectionSecurity.Split(CChar(","))
+                        If sSelectionSecurity = String.Empty Then
+                            aSecurityId = New String() {"NULL"}
+                        Else
+                            aSecurityId = sSelectionSecurity.Split(CChar(","))
+                        End If
                         ' Do...Loop While runs its body at least once, so the first element of the
                         ' split list is always queried. Only that first query loads the main
                         ' table; the rest go through TEMP_TABLE.
@@ -283,11 +287,11 @@ Partial Public Class F_STrend
                             Else
                                 BddMod.LoadTableBddInTableDts("TEMP_TABLE", sRequest, BddMod.oConnection, BddMod.oDataSetMain, Nothing)
 
-                                ' A later security is merged only when its query returns exactly
-                                ' one row. Zero or several rows add nothing to the main table.
-                                If BddMod.oDataSetMain.Tables("TEMP_TABLE").Rows.Count = 1 Then
-                                    BddMod.oDataSetMain.Tables(oSTrendMsg.GetString("str_TableTrendMainName")).ImportRow(BddMod.oDataSetMain.Tables("TEMP_TABLE").Rows(0))
-                                End If
+                                ' Every row returned for a later security is merged into the
+                                ' main table. Zero rows add nothing.
+                                For Each drTemp As DataRow In BddMod.oDataSetMain.Tables("TEMP_TABLE").Rows
+                                    BddMod.oDataSetMain.Tables(oSTrendMsg.GetString("str_TableTrendMainName")).ImportRow(drTemp)
+                                Next
                             End If
                             iIndexSec1 += 1
                         Loop While iIndexSec1 <= aSecurityId.Length - 1
