@@ -89,7 +89,7 @@ Partial Public Class F_STrend
     Private Sub ResizeGraphPane(ByVal sender As Object, ByVal e As EventArgs)
         Try
             ' The pane is resized only when the chart's form sits inside two further parent forms.
-            If TrendChart.ParentForm.ParentForm.ParentForm IsNot Nothing Then
+            If TrendChart.ParentForm IsNot Nothing AndAlso TrendChart.ParentForm.ParentForm IsNot Nothing AndAlso TrendChart.ParentForm.ParentForm.ParentForm IsNot Nothing Then
                 ' Skips the pane resize when the chart has no panes, but the slider is still
                 ' resized.
                 If Me.TrendChart.MasterPane.PaneList.Count > 0 Then
