@@ -534,7 +534,7 @@ Partial Class F_STrend
         Me.Controls.Add(Me.MainSplit)
         Me.Controls.Add(Me.MainToolStrip)
         Me.HelpSource.SetHelpKeyword(Me, "SecurityTrend.htm")
-        Me.HelpSource.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpSource.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_STrend"
         Me.HelpSource.SetShowHelp(Me, True)
         Me.MainSplit.Panel1.ResumeLayout(False)
