@@ -380,7 +380,7 @@ Public Class F_TSOAddCoupon
                 oMsg.ShowDialog(RM_Err_ActionImpossible_KindValue, RM_Word_Error, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 'Récupération du type de la transaction
-                Dim oKind As TSKind = Get_TSOKindDefault(strTSOOrigin.iIdSecurity)
+                Dim oKind As TSKind = Get_TSOKindDefault(CInt(CB_Security.SelectedValue))
                 ' A security whose default kind is not None accepts only that kind.
                 If CInt(CB_Kind.SelectedValue) <> oKind AndAlso oKind <> TSKind.None Then
                     oMsg.ShowDialog(RM_Err_ActionImpossible_TSKindbyIdSec, RM_Word_Error, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -434,6 +434,7 @@ Public Class F_TSOAddCoupon
                                 stAmount = FormatNumber_Transaction(NUD_Amount.Value, acAccount.iNbDecimalMax, acAccount.iNbDecimalDisplay, True, False)
                             End If
                             Dim stNbQuantity As String = FormatNumber_Transaction(NUD_NbSecurity.Value, sSecurity.iDecimalMaxSecurity, 0, True, False)
+                            Dim bSaved As Boolean = False
 
                             Select Case eFormType
                                 Case FormType.FTAdd
@@ -459,6 +460,7 @@ Public Class F_TSOAddCoupon
                                     If stSQLQuery <> String.Empty Then
                                         If ExecuteSQLNonQuery(stSQLQuery, oConnection, True, False, True, Nothing, stError) Then
                                             bChangeSomeThing = True
+                                            bSaved = True
                                             ' The new Id is read back as the highest Id for this
                                             ' security and account pair, so it relies on the
                                             ' inserted row being the latest one for that pair.
@@ -551,6 +553,7 @@ Public Class F_TSOAddCoupon
                                             End If
                                         End If
                                         strTSOOrigin.bNeedUpdateData = True
+                                        bSaved = True
 
                                     Else
                                         strTSOOrigin.iIdTSO = 0
@@ -559,7 +562,7 @@ Public Class F_TSOAddCoupon
                             End Select
 
                             'Ajout de la transaction courante si son compte associer
-                            If oUpdateType <> UpdateType.None Then
+                            If bSaved AndAlso oUpdateType <> UpdateType.None Then
                                 ' Unit price is amount divided by count, for example 150 / 60 =
                                 ' 2.5 in the security's currency. The count cannot be zero here
                                 ' because counts of zero or less are rejected before any save.

@@ -122,6 +122,31 @@ Public Class MainSecurityTSTests
     End Sub
 
     <Fact>
+    Public Sub Coupon_OfAnotherKindThanTheSecuritysTransactions_IsRefused()
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TransactionSecurityOrigin (IdSecurityStock, IdAccount, Status, Kind, DateDetachment, NbSecurity, Value, Amount) VALUES (5, 1, 1, 1, '2026-01-02 12:00:00', 10, 25, -250)", oConnection, False, False, False))
+        Dim bRefused As Boolean
+        ' The dialog opens with no security: the one chosen in it, whose transactions are of kind Cash, decides.
+        Run_WithDialogs(
+            Sub() Get_TSOPlugin().OpenForm3(FormType.FTAdd, IntPtr.Zero, New Object() {New TransactionSecurityOrigin With {.iIdAccount = 1}, TCLinkType.TypeInFromTSC}),
+            Sub(oForm)
+                Dim oSecurity As ComboBox = Find(Of ComboBox)(oForm, "CB_Security")
+                oSecurity.SelectedIndex = oSecurity.FindStringExact("ACME")
+                ' The kinds offered: Cash, Option, CashSpent.
+                Find(Of ComboBox)(oForm, "CB_Kind").SelectedIndex = 1
+                Find(Of NumericUpDown)(oForm, "NUD_NbSecurity").Value = 10
+                Find(Of NumericUpDown)(oForm, "NUD_Amount").Value = 15
+                Find(Of Button)(oForm, "OK").PerformClick()
+                oForm.Close()
+            End Sub,
+            Sub(oForm)
+                bRefused = TypeOf oForm IsNot MainSecurityTS.F_TSOAddCoupon
+                oForm.Close()
+            End Sub)
+        Assert.True(bRefused)
+        Assert.Single(Get_Rows())
+    End Sub
+
+    <Fact>
     Public Sub Delete_FromTheToolbar_RemovesTheSelectedTransaction()
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TransactionSecurityOrigin (IdSecurityStock, IdAccount, Status, Kind, DateDetachment, NbSecurity, Value, Amount) VALUES (5, 1, 1, 1, '2026-01-02 12:00:00', 10, 25, -250), (5, 1, 2, 1, '2026-01-03 12:00:00', 4, 30, 120)", oConnection, False, False, False))
         Dim oHost As Form = Nothing
