@@ -382,8 +382,8 @@ Partial Public Class F_TSOAddDelShare
 
             Else
 
-                ' This is the same default kind used to preselect CB_Kind in Add.
-                Dim oTSK As BddMod.TSKind = BddMod.Get_TSOKindDefault(Me.strTransactionInput.iIdSecurity)
+                ' This is the default kind of the security currently selected in CB_Security.
+                Dim oTSK As BddMod.TSKind = BddMod.Get_TSOKindDefault(CType(Me.CB_Security.SelectedValue, Integer))
 
                 ' A mismatch is refused only when a default kind exists. With TSKind.None any
                 ' selected kind is accepted.
