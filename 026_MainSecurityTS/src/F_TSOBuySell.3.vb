@@ -182,10 +182,10 @@ Partial Public Class F_TSOBuySell
 
             'DateTime Picker : 
             DtBuySell.Format = DateTimePickerFormat.Custom
-            ' Date and time patterns both come from CurrentUICulture, so their order follows the
-            ' user's language. Under en-US, for example, this gives M/d/yyyy followed by h:mm tt.
-            DtBuySell.CustomFormat = System.Globalization.CultureInfo.CurrentUICulture.DateTimeFormat.ShortDatePattern _
-                                     & SpaceEx(2) & System.Globalization.CultureInfo.CurrentUICulture.DateTimeFormat.ShortTimePattern
+            ' Date and time patterns both come from CurrentCulture, so their order follows the
+            ' user's regional format. Under en-US, for example, this gives M/d/yyyy followed by h:mm tt.
+            DtBuySell.CustomFormat = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern _
+                                     & SpaceEx(2) & System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
 
             'tooltip:
             oToolTip.AutoPopDelay = 10000
