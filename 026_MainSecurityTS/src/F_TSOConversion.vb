@@ -226,8 +226,8 @@ Public Class F_TSOConversion
         Try
             Dim strPluginFilePath As String = IO.Path.Combine(My.Application.Info.DirectoryPath, My.Resources.XX01GF_StartupName)
             Dim strSymbols As String = My.Resources.XX01GF_AssemblyName, strPublicClass As String = My.Resources.XX01GF_Name_Internal
-            ' Paired with the call at the end of this handler. That call runs after every branch
-            ' of the Select, but not when an exception reaches the Catch.
+            ' Paired with the call in the Finally of this handler, which runs after every branch
+            ' of the Select and also when an exception reaches the Catch.
             Run_SubStaticFromPlugin(strPluginFilePath, strSymbols, strPublicClass, New Object() {oRM.GetString(My.Resources.FS11GF_Form_Title), True})
 
             ' An empty account selection gives "0" here.
@@ -248,11 +248,11 @@ Public Class F_TSOConversion
                     ElseIf iIdTSOSecuritySource = iIdTSOSecurityTarget Then
                         oMsg.ShowDialog(oRM.GetString(My.Resources.WA04RS_MessageBox_Text), oRM.GetString(My.Resources.WA08RS_MessageBox_Caption), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
-                        ' Both kinds are looked up from the securities stored on the opened
-                        ' transactions, not from the combo selections. If either default is
-                        ' anything other than share creation or none, the save is blocked.
-                        Dim iKindInserted As TSKind = Get_TSOKindDefault(strTSOSelectedOrigin.iIdSecurity)
-                        Dim iKindDetected As TSKind = Get_TSOKindDefault(strTSOSelected_Link.iIdSecurity)
+                        ' Both kinds are looked up from the securities chosen in the source and
+                        ' target combos. If either default is anything other than share creation
+                        ' or none, the save is blocked.
+                        Dim iKindInserted As TSKind = Get_TSOKindDefault(iIdTSOSecuritySource)
+                        Dim iKindDetected As TSKind = Get_TSOKindDefault(iIdTSOSecurityTarget)
                         If ((iKindInserted <> TSKind.iKindShareCreation) AndAlso (iKindInserted <> TSKind.iKindNone)) OrElse ((iKindDetected <> TSKind.iKindShareCreation) AndAlso (iKindDetected <> TSKind.iKindNone)) Then
                             oMsg.ShowDialog(oRM.GetString(My.Resources.WA06RS_MessageBox_Text), oRM.GetString(My.Resources.WA08RS_MessageBox_Caption), MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Else
@@ -465,11 +465,12 @@ Public Class F_TSOConversion
                     oMsg.ShowDialog(oRM.GetString(My.Resources.WA09RS_MessageBox_Text), oRM.GetString(My.Resources.WA08RS_MessageBox_Caption), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Select
 
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, My.Resources.XX02RS_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
+        Finally
             Dim strPluginFilePathEnd As String = IO.Path.Combine(My.Application.Info.DirectoryPath, My.Resources.XX01GF_StartupName)
             Dim strSymbolsEnd As String = My.Resources.XX01GF_AssemblyName, strPublicClassEnd As String = My.Resources.XX01GF_Name_InternalEnd
             Run_SubStaticFromPlugin(strPluginFilePathEnd, strSymbolsEnd, strPublicClassEnd, New Object() {True})
-        Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, My.Resources.XX02RS_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
