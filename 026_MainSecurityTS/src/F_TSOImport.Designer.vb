@@ -403,7 +403,7 @@ Partial Class F_TSOImport
         Me.ClientSize = New System.Drawing.Size(1044, 552)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider.SetHelpKeyword(Me, "SecurityTSOImport.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_TSOImport"
         Me.Padding = New System.Windows.Forms.Padding(10)
         Me.HelpProvider.SetShowHelp(Me, True)
