@@ -85,7 +85,7 @@ Public Class F_TSOImport
                 oColumn = New DataColumn
                 oColumn.ColumnName = stSplit(iNb)
                 Select Case stSplit(iNb)
-                    Case stColID, stColIdSecurity, stColIdHolder, stColType, stColPayment, stColTypePayOri, stColStatusOri, stColIdOri,
+                    Case stColID, stColIdSecurity, stColIdHolder, stColType, stColPayment, stColStatus, stColTypePayOri, stColStatusOri, stColIdOri,
                          stColNbDecimalMaxSecurity, stColNbDecimalMaxPrice, stColNbDecimalDisplayPrice, stColNbDecimalMaxCalcul, stColStatusImport
                         oColumn.DataType = GetType(Int64)
                     Case stColNb, stColQuo, stColAmount, stColNom, stColAcc
@@ -94,7 +94,7 @@ Public Class F_TSOImport
                         oColumn.DataType = GetType(Date)
                     Case stColPerfo, stColImport
                         oColumn.DataType = GetType(Boolean)
-                    Case stColISIN, stColSecurity, stColStatus, stColNote, stColIdImport
+                    Case stColISIN, stColSecurity, stColNote, stColIdImport
                         oColumn.DataType = GetType(String)
                     Case Else
                         oColumn.DataType = GetType(Object)
@@ -871,7 +871,7 @@ Public Class F_TSOImport
                                                                            stPlgNameDllSecurityTS, "Get_MainSecurityTS_SecurityAccount",
                                                                            Nothing))
                             ' Refresh SQL tables with list of note of holder securities
-                            bPushNoteList = CBool(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(My.Application.Info.DirectoryPath, stSysFolderPlg), stPlgDirNameSecurity),
+                            bPushNoteList = CBool(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(My.Application.Info.DirectoryPath, stSysFolderPlg), stPlgDirNameSecurityTS),
                                                                                stPlgNameDllSecurityTS, "Get_MainSecurityTS_PushNoteList",
                                                                                Nothing))
                             ' Refreshes the note list in SQL, then rebuilds the stock up to the
