@@ -133,7 +133,7 @@ Partial Public Class F_TSOM
                 .ColumnTransactionDate.HeaderText = oRM.GetString("LB_TN_TransactionDate")
                 .ColumnTotalValuation.HeaderText = oRM.GetString("LB_QLR_TotalValuation")
                 .ColumnSecurityCode.HeaderText = oRM.GetString("LB_SecurityCode")
-                .ColumnPayment.HeaderText = oRM.GetString("LB_TSO_TransactionStatus")
+                .ColumnPayment.HeaderText = oRM.GetString("LB_TSO_Payment")
                 .ColumnTransactionStatus.HeaderText = oRM.GetString("LB_TSO_TransactionStatus")
                 .ColumnKind.HeaderText = oRM.GetString("LB_TiersOrgan_Kind")
                 .ColumnQuantity.HeaderText = oRM.GetString("LB_TN_TransactionQuantity")
