@@ -298,9 +298,9 @@ Partial Public Class F_TSOM
                                         ' CDec on e.Value throws when the formatted text cannot be
                                         ' converted. The catch then shows a message and the cell
                                         ' is left as it was.
-                                        e.Value = BddMod.FormatNumber_Transaction(Decimal.Negate(CDec(e.Value)), oRow.Item(TSOperation_Fields.TSO_Cur_Id), 0, True, True)
+                                        If oRow.Item(TSOperation_Fields.TSO_w_Amount_OC) IsNot DBNull.Value Then e.Value = BddMod.FormatNumber_Transaction(Decimal.Negate(CDec(e.Value)), oRow.Item(TSOperation_Fields.TSO_Cur_Id), 0, True, True)
                                     Case TSStatus.TS_Refunded
-                                        e.Value = BddMod.FormatNumber_Transaction(Decimal.Negate(CDec(e.Value)), oRow.Item(TSOperation_Fields.TSO_Cur_Id), 0, True, True)
+                                        If oRow.Item(TSOperation_Fields.TSO_w_Amount_OC) IsNot DBNull.Value Then e.Value = BddMod.FormatNumber_Transaction(Decimal.Negate(CDec(e.Value)), oRow.Item(TSOperation_Fields.TSO_Cur_Id), 0, True, True)
                                         bchangeForecolor = False
                                     Case TSStatus.TS_Pointed
                                         bchangeForecolor = False
