@@ -105,6 +105,7 @@ Partial Public Class F_TSOM
                 ' RunWorkerAsync throws InvalidOperationException while the worker is busy, hence
                 ' the wait. Thread.Sleep here blocks the UI thread.
                 While w_Worker.IsBusy
+                    System.Windows.Forms.Application.DoEvents()
                     Thread.Sleep(200)
                 End While
                 w_Worker.RunWorkerAsync()
