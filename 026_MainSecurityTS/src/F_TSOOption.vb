@@ -155,7 +155,7 @@ Public Class F_TSOOption
             End If
             Get_TSOptionKindCombo(CB_Kind, "tsoptionkind", strKind, bGlobalInProgress)
             DTP_Date.Value = strTSOData.dDate
-            DTP_DateValue.Value = strTSOData.dDateReceipt
+            If strTSOData.dDateReceipt <> Date.MinValue Then DTP_DateValue.Value = strTSOData.dDateReceipt
 
             ' The deferred box is checked only when a receipt date is set and falls on another day
             ' than the actual date.
@@ -379,13 +379,14 @@ Public Class F_TSOOption
             Dim strTSOPayment As TSPayment = TSPayment.Cash
             If strTSOPayment <> strTSOPaymentCombo AndAlso strTSOPaymentCombo <> TSPayment.None Then
                 Select Case strTSOPaymentCombo
-                    Case TSPayment.Cash
-                        oMsg.ShowDialog(oRM.GetString("transaction_option_termaccount"), oRM.GetString("transaction"), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     Case TSPayment.PEA
                         oMsg.ShowDialog(oRM.GetString("transaction_option_pea"), oRM.GetString("transaction"), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                    Case Else
+                        oMsg.ShowDialog(oRM.GetString("transaction_option_termaccount"), oRM.GetString("transaction"), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 End Select
             Else
                 'Capitalization
+                Dim strTSOStockOptionBase As TransactionSecurityOrigin = strTSOStockOptionData
                 Dim Split As Double = Get_SplitRatioDivision("capitalization", strTSOStockOptionData.iIdSecurity, strTSOStockOptionData.dDate, DTP_Date.Value.Date)
                 If Split <> 1 Then
                     strTSOStockOptionData.dcValue = Math.Round(Convert.ToDouble(strTSOStockOptionData.dcValue) / Split, strSecurityData.iDecimalMaxPrice)
@@ -434,7 +435,7 @@ Public Class F_TSOOption
                         ' 20 - 60 - 30 = 30, which is accepted. In modify mode the check is
                         ' skipped when the parent has no id.
                         If (eFormType = FormType.FTAdd AndAlso (strTSOStockOptionData.dcNb - dcNb - NUD_NbOption.Value) < 0) OrElse (eFormType = FormType.FTModify AndAlso strTSOStockOptionData.iIdTSO > 0 AndAlso (strTSOStockOptionData.dcNb + strTSOData.dcNb - dcNb - NUD_NbOption.Value) < 0) Then
-                            oMsg.ShowDialog(String.Format(oRM.GetString("transaction_limited_maxauthorized"), strTSOStockOptionData.dcNb - dcNb), oRM.GetString("transaction"), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                            oMsg.ShowDialog(String.Format(oRM.GetString("transaction_limited_maxauthorized"), strTSOStockOptionData.dcNb - dcNb + If(eFormType = FormType.FTModify, strTSOData.dcNb, 0D)), oRM.GetString("transaction"), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                         Else
                             Dim accountAssociated As AccountHolder = Nothing
                             If strAccountData.Kind = AType.Titre Then
@@ -451,6 +452,7 @@ Public Class F_TSOOption
                             End If
 
                             Dim eUpdateType As UpdateType = UpdateType.None
+                            Dim bRecordFailed As Boolean = False
                             ' This decides whether and how the matching cash movement is posted,
                             ' through eUpdateType. On False nothing is saved and the dialog stays
                             ' open.
@@ -517,6 +519,7 @@ Public Class F_TSOOption
                                             Else
                                                 'Rollback Id of TSO
                                                 strTSOData.iIdTSO = 0
+                                                bRecordFailed = True
 
                                                 oMsg.ShowDialog(oRM.GetString("error_record") & Environment.NewLine & Environment.NewLine & strError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                             End If
@@ -569,8 +572,8 @@ Public Class F_TSOOption
                                                 End If
                                             End If
                                         Else
-                                            'Rollback Id of TSO
-                                            strTSOData.iIdTSO = 0
+                                            'Record not saved, the Id of TSO is kept
+                                            bRecordFailed = True
 
                                             oMsg.ShowDialog(oRM.GetString("error_record") & Environment.NewLine & Environment.NewLine & strError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                         End If
@@ -603,15 +606,16 @@ Public Class F_TSOOption
                                 End Select
 
                                 'Add recording in account
-                                If eUpdateType <> UpdateType.None Then
+                                If Not bRecordFailed AndAlso eUpdateType <> UpdateType.None Then
                                     AddModify_SecurityTransactionCurrentAssociated(eUpdateType, strTSOData, accountAssociated, strSecurityData, strTCType, DTP_Date.Value.Date, dateReceipt, dcAmount, iIdCatTC, TCLinkType.TSO, strNoteTransaction)
                                 End If
 
-                                Me.Close()
+                                If Not bRecordFailed Then Me.Close()
                             End If
                         End If
                     End If
                 End If
+                strTSOStockOptionData = strTSOStockOptionBase
             End If
 
             ' ReDim without Preserve leaves a single fresh element.
@@ -650,7 +654,7 @@ Public Class F_TSOOption
                     NUD_Quotation.Enabled = False
                     Dim Split As Double = Get_SplitRatioDivision("capitalization", strTSOStockOptionData.iIdSecurity, strTSOStockOptionData.dDate, DTP_Date.Value.Date)
                     If Split <> 1 Then
-                        NUD_Quotation.Value = Math.Round(Convert.ToDouble(strTSOStockOptionData.dcValue) / Split, strSecurityData.iDecimalMaxSecurity)
+                        NUD_Quotation.Value = Math.Round(Convert.ToDouble(strTSOStockOptionData.dcValue) / Split, strSecurityData.iDecimalMaxPrice)
                     Else
                         NUD_Quotation.Value = strTSOStockOptionData.dcValue
                     End If
@@ -772,7 +776,7 @@ Public Class F_TSOOption
                 If CInt(CB_Kind.SelectedValue) = 2 Then
                     Dim Split As Double = Get_SplitRatioDivision("capitalization", strTSOStockOptionData.iIdSecurity, strTSOStockOptionData.dDate, DTP_Date.Value.Date)
                     If Split <> 1 Then
-                        NUD_Quotation.Value = Math.Round(Convert.ToDouble(strTSOStockOptionData.dcValue) / Split, strSecurityData.iDecimalMaxSecurity)
+                        NUD_Quotation.Value = Math.Round(Convert.ToDouble(strTSOStockOptionData.dcValue) / Split, strSecurityData.iDecimalMaxPrice)
                     Else
                         NUD_Quotation.Value = strTSOStockOptionData.dcValue
                     End If
