@@ -408,6 +408,8 @@ Public Class F_TSOProrogue
                 If tiAccountSelected.Kind = BddMod.AType.Associate Then
                     Dim tmpTvSelected As TreeView = DirectCast(BddMod.Get_Plugin(PluginAccount, True), PluginUIInterface.IPlugin).ReturnControlOfItems
                     tiAccountSelected_Associate = BddMod.Get_AccountAssociate(tmpTvSelected, tiAccountSelected)
+                Else
+                    tiAccountSelected_Associate = Nothing
                 End If
 
                 Calcul_TransValueAmount()
