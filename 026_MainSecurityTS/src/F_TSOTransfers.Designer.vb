@@ -239,7 +239,7 @@ Partial Class F_TSOTransfers
         Me.ClientSize = New System.Drawing.Size(482, 285)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider.SetHelpKeyword(Me, "TSO_Transfers.html")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "F_TSOTransfers"
