@@ -247,10 +247,9 @@ Public Class F_TSOTransfers
             ElseIf iIdAcountOut = iIdAccountIn Then
                 oMsg.ShowDialog(oRM.GetString("FTSOTransfers_MsgSameAccount"), oRM.GetString("SerTitle"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
-                ' The kind is checked against the security the dialog was opened with, not the
-                ' combo selection. A default of 0 means there is no existing kind, so any kind is
-                ' accepted.
-                Dim eTSOKindExist As TSKind = Get_TSOKindDefault(strTSOSelected.iIdSecurity)
+                ' The kind is checked against the security selected in the combo. A default of 0
+                ' means there is no existing kind, so any kind is accepted.
+                Dim eTSOKindExist As TSKind = Get_TSOKindDefault(CInt(CB_Security.SelectedValue))
                 If CInt(CB_Kind.SelectedValue) <> CInt(eTSOKindExist) AndAlso eTSOKindExist <> 0 Then
                     oMsg.ShowDialog(oRM.GetString("FTSOTransfers_MsgdifferentKind"), oRM.GetString("SerTitle"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
@@ -434,11 +433,12 @@ Public Class F_TSOTransfers
                 End If
             End If
 
-            ' Reached on every path that does not throw, including validation failures, so the
-            ' pause started by Plugin_Stop ends before the user retries.
-            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin.dll"), "Plugin.Main", "Plugin_Start", New Object() {True})
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, TB_MsgTitleErrorWrite, MessageBoxButtons.OK, MessageBoxIcon.None)
+        Finally
+            ' Reached on every path, including validation failures and errors, so the
+            ' pause started by Plugin_Stop ends before the user retries.
+            Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin.dll"), "Plugin.Main", "Plugin_Start", New Object() {True})
         End Try
     End Sub
 
