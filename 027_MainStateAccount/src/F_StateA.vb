@@ -270,7 +270,11 @@ Public Class F_StateA
 
                     ' The old grid is removed before the new one is added. SetChildIndex then puts
                     ' the new grid at index 0, where every other routine looks for it.
-                    If Me.Controls.Count = 2 Then Me.Controls.RemoveAt(0)
+                    If Me.Controls.Count = 2 Then
+                        Dim oTGVOld As Control = Me.Controls.Item(0)
+                        Me.Controls.RemoveAt(0)
+                        oTGVOld.Dispose()
+                    End If
                     Me.Controls.Add(oTGV)
                     Me.Controls.SetChildIndex(oTGV, 0)
                 Else
@@ -799,6 +803,7 @@ Public Class F_StateA
 
                                     If dcExchangeRateBalanceN <> 0 Then
 
+                                        stCurrencyNameLast = String.Empty
                                         drArray = BddMod.oDataSetMain.Tables("DateLastValuesAccountCurrent").Select("IdAccount = " & oAccount.iIdAccount, "DateRevision DESC")
 
                                         iIdXRevisionN2 = 0
@@ -879,7 +884,6 @@ Public Class F_StateA
                                         If oAccountXReference.iNbDecimalMax > oAccount.iNbDecimalMax Then iNbDecimal = oAccountXReference.iNbDecimalMax
                                         dcRemaingDebt = dcSelectBalance + Math.Round(CDec(drCurrencyOXReference.Item("Balance")), iNbDecimal)
                                         dtDateWarning = BddMod.FormatDate_BddToDate(drCurrencyOXReference.Item("DateRevision").ToString)
-                                        If dtDateCurrentBalance > dtDateWarning Then dtDateWarning = dtDateCurrentBalance
                                     End If
                                 End If
 
@@ -896,6 +900,7 @@ Public Class F_StateA
                                 dcSelectBalanceCurrent = 0
                                 dtDateCurrentBalance = Nothing
                             End If
+                            If dtDateWarning <> Nothing AndAlso dtDateCurrentBalance > dtDateWarning Then dtDateWarning = dtDateCurrentBalance
 
                             ' The Balance column receives, in order: the reference balance, the
                             ' computed balance, its part effective by the reference date, and the
@@ -1407,7 +1412,7 @@ Public Class F_StateA
                                     ' example, 200 with rates 2 and 1.5 gives 200 / 2 * 1.5 = 150.
                                     ' An account whose currency rate is zero is left out of the
                                     ' group total.
-                                    If CDec(drQuery.Item("Balance")) <> 0 Then
+                                    If drQuery IsNot Nothing AndAlso CDec(drQuery.Item("Balance")) <> 0 Then
                                         gcLastStateTag.dcBalanceInCurRef = Math.Round((gcLastStateTag.dcBalance / CDec(drQuery.Item("Balance"))) * dcExchangeRateBalance, gcLastStateTag.strAccount.iNbDecimalMax)
                                         dcBalance += gcLastStateTag.dcBalanceInCurRef
                                     End If
@@ -1416,7 +1421,7 @@ Public Class F_StateA
                                     dcQueryReference = BddMod.oDataSetMain.Tables(stTableNameReference).Rows.Find(oNodeChild.Cells.Item(oTGV.Columns.Item("TGVA_Currency").Index).Value.ToString)
                                     ' The future balance is converted the same way, using the
                                     ' rates from the reference table.
-                                    If CDec(dcQueryReference.Item("Balance")) <> 0 Then
+                                    If dcQueryReference IsNot Nothing AndAlso CDec(dcQueryReference.Item("Balance")) <> 0 Then
                                         gcLastStateTag.dcBalanceFuturInCurRef = Math.Round((gcLastStateTag.dcBalanceFutur / CDec(dcQueryReference.Item("Balance"))) * dcExchangeRateBalanceReference, gcLastStateTag.strAccount.iNbDecimalMax)
                                         dcBalanceN2 += gcLastStateTag.dcBalanceFuturInCurRef
                                     End If

@@ -95,6 +95,19 @@ Public Class MainStateAccountTests
     End Sub
 
     <Fact>
+    Public Sub Load_AnAccountInACurrencyWithoutRate_ShowsItsBalanceWithoutError()
+        Assert.True(ExecuteSQLNonQuery("UPDATE Account SET Sit = 'USD' WHERE IdAccount = 1", oConnection, False))
+        Quiet(Sub() oAccounts.LoadDataAll(0))
+        Quiet(Sub() CType(oAccounts.ReturnControlOfItems(), TreeView).Nodes(0).Nodes(0).Checked = True)
+
+        Open()
+
+        Dim oAccount As TreeGridNode = Grid.Nodes(2).Nodes(0)
+        Assert.Equal("USD", Cell(oAccount, "TGVA_Currency"))
+        Assert.Contains(FormatNumber_Transaction(70D, 2, 2, True, False), Cell(oAccount, "TGVA_Balance"))
+    End Sub
+
+    <Fact>
     Public Sub DisplayChoice_OffersNarrowAndWideAndSavesTheChoice()
         Open()
         Dim oDisplay As ToolStripComboBox = CType(Tool().Items("TSCB_StateDisplay"), ToolStripComboBox)
