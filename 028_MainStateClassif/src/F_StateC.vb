@@ -323,7 +323,7 @@ Partial Public Class F_StateC
                         'confirme que le reseau peut aller chercher une info sur RDBMS
                         oStructureFichier = Get_AccountListSecurityCheck(sListIdSecurity)
                         'recupere le nom de la table ou donner les id security 
-                        sListIdSecurityOnline = Run_FunctionStaticFromPlugin(IO.Path.Combine(oPlugin.Info.DirectoryPath, S_PluginNameStateC), S_PluginNameControlStaticClass, "Get_TableIdSecurity", Nothing).ToString()
+                        sListIdSecurityOnline = Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(oPlugin.Info.DirectoryPath, S_PluginNameControl), S_PluginNameControlStaticClass), S_PluginNameControlStaticClass, "Get_TableIdSecurity", Nothing).ToString()
                         Dim bOnlineMarket1Price As Boolean = True
                         ' The two other-currency data types are loaded with online market prices
                         ' off. Every other type loads with them on.
@@ -352,9 +352,9 @@ Partial Public Class F_StateC
                         End If
 
                         ' A second set of market tables is loaded only in two cases: the dates
-                        ' differ, or the second side needs stored prices while the first side used
-                        ' online prices. Otherwise the second pie reads the first side's tables.
-                        If DateRef1Picker.Value.Date <> DateRef2Picker.Value.Date OrElse (bOnlineMarket1Price <> bOnlineMarket2Price AndAlso bOnlineMarket2Price = False) Then
+                        ' differ, or the two sides differ in whether they use online prices.
+                        ' Otherwise the second pie reads the first side's tables.
+                        If DateRef1Picker.Value.Date <> DateRef2Picker.Value.Date OrElse bOnlineMarket1Price <> bOnlineMarket2Price Then
                             sTableExMarketStateC2 = S_TBL_Calculate & S_TableEx2
                             SecurityTSLoad(iIndexRefenceList, iIndexPrice, oRefreshType, sTableExMarketStateC2, sTableExMarketStateC2 & S_TableEx, Me.LiveComboBox.SelectedIndex, False, sListIdSecurity, True, Nothing, Me.DateRef2Picker.Value.Date, True, sListIdSecurityOnline, bOnlineMarket2Price)
                         End If
