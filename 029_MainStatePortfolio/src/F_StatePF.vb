@@ -11,6 +11,10 @@ Public Class F_StatePF
 
 #Region "Variable"
 
+    Private oFontLinkSource As Font
+    Private oFontLinkUnderline As Font
+    Private oFontLinkRegular As Font
+
 #End Region
 
 #Region "Initialisation"
@@ -122,8 +126,8 @@ Public Class F_StatePF
 
             Return True
         Catch ex As Exception
-            ' Any failure is swallowed and reported only through the False result, with no message
-            ' shown.
+            ' Any failure is shown in a message and reported through the False result.
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, NameOfAssembly, MessageBoxButtons.OK, MessageBoxIcon.None)
             Return False
         End Try
     End Function
@@ -906,7 +910,8 @@ Public Class F_StatePF
             End Select
 
             oTGV_PF.Cursor = Cursors.Hand
-            oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
+            Update_LinkFonts()
+            oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = oFontLinkUnderline
             oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = ColorLink
 
 
@@ -934,13 +939,22 @@ Public Class F_StatePF
             End Select
 
             ' Restores the look set on mouse enter.
-            oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Regular))
+            Update_LinkFonts()
+            oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = oFontLinkRegular
             oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = ColorText
             oTGV_PF.Cursor = Cursors.Default
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, NameOfAssembly, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
+    End Sub
+
+    Private Sub Update_LinkFonts()
+        If oFontLinkSource IsNot oFontMain Then
+            oFontLinkUnderline = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
+            oFontLinkRegular = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Regular))
+            oFontLinkSource = oFontMain
+        End If
     End Sub
 
 #End Region
