@@ -465,7 +465,11 @@ Partial Public Class F_StateTS
                 ' Controls.Count = 2 means a grid sits at index 0 next to the toolbar. The old
                 ' grid is removed and the new one is forced to index 0, because every other member
                 ' reaches the grid as Controls(0).
-                If Me.Controls.Count = 2 Then Me.Controls.RemoveAt(0)
+                If Me.Controls.Count = 2 Then
+                    Dim oOldGrid As Control = Me.Controls(0)
+                    Me.Controls.RemoveAt(0)
+                    oOldGrid.Dispose()
+                End If
                 Me.Controls.Add(dgv)
                 Me.Controls.SetChildIndex(dgv, 0)
                 ' Tag holds the sorted period keys. SelectedIndexChanged_TSCB_StateTSGroup casts
