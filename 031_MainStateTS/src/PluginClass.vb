@@ -262,9 +262,11 @@ Public Class PluginClass
             ' The first control of the form is cast to the tree grid, and the Tag of the selected
             ' row carries the TSStateTag.
             TreeGrid_DataGridView = CType(oForm.Controls(0), TreeGridView)
-            With CType(TreeGrid_DataGridView.SelectedRows(0), TreeGridNode)
-                Return CType(.Tag, TSStateTag)
-            End With
+            If TreeGrid_DataGridView.SelectedRows.Count > 0 Then
+                With CType(TreeGrid_DataGridView.SelectedRows(0), TreeGridNode)
+                    Return CType(.Tag, TSStateTag)
+                End With
+            End If
         End If
         Return Nothing
     End Function
