@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Collections.Generic
 Imports GesFineBdd
 
 ''' <summary>
@@ -21,6 +22,9 @@ Public Class AccountPickerDialog
 
     'Données échangées avec l'appelant de Open()
     Private objDLLCall As Object
+
+    'Holders in the same order as AccountComboBox.Items
+    Private lstHolders As New List(Of BddMod.Holder)
 
     '------------------------------------ Sauvegarde des données de sortie ------------------------------------
 
@@ -64,6 +68,7 @@ Public Class AccountPickerDialog
 
             'Display Information  
             AccountComboBox.Items.Clear()
+            lstHolders.Clear()
 
             Dim oNodeT As TreeNode
             Dim oHolder As BddMod.Holder
@@ -79,9 +84,10 @@ Public Class AccountPickerDialog
                 ' stops filling at that node.
                 oHolder = oNodeT.Tag
                 If oHolder.bArchived = False AndAlso oHolder.iIdHolder <> iIdTarget Then
-                    ' Only the display text is stored. Button_Validation maps the text back to a
-                    ' holder, so holders with the same text resolve to the first match.
+                    ' The display text is shown, and the holder is kept at the same index for
+                    ' Button_Validation.
                     AccountComboBox.Items.Add(oNodeT.Text)
+                    lstHolders.Add(oHolder)
                 End If
             Next
 
@@ -237,21 +243,18 @@ Public Class AccountPickerDialog
 
         Try
 
-            Dim oNodeT As TreeNode
-            ' With no selection the Text is empty, so unless a node's text is empty the caller
-            ' receives this default Holder rather than Nothing. The plugin is queried again at
-            ' click time.
-            Dim oHolder As New BddMod.Holder
+            ' With no selection, the text picks the first listed item with that text; with no
+            ' match the caller receives Nothing.
+            Dim iIndex As Integer = AccountComboBox.SelectedIndex
 
             'Get Holder
-            For Each oNodeT In CType(BddMod.Get_Plugin(StringLookup.ao(1398017871), True), PluginUIInterface.IPlugin).ReturnAllItems()
-                If oNodeT.Text = AccountComboBox.Text Then
-                    oHolder = oNodeT.Tag
-                    Exit For
-                End If
-            Next
+            If iIndex < 0 Then iIndex = AccountComboBox.Items.IndexOf(AccountComboBox.Text)
 
-            Me.objDLLCall = oHolder
+            If iIndex >= 0 Then
+                Me.objDLLCall = lstHolders(iIndex)
+            Else
+                Me.objDLLCall = Nothing
+            End If
 
             Me.Close()
 
