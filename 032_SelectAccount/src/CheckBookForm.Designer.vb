@@ -201,7 +201,7 @@ Partial Class CheckBookForm
         Me.ClientSize = New System.Drawing.Size(344, 232)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider.SetHelpKeyword(Me, "Chapter_Account.html#BelsaRa_AccurLink_checkbook")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = false
         Me.MinimizeBox = false
         Me.Name = "CheckBookForm"
