@@ -165,7 +165,7 @@ Partial Class F_Rate
         Me.ClientSize = New System.Drawing.Size(359, 155)
         Me.Controls.Add(Me.SplitContainer)
         Me.Help.SetHelpKeyword(Me, "SelectAccount/F_Rate.html")
-        Me.Help.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.Help.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "F_Rate"
