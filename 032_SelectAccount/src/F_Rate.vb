@@ -142,7 +142,7 @@ Public Class F_Rate
             ' Chr(38) is the ampersand, which makes the first letter of the translated text the
             ' button's Alt shortcut.
             Sender.OkButton.Text = cSep & Chr(38) & oRM.GetString("cOk")
-            Sender.CancelButton.Text = cSep & Chr(38) & oRM.GetString("cApply")
+            Sender.CancelButton.Text = cSep & Chr(38) & oRM.GetString("cCancel")
 
             ' Fin de traduction
             Set_Language = True
