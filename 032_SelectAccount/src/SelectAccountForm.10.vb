@@ -310,7 +310,7 @@ Partial Public Class SelectAccountForm
                         Dim stCB As CardDebit
                         stCB.iIdCB = oRow.Item("IdCB")
                         stCB.iIdAccount = oRow.Item("IdAccount")
-                        stCB.stNameDecrypted = oEncrypt.EncryptData(oRow.Item("NameCB").ToString)
+                        stCB.stNameDecrypted = oEncrypt.DecryptData(oRow.Item("NameCB").ToString)
                         stCB.bDefferedDebit = oRow.Item("DefferedDebit")
                         stCB.iFixedDay = oRow.Item("FixedDay")
                         stCB.iDebitDay = oRow.Item("DebitDay")
@@ -342,9 +342,12 @@ Partial Public Class SelectAccountForm
     End Sub
     Private Sub DeleteCardDebitRecord(ByVal iIdCB As Integer, ByVal iIdAccount As Integer)
         Try
-            Dim strSQL As String = "SELECT * FROM HistoricaleSheet WHERE IdCB = " & CStr(iIdCB)
+            Dim strSQL As String = "DELETE FROM HistoricaleSheet WHERE IdCB = " & CStr(iIdCB)
             Dim strlSQL As String = strSQL
             ExecuteSQLNonQuery(strlSQL, oConnection)
+            Dim oParameters As New ParametersSQL
+            oParameters.Add("@IdCB", iIdCB, DbType.Int32)
+            ExecuteSQLNonQuery("DELETE FROM CB WHERE IdCB = @IdCB", oConnection, True, True, False, oParameters)
             'Mettre à jour la table CB
             strSQL = "SELECT * FROM CB WHERE IdAccount = " & CStr(iIdAccount) & " ORDER BY IndexLineDGV ASC"
             ' The reload is ordered by IndexLineDGV, so Set_SortDelete receives the rows in
