@@ -45,9 +45,9 @@ Partial Public Class SelectAccountForm
                     If DataGridView29.Rows(DataGridView29.RowCount - 1).Displayed = False AndAlso _
                     DataGridView29.Rows.Count > 0 Then
                         ' Scrolls so the last row comes into view. Example: with 30 rows and 10
-                        ' fully shown, the first shown row becomes 29 - 10 = 19.
+                        ' fully shown, the first shown row becomes 29 - 10 + 1 = 20.
                         DataGridView29.FirstDisplayedScrollingRowIndex = _
-                        DataGridView29.Rows(DataGridView29.RowCount - 1).Index - DataGridView29.DisplayedRowCount(False)
+                        DataGridView29.Rows(DataGridView29.RowCount - 1).Index - Math.Max(DataGridView29.DisplayedRowCount(False), 1) + 1
                     End If
                 End If
             End If
@@ -107,9 +107,9 @@ Partial Public Class SelectAccountForm
 
             Return cardDebitData
         Catch ex As Exception
-            ' After a caught exception the message is shown and the caller still receives the
-            ' default CardDebit value.
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
+            ' The exception is passed on to the caller, which shows the message, so no CardDebit
+            ' value is returned.
+            Throw
         End Try
     End Function
 
