@@ -69,7 +69,7 @@ Partial Public Class SelectAccountForm
 
                         ' Any returned row blocks turning interest on, and the box is unticked
                         ' again.
-                        sQuery = "SELECT AK_Id FROM T_AccountKind WHERE AK_Interest = " & Get_BoolToSQL(False) & " AND AK_Id <> " & _accountId & " ORDER BY AK_Sort"
+                        sQuery = "SELECT AK_Id FROM T_AccountKind WHERE AK_Interest = " & Get_BoolToSQL(False) & " AND AK_Id = " & CInt(ComboBox2.SelectedValue) & " ORDER BY AK_Sort"
 
                         Call LoadTableBddInTableDts("T_AccountKindCredit", sQuery, oConnection, oDataSetMain, Nothing)
 
