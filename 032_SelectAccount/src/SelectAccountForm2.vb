@@ -108,8 +108,6 @@ Public Class SelectAccountForm2
             oF_AM.Btn_A_NoCheck.Text = oRM.GetString("b11")
             oF_AM.Btn_A_Expand.Text = oRM.GetString("b8")
             oF_AM.Btn_A_Collapse.Text = oRM.GetString("b9")
-            oF_AM.Btn_A_Collapse.Text = oRM.GetString("b41")
-            oF_AM.Btn_A_Expand.Text = oRM.GetString("b42")
             ' context menu
             oF_AM.TSMI_A_Modify.Text = oRM.GetString("b5")
             oF_AM.TSMI_A_ShowArchived.Text = oRM.GetString("b6")
@@ -813,8 +811,8 @@ Public Class SelectAccountForm2
         Try
             Dim iTotalActive As Integer = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, "Plugins"), "SelectAccount.dll"), "SelectAccount.PluginSelectAccount", "GetIdHolderActivate", Nothing))
             If iTotalActive > 0 Then
-                ' The Checked column is read under the alias IsChecked whatever the mode.
-                Dim strRequest As String = "SELECT id_account, Checked AS IsChecked FROM TA_account WHERE id_layer = '" & GetXml_KeyInteger(XmlDocReference, "Layer", String.Empty) &
+                ' The column of the current mode is read under the alias IsChecked.
+                Dim strRequest As String = "SELECT id_account, " & If(AccountSetting.oMultiOrSingleMode = MultiOrSingleMode.Multi, "Checked", "SingleChecked") & " AS IsChecked FROM TA_account WHERE id_layer = '" & GetXml_KeyInteger(XmlDocReference, "Layer", String.Empty) &
                     "' AND id_holder = '" & iTotalActive & "'"
                 LoadTableBddInTableDts("TA_account_check", strRequest, oConnection, oDataSetMain)
                 ' Rows.Find needs a primary key on id_account and throws without one.

@@ -85,6 +85,16 @@ Public Class SelectAccountTests
     End Sub
 
     <Fact>
+    Public Sub SwitchToSingleMode_KeepsTheTickShown()
+        Assert.Empty(RunClosingDialogs(Sub() Tree.Nodes(0).Nodes(1).Checked = True))
+
+        Assert.Empty(RunClosingDialogs(Sub() oPlugin.ApplyMultiModeTicking(MultiOrSingleMode.Single, Nothing)))
+
+        Assert.Equal({False, True, False}, Tree.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Checked).ToArray)
+        Assert.Equal(2L, Scalar("SELECT id_account FROM TA_account WHERE SingleChecked = 1"))
+    End Sub
+
+    <Fact>
     Public Sub MoveDown_SwapsThePlaces_AndTheOrderStaysAfterATick()
         Tree.SelectedNode = Tree.Nodes(0).Nodes(0)
 
