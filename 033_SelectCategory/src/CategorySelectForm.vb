@@ -908,18 +908,12 @@ Public Class CategorySelectForm
     Private Sub TB_Category_KeyPress(ByVal sender As System.Object, _
                                      ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Try
-            ' Keys values convert to characters: Back 8, Delete 46 ('.'), Left 37 ('%'), Right 39
-            ' (apostrophe), Enter 13; each of these characters is marked handled before the
-            ' Enter-to-Tab helper runs.
-            If e.KeyChar = Convert.ToChar(Keys.Back) _
-                 OrElse e.KeyChar = Convert.ToChar(Keys.Delete) _
-                 OrElse e.KeyChar = Convert.ToChar(Keys.Left) _
-                 OrElse e.KeyChar = Convert.ToChar(Keys.Right) _
-                 OrElse e.KeyChar = Convert.ToChar(Keys.Enter) Then
+            ' Enter (13) is marked handled before the Enter-to-Tab helper runs; other characters
+            ' reach the text box.
+            If e.KeyChar = Convert.ToChar(Keys.Enter) Then
                 e.Handled = True
             End If
-            ' The Enter-to-Tab helper runs for every key, after the characters above have been
-            ' marked handled.
+            ' The Enter-to-Tab helper runs for every key, after Enter has been marked handled.
             GesFineBdd.BddMod.TB_KeyEnterToTab(e)
 
         Catch oException As Exception
