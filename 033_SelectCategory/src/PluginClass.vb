@@ -147,7 +147,9 @@ Public Class PluginClass
         If Me.fr IsNot Nothing AndAlso Me.fr.IsHandleCreated = True AndAlso
             Me.fr.Disposing = False AndAlso Me.fr.IsDisposed = False Then
             ' This returns the Category stored in the Tag of the selected node.
-            Return CType(CType(Me.fr.GetCategoryTree(), TreeView).SelectedNode.Tag, GesFineBdd.BddMod.Category)
+            If CType(Me.fr.GetCategoryTree(), TreeView).SelectedNode IsNot Nothing Then
+                Return CType(CType(Me.fr.GetCategoryTree(), TreeView).SelectedNode.Tag, GesFineBdd.BddMod.Category)
+            End If
         End If
         Return Nothing
     End Function

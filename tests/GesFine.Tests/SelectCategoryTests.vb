@@ -117,6 +117,18 @@ Public Class SelectCategoryTests
     End Sub
 
 
+    <Fact>
+    Public Sub SelectedItem_WithNoNodeSelected_IsNothing()
+        New_Database()
+        Using oHost As New Form
+            Dim oPanel As SelectCategory.SelectCategoryForm = Nothing
+            Dim oPlugin As SelectCategory.PluginClass = New_Panel(oHost, oPanel)
+            CType(oPlugin.ReturnControlOfItems(), TreeView).SelectedNode = Nothing
+
+            Assert.Null(oPlugin.ReturnSelectedItem())
+        End Using
+    End Sub
+
     ''' <summary>Opens the panel's dialog by the tool strip button stButton on the selected node and types stName in it.</summary>
     Private Shared Sub Run_Dialog(ByVal oPanel As SelectCategory.SelectCategoryForm, ByVal stButton As String, ByVal stName As String, ByVal astMessages As List(Of String))
         Run_WithDialog(Of SelectCategory.CategorySelectForm)(
