@@ -266,7 +266,7 @@ Public Class SelectCategoryForm
             For Each RowSubCategoryItem In oDataSetMain.Tables("SubCategory").Rows
                 Item_Category.iLevel = 2
                 Item_Category.Kind = RowSubCategoryItem.Item("Type_Credit_Debit")
-                Item_Category.stNameCrypted = RowSubCategoryItem.Item("Category").ToString
+                Item_Category.stNameCrypted = RowSubCategoryItem.Item("SubCategory").ToString
                 Item_Category.iCategory = RowSubCategoryItem.Item("iCategory")
                 Item_Category.iSubCategory = RowSubCategoryItem.Item("iSubCategory")
                 Item_Category.iGesFine = RowSubCategoryItem.Item("iGesFine")
@@ -274,8 +274,8 @@ Public Class SelectCategoryForm
                 ' --------------------------------------------------------------
                 ' Test if GesFine Record
                 ' --------------------------------------------------------------
-                If Not Item_Category.iGesFine = 0 AndAlso Item_Category.iGesFine.ToString = Item_Category.stNameCrypted Then
-                    StNameDecrypted = Translate_Category(Item_Category.iGesFine, True)
+                If CInt(RowSubCategoryItem.Item("iGesFine2")) <> 0 AndAlso RowSubCategoryItem.Item("iGesFine2").ToString = Item_Category.stNameCrypted Then
+                    StNameDecrypted = Translate_Category(CInt(RowSubCategoryItem.Item("iGesFine2")), True)
                 Else
                     '-----------------------------------------
                     'Decrypt Category
@@ -334,6 +334,8 @@ Public Class SelectCategoryForm
             ' Clears the flag if the load failed between setting and clearing it; otherwise
             ' TV_Cat_AfterCheck would ignore every later check.
             bGlobalInProgress = False
+            TV_Cat.EndUpdate()
+            TV_Cat.ResumeLayout()
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
