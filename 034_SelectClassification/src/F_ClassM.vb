@@ -323,6 +323,8 @@ Public Class F_ClassM
             ' Lowers the flag so a failure in the middle of a load does not leave later checks
             ' ignored.
             ClassificationVariable.bGlobalInProgress = False
+            TV_Class.EndUpdate()
+            TV_Class.ResumeLayout()
 
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, GetString(enumSpecialCodeBlock.SelClassificationCode), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
