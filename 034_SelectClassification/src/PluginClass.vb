@@ -126,7 +126,7 @@ Partial Public Class PluginClass
     Public Sub DefineParametersSaved(ByVal iIndexOfSubPlugin As Integer, ByVal stParameters As System.String) Implements PluginUIInterface.IPlugin.DefineParametersSaved
     End Sub
     Public Function ReturnSelectedItem() As System.Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
-        If Not oF_ClassM Is Nothing AndAlso oF_ClassM.IsHandleCreated AndAlso Not oF_ClassM.Disposing AndAlso Not oF_ClassM.IsDisposed Then
+        If Not oF_ClassM Is Nothing AndAlso oF_ClassM.IsHandleCreated AndAlso Not oF_ClassM.Disposing AndAlso Not oF_ClassM.IsDisposed AndAlso Not oF_ClassM.GetClassTree().SelectedNode Is Nothing Then
             Return CType(Me.oF_ClassM.GetClassTree().SelectedNode.Tag, BddMod.Classification)
         End If
         ReturnSelectedItem = Nothing
