@@ -389,6 +389,8 @@ Public Class HolderSelectForm2
          ' A flag left True would make every later AfterCheck exit at once, so no holder could
          ' ever be checked again.
          HolderVariable.bGlobalInProgress = False
+         Me.TV_H.EndUpdate()
+         Me.TV_H.ResumeLayout()
          oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "SelectHolder", MessageBoxButtons.OK, MessageBoxIcon.None)
       End Try
    End Sub
@@ -551,6 +553,7 @@ Public Class HolderSelectForm2
       Dim stQuerySession As String
       Dim oOpenOpTemp As Bookmark 'Index where begin default operation temp
       Dim oParams As Object()
+      Dim bSwitchInProgress As Boolean = False
 
       Try
          Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectHolder.dll"), "SelectHolder.SelectHolderPlugin", "ModifySaveAllowed", New Object() {oRM.GetString("CheckHolder"), True})
@@ -559,6 +562,7 @@ Public Class HolderSelectForm2
          If oNode.Checked Then
             'Holder enable
             HolderSetting.TimerSessionEnable = False
+            bSwitchInProgress = True
 
             iIdSession = GetXml_KeyInteger(XmlDocReference, "IdSessionNotify", String.Empty)
             'Update Database
@@ -667,6 +671,7 @@ Public Class HolderSelectForm2
             End If
 
             HolderSetting.TimerSessionEnable = True
+            bSwitchInProgress = False
          Else
             Reset_DefaultHolder()
          End If
@@ -700,6 +705,10 @@ Public Class HolderSelectForm2
          Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "SelectHolder.dll"), "SelectHolder.SelectHolderPlugin", "SelectPlugin", New Object() {stTagSearch, False})
 
       Catch ex As Exception
+         If bSwitchInProgress Then
+            Reset_DefaultHolder()
+            HolderSetting.TimerSessionEnable = True
+         End If
          oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "SelectHolder", MessageBoxButtons.OK, MessageBoxIcon.None)
       End Try
    End Sub
