@@ -104,7 +104,7 @@ Public Class PluginClass
         Dim oHolder As Holder
         If Not c_Select_Holder Is Nothing Then
             If c_Select_Holder.IsHandleCreated AndAlso Not c_Select_Holder.Disposing AndAlso Not c_Select_Holder.IsDisposed Then
-                Dim oTagSelect As Object = c_Select_Holder.GetHolderTreeView().SelectedNode.Tag
+                Dim oTagSelect As Object = If(c_Select_Holder.GetHolderTreeView().SelectedNode Is Nothing, Nothing, c_Select_Holder.GetHolderTreeView().SelectedNode.Tag)
                 If oTagSelect Is Nothing Then
                     oHolder = Nothing
                 Else
