@@ -219,7 +219,7 @@ Partial Class LoanSelectForm
         Me.ClientSize = New System.Drawing.Size(214, 262)
         Me.Controls.Add(Me.Split_SelectLoan)
         Me.HelpProvider.SetHelpKeyword(Me, "ih_selectloan.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_LnM"
         Me.HelpProvider.SetShowHelp(Me, True)
         Me.Split_SelectLoan.Panel1.ResumeLayout(False)
