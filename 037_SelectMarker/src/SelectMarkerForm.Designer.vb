@@ -22,6 +22,7 @@ Partial Class SelectMarkerForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.SplitMain = New System.Windows.Forms.SplitContainer()
         Me.LabelMarker = New System.Windows.Forms.Label()
         Me.LabelCheck = New System.Windows.Forms.Label()
@@ -31,7 +32,7 @@ Partial Class SelectMarkerForm
         Me.ButtonAllCheck = New System.Windows.Forms.ToolStripButton()
         Me.ButtonNoCheck = New System.Windows.Forms.ToolStripButton()
         Me.TreeViewMarker = New GesFineClass.BufferedTreeView()
-        Me.ContextMenuMarker = New System.Windows.Forms.ContextMenuStrip()
+        Me.ContextMenuMarker = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.MenuModify = New System.Windows.Forms.ToolStripMenuItem()
         Me.SeparatorMenu1 = New System.Windows.Forms.ToolStripSeparator()
         Me.MenuAllCheck = New System.Windows.Forms.ToolStripMenuItem()
@@ -41,6 +42,7 @@ Partial Class SelectMarkerForm
         Me.MenuDelete = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuMerge = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpSupport = New System.Windows.Forms.HelpProvider()
+        Me.components.Add(Me.HelpSupport)
         CType(Me.SplitMain, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SplitMain.Panel1.SuspendLayout()
         Me.SplitMain.Panel2.SuspendLayout()
