@@ -473,7 +473,7 @@ Partial Class F_LS
         Me.ClientSize = New System.Drawing.Size(649, 512)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider.SetHelpKeyword(Me, "selectsecurity/modify_permitssnet_update.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_LS"
         Me.Padding = New System.Windows.Forms.Padding(10)
         Me.HelpProvider.SetShowHelp(Me, True)
