@@ -104,8 +104,8 @@ Partial Public Class F_S
             Get_SourceCombo(CB_SSCSecuritySource, p(14), SourceImportedData.JokerDistributionBySecurity, True, False, False, 0, bGlobalInProgress)
             ' This must follow the combos above, and it uses the closing price source held in oSS.
             SSC_SetVisible_PriceServer(oSS.iSourcePriceClosing, SourceImportedData.JokerLastBySecurity)
-            Get_SourceCombo(CBI_SSCDistributionSource, p(9), SourceImportedData.JokerLiveBySecurity, True, False, False, 0, bGlobalInProgress)
-            Get_SourceCombo(CBI_SSCLiveFrequency, p(10), SourceImportedData.JokerDistributionBySecurity, True, False, False, 0, bGlobalInProgress)
+            Get_SourceCombo(CBI_SSCDistributionSource, p(9), SourceImportedData.JokerDistributionBySecurity, True, False, False, 0, bGlobalInProgress)
+            Get_SourceCombo(CBI_SSCLiveFrequency, p(10), SourceImportedData.JokerLiveBySecurity, True, False, False, 0, bGlobalInProgress)
             ' The live price source gets the same check, made only after the live and distribution
             ' combos are loaded.
             SSC_SetVisible_PriceServer(oSS.iSourcePriceLive, SourceImportedData.JokerLiveBySecurity)
