@@ -106,7 +106,7 @@ Partial Public Class F_S
 
             oForm.PB_Split_Add.Image = oIcon.ImageList_generic.Images(INS_Add)
             oForm.PB_Split_Edit.Image = oIcon.ImageList_generic.Images(INS_Edit)
-            oForm.PB_Split_Delete.Image = oIcon.ImageList_generic.Images(INS_Add)
+            oForm.PB_Split_Delete.Image = oIcon.ImageList_generic.Images(INS_Delete)
             oForm.PB_Split_Refresh.Image = oIcon.ImageList_generic.Images(INS_Edit)
             oForm.PB_Split_Export.Image = oIcon.ImageList_generic.Images(INS_Export)
 
@@ -116,7 +116,7 @@ Partial Public Class F_S
 
             oForm.PB_Alert_Add.Image = oIcon.ImageList_generic.Images(INS_Add)
             oForm.PB_Alert_Edit.Image = oIcon.ImageList_generic.Images(INS_Edit)
-            oForm.PB_Alert_Delete.Image = oIcon.ImageList_generic.Images(INS_Add)
+            oForm.PB_Alert_Delete.Image = oIcon.ImageList_generic.Images(INS_Delete)
             oForm.PB_Alert_Refresh.Image = oIcon.ImageList_generic.Images(INS_Edit)
 
             oForm.PB_NewValue.Image = oIcon.ImageList_generic.Images(INS_NewValue)
