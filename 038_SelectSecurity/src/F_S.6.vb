@@ -36,12 +36,12 @@ Partial Public Class F_S
             Select Case SecurityAlert_Source.oTypeValue
                 Case SAType.Percent
                     Dim lc_Unit As String
-                    ' A percent alert gets the currency suffix only for options. For other kinds
-                    ' the bare number is shown.
+                    ' A percent alert is shown with a percent sign for options and for
+                    ' every other kind of security.
                     If ScrtStc_Source.oKind = SKind.Options Then
-                        lc_Unit = SpaceEx(1) & ScrtStc_Source.stCurrency
+                        lc_Unit = SpaceEx(1) & "%"
                     Else
-                        lc_Unit = String.Empty
+                        lc_Unit = SpaceEx(1) & "%"
                     End If
                     ro_Target.Cells(tcL_Value.Index).Value = SecurityAlert_Source.dcValue & lc_Unit
                 Case SAType.Value
