@@ -285,7 +285,7 @@ Partial Public Class F_S
                             oSecurityAlertUpd.strAlert.iIdSecurity = CurrentObjectSecurity.iIdSecurity
                             ArrayListSecurityAlertChange(iIndice) = oSecurityAlertUpd
                             If oSecurityAlertUpd.UpdateKind = UpdateType.Insert Then
-                                stSQLQuery &= Environment.NewLine & "UPDATE T_SecurityAlert SET TypeAllocation_Id = " & oSecurityAlertUpd.strAlert.iIdAlert & ", SecurityAlert_LastDate = " & FormatDate_DateToBdd(Get_DateLastWorkingDay(Date.Today, CultureInfo.CurrentCulture, WorkingDayType.Auto)) & " WHERE ID_Security = " & CStr(7) & ";"
+                                stSQLQuery &= Environment.NewLine & "UPDATE T_SecurityAlert SET TypeAllocation_Id = " & oSecurityAlertUpd.strAlert.iIdAlert & ", SecurityAlert_LastDate = " & FormatDate_DateToBdd(Get_DateLastWorkingDay(Date.Today, CultureInfo.CurrentCulture, WorkingDayType.Auto)) & " WHERE ID_Security = " & CStr(CurrentObjectSecurity.iIdSecurity) & ";"
                             End If
                         Next
                         stSQLQuery &= Environment.NewLine & Get_SQLUpdateSecurityAlert(ArrayListSecurityAlertChange)
