@@ -178,6 +178,7 @@ Partial Public Class F_S
     ''' own message.
     ''' </summary>
     Private Sub Search()
+        Dim bSplashShown As Boolean = False
         Try
 
             Dim strSource As String
@@ -194,6 +195,7 @@ Partial Public Class F_S
 
                         'Splash
                         GesFineBdd.BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(GesFineClass.ClassMod.FineIni.Info.DirectoryPath, "GesFineIcon.dll"), "GesFineIcon.FormIPSplash", "ShowSplash", GesFineBdd.BddMod.oRM.GetString("KMsgLoadingData"), True)
+                        bSplashShown = True
 
                         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
@@ -234,6 +236,7 @@ Partial Public Class F_S
 
                         'Splash
                         GesFineBdd.BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(GesFineClass.ClassMod.FineIni.Info.DirectoryPath, "GesFineIcon.dll"), "GesFineIcon.FormIPSplash", "CloseSplash", True)
+                        bSplashShown = False
 
                         System.Windows.Forms.Cursor.Current = Cursors.Default
 
@@ -276,6 +279,12 @@ Partial Public Class F_S
                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("KMsgMandatorySecurityName"), GesFineBdd.BddMod.oRM.GetString("KHeader"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
+
+            If bSplashShown = True Then
+                GesFineBdd.BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(GesFineClass.ClassMod.FineIni.Info.DirectoryPath, "GesFineIcon.dll"), "GesFineIcon.FormIPSplash", "CloseSplash", True)
+            End If
+
+            System.Windows.Forms.Cursor.Current = Cursors.Default
 
             GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, GesFineClass.ClassMod.sCaptionAppliGesFine, MessageBoxButtons.OK, MessageBoxIcon.None)
 
