@@ -318,7 +318,7 @@ Partial Public Class AddressBookForm2
                 oMsg.ShowDialog(oRM.GetString("stFonctionnalityNotAvailable"), oRM.GetString("stTitleInformation"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "stTitleError", MessageBoxButtons.OK, MessageBoxIcon.None)
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, oRM.GetString("stTitleError"), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
