@@ -618,7 +618,7 @@ Partial Public Class AddressBookForm2
         Me.Controls.Add(Me.SplitContainer)
         Me.Controls.Add(Me.ToolStrip)
         Me.HelpProvider.SetHelpKeyword(Me, "cAdBM.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_AdBM"
         Me.HelpProvider.SetShowHelp(Me, True)
         CType(Me.DataGridView, System.ComponentModel.ISupportInitialize).EndInit()
