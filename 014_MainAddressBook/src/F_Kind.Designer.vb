@@ -93,7 +93,7 @@ Partial Class F_Kind
         Me.ClientSize = New System.Drawing.Size(344, 117)
         Me.Controls.Add(Me.GetSplitContainer)
         Me.GetHelpProvider.SetHelpKeyword(Me, "Main_AddressBook.chm::/html/kind.htm")
-        Me.GetHelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.GetHelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "F_Kind"
