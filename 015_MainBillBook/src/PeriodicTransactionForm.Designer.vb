@@ -642,7 +642,7 @@ Partial Class PeriodicTransactionForm
         Me.ClientSize = New System.Drawing.Size(730, 597)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider.SetHelpKeyword(Me, "F_TransactionAdd.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "PeriodicTransactionForm"
