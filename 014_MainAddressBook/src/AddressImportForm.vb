@@ -895,11 +895,10 @@ Public Class AddressImportForm
                                         End If
                                     Case Me.CountryColumn.Index
                                         If oDR_ADC(ComInfo.sComConst.sC_Addr_CodeCountry) IsNot System.DBNull.Value Then
-                                            ' The stored country code must exist in the country
-                                            ' table. If Find returns Nothing, the next line
-                                            ' throws.
+                                            ' A country code missing from the country table
+                                            ' leaves the cell empty.
                                             oRow_AddressFull = BddMod.oDataSetMain.Tables(ComInfo.sComConst.sTableNameClassCountry).Rows.Find(oDR_ADC(ComInfo.sComConst.sC_Addr_CodeCountry).ToString)
-                                            arrayV_InsertRowADC(iInRADC) = oRow_AddressFull(ComInfo.sComConst.sC_Addr_Country).ToString
+                                            If oRow_AddressFull IsNot Nothing Then arrayV_InsertRowADC(iInRADC) = oRow_AddressFull(ComInfo.sComConst.sC_Addr_Country).ToString
                                         End If
                                     Case Me.Phone1Column.Index
                                         If oDR_ADC(ComInfo.sComConst.sC_Addr_Phone1) IsNot System.DBNull.Value Then
