@@ -386,7 +386,7 @@
         Me.ClientSize = New System.Drawing.Size(544, 422)
         Me.Controls.Add(Me.MainSplit)
         Me.HelpProvider.SetHelpKeyword(Me, "TOOL.HTM#BP")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_BPA"
         Me.Padding = New System.Windows.Forms.Padding(10)
         Me.HelpProvider.SetShowHelp(Me, True)
