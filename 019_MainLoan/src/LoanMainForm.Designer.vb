@@ -672,7 +672,7 @@ Partial Class LoanMainForm
         Me.Controls.Add(Me.Split_LoanMain)
         Me.Controls.Add(Me.Tool_Loan)
         Me.HelpProvider.SetHelpKeyword(Me, "Traitement_Credit.html")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_LnM"
         Me.HelpProvider.SetShowHelp(Me, True)
         Me.Tool_Loan.ResumeLayout(False)
