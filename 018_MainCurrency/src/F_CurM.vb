@@ -122,7 +122,7 @@ Public Class F_CurM
             oF_CurM.CurrencyLabel.Text = BddMod.oRM.GetString("MC_Currency")
             oF_CurM.DefaultLabel.Text = BddMod.oRM.GetString("PT_CurrenciesConvertedIn")
 
-            Dim oToolTipCurrencyDisplay As ToolTip = New ToolTip()
+            Static oToolTipCurrencyDisplay As ToolTip = New ToolTip()
             oToolTipCurrencyDisplay.AutoPopDelay = 10000
             oToolTipCurrencyDisplay.SetToolTip(oF_CurM.SwapButton, BddMod.oRM.GetString("PT_ToolTipCurExchangeDisplay"))
 
