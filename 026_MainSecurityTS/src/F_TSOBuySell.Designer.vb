@@ -544,7 +544,7 @@ Partial Class F_TSOBuySell
         Me.ClientSize = New System.Drawing.Size(514, 602)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider1.SetHelpKeyword(Me, "Buy_Sell.html")
-        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "F_TSOBuySell"
