@@ -1060,7 +1060,7 @@ Partial Class F_TSOM
         Me.Controls.Add(Me.Split_conteneur)
         Me.Controls.Add(Me.ToolStrip)
         Me.HelpProvider1.SetHelpKeyword(Me, "Voir_operations.htm")
-        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_TSOM"
         Me.HelpProvider1.SetShowHelp(Me, True)
         Me.Split_conteneur.Panel1.ResumeLayout(False)
