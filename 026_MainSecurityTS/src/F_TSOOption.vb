@@ -311,8 +311,8 @@ Public Class F_TSOOption
             F.L_Currency.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
 
             DTP_Date.Format = DateTimePickerFormat.Custom
-            ' The picker shows both date and time in the UI culture.
-            DTP_Date.CustomFormat = CultureInfo.CurrentUICulture.DateTimeFormat.ShortDatePattern & SpaceEx(2) & CultureInfo.CurrentUICulture.DateTimeFormat.ShortTimePattern
+            ' The picker shows both date and time in the regional format.
+            DTP_Date.CustomFormat = CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern & SpaceEx(2) & CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
 
             Return True
         Catch ex As Exception
