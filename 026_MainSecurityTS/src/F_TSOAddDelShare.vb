@@ -262,9 +262,9 @@ Partial Public Class F_TSOAddDelShare
             Instance.L_LastData.Font = New Font(oFontMain.Name, oFontMain.Size - 1, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Regular))
 
             Me.DTP_Date.Format = DateTimePickerFormat.Custom
-            ' The picker shows both date and time in the UI culture, two spaces apart. The
+            ' The picker shows both date and time in the regional format, two spaces apart. The
             ' shortage messages reuse this format.
-            Me.DTP_Date.CustomFormat = CultureInfo.CurrentUICulture.DateTimeFormat.ShortDatePattern & SpaceEx(2) & CultureInfo.CurrentUICulture.DateTimeFormat.ShortTimePattern
+            Me.DTP_Date.CustomFormat = CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern & SpaceEx(2) & CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
 
             Return True
 
