@@ -166,7 +166,7 @@ Public Class F_TSOAddDelShareAll
 
             DTP_Date.Format = DateTimePickerFormat.Custom
             ' The time pattern is appended so the hour of the transaction can be seen and edited.
-            DTP_Date.CustomFormat = CultureInfo.CurrentUICulture.DateTimeFormat.ShortDatePattern & SpaceEx(2) & CultureInfo.CurrentUICulture.DateTimeFormat.ShortTimePattern
+            DTP_Date.CustomFormat = CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern & SpaceEx(2) & CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
 
             Load_Form = True
         Catch ex As Exception
