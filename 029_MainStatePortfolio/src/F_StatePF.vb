@@ -378,7 +378,9 @@ Public Class F_StatePF
                         DGV_Apply_DisplayColumn(oTGV.Columns, GetXml_KeyString(XmlDocReference, "pfcolumn", NameOfAssembly), bGlobalInProgress)
 
                         If Me.Controls.Count = 2 Then
+                            Dim oTGVOld As Control = Me.Controls(0)
                             Me.Controls.RemoveAt(0)
+                            oTGVOld.Dispose()
                         End If
 
                         Me.Controls.Add(oTGV)
