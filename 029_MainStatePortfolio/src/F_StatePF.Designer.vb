@@ -24,7 +24,8 @@ Partial Class F_StatePF
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.HelpProvider = New System.Windows.Forms.HelpProvider()
-        Me.ContextMenu_StatePF = New System.Windows.Forms.ContextMenuStrip()
+        Me.components = New System.ComponentModel.Container()
+        Me.ContextMenu_StatePF = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.TSMI_StatePF_Collapse = New System.Windows.Forms.ToolStripMenuItem()
         Me.TSMI_StatePF_Expand = New System.Windows.Forms.ToolStripMenuItem()
         Me.Tool_StatePF = New System.Windows.Forms.ToolStrip()
