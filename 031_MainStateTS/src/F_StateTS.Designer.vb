@@ -23,7 +23,8 @@ Partial Class F_StateTS
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.HelpProvider = New System.Windows.Forms.HelpProvider
-        Me.ContextMenu_StateTS = New System.Windows.Forms.ContextMenuStrip
+        Me.components = New System.ComponentModel.Container
+        Me.ContextMenu_StateTS = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.TSMI_StateTS_DisplayLast = New System.Windows.Forms.ToolStripMenuItem
         Me.TSMI_StateTS_Separator1 = New System.Windows.Forms.ToolStripSeparator
         Me.TSMI_StateTS_Collapse = New System.Windows.Forms.ToolStripMenuItem
