@@ -587,10 +587,11 @@ Public Class F_TSOAddCoupon
                     End If
                 End If
             End If
-            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, cIdPluginOBM & ".dll"), cIdPluginOBMClass, "IShortCut", New Object() {True})
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, cProcedureInProgress, MessageBoxButtons.OK, Nothing)
+        Finally
+            Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, cIdPluginOBM & ".dll"), cIdPluginOBMClass, "IShortCut", New Object() {True})
         End Try
     End Sub
 
