@@ -618,13 +618,10 @@ Public Class F_TSOOption
                 strTSOStockOptionData = strTSOStockOptionBase
             End If
 
-            ' ReDim without Preserve leaves a single fresh element.
-            ReDim arrLauncher(0)
-            arrLauncher(0) = True
-            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "launcher"), "Launcher", "WaitUntilFormRunning", arrLauncher)
-
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Processing", MessageBoxButtons.OK, MessageBoxIcon.None)
+        Finally
+            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "launcher"), "Launcher", "WaitUntilFormRunning", New Object() {True})
         End Try
     End Sub
 
