@@ -382,11 +382,12 @@ Public Class F_TSOAddDelShareAll
                     oMsg.ShowDialog(oRM.GetString("TS_AccountSecuirtycash|M:"), oRM.GetString("SD_965|T:"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Select
 
+        Catch ex As Exception
+            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, NameMessage_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
+        Finally
             '---------------------------------------------------------------------
             'message status d'avancement
             Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, NamePresenter_SecurityTS), NameClass_Main_Status, NameSub_Main_LostFocus, New Object() {True})
-        Catch ex As Exception
-            oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, NameMessage_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
 
