@@ -539,8 +539,9 @@ Partial Public Class F_TSOBuySell
                     End Select
             End Select
 
-            ' 0 means the date check found no cash movement to add or modify.
-            If enumUpdateType <> 0 Then
+            ' 0 means the date check found no cash movement to add or modify. An entry left
+            ' with id 0 was not saved, so no cash movement is booked for it.
+            If enumUpdateType <> 0 AndAlso recTSOSelected.iIdTSO > 0 Then
                 'REQUEST UPDATE CASH ASSOCIATED
                 If bCurrent_Ok Then
                     ' Books the movement at the trade date, with the pivot date and the signed

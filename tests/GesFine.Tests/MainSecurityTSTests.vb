@@ -179,6 +179,21 @@ Public Class MainSecurityTSTests
     End Sub
 
     <Fact>
+    Public Sub Modify_ThatIsNotSaved_BooksNoCashMovement()
+        Assert.True(ExecuteSQLNonQuery("INSERT INTO TransactionSecurityOrigin (IdSecurityStock, IdAccount, Status, Kind, TSPayment, DateDetachment, DateReceipt, NbSecurity, Value, Amount) VALUES (5, 1, 1, 1, 3, '2026-01-02 12:00:00', '2026-01-02 12:00:00', 10, 25, -250)", oConnection, False, False, False))
+        Dim oHost As Form = Nothing
+        Quiet(Sub() oHost = Show_Plugin(Get_TSOPlugin()))
+        Using oHost
+            Dim oToolStrip As ToolStrip = Find(Of ToolStrip)(oHost, "ToolStrip")
+            ' The update stops at its hidden SQL (README, 026) and says so; the dialog then closes.
+            Run_WithDialogs(Sub() oToolStrip.Items("ToolStripButton_Modifier").PerformClick(),
+                            Sub(oForm) Find(Of Button)(oForm, "btn_buy").PerformClick(),
+                            Sub(oForm) oForm.Close())
+        End Using
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM [transaction] WHERE iIdLinkTransaction = 0")))
+    End Sub
+
+    <Fact>
     Public Sub OpenForm2_OpensTheOptionDialogOnTheTransaction()
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TransactionSecurityOrigin (IdSecurityStock, IdAccount, Status, Kind, DateDetachment, NbSecurity, Value, Amount) VALUES (5, 1, 1, 2, '2026-01-02 12:00:00', 10, 25, 250)", oConnection, False, False, False))
         Dim oShown As Form = Nothing
