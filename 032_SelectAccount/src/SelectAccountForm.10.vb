@@ -448,9 +448,9 @@ Partial Public Class SelectAccountForm
                 DataGridView29.MultiSelect = True
                 DataGridView29.Rows(iLine + 1).Selected = True
                 If DataGridView29.Rows(iLine + 1).Displayed = False AndAlso DataGridView29.Rows.Count > 0 Then
-                    ' Scrolls back by the number of fully shown rows. For example, with row 12 and
-                    ' 10 fully shown rows, the first displayed row becomes 2.
-                    DataGridView29.FirstDisplayedScrollingRowIndex = DataGridView29.Rows(iLine + 1).Index - DataGridView29.DisplayedRowCount(False)
+                    ' Scrolls so the moved row is the last fully shown one. For example, with row 12
+                    ' and 10 fully shown rows, the first displayed row becomes 12 - 10 + 1 = 3.
+                    DataGridView29.FirstDisplayedScrollingRowIndex = DataGridView29.Rows(iLine + 1).Index - Math.Max(DataGridView29.DisplayedRowCount(False), 1) + 1
                 End If
             End If
         Catch ex As Exception
