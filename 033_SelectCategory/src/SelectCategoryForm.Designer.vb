@@ -309,7 +309,7 @@ Partial Class SelectCategoryForm
         Me.ClientSize = New System.Drawing.Size(214, 262)
         Me.Controls.Add(Me.Split_SelectCategory)
         Me.HelpProvider.SetHelpKeyword(Me, "Plugin_SelectCategory.F_CatM.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_CatM"
         Me.HelpProvider.SetShowHelp(Me, true)
         Me.Split_SelectCategory.Panel1.ResumeLayout(false)
