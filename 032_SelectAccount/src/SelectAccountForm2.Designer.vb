@@ -293,7 +293,7 @@ Partial Class SelectAccountForm2
         Me.ClientSize = New System.Drawing.Size(214, 262)
         Me.Controls.Add(Me.Split_SelectAccount)
         Me.HelpProvider.SetHelpKeyword(Me, "http://www.help.example/yaki/pmwiki.php?n=Aide.Onglets")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "SelectAccountForm2"
         Me.HelpProvider.SetShowHelp(Me, True)
         Me.ContextMenu_A.ResumeLayout(False)
