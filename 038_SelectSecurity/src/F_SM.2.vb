@@ -327,7 +327,7 @@ Partial Public Class F_SM
         Me.ClientSize = New System.Drawing.Size(214, 262)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider1.SetHelpKeyword(Me, "5300_sécurités.chm::/sécurités_/sceSélectionsécurité.htm")
-        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_SM"
         Me.HelpProvider1.SetShowHelp(Me, True)
         Me.SplitContainer1.Panel1.ResumeLayout(False)
