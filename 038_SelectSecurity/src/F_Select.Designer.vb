@@ -206,7 +206,7 @@ Partial Class F_S
         Me.TabPageGroups.Controls.Add(Me.GroupsFamilyLabel)
         Me.TabPageGroups.Controls.Add(Me.GroupsCodeLabel)
         Me.MainHelpProvider.SetHelpKeyword(Me.TabPageGroups, "05-secur_select_groupe.htm")
-        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageGroups, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageGroups, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPageGroups.Location = New System.Drawing.Point(4, 5)
         Me.TabPageGroups.Name = "TabPageGroups"
         Me.TabPageGroups.Padding = New System.Windows.Forms.Padding(3)
@@ -456,7 +456,7 @@ Partial Class F_S
         Me.TabPageSecurity.Controls.Add(Me.SecuritySubjectLabel)
         Me.TabPageSecurity.Controls.Add(Me.SecurityTitleLabel)
         Me.MainHelpProvider.SetHelpKeyword(Me.TabPageSecurity, "05-secur_select_groupe.htm")
-        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageSecurity, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageSecurity, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPageSecurity.Location = New System.Drawing.Point(4, 5)
         Me.TabPageSecurity.Name = "TabPageSecurity"
         Me.TabPageSecurity.Padding = New System.Windows.Forms.Padding(3)
@@ -782,7 +782,7 @@ Partial Class F_S
         Me.TabPageListGroup.Controls.Add(Me.GroupsGrid)
         Me.TabPageListGroup.Controls.Add(Me.GroupsToolStrip)
         Me.MainHelpProvider.SetHelpKeyword(Me.TabPageListGroup, "0502-safetyview.htm")
-        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageListGroup, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageListGroup, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPageListGroup.Location = New System.Drawing.Point(4, 5)
         Me.TabPageListGroup.Name = "TabPageListGroup"
         Me.TabPageListGroup.Padding = New System.Windows.Forms.Padding(3)
@@ -923,7 +923,7 @@ Partial Class F_S
         Me.TabPageFields.Controls.Add(Me.FieldsGrid)
         Me.TabPageFields.Controls.Add(Me.FieldsToolStrip)
         Me.MainHelpProvider.SetHelpKeyword(Me.TabPageFields, "0501-champs_select.htm")
-        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageFields, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageFields, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPageFields.Location = New System.Drawing.Point(4, 5)
         Me.TabPageFields.Name = "TabPageFields"
         Me.TabPageFields.Padding = New System.Windows.Forms.Padding(3)
@@ -1092,7 +1092,7 @@ Partial Class F_S
         Me.TabPageGroupsTree.Controls.Add(Me.TreeGroupsView)
         Me.TabPageGroupsTree.Controls.Add(Me.TreeGroupsToolStrip)
         Me.MainHelpProvider.SetHelpKeyword(Me.TabPageGroupsTree, "0503-selectgroupedechampsarborescence.htm")
-        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageGroupsTree, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageGroupsTree, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPageGroupsTree.Location = New System.Drawing.Point(4, 5)
         Me.TabPageGroupsTree.Name = "TabPageGroupsTree"
         Me.TabPageGroupsTree.Padding = New System.Windows.Forms.Padding(3)
@@ -1247,7 +1247,7 @@ Partial Class F_S
         '
         Me.TabPageSecurityTree.Controls.Add(Me.MainDataGridSplitContainer)
         Me.MainHelpProvider.SetHelpKeyword(Me.TabPageSecurityTree, "0502-safetyview.htm")
-        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageSecurityTree, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MainHelpProvider.SetHelpNavigator(Me.TabPageSecurityTree, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPageSecurityTree.Location = New System.Drawing.Point(4, 5)
         Me.TabPageSecurityTree.Name = "TabPageSecurityTree"
         Me.TabPageSecurityTree.Padding = New System.Windows.Forms.Padding(3)
@@ -1552,7 +1552,7 @@ Partial Class F_S
         Me.ClientSize = New System.Drawing.Size(754, 462)
         Me.Controls.Add(Me.TreeGroupsBodySplitContainer)
         Me.MainHelpProvider.SetHelpKeyword(Me, "0500-selectionFiltration.htm")
-        Me.MainHelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.MainHelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_S"
         Me.Padding = New System.Windows.Forms.Padding(10)
         Me.MainHelpProvider.SetShowHelp(Me, True)
