@@ -193,7 +193,7 @@ Partial Class F_Input
         Me.ClientSize = New System.Drawing.Size(344, 142)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider.SetHelpKeyword(Me, "PlugInFunction/Security/BeforePrice/AssistedSecurityAdvMXMhistorical.htm")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "F_Input"
