@@ -228,7 +228,7 @@ Partial Class SelectThirdPartyForm
         Me.ClientSize = New System.Drawing.Size(214, 262)
         Me.Controls.Add(Me.SplitMain)
         Me.ContextHelp.SetHelpKeyword(Me, "F_TP.htm")
-        Me.ContextHelp.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.ContextHelp.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_TPM"
         Me.ContextHelp.SetShowHelp(Me, True)
         Me.SplitMain.Panel1.ResumeLayout(False)
