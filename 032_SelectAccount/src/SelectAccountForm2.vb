@@ -380,6 +380,8 @@ Public Class SelectAccountForm2
             ' The flag is cleared on failure because an exception between the raise and the reset
             ' would otherwise mute every later user check.
             AccountVariable.bGlobalInProgress = False
+            TV_A.EndUpdate()
+            TV_A.ResumeLayout()
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, GetLibelle(142), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
