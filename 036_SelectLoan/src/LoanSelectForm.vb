@@ -312,6 +312,8 @@ Public Class LoanSelectForm
             ' The flag is reset here as well, so a failure while it is set cannot leave every
             ' later check ignored.
             bGlobalInProgress = False
+            TV_Loan.EndUpdate()
+            TV_Loan.ResumeLayout()
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, ModuleName, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
