@@ -298,6 +298,8 @@ Public Class SelectMarkerForm
         Catch ex As Exception
             ' The flag is cleared so that a failure between setting and clearing does not leave
             ' later user checks ignored.
+            Me.TreeViewMarker.EndUpdate()
+            Me.TreeViewMarker.ResumeLayout()
             MarkerVariable.bGlobalInProgress = False : oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Name_DllMarker, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
