@@ -453,6 +453,8 @@ Partial Public Class F_SM
                                  New Object() {True})
             End If
         Catch ex As Exception
+            CtrlTreeView1.EndUpdate()
+            CtrlTreeView1.ResumeLayout()
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, f.ao(-1176782480), MessageBoxButtons.OK, _
                             MessageBoxIcon.None)
         End Try
