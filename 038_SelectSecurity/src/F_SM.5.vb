@@ -293,6 +293,7 @@ Partial Public Class F_SM
         Catch ex
             ' The flag is cleared here too, so an exception cannot leave it set.
             bGlobalInProgress = False
+            CType(Get_TreeView(), TreeView).EndUpdate()
             GF.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, cG_MsgBox_Caption, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
@@ -573,6 +574,7 @@ Partial Public Class F_SM
         Catch ex
             ' This clears the in-progress flag so a failed rebuild does not leave it set.
             bThreadLiveInProgress = False
+            CType(Get_TreeView(), TreeView).EndUpdate()
             GF.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, cG_MsgBox_Caption, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
