@@ -441,6 +441,8 @@ Partial Public Class SelectThirdPartyForm
             ' The flag is reset here so that an exception between setting and clearing it cannot
             ' leave AfterCheck permanently ignoring user checks.
             ThirdPartyVariable.bGlobalInProgress = False
+            ThirdPartyTree.EndUpdate()
+            ThirdPartyTree.ResumeLayout()
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Me.Name, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
 
