@@ -167,8 +167,8 @@ Public Class PluginClass
 
     Public Function ReturnSelectedItem() As Object Implements IPlugin.ReturnSelectedItem
         Dim oItem As GesFineBdd.BddMod.Loan
-        If frmLoanSelect IsNot Nothing AndAlso frmLoanSelect.IsHandleCreated AndAlso Not frmLoanSelect.Disposing AndAlso Not frmLoanSelect.IsDisposed Then
-            ' Throws if no node is selected or its Tag is not a Loan.
+        If frmLoanSelect IsNot Nothing AndAlso frmLoanSelect.IsHandleCreated AndAlso Not frmLoanSelect.Disposing AndAlso Not frmLoanSelect.IsDisposed AndAlso frmLoanSelect.TV_Loan.SelectedNode IsNot Nothing Then
+            ' Throws if the selected node's Tag is not a Loan.
             oItem = CType(frmLoanSelect.TV_Loan.SelectedNode.Tag, GesFineBdd.BddMod.Loan)
             Return oItem
         End If
