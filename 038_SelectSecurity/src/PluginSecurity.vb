@@ -255,7 +255,7 @@ Public Class PluginClass
 
     Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
         If xFormContent IsNot Nothing Then
-            If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
+            If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False AndAlso DirectCast(xFormContent.CtrlTreeView1, TreeView).SelectedNode IsNot Nothing Then
                 Return DirectCast(DirectCast(xFormContent.CtrlTreeView1, TreeView).SelectedNode.Tag, SecurityStock)
             End If
         End If
