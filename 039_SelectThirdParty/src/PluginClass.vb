@@ -224,7 +224,7 @@ END_ApplyParameters:
 
     'Returns the item as selected for the plugin UI
     Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
-        If Not oSelectThirdpartyPlugin Is Nothing AndAlso oSelectThirdpartyPlugin.IsHandleCreated AndAlso Not oSelectThirdpartyPlugin.Disposing AndAlso Not oSelectThirdpartyPlugin.IsDisposed Then
+        If Not oSelectThirdpartyPlugin Is Nothing AndAlso oSelectThirdpartyPlugin.IsHandleCreated AndAlso Not oSelectThirdpartyPlugin.Disposing AndAlso Not oSelectThirdpartyPlugin.IsDisposed AndAlso oSelectThirdpartyPlugin.ThirdPartyTree.SelectedNode IsNot Nothing Then
             Return CType(oSelectThirdpartyPlugin.ThirdPartyTree.SelectedNode.Tag, ThirdParty)
         End If
         Return Nothing
