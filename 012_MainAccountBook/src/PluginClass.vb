@@ -268,8 +268,7 @@ Partial Public Class PluginClass
                         If (tabstQueryDetail(0).Trim = g.ap(2123067340)) Then
                             ' With a mode given, the delegate is invoked only when the current
                             ' flag differs from the requested mode, and an unknown mode does
-                            ' nothing. With no mode, multi-account is set and the delegate is
-                            ' always invoked.
+                            ' nothing. With no mode, multi-account is turned on unless it is on.
                             If (tabstQueryDetail.Length > 1) Then
                                 Select Case tabstQueryDetail(1)
                                     Case g.ap(2123067344)
@@ -281,8 +280,7 @@ Partial Public Class PluginClass
                                 End Select
                             Else
                                 'Activate multi account
-                                EnableMultiAccount = True
-                                F_ABMReference.Invoke(F_ABMReference.EnableMultiAccountDelegate)
+                                If (EnableMultiAccount = False) Then F_ABMReference.Invoke(F_ABMReference.EnableMultiAccountDelegate)
                             End If
                         End If
 
