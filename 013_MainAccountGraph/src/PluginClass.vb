@@ -230,9 +230,7 @@ Public Class PluginClass
                                     oF_AGM.Invoke(oF_AGM.EnableMultiAccountDelegate)
                                 End If
                         End Select
-                    Else
-                        AccountGraphSetting.EnableMultiAccount = True
-
+                    ElseIf AccountGraphSetting.EnableMultiAccount = False Then
                         oF_AGM.Invoke(oF_AGM.EnableMultiAccountDelegate)
                     End If
                 End If
