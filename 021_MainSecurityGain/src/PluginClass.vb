@@ -470,10 +470,11 @@ Public Class PluginClass
                 End If
 
                 ' Sub-plugin 1 writes eight comma-separated key=value entries and sub-plugin 2
-                ' writes five. Any other index returns an empty string.
+                ' writes five, after the plug-in's name and '/', as ApplyParameters reads them. Any
+                ' other index returns an empty string.
                 Select Case SecurityGainSetting.IndexOfSubPlugin
                     Case 1
-                        Return stPeriod1 & "," &
+                        Return STR_PluginNameSecurityGain & "/" & stPeriod1 & "," &
                                stPeriod2 & "," &
                                SecurityGainSetting.Parameter5Integer & "=" & CStr(oMainForm.oCbodOperator1.SelectedIndex) & "," &
                                SecurityGainSetting.Parameter3 & "=" & CStr(oMainForm.oCbodOperator2.SelectedIndex) & "," &
@@ -482,7 +483,7 @@ Public Class PluginClass
                                SecurityGainSetting.Parameter8Bool & "=" & BddMod.Get_BoolToSQL(oMainForm.chkMigrateLost.Checked) & "," &
                                SecurityGainSetting.Parameter9Bool & "=" & BddMod.Get_BoolToSQL(oMainForm.chkForceMigration.Checked)
                     Case 2
-                        Return stPeriod1 & "," &
+                        Return STR_PluginNameSecurityGain & "/" & stPeriod1 & "," &
                                stPeriod2 & "," &
                                SecurityGainSetting.Parameter7Integer & "=" & CStr(oMainForm.oCbodOperator4.SelectedIndex) & "," &
                                SecurityGainSetting.Parameter3 & "=" & CStr(oMainForm.oCbodOperator2.SelectedIndex) & "," &

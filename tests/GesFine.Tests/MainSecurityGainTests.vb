@@ -71,7 +71,7 @@ Public Class MainSecurityGainTests
             oStart.Value = New Date(2021, 1, 1)
             oEnd.Value = New Date(2021, 2, 1)
             MainSecurityGain.SecurityGainVariable.bGlobalInProgress = False
-            Assert.Empty(RunClosingDialogs(Sub() oPlugin.ApplyParameters("MainSecurityGain/" & stView)))
+            Assert.Empty(RunClosingDialogs(Sub() oPlugin.ApplyParameters(stView)))
 
             Assert.Equal(New Date(2020, 3, 2), oStart.Value.Date)
             Assert.Equal(New Date(2020, 9, 30), oEnd.Value.Date)
