@@ -222,7 +222,7 @@ Partial Public Class F_Main
                 ' Only notifications timed today or later count as existing. Older ones are left
                 ' alone and a new one is created beside them. The time is compared as text, and
                 ' oHolderInfo must be set before this runs.
-                oNotiSEL = .Select("id_holder = " & oSelectedHolder.iIdHolder & stSelect & _
+                oNotiSEL = .Select("id_holder" & If(oSelectedHolder.iIdHolder > 0, " = " & oSelectedHolder.iIdHolder, " IS NULL") & stSelect & _
                                    " AND id_reference = " & CInt(e(cFieldAccountID)) & _
                                    " AND time >= '" & FormatDate_DateToBdd(Date.Today) & "'")
             End With

@@ -120,7 +120,7 @@ Partial Public Class F_Main
                  Math.Abs(CDec(e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PercentageChangeVsBam))) >= GesFineBdd.BddMod.GetXml_KeyDouble(GesFineBdd.BddMod.XmlDocReference, GesFineBdd.BddMod.XmlNode_temp_Limitgap, String.Empty) Then
 
                 'Create ExceedMore notification
-                Dim dataRowNotification() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableNotification_Field_idHolder & "=" & oSelectedHolder.iIdHolder & " AND " &
+                Dim dataRowNotification() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableNotification_Field_idHolder & If(oSelectedHolder.iIdHolder > 0, "=" & oSelectedHolder.iIdHolder, " IS NULL") & " AND " &
                                                                                                                               GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idAlert & "=" & 8 & " AND " &
                                                                                                                               GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idReference & "=" & CInt(e(GesFineBdd.BddMod.sDataSetMainTableSecurity_Field_idSecurity)) & " AND " &
                                                                                                                               GesFineBdd.BddMod.sDataSetMainTableAlert_Field_dateLastNotification & "=#" & FormatDate_DateToBdd(CDate(e(GesFineBdd.BddMod.sDataSetMainTableAlert_V_Holding_Field_PriceDate))) & "#")
@@ -249,7 +249,7 @@ Partial Public Class F_Main
     Private Sub SchedulerEP_Logon(ByVal EnablePeriodic As Date, ByVal iTimeEpDelay As Integer, ByVal oToday_France As Date, ByRef r As Boolean, ByRef rTextForLog As String)
         Try
             'Create EP_Logon notification
-            Dim MyData() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableNotification_Field_idHolder & "=" & oSelectedHolder.iIdHolder & " AND " & _
+            Dim MyData() As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.sDataSetMainTableNotification).Select(GesFineBdd.BddMod.sDataSetMainTableNotification_Field_idHolder & If(oSelectedHolder.iIdHolder > 0, "=" & oSelectedHolder.iIdHolder, " IS NULL") & " AND " & _
                                                                                                                   GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idAlert & "=" & 9 & " AND " & _
                                                                                                                   GesFineBdd.BddMod.sDataSetMainTableAlert_Field_idReference & "=" & CInt(EnablePeriodic.ToOADate) & " AND " & _
                                                                                                                   GesFineBdd.BddMod.sDataSetMainTableAlert_Field_dateLastNotification & "=#" & FormatDate_DateToBdd(DateTime.Today) & "#")
