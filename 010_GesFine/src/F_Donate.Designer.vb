@@ -158,7 +158,7 @@ Partial Class F_Donate
         Me.ClientSize = New System.Drawing.Size(544, 407)
         Me.Controls.Add(Me.SplitContainerMain)
         Me.HelpProviderComponent.SetHelpKeyword(Me, "h_F_Donate.htm")
-        Me.HelpProviderComponent.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProviderComponent.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.MinimumSize = New System.Drawing.Size(560, 445)
