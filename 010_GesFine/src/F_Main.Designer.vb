@@ -564,7 +564,7 @@ Partial Public Class F_Main
         Me.Controls.Add(Me.MainMenu)
         Me.Controls.Add(Me.StatusBar)
         Me.HelpSupport.SetHelpKeyword(Me, "ma_v6.3.html")
-        Me.HelpSupport.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpSupport.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "GesFine"
         Me.HelpSupport.SetShowHelp(Me, True)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
