@@ -137,7 +137,7 @@ Partial Class F_Setup
         Me.TabPage06.Controls.Add(Me.Label11)
         Me.TabPage06.Controls.Add(Me.ComboBox12)
         Me.HelpProvider01.SetHelpKeyword(Me.TabPage06, "Utilisation_du_logiciel/Configuration_du_logiciel/Compte.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage06, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage06, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage06.Location = New System.Drawing.Point(4, 5)
         Me.TabPage06.Name = "TabPage06"
         Me.TabPage06.Padding = New System.Windows.Forms.Padding(3)
@@ -454,7 +454,7 @@ Partial Class F_Setup
         Me.TabPage24.Controls.Add(Me.Button38)
         Me.TabPage24.Controls.Add(Me.Label39)
         Me.HelpProvider01.SetHelpKeyword(Me.TabPage24, "Utilisation_du_logiciel/Configuration_du_logiciel/Impressions.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage24, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage24, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage24.Location = New System.Drawing.Point(4, 5)
         Me.TabPage24.Name = "TabPage24"
         Me.HelpProvider01.SetShowHelp(Me.TabPage24, True)
@@ -655,7 +655,7 @@ Partial Class F_Setup
         Me.TabPage40.Controls.Add(Me.Label51)
         Me.TabPage40.Controls.Add(Me.Button52)
         Me.HelpProvider01.SetHelpKeyword(Me.TabPage40, "Utilisation_du_logiciel/Configuration_du_logiciel/Rapports.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage40, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage40, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage40.Location = New System.Drawing.Point(4, 5)
         Me.TabPage40.Name = "TabPage40"
         Me.TabPage40.Padding = New System.Windows.Forms.Padding(3)
@@ -889,7 +889,7 @@ Partial Class F_Setup
         Me.TabPage57.Controls.Add(Me.Label63)
         Me.HelpProvider01.SetHelpKeyword(Me.TabPage57, "Utilisation_du_logiciel/Configuration_du_logiciel/Sauvegarde_automatique_des_" & _
                 "données.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage57, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage57, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage57.Location = New System.Drawing.Point(4, 5)
         Me.TabPage57.Name = "TabPage57"
         Me.TabPage57.Padding = New System.Windows.Forms.Padding(3)
@@ -981,7 +981,7 @@ Partial Class F_Setup
         Me.TabPage64.Controls.Add(Me.Label74)
         Me.TabPage64.Controls.Add(Me.Label75)
         Me.HelpProvider01.SetHelpKeyword(Me.TabPage64, "Utilisation_du_logiciel/Configuration_du_logiciel/Impessions.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage64, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider01.SetHelpNavigator(Me.TabPage64, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage64.Location = New System.Drawing.Point(4, 5)
         Me.TabPage64.Name = "TabPage64"
         Me.TabPage64.Padding = New System.Windows.Forms.Padding(3)
@@ -1254,7 +1254,7 @@ Partial Class F_Setup
         Me.ClientSize = New System.Drawing.Size(704, 502)
         Me.Controls.Add(Me.SplitContainer02)
         Me.HelpProvider01.SetHelpKeyword(Me, "Utilisation_du_logiciel/Configuration_du_logiciel.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider01.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MinimumSize = New System.Drawing.Size(638, 454)
         Me.Name = "F_Setup"
         Me.Padding = New System.Windows.Forms.Padding(10)
