@@ -256,7 +256,7 @@ Partial Class FormatSelectForm
         Me.ClientSize = New System.Drawing.Size(442, 237)
         Me.Controls.Add(Me.SplitContainer1)
         Me.HelpProvider.SetHelpKeyword(Me, "49-Filedimport.xhtml")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "FormatSelectForm"
         Me.Padding = New System.Windows.Forms.Padding(10)
         Me.HelpProvider.SetShowHelp(Me, True)
