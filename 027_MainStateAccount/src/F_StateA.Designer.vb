@@ -214,7 +214,7 @@ Partial Class F_StateA
         Me.ClientSize = New System.Drawing.Size(784, 562)
         Me.Controls.Add(Me.Tool_StateA)
         Me.HelpSupport.SetHelpKeyword(Me, "StateA.htm")
-        Me.HelpSupport.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpSupport.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_StateA"
         Me.HelpSupport.SetShowHelp(Me, True)
         Me.Tool_StateA.ResumeLayout(False)
