@@ -203,7 +203,7 @@ Partial Class F_StatePF
         Me.ClientSize = New System.Drawing.Size(784, 562)
         Me.Controls.Add(Me.Tool_StatePF)
         Me.HelpProvider.SetHelpKeyword(Me, "Pages/F_StatePF.html")
-        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.Name = "F_StatePF"
         Me.HelpProvider.SetShowHelp(Me, True)
         Me.ContextMenu_StatePF.ResumeLayout(False)
