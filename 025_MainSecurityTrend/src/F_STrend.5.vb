@@ -175,17 +175,6 @@ Partial Public Class F_STrend
 
     End Sub
 
-    Private _boldDateFont As Font
-
-    Private Function GetBoldDateFont() As Font
-        Dim oBase As Font = GesFineBdd.BddMod.oFontMain
-        If _boldDateFont Is Nothing OrElse _boldDateFont.Name <> oBase.Name OrElse _boldDateFont.Size <> oBase.Size OrElse _boldDateFont.Style <> GesFineBdd.BddMod.Set_FontStyleAddOnly(oBase.Style, FontStyle.Bold) Then
-            If _boldDateFont IsNot Nothing Then _boldDateFont.Dispose()
-            _boldDateFont = New Font(oBase.Name, oBase.Size, GesFineBdd.BddMod.Set_FontStyleAddOnly(oBase.Style, FontStyle.Bold))
-        End If
-        Return _boldDateFont
-    End Function
-
     ''' <summary>
     ''' Runs for every painted cell. Only the date column and the three numeric columns are styled,
     ''' and nothing is styled while an update is in progress.
@@ -201,7 +190,7 @@ Partial Public Class F_STrend
                     ' colour; HandleCellClick uses the same comparison to choose the list id.
                     If e.Value.ToString = ChartTypeCombo.Text Then
                         e.CellStyle.ForeColor = GesFineBdd.GesFineColor.ColorTextSelect
-                        e.CellStyle.Font = GetBoldDateFont()
+                        e.CellStyle.Font = GesFineBdd.BddMod.Get_FontMainStyleAdd(FontStyle.Bold)
                     End If
                 Else
                     ' The numeric columns take their colour from the shared rule in

@@ -319,7 +319,7 @@ Partial Public Class F_TSOM
             ' text.
             If DTGV_TS.Cursor = Cursors.Hand Then
 
-              DTGV_TS.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = Get_TSCellFont(oFontTSCellLink, FontStyle.Underline)
+              DTGV_TS.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = Get_FontMainStyleAdd(FontStyle.Underline)
               DTGV_TS.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = ColorLink
             End If
 
@@ -340,7 +340,7 @@ Partial Public Class F_TSOM
                DGVTS_FundPrice.Index
             ' Every leave restores the plain font, the text color and the default cursor, undoing
             ' the link styling from CellMouseEnter.
-            DTGV_TS.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = Get_TSCellFont(oFontTSCellPlain, FontStyle.Regular)
+            DTGV_TS.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = Get_FontMainStyleAdd(FontStyle.Regular)
             DTGV_TS.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = ColorText
             DTGV_TS.Cursor = Cursors.Default
         End Select
@@ -349,17 +349,6 @@ Partial Public Class F_TSOM
       oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, CstAppName, MessageBoxButtons.OK, MessageBoxIcon.None)
     End Try
   End Sub
-
-  Private oFontTSCellLink As Font
-  Private oFontTSCellPlain As Font
-
-  Private Function Get_TSCellFont(ByRef oCache As Font, ByVal oAddStyle As FontStyle) As Font
-    Dim oWanted As FontStyle = Set_FontStyleAddOnly(oFontMain.Style, oAddStyle)
-    If oCache Is Nothing OrElse oCache.Name <> oFontMain.Name OrElse oCache.Size <> oFontMain.Size OrElse oCache.Style <> oWanted Then
-      oCache = New Font(oFontMain.Name, oFontMain.Size, oWanted)
-    End If
-    Return oCache
-  End Function
 
 #End Region
 

@@ -1920,8 +1920,7 @@ Public Class F_StateA
 
                         ' Link styling follows from the cursor chosen above.
                         If dgv.Cursor Is Cursors.Hand Then
-                            Update_LinkFonts()
-                            dgv.Rows.Item(e.RowIndex).Cells.Item(e.ColumnIndex).Style.Font = oFontLinkUnderline
+                            dgv.Rows.Item(e.RowIndex).Cells.Item(e.ColumnIndex).Style.Font = BddMod.Get_FontMainStyleAdd(FontStyle.Underline)
                             dgv.Rows.Item(e.RowIndex).Cells.Item(e.ColumnIndex).Style.ForeColor = GesFineColor.ColorLink
                         End If
                     End If
@@ -1943,8 +1942,7 @@ Public Class F_StateA
                         Dim dgv As DataGridView = CType(sender, DataGridView)
                         ' Leaving always restores the regular font, text colour and default cursor
                         ' on these two columns.
-                        Update_LinkFonts()
-                        dgv.Rows.Item(e.RowIndex).Cells.Item(e.ColumnIndex).Style.Font = oFontLinkRegular
+                        dgv.Rows.Item(e.RowIndex).Cells.Item(e.ColumnIndex).Style.Font = BddMod.Get_FontMainStyleAdd(FontStyle.Regular)
                         dgv.Rows.Item(e.RowIndex).Cells.Item(e.ColumnIndex).Style.ForeColor = GesFineColor.ColorText
                         dgv.Cursor = Cursors.Default
 
@@ -1954,19 +1952,6 @@ Public Class F_StateA
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, PluginNameMain, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
-    End Sub
-
-    Private oFontLinkSource As Font
-    Private oFontLinkUnderline As Font
-    Private oFontLinkRegular As Font
-
-    ''' <summary>The link fonts are made once per main font, not on every mouse enter and leave.</summary>
-    Private Sub Update_LinkFonts()
-        If oFontLinkSource IsNot BddMod.oFontMain Then
-            oFontLinkUnderline = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
-            oFontLinkRegular = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Regular))
-            oFontLinkSource = BddMod.oFontMain
-        End If
     End Sub
 
 #End Region

@@ -11,10 +11,6 @@ Public Class F_StatePF
 
 #Region "Variable"
 
-    Private oFontLinkSource As Font
-    Private oFontLinkUnderline As Font
-    Private oFontLinkRegular As Font
-
 #End Region
 
 #Region "Initialisation"
@@ -912,8 +908,7 @@ Public Class F_StatePF
             End Select
 
             oTGV_PF.Cursor = Cursors.Hand
-            Update_LinkFonts()
-            oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = oFontLinkUnderline
+            oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = Get_FontMainStyleAdd(FontStyle.Underline)
             oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = ColorLink
 
 
@@ -941,22 +936,13 @@ Public Class F_StatePF
             End Select
 
             ' Restores the look set on mouse enter.
-            Update_LinkFonts()
-            oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = oFontLinkRegular
+            oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = Get_FontMainStyleAdd(FontStyle.Regular)
             oTGV_PF.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = ColorText
             oTGV_PF.Cursor = Cursors.Default
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, NameOfAssembly, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
-    End Sub
-
-    Private Sub Update_LinkFonts()
-        If oFontLinkSource IsNot oFontMain Then
-            oFontLinkUnderline = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
-            oFontLinkRegular = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Regular))
-            oFontLinkSource = oFontMain
-        End If
     End Sub
 
 #End Region

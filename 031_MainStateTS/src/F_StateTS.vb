@@ -919,8 +919,7 @@ Partial Public Class F_StateTS
                 End Select
                 If bClickOnAccount Then
                     CType(sender, DataGridView).Cursor = Cursors.Hand
-                    Update_LinkFonts()
-                    CType(sender, DataGridView).Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = oFontLinkUnderline
+                    CType(sender, DataGridView).Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = Get_FontMainStyleAdd(FontStyle.Underline)
                     CType(sender, DataGridView).Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = GesFineColor.ColorLink
                 End If
             End If
@@ -956,8 +955,7 @@ Partial Public Class F_StateTS
                         End Select
                 End Select
                 If bClickOnAccount Then
-                    Update_LinkFonts()
-                    CType(sender, DataGridView).Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = oFontLinkRegular
+                    CType(sender, DataGridView).Rows(e.RowIndex).Cells(e.ColumnIndex).Style.Font = Get_FontMainStyleAdd(FontStyle.Regular)
                     CType(sender, DataGridView).Rows(e.RowIndex).Cells(e.ColumnIndex).Style.ForeColor = GesFineColor.ColorText
                     CType(sender, DataGridView).Cursor = Cursors.Default
                 End If
@@ -966,19 +964,6 @@ Partial Public Class F_StateTS
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, stTITLE_MESSAGE, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
-    End Sub
-
-    Private oFontLinkSource As Font
-    Private oFontLinkUnderline As Font
-    Private oFontLinkRegular As Font
-
-    ''' <summary>The link fonts are made once per main font, not on every mouse enter and leave.</summary>
-    Private Sub Update_LinkFonts()
-        If oFontLinkSource IsNot oFontMain Then
-            oFontLinkUnderline = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
-            oFontLinkRegular = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Regular))
-            oFontLinkSource = oFontMain
-        End If
     End Sub
 
 #End Region

@@ -119,6 +119,26 @@ Partial Public Module BddMod
         Return oStyle Or oStyleAdd
     End Function
 
+    Private oFontMainStyleAddSource As Font
+    Private ReadOnly oFontMainStyleAdd As New Dictionary(Of FontStyle, Font)
+
+    ''' <summary>
+    ''' The program's font with oStyleAdd added to its style, made once per program font and style, so that cells
+    ''' restyled on every mouse move or paint share one font instead of making a new one each time.
+    ''' </summary>
+    Public Function Get_FontMainStyleAdd(ByVal oStyleAdd As FontStyle) As Font
+        If oFontMainStyleAddSource IsNot oFontMain Then
+            oFontMainStyleAdd.Clear()
+            oFontMainStyleAddSource = oFontMain
+        End If
+        Dim oFont As Font = Nothing
+        If Not oFontMainStyleAdd.TryGetValue(oStyleAdd, oFont) Then
+            oFont = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, oStyleAdd))
+            oFontMainStyleAdd(oStyleAdd) = oFont
+        End If
+        Return oFont
+    End Function
+
     ''' <summary>Gives the controls (and their children) the program's font, keeping each one's style; scales the rows of oTableLayoutPanel.</summary>
     Public Sub Set_ScalePanel(ByVal oForm As Control, ByVal oControls As Control.ControlCollection, Optional ByVal oTableLayoutPanel As Control = Nothing)
         If oForm IsNot Nothing Then oForm.Font = New Font(oFontMain.FontFamily, oFontMain.Size, oForm.Font.Style)
