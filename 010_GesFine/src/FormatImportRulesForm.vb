@@ -233,14 +233,7 @@ Partial Public Class FormatImportRulesForm
             ' Any close other than OK rebuilds the working tables from the committed copies, as
             ' Cancel does.
             If Me.m_pDialogResult <> Windows.Forms.DialogResult.OK Then
-                oDataSetMain.Tables(Variable.TableAff_Select_Rule).Clear()
-                oDataSetMain.Tables(Variable.TableAff_Select_Rule).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule))
-
-                oDataSetMain.Tables(Variable.TableAff_Select_Rule_Type).Clear()
-                oDataSetMain.Tables(Variable.TableAff_Select_Rule_Type).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule_Type))
-
-                oDataSetMain.Tables(Variable.TableAff_Select_Rule_CompTypes).Clear()
-                oDataSetMain.Tables(Variable.TableAff_Select_Rule_CompTypes).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule_CompTypes))
+                Restore_WorkingTables()
             End If
         Catch ex As Exception
             [oMsg].ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Variable.MsgCaption_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -291,19 +284,23 @@ Partial Public Class FormatImportRulesForm
             [oMsg].ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, Variable.MsgCaption_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
+    ''' <summary>Rebuilds the working tables from the committed copies (Cancel, or any close other than OK).</summary>
+    Private Sub Restore_WorkingTables()
+        oDataSetMain.Tables(Variable.TableAff_Select_Rule).Clear()
+        oDataSetMain.Tables(Variable.TableAff_Select_Rule).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule))
+
+        oDataSetMain.Tables(Variable.TableAff_Select_Rule_Type).Clear()
+        oDataSetMain.Tables(Variable.TableAff_Select_Rule_Type).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule_Type))
+
+        oDataSetMain.Tables(Variable.TableAff_Select_Rule_CompTypes).Clear()
+        oDataSetMain.Tables(Variable.TableAff_Select_Rule_CompTypes).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule_CompTypes))
+    End Sub
     Private Sub Cancel_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' Cancel is the mirror of OK: the working tables are rebuilt from the committed
             ' copies. This discards all adds, deletes, moves and edits made since the dialog
             ' opened.
-            oDataSetMain.Tables(Variable.TableAff_Select_Rule).Clear()
-            oDataSetMain.Tables(Variable.TableAff_Select_Rule).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule))
-
-            oDataSetMain.Tables(Variable.TableAff_Select_Rule_Type).Clear()
-            oDataSetMain.Tables(Variable.TableAff_Select_Rule_Type).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule_Type))
-
-            oDataSetMain.Tables(Variable.TableAff_Select_Rule_CompTypes).Clear()
-            oDataSetMain.Tables(Variable.TableAff_Select_Rule_CompTypes).Merge(oDataSetMain.Tables(Variable.TableMod_Select_Rule_CompTypes))
+            Restore_WorkingTables()
 
             Me.Close()
         Catch ex As Exception
