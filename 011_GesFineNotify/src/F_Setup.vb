@@ -297,13 +297,13 @@ Public Class F_Setup
             Set_ScaleVariableForm(frm, 630, 460, iWidth, iHeight)
 
             ' Font
-            Set_HeaderFontBold(frm.L_Language)
+            frm.L_Language.Font = Get_FontMainStyleAdd(FontStyle.Bold)
             ' Each header label keeps the main font's name, size and style with Bold added.
-            Set_HeaderFontBold(frm.L_Font)
-            Set_HeaderFontBold(frm.L_Timer)
-            Set_HeaderFontBold(frm.L_EnableNotification)
-            Set_HeaderFontBold(frm.L_Proxy)
-            Set_HeaderFontBold(frm.L_Database)
+            frm.L_Font.Font = Get_FontMainStyleAdd(FontStyle.Bold)
+            frm.L_Timer.Font = Get_FontMainStyleAdd(FontStyle.Bold)
+            frm.L_EnableNotification.Font = Get_FontMainStyleAdd(FontStyle.Bold)
+            frm.L_Proxy.Font = Get_FontMainStyleAdd(FontStyle.Bold)
+            frm.L_Database.Font = Get_FontMainStyleAdd(FontStyle.Bold)
 
 
             ' Menu
@@ -363,14 +363,6 @@ Public Class F_Setup
             Return False
         End Try
     End Function
-
-    Private Sub Set_HeaderFontBold(ctl As Control)
-        Dim oOldFont As Font = ctl.Font
-        ctl.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-        If ctl.Parent IsNot Nothing AndAlso oOldFont IsNot ctl.Parent.Font AndAlso oOldFont IsNot Control.DefaultFont AndAlso oOldFont IsNot oFontMain Then
-            oOldFont.Dispose()
-        End If
-    End Sub
 
 
     Private Sub XEvents_TV_Setup(sender As Object, e As TreeViewEventArgs)
