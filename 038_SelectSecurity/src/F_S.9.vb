@@ -23,7 +23,7 @@ Partial Public Class F_S
                     Dim stInternetConnection As String = String.Empty
                     If CheckInternetConnection(False, stInternetConnection, "Utiliser la connexion internet.") = True Then
                         ' The progress bar is shown before the lookup. It is closed by the
-                        ' one-argument call once the import returns.
+                        ' one-argument call once the import ends, whether or not it succeeds.
                         Call Run_SubStaticFromPlugin(IO.Path.Combine(PluginUIInterface.BxUIInterface.Info.DirectoryPath, s_GesFineBdd_Dll), "GesFineBdd.BddMod", "ShowToolStripProgressBar", New Object() {oRM.GetString("rm_GeneralCollectData"), True})
 
                         Cursor.Current = Cursors.WaitCursor
@@ -45,8 +45,11 @@ Partial Public Class F_S
                         Dim oSource As Source = Get_SourceFromId(iIdSource, oConnection, oDataSetMain)
                         Dim oStatusStrip As StatusStrip
                         oStatusStrip = Run_FunctionStaticFromPlugin(IO.Path.Combine(PluginUIInterface.BxUIInterface.Info.DirectoryPath, s_GesFineBdd_Dll), "GesFineBdd.BddMod", "Get_StatusBarAppli", Nothing)
-                        ImportNetData(oF_SM, oStatusStrip, oIcon.ImageList_connection, oConnection, oDataSetMain, Nothing, oSource, arrSourceDataToImport, oListCode, Nothing, 0, 0)
-                        Call Run_SubStaticFromPlugin(IO.Path.Combine(PluginUIInterface.BxUIInterface.Info.DirectoryPath, s_GesFineBdd_Dll), "GesFineBdd.BddMod", "ShowToolStripProgressBar", New Object() {True})
+                        Try
+                            ImportNetData(oF_SM, oStatusStrip, oIcon.ImageList_connection, oConnection, oDataSetMain, Nothing, oSource, arrSourceDataToImport, oListCode, Nothing, 0, 0)
+                        Finally
+                            Call Run_SubStaticFromPlugin(IO.Path.Combine(PluginUIInterface.BxUIInterface.Info.DirectoryPath, s_GesFineBdd_Dll), "GesFineBdd.BddMod", "ShowToolStripProgressBar", New Object() {True})
+                        End Try
                         ' The cursor is restored before any dialog below is shown.
                         Cursor.Current = Cursors.Default
                         If Not oListCode Is Nothing AndAlso CType(oListCode, SortedList).Count > 0 Then
