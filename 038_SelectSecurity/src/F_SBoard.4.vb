@@ -59,7 +59,7 @@ Partial Public Class F_SBoard
         If oDataSetMain.Tables(_oResources.Value.stT_SecurityList) IsNot Nothing Then
 
           Dim aoRowTemp() As DataRow = oDataSetMain.Tables(_oResources.Value.stT_SecurityList).Select(_oResources.Value.stF_IsSelected & "=" & True)
-          If aoRowTemp.Length > 0 Then stWhere = " AND " & Get_SQLWhereFromDataRow(_oResources.Value.stF_IdSecurity, aoRowTemp, False) & " "
+          If aoRowTemp.Length > 0 Then stWhere = Get_SQLWhereFromDataRow(_oResources.Value.stF_IdSecurity, aoRowTemp, False) & " "
 
         End If
 
