@@ -143,7 +143,7 @@ Partial Public Class F_SM
                     Else
                         For Each oTreeNodeElt As TreeNode In oTreeNodeList.Nodes
                             'L'element est deja present ?, On le modifie
-                            If htIdSecurityChecked.ContainsKey(CInt(oTreeNodeElt.Name)) Then
+                            If htIdSecurityChecked IsNot Nothing AndAlso htIdSecurityChecked.ContainsKey(CInt(oTreeNodeElt.Name)) Then
                                 oTreeNodeElt.Checked = CBool(htIdSecurityChecked.Item(CInt(oTreeNodeElt.Name)))
                             Else
                                 ' In multi mode, an id missing from the saved table is treated as
@@ -511,6 +511,7 @@ Partial Public Class F_SM
             ' The flag is cleared so a failure halfway through the loop does not leave later
             ' AfterCheck events ignored.
             SecurityVariable.bGlobalInProgress = False
+            Me.CtrlTreeView1.ResumeLayout()
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
 
