@@ -381,7 +381,7 @@ Public Class F_Sa
             ElseIf CB_Kind.SelectedIndex = SAType.Percent AndAlso Not DTP_DateBegin.Checked Then
                 oMsg.ShowDialog(oRM.GetString(cRM_DateBeginCantBeNulMsg), oRM.GetString(cRm_StringCompulsory), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
-            ElseIf DTP_DateBegin.Checked AndAlso DTP_DateEnd.Checked AndAlso DTP_DateBegin.Value > DTP_DateEnd.Value Then
+            ElseIf DTP_DateBegin.Checked AndAlso DTP_DateEnd.Checked AndAlso DTP_DateBegin.Value.Date > DTP_DateEnd.Value.Date Then
                 oMsg.ShowDialog(oRM.GetString(cRM_DateBeginMoreDateEndMsg), oRM.GetString(cRm_StringCompulsory), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
