@@ -172,8 +172,8 @@ Public Class F_Spl
             frmForm.L_Date.Text = BddMod.oRM.GetString("ST_LABEL_SecuritySplit_Date")
             frmForm.L_Ratio.Text = BddMod.oRM.GetString("ST_LABEL_Edit_Ratio")
             frmForm.L_RatioKind.Text = BddMod.oRM.GetString("ST_LABEL_RatioDivision")
-            frmForm.OK.Text = System.Windows.Forms.Control.ModifierKeys.ToString & BddMod.oRM.GetString("ST_FORM_ButtonOK")
-            frmForm.Cancel.Text = System.Windows.Forms.Control.ModifierKeys.ToString & BddMod.oRM.GetString("ST_FORM_ButtonCancel")
+            frmForm.OK.Text = BddMod.oRM.GetString("ST_FORM_ButtonOK")
+            frmForm.Cancel.Text = BddMod.oRM.GetString("ST_FORM_ButtonCancel")
 
             Return True
         Catch ex As Exception
