@@ -61,7 +61,7 @@ Public Class ToolGraphEx
                 'Change Cursor for moving
                 Dim oGraphObj As Object
                 oGraphObj = Nothing
-                If oGraphPane.FindNearestObject(oPointPane, oGraph.CreateGraphics, oGraphObj, 0) = True Then
+                If Graph_FindNearestObject(oGraph, oGraphPane, oPointPane, oGraphObj) = True Then
 
                     ' While the left button is held, the cursor keeps the shape it had when the
                     ' drag began.
@@ -436,13 +436,13 @@ Public Class ToolGraphEx
                                 oPointPair = New ZedGraph.PointPair
 
                                 Select Case oGraphPane.XAxis.Type
-                                    ' On an ordinal axis the point index itself stands for X. On a
+                                    ' On an ordinal axis the point index plus one stands for X. On a
                                     ' date axis the stored date value is used.
                                     Case Is = ZedGraph.AxisType.DateAsOrdinal
-                                        If i >= oF_ToolGraph.oGraphAddObjetPoint1.X AndAlso _
-                                            i <= dXValue Then
+                                        If i + 1 >= oF_ToolGraph.oGraphAddObjetPoint1.X AndAlso _
+                                            i + 1 <= dXValue Then
 
-                                            oPointPair.X = i
+                                            oPointPair.X = i + 1
                                             oPointPair.Y = oCurve.Points.Item(i).Y
                                             oPointPairList.Insert(0, oPointPair)
 
@@ -820,7 +820,7 @@ Public Class ToolGraphEx
                                 Else
                                     Dim oGraphObj As Object
                                     oGraphObj = Nothing
-                                    If dolgpMouseDown.FindNearestObject(oPointPane, oGraph.CreateGraphics, oGraphObj, 0) = True Then
+                                    If Graph_FindNearestObject(oGraph, dolgpMouseDown, oPointPane, oGraphObj) = True Then
 
                                         Dim bCloseInside As Boolean
                                         bCloseInside = False
@@ -857,7 +857,7 @@ Public Class ToolGraphEx
                             Case Is = GraphObject.MouseObject
                                 Dim oGraphObj As Object
                                 oGraphObj = Nothing
-                                If dolgpMouseDown.FindNearestObject(oPointPane, oGraph.CreateGraphics, oGraphObj, 0) = True Then
+                                If Graph_FindNearestObject(oGraph, dolgpMouseDown, oPointPane, oGraphObj) = True Then
                                     If TypeOf (oGraphObj) Is ZedGraph.GraphObj AndAlso Not CType(oGraphObj, ZedGraph.GraphObj).Tag Is Nothing Then
 
                                         Dim oGraphObjSelected As ZedGraph.GraphObj
@@ -914,7 +914,7 @@ Public Class ToolGraphEx
                             Case Is = GraphObject.DeleteObject
                                 Dim oGraphObj As Object
                                 oGraphObj = Nothing
-                                If dolgpMouseDown.FindNearestObject(oPointPane, oGraph.CreateGraphics, oGraphObj, 0) = True Then
+                                If Graph_FindNearestObject(oGraph, dolgpMouseDown, oPointPane, oGraphObj) = True Then
                                     If TypeOf (oGraphObj) Is ZedGraph.GraphObj AndAlso Not CType(oGraphObj, ZedGraph.GraphObj).Tag Is Nothing Then
 
                                         Dim oGraphObjSelected As ZedGraph.GraphObj
@@ -993,7 +993,7 @@ Public Class ToolGraphEx
 
                             Dim oGraphObj As Object
                             oGraphObj = Nothing
-                            If dolgpMouseDown.FindNearestObject(oPointPane, oGraph.CreateGraphics, oGraphObj, 0) = True Then
+                            If Graph_FindNearestObject(oGraph, dolgpMouseDown, oPointPane, oGraphObj) = True Then
 
                                 ' Zoom is turned off whenever an object lies near the click, even
                                 ' when no form is opened.
@@ -1369,7 +1369,7 @@ Public Class ToolGraphEx
                     ' The input dialog gets the parent form's handle as owner when the control's
                     ' form is nested in another, and the form's own handle otherwise.
                     If Not ofMain.ParentForm Is Nothing Then
-                        oHandle = oGraph.ParentForm.Handle
+                        oHandle = ofMain.ParentForm.Handle
                     Else
                         oHandle = ofMain.Handle
                     End If
@@ -1907,6 +1907,15 @@ Public Class ToolGraphEx
     End Function
 
 #End Region
+
+    Private Function Graph_FindNearestObject(ByVal oGraph As ZedGraph.ZedGraphControl, _
+                                             ByVal oGraphPane As ZedGraph.GraphPane, _
+                                             ByVal oPointPane As PointF, _
+                                             ByRef oGraphObj As Object) As Boolean
+        Using oGraphics As Graphics = oGraph.CreateGraphics
+            Return oGraphPane.FindNearestObject(oPointPane, oGraphics, oGraphObj, 0)
+        End Using
+    End Function
 
 #Region " Control Load Event "
     '************************************************************

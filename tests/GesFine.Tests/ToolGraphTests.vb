@@ -53,7 +53,7 @@ Public Class ToolGraphTests
     Public Sub RaffChannel_DrawsTheRegressionLineAndTwoParallelsAtTheLargestDeviation()
         Using oForm As New Form
             Dim oTool As ToolGraph.ToolGraphEx = Nothing
-            ' Points 1 to 5: (1,14) (2,12) (3,16) (4,14) (5,18): regression y = x + 11.8, largest deviation 1.8.
+            ' Point i sits at X = i + 1, so points 1 to 5: (1,10) (2,14) (3,12) (4,16) (5,14): regression y = x + 10.2, largest deviation 1.8.
             Dim oGraph As ZedGraph.ZedGraphControl = New_Graph(oForm, {10, 14, 12, 16, 14, 18, 30}, ZedGraph.AxisType.DateAsOrdinal, oTool)
             Assert.Empty(RunClosingDialogs(Sub()
                                                oTool.oF_ToolGraph.Btn_Graph_ChannelRaff.PerformClick()
@@ -65,9 +65,9 @@ Public Class ToolGraphTests
             Dim dbX1 As Double = oTool.oF_ToolGraph.oGraphAddObjetPoint1.X
             Dim adbY1 As Double() = oGraph.GraphPane.GraphObjList.Select(Function(o) o.Location.Y1).OrderBy(Function(y) y).ToArray()
             Assert.Equal(3, adbY1.Length)
-            Assert.Equal(dbX1 + 11.8 - 1.8, adbY1(0), 3)
-            Assert.Equal(dbX1 + 11.8, adbY1(1), 3)
-            Assert.Equal(dbX1 + 11.8 + 1.8, adbY1(2), 3)
+            Assert.Equal(dbX1 + 10.2 - 1.8, adbY1(0), 3)
+            Assert.Equal(dbX1 + 10.2, adbY1(1), 3)
+            Assert.Equal(dbX1 + 10.2 + 1.8, adbY1(2), 3)
             For Each oLine As ZedGraph.GraphObj In oGraph.GraphPane.GraphObjList
                 ' Parallel lines of slope 1 from the first click to the cursor.
                 Assert.Equal(oLine.Location.X2 - oLine.Location.X1, oLine.Location.Y2 - oLine.Location.Y1, 3)
