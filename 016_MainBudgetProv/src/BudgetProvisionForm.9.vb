@@ -133,7 +133,11 @@ Partial Public Class BudgetProvisionForm
                 If pane IsNot Nothing Then
                     Dim nearestObject As Object = Nothing
                     Dim iPt As Integer
-                    If pane.FindNearestObject(mousePt, ChartControl.CreateGraphics(), nearestObject, iPt) Then
+                    Dim bNearest As Boolean
+                    Using oGraphics As Graphics = ChartControl.CreateGraphics
+                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObject, iPt)
+                    End Using
+                    If bNearest Then
                         If TypeOf nearestObject Is BarItem Then
                             ' This label test must match the one in HandleGraphClick, so the hand
                             ' cursor only shows over bars that open the account book.
@@ -169,7 +173,11 @@ Partial Public Class BudgetProvisionForm
                 If pane IsNot Nothing Then
                     Dim nearestObject As Object = Nothing
                     Dim iPt As Integer
-                    If pane.FindNearestObject(mousePt, ChartControl.CreateGraphics(), nearestObject, iPt) Then
+                    Dim bNearest As Boolean
+                    Using oGraphics As Graphics = ChartControl.CreateGraphics
+                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObject, iPt)
+                    End Using
+                    If bNearest Then
                         ' If the nearest object is a Graph Bar 
                         If TypeOf nearestObject Is BarItem Then
                             Dim oBarItemRev As BarItem

@@ -432,7 +432,11 @@ Partial Public Class F_BR
                     ' Point is in a pane
                     Dim nearestObj As Object = Nothing
                     Dim iPt As Integer = 0
-                    If pane.FindNearestObject(mousePt, Graph_BR.CreateGraphics, nearestObj, iPt) Then
+                    Dim bNearest As Boolean
+                    Using oGraphics As Graphics = Graph_BR.CreateGraphics
+                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObj, iPt)
+                    End Using
+                    If bNearest Then
                         ' Point is near a curve
                         If TypeOf nearestObj Is ZedGraph.BarItem AndAlso DirectCast(nearestObj, ZedGraph.BarItem).Label.Text <> "L_BR_BudgetTitle6" Then
                             Graph_BR.Cursor = Cursors.Hand

@@ -1141,7 +1141,11 @@ Partial Public Class F_StateS
 
                     Dim nearestObject As Object = Nothing
                     ' The hand cursor marks a bar as clickable; everywhere else shows the cross.
-                    If pane.FindNearestObject(mousePt, Graph_StateS.CreateGraphics, nearestObject, 0) Then
+                    Dim bNearest As Boolean
+                    Using oGraphics As Graphics = Graph_StateS.CreateGraphics
+                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObject, 0)
+                    End Using
+                    If bNearest Then
                         If TypeOf nearestObject Is ZedGraph.BarItem Then
                             Graph_StateS.Cursor = System.Windows.Forms.Cursors.Hand
                         Else
@@ -1166,7 +1170,11 @@ Partial Public Class F_StateS
                 If pane IsNot Nothing Then
                     Dim nearestObject As Object = Nothing
                     Dim indexNear As Integer
-                    If pane.FindNearestObject(mousePt, Graph_StateS.CreateGraphics, nearestObject, indexNear) Then
+                    Dim bNearest As Boolean
+                    Using oGraphics As Graphics = Graph_StateS.CreateGraphics
+                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObject, indexNear)
+                    End Using
+                    If bNearest Then
                         If TypeOf nearestObject Is ZedGraph.BarItem Then
 
                             Dim m_BarItem As ZedGraph.BarItem = CType(nearestObject, ZedGraph.BarItem)
