@@ -133,11 +133,7 @@ Partial Public Class BudgetProvisionForm
                 If pane IsNot Nothing Then
                     Dim nearestObject As Object = Nothing
                     Dim iPt As Integer
-                    Dim bNearest As Boolean
-                    Using oGraphics As Graphics = ChartControl.CreateGraphics
-                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObject, iPt)
-                    End Using
-                    If bNearest Then
+                    If Graph_FindNearestObject(ChartControl, pane, mousePt, nearestObject, iPt) Then
                         If TypeOf nearestObject Is BarItem Then
                             ' This label test must match the one in HandleGraphClick, so the hand
                             ' cursor only shows over bars that open the account book.
@@ -173,11 +169,7 @@ Partial Public Class BudgetProvisionForm
                 If pane IsNot Nothing Then
                     Dim nearestObject As Object = Nothing
                     Dim iPt As Integer
-                    Dim bNearest As Boolean
-                    Using oGraphics As Graphics = ChartControl.CreateGraphics
-                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObject, iPt)
-                    End Using
-                    If bNearest Then
+                    If Graph_FindNearestObject(ChartControl, pane, mousePt, nearestObject, iPt) Then
                         ' If the nearest object is a Graph Bar 
                         If TypeOf nearestObject Is BarItem Then
                             Dim oBarItemRev As BarItem

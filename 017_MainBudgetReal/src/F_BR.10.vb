@@ -432,11 +432,7 @@ Partial Public Class F_BR
                     ' Point is in a pane
                     Dim nearestObj As Object = Nothing
                     Dim iPt As Integer = 0
-                    Dim bNearest As Boolean
-                    Using oGraphics As Graphics = Graph_BR.CreateGraphics
-                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObj, iPt)
-                    End Using
-                    If bNearest Then
+                    If Graph_FindNearestObject(Graph_BR, pane, mousePt, nearestObj, iPt) Then
                         ' Point is near a curve
                         If TypeOf nearestObj Is ZedGraph.BarItem AndAlso DirectCast(nearestObj, ZedGraph.BarItem).Label.Text <> "L_BR_BudgetTitle6" Then
                             Graph_BR.Cursor = Cursors.Hand

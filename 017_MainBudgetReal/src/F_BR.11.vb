@@ -31,11 +31,7 @@ Partial Public Class F_BR
                 If oPane Is Nothing = False Then
                     Dim val_th As Object = Nothing
                     Dim ptIndex As Integer = 0
-                    Dim bNearest As Boolean
-                    Using oGraphics As Graphics = Me.Graph_BR.CreateGraphics
-                        bNearest = oPane.FindNearestObject(pt, oGraphics, val_th, ptIndex)
-                    End Using
-                    If bNearest Then
+                    If Graph_FindNearestObject(Me.Graph_BR, oPane, pt, val_th, ptIndex) = True Then
                         ' Bars labelled Ecart never open transactions; only the other bars do.
                         If TypeOf val_th Is BarItem AndAlso CType(val_th, BarItem).Label.Text <> My.Resources.Ecart Then
                             Dim oBI As BarItem = CType(val_th, BarItem)

@@ -1141,11 +1141,7 @@ Partial Public Class F_StateS
 
                     Dim nearestObject As Object = Nothing
                     ' The hand cursor marks a bar as clickable; everywhere else shows the cross.
-                    Dim bNearest As Boolean
-                    Using oGraphics As Graphics = Graph_StateS.CreateGraphics
-                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObject, 0)
-                    End Using
-                    If bNearest Then
+                    If Graph_FindNearestObject(Graph_StateS, pane, mousePt, nearestObject, 0) Then
                         If TypeOf nearestObject Is ZedGraph.BarItem Then
                             Graph_StateS.Cursor = System.Windows.Forms.Cursors.Hand
                         Else
@@ -1170,11 +1166,7 @@ Partial Public Class F_StateS
                 If pane IsNot Nothing Then
                     Dim nearestObject As Object = Nothing
                     Dim indexNear As Integer
-                    Dim bNearest As Boolean
-                    Using oGraphics As Graphics = Graph_StateS.CreateGraphics
-                        bNearest = pane.FindNearestObject(mousePt, oGraphics, nearestObject, indexNear)
-                    End Using
-                    If bNearest Then
+                    If Graph_FindNearestObject(Graph_StateS, pane, mousePt, nearestObject, indexNear) Then
                         If TypeOf nearestObject Is ZedGraph.BarItem Then
 
                             Dim m_BarItem As ZedGraph.BarItem = CType(nearestObject, ZedGraph.BarItem)

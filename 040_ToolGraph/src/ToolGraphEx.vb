@@ -1908,15 +1908,6 @@ Public Class ToolGraphEx
 
 #End Region
 
-    Private Function Graph_FindNearestObject(ByVal oGraph As ZedGraph.ZedGraphControl, _
-                                             ByVal oGraphPane As ZedGraph.GraphPane, _
-                                             ByVal oPointPane As PointF, _
-                                             ByRef oGraphObj As Object) As Boolean
-        Using oGraphics As Graphics = oGraph.CreateGraphics
-            Return oGraphPane.FindNearestObject(oPointPane, oGraphics, oGraphObj, 0)
-        End Using
-    End Function
-
 #Region " Control Load Event "
     '************************************************************
     '*                                                          *

@@ -187,4 +187,14 @@ Partial Public Module BddMod
         Return oResult.ToString
     End Function
 
+    ''' <summary>
+    ''' ZedGraph's FindNearestObject with a graphics of oGraph made for the look-up and released after it (the graphs'
+    ''' hover and click handlers: 016, 017, 030, 040).
+    ''' </summary>
+    Public Function Graph_FindNearestObject(ByVal oGraph As ZedGraph.ZedGraphControl, ByVal oGraphPane As ZedGraph.GraphPane, ByVal oPointPane As PointF, ByRef oGraphObj As Object, Optional ByRef iIndex As Integer = 0) As Boolean
+        Using oGraphics As Graphics = oGraph.CreateGraphics
+            Return oGraphPane.FindNearestObject(oPointPane, oGraphics, oGraphObj, iIndex)
+        End Using
+    End Function
+
 End Module
