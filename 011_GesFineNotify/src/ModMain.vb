@@ -1,4 +1,4 @@
-' The start of the notifier and its shared state, names and constants (missing from the first commit),
+' The start of the notifier and its shared state, names and constants,
 ' written from the calls of F_Main and F_Setup.
 Imports System.Globalization
 Imports GesFineBdd.BddMod

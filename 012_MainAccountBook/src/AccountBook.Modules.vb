@@ -1,4 +1,4 @@
-' The account book's own state, shared by its forms (declared nowhere in the first commit): the flags that keep
+' The account book's own state, shared by its forms: the flags that keep
 ' the forms' events from running while a form fills itself, the settings of the account ticked in single mode
 ' and the kind of the input dialog F_Input. Their texts (names of plug-ins, DLLs and tables) are hidden: the
 ' stand-ins are in stubs/hidden-strings.

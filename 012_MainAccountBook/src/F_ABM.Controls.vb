@@ -1,4 +1,4 @@
-' The controls and fields the code of F_ABM uses that no file of the first commit declares. Each part of F_ABM
+' The controls and fields the code of F_ABM uses that no designer file declares. Each part of F_ABM
 ' names its controls its own way and none of these is created (F_ABM.New runs only LoadMain; the designer files
 ' create other controls): they are declared here so that the code compiles, and they stay Nothing.
 Partial Public Class F_ABM

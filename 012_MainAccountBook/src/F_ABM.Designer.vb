@@ -1436,7 +1436,7 @@ Partial Class F_ABM
 
     End Sub
 
-    ' The controls InitializeComponent creates (declared nowhere in the first commit).
+    ' The controls InitializeComponent creates.
     Friend WithEvents Contextuel As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents MiParamétrerFiltes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CtxMnu_FermerTous As System.Windows.Forms.ToolStripMenuItem

@@ -1,4 +1,4 @@
-' The controls and fields of F_TC that no file of the first commit declares, used by the parts of F_TC that still name
+' The controls and fields of F_TC that no designer file declares, used by the parts of F_TC that still name
 ' controls their own way: these are not created (InitializeComponent of F_TC.Designer.vb creates the form) and stay
 ' Nothing. Add, ModifyCopy and the start of cDataTC_Save use the designer's controls.
 Partial Public Class F_TC

@@ -1026,7 +1026,7 @@ Partial Class F_TC
         Me.ResumeLayout(False)
 
     End Sub
-    ' The controls InitializeComponent creates (declared nowhere in the first commit).
+    ' The controls InitializeComponent creates.
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents txt_amount_to As System.Windows.Forms.MaskedTextBox

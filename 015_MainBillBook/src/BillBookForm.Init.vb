@@ -1,4 +1,4 @@
-' BillBookForm's designer code, missing in the first commit (New() calls InitializeComponent): it creates the controls
+' BillBookForm's designer code (New() calls InitializeComponent): it creates the controls
 ' BillBookForm.Designer.vb declares and lays them out; the other files reach the same controls by the generic names
 ' below (GetXxx(), DataGridView1/2 ...), which point at them.
 Partial Class BillBookForm

@@ -1,7 +1,7 @@
 Imports ZedGraph
 Imports GesFineBdd.BddMod
 
-' Members of BudgetProvisionForm that its own files call (AddressOf) but that the first commit lacks.
+' Members of BudgetProvisionForm that its own files call (AddressOf) and no other file holds.
 Partial Public Class BudgetProvisionForm
 
     ''' <summary>ResetData (Btn_BP_Erase_ClickDelegate): shows the selected budget provision again from the data.</summary>

@@ -1,4 +1,4 @@
-' The controls the code of F_BR uses that no file of the first commit declares. Each part of F_BR names its
+' The controls the code of F_BR uses that no designer file declares. Each part of F_BR names its
 ' controls its own way and none of these is created (F_BR.designer.vb's InitializeComponent creates the form):
 ' they are declared here so that the code compiles, and they stay Nothing. Those that the host's calls and the
 ' view buttons reach (PluginClass's LoadForm, ApplyParameters, ReturnParametersSelected; Btn_BR_*_Check) are

@@ -1,4 +1,4 @@
-' The members of F_BR that its code calls and no file of the first commit holds. Where the callers, their names
+' The members of F_BR that its code calls and no other file holds. Where the callers, their names
 ' and the code beside them tell what a member does, it does that; the others are marked "not known": they keep
 ' the form of their calls and do nothing (reported in the README).
 Partial Public Class F_BR

@@ -1,4 +1,4 @@
-' The controls that F_BR.designer.vb's InitializeComponent creates but the first commit declares nowhere.
+' The controls that F_BR.designer.vb's InitializeComponent creates.
 Partial Public Class F_BR
 
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Names and keys used by the loan panel and its dialog that the first commit declares nowhere.
+''' Names and keys used by the loan panel and its dialog.
 ''' </summary>
 Public Module LoanConstant
 

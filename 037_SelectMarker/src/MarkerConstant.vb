@@ -1,5 +1,5 @@
 ''' <summary>
-''' Names and keys used by the marker panel and its dialogs that the first commit declares nowhere.
+''' Names and keys used by the marker panel and its dialogs.
 ''' </summary>
 Public Module MarkerConstant
 

@@ -5,7 +5,7 @@ Partial Public Module BddMod
 
     ''' <summary>A budget provision (016): its holder, year, account list, name and note.</summary>
     Public Structure BPHolder
-        ''' <summary>Data-set table names (hidden in the first commit: each holds its own name).</summary>
+        ''' <summary>Data-set table names (hidden: each holds its own name).</summary>
         Public Const gc_Table As String = "gc_Table"
         Public Const gc_Table_BP_Month_Condensed_Summarized As String = "gc_Table_BP_Month_Condensed_Summarized"
         Public iIdBudget As Integer

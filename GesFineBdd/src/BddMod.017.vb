@@ -14,7 +14,7 @@ Partial Public Module BddMod
         ROOTTHIRDPARTY_MODE = 1
     End Enum
 
-    ''' <summary>Table and column names 017 reads (hidden in the first commit: each holds its own name).</summary>
+    ''' <summary>Table and column names 017 reads (hidden: each holds its own name).</summary>
     Public NotInheritable Class DbTableName
         Public Const A_PARTY As String = "A_PARTY"
     End Class

@@ -1,5 +1,5 @@
 ' The My.Settings property of the project's settings class (the part of the generated settings file that
-' the first commit lacks; MySettings.Designer.vb's auto-save reads it).
+' MySettings.Designer.vb's auto-save reads).
 Namespace My
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
