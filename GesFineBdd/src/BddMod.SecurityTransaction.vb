@@ -5,7 +5,7 @@ Imports System.Globalization
 ' sell books on the associated account. Written from their callers in F_TSOBuySell and F_TSOM.
 Partial Public Module BddMod
 
-    ''' <summary>The kind of a security transaction. Stock and Bond are the names F_TSOBuySell.2 gives to Cash and CashSpent, iKindNone the name F_TSOConversion gives to None.</summary>
+    ''' <summary>The kind of a security transaction. Stock and Bond are the names F_TSOBuySell.AddModify gives to Cash and CashSpent, iKindNone the name F_TSOConversion gives to None.</summary>
     Public Enum TSKind
         None = 0
         Cash
@@ -22,7 +22,7 @@ Partial Public Module BddMod
         Stock = Cash
         Bond = CashSpent
         iKindNone = None
-        ''' <summary>The names F_SGraph.6 (022) gives to a kind counted in securities and to a cost entry.</summary>
+        ''' <summary>The names F_SGraph.PriceGraph (022) gives to a kind counted in securities and to a cost entry.</summary>
         TSNumber = Stock
         TSCosts
     End Enum
@@ -35,7 +35,7 @@ Partial Public Module BddMod
         Transaction = Associated
         ''' <summary>The other half of a transfer between two accounts (F_TSOTransfers).</summary>
         AccountLink
-        ''' <summary>The names F_TSOM.7 gives to the links: the cash movement, the other half of a placement or of a disinvestment.</summary>
+        ''' <summary>The names F_TSOM.EditDelete gives to the links: the cash movement, the other half of a placement or of a disinvestment.</summary>
         eTSOLinkTC = Associated
         eTSOLinkPlacement
         eTSOLinkDesinvest
@@ -73,7 +73,7 @@ Partial Public Module BddMod
         Monetary
     End Enum
 
-    ''' <summary>The columns an export of security transactions may hold (F_TSOM.11).</summary>
+    ''' <summary>The columns an export of security transactions may hold (F_TSOM.ExportText).</summary>
     Public Enum enumSecurityTsCdcItem
         Blank = 0
         Label

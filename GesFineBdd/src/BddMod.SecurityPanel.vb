@@ -262,12 +262,12 @@ Partial Public Module BddMod
         Return Get_Count038("SELECT COUNT(*) FROM TransactionSecurityOrigin WHERE IdSecurityStock = @id", iIdSecurity)
     End Function
 
-    ''' <summary>The number of index lists (T_Security_List rows that F_S.7 writes active, for a master fund) that hold the security iIdSecurity (SecurityListItem).</summary>
+    ''' <summary>The number of index lists (T_Security_List rows that F_S.Save writes active, for a master fund) that hold the security iIdSecurity (SecurityListItem).</summary>
     Public Function Ctrl_IfSecurityIsInIndice(ByVal iIdSecurity As Integer) As Integer
         Return Get_Count038("SELECT COUNT(*) FROM SecurityListItem i JOIN T_Security_List l ON l.Security_Id = i.IdList WHERE i.IdSecurity = @id AND l.Security_List_Active = 1", iIdSecurity)
     End Function
 
-    ''' <summary>The id of the security list named stName (T_Security_List, as F_LS and F_S.7 add them); 0 when there is none.</summary>
+    ''' <summary>The id of the security list named stName (T_Security_List, as F_LS and F_S.Save add them); 0 when there is none.</summary>
     Public Function Get_SecurityIdListFromBdd(ByVal stName As String) As Integer
         Dim oParameters As New ParametersSQL
         oParameters.Add("@name", If(stName, String.Empty))
@@ -308,7 +308,7 @@ Partial Public Module BddMod
         Set_ComboItems(oComboBox, stTable, oItems, GetType(Integer), If(oSelected Is Nothing, Nothing, CObj(CInt(oSelected))), bGlobalInProgress)
     End Sub
 
-    ''' <summary>One hit of a code look-up on the net (F_S.9 ImportDataNet, listed in F_Code): name, code and exchange.</summary>
+    ''' <summary>One hit of a code look-up on the net (F_S.SplitsAndAlerts ImportDataNet, listed in F_Code): name, code and exchange.</summary>
     Public Structure SecurityCodeImportText
         Public stName As String
         Public stCode As String

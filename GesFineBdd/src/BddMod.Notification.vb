@@ -25,7 +25,7 @@ Partial Public Module BddMod
     ''' <summary>
     ''' The kind of a notification. The popup groups them by value: 0 the ideas, 1 to 6 the balance
     ''' alerts, 7 to 9 the system alerts (reassurance, exceed, scheduler: the values 8 and 9 that
-    ''' F_Main.7 looks them up with).
+    ''' F_Main.SecurityAlerts looks them up with).
     ''' </summary>
     Public Enum NotificationType
         Ideas = 0
@@ -103,7 +103,7 @@ Partial Public Module BddMod
     Public Const sDataSetMainTableAlert_Field_idAlert As String = "type"
     Public Const sDataSetMainTableAlert_Field_idReference As String = "id_reference"
     Public Const sDataSetMainTableAlert_Field_dateLastNotification As String = "date_reference"
-    ''' <summary>The columns of the live-price rows of the securities (their tables' names are hidden in F_Main.5).</summary>
+    ''' <summary>The columns of the live-price rows of the securities (their tables' names are hidden in F_Main.LoadNotifications).</summary>
     Public Const sDataSetMainTableAlert_V_Holding_Field_PriceDate As String = "PriceDate"
     Public Const sDataSetMainTableAlert_V_Holding_Field_SecurityPrice As String = "SecurityPrice"
     Public Const sDataSetMainTableAlert_V_Holding_Field_DateChangeVsBam As String = "DateChangeVsBam"
@@ -119,7 +119,7 @@ Partial Public Module BddMod
     Public Const sTitleError As String = "msgError"
 
     ' The imports of the currencies' rates, the securities' prices and their live prices (the notifier's daily
-    ' import, F_Main.5; the main program's imports, FormCallbacks). Each item names its source in the program's
+    ' import, F_Main.LoadNotifications; the main program's imports, FormCallbacks). Each item names its source in the program's
     ' settings (TableCurrencyManaged.id_sd, tblSecurity.SourceID: a row of T_Source): its URL, its parameters
     ' and its format (T_Format) say how to ask and how to read the answer. bToday: up to today, else up to
     ' yesterday; iDelay: the pause before each request (ms); bShowMessage: the errors are shown, else logged.

@@ -2,7 +2,7 @@
 
 ''' <summary>
 ''' Stand-in for the hidden texts of GesFineClass.Common (the pieces of the tags of the transaction form's category
-''' split, F_TC.7). Like the stand-ins under stubs/hidden-strings it decodes nothing: each member returns its own name.
+''' split, F_TC.AddressLinks). Like the stand-ins under stubs/hidden-strings it decodes nothing: each member returns its own name.
 ''' </summary>
 Public NotInheritable Class Common
 

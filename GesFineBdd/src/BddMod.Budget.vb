@@ -383,7 +383,7 @@ Partial Public Module BddMod
 
     ''' <summary>The SQL pieces of a budget graph by period (016, 017) between dDateBegin and dDateEnd over the date column
     ''' stDateColumn: stGetID groups the rows by period (its text is the period key), stGetAccount is the key the
-    ''' caller selects (017's F_BR.7 names it "AS Period" itself); iNbPeriod is the number of periods and dFirst the
+    ''' caller selects (017's F_BR.PeriodGraph names it "AS Period" itself); iNbPeriod is the number of periods and dFirst the
     ''' first day of the first one.</summary>
     Public Sub Budget_ByPeriodGetStringByGroup(ByVal dDateBegin As Date, ByVal dDateEnd As Date, ByVal stDateColumn As String, ByVal eGroupType As BudgetGroupType, ByRef stGetID As String, ByRef stGetAccount As String, ByRef iNbPeriod As Integer, ByRef dFirst As Date)
         Select Case eGroupType

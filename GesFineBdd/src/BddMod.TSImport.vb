@@ -1,7 +1,7 @@
 Imports System.Collections
 Imports System.Globalization
 
-' The import of a file of security transactions that F_TSOM.10's Import calls (BddMod.ImportTSOQif,
+' The import of a file of security transactions that F_TSOM.ImportExport's Import calls (BddMod.ImportTSOQif,
 ' BddMod.ImportTSOFormatted) and no file writes. A line holds the fields of TransactionSecurityOriginImportText in
 ' its order, split by the format's field separator; F_TSOImport.Open reads the lines kept under the keys 1 to Count.
 Partial Public Module BddMod

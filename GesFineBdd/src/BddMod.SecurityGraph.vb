@@ -33,7 +33,7 @@ Partial Public Module BddMod
         SP
         ST
         TM
-        ' f_sgraph.7: on-balance volume and the transactions pane.
+        ' F_SGraph.IndicatorDrawing: on-balance volume and the transactions pane.
         OBV
         Trans
     End Enum
@@ -386,7 +386,7 @@ Partial Public Module BddMod
     ''' <summary>Suffix of the copy of a price table that the price grid of the chart shows (hidden name: holds its own name).</summary>
     Public Const TABLE_SUFFIX_TABLEVIEWER As String = "TABLE_SUFFIX_TABLEVIEWER"
 
-    ''' <summary>Column indexes of a price table read by the chart (SELECT * of the prices: id, date, price, high, open, close, low; F_SGraph.4 adds its live row in this order).</summary>
+    ''' <summary>Column indexes of a price table read by the chart (SELECT * of the prices: id, date, price, high, open, close, low; F_SGraph.CommonLayout adds its live row in this order).</summary>
     Public Enum DataStockPricePeriod
         ci_IdSecurity
         ci_DateQuote
@@ -430,7 +430,7 @@ Partial Public Module BddMod
         ci_SADateStopAlert
     End Enum
 
-    ''' <summary>The separator of a split-table filter (F_SGraph.6).</summary>
+    ''' <summary>The separator of a split-table filter (F_SGraph.PriceGraph).</summary>
     Public Enum TypeQuote
         NODIV
     End Enum
@@ -456,7 +456,7 @@ Partial Public Module BddMod
     End Class
 
 
-    ' Texts and column names f_sgraph.7 (022) reads (hidden names: each holds its own name); its date and balance
+    ' Texts and column names F_SGraph.IndicatorDrawing (022) reads (hidden names: each holds its own name); its date and balance
     ' columns are those of the price table.
     Public Const C_MSG As String = "C_MSG"
     Public Const C_LAB17 As String = "C_LAB17"
