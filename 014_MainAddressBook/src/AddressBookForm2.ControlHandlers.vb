@@ -2,7 +2,7 @@ Imports GesFineBdd
 Imports GesFineBdd.BddMod
 
 ''' <summary>
-''' The handlers that Handler_F_AdBM (AddressBookForm2.3) attaches to the controls of InitializeComponent, joined to
+''' The handlers that Handler_F_AdBM (AddressBookForm2.Handler) attaches to the controls of InitializeComponent, joined to
 ''' the list's own methods. Toolbar: ToolStripButton2 add, ToolStripButton3 modify (the context menu's
 ''' ToolStripMenuItem4 and ToolStripMenuItem3 share their captions and icons), ToolStripButton5 the search panel,
 ''' ToolStripButton4 erase the filters, ToolStripButton1 the calculator, ToolStripDropDownButton1 the columns,
@@ -228,7 +228,7 @@ Partial Public Class AddressBookForm2
         If astMail.Count > 0 Then Clipboard.SetText(String.Join(Environment.NewLine, astMail))
     End Sub
 
-    ''' <summary>The import of an address file (AddressBookForm2.6) is not in this build (see the project file).</summary>
+    ''' <summary>The import of an address file (AddressBookForm2.AutoImport) is not in this build (see the project file).</summary>
     Private Sub ToolStripMenuItem10_Click(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
 
