@@ -29,7 +29,7 @@ Partial Public Class F_SG
     Inherits System.Windows.Forms.Form
 
 #Region " Declarations Windows - SG - declarations de l'UI (User Interface) "
-    ' A third set of names for the designer's controls (F_SG.2.Designer.vb creates them under the names of F_SG.9.vb): kept out of the build.
+    ' A third set of names for the designer's controls (F_SG.InitializeComponent.Designer.vb creates them under the names of F_SG.Controls.vb): kept out of the build.
 #If False Then
 
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider

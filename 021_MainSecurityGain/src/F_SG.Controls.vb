@@ -1,6 +1,6 @@
 Partial Public Class F_SG
 
-    ' The controls that InitializeComponent (F_SG.2.Designer.vb) creates.
+    ' The controls that InitializeComponent (F_SG.InitializeComponent.Designer.vb) creates.
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
