@@ -1,5 +1,5 @@
-' The QIF writer that Export (F_TSOM.10) calls as qq(table, format, builder) and no file writes. It reads the
-' columns that ExportSecurityTS (F_TSOM.11) reads from the same table.
+' The QIF writer that Export (F_TSOM.ImportExport) calls as qq(table, format, builder) and no file writes. It reads the
+' columns that ExportSecurityTS (F_TSOM.ExportText) reads from the same table.
 Partial Public Class F_TSOM
 
     ''' <summary>Appends the rows of stTable to oBuilder as QIF investment records (D date, Y security, I price, Q quantity, ^).</summary>

@@ -1,4 +1,4 @@
-' The names F_TSOM.7 (edit and delete of the selected transaction) uses and no file declares: the table of the
+' The names F_TSOM.EditDelete (edit and delete of the selected transaction) uses and no file declares: the table of the
 ' security transactions and its columns, the plug-ins it asks for, its settings key and its texts.
 Partial Public Class F_TSOM
 
