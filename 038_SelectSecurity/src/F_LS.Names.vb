@@ -2,7 +2,7 @@
 Partial Class F_LS
 
     ' The SQL pieces, data set table and column of the security lists: their texts are in no file (the lists' table is
-    ' read by hidden SQL in F_SM.4): as in the hidden holders' stand-ins, each holds its own name.
+    ' read by hidden SQL in F_SM.LoadSecurities): as in the hidden holders' stand-ins, each holds its own name.
     Private Const constDtsSecurityList As String = "constDtsSecurityList"
     Private Const tlBhvSecurityList As String = "tlBhvSecurityList"
     Private Const fdName As String = "fdName"

@@ -1,4 +1,4 @@
-' Holders that F_SL (and F_SBoard.6) name and no file declares, written from their callers: the message and text
+' Holders that F_SL (and F_SBoard.Closing) name and no file declares, written from their callers: the message and text
 ' keys, the help key, the DLL and class of the translation plug-in they call. Their values are in no file: as in
 ' the hidden holders' stand-ins, each constant holds its own name.
 

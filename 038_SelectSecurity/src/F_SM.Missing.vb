@@ -141,14 +141,14 @@ Partial Public Class F_SM
 
 #End Region
 
-    ' Controls of a bottom bar named by the size handlers of F_SM.6; the layout of this form (F_SM.2) does not
+    ' Controls of a bottom bar named by the size handlers of F_SM.TreeEvents; the layout of this form (F_SM.InitializeComponent) does not
     ' create them and nothing attaches those handlers.
     Friend Button_UnSelectSecurity As Button
     Friend Button_SizeUp As Button
     Friend Button_SizeDown As Button
     Friend TLPSinglePluginBottom As TableLayoutPanel
 
-#Region "Written from the callers of F_SM.5, F_SM.7 and F_SM.8"
+#Region "Written from the callers of F_SM.SecurityNodes, F_SM.DisplayAndActions and F_SM.TreeCommands"
 
     ''' <summary>The search box of the panel.</summary>
     Private Function Get_SearchTextBox() As ToolStripTextBox
@@ -163,7 +163,7 @@ Partial Public Class F_SM
     Private Const stStockIcon As String = "icon_securitygroupall.ico"
     Private Const stLiveIcon As String = "icon_securitygroupportfolio.ico"
 
-    ' SQL pieces, table and column names of AddSecurityClosing / AddSecurityThreadLive (F_SM.5), whose texts are in
+    ' SQL pieces, table and column names of AddSecurityClosing / AddSecurityThreadLive (F_SM.SecurityNodes), whose texts are in
     ' no file: as in the hidden holders' stand-ins, each holds its own name.
     Private Const swr As String = "swr"
     Private Const srd As String = "srd"
@@ -184,20 +184,20 @@ Partial Public Class F_SM
     Private Const stColumn_IdSecurity As String = "stColumn_IdSecurity"
     Private Const stColumn_SecurityName As String = "stColumn_SecurityName"
     Private Const stColumn_SQLReload As String = "stColumn_SQLReload"
-    ' The settings keys of the ticked list of each mode (the keys SetDisplay, F_SM.7, reads).
+    ' The settings keys of the ticked list of each mode (the keys SetDisplay, F_SM.DisplayAndActions, reads).
     Private Const stIdSecurityTracker As String = "SSelectLastList"
     Private Const stIdMultiSelectSecurity As String = "SSelectMultiList"
 
     ''' <summary>The caption of the panel's messages and the settings section of its keys.</summary>
     Private Const cG_MsgBox_Caption As String = stCatRoot_SecuritySetting
 
-    ' Display items of the multi-list mode named by SetDisplay (F_SM.7); the layout of this form does not create them.
+    ' Display items of the multi-list mode named by SetDisplay (F_SM.DisplayAndActions); the layout of this form does not create them.
     Friend GUI_ISINToolStripMenuItem As New ToolStripMenuItem
     Friend DisplayLocal_SubMenuNameToolStripMenuItem As New ToolStripMenuItem
     Friend DisplayOnGestockToolStripMenuItem As New ToolStripMenuItem
     Friend DisplayLocal_SubListToolStripMenuItem As New ToolStripMenuItem
 
-    ''' <summary>Applies the ticks of the mode to the securities of the lists (SetDisplay, F_SM.7).</summary>
+    ''' <summary>Applies the ticks of the mode to the securities of the lists (SetDisplay, F_SM.DisplayAndActions).</summary>
     Private Sub SetDisplay_ItemChecked(ByVal eMode As MultiOrSingleMode, ByVal bUniqueCheckBox As Boolean, ByVal bExceptNoCheckBox As Boolean)
         TVSecurity_Update(eMode, bUniqueCheckBox, bExceptNoCheckBox)
     End Sub
