@@ -53,7 +53,7 @@ Public Class F_Prt
             ' Starts with no unsaved changes; selecting a profile in Profile_Load runs AfterSelect
             ' and Mode_Write, which also leave Save disabled.
             Set_LayoutSave(False)
-            ' Profile_Load reads the profiles from the data set, which the session load (F_Login.8.vb) fills
+            ' Profile_Load reads the profiles from the data set, which the session load (F_Login.LoginFlow.vb) fills
             ' only after the plug-in of a hidden key: they are read here.
             BddMod.PrintingProfiles_LoadData()
             Profile_Load(oPrintingProfile.iIdProfile)

@@ -132,7 +132,7 @@ Friend NotInheritable Class C_Img16
     Friend Const REPLY As String = "Repriser.ico"
 End Class
 
-''' <summary>Table names and SQL pieces of the notifications (F_Main.6).</summary>
+''' <summary>Table names and SQL pieces of the notifications (F_Main.AddNotification).</summary>
 Friend NotInheritable Class Constants
     ''' <summary>The database table of the notifications.</summary>
     Friend Const cTnotification As String = "Tnotification"

@@ -59,7 +59,7 @@ Partial Public Module ColumnDefault
 
 End Module
 
-''' <summary>The kinds of the lines the bulk edit of the account book changes (F_ABM.16).</summary>
+''' <summary>The kinds of the lines the bulk edit of the account book changes (F_ABM.BulkEdit).</summary>
 Public Enum TransactionKind
     NormalTransfer
     UnilateralTransfer

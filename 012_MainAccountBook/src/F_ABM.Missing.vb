@@ -44,13 +44,13 @@ Partial Public Class F_ABM
 
 #End Region
 
-    ''' <summary>The reload asked by the toolbar's refresh (F_ABM.17: Refresh(RefreshType) / Refresh(Boolean)).</summary>
+    ''' <summary>The reload asked by the toolbar's refresh (F_ABM.FilterEvents: Refresh(RefreshType) / Refresh(Boolean)).</summary>
     Public Overloads Sub Refresh(ByVal oRefresh As Object)
         LoadMain(If(TypeOf oRefresh Is GesFineBdd.BddMod.RefreshType, CType(oRefresh, GesFineBdd.BddMod.RefreshType), GesFineBdd.BddMod.RefreshType.All))
     End Sub
 
     ''' <summary>
-    ''' The export's call with four arguments (F_ABM.18): the second is the other table of the book (String) or the
+    ''' The export's call with four arguments (F_ABM.TransactionFile): the second is the other table of the book (String) or the
     ''' reverse order (Boolean); the fields are separated as the format says.
     ''' </summary>
     Private Sub _AppendBodyFromDgv(ByVal stTableName As String, ByVal oReverseOrTable As Object, ByVal oFormatImport As GesFineBdd.BddMod.FormatImport, ByRef oStringBuilder As Text.StringBuilder)
@@ -269,7 +269,7 @@ Partial Public Class F_ABM
         Return My.Application
     End Function
 
-    ''' <summary>Declared nowhere; what it is is not known (F_ABM.16 reads p.GetCurrentPartitionData.Info).</summary>
+    ''' <summary>Declared nowhere; what it is is not known (F_ABM.BulkEdit reads p.GetCurrentPartitionData.Info).</summary>
     Private p As Object
 
 #End Region

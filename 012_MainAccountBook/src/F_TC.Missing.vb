@@ -28,7 +28,7 @@ Partial Public Class F_TC
         Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
     End Sub
 
-    ''' <summary>The call with the node of the category list (F_TC.7): its category, in import mode.</summary>
+    ''' <summary>The call with the node of the category list (F_TC.AddressLinks): its category, in import mode.</summary>
     Private Sub Move_Category_DataData(ByVal oNode As TreeNode)
         If oNode IsNot Nothing Then Move_Category_DataData(CInt(oNode.Name), True)
     End Sub

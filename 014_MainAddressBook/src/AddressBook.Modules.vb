@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class ComInfo
     End Enum
 End Class
 
-''' <summary>The actions asked of the main program's progress bar and import helpers (AddressBookForm2.6).</summary>
+''' <summary>The actions asked of the main program's progress bar and import helpers (AddressBookForm2.AutoImport).</summary>
 Friend Enum enumAction
     GetFormatExportType
     GetStatus

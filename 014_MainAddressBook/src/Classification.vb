@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The static members that the list reaches by name through Run_FunctionStaticFromPlugin
-''' ("Classification\GesFineClassification.dll", class Classification; AddressBookForm2.5): the holder whose contacts
+''' ("Classification\GesFineClassification.dll", class Classification; AddressBookForm2.GridActions): the holder whose contacts
 ''' are added and deleted, the holder ticked in the holder selector, and the refresh of his third parties' list. In
 ''' the global namespace, so that the class name the callers give finds it before the library's structure Classification.
 ''' </summary>

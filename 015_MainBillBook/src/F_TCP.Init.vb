@@ -1,4 +1,4 @@
-' F_TCP's designer code (New() calls InitializeComponent; F_TCP.10 holds only an empty
+' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
 ' controls under other names (Button1..8, ComboBox1..5, CategoryTreeView/tvw_Category/CategoryTree ...), which point at
 ' them below; the few controls no declared one matches are declared here.

@@ -14,7 +14,7 @@ Partial Public Class F_BR
     Friend DTP_BR_Grid_Chart_Grid_Draw As New ComboBox, DTP_BR_Grid_Chart_Grid_Sort As New ComboBox
     Friend DTP_BR_Grid_Chart_Grid_Order As New ComboBox, DTP_BR_Grid_Chart_Grid_Icon As New ComboBox
 
-    ' F_BR.3.vb
+    ' F_BR.Presentation.vb
     Friend TsmiExpandCollapseColumn, TsmiTools, TsmiModBRSearch, TsmiModBRExpandCollapse, TsmiModBRPrint As ToolStripMenuItem
     Friend TsiGraphLine, TsiModBRSearchParamDisplayCatWithoutValue, TsiSAMultiAccount As ToolStripMenuItem
     Friend TsbHeaderBudgetOption, TsbHeaderRealOption, TsbHeaderLegendOption, TsbHeaderAxisOption As ToolStripDropDownButton
@@ -29,13 +29,13 @@ Partial Public Class F_BR
     Friend TsComboYear, TsComboThirdParty As ComboBox
     Friend TsDtpDateStart, TsDtpDateEnd As DateTimePicker
     Friend PnlBRParam, PnlBRParamYear As Panel
-    ' F_BR.4.vb (the grid's refresh reads it: off the form)
+    ' F_BR.ViewButtons.vb (the grid's refresh reads it: off the form)
     Friend Cbb_BR_TimeLapse As New ComboBox
     ' The filter boxes each view shows or hides (Btn_BR_*_Check): off the form.
     Friend PB_BR_Category1 As New Panel, PB_BR_Category2 As New Panel, PB_BR_Category3 As New Panel
     Friend PB_BR_Period1 As New Panel, PB_BR_Period2 As New Panel, PB_BR_Period3 As New Panel, PB_BR_Period4 As New Panel
     Friend PB_BR_PeriodOnly1 As New Panel, PB_BR_PeriodOnly2 As New Panel
-    ' F_BR.10.vb
+    ' F_BR.GraphEvents.vb
     ' The graph criteria Get_GraphCriteria and the graph's tooltips read (PluginClass.ReturnParametersSelected): off the form.
     Friend cb_ShowBalance As New CheckBox, cb_ShowEndOfMonth As New CheckBox
     Friend cb_ShowDetail As New CheckBox, cb_ShowCommitted As New CheckBox, cb_ShowPercent As New CheckBox
@@ -43,18 +43,18 @@ Partial Public Class F_BR
     Friend rb_AllAccount As New RadioButton, rb_Summary As New RadioButton
     Friend pnl_Filter As Panel
     Friend txt_FilterPartyName As TextBox
-    ' F_BR.11.vb
+    ' F_BR.FilterEvents.vb
     Friend CHK_Nature, CHK_Category, CHK_Class As CheckBox
     Friend RB_Month As New RadioButton, RB_Quarter As New RadioButton, RB_Year As New RadioButton
-    ' F_BR.7.vb (no control of the designer's sets the week grouping or the date the period graph reads)
+    ' F_BR.PeriodGraph.vb (no control of the designer's sets the week grouping or the date the period graph reads)
     ' (the graph by period's refresh reads them: off the form)
     Friend RB_Week As New RadioButton, ComboBoxDateFilter As New ComboBox
-    ' F_BR.9.vb (the synthesis grid's hidden graph-id column and two label options of the graph by category)
+    ' F_BR.CategoryGraph.vb (the synthesis grid's hidden graph-id column and two label options of the graph by category)
     Friend GraphId As DataGridViewColumn, CheckBoxSubBDCat As CheckBox, CheckBoxSubCat As CheckBox
     Friend CB_Account As ComboBox
     Friend ModBRGraphPer As Control
     Friend TreeGridViewDetailPer As AdvancedDataGridView.TreeGridView
-    ' F_BR.12.vb
+    ' F_BR.ThematicPrinting.vb
     Friend WithEvents Chk_Display_BR_Thematic_Grid As CheckBox
     Friend WithEvents Btn_BR_Thematic_Run_Calc As ToolStripButton
     Friend WithEvents Btn_BR_Thematic_Run_Bookmark As ToolStripButton

@@ -2,7 +2,7 @@ Partial Public Class F_BR
     Inherits Form
 
     ''' <summary>
-    ''' Attaches the handlers of the form (PluginClass.LoadForm calls it once). F_BR.2.vb, left out, wired 70
+    ''' Attaches the handlers of the form (PluginClass.LoadForm calls it once). F_BR.Translation.vb, left out, wired 70
     ''' handlers that exist in no file to controls that exist in no file; here the handlers the other files hold
     ''' are attached to the controls F_BR.designer.vb creates.
     ''' </summary>
@@ -13,17 +13,17 @@ Partial Public Class F_BR
         AddHandler Tbn_Save.Click, AddressOf Btn_BR_ByPeriod_Click
         AddHandler Tbn_Calc.Click, AddressOf Btn_BR_ByCategoryPeriod_Click
         AddHandler Tbn_plot.Click, AddressOf Btn_BR_ByCategory_Click
-        ' Expand and collapse the grid (F_BR.6.vb).
+        ' Expand and collapse the grid (F_BR.GridEvents.vb).
         AddHandler Tbn_ExpandAll.Click, AddressOf F_BR_GridViewExpandAll
         AddHandler Tbn_ReduceAll.Click, AddressOf F_BR_GridViewCollapseAll
-        ' The graph: its layout, cursor and point tooltips (F_BR.10.vb).
+        ' The graph: its layout, cursor and point tooltips (F_BR.GraphEvents.vb).
         AddHandler Graph_BR.Resize, AddressOf graph_Resize
         AddHandler Graph_BR.MouseMove, AddressOf zgwBR_MouseMove
         AddHandler Graph_BR.PointValueEvent, AddressOf Get_TooltipTextPerD
         AddHandler Graph_BR.MouseDownEvent, AddressOf GraphTransac_ObjectClick
         ' The reset button (shown when a filter is on, Update_BR_Grid).
         AddHandler ToolStripButton1.Click, AddressOf Btn_BR_Reset_Click
-        ' The two pairs of pickers, their period presets and the third party (F_BR.11.vb).
+        ' The two pairs of pickers, their period presets and the third party (F_BR.FilterEvents.vb).
         AddHandler Cbx_dimension.SelectedIndexChanged, AddressOf CB_BudgetDesignation_SelectedIndexChanged
         AddHandler Cbx_typeReal.SelectedIndexChanged, AddressOf CB_BudgetDate_SelectedIndexChanged
         AddHandler Dt_Debut.ValueChanged, AddressOf DTP_DateMin_ValueChanged
@@ -50,7 +50,7 @@ Partial Public Class F_BR
     End Sub
 
     ''' <summary>
-    ''' Translates the form (PluginClass.LoadForm, ReloadUserInterface). F_BR.2.vb's version texts only controls
+    ''' Translates the form (PluginClass.LoadForm, ReloadUserInterface). F_BR.Translation.vb's version texts only controls
     ''' that exist in no file; as it did for its own date combos, the period presets of the two pairs of pickers
     ''' are filled from the saved settings PluginClass checks (ReloadDateToday reads the same keys).
     ''' </summary>

@@ -27,17 +27,17 @@ Partial Public Class F_BR
         End Select
     End Sub
 
-    ''' <summary>The graph by period and its synthesis grid (F_BR.7).</summary>
+    ''' <summary>The graph by period and its synthesis grid (F_BR.PeriodGraph).</summary>
     Private Sub Update_BR_GraphPer(ByVal bNeedUpdate As Boolean)
         FormDisplayPer(bNeedUpdate)
     End Sub
 
-    ''' <summary>The graph by category and period and its synthesis grid (F_BR.8).</summary>
+    ''' <summary>The graph by category and period and its synthesis grid (F_BR.CategoryPeriodGraph).</summary>
     Private Sub Update_BR_GraphCatPer(ByVal bNeedUpdate As Boolean)
         fq(bNeedUpdate)
     End Sub
 
-    ''' <summary>The graph by category and its synthesis grid (F_BR.9).</summary>
+    ''' <summary>The graph by category and its synthesis grid (F_BR.CategoryGraph).</summary>
     Private Sub Update_BR_GraphCat(ByVal bNeedUpdate As Boolean)
         DrawRefresh(bNeedUpdate)
     End Sub
@@ -50,15 +50,15 @@ Partial Public Class F_BR
     Private Sub BR_TreeGridView_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
 
-    ''' <summary>Not known (the other list's date range, F_BR.6): nothing.</summary>
+    ''' <summary>Not known (the other list's date range, F_BR.GridEvents): nothing.</summary>
     Private Sub Fct_OtherList_DateRangeChanged(ByVal oList As TreeView, ByVal bOtherListMode As Boolean, ByVal iYear As Integer, ByVal dDateMin As Date, ByVal dDateMax As Date)
     End Sub
 
-    ''' <summary>Not known (what the grid's print prepares, F_BR.6): nothing.</summary>
+    ''' <summary>Not known (what the grid's print prepares, F_BR.GridEvents): nothing.</summary>
     Private Sub Fct_BR_PrintPrepare()
     End Sub
 
-    ''' <summary>Not known (the grid's budget view changed, F_BR.6): nothing.</summary>
+    ''' <summary>Not known (the grid's budget view changed, F_BR.GridEvents): nothing.</summary>
     Private Sub Fct_BR_GridOption_BudgetView_Changed()
     End Sub
 
@@ -82,20 +82,20 @@ Partial Public Class F_BR
         ToolStripButton1.Visible = Not (bAllCategory AndAlso bAllMarker AndAlso bAllThirdParty)
     End Sub
 
-    ''' <summary>Not known (the extra filter of the graph by period's query, F_BR.7): none.</summary>
+    ''' <summary>Not known (the extra filter of the graph by period's query, F_BR.PeriodGraph): none.</summary>
     Private Function _TransactionsWhere(ByRef sFilter As String) As String
         Return String.Empty
     End Function
 
-    ''' <summary>Not known (the axis options of the graph by period, F_BR.7): nothing.</summary>
+    ''' <summary>Not known (the axis options of the graph by period, F_BR.PeriodGraph): nothing.</summary>
     Private Sub Form_AdjustAxisOptionAndDisplay(ByVal oPane As ZedGraph.GraphPane, Optional ByVal asXAxis As String() = Nothing, Optional ByVal bOption As Boolean = False)
     End Sub
 
-    ''' <summary>Not known (the ids and names of the enabled categories, F_BR.9): none.</summary>
+    ''' <summary>Not known (the ids and names of the enabled categories, F_BR.CategoryGraph): none.</summary>
     Private Sub Get_IdAndTextCategoryEnable(ByVal oTreeView As TreeView, ByRef adId As Double(), ByRef asName As String(), ByVal bCategory As Boolean, ByVal stTable As String)
     End Sub
 
-    ''' <summary>Not known (the sub-category pane of the graph by category, F_BR.9): nothing.</summary>
+    ''' <summary>Not known (the sub-category pane of the graph by category, F_BR.CategoryGraph): nothing.</summary>
     Private Sub RoutineSubRenderGraph_ForSubCat(ByVal oPane As ZedGraph.GraphPane)
     End Sub
 

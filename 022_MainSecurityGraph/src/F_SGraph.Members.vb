@@ -144,10 +144,10 @@ Partial Public Class F_SGraph
     End Sub
 
 
-    ''' <summary>Set while SecurityFollowedLoadBuild re-checks the graph's security in the tree (F_SGraph.4).</summary>
+    ''' <summary>Set while SecurityFollowedLoadBuild re-checks the graph's security in the tree (F_SGraph.CommonLayout).</summary>
     Private bGoBackInProgress As Boolean
 
-    ''' <summary>Rescales and redraws the chart once its price pane is built (F_SGraph.6).</summary>
+    ''' <summary>Rescales and redraws the chart once its price pane is built (F_SGraph.PriceGraph).</summary>
     Private Sub RefreshGraph(ByVal oGraph As ZedGraphControl, ByVal oPane As GraphPane)
         oGraph.AxisChange()
         oGraph.Invalidate()
@@ -207,7 +207,7 @@ Partial Public Class F_SGraph
     End Sub
 
 
-    ''' <summary>The label of the price curve of the price pane (F_SGraph.6 names it so).</summary>
+    ''' <summary>The label of the price curve of the price pane (F_SGraph.PriceGraph names it so).</summary>
     Friend Shared ReadOnly Property aszgVariableLabel As String
         Get
             Return BddMod.oRM.GetString("psmoney1")

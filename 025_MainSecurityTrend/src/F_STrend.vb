@@ -30,7 +30,7 @@ Partial Public Class F_STrend
     'Requise par le Concepteur Windows Form
     Private _components As System.ComponentModel.IContainer
 
-    ' A second copy of the designer's controls under other names that nothing creates: kept out of the build (F_STrend.2.vb declares the designer's set).
+    ' A second copy of the designer's controls under other names that nothing creates: kept out of the build (F_STrend.Handler.vb declares the designer's set).
 #If False Then
     Friend WithEvents _splitSecurityTrend As SplitContainer
     Friend WithEvents _dateMaxComboBox As ComboBox

@@ -1,4 +1,4 @@
-' The members of F_TSOBuySell that Add and Modify (F_TSOBuySell.2) call and no file writes, written from their
+' The members of F_TSOBuySell that Add and Modify (F_TSOBuySell.AddModify) call and no file writes, written from their
 ' callers: the texts, the window's place, the fields a buy or a sell uses and the value date of a deferred payment.
 Partial Public Class F_TSOBuySell
 

@@ -1,7 +1,7 @@
 ' The members of F_TSOM that its other parts call and no file writes (LoadMain_F_TSOM, LoadParameter_F_TSOM,
 ' EnableMultiSecurity_F_TSOM), and the setup PluginClass calls (Handler_F_TSOM, Translate_F_TSOM,
-' Presentation_F_TSOM), whose files F_TSOM.vb and F_TSOM.2.vb stay out of the build: they use controls under names
-' that InitializeComponent does not create. The toolbar opens the buy/sell dialog and Edit / Delete (F_TSOM.7).
+' Presentation_F_TSOM), whose files F_TSOM.vb and F_TSOM.TranslatePresentation.vb stay out of the build: they use controls under names
+' that InitializeComponent does not create. The toolbar opens the buy/sell dialog and Edit / Delete (F_TSOM.EditDelete).
 Partial Public Class F_TSOM
 
     Friend Const stTableTSO As String = "TransactionSecurityOrigin"

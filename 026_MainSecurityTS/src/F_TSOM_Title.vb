@@ -10,7 +10,7 @@ Partial Public Class F_TSOM
     ''' <summary>
     ''' Field initializers run before the constructor body, so every delegate below already exists
     ''' when LoadMain_F_TSOM is called from New. Their types, with the arguments PluginClass passes
-    ''' to Control.Invoke, are declared in F_TSOM.11.
+    ''' to Control.Invoke, are declared in F_TSOM.ExportText.
     ''' </summary>
     Public Translate_F_TSOMDelegate As New Translate_F_TSOMDelegateHandler(AddressOf Translate_F_TSOM)
 

@@ -1,4 +1,4 @@
-' The return-of-capital dialog that PluginClass.OpenForm3 opens (TypeInRTC, TypeInLTC) and F_TSOM.7 names; no file
+' The return-of-capital dialog that PluginClass.OpenForm3 opens (TypeInRTC, TypeInLTC) and F_TSOM.EditDelete names; no file
 ' holds it. Written from its callers: its opening type, its parent window, and Add / Modify of a transaction with the
 ' status it takes. It opens the coupon dialog (F_TSOAddCoupon), which records an amount received on a security.
 Public Class F_TSOReturnCapital

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Names the account dialogs use unqualified: image keys of oIcon's lists, SQL words and the names of
-''' the transaction view (SelectAccountForm.5.vb), the wait-screen plug-in and the text keys of
+''' the transaction view (SelectAccountForm.FormLoad.vb), the wait-screen plug-in and the text keys of
 ''' DebitRuleForm and CheckBookForm, and the button caption prefixes.
 ''' </summary>
 Friend Module SelectAccountConst

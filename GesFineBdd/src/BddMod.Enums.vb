@@ -525,8 +525,8 @@ Partial Public Module BddMod
         VolumeSac
         Atr
         VolatilHV
-        ' The price pane of the chart, and the names F_SGraph.4 and f_sgraph.7 give to the panes: price (empty: all
-        ' panes), and the three other panes, whose combos and scales F_SGraph.9 reads under VolumeSac/Atr/VolatilHV.
+        ' The price pane of the chart, and the names F_SGraph.CommonLayout and F_SGraph.IndicatorDrawing give to the panes: price (empty: all
+        ' panes), and the three other panes, whose combos and scales F_SGraph.IndicatorSettings reads under VolumeSac/Atr/VolatilHV.
         PGraphPriceStock
         PANE_PRICE = PGraphPriceStock
         PANE_DIVIDEND = Div

@@ -1,4 +1,4 @@
-' The fields of a text export (012 F_ABM.18-20, 014, 026) written as the export format (FormatImport) asks: texts
+' The fields of a text export (012 F_ABM.TransactionFile, .ExportExchange, .ExportText, 014, 026) written as the export format (FormatImport) asks: texts
 ' between its text separator, dates and numbers in the invariant culture.
 Imports System.Globalization
 

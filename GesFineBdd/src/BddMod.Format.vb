@@ -61,7 +61,7 @@ Partial Public Module BddMod
         cst_Int_ColumnIdeNoNote
         cst_Int_ColumnActive
         cst_Int_ColumnDateCreation
-        ''' <summary>A rate or a price (the imports of BddMod.011).</summary>
+        ''' <summary>A rate or a price (the imports of BddMod.Notification).</summary>
         cst_Int_ColumnValue
     End Enum
 

@@ -1,5 +1,5 @@
 ' The securities' transactions as several parts ask them (011, 021, 022, 024, 026, 027, 029, 030, 031).
-' Their table is TransactionSecurityOrigin (026_MainSecurityTS, BddMod.026.vb): the payment kinds, the result tables
+' Their table is TransactionSecurityOrigin (026_MainSecurityTS, BddMod.SecurityTransaction.vb): the payment kinds, the result tables
 ' SecurityTSLoad hands the callers, the balance or gain of a row and the default payment of accounts.
 Partial Public Module BddMod
 

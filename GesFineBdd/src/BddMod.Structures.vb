@@ -170,7 +170,7 @@ Partial Public Module BddMod
     ''' <summary>A trading-system transaction drawn on a price graph (GraphTag.dicListTS).</summary>
     Public Structure GraphTS
         Public stTooltip As String
-        ' 022 F_SGraph.6: the transaction, its point on the price pane and its quantities.
+        ' 022 F_SGraph.PriceGraph: the transaction, its point on the price pane and its quantities.
         Public iIdTSO As Integer
         Public oTSStatus As TSStatus
         Public oTSKind As TSKind

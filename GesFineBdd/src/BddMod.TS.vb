@@ -49,7 +49,7 @@ Partial Public Module BddMod
         Interests
         Water
         PartOrDividend
-        ' The states of an order that F_TSOM.4's Refresh_spAO adds up.
+        ' The states of an order that F_TSOM.ListRefresh's Refresh_spAO adds up.
         Operated
         OperatedFromUnconfirmedPositionAccount
         OperationRejected
@@ -61,7 +61,7 @@ Partial Public Module BddMod
         OptionPut
         Conversion
         None = TNeutre
-        ' The names F_TSOM.7 gives to the states the dialogs save.
+        ' The names F_TSOM.EditDelete gives to the states the dialogs save.
         eTSStatusBuy = Buy
         eTSStatusSell = Sell
         eTSStatusCoupon = Delayed

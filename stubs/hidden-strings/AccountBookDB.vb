@@ -1,4 +1,4 @@
-' Stand-in for the hidden-string class AccountBookDB of 012_MainAccountBook (the names of the tables, views, columns and settings keys of the account book's database reads (F_ABM.5)).
+' Stand-in for the hidden-string class AccountBookDB of 012_MainAccountBook (the names of the tables, views, columns and settings keys of the account book's database reads (F_ABM.LoadTransactions)).
 ' It decodes nothing: these members have no number, so each one returns its own name as the id's text.
 ' Parts add only the members they call.
 

@@ -1,6 +1,6 @@
 ' Stand-in for the hidden texts of 012_MainAccountBook's module AccountBookVariable (the names of the period
 ' plug-in's DLL, class and function, of the account panel's plug-in and of the transaction table, and the SQL
-' that deletes transactions; F_ABM.11, F_Input). It decodes nothing: these members have no number, so each one
+' that deletes transactions; F_ABM.NewModifyDelete, F_Input). It decodes nothing: these members have no number, so each one
 ' returns its own name as the id's text. Parts add only the members they call. The module's flags are in
 ' 012_MainAccountBook/src/AccountBook.Modules.vb.
 

@@ -1,5 +1,5 @@
 ' Stand-in for the hidden constants of 014_MainAddressBook's holder AddressBook (names of the data set's tables and
-' columns, text keys, the sort plug-in's class and function; AddressBookForm2.5). It decodes nothing: these members
+' columns, text keys, the sort plug-in's class and function; AddressBookForm2.GridActions). It decodes nothing: these members
 ' have no number, so each one returns its own name as its text. Parts add only the members they call.
 
 Friend NotInheritable Class AddressBook

@@ -1,6 +1,6 @@
 ' Stand-in for the hidden constants that 014_MainAddressBook names bare (declared in no file: the import's and
 ' export's tables, columns and SQL pieces, the helper plug-ins' folders, DLLs, classes and functions, the deletion's
-' SQL pieces, the classification table and a number format; AddressBookForm2.5-2.7, F_AdBSet, F_Classif). It decodes
+' SQL pieces, the classification table and a number format; AddressBookForm2.GridActions, .AutoImport, .ExportFormat, F_AdBSet, F_Classif). It decodes
 ' nothing: these members have no number, so each one returns its own name as its text. Parts add only the members
 ' they call.
 

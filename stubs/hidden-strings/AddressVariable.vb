@@ -1,5 +1,5 @@
 ' Stand-in for the hidden keys of 014_MainAddressBook's module AddressVariable (the settings keys of the list and
-' the keys of its saved parameters; PluginClass, AddressBookForm2.5). It decodes nothing: these members have no
+' the keys of its saved parameters; PluginClass, AddressBookForm2.GridActions). It decodes nothing: these members have no
 ' number, so each one returns its own name as its text. Parts add only the members they call. The module's flags
 ' are in 014_MainAddressBook/src/AddressBook.Modules.vb.
 

@@ -1,4 +1,4 @@
-' Stand-in for the hidden-string holder BddCst (GesFineBdd.BddCst: column keys, formats and plug-in names used by 021_MainSecurityGain's F_SG.7). It decodes nothing: these members have no number,
+' Stand-in for the hidden-string holder BddCst (GesFineBdd.BddCst: column keys, formats and plug-in names used by 021_MainSecurityGain's F_SG.GainGrid). It decodes nothing: these members have no number,
 ' so each one returns its own name as the text. Parts add only the members they call.
 
 Namespace Global.GesFineBdd

@@ -1,5 +1,5 @@
 ' Stand-in for the resource texts of 017_MainBudgetReal (My.Resources.Ecart, My.Resources.Depense: the bar labels
-' F_BR.11.vb compares). There is no resource file: it decodes nothing, each member returns its own name.
+' F_BR.FilterEvents.vb compares). There is no resource file: it decodes nothing, each member returns its own name.
 
 Namespace My.Resources
 

@@ -1,5 +1,5 @@
 ' Stand-in for the hidden settings keys of 012_MainAccountBook's module ColumnDefault (the keys of the saved column
-' settings of the account book's grids, F_ABM.15). It decodes nothing: these members have no number, so each one
+' settings of the account book's grids, F_ABM.ButtonEvents). It decodes nothing: these members have no number, so each one
 ' returns its own name as the id's text. Parts add only the members they call. The module's values (TC,
 ' TCSynthesis) are in 012_MainAccountBook/src/AccountBook.Modules.vb.
 

@@ -1,4 +1,4 @@
-' Stand-in for the hidden-string holder DataTableConst (the table and columns of the price series that 021_MainSecurityGain's F_SG.5 reads). It decodes nothing: these members have no number,
+' Stand-in for the hidden-string holder DataTableConst (the table and columns of the price series that 021_MainSecurityGain's F_SG.GainCalculation reads). It decodes nothing: these members have no number,
 ' so each one returns its own name as the text. Parts add only the members they call.
 
 Friend NotInheritable Class DataTableConst

@@ -1,4 +1,4 @@
-' Stand-in for the hidden-string class GC of 012_MainAccountBook (the column names and text keys of the transaction grid (F_ABM.8)).
+' Stand-in for the hidden-string class GC of 012_MainAccountBook (the column names and text keys of the transaction grid (F_ABM.ActionsMenu)).
 ' It decodes nothing: these members have no number, so each one returns its own name as the id's text.
 ' Parts add only the members they call.
 

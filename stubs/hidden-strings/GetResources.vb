@@ -1,4 +1,4 @@
-' Stand-in for GetResources(id) (021_MainSecurityGain's own strings hidden behind numeric ids, F_SG.8). It decodes
+' Stand-in for GetResources(id) (021_MainSecurityGain's own strings hidden behind numeric ids, F_SG.PrintExport). It decodes
 ' nothing: it returns the id's decimal text.
 Imports System.Globalization
 

@@ -1,5 +1,5 @@
 ' Stand-in for the hidden-string class GesFine.GlobalsConst (the text keys of the balance tooltip of
-' 012_MainAccountBook's F_ABM.6). It decodes nothing: these members have no number, so each one returns its own
+' 012_MainAccountBook's F_ABM.Balances). It decodes nothing: these members have no number, so each one returns its own
 ' name as the id's text. Parts add only the members they call.
 
 Namespace GesFine

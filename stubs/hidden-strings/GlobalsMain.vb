@@ -1,4 +1,4 @@
-' Stand-in for the hidden-string class GlobalsMain of 012_MainAccountBook (the module, class and method names of the state plug-in (F_ABM.6)).
+' Stand-in for the hidden-string class GlobalsMain of 012_MainAccountBook (the module, class and method names of the state plug-in (F_ABM.Balances)).
 ' It decodes nothing: these members have no number, so each one returns its own name as the id's text.
 ' Parts add only the members they call.
 

@@ -1,5 +1,5 @@
 ' Stand-in for the hidden-string holder MainSG_Define of 022_MainSecurityGraph (names of plug-ins, classes,
-' routines, settings keys and table prefixes that F_SGraph.3.vb reads). It decodes nothing: these members have no
+' routines, settings keys and table prefixes that F_SGraph.Presentation.vb reads). It decodes nothing: these members have no
 ' number, so each returns its own name as the id's text. Parts add only the members they call.
 Friend NotInheritable Class MainSG_Define
     Friend Const MainSGT_FunctionGetTuto As String = "MainSGT_FunctionGetTuto"

@@ -1,5 +1,5 @@
-' Stand-in for the hidden texts of 022_MainSecurityGraph's chart: the message function MsgGF_Get(id) (F_SGraph.4)
-' and the My.Resources texts of F_SGraph.8, whose resource file is not part of the sources. It decodes nothing:
+' Stand-in for the hidden texts of 022_MainSecurityGraph's chart: the message function MsgGF_Get(id) (F_SGraph.CommonLayout)
+' and the My.Resources texts of F_SGraph.Oscillators, whose resource file is not part of the sources. It decodes nothing:
 ' MsgGF_Get returns the id's decimal text, each resource its own name. Parts add only the members they call.
 Friend Module MainSecurityGraphMsg
     Friend Function MsgGF_Get(ByVal iId As Integer) As String

@@ -1,4 +1,4 @@
-' Stand-in for the hidden-string class Plugin of 012_MainAccountBook (the plug-in keys, file types, directory, table, function and text names of the bank-file import (F.ABM, F_ABM.17)).
+' Stand-in for the hidden-string class Plugin of 012_MainAccountBook (the plug-in keys, file types, directory, table, function and text names of the bank-file import (F.ABM, F_ABM.FilterEvents)).
 ' It decodes nothing: these members have no number, so each one returns its own name as the id's text.
 ' Parts add only the members they call.
 

@@ -1,5 +1,5 @@
 ' Stand-in for the hidden strings of 012_MainAccountBook's resource file Resource (My.Resources.Resource.StringN:
-' column and table names of the text export, F_ABM.20). There is no such resource file: it decodes nothing,
+' column and table names of the text export, F_ABM.ExportText). There is no such resource file: it decodes nothing,
 ' each member returns its own name as the id's text. Parts add only the members they call.
 
 Namespace My.Resources

@@ -1,4 +1,4 @@
-' Stand-in for the hidden-string class SC of 012_MainAccountBook (the names of the dialogs plug-in and of the account book's plug-in key (F_ABM.8)).
+' Stand-in for the hidden-string class SC of 012_MainAccountBook (the names of the dialogs plug-in and of the account book's plug-in key (F_ABM.ActionsMenu)).
 ' It decodes nothing: these members have no number, so each one returns its own name as the id's text.
 ' Parts add only the members they call.
 

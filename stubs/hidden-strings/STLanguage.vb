@@ -1,5 +1,5 @@
 ' Stand-in for the hidden-string holder STLanguage (texts of 025_MainSecurityTrend's graph menu and messages,
-' F_STrend.7). It decodes nothing: these members have no number, so each one returns its own name as the text.
+' F_STrend.GraphEvents). It decodes nothing: these members have no number, so each one returns its own name as the text.
 ' Parts add only the members they call.
 
 Friend NotInheritable Class STLanguage

@@ -1,5 +1,5 @@
 ' Stand-in for the hidden-string holder GesFineBdd.STXML (settings keys and the data library's file and class
-' names, used by 025_MainSecurityTrend's F_STrend.7). It decodes nothing: these members have no number, so each
+' names, used by 025_MainSecurityTrend's F_STrend.GraphEvents). It decodes nothing: these members have no number, so each
 ' one returns its own name as the text. Parts add only the members they call.
 
 Namespace Global.GesFineBdd

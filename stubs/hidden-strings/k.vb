@@ -1,4 +1,4 @@
-' Stand-in for the hidden text constants k of 038_SelectSecurity (F_SM.8: the SQL of the securities' transactions
+' Stand-in for the hidden text constants k of 038_SelectSecurity (F_SM.TreeCommands: the SQL of the securities' transactions
 ' and its separators), whose values are not part of the sources.
 ' It decodes nothing: each constant holds its own name, as the other stand-ins return their id.
 Friend Module k

@@ -1,5 +1,5 @@
 ' Stand-in for the hidden-string holder myNameSpace of 022_MainSecurityGraph (plug-in, form, routine and settings
-' names that F_SGraph.11.vb reads). It decodes nothing: these members have no number, so each returns its own name
+' names that F_SGraph.MenuEvents.vb reads). It decodes nothing: these members have no number, so each returns its own name
 ' as the id's text. Parts add only the members they call.
 Friend NotInheritable Class myNameSpace
     Friend Const stFollowupDisplayVariations As String = "stFollowupDisplayVariations"

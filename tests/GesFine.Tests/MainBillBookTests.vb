@@ -93,7 +93,7 @@ Public Class MainBillBookTests
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage) VALUES (1, " & SelectFixture.C_HOLDER & ", @name, 1)", oConnection, False, False, False, oParam))
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TransactionPeriodic (iIdTransaction, iIdAccount, dcAmount, dDateBegin) VALUES (5, 1, -10, '2026-01-01')", oConnection, False, False, False, Nothing))
         Dim oTCP As New TransactionPeriodic With {.iIdTransaction = 5, .iIdAccount = 1, .dcAmount = -10D, .dDateBegin = New Date(2026, 1, 1)}
-        ' As 012 does before the call (F_TC.4.vb).
+        ' As 012 does before the call (F_TC.Save.vb).
         Load_DataTableForTCP("5")
         Dim oPlugin As PluginUIInterface.IPlugin = CType(Get_Plugin("MATURITY", True), PluginUIInterface.IPlugin)
         Dim dcShown As Decimal

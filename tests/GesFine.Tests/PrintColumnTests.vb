@@ -36,7 +36,7 @@ Public Class PrintColumnTests
 
     ''' <summary>
     ''' A profile saved in one opening is listed in the next; each opening starts as after a start of the program, the
-    ''' profiles in the database only (the session load that reads them, F_Login.8.vb, stops earlier).
+    ''' profiles in the database only (the session load that reads them, F_Login.LoginFlow.vb, stops earlier).
     ''' </summary>
     <Fact>
     Public Sub PrintProfiles_OpenWithNoMessage_AndListThePluginsSavedProfiles()

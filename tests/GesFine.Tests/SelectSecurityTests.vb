@@ -25,7 +25,7 @@ Public Class SelectSecurityTests
     Public Sub Open_ThroughTheRegistry_ShowsTheSecurityTree_WhoseLoadStopsAtTheHiddenListQuery()
         Assert.IsType(Of SelectSecurity.PluginClass)(oPlugin)
         Assert.Same(Find(Of TreeView)(oHost, "CtrlTreeView1"), oPlugin.ReturnControlOfItems())
-        ' F_SM.4 reads the security lists with SQL hidden behind f.ao: the only message names its table's id.
+        ' F_SM.LoadSecurities reads the security lists with SQL hidden behind f.ao: the only message names its table's id.
         Assert.Equal(1, oShown.Count)
         Assert.Contains("-1176789083", oShown(0))
     End Sub

@@ -48,7 +48,7 @@ CREATE TABLE Holder (IdHolder INTEGER PRIMARY KEY, NameCrypted TEXT NOT NULL DEF
 CREATE TABLE HolderRelationship (IdHolderRelationship INTEGER PRIMARY KEY, IdHolder INTEGER NOT NULL, IdHolderChild INTEGER NOT NULL, NameHolderChild TEXT NOT NULL DEFAULT '', NameCrypted TEXT NOT NULL DEFAULT '');
 CREATE TABLE Session (IdSession INTEGER PRIMARY KEY);
 
--- 018_MainCurrency: the rates of the currencies against the reference currency EUR (F_CurM, F_CurV, F_CurC; BddMod.018.vb)
+-- 018_MainCurrency: the rates of the currencies against the reference currency EUR (F_CurM, F_CurV, F_CurC; BddMod.CurrencyRates.vb)
 CREATE TABLE CurrencyValue (IdCurrency TEXT NOT NULL, Date DATETIME NOT NULL, Value REAL NOT NULL, PRIMARY KEY (IdCurrency, Date));
 
 -- 020_MainPass: the logins of the password book, their texts crypted (F_Pass, F_PassM), and their kinds (BddMod.Get_PassKindCombo)
@@ -105,7 +105,7 @@ CREATE TABLE SecurityPrice (IdSecurity INTEGER NOT NULL, Date TEXT NOT NULL, Val
 -- and the daily prices entered by hand (F_SP; the table is named by the text DBTPrice).
 CREATE TABLE t_dayevent (i_DayLinkEvent INTEGER PRIMARY KEY AUTOINCREMENT, i_IdSecurity INTEGER NOT NULL, i_EventType INTEGER NOT NULL DEFAULT 0, d_Event_Date TEXT, s_Event_Desc TEXT, s_Value TEXT, i_Enable INTEGER NOT NULL DEFAULT 1);
 CREATE TABLE T_Price (Id INTEGER PRIMARY KEY AUTOINCREMENT, iIdSecurity INTEGER NOT NULL, dDate TEXT NOT NULL, dbOpen NUMERIC NOT NULL DEFAULT 0, dbHigh NUMERIC NOT NULL DEFAULT 0, dbLow NUMERIC NOT NULL DEFAULT 0, dbClose NUMERIC NOT NULL DEFAULT 0, dbVolume NUMERIC NOT NULL DEFAULT 0);
--- 022_MainSecurityGraph: the chart (F_SGraph.4) reads these prices as SECURITY_HISTORIC (price = close) and the splits
+-- 022_MainSecurityGraph: the chart (F_SGraph.CommonLayout) reads these prices as SECURITY_HISTORIC (price = close) and the splits
 -- to apply to them from SELECT_SPLIT_FOR_GRAPH (a reverse split divides by dquotient, a split multiplies by it).
 CREATE VIEW SECURITY_HISTORIC AS SELECT iIdSecurity AS idsecurity, dDate, dbClose AS fCurrentValue, dbHigh AS fMaxPriceD, dbOpen AS fOpen, dbClose AS fClose, dbLow AS fMinPriceD FROM T_Price;
 CREATE TABLE SELECT_SPLIT_FOR_GRAPH (idsecurity INTEGER NOT NULL, dDate TEXT NOT NULL, bisrevsplit BOOLEAN NOT NULL DEFAULT 0, dquotient NUMERIC NOT NULL DEFAULT 1);
@@ -135,9 +135,9 @@ CREATE TABLE Account_Check (IdCB INTEGER, IdAccount INTEGER, DesName TEXT);
 CREATE TABLE HistoricaleSheet (IdCB INTEGER);
 CREATE TABLE T_AccountKind (AK_Id INTEGER PRIMARY KEY, AK_Interest BOOLEAN NOT NULL DEFAULT 0, AK_SearchBalance BOOLEAN NOT NULL DEFAULT 0, AK_Sort INTEGER);
 
--- 011_GesFineNotify: the notifications of the tray notifier (F_Main.6: AddNotificationGeneric inserts them and reads their id back)
+-- 011_GesFineNotify: the notifications of the tray notifier (F_Main.AddNotification: AddNotificationGeneric inserts them and reads their id back)
 CREATE TABLE Tnotification (id INTEGER PRIMARY KEY AUTOINCREMENT, id_holder INTEGER, id_reference INTEGER, date_reference TEXT, value_reference REAL, type INTEGER, criticality INTEGER, icon INTEGER, title TEXT, text TEXT, time TEXT, already_show INTEGER);
--- 011_GesFineNotify: the popup's notifications of the holder and their data (F_Main.4 Load_Data reads them with the filter Holder)
+-- 011_GesFineNotify: the popup's notifications of the holder and their data (F_Main.LoadData Load_Data reads them with the filter Holder)
 CREATE TABLE Notifications (Id_Data INTEGER, Holder INTEGER, dtDateNotification TEXT);
 CREATE TABLE HolderData (Id_Data INTEGER, Holder INTEGER);
 
@@ -155,27 +155,27 @@ CREATE VIEW AccountOfTable AS SELECT id_account AS Id, id_holder AS IdHolder, NU
 CREATE VIEW LinkAccountPlugin AS SELECT id_account AS IdAccount, 0 AS IdPlugin, id_holder AS IdObjectType, 1 AS NumberLink, CASE WHEN No_plugin THEN 0 ELSE 1 END AS AddLink FROM TA_account;
 
 -- 015_MainBillBook: the amounts set in advance for the coming occurrences of a periodic transaction (iIndex: the
--- occurrence), BddMod.MaturityAmount / Get_SQLUpdateMaturityAmount (BddMod.015.vb).
+-- occurrence), BddMod.MaturityAmount / Get_SQLUpdateMaturityAmount (BddMod.PeriodicTransaction.vb).
 CREATE TABLE TransactionPeriodicAmount (iIdTCPA INTEGER PRIMARY KEY AUTOINCREMENT, iIdTCP INTEGER NOT NULL, iIndex INTEGER NOT NULL DEFAULT 0, dcAmount NUMERIC NOT NULL DEFAULT 0);
 
 -- 014_MainAddressBook: the addresses of the address book (BddMod.Address.vb: Get_TableName_ADDRESS, Get_ColumnNameId,
 -- Get_ColumnNameIdHolder), with the columns its plain SQL names (NameX, IdDelete, IdClassification) and those that
--- Add_Address / Update_Address write (BddMod.014.vb, texts crypted); the list's own SQL is hidden in 014. The
+-- Add_Address / Update_Address write (BddMod.AddressBook.vb, texts crypted); the list's own SQL is hidden in 014. The
 -- classifications of a holder's contacts (AddressBookForm, F_Kind: IdHolder, NameX crypted).
 CREATE TABLE Address (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL DEFAULT 0, IdDelete INTEGER NOT NULL DEFAULT 0, NameX TEXT, IdClassification INTEGER NOT NULL DEFAULT 0, Kind INTEGER NOT NULL DEFAULT 0, Address1X TEXT, Address2X TEXT, CodeX TEXT, CityX TEXT, CodeCountry TEXT, Phone1X TEXT, Phone2X TEXT, Phone3X TEXT, MailX TEXT, InMailingList BOOLEAN NOT NULL DEFAULT 0, DateOfBirth DATETIME, NoteX TEXT);
 CREATE TABLE AddressClassification (Id INTEGER PRIMARY KEY AUTOINCREMENT, IdHolder INTEGER NOT NULL DEFAULT 0, NameX TEXT);
 
--- 038_SelectSecurity: the securities of each security list (F_SM.8 counts them; F_LS and F_SM.8 save them through
+-- 038_SelectSecurity: the securities of each security list (F_SM.TreeCommands counts them; F_LS and F_SM.TreeCommands save them through
 -- BddMod.Get_SQLUpdateSecurityList).
 CREATE TABLE SecurityListItem (IdList INTEGER NOT NULL, IdSecurity INTEGER NOT NULL, PRIMARY KEY (IdList, IdSecurity));
 
 -- 016_MainBudgetProv: the budget provisions of a holder (name and note crypted with the holder's key) and their month
--- amounts by category or sub-category (BddMod.016.vb: Get_BudgetProvCombo, Add_TransactionBudgetProv).
+-- amounts by category or sub-category (BddMod.Budget.vb: Get_BudgetProvCombo, Add_TransactionBudgetProv).
 CREATE TABLE BudgetProv (iIdBudget INTEGER PRIMARY KEY AUTOINCREMENT, iIdHolder INTEGER NOT NULL, iYear INTEGER NOT NULL, stListAccount TEXT, stDesignationCrypted TEXT, stNoteCrypted TEXT);
 CREATE TABLE BudgetProvAmount (iIdBudgetAmount INTEGER PRIMARY KEY AUTOINCREMENT, iIdBudget INTEGER NOT NULL, iMonth INTEGER NOT NULL, iIdCategory INTEGER NOT NULL, bSubCategory BOOLEAN NOT NULL DEFAULT 0, dcAmount NUMERIC NOT NULL DEFAULT 0, stNoteCrypted TEXT);
--- 038_SelectSecurity: the splits of a security (its own INSERT in F_S.7), read again by BddMod.Get_Split.
+-- 038_SelectSecurity: the splits of a security (its own INSERT in F_S.Save), read again by BddMod.Get_Split.
 CREATE TABLE T_SecuritySplit (Id INTEGER PRIMARY KEY AUTOINCREMENT, ID_Security INTEGER NOT NULL, SecuritySplit_CreateDate TEXT, SecuritySplit_CreateUser INTEGER, SecuritySplit_Type INTEGER NOT NULL DEFAULT 0, SecuritySplit_Rate TEXT);
--- 038_SelectSecurity: the security lists (F_LS adds them, F_S.7 adds the active index list of a master fund), by name.
+-- 038_SelectSecurity: the security lists (F_LS adds them, F_S.Save adds the active index list of a master fund), by name.
 CREATE TABLE T_Security_List (Security_Id INTEGER PRIMARY KEY AUTOINCREMENT, Currency_Name TEXT, Security_List_Active BOOLEAN NOT NULL DEFAULT 0);
 -- 027_MainStateAccount: the account state report reads the balances (ListRevisionAccounts: each transaction of [transaction] not archived, a plain revision (Kind 0), its credit or debit, its dates, the account of its linked transaction, -1 for none) and the operations (Transactions, TIAS the account of the linked transaction) in its own SQL.
 CREATE VIEW ListRevisionAccounts AS SELECT t.idAccount AS IdAccount, t.dcAmount AS Balance, CASE WHEN t.dcAmount > 0 THEN t.dcAmount ELSE 0 END AS Credit, CASE WHEN t.dcAmount < 0 THEN t.dcAmount ELSE 0 END AS Debit, t.dDateReal AS DateRevision, COALESCE(t.dDateValue, t.dDateReal) AS DateEffect, t.dDateReal AS DateBlock, 0 AS Kind, COALESCE(l.idAccount, -1) AS IdAccountLink, 1 AS IdDateRevision, 1 AS [Transaction] FROM [transaction] t LEFT JOIN [transaction] l ON l.idLine = t.iIdLinkTransaction WHERE t.bArchived = 0;
