@@ -37,7 +37,7 @@ Partial Public Class F_StateTS
             ' does nothing. A second call made before creation would attach every handler twice.
             If Not Me.Created Then
 
-                AddHandler ContextMenu_StateTS.Opening, AddressOf LoadMain
+                AddHandler ContextMenu_StateTS.Opening, AddressOf ContextMenu_StateTS_Opening
                 AddHandler Btn_StateTS_Collapse.Click, AddressOf Click_BtnCollapse
                 AddHandler Btn_StateTS_Expand.Click, AddressOf Click_BtnExpand
                 AddHandler TSMI_StateTS_DisplayLast.Click, AddressOf Click_DisplayLast
@@ -166,7 +166,7 @@ Partial Public Class F_StateTS
     ''' Runs when the context menu opens. It only matches the last-period item's image and check
     ''' state to the setting, never reloads data and never cancels the opening.
     ''' </summary>
-    Private Sub LoadMain(ByVal oCT As Object, ByVal oCE As ComponentModel.CancelEventArgs)
+    Private Sub ContextMenu_StateTS_Opening(ByVal oCT As Object, ByVal oCE As ComponentModel.CancelEventArgs)
         Try
             If StateTSSetting.DisplayOnlyLastPeriod Then
                 TSMI_StateTS_DisplayLast.Image = oIcon.ImageList_generic.Images(STR_ICN_CHK_VALID)
