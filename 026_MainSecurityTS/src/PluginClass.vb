@@ -275,14 +275,10 @@ Public Class PluginClass
                 If oHolder.Combo_Type_Filter.SelectedIndex > 0 Then
 
                     'Gere les cours
-                    Dim iDateMaxFromToday As Integer = GesFineBdd.BddMod.GetXml_KeyInteger(GesFineBdd.BddMod.XmlDocReference, stNodeInterval1, c_stSectionXml)
-                    Dim iDateMinToToday As Integer = GesFineBdd.BddMod.GetXml_KeyInteger(GesFineBdd.BddMod.XmlDocReference, stNodeInterval2, c_stSectionXml)
+                    Dim iDateMinFromDateMax As Integer = GesFineBdd.BddMod.GetXml_KeyInteger(GesFineBdd.BddMod.XmlDocReference, stNodeInterval1, c_stSectionXml)
+                    Dim iDateMaxFromToday As Integer = GesFineBdd.BddMod.GetXml_KeyInteger(GesFineBdd.BddMod.XmlDocReference, stNodeInterval2, c_stSectionXml)
 
-                    'Gere les variables
-                    Dim oControlDateMax As Control = DirectCast(oHolder.DTp_DateMin, Control)
-                    Dim oControlDateMin As Control = DirectCast(oHolder.DTp_DateMax, Control)
-
-                    GesFineBdd.BddMod.Get_DateMaxDTP(oControlDateMax, iDateMaxFromToday, oControlDateMin, iDateMinToToday, SecurityTSVariable.bGlobalInProgress, False)
+                    GesFineBdd.BddMod.Get_DateMaxDTP(oHolder.DTp_DateMin, iDateMinFromDateMax, oHolder.DTp_DateMax, iDateMaxFromToday, SecurityTSVariable.bGlobalInProgress, False)
 
                 End If
 
