@@ -48,7 +48,7 @@ Public Class F_TSOAddCoupon
 
             'Obtenir Security
             If strTSOOrigin.iIdSecurity > 0 Then
-                Dim tvwStock As TreeView = CType(Get_Plugin(cIdPluginInvestment, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+                Dim tvwStock As TreeView = Get_Plugin(cIdPluginInvestment, True).ReturnControlOfItems()
                 sSecurity = Get_SecurityData(tvwStock, strTSOOrigin.iIdSecurity)
                 L_Currency.Text = sSecurity.stCurrency
             End If
@@ -60,7 +60,7 @@ Public Class F_TSOAddCoupon
 
             'Obtenir le compte associé
             If acAccount.Kind = AType.Invest Then
-                Dim tvwBank As TreeView = CType(Get_Plugin(cIdPluginBank, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+                Dim tvwBank As TreeView = Get_Plugin(cIdPluginBank, True).ReturnControlOfItems()
                 acAccountAssociated = Get_AccountAssociate(tvwBank, acAccount)
             Else
                 CB_AccountAssociated.Enabled = False
@@ -138,7 +138,7 @@ Public Class F_TSOAddCoupon
             strTSOOrigin = strTSOSelected
 
             'Obtenir Security
-            Dim tvwStock As TreeView = CType(Get_Plugin(cIdPluginInvestment, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+            Dim tvwStock As TreeView = Get_Plugin(cIdPluginInvestment, True).ReturnControlOfItems()
             sSecurity = Get_SecurityData(tvwStock, strTSOOrigin.iIdSecurity)
             L_Currency.Text = sSecurity.stCurrency
 
@@ -150,7 +150,7 @@ Public Class F_TSOAddCoupon
                 ' The linked account is the one holding the cash transaction that this entry is
                 ' linked to.
                 If strTSOOrigin.oKindLink = TSOLinkType.AT AndAlso strTSOOrigin.iIdLinkTransaction > 0 Then
-                    Dim tvwBank As TreeView = CType(Get_Plugin(cIdPluginBank, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+                    Dim tvwBank As TreeView = Get_Plugin(cIdPluginBank, True).ReturnControlOfItems()
                     acAccountAssociated = Get_AccountAssociate(tvwBank, Get_AccountFromIdTransaction(strTSOOrigin.iIdLinkTransaction, TCorTCPorTSO.TSO, False))
                 End If
             Else
@@ -608,7 +608,7 @@ Public Class F_TSOAddCoupon
         Try
             If bGlobalInProgress = False Then
                 'Obtenir information du titre si changement de titre
-                Dim tvwStock As TreeView = CType(Get_Plugin(cIdPluginInvestment, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+                Dim tvwStock As TreeView = Get_Plugin(cIdPluginInvestment, True).ReturnControlOfItems()
                 sSecurity = Get_SecurityData(tvwStock, CInt(CB_Security.SelectedValue))
                 L_Currency.Text = sSecurity.stCurrency
 
@@ -630,7 +630,7 @@ Public Class F_TSOAddCoupon
                 acAccount = Get_AccountData(CInt(CB_Account.SelectedValue))
 
                 If acAccount.Kind = AType.Invest Then
-                    Dim tvwBank As TreeView = CType(Get_Plugin(cIdPluginBank, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+                    Dim tvwBank As TreeView = Get_Plugin(cIdPluginBank, True).ReturnControlOfItems()
                     acAccountAssociated = Get_AccountAssociate(tvwBank, acAccount)
                     ' If this changes the selection, CB_AccountAssociated_SelectedIndexChanged
                     ' reloads acAccountAssociated from the combo value.

@@ -39,7 +39,7 @@ Partial Public Class F_TSOAddDelShare
             Me.strTransactionInput = strTSOSelected
 
             If Me.strTransactionInput.iIdSecurity > 0 Then
-                strSecurityInfo = BddMod.Get_SecurityData(CType(DirectCast(BddMod.Get_Plugin(GesFine.Const_PluginQuote, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView), Me.strTransactionInput.iIdSecurity)
+                strSecurityInfo = BddMod.Get_SecurityData(CType(BddMod.Get_Plugin(GesFine.Const_PluginQuote, True).ReturnControlOfItems, TreeView), Me.strTransactionInput.iIdSecurity)
             End If
 
             If Me.strTransactionInput.iIdAccount > 0 Then
@@ -108,7 +108,7 @@ Partial Public Class F_TSOAddDelShare
 
             Me.strTransactionInput = strTSOSelected
 
-            strSecurityInfo = BddMod.Get_SecurityData(CType(DirectCast(BddMod.Get_Plugin(GesFine.Const_PluginQuote, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView), Me.strTransactionInput.iIdSecurity)
+            strSecurityInfo = BddMod.Get_SecurityData(CType(BddMod.Get_Plugin(GesFine.Const_PluginQuote, True).ReturnControlOfItems, TreeView), Me.strTransactionInput.iIdSecurity)
             strAccountInfo = BddMod.Get_AccountData(Me.strTransactionInput.iIdAccount)
 
             Subscribe_Events()
@@ -633,7 +633,7 @@ Partial Public Class F_TSOAddDelShare
             ' This is skipped while bGlobalInProgress is set, which is the flag passed to the
             ' combo loaders.
             If Not bGlobalInProgress Then
-                Me.strSecurityInfo = BddMod.Get_SecurityData(CType(DirectCast(BddMod.Get_Plugin(GesFine.Const_PluginQuote, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView), CType(Me.CB_Security.SelectedValue, Integer))
+                Me.strSecurityInfo = BddMod.Get_SecurityData(CType(BddMod.Get_Plugin(GesFine.Const_PluginQuote, True).ReturnControlOfItems, TreeView), CType(Me.CB_Security.SelectedValue, Integer))
             End If
 
         Catch ex As Exception

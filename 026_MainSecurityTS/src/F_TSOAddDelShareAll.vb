@@ -294,7 +294,7 @@ Public Class F_TSOAddDelShareAll
 
                         '---------------------------------------------------------------------
                         'recuperation du treeview
-                        Dim TV_Temp As TreeView = CType(CType(Get_Plugin(PlugInTS_Share, True), PluginUIInterface.IPlugin).ReturnControlOfItems(), TreeView)
+                        Dim TV_Temp As TreeView = CType(Get_Plugin(PlugInTS_Share, True).ReturnControlOfItems(), TreeView)
 
                         'recuperation de la liste d'id des valeurs : security list
                         Dim strIdList As String = Get_SecurityListIdCheckedFromIdList(TV_Temp, Get_SecurityListCheck(TV_Temp, String.Empty).iIdList, True)

@@ -20,7 +20,7 @@ Public Class F_TSOConversion
         Try
             strTSOSelectedOrigin = strTSOSelected
             If strTSOSelectedOrigin.iIdSecurity > 0 Then
-                Dim TVwSearch As TreeView = CType(Get_Plugin(My.Resources.XX02GF_Title_TreeView, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+                Dim TVwSearch As TreeView = Get_Plugin(My.Resources.XX02GF_Title_TreeView, True).ReturnControlOfItems()
                 strSecuritySource = Get_SecurityData(TVwSearch, strTSOSelectedOrigin.iIdSecurity)
             End If
             If strTSOSelectedOrigin.iIdAccount > 0 Then
@@ -61,7 +61,7 @@ Public Class F_TSOConversion
             If (strTSOSelectedOrigin.oKindLink = TSOLinkType.Transaction) AndAlso (strTSOSelectedOrigin.iIdLinkTransaction > 0) Then
                 strTSOSelected_Link = Get_TSOData(strTSOSelectedOrigin.iIdLinkTransaction)
             End If
-            Dim TVwSearch As TreeView = CType(Get_Plugin(My.Resources.XX02GF_Title_TreeView, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+            Dim TVwSearch As TreeView = Get_Plugin(My.Resources.XX02GF_Title_TreeView, True).ReturnControlOfItems()
             strAccount = Get_AccountData(strTSOSelectedOrigin.iIdAccount)
             Set_Properties()
             Set_LayoutTexts(Me)
@@ -488,7 +488,7 @@ Public Class F_TSOConversion
         Try
             ' Ignored while bGlobalInProgress is True, the same flag passed to the combo loaders.
             If SecurityTSVariable.bGlobalInProgress = False Then
-                Dim TVwSearch As TreeView = CType(Get_Plugin(My.Resources.XX02GF_Title_TreeView, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+                Dim TVwSearch As TreeView = Get_Plugin(My.Resources.XX02GF_Title_TreeView, True).ReturnControlOfItems()
                 strSecuritySource = Get_SecurityData(TVwSearch, CInt(CB_SecuritySource.SelectedValue))
             End If
         Catch ex As Exception
@@ -503,7 +503,7 @@ Public Class F_TSOConversion
     Private Sub CB_SecurityTarget_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             If SecurityTSVariable.bGlobalInProgress = False Then
-                Dim TVwSearch As TreeView = CType(Get_Plugin(My.Resources.XX02GF_Title_TreeView, True), PluginUIInterface.IPlugin).ReturnControlOfItems()
+                Dim TVwSearch As TreeView = Get_Plugin(My.Resources.XX02GF_Title_TreeView, True).ReturnControlOfItems()
                 strSecurityTarget = Get_SecurityData(TVwSearch, CInt(CB_SecurityTarget.SelectedValue))
             End If
         Catch ex As Exception

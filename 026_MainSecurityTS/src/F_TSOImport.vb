@@ -107,7 +107,7 @@ Public Class F_TSOImport
                 .PrimaryKey = {oDataSetMain.Tables("ComboAcc").Columns(stColID)}
             End With
             ' Load transactions from plug-in of securities
-            oTreeView = CType(CType(Get_Plugin(stPlgCodeIdSymbol, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
+            oTreeView = CType(Get_Plugin(stPlgCodeIdSymbol, True).ReturnControlOfItems, TreeView)
             ' The SortedList is read with the keys 1 to Count. The same number becomes the row id,
             ' so ids start at 1.
             For iCycle = 1 To oListTSImport.Count
@@ -697,7 +697,7 @@ Public Class F_TSOImport
                                         oRM.GetString("stApplicationError"),
                                         MessageBoxButtons.OK, MessageBoxIcon.Hand)
                     Else
-                        oTreeView = CType(CType(Get_Plugin(stPlgCodeIdSymbol, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
+                        oTreeView = CType(Get_Plugin(stPlgCodeIdSymbol, True).ReturnControlOfItems, TreeView)
                         ' Test if current data of securities exists for the holder associated
                         oListSS = {}
                         stIList = String.Empty
@@ -1222,7 +1222,7 @@ Public Class F_TSOImport
                             ' Get data
                             stSecurity = [oR](stColSecurity).ToString
                             ' Data securities
-                            oTreeView = CType(CType(Get_Plugin(stPlgCodeIdSymbol, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
+                            oTreeView = CType(Get_Plugin(stPlgCodeIdSymbol, True).ReturnControlOfItems, TreeView)
                             oSecurity = Get_SecurityData(oTreeView, CInt(stIdSecurity))
                             ' The chosen security is applied to every import row with the same
                             ' label in stColSecurity, not only to the clicked row. Each such row

@@ -56,7 +56,7 @@ Public Class F_TSOOption
             strTSOData = strTSOSelected
             strTSOStockOptionData = strTSOStockOptionSelected
 
-            Dim oTreeViewSecurities As TreeView = CType(DirectCast(Get_Plugin("categorization", True), IPlugin).ReturnControlOfItems(), TreeView)
+            Dim oTreeViewSecurities As TreeView = CType(Get_Plugin("categorization", True).ReturnControlOfItems(), TreeView)
             strSecurityData = Get_SecurityData(oTreeViewSecurities, strTSOData.iIdSecurity)
             L_Currency.Text = strSecurityData.stCurrency
 
@@ -65,7 +65,7 @@ Public Class F_TSOOption
             ' the combo is disabled, and the account itself receives the cash movement (see
             ' Ok_Click).
             If strAccountData.Kind = AType.Titre Then
-                Dim oTreeViewAccount As TreeView = CType(DirectCast(Get_Plugin("portfolio", True), IPlugin).ReturnControlOfItems(), TreeView)
+                Dim oTreeViewAccount As TreeView = CType(Get_Plugin("portfolio", True).ReturnControlOfItems(), TreeView)
                 strAccountAssociatedData = Get_AccountAssociate(oTreeViewAccount, strAccountData)
             Else
                 CB_AccountAssociated.Enabled = False
@@ -115,7 +115,7 @@ Public Class F_TSOOption
         Try
             strTSOData = strTSOSelected
 
-            Dim oTreeViewSecurities As TreeView = CType(DirectCast(Get_Plugin("categorization", True), IPlugin).ReturnControlOfItems(), TreeView)
+            Dim oTreeViewSecurities As TreeView = CType(Get_Plugin("categorization", True).ReturnControlOfItems(), TreeView)
             strSecurityData = Get_SecurityData(oTreeViewSecurities, strTSOData.iIdSecurity)
             L_Currency.Text = strSecurityData.stCurrency
 
@@ -124,7 +124,7 @@ Public Class F_TSOOption
                 ' The associated account is resolved only from a linked transaction with a
                 ' positive id. Otherwise the field keeps whatever value it already had.
                 If strTSOData.oKindLink = TSOLinkType.Transaction AndAlso strTSOData.iIdLinkTransaction > 0 Then
-                    Dim oTreeViewAccount As TreeView = CType(DirectCast(Get_Plugin("portfolio", True), IPlugin).ReturnControlOfItems(), TreeView)
+                    Dim oTreeViewAccount As TreeView = CType(Get_Plugin("portfolio", True).ReturnControlOfItems(), TreeView)
                     strAccountAssociatedData = Get_AccountAssociate(oTreeViewAccount, Get_AccountFromIdTransaction(strTSOData.iIdLinkTransaction, TCorTCPorTSO.TC, False))
                 End If
             Else

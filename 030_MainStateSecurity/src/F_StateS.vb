@@ -282,7 +282,7 @@ Partial Public Class F_StateS
                                    Me.oDTP_DateReference.Value.Date, True, m_stCurrency, True)
 
                     'Recupère le treeview dans Accountlist.dll
-                    Dim m_oTreeView As TreeView = CType(CType(GesFineBdd.BddMod.Get_Plugin("AccountList", True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
+                    Dim m_oTreeView As TreeView = CType(GesFineBdd.BddMod.Get_Plugin("AccountList", True).ReturnControlOfItems, TreeView)
                     ' Arguments bind by position: CalcValueDate fills statNbValue_Array,
                     ' CalcValueClose fills statNbPru_Array and CalcValuePRU fills
                     ' statNbClose_Array. LoadGraph is called with the same order here and from

@@ -400,7 +400,7 @@ Partial Public Class F_StateTS
 
                 Dim stWhere As String = Get_SQLWhereFromDataTable(stFLD_ACCOUNTID, stNameResultTable, oDataSetMain, False)
 
-                Dim tgv As TreeView = CType(CType(Get_Plugin(stPLUGIN_UI_PORTFOLIOACTIVE, True), IPlugin).ReturnControlOfItems, TreeView)
+                Dim tgv As TreeView = CType(Get_Plugin(stPLUGIN_UI_PORTFOLIOACTIVE, True).ReturnControlOfItems, TreeView)
                 Dim ssSecurity() As SecurityStock = Get_SecurityStructureFromSecurityId(tgv, stWhere)
 
                 ' Stays an empty array when the table gives no period keys. The helper returns the
@@ -745,7 +745,7 @@ Partial Public Class F_StateTS
 
                 Dim stWhere As String = Get_SQLWhereFromDataTable(stFLD_ACCOUNTID, stNameResultTable, oDataSetMain, False)
 
-                Dim tgv As TreeView = CType(CType(Get_Plugin(stPLUGIN_UI_PORTFOLIOACTIVE, True), IPlugin).ReturnControlOfItems, TreeView)
+                Dim tgv As TreeView = CType(Get_Plugin(stPLUGIN_UI_PORTFOLIOACTIVE, True).ReturnControlOfItems, TreeView)
                 Dim ssSecurity() As SecurityStock = Get_SecurityStructureFromSecurityId(tgv, stWhere)
 
                 Load_Grid(stClickedTab, False, stNameResultTable, stCurrencyName, ssSecurity, CType(CType(Me.Controls(0), AdvancedDataGridView.TreeGridView).Tag, String()))
