@@ -12,7 +12,7 @@ Partial Public Class F_SM
             ' Handlers are wired only while the form is not yet created, so calls made after
             ' creation add nothing. Two calls before creation would attach every handler twice.
             If Not Created Then
-                AddHandler LblIcon.Click, AddressOf Button_UnSelectSecurity_Click
+                AddHandler LblSecurity.Click, AddressOf Button_UnSelectSecurity_Click
                 AddHandler LblTitreSelect.Click, AddressOf Button_SizeUp_Click
                 AddHandler SplitContainer1.Panel1.Click, AddressOf Button_SizeDown_Click
                 AddHandler CtrlTreeView1.AfterCheck, AddressOf TVSecurity_AfterCheck
@@ -20,31 +20,31 @@ Partial Public Class F_SM
                 AddHandler CtrlTreeView1.NodeMouseDoubleClick, AddressOf TV_S_NodeMouseDoubleClick
                 AddHandler CtrlTreeView1.NodeMouseClick, AddressOf TVSecurity_MouseClick
                 AddHandler CtrlTreeView1.MouseMove, AddressOf TVSecurity_MouseMove
-                AddHandler ToolStripTextBox1.KeyPress, AddressOf TSTB_S_Search_KeyPress
-                AddHandler TsbRecherche.Click, AddressOf mnContext_TvNew_Click
-                AddHandler TsbInverserselection.Click, AddressOf VSToolStripdt_bt_Refresh_Click
-                AddHandler tlbSupprimerSelect.Click, AddressOf Btn_S_Add_Click
-                AddHandler ToolStripButton2.Click, AddressOf Btn_S_SubAdd_Click
+                AddHandler TextBoxSearch.KeyPress, AddressOf TSTB_S_Search_KeyPress
+                AddHandler TsbErase.Click, AddressOf mnContext_TvNew_Click
+                AddHandler TsbRefresh.Click, AddressOf VSToolStripdt_bt_Refresh_Click
+                AddHandler tlbAdd.Click, AddressOf Btn_S_Add_Click
+                AddHandler tlbSubAdd.Click, AddressOf Btn_S_SubAdd_Click
                 AddHandler tlbEditerSelect.Click, AddressOf Btn_S_Modify_Click
-                AddHandler tlbSauvegarderSelect.Click, AddressOf Btn_S_ModifyBoard_Click
+                AddHandler tlbModifyBoard.Click, AddressOf Btn_S_ModifyBoard_Click
                 AddHandler tlbSelectionnerTous.Click, AddressOf mnContext_TvSelect_Click
                 AddHandler tlbDeselectionnerTous.Click, AddressOf mnContext_TvUnSelect_Click
-                AddHandler ToolStripButton1.Click, AddressOf mnContext_TvUndo_Click
-                AddHandler tlbInvertSelect.Click, AddressOf mnContext_TvRedo_Click
-                AddHandler ToolStrip3.Resize, AddressOf Tool_S_Search_Resize
+                AddHandler tlbCollapse.Click, AddressOf mnContext_TvUndo_Click
+                AddHandler tlbExpand.Click, AddressOf mnContext_TvRedo_Click
+                AddHandler SearchToolStrip.Resize, AddressOf Tool_S_Search_Resize
                 AddHandler PB_S_Multiaxis.MouseHover, AddressOf PB_S_Multiaxis_MouseHover
-                AddHandler mnuDécocher.Click, AddressOf TSMI_S_Modify_Click
-                AddHandler mnuNomModule.Click, AddressOf Btn_S_Modify_Board_Click
+                AddHandler mnuModify.Click, AddressOf TSMI_S_Modify_Click
+                AddHandler mnuModifyBoard.Click, AddressOf Btn_S_Modify_Board_Click
                 AddHandler mnuSelectionnerTous.Click, AddressOf mnContext_TvSelect_Click
-                AddHandler mnuCacher.Click, AddressOf mnContext_TvUnSelect_Click
-                AddHandler mnuDeselectionnerTous.Click, AddressOf mnContext_TvUndo_Click
-                AddHandler mnuInverserSélection.Click, AddressOf mnContext_TvRedo_Click
-                AddHandler AnnulerInversionToolStripMenuItem.Click, AddressOf TV_S_AddNode_Click
-                AddHandler ToolStripMenuItem2.Click, AddressOf TV_S_AddSubNode_Click
-                AddHandler SupprimerLaPermissionToolStripMenuItem.Click, AddressOf TV_S_btnCopy_Click
-                AddHandler RechercherToolStripMenuItem.Click, AddressOf VSToolStripdt_bt_IdList_Click
-                AddHandler ToolStripMenuItem4.Click, AddressOf TV_S_DeleteNode_Click
-                AddHandler ToolStripMenuItem3.Click, AddressOf mnContext_TvRemove_Click
+                AddHandler mnuDeselectionnerTous.Click, AddressOf mnContext_TvUnSelect_Click
+                AddHandler mnuCollapse.Click, AddressOf mnContext_TvUndo_Click
+                AddHandler mnuExpand.Click, AddressOf mnContext_TvRedo_Click
+                AddHandler AddToolStripMenuItem.Click, AddressOf TV_S_AddNode_Click
+                AddHandler SubAddToolStripMenuItem.Click, AddressOf TV_S_AddSubNode_Click
+                AddHandler CopyToolStripMenuItem.Click, AddressOf TV_S_btnCopy_Click
+                AddHandler AssociateToolStripMenuItem.Click, AddressOf VSToolStripdt_bt_IdList_Click
+                AddHandler DeleteToolStripMenuItem.Click, AddressOf TV_S_DeleteNode_Click
+                AddHandler RemoveToolStripMenuItem.Click, AddressOf mnContext_TvRemove_Click
                 AddHandler ContextMenuStrip1.Opening, AddressOf TVSecurityAfterSelect
                 AddHandler ContextMenuStrip1.Closed, AddressOf SecurityContext_Opening
             End If
@@ -58,32 +58,32 @@ Partial Public Class F_SM
     Public Function Translate_F_SM(ByVal oF_SM As F_SM) As Boolean
         Try
             ' The tooltip joins two resource strings, the hint text followed by its newline hint.
-            oF_SM.ToolStripTextBox1.ToolTipText = oRM.GetString("AdvancedTextToolTip") & oRM.GetString("NewLineHint")
-            oF_SM.LblIcon.Text = oRM.GetString("str_Security")
-            oF_SM.TsbInverserselection.Text = oRM.GetString("TV_Command_Refresh")
-            oF_SM.TsbRecherche.Text = oRM.GetString("TV_Command_Erase")
-            oF_SM.tlbSupprimerSelect.Text = oRM.GetString("TV_Command_Add")
-            oF_SM.ToolStripButton2.Text = oRM.GetString("TV_Command_SubAdd")
+            oF_SM.TextBoxSearch.ToolTipText = oRM.GetString("AdvancedTextToolTip") & oRM.GetString("NewLineHint")
+            oF_SM.LblSecurity.Text = oRM.GetString("str_Security")
+            oF_SM.TsbRefresh.Text = oRM.GetString("TV_Command_Refresh")
+            oF_SM.TsbErase.Text = oRM.GetString("TV_Command_Erase")
+            oF_SM.tlbAdd.Text = oRM.GetString("TV_Command_Add")
+            oF_SM.tlbSubAdd.Text = oRM.GetString("TV_Command_SubAdd")
             oF_SM.tlbEditerSelect.Text = oRM.GetString("TV_Command_Modify")
-            oF_SM.tlbSauvegarderSelect.Text = oRM.GetString("AddValueToolTip")
+            oF_SM.tlbModifyBoard.Text = oRM.GetString("AddValueToolTip")
             oF_SM.tlbSelectionnerTous.Text = oRM.GetString("SelectAll")
             oF_SM.tlbDeselectionnerTous.Text = oRM.GetString("UnselectAll")
-            oF_SM.tlbInvertSelect.Text = oRM.GetString("TV_Command_Expand")
-            oF_SM.ToolStripButton1.Text = oRM.GetString("Btn_SearchAll_Collapse")
-            oF_SM.mnuDécocher.Text = oRM.GetString("TV_Command_Modify")
-            oF_SM.mnuNomModule.Text = oRM.GetString("AddValueToolTip")
-            oF_SM.SupprimerLaPermissionToolStripMenuItem.Text = oRM.GetString("TV_Command_CopySelected")
+            oF_SM.tlbExpand.Text = oRM.GetString("TV_Command_Expand")
+            oF_SM.tlbCollapse.Text = oRM.GetString("Btn_SearchAll_Collapse")
+            oF_SM.mnuModify.Text = oRM.GetString("TV_Command_Modify")
+            oF_SM.mnuModifyBoard.Text = oRM.GetString("AddValueToolTip")
+            oF_SM.CopyToolStripMenuItem.Text = oRM.GetString("TV_Command_CopySelected")
             oF_SM.mnuSelectionnerTous.Text = oRM.GetString("SelectAll")
-            oF_SM.mnuCacher.Text = oRM.GetString("UnselectAll")
-            oF_SM.mnuInverserSélection.Text = oRM.GetString("TV_Command_Expand")
-            oF_SM.mnuDeselectionnerTous.Text = oRM.GetString("Btn_SearchAll_Collapse")
-            oF_SM.AnnulerInversionToolStripMenuItem.Text = oRM.GetString("TV_Command_Add")
-            oF_SM.ToolStripMenuItem2.Text = oRM.GetString("TV_Command_SubAdd")
-            oF_SM.RechercherToolStripMenuItem.Text = oRM.GetString("TV_Command_Associate")
-            oF_SM.ToolStripMenuItem4.Text = oRM.GetString("TV_Command_DeleteSelected")
+            oF_SM.mnuDeselectionnerTous.Text = oRM.GetString("UnselectAll")
+            oF_SM.mnuExpand.Text = oRM.GetString("TV_Command_Expand")
+            oF_SM.mnuCollapse.Text = oRM.GetString("Btn_SearchAll_Collapse")
+            oF_SM.AddToolStripMenuItem.Text = oRM.GetString("TV_Command_Add")
+            oF_SM.SubAddToolStripMenuItem.Text = oRM.GetString("TV_Command_SubAdd")
+            oF_SM.AssociateToolStripMenuItem.Text = oRM.GetString("TV_Command_Associate")
+            oF_SM.DeleteToolStripMenuItem.Text = oRM.GetString("TV_Command_DeleteSelected")
             ' The resource text is a format string, and the localized board word fills its first
             ' placeholder.
-            oF_SM.ToolStripMenuItem3.Text = String.Format(oRM.GetString("TV_Command_DeleteWithoutList"), oRM.GetString("str_Board"))
+            oF_SM.RemoveToolStripMenuItem.Text = String.Format(oRM.GetString("TV_Command_DeleteWithoutList"), oRM.GetString("str_Board"))
 
             ' The plugin tables are refreshed only once the window handle exists. Before that,
             ' only the texts change.
@@ -118,33 +118,33 @@ Partial Public Class F_SM
 
             ' Toolbar buttons and context menu items take the same keys from the shared generic
             ' list, so each command looks alike in both places.
-            oF_SM.TsbInverserselection.Image = oIcon.ImageList_generic.Images.Item(IMG_REFRESH)
-            oF_SM.TsbRecherche.Image = oIcon.ImageList_generic.Images.Item(IMG_ERASE)
-            oF_SM.tlbSupprimerSelect.Image = oIcon.ImageList_generic.Images.Item(IMG_ADD)
-            oF_SM.ToolStripButton2.Image = oIcon.ImageList_generic.Images.Item(IMG_SUBADD)
+            oF_SM.TsbRefresh.Image = oIcon.ImageList_generic.Images.Item(IMG_REFRESH)
+            oF_SM.TsbErase.Image = oIcon.ImageList_generic.Images.Item(IMG_ERASE)
+            oF_SM.tlbAdd.Image = oIcon.ImageList_generic.Images.Item(IMG_ADD)
+            oF_SM.tlbSubAdd.Image = oIcon.ImageList_generic.Images.Item(IMG_SUBADD)
             oF_SM.tlbEditerSelect.Image = oIcon.ImageList_generic.Images.Item(IMG_LINK)
-            oF_SM.tlbSauvegarderSelect.Image = oIcon.ImageList_generic.Images.Item(IMG_EDIT)
-            oF_SM.tlbInvertSelect.Image = oIcon.ImageList_generic.Images.Item(IMG_EXPAND)
-            oF_SM.ToolStripButton1.Image = oIcon.ImageList_generic.Images.Item(IMG_COLLAPSE)
+            oF_SM.tlbModifyBoard.Image = oIcon.ImageList_generic.Images.Item(IMG_EDIT)
+            oF_SM.tlbExpand.Image = oIcon.ImageList_generic.Images.Item(IMG_EXPAND)
+            oF_SM.tlbCollapse.Image = oIcon.ImageList_generic.Images.Item(IMG_COLLAPSE)
             ' Check all uses the unlock image and uncheck all uses the lock image. Keep the button
             ' and the menu item on the same pair.
             oF_SM.tlbSelectionnerTous.Image = oIcon.ImageList_generic.Images.Item(IMG_UNLOCK)
             oF_SM.tlbDeselectionnerTous.Image = oIcon.ImageList_generic.Images.Item(IMG_LOCK)
-            oF_SM.AnnulerInversionToolStripMenuItem.Image = oIcon.ImageList_generic.Images.Item(IMG_ADD)
-            oF_SM.ToolStripMenuItem2.Image = oIcon.ImageList_generic.Images.Item(IMG_SUBADD)
-            oF_SM.ToolStripMenuItem4.Image = oIcon.ImageList_generic.Images.Item(IMG_DELETE)
-            oF_SM.mnuDécocher.Image = oIcon.ImageList_generic.Images.Item(IMG_LINK)
-            oF_SM.mnuNomModule.Image = oIcon.ImageList_generic.Images.Item(IMG_EDIT)
-            oF_SM.mnuInverserSélection.Image = oIcon.ImageList_generic.Images.Item(IMG_EXPAND)
-            oF_SM.mnuDeselectionnerTous.Image = oIcon.ImageList_generic.Images.Item(IMG_COLLAPSE)
+            oF_SM.AddToolStripMenuItem.Image = oIcon.ImageList_generic.Images.Item(IMG_ADD)
+            oF_SM.SubAddToolStripMenuItem.Image = oIcon.ImageList_generic.Images.Item(IMG_SUBADD)
+            oF_SM.DeleteToolStripMenuItem.Image = oIcon.ImageList_generic.Images.Item(IMG_DELETE)
+            oF_SM.mnuModify.Image = oIcon.ImageList_generic.Images.Item(IMG_LINK)
+            oF_SM.mnuModifyBoard.Image = oIcon.ImageList_generic.Images.Item(IMG_EDIT)
+            oF_SM.mnuExpand.Image = oIcon.ImageList_generic.Images.Item(IMG_EXPAND)
+            oF_SM.mnuCollapse.Image = oIcon.ImageList_generic.Images.Item(IMG_COLLAPSE)
             oF_SM.mnuSelectionnerTous.Image = oIcon.ImageList_generic.Images.Item(IMG_UNLOCK)
-            oF_SM.mnuCacher.Image = oIcon.ImageList_generic.Images.Item(IMG_LOCK)
+            oF_SM.mnuDeselectionnerTous.Image = oIcon.ImageList_generic.Images.Item(IMG_LOCK)
 
             ' The split container gets the security background, while the tree keeps the general
             ' background set below.
             Call Color_PluginSelect(oF_SM.SplitContainer1, [GesFineColor].ColorBackSecurity)
             oF_SM.CtrlTreeView1.BackColor = [GesFineColor].ColorBack
-            oF_SM.LblIcon.ForeColor = [GesFineColor].ColorTextTitle
+            oF_SM.LblSecurity.ForeColor = [GesFineColor].ColorTextTitle
             oF_SM.CtrlTreeView1.ForeColor = [GesFineColor].ColorText
             oF_SM.LblTitreSelect.ForeColor = [GesFineColor].ColorTextTitleSelect
 

@@ -17,38 +17,38 @@ Partial Public Class F_SM
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
-        Me.LblIcon = New System.Windows.Forms.Label
+        Me.LblSecurity = New System.Windows.Forms.Label
         Me.LblTitreSelect = New System.Windows.Forms.Label
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.tlbEditerSelect = New System.Windows.Forms.ToolStripButton
-        Me.tlbSauvegarderSelect = New System.Windows.Forms.ToolStripButton
-        Me.tlbInvertSelect = New System.Windows.Forms.ToolStripButton
+        Me.tlbModifyBoard = New System.Windows.Forms.ToolStripButton
+        Me.tlbExpand = New System.Windows.Forms.ToolStripButton
         Me.tlbSelectionnerTous = New System.Windows.Forms.ToolStripButton
         Me.tlbDeselectionnerTous = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
-        Me.tlbSupprimerSelect = New System.Windows.Forms.ToolStripButton
+        Me.tlbCollapse = New System.Windows.Forms.ToolStripButton
+        Me.tlbSubAdd = New System.Windows.Forms.ToolStripButton
+        Me.tlbAdd = New System.Windows.Forms.ToolStripButton
         Me.CtrlTreeView1 = New GesFineClass.BufferedTreeView
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.mnuDécocher = New System.Windows.Forms.ToolStripMenuItem
-        Me.mnuNomModule = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuModify = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuModifyBoard = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuSéparateur3 = New System.Windows.Forms.ToolStripSeparator
-        Me.mnuCacher = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuDeselectionnerTous = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuSelectionnerTous = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
-        Me.mnuDeselectionnerTous = New System.Windows.Forms.ToolStripMenuItem
-        Me.mnuInverserSélection = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuCollapse = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuExpand = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
-        Me.AnnulerInversionToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
-        Me.SupprimerLaPermissionToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.RechercherToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStrip3 = New System.Windows.Forms.ToolStrip
-        Me.TsbInverserselection = New System.Windows.Forms.ToolStripButton
-        Me.TsbRecherche = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripTextBox1 = New System.Windows.Forms.ToolStripTextBox
+        Me.AddToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.SubAddToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.CopyToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.AssociateToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.DeleteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.RemoveToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.SearchToolStrip = New System.Windows.Forms.ToolStrip
+        Me.TsbRefresh = New System.Windows.Forms.ToolStripButton
+        Me.TsbErase = New System.Windows.Forms.ToolStripButton
+        Me.TextBoxSearch = New System.Windows.Forms.ToolStripTextBox
         Me.HelpProvider1 = New System.Windows.Forms.HelpProvider
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SplitContainer1.Panel1.SuspendLayout()
@@ -56,7 +56,7 @@ Partial Public Class F_SM
         Me.SplitContainer1.SuspendLayout()
         Me.ToolStrip1.SuspendLayout()
         Me.ContextMenuStrip1.SuspendLayout()
-        Me.ToolStrip3.SuspendLayout()
+        Me.SearchToolStrip.SuspendLayout()
         Me.SuspendLayout()
         '
         'SplitContainer1
@@ -70,28 +70,28 @@ Partial Public Class F_SM
         '
         'SplitContainer1.Panel1
         '
-        Me.SplitContainer1.Panel1.Controls.Add(Me.LblIcon)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.LblSecurity)
         Me.SplitContainer1.Panel1.Controls.Add(Me.LblTitreSelect)
         Me.SplitContainer1.Panel1.Controls.Add(Me.ToolStrip1)
         '
         'SplitContainer1.Panel2
         '
         Me.SplitContainer1.Panel2.Controls.Add(Me.CtrlTreeView1)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.ToolStrip3)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.SearchToolStrip)
         Me.SplitContainer1.Size = New System.Drawing.Size(214, 262)
         Me.SplitContainer1.SplitterDistance = 51
         Me.SplitContainer1.SplitterWidth = 1
         Me.SplitContainer1.TabIndex = 1
         '
-        'LblIcon
+        'LblSecurity
         '
-        Me.LblIcon.AutoSize = True
-        Me.LblIcon.BackColor = System.Drawing.Color.Transparent
-        Me.LblIcon.Location = New System.Drawing.Point(3, 6)
-        Me.LblIcon.Name = "LblIcon"
-        Me.LblIcon.Size = New System.Drawing.Size(53, 13)
-        Me.LblIcon.TabIndex = 1
-        Me.LblIcon.Text = "BibliothèqueNom"
+        Me.LblSecurity.AutoSize = True
+        Me.LblSecurity.BackColor = System.Drawing.Color.Transparent
+        Me.LblSecurity.Location = New System.Drawing.Point(3, 6)
+        Me.LblSecurity.Name = "LblIcon"
+        Me.LblSecurity.Size = New System.Drawing.Size(53, 13)
+        Me.LblSecurity.TabIndex = 1
+        Me.LblSecurity.Text = "BibliothèqueNom"
         '
         'LblTitreSelect
         '
@@ -110,7 +110,7 @@ Partial Public Class F_SM
         Me.ToolStrip1.AutoSize = False
         Me.ToolStrip1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tlbEditerSelect, Me.tlbSauvegarderSelect, Me.tlbInvertSelect, Me.tlbSelectionnerTous, Me.tlbDeselectionnerTous, Me.ToolStripButton1, Me.ToolStripButton2, Me.tlbSupprimerSelect})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tlbEditerSelect, Me.tlbModifyBoard, Me.tlbExpand, Me.tlbSelectionnerTous, Me.tlbDeselectionnerTous, Me.tlbCollapse, Me.tlbSubAdd, Me.tlbAdd})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 26)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
@@ -125,20 +125,20 @@ Partial Public Class F_SM
         Me.tlbEditerSelect.Name = "tlbEditerSelect"
         Me.tlbEditerSelect.Size = New System.Drawing.Size(23, 22)
         '
-        'tlbSauvegarderSelect
+        'tlbModifyBoard
         '
-        Me.tlbSauvegarderSelect.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.tlbSauvegarderSelect.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tlbSauvegarderSelect.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.tlbSauvegarderSelect.Name = "tlbSauvegarderSelect"
-        Me.tlbSauvegarderSelect.Size = New System.Drawing.Size(23, 22)
+        Me.tlbModifyBoard.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.tlbModifyBoard.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbModifyBoard.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbModifyBoard.Name = "tlbSauvegarderSelect"
+        Me.tlbModifyBoard.Size = New System.Drawing.Size(23, 22)
         '
-        'tlbInvertSelect
+        'tlbExpand
         '
-        Me.tlbInvertSelect.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tlbInvertSelect.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.tlbInvertSelect.Name = "tlbInvertSelect"
-        Me.tlbInvertSelect.Size = New System.Drawing.Size(23, 22)
+        Me.tlbExpand.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbExpand.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbExpand.Name = "tlbInvertSelect"
+        Me.tlbExpand.Size = New System.Drawing.Size(23, 22)
         '
         'tlbSelectionnerTous
         '
@@ -154,28 +154,28 @@ Partial Public Class F_SM
         Me.tlbDeselectionnerTous.Name = "tlbDeselectionnerTous"
         Me.tlbDeselectionnerTous.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton1
+        'tlbCollapse
         '
-        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton1.Name = "ToolStripButton1"
-        Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
+        Me.tlbCollapse.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbCollapse.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbCollapse.Name = "ToolStripButton1"
+        Me.tlbCollapse.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton2
+        'tlbSubAdd
         '
-        Me.ToolStripButton2.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton2.Name = "ToolStripButton2"
-        Me.ToolStripButton2.Size = New System.Drawing.Size(23, 22)
+        Me.tlbSubAdd.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.tlbSubAdd.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbSubAdd.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbSubAdd.Name = "ToolStripButton2"
+        Me.tlbSubAdd.Size = New System.Drawing.Size(23, 22)
         '
-        'tlbSupprimerSelect
+        'tlbAdd
         '
-        Me.tlbSupprimerSelect.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.tlbSupprimerSelect.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tlbSupprimerSelect.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.tlbSupprimerSelect.Name = "tlbSupprimerSelect"
-        Me.tlbSupprimerSelect.Size = New System.Drawing.Size(23, 22)
+        Me.tlbAdd.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.tlbAdd.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tlbAdd.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tlbAdd.Name = "tlbSupprimerSelect"
+        Me.tlbAdd.Size = New System.Drawing.Size(23, 22)
         '
         'CtrlTreeView1
         '
@@ -191,32 +191,32 @@ Partial Public Class F_SM
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuDécocher, Me.mnuNomModule, Me.mnuSéparateur3, Me.mnuCacher, Me.mnuSelectionnerTous, Me.ToolStripSeparator3, Me.mnuDeselectionnerTous, Me.mnuInverserSélection, Me.ToolStripSeparator4, Me.AnnulerInversionToolStripMenuItem, Me.ToolStripMenuItem2, Me.SupprimerLaPermissionToolStripMenuItem, Me.RechercherToolStripMenuItem, Me.ToolStripMenuItem4, Me.ToolStripMenuItem3})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuModify, Me.mnuModifyBoard, Me.mnuSéparateur3, Me.mnuDeselectionnerTous, Me.mnuSelectionnerTous, Me.ToolStripSeparator3, Me.mnuCollapse, Me.mnuExpand, Me.ToolStripSeparator4, Me.AddToolStripMenuItem, Me.SubAddToolStripMenuItem, Me.CopyToolStripMenuItem, Me.AssociateToolStripMenuItem, Me.DeleteToolStripMenuItem, Me.RemoveToolStripMenuItem})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(400, 286)
         '
-        'mnuDécocher
+        'mnuModify
         '
-        Me.mnuDécocher.Name = "mnuDécocher"
-        Me.mnuDécocher.Size = New System.Drawing.Size(399, 22)
-        Me.mnuDécocher.Text = "&Décocher"
+        Me.mnuModify.Name = "mnuDécocher"
+        Me.mnuModify.Size = New System.Drawing.Size(399, 22)
+        Me.mnuModify.Text = "&Décocher"
         '
-        'mnuNomModule
+        'mnuModifyBoard
         '
-        Me.mnuNomModule.Name = "mnuNomModule"
-        Me.mnuNomModule.Size = New System.Drawing.Size(399, 22)
-        Me.mnuNomModule.Text = "Afficher les noms dans le module"
+        Me.mnuModifyBoard.Name = "mnuNomModule"
+        Me.mnuModifyBoard.Size = New System.Drawing.Size(399, 22)
+        Me.mnuModifyBoard.Text = "Afficher les noms dans le module"
         '
         'mnuSéparateur3
         '
         Me.mnuSéparateur3.Name = "mnuSéparateur3"
         Me.mnuSéparateur3.Size = New System.Drawing.Size(396, 6)
         '
-        'mnuCacher
+        'mnuDeselectionnerTous
         '
-        Me.mnuCacher.Name = "mnuCacher"
-        Me.mnuCacher.Size = New System.Drawing.Size(399, 22)
-        Me.mnuCacher.Text = "Montrer que les modules sélectionnés"
+        Me.mnuDeselectionnerTous.Name = "mnuCacher"
+        Me.mnuDeselectionnerTous.Size = New System.Drawing.Size(399, 22)
+        Me.mnuDeselectionnerTous.Text = "Montrer que les modules sélectionnés"
         '
         'mnuSelectionnerTous
         '
@@ -229,92 +229,92 @@ Partial Public Class F_SM
         Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
         Me.ToolStripSeparator3.Size = New System.Drawing.Size(396, 6)
         '
-        'mnuDeselectionnerTous
+        'mnuCollapse
         '
-        Me.mnuDeselectionnerTous.Name = "mnuDeselectionnerTous"
-        Me.mnuDeselectionnerTous.Size = New System.Drawing.Size(399, 22)
-        Me.mnuDeselectionnerTous.Text = "Désélectionner tout"
+        Me.mnuCollapse.Name = "mnuDeselectionnerTous"
+        Me.mnuCollapse.Size = New System.Drawing.Size(399, 22)
+        Me.mnuCollapse.Text = "Désélectionner tout"
         '
-        'mnuInverserSélection
+        'mnuExpand
         '
-        Me.mnuInverserSélection.Name = "mnuInverserSélection"
-        Me.mnuInverserSélection.Size = New System.Drawing.Size(399, 22)
-        Me.mnuInverserSélection.Text = "Inverser la sélection"
+        Me.mnuExpand.Name = "mnuInverserSélection"
+        Me.mnuExpand.Size = New System.Drawing.Size(399, 22)
+        Me.mnuExpand.Text = "Inverser la sélection"
         '
         'ToolStripSeparator4
         '
         Me.ToolStripSeparator4.Name = "ToolStripSeparator4"
         Me.ToolStripSeparator4.Size = New System.Drawing.Size(396, 6)
         '
-        'AnnulerInversionToolStripMenuItem
+        'AddToolStripMenuItem
         '
-        Me.AnnulerInversionToolStripMenuItem.Name = "AnnulerInversionToolStripMenuItem"
-        Me.AnnulerInversionToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
-        Me.AnnulerInversionToolStripMenuItem.Text = "Annuler inversion"
+        Me.AddToolStripMenuItem.Name = "AnnulerInversionToolStripMenuItem"
+        Me.AddToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.AddToolStripMenuItem.Text = "Annuler inversion"
         '
-        'ToolStripMenuItem2
+        'SubAddToolStripMenuItem
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(399, 22)
-        Me.ToolStripMenuItem2.Text = "Montrer les permissions sélectionnées"
+        Me.SubAddToolStripMenuItem.Name = "ToolStripMenuItem2"
+        Me.SubAddToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.SubAddToolStripMenuItem.Text = "Montrer les permissions sélectionnées"
         '
-        'SupprimerLaPermissionToolStripMenuItem
+        'CopyToolStripMenuItem
         '
-        Me.SupprimerLaPermissionToolStripMenuItem.Name = "SupprimerLaPermissionToolStripMenuItem"
-        Me.SupprimerLaPermissionToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
-        Me.SupprimerLaPermissionToolStripMenuItem.Text = "Supprimer la permission"
+        Me.CopyToolStripMenuItem.Name = "SupprimerLaPermissionToolStripMenuItem"
+        Me.CopyToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.CopyToolStripMenuItem.Text = "Supprimer la permission"
         '
-        'RechercherToolStripMenuItem
+        'AssociateToolStripMenuItem
         '
-        Me.RechercherToolStripMenuItem.Name = "RechercherToolStripMenuItem"
-        Me.RechercherToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
-        Me.RechercherToolStripMenuItem.Text = "Rechercher..."
+        Me.AssociateToolStripMenuItem.Name = "RechercherToolStripMenuItem"
+        Me.AssociateToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.AssociateToolStripMenuItem.Text = "Rechercher..."
         '
-        'ToolStripMenuItem4
+        'DeleteToolStripMenuItem
         '
-        Me.ToolStripMenuItem4.Name = "ToolStripMenuItem4"
-        Me.ToolStripMenuItem4.Size = New System.Drawing.Size(399, 22)
-        Me.ToolStripMenuItem4.Text = "Réinitialiser la mise en forme"
+        Me.DeleteToolStripMenuItem.Name = "ToolStripMenuItem4"
+        Me.DeleteToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.DeleteToolStripMenuItem.Text = "Réinitialiser la mise en forme"
         '
-        'ToolStripMenuItem3
+        'RemoveToolStripMenuItem
         '
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(399, 22)
-        Me.ToolStripMenuItem3.Text = "Editer le blocage automatique par défaut des permissions"
+        Me.RemoveToolStripMenuItem.Name = "ToolStripMenuItem3"
+        Me.RemoveToolStripMenuItem.Size = New System.Drawing.Size(399, 22)
+        Me.RemoveToolStripMenuItem.Text = "Editer le blocage automatique par défaut des permissions"
         '
-        'ToolStrip3
+        'SearchToolStrip
         '
-        Me.ToolStrip3.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.ToolStrip3.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip3.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TsbInverserselection, Me.TsbRecherche, Me.ToolStripTextBox1})
-        Me.ToolStrip3.Location = New System.Drawing.Point(0, 185)
-        Me.ToolStrip3.Name = "ToolStrip3"
-        Me.ToolStrip3.Padding = New System.Windows.Forms.Padding(3, 0, 1, 0)
-        Me.ToolStrip3.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
-        Me.ToolStrip3.Size = New System.Drawing.Size(214, 25)
-        Me.ToolStrip3.TabIndex = 8
+        Me.SearchToolStrip.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.SearchToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.SearchToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TsbRefresh, Me.TsbErase, Me.TextBoxSearch})
+        Me.SearchToolStrip.Location = New System.Drawing.Point(0, 185)
+        Me.SearchToolStrip.Name = "ToolStrip3"
+        Me.SearchToolStrip.Padding = New System.Windows.Forms.Padding(3, 0, 1, 0)
+        Me.SearchToolStrip.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.SearchToolStrip.Size = New System.Drawing.Size(214, 25)
+        Me.SearchToolStrip.TabIndex = 8
         '
-        'TsbInverserselection
+        'TsbRefresh
         '
-        Me.TsbInverserselection.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.TsbInverserselection.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.TsbInverserselection.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.TsbInverserselection.Name = "TsbInverserselection"
-        Me.TsbInverserselection.Size = New System.Drawing.Size(23, 22)
+        Me.TsbRefresh.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.TsbRefresh.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TsbRefresh.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.TsbRefresh.Name = "TsbInverserselection"
+        Me.TsbRefresh.Size = New System.Drawing.Size(23, 22)
         '
-        'TsbRecherche
+        'TsbErase
         '
-        Me.TsbRecherche.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.TsbRecherche.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.TsbRecherche.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.TsbRecherche.Name = "TsbRecherche"
-        Me.TsbRecherche.Size = New System.Drawing.Size(23, 22)
+        Me.TsbErase.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.TsbErase.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TsbErase.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.TsbErase.Name = "TsbRecherche"
+        Me.TsbErase.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripTextBox1
+        'TextBoxSearch
         '
-        Me.ToolStripTextBox1.AutoSize = False
-        Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
-        Me.ToolStripTextBox1.Size = New System.Drawing.Size(150, 23)
+        Me.TextBoxSearch.AutoSize = False
+        Me.TextBoxSearch.Name = "ToolStripTextBox1"
+        Me.TextBoxSearch.Size = New System.Drawing.Size(150, 23)
         '
         'HelpProvider1
         '
@@ -339,8 +339,8 @@ Partial Public Class F_SM
         Me.ToolStrip1.ResumeLayout(False)
         Me.ToolStrip1.PerformLayout()
         Me.ContextMenuStrip1.ResumeLayout(False)
-        Me.ToolStrip3.ResumeLayout(False)
-        Me.ToolStrip3.PerformLayout()
+        Me.SearchToolStrip.ResumeLayout(False)
+        Me.SearchToolStrip.PerformLayout()
         Me.ResumeLayout(False)
 
     End Sub
@@ -349,22 +349,22 @@ Partial Public Class F_SM
     ''' tree panel.
     ''' </summary>
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
-    Friend WithEvents LblIcon As System.Windows.Forms.Label
+    Friend WithEvents LblSecurity As System.Windows.Forms.Label
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     ''' <summary>
     ''' Because this is WithEvents, assigning a new button moves any Handles-clause handlers to it.
     ''' </summary>
     Friend WithEvents tlbEditerSelect As System.Windows.Forms.ToolStripButton
-    Friend WithEvents tlbSauvegarderSelect As System.Windows.Forms.ToolStripButton
-    Friend WithEvents tlbInvertSelect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbModifyBoard As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbExpand As System.Windows.Forms.ToolStripButton
     Friend WithEvents tlbSelectionnerTous As System.Windows.Forms.ToolStripButton
     Friend WithEvents tlbDeselectionnerTous As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents tlbSupprimerSelect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbSubAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbAdd As System.Windows.Forms.ToolStripButton
     ''' <summary>
     ''' This is set as CtrlTreeView1's context menu, so it opens on right-click over the tree only.
     ''' </summary>
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents mnuDécocher As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuModify As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuSéparateur3 As System.Windows.Forms.ToolStripSeparator
 End Class

@@ -273,7 +273,7 @@ Partial Public Class F_SM
             ' The visible tree only ever holds filtered copies of its nodes.
             CtrlTreeView1.Tag = oTVNew
             ' The filter is cleared so that the rebuild shows every security.
-            ToolStripTextBox1.Text = String.Empty
+            TextBoxSearch.Text = String.Empty
             ' Remplissage de la treeview
             LoadSelectSecurity_Security(bResetCheckedDefaut, bResetCheckedPortfolioDefaut, oSelectedNode, bTSReset)
 
@@ -298,11 +298,11 @@ Partial Public Class F_SM
             bFilter = True
             ' With a filter, the ids of the matching securities are read from the database. The
             ' same quoted filter text goes into every condition of the query.
-            If ToolStripTextBox1.Text <> String.Empty Then
+            If TextBoxSearch.Text <> String.Empty Then
                 ' There is a filter
 
                 ' Initialisation de la commande
-                stFilter = SQLQuoteSecure(ToolStripTextBox1.Text)
+                stFilter = SQLQuoteSecure(TextBoxSearch.Text)
                 stCommand = f.ao(-1176766802) & stFilter & f.ao(-1176766593) & stFilter & f.ao(-1176765967) & _
                             stFilter & f.ao(-1176766060) & stFilter & f.ao(-1176766069) & stFilter & _
                             f.ao(-1176766697) & stFilter & f.ao(-1176766705) & stFilter & f.ao(-1176766681)

@@ -129,7 +129,7 @@ Partial Public Class F_SM
 
     ''' <summary>The search box takes the width the search bar's buttons leave.</summary>
     Private Sub Tool_S_Search_Resize(ByVal sender As Object, ByVal e As EventArgs)
-        ToolStripTextBox1.Width = Math.Max(20, ToolStrip3.Width - TsbInverserselection.Width - TsbRecherche.Width - 12)
+        TextBoxSearch.Width = Math.Max(20, SearchToolStrip.Width - TsbRefresh.Width - TsbErase.Width - 12)
     End Sub
 
     ''' <summary>The picture of the ticking mode and its tooltip (one security or several).</summary>
@@ -152,7 +152,7 @@ Partial Public Class F_SM
 
     ''' <summary>The search box of the panel.</summary>
     Private Function Get_SearchTextBox() As ToolStripTextBox
-        Return ToolStripTextBox1
+        Return TextBoxSearch
     End Function
 
     ' Image keys (008 ImageList_s) of a security by its price sources (closing S, live L, both SL, none) and of the lists.

@@ -510,7 +510,7 @@ Partial Public Class F_SM
             '---------------------------------------------------------------------
             '---Libellé sélection
             '---------------------------------------------------------------------
-            Set_SizeControlFromText(LblTitreSelect, stList, True, False, (SplitContainer1.Panel1.Width - LblIcon.Width) - LblIcon.Location.X)
+            Set_SizeControlFromText(LblTitreSelect, stList, True, False, (SplitContainer1.Panel1.Width - LblSecurity.Width) - LblSecurity.Location.X)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -525,11 +525,11 @@ Partial Public Class F_SM
                 ' A level-0 root disables the list and remove entries, and any deeper level
                 ' enables them. With no selection they keep their previous state.
                 If CtrlTreeView1.SelectedNode.Level = 0 Then
-                    Me.RechercherToolStripMenuItem.Enabled = False
-                    Me.ToolStripMenuItem3.Enabled = False
+                    Me.AssociateToolStripMenuItem.Enabled = False
+                    Me.RemoveToolStripMenuItem.Enabled = False
                 Else
-                    Me.RechercherToolStripMenuItem.Enabled = True
-                    Me.ToolStripMenuItem3.Enabled = True
+                    Me.AssociateToolStripMenuItem.Enabled = True
+                    Me.RemoveToolStripMenuItem.Enabled = True
                 End If
             End If
         Catch ex As Exception
@@ -553,8 +553,8 @@ Partial Public Class F_SM
                              f.ao(-1176782662),
                              oRM.GetString("k_LoadTsoMoreData"), True)
 
-        ' Unlike mnContext_TvNew2_Click, this handler clears ToolStripTextBox1 before redisplaying.
-        ToolStripTextBox1.Text = String.Empty
+        ' Unlike mnContext_TvNew2_Click, this handler clears TextBoxSearch before redisplaying.
+        TextBoxSearch.Text = String.Empty
         LoadSelectSecurity(False, False, CtrlTreeView1.SelectedNode, False)
         Update_PluginTables(stSelectSecurity, False)
         Update_PluginData()

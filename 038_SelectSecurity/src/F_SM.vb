@@ -38,27 +38,27 @@ Partial Public Class F_SM
     ''' These controls are Nothing until InitializeComponent runs. Because they are WithEvents,
     ''' assigning a new instance moves any Handles subscriptions to it.
     ''' </summary>
-    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents mnuCacher As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tlbCollapse As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuDeselectionnerTous As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuSelectionnerTous As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuDeselectionnerTous As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuInverserSélection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCollapse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExpand As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents AnnulerInversionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SupprimerLaPermissionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents RechercherToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SubAddToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AssociateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents CtrlTreeView1 As GesFineClass.BufferedTreeView
     Friend WithEvents LblTitreSelect As System.Windows.Forms.Label
-    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
-    Friend WithEvents TsbInverserselection As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TsbRecherche As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
-    Friend WithEvents mnuNomModule As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SearchToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents TsbRefresh As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TsbErase As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TextBoxSearch As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents mnuModifyBoard As System.Windows.Forms.ToolStripMenuItem
 
     Private m_SelectedNode As TreeNode
     Private m_ToolTip As New ToolTip

@@ -445,11 +445,11 @@ Public Class PluginClass
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
                 If bExistCursor = True Then
-                    xFormContent.LblIcon.Cursor = Cursors.Hand
+                    xFormContent.LblSecurity.Cursor = Cursors.Hand
                     xFormContent.LblTitreSelect.Cursor = Cursors.Hand
                     xFormContent.SplitContainer1.Panel1.Cursor = Cursors.Hand
                 Else
-                    xFormContent.LblIcon.Cursor = Cursors.Default
+                    xFormContent.LblSecurity.Cursor = Cursors.Default
                     xFormContent.LblTitreSelect.Cursor = Cursors.Default
                     xFormContent.SplitContainer1.Panel1.Cursor = Cursors.Default
                 End If
@@ -467,7 +467,7 @@ Public Class PluginClass
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
                 'On traite la position et la taille des boutons
-                Set_SizeControlFromText(xFormContent.LblTitreSelect, xFormContent.LblTitreSelect.Text, True, True, (xFormContent.SplitContainer1.Panel1.Width - xFormContent.LblIcon.Width) - xFormContent.LblIcon.Location.X)
+                Set_SizeControlFromText(xFormContent.LblTitreSelect, xFormContent.LblTitreSelect.Text, True, True, (xFormContent.SplitContainer1.Panel1.Width - xFormContent.LblSecurity.Width) - xFormContent.LblSecurity.Location.X)
             End If
         End If
 
