@@ -21,7 +21,7 @@ Partial Public Class F_SM
                 AddHandler CtrlTreeView1.NodeMouseClick, AddressOf TVSecurity_MouseClick
                 AddHandler CtrlTreeView1.MouseMove, AddressOf TVSecurity_MouseMove
                 AddHandler TextBoxSearch.KeyPress, AddressOf TSTB_S_Search_KeyPress
-                AddHandler TsbErase.Click, AddressOf mnContext_TvNew_Click
+                AddHandler TsbErase.Click, AddressOf mnContext_TvErase_Click
                 AddHandler TsbRefresh.Click, AddressOf VSToolStripdt_bt_Refresh_Click
                 AddHandler tlbAdd.Click, AddressOf Btn_S_Add_Click
                 AddHandler tlbSubAdd.Click, AddressOf Btn_S_SubAdd_Click
@@ -29,24 +29,24 @@ Partial Public Class F_SM
                 AddHandler tlbModifyBoard.Click, AddressOf Btn_S_ModifyBoard_Click
                 AddHandler tlbSelectionnerTous.Click, AddressOf mnContext_TvSelect_Click
                 AddHandler tlbDeselectionnerTous.Click, AddressOf mnContext_TvUnSelect_Click
-                AddHandler tlbCollapse.Click, AddressOf mnContext_TvUndo_Click
-                AddHandler tlbExpand.Click, AddressOf mnContext_TvRedo_Click
+                AddHandler tlbCollapse.Click, AddressOf mnContext_TvCollapse_Click
+                AddHandler tlbExpand.Click, AddressOf mnContext_TvExpand_Click
                 AddHandler SearchToolStrip.Resize, AddressOf Tool_S_Search_Resize
                 AddHandler PB_S_Multiaxis.MouseHover, AddressOf PB_S_Multiaxis_MouseHover
                 AddHandler mnuModify.Click, AddressOf TSMI_S_Modify_Click
                 AddHandler mnuModifyBoard.Click, AddressOf Btn_S_Modify_Board_Click
                 AddHandler mnuSelectionnerTous.Click, AddressOf mnContext_TvSelect_Click
                 AddHandler mnuDeselectionnerTous.Click, AddressOf mnContext_TvUnSelect_Click
-                AddHandler mnuCollapse.Click, AddressOf mnContext_TvUndo_Click
-                AddHandler mnuExpand.Click, AddressOf mnContext_TvRedo_Click
+                AddHandler mnuCollapse.Click, AddressOf mnContext_TvCollapse_Click
+                AddHandler mnuExpand.Click, AddressOf mnContext_TvExpand_Click
                 AddHandler AddToolStripMenuItem.Click, AddressOf TV_S_AddNode_Click
                 AddHandler SubAddToolStripMenuItem.Click, AddressOf TV_S_AddSubNode_Click
                 AddHandler CopyToolStripMenuItem.Click, AddressOf TV_S_btnCopy_Click
                 AddHandler AssociateToolStripMenuItem.Click, AddressOf VSToolStripdt_bt_IdList_Click
                 AddHandler DeleteToolStripMenuItem.Click, AddressOf TV_S_DeleteNode_Click
                 AddHandler RemoveToolStripMenuItem.Click, AddressOf mnContext_TvRemove_Click
-                AddHandler ContextMenuStrip1.Opening, AddressOf TVSecurityAfterSelect
-                AddHandler ContextMenuStrip1.Closed, AddressOf SecurityContext_Opening
+                AddHandler ContextMenuStrip1.Opening, AddressOf SecurityContext_Opening
+                AddHandler ContextMenuStrip1.Closed, AddressOf SecurityContext_Closed
             End If
         Catch oEx As Exception
             ' Handlers attached before the failure stay attached. The error is shown with its

@@ -123,7 +123,7 @@ Partial Public Class F_SM
     Private Sub TSTB_S_Search_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         If e.KeyChar = Convert.ToChar(Keys.Return) Then
             e.Handled = True
-            mnContext_TvNew2_Click(sender, e)
+            mnContext_TvReload_Click(sender, e)
         End If
     End Sub
 
@@ -240,7 +240,7 @@ Partial Public Class F_SM
 
     ''' <summary>Reloads the tree from the database and tells the plug-ins.</summary>
     Private Sub TVSecurityRefresh()
-        mnContext_TvNew2_Click(Me, EventArgs.Empty)
+        mnContext_TvReload_Click(Me, EventArgs.Empty)
     End Sub
 
 #End Region

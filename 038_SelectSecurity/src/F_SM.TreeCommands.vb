@@ -517,7 +517,7 @@ Partial Public Class F_SM
 
     End Sub
 
-    Private Sub TVSecurityAfterSelect(ByVal o As Object, ByVal e As ComponentModel.CancelEventArgs)
+    Private Sub SecurityContext_Opening(ByVal o As Object, ByVal e As ComponentModel.CancelEventArgs)
         Try
             'gérer activation des menus contextuels
 
@@ -538,12 +538,12 @@ Partial Public Class F_SM
 
     End Sub
 
-    Private Sub SecurityContext_Opening(ByVal o As Object, _
+    Private Sub SecurityContext_Closed(ByVal o As Object, _
                                      ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs)
         Application.DoEvents()
     End Sub
 
-    Private Sub mnContext_TvNew_Click(ByVal sender As System.Object,
+    Private Sub mnContext_TvErase_Click(ByVal sender As System.Object,
                                      ByVal e As System.EventArgs)
 
         '---Lance la sauvegarde en cas de modification BDD
@@ -553,14 +553,14 @@ Partial Public Class F_SM
                              f.ao(-1176782662),
                              oRM.GetString("k_LoadTsoMoreData"), True)
 
-        ' Unlike mnContext_TvNew2_Click, this handler clears TextBoxSearch before redisplaying.
+        ' Unlike mnContext_TvReload_Click, this handler clears TextBoxSearch before redisplaying.
         TextBoxSearch.Text = String.Empty
         LoadSelectSecurity(False, False, CtrlTreeView1.SelectedNode, False)
         Update_PluginTables(stSelectSecurity, False)
         Update_PluginData()
     End Sub
 
-    Private Sub mnContext_TvNew2_Click(ByVal sender As System.Object,
+    Private Sub mnContext_TvReload_Click(ByVal sender As System.Object,
                                        ByVal e As System.EventArgs)
 
         '---Lance la sauvegarde en cas de modification BDD
@@ -609,13 +609,13 @@ Partial Public Class F_SM
         Update_PluginData()
     End Sub
 
-    Private Sub mnContext_TvUndo_Click(ByVal sender As System.Object,
+    Private Sub mnContext_TvCollapse_Click(ByVal sender As System.Object,
                                          ByVal e As System.EventArgs)
         ' This entry collapses one level of the tree.
         TVSecurityCollapse1Level()
     End Sub
 
-    Private Sub mnContext_TvRedo_Click(ByVal sender As System.Object,
+    Private Sub mnContext_TvExpand_Click(ByVal sender As System.Object,
                                      ByVal e As System.EventArgs)
         ' This entry expands one level of the tree.
         TVSecurityExpand1Level()
@@ -637,24 +637,24 @@ Partial Public Class F_SM
         TVSecurityImportIndice()
     End Sub
 
-    Private Sub VSToolStripdt_bt_Risk_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub VSToolStripdt_btUnCheckAll_Click(ByVal sender As Object, ByVal e As EventArgs)
         ' This button unchecks every security, then updates the plugin data.
         SelectSecurityNoCheck()
         Update_PluginData()
     End Sub
 
-    Private Sub VSToolStripdt_bt_Data_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub VSToolStripdt_btCheckAll_Click(ByVal sender As Object, ByVal e As EventArgs)
         ' This button checks every security, then updates the plugin data.
         TVSecurityCheck()
         Update_PluginData()
     End Sub
 
-    Private Sub VSToolStripdt_btUnCheckAll_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub VSToolStripdt_bt_Collapse_Click(ByVal sender As Object, ByVal e As EventArgs)
         ' This button collapses one level and changes no check state.
         TVSecurityCollapse1Level()
     End Sub
 
-    Private Sub VSToolStripdt_btCheckAll_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub VSToolStripdt_bt_Expand_Click(ByVal sender As Object, ByVal e As EventArgs)
         ' This button expands one level and changes no check state.
         TVSecurityExpand1Level()
     End Sub
