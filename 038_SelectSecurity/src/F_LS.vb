@@ -63,7 +63,7 @@ Public Class F_LS
             oSelectSecurityParent = oF_SMSelected
             ' With no node selected in the parent tree, nothing is loaded and the dialog is not
             ' shown.
-            If oSelectSecurityParent.CtrlTreeView1.SelectedNode IsNot Nothing Then
+            If oSelectSecurityParent.TreeViewSecurity.SelectedNode IsNot Nothing Then
                 Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineSelectSecurity.dll"), "SelectSecurity.BddMain", "Set_WhereBhv", {oRM.GetString("ID_21394"), True})
 
                 Me.Set_Feature()
@@ -74,10 +74,10 @@ Public Class F_LS
                 Dim oNodeSecurityList As TreeNode
                 ' A level-0 node is the list itself. Any deeper selection is a member, so its
                 ' parent supplies the list.
-                If oSelectSecurityParent.CtrlTreeView1.SelectedNode.Level = 0 Then
-                    oNodeSecurityList = oSelectSecurityParent.CtrlTreeView1.SelectedNode
+                If oSelectSecurityParent.TreeViewSecurity.SelectedNode.Level = 0 Then
+                    oNodeSecurityList = oSelectSecurityParent.TreeViewSecurity.SelectedNode
                 Else
-                    oNodeSecurityList = oSelectSecurityParent.CtrlTreeView1.SelectedNode.Parent
+                    oNodeSecurityList = oSelectSecurityParent.TreeViewSecurity.SelectedNode.Parent
                 End If
                 oSecurityList = oNodeSecurityList.Tag
                 Me.TB_SecurityList.Text = oSecurityList.stList
@@ -234,7 +234,7 @@ Public Class F_LS
             If Me.eFormType = BddMod.FormType.RequestAdd Then
                 If bOkClick Then
                     Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, "GesFineSelectSecurity.dll"), "SelectSecurity.BddMain", "Set_WhereBhv", {oRM.GetString("ID_21394"), True})
-                    oSelectSecurityParent.LoadSelectSecurity(False, False, oSelectSecurityParent.CtrlTreeView1.SelectedNode, True)
+                    oSelectSecurityParent.LoadSelectSecurity(False, False, oSelectSecurityParent.TreeViewSecurity.SelectedNode, True)
                 End If
             End If
         Catch ex As Exception
@@ -251,7 +251,7 @@ Public Class F_LS
             Dim stTextFilter As String = Me.TB_Search.Text
             If Not stTextFilter = String.Empty Then bTextFilter = True
 
-            Dim oTreeViewSecurity As BufferedTreeView = Me.oSelectSecurityParent.CtrlTreeView1
+            Dim oTreeViewSecurity As BufferedTreeView = Me.oSelectSecurityParent.TreeViewSecurity
             ' Only the children of the node keyed "-3" are listed. If that node is missing, the
             ' grid stays empty.
             If oTreeViewSecurity.Nodes((-3).ToString) IsNot Nothing Then
@@ -305,7 +305,7 @@ Public Class F_LS
 
             ' The tree of lists is stored in tvSecurity.Tag, and each list node is keyed by its id
             ' as a string.
-            Dim oTreeViewSecurityList As BufferedTreeView = CType(Me.oSelectSecurityParent.CtrlTreeView1.Tag, BufferedTreeView)
+            Dim oTreeViewSecurityList As BufferedTreeView = CType(Me.oSelectSecurityParent.TreeViewSecurity.Tag, BufferedTreeView)
 
             If oTreeViewSecurityList.Nodes(Me.iIdListOld.ToString) IsNot Nothing Then
                 Dim oNodeSecurityList As TreeNode
@@ -441,7 +441,7 @@ Public Class F_LS
                         If Not ExecuteSQLNonQuery(stCommand, oConnection, True, False, True, Nothing, stError) Then
                             oMsg.ShowDialog(oRM.GetString("ID_22174") & Environment.NewLine & Environment.NewLine & stError, "ID_22172", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
-                        oSelectSecurityParent.LoadSelectSecurity(False, False, oSelectSecurityParent.CtrlTreeView1.SelectedNode, True)
+                        oSelectSecurityParent.LoadSelectSecurity(False, False, oSelectSecurityParent.TreeViewSecurity.SelectedNode, True)
                         Update_PluginData(RefreshType.All, String.Empty)
                         Me.Close()
                 End Select

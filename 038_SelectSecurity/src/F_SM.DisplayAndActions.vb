@@ -31,7 +31,7 @@ Partial Public Class F_SM
                         DisplayOnGestockToolStripMenuItem.Enabled = False
                         DisplayLocal_SubListToolStripMenuItem.Enabled = False
 
-                        Me.CtrlTreeView1.SuspendLayout()
+                        Me.TreeViewSecurity.SuspendLayout()
 
                         If bInternalUsage = False Then
                             ' The flag is raised only while the loop sets Checked on nodes. The
@@ -41,7 +41,7 @@ Partial Public Class F_SM
 
                             ' Only root nodes, which are lists, are visited. CInt throws on a node
                             ' whose Name is not numeric, and the catch then reports it.
-                            For Each oNode In CtrlTreeView1.Nodes
+                            For Each oNode In TreeViewSecurity.Nodes
                                 ' In single mode only the last selected list is checked and
                                 ' expanded; every other list is unchecked and collapsed.
                                 If CInt(oNode.Name) = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "SSelectLastList", cG_MsgBox_Caption) Then
@@ -62,7 +62,7 @@ Partial Public Class F_SM
 
                         Call SetDisplay_ItemChecked(SecuritySetting.oMultiOrSingleMode, True, bInternalUsage)
 
-                        Me.CtrlTreeView1.ResumeLayout()
+                        Me.TreeViewSecurity.ResumeLayout()
 
                         If bInternalUsage = False Then
                             Call Save_SelectSecurityModel_List()
@@ -77,12 +77,12 @@ Partial Public Class F_SM
                         DisplayOnGestockToolStripMenuItem.Enabled = True
                         DisplayLocal_SubListToolStripMenuItem.Enabled = True
 
-                        Me.CtrlTreeView1.SuspendLayout()
+                        Me.TreeViewSecurity.SuspendLayout()
 
                         If bInternalUsage = False Then
                             SecurityVariable.bGlobalInProgress = True
 
-                            For Each oNode In CtrlTreeView1.Nodes
+                            For Each oNode In TreeViewSecurity.Nodes
                                 ' In multi mode the stored multi list is checked but, unlike
                                 ' single mode, stays collapsed.
                                 If CInt(oNode.Name) = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, "SSelectMultiList", cG_MsgBox_Caption) Then
@@ -101,7 +101,7 @@ Partial Public Class F_SM
 
                         Call SetDisplay_ItemChecked(SecuritySetting.oMultiOrSingleMode, True, bInternalUsage)
 
-                        Me.CtrlTreeView1.ResumeLayout()
+                        Me.TreeViewSecurity.ResumeLayout()
 
                         If bInternalUsage = False Then
                             Call Save_SelectSecurityModel_List()
@@ -146,13 +146,13 @@ Partial Public Class F_SM
     ''' </summary>
     Private Sub Modify_SelectedItem()
         Try
-            If CtrlTreeView1.SelectedNode IsNot Nothing Then
+            If TreeViewSecurity.SelectedNode IsNot Nothing Then
                 ' Keeps the selection visible while the edit form holds the focus.
-                CtrlTreeView1.HideSelection = False
+                TreeViewSecurity.HideSelection = False
 
-                If CtrlTreeView1.SelectedNode.Level = 0 Then
+                If TreeViewSecurity.SelectedNode.Level = 0 Then
                     Dim oList As BddMod.SecurityList
-                    oList = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityList)
+                    oList = CType(TreeViewSecurity.SelectedNode.Tag, BddMod.SecurityList)
 
                     ' Only user lists can be edited. Index and other list kinds only get a
                     ' message.
@@ -164,15 +164,15 @@ Partial Public Class F_SM
                             oF_LS.oHandleParent = Me.Handle
                             oF_LS.Modify(Me)
                         Case BddMod.SList.Indice
-                            oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                            oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeViewSecurity.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                         Case Else
-                            oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                            oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeViewSecurity.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                     End Select
                 Else
                     Dim oStock As BddMod.SecurityStock
 #If F_S_IN_BUILD Then ' F_S and F_SBoard are left out of the build (README, "Parts and files not in the build")
                     Dim oF_S As F_S
-                    oStock = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityStock)
+                    oStock = CType(TreeViewSecurity.SelectedNode.Tag, BddMod.SecurityStock)
                     oF_S = New F_S
                     oF_S.eFormType = BddMod.FormType.Modify
                     oF_S.oHandleParent = Me.Handle
@@ -180,13 +180,13 @@ Partial Public Class F_SM
 #End If
                 End If
 
-                CtrlTreeView1.HideSelection = True
+                TreeViewSecurity.HideSelection = True
                 ' Focus goes back to the parent form after the edit form returns.
                 Me.ParentForm.Select()
                 Me.ParentForm.Focus()
             End If
         Catch ex As Exception
-            CtrlTreeView1.HideSelection = True
+            TreeViewSecurity.HideSelection = True
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
@@ -200,15 +200,15 @@ Partial Public Class F_SM
         Dim oEx As Exception
 
         Try
-            If CtrlTreeView1.SelectedNode IsNot Nothing Then
-                CtrlTreeView1.HideSelection = False
+            If TreeViewSecurity.SelectedNode IsNot Nothing Then
+                TreeViewSecurity.HideSelection = False
 
                 ' On a security node the board opens for its parent list, so a board always gets a
                 ' list.
-                If CtrlTreeView1.SelectedNode.Level = 0 Then
-                    oNode = CtrlTreeView1.SelectedNode
+                If TreeViewSecurity.SelectedNode.Level = 0 Then
+                    oNode = TreeViewSecurity.SelectedNode
                 Else
-                    oNode = CtrlTreeView1.SelectedNode.Parent
+                    oNode = TreeViewSecurity.SelectedNode.Parent
                 End If
 
                 oList = CType(oNode.Tag, BddMod.SecurityList)
@@ -219,10 +219,10 @@ Partial Public Class F_SM
                 oF_SBoard.Open(Me, oList)
 #End If
 
-                CtrlTreeView1.HideSelection = True
+                TreeViewSecurity.HideSelection = True
             End If
         Catch oEx
-            CtrlTreeView1.HideSelection = True
+            TreeViewSecurity.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
@@ -235,13 +235,13 @@ Partial Public Class F_SM
         Dim oEx As Exception
 
         Try
-            If CtrlTreeView1.SelectedNode IsNot Nothing Then
-                CtrlTreeView1.HideSelection = False
+            If TreeViewSecurity.SelectedNode IsNot Nothing Then
+                TreeViewSecurity.HideSelection = False
 
                 ' Only security nodes can be copied; on a list node nothing happens apart from the
                 ' selection toggling.
-                If CtrlTreeView1.SelectedNode.Level = 1 Then
-                    oStock = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityStock)
+                If TreeViewSecurity.SelectedNode.Level = 1 Then
+                    oStock = CType(TreeViewSecurity.SelectedNode.Tag, BddMod.SecurityStock)
 
                     ' Clears the identifying fields and the index link so the copy form starts
                     ' without the source's ISIN, name or source codes.
@@ -260,10 +260,10 @@ Partial Public Class F_SM
 #End If
                 End If
 
-                CtrlTreeView1.HideSelection = True
+                TreeViewSecurity.HideSelection = True
             End If
         Catch oEx
-            CtrlTreeView1.HideSelection = True
+            TreeViewSecurity.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub
@@ -290,16 +290,16 @@ Partial Public Class F_SM
             ' No delete of any kind runs while a data, price or index import is in progress. The
             ' user only gets the message in the Else branch.
             If Not oStatutImport.bImportData AndAlso Not oStatutImport.bImportPrice AndAlso Not oStatutImport.bImportIndice Then
-                If CtrlTreeView1.SelectedNode IsNot Nothing Then
-                    CtrlTreeView1.HideSelection = False
+                If TreeViewSecurity.SelectedNode IsNot Nothing Then
+                    TreeViewSecurity.HideSelection = False
 
-                    If CtrlTreeView1.SelectedNode.Level = 0 Then
-                        oList = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityList)
+                    If TreeViewSecurity.SelectedNode.Level = 0 Then
+                        oList = CType(TreeViewSecurity.SelectedNode.Tag, BddMod.SecurityList)
 
                         Select Case oList.eSList
                             Case BddMod.SList.User
                                 ' Button2 makes No the default, so pressing Enter does not delete.
-                                If oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+                                If oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeViewSecurity.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                                     ' The plugin is called before the SQL delete runs.
                                     BddMod.Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, ""), "", "", New Object() {oRM.GetString(""), True})
 
@@ -308,13 +308,13 @@ Partial Public Class F_SM
 
                                     ' Captured before the model tree changes and is refreshed, so
                                     ' it reflects the checked state the user saw.
-                                    bChecked = CtrlTreeView1.SelectedNode.Checked
+                                    bChecked = TreeViewSecurity.SelectedNode.Checked
 
                                     ' The model tree is the TreeView kept in
-                                    ' CtrlTreeView1.Tag. Its root nodes are keyed by the
+                                    ' TreeViewSecurity.Tag. Its root nodes are keyed by the
                                     ' list id as a string. If no node has that key, Remove fails
                                     ' and the catch handles it.
-                                    oTreeView = CType(CtrlTreeView1.Tag, System.Windows.Forms.TreeView)
+                                    oTreeView = CType(TreeViewSecurity.Tag, System.Windows.Forms.TreeView)
                                     oTreeView.Nodes(oList.iIdList.ToString()).Remove()
                                     Call Refresh_TreeViewModel(oTreeView)
 
@@ -328,15 +328,15 @@ Partial Public Class F_SM
                                     End If
                                 End If
                             Case BddMod.SList.Indice
-                                oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                                oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeViewSecurity.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & String.Format(oRM.GetString(""), TreeViewSecurity.SelectedNode.Text.ToUpper()), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                             Case Else
-                                oMsg.ShowDialog(String.Format(oRM.GetString(""), CtrlTreeView1.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                                oMsg.ShowDialog(String.Format(oRM.GetString(""), TreeViewSecurity.SelectedNode.Text.ToUpper()) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                         End Select
                     Else
                         ' The parent's list kind, not the security, decides whether this removes a
                         ' link or deletes the security.
-                        oStock = CType(CtrlTreeView1.SelectedNode.Tag, BddMod.SecurityStock)
-                        oParentList = CType(CtrlTreeView1.SelectedNode.Parent.Tag, BddMod.SecurityList)
+                        oStock = CType(TreeViewSecurity.SelectedNode.Tag, BddMod.SecurityStock)
+                        oParentList = CType(TreeViewSecurity.SelectedNode.Parent.Tag, BddMod.SecurityList)
 
                         Select Case oParentList.eSList
                             Case BddMod.SList.User
@@ -351,11 +351,11 @@ Partial Public Class F_SM
                                     bRefresh = False
                                     ' A full refresh is needed only when both the list and the
                                     ' security were checked.
-                                    If CtrlTreeView1.SelectedNode.Parent.Checked AndAlso CtrlTreeView1.SelectedNode.Checked Then
+                                    If TreeViewSecurity.SelectedNode.Parent.Checked AndAlso TreeViewSecurity.SelectedNode.Checked Then
                                         bRefresh = True
                                     End If
 
-                                    oTreeViewModel = CType(CtrlTreeView1.Tag, System.Windows.Forms.TreeView)
+                                    oTreeViewModel = CType(TreeViewSecurity.Tag, System.Windows.Forms.TreeView)
                                     ' Security nodes sit under their list node and are keyed by
                                     ' the security id as a string.
                                     oTreeViewModel.Nodes(oParentList.iIdList.ToString()).Nodes(oStock.iIdSecurity.ToString()).Remove()
@@ -407,7 +407,7 @@ Partial Public Class F_SM
                                         ' Read before LoadSelectSecurity reloads the tree, so the
                                         ' test uses the node the user picked.
                                         bRefreshAll = False
-                                        If CtrlTreeView1.SelectedNode.Parent.Checked AndAlso CtrlTreeView1.SelectedNode.Checked Then
+                                        If TreeViewSecurity.SelectedNode.Parent.Checked AndAlso TreeViewSecurity.SelectedNode.Checked Then
                                             bRefreshAll = True
                                         End If
 
@@ -429,13 +429,13 @@ Partial Public Class F_SM
                         End Select
                     End If
 
-                    CtrlTreeView1.HideSelection = True
+                    TreeViewSecurity.HideSelection = True
                 End If
             Else
                 oMsg.ShowDialog(oRM.GetString(""), oRM.GetString(""), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End If
         Catch oEx
-            CtrlTreeView1.HideSelection = True
+            TreeViewSecurity.HideSelection = True
             oMsg.ShowDialog(oEx.Message & System.Environment.NewLine & oEx.StackTrace, cG_MsgBox_Caption)
         End Try
     End Sub

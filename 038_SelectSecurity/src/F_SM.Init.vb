@@ -15,11 +15,11 @@ Partial Public Class F_SM
                 AddHandler LblSecurity.Click, AddressOf Button_UnSelectSecurity_Click
                 AddHandler LblTitreSelect.Click, AddressOf Button_SizeUp_Click
                 AddHandler SplitContainer1.Panel1.Click, AddressOf Button_SizeDown_Click
-                AddHandler CtrlTreeView1.AfterCheck, AddressOf TVSecurity_AfterCheck
-                AddHandler CtrlTreeView1.AfterSelect, AddressOf TV_S_AfterSelect
-                AddHandler CtrlTreeView1.NodeMouseDoubleClick, AddressOf TV_S_NodeMouseDoubleClick
-                AddHandler CtrlTreeView1.NodeMouseClick, AddressOf TVSecurity_MouseClick
-                AddHandler CtrlTreeView1.MouseMove, AddressOf TVSecurity_MouseMove
+                AddHandler TreeViewSecurity.AfterCheck, AddressOf TVSecurity_AfterCheck
+                AddHandler TreeViewSecurity.AfterSelect, AddressOf TV_S_AfterSelect
+                AddHandler TreeViewSecurity.NodeMouseDoubleClick, AddressOf TV_S_NodeMouseDoubleClick
+                AddHandler TreeViewSecurity.NodeMouseClick, AddressOf TVSecurity_MouseClick
+                AddHandler TreeViewSecurity.MouseMove, AddressOf TVSecurity_MouseMove
                 AddHandler TextBoxSearch.KeyPress, AddressOf TSTB_S_Search_KeyPress
                 AddHandler TsbErase.Click, AddressOf mnContext_TvErase_Click
                 AddHandler TsbRefresh.Click, AddressOf VSToolStripdt_bt_Refresh_Click
@@ -104,7 +104,7 @@ Partial Public Class F_SM
             Call Set_ScalePanel(oF_SM, oF_SM.Controls, oF_SM.ParentForm.Parent)
             ' The tree and the check label use the main font's face and size with Bold added to
             ' its style.
-            oF_SM.CtrlTreeView1.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            oF_SM.TreeViewSecurity.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             oF_SM.LblTitreSelect.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
 
             ' Delays are in milliseconds. The tooltip appears after 1.2 seconds of hovering and
@@ -112,9 +112,9 @@ Partial Public Class F_SM
             ToolTip_S_Multiaxis.InitialDelay = 1200
             ToolTip_S_Multiaxis.AutoPopDelay = 10000
 
-            oF_SM.CtrlTreeView1.ImageList = oIcon.ImageList_s
+            oF_SM.TreeViewSecurity.ImageList = oIcon.ImageList_s
             ' The state image list supplies the images shown for each node's check state.
-            oF_SM.CtrlTreeView1.StateImageList = oIcon.ImageList_status
+            oF_SM.TreeViewSecurity.StateImageList = oIcon.ImageList_status
 
             ' Toolbar buttons and context menu items take the same keys from the shared generic
             ' list, so each command looks alike in both places.
@@ -143,9 +143,9 @@ Partial Public Class F_SM
             ' The split container gets the security background, while the tree keeps the general
             ' background set below.
             Call Color_PluginSelect(oF_SM.SplitContainer1, [GesFineColor].ColorBackSecurity)
-            oF_SM.CtrlTreeView1.BackColor = [GesFineColor].ColorBack
+            oF_SM.TreeViewSecurity.BackColor = [GesFineColor].ColorBack
             oF_SM.LblSecurity.ForeColor = [GesFineColor].ColorTextTitle
-            oF_SM.CtrlTreeView1.ForeColor = [GesFineColor].ColorText
+            oF_SM.TreeViewSecurity.ForeColor = [GesFineColor].ColorText
             oF_SM.LblTitreSelect.ForeColor = [GesFineColor].ColorTextTitleSelect
 
             Return True

@@ -28,7 +28,7 @@ Partial Public Class F_SM
         Me.tlbCollapse = New System.Windows.Forms.ToolStripButton
         Me.tlbSubAdd = New System.Windows.Forms.ToolStripButton
         Me.tlbAdd = New System.Windows.Forms.ToolStripButton
-        Me.CtrlTreeView1 = New GesFineClass.BufferedTreeView
+        Me.TreeViewSecurity = New GesFineClass.BufferedTreeView
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.mnuModify = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuModifyBoard = New System.Windows.Forms.ToolStripMenuItem
@@ -76,7 +76,7 @@ Partial Public Class F_SM
         '
         'SplitContainer1.Panel2
         '
-        Me.SplitContainer1.Panel2.Controls.Add(Me.CtrlTreeView1)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.TreeViewSecurity)
         Me.SplitContainer1.Panel2.Controls.Add(Me.SearchToolStrip)
         Me.SplitContainer1.Size = New System.Drawing.Size(214, 262)
         Me.SplitContainer1.SplitterDistance = 51
@@ -177,17 +177,17 @@ Partial Public Class F_SM
         Me.tlbAdd.Name = "tlbSupprimerSelect"
         Me.tlbAdd.Size = New System.Drawing.Size(23, 22)
         '
-        'CtrlTreeView1
+        'TreeViewSecurity
         '
-        Me.CtrlTreeView1.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.CtrlTreeView1.CheckBoxes = True
-        Me.CtrlTreeView1.ContextMenuStrip = Me.ContextMenuStrip1
-        Me.CtrlTreeView1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.CtrlTreeView1.Location = New System.Drawing.Point(0, 0)
-        Me.CtrlTreeView1.Name = "CtrlTreeView1"
-        Me.CtrlTreeView1.ShowLines = False
-        Me.CtrlTreeView1.Size = New System.Drawing.Size(214, 185)
-        Me.CtrlTreeView1.TabIndex = 0
+        Me.TreeViewSecurity.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TreeViewSecurity.CheckBoxes = True
+        Me.TreeViewSecurity.ContextMenuStrip = Me.ContextMenuStrip1
+        Me.TreeViewSecurity.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TreeViewSecurity.Location = New System.Drawing.Point(0, 0)
+        Me.TreeViewSecurity.Name = "CtrlTreeView1"
+        Me.TreeViewSecurity.ShowLines = False
+        Me.TreeViewSecurity.Size = New System.Drawing.Size(214, 185)
+        Me.TreeViewSecurity.TabIndex = 0
         '
         'ContextMenuStrip1
         '
@@ -362,7 +362,7 @@ Partial Public Class F_SM
     Friend WithEvents tlbSubAdd As System.Windows.Forms.ToolStripButton
     Friend WithEvents tlbAdd As System.Windows.Forms.ToolStripButton
     ''' <summary>
-    ''' This is set as CtrlTreeView1's context menu, so it opens on right-click over the tree only.
+    ''' This is set as TreeViewSecurity's context menu, so it opens on right-click over the tree only.
     ''' </summary>
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents mnuModify As System.Windows.Forms.ToolStripMenuItem

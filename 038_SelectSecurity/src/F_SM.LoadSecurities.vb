@@ -33,7 +33,7 @@ Partial Public Class F_SM
             Dim oNodeListOfSecurity As TreeNode
             Dim oSecurityListSrc As SecurityList
 
-            ' The full tree is built off screen in a new tree, so the visible CtrlTreeView1 is
+            ' The full tree is built off screen in a new tree, so the visible TreeViewSecurity is
             ' untouched until LoadSelectSecurity_Security rebuilds it from this tree.
             Dim oTVNew As New BufferedTreeView
             Dim oSecurityList As New SecurityList
@@ -240,8 +240,8 @@ Partial Public Class F_SM
                 If bResetCheckedDefaut Then
                     TVSecuritySetCheckedDefault(oTVNew, oSecurityList, True, True, True, 0)
                 Else
-                    If CtrlTreeView1.Nodes(oSecurityList.iIdList.ToString) IsNot Nothing Then
-                        oSecurityListSrc = CType(CtrlTreeView1.Nodes(oSecurityList.iIdList.ToString).Tag, SecurityList)
+                    If TreeViewSecurity.Nodes(oSecurityList.iIdList.ToString) IsNot Nothing Then
+                        oSecurityListSrc = CType(TreeViewSecurity.Nodes(oSecurityList.iIdList.ToString).Tag, SecurityList)
                         Dim iIdSecurityCheckedSingleMode As Integer = oSecurityListSrc.iIdSecurityCheckedSingleMode
                         ' Parcours de toutes les securities de la liste
                         Dim htIdSecurityCheckedMultiMode As New Hashtable
@@ -271,14 +271,14 @@ Partial Public Class F_SM
             Next
             ' The complete, unfiltered tree is kept in the Tag as the source for every rebuild.
             ' The visible tree only ever holds filtered copies of its nodes.
-            CtrlTreeView1.Tag = oTVNew
+            TreeViewSecurity.Tag = oTVNew
             ' The filter is cleared so that the rebuild shows every security.
             TextBoxSearch.Text = String.Empty
             ' Remplissage de la treeview
             LoadSelectSecurity_Security(bResetCheckedDefaut, bResetCheckedPortfolioDefaut, oSelectedNode, bTSReset)
 
         Catch ex As Exception
-            ' Any failure before CtrlTreeView1.Tag is assigned leaves the previous source tree
+            ' Any failure before TreeViewSecurity.Tag is assigned leaves the previous source tree
             ' in place, and the visible tree is not rebuilt. The error is shown with its stack
             ' trace and the method returns normally.
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, f.ao(-1176782480), MessageBoxButtons.OK, _
@@ -286,7 +286,7 @@ Partial Public Class F_SM
         End Try
     End Sub
     ''' <summary>
-    ''' Redraws the visible tree from the tree stored in CtrlTreeView1.Tag. It applies the text
+    ''' Redraws the visible tree from the tree stored in TreeViewSecurity.Tag. It applies the text
     ''' filter, keeps the portfolio All and Unsorted nodes, and restores expansion, the checked list
     ''' and the selection.
     ''' </summary>
@@ -330,7 +330,7 @@ Partial Public Class F_SM
             ' Expansion is recorded by list id before the nodes are cleared. The existing
             ' portfolio All and Unsorted nodes are not part of the source tree and are reinserted
             ' as they are.
-            For Each oNodeSrc In CtrlTreeView1.Nodes
+            For Each oNodeSrc In TreeViewSecurity.Nodes
                 If oNodeSrc.IsExpanded Then
                     arliExpandedNode.Add(CInt(oNodeSrc.Name))
                 End If
@@ -344,23 +344,23 @@ Partial Public Class F_SM
 
             ' Layout and painting are held for the whole rebuild. EndUpdate comes before the
             ' selection is restored, and ResumeLayout comes after it.
-            CtrlTreeView1.SuspendLayout()
-            CtrlTreeView1.BeginUpdate()
-            CtrlTreeView1.Nodes.Clear()
+            TreeViewSecurity.SuspendLayout()
+            TreeViewSecurity.BeginUpdate()
+            TreeViewSecurity.Nodes.Clear()
             ' Portfolio All always comes first. Portfolio Unsorted takes index 1, or index 0 when
             ' there is no All node.
             If oNodeAll IsNot Nothing Then
-                CtrlTreeView1.Nodes.Insert(0, oNodeAll)
+                TreeViewSecurity.Nodes.Insert(0, oNodeAll)
             End If
             If oNodeUnsorted IsNot Nothing Then
                 If oNodeAll IsNot Nothing Then
-                    CtrlTreeView1.Nodes.Insert(1, oNodeUnsorted)
+                    TreeViewSecurity.Nodes.Insert(1, oNodeUnsorted)
                 Else
-                    CtrlTreeView1.Nodes.Insert(0, oNodeUnsorted)
+                    TreeViewSecurity.Nodes.Insert(0, oNodeUnsorted)
                 End If
             End If
             Dim oTvMainControl As TreeView
-            oTvMainControl = CType(CtrlTreeView1.Tag, TreeView)
+            oTvMainControl = CType(TreeViewSecurity.Tag, TreeView)
 
             Dim oNodeCollection As TreeNodeCollection
             oNodeCollection = oTvMainControl.Nodes
@@ -402,12 +402,12 @@ Partial Public Class F_SM
                 ' Parcours des securities de chaque list
                 GetSecurity(oNodeSrc, oNodeNew, bFilter, arlSecurityPortfolioAutomatic)
                 ' Add Node de security list
-                CtrlTreeView1.Nodes.Add(oNodeNew)
+                TreeViewSecurity.Nodes.Add(oNodeNew)
             Next
 
             ' Le mode d'affichage change ?
             TVSecurity_Update(SecuritySetting.oMultiOrSingleMode, False, False)
-            CtrlTreeView1.EndUpdate()
+            TreeViewSecurity.EndUpdate()
             ' Recherche de tous les Lists désverrouillés par le selectSecurity
             SearchAllLockedList(bResetCheckedPortfolioDefaut)
             ' Search locked security
@@ -420,31 +420,31 @@ Partial Public Class F_SM
             If Not oSelectedNode Is Nothing Then
                 Select Case oSelectedNode.Level
                     Case 0
-                        If CtrlTreeView1.Nodes(oSelectedNode.Name) IsNot Nothing Then
-                            CtrlTreeView1.SelectedNode = CtrlTreeView1.Nodes(oSelectedNode.Name)
+                        If TreeViewSecurity.Nodes(oSelectedNode.Name) IsNot Nothing Then
+                            TreeViewSecurity.SelectedNode = TreeViewSecurity.Nodes(oSelectedNode.Name)
                         End If
                     Case 1
-                        If CtrlTreeView1.Nodes(oSelectedNode.Parent.Name) IsNot Nothing Then
-                            CtrlTreeView1.Nodes(oSelectedNode.Parent.Name).Expand()
-                            If CtrlTreeView1.Nodes(oSelectedNode.Parent.Name).Nodes(oSelectedNode.Name) IsNot Nothing Then
-                                CtrlTreeView1.SelectedNode = CtrlTreeView1.Nodes(oSelectedNode.Parent.Name).Nodes(oSelectedNode.Name)
+                        If TreeViewSecurity.Nodes(oSelectedNode.Parent.Name) IsNot Nothing Then
+                            TreeViewSecurity.Nodes(oSelectedNode.Parent.Name).Expand()
+                            If TreeViewSecurity.Nodes(oSelectedNode.Parent.Name).Nodes(oSelectedNode.Name) IsNot Nothing Then
+                                TreeViewSecurity.SelectedNode = TreeViewSecurity.Nodes(oSelectedNode.Parent.Name).Nodes(oSelectedNode.Name)
                             End If
                         End If
                 End Select
 
             End If
 
-            If Not (CtrlTreeView1.SelectedNode Is Nothing) Then
-                CtrlTreeView1.SelectedNode.EnsureVisible()
+            If Not (TreeViewSecurity.SelectedNode Is Nothing) Then
+                TreeViewSecurity.SelectedNode.EnsureVisible()
             Else
                 ' Recherche du premier noeud fonctionnel en cas de problème
-                If CtrlTreeView1.Nodes.Count > 0 Then
+                If TreeViewSecurity.Nodes.Count > 0 Then
                     ' If nothing could be selected, the first node is selected. An empty tree is
                     ' left with no selection.
-                    CtrlTreeView1.SelectedNode = CType(CtrlTreeView1.Nodes(0), TreeNode)
+                    TreeViewSecurity.SelectedNode = CType(TreeViewSecurity.Nodes(0), TreeNode)
                 End If
             End If
-            CtrlTreeView1.ResumeLayout()
+            TreeViewSecurity.ResumeLayout()
             ' Plugins are notified only when the caller asks for a reset.
             If (bTSReset) Then
                 ' Mise à  jour des données de simulation pour les plugins
@@ -453,8 +453,8 @@ Partial Public Class F_SM
                                  New Object() {True})
             End If
         Catch ex As Exception
-            CtrlTreeView1.EndUpdate()
-            CtrlTreeView1.ResumeLayout()
+            TreeViewSecurity.EndUpdate()
+            TreeViewSecurity.ResumeLayout()
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, f.ao(-1176782480), MessageBoxButtons.OK, _
                             MessageBoxIcon.None)
         End Try

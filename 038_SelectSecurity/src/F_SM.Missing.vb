@@ -6,12 +6,12 @@ Partial Public Class F_SM
 
     ''' <summary>Reloads the tree resetting (or keeping) the ticks of the portfolio lists.</summary>
     Public Sub LoadSelectPortfolio(ByVal bResetCheckedDefaut As Boolean)
-        LoadSelectSecurity(False, bResetCheckedDefaut, CtrlTreeView1.SelectedNode, False)
+        LoadSelectSecurity(False, bResetCheckedDefaut, TreeViewSecurity.SelectedNode, False)
     End Sub
 
     ''' <summary>Reloads the tree (alerts shown on the securities), resetting (or keeping) the ticks of the securities.</summary>
     Public Sub LoadSelectSecurityAlert(ByVal bResetCheckedDefaut As Boolean)
-        LoadSelectSecurity(bResetCheckedDefaut, False, CtrlTreeView1.SelectedNode, False)
+        LoadSelectSecurity(bResetCheckedDefaut, False, TreeViewSecurity.SelectedNode, False)
     End Sub
 
     ''' <summary>Sets the ticking mode (one security or several) and applies the saved ticks of that mode to the tree.</summary>
@@ -30,24 +30,24 @@ Partial Public Class F_SM
 
     ''' <summary>The tree of the panel.</summary>
     Private Function Get_TreeView() As GesFineClass.BufferedTreeView
-        Return CtrlTreeView1
+        Return TreeViewSecurity
     End Function
 
     ''' <summary>Resets the saved ticks of the portfolio lists (-1, -2: kept in their own node) to "all ticked".</summary>
     Private Sub SearchAllLockedList(ByVal bResetCheckedPortfolioDefaut As Boolean)
         If Not bResetCheckedPortfolioDefaut Then Return
-        For Each oNode As TreeNode In CtrlTreeView1.Nodes
+        For Each oNode As TreeNode In TreeViewSecurity.Nodes
             If CInt(oNode.Name) = SList.AllPortfolio OrElse CInt(oNode.Name) = SList.UnsortedPortfolio Then
-                TVSecuritySetCheckedDefault(CtrlTreeView1, DirectCast(oNode.Tag, SecurityList), True, True, True)
+                TVSecuritySetCheckedDefault(TreeViewSecurity, DirectCast(oNode.Tag, SecurityList), True, True, True)
             End If
         Next
         TVSecurity_Update(SecuritySetting.oMultiOrSingleMode, True, False)
     End Sub
 
-    ''' <summary>Resets the saved ticks of the other lists (kept in the source tree, CtrlTreeView1.Tag) to "all ticked".</summary>
+    ''' <summary>Resets the saved ticks of the other lists (kept in the source tree, TreeViewSecurity.Tag) to "all ticked".</summary>
     Private Sub SearchLockedSecurity(ByVal bResetCheckedDefaut As Boolean)
         If Not bResetCheckedDefaut Then Return
-        Dim oTVRef As GesFineClass.BufferedTreeView = TryCast(CtrlTreeView1.Tag, GesFineClass.BufferedTreeView)
+        Dim oTVRef As GesFineClass.BufferedTreeView = TryCast(TreeViewSecurity.Tag, GesFineClass.BufferedTreeView)
         If oTVRef Is Nothing Then Return
         For Each oNode As TreeNode In oTVRef.Nodes
             TVSecuritySetCheckedDefault(oTVRef, DirectCast(oNode.Tag, SecurityList), True, True, True)
@@ -57,15 +57,15 @@ Partial Public Class F_SM
 
     ''' <summary>Shows the ticked list in bold and the selection text of the panel.</summary>
     Private Sub DisplayActivePortfolio()
-        For Each oNode As TreeNode In CtrlTreeView1.Nodes
-            If oNode.Checked Then oNode.NodeFont = New Font(CtrlTreeView1.Font, FontStyle.Bold)
+        For Each oNode As TreeNode In TreeViewSecurity.Nodes
+            If oNode.Checked Then oNode.NodeFont = New Font(TreeViewSecurity.Font, FontStyle.Bold)
         Next
         TVSecurityDispTextSelection()
     End Sub
 
     ''' <summary>Redraws the tree and the selection text after a tick.</summary>
     Private Sub Refresh_Display()
-        CtrlTreeView1.Refresh()
+        TreeViewSecurity.Refresh()
         TVSecurityDispTextSelection()
     End Sub
 
@@ -204,7 +204,7 @@ Partial Public Class F_SM
 
     ''' <summary>Saves the ticked list of the mode (keys SSelectLastList / SSelectMultiList, read back by SetDisplay).</summary>
     Private Sub Save_SelectSecurityModel_List()
-        For Each oNode As TreeNode In CtrlTreeView1.Nodes
+        For Each oNode As TreeNode In TreeViewSecurity.Nodes
             If oNode.Checked Then
                 SetXml_KeyValue(If(SecuritySetting.oMultiOrSingleMode = MultiOrSingleMode.Single, stIdSecurityTracker, stIdMultiSelectSecurity), CInt(oNode.Name), cG_MsgBox_Caption)
                 Exit For
@@ -212,10 +212,10 @@ Partial Public Class F_SM
         Next
     End Sub
 
-    ''' <summary>Redraws the panel's tree from the source tree oTreeView (kept in CtrlTreeView1.Tag) after a change.</summary>
+    ''' <summary>Redraws the panel's tree from the source tree oTreeView (kept in TreeViewSecurity.Tag) after a change.</summary>
     Private Sub Refresh_TreeViewModel(ByVal oTreeView As TreeView)
-        CtrlTreeView1.Tag = oTreeView
-        LoadSelectSecurity_Security(False, False, CtrlTreeView1.SelectedNode, False)
+        TreeViewSecurity.Tag = oTreeView
+        LoadSelectSecurity_Security(False, False, TreeViewSecurity.SelectedNode, False)
     End Sub
 
     ''' <summary>Unticks every security of the panel (context menu "remove").</summary>

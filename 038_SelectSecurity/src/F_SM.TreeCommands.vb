@@ -26,19 +26,19 @@ Partial Public Class F_SM
             '---Enregistre la sélection
             '----------------------------------
             stErrorMessage = String.Empty
-            oSecurityList = Get_SecurityListCheck(CtrlTreeView1, stErrorMessage)
+            oSecurityList = Get_SecurityListCheck(TreeViewSecurity, stErrorMessage)
 
             ' Single mode reapplies the defaults around the one checked security, whose id is
             ' passed last. Multi mode passes 0 and a different set of flags.
             If SecuritySetting.oMultiOrSingleMode = MultiOrSingleMode.SingleMode Then
-                TVSecuritySetCheckedDefault(CtrlTreeView1,
+                TVSecuritySetCheckedDefault(TreeViewSecurity,
                                             oSecurityList,
                                             False,
                                             False,
                                             True,
-                                            Get_SecurityCheckUnique(CtrlTreeView1, oSecurityList.iIdList).iIdSecurity)
+                                            Get_SecurityCheckUnique(TreeViewSecurity, oSecurityList.iIdList).iIdSecurity)
             Else
-                TVSecuritySetCheckedDefault(CtrlTreeView1, oSecurityList, False, True, False, 0)
+                TVSecuritySetCheckedDefault(TreeViewSecurity, oSecurityList, False, True, False, 0)
             End If
 
             stTSOFilter = k.TSO_TitreRVTous
@@ -69,7 +69,7 @@ Partial Public Class F_SM
                     End If
 
                     oTreeView.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, oTVNodeNew)
-                    CtrlTreeView1.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, oTVNodeNew)
+                    TreeViewSecurity.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, oTVNodeNew)
                 End If
                 ' The counter advances on every row, skipped or not, so a new node is inserted at
                 ' the index of its row and keeps the table order.
@@ -79,7 +79,7 @@ Partial Public Class F_SM
             ' tmpSecurity into the next load.
             oDataSetMain.Tables.Remove("tmpSecurity")
 
-            CtrlTreeView1.Tag = oTreeView
+            TreeViewSecurity.Tag = oTreeView
             LoadSelectSecurity(False, False, Nothing, False)
 
         Catch ex As Exception
@@ -114,15 +114,15 @@ Partial Public Class F_SM
                 Not oStatusImport.bImportIndice Then
 
                 'sélectionner le premier noeud
-                CtrlTreeView1.SelectedNode = CtrlTreeView1.Nodes((-4).ToString)
-                CtrlTreeView1.SelectedNode.Expand()
-                CtrlTreeView1.SelectedNode.EnsureVisible()
+                TreeViewSecurity.SelectedNode = TreeViewSecurity.Nodes((-4).ToString)
+                TreeViewSecurity.SelectedNode.Expand()
+                TreeViewSecurity.SelectedNode.EnsureVisible()
                 ' The root's check state is taken before the import runs; it later decides whether
                 ' the reload also refreshes the plugin data.
-                bNodeCheck = CtrlTreeView1.SelectedNode.Checked
+                bNodeCheck = TreeViewSecurity.SelectedNode.Checked
 
                 'confirmer import
-                CtrlTreeView1.HideSelection = False
+                TreeViewSecurity.HideSelection = False
                 ' Button2 makes No the default, so pressing Enter does not start the import.
                 If oMsg.ShowDialog(String.Format(oRM.GetString("k_ConfirmImportMode"), oRM.GetString("k_RES_01").ToUpper) &
                                   Environment.NewLine & Environment.NewLine &
@@ -139,7 +139,7 @@ Partial Public Class F_SM
 
                     'controler IdSecurity manquant apres import
                     stSecurityNotImport = String.Empty
-                    For Each oTVNode As TreeNode In CtrlTreeView1.Nodes((-4).ToString).Nodes()
+                    For Each oTVNode As TreeNode In TreeViewSecurity.Nodes((-4).ToString).Nodes()
                         oSecurity = CType(oTVNode.Tag, SecurityStock)
 
                         ' Only checked securities are verified, and Ctrl_IfExistTSO returning 0
@@ -183,14 +183,14 @@ Partial Public Class F_SM
                         LoadSelectSecurity(False, False, Nothing, True)
                     End If
                 End If
-                CtrlTreeView1.HideSelection = True
+                TreeViewSecurity.HideSelection = True
             Else
                 oMsg.ShowDialog(oRM.GetString("k_ImportAlreadyLaunch"), oRM.GetString("k_GEST"),
                                   MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             End If
         Catch ex As Exception
-            CtrlTreeView1.HideSelection = True
+            TreeViewSecurity.HideSelection = True
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur",
                                MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -216,17 +216,17 @@ Partial Public Class F_SM
 
             ' Only a level-1 node can be added. With no selection, or with a root selected, the
             ' method does nothing.
-            If CtrlTreeView1.SelectedNode IsNot Nothing AndAlso
-                CtrlTreeView1.SelectedNode.Level = 1 Then
+            If TreeViewSecurity.SelectedNode IsNot Nothing AndAlso
+                TreeViewSecurity.SelectedNode.Level = 1 Then
 
-                CtrlTreeView1.HideSelection = False
+                TreeViewSecurity.HideSelection = False
 
                 'Ouvrir fenêtre de sélection
                 Dim oFSL As New F_SL
                 oErrorList = New SecurityList
 
                 oFSL.oHandleParent = Me.Handle
-                oFSL.Open(CtrlTreeView1, oErrorList)
+                oFSL.Open(TreeViewSecurity, oErrorList)
 
                 'intégrer liste sélectionnée si valide
                 If oErrorList.iIdList > 0 Then
@@ -244,7 +244,7 @@ Partial Public Class F_SM
                                f.ao(-1176782662),
                                oRM.GetString("k_LoadTsoMoreData"), True)
 
-                    oSecurity = CType(CtrlTreeView1.SelectedNode.Tag, SecurityStock)
+                    oSecurity = CType(TreeViewSecurity.SelectedNode.Tag, SecurityStock)
 
                     '-------------------------------------------
                     '---Rechercher le titre dans la liste
@@ -291,7 +291,7 @@ Partial Public Class F_SM
 
                         ' The reload and plugin update run whether or not the insert succeeded; a
                         ' failed insert only adds the error box.
-                        LoadSelectSecurity(False, False, CtrlTreeView1.SelectedNode, False)
+                        LoadSelectSecurity(False, False, TreeViewSecurity.SelectedNode, False)
                         Update_PluginData()
                     Else
 
@@ -313,12 +313,12 @@ Partial Public Class F_SM
                 End If
 
                 'Supprimer sélection
-                CtrlTreeView1.HideSelection = True
+                TreeViewSecurity.HideSelection = True
                 Me.ParentForm.Select()
                 Me.ParentForm.Focus()
             End If
         Catch ex As Exception
-            CtrlTreeView1.HideSelection = True
+            TreeViewSecurity.HideSelection = True
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur",
                                MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -329,7 +329,7 @@ Partial Public Class F_SM
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub TVSecurityExpand1Level()
-        Treeview_Expand1Level(CtrlTreeView1)
+        Treeview_Expand1Level(TreeViewSecurity)
     End Sub
 
     ''' <summary>
@@ -337,7 +337,7 @@ Partial Public Class F_SM
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub TVSecurityCollapse1Level()
-        Treeview_Collapse1Level(CtrlTreeView1)
+        Treeview_Collapse1Level(TreeViewSecurity)
     End Sub
 
     ''' <summary>
@@ -350,7 +350,7 @@ Partial Public Class F_SM
 
         Try
             stErrorMessage = String.Empty
-            oSecurityList = Get_SecurityListCheck(CtrlTreeView1, stErrorMessage)
+            oSecurityList = Get_SecurityListCheck(TreeViewSecurity, stErrorMessage)
 
             ' A non-empty stErrorMessage is used as the key of the root whose children are
             ' checked. If it stays empty, nothing changes.
@@ -366,12 +366,12 @@ Partial Public Class F_SM
                 ' handler, so an exception cannot leave it set.
                 bGlobalInProgress = True
                 'tout cochée
-                Treeview_CheckDown(True, CtrlTreeView1.Nodes.Item(stErrorMessage).Nodes, False, GesFineColor.ColorText, 1, bGlobalInProgress)
+                Treeview_CheckDown(True, TreeViewSecurity.Nodes.Item(stErrorMessage).Nodes, False, GesFineColor.ColorText, 1, bGlobalInProgress)
                 bGlobalInProgress = False
 
                 ' The defaults are reapplied from the list read before the bulk check, then the
                 ' label and the plugin tables follow.
-                TVSecuritySetCheckedDefault(CtrlTreeView1, oSecurityList, False, True, False, 0)
+                TVSecuritySetCheckedDefault(TreeViewSecurity, oSecurityList, False, True, False, 0)
                 TVSecurityDispTextSelection()
                 Update_PluginTables(stSelectSecurity, True)
 
@@ -395,7 +395,7 @@ Partial Public Class F_SM
         Try
 
             stErrorMessage = String.Empty
-            oSecurityList = Get_SecurityListCheck(CtrlTreeView1, stErrorMessage)
+            oSecurityList = Get_SecurityListCheck(TreeViewSecurity, stErrorMessage)
 
             If stErrorMessage <> String.Empty Then
                 '---Lance la sauvegarde en cas de modification BDD
@@ -408,10 +408,10 @@ Partial Public Class F_SM
                 ' Cleared in the handler as well, so a failure cannot leave it raised.
                 bGlobalInProgress = True
                 'aucun coché
-                Treeview_CheckDown(False, CtrlTreeView1.Nodes.Item(stErrorMessage).Nodes, False, GesFineColor.ColorText, 1, bGlobalInProgress)
+                Treeview_CheckDown(False, TreeViewSecurity.Nodes.Item(stErrorMessage).Nodes, False, GesFineColor.ColorText, 1, bGlobalInProgress)
                 bGlobalInProgress = False
 
-                TVSecuritySetCheckedDefault(CtrlTreeView1, oSecurityList, False, True, False, 0)
+                TVSecuritySetCheckedDefault(TreeViewSecurity, oSecurityList, False, True, False, 0)
                 TVSecurityDispTextSelection()
                 Update_PluginTables(stSelectSecurity, True)
 
@@ -442,7 +442,7 @@ Partial Public Class F_SM
             '----calcule récupérer liste sélection-----------
             '---------------------------------------------------------------------
             stErrorMessage = String.Empty
-            oListSelection = Get_SecurityListCheck(CtrlTreeView1, stErrorMessage)
+            oListSelection = Get_SecurityListCheck(TreeViewSecurity, stErrorMessage)
 
             stList = String.Empty
             ' With no root key there is nothing to count, and the label falls back to the null
@@ -454,7 +454,7 @@ Partial Public Class F_SM
                 '---décompte noeud coché---
                 '---------------------------------------------------------------------
 
-                For Each oNode In CtrlTreeView1.Nodes.Item(stErrorMessage).Nodes
+                For Each oNode In TreeViewSecurity.Nodes.Item(stErrorMessage).Nodes
                     If oNode.Checked Then
                         iCounterCheckChild += 1
                         ' Only the text of the last checked child is kept. In single mode it is
@@ -473,8 +473,8 @@ Partial Public Class F_SM
                     ' In multi mode {0} takes the null, no-filter or partial text. When exactly
                     ' one child is checked, or the only child is checked, that child's name
                     ' replaces the whole label.
-                    stList = CtrlTreeView1.Nodes.Item(stErrorMessage).Text & SpaceEx(1) & "({0})"
-                    If CtrlTreeView1.Nodes.Item(stErrorMessage).Nodes.Count = 0 Then
+                    stList = TreeViewSecurity.Nodes.Item(stErrorMessage).Text & SpaceEx(1) & "({0})"
+                    If TreeViewSecurity.Nodes.Item(stErrorMessage).Nodes.Count = 0 Then
                         stList = String.Format(stList, oRM.GetString("k_TagText_Null"))
                     Else
 
@@ -483,16 +483,16 @@ Partial Public Class F_SM
                         ' text. None checked gives 5 and the null text. 1 checked gives 4 and that
                         ' child's name. 3 checked gives 2 and the partial text. With a single
                         ' child, both of its states are settled by the first two cases.
-                        Select Case CtrlTreeView1.Nodes.Item(stErrorMessage).Nodes.Count - iCounterCheckChild
+                        Select Case TreeViewSecurity.Nodes.Item(stErrorMessage).Nodes.Count - iCounterCheckChild
                             Case 0 'tout coché
-                                If CtrlTreeView1.Nodes.Item(stErrorMessage).Nodes.Count = 1 Then
+                                If TreeViewSecurity.Nodes.Item(stErrorMessage).Nodes.Count = 1 Then
                                     stList = stNodeNamsge
                                 Else
                                     stList = String.Format(stList, oRM.GetString("k_TagText_NoFilter"))
                                 End If
-                            Case (CtrlTreeView1.Nodes.Item(stErrorMessage).Nodes.Count) 'tout décoché
+                            Case (TreeViewSecurity.Nodes.Item(stErrorMessage).Nodes.Count) 'tout décoché
                                 stList = String.Format(stList, oRM.GetString("k_TagText_Null"))
-                            Case (CtrlTreeView1.Nodes.Item(stErrorMessage).Nodes.Count - 1) 'que un
+                            Case (TreeViewSecurity.Nodes.Item(stErrorMessage).Nodes.Count - 1) 'que un
                                 stList = stNodeNamsge
                             Case Else 'autre
                                 stList = String.Format(stList, oRM.GetString("k_TagText_PartialFilter"))
@@ -521,10 +521,10 @@ Partial Public Class F_SM
         Try
             'gérer activation des menus contextuels
 
-            If CtrlTreeView1.SelectedNode IsNot Nothing Then
+            If TreeViewSecurity.SelectedNode IsNot Nothing Then
                 ' A level-0 root disables the list and remove entries, and any deeper level
                 ' enables them. With no selection they keep their previous state.
-                If CtrlTreeView1.SelectedNode.Level = 0 Then
+                If TreeViewSecurity.SelectedNode.Level = 0 Then
                     Me.AssociateToolStripMenuItem.Enabled = False
                     Me.RemoveToolStripMenuItem.Enabled = False
                 Else
@@ -555,7 +555,7 @@ Partial Public Class F_SM
 
         ' Unlike mnContext_TvReload_Click, this handler clears TextBoxSearch before redisplaying.
         TextBoxSearch.Text = String.Empty
-        LoadSelectSecurity(False, False, CtrlTreeView1.SelectedNode, False)
+        LoadSelectSecurity(False, False, TreeViewSecurity.SelectedNode, False)
         Update_PluginTables(stSelectSecurity, False)
         Update_PluginData()
     End Sub
@@ -571,7 +571,7 @@ Partial Public Class F_SM
                              oRM.GetString("k_LoadTsoMoreData"), True)
 
 
-        LoadSelectSecurity(False, False, CtrlTreeView1.SelectedNode, False)
+        LoadSelectSecurity(False, False, TreeViewSecurity.SelectedNode, False)
         Update_PluginTables(stSelectSecurity, False)
         Update_PluginData()
 
@@ -623,7 +623,7 @@ Partial Public Class F_SM
 
     Private Sub oTvSecurity_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            CtrlTreeView1.Focus()
+            TreeViewSecurity.Focus()
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

@@ -60,9 +60,9 @@ Partial Public Class F_SM
                             ' the list are kept.
                             htIdSecurityChecked = stSecurityList.htIdSecurityCheckedMultiMode
                         End If
-                        ' Check states are read from Me.CtrlTreeView1, whatever oTVRef is. A list
+                        ' Check states are read from Me.TreeViewSecurity, whatever oTVRef is. A list
                         ' missing from it throws, and the Catch shows it.
-                        For Each oTreeNode As TreeNode In Me.CtrlTreeView1.Nodes.Item(strSecurityList.iIdList.ToString).Nodes
+                        For Each oTreeNode As TreeNode In Me.TreeViewSecurity.Nodes.Item(strSecurityList.iIdList.ToString).Nodes
                             'L'element est déjà present ?, On le modifie
                             If htIdSecurityChecked.ContainsKey(CInt(oTreeNode.Name)) Then
                                 ' Remove then Add overwrites the stored state with the current
@@ -92,19 +92,19 @@ Partial Public Class F_SM
         Dim oTVRef As TreeView
         Dim stSecurityList As New SecurityList
         Try
-            ' The Tag of CtrlTreeView1 holds a second TreeView. It keeps the saved state of each list
+            ' The Tag of TreeViewSecurity holds a second TreeView. It keeps the saved state of each list
             ' by list id. Lists -1 and -2 keep their state in their own node Tag instead.
-            oTVRef = Me.CtrlTreeView1.Tag
+            oTVRef = Me.TreeViewSecurity.Tag
             'Recupere l'element TV associé
             iIdSecurityCheckedSingleMode = -1
             htIdSecurityChecked = Nothing
             ' While this flag is set, TVSecurity_AfterCheck ignores the Checked changes made
             ' below. The Catch clears it too, so a failure cannot block later checks.
             SecurityVariable.bGlobalInProgress = True
-            For Each oTreeNodeList As TreeNode In Me.CtrlTreeView1.Nodes
+            For Each oTreeNodeList As TreeNode In Me.TreeViewSecurity.Nodes
                 If (oTreeNodeList.Checked) AndAlso (bExceptNoCheckBox = False) Then
                     oTreeNodeList.EnsureVisible()
-                    Me.CtrlTreeView1.SelectedNode = oTreeNodeList
+                    Me.TreeViewSecurity.SelectedNode = oTreeNodeList
                 End If
                 ' Lists -1 and -2 are refreshed only when bUniqueCheckBox is True.
                 If ((CInt(oTreeNodeList.Name) <> -1) AndAlso (CInt(oTreeNodeList.Name) <> -2)) OrElse (bUniqueCheckBox = True) Then
@@ -133,7 +133,7 @@ Partial Public Class F_SM
                                 oTreeNodeElt.Checked = True
                                 If oTreeNodeList.Checked AndAlso (bExceptNoCheckBox = False) Then
                                     oTreeNodeElt.EnsureVisible()
-                                    Me.CtrlTreeView1.SelectedNode = oTreeNodeElt
+                                    Me.TreeViewSecurity.SelectedNode = oTreeNodeElt
                                 End If
                             Else
                                 oTreeNodeElt.Checked = False
@@ -249,7 +249,7 @@ Partial Public Class F_SM
         Try
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 ' A right click moves SelectedNode to the node under the pointer.
-                Me.CtrlTreeView1.SelectedNode = e.Node
+                Me.TreeViewSecurity.SelectedNode = e.Node
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
@@ -264,7 +264,7 @@ Partial Public Class F_SM
         Try
 
             'Mise a jour du tooltip
-            oTreeNode = Me.CtrlTreeView1.GetNodeAt(e.X, e.Y)
+            oTreeNode = Me.TreeViewSecurity.GetNodeAt(e.X, e.Y)
             If oTreeNode IsNot Nothing Then
 
                 If oTreeNode.Level = 1 Then
@@ -276,7 +276,7 @@ Partial Public Class F_SM
                         If m_ToolTip.Active = True Then
                             m_ToolTip.Active = False
                         End If
-                        m_ToolTip.SetToolTip(Me.CtrlTreeView1, Infos_TVSecurity(CType(oTreeNode.Tag, SecurityStock)))
+                        m_ToolTip.SetToolTip(Me.TreeViewSecurity, Infos_TVSecurity(CType(oTreeNode.Tag, SecurityStock)))
                         m_ToolTip.Active = True
                     End If
                 Else
@@ -350,7 +350,7 @@ Partial Public Class F_SM
                 e.Handled = True
                 Dim arBuffer() As Object = New Object() {oRM.GetString("NC_BDD0006"), True}
                 Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), f.ao(-1176782662), arBuffer)
-                LoadSelectSecurity(False, False, Me.CtrlTreeView1.SelectedNode, False)
+                LoadSelectSecurity(False, False, Me.TreeViewSecurity.SelectedNode, False)
                 Update_PluginTables(stSelectSecurity, False, MultiOrSingleMode.eMultiMode)
                 Update_PluginData(RefreshType.eAll_Process, String.Empty)
             End If
@@ -401,7 +401,7 @@ Partial Public Class F_SM
                 Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, f.ao(-1176782692)), f.ao(-1176782710), f.ao(-1176782662), arBuffer)
             End If
 
-            Me.CtrlTreeView1.SuspendLayout()
+            Me.TreeViewSecurity.SuspendLayout()
 
             Dim oTreeNodeModified As TreeNode = e.Node
 
@@ -411,7 +411,7 @@ Partial Public Class F_SM
                     ' At most one list stays checked. The flag keeps the unchecks below from
                     ' re-entering this handler.
                     SecurityVariable.bGlobalInProgress = True
-                    For Each oTreeNode As TreeNode In Me.CtrlTreeView1.Nodes
+                    For Each oTreeNode As TreeNode In Me.TreeViewSecurity.Nodes
                         If oTreeNode Is oTreeNodeModified Then
                             oTreeNode.ForeColor = GesFineColor.ColorTextSelect
                             If SecuritySetting.oMultiOrSingleMode = MultiOrSingleMode.eSingleMode Then
@@ -450,7 +450,7 @@ Partial Public Class F_SM
 
                 ' After the table update the node may be out of the tree. If so, it is looked up
                 ' again by its Name, and a Nothing result is skipped.
-                If oTreeNodeModified.TreeView Is Nothing Then oTreeNodeModified = Me.CtrlTreeView1.Nodes.Item(oTreeNodeModified.Name)
+                If oTreeNodeModified.TreeView Is Nothing Then oTreeNodeModified = Me.TreeViewSecurity.Nodes.Item(oTreeNodeModified.Name)
                 If Not oTreeNodeModified Is Nothing Then
                     oTreeNodeModified.TreeView.SelectedNode = oTreeNodeModified
                 End If
@@ -468,9 +468,9 @@ Partial Public Class F_SM
                         ' -1 is stored as the single-mode id when the security is unchecked.
                         iIdSelected = -1
                     End If
-                    TVSecuritySetCheckedDefault(Me.CtrlTreeView1, stSecurityList, False, False, True, iIdSelected)
+                    TVSecuritySetCheckedDefault(Me.TreeViewSecurity, stSecurityList, False, False, True, iIdSelected)
                 Else
-                    TVSecuritySetCheckedDefault(Me.CtrlTreeView1, stSecurityList, False, True, False, 0)
+                    TVSecuritySetCheckedDefault(Me.TreeViewSecurity, stSecurityList, False, True, False, 0)
                 End If
 
                 ' Setting Checked from code raises AfterCheck again with Action Unknown. That pass
@@ -492,7 +492,7 @@ Partial Public Class F_SM
 
                 ' The child is looked up again under its list by id, in case the refresh put new
                 ' nodes in the tree.
-                If oTreeNodeModified.TreeView Is Nothing Then oTreeNodeModified = Me.CtrlTreeView1.Nodes.Item(stSecurityList.iIdList.ToString).Nodes.Item(oTreeNodeModified.Name)
+                If oTreeNodeModified.TreeView Is Nothing Then oTreeNodeModified = Me.TreeViewSecurity.Nodes.Item(stSecurityList.iIdList.ToString).Nodes.Item(oTreeNodeModified.Name)
                 If Not oTreeNodeModified Is Nothing Then
                     If oMyNodeClick IsNot Nothing Then
                         oTreeNodeModified.TreeView.SelectedNode = oMyNodeClick
@@ -503,7 +503,7 @@ Partial Public Class F_SM
                 End If
             End If
 
-            Me.CtrlTreeView1.ResumeLayout()
+            Me.TreeViewSecurity.ResumeLayout()
             Refresh_Display()
 
         Catch ex1 As Exception
@@ -511,7 +511,7 @@ Partial Public Class F_SM
             ' The flag is cleared so a failure halfway through the loop does not leave later
             ' AfterCheck events ignored.
             SecurityVariable.bGlobalInProgress = False
-            Me.CtrlTreeView1.ResumeLayout()
+            Me.TreeViewSecurity.ResumeLayout()
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, stCatRoot_SecuritySetting, MessageBoxButtons.OK, Nothing)
         End Try
 

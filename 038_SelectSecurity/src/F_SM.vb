@@ -52,7 +52,7 @@ Partial Public Class F_SM
     Friend WithEvents DeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RemoveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
-    Friend WithEvents CtrlTreeView1 As GesFineClass.BufferedTreeView
+    Friend WithEvents TreeViewSecurity As GesFineClass.BufferedTreeView
     Friend WithEvents LblTitreSelect As System.Windows.Forms.Label
     Friend WithEvents SearchToolStrip As System.Windows.Forms.ToolStrip
     Friend WithEvents TsbRefresh As System.Windows.Forms.ToolStripButton
