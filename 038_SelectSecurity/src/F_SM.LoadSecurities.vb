@@ -441,7 +441,7 @@ Partial Public Class F_SM
                 If TreeViewSecurity.Nodes.Count > 0 Then
                     ' If nothing could be selected, the first node is selected. An empty tree is
                     ' left with no selection.
-                    TreeViewSecurity.SelectedNode = CType(TreeViewSecurity.Nodes(0), TreeNode)
+                    TreeViewSecurity.SelectedNode = TreeViewSecurity.Nodes(0)
                 End If
             End If
             TreeViewSecurity.ResumeLayout()

@@ -144,7 +144,7 @@ Public Class PluginClass
 
                                 ' Each root node's Tag must be a SecurityList and each child's Tag
                                 ' a SecurityStock, or DirectCast throws.
-                                For Each tnFound As TreeNode In DirectCast(xFormContent.TreeViewSecurity, TreeView).Nodes
+                                For Each tnFound As TreeNode In xFormContent.TreeViewSecurity.Nodes
 
                                     'Récupération de la structure
                                     oSecurityList = DirectCast(tnFound.Tag, SecurityList)
@@ -182,7 +182,7 @@ Public Class PluginClass
                                                     ' Each matching stock overwrites the previous one,
                                                     ' so the last matching stock ends up as the selected
                                                     ' node.
-                                                    DirectCast(xFormContent.TreeViewSecurity, TreeView).SelectedNode = tnFoundStock
+                                                    xFormContent.TreeViewSecurity.SelectedNode = tnFoundStock
                                                 End If
                                             Else
                                                 If tnFoundStock.Checked = True Then tnFoundStock.Checked = False
@@ -207,7 +207,7 @@ Public Class PluginClass
                                 xFormContent.Invoke(xFormContent.SelectSecurityUpdateLabelDelegate)
 
                                 'On sauv le résultat
-                                Dim oSecurityListCheck As SecurityList = Get_SecurityListCheck(DirectCast(xFormContent.TreeViewSecurity, TreeView), String.Empty)
+                                Dim oSecurityListCheck As SecurityList = Get_SecurityListCheck(xFormContent.TreeViewSecurity, String.Empty)
 
                                 ' Branches on the shared SecuritySetting mode, not on the
                                 ' oMultiOrSingleMode parsed from the parameters. In Multi mode the
@@ -218,7 +218,7 @@ Public Class PluginClass
 
                                     ' Multi mode passes the id returned by Get_SecurityCheckUnique
                                     ' for the checked lists. Single mode passes 0.
-                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.TreeViewSecurity, oSecurityListCheck, False, False, True, Get_SecurityCheckUnique(DirectCast(xFormContent.TreeViewSecurity, TreeView), oSecurityListCheck.iIdList).iIdSecurity})
+                                    xFormContent.Invoke(xFormContent.TVSecuritySetCheckedDefaultDelegate, New Object() {xFormContent.TreeViewSecurity, oSecurityListCheck, False, False, True, Get_SecurityCheckUnique(xFormContent.TreeViewSecurity, oSecurityListCheck.iIdList).iIdSecurity})
                                 Else
                                     SetXml_KeyValue(stMultiOrSingleTicking, oSecurityListCheck.iIdList, stCatRoot_SecuritySetting)
 
@@ -255,8 +255,8 @@ Public Class PluginClass
 
     Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
         If xFormContent IsNot Nothing Then
-            If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False AndAlso DirectCast(xFormContent.TreeViewSecurity, TreeView).SelectedNode IsNot Nothing Then
-                Return DirectCast(DirectCast(xFormContent.TreeViewSecurity, TreeView).SelectedNode.Tag, SecurityStock)
+            If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False AndAlso xFormContent.TreeViewSecurity.SelectedNode IsNot Nothing Then
+                Return DirectCast(xFormContent.TreeViewSecurity.SelectedNode.Tag, SecurityStock)
             End If
         End If
 
@@ -280,7 +280,7 @@ Public Class PluginClass
                 Dim stRootToShow As String = stKeyCheckStatusNone
 
 
-                For Each tnFound As TreeNode In DirectCast(xFormContent.TreeViewSecurity, TreeView).Nodes
+                For Each tnFound As TreeNode In xFormContent.TreeViewSecurity.Nodes
                     If tnFound.Checked = True Then
                         ' Holds the name of the last checked list node. Only children of checked
                         ' lists are counted.
@@ -343,7 +343,7 @@ Public Class PluginClass
     Public Function ReturnAllItems() As Object Implements PluginUIInterface.IPlugin.ReturnAllItems
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
-                Return DirectCast(xFormContent.TreeViewSecurity, TreeView).Nodes
+                Return xFormContent.TreeViewSecurity.Nodes
             End If
         End If
 
@@ -353,7 +353,7 @@ Public Class PluginClass
     Public Function ReturnControlOfItems() As Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
         If xFormContent IsNot Nothing Then
             If xFormContent.IsHandleCreated = True AndAlso xFormContent.Disposing = False AndAlso xFormContent.IsDisposed = False Then
-                Return DirectCast(xFormContent.TreeViewSecurity, GesFineClass.BufferedTreeView)
+                Return xFormContent.TreeViewSecurity
             End If
         End If
 
