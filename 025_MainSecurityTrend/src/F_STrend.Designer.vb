@@ -10,16 +10,16 @@ Partial Class F_STrend
         Dim _DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
         Dim _DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
         Me.MainSplit = New System.Windows.Forms.SplitContainer
-        Me.ChartTypeCombo = New System.Windows.Forms.ComboBox
-        Me.UnitLabel = New System.Windows.Forms.Label
+        Me.ReferenceIndexCombo = New System.Windows.Forms.ComboBox
+        Me.ReferenceIndexLabel = New System.Windows.Forms.Label
         Me.EndDatePicker = New GesFineClass.BufferedDateTimePicker
         Me.StartDatePicker = New GesFineClass.BufferedDateTimePicker
-        Me.ProductCombo = New System.Windows.Forms.ComboBox
-        Me.RegionCombo = New System.Windows.Forms.ComboBox
-        Me.ThresholdSpin = New System.Windows.Forms.NumericUpDown
-        Me.TitleLabel = New System.Windows.Forms.Label
-        Me.FromLabel = New System.Windows.Forms.Label
-        Me.ToLabel = New System.Windows.Forms.Label
+        Me.DateMaxCombo = New System.Windows.Forms.ComboBox
+        Me.DateMinCombo = New System.Windows.Forms.ComboBox
+        Me.RateSpin = New System.Windows.Forms.NumericUpDown
+        Me.RateLabel = New System.Windows.Forms.Label
+        Me.EndDateLabel = New System.Windows.Forms.Label
+        Me.StartDateLabel = New System.Windows.Forms.Label
         Me.SecurityLabel = New System.Windows.Forms.Label
         Me.TrendGrid = New System.Windows.Forms.DataGridView
         Me.TrendChart = New ZedGraph.ZedGraphControl
@@ -62,7 +62,7 @@ Partial Class F_STrend
         Me.MainSplit.Panel1.SuspendLayout()
         Me.MainSplit.Panel2.SuspendLayout()
         Me.MainSplit.SuspendLayout()
-        CType(Me.ThresholdSpin, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.RateSpin, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.TrendGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.MainToolStrip.SuspendLayout()
         Me.SuspendLayout()
@@ -78,16 +78,16 @@ Partial Class F_STrend
         '
         'MainSplit.Panel1
         '
-        Me.MainSplit.Panel1.Controls.Add(Me.ChartTypeCombo)
-        Me.MainSplit.Panel1.Controls.Add(Me.UnitLabel)
+        Me.MainSplit.Panel1.Controls.Add(Me.ReferenceIndexCombo)
+        Me.MainSplit.Panel1.Controls.Add(Me.ReferenceIndexLabel)
         Me.MainSplit.Panel1.Controls.Add(Me.EndDatePicker)
         Me.MainSplit.Panel1.Controls.Add(Me.StartDatePicker)
-        Me.MainSplit.Panel1.Controls.Add(Me.ProductCombo)
-        Me.MainSplit.Panel1.Controls.Add(Me.RegionCombo)
-        Me.MainSplit.Panel1.Controls.Add(Me.ThresholdSpin)
-        Me.MainSplit.Panel1.Controls.Add(Me.TitleLabel)
-        Me.MainSplit.Panel1.Controls.Add(Me.FromLabel)
-        Me.MainSplit.Panel1.Controls.Add(Me.ToLabel)
+        Me.MainSplit.Panel1.Controls.Add(Me.DateMaxCombo)
+        Me.MainSplit.Panel1.Controls.Add(Me.DateMinCombo)
+        Me.MainSplit.Panel1.Controls.Add(Me.RateSpin)
+        Me.MainSplit.Panel1.Controls.Add(Me.RateLabel)
+        Me.MainSplit.Panel1.Controls.Add(Me.EndDateLabel)
+        Me.MainSplit.Panel1.Controls.Add(Me.StartDateLabel)
         Me.MainSplit.Panel1.Controls.Add(Me.SecurityLabel)
         '
         'MainSplit.Panel2
@@ -99,25 +99,25 @@ Partial Class F_STrend
         Me.MainSplit.TabIndex = 2
         Me.MainSplit.TabStop = False
         '
-        'ChartTypeCombo
+        'ReferenceIndexCombo
         '
-        Me.ChartTypeCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ChartTypeCombo.FormattingEnabled = True
-        Me.ChartTypeCombo.Location = New System.Drawing.Point(652, 3)
-        Me.ChartTypeCombo.MaxDropDownItems = 30
-        Me.ChartTypeCombo.Name = "CmBChart"
-        Me.ChartTypeCombo.Size = New System.Drawing.Size(133, 21)
-        Me.ChartTypeCombo.TabIndex = 11
+        Me.ReferenceIndexCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ReferenceIndexCombo.FormattingEnabled = True
+        Me.ReferenceIndexCombo.Location = New System.Drawing.Point(652, 3)
+        Me.ReferenceIndexCombo.MaxDropDownItems = 30
+        Me.ReferenceIndexCombo.Name = "CmBChart"
+        Me.ReferenceIndexCombo.Size = New System.Drawing.Size(133, 21)
+        Me.ReferenceIndexCombo.TabIndex = 11
         '
-        'UnitLabel
+        'ReferenceIndexLabel
         '
-        Me.UnitLabel.AutoEllipsis = True
-        Me.UnitLabel.Location = New System.Drawing.Point(507, 3)
-        Me.UnitLabel.Name = "lblChart"
-        Me.UnitLabel.Size = New System.Drawing.Size(145, 20)
-        Me.UnitLabel.TabIndex = 10
-        Me.UnitLabel.Text = "#SecTrend_lblChart#"
-        Me.UnitLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ReferenceIndexLabel.AutoEllipsis = True
+        Me.ReferenceIndexLabel.Location = New System.Drawing.Point(507, 3)
+        Me.ReferenceIndexLabel.Name = "lblChart"
+        Me.ReferenceIndexLabel.Size = New System.Drawing.Size(145, 20)
+        Me.ReferenceIndexLabel.TabIndex = 10
+        Me.ReferenceIndexLabel.Text = "#SecTrend_lblChart#"
+        Me.ReferenceIndexLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'EndDatePicker
         '
@@ -135,70 +135,70 @@ Partial Class F_STrend
         Me.StartDatePicker.Size = New System.Drawing.Size(100, 20)
         Me.StartDatePicker.TabIndex = 4
         '
-        'ProductCombo
+        'DateMaxCombo
         '
-        Me.ProductCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ProductCombo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.ProductCombo.FormattingEnabled = True
-        Me.ProductCombo.Location = New System.Drawing.Point(383, 3)
-        Me.ProductCombo.MaxDropDownItems = 10
-        Me.ProductCombo.Name = "CmBChartType"
-        Me.ProductCombo.Size = New System.Drawing.Size(17, 21)
-        Me.ProductCombo.TabIndex = 6
-        Me.ProductCombo.TabStop = False
+        Me.DateMaxCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.DateMaxCombo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.DateMaxCombo.FormattingEnabled = True
+        Me.DateMaxCombo.Location = New System.Drawing.Point(383, 3)
+        Me.DateMaxCombo.MaxDropDownItems = 10
+        Me.DateMaxCombo.Name = "CmBChartType"
+        Me.DateMaxCombo.Size = New System.Drawing.Size(17, 21)
+        Me.DateMaxCombo.TabIndex = 6
+        Me.DateMaxCombo.TabStop = False
         '
-        'RegionCombo
+        'DateMinCombo
         '
-        Me.RegionCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.RegionCombo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.RegionCombo.FormattingEnabled = True
-        Me.RegionCombo.Location = New System.Drawing.Point(186, 3)
-        Me.RegionCombo.MaxDropDownItems = 10
-        Me.RegionCombo.Name = "CmBChartPeriodicity"
-        Me.RegionCombo.Size = New System.Drawing.Size(17, 21)
-        Me.RegionCombo.TabIndex = 3
-        Me.RegionCombo.TabStop = False
+        Me.DateMinCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.DateMinCombo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.DateMinCombo.FormattingEnabled = True
+        Me.DateMinCombo.Location = New System.Drawing.Point(186, 3)
+        Me.DateMinCombo.MaxDropDownItems = 10
+        Me.DateMinCombo.Name = "CmBChartPeriodicity"
+        Me.DateMinCombo.Size = New System.Drawing.Size(17, 21)
+        Me.DateMinCombo.TabIndex = 3
+        Me.DateMinCombo.TabStop = False
         '
-        'ThresholdSpin
+        'RateSpin
         '
-        Me.ThresholdSpin.DecimalPlaces = 2
-        Me.ThresholdSpin.Location = New System.Drawing.Point(919, 4)
-        Me.ThresholdSpin.Maximum = New Decimal(New Integer() {10000, 0, 0, 0})
-        Me.ThresholdSpin.Minimum = New Decimal(New Integer() {10000, 0, 0, -2147483648})
-        Me.ThresholdSpin.Name = "NUDSize"
-        Me.ThresholdSpin.Size = New System.Drawing.Size(71, 20)
-        Me.ThresholdSpin.TabIndex = 9
-        Me.ThresholdSpin.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.RateSpin.DecimalPlaces = 2
+        Me.RateSpin.Location = New System.Drawing.Point(919, 4)
+        Me.RateSpin.Maximum = New Decimal(New Integer() {10000, 0, 0, 0})
+        Me.RateSpin.Minimum = New Decimal(New Integer() {10000, 0, 0, -2147483648})
+        Me.RateSpin.Name = "NUDSize"
+        Me.RateSpin.Size = New System.Drawing.Size(71, 20)
+        Me.RateSpin.TabIndex = 9
+        Me.RateSpin.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
-        'TitleLabel
+        'RateLabel
         '
-        Me.TitleLabel.AutoEllipsis = True
-        Me.TitleLabel.Location = New System.Drawing.Point(791, 3)
-        Me.TitleLabel.Name = "lblSize"
-        Me.TitleLabel.Size = New System.Drawing.Size(128, 20)
-        Me.TitleLabel.TabIndex = 8
-        Me.TitleLabel.Text = "#SecTrend_lblSize#:"
-        Me.TitleLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.RateLabel.AutoEllipsis = True
+        Me.RateLabel.Location = New System.Drawing.Point(791, 3)
+        Me.RateLabel.Name = "lblSize"
+        Me.RateLabel.Size = New System.Drawing.Size(128, 20)
+        Me.RateLabel.TabIndex = 8
+        Me.RateLabel.Text = "#SecTrend_lblSize#:"
+        Me.RateLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'FromLabel
+        'EndDateLabel
         '
-        Me.FromLabel.AutoEllipsis = True
-        Me.FromLabel.Location = New System.Drawing.Point(333, 3)
-        Me.FromLabel.Name = "lblChartPeriodicity"
-        Me.FromLabel.Size = New System.Drawing.Size(45, 20)
-        Me.FromLabel.TabIndex = 5
-        Me.FromLabel.Text = "#SecTrend_lblChartPeriodicity#:"
-        Me.FromLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.EndDateLabel.AutoEllipsis = True
+        Me.EndDateLabel.Location = New System.Drawing.Point(333, 3)
+        Me.EndDateLabel.Name = "lblChartPeriodicity"
+        Me.EndDateLabel.Size = New System.Drawing.Size(45, 20)
+        Me.EndDateLabel.TabIndex = 5
+        Me.EndDateLabel.Text = "#SecTrend_lblChartPeriodicity#:"
+        Me.EndDateLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'ToLabel
+        'StartDateLabel
         '
-        Me.ToLabel.AutoEllipsis = True
-        Me.ToLabel.Location = New System.Drawing.Point(136, 3)
-        Me.ToLabel.Name = "lblChartType"
-        Me.ToLabel.Size = New System.Drawing.Size(45, 20)
-        Me.ToLabel.TabIndex = 2
-        Me.ToLabel.Text = "#SecTrend_lblChartType#:"
-        Me.ToLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.StartDateLabel.AutoEllipsis = True
+        Me.StartDateLabel.Location = New System.Drawing.Point(136, 3)
+        Me.StartDateLabel.Name = "lblChartType"
+        Me.StartDateLabel.Size = New System.Drawing.Size(45, 20)
+        Me.StartDateLabel.TabIndex = 2
+        Me.StartDateLabel.Text = "#SecTrend_lblChartType#:"
+        Me.StartDateLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'SecurityLabel
         '
@@ -542,7 +542,7 @@ Partial Class F_STrend
         Me.MainSplit.Panel2.ResumeLayout(False)
         CType(Me.MainSplit, System.ComponentModel.ISupportInitialize).EndInit()
         Me.MainSplit.ResumeLayout(False)
-        CType(Me.ThresholdSpin, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.RateSpin, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.TrendGrid, System.ComponentModel.ISupportInitialize).EndInit()
         Me.MainToolStrip.ResumeLayout(False)
         Me.MainToolStrip.PerformLayout()

@@ -30,7 +30,7 @@ Partial Public Class F_STrend
 #Region " Sub & Function "
 
     Private Sub NudSelectClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        NUD_Select(ThresholdSpin, FormType.Computation)
+        NUD_Select(RateSpin, FormType.Computation)
     End Sub
 
     Private Sub BuildGraphContextMenu(ByVal Sender As ZedGraphControl, ByVal cms As ContextMenuStrip, ByVal pCurrentPostion As System.Drawing.Point, ByVal [Object] As ZedGraphControl.ContextMenuObjectState)

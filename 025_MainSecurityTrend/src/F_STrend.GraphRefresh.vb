@@ -419,7 +419,7 @@ Partial Public Class F_STrend
                                 ' The reference index is titled with the chart type text, drawn
                                 ' twice as thick, and always uses ColorGraphLineSelect instead of
                                 ' its cached color.
-                                stGraphTitle = ChartTypeCombo.Text
+                                stGraphTitle = ReferenceIndexCombo.Text
                                 iCurveWidth = 2
                                 ' on change aims la couleur de l'indice blanc par défaut... testé sur des graph fonçés
                                 oColor = ColorGraphLineSelect
@@ -600,7 +600,7 @@ Partial Public Class F_STrend
                     Next
 
                     ' A zero rate means no line; any line from a previous rate was removed above.
-                    If ThresholdSpin.Value <> 0 Then
+                    If RateSpin.Value <> 0 Then
                         ' récup des limites du graphique grâce au TAG
                         Dim oGraphTag As GraphTag = DirectCast(TrendChart.Tag, GraphTag)
 
@@ -618,7 +618,7 @@ Partial Public Class F_STrend
                                 ' Y end = yearly rate × years spanned, in the same fraction units
                                 ' as the curves. Example: 5 over 730.5 days gives 0.05 × 2 = 0.10.
                                 ' The growth is linear, not compounded.
-                                astArrayYValue(1) = (CDbl(ThresholdSpin.Value / 100)) * ((astArrayXValue(1) - astArrayXValue(0)) / 365.25)
+                                astArrayYValue(1) = (CDbl(RateSpin.Value / 100)) * ((astArrayXValue(1) - astArrayXValue(0)) / 365.25)
 
                                 Dim oGraphObjTag2 As New GraphObjTag
                                 With oGraphObjTag2

@@ -188,7 +188,7 @@ Partial Public Class F_STrend
                 If e.ColumnIndex = DateColumn.Index Then
                     ' Date text matching the chart-type combo is drawn bold in the selection
                     ' colour; HandleCellClick uses the same comparison to choose the list id.
-                    If e.Value.ToString = ChartTypeCombo.Text Then
+                    If e.Value.ToString = ReferenceIndexCombo.Text Then
                         e.CellStyle.ForeColor = GesFineBdd.GesFineColor.ColorTextSelect
                         e.CellStyle.Font = GesFineBdd.BddMod.Get_FontMainStyleAdd(FontStyle.Bold)
                     End If
@@ -237,7 +237,7 @@ Partial Public Class F_STrend
                         ' When the date text equals the chart-type combo text, -3 is sent as the
                         ' list id instead of the checked security list's id. ApplyCellForecolor
                         ' bolds the same cells, so the two checks must stay alike.
-                        If TrendGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString = ChartTypeCombo.Text Then
+                        If TrendGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString = ReferenceIndexCombo.Text Then
                             iOpenAssetPortfolioIdValue = -3
                         Else
                             iOpenAssetPortfolioIdValue = GesFineBdd.BddMod.Get_SecurityListCheck(svPFilterMain, String.Empty).iIdList

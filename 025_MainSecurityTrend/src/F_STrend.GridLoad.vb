@@ -14,12 +14,12 @@ Partial Public Class F_STrend
                 bNeedUpdateModTrendGrid = True
                 bNeedUpdateModTrendGraph = True
 
-                ' The ProductCombo selection is saved under its settings key before the pickers
+                ' The DateMaxCombo selection is saved under its settings key before the pickers
                 ' are recomputed from it.
-                BddMod.SetXml_KeyValue(oSTrendMsg.GetString("str_AppKeyCalendarDateMaxFromToday"), CType(ProductCombo.SelectedValue, Integer), oSTrendMsg.GetString("str_AppName"))
+                BddMod.SetXml_KeyValue(oSTrendMsg.GetString("str_AppKeyCalendarDateMaxFromToday"), CType(DateMaxCombo.SelectedValue, Integer), oSTrendMsg.GetString("str_AppName"))
 
 
-                BddMod.Get_DateMaxDTP(StartDatePicker, CType(RegionCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), EndDatePicker, CType(ProductCombo.SelectedValue, BddMod.CalendarDateMaxFromToday), bGlobalInProgress, False) 'Control Value
+                BddMod.Get_DateMaxDTP(StartDatePicker, CType(DateMinCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), EndDatePicker, CType(DateMaxCombo.SelectedValue, BddMod.CalendarDateMaxFromToday), bGlobalInProgress, False) 'Control Value
                 RefreshData(BddMod.RefreshType.UpdateAll)
             End If
         Catch ex As Exception
@@ -34,7 +34,7 @@ Partial Public Class F_STrend
                 bNeedUpdateModTrendGrid = True
                 bNeedUpdateModTrendGraph = True
 
-                ' Raising bGlobalInProgress before writing StartDatePicker.Value and RegionCombo
+                ' Raising bGlobalInProgress before writing StartDatePicker.Value and DateMinCombo
                 ' makes every handler that tests the flag return at once. That keeps this clamp
                 ' from re-entering itself and from marking the picker as changed. The flag must be
                 ' lowered again before RefreshData, and the Catch lowers it too, or all guarded
@@ -44,8 +44,8 @@ Partial Public Class F_STrend
                     StartDatePicker.Value = EndDatePicker.Value.Date
                 End If
 
-                RegionCombo.SelectedIndex = 0 '-- Reset CmbList
-                RegionCombo.Refresh()
+                DateMinCombo.SelectedIndex = 0 '-- Reset CmbList
+                DateMinCombo.Refresh()
 
                 bGlobalInProgress = False
                 RefreshData(BddMod.RefreshType.UpdateAll)
@@ -71,15 +71,15 @@ Partial Public Class F_STrend
                     EndDatePicker.Value = StartDatePicker.Value.Date
                 End If
 
-                ProductCombo.SelectedIndex = 0 '-- Reset CmbList
-                ProductCombo.Refresh()
+                DateMaxCombo.SelectedIndex = 0 '-- Reset CmbList
+                DateMaxCombo.Refresh()
 
                 bGlobalInProgress = False
 
-                ' Get_DateMinDTP runs after the guard is lowered and is given the RegionCombo
-                ' setting and both pickers. ProductCombo was reset just above because the end date
+                ' Get_DateMinDTP runs after the guard is lowered and is given the DateMinCombo
+                ' setting and both pickers. DateMaxCombo was reset just above because the end date
                 ' was set by hand.
-                BddMod.Get_DateMinDTP(StartDatePicker, CType(RegionCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), EndDatePicker, bGlobalInProgress, False) 'Control Value
+                BddMod.Get_DateMinDTP(StartDatePicker, CType(DateMinCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), EndDatePicker, bGlobalInProgress, False) 'Control Value
                 RefreshData(BddMod.RefreshType.UpdateAll)
                 _initialized = False
             End If
@@ -128,7 +128,7 @@ Partial Public Class F_STrend
             If Not bGlobalInProgress Then
                 ' RefreshGrid adds iIdIndiceRef to the security selection, so changing it needs a
                 ' full reload.
-                iIdIndiceRef = ChartTypeCombo.SelectedValue 'Control Value
+                iIdIndiceRef = ReferenceIndexCombo.SelectedValue 'Control Value
                 bNeedUpdateModTrendGraph = True
                 bNeedUpdateModTrendGrid = True
                 RefreshData(BddMod.RefreshType.UpdateAll)

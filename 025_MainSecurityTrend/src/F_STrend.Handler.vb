@@ -6,12 +6,12 @@ Partial Public Class F_STrend
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents MainSplit As System.Windows.Forms.SplitContainer
-    Friend WithEvents ProductCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents RegionCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents ThresholdSpin As System.Windows.Forms.NumericUpDown
-    Friend WithEvents TitleLabel As System.Windows.Forms.Label
-    Friend WithEvents FromLabel As System.Windows.Forms.Label
-    Friend WithEvents ToLabel As System.Windows.Forms.Label
+    Friend WithEvents DateMaxCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents DateMinCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents RateSpin As System.Windows.Forms.NumericUpDown
+    Friend WithEvents RateLabel As System.Windows.Forms.Label
+    Friend WithEvents EndDateLabel As System.Windows.Forms.Label
+    Friend WithEvents StartDateLabel As System.Windows.Forms.Label
     Friend WithEvents SecurityLabel As System.Windows.Forms.Label
     Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
     Friend WithEvents ExportButton As System.Windows.Forms.ToolStripButton
@@ -27,8 +27,8 @@ Partial Public Class F_STrend
     Friend WithEvents EndDatePicker As GesFineClass.BufferedDateTimePicker
     Friend WithEvents HelpSource As System.Windows.Forms.HelpProvider
     Friend WithEvents TrendChart As ZedGraph.ZedGraphControl
-    Friend WithEvents ChartTypeCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents UnitLabel As System.Windows.Forms.Label
+    Friend WithEvents ReferenceIndexCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents ReferenceIndexLabel As System.Windows.Forms.Label
     Friend WithEvents ToolbarSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents RefreshButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolbarUnitLabel As System.Windows.Forms.ToolStripLabel
@@ -72,8 +72,8 @@ Partial Public Class F_STrend
                 AddHandler RefreshButton.Click, AddressOf OnPluginUpdated
                 AddHandler ToolbarPeriodCombo.SelectedIndexChanged, AddressOf UpdateClassificationColumnHeader
                 AddHandler ToolbarProductCombo.SelectedIndexChanged, AddressOf OnDisplayModeChanged
-                AddHandler RegionCombo.SelectedIndexChanged, AddressOf OnDateMinChanged
-                AddHandler ProductCombo.SelectedIndexChanged, AddressOf HandleDateMaxSelection
+                AddHandler DateMinCombo.SelectedIndexChanged, AddressOf OnDateMinChanged
+                AddHandler DateMaxCombo.SelectedIndexChanged, AddressOf HandleDateMaxSelection
                 ' Validated is raised only after focus leaves a picker and validation has passed.
                 ' These handlers run once per edit, not on every change like ValueChanged below.
                 AddHandler StartDatePicker.Validated, AddressOf ClampStartDateToEnd
@@ -88,12 +88,12 @@ Partial Public Class F_STrend
                 AddHandler EndDatePicker.CloseUp, AddressOf InitEndDateHandling
                 AddHandler StartDatePicker.KeyPress, AddressOf OnTextBoxKeyPress
                 AddHandler EndDatePicker.KeyPress, AddressOf OnFilterKeyPress
-                AddHandler ThresholdSpin.ValueChanged, AddressOf UpdateParameterLine
-                AddHandler ThresholdSpin.KeyPress, AddressOf OnKeyDecimalSeparator
-                AddHandler ThresholdSpin.KeyDown, AddressOf OnKeyEnterToTab
-                AddHandler ThresholdSpin.Enter, AddressOf NudSelectClicked
-                AddHandler ChartTypeCombo.SelectedIndexChanged, AddressOf OnReferenceIndexChanged
-                AddHandler ChartTypeCombo.KeyDown, AddressOf OnComboKeyDown
+                AddHandler RateSpin.ValueChanged, AddressOf UpdateParameterLine
+                AddHandler RateSpin.KeyPress, AddressOf OnKeyDecimalSeparator
+                AddHandler RateSpin.KeyDown, AddressOf OnKeyEnterToTab
+                AddHandler RateSpin.Enter, AddressOf NudSelectClicked
+                AddHandler ReferenceIndexCombo.SelectedIndexChanged, AddressOf OnReferenceIndexChanged
+                AddHandler ReferenceIndexCombo.KeyDown, AddressOf OnComboKeyDown
                 ' Configuration pour le dataGridview
                 AddHandler TrendGrid.CellValueNeeded, AddressOf FormatCellValue
                 ' CellValueNeeded above is raised only when the grid runs in virtual mode.

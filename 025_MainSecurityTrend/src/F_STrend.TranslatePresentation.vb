@@ -64,9 +64,9 @@ Partial Public Class F_STrend
             'Information_ChartSecurity
             oF_STrend.ToolbarUnitLabel.Text = oRM.GetString("Information_ChartSecurity")
             'PrevZoomGraph
-            oF_STrend.ToLabel.Text = oRM.GetString("PrevZoomGraph")
+            oF_STrend.StartDateLabel.Text = oRM.GetString("PrevZoomGraph")
             'NextZoomGraph
-            oF_STrend.FromLabel.Text = oRM.GetString("NextZoomGraph")
+            oF_STrend.EndDateLabel.Text = oRM.GetString("NextZoomGraph")
 
             ' The same iMin and iMax feed both their combos and the date pickers, so the pickers
             ' start in line with the saved combo values.
@@ -78,12 +78,12 @@ Partial Public Class F_STrend
             "CalendarDateMaxFromTodayCombo", _
             sMainDefTitle))
 
-            Get_DateMinCombo(oF_STrend.RegionCombo, _
+            Get_DateMinCombo(oF_STrend.DateMinCombo, _
             "CalendarDateMinFromDateMaxCombo", _
             iMin, _
             SecurityTrendVariable.bGlobalInProgress)
 
-            Get_DateMaxCombo(oF_STrend.ProductCombo, _
+            Get_DateMaxCombo(oF_STrend.DateMaxCombo, _
             "CalendarDateMaxFromTodayCombo", _
             iMax, _
             SecurityTrendVariable.bGlobalInProgress)
@@ -97,10 +97,10 @@ Partial Public Class F_STrend
             False)
 
             'AddToGraph
-            oF_STrend.TitleLabel.Text = oRM.GetString("AddToGraph")
+            oF_STrend.RateLabel.Text = oRM.GetString("AddToGraph")
 
             'IGrid
-            oF_STrend.UnitLabel.Text = oRM.GetString("IGrid")
+            oF_STrend.ReferenceIndexLabel.Text = oRM.GetString("IGrid")
 
             'Spécifique à la grid
             oF_STrend.TrendIconColumn.HeaderText = String.Empty 'CheckColumn
@@ -208,9 +208,9 @@ Partial Public Class F_STrend
 
             oF_STrend.MainSplit.Panel1.ForeColor = ColorTextControl
 
-            oF_STrend.ThresholdSpin.ForeColor = ColorTextSelect
+            oF_STrend.RateSpin.ForeColor = ColorTextSelect
 
-            oF_STrend.ChartTypeCombo.ForeColor = ColorTextSelect
+            oF_STrend.ReferenceIndexCombo.ForeColor = ColorTextSelect
 
             'Spécifique à la grid
             oF_STrend.TrendColumn.DefaultCellStyle.ForeColor = ColorTextValueDark
@@ -347,13 +347,13 @@ Partial Public Class F_STrend
                 If ToolbarPeriodCombo.SelectedIndex = -1 Then SecurityTrendSetting.iIdClassification = 0
 
                 'SecurityIndiceCombo
-                Get_SecurityIndiceCombo(ChartTypeCombo, _
+                Get_SecurityIndiceCombo(ReferenceIndexCombo, _
                 "SecurityIndiceCombo", _
                 SecurityTrendSetting.iIdIndiceRef, _
                 SecurityTrendVariable.bGlobalInProgress)
 
                 'au premier coup
-                If ChartTypeCombo.SelectedIndex = -1 Then SecurityTrendSetting.iIdIndiceRef = 0
+                If ReferenceIndexCombo.SelectedIndex = -1 Then SecurityTrendSetting.iIdIndiceRef = 0
 
             End If
 
@@ -462,8 +462,8 @@ Partial Public Class F_STrend
                 ReportDropDown.Visible = True
                 ToolbarPeriodLabel.Visible = True
                 ToolbarPeriodCombo.Visible = True
-                TitleLabel.Visible = False
-                ThresholdSpin.Visible = False
+                RateLabel.Visible = False
+                RateSpin.Visible = False
                 MainToolStrip.Invalidate()
 
                 ' Grid view is 1 and comparison view is 2, as set in Btn_S_Comparison_Check.
@@ -528,8 +528,8 @@ Partial Public Class F_STrend
                 ReportDropDown.Visible = False
                 ToolbarPeriodLabel.Visible = False
                 ToolbarPeriodCombo.Visible = False
-                TitleLabel.Visible = True
-                ThresholdSpin.Visible = True
+                RateLabel.Visible = True
+                RateSpin.Visible = True
                 MainToolStrip.Invalidate()
 
                 SecurityTrendSetting.IndexOfSubPlugin = 2
@@ -598,7 +598,7 @@ Partial Public Class F_STrend
 
     Private Sub OnDateMinChanged(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            ' Ignored while the global flag is set, so filling RegionCombo during
+            ' Ignored while the global flag is set, so filling DateMinCombo during
             ' Translate_F_STrend does not refresh or save.
             If Not SecurityTrendVariable.bGlobalInProgress Then
 
@@ -608,11 +608,11 @@ Partial Public Class F_STrend
                 ' The new offset is saved before the pickers are recomputed, so the stored setting
                 ' and the date pickers agree before the refresh.
                 SetXml_KeyValue("CalendarDateMinFromDateMaxCombo", _
-                CInt(RegionCombo.SelectedValue), _
+                CInt(DateMinCombo.SelectedValue), _
                 sMainDefTitle)
 
                 Get_DateMinDTP(StartDatePicker, _
-                CInt(RegionCombo.SelectedValue), _
+                CInt(DateMinCombo.SelectedValue), _
                 EndDatePicker, _
                 SecurityTrendVariable.bGlobalInProgress, _
                 False)

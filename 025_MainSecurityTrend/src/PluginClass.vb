@@ -99,8 +99,8 @@ Public Class PluginClass
         ' The panel starts with the grid view; the chart and its controls stay hidden.
         oF_STrend.TrendChart.Visible = False
         oF_STrend.oToolGraph.Visible = False
-        oF_STrend.TitleLabel.Visible = False
-        oF_STrend.ThresholdSpin.Visible = False
+        oF_STrend.RateLabel.Visible = False
+        oF_STrend.RateSpin.Visible = False
 
         oF_STrend.Handler_F_STrend()
 
@@ -209,7 +209,7 @@ Public Class PluginClass
         If oF_STrend IsNot Nothing AndAlso oF_STrend.IsHandleCreated AndAlso Not oF_STrend.Disposing AndAlso Not oF_STrend.IsDisposed Then
             ' Dates are recomputed only when a product with an index above 0 is selected; index 0
             ' and no selection (-1) leave them unchanged.
-            If oF_STrend.ProductCombo.SelectedIndex > 0 Then
+            If oF_STrend.DateMaxCombo.SelectedIndex > 0 Then
                 Dim iDateMinDMaxPastDay As Integer
                 Dim iDateMaxDTodayPastDay As Integer
 
@@ -253,17 +253,17 @@ Public Class PluginClass
                                             ' CType throws on a non-numeric value; the Catch below
                                             ' resets the flag and shows the message. The same
                                             ' integer is reused as the start-date enum.
-                                            oF_STrend.RegionCombo.SelectedValue = CType(stCtrlAndValue(1).Trim(), Integer)
+                                            oF_STrend.DateMinCombo.SelectedValue = CType(stCtrlAndValue(1).Trim(), Integer)
                                             bGlobalInProgress = False
                                             Get_DateMinDTP(oF_STrend.StartDatePicker, CType(stCtrlAndValue(1).Trim(), CalendarDateMinFromDateMax), oF_STrend.EndDatePicker, bGlobalInProgress, False)
                                         Case Messages.ap(1433802148)
                                             bGlobalInProgress = True
-                                            oF_STrend.ProductCombo.SelectedValue = CType(stCtrlAndValue(1).Trim(), Integer)
+                                            oF_STrend.DateMaxCombo.SelectedValue = CType(stCtrlAndValue(1).Trim(), Integer)
                                             bGlobalInProgress = False
-                                            ' The start-date enum comes from RegionCombo's current
+                                            ' The start-date enum comes from DateMinCombo's current
                                             ' value, so a region pair must come earlier in the
                                             ' same string than this product pair to take effect.
-                                            Get_DateMaxDTP(oF_STrend.StartDatePicker, CType(oF_STrend.RegionCombo.SelectedValue, CalendarDateMinFromDateMax), oF_STrend.EndDatePicker, CType(stCtrlAndValue(1).Trim(), CalendarDateMaxFromToday), bGlobalInProgress, False)
+                                            Get_DateMaxDTP(oF_STrend.StartDatePicker, CType(oF_STrend.DateMinCombo.SelectedValue, CalendarDateMinFromDateMax), oF_STrend.EndDatePicker, CType(stCtrlAndValue(1).Trim(), CalendarDateMaxFromToday), bGlobalInProgress, False)
                                         Case Else
                                             bGlobalInProgress = True
                                             Select Case stCtrlAndValue(0).Trim()
@@ -274,7 +274,7 @@ Public Class PluginClass
                                                 Case Messages.ap(1433802121)
                                                     oF_STrend.ToolbarProductCombo.SelectedIndex = CType(stCtrlAndValue(1).Trim(), Integer)
                                                 Case Messages.ap(1433802086)
-                                                    oF_STrend.ThresholdSpin.Value = CType(stCtrlAndValue(1).Trim(), Decimal)
+                                                    oF_STrend.RateSpin.Value = CType(stCtrlAndValue(1).Trim(), Decimal)
                                                 Case Messages.ap(1433802091)
                                                     SecurityTrendSetting.iIdIndiceRef = CType(stCtrlAndValue(1).Trim(), Integer)
                                                 Case Messages.ap(1433802054)
@@ -303,18 +303,18 @@ Public Class PluginClass
 
             ' CType turns a missing SelectedValue into 0, so having no region selected also writes
             ' the start date instead of a region id.
-            If CType(oF_STrend.RegionCombo.SelectedValue, Integer) = 0 Then
+            If CType(oF_STrend.DateMinCombo.SelectedValue, Integer) = 0 Then
                 stDateMaxDTodayPastDay = Messages.ap(1433802078) & FormatDate_DateToBdd(oF_STrend.StartDatePicker.Value)
             Else
-                stDateMaxDTodayPastDay = Messages.ap(1433802037) & CType(oF_STrend.RegionCombo.SelectedValue, Integer)
+                stDateMaxDTodayPastDay = Messages.ap(1433802037) & CType(oF_STrend.DateMinCombo.SelectedValue, Integer)
             End If
 
             ' With product 0 or no product, the end date is written; otherwise the product id is
             ' written.
-            If CType(oF_STrend.ProductCombo.SelectedValue, Integer) = 0 Then
+            If CType(oF_STrend.DateMaxCombo.SelectedValue, Integer) = 0 Then
                 stDateMinDMaxPastDay = Messages.ap(1433801989) & FormatDate_DateToBdd(oF_STrend.EndDatePicker.Value)
             Else
-                stDateMinDMaxPastDay = Messages.ap(1433802008) & CType(oF_STrend.ProductCombo.SelectedValue, Integer)
+                stDateMinDMaxPastDay = Messages.ap(1433802008) & CType(oF_STrend.DateMaxCombo.SelectedValue, Integer)
             End If
             ' Sub-plugin 1 ends with the classification id and 2 with the threshold; any other
             ' index gives an empty string.
@@ -322,7 +322,7 @@ Public Class PluginClass
                 Case 1 'Security Trend
                     Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarProductCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801936) & SecurityTrendSetting.iIdClassification
                 Case 2 'Security Compare
-                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarProductCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801910) & oF_STrend.ThresholdSpin.Value
+                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarProductCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801910) & oF_STrend.RateSpin.Value
                 Case Else
                     Return String.Empty
             End Select

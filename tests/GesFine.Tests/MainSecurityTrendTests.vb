@@ -65,7 +65,7 @@ Public Class MainSecurityTrendTests
         Assert.True(ExecuteSQLNonQuery("INSERT INTO tblSecurity (SecurityID, Code) VALUES (7, 'CAC40')", oConnection, False, False))
         Using oHost As New Form
             Dim oTrend = Show_Trend(oHost)
-            Dim oCombo As ComboBox = C(Of ComboBox)(oTrend, "ChartTypeCombo")
+            Dim oCombo As ComboBox = C(Of ComboBox)(oTrend, "ReferenceIndexCombo")
 
             Assert.Empty(RunClosingDialogs(Sub() oCombo.SelectedIndex = oCombo.FindStringExact("CAC40")))
 
@@ -83,9 +83,9 @@ Public Class MainSecurityTrendTests
         SelectCategoryTests.New_Database()
         Using oHost As New Form
             Dim oTrend = Show_Trend(oHost)
-            Dim oRegion As ComboBox = C(Of ComboBox)(oTrend, "RegionCombo")
+            Dim oDateMin As ComboBox = C(Of ComboBox)(oTrend, "DateMinCombo")
 
-            RunClosingDialogs(Sub() oRegion.SelectedValue = CInt(CalendarDateMinFromDateMax.ThreeMonths))
+            RunClosingDialogs(Sub() oDateMin.SelectedValue = CInt(CalendarDateMinFromDateMax.ThreeMonths))
 
             Assert.Equal(CInt(CalendarDateMinFromDateMax.ThreeMonths), GetXml_KeyInteger(XmlDocReference, "CalendarDateMinFromDateMaxCombo", "MainSecurityTrend"))
             Assert.Equal(Get_DateMin(C(Of DateTimePicker)(oTrend, "EndDatePicker").Value.Date, CalendarDateMinFromDateMax.ThreeMonths), C(Of DateTimePicker)(oTrend, "StartDatePicker").Value.Date)
