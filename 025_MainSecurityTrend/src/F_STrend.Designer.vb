@@ -24,25 +24,25 @@ Partial Class F_STrend
         Me.TrendGrid = New System.Windows.Forms.DataGridView
         Me.TrendChart = New ZedGraph.ZedGraphControl
         Me.MainToolStrip = New System.Windows.Forms.ToolStrip
-        Me.ShowPointsButton = New System.Windows.Forms.ToolStripButton
-        Me.ShowLinesButton = New System.Windows.Forms.ToolStripButton
-        Me.ExportButton = New System.Windows.Forms.ToolStripButton
+        Me.GrowthButton = New System.Windows.Forms.ToolStripButton
+        Me.ComparisonButton = New System.Windows.Forms.ToolStripButton
+        Me.CalcButton = New System.Windows.Forms.ToolStripButton
         Me.MoreButton = New System.Windows.Forms.ToolStripDropDownButton
-        Me.ExportMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.PrintMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ColumnDisplayMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ColumnResetMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ReportDropDown = New System.Windows.Forms.ToolStripDropDownButton
         Me.SaveMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.CopyMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.PrintPreviewMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.OptionsMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SearchBox = New System.Windows.Forms.ToolStripTextBox
-        Me.ToolbarProductCombo = New System.Windows.Forms.ToolStripComboBox
-        Me.ToolbarTitleLabel = New System.Windows.Forms.ToolStripLabel
+        Me.ToolbarLiveCombo = New System.Windows.Forms.ToolStripComboBox
+        Me.ToolbarLiveLabel = New System.Windows.Forms.ToolStripLabel
         Me.ToolbarSeparator = New System.Windows.Forms.ToolStripSeparator
         Me.RefreshButton = New System.Windows.Forms.ToolStripButton
-        Me.ToolbarUnitLabel = New System.Windows.Forms.ToolStripLabel
-        Me.ToolbarPeriodCombo = New System.Windows.Forms.ToolStripComboBox
-        Me.ToolbarPeriodLabel = New System.Windows.Forms.ToolStripLabel
+        Me.ToolbarFilterLabel = New System.Windows.Forms.ToolStripLabel
+        Me.ToolbarClassificationCombo = New System.Windows.Forms.ToolStripComboBox
+        Me.ToolbarClassificationLabel = New System.Windows.Forms.ToolStripLabel
         Me.HelpSource = New System.Windows.Forms.HelpProvider
         Me.AlertIconColumn = New System.Windows.Forms.DataGridViewImageColumn
         Me.TrendIconColumn = New System.Windows.Forms.DataGridViewImageColumn
@@ -261,59 +261,59 @@ Partial Class F_STrend
         '
         Me.MainToolStrip.AutoSize = False
         Me.MainToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.MainToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShowPointsButton, Me.ShowLinesButton, Me.ExportButton, Me.MoreButton, Me.ReportDropDown, Me.ToolbarProductCombo, Me.ToolbarTitleLabel, Me.ToolbarSeparator, Me.RefreshButton, Me.ToolbarUnitLabel, Me.ToolbarPeriodCombo, Me.ToolbarPeriodLabel})
+        Me.MainToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GrowthButton, Me.ComparisonButton, Me.CalcButton, Me.MoreButton, Me.ReportDropDown, Me.ToolbarLiveCombo, Me.ToolbarLiveLabel, Me.ToolbarSeparator, Me.RefreshButton, Me.ToolbarFilterLabel, Me.ToolbarClassificationCombo, Me.ToolbarClassificationLabel})
         Me.MainToolStrip.Location = New System.Drawing.Point(0, 0)
         Me.MainToolStrip.Name = "ToolStrip"
         Me.MainToolStrip.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.MainToolStrip.Size = New System.Drawing.Size(1052, 25)
         Me.MainToolStrip.TabIndex = 0
         '
-        'ShowPointsButton
+        'GrowthButton
         '
-        Me.ShowPointsButton.CheckOnClick = True
-        Me.ShowPointsButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ShowPointsButton.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ShowPointsButton.Name = "TSBIsCross"
-        Me.ShowPointsButton.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ShowPointsButton.Size = New System.Drawing.Size(23, 22)
+        Me.GrowthButton.CheckOnClick = True
+        Me.GrowthButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.GrowthButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.GrowthButton.Name = "TSBIsCross"
+        Me.GrowthButton.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.GrowthButton.Size = New System.Drawing.Size(23, 22)
         '
-        'ShowLinesButton
+        'ComparisonButton
         '
-        Me.ShowLinesButton.CheckOnClick = True
-        Me.ShowLinesButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ShowLinesButton.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ShowLinesButton.Name = "TSBProperties"
-        Me.ShowLinesButton.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ShowLinesButton.Size = New System.Drawing.Size(23, 22)
+        Me.ComparisonButton.CheckOnClick = True
+        Me.ComparisonButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ComparisonButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ComparisonButton.Name = "TSBProperties"
+        Me.ComparisonButton.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.ComparisonButton.Size = New System.Drawing.Size(23, 22)
         '
-        'ExportButton
+        'CalcButton
         '
-        Me.ExportButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ExportButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ExportButton.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ExportButton.Name = "TSBHelp"
-        Me.ExportButton.Size = New System.Drawing.Size(23, 22)
+        Me.CalcButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.CalcButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.CalcButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.CalcButton.Name = "TSBHelp"
+        Me.CalcButton.Size = New System.Drawing.Size(23, 22)
         '
         'MoreButton
         '
         Me.MoreButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
         Me.MoreButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.MoreButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ExportMenuItem, Me.PrintMenuItem})
+        Me.MoreButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ColumnDisplayMenuItem, Me.ColumnResetMenuItem})
         Me.MoreButton.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.MoreButton.Name = "TSDDBChart"
         Me.MoreButton.Size = New System.Drawing.Size(13, 22)
         '
-        'ExportMenuItem
+        'ColumnDisplayMenuItem
         '
-        Me.ExportMenuItem.Name = "TSMICrossPanel"
-        Me.ExportMenuItem.Size = New System.Drawing.Size(257, 22)
-        Me.ExportMenuItem.Text = "#SecTrend_TSMICrossPanel#"
+        Me.ColumnDisplayMenuItem.Name = "TSMICrossPanel"
+        Me.ColumnDisplayMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.ColumnDisplayMenuItem.Text = "#SecTrend_TSMICrossPanel#"
         '
-        'PrintMenuItem
+        'ColumnResetMenuItem
         '
-        Me.PrintMenuItem.Name = "TSMIGraphPanel"
-        Me.PrintMenuItem.Size = New System.Drawing.Size(257, 22)
-        Me.PrintMenuItem.Text = "#SecTrend_TSMIGraphPanel#"
+        Me.ColumnResetMenuItem.Name = "TSMIGraphPanel"
+        Me.ColumnResetMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.ColumnResetMenuItem.Text = "#SecTrend_TSMIGraphPanel#"
         '
         'ReportDropDown
         '
@@ -355,22 +355,22 @@ Partial Class F_STrend
         Me.SearchBox.Name = "TSTBSize"
         Me.SearchBox.Size = New System.Drawing.Size(160, 16)
         '
-        'ToolbarProductCombo
+        'ToolbarLiveCombo
         '
-        Me.ToolbarProductCombo.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarProductCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ToolbarProductCombo.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
-        Me.ToolbarProductCombo.Name = "TSCBChartPeriodicity"
-        Me.ToolbarProductCombo.Size = New System.Drawing.Size(100, 25)
+        Me.ToolbarLiveCombo.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolbarLiveCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ToolbarLiveCombo.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
+        Me.ToolbarLiveCombo.Name = "TSCBChartPeriodicity"
+        Me.ToolbarLiveCombo.Size = New System.Drawing.Size(100, 25)
         '
-        'ToolbarTitleLabel
+        'ToolbarLiveLabel
         '
-        Me.ToolbarTitleLabel.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarTitleLabel.BackColor = System.Drawing.Color.Transparent
-        Me.ToolbarTitleLabel.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.ToolbarTitleLabel.Name = "TSLblChartPeriodicity"
-        Me.ToolbarTitleLabel.Size = New System.Drawing.Size(57, 22)
-        Me.ToolbarTitleLabel.Text = "#SecTrend_lblPeriodicity#:"
+        Me.ToolbarLiveLabel.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolbarLiveLabel.BackColor = System.Drawing.Color.Transparent
+        Me.ToolbarLiveLabel.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolbarLiveLabel.Name = "TSLblChartPeriodicity"
+        Me.ToolbarLiveLabel.Size = New System.Drawing.Size(57, 22)
+        Me.ToolbarLiveLabel.Text = "#SecTrend_lblPeriodicity#:"
         '
         'ToolbarSeparator
         '
@@ -387,30 +387,30 @@ Partial Class F_STrend
         Me.RefreshButton.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
         Me.RefreshButton.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolbarUnitLabel
+        'ToolbarFilterLabel
         '
-        Me.ToolbarUnitLabel.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
-        Me.ToolbarUnitLabel.Name = "TSLblChartType"
-        Me.ToolbarUnitLabel.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarUnitLabel.Size = New System.Drawing.Size(33, 22)
-        Me.ToolbarUnitLabel.Text = "#SecTrend_lblChartType#:"
+        Me.ToolbarFilterLabel.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
+        Me.ToolbarFilterLabel.Name = "TSLblChartType"
+        Me.ToolbarFilterLabel.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.ToolbarFilterLabel.Size = New System.Drawing.Size(33, 22)
+        Me.ToolbarFilterLabel.Text = "#SecTrend_lblChartType#:"
         '
-        'ToolbarPeriodCombo
+        'ToolbarClassificationCombo
         '
-        Me.ToolbarPeriodCombo.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarPeriodCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ToolbarPeriodCombo.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
-        Me.ToolbarPeriodCombo.Name = "TSCbChartType"
-        Me.ToolbarPeriodCombo.Size = New System.Drawing.Size(100, 25)
+        Me.ToolbarClassificationCombo.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolbarClassificationCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ToolbarClassificationCombo.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
+        Me.ToolbarClassificationCombo.Name = "TSCbChartType"
+        Me.ToolbarClassificationCombo.Size = New System.Drawing.Size(100, 25)
         '
-        'ToolbarPeriodLabel
+        'ToolbarClassificationLabel
         '
-        Me.ToolbarPeriodLabel.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarPeriodLabel.BackColor = System.Drawing.Color.Transparent
-        Me.ToolbarPeriodLabel.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.ToolbarPeriodLabel.Name = "TSLblSize"
-        Me.ToolbarPeriodLabel.Size = New System.Drawing.Size(77, 22)
-        Me.ToolbarPeriodLabel.Text = "#SecTrend_lblSize#:"
+        Me.ToolbarClassificationLabel.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolbarClassificationLabel.BackColor = System.Drawing.Color.Transparent
+        Me.ToolbarClassificationLabel.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolbarClassificationLabel.Name = "TSLblSize"
+        Me.ToolbarClassificationLabel.Size = New System.Drawing.Size(77, 22)
+        Me.ToolbarClassificationLabel.Text = "#SecTrend_lblSize#:"
         '
         'HelpSource
         '

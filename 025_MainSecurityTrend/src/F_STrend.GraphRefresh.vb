@@ -169,9 +169,9 @@ Partial Public Class F_STrend
 
                 ' The warning shows when either tree is not fully checked.
                 If bAllClassifSelected = False OrElse bAllSecuritySelected = False Then
-                    ToolbarUnitLabel.Visible = True
+                    ToolbarFilterLabel.Visible = True
                 Else
-                    ToolbarUnitLabel.Visible = False
+                    ToolbarFilterLabel.Visible = False
                 End If
 
                 ' on recharge dans tous les cas si la table Security n'existe pas
@@ -215,7 +215,7 @@ Partial Public Class F_STrend
                 End If
 
                 ' cableage ratable si vide et mode de trend sélectionné
-                If astIdListSecuritySelected(0) <> String.Empty AndAlso ToolbarProductCombo.SelectedIndex = 1 Then
+                If astIdListSecuritySelected(0) <> String.Empty AndAlso ToolbarLiveCombo.SelectedIndex = 1 Then
                     If oDataSetLive.Tables(XTSL) IsNot Nothing Then
                         ' recup table Security
                         Dim oDRSecurty As DataRow

@@ -154,9 +154,9 @@ Partial Public Class F_STrend
                                 End If
 
                             Case MaxColumn.Index
-                                ' SelectedIndex is -1 when the period combo has no selection, and
+                                ' SelectedIndex is -1 when the classification combo has no selection, and
                                 ' it is passed on as is.
-                                e.Value = GesFineBdd.BddMod.Get_ClassificationListSubClassLabel(_classificationTree, Messages.ap(1433800564), _classNames, CType(rowDatasetTrend(Messages.ap(1433800660)), Integer), ToolbarPeriodCombo.SelectedIndex)
+                                e.Value = GesFineBdd.BddMod.Get_ClassificationListSubClassLabel(_classificationTree, Messages.ap(1433800564), _classNames, CType(rowDatasetTrend(Messages.ap(1433800660)), Integer), ToolbarClassificationCombo.SelectedIndex)
 
                             Case NoteColumn.Index
                                 ' The row id is kept as Integer here so HandleCellClick can read
@@ -359,8 +359,8 @@ Partial Public Class F_STrend
 
     Private Sub ApplyDefaultColumns(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If ShowPointsButton.CheckState = CheckState.Checked Then
-                ' Nothing happens unless ShowPointsButton is checked. The default layout is saved
+            If GrowthButton.CheckState = CheckState.Checked Then
+                ' Nothing happens unless GrowthButton is checked. The default layout is saved
                 ' before it is applied, so the stored setting and the visible columns agree.
                 GesFineBdd.BddMod.SetXml_KeyValue(Messages.ap(1433801031), ColumnDefault.SGrowth, Messages.ap(1433797717))
                 GesFineBdd.BddMod.DGV_Apply_DisplayColumn(TrendGrid.Columns, ColumnDefault.SGrowth, SecurityTrendVariable.bGlobalInProgress)

@@ -142,7 +142,7 @@ Partial Public Class F_STrend
     End Sub
     Private Sub OnDisplayModeChanged(ByVal e As Object, ByVal as1 As System.EventArgs)
         If Not bGlobalInProgress Then
-            BddMod.SetXml_KeyValue(oSTrendMsg.GetString("str_AppKeyCalendarTrendValue"), CType(ToolbarProductCombo.SelectedIndex, Integer), oSTrendMsg.GetString("str_AppName")) 'Xml Value
+            BddMod.SetXml_KeyValue(oSTrendMsg.GetString("str_AppKeyCalendarTrendValue"), CType(ToolbarLiveCombo.SelectedIndex, Integer), oSTrendMsg.GetString("str_AppName")) 'Xml Value
 
             bNeedUpdateModTrendGrid = True
             bNeedUpdateModTrendGraph = True
@@ -249,9 +249,9 @@ Partial Public Class F_STrend
 
                 ' The link button is shown when either tree is not fully checked.
                 If bChkAllStatus = False OrElse bChkStatus = False Then
-                    ToolbarUnitLabel.Visible = True
+                    ToolbarFilterLabel.Visible = True
                 Else
-                    ToolbarUnitLabel.Visible = False
+                    ToolbarFilterLabel.Visible = False
                 End If
 
                 'Verify if we need to add SecurityId PortFolio
@@ -338,7 +338,7 @@ Partial Public Class F_STrend
 
                     ' Index 1 selects live values; OnDisplayModeChanged saves this index to the
                     ' settings.
-                    If ToolbarProductCombo.SelectedIndex = 1 Then
+                    If ToolbarLiveCombo.SelectedIndex = 1 Then
                         'Update Change for Live
                         For Each dr2 In BddMod.oDataSetMain.Tables(oSTrendMsg.GetString("str_TableTrendMainName")).Rows
                             If Not BddMod.oDataSetLive.Tables(oSTrendMsg.GetString("str_TableTrendLiveName")) Is Nothing Then
@@ -466,12 +466,12 @@ Partial Public Class F_STrend
         Try
 
             If Not bGlobalInProgress Then
-                iIdClassification = CType(ToolbarPeriodCombo.ComboBox.SelectedValue, Integer)
+                iIdClassification = CType(ToolbarClassificationCombo.ComboBox.SelectedValue, Integer)
 
                 ' The header takes the text of the tree node keyed by the classification id. An id
                 ' of 0 or a missing node falls back to the resource header.
-                If iIdClassification > 0 AndAlso Not _classificationTree Is Nothing AndAlso Not _classificationTree.Nodes(CType(ToolbarPeriodCombo.ComboBox.SelectedValue, Integer).ToString) Is Nothing Then
-                    MaxColumn.HeaderText = _classificationTree.Nodes(CType(ToolbarPeriodCombo.ComboBox.SelectedValue, Integer).ToString).Text
+                If iIdClassification > 0 AndAlso Not _classificationTree Is Nothing AndAlso Not _classificationTree.Nodes(CType(ToolbarClassificationCombo.ComboBox.SelectedValue, Integer).ToString) Is Nothing Then
+                    MaxColumn.HeaderText = _classificationTree.Nodes(CType(ToolbarClassificationCombo.ComboBox.SelectedValue, Integer).ToString).Text
                 Else
                     MaxColumn.HeaderText = BddMod.oRM.GetString("str_DgvCurrentClassificationHeaderText")
                 End If

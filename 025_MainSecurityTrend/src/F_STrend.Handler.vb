@@ -14,14 +14,14 @@ Partial Public Class F_STrend
     Friend WithEvents StartDateLabel As System.Windows.Forms.Label
     Friend WithEvents SecurityLabel As System.Windows.Forms.Label
     Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents ExportButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CalcButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents MoreButton As System.Windows.Forms.ToolStripDropDownButton
-    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PrintMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolbarProductCombo As System.Windows.Forms.ToolStripComboBox
-    Friend WithEvents ToolbarTitleLabel As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents ShowPointsButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ShowLinesButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ColumnDisplayMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColumnResetMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolbarLiveCombo As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolbarLiveLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents GrowthButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ComparisonButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents TrendGrid As System.Windows.Forms.DataGridView
     Friend WithEvents StartDatePicker As GesFineClass.BufferedDateTimePicker
     Friend WithEvents EndDatePicker As GesFineClass.BufferedDateTimePicker
@@ -31,9 +31,9 @@ Partial Public Class F_STrend
     Friend WithEvents ReferenceIndexLabel As System.Windows.Forms.Label
     Friend WithEvents ToolbarSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents RefreshButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarUnitLabel As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents ToolbarPeriodCombo As System.Windows.Forms.ToolStripComboBox
-    Friend WithEvents ToolbarPeriodLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolbarFilterLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolbarClassificationCombo As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolbarClassificationLabel As System.Windows.Forms.ToolStripLabel
     Friend WithEvents ReportDropDown As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CopyMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -67,11 +67,11 @@ Partial Public Class F_STrend
             If Me.Created = False Then
                 ' CheckStateChanged is also raised when Checked is set in code, so changing these
                 ' buttons from code runs the same handlers as a user click.
-                AddHandler ShowPointsButton.CheckStateChanged, AddressOf OnGrowthButtonClick
-                AddHandler ShowLinesButton.CheckStateChanged, AddressOf OnComparisonButtonClick
+                AddHandler GrowthButton.CheckStateChanged, AddressOf OnGrowthButtonClick
+                AddHandler ComparisonButton.CheckStateChanged, AddressOf OnComparisonButtonClick
                 AddHandler RefreshButton.Click, AddressOf OnPluginUpdated
-                AddHandler ToolbarPeriodCombo.SelectedIndexChanged, AddressOf UpdateClassificationColumnHeader
-                AddHandler ToolbarProductCombo.SelectedIndexChanged, AddressOf OnDisplayModeChanged
+                AddHandler ToolbarClassificationCombo.SelectedIndexChanged, AddressOf UpdateClassificationColumnHeader
+                AddHandler ToolbarLiveCombo.SelectedIndexChanged, AddressOf OnDisplayModeChanged
                 AddHandler DateMinCombo.SelectedIndexChanged, AddressOf OnDateMinChanged
                 AddHandler DateMaxCombo.SelectedIndexChanged, AddressOf HandleDateMaxSelection
                 ' Validated is raised only after focus leaves a picker and validation has passed.
@@ -120,9 +120,9 @@ Partial Public Class F_STrend
                 AddHandler TrendChart.MouseUpEvent, AddressOf HandleGraphMouseUp
                 AddHandler TrendChart.Resize, AddressOf ResizeGraphPane
                 AddHandler TrendChart.ZoomEvent, AddressOf HandleGraphZoom
-                AddHandler ExportMenuItem.Click, AddressOf LoadColumnSettings
-                AddHandler PrintMenuItem.Click, AddressOf ApplyDefaultColumns
-                AddHandler ExportButton.Click, AddressOf OnRunCalculation
+                AddHandler ColumnDisplayMenuItem.Click, AddressOf LoadColumnSettings
+                AddHandler ColumnResetMenuItem.Click, AddressOf ApplyDefaultColumns
+                AddHandler CalcButton.Click, AddressOf OnRunCalculation
                 ' DropDownOpening is raised before the items are shown, so the profile is loaded
                 ' again each time the menu opens.
                 AddHandler ReportDropDown.DropDownOpening, AddressOf LoadPrintingProfile

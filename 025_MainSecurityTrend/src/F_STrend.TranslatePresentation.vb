@@ -21,9 +21,9 @@ Partial Public Class F_STrend
 
         Try
 
-            oF_STrend.ToolbarTitleLabel.Text = oRM.GetString("PlaceTodayVariation")
+            oF_STrend.ToolbarLiveLabel.Text = oRM.GetString("PlaceTodayVariation")
 
-            oF_STrend.ToolbarPeriodLabel.Text = oRM.GetString("TemporallyandQuarterly")
+            oF_STrend.ToolbarClassificationLabel.Text = oRM.GetString("TemporallyandQuarterly")
 
             'PrevItemData
             oF_STrend.RefreshButton.ToolTipText = oRM.GetString("PrevItemData")
@@ -31,20 +31,20 @@ Partial Public Class F_STrend
             oF_STrend.SecurityLabel.Text = oRM.GetString("GeneralOption")
 
             'priceonlinecombo
-            Get_PriceOnlineCombo(oF_STrend.ToolbarProductCombo.ComboBox, _
+            Get_PriceOnlineCombo(oF_STrend.ToolbarLiveCombo.ComboBox, _
             GetXml_KeyInteger(XmlDocReference, _
             "PriceOnlineCombo", _
             sMainDefTitle), _
             SecurityTrendVariable.bGlobalInProgress)
 
             'Les DateMax et DateMin
-            oF_STrend.ExportButton.Text = oRM.GetString("No_historic_security")
+            oF_STrend.CalcButton.Text = oRM.GetString("No_historic_security")
             oF_STrend.MoreButton.Text = oRM.GetString("Historic_security")
 
             'PrevSectorData
             oF_STrend.SectorButton.Text = oRM.GetString("PrevSectorData")
             'ComparisonGraphMode
-            oF_STrend.PrintMenuItem.Text = oRM.GetString("ComparisonGraphMode")
+            oF_STrend.ColumnResetMenuItem.Text = oRM.GetString("ComparisonGraphMode")
             'ComparisonPane
             oF_STrend.ReportDropDown.Text = oRM.GetString("ComparisonPane")
             'TitleTrendGraph
@@ -54,15 +54,15 @@ Partial Public Class F_STrend
             'Translate_Title2GraphMode
             oF_STrend.PrintPreviewMenuItem.Text = oRM.GetString("Translate_Title2GraphMode")
             'ToolGraphSetting
-            oF_STrend.ExportMenuItem.Text = oRM.GetString("ToolGraphSetting")
+            oF_STrend.ColumnDisplayMenuItem.Text = oRM.GetString("ToolGraphSetting")
             'La comboClassification
-            oF_STrend.ToolbarPeriodCombo.ToolTipText = oRM.GetString("PlaceholderClassification")
+            oF_STrend.ToolbarClassificationCombo.ToolTipText = oRM.GetString("PlaceholderClassification")
             'GetSecurityData
-            oF_STrend.ShowPointsButton.Text = oRM.GetString("GetSecurityData")
+            oF_STrend.GrowthButton.Text = oRM.GetString("GetSecurityData")
             'TitleComparison
-            oF_STrend.ShowLinesButton.Text = oRM.GetString("TitleComparison")
+            oF_STrend.ComparisonButton.Text = oRM.GetString("TitleComparison")
             'Information_ChartSecurity
-            oF_STrend.ToolbarUnitLabel.Text = oRM.GetString("Information_ChartSecurity")
+            oF_STrend.ToolbarFilterLabel.Text = oRM.GetString("Information_ChartSecurity")
             'PrevZoomGraph
             oF_STrend.StartDateLabel.Text = oRM.GetString("PrevZoomGraph")
             'NextZoomGraph
@@ -165,15 +165,15 @@ Partial Public Class F_STrend
             'Choix Précédent
             oF_STrend.RefreshButton.Image = oIcon.ImageList_generic.Images("PrevItem")
 
-            oF_STrend.ExportButton.Image = oIcon.ImageList_generic.Images("Time")
+            oF_STrend.CalcButton.Image = oIcon.ImageList_generic.Images("Time")
 
             'Les DateMax et DateMin
             oF_STrend.MoreButton.Image = oIcon.ImageList_generic.Images("icon_calendar.ico")
             oF_STrend.MoreButton.DropDownDirection = ToolStripDropDownDirection.BelowLeft
 
-            oF_STrend.ShowPointsButton.Image = oIcon.ImageList_generic.Images("DataToObject")
+            oF_STrend.GrowthButton.Image = oIcon.ImageList_generic.Images("DataToObject")
 
-            oF_STrend.ShowLinesButton.Image = oIcon.ImageList_generic.Images("GraphModeChart")
+            oF_STrend.ComparisonButton.Image = oIcon.ImageList_generic.Images("GraphModeChart")
 
             'ComparisonPane
             oF_STrend.ReportDropDown.Image = oIcon.ImageList_graphmenu.Images("GraphPane")
@@ -185,10 +185,10 @@ Partial Public Class F_STrend
             oF_STrend.PrintPreviewMenuItem.Image = oIcon.ImageList_graphmenu.Images("Settings")
 
             'ToolGraphSetting
-            oF_STrend.ExportMenuItem.Image = oIcon.ImageList_graphmenu.Images("GraphPane")
+            oF_STrend.ColumnDisplayMenuItem.Image = oIcon.ImageList_graphmenu.Images("GraphPane")
 
             'The Combo Classification
-            oF_STrend.ToolbarPeriodCombo.ForeColor = ColorTextSelect
+            oF_STrend.ToolbarClassificationCombo.ForeColor = ColorTextSelect
 
             'ComparisonPane
             oF_STrend.ReportDropDown.DropDownDirection = ToolStripDropDownDirection.BelowLeft
@@ -197,14 +197,14 @@ Partial Public Class F_STrend
             oF_STrend.TrendChart.MasterPane.Border.Color = ColorGraphBack
 
             'Information_ChartSecurity
-            oF_STrend.ToolbarUnitLabel.Font = New Drawing.Font(oFontMain.Name, _
+            oF_STrend.ToolbarFilterLabel.Font = New Drawing.Font(oFontMain.Name, _
             oFontMain.Size, _
             Set_FontStyleAddOnly(oFontMain.Style, _
             System.Drawing.FontStyle.Underline))
 
 
-            oF_STrend.ToolbarPeriodLabel.ForeColor = ColorTextControl
-            oF_STrend.ToolbarTitleLabel.ForeColor = ColorTextControl
+            oF_STrend.ToolbarClassificationLabel.ForeColor = ColorTextControl
+            oF_STrend.ToolbarLiveLabel.ForeColor = ColorTextControl
 
             oF_STrend.MainSplit.Panel1.ForeColor = ColorTextControl
 
@@ -337,14 +337,14 @@ Partial Public Class F_STrend
             Created = True Then
 
                 'récup de la liste des classifications
-                Get_ClassificationCombo(ToolbarPeriodCombo.ComboBox, _
+                Get_ClassificationCombo(ToolbarClassificationCombo.ComboBox, _
                 "ClassificationCombo", _
                 True, _
                 SecurityTrendSetting.iIdClassification, _
                 SecurityTrendVariable.bGlobalInProgress)
 
                 'au premier coup
-                If ToolbarPeriodCombo.SelectedIndex = -1 Then SecurityTrendSetting.iIdClassification = 0
+                If ToolbarClassificationCombo.SelectedIndex = -1 Then SecurityTrendSetting.iIdClassification = 0
 
                 'SecurityIndiceCombo
                 Get_SecurityIndiceCombo(ReferenceIndexCombo, _
@@ -381,13 +381,13 @@ Partial Public Class F_STrend
                 Dim bContinue As Boolean = False
 
                 ' Forced and refresh-button calls always continue. A user action continues only
-                ' when ToolbarProductCombo is at index 1.
+                ' when ToolbarLiveCombo is at index 1.
                 If e = RefreshType.Called_By_ForceDB OrElse _
                 e = RefreshType.Called_By_RefreshButtonDB Then
 
                     bContinue = True
 
-                ElseIf e = RefreshType.Called_By_UserAction AndAlso ToolbarProductCombo.SelectedIndex = 1 Then
+                ElseIf e = RefreshType.Called_By_UserAction AndAlso ToolbarLiveCombo.SelectedIndex = 1 Then
 
                     bContinue = True
 
@@ -405,7 +405,7 @@ Partial Public Class F_STrend
                 If bContinue = True Then
 
                     'si on est sur la grid
-                    If ShowPointsButton.CheckState = CheckState.Checked Then
+                    If GrowthButton.CheckState = CheckState.Checked Then
 
                         ' Only the view whose button is checked is refreshed. The other view keeps
                         ' its update flag and refreshes when it is next shown.
@@ -416,7 +416,7 @@ Partial Public Class F_STrend
                     End If
 
                     'si on est sur le graph
-                    If ShowLinesButton.CheckState = CheckState.Checked Then
+                    If ComparisonButton.CheckState = CheckState.Checked Then
 
                         RefreshGraph(SecurityTrendSetting.bNeedUpdateModTrendGraph, _
                         e)
@@ -456,12 +456,12 @@ Partial Public Class F_STrend
             ' the normal and the exception path, so any new exit path must clear it too.
             SecurityTrendVariable.bGlobalInProgress = True
 
-            If ShowPointsButton.CheckState = CheckState.Checked Then
+            If GrowthButton.CheckState = CheckState.Checked Then
 
-                ShowLinesButton.CheckState = CheckState.Unchecked
+                ComparisonButton.CheckState = CheckState.Unchecked
                 ReportDropDown.Visible = True
-                ToolbarPeriodLabel.Visible = True
-                ToolbarPeriodCombo.Visible = True
+                ToolbarClassificationLabel.Visible = True
+                ToolbarClassificationCombo.Visible = True
                 RateLabel.Visible = False
                 RateSpin.Visible = False
                 MainToolStrip.Invalidate()
@@ -492,7 +492,7 @@ Partial Public Class F_STrend
             Else
                 ' When the grid button is not checked, this call only checks it. No view is
                 ' changed and nothing is refreshed here.
-                ShowPointsButton.CheckState = CheckState.Checked
+                GrowthButton.CheckState = CheckState.Checked
             End If
 
             SecurityTrendVariable.bGlobalInProgress = False
@@ -522,12 +522,12 @@ Partial Public Class F_STrend
         Try
             SecurityTrendVariable.bGlobalInProgress = True
 
-            If ShowLinesButton.CheckState = CheckState.Checked Then
+            If ComparisonButton.CheckState = CheckState.Checked Then
 
-                ShowPointsButton.CheckState = CheckState.Unchecked
+                GrowthButton.CheckState = CheckState.Unchecked
                 ReportDropDown.Visible = False
-                ToolbarPeriodLabel.Visible = False
-                ToolbarPeriodCombo.Visible = False
+                ToolbarClassificationLabel.Visible = False
+                ToolbarClassificationCombo.Visible = False
                 RateLabel.Visible = True
                 RateSpin.Visible = True
                 MainToolStrip.Invalidate()
@@ -550,7 +550,7 @@ Partial Public Class F_STrend
                 TrendGrid.Visible = False
 
             Else
-                ShowLinesButton.CheckState = CheckState.Checked
+                ComparisonButton.CheckState = CheckState.Checked
             End If
 
             SecurityTrendVariable.bGlobalInProgress = False

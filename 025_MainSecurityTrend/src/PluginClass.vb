@@ -93,7 +93,7 @@ Public Class PluginClass
 
         'Changement d'affichage
         bGlobalInProgress = True
-        oF_STrend.ShowPointsButton.CheckState = CheckState.Checked
+        oF_STrend.GrowthButton.CheckState = CheckState.Checked
         bGlobalInProgress = False
 
         ' The panel starts with the grid view; the chart and its controls stay hidden.
@@ -272,7 +272,7 @@ Public Class PluginClass
                                                 Case Messages.ap(1433802118)
                                                     oF_STrend.EndDatePicker.Value = FormatDate_BddToDate(stCtrlAndValue(1).Trim())
                                                 Case Messages.ap(1433802121)
-                                                    oF_STrend.ToolbarProductCombo.SelectedIndex = CType(stCtrlAndValue(1).Trim(), Integer)
+                                                    oF_STrend.ToolbarLiveCombo.SelectedIndex = CType(stCtrlAndValue(1).Trim(), Integer)
                                                 Case Messages.ap(1433802086)
                                                     oF_STrend.RateSpin.Value = CType(stCtrlAndValue(1).Trim(), Decimal)
                                                 Case Messages.ap(1433802091)
@@ -320,9 +320,9 @@ Public Class PluginClass
             ' index gives an empty string.
             Select Case SecurityTrendSetting.IndexOfSubPlugin
                 Case 1 'Security Trend
-                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarProductCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801936) & SecurityTrendSetting.iIdClassification
+                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarLiveCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801936) & SecurityTrendSetting.iIdClassification
                 Case 2 'Security Compare
-                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarProductCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801910) & oF_STrend.RateSpin.Value
+                    Return stDateMaxDTodayPastDay & Messages.ap(1433799370) & stDateMinDMaxPastDay & Messages.ap(1433801960) & oF_STrend.ToolbarLiveCombo.SelectedIndex & Messages.ap(1433801927) & SecurityTrendSetting.iIdIndiceRef & Messages.ap(1433801910) & oF_STrend.RateSpin.Value
                 Case Else
                     Return String.Empty
             End Select
@@ -402,7 +402,7 @@ Public Class PluginClass
             Select Case iIndexOfSubPlugin
                 Case 1
                     bGlobalInProgress = True
-                    oF_STrend.ShowPointsButton.CheckState = CheckState.Checked
+                    oF_STrend.GrowthButton.CheckState = CheckState.Checked
                     bGlobalInProgress = False
 
                     ' Mode 1 pairs the points button with the growth view, and mode 2 pairs the
@@ -410,7 +410,7 @@ Public Class PluginClass
                     oF_STrend.Btn_S_Growth_Check(False)
                 Case 2 'Security comparator
                     bGlobalInProgress = True
-                    oF_STrend.ShowLinesButton.CheckState = CheckState.Checked
+                    oF_STrend.ComparisonButton.CheckState = CheckState.Checked
                     bGlobalInProgress = False
 
                     oF_STrend.Btn_S_Comparison_Check(False)

@@ -19,7 +19,7 @@ Public Class MainSecurityTrendTests
         oTrend.oToolGraph = New ToolGraph.ToolGraphEx With {.Height = 25, .Dock = DockStyle.Bottom}
         C(Of SplitContainer)(oTrend, "MainSplit").Panel2.Controls.Add(oTrend.oToolGraph)
         MainSecurityTrend.SecurityTrendVariable.bGlobalInProgress = True
-        C(Of ToolStripButton)(oTrend, "ShowPointsButton").CheckState = CheckState.Checked
+        C(Of ToolStripButton)(oTrend, "GrowthButton").CheckState = CheckState.Checked
         MainSecurityTrend.SecurityTrendVariable.bGlobalInProgress = False
         C(Of ZedGraph.ZedGraphControl)(oTrend, "TrendChart").Visible = False
         oTrend.oToolGraph.Visible = False
@@ -48,13 +48,13 @@ Public Class MainSecurityTrendTests
             ' program: the chart counts as up to date, so the switch redraws nothing.
             MainSecurityTrend.SecurityTrendSetting.bNeedUpdateModTrendGraph = False
 
-            Assert.Empty(RunClosingDialogs(Sub() C(Of ToolStripButton)(oTrend, "ShowLinesButton").PerformClick()))
+            Assert.Empty(RunClosingDialogs(Sub() C(Of ToolStripButton)(oTrend, "ComparisonButton").PerformClick()))
 
             Assert.Equal(2, MainSecurityTrend.SecurityTrendSetting.IndexOfSubPlugin)
             Assert.True(C(Of ZedGraph.ZedGraphControl)(oTrend, "TrendChart").Visible)
             Assert.True(oTrend.oToolGraph.Visible)
             Assert.False(C(Of DataGridView)(oTrend, "TrendGrid").Visible)
-            Assert.Equal(CheckState.Unchecked, C(Of ToolStripButton)(oTrend, "ShowPointsButton").CheckState)
+            Assert.Equal(CheckState.Unchecked, C(Of ToolStripButton)(oTrend, "GrowthButton").CheckState)
         End Using
     End Sub
 
