@@ -31,11 +31,11 @@ Partial Class F_STrend
         Me.ColumnDisplayMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ColumnResetMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ReportDropDown = New System.Windows.Forms.ToolStripDropDownButton
-        Me.SaveMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.CopyMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.PrintProfileMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.PageSetupMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.PrintPreviewMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.OptionsMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.SearchBox = New System.Windows.Forms.ToolStripTextBox
+        Me.PrintRunMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.PrintNameBox = New System.Windows.Forms.ToolStripTextBox
         Me.ToolbarLiveCombo = New System.Windows.Forms.ToolStripComboBox
         Me.ToolbarLiveLabel = New System.Windows.Forms.ToolStripLabel
         Me.ToolbarSeparator = New System.Windows.Forms.ToolStripSeparator
@@ -319,23 +319,23 @@ Partial Class F_STrend
         '
         Me.ReportDropDown.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
         Me.ReportDropDown.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ReportDropDown.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SaveMenuItem, Me.CopyMenuItem, Me.PrintPreviewMenuItem, Me.OptionsMenuItem, Me.SearchBox})
+        Me.ReportDropDown.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PrintProfileMenuItem, Me.PageSetupMenuItem, Me.PrintPreviewMenuItem, Me.PrintRunMenuItem, Me.PrintNameBox})
         Me.ReportDropDown.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ReportDropDown.Margin = New System.Windows.Forms.Padding(0, 1, 5, 2)
         Me.ReportDropDown.Name = "TSDDBPreferences"
         Me.ReportDropDown.Size = New System.Drawing.Size(13, 22)
         '
-        'SaveMenuItem
+        'PrintProfileMenuItem
         '
-        Me.SaveMenuItem.Name = "TSMIMainValues"
-        Me.SaveMenuItem.Size = New System.Drawing.Size(220, 22)
-        Me.SaveMenuItem.Text = "#SecTrend_TSMIMainValues#..."
+        Me.PrintProfileMenuItem.Name = "TSMIMainValues"
+        Me.PrintProfileMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.PrintProfileMenuItem.Text = "#SecTrend_TSMIMainValues#..."
         '
-        'CopyMenuItem
+        'PageSetupMenuItem
         '
-        Me.CopyMenuItem.Name = "TSMIPeriod"
-        Me.CopyMenuItem.Size = New System.Drawing.Size(220, 22)
-        Me.CopyMenuItem.Text = "#SecTrend_TSMIPeriod#..."
+        Me.PageSetupMenuItem.Name = "TSMIPeriod"
+        Me.PageSetupMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.PageSetupMenuItem.Text = "#SecTrend_TSMIPeriod#..."
         '
         'PrintPreviewMenuItem
         '
@@ -343,17 +343,17 @@ Partial Class F_STrend
         Me.PrintPreviewMenuItem.Size = New System.Drawing.Size(220, 22)
         Me.PrintPreviewMenuItem.Text = "#SecTrend_TSMIPreference#..."
         '
-        'OptionsMenuItem
+        'PrintRunMenuItem
         '
-        Me.OptionsMenuItem.Name = "TSMIPrintPreview"
-        Me.OptionsMenuItem.Size = New System.Drawing.Size(220, 22)
-        Me.OptionsMenuItem.Text = "#SecTrend_TSMIPrintPreview#..."
+        Me.PrintRunMenuItem.Name = "TSMIPrintPreview"
+        Me.PrintRunMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.PrintRunMenuItem.Text = "#SecTrend_TSMIPrintPreview#..."
         '
-        'SearchBox
+        'PrintNameBox
         '
-        Me.SearchBox.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.SearchBox.Name = "TSTBSize"
-        Me.SearchBox.Size = New System.Drawing.Size(160, 16)
+        Me.PrintNameBox.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.PrintNameBox.Name = "TSTBSize"
+        Me.PrintNameBox.Size = New System.Drawing.Size(160, 16)
         '
         'ToolbarLiveCombo
         '

@@ -37,8 +37,8 @@ Partial Public Class F_STrend
 
             ' The check uses the untrimmed text, so a title of spaces only prints as an empty
             ' title.
-            If SearchBox.Text <> String.Empty Then
-                stCurrentPluginName = SearchBox.Text.Trim()
+            If PrintNameBox.Text <> String.Empty Then
+                stCurrentPluginName = PrintNameBox.Text.Trim()
             End If
 
             '----- on imprime

@@ -376,7 +376,7 @@ Partial Public Class F_STrend
         Try
             ' The bookmark name replaces the label only when the label does not already start with
             ' it, so text after the name is kept.
-            If GesFineBdd.BddMod.stNameOfSelectedBookmark <> String.Empty AndAlso Not SearchBox.Text.StartsWith(GesFineBdd.BddMod.stNameOfSelectedBookmark) Then SearchBox.Text = GesFineBdd.BddMod.stNameOfSelectedBookmark
+            If GesFineBdd.BddMod.stNameOfSelectedBookmark <> String.Empty AndAlso Not PrintNameBox.Text.StartsWith(GesFineBdd.BddMod.stNameOfSelectedBookmark) Then PrintNameBox.Text = GesFineBdd.BddMod.stNameOfSelectedBookmark
             Dim stPrintingProfilesName As String = GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, Messages.ap(1433799527)), Messages.ap(1433800978), Messages.ap(1433800861), CType(Nothing, Object())).ToString
             GesFineBdd.BddMod.PrintingProfiles_LoadItem(ReportDropDown, stPrintingProfilesName)
         Catch ex As Exception
@@ -419,7 +419,7 @@ Partial Public Class F_STrend
             'get plugin name from mode search or from bookmark done
             stPluginName = GesFineBdd.BddMod.Get_PluginNameDisplay(stModeSearch)
             'check name
-            If SearchBox.Text <> String.Empty Then stPluginName = SearchBox.Text.Trim
+            If PrintNameBox.Text <> String.Empty Then stPluginName = PrintNameBox.Text.Trim
 
             'define not resize column
             shValueColumnNotResize = New SortedList

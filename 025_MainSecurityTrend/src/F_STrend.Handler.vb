@@ -35,11 +35,11 @@ Partial Public Class F_STrend
     Friend WithEvents ToolbarClassificationCombo As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolbarClassificationLabel As System.Windows.Forms.ToolStripLabel
     Friend WithEvents ReportDropDown As System.Windows.Forms.ToolStripDropDownButton
-    Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CopyMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintProfileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PageSetupMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrintPreviewMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents OptionsMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SearchBox As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents PrintRunMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintNameBox As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents AlertIconColumn As System.Windows.Forms.DataGridViewImageColumn
     Friend WithEvents TrendIconColumn As System.Windows.Forms.DataGridViewImageColumn
     Friend WithEvents DateColumn As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -126,10 +126,10 @@ Partial Public Class F_STrend
                 ' DropDownOpening is raised before the items are shown, so the profile is loaded
                 ' again each time the menu opens.
                 AddHandler ReportDropDown.DropDownOpening, AddressOf LoadPrintingProfile
-                AddHandler SaveMenuItem.Click, AddressOf PrintGridWithProfile
-                AddHandler CopyMenuItem.Click, AddressOf ShowPageSetup
+                AddHandler PrintProfileMenuItem.Click, AddressOf PrintGridWithProfile
+                AddHandler PageSetupMenuItem.Click, AddressOf ShowPageSetup
                 AddHandler PrintPreviewMenuItem.Click, AddressOf ShowPrintPreview
-                AddHandler OptionsMenuItem.Click, AddressOf PrintTrendGrid
+                AddHandler PrintRunMenuItem.Click, AddressOf PrintTrendGrid
             End If
         Catch ex As Exception
             ' If one AddHandler throws, the handlers attached before it stay in place and the rest

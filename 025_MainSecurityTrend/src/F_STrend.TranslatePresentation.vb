@@ -48,9 +48,9 @@ Partial Public Class F_STrend
             'ComparisonPane
             oF_STrend.ReportDropDown.Text = oRM.GetString("ComparisonPane")
             'TitleTrendGraph
-            oF_STrend.SaveMenuItem.Text = oRM.GetString("TitleTrendGraph")
+            oF_STrend.PrintProfileMenuItem.Text = oRM.GetString("TitleTrendGraph")
             'Title2GraphMode
-            oF_STrend.CopyMenuItem.Text = oRM.GetString("Title2GraphMode")
+            oF_STrend.PageSetupMenuItem.Text = oRM.GetString("Title2GraphMode")
             'Translate_Title2GraphMode
             oF_STrend.PrintPreviewMenuItem.Text = oRM.GetString("Translate_Title2GraphMode")
             'ToolGraphSetting
@@ -178,9 +178,9 @@ Partial Public Class F_STrend
             'ComparisonPane
             oF_STrend.ReportDropDown.Image = oIcon.ImageList_graphmenu.Images("GraphPane")
 
-            oF_STrend.SaveMenuItem.Image = oIcon.ImageList_generic.Images("SendPlugin")
+            oF_STrend.PrintProfileMenuItem.Image = oIcon.ImageList_generic.Images("SendPlugin")
 
-            oF_STrend.CopyMenuItem.Image = oIcon.ImageList_graphmenu.Images("Securities")
+            oF_STrend.PageSetupMenuItem.Image = oIcon.ImageList_graphmenu.Images("Securities")
 
             oF_STrend.PrintPreviewMenuItem.Image = oIcon.ImageList_graphmenu.Images("Settings")
 
