@@ -291,7 +291,7 @@ Partial Public Class F_SGraph
                             stToolTip = stToolTip & BddMod.SpaceEx(1) & MsgGF_Get(470) & BddMod.SpaceEx(1) & CType(drLiveSecurity("dDateLastValue"), Date).ToShortDateString
                         End If
                         If oForm.bMainForm = True Then
-                            hp.SetToolTip(oForm.Label1, stToolTip)
+                            oToolTipControls.SetToolTip(oForm.Label1, stToolTip)
                         Else
                             ' Only the text before the first "|" is kept as the base title.
                             ' TrimEnd with an empty array strips the trailing white space before
@@ -303,7 +303,7 @@ Partial Public Class F_SGraph
                 End If
             Else
                 If oForm.bMainForm = True Then
-                    hp.SetToolTip(oForm.Label1, String.Empty)
+                    oToolTipControls.SetToolTip(oForm.Label1, String.Empty)
                 Else
                     ' With no live quote shown, the title is cut back to its base part.
                     Dim otString As String() = oForm.Text.Split(CType("|", Char))

@@ -14,7 +14,7 @@ Partial Public Class F_SGraph
 	''' Set once the saved splitter position has been restored; until then splitter moves are not
 	''' saved.
 	''' </summary>
-	Private ho As Boolean
+	Private bSplitterRestored As Boolean
 	
 	Private Sub DisplayCombo(oPGraphPrice As BddMod.PGraphPrice, _
 	                         bDisplayDailyValueThatChage As Boolean)
@@ -374,7 +374,7 @@ Partial Public Class F_SGraph
 			If bMainForm Then
 				' Only saves once the saved position has been restored; otherwise the layout's
 				' starting distance would overwrite the stored one.
-				If ho AndAlso _
+				If bSplitterRestored AndAlso _
 					bGlobalInProgress = False Then
 					
 					SetXml_KeyValue(sXmlKey_LastIdDisplaySpliter,SplitContainerPrincipal.SplitterDistance,sXmlSubKey_Settings)
@@ -394,10 +394,10 @@ Partial Public Class F_SGraph
 			If bMainForm Then
 				' The restore runs only the first time the form becomes visible in main-form mode.
 				' The flag is set before the call, so a failing restore is not retried.
-				If ho = False AndAlso _
+				If bSplitterRestored = False AndAlso _
 					bGlobalInProgress = False Then
 					
-					ho = True
+					bSplitterRestored = True
 					Presentation_F_SGraph()
 				
 				End If

@@ -42,14 +42,14 @@ Partial Public Class F_SGraph
             Else
                 oForm.CmbCouleur5.Visible = True
             End If
-            ' Clears every tip held by hp before the five groups are set again. Any control whose
+            ' Clears every tip held by oToolTipControls before the five groups are set again. Any control whose
             ' new selection sets no tip is left without one.
-            oForm.hp.RemoveAll()
-            Me.Graph_SetIndicatorToolTip(oForm.hp, oForm.CmbCouleur2, oForm.TxtVariable1, oForm.TxtVariable2, oForm.TxtVariable3)
-            Me.Graph_SetIndicatorToolTip(oForm.hp, oForm.CmbCouleur3, oForm.TxtVariable4, oForm.TxtVariable5, oForm.TxtVariable6)
-            Me.Graph_SetOtherToolTip(oForm.hp, oForm.CmbCouleur4, oForm.TxtVariable7, oForm.TxtVariable8, oForm.TxtVariable9)
-            Me.Graph_SetOtherToolTip(oForm.hp, oForm.CmbCouleur5, oForm.TxtVariable10, oForm.TxtVariable11, oForm.TxtVariable12)
-            Me.Graph_SetOtherToolTip(oForm.hp, oForm.CmbCouleur6, oForm.TxtUserMax1, oForm.TxtUserMax2, oForm.TxtUserMax3)
+            oForm.oToolTipControls.RemoveAll()
+            Me.Graph_SetIndicatorToolTip(oForm.oToolTipControls, oForm.CmbCouleur2, oForm.TxtVariable1, oForm.TxtVariable2, oForm.TxtVariable3)
+            Me.Graph_SetIndicatorToolTip(oForm.oToolTipControls, oForm.CmbCouleur3, oForm.TxtVariable4, oForm.TxtVariable5, oForm.TxtVariable6)
+            Me.Graph_SetOtherToolTip(oForm.oToolTipControls, oForm.CmbCouleur4, oForm.TxtVariable7, oForm.TxtVariable8, oForm.TxtVariable9)
+            Me.Graph_SetOtherToolTip(oForm.oToolTipControls, oForm.CmbCouleur5, oForm.TxtVariable10, oForm.TxtVariable11, oForm.TxtVariable12)
+            Me.Graph_SetOtherToolTip(oForm.oToolTipControls, oForm.CmbCouleur6, oForm.TxtUserMax1, oForm.TxtUserMax2, oForm.TxtUserMax3)
             ' ePrice picks which group is reset to its defaults, overwriting values the user
             ' typed. None resets all five groups. Any other value resets only the matching group.
             If ePrice = BddMod.PGraphPrice.Global OrElse ePrice = BddMod.PGraphPrice.None Then Me.Graph_SetIndicatorDefault(oForm.CmbCouleur2, oForm.TxtVariable1, oForm.TxtVariable2, oForm.TxtVariable3, SecurityManageVariable.bGlobalInProgress)
@@ -339,15 +339,15 @@ Partial Public Class F_SGraph
                         ' RSI default of 30 gives 30 and 70, and the Stochastic default of 20
                         ' gives 20 and 80. nudBound is only read here, where the pane's Tag has
                         ' already set it.
-                        Me.hq(oPane, Convert.ToInt32(nudBound.Value), 100 - Convert.ToInt32(nudBound.Value))
+                        Me.DrawThresholdLines(oPane, Convert.ToInt32(nudBound.Value), 100 - Convert.ToInt32(nudBound.Value))
                     Case BddMod.PGraphOther.SMA
                         ' SMA panes always get the fixed pair -10 and 10, whatever is entered in
                         ' the numeric box.
-                        Me.hq(oPane, -10, 10)
+                        Me.DrawThresholdLines(oPane, -10, 10)
                 End Select
             Next
             ' Runs once after every pane has been handled, then raises the zoom event with False.
-            Me.hq(zgcGraph, cboMain, bOption)
+            Me.RescaleGraph(zgcGraph, cboMain, bOption)
             oToolGraph.Graph_ZoomEvent(zgcGraph, False)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, MyResources.MsgXML_TitleError, MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -129,7 +129,7 @@ Partial Public Class F_SGraph
     End Function
 
     ''' <summary>The two threshold lines of an oscillator pane (RSI 30/70, stochastic 20/80, SMA -10/10).</summary>
-    Private Sub hq(ByVal oPane As GraphPane, ByVal iLow As Integer, ByVal iHigh As Integer)
+    Private Sub DrawThresholdLines(ByVal oPane As GraphPane, ByVal iLow As Integer, ByVal iHigh As Integer)
         For Each iY As Integer In {iLow, iHigh}
             Dim oLine As New LineObj(GesFineColor.ColorGraphGrid, 0, iY, 1, iY)
             oLine.Location.CoordinateFrame = CoordType.XChartFractionYScale
@@ -138,7 +138,7 @@ Partial Public Class F_SGraph
     End Sub
 
     ''' <summary>Rescales the chart once its panes are set.</summary>
-    Private Sub hq(ByVal oGraph As ZedGraphControl, ByVal oCombo As ComboBox, ByVal bOption As Boolean)
+    Private Sub RescaleGraph(ByVal oGraph As ZedGraphControl, ByVal oCombo As ComboBox, ByVal bOption As Boolean)
         oGraph.AxisChange()
         oGraph.Invalidate()
     End Sub

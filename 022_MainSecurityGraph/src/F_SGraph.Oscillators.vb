@@ -243,7 +243,7 @@ Partial Public Class F_SGraph
 
                 'Tracé du BandBorder
                 Call GraphiqueLigneZero(RsiGraphPane)
-                Call hq(RsiGraphPane, iSeuil, 100 - iSeuil)
+                Call DrawThresholdLines(RsiGraphPane, iSeuil, 100 - iSeuil)
 
             Else
                 'Pas de courbe à afficher ==> Suppression de tous les graphes
@@ -477,7 +477,7 @@ Partial Public Class F_SGraph
 
                 'Tracé du BandBorder
                 Call GraphiqueLigneZero(StochGraphPane)
-                Call hq(StochGraphPane, iSeuil, 100 - iSeuil)
+                Call DrawThresholdLines(StochGraphPane, iSeuil, 100 - iSeuil)
 
             Else
                 'Pas de courbe à afficher ==> Suppression de tous les graphes
@@ -631,7 +631,7 @@ Partial Public Class F_SGraph
                 'Tracé du BandBorder
                 Call GraphiqueLigneZero(RocGraphPane)
                 ' A Latitude of 5 draws the band from −5 to 5.
-                Call hq(RocGraphPane, -iLatitude, iLatitude)
+                Call DrawThresholdLines(RocGraphPane, -iLatitude, iLatitude)
 
             Else
                 'Pas de courbe à afficher ==> Suppression de tous les graphes

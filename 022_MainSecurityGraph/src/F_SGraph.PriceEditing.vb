@@ -13,7 +13,7 @@ Partial Public Class F_SGraph
     ''' Leave handlers act only while it is True and clear it afterwards, so the graph is
     ''' redrawn once per user edit instead of on every focus loss.
     ''' </summary>
-    Private hm As Boolean
+    Private bDateEdited As Boolean
 
     Private Sub ShowAlert_Click(ByVal sender As Object, ByVal e As EventArgs)
 
@@ -325,7 +325,7 @@ Partial Public Class F_SGraph
     Private Sub dtp_GDateMin_Leave(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
-            If bGlobalInProgress = False AndAlso hm = True Then
+            If bGlobalInProgress = False AndAlso bDateEdited = True Then
                 bGlobalInProgress = True
                 ' Start after end is pulled back to the end date. For example, a start of 10
                 ' March with an end of 1 March becomes 1 March.
@@ -338,7 +338,7 @@ Partial Public Class F_SGraph
                 ComboDate1.Refresh()
                 bGlobalInProgress = False
                 GraphRefresh(PGraphPrice.None, True)
-                hm = False
+                bDateEdited = False
             End If
         Catch ex As Exception
             ' Clears the guard here too. Otherwise every handler that tests bGlobalInProgress
@@ -352,7 +352,7 @@ Partial Public Class F_SGraph
     Private Sub dtp_GDateMax_Leave(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
-            If bGlobalInProgress = False AndAlso hm = True Then
+            If bGlobalInProgress = False AndAlso bDateEdited = True Then
                 bGlobalInProgress = True
                 ' An end date before the start date is moved up to the start date, mirroring
                 ' the clamp on the start picker.
@@ -367,7 +367,7 @@ Partial Public Class F_SGraph
                 ' redraw.
                 Get_DateMinDTP(TxtDate1, ComboDate1.SelectedValue, TxtDate2, bGlobalInProgress, False)
                 GraphRefresh(PGraphPrice.None, True)
-                hm = False
+                bDateEdited = False
             End If
         Catch ex As Exception
             bGlobalInProgress = False
@@ -381,22 +381,22 @@ Partial Public Class F_SGraph
     ''' handlers, must not mark the range as edited by the user.
     ''' </summary>
     Private Sub dtp_GDateMin_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
-        If bGlobalInProgress = False Then hm = True
+        If bGlobalInProgress = False Then bDateEdited = True
     End Sub
 
     Private Sub dtp_GDateMax_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
-        If bGlobalInProgress = False Then hm = True
+        If bGlobalInProgress = False Then bDateEdited = True
     End Sub
 
     ''' <summary>
-    ''' Re-attaches the handler removed in DropDown and forces hm so that closing the calendar
+    ''' Re-attaches the handler removed in DropDown and forces bDateEdited so that closing the calendar
     ''' always redraws, even if the same date was picked again. The Leave handler uses neither
     ''' sender nor e, so Nothing is passed.
     ''' </summary>
     Private Sub dtp_GDateMin_CloseUp(ByVal sender As Object, ByVal e As EventArgs)
 
         AddHandler TxtDate1.ValueChanged, AddressOf dtp_GDateMin_ValueChanged
-        hm = True
+        bDateEdited = True
 
         'Ici on force un update du graphe
         dtp_GDateMin_Leave(Nothing, Nothing)
@@ -406,7 +406,7 @@ Partial Public Class F_SGraph
     Private Sub dtp_GDateMax_CloseUp(ByVal sender As Object, ByVal e As EventArgs)
 
         AddHandler TxtDate2.ValueChanged, AddressOf dtp_GDateMax_ValueChanged
-        hm = True
+        bDateEdited = True
 
         'Ici on force un update du graphe
         dtp_GDateMax_Leave(Nothing, Nothing)

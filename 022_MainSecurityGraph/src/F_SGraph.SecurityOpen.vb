@@ -13,7 +13,7 @@ Partial Public Class F_SGraph
 
 #Region "F_SGraph -> Property"
 
-    Private hn As Boolean
+    Private bSecurityFollowedShowStartPoint As Boolean
 
 #End Region ' F_SGraph -> Property
 
@@ -202,7 +202,7 @@ Partial Public Class F_SGraph
             '3) Preload data from XmlKey
             Me.bSecurityFollowedShowAlert = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowAlert, strTextGeneric)
             Me.bSecurityFollowedShowOperation = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowOperation, strTextGeneric)
-            Me.hn = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowStartPoint, strTextGeneric)
+            Me.bSecurityFollowedShowStartPoint = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowStartPoint, strTextGeneric)
             Me.bSecurityFollowedShowStep = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowStep, strTextGeneric)
             Me.bSecurityFollowedShowTips = GesFineBdd.BddMod.GetXml_KeyBoolean(GesFineBdd.BddMod.XmlDocReference, F_SGraph.bXml_SecurityFollowedShowTips, strTextGeneric)
 

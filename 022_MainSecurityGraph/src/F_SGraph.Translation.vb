@@ -6,7 +6,7 @@ Partial Public Class F_SGraph
     ''' applies to all of them. It must be assigned before Translate_F_SGraph runs. Otherwise its
     ''' first use throws, and the function returns False with the later captions untranslated.
     ''' </summary>
-    Private hp As System.Windows.Forms.ToolTip
+    Private oToolTipControls As System.Windows.Forms.ToolTip
 
     Public Sub Handler_F_SGraph()
 
@@ -185,7 +185,7 @@ Partial Public Class F_SGraph
             ' decides whether the close button gets this tooltip. The tooltip belongs to the
             ' instance whose method runs, which need not be oF_SGraph.
             If bMainForm = True Then
-                hp.SetToolTip(oF_SGraph.Label24, GesFineBdd.BddMod.oRM.GetString("sExpandReduce_SGraph_Close"))
+                oToolTipControls.SetToolTip(oF_SGraph.Label24, GesFineBdd.BddMod.oRM.GetString("sExpandReduce_SGraph_Close"))
             End If
 
             'SelectionMode
@@ -217,10 +217,10 @@ Partial Public Class F_SGraph
             oF_SGraph.Label14.Text = GesFineBdd.BddMod.oRM.GetString("sPriceGraph_FSGraph_lPriceType")
 
             'Tooltip sGraph_PriceGraphDisplay
-            hp.AutoPopDelay = 10000
+            oToolTipControls.AutoPopDelay = 10000
             ' The delay set just above is in milliseconds, so 10000 keeps a tooltip up for 10
             ' seconds. It also covers the close button tooltip set earlier on the same ToolTip.
-            hp.SetToolTip(oF_SGraph.CmbCouleur1, GesFineBdd.BddMod.oRM.GetString("sPriceGraphDisplay_FSGraph"))
+            oToolTipControls.SetToolTip(oF_SGraph.CmbCouleur1, GesFineBdd.BddMod.oRM.GetString("sPriceGraphDisplay_FSGraph"))
 
             oF_SGraph.Label23.Text = GesFineBdd.BddMod.oRM.GetString("sComboChoice_GraphPrice")
 

@@ -167,7 +167,7 @@ Partial Public Class F_SGraph
     ''' before this body. The delegates are therefore already bound when the combo is filled here.
     ''' </summary>
     Public Sub New()
-        hp = oToolTip
+        oToolTipControls = oToolTip
         InitializeComponent()
         SecurityFollowed_DisplayCombo()
 
