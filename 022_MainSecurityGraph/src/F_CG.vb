@@ -241,11 +241,11 @@ Public Class F_CG
   ''' Gestion de la fermeture du Form en cours
   ''' </summary>
   Private Sub F_CG_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
-    CloseFormTopMost(CType(sender, Object), oHandleParent, True)
+    CloseFormTopMost(sender, oHandleParent, True)
   End Sub
 
   Private Sub F_CG_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
-    CloseFormTopMost(CType(sender, Object), oHandleParent, False)
+    CloseFormTopMost(sender, oHandleParent, False)
   End Sub
 
   Private Sub RB_ThresholdInf_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -682,7 +682,7 @@ Partial Public Class F_SPerfo
                     ' Only a security with the new-calculation status on today's date opens the
                     ' net-position sheet. Every other case opens the archive sheet.
                     If oStTS.oTSStatus = TSStatus.TSStatusIsNewClc Then
-                        Dim oDteRef As Date = CType(oDTP_DateReference.Value.Date, Date)
+                        Dim oDteRef As Date = oDTP_DateReference.Value.Date
                         If oDteRef = Date.Today Then
                             Select_PluginMain(ConstPluginName_Perfo_F01, True,
                               ConstTextselect & ConstFeuilletNetPosi & ConstTextBinaryOperatorOrEqual &

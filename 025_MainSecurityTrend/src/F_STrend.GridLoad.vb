@@ -142,7 +142,7 @@ Partial Public Class F_STrend
     End Sub
     Private Sub OnDisplayModeChanged(ByVal e As Object, ByVal as1 As System.EventArgs)
         If Not bGlobalInProgress Then
-            BddMod.SetXml_KeyValue(oSTrendMsg.GetString("str_AppKeyCalendarTrendValue"), CType(ToolbarLiveCombo.SelectedIndex, Integer), oSTrendMsg.GetString("str_AppName")) 'Xml Value
+            BddMod.SetXml_KeyValue(oSTrendMsg.GetString("str_AppKeyCalendarTrendValue"), ToolbarLiveCombo.SelectedIndex, oSTrendMsg.GetString("str_AppName")) 'Xml Value
 
             bNeedUpdateModTrendGrid = True
             bNeedUpdateModTrendGraph = True
