@@ -208,7 +208,7 @@ Partial Public Class F_SGraph
                         'Echelle non visible
                         .Scale.IsVisible = False
 
-                        'Fix issue #1812: etendre l'axe jusqu'à la fin des dates pour ne pas masquer le dernier enregistrements
+                        'Etendre l'axe jusqu'à la fin des dates pour ne pas masquer le dernier enregistrements
                         Dim iMaxNumberofvalue As Integer = Math.Ceiling((colDataResult.Length - 1) * 1.02)
                         ' Scale.Max counts points, not dates, because the axis is ordinal. 30
                         ' points give Ceiling(29 × 1.02) = 30, so the max falls back to 31. 100
@@ -447,7 +447,7 @@ Partial Public Class F_SGraph
                         'Echelle non visible
                         .Scale.IsVisible = False
 
-                        'Fix issue #1812: etendre l'axe jusqu'à la fin des dates pour ne pas masquer le dernier enregistrements
+                        'Etendre l'axe jusqu'à la fin des dates pour ne pas masquer le dernier enregistrements
                         Dim iMaxNumberofvalue As Integer = Math.Ceiling((colDataResult1.Length - 1) * 1.02)
                         If (iMaxNumberofvalue <= colDataResult1.Length) Then
                             .Scale.Max = colDataResult1.Length + 1
@@ -604,7 +604,7 @@ Partial Public Class F_SGraph
                         'Echelle non visible
                         .Scale.IsVisible = False
 
-                        'Fix issue #1812: etendre l'axe jusqu'à la fin des dates pour ne pas masquer le dernier enregistrements
+                        'Etendre l'axe jusqu'à la fin des dates pour ne pas masquer le dernier enregistrements
                         Dim iMaxNumberofvalue As Integer = Math.Ceiling((colDataResult1.Length - 1) * 1.02)
                         If (iMaxNumberofvalue <= colDataResult1.Length) Then
                             .Scale.Max = colDataResult1.Length + 1
@@ -754,7 +754,7 @@ Partial Public Class F_SGraph
                         'Echelle non visible
                         .Scale.IsVisible = False
 
-                        'Fix issue #1812: etendre l'axe jusqu'à la fin des dates pour ne pas masquer le dernier enregistrements
+                        'Etendre l'axe jusqu'à la fin des dates pour ne pas masquer le dernier enregistrements
                         Dim iMaxNumberofvalue As Integer = Math.Ceiling((colDataResult1.Length - 1) * 1.02)
                         If (iMaxNumberofvalue <= colDataResult1.Length) Then
                             .Scale.Max = colDataResult1.Length + 1
