@@ -17,7 +17,7 @@ Partial Public Module CallbackHub
         Next
         If SharedContext.MainForm IsNot Nothing Then
             With SharedContext.MainForm
-                For Each oPanel As Control In New Control() {.ContentPanel, .LayoutPanelOne}
+                For Each oPanel As Control In New Control() {.ContentPanel, .SelectLayoutPanel}
                     For Each oControl As Control In New ArrayList(oPanel.Controls)
                         If TypeOf oControl Is Form Then oPanel.Controls.Remove(oControl)
                     Next

@@ -190,8 +190,8 @@ Public Class DownloadForm
                     TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
                 End If
                 SharedContext.MainForm.MainMenu.Enabled = True
-                SharedContext.MainForm.MenuEntry08.Enabled = True
-                SharedContext.MainForm.MenuEntry23.Enabled = True
+                SharedContext.MainForm.ImportDatabaseFromMenuItem.Enabled = True
+                SharedContext.MainForm.CheckUpdatesMenuItem.Enabled = True
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message, BddMod.Temp_Folder, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -185,10 +185,10 @@ Partial Public Class F_Login
                         If GetXml_KeyBoolean(XmlDocReference, "Info_ConnexionPrivee", String.Empty) = False Then
                             SetXml_KeyValue("Info_ConnexionPrivee", True, String.Empty)
 
-                            SharedContext.MainForm.MenuEntry31.Text = oRM.GetString("Helps_Info_Pref")
+                            SharedContext.MainForm.MenuPanelMenuItem.Text = oRM.GetString("Helps_Info_Pref")
                             SharedContext.MainForm.MainSplitContainer.Panel1Collapsed = False
-                            SharedContext.MainForm.MenuEntry31.ShortcutKeys = Keys.Control Or Keys.Left
-                            SharedContext.MainForm.MenuEntry31.Image = oIcon.ImageList_generic.Images.Item(VI_Infobulles)
+                            SharedContext.MainForm.MenuPanelMenuItem.ShortcutKeys = Keys.Control Or Keys.Left
+                            SharedContext.MainForm.MenuPanelMenuItem.Image = oIcon.ImageList_generic.Images.Item(VI_Infobulles)
                         End If
 
                         CType(Get_Plugin(stPIP_Notify, True), IPlugin).ResetData()

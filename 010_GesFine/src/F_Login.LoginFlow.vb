@@ -341,11 +341,11 @@ Partial Public Class F_Login
                     Thread.Sleep(500)
 
                     If bLoadingGesFine = True Then
-                        SharedContext.MainForm.LayoutPanelOne.Hide()
+                        SharedContext.MainForm.SelectLayoutPanel.Hide()
 
                         ' The second menu panel is hidden only when the menu layout holds exactly
                         ' one control.
-                        If SharedContext.MainForm.ContentPanel.Controls.Count = 1 Then SharedContext.MainForm.LayoutPanelTwo.Hide()
+                        If SharedContext.MainForm.ContentPanel.Controls.Count = 1 Then SharedContext.MainForm.DashboardLayoutPanel.Hide()
 
                         If GetXml_KeyBoolean(XmlDocReference, Global.StringDecoder.DecodeString(-1934104138), String.Empty) = True Then SharedContext.MainForm.WindowState = FormWindowState.Maximized
                         ' The login form is made invisible before the main form appears, then

@@ -308,16 +308,16 @@ Partial Public Class F_Login
             End If
             'Icon MainForm
             If GetXml_KeyBoolean(XmlDocReference, StringDecoder.DecodeString(-1934141091), String.Empty) = True Then
-                SharedContext.MainForm.MenuEntry05.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934101161))
+                SharedContext.MainForm.FullScreenMenuItem.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934101161))
             Else
-                SharedContext.MainForm.MenuEntry05.Image = Nothing
+                SharedContext.MainForm.FullScreenMenuItem.Image = Nothing
             End If
             'ToolBar (NetLive Request desactivé)
-            SharedContext.MainForm.MenuEntry34.Enabled = False
-            SharedContext.MainForm.MenuEntry35.Enabled = False
-            SharedContext.MainForm.MenuEntry11.Enabled = False
-            SharedContext.MainForm.MenuEntry13.Enabled = False
-            SharedContext.MainForm.MenuEntry12.Enabled = False
+            SharedContext.MainForm.AddColumnMenuItem.Enabled = False
+            SharedContext.MainForm.RemoveColumnMenuItem.Enabled = False
+            SharedContext.MainForm.ImportCurrencyMenuItem.Enabled = False
+            SharedContext.MainForm.ImportPriceLiveMenuItem.Enabled = False
+            SharedContext.MainForm.ImportPriceMenuItem.Enabled = False
 
             'NetLive Political Law
             Dim typData As NetON  'false ou true accepte
@@ -339,15 +339,15 @@ Partial Public Class F_Login
             ' The value is read again so that a reset just above is picked up.
             Select Case GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934104413), String.Empty)
                 Case 10
-                    SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry27.Image
+                    SharedContext.MainForm.UpdateIntervalButton.Image = SharedContext.MainForm.Interval10MenuItem.Image
                     ' The tooltip is two localized strings joined by a line break.
-                    SharedContext.MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934103945))
+                    SharedContext.MainForm.UpdateIntervalButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934103945))
                 Case 20
-                    SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry28.Image
-                    SharedContext.MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104046))
+                    SharedContext.MainForm.UpdateIntervalButton.Image = SharedContext.MainForm.Interval20MenuItem.Image
+                    SharedContext.MainForm.UpdateIntervalButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104046))
                 Case 30
-                    SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry29.Image
-                    SharedContext.MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104013))
+                    SharedContext.MainForm.UpdateIntervalButton.Image = SharedContext.MainForm.Interval30MenuItem.Image
+                    SharedContext.MainForm.UpdateIntervalButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104013))
             End Select
             ' This is skipped when the database path is Nothing or empty. The registry is checked
             ' only when the database folder differs from the application's startup folder.
@@ -362,17 +362,17 @@ Partial Public Class F_Login
                     ' in the lookups above.
                     Dim obj As Object = reg.GetValue(StringDecoder.DecodeString(-1934141200))
                     If obj Is Nothing Then
-                        SharedContext.MainForm.MenuEntry04.Image = Nothing
+                        SharedContext.MainForm.AutoStartMenuItem.Image = Nothing
                         Call oSystem.KillProcess(StringDecoder.DecodeString(-1934103838))
                     Else
                         ' This is an exact string comparison against a path built from
                         ' Environment.CurrentDirectory, which can differ from the startup path.
                         If obj.ToString() = System.IO.Path.Combine(Environment.CurrentDirectory, StringDecoder.DecodeString(-1934103838)) Then
                             'Icon Main
-                            SharedContext.MainForm.MenuEntry04.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934101161))
+                            SharedContext.MainForm.AutoStartMenuItem.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934101161))
                         Else
                             'Icon Main
-                            SharedContext.MainForm.MenuEntry04.Image = Nothing
+                            SharedContext.MainForm.AutoStartMenuItem.Image = Nothing
                             ' An entry pointing anywhere else is removed, and then the named
                             ' process is stopped.
                             reg.DeleteValue(StringDecoder.DecodeString(-1934141200))
@@ -389,14 +389,14 @@ Partial Public Class F_Login
             SharedContext.MainForm.MainSplitContainer.SplitterDistance = GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934102510), String.Empty)
             'Icon Main
             If SharedContext.MainForm.MainSplitContainer.Panel1Collapsed = True Then
-                SharedContext.MainForm.MenuEntry31.Text = oRM.GetString(StringDecoder.DecodeString(-1934103926))
-                SharedContext.MainForm.MenuEntry31.ShortcutKeys = System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Right
-                SharedContext.MainForm.MenuEntry31.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934103895))
+                SharedContext.MainForm.MenuPanelMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934103926))
+                SharedContext.MainForm.MenuPanelMenuItem.ShortcutKeys = System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Right
+                SharedContext.MainForm.MenuPanelMenuItem.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934103895))
             Else
                 'DashBoard 
-                SharedContext.MainForm.MenuEntry31.Text = oRM.GetString(StringDecoder.DecodeString(-1934100592))
-                SharedContext.MainForm.MenuEntry31.ShortcutKeys = System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Left
-                SharedContext.MainForm.MenuEntry31.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934100545))
+                SharedContext.MainForm.MenuPanelMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934100592))
+                SharedContext.MainForm.MenuPanelMenuItem.ShortcutKeys = System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Left
+                SharedContext.MainForm.MenuPanelMenuItem.Image = oIcon.ImageList_generic.Images(StringDecoder.DecodeString(-1934100545))
             End If
             'Menu EnablePartData ActionsLevel
             Dim typSelect As SelectorItem
@@ -410,7 +410,7 @@ Partial Public Class F_Login
             SharedContext.MainForm.ToolBarLabel.Tag = typSelect
             ' The right padding is one less than PluginDashboardMarginScale. For example, a scale
             ' of 5 gives 4.
-            SharedContext.MainForm.LayoutPanelTwo.Padding = New System.Windows.Forms.Padding(0, 0, PluginDashboardMarginScale - 1, 0)
+            SharedContext.MainForm.DashboardLayoutPanel.Padding = New System.Windows.Forms.Padding(0, 0, PluginDashboardMarginScale - 1, 0)
 
             'PAS SUR TOUTE L'ECRAN NI HORS ECRAN
             If GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934102443), String.Empty) > oSystem.TailleEcran.X + oSystem.TailleEcran.Width Then

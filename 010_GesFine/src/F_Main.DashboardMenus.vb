@@ -11,8 +11,8 @@ Partial Public Class F_Main
     Public Sub Plugin_DashBoard_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         Try
-            ' A non-null image on MenuEntry36 marks dashboard edit mode; dragging works only then.
-            If e.Button = Windows.Forms.MouseButtons.Left AndAlso MenuEntry36.Image IsNot Nothing Then
+            ' A non-null image on DashboardEditMenuItem marks dashboard edit mode; dragging works only then.
+            If e.Button = Windows.Forms.MouseButtons.Left AndAlso DashboardEditMenuItem.Image IsNot Nothing Then
 
                 ' The window that moves is the parent of the form that owns the sender.
                 Dim oForm As Form = DirectCast(DirectCast(sender, Control).FindForm.Parent, Form)
@@ -63,7 +63,7 @@ Partial Public Class F_Main
     Public Sub Plugin_DashBoard_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         Try
-            If e.Button = Windows.Forms.MouseButtons.Left AndAlso MenuEntry36.Image IsNot Nothing Then
+            If e.Button = Windows.Forms.MouseButtons.Left AndAlso DashboardEditMenuItem.Image IsNot Nothing Then
 
                 '----
 
@@ -80,10 +80,10 @@ Partial Public Class F_Main
 
                 '----
 
-                Dim Child_Control As Control = LayoutPanelTwo.GetChildAtPoint(New Point(CInt(_panelX + oForm.Width / 2), _panelY + 15))
+                Dim Child_Control As Control = DashboardLayoutPanel.GetChildAtPoint(New Point(CInt(_panelX + oForm.Width / 2), _panelY + 15))
 
                 If Not TypeOf Child_Control Is FlowLayoutPanel Then
-                    Child_Control = LayoutPanelTwo.GetChildAtPoint(New Point(CInt(_panelX + oForm.Width / 2) - PluginDashboardMarginScale, _panelY + 15))
+                    Child_Control = DashboardLayoutPanel.GetChildAtPoint(New Point(CInt(_panelX + oForm.Width / 2) - PluginDashboardMarginScale, _panelY + 15))
                 End If
 
                 '----
@@ -133,7 +133,7 @@ Partial Public Class F_Main
 
                     '----
 
-                    If String.Compare(CType(LayoutPanelTwo.GetColumn(Child_FlowLayoutPanel) / 2 + 1, String), DashBoardLine(0), True) <> 0 Then 'if it is moved or not
+                    If String.Compare(CType(DashboardLayoutPanel.GetColumn(Child_FlowLayoutPanel) / 2 + 1, String), DashBoardLine(0), True) <> 0 Then 'if it is moved or not
 
                         For ii As Integer = 0 To Child_FlowLayoutPanel.Controls.Count - 1
 
@@ -153,7 +153,7 @@ Partial Public Class F_Main
 
                             If Plugin_Info.Length > 2 Then
 
-                                Plugin_Info(0) = CType(LayoutPanelTwo.GetColumn(Child_FlowLayoutPanel) / 2 + 1, String)
+                                Plugin_Info(0) = CType(DashboardLayoutPanel.GetColumn(Child_FlowLayoutPanel) / 2 + 1, String)
                                 Plugin_Info(1) = (ii + 1).ToString("D2")
 
                                 SetXml_KeyValue(ksDashboardLineXml, _
@@ -171,7 +171,7 @@ Partial Public Class F_Main
 
                     '----
 
-                    Dim Child_FlowLayoutPanel_Origin As FlowLayoutPanel = CType(LayoutPanelTwo.GetControlFromPosition(CInt(DashBoardLine(0)) * 2 - 2, 0), FlowLayoutPanel)
+                    Dim Child_FlowLayoutPanel_Origin As FlowLayoutPanel = CType(DashboardLayoutPanel.GetControlFromPosition(CInt(DashBoardLine(0)) * 2 - 2, 0), FlowLayoutPanel)
 
                     For ii As Integer = 0 To Child_FlowLayoutPanel_Origin.Controls.Count - 1
 
@@ -208,8 +208,8 @@ Partial Public Class F_Main
                     oForm.TopLevel = False
                     oForm.Opacity = 1
 
-                    LayoutPanelTwo.Controls((CInt(DashBoardLine(0)) - 1) * 2).Controls.Add(oForm)
-                    LayoutPanelTwo.Controls((CInt(DashBoardLine(0)) - 1) * 2).Controls.SetChildIndex(oForm, CInt(DashBoardLine(1)) - 1)
+                    DashboardLayoutPanel.Controls((CInt(DashBoardLine(0)) - 1) * 2).Controls.Add(oForm)
+                    DashboardLayoutPanel.Controls((CInt(DashBoardLine(0)) - 1) * 2).Controls.SetChildIndex(oForm, CInt(DashBoardLine(1)) - 1)
 
                 End If
                 '----
@@ -341,7 +341,7 @@ Partial Public Class F_Main
 
             '-----
 
-            If MenuEntry04.Image Is Nothing Then
+            If AutoStartMenuItem.Image Is Nothing Then
 
                 ' The registry value is written only when the database lies outside the startup
                 ' directory.
@@ -358,7 +358,7 @@ Partial Public Class F_Main
 
                 ' The check image is set only when the process actually started.
                 If bRetValue = True Then
-                    MenuEntry04.Image = oIcon.ImageList_generic.Images(iIconDefault)
+                    AutoStartMenuItem.Image = oIcon.ImageList_generic.Images(iIconDefault)
                 Else
                     oMsg.ShowDialog(sError, oRM.GetString(ksErrorStartExe), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
@@ -370,7 +370,7 @@ Partial Public Class F_Main
                     oRegKey.DeleteValue(ksProfil, False)
                 End If
                 oComSys.KillProcess(ksMainGesFineExeFile)
-                MenuEntry04.Image = Nothing
+                AutoStartMenuItem.Image = Nothing
             End If
 
             '-----
@@ -392,10 +392,10 @@ Partial Public Class F_Main
 
             ' The XML flag is the source of truth and the menu image mirrors it.
             If GetXml_KeyBoolean(XmlDocReference, ksFullScreenXml) = True Then
-                MenuEntry05.Image = Nothing
+                FullScreenMenuItem.Image = Nothing
                 SetXml_KeyValue(ksFullScreenXml, False)
             Else
-                MenuEntry05.Image = oIcon.ImageList_generic.Images(iIconDefault)
+                FullScreenMenuItem.Image = oIcon.ImageList_generic.Images(iIconDefault)
                 SetXml_KeyValue(ksFullScreenXml, True)
             End If
 
@@ -415,15 +415,15 @@ Partial Public Class F_Main
             '-----
 
             If GetXml_KeyBoolean(XmlDocReference, ksMenuMaximized) = True Then
-                MenuEntry31.Text = oRM.GetString(ksMenu_Hide)
-                MenuEntry31.Image = oIcon.ImageList_generic.Images(iIconSearch)
-                MenuEntry31.ShortcutKeys = Keys.Control Or Keys.Right
+                MenuPanelMenuItem.Text = oRM.GetString(ksMenu_Hide)
+                MenuPanelMenuItem.Image = oIcon.ImageList_generic.Images(iIconSearch)
+                MenuPanelMenuItem.ShortcutKeys = Keys.Control Or Keys.Right
                 SetXml_KeyValue(ksMenuMaximized, False)
                 MainSplitContainer.Panel1Collapsed = True
             Else
-                MenuEntry31.Text = oRM.GetString(ksMenu_Show)
-                MenuEntry31.ShortcutKeys = Keys.Control Or Keys.Left
-                MenuEntry31.Image = oIcon.ImageList_generic.Images(iIconSearch24)
+                MenuPanelMenuItem.Text = oRM.GetString(ksMenu_Show)
+                MenuPanelMenuItem.ShortcutKeys = Keys.Control Or Keys.Left
+                MenuPanelMenuItem.Image = oIcon.ImageList_generic.Images(iIconSearch24)
                 SetXml_KeyValue(ksMenuMaximized, True)
                 MainSplitContainer.Panel1Collapsed = False
             End If
@@ -439,22 +439,22 @@ Partial Public Class F_Main
         Try
 
             If GetXml_KeyBoolean(XmlDocReference, ksList, StringDecoder.DecodeString(-1934101785)) = True Then
-                MenuEntry32.Image = Nothing
+                DisplayBookmarkMenuItem.Image = Nothing
                 SetXml_KeyValue(ksList, False, StringDecoder.DecodeString(-1934101785))
-                SharedContext.MainForm.LayoutPanelOne.RowStyles(0).Height = 0
+                SharedContext.MainForm.SelectLayoutPanel.RowStyles(0).Height = 0
                 Exit Sub
             Else
-                MenuEntry32.Image = oIcon.ImageList_generic.Images(iIconDefault)
+                DisplayBookmarkMenuItem.Image = oIcon.ImageList_generic.Images(iIconDefault)
                 SetXml_KeyValue(ksList, True, StringDecoder.DecodeString(-1934101785))
-                SharedContext.MainForm.LayoutPanelOne.RowStyles(0).Height = GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934101136), StringDecoder.DecodeString(-1934101785))
+                SharedContext.MainForm.SelectLayoutPanel.RowStyles(0).Height = GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934101136), StringDecoder.DecodeString(-1934101785))
                 ' Showing the header row also forces the side menu visible and keeps its setting
                 ' and menu entry in step.
                 If GetXml_KeyBoolean(XmlDocReference, ksMenuMaximized) = False Then
                     SetXml_KeyValue(ksMenuMaximized, True)
-                    SharedContext.MainForm.MenuEntry31.Text = oRM.GetString(ksMenu_Show)
+                    SharedContext.MainForm.MenuPanelMenuItem.Text = oRM.GetString(ksMenu_Show)
                     SharedContext.MainForm.MainSplitContainer.Panel1Collapsed = False
-                    SharedContext.MainForm.MenuEntry31.ShortcutKeys = Keys.Control Or Keys.Left
-                    SharedContext.MainForm.MenuEntry31.Image = oIcon.ImageList_generic.Images(iIconSearch24)
+                    SharedContext.MainForm.MenuPanelMenuItem.ShortcutKeys = Keys.Control Or Keys.Left
+                    SharedContext.MainForm.MenuPanelMenuItem.Image = oIcon.ImageList_generic.Images(iIconSearch24)
                 End If
             End If
 
@@ -471,15 +471,15 @@ Partial Public Class F_Main
 
             '-----
 
-            If MenuEntry36.Image Is Nothing Then
-                MenuEntry36.Image = oIcon.ImageList_generic.Images(iIconDefault)
-                MenuEntry34.Enabled = True
-                MenuEntry35.Enabled = True
+            If DashboardEditMenuItem.Image Is Nothing Then
+                DashboardEditMenuItem.Image = oIcon.ImageList_generic.Images(iIconDefault)
+                AddColumnMenuItem.Enabled = True
+                RemoveColumnMenuItem.Enabled = True
                 bEnable = True
             Else
-                MenuEntry36.Image = Nothing
-                MenuEntry34.Enabled = False
-                MenuEntry35.Enabled = False
+                DashboardEditMenuItem.Image = Nothing
+                AddColumnMenuItem.Enabled = False
+                RemoveColumnMenuItem.Enabled = False
                 bEnable = False
             End If
 
@@ -515,21 +515,21 @@ Partial Public Class F_Main
 
             ' Flow panels sit at even column indices with a splitter between each pair, so
             ' (ColumnCount+1)/2 is the number of dashboard columns. This caps them at 9.
-            If CType((LayoutPanelTwo.ColumnCount + 1) / 2, Double) < 9 Then
+            If CType((DashboardLayoutPanel.ColumnCount + 1) / 2, Double) < 9 Then
 
                 ' Suppresses FLP_Dashboard_SizeChanged while columns are being added. Every row is
                 ' arranged once at the end instead, and the Catch clears the flag again.
                 SharedContext.IsRunning = True
 
-                LayoutPanelTwo.ColumnCount = LayoutPanelTwo.ColumnCount + 1
+                DashboardLayoutPanel.ColumnCount = DashboardLayoutPanel.ColumnCount + 1
 
                 ' The splitter goes in before the new flow panel so the even/odd alternation of
                 ' panels and splitters is kept.
-                LayoutPanelTwo.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, PluginDashboardMarginScale))
+                DashboardLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, PluginDashboardMarginScale))
 
                 Dim oSplitter As New Panel
                 oSplitter.Margin = New Padding(0)
-                oSplitter.Size = New Size(PluginDashboardMarginScale, LayoutPanelTwo.Height)
+                oSplitter.Size = New Size(PluginDashboardMarginScale, DashboardLayoutPanel.Height)
                 oSplitter.Dock = DockStyle.Left
                 oSplitter.Cursor = Cursors.VSplit
 
@@ -537,16 +537,16 @@ Partial Public Class F_Main
                 AddHandler oSplitter.MouseMove, AddressOf Panel_DashBoardSeparator_MouseMove
                 AddHandler oSplitter.MouseUp, AddressOf Panel_DashBoardSeparator_MouseUp
 
-                LayoutPanelTwo.Controls.Add(oSplitter, LayoutPanelTwo.ColumnCount - 1, 0)
+                DashboardLayoutPanel.Controls.Add(oSplitter, DashboardLayoutPanel.ColumnCount - 1, 0)
 
                 Dim sTemp As String = String.Empty
-                For ii As Integer = 0 To LayoutPanelTwo.ColumnCount - 1
-                    If LayoutPanelTwo.ColumnStyles(ii).SizeType = SizeType.Percent Then
+                For ii As Integer = 0 To DashboardLayoutPanel.ColumnCount - 1
+                    If DashboardLayoutPanel.ColumnStyles(ii).SizeType = SizeType.Percent Then
                         ' Every existing percent column shrinks by 1/(flow columns after the add).
                         ' ColumnCount is already even here: going from 3 to 4 gives 4/2+1 = 3, so
                         ' 50 becomes 33.33.
-                        dWidth_Temp = Math.Round(LayoutPanelTwo.ColumnStyles(ii).Width * (1 - 100.0 / ((LayoutPanelTwo.ColumnCount / 2) + 1) / 100), 2)
-                        LayoutPanelTwo.ColumnStyles(ii).Width = CSng(dWidth_Temp)
+                        dWidth_Temp = Math.Round(DashboardLayoutPanel.ColumnStyles(ii).Width * (1 - 100.0 / ((DashboardLayoutPanel.ColumnCount / 2) + 1) / 100), 2)
+                        DashboardLayoutPanel.ColumnStyles(ii).Width = CSng(dWidth_Temp)
                         dTotal += dWidth_Temp
                         If sTemp = String.Empty Then
                             sTemp = dWidth_Temp.ToString(CultureInfo.InvariantCulture)
@@ -556,11 +556,11 @@ Partial Public Class F_Main
                     End If
                 Next
 
-                LayoutPanelTwo.ColumnCount = LayoutPanelTwo.ColumnCount + 1
+                DashboardLayoutPanel.ColumnCount = DashboardLayoutPanel.ColumnCount + 1
 
                 ' The new column takes the remainder rather than its own share, so the saved
                 ' widths still add up to 100 despite rounding (33.33+33.33+33.34).
-                LayoutPanelTwo.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, CSng(100 - dTotal)))
+                DashboardLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, CSng(100 - dTotal)))
                 sTemp += "|" + (100 - dTotal).ToString(CultureInfo.InvariantCulture)
 
                 '-----
@@ -573,12 +573,12 @@ Partial Public Class F_Main
 
                 AddHandler oFlowLayoutPanel.SizeChanged, AddressOf FLP_Dashboard_SizeChanged
 
-                LayoutPanelTwo.Controls.Add(oFlowLayoutPanel, LayoutPanelTwo.ColumnCount - 1, 0)
+                DashboardLayoutPanel.Controls.Add(oFlowLayoutPanel, DashboardLayoutPanel.ColumnCount - 1, 0)
 
                 ' ColumnCount is odd again here, so this visits every flow panel at columns 0, 2,
                 ' 4 and so on.
-                For ii As Integer = 1 To CInt((LayoutPanelTwo.ColumnCount + 1) / 2)
-                    ArrangeDashboardRow(DirectCast(LayoutPanelTwo.GetControlFromPosition(ii * 2 - 2, 0), FlowLayoutPanel))
+                For ii As Integer = 1 To CInt((DashboardLayoutPanel.ColumnCount + 1) / 2)
+                    ArrangeDashboardRow(DirectCast(DashboardLayoutPanel.GetControlFromPosition(ii * 2 - 2, 0), FlowLayoutPanel))
                 Next
 
                 SharedContext.IsRunning = False

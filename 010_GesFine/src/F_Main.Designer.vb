@@ -10,63 +10,63 @@ Partial Public Class F_Main
     Private Sub InitializeComponent()
         Me._components = New System.ComponentModel.Container()
         Me.HelpSupport = New System.Windows.Forms.HelpProvider()
-        Me.LayoutPanelOne = New System.Windows.Forms.TableLayoutPanel()
-        Me.LayoutPanelTwo = New System.Windows.Forms.TableLayoutPanel()
+        Me.SelectLayoutPanel = New System.Windows.Forms.TableLayoutPanel()
+        Me.DashboardLayoutPanel = New System.Windows.Forms.TableLayoutPanel()
         Me.DashboardColumn = New System.Windows.Forms.FlowLayoutPanel()
         Me.MainMenu = New System.Windows.Forms.MenuStrip()
-        Me.MenuEntry37 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry38 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry01 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry02 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolBarComboBox = New System.Windows.Forms.ToolStripComboBox()
-        Me.MenuEntry03 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry04 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry05 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HistoryBackKeyMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HistoryForwardKeyMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HistoryBackMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HistoryForwardMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HistoryComboBox = New System.Windows.Forms.ToolStripComboBox()
+        Me.FileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AutoStartMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FullScreenMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuSeparator01 = New System.Windows.Forms.ToolStripSeparator()
-        Me.MenuEntry06 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry30 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry31 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry32 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry33 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry36 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry34 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry35 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.QuitMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ViewMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MenuPanelMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DisplayBookmarkMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DashboardMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DashboardEditMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AddColumnMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RemoveColumnMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuEntry41 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry10 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry11 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry12 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry13 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry14 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry07 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry08 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry09 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry15 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry17 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry42 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry16 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry18 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry19 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImportMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImportCurrencyMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImportPriceMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImportPriceLiveMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImportCurrencyFileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DatabaseMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImportDatabaseFromMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImportDatabaseToMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FormatDetailMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SourceEditorMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CurrencyMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ColorMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.NewDatabaseMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuSeparator02 = New System.Windows.Forms.ToolStripSeparator()
-        Me.MenuEntry43 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.LicenseMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuSeparator03 = New System.Windows.Forms.ToolStripSeparator()
-        Me.MenuEntry20 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry21 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry22 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry23 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry24 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry25 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry26 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry40 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SetupMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HelpMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ShowHelpMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CheckUpdatesMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.WebsiteMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DonateMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AboutMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SendErrorReportMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuEntry39 = New System.Windows.Forms.ToolStripMenuItem()
         Me.StatusBar = New System.Windows.Forms.StatusStrip()
         Me.StatusLabelOne = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ProgressIndicator = New System.Windows.Forms.ToolStripProgressBar()
         Me.StatusLabelTwo = New System.Windows.Forms.ToolStripStatusLabel()
         Me.StatusLabelThree = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.DropDownButton = New System.Windows.Forms.ToolStripDropDownButton()
-        Me.MenuEntry27 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry28 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuEntry29 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.UpdateIntervalButton = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.Interval10MenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.Interval20MenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.Interval30MenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StatusLabelFour = New System.Windows.Forms.ToolStripStatusLabel()
         Me.MainSplitContainer = New System.Windows.Forms.SplitContainer()
         Me.ContentPanel = New System.Windows.Forms.Panel()
@@ -74,7 +74,7 @@ Partial Public Class F_Main
         Me.ToolBarLabel = New System.Windows.Forms.ToolStripLabel()
         Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
         Me.PollTimer = New System.Windows.Forms.Timer(Me._components)
-        Me.MenuEntry44 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImportPriceFileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MainMenu.SuspendLayout()
         Me.StatusBar.SuspendLayout()
         CType(Me.MainSplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -89,38 +89,38 @@ Partial Public Class F_Main
         '
         Me.HelpSupport.HelpNamespace = ""
         '
-        'LayoutPanelOne
+        'SelectLayoutPanel
         '
-        Me.LayoutPanelOne.ColumnCount = 1
-        Me.LayoutPanelOne.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.LayoutPanelOne.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.HelpSupport.SetHelpNavigator(Me.LayoutPanelOne, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.LayoutPanelOne.Location = New System.Drawing.Point(0, 0)
-        Me.LayoutPanelOne.Name = "TableLayoutPanelR"
-        Me.LayoutPanelOne.Padding = New System.Windows.Forms.Padding(1, 0, 1, 0)
-        Me.LayoutPanelOne.RowCount = 2
-        Me.LayoutPanelOne.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 152.0!))
-        Me.LayoutPanelOne.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.HelpSupport.SetShowHelp(Me.LayoutPanelOne, True)
-        Me.LayoutPanelOne.Size = New System.Drawing.Size(200, 610)
-        Me.LayoutPanelOne.TabIndex = 1
+        Me.SelectLayoutPanel.ColumnCount = 1
+        Me.SelectLayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.SelectLayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.HelpSupport.SetHelpNavigator(Me.SelectLayoutPanel, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.SelectLayoutPanel.Location = New System.Drawing.Point(0, 0)
+        Me.SelectLayoutPanel.Name = "TableLayoutPanelR"
+        Me.SelectLayoutPanel.Padding = New System.Windows.Forms.Padding(1, 0, 1, 0)
+        Me.SelectLayoutPanel.RowCount = 2
+        Me.SelectLayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 152.0!))
+        Me.SelectLayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.HelpSupport.SetShowHelp(Me.SelectLayoutPanel, True)
+        Me.SelectLayoutPanel.Size = New System.Drawing.Size(200, 610)
+        Me.SelectLayoutPanel.TabIndex = 1
         '
-        'LayoutPanelTwo
+        'DashboardLayoutPanel
         '
-        Me.LayoutPanelTwo.ColumnCount = 1
-        Me.LayoutPanelTwo.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-        Me.LayoutPanelTwo.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.HelpSupport.SetHelpKeyword(Me.LayoutPanelTwo, "4.6.2 Disposition en lignes ou en colonnes")
-        Me.HelpSupport.SetHelpNavigator(Me.LayoutPanelTwo, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.LayoutPanelTwo.Location = New System.Drawing.Point(0, 0)
-        Me.LayoutPanelTwo.Name = "TableLayoutPanelC"
-        Me.LayoutPanelTwo.RowCount = 1
-        Me.LayoutPanelTwo.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.LayoutPanelTwo.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 572.0!))
-        Me.HelpSupport.SetShowHelp(Me.LayoutPanelTwo, True)
-        Me.LayoutPanelTwo.Size = New System.Drawing.Size(798, 572)
-        Me.LayoutPanelTwo.TabIndex = 1
-        Me.LayoutPanelTwo.Controls.Add(Me.DashboardColumn, 0, 0)
+        Me.DashboardLayoutPanel.ColumnCount = 1
+        Me.DashboardLayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.DashboardLayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.HelpSupport.SetHelpKeyword(Me.DashboardLayoutPanel, "4.6.2 Disposition en lignes ou en colonnes")
+        Me.HelpSupport.SetHelpNavigator(Me.DashboardLayoutPanel, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.DashboardLayoutPanel.Location = New System.Drawing.Point(0, 0)
+        Me.DashboardLayoutPanel.Name = "TableLayoutPanelC"
+        Me.DashboardLayoutPanel.RowCount = 1
+        Me.DashboardLayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.DashboardLayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 572.0!))
+        Me.HelpSupport.SetShowHelp(Me.DashboardLayoutPanel, True)
+        Me.DashboardLayoutPanel.Size = New System.Drawing.Size(798, 572)
+        Me.DashboardLayoutPanel.TabIndex = 1
+        Me.DashboardLayoutPanel.Controls.Add(Me.DashboardColumn, 0, 0)
         '
         'DashboardColumn: the first column of the dashboard (AddDashboardColumn adds the next ones alike)
         '
@@ -131,7 +131,7 @@ Partial Public Class F_Main
         '
         Me.MainMenu.AutoSize = False
         Me.MainMenu.BackColor = System.Drawing.SystemColors.Control
-        Me.MainMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry37, Me.MenuEntry38, Me.MenuEntry01, Me.MenuEntry02, Me.ToolBarComboBox, Me.MenuEntry03, Me.MenuEntry30, Me.MenuEntry10, Me.MenuEntry07, Me.MenuEntry15, Me.MenuEntry21, Me.MenuEntry39})
+        Me.MainMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HistoryBackKeyMenuItem, Me.HistoryForwardKeyMenuItem, Me.HistoryBackMenuItem, Me.HistoryForwardMenuItem, Me.HistoryComboBox, Me.FileMenuItem, Me.ViewMenuItem, Me.ImportMenuItem, Me.DatabaseMenuItem, Me.ToolsMenuItem, Me.HelpMenuItem, Me.MenuEntry39})
         Me.MainMenu.Location = New System.Drawing.Point(0, 0)
         Me.MainMenu.Name = "MenuStrip"
         Me.MainMenu.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
@@ -139,117 +139,117 @@ Partial Public Class F_Main
         Me.MainMenu.Size = New System.Drawing.Size(1008, 27)
         Me.MainMenu.TabIndex = 4
         '
-        'MenuEntry37
+        'HistoryBackKeyMenuItem
         '
-        Me.MenuEntry37.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.MenuEntry37.Name = "TSMI_CPs_PlanCP"
-        Me.MenuEntry37.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.Left), System.Windows.Forms.Keys)
-        Me.MenuEntry37.Size = New System.Drawing.Size(12, 23)
-        Me.MenuEntry37.Visible = False
+        Me.HistoryBackKeyMenuItem.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.HistoryBackKeyMenuItem.Name = "TSMI_CPs_PlanCP"
+        Me.HistoryBackKeyMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.Left), System.Windows.Forms.Keys)
+        Me.HistoryBackKeyMenuItem.Size = New System.Drawing.Size(12, 23)
+        Me.HistoryBackKeyMenuItem.Visible = False
         '
-        'MenuEntry38
+        'HistoryForwardKeyMenuItem
         '
-        Me.MenuEntry38.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.MenuEntry38.Name = "TSMI_Global_Sauver"
-        Me.MenuEntry38.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.Right), System.Windows.Forms.Keys)
-        Me.MenuEntry38.Size = New System.Drawing.Size(12, 23)
-        Me.MenuEntry38.Visible = False
+        Me.HistoryForwardKeyMenuItem.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.HistoryForwardKeyMenuItem.Name = "TSMI_Global_Sauver"
+        Me.HistoryForwardKeyMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.Right), System.Windows.Forms.Keys)
+        Me.HistoryForwardKeyMenuItem.Size = New System.Drawing.Size(12, 23)
+        Me.HistoryForwardKeyMenuItem.Visible = False
         '
-        'MenuEntry01
+        'HistoryBackMenuItem
         '
-        Me.MenuEntry01.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.MenuEntry01.Name = "TSMI_Actions"
-        Me.MenuEntry01.Size = New System.Drawing.Size(12, 23)
+        Me.HistoryBackMenuItem.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.HistoryBackMenuItem.Name = "TSMI_Actions"
+        Me.HistoryBackMenuItem.Size = New System.Drawing.Size(12, 23)
         '
-        'MenuEntry02
+        'HistoryForwardMenuItem
         '
-        Me.MenuEntry02.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.MenuEntry02.Name = "TSMI_Annees"
-        Me.MenuEntry02.Size = New System.Drawing.Size(12, 23)
+        Me.HistoryForwardMenuItem.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.HistoryForwardMenuItem.Name = "TSMI_Annees"
+        Me.HistoryForwardMenuItem.Size = New System.Drawing.Size(12, 23)
         '
-        'ToolBarComboBox
+        'HistoryComboBox
         '
-        Me.ToolBarComboBox.AutoSize = False
-        Me.ToolBarComboBox.BackColor = System.Drawing.SystemColors.Control
-        Me.ToolBarComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ToolBarComboBox.DropDownWidth = 12
-        Me.ToolBarComboBox.MaxDropDownItems = 100
-        Me.ToolBarComboBox.Name = "CB_Annees"
-        Me.ToolBarComboBox.Size = New System.Drawing.Size(13, 23)
+        Me.HistoryComboBox.AutoSize = False
+        Me.HistoryComboBox.BackColor = System.Drawing.SystemColors.Control
+        Me.HistoryComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.HistoryComboBox.DropDownWidth = 12
+        Me.HistoryComboBox.MaxDropDownItems = 100
+        Me.HistoryComboBox.Name = "CB_Annees"
+        Me.HistoryComboBox.Size = New System.Drawing.Size(13, 23)
         '
-        'MenuEntry03
+        'FileMenuItem
         '
-        Me.MenuEntry03.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry04, Me.MenuEntry05, Me.MenuSeparator01, Me.MenuEntry06})
-        Me.MenuEntry03.Name = "TSMI_Fichier"
-        Me.MenuEntry03.Size = New System.Drawing.Size(46, 23)
-        Me.MenuEntry03.Text = "Fichier"
+        Me.FileMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AutoStartMenuItem, Me.FullScreenMenuItem, Me.MenuSeparator01, Me.QuitMenuItem})
+        Me.FileMenuItem.Name = "TSMI_Fichier"
+        Me.FileMenuItem.Size = New System.Drawing.Size(46, 23)
+        Me.FileMenuItem.Text = "Fichier"
         '
-        'MenuEntry04
+        'AutoStartMenuItem
         '
-        Me.MenuEntry04.Name = "TSMI_Fichier_Nouveau"
-        Me.MenuEntry04.Size = New System.Drawing.Size(172, 22)
-        Me.MenuEntry04.Text = "Nouveau"
+        Me.AutoStartMenuItem.Name = "TSMI_Fichier_Nouveau"
+        Me.AutoStartMenuItem.Size = New System.Drawing.Size(172, 22)
+        Me.AutoStartMenuItem.Text = "Nouveau"
         '
-        'MenuEntry05
+        'FullScreenMenuItem
         '
-        Me.MenuEntry05.Name = "TSMI_Fichier_Ouvrir"
-        Me.MenuEntry05.Size = New System.Drawing.Size(172, 22)
-        Me.MenuEntry05.Text = "Ouvrir"
+        Me.FullScreenMenuItem.Name = "TSMI_Fichier_Ouvrir"
+        Me.FullScreenMenuItem.Size = New System.Drawing.Size(172, 22)
+        Me.FullScreenMenuItem.Text = "Ouvrir"
         '
         'MenuSeparator01
         '
         Me.MenuSeparator01.Name = "ToolStripSeparator16"
         Me.MenuSeparator01.Size = New System.Drawing.Size(169, 6)
         '
-        'MenuEntry06
+        'QuitMenuItem
         '
-        Me.MenuEntry06.Name = "TSMI_Fichier_Rescue"
-        Me.MenuEntry06.Size = New System.Drawing.Size(172, 22)
-        Me.MenuEntry06.Text = "Sauvegarder"
+        Me.QuitMenuItem.Name = "TSMI_Fichier_Rescue"
+        Me.QuitMenuItem.Size = New System.Drawing.Size(172, 22)
+        Me.QuitMenuItem.Text = "Sauvegarder"
         '
-        'MenuEntry30
+        'ViewMenuItem
         '
-        Me.MenuEntry30.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry31, Me.MenuEntry32, Me.MenuEntry33})
-        Me.MenuEntry30.Name = "TSMI_Edition"
-        Me.MenuEntry30.Size = New System.Drawing.Size(57, 23)
-        Me.MenuEntry30.Text = "Edition"
+        Me.ViewMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuPanelMenuItem, Me.DisplayBookmarkMenuItem, Me.DashboardMenuItem})
+        Me.ViewMenuItem.Name = "TSMI_Edition"
+        Me.ViewMenuItem.Size = New System.Drawing.Size(57, 23)
+        Me.ViewMenuItem.Text = "Edition"
         '
-        'MenuEntry31
+        'MenuPanelMenuItem
         '
-        Me.MenuEntry31.Name = "TSMI_Edition_Aide"
-        Me.MenuEntry31.Size = New System.Drawing.Size(174, 22)
-        Me.MenuEntry31.Text = "Aide Module en cours"
+        Me.MenuPanelMenuItem.Name = "TSMI_Edition_Aide"
+        Me.MenuPanelMenuItem.Size = New System.Drawing.Size(174, 22)
+        Me.MenuPanelMenuItem.Text = "Aide Module en cours"
         '
-        'MenuEntry32
+        'DisplayBookmarkMenuItem
         '
-        Me.MenuEntry32.Name = "TSMI_Edition_Savegarder"
-        Me.MenuEntry32.Size = New System.Drawing.Size(174, 22)
-        Me.MenuEntry32.Text = "Enregistrer"
+        Me.DisplayBookmarkMenuItem.Name = "TSMI_Edition_Savegarder"
+        Me.DisplayBookmarkMenuItem.Size = New System.Drawing.Size(174, 22)
+        Me.DisplayBookmarkMenuItem.Text = "Enregistrer"
         '
-        'MenuEntry33
+        'DashboardMenuItem
         '
-        Me.MenuEntry33.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry36, Me.MenuEntry34, Me.MenuEntry35, Me.MenuEntry41})
-        Me.MenuEntry33.Name = "TSMI_Fichier_Exporter"
-        Me.MenuEntry33.Size = New System.Drawing.Size(174, 22)
-        Me.MenuEntry33.Text = "Exporter vers"
+        Me.DashboardMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DashboardEditMenuItem, Me.AddColumnMenuItem, Me.RemoveColumnMenuItem, Me.MenuEntry41})
+        Me.DashboardMenuItem.Name = "TSMI_Fichier_Exporter"
+        Me.DashboardMenuItem.Size = New System.Drawing.Size(174, 22)
+        Me.DashboardMenuItem.Text = "Exporter vers"
         '
-        'MenuEntry36
+        'DashboardEditMenuItem
         '
-        Me.MenuEntry36.Name = "TSMI_Fichier_Exporter_odsExcel"
-        Me.MenuEntry36.Size = New System.Drawing.Size(204, 22)
-        Me.MenuEntry36.Text = "Classeur Excel (.xlsx)"
+        Me.DashboardEditMenuItem.Name = "TSMI_Fichier_Exporter_odsExcel"
+        Me.DashboardEditMenuItem.Size = New System.Drawing.Size(204, 22)
+        Me.DashboardEditMenuItem.Text = "Classeur Excel (.xlsx)"
         '
-        'MenuEntry34
+        'AddColumnMenuItem
         '
-        Me.MenuEntry34.Name = "TSMI_Fichier_Exporter_odsLO"
-        Me.MenuEntry34.Size = New System.Drawing.Size(204, 22)
-        Me.MenuEntry34.Text = "Classeur ODF (.ods)"
+        Me.AddColumnMenuItem.Name = "TSMI_Fichier_Exporter_odsLO"
+        Me.AddColumnMenuItem.Size = New System.Drawing.Size(204, 22)
+        Me.AddColumnMenuItem.Text = "Classeur ODF (.ods)"
         '
-        'MenuEntry35
+        'RemoveColumnMenuItem
         '
-        Me.MenuEntry35.Name = "TSMI_Fichier_Exporter_TXT"
-        Me.MenuEntry35.Size = New System.Drawing.Size(204, 22)
-        Me.MenuEntry35.Text = "Gesfine (.txt)"
+        Me.RemoveColumnMenuItem.Name = "TSMI_Fichier_Exporter_TXT"
+        Me.RemoveColumnMenuItem.Size = New System.Drawing.Size(204, 22)
+        Me.RemoveColumnMenuItem.Text = "Gesfine (.txt)"
         '
         'MenuEntry41
         '
@@ -257,108 +257,108 @@ Partial Public Class F_Main
         Me.MenuEntry41.Size = New System.Drawing.Size(204, 22)
         Me.MenuEntry41.Text = "Version Autonome (Exe)"
         '
-        'MenuEntry10
+        'ImportMenuItem
         '
-        Me.MenuEntry10.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry11, Me.MenuEntry12, Me.MenuEntry13, Me.MenuEntry44, Me.MenuEntry14})
-        Me.MenuEntry10.Name = "TSMI_Plugins"
-        Me.MenuEntry10.Size = New System.Drawing.Size(55, 23)
-        Me.MenuEntry10.Text = "Plugins"
+        Me.ImportMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ImportCurrencyMenuItem, Me.ImportPriceMenuItem, Me.ImportPriceLiveMenuItem, Me.ImportPriceFileMenuItem, Me.ImportCurrencyFileMenuItem})
+        Me.ImportMenuItem.Name = "TSMI_Plugins"
+        Me.ImportMenuItem.Size = New System.Drawing.Size(55, 23)
+        Me.ImportMenuItem.Text = "Plugins"
         '
-        'MenuEntry11
+        'ImportCurrencyMenuItem
         '
-        Me.MenuEntry11.Name = "TSMI_AddPlugins"
-        Me.MenuEntry11.ShortcutKeys = System.Windows.Forms.Keys.F7
-        Me.MenuEntry11.Size = New System.Drawing.Size(257, 22)
-        Me.MenuEntry11.Text = "Ajouter des Extensions"
+        Me.ImportCurrencyMenuItem.Name = "TSMI_AddPlugins"
+        Me.ImportCurrencyMenuItem.ShortcutKeys = System.Windows.Forms.Keys.F7
+        Me.ImportCurrencyMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.ImportCurrencyMenuItem.Text = "Ajouter des Extensions"
         '
-        'MenuEntry12
+        'ImportPriceMenuItem
         '
-        Me.MenuEntry12.Name = "TSMI_SetupPlugins"
-        Me.MenuEntry12.ShortcutKeys = System.Windows.Forms.Keys.F6
-        Me.MenuEntry12.Size = New System.Drawing.Size(257, 22)
-        Me.MenuEntry12.Text = "Configurer les Extensions"
+        Me.ImportPriceMenuItem.Name = "TSMI_SetupPlugins"
+        Me.ImportPriceMenuItem.ShortcutKeys = System.Windows.Forms.Keys.F6
+        Me.ImportPriceMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.ImportPriceMenuItem.Text = "Configurer les Extensions"
         '
-        'MenuEntry13
+        'ImportPriceLiveMenuItem
         '
-        Me.MenuEntry13.Name = "TSMI_Affichage_Opt"
-        Me.MenuEntry13.ShortcutKeys = System.Windows.Forms.Keys.F5
-        Me.MenuEntry13.Size = New System.Drawing.Size(257, 22)
-        Me.MenuEntry13.Text = "Options GesFine"
+        Me.ImportPriceLiveMenuItem.Name = "TSMI_Affichage_Opt"
+        Me.ImportPriceLiveMenuItem.ShortcutKeys = System.Windows.Forms.Keys.F5
+        Me.ImportPriceLiveMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.ImportPriceLiveMenuItem.Text = "Options GesFine"
         '
-        'MenuEntry14
+        'ImportCurrencyFileMenuItem
         '
-        Me.MenuEntry14.Name = "TSMI_Help_MajInstall"
-        Me.MenuEntry14.Size = New System.Drawing.Size(257, 22)
-        Me.MenuEntry14.Text = "Vérifier les mises à jours"
+        Me.ImportCurrencyFileMenuItem.Name = "TSMI_Help_MajInstall"
+        Me.ImportCurrencyFileMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.ImportCurrencyFileMenuItem.Text = "Vérifier les mises à jours"
         '
-        'MenuEntry07
+        'DatabaseMenuItem
         '
-        Me.MenuEntry07.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry08, Me.MenuEntry09})
-        Me.MenuEntry07.Name = "TSMI_Help"
-        Me.MenuEntry07.Size = New System.Drawing.Size(58, 23)
-        Me.MenuEntry07.Text = "Docs/Aide"
+        Me.DatabaseMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ImportDatabaseFromMenuItem, Me.ImportDatabaseToMenuItem})
+        Me.DatabaseMenuItem.Name = "TSMI_Help"
+        Me.DatabaseMenuItem.Size = New System.Drawing.Size(58, 23)
+        Me.DatabaseMenuItem.Text = "Docs/Aide"
         '
-        'MenuEntry08
+        'ImportDatabaseFromMenuItem
         '
-        Me.MenuEntry08.Name = "TSMI_Help_Aide"
-        Me.MenuEntry08.ShortcutKeys = System.Windows.Forms.Keys.F9
-        Me.MenuEntry08.Size = New System.Drawing.Size(293, 22)
-        Me.MenuEntry08.Text = "Documentation GesFine (html)"
+        Me.ImportDatabaseFromMenuItem.Name = "TSMI_Help_Aide"
+        Me.ImportDatabaseFromMenuItem.ShortcutKeys = System.Windows.Forms.Keys.F9
+        Me.ImportDatabaseFromMenuItem.Size = New System.Drawing.Size(293, 22)
+        Me.ImportDatabaseFromMenuItem.Text = "Documentation GesFine (html)"
         '
-        'MenuEntry09
+        'ImportDatabaseToMenuItem
         '
-        Me.MenuEntry09.Name = "TSMI_Help_DocOO"
-        Me.MenuEntry09.Size = New System.Drawing.Size(293, 22)
-        Me.MenuEntry09.Text = "Documentation pour LibreOffice"
+        Me.ImportDatabaseToMenuItem.Name = "TSMI_Help_DocOO"
+        Me.ImportDatabaseToMenuItem.Size = New System.Drawing.Size(293, 22)
+        Me.ImportDatabaseToMenuItem.Text = "Documentation pour LibreOffice"
         '
-        'MenuEntry15
+        'ToolsMenuItem
         '
-        Me.MenuEntry15.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry17, Me.MenuEntry42, Me.MenuEntry16, Me.MenuEntry18, Me.MenuEntry19, Me.MenuSeparator02, Me.MenuEntry43, Me.MenuSeparator03, Me.MenuEntry20})
-        Me.MenuEntry15.Name = "TSMI_Affichage"
-        Me.MenuEntry15.Size = New System.Drawing.Size(93, 23)
-        Me.MenuEntry15.Text = "Affichage CP"
+        Me.ToolsMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FormatDetailMenuItem, Me.SourceEditorMenuItem, Me.CurrencyMenuItem, Me.ColorMenuItem, Me.NewDatabaseMenuItem, Me.MenuSeparator02, Me.LicenseMenuItem, Me.MenuSeparator03, Me.SetupMenuItem})
+        Me.ToolsMenuItem.Name = "TSMI_Affichage"
+        Me.ToolsMenuItem.Size = New System.Drawing.Size(93, 23)
+        Me.ToolsMenuItem.Text = "Affichage CP"
         '
-        'MenuEntry17
+        'FormatDetailMenuItem
         '
-        Me.MenuEntry17.Name = "TSMI_Affichage_A1"
-        Me.MenuEntry17.Size = New System.Drawing.Size(242, 22)
-        Me.MenuEntry17.Text = "Actions1"
+        Me.FormatDetailMenuItem.Name = "TSMI_Affichage_A1"
+        Me.FormatDetailMenuItem.Size = New System.Drawing.Size(242, 22)
+        Me.FormatDetailMenuItem.Text = "Actions1"
         '
-        'MenuEntry42
+        'SourceEditorMenuItem
         '
-        Me.MenuEntry42.Name = "TSMI_Affichage_Coeff1"
-        Me.MenuEntry42.Size = New System.Drawing.Size(242, 22)
-        Me.MenuEntry42.Text = "Coeffs1"
+        Me.SourceEditorMenuItem.Name = "TSMI_Affichage_Coeff1"
+        Me.SourceEditorMenuItem.Size = New System.Drawing.Size(242, 22)
+        Me.SourceEditorMenuItem.Text = "Coeffs1"
         '
-        'MenuEntry16
+        'CurrencyMenuItem
         '
-        Me.MenuEntry16.Name = "TSMI_Affichage_Feuilles"
-        Me.MenuEntry16.Size = New System.Drawing.Size(242, 22)
-        Me.MenuEntry16.Text = "Infos Feuilles"
+        Me.CurrencyMenuItem.Name = "TSMI_Affichage_Feuilles"
+        Me.CurrencyMenuItem.Size = New System.Drawing.Size(242, 22)
+        Me.CurrencyMenuItem.Text = "Infos Feuilles"
         '
-        'MenuEntry18
+        'ColorMenuItem
         '
-        Me.MenuEntry18.Name = "TSMI_Affichage_InfosActions"
-        Me.MenuEntry18.Size = New System.Drawing.Size(242, 22)
-        Me.MenuEntry18.Text = "Infos Actions"
+        Me.ColorMenuItem.Name = "TSMI_Affichage_InfosActions"
+        Me.ColorMenuItem.Size = New System.Drawing.Size(242, 22)
+        Me.ColorMenuItem.Text = "Infos Actions"
         '
-        'MenuEntry19
+        'NewDatabaseMenuItem
         '
-        Me.MenuEntry19.Name = "TSMI_Affichage_CoeffEleves"
-        Me.MenuEntry19.Size = New System.Drawing.Size(242, 22)
-        Me.MenuEntry19.Text = "Coeffs Individuels"
+        Me.NewDatabaseMenuItem.Name = "TSMI_Affichage_CoeffEleves"
+        Me.NewDatabaseMenuItem.Size = New System.Drawing.Size(242, 22)
+        Me.NewDatabaseMenuItem.Text = "Coeffs Individuels"
         '
         'MenuSeparator02
         '
         Me.MenuSeparator02.Name = "ToolStripSeparator3"
         Me.MenuSeparator02.Size = New System.Drawing.Size(239, 6)
         '
-        'MenuEntry43
+        'LicenseMenuItem
         '
-        Me.MenuEntry43.Name = "TSMI_Help_Raz"
-        Me.MenuEntry43.Size = New System.Drawing.Size(242, 22)
-        Me.MenuEntry43.Text = "Effacer toutes les données GesFine"
-        Me.MenuEntry43.Visible = False
+        Me.LicenseMenuItem.Name = "TSMI_Help_Raz"
+        Me.LicenseMenuItem.Size = New System.Drawing.Size(242, 22)
+        Me.LicenseMenuItem.Text = "Effacer toutes les données GesFine"
+        Me.LicenseMenuItem.Visible = False
         '
         'MenuSeparator03
         '
@@ -366,56 +366,56 @@ Partial Public Class F_Main
         Me.MenuSeparator03.Size = New System.Drawing.Size(239, 6)
         Me.MenuSeparator03.Visible = False
         '
-        'MenuEntry20
+        'SetupMenuItem
         '
-        Me.MenuEntry20.Name = "TSMI_Help_Debug"
-        Me.MenuEntry20.ShortcutKeys = System.Windows.Forms.Keys.F12
-        Me.MenuEntry20.Size = New System.Drawing.Size(242, 22)
-        Me.MenuEntry20.Text = "Debuggage GesFine (a ne pas utiliser)"
+        Me.SetupMenuItem.Name = "TSMI_Help_Debug"
+        Me.SetupMenuItem.ShortcutKeys = System.Windows.Forms.Keys.F12
+        Me.SetupMenuItem.Size = New System.Drawing.Size(242, 22)
+        Me.SetupMenuItem.Text = "Debuggage GesFine (a ne pas utiliser)"
         '
-        'MenuEntry21
+        'HelpMenuItem
         '
-        Me.MenuEntry21.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry22, Me.MenuEntry23, Me.MenuEntry24, Me.MenuEntry25, Me.MenuEntry26, Me.MenuEntry40})
-        Me.MenuEntry21.Name = "MenuEntry21"
-        Me.MenuEntry21.Size = New System.Drawing.Size(24, 23)
-        Me.MenuEntry21.Text = "?"
+        Me.HelpMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShowHelpMenuItem, Me.CheckUpdatesMenuItem, Me.WebsiteMenuItem, Me.DonateMenuItem, Me.AboutMenuItem, Me.SendErrorReportMenuItem})
+        Me.HelpMenuItem.Name = "MenuEntry21"
+        Me.HelpMenuItem.Size = New System.Drawing.Size(24, 23)
+        Me.HelpMenuItem.Text = "?"
         '
-        'MenuEntry22
+        'ShowHelpMenuItem
         '
-        Me.MenuEntry22.Name = "TSMI_Help_Forum"
-        Me.MenuEntry22.Size = New System.Drawing.Size(156, 22)
-        Me.MenuEntry22.Text = "Forum d'entr'Aide GesFine"
+        Me.ShowHelpMenuItem.Name = "TSMI_Help_Forum"
+        Me.ShowHelpMenuItem.Size = New System.Drawing.Size(156, 22)
+        Me.ShowHelpMenuItem.Text = "Forum d'entr'Aide GesFine"
         '
-        'MenuEntry23
+        'CheckUpdatesMenuItem
         '
-        Me.MenuEntry23.Name = "TSMI_Help_bugs"
-        Me.MenuEntry23.Size = New System.Drawing.Size(156, 22)
-        Me.MenuEntry23.Text = "Liste des bugs/améliorations"
+        Me.CheckUpdatesMenuItem.Name = "TSMI_Help_bugs"
+        Me.CheckUpdatesMenuItem.Size = New System.Drawing.Size(156, 22)
+        Me.CheckUpdatesMenuItem.Text = "Liste des bugs/améliorations"
         '
-        'MenuEntry24
+        'WebsiteMenuItem
         '
-        Me.MenuEntry24.Name = "TSMI_Help_credits"
-        Me.MenuEntry24.Size = New System.Drawing.Size(156, 22)
-        Me.MenuEntry24.Text = "Crédits GesFine"
+        Me.WebsiteMenuItem.Name = "TSMI_Help_credits"
+        Me.WebsiteMenuItem.Size = New System.Drawing.Size(156, 22)
+        Me.WebsiteMenuItem.Text = "Crédits GesFine"
         '
-        'MenuEntry25
+        'DonateMenuItem
         '
-        Me.MenuEntry25.Name = "TSMI_Help_Manuel"
-        Me.MenuEntry25.Size = New System.Drawing.Size(156, 22)
-        Me.MenuEntry25.Text = "Licences utilisées"
+        Me.DonateMenuItem.Name = "TSMI_Help_Manuel"
+        Me.DonateMenuItem.Size = New System.Drawing.Size(156, 22)
+        Me.DonateMenuItem.Text = "Licences utilisées"
         '
-        'MenuEntry26
+        'AboutMenuItem
         '
-        Me.MenuEntry26.Name = "TSMI_Help_Licence"
-        Me.MenuEntry26.Size = New System.Drawing.Size(156, 22)
-        Me.MenuEntry26.Text = "Licences GesFine"
+        Me.AboutMenuItem.Name = "TSMI_Help_Licence"
+        Me.AboutMenuItem.Size = New System.Drawing.Size(156, 22)
+        Me.AboutMenuItem.Text = "Licences GesFine"
         '
-        'MenuEntry40
+        'SendErrorReportMenuItem
         '
-        Me.MenuEntry40.Name = "TSMI_Help_Docs"
-        Me.MenuEntry40.Size = New System.Drawing.Size(156, 22)
-        Me.MenuEntry40.Text = "Notes de version Generales"
-        Me.MenuEntry40.Visible = False
+        Me.SendErrorReportMenuItem.Name = "TSMI_Help_Docs"
+        Me.SendErrorReportMenuItem.Size = New System.Drawing.Size(156, 22)
+        Me.SendErrorReportMenuItem.Text = "Notes de version Generales"
+        Me.SendErrorReportMenuItem.Visible = False
         '
         'MenuEntry39
         '
@@ -426,7 +426,7 @@ Partial Public Class F_Main
         'StatusBar
         '
         Me.StatusBar.AutoSize = False
-        Me.StatusBar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.StatusLabelOne, Me.ProgressIndicator, Me.StatusLabelTwo, Me.StatusLabelThree, Me.DropDownButton, Me.StatusLabelFour})
+        Me.StatusBar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.StatusLabelOne, Me.ProgressIndicator, Me.StatusLabelTwo, Me.StatusLabelThree, Me.UpdateIntervalButton, Me.StatusLabelFour})
         Me.StatusBar.Location = New System.Drawing.Point(0, 637)
         Me.StatusBar.Name = "StatusStrip"
         Me.StatusBar.ShowItemToolTips = True
@@ -467,30 +467,30 @@ Partial Public Class F_Main
         Me.StatusLabelThree.Size = New System.Drawing.Size(160, 20)
         Me.StatusLabelThree.Visible = False
         '
-        'DropDownButton
+        'UpdateIntervalButton
         '
-        Me.DropDownButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.DropDownButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.DropDownButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuEntry27, Me.MenuEntry28, Me.MenuEntry29})
-        Me.DropDownButton.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.DropDownButton.Margin = New System.Windows.Forms.Padding(0, 2, 5, 0)
-        Me.DropDownButton.Name = "TSDDB_Update"
-        Me.DropDownButton.Size = New System.Drawing.Size(13, 23)
+        Me.UpdateIntervalButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.UpdateIntervalButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.UpdateIntervalButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Interval10MenuItem, Me.Interval20MenuItem, Me.Interval30MenuItem})
+        Me.UpdateIntervalButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.UpdateIntervalButton.Margin = New System.Windows.Forms.Padding(0, 2, 5, 0)
+        Me.UpdateIntervalButton.Name = "TSDDB_Update"
+        Me.UpdateIntervalButton.Size = New System.Drawing.Size(13, 23)
         '
-        'MenuEntry27
+        'Interval10MenuItem
         '
-        Me.MenuEntry27.Name = "Permettre_la_vérification_de_mises_à_jourToolStripMenuItem1"
-        Me.MenuEntry27.Size = New System.Drawing.Size(67, 22)
+        Me.Interval10MenuItem.Name = "Permettre_la_vérification_de_mises_à_jourToolStripMenuItem1"
+        Me.Interval10MenuItem.Size = New System.Drawing.Size(67, 22)
         '
-        'MenuEntry28
+        'Interval20MenuItem
         '
-        Me.MenuEntry28.Name = "MenuUpToDate_Online"
-        Me.MenuEntry28.Size = New System.Drawing.Size(67, 22)
+        Me.Interval20MenuItem.Name = "MenuUpToDate_Online"
+        Me.Interval20MenuItem.Size = New System.Drawing.Size(67, 22)
         '
-        'MenuEntry29
+        'Interval30MenuItem
         '
-        Me.MenuEntry29.Name = "MenuUpToDate_Forced"
-        Me.MenuEntry29.Size = New System.Drawing.Size(67, 22)
+        Me.Interval30MenuItem.Name = "MenuUpToDate_Forced"
+        Me.Interval30MenuItem.Size = New System.Drawing.Size(67, 22)
         '
         'StatusLabelFour
         '
@@ -508,7 +508,7 @@ Partial Public Class F_Main
         '
         'MainSplitContainer.Panel1
         '
-        Me.MainSplitContainer.Panel1.Controls.Add(Me.LayoutPanelOne)
+        Me.MainSplitContainer.Panel1.Controls.Add(Me.SelectLayoutPanel)
         Me.MainSplitContainer.Panel1MinSize = 180
         '
         'MainSplitContainer.Panel2
@@ -524,7 +524,7 @@ Partial Public Class F_Main
         '
         'ContentPanel
         '
-        Me.ContentPanel.Controls.Add(Me.LayoutPanelTwo)
+        Me.ContentPanel.Controls.Add(Me.DashboardLayoutPanel)
         Me.ContentPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ContentPanel.Location = New System.Drawing.Point(4, 35)
         Me.ContentPanel.Name = "Panel_Content"
@@ -549,11 +549,11 @@ Partial Public Class F_Main
         Me.ToolBarLabel.Size = New System.Drawing.Size(49, 28)
         Me.ToolBarLabel.Text = "Année: "
         '
-        'MenuEntry44
+        'ImportPriceFileMenuItem
         '
-        Me.MenuEntry44.Name = "TSMI_Help_AllVersions"
-        Me.MenuEntry44.Size = New System.Drawing.Size(257, 22)
-        Me.MenuEntry44.Text = "Toutes les versions de GesFine"
+        Me.ImportPriceFileMenuItem.Name = "TSMI_Help_AllVersions"
+        Me.ImportPriceFileMenuItem.Size = New System.Drawing.Size(257, 22)
+        Me.ImportPriceFileMenuItem.Text = "Toutes les versions de GesFine"
         '
         'F_Main
         '
@@ -584,63 +584,63 @@ Partial Public Class F_Main
     End Sub
 
     Friend WithEvents HelpSupport As System.Windows.Forms.HelpProvider
-    Friend WithEvents LayoutPanelOne As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents LayoutPanelTwo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents SelectLayoutPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents DashboardLayoutPanel As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents DashboardColumn As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents MainMenu As System.Windows.Forms.MenuStrip
-    Friend WithEvents MenuEntry37 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry38 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry01 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry02 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolBarComboBox As System.Windows.Forms.ToolStripComboBox
-    Friend WithEvents MenuEntry03 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry04 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry05 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HistoryBackKeyMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HistoryForwardKeyMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HistoryBackMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HistoryForwardMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HistoryComboBox As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutoStartMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FullScreenMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuSeparator01 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents MenuEntry06 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry30 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry31 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry32 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry33 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry36 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry34 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry35 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuitMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuPanelMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DisplayBookmarkMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DashboardMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DashboardEditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddColumnMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveColumnMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuEntry41 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry10 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry11 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry12 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry13 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry14 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry07 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry08 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry09 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry15 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry17 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry42 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry16 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry18 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry19 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportCurrencyMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportPriceMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportPriceLiveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportCurrencyFileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DatabaseMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportDatabaseFromMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportDatabaseToMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FormatDetailMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SourceEditorMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CurrencyMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColorMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewDatabaseMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuSeparator02 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents MenuEntry43 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LicenseMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuSeparator03 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents MenuEntry20 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry21 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry22 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry23 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry24 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry25 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry26 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry40 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetupMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowHelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckUpdatesMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WebsiteMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DonateMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SendErrorReportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuEntry39 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StatusBar As System.Windows.Forms.StatusStrip
     Friend WithEvents StatusLabelOne As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ProgressIndicator As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents StatusLabelTwo As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents StatusLabelThree As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents DropDownButton As System.Windows.Forms.ToolStripDropDownButton
-    Friend WithEvents MenuEntry27 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry28 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuEntry29 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateIntervalButton As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents Interval10MenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Interval20MenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Interval30MenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StatusLabelFour As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents MainSplitContainer As System.Windows.Forms.SplitContainer
     Friend WithEvents ContentPanel As System.Windows.Forms.Panel
@@ -648,5 +648,5 @@ Partial Public Class F_Main
     Friend WithEvents ToolBarLabel As System.Windows.Forms.ToolStripLabel
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
     Friend WithEvents PollTimer As System.Windows.Forms.Timer
-    Friend WithEvents MenuEntry44 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportPriceFileMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -12,10 +12,10 @@ Partial Public Class F_Main
             ' Setting SizeType to Percent and back to Absolute leaves each row Absolute with the
             ' same Height. The round trip only makes the panel lay those rows out again. Row 0 and
             ' rows with zero height are left alone.
-            For d = 1 To LayoutPanelOne.RowStyles.Count - 1
-                If LayoutPanelOne.RowStyles(d).Height > 0 AndAlso LayoutPanelOne.RowStyles(d).SizeType = SizeType.Absolute Then
-                    LayoutPanelOne.RowStyles(d).SizeType = SizeType.Percent
-                    LayoutPanelOne.RowStyles(d).SizeType = SizeType.Absolute
+            For d = 1 To SelectLayoutPanel.RowStyles.Count - 1
+                If SelectLayoutPanel.RowStyles(d).Height > 0 AndAlso SelectLayoutPanel.RowStyles(d).SizeType = SizeType.Absolute Then
+                    SelectLayoutPanel.RowStyles(d).SizeType = SizeType.Percent
+                    SelectLayoutPanel.RowStyles(d).SizeType = SizeType.Absolute
                 End If
             Next
 
@@ -34,15 +34,15 @@ Partial Public Class F_Main
             ' + 1) / 2 gives 3 passes, at indices 0, 2 and 4. The outer loop repeats the whole
             ' arrangement a second time.
             For d As Integer = 1 To 2
-                For z As Integer = 1 To CInt((SharedContext.MainForm.LayoutPanelTwo.ColumnCount + 1) / 2)
-                    SharedContext.MainForm.ArrangeDashboardRow(CType(SharedContext.MainForm.LayoutPanelTwo.GetControlFromPosition(z * 2 - 2, 0), FlowLayoutPanel))
+                For z As Integer = 1 To CInt((SharedContext.MainForm.DashboardLayoutPanel.ColumnCount + 1) / 2)
+                    SharedContext.MainForm.ArrangeDashboardRow(CType(SharedContext.MainForm.DashboardLayoutPanel.GetControlFromPosition(z * 2 - 2, 0), FlowLayoutPanel))
                 Next
             Next
 
-            LayoutPanelTwo.Select()
+            DashboardLayoutPanel.Select()
             Me.Text = StringDecoder.DecodeString(-1934141200)
-            LayoutPanelOne.Show()
-            If ContentPanel.Controls.Count = 1 Then LayoutPanelTwo.Show()
+            SelectLayoutPanel.Show()
+            If ContentPanel.Controls.Count = 1 Then DashboardLayoutPanel.Show()
 
             ' Pending paint and layout messages are processed here, before any handlers are wired
             ' or timers started.
@@ -106,16 +106,16 @@ Partial Public Class F_Main
                         End If
 
                     Else
-                        MenuEntry11.Enabled = True
-                        MenuEntry13.Enabled = True
-                        MenuEntry12.Enabled = True
+                        ImportCurrencyMenuItem.Enabled = True
+                        ImportPriceLiveMenuItem.Enabled = True
+                        ImportPriceMenuItem.Enabled = True
                     End If
 
                 Else
-                    ' A non-null image on MenuEntry04 acts as the auto-start setting. The
+                    ' A non-null image on AutoStartMenuItem acts as the auto-start setting. The
                     ' process starts only if it is not already running. Its path is built from the
                     ' current working directory, not the program folder.
-                    If MenuEntry04.Image IsNot Nothing Then
+                    If AutoStartMenuItem.Image IsNot Nothing Then
                         Dim oComSystem As New GesFineClass.ComSystem
                         If Not oComSystem.ExistProcess(StringDecoder.DecodeString(-1934103838)) Then oComSystem.RunProcess(IO.Path.Combine(Environment.CurrentDirectory, StringDecoder.DecodeString(-1934103838)), String.Empty, String.Empty)
                     End If
@@ -360,42 +360,42 @@ Partial Public Class F_Main
             AddHandler ToolBarLabel.MouseDown, New MouseEventHandler(AddressOf Me.ShowSelectorPanel)
             AddHandler ToolBarLabel.MouseMove, New MouseEventHandler(AddressOf Me.OnItemMouseEnter)
             AddHandler ToolBarLabel.MouseLeave, AddressOf OnItemMouseLeave
-            AddHandler MenuEntry43.Click, AddressOf OpenListForm
-            AddHandler MenuEntry04.Click, AddressOf ToggleAutoStart
-            AddHandler MenuEntry05.Click, AddressOf ToggleStatusIcon
-            AddHandler MenuEntry06.Click, AddressOf CloseForm
-            AddHandler MenuEntry32.Click, AddressOf ToggleHeaderRow
-            AddHandler MenuEntry31.Click, AddressOf ToggleMenuPanel
-            AddHandler MenuEntry36.Click, AddressOf ToggleCursorMode
-            AddHandler MenuEntry34.Click, AddressOf AddDashboardColumn
-            AddHandler MenuEntry35.Click, AddressOf ResetColumnLayout
-            AddHandler MenuEntry08.Click, AddressOf ImportDatabaseFile
-            AddHandler MenuEntry09.Click, AddressOf ChooseImportFile
-            AddHandler MenuEntry11.Click, AddressOf RefreshData
-            AddHandler MenuEntry12.Click, AddressOf ReloadSettings
-            AddHandler MenuEntry13.Click, AddressOf SaveState
-            AddHandler MenuEntry44.Click, AddressOf ApplyToWindow
-            AddHandler MenuEntry14.Click, AddressOf ShowHandle
-            AddHandler MenuEntry17.Click, AddressOf OpenFiForm
-            AddHandler MenuEntry42.Click, AddressOf OpenSdForm
-            AddHandler MenuEntry16.Click, AddressOf OpenCurrencyForm
-            AddHandler MenuEntry18.Click, AddressOf OpenColorForm
-            AddHandler MenuEntry19.Click, AddressOf LoginAndInitialize
-            AddHandler MenuEntry20.Click, AddressOf OpenSetupForm
-            AddHandler MenuEntry22.Click, AddressOf OpenHelp
-            AddHandler MenuEntry23.Click, AddressOf CheckForUpdates
-            AddHandler MenuEntry24.Click, AddressOf OpenWebsite
-            AddHandler MenuEntry25.Click, AddressOf OpenDonateForm
-            AddHandler MenuEntry26.Click, AddressOf OpenAboutForm
-            AddHandler MenuEntry40.Click, AddressOf UploadAndShowResult
-            AddHandler MenuEntry37.Click, AddressOf SelectNextItem
-            AddHandler MenuEntry38.Click, AddressOf SelectPreviousItem
-            AddHandler MenuEntry01.Click, AddressOf SelectNextItem
-            AddHandler MenuEntry02.Click, AddressOf SelectPreviousItem
-            AddHandler ToolBarComboBox.SelectedIndexChanged, AddressOf RunSelectedPlugin
-            AddHandler MenuEntry27.Click, AddressOf SelectInterval10
-            AddHandler MenuEntry28.Click, AddressOf SelectInterval20
-            AddHandler MenuEntry29.Click, AddressOf SelectInterval30
+            AddHandler LicenseMenuItem.Click, AddressOf OpenListForm
+            AddHandler AutoStartMenuItem.Click, AddressOf ToggleAutoStart
+            AddHandler FullScreenMenuItem.Click, AddressOf ToggleStatusIcon
+            AddHandler QuitMenuItem.Click, AddressOf CloseForm
+            AddHandler DisplayBookmarkMenuItem.Click, AddressOf ToggleHeaderRow
+            AddHandler MenuPanelMenuItem.Click, AddressOf ToggleMenuPanel
+            AddHandler DashboardEditMenuItem.Click, AddressOf ToggleCursorMode
+            AddHandler AddColumnMenuItem.Click, AddressOf AddDashboardColumn
+            AddHandler RemoveColumnMenuItem.Click, AddressOf ResetColumnLayout
+            AddHandler ImportDatabaseFromMenuItem.Click, AddressOf ImportDatabaseFile
+            AddHandler ImportDatabaseToMenuItem.Click, AddressOf ChooseImportFile
+            AddHandler ImportCurrencyMenuItem.Click, AddressOf RefreshData
+            AddHandler ImportPriceMenuItem.Click, AddressOf ReloadSettings
+            AddHandler ImportPriceLiveMenuItem.Click, AddressOf SaveState
+            AddHandler ImportPriceFileMenuItem.Click, AddressOf ApplyToWindow
+            AddHandler ImportCurrencyFileMenuItem.Click, AddressOf ShowHandle
+            AddHandler FormatDetailMenuItem.Click, AddressOf OpenFiForm
+            AddHandler SourceEditorMenuItem.Click, AddressOf OpenSdForm
+            AddHandler CurrencyMenuItem.Click, AddressOf OpenCurrencyForm
+            AddHandler ColorMenuItem.Click, AddressOf OpenColorForm
+            AddHandler NewDatabaseMenuItem.Click, AddressOf LoginAndInitialize
+            AddHandler SetupMenuItem.Click, AddressOf OpenSetupForm
+            AddHandler ShowHelpMenuItem.Click, AddressOf OpenHelp
+            AddHandler CheckUpdatesMenuItem.Click, AddressOf CheckForUpdates
+            AddHandler WebsiteMenuItem.Click, AddressOf OpenWebsite
+            AddHandler DonateMenuItem.Click, AddressOf OpenDonateForm
+            AddHandler AboutMenuItem.Click, AddressOf OpenAboutForm
+            AddHandler SendErrorReportMenuItem.Click, AddressOf UploadAndShowResult
+            AddHandler HistoryBackKeyMenuItem.Click, AddressOf SelectNextItem
+            AddHandler HistoryForwardKeyMenuItem.Click, AddressOf SelectPreviousItem
+            AddHandler HistoryBackMenuItem.Click, AddressOf SelectNextItem
+            AddHandler HistoryForwardMenuItem.Click, AddressOf SelectPreviousItem
+            AddHandler HistoryComboBox.SelectedIndexChanged, AddressOf RunSelectedPlugin
+            AddHandler Interval10MenuItem.Click, AddressOf SelectInterval10
+            AddHandler Interval20MenuItem.Click, AddressOf SelectInterval20
+            AddHandler Interval30MenuItem.Click, AddressOf SelectInterval30
 
         Catch ex As Exception
             GesFineBdd.BddMod.oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)

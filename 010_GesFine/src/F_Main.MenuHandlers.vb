@@ -30,25 +30,25 @@ Partial Public Class F_Main
         Dim iPanel As Integer
 
         Try
-            oFlow = CType(LayoutPanelTwo.GetControlFromPosition(LayoutPanelTwo.ColumnCount - 1, 0), FlowLayoutPanel)
+            oFlow = CType(DashboardLayoutPanel.GetControlFromPosition(DashboardLayoutPanel.ColumnCount - 1, 0), FlowLayoutPanel)
             ' Columns are merged only when the last dashboard column holds nothing. Otherwise the
             ' user gets a message and the layout is left as it is.
             If oFlow.Controls.Count = 0 Then
                 ' IsRunning stays True for the whole rebuild. It is cleared both on the normal
                 ' path and in the Catch, so a failure never leaves it set.
                 SharedContext.IsRunning = True
-                sgLast = CSng(Math.Round(LayoutPanelTwo.ColumnStyles(LayoutPanelTwo.ColumnCount - 1).Width, 2))
+                sgLast = CSng(Math.Round(DashboardLayoutPanel.ColumnStyles(DashboardLayoutPanel.ColumnCount - 1).Width, 2))
                 stWidths = String.Empty
 
                 'Share the width of the last column between the others
-                For iCol = 0 To LayoutPanelTwo.ColumnCount - 3
-                    If LayoutPanelTwo.ColumnStyles(iCol).SizeType = SizeType.Percent Then
-                        If iCol < LayoutPanelTwo.ColumnCount - 3 Then
+                For iCol = 0 To DashboardLayoutPanel.ColumnCount - 3
+                    If DashboardLayoutPanel.ColumnStyles(iCol).SizeType = SizeType.Percent Then
+                        If iCol < DashboardLayoutPanel.ColumnCount - 3 Then
                             ' Each percent column grows by the factor 1 + last × ((n + 1) / 2) /
                             ' ((n - 1) / 2) / 100, where n is ColumnCount before two columns are
                             ' removed. With n = 5 and a last width of 20, the factor is 1 + 20 × 3
                             ' / 2 / 100 = 1.3, so a width of 30 becomes 39.
-                            dWidth = Math.Round(LayoutPanelTwo.ColumnStyles(iCol).Width * (1 + sgLast * ((LayoutPanelTwo.ColumnCount + 1) / 2) / ((LayoutPanelTwo.ColumnCount - 1) / 2) / 100), 2)
+                            dWidth = Math.Round(DashboardLayoutPanel.ColumnStyles(iCol).Width * (1 + sgLast * ((DashboardLayoutPanel.ColumnCount + 1) / 2) / ((DashboardLayoutPanel.ColumnCount - 1) / 2) / 100), 2)
                             dTotal += dWidth
                         Else
                             ' The last column handled here takes 100 minus the rounded widths
@@ -56,7 +56,7 @@ Partial Public Class F_Main
                             ' despite the rounding.
                             dWidth = 100 - dTotal
                         End If
-                        LayoutPanelTwo.ColumnStyles(iCol).Width = CSng(dWidth)
+                        DashboardLayoutPanel.ColumnStyles(iCol).Width = CSng(dWidth)
                         If stWidths = String.Empty Then
                             ' Widths are written with the invariant culture, so the saved list
                             ' reads back the same whatever decimal separator the user's locale
@@ -73,17 +73,17 @@ Partial Public Class F_Main
                     ' Controls.Count - 1 is used as the column index, so this holds only while row
                     ' 0 has one control per column. Each of the two passes removes the rightmost
                     ' control, disposes it and drops one column.
-                    oControl = LayoutPanelTwo.GetControlFromPosition(LayoutPanelTwo.Controls.Count - 1, 0)
-                    LayoutPanelTwo.Controls.Remove(oControl)
+                    oControl = DashboardLayoutPanel.GetControlFromPosition(DashboardLayoutPanel.Controls.Count - 1, 0)
+                    DashboardLayoutPanel.Controls.Remove(oControl)
                     oControl.Dispose()
                     oControl = Nothing
-                    LayoutPanelTwo.ColumnCount = LayoutPanelTwo.ColumnCount - 1
+                    DashboardLayoutPanel.ColumnCount = DashboardLayoutPanel.ColumnCount - 1
                 Next
 
                 ' Dashboard panels sit in the even columns, so iPanel 1, 2, 3 maps to columns 0,
                 ' 2, 4. With five columns left, the loop runs (5 + 1) / 2 = 3 times.
-                For iPanel = 1 To CInt((LayoutPanelTwo.ColumnCount + 1) / 2)
-                    ArrangeDashboardRow(CType(LayoutPanelTwo.GetControlFromPosition(iPanel * 2 - 2, 0), FlowLayoutPanel))
+                For iPanel = 1 To CInt((DashboardLayoutPanel.ColumnCount + 1) / 2)
+                    ArrangeDashboardRow(CType(DashboardLayoutPanel.GetControlFromPosition(iPanel * 2 - 2, 0), FlowLayoutPanel))
                 Next
 
                 SharedContext.IsRunning = False
@@ -450,9 +450,9 @@ Partial Public Class F_Main
                     End If
                 End If
 
-                MenuEntry11.Enabled = True
-                MenuEntry12.Enabled = True
-                MenuEntry13.Enabled = True
+                ImportCurrencyMenuItem.Enabled = True
+                ImportPriceMenuItem.Enabled = True
+                ImportPriceLiveMenuItem.Enabled = True
             Else
                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString(StringDecoder.DecodeString(-1934140566)), GesFineBdd.BddMod.oRM.GetString(StringDecoder.DecodeString(-1934140394)), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If

@@ -14,46 +14,46 @@ Partial Public Class F_Main
     Public Function Translate_F_Main() As Boolean
         Try
 
-            MainForm.MenuEntry03.Text = oRM.GetString(StringDecoder.DecodeString(-1934216600))
-            MainForm.MenuEntry06.Text = oRM.GetString(StringDecoder.DecodeString(-1934216680))
-            MainForm.MenuEntry06.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216643))
-            MainForm.MenuEntry43.Text = oRM.GetString(StringDecoder.DecodeString(-1934216495))
-            MainForm.MenuEntry43.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216456))
-            MainForm.MenuEntry05.Text = oRM.GetString(StringDecoder.DecodeString(-1934216552))
-            MainForm.MenuEntry05.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216563))
-            MainForm.MenuEntry05.Text = oRM.GetString(StringDecoder.DecodeString(-1934216521))
-            MainForm.MenuEntry30.Text = oRM.GetString(StringDecoder.DecodeString(-1934216537))
-            MainForm.MenuEntry32.Text = oRM.GetString(StringDecoder.DecodeString(-1934215864))
-            MainForm.MenuEntry33.Text = oRM.GetString(StringDecoder.DecodeString(-1934215819))
-            MainForm.MenuEntry36.Text = oRM.GetString(StringDecoder.DecodeString(-1934215919))
-            MainForm.MenuEntry34.Text = oRM.GetString(StringDecoder.DecodeString(-1934215886))
-            MainForm.MenuEntry35.Text = oRM.GetString(StringDecoder.DecodeString(-1934215735))
+            MainForm.FileMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216600))
+            MainForm.QuitMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216680))
+            MainForm.QuitMenuItem.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216643))
+            MainForm.LicenseMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216495))
+            MainForm.LicenseMenuItem.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216456))
+            MainForm.FullScreenMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216552))
+            MainForm.FullScreenMenuItem.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934216563))
+            MainForm.FullScreenMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216521))
+            MainForm.ViewMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216537))
+            MainForm.DisplayBookmarkMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215864))
+            MainForm.DashboardMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215819))
+            MainForm.DashboardEditMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215919))
+            MainForm.AddColumnMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215886))
+            MainForm.RemoveColumnMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215735))
             MainForm.MenuEntry41.Text = oRM.GetString(StringDecoder.DecodeString(-1934215700))
-            MainForm.MenuEntry07.Text = oRM.GetString(StringDecoder.DecodeString(-1934215806))
-            MainForm.MenuEntry08.Text = oRM.GetString(StringDecoder.DecodeString(-1934215756))
-            MainForm.MenuEntry09.Text = oRM.GetString(StringDecoder.DecodeString(-1934216100))
-            MainForm.MenuEntry10.Text = oRM.GetString(StringDecoder.DecodeString(-1934216124))
-            MainForm.MenuEntry11.Text = oRM.GetString(StringDecoder.DecodeString(-1934216074))
-            MainForm.MenuEntry12.Text = oRM.GetString(StringDecoder.DecodeString(-1934216176))
-            MainForm.MenuEntry13.Text = oRM.GetString(StringDecoder.DecodeString(-1934216135))
-            MainForm.MenuEntry44.Text = oRM.GetString(StringDecoder.DecodeString(-1934216158))
-            MainForm.MenuEntry14.Text = oRM.GetString(StringDecoder.DecodeString(-1934215992))
-            MainForm.MenuEntry15.Text = oRM.GetString(StringDecoder.DecodeString(-1934215939))
-            MainForm.MenuEntry17.Text = oRM.GetString(StringDecoder.DecodeString(-1934110033))
-            MainForm.MenuEntry42.Text = oRM.GetString(StringDecoder.DecodeString(-1934215964))
-            MainForm.MenuEntry16.Text = oRM.GetString(StringDecoder.DecodeString(-1934155313))
-            MainForm.MenuEntry18.Text = oRM.GetString(StringDecoder.DecodeString(-1934160217))
-            MainForm.MenuEntry19.Text = oRM.GetString(StringDecoder.DecodeString(-1934216059))
-            MainForm.MenuEntry20.Text = oRM.GetString(StringDecoder.DecodeString(-1934216010))
-            MainForm.MenuEntry22.Text = oRM.GetString(StringDecoder.DecodeString(-1934215335))
-            MainForm.MenuEntry23.Text = oRM.GetString(StringDecoder.DecodeString(-1934107828))
-            MainForm.MenuEntry24.Text = oRM.GetString(StringDecoder.DecodeString(-1934215351))
-            MainForm.MenuEntry25.Text = oRM.GetString(StringDecoder.DecodeString(-1934215301))
-            MainForm.MenuEntry26.Text = oRM.GetString(StringDecoder.DecodeString(-1934215315))
+            MainForm.DatabaseMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215806))
+            MainForm.ImportDatabaseFromMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215756))
+            MainForm.ImportDatabaseToMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216100))
+            MainForm.ImportMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216124))
+            MainForm.ImportCurrencyMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216074))
+            MainForm.ImportPriceMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216176))
+            MainForm.ImportPriceLiveMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216135))
+            MainForm.ImportPriceFileMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216158))
+            MainForm.ImportCurrencyFileMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215992))
+            MainForm.ToolsMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215939))
+            MainForm.FormatDetailMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934110033))
+            MainForm.SourceEditorMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215964))
+            MainForm.CurrencyMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934155313))
+            MainForm.ColorMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934160217))
+            MainForm.NewDatabaseMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216059))
+            MainForm.SetupMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934216010))
+            MainForm.ShowHelpMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215335))
+            MainForm.CheckUpdatesMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934107828))
+            MainForm.WebsiteMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215351))
+            MainForm.DonateMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215301))
+            MainForm.AboutMenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934215315))
             MainForm.StatusLabelFour.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934215396))
-            MainForm.MenuEntry27.Text = oRM.GetString(StringDecoder.DecodeString(-1934103945))
-            MainForm.MenuEntry28.Text = oRM.GetString(StringDecoder.DecodeString(-1934104046))
-            MainForm.MenuEntry29.Text = oRM.GetString(StringDecoder.DecodeString(-1934104013))
+            MainForm.Interval10MenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934103945))
+            MainForm.Interval20MenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934104046))
+            MainForm.Interval30MenuItem.Text = oRM.GetString(StringDecoder.DecodeString(-1934104013))
             ' The toolbar label text is padded with four spaces on each side.
             MainForm.ToolBarLabel.Text = SpaceEx(4) & oRM.GetString(StringDecoder.DecodeString(-1934217135)) & SpaceEx(4)
 
@@ -71,7 +71,7 @@ Partial Public Class F_Main
 
             ' The combo box is 13/6 of the current auto-scale width, e.g. 6 gives 13, so it
             ' follows the font scaling.
-            MainForm.ToolBarComboBox.Width = 13 * MainForm.CurrentAutoScaleDimensions.Width / 6
+            MainForm.HistoryComboBox.Width = 13 * MainForm.CurrentAutoScaleDimensions.Width / 6
             MainForm.StatusLabelOne.Width = StatusMainTS1Scale
             MainForm.StatusLabelTwo.Width = StatusMainTS2Scale
             MainForm.StatusLabelThree.Width = StatusMainTS3Scale
@@ -87,28 +87,28 @@ Partial Public Class F_Main
                 End If
             End If
 
-            MainForm.MenuEntry05.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215176))
-            MainForm.MenuEntry08.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215188))
-            MainForm.MenuEntry09.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215278))
-            MainForm.MenuEntry12.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215240))
-            MainForm.MenuEntry11.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215259))
-            MainForm.MenuEntry44.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934109431))
-            MainForm.MenuEntry14.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934109431))
-            MainForm.MenuEntry17.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934100329))
-            MainForm.MenuEntry42.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215613))
-            MainForm.MenuEntry16.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934108935))
-            MainForm.MenuEntry18.Image = oIcon.ImageList_edit.Images.Item(StringDecoder.DecodeString(-1934215575))
-            MainForm.MenuEntry20.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215650))
-            MainForm.MenuEntry22.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215675))
-            MainForm.MenuEntry26.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215639))
-            MainForm.MenuEntry01.Image = oIcon.ImageList_nav.Images.Item(StringDecoder.DecodeString(-1934215459))
-            MainForm.MenuEntry02.Image = oIcon.ImageList_nav.Images.Item(StringDecoder.DecodeString(-1934215483))
+            MainForm.FullScreenMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215176))
+            MainForm.ImportDatabaseFromMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215188))
+            MainForm.ImportDatabaseToMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215278))
+            MainForm.ImportPriceMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215240))
+            MainForm.ImportCurrencyMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215259))
+            MainForm.ImportPriceFileMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934109431))
+            MainForm.ImportCurrencyFileMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934109431))
+            MainForm.FormatDetailMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934100329))
+            MainForm.SourceEditorMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215613))
+            MainForm.CurrencyMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934108935))
+            MainForm.ColorMenuItem.Image = oIcon.ImageList_edit.Images.Item(StringDecoder.DecodeString(-1934215575))
+            MainForm.SetupMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215650))
+            MainForm.ShowHelpMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215675))
+            MainForm.AboutMenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215639))
+            MainForm.HistoryBackMenuItem.Image = oIcon.ImageList_nav.Images.Item(StringDecoder.DecodeString(-1934215459))
+            MainForm.HistoryForwardMenuItem.Image = oIcon.ImageList_nav.Images.Item(StringDecoder.DecodeString(-1934215483))
             MainForm.MenuEntry39.ForeColor = GesFineBdd.GesFineColor.ColorTextControl
             MainForm.StatusLabelFour.Image = oIcon.ImageList_connection.Images.Item(StringDecoder.DecodeString(-1934215447))
-            MainForm.MenuEntry27.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215521))
-            MainForm.MenuEntry28.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215494))
+            MainForm.Interval10MenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215521))
+            MainForm.Interval20MenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934215494))
 
-            MainForm.MenuEntry29.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934218917))
+            MainForm.Interval30MenuItem.Image = oIcon.ImageList_generic.Images.Item(StringDecoder.DecodeString(-1934218917))
 
 
             ' Panel2 of the main splitter cannot be made narrower than 500 px.
@@ -126,8 +126,8 @@ Partial Public Class F_Main
 
     Private Sub SelectInterval10(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            DropDownButton.Image = MenuEntry27.Image
-            MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934103945))
+            UpdateIntervalButton.Image = Interval10MenuItem.Image
+            MainForm.UpdateIntervalButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934103945))
             SetXml_KeyValue(StringDecoder.DecodeString(-1934104413), 10, String.Empty)
 
             ' The interval is read back from the settings file just written and stored in minutes,
@@ -141,8 +141,8 @@ Partial Public Class F_Main
 
     Private Sub SelectInterval20(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            DropDownButton.Image = MenuEntry28.Image
-            MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104046))
+            UpdateIntervalButton.Image = Interval20MenuItem.Image
+            MainForm.UpdateIntervalButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104046))
             SetXml_KeyValue(StringDecoder.DecodeString(-1934104413), 20, String.Empty)
 
             ' 20 minutes gives 1,200,000 ms.
@@ -155,8 +155,8 @@ Partial Public Class F_Main
 
     Private Sub SelectInterval30(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            DropDownButton.Image = MenuEntry29.Image
-            MainForm.DropDownButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104013))
+            UpdateIntervalButton.Image = Interval30MenuItem.Image
+            MainForm.UpdateIntervalButton.ToolTipText = oRM.GetString(StringDecoder.DecodeString(-1934103970)) & Environment.NewLine & StringDecoder.DecodeString(-1934103937) & SpaceEx(1) & oRM.GetString(StringDecoder.DecodeString(-1934104013))
             SetXml_KeyValue(StringDecoder.DecodeString(-1934104413), 30, String.Empty)
 
             ' 30 minutes gives 1,800,000 ms.
@@ -169,34 +169,34 @@ Partial Public Class F_Main
 
     ''' <summary>
     ''' Runs after the main splitter moves: saves the new distance and makes the plugin rows in
-    ''' LayoutPanelOne lay out again.
+    ''' SelectLayoutPanel lay out again.
     ''' </summary>
     Private Sub OnPluginSplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
         Try
 
             SetXml_KeyValue(StringDecoder.DecodeString(-1934102510), MainSplitContainer.SplitterDistance, String.Empty)
 
-            LayoutPanelOne.Hide()
+            SelectLayoutPanel.Hide()
 
             Dim IsZero As Boolean = False
 
             ' Only Absolute rows are touched; Percent and AutoSize rows keep their styles.
-            For i As Integer = 0 To LayoutPanelOne.RowStyles.Count - 1
+            For i As Integer = 0 To SelectLayoutPanel.RowStyles.Count - 1
 
-                If LayoutPanelOne.RowStyles(i).SizeType = Windows.Forms.SizeType.Absolute Then
+                If SelectLayoutPanel.RowStyles(i).SizeType = Windows.Forms.SizeType.Absolute Then
                     IsZero = False
                     ' A row at height 0 is given PluginSelectHeightScale only for the style toggle
                     ' and set back to 0 afterwards, so it stays collapsed.
-                    If LayoutPanelOne.RowStyles(i).Height = 0 Then
+                    If SelectLayoutPanel.RowStyles(i).Height = 0 Then
                         IsZero = True
-                        LayoutPanelOne.RowStyles(i).Height = PluginSelectHeightScale
+                        SelectLayoutPanel.RowStyles(i).Height = PluginSelectHeightScale
                     End If
                     ' Switching SizeType away and back leaves the row Absolute with the same
                     ' height, but marks the style as changed so the table lays the row out again.
-                    LayoutPanelOne.RowStyles(i).SizeType = Windows.Forms.SizeType.Percent
-                    LayoutPanelOne.RowStyles(i).SizeType = Windows.Forms.SizeType.Absolute
+                    SelectLayoutPanel.RowStyles(i).SizeType = Windows.Forms.SizeType.Percent
+                    SelectLayoutPanel.RowStyles(i).SizeType = Windows.Forms.SizeType.Absolute
                     If IsZero Then
-                        LayoutPanelOne.RowStyles(i).Height = 0
+                        SelectLayoutPanel.RowStyles(i).Height = 0
                     End If
                 End If
 
@@ -214,7 +214,7 @@ Partial Public Class F_Main
                 DirectCast(CurrentDataRow.Item(StringDecoder.DecodeString(-1934159549)), IPlugin).ReturnControl(0)
             Next
 
-            LayoutPanelOne.Show()
+            SelectLayoutPanel.Show()
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -229,13 +229,13 @@ Partial Public Class F_Main
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 Dim CurrentSplitPanel As Panel = DirectCast(sender, Panel)
 
-                Dim _currentColumn As Integer = LayoutPanelTwo.GetColumn(CurrentSplitPanel)
+                Dim _currentColumn As Integer = DashboardLayoutPanel.GetColumn(CurrentSplitPanel)
                 Dim _tmpInt1 As Integer = CurrentSplitPanel.Location.X
-                Dim _tmpInt2 As Integer = LayoutPanelTwo.GetControlFromPosition(_currentColumn - 1, 0).Location.X
+                Dim _tmpInt2 As Integer = DashboardLayoutPanel.GetControlFromPosition(_currentColumn - 1, 0).Location.X
                 ' min is the pixel distance from the left neighbour's left edge to the separator,
                 ' e.g. 300 - 100 = 200.
                 Dim min As Integer = _tmpInt1 - _tmpInt2
-                Dim _tmpFLP As Control = LayoutPanelTwo.GetControlFromPosition(_currentColumn + 1, 0)
+                Dim _tmpFLP As Control = DashboardLayoutPanel.GetControlFromPosition(_currentColumn + 1, 0)
                 _tmpInt2 = _tmpFLP.Location.X
                 Dim _tmpInt3 As Integer = _tmpInt2 + _tmpFLP.Width
                 _tmpInt1 = _tmpInt3 - CurrentSplitPanel.Location.X
@@ -254,7 +254,7 @@ Partial Public Class F_Main
                 ' The separator is undocked and moved into ContentPanel so it floats above the
                 ' table while dragged; MouseUp puts it back in its column.
                 CurrentSplitPanel.Dock = DockStyle.None
-                CurrentSplitPanel.Height = LayoutPanelTwo.Height - PluginDashboardMarginScale
+                CurrentSplitPanel.Height = DashboardLayoutPanel.Height - PluginDashboardMarginScale
 
                 CurrentSplitPanel.Location = New Point(Me._panelX, PluginDashboardMarginScale)
 
@@ -314,9 +314,9 @@ Partial Public Class F_Main
 
                 ' The two neighbour columns share their combined width, so the other columns keep
                 ' their sizes.
-                Dim WidthSum = LayoutPanelTwo.ColumnStyles(column - 1).Width + LayoutPanelTwo.ColumnStyles(column + 1).Width
+                Dim WidthSum = DashboardLayoutPanel.ColumnStyles(column - 1).Width + DashboardLayoutPanel.ColumnStyles(column + 1).Width
 
-                LayoutPanelTwo.SuspendLayout()
+                DashboardLayoutPanel.SuspendLayout()
                 ' IsRunning is set while the column widths change and is cleared in the Catch as
                 ' well.
                 IsRunning = True
@@ -324,33 +324,33 @@ Partial Public Class F_Main
                 ' The left column's width maps onto min pixels, so it scales by the moved distance
                 ' over min. With width 40, min 200 and a 50 px move right: 40 * 1.25 = 50, rounded
                 ' to two decimals.
-                LayoutPanelTwo.ColumnStyles(column - 1).Width = Math.Round(LayoutPanelTwo.ColumnStyles(column - 1).Width * (1 + (Me._panelX - oldX) / min), 2)
+                DashboardLayoutPanel.ColumnStyles(column - 1).Width = Math.Round(DashboardLayoutPanel.ColumnStyles(column - 1).Width * (1 + (Me._panelX - oldX) / min), 2)
                 ' The right column takes the remainder, e.g. a sum of 80 leaves 30.
-                LayoutPanelTwo.ColumnStyles(column + 1).Width = WidthSum - LayoutPanelTwo.ColumnStyles(column - 1).Width
+                DashboardLayoutPanel.ColumnStyles(column + 1).Width = WidthSum - DashboardLayoutPanel.ColumnStyles(column - 1).Width
 
 
                 IsRunning = False
 
                 ' The separator goes back into its original column and is docked again, undoing
                 ' the MouseDown changes.
-                LayoutPanelTwo.Controls.Add(CurrentSplitPanel, column, 0)
+                DashboardLayoutPanel.Controls.Add(CurrentSplitPanel, column, 0)
                 CurrentSplitPanel.Dock = DockStyle.Left
                 CurrentSplitPanel.BackgroundImage = Nothing
 
-                Me.ArrangeDashboardRow(DirectCast(LayoutPanelTwo.GetControlFromPosition(column - 1, 0), FlowLayoutPanel))
-                Me.ArrangeDashboardRow(DirectCast(LayoutPanelTwo.GetControlFromPosition(column + 1, 0), FlowLayoutPanel))
-                LayoutPanelTwo.ResumeLayout()
+                Me.ArrangeDashboardRow(DirectCast(DashboardLayoutPanel.GetControlFromPosition(column - 1, 0), FlowLayoutPanel))
+                Me.ArrangeDashboardRow(DirectCast(DashboardLayoutPanel.GetControlFromPosition(column + 1, 0), FlowLayoutPanel))
+                DashboardLayoutPanel.ResumeLayout()
 
                 Dim SetVal As String = String.Empty
                 ' Only Percent columns are saved, one value each, joined by a separator string.
-                For _i As Integer = 0 To LayoutPanelTwo.ColumnCount - 1
-                    If LayoutPanelTwo.ColumnStyles(_i).SizeType = SizeType.Percent Then
+                For _i As Integer = 0 To DashboardLayoutPanel.ColumnCount - 1
+                    If DashboardLayoutPanel.ColumnStyles(_i).SizeType = SizeType.Percent Then
                         If SetVal = String.Empty Then
                             ' Invariant culture keeps a point as the decimal mark, e.g. "33.5",
                             ' whatever the user's locale.
-                            SetVal = LayoutPanelTwo.ColumnStyles(_i).Width.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                            SetVal = DashboardLayoutPanel.ColumnStyles(_i).Width.ToString(System.Globalization.CultureInfo.InvariantCulture)
                         Else
-                            SetVal &= StringDecoder.DecodeString(-1934160325) & LayoutPanelTwo.ColumnStyles(_i).Width.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                            SetVal &= StringDecoder.DecodeString(-1934160325) & DashboardLayoutPanel.ColumnStyles(_i).Width.ToString(System.Globalization.CultureInfo.InvariantCulture)
                         End If
                     End If
                 Next
@@ -364,13 +364,13 @@ Partial Public Class F_Main
 
     ''' <summary>
     ''' Detaches a plugin panel from its dashboard row into a floating tool window. It acts only on
-    ''' a left click, while MenuEntry36 shows an image, and when the plugin's form sits in a
+    ''' a left click, while DashboardEditMenuItem shows an image, and when the plugin's form sits in a
     ''' FlowLayoutPanel.
     ''' </summary>
     Public Sub Plugin_DashBoard_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Try
             If e.Button = Windows.Forms.MouseButtons.Left Then
-                If MenuEntry36.Image IsNot Nothing Then
+                If DashboardEditMenuItem.Image IsNot Nothing Then
                     Dim CurrentForm As Form = DirectCast(DirectCast(sender, Control).FindForm.Parent, Form)
 
                     If TypeOf CurrentForm.Parent Is Windows.Forms.FlowLayoutPanel Then

@@ -235,12 +235,12 @@ Partial Public Class F_Main
           ItemRegistry.HistoryCurrent = e
 
           Dim bInsertNewItem As Boolean = False
-          If Me.ToolBarComboBox.SelectedIndex > 0 Then
+          If Me.HistoryComboBox.SelectedIndex > 0 Then
 
             'If we currently don't navigate in the History
             If ItemRegistry.HistoryEnabled = False Then
 
-              Dim oHistoryItem() As String = ItemRegistry.Items(Me.ToolBarComboBox.SelectedIndex)
+              Dim oHistoryItem() As String = ItemRegistry.Items(Me.HistoryComboBox.SelectedIndex)
               Dim stKey As String = oHistoryItem(0)
 
               'If it is the same for the selected Item, we don't add a new Item
@@ -248,14 +248,14 @@ Partial Public Class F_Main
                 ' The selected entry differs from the target, so compare with the next newer
                 ' neighbour. If that matches, the code steps forward to it instead of branching a
                 ' new history.
-                oHistoryItem = ItemRegistry.Items(Me.ToolBarComboBox.SelectedIndex - 1)
+                oHistoryItem = ItemRegistry.Items(Me.HistoryComboBox.SelectedIndex - 1)
                 stKey = oHistoryItem(0)
 
                 'Compare only the Plugins Key
                 'If it is the same for the selected Item, we don't add a new Item
                 If stKey <> e Then
 
-                  Dim iIndex As Integer = Me.ToolBarComboBox.SelectedIndex
+                  Dim iIndex As Integer = Me.HistoryComboBox.SelectedIndex
 
                   'Save the Parameters
                   'Send informations to a Plugin that is leaving when bSaveParametersByLeaving is equal to True
@@ -272,12 +272,12 @@ Partial Public Class F_Main
                   Next
 
                   'Clear all Items under the Position selected
-                  ItemRegistry.Items.RemoveRange(0, Me.ToolBarComboBox.SelectedIndex)
+                  ItemRegistry.Items.RemoveRange(0, Me.HistoryComboBox.SelectedIndex)
                   ItemRegistry.HistoryTopItemIndex = 0
 
                   'Remove the Items from the ToolStripComboBox
                   For i As Integer = 0 To iIndex - 1
-                    Me.ToolBarComboBox.Items.RemoveAt(0)
+                    Me.HistoryComboBox.Items.RemoveAt(0)
                   Next
                   bInsertNewItem = True
 
@@ -286,7 +286,7 @@ Partial Public Class F_Main
                   'The Plugin clicked match with the previous Item
                   'So we move the selectedIndex to the previous Item
                   SharedContext.IsRunning = True
-                  Me.ToolBarComboBox.SelectedIndex = Me.ToolBarComboBox.SelectedIndex - 1
+                  Me.HistoryComboBox.SelectedIndex = Me.HistoryComboBox.SelectedIndex - 1
                   ItemRegistry.HistoryTopItemIndex = ItemRegistry.HistoryGetIndex - 1
                   SharedContext.IsRunning = False
 
@@ -309,31 +309,31 @@ Partial Public Class F_Main
             ItemRegistry.Items.Insert(0, New String() {e, stParameters})
 
             'Add the New Item
-            Me.ToolBarComboBox.Items.Insert(0, stPluginKey_Display)
-            BddMod.Set_ComboWidth(Me.ToolBarComboBox.ComboBox, False)
+            Me.HistoryComboBox.Items.Insert(0, stPluginKey_Display)
+            BddMod.Set_ComboWidth(Me.HistoryComboBox.ComboBox, False)
             SharedContext.IsRunning = True
-            Me.ToolBarComboBox.SelectedIndex = 0
+            Me.HistoryComboBox.SelectedIndex = 0
             SharedContext.IsRunning = False
           End If
 
-          ' Index 0 is the newest entry, so MenuEntry02 has a target only when a newer item exists
+          ' Index 0 is the newest entry, so HistoryForwardMenuItem has a target only when a newer item exists
           ' at SelectedIndex - 1.
-          If Me.ToolBarComboBox.SelectedIndex = 0 Then
-            Me.MenuEntry02.Enabled = False
-            Me.MenuEntry02.ToolTipText = String.Empty
+          If Me.HistoryComboBox.SelectedIndex = 0 Then
+            Me.HistoryForwardMenuItem.Enabled = False
+            Me.HistoryForwardMenuItem.ToolTipText = String.Empty
           Else
-            Me.MenuEntry02.Enabled = True
-            Me.MenuEntry02.ToolTipText = String.Format(BddMod.oRM.GetString(StringDecoder.DecodeString(-1934218244)), Me.ToolBarComboBox.Items.Item(Me.ToolBarComboBox.SelectedIndex - 1).ToString)
+            Me.HistoryForwardMenuItem.Enabled = True
+            Me.HistoryForwardMenuItem.ToolTipText = String.Format(BddMod.oRM.GetString(StringDecoder.DecodeString(-1934218244)), Me.HistoryComboBox.Items.Item(Me.HistoryComboBox.SelectedIndex - 1).ToString)
           End If
 
-          ' MenuEntry01 points to the older item at SelectedIndex + 1. It is disabled on the
+          ' HistoryBackMenuItem points to the older item at SelectedIndex + 1. It is disabled on the
           ' oldest entry.
-          If Me.ToolBarComboBox.SelectedIndex = Me.ToolBarComboBox.Items.Count - 1 Then
-            Me.MenuEntry01.Enabled = False
-            Me.MenuEntry01.ToolTipText = String.Empty
+          If Me.HistoryComboBox.SelectedIndex = Me.HistoryComboBox.Items.Count - 1 Then
+            Me.HistoryBackMenuItem.Enabled = False
+            Me.HistoryBackMenuItem.ToolTipText = String.Empty
           Else
-            Me.MenuEntry01.Enabled = True
-            Me.MenuEntry01.ToolTipText = String.Format(BddMod.oRM.GetString(StringDecoder.DecodeString(-1934218271)), Me.ToolBarComboBox.Items.Item(Me.ToolBarComboBox.SelectedIndex + 1).ToString)
+            Me.HistoryBackMenuItem.Enabled = True
+            Me.HistoryBackMenuItem.ToolTipText = String.Format(BddMod.oRM.GetString(StringDecoder.DecodeString(-1934218271)), Me.HistoryComboBox.Items.Item(Me.HistoryComboBox.SelectedIndex + 1).ToString)
           End If
 
           ' Clear the navigation flag so the next plugin change is treated as a new visit. The
@@ -368,16 +368,16 @@ Partial Public Class F_Main
           End If
         End If
 
-        Me.MenuEntry01.Enabled = False
-        Me.MenuEntry01.ToolTipText = String.Empty
-        Me.MenuEntry02.Enabled = False
-        Me.MenuEntry02.ToolTipText = String.Empty
+        Me.HistoryBackMenuItem.Enabled = False
+        Me.HistoryBackMenuItem.ToolTipText = String.Empty
+        Me.HistoryForwardMenuItem.Enabled = False
+        Me.HistoryForwardMenuItem.ToolTipText = String.Empty
 
         Dim oHistoryItem() As String
         'Save the Parameters
         'Send informations to a Plugin that is leaving when bSaveParametersByLeaving is equal to True
         'Use For to be Thread Safe
-        For iIndex As Integer = 0 To Me.ToolBarComboBox.Items.Count - 1
+        For iIndex As Integer = 0 To Me.HistoryComboBox.Items.Count - 1
           oHistoryItem = ItemRegistry.Items(iIndex)
           'Set the LastState
           Dim aoHistoryCurrent() As String = oHistoryItem(0).Split("|")
@@ -395,17 +395,17 @@ Partial Public Class F_Main
         ItemRegistry.Items.Add(New String() {stPluginKey, stParameters})
         ItemRegistry.HistoryTopItemIndex = 0
 
-        Me.ToolBarComboBox.Items.Clear()
-        Me.ToolBarComboBox.Items.Insert(0, stPluginKey_Display)
+        Me.HistoryComboBox.Items.Clear()
+        Me.HistoryComboBox.Items.Insert(0, stPluginKey_Display)
 
         Dim oLabel As New System.Windows.Forms.Label
         ' A temporary Label measures the caption to size the drop-down. It is disposed right
         ' after.
-        Me.ToolBarComboBox.DropDownWidth = BddMod.Set_SizeControlFromText(oLabel, Me.ToolBarComboBox.Items.Item(0).ToString, False, True, 0).Width
+        Me.HistoryComboBox.DropDownWidth = BddMod.Set_SizeControlFromText(oLabel, Me.HistoryComboBox.Items.Item(0).ToString, False, True, 0).Width
         oLabel.Dispose()
 
         SharedContext.IsRunning = True
-        Me.ToolBarComboBox.SelectedIndex = 0
+        Me.HistoryComboBox.SelectedIndex = 0
         SharedContext.IsRunning = False
       End If
     Catch ex As Exception

@@ -18,11 +18,11 @@ Partial Public Class F_Main
 
         Try
 
-            If ToolBarComboBox.SelectedIndex < ToolBarComboBox.Items.Count - 1 Then
-                ToolBarComboBox.SelectedIndex = ToolBarComboBox.SelectedIndex + 1
+            If HistoryComboBox.SelectedIndex < HistoryComboBox.Items.Count - 1 Then
+                HistoryComboBox.SelectedIndex = HistoryComboBox.SelectedIndex + 1
             Else
                 ' With no items, Count - 1 is -1, which clears the selection.
-                ToolBarComboBox.SelectedIndex = ToolBarComboBox.Items.Count - 1
+                HistoryComboBox.SelectedIndex = HistoryComboBox.Items.Count - 1
             End If
 
         Catch ex As System.Exception
@@ -35,10 +35,10 @@ Partial Public Class F_Main
 
         Try
 
-            If ToolBarComboBox.SelectedIndex > 0 Then
-                ToolBarComboBox.SelectedIndex = ToolBarComboBox.SelectedIndex - 1
-            ElseIf ToolBarComboBox.Items.Count > 0 Then
-                ToolBarComboBox.SelectedIndex = 0
+            If HistoryComboBox.SelectedIndex > 0 Then
+                HistoryComboBox.SelectedIndex = HistoryComboBox.SelectedIndex - 1
+            ElseIf HistoryComboBox.Items.Count > 0 Then
+                HistoryComboBox.SelectedIndex = 0
             End If
 
         Catch ex As System.Exception
@@ -51,7 +51,7 @@ Partial Public Class F_Main
 
         Try
 
-            If Not SharedContext.IsRunning AndAlso ToolBarComboBox.SelectedIndex >= 0 AndAlso ToolBarComboBox.SelectedIndex < ToolBarComboBox.Items.Count Then
+            If Not SharedContext.IsRunning AndAlso HistoryComboBox.SelectedIndex >= 0 AndAlso HistoryComboBox.SelectedIndex < HistoryComboBox.Items.Count Then
 
                 ' History state is set before the plugin runs and replaced by the selected index
                 ' afterwards. The catch sets it to False so a failed run does not leave it set.
@@ -59,13 +59,13 @@ Partial Public Class F_Main
 
                 ' Each registry entry must be a String array holding the item name at 0 and its
                 ' parameter at 1.
-                Dim stValues As String() = CType(ItemRegistry.Items(ToolBarComboBox.SelectedIndex), String())
+                Dim stValues As String() = CType(ItemRegistry.Items(HistoryComboBox.SelectedIndex), String())
                 Dim stItem As String = stValues(0)
                 Dim stParam As String = stValues(1)
 
                 BddMod.Select_PluginMain(stItem, True, stParam)
 
-                ItemRegistry.SetHistoryState(ToolBarComboBox.SelectedIndex)
+                ItemRegistry.SetHistoryState(HistoryComboBox.SelectedIndex)
             End If
 
         Catch ex As System.Exception
@@ -266,7 +266,7 @@ Partial Public Class F_Main
 
         Try
 
-            LayoutPanelOne.Select()
+            SelectLayoutPanel.Select()
 
             If SharedContext.SelectorForm.Created Then
                 If Not SharedContext.SelectorForm.Visible Then

@@ -232,11 +232,11 @@ Partial Public Class F_Setup
       ' Only 10, 20 and 30 change the status image; any other value keeps the current one.
       Select Case GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934104413), String.Empty)
         Case 10
-          SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry27.Image
+          SharedContext.MainForm.UpdateIntervalButton.Image = SharedContext.MainForm.Interval10MenuItem.Image
         Case 20
-          SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry28.Image
+          SharedContext.MainForm.UpdateIntervalButton.Image = SharedContext.MainForm.Interval20MenuItem.Image
         Case 30
-          SharedContext.MainForm.DropDownButton.Image = SharedContext.MainForm.MenuEntry29.Image
+          SharedContext.MainForm.UpdateIntervalButton.Image = SharedContext.MainForm.Interval30MenuItem.Image
       End Select
       SetXml_KeyValue(StringDecoder.DecodeString(-1934103676), GetTextBox60().Text, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934103609), CInt(GetMaxBackupFileNumericUpDown().Value), String.Empty)

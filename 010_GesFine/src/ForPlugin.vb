@@ -30,15 +30,15 @@ Public Class ForPlugin
     ''' </summary>
     Public Shared Function F_Main_TLP_DashBoard_Return() As TableLayoutPanel
 
-        Return F_Main_Return.LayoutPanelTwo
+        Return F_Main_Return.DashboardLayoutPanel
 
     End Function
 
     Public Shared Function F_Main_TLP_Select_Return() As TableLayoutPanel
 
-        ' The selector table is LayoutPanelOne and the dashboard table above is LayoutPanelTwo.
+        ' The selector table is SelectLayoutPanel and the dashboard table above is DashboardLayoutPanel.
         ' Keep this mapping if the panels are renamed.
-        Return F_Main_Return.LayoutPanelOne
+        Return F_Main_Return.SelectLayoutPanel
 
     End Function
 
@@ -53,11 +53,11 @@ Public Class ForPlugin
     End Function
 
     ''' <summary>
-    ''' Retourne le Handle de F_Main.MenuEntry32
+    ''' Retourne le Handle de F_Main.DisplayBookmarkMenuItem
     ''' </summary>
     Public Shared Function F_Main_MI_DisplayBookmark_Return() As ToolStripMenuItem
 
-        Return F_Main_Return.MenuEntry32
+        Return F_Main_Return.DisplayBookmarkMenuItem
 
     End Function
 

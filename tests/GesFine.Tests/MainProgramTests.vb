@@ -191,7 +191,7 @@ Public Class MainProgramTests
     Public Sub HeaderRow_HidesTheHeaderRow_AndKeepsTheChoice()
         SetXml_KeyValue(ksList, True, "-1934101785")
         Quiet(Sub() Run_Entry("ToggleHeaderRow"))
-        Assert.Equal(0, Member(Of TableLayoutPanel)(oMain, "LayoutPanelOne").RowStyles(0).Height)
+        Assert.Equal(0, Member(Of TableLayoutPanel)(oMain, "SelectLayoutPanel").RowStyles(0).Height)
         Assert.False(GetXml_KeyBoolean(XmlDocReference, ksList, "-1934101785"))
     End Sub
 
@@ -199,19 +199,19 @@ Public Class MainProgramTests
     Public Sub FullScreen_IsTicked_AndKept()
         Quiet(Sub() Run_Entry("ToggleStatusIcon"))
         Assert.True(GetXml_KeyBoolean(XmlDocReference, ksFullScreenXml))
-        Assert.NotNull(Entry("MenuEntry05").Image)
+        Assert.NotNull(Entry("FullScreenMenuItem").Image)
     End Sub
 
     <Fact>
     Public Sub DashboardUnlock_EnablesTheColumnEntries()
         Quiet(Sub() Run_Entry("ToggleCursorMode"))
-        Assert.True(Entry("MenuEntry34").Enabled)
-        Assert.True(Entry("MenuEntry35").Enabled)
+        Assert.True(Entry("AddColumnMenuItem").Enabled)
+        Assert.True(Entry("RemoveColumnMenuItem").Enabled)
     End Sub
 
     <Fact>
     Public Sub DashboardColumns_AddAndRemove_KeepTheLayout()
-        Dim oDashboard As TableLayoutPanel = Member(Of TableLayoutPanel)(oMain, "LayoutPanelTwo")
+        Dim oDashboard As TableLayoutPanel = Member(Of TableLayoutPanel)(oMain, "DashboardLayoutPanel")
         Quiet(Sub() Run_Entry("AddDashboardColumn"))
         Assert.Equal(3, oDashboard.ColumnCount)
         Assert.IsType(Of FlowLayoutPanel)(oDashboard.GetControlFromPosition(2, 0))
@@ -223,7 +223,7 @@ Public Class MainProgramTests
 
     <Fact>
     Public Sub Previous_WithAnEmptyHistory_ShowsNoError()
-        Assert.Equal(0, Member(Of ToolStripComboBox)(oMain, "ToolBarComboBox").Items.Count)
+        Assert.Equal(0, Member(Of ToolStripComboBox)(oMain, "HistoryComboBox").Items.Count)
         Assert.Empty(Run_Entry("SelectPreviousItem"))
     End Sub
 
