@@ -386,7 +386,7 @@ Partial Public Class F_Main
 
     End Sub
 
-    Private Sub ToggleStatusIcon(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToggleFullScreen(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Try
 

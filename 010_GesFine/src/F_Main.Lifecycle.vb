@@ -362,20 +362,20 @@ Partial Public Class F_Main
             AddHandler ToolBarLabel.MouseLeave, AddressOf OnItemMouseLeave
             AddHandler LicenseMenuItem.Click, AddressOf OpenListForm
             AddHandler AutoStartMenuItem.Click, AddressOf ToggleAutoStart
-            AddHandler FullScreenMenuItem.Click, AddressOf ToggleStatusIcon
+            AddHandler FullScreenMenuItem.Click, AddressOf ToggleFullScreen
             AddHandler QuitMenuItem.Click, AddressOf CloseForm
             AddHandler DisplayBookmarkMenuItem.Click, AddressOf ToggleHeaderRow
             AddHandler MenuPanelMenuItem.Click, AddressOf ToggleMenuPanel
             AddHandler DashboardEditMenuItem.Click, AddressOf ToggleCursorMode
             AddHandler AddColumnMenuItem.Click, AddressOf AddDashboardColumn
-            AddHandler RemoveColumnMenuItem.Click, AddressOf ResetColumnLayout
+            AddHandler RemoveColumnMenuItem.Click, AddressOf RemoveDashboardColumn
             AddHandler ImportDatabaseFromMenuItem.Click, AddressOf ImportDatabaseFile
             AddHandler ImportDatabaseToMenuItem.Click, AddressOf ChooseImportFile
-            AddHandler ImportCurrencyMenuItem.Click, AddressOf RefreshData
-            AddHandler ImportPriceMenuItem.Click, AddressOf ReloadSettings
-            AddHandler ImportPriceLiveMenuItem.Click, AddressOf SaveState
-            AddHandler ImportPriceFileMenuItem.Click, AddressOf ApplyToWindow
-            AddHandler ImportCurrencyFileMenuItem.Click, AddressOf ShowHandle
+            AddHandler ImportCurrencyMenuItem.Click, AddressOf ImportCurrencies
+            AddHandler ImportPriceMenuItem.Click, AddressOf ImportPrices
+            AddHandler ImportPriceLiveMenuItem.Click, AddressOf ImportLivePrices
+            AddHandler ImportPriceFileMenuItem.Click, AddressOf ImportPricesFromFile
+            AddHandler ImportCurrencyFileMenuItem.Click, AddressOf ImportCurrenciesFromFile
             AddHandler FormatDetailMenuItem.Click, AddressOf OpenFiForm
             AddHandler SourceEditorMenuItem.Click, AddressOf OpenSdForm
             AddHandler CurrencyMenuItem.Click, AddressOf OpenCurrencyForm

@@ -18,7 +18,7 @@ Partial Public Class F_Main
 
 
 #Region "Layout"
-    Private Sub ResetColumnLayout(sender As System.Object, e As System.EventArgs)
+    Private Sub RemoveDashboardColumn(sender As System.Object, e As System.EventArgs)
         Dim oFlow As FlowLayoutPanel
         Dim dWidth As Double
         Dim dTotal As Double
@@ -288,31 +288,31 @@ Partial Public Class F_Main
 #End Region
 
 #Region "Display"
-    Private Sub RefreshData(sender As System.Object, e As System.EventArgs)
+    Private Sub ImportCurrencies(sender As System.Object, e As System.EventArgs)
         ' DoEvents handles pending window messages before the callback runs, and the same applies
         ' to the other menu handlers here.
         Application.DoEvents()
         FormCallbacks.ImportCurrencyByUser()
     End Sub
 
-    Private Sub ReloadSettings(sender As System.Object, e As System.EventArgs)
+    Private Sub ImportPrices(sender As System.Object, e As System.EventArgs)
         Application.DoEvents()
         FormCallbacks.ImportPriceByUser()
     End Sub
 
-    Private Sub SaveState(sender As System.Object, e As System.EventArgs)
+    Private Sub ImportLivePrices(sender As System.Object, e As System.EventArgs)
         Application.DoEvents()
         FormCallbacks.ImportPriceLiveByUser()
     End Sub
 
-    Private Sub ApplyToWindow(sender As System.Object, e As System.EventArgs)
+    Private Sub ImportPricesFromFile(sender As System.Object, e As System.EventArgs)
         Application.DoEvents()
-        FormCallbacks.ReloadSettings(Me.Handle)
+        FormCallbacks.ImportPriceFromFile(Me.Handle)
     End Sub
 
-    Private Sub ShowHandle(sender As System.Object, e As System.EventArgs)
+    Private Sub ImportCurrenciesFromFile(sender As System.Object, e As System.EventArgs)
         Application.DoEvents()
-        FormCallbacks.ShowForHandle(Me.Handle)
+        FormCallbacks.ImportCurrencyFromFile(Me.Handle)
     End Sub
 #End Region
 

@@ -124,12 +124,12 @@ Partial Public Module FormCallbacks
         If Not oStatutImport.bImportIndice Then ScheduleImport(New BddMod.StatutImport With {.bImportCurrency = True, .bImportPrice = True, .bImportData = True}, iDelay, bCheckInternet, bInternetOpen, stPathFileDB, False)
     End Sub
 
-    ''' <summary>The import of prices (ReloadSettings) or of currencies (ShowForHandle) from a file the user picks.</summary>
-    Public Sub ReloadSettings(ByVal oHandle As IntPtr)
+    ''' <summary>The import of prices (ImportPriceFromFile) or of currencies (ImportCurrencyFromFile) from a file the user picks.</summary>
+    Public Sub ImportPriceFromFile(ByVal oHandle As IntPtr)
         If Pick_ImportFile() Then Run_Import(BddMod.ImportType.Online)
     End Sub
 
-    Public Sub ShowForHandle(ByVal oHandle As IntPtr)
+    Public Sub ImportCurrencyFromFile(ByVal oHandle As IntPtr)
         If Pick_ImportFile() Then Run_Import(BddMod.ImportType.Currency)
     End Sub
 

@@ -197,7 +197,7 @@ Public Class MainProgramTests
 
     <Fact>
     Public Sub FullScreen_IsTicked_AndKept()
-        Quiet(Sub() Run_Entry("ToggleStatusIcon"))
+        Quiet(Sub() Run_Entry("ToggleFullScreen"))
         Assert.True(GetXml_KeyBoolean(XmlDocReference, ksFullScreenXml))
         Assert.NotNull(Entry("FullScreenMenuItem").Image)
     End Sub
@@ -216,7 +216,7 @@ Public Class MainProgramTests
         Assert.Equal(3, oDashboard.ColumnCount)
         Assert.IsType(Of FlowLayoutPanel)(oDashboard.GetControlFromPosition(2, 0))
         Assert.Equal("25|75", GetXml_KeyString(XmlDocReference, ksDashboardPercentXml))
-        Quiet(Sub() Run_Entry("ResetColumnLayout"))
+        Quiet(Sub() Run_Entry("RemoveDashboardColumn"))
         Assert.Equal(1, oDashboard.ColumnCount)
         Assert.Equal(100, oDashboard.ColumnStyles(0).Width)
     End Sub

@@ -123,7 +123,7 @@ Public Class QuoteSourceTests
                                                        Member(Of Button)(f, "OK").PerformClick()
                                                    End Sub))
 
-        Quiet(Sub() GetType(F_Main).GetMethod("RefreshData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oMain, {oMain, EventArgs.Empty}))
+        Quiet(Sub() GetType(F_Main).GetMethod("ImportCurrencies", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oMain, {oMain, EventArgs.Empty}))
 
         ' The server's value of a code on a day: 1 + (sum of its characters mod 97) / 100 + day / 10000 (CHF: 15, USD: 42).
         Assert.Equal(1 + 15 / 100 + Date.Today.Day / 10000, CDbl(Scalar("SELECT Value FROM CurrencyValue WHERE IdCurrency = 'CHF'")), 6)
