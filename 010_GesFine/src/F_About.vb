@@ -153,10 +153,10 @@ Public Class F_About
                 oLGB2.Dispose()
 
                 'Logo gesfine
-                .DrawImage(ResourceAccessor.GetBitmapResource1(), New Rectangle(CType(22 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(45 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer), CType(170 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(82 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer)))
+                .DrawImage(ResourceAccessor.GetLogoBitmap(), New Rectangle(CType(22 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(45 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer), CType(170 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(82 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer)))
 
                 'gesfine label
-                .DrawImage(ResourceAccessor.GetBitmapResource2(), New Rectangle(CType(530 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(42 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer), CType(88 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(31 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer)))
+                .DrawImage(ResourceAccessor.GetLogoLabelBitmap(), New Rectangle(CType(530 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(42 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer), CType(88 * [oF].CurrentAutoScaleDimensions.Width / 6, Integer), CType(31 * [oF].CurrentAutoScaleDimensions.Height / 13, Integer)))
 
                 ' Only the Graphics is released here. The bitmap must stay alive because it
                 ' becomes the form's background image.

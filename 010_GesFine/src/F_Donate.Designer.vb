@@ -91,7 +91,7 @@ Partial Class F_Donate
         Me.VisaPicture.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.VisaPicture.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.VisaPicture.Image = CType(ResourceAccessor.GetBitmapResource3(), System.Drawing.Image)
+        Me.VisaPicture.Image = CType(ResourceAccessor.GetVisaBitmap(), System.Drawing.Image)
         Me.VisaPicture.Location = New System.Drawing.Point(147, 3)
         Me.VisaPicture.Name = "PB_Visa"
         Me.VisaPicture.Size = New System.Drawing.Size(67, 44)
@@ -104,7 +104,7 @@ Partial Class F_Donate
         Me.MasterCardPicture.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.MasterCardPicture.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.MasterCardPicture.Image = CType(ResourceAccessor.GetBitmapResource5(), System.Drawing.Image)
+        Me.MasterCardPicture.Image = CType(ResourceAccessor.GetMasterCardBitmap(), System.Drawing.Image)
         Me.MasterCardPicture.Location = New System.Drawing.Point(3, 3)
         Me.MasterCardPicture.Name = "PB_MasterCard"
         Me.MasterCardPicture.Size = New System.Drawing.Size(66, 44)
@@ -117,7 +117,7 @@ Partial Class F_Donate
         Me.PaypalPicture.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.PaypalPicture.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.PaypalPicture.Image = CType(ResourceAccessor.GetBitmapResource4(), System.Drawing.Image)
+        Me.PaypalPicture.Image = CType(ResourceAccessor.GetPaypalBitmap(), System.Drawing.Image)
         Me.PaypalPicture.Location = New System.Drawing.Point(75, 3)
         Me.PaypalPicture.Name = "PB_Paypal"
         Me.PaypalPicture.Size = New System.Drawing.Size(66, 44)

@@ -255,7 +255,7 @@ Partial Public Class F_Login
         ' a gradient strip of CacheTopBottom at the top and the bottom.
         Gfx.FillRectangle(New Drawing2D.LinearGradientBrush(New Drawing.Rectangle(0, CacheTopBottom, PictureBack.Width, PictureBack.Height - (2 * CacheTopBottom)), Color.FromArgb(40, 40, 40), Color.FromArgb(40, 40, 40), Drawing2D.LinearGradientMode.Horizontal), New Drawing.Rectangle(0, CacheTopBottom, PictureBack.Width, PictureBack.Height - (2 * CacheTopBottom)))
 
-        Gfx.DrawImage(ResourceAccessor.GetBitmapResource1(), New Drawing.Rectangle(12 * CurrentAutoScaleDimensions.Width / 6, 25 * CurrentAutoScaleDimensions.Height / 13, 170 * CurrentAutoScaleDimensions.Width / 6, 82 * CurrentAutoScaleDimensions.Height / 13))
+        Gfx.DrawImage(ResourceAccessor.GetLogoBitmap(), New Drawing.Rectangle(12 * CurrentAutoScaleDimensions.Width / 6, 25 * CurrentAutoScaleDimensions.Height / 13, 170 * CurrentAutoScaleDimensions.Width / 6, 82 * CurrentAutoScaleDimensions.Height / 13))
 
         Gfx.Dispose()
 

@@ -43,7 +43,7 @@ Friend Module ResourceAccessor
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Bitmap.
     '''</summary>
-    Friend Function GetBitmapResource1() As System.Drawing.Bitmap
+    Friend Function GetLogoBitmap() As System.Drawing.Bitmap
         Dim obj As Object = GetResourceManager().GetObject(StringDecoder.DecodeString(-1934166665), resourceCulture)
         Return CType(obj, System.Drawing.Bitmap)
     End Function
@@ -51,7 +51,7 @@ Friend Module ResourceAccessor
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Bitmap.
     '''</summary>
-    Friend Function GetBitmapResource2() As System.Drawing.Bitmap
+    Friend Function GetLogoLabelBitmap() As System.Drawing.Bitmap
         Dim obj As Object = GetResourceManager().GetObject(StringDecoder.DecodeString(-1934166760), resourceCulture)
         Return CType(obj, System.Drawing.Bitmap)
     End Function
@@ -59,7 +59,7 @@ Friend Module ResourceAccessor
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Bitmap.
     '''</summary>
-    Friend Function GetBitmapResource3() As System.Drawing.Bitmap
+    Friend Function GetVisaBitmap() As System.Drawing.Bitmap
         Dim obj As Object = GetResourceManager().GetObject(StringDecoder.DecodeString(-1934166771), resourceCulture)
         Return CType(obj, System.Drawing.Bitmap)
     End Function
@@ -67,7 +67,7 @@ Friend Module ResourceAccessor
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Bitmap.
     '''</summary>
-    Friend Function GetBitmapResource4() As System.Drawing.Bitmap
+    Friend Function GetPaypalBitmap() As System.Drawing.Bitmap
         Dim obj As Object = GetResourceManager().GetObject(StringDecoder.DecodeString(-1934166722), resourceCulture)
         Return CType(obj, System.Drawing.Bitmap)
     End Function
@@ -75,7 +75,7 @@ Friend Module ResourceAccessor
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Bitmap.
     '''</summary>
-    Friend Function GetBitmapResource5() As System.Drawing.Bitmap
+    Friend Function GetMasterCardBitmap() As System.Drawing.Bitmap
         Dim obj As Object = GetResourceManager().GetObject(StringDecoder.DecodeString(-1934166737), resourceCulture)
         Return CType(obj, System.Drawing.Bitmap)
     End Function
