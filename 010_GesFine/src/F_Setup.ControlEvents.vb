@@ -239,8 +239,8 @@ Partial Public Class F_Setup
 
                 ' When the typed folder does not exist, the dialog starts in the folder of the
                 ' current database file instead.
-                If oFileFolder.DirectoryExists(GetDatabaseFolderTextBox.Text) Then
-                    .SelectedPath = GetDatabaseFolderTextBox.Text
+                If oFileFolder.DirectoryExists(GetBackupCurrentDirectoryTextBox.Text) Then
+                    .SelectedPath = GetBackupCurrentDirectoryTextBox.Text
                 Else
                     .SelectedPath = System.IO.Path.GetDirectoryName(stPathFileDB)
                 End If
@@ -248,7 +248,7 @@ Partial Public Class F_Setup
 
             If oFolderBrowserDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 System.Windows.Forms.Application.DoEvents()
-                GetDatabaseFolderTextBox.Text = oFolderBrowserDialog.SelectedPath
+                GetBackupCurrentDirectoryTextBox.Text = oFolderBrowserDialog.SelectedPath
             End If
         Catch ex As System.Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace,

@@ -97,11 +97,11 @@ Partial Public Class F_Setup
         Case GetTabPage06().Name
           GetTabControl05().SelectTab(GetTabPage06())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179900)
-        Case GetPluginTabPage().Name
-          GetTabControl05().SelectTab(GetPluginTabPage())
+        Case GetConnectionTabPage().Name
+          GetTabControl05().SelectTab(GetConnectionTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179945)
-        Case GetDatabaseTabPage().Name
-          GetTabControl05().SelectTab(GetDatabaseTabPage())
+        Case GetBackupTabPage().Name
+          GetTabControl05().SelectTab(GetBackupTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179932)
         Case GetTabPage53().Name
           GetTabControl05().SelectTab(GetTabPage53())
@@ -173,20 +173,20 @@ Partial Public Class F_Setup
       Else
         SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), String.Empty, String.Empty)
       End If
-      ' If the new log folder neither exists nor can be created, the text box falls back to the
+      ' If the new backup folder neither exists nor can be created, the text box falls back to the
       ' stored folder. The paths then match and no file is moved.
-      If Not oFileFolder.DirectoryExists(GetLogPathTextBox().Text) Then
-        If Not oFileFolder.DirectoryCreate(GetLogPathTextBox().Text) Then
-          GetLogPathTextBox().Text = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
+      If Not oFileFolder.DirectoryExists(GetBackupCurrentDirectoryTextBox().Text) Then
+        If Not oFileFolder.DirectoryCreate(GetBackupCurrentDirectoryTextBox().Text) Then
+          GetBackupCurrentDirectoryTextBox().Text = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
         End If
       End If
-      ' The stored log path must be read here, before it is overwritten further down, so the move
+      ' The stored backup folder must be read here, before it is overwritten further down, so the move
       ' goes from the old folder to the new one.
       sFilePath = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
       ' The folders are compared case-insensitively, so changing only the letter case moves
       ' nothing.
-      If oFileFolder.FileExists(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961))) AndAlso String.Compare(System.IO.Path.Combine(sFilePath, String.Empty), System.IO.Path.Combine(GetLogPathTextBox().Text, String.Empty), True) <> 0 Then
-        oFileFolder.FileMove(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961)), System.IO.Path.Combine(GetLogPathTextBox().Text, StringDecoder.DecodeString(-1934158961)), String.Empty)
+      If oFileFolder.FileExists(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961))) AndAlso String.Compare(System.IO.Path.Combine(sFilePath, String.Empty), System.IO.Path.Combine(GetBackupCurrentDirectoryTextBox().Text, String.Empty), True) <> 0 Then
+        oFileFolder.FileMove(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961)), System.IO.Path.Combine(GetBackupCurrentDirectoryTextBox().Text, StringDecoder.DecodeString(-1934158961)), String.Empty)
       End If
 
       If Not oFileFolder.DirectoryExists(GetTextBox35().Text) Then
@@ -209,7 +209,7 @@ Partial Public Class F_Setup
       End If
       ' These two writes come after both moves because the moves read the old values from the same
       ' keys.
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934161013), System.IO.Path.Combine(GetLogPathTextBox().Text, String.Empty), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934161013), System.IO.Path.Combine(GetBackupCurrentDirectoryTextBox().Text, String.Empty), String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934103734), System.IO.Path.Combine(GetTextBox35().Text, String.Empty), String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934103805), GetCheckBox32().Checked, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934103701), GetCheckBox31().Checked, String.Empty)

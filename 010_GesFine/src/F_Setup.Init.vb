@@ -50,7 +50,7 @@ Partial Public Class F_Setup
         Return Button77 : End Function
     Friend Function GetButton84() As Button
         Return Button84 : End Function
-    Friend Function GetButton91() As Button
+    Friend Function GetResetImportStatusButton() As Button
         Return Button73 : End Function
     Friend Function GetCheckBox14() As CheckBox
         Return CheckBox14 : End Function
@@ -76,9 +76,9 @@ Partial Public Class F_Setup
         Return ComboBox12 : End Function
     Friend Function GetComboBox54() As ComboBox
         Return ComboBox54 : End Function
-    Friend Function GetDatabaseFolderTextBox() As TextBox
+    Friend Function GetBackupCurrentDirectoryTextBox() As TextBox
         Return TextBox25 : End Function
-    Friend Function GetDatabaseTabPage() As TabPage
+    Friend Function GetBackupTabPage() As TabPage
         Return TabPage24 : End Function
     Friend Function GetDefaultPrinterCheckBox() As CheckBox
         Return DefaultPrinterCheckBox : End Function
@@ -152,8 +152,6 @@ Partial Public Class F_Setup
         Return Label82 : End Function
     Friend Function GetLabel83() As Label
         Return Label83 : End Function
-    Friend Function GetLabel94() As Label
-        Return Label15 : End Function
     Friend Function GetLabel95() As Label
         Return Label34 : End Function
     Friend Function GetLabel96() As Label
@@ -164,8 +162,6 @@ Partial Public Class F_Setup
         Return Label46 : End Function
     Friend Function GetLabel99() As Label
         Return Label55 : End Function
-    Friend Function GetLogPathTextBox() As TextBox
-        Return TextBox25 : End Function
     Friend Function GetMaxBackupFileNumericUpDown() As NumericUpDown
         Return NumericUpDown59 : End Function
     Friend Function GetNumericUpDown19() As NumericUpDown
@@ -182,7 +178,7 @@ Partial Public Class F_Setup
         Return Label37 : End Function
     Friend Function GetPasswordLabel() As Label
         Return Label15 : End Function
-    Friend Function GetPluginTabPage() As TabPage
+    Friend Function GetConnectionTabPage() As TabPage
         Return TabPage13 : End Function
     Friend Function GetPrinterLabel() As Label
         Return PrinterLabel : End Function
@@ -204,10 +200,6 @@ Partial Public Class F_Setup
         Return TabPage57 : End Function
     Friend Function GetTabPage64() As TabPage
         Return TabPage64 : End Function
-    Friend Function GetTabPage92() As TabPage
-        Return TabPage13 : End Function
-    Friend Function GetTabPage93() As TabPage
-        Return TabPage24 : End Function
     Friend Function GetTextBox20() As TextBox
         Return TextBox20 : End Function
     Friend Function GetTextBox21() As TextBox
@@ -218,8 +210,6 @@ Partial Public Class F_Setup
         Return TextBox35 : End Function
     Friend Function GetTextBox60() As TextBox
         Return TextBox60 : End Function
-    Friend Function GetTextBox88() As TextBox
-        Return TextBox25 : End Function
     Friend Function GetTimeRefreshLabel() As Label
         Return Label46 : End Function
     Friend Function GetUpdateSearchCheckBox() As CheckBox
@@ -300,7 +290,7 @@ Partial Public Class F_Setup
 
             UpdateControlStates()
 
-            GetTextBox88.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
+            GetBackupCurrentDirectoryTextBox.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
             GetTextBox35.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
             GetCheckBox32.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103805), String.Empty)
             GetCheckBox31.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103701), String.Empty)
@@ -393,7 +383,7 @@ Partial Public Class F_Setup
                 AddHandler GetButton38.Click, AddressOf BrowseDatabaseFolder
                 AddHandler GetButton36.Click, AddressOf BrowseSecondaryFolder
                 AddHandler GetCheckBox32.CheckedChanged, AddressOf RefreshDependentControls
-                AddHandler GetTextBox88.KeyPress, AddressOf TextKeyEnterToTab4
+                AddHandler GetBackupCurrentDirectoryTextBox.KeyPress, AddressOf TextKeyEnterToTab4
                 AddHandler GetTextBox35.KeyPress, AddressOf TextKeyEnterToTab5
                 AddHandler GetNumericUpDown28.KeyDown, AddressOf NumericKeyEnterToTab2
                 AddHandler GetNumericUpDown28.Enter, AddressOf NumericSelect2
@@ -410,7 +400,7 @@ Partial Public Class F_Setup
                 AddHandler GetRadioButton45.KeyDown, AddressOf ComboKeyEnterToTab10
                 AddHandler GetButton71.Click, AddressOf PurgeAndLoadThirdParty
                 AddHandler GetButton70.Click, AddressOf ExportBddLog
-                AddHandler GetButton91.Click, AddressOf ResetImportStatus
+                AddHandler GetResetImportStatusButton.Click, AddressOf ResetImportStatus
                 AddHandler GetCheckBox90.KeyDown, AddressOf ComboFirstKeyEnterToTab
                 AddHandler GetCheckBox66.KeyDown, AddressOf ComboSecondKeyEnterToTab
                 AddHandler GetNumericUpDown89.KeyDown, AddressOf NumericKeyEnterToTab
@@ -445,9 +435,9 @@ Partial Public Class F_Setup
             ' looks nodes up by this key.
             F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage06.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179873)), StringDecoder.DecodeString(-1934179900))
 
-            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage92.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179860)), StringDecoder.DecodeString(-1934179945))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetConnectionTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179860)), StringDecoder.DecodeString(-1934179945))
 
-            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage93.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179919)), StringDecoder.DecodeString(-1934179932))
+            F.GetBufferedTreeView04.Nodes.Add(F.GetBackupTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179919)), StringDecoder.DecodeString(-1934179932))
 
             F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage40.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180275)), StringDecoder.DecodeString(-1934180238))
 
@@ -491,7 +481,7 @@ Partial Public Class F_Setup
 
             F.GetLabel16.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179413))
 
-            F.GetLabel94.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098739))
+            F.GetPasswordLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098739))
 
             F.GetCheckBox14.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098703))
 
@@ -564,7 +554,7 @@ Partial Public Class F_Setup
 
             F.GetLabel72.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178510))
 
-            F.GetButton91.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178343))
+            F.GetResetImportStatusButton.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178343))
 
             F.GetDisablePerfoDBCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178356))
 
