@@ -105,9 +105,9 @@ Partial Public Class BudgetProvInputForm
         Me.BtnEnd.Visible = False
 
         'Deselectionne les boutons menus des catégories
-        F_BPLinked.ToolbarButtonOne.Enabled = False
+        F_BPLinked.Btn_BP_Add.Enabled = False
         ' Both items are re-enabled in FORM_FormClosed.
-        F_BPLinked.ChartMenuItemThree.Enabled = False
+        F_BPLinked.M_BP_Add.Enabled = False
 
         'Affance la taille original du formulaire
         Me.Size = New Drawing.Size(iFormWidthManual, iFormHeightManual)
@@ -337,8 +337,8 @@ Partial Public Class BudgetProvInputForm
       CloseFormTopMost(sender, oHandleParent, False)
 
       'Activation des bouton menus des catégories
-      F_BPLinked.ToolbarButtonOne.Enabled = True
-      F_BPLinked.ChartMenuItemThree.Enabled = True
+      F_BPLinked.Btn_BP_Add.Enabled = True
+      F_BPLinked.M_BP_Add.Enabled = True
 
       'enleve les données du dataset
       If Not oDataSetMain Is Nothing Then
@@ -1242,7 +1242,7 @@ Partial Public Class BudgetProvInputForm
                   End If
 
                   'Date utilisée suivant le formulaire
-                  If Me.F_BPLinked.ToolbarComboBoxThree.SelectedIndex = 0 Then
+                  If Me.F_BPLinked.CB_BP_DateReference.SelectedIndex = 0 Then
                     stFOVAccount = CST_SQLVAR_ACCOUNT_DATE
                   Else
                     stFOVAccount = CST_SQLVAR_ACCOUNT_DATE_VALUE

@@ -44,9 +44,9 @@ Partial Public Class BudgetProvisionForm
             If Not bLoadCategorieTree Then
                 ' The label is shown exactly when the all-checked test returned False, meaning a
                 ' category filter is in effect.
-                ToolbarLabelFour.Visible = True
+                L_BP_Filter.Visible = True
             Else
-                ToolbarLabelFour.Visible = False
+                L_BP_Filter.Visible = False
             End If
 
 
@@ -152,11 +152,11 @@ Partial Public Class BudgetProvisionForm
 
                     ' Before to begin the conversion, we need to determine in fonction of the period choice 
                     ' which period we need to add to oDate
-                    If OptionRadioTwo.Checked Then
+                    If RB_BP_ByMonth.Checked Then
                         oBudgetGroupType = BudgetGroupType.Monthly
                     End If
 
-                    If OptionRadioOne.Checked Then
+                    If RB_BP_ByQuarter.Checked Then
                         oBudgetGroupType = BudgetGroupType.Quarterly
                     End If
 
@@ -199,7 +199,7 @@ Partial Public Class BudgetProvisionForm
 
                     ' The combo choice selects which grouping field is spliced into the realized
                     ' queries and passed to the period function.
-                    If ToolbarComboBoxThree.SelectedIndex = 0 Then
+                    If CB_BP_DateReference.SelectedIndex = 0 Then
                         sSqlGroupBudCatChild = StringLookup.ap(-1076511327)
                     Else
                         sSqlGroupBudCatChild = StringLookup.ap(-1076511301)
@@ -438,7 +438,7 @@ Partial Public Class BudgetProvisionForm
 
 
                     ' now if charts is requiered start to fill series , axis, ..
-                    If FilterCheckBoxTwo.Checked Then
+                    If CB_BP_DisplayDelta.Checked Then
 
                         ' solid line
                         Dim myCurve7 As LineItem = oGraph.AddCurve(StringLookup.ap(-1076523178), adRes, adDiffBal, ColorGraphLineSelect, SymbolType.Square)
@@ -449,7 +449,7 @@ Partial Public Class BudgetProvisionForm
                         myCurve7.IsY2Axis = True
 
                     End If
-                    If FilterCheckBoxOne.Checked Then
+                    If CB_BP_DisplayDeltaCumul.Checked Then
 
                         ' cumulated line
                         Dim oLI As LineItem = oGraph.AddCurve(StringLookup.ap(-1076523158), adRes, adTotalDiffBal, ColorGraphLineValue, SymbolType.Square)
@@ -529,7 +529,7 @@ Partial Public Class BudgetProvisionForm
                             ' When a difference curve is shown, the Y2 axis takes the right side,
                             ' so Y tics are not mirrored there. Without curves, Y2 is hidden and Y
                             ' tics are mirrored.
-                            If FilterCheckBoxTwo.Checked OrElse FilterCheckBoxOne.Checked Then
+                            If CB_BP_DisplayDelta.Checked OrElse CB_BP_DisplayDeltaCumul.Checked Then
                                 .MinorTic.IsOpposite = False
                                 .MajorTic.IsOpposite = False
                             Else
@@ -553,7 +553,7 @@ Partial Public Class BudgetProvisionForm
                         oY2Axis = .Y2Axis
                         ' Y2 is shown only when at least one difference curve was added, matching
                         ' the checks that add them.
-                        If FilterCheckBoxTwo.Checked OrElse FilterCheckBoxOne.Checked Then
+                        If CB_BP_DisplayDelta.Checked OrElse CB_BP_DisplayDeltaCumul.Checked Then
                             With oY2Axis
                                 ' active hidden axis
                                 .IsVisible = True

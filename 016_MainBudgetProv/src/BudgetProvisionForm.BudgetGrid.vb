@@ -37,7 +37,7 @@ Partial Public Class BudgetProvisionForm
                 End If
                 TGV = TGV_BuildTGVBP()
 
-                TGV.ContextMenuStrip = Me.ChartContextMenu
+                TGV.ContextMenuStrip = Me.ContextMenu_BP
                 TGV.ShowLines = False
 
                 AddHandler TGV.ColumnWidthChanged, AddressOf Me.SaveColumnWidth
@@ -71,7 +71,7 @@ Partial Public Class BudgetProvisionForm
                 TGV.Nodes.Clear()
                 ' The reused grid keeps its columns, so only the first header is refreshed to
                 ' match the grouping choice.
-                TGV.Columns(0).HeaderText = Me.ToolbarComboBoxTwo.SelectedItem.ToString
+                TGV.Columns(0).HeaderText = Me.CB_BP_GroupingBy.SelectedItem.ToString
 
             End If
 
@@ -94,7 +94,7 @@ Partial Public Class BudgetProvisionForm
                             iCatLevel = 4
                         End If
 
-                        Call TGV_BuildTreeCat(iTree, TGV.Nodes, CType(ToolbarComboBoxTwo.SelectedIndex, BudgetGroupingBy), bFlagDevise, _
+                        Call TGV_BuildTreeCat(iTree, TGV.Nodes, CType(CB_BP_GroupingBy.SelectedIndex, BudgetGroupingBy), bFlagDevise, _
                                           BudgetType.Provisionnel, _
                                           New Date(Me._budgetHolder.iYear, 1, 1), New Date(Me._budgetHolder.iYear, 12, 31))
 
@@ -106,7 +106,7 @@ Partial Public Class BudgetProvisionForm
                         ' Totals roll up from the deepest level to the root, so each parent sums
                         ' children that already hold their own totals.
                         For i As Integer = iMonthStartMax To 1 Step -1
-                            Call ApplyGroupTraversal(TGV, TGV.Nodes, CType(ToolbarComboBoxTwo.SelectedIndex, BudgetGroupingBy), i, iYear)
+                            Call ApplyGroupTraversal(TGV, TGV.Nodes, CType(CB_BP_GroupingBy.SelectedIndex, BudgetGroupingBy), i, iYear)
                         Next
 
 
@@ -114,7 +114,7 @@ Partial Public Class BudgetProvisionForm
                         ' expansion; other groupings stay collapsed.
                         If BPSetting.stParametersSaved1 = String.Empty OrElse stNodeExpandText = String.Empty Then
 
-                            Select Case ToolbarComboBoxTwo.SelectedIndex
+                            Select Case CB_BP_GroupingBy.SelectedIndex
 
                                 Case BudgetGroupingBy.Type, BudgetGroupingBy.Category
 

@@ -86,12 +86,12 @@ Partial Public Class BudgetProvisionForm
         Try
             Dim stLabelDate As String = String.Empty
 
-            If OptionRadioTwo.Checked = True Then
+            If RB_BP_ByMonth.Checked = True Then
                 stLabelDate = DateTime.FromOADate(value).ToString("MMM. yyyy")
             End If
             ' This test runs after the month test, so if both radios are checked the quarter text
             ' wins; if neither is, the result is empty.
-            If OptionRadioOne.Checked = True Then
+            If RB_BP_ByQuarter.Checked = True Then
                 Dim stQ As String = oRM.GetString("L_QUARTER")
                 ' For quarter-start months, month 1 gives 1, 4 gives 2, 7 gives 3, and 10 gives
                 ' Floor(11 / 3) + 1 = 4.
@@ -196,11 +196,11 @@ Partial Public Class BudgetProvisionForm
                                 ' The bar's X value is the first day of the period.
                                 Dim oDate As DateTime = DateTime.FromOADate(oBarItemRev.Points(iPt).X)
                                 Dim odateMax As DateTime
-                                If OptionRadioTwo.Checked = True Then
+                                If RB_BP_ByMonth.Checked = True Then
                                     ' If the period starts on the 1st of a 31-day month, this
                                     ' gives the 31st of that month.
                                     odateMax = oDate.AddMonths(1).AddDays(-1)
-                                ElseIf OptionRadioOne.Checked = True Then
+                                ElseIf RB_BP_ByQuarter.Checked = True Then
                                     ' If the quarter starts on the 1st of month 4, this gives the
                                     ' last day of month 6. If neither radio is checked, odateMax
                                     ' keeps its default value.
@@ -218,7 +218,7 @@ Partial Public Class BudgetProvisionForm
 
                                 Budget_GoToAccountBook(oBudgetTag, _
                                                        BudgetGroupingBy.GROUPING_DATE, _
-                                                       ToolbarComboBoxThree.SelectedIndex.ToString, _
+                                                       CB_BP_DateReference.SelectedIndex.ToString, _
                                                        False, 0, 0, bIsListAccount, stListAccount, False, Nothing)
 
 
@@ -245,17 +245,17 @@ Partial Public Class BudgetProvisionForm
         Try
             ' If neither radio is checked, this keeps the enum's default value.
             Dim oGroupingType As BudgetGroupType
-            If OptionRadioTwo.Checked = True Then
+            If RB_BP_ByMonth.Checked = True Then
                 oGroupingType = BudgetGroupType.GROUPING_MONTH
             End If
 
-            If OptionRadioOne.Checked = True Then
+            If RB_BP_ByQuarter.Checked = True Then
                 oGroupingType = BudgetGroupType.GROUPING_QUARTER
             End If
 
-            ' The order is grouping|FilterCheckBoxTwo|FilterCheckBoxOne, and code that reads the
+            ' The order is grouping|CB_BP_DisplayDelta|CB_BP_DisplayDeltaCumul, and code that reads the
             ' saved criteria must split it in this order.
-            Return oGroupingType & "|" & Get_BoolToSQL(FilterCheckBoxTwo.Checked) & "|" & Get_BoolToSQL(FilterCheckBoxOne.Checked)
+            Return oGroupingType & "|" & Get_BoolToSQL(CB_BP_DisplayDelta.Checked) & "|" & Get_BoolToSQL(CB_BP_DisplayDeltaCumul.Checked)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "", MessageBoxButtons.OK, MessageBoxIcon.None)
             Return "GROUPING_MONTH|0|0"
@@ -267,7 +267,7 @@ Partial Public Class BudgetProvisionForm
         If Me.IsHandleCreated = True AndAlso BRVariable.bGlobalInProgress = False Then
             ' CheckedChanged fires for the radio losing its check as well, and testing Checked
             ' means only one refresh runs per switch.
-            If OptionRadioOne.Checked = True Then
+            If RB_BP_ByQuarter.Checked = True Then
                 SetXml_KeyValue(sBudget_GroupingCriteria, Get_GraphCriteria, "")
                 BPSetting.bNeedUpdateModBPGraph = True
                 RefreshBudgetGraph(BPSetting.bNeedUpdateModBPGraph)
@@ -276,7 +276,7 @@ Partial Public Class BudgetProvisionForm
     End Sub
     Private Sub OnMonthChecked(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.IsHandleCreated = True AndAlso BRVariable.bGlobalInProgress = False Then
-            If OptionRadioTwo.Checked = True Then
+            If RB_BP_ByMonth.Checked = True Then
                 SetXml_KeyValue(sBudget_GroupingCriteria, Get_GraphCriteria, "")
                 BPSetting.bNeedUpdateModBPGraph = True
                 RefreshBudgetGraph(BPSetting.bNeedUpdateModBPGraph)

@@ -236,7 +236,7 @@ lbl_PluginDone:         Update_PluginDone(cPLUGIN_NAME)
                                 _GroupMin = 4
                             End If
                             For i As Integer = _GroupMin To 1 Step -1
-                                ApplyGroupTraversal(oTGV, oTGV.Nodes, CType(Me.ToolbarComboBoxTwo.SelectedIndex, BddMod.BudgetGroupingBy), i, Me._budgetHolder.iYear)
+                                ApplyGroupTraversal(oTGV, oTGV.Nodes, CType(Me.CB_BP_GroupingBy.SelectedIndex, BddMod.BudgetGroupingBy), i, Me._budgetHolder.iYear)
                             Next
                             'FIN XXX YYY Refresh Sum Cat and Sum Sub Cat
                             '------------------------------------------------
@@ -338,7 +338,7 @@ lbl_PluginDone:         Update_PluginDone(cPLUGIN_NAME)
             If st_NumAccount.Split(","c).Length > 1 Then b_IsMultiAcc = True
             ' Both year bounds come from the row's start date, so the account book covers that one
             ' year.
-            Budget_GoToAccountBook(_Tag, CType(Me.ToolbarComboBoxTwo.SelectedIndex, BddMod.BudgetGroupingBy), Me.ToolbarComboBoxThree.SelectedIndex.ToString, True, _Tag.dDateMin.Year, _Tag.dDateMin.Year, b_IsMultiAcc, st_NumAccount, False, Nothing)
+            Budget_GoToAccountBook(_Tag, CType(Me.CB_BP_GroupingBy.SelectedIndex, BddMod.BudgetGroupingBy), Me.CB_BP_DateReference.SelectedIndex.ToString, True, _Tag.dDateMin.Year, _Tag.dDateMin.Year, b_IsMultiAcc, st_NumAccount, False, Nothing)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, cPLUGIN_NAME, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

@@ -9,58 +9,58 @@ Partial Class BudgetProvisionForm
         Me._components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Me.MainToolStrip = New System.Windows.Forms.ToolStrip()
-        Me.ToggleButtonOne = New System.Windows.Forms.ToolStripButton()
-        Me.ToggleButtonTwo = New System.Windows.Forms.ToolStripButton()
-        Me.ToolbarComboBoxOne = New System.Windows.Forms.ToolStripComboBox()
-        Me.ToolbarButtonOne = New System.Windows.Forms.ToolStripButton()
-        Me.ToolbarButtonSeven = New System.Windows.Forms.ToolStripButton()
-        Me.ToolbarButtonEight = New System.Windows.Forms.ToolStripButton()
-        Me.ToolbarButtonTwo = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Grid = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Graph = New System.Windows.Forms.ToolStripButton()
+        Me.CB_BP_Budget = New System.Windows.Forms.ToolStripComboBox()
+        Me.Btn_BP_Add = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Modify = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Editor = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Generate = New System.Windows.Forms.ToolStripButton()
         Me.ToolbarSeparatorOne = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolbarButtonFour = New System.Windows.Forms.ToolStripButton()
-        Me.ToolbarButtonFive = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Collapse = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Expand = New System.Windows.Forms.ToolStripButton()
         Me.ToolbarSeparatorTwo = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolbarButtonSix = New System.Windows.Forms.ToolStripButton()
-        Me.ToolbarButtonThree = New System.Windows.Forms.ToolStripButton()
-        Me.DropDownButton = New System.Windows.Forms.ToolStripDropDownButton()
-        Me.MenuItemOne = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuItemTwo = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolbarDropDownButton = New System.Windows.Forms.ToolStripDropDownButton()
-        Me.MenuItemEight = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuItemNine = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuItemTen = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuItemEleven = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolbarTextBox = New System.Windows.Forms.ToolStripTextBox()
-        Me.ToolbarComboBoxThree = New System.Windows.Forms.ToolStripComboBox()
-        Me.ToolbarLabelThree = New System.Windows.Forms.ToolStripLabel()
-        Me.ToolbarComboBoxTwo = New System.Windows.Forms.ToolStripComboBox()
-        Me.ToolbarLabelOne = New System.Windows.Forms.ToolStripLabel()
-        Me.ToolbarLabelFour = New System.Windows.Forms.ToolStripLabel()
-        Me.ToolbarLabelTwo = New System.Windows.Forms.ToolStripLabel()
+        Me.Btn_BP_Refresh = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Calc = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_BP_Column = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.M_BP_ColumnDisplay = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_ColumnReset = New System.Windows.Forms.ToolStripMenuItem()
+        Me.Btn_BP_Print = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.M_BP_PrintProfile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_PageSetup = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_PrintPreview = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_Print = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TB_BP_PrintTitle = New System.Windows.Forms.ToolStripTextBox()
+        Me.CB_BP_DateReference = New System.Windows.Forms.ToolStripComboBox()
+        Me.L_BP_DateReference = New System.Windows.Forms.ToolStripLabel()
+        Me.CB_BP_GroupingBy = New System.Windows.Forms.ToolStripComboBox()
+        Me.L_BP_GroupingBy = New System.Windows.Forms.ToolStripLabel()
+        Me.L_BP_Filter = New System.Windows.Forms.ToolStripLabel()
+        Me.L_BP_CurrencyAlert = New System.Windows.Forms.ToolStripLabel()
         Me.OuterSplitContainer = New System.Windows.Forms.SplitContainer()
         Me.InnerSplitContainer = New System.Windows.Forms.SplitContainer()
-        Me.FilterCheckBoxOne = New System.Windows.Forms.CheckBox()
-        Me.FilterCheckBoxTwo = New System.Windows.Forms.CheckBox()
+        Me.CB_BP_DisplayDeltaCumul = New System.Windows.Forms.CheckBox()
+        Me.CB_BP_DisplayDelta = New System.Windows.Forms.CheckBox()
         Me.OptionsGroupBox = New System.Windows.Forms.GroupBox()
-        Me.OptionRadioOne = New System.Windows.Forms.RadioButton()
-        Me.OptionRadioTwo = New System.Windows.Forms.RadioButton()
+        Me.RB_BP_ByQuarter = New System.Windows.Forms.RadioButton()
+        Me.RB_BP_ByMonth = New System.Windows.Forms.RadioButton()
         Me.DataGrid = New System.Windows.Forms.DataGridView()
-        Me.GridTextColumnOne = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.GridTextColumnTwo = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.GridTextColumnThree = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.GridTextColumnFour = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_BP_Name = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_BP_Forecast = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_BP_Real = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_BP_Delta = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.ChartControl = New ZedGraph.ZedGraphControl()
-        Me.ChartContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-        Me.ToolbarMenuItemSix = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ChartSeparatorOne = New System.Windows.Forms.ToolStripSeparator()
-        Me.ChartMenuItemOne = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ChartMenuItemTwo = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ChartSeparatorTwo = New System.Windows.Forms.ToolStripSeparator()
-        Me.ChartMenuItemThree = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolbarMenuItemSeven = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ChartMenuItemFour = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolbarSeparatorThree = New System.Windows.Forms.ToolStripSeparator()
-        Me.ChartMenuItemFive = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ContextMenu_BP = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.M_BP_Modify = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_Separator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.M_BP_Collapse = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_Expand = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_Separator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.M_BP_Add = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_Editor = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_Generate = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_BP_Separator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.M_BP_Delete = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpProviderComponent = New System.Windows.Forms.HelpProvider()
         Me.MainPanel = New System.Windows.Forms.Panel()
         Me.MainToolStrip.SuspendLayout()
@@ -74,79 +74,79 @@ Partial Class BudgetProvisionForm
         Me.InnerSplitContainer.SuspendLayout()
         Me.OptionsGroupBox.SuspendLayout()
         CType(Me.DataGrid, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.ChartContextMenu.SuspendLayout()
+        Me.ContextMenu_BP.SuspendLayout()
         Me.SuspendLayout()
         '
         'MainToolStrip
         '
         Me.MainToolStrip.AutoSize = False
         Me.MainToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.MainToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToggleButtonOne, Me.ToggleButtonTwo, Me.ToolbarComboBoxOne, Me.ToolbarButtonOne, Me.ToolbarButtonSeven, Me.ToolbarButtonEight, Me.ToolbarButtonTwo, Me.ToolbarSeparatorOne, Me.ToolbarButtonFour, Me.ToolbarButtonFive, Me.ToolbarSeparatorTwo, Me.ToolbarButtonSix, Me.ToolbarButtonThree, Me.DropDownButton, Me.ToolbarDropDownButton, Me.ToolbarComboBoxThree, Me.ToolbarLabelThree, Me.ToolbarComboBoxTwo, Me.ToolbarLabelOne, Me.ToolbarLabelFour, Me.ToolbarLabelTwo})
+        Me.MainToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_BP_Grid, Me.Btn_BP_Graph, Me.CB_BP_Budget, Me.Btn_BP_Add, Me.Btn_BP_Modify, Me.Btn_BP_Editor, Me.Btn_BP_Generate, Me.ToolbarSeparatorOne, Me.Btn_BP_Collapse, Me.Btn_BP_Expand, Me.ToolbarSeparatorTwo, Me.Btn_BP_Refresh, Me.Btn_BP_Calc, Me.Btn_BP_Column, Me.Btn_BP_Print, Me.CB_BP_DateReference, Me.L_BP_DateReference, Me.CB_BP_GroupingBy, Me.L_BP_GroupingBy, Me.L_BP_Filter, Me.L_BP_CurrencyAlert})
         Me.MainToolStrip.Location = New System.Drawing.Point(0, 0)
         Me.MainToolStrip.Name = "Panel1"
         Me.MainToolStrip.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.MainToolStrip.Size = New System.Drawing.Size(964, 25)
         Me.MainToolStrip.TabIndex = 1
         '
-        'ToggleButtonOne
+        'Btn_BP_Grid
         '
-        Me.ToggleButtonOne.CheckOnClick = True
-        Me.ToggleButtonOne.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToggleButtonOne.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToggleButtonOne.Name = "B_effacer"
-        Me.ToggleButtonOne.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToggleButtonOne.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Grid.CheckOnClick = True
+        Me.Btn_BP_Grid.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Grid.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Grid.Name = "B_effacer"
+        Me.Btn_BP_Grid.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Grid.Size = New System.Drawing.Size(23, 22)
         '
-        'ToggleButtonTwo
+        'Btn_BP_Graph
         '
-        Me.ToggleButtonTwo.CheckOnClick = True
-        Me.ToggleButtonTwo.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToggleButtonTwo.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToggleButtonTwo.Margin = New System.Windows.Forms.Padding(0, 1, 6, 2)
-        Me.ToggleButtonTwo.Name = "B_sauve"
-        Me.ToggleButtonTwo.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToggleButtonTwo.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Graph.CheckOnClick = True
+        Me.Btn_BP_Graph.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Graph.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Graph.Margin = New System.Windows.Forms.Padding(0, 1, 6, 2)
+        Me.Btn_BP_Graph.Name = "B_sauve"
+        Me.Btn_BP_Graph.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Graph.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolbarComboBoxOne
+        'CB_BP_Budget
         '
-        Me.ToolbarComboBoxOne.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ToolbarComboBoxOne.MaxDropDownItems = 30
-        Me.ToolbarComboBoxOne.Name = "TC_version"
-        Me.ToolbarComboBoxOne.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarComboBoxOne.Size = New System.Drawing.Size(100, 25)
+        Me.CB_BP_Budget.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_BP_Budget.MaxDropDownItems = 30
+        Me.CB_BP_Budget.Name = "TC_version"
+        Me.CB_BP_Budget.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.CB_BP_Budget.Size = New System.Drawing.Size(100, 25)
         '
-        'ToolbarButtonOne
+        'Btn_BP_Add
         '
-        Me.ToolbarButtonOne.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarButtonOne.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarButtonOne.Margin = New System.Windows.Forms.Padding(6, 1, 0, 2)
-        Me.ToolbarButtonOne.Name = "B_zoomA"
-        Me.ToolbarButtonOne.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarButtonOne.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Add.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Add.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Add.Margin = New System.Windows.Forms.Padding(6, 1, 0, 2)
+        Me.Btn_BP_Add.Name = "B_zoomA"
+        Me.Btn_BP_Add.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Add.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolbarButtonSeven
+        'Btn_BP_Modify
         '
-        Me.ToolbarButtonSeven.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarButtonSeven.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarButtonSeven.Name = "B_zoomR"
-        Me.ToolbarButtonSeven.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarButtonSeven.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Modify.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Modify.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Modify.Name = "B_zoomR"
+        Me.Btn_BP_Modify.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Modify.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolbarButtonEight
+        'Btn_BP_Editor
         '
-        Me.ToolbarButtonEight.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarButtonEight.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarButtonEight.Name = "B_AV_copy"
-        Me.ToolbarButtonEight.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarButtonEight.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Editor.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Editor.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Editor.Name = "B_AV_copy"
+        Me.Btn_BP_Editor.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Editor.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolbarButtonTwo
+        'Btn_BP_Generate
         '
-        Me.ToolbarButtonTwo.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarButtonTwo.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarButtonTwo.Name = "B_MAJ_ANO"
-        Me.ToolbarButtonTwo.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarButtonTwo.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Generate.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Generate.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Generate.Name = "B_MAJ_ANO"
+        Me.Btn_BP_Generate.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Generate.Size = New System.Drawing.Size(23, 22)
         '
         'ToolbarSeparatorOne
         '
@@ -155,21 +155,21 @@ Partial Class BudgetProvisionForm
         Me.ToolbarSeparatorOne.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
         Me.ToolbarSeparatorOne.Size = New System.Drawing.Size(6, 25)
         '
-        'ToolbarButtonFour
+        'Btn_BP_Collapse
         '
-        Me.ToolbarButtonFour.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarButtonFour.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarButtonFour.Name = "B_copie"
-        Me.ToolbarButtonFour.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarButtonFour.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Collapse.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Collapse.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Collapse.Name = "B_copie"
+        Me.Btn_BP_Collapse.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Collapse.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolbarButtonFive
+        'Btn_BP_Expand
         '
-        Me.ToolbarButtonFive.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarButtonFive.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarButtonFive.Name = "B_coller"
-        Me.ToolbarButtonFive.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarButtonFive.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Expand.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Expand.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Expand.Name = "B_coller"
+        Me.Btn_BP_Expand.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Expand.Size = New System.Drawing.Size(23, 22)
         '
         'ToolbarSeparatorTwo
         '
@@ -178,126 +178,126 @@ Partial Class BudgetProvisionForm
         Me.ToolbarSeparatorTwo.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
         Me.ToolbarSeparatorTwo.Size = New System.Drawing.Size(6, 25)
         '
-        'ToolbarButtonSix
+        'Btn_BP_Refresh
         '
-        Me.ToolbarButtonSix.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarButtonSix.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarButtonSix.Name = "TB_previous"
-        Me.ToolbarButtonSix.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
-        Me.ToolbarButtonSix.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Refresh.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Refresh.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Refresh.Name = "TB_previous"
+        Me.Btn_BP_Refresh.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
+        Me.Btn_BP_Refresh.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolbarButtonThree
+        'Btn_BP_Calc
         '
-        Me.ToolbarButtonThree.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarButtonThree.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarButtonThree.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarButtonThree.Name = "TB_next"
-        Me.ToolbarButtonThree.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_BP_Calc.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.Btn_BP_Calc.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Calc.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Calc.Name = "TB_next"
+        Me.Btn_BP_Calc.Size = New System.Drawing.Size(23, 22)
         '
-        'DropDownButton
+        'Btn_BP_Column
         '
-        Me.DropDownButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.DropDownButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.DropDownButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuItemOne, Me.MenuItemTwo})
-        Me.DropDownButton.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.DropDownButton.Name = "B_modepb"
-        Me.DropDownButton.Size = New System.Drawing.Size(13, 22)
+        Me.Btn_BP_Column.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.Btn_BP_Column.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Column.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_BP_ColumnDisplay, Me.M_BP_ColumnReset})
+        Me.Btn_BP_Column.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Column.Name = "B_modepb"
+        Me.Btn_BP_Column.Size = New System.Drawing.Size(13, 22)
         '
-        'MenuItemOne
+        'M_BP_ColumnDisplay
         '
-        Me.MenuItemOne.Name = "TM_annee"
-        Me.MenuItemOne.Size = New System.Drawing.Size(257, 22)
-        Me.MenuItemOne.Text = "Budget par rapport à l'année (mois $)"
+        Me.M_BP_ColumnDisplay.Name = "TM_annee"
+        Me.M_BP_ColumnDisplay.Size = New System.Drawing.Size(257, 22)
+        Me.M_BP_ColumnDisplay.Text = "Budget par rapport à l'année (mois $)"
         '
-        'MenuItemTwo
+        'M_BP_ColumnReset
         '
-        Me.MenuItemTwo.Name = "TM_dept"
-        Me.MenuItemTwo.Size = New System.Drawing.Size(257, 22)
-        Me.MenuItemTwo.Text = "Budget par année suivant le département"
+        Me.M_BP_ColumnReset.Name = "TM_dept"
+        Me.M_BP_ColumnReset.Size = New System.Drawing.Size(257, 22)
+        Me.M_BP_ColumnReset.Text = "Budget par année suivant le département"
         '
-        'ToolbarDropDownButton
+        'Btn_BP_Print
         '
-        Me.ToolbarDropDownButton.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarDropDownButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolbarDropDownButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuItemEight, Me.MenuItemNine, Me.MenuItemTen, Me.MenuItemEleven, Me.ToolbarTextBox})
-        Me.ToolbarDropDownButton.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolbarDropDownButton.Margin = New System.Windows.Forms.Padding(0, 1, 5, 2)
-        Me.ToolbarDropDownButton.Name = "B_filter"
-        Me.ToolbarDropDownButton.Size = New System.Drawing.Size(13, 22)
+        Me.Btn_BP_Print.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.Btn_BP_Print.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_BP_Print.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_BP_PrintProfile, Me.M_BP_PageSetup, Me.M_BP_PrintPreview, Me.M_BP_Print, Me.TB_BP_PrintTitle})
+        Me.Btn_BP_Print.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_BP_Print.Margin = New System.Windows.Forms.Padding(0, 1, 5, 2)
+        Me.Btn_BP_Print.Name = "B_filter"
+        Me.Btn_BP_Print.Size = New System.Drawing.Size(13, 22)
         '
-        'MenuItemEight
+        'M_BP_PrintProfile
         '
-        Me.MenuItemEight.Name = "TM_reinit"
-        Me.MenuItemEight.Size = New System.Drawing.Size(220, 22)
-        Me.MenuItemEight.Text = "Réinit filtre"
+        Me.M_BP_PrintProfile.Name = "TM_reinit"
+        Me.M_BP_PrintProfile.Size = New System.Drawing.Size(220, 22)
+        Me.M_BP_PrintProfile.Text = "Réinit filtre"
         '
-        'MenuItemNine
+        'M_BP_PageSetup
         '
-        Me.MenuItemNine.Name = "TM_u_reinit"
-        Me.MenuItemNine.Size = New System.Drawing.Size(220, 22)
-        Me.MenuItemNine.Text = "<R> : réinitialiser la recherche"
+        Me.M_BP_PageSetup.Name = "TM_u_reinit"
+        Me.M_BP_PageSetup.Size = New System.Drawing.Size(220, 22)
+        Me.M_BP_PageSetup.Text = "<R> : réinitialiser la recherche"
         '
-        'MenuItemTen
+        'M_BP_PrintPreview
         '
-        Me.MenuItemTen.Name = "TM_switchT1"
-        Me.MenuItemTen.Size = New System.Drawing.Size(220, 22)
-        Me.MenuItemTen.Text = "<T> : switch TypeC1 <=> TypeC2"
+        Me.M_BP_PrintPreview.Name = "TM_switchT1"
+        Me.M_BP_PrintPreview.Size = New System.Drawing.Size(220, 22)
+        Me.M_BP_PrintPreview.Text = "<T> : switch TypeC1 <=> TypeC2"
         '
-        'MenuItemEleven
+        'M_BP_Print
         '
-        Me.MenuItemEleven.Name = "TM_switchT2"
-        Me.MenuItemEleven.Size = New System.Drawing.Size(220, 22)
-        Me.MenuItemEleven.Text = "<É> : switch Type1 <=> Type2"
+        Me.M_BP_Print.Name = "TM_switchT2"
+        Me.M_BP_Print.Size = New System.Drawing.Size(220, 22)
+        Me.M_BP_Print.Text = "<É> : switch Type1 <=> Type2"
         '
-        'ToolbarTextBox
+        'TB_BP_PrintTitle
         '
-        Me.ToolbarTextBox.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.ToolbarTextBox.Name = "TB_filtre"
-        Me.ToolbarTextBox.Size = New System.Drawing.Size(160, 16)
+        Me.TB_BP_PrintTitle.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TB_BP_PrintTitle.Name = "TB_filtre"
+        Me.TB_BP_PrintTitle.Size = New System.Drawing.Size(160, 16)
         '
-        'ToolbarComboBoxThree
+        'CB_BP_DateReference
         '
-        Me.ToolbarComboBoxThree.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarComboBoxThree.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ToolbarComboBoxThree.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
-        Me.ToolbarComboBoxThree.Name = "TC_typeBudget"
-        Me.ToolbarComboBoxThree.Size = New System.Drawing.Size(120, 25)
+        Me.CB_BP_DateReference.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.CB_BP_DateReference.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_BP_DateReference.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
+        Me.CB_BP_DateReference.Name = "TC_typeBudget"
+        Me.CB_BP_DateReference.Size = New System.Drawing.Size(120, 25)
         '
-        'ToolbarLabelThree
+        'L_BP_DateReference
         '
-        Me.ToolbarLabelThree.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarLabelThree.Name = "B_Ana"
-        Me.ToolbarLabelThree.Size = New System.Drawing.Size(85, 22)
-        Me.ToolbarLabelThree.Text = "Budget analytique"
+        Me.L_BP_DateReference.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.L_BP_DateReference.Name = "B_Ana"
+        Me.L_BP_DateReference.Size = New System.Drawing.Size(85, 22)
+        Me.L_BP_DateReference.Text = "Budget analytique"
         '
-        'ToolbarComboBoxTwo
+        'CB_BP_GroupingBy
         '
-        Me.ToolbarComboBoxTwo.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarComboBoxTwo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ToolbarComboBoxTwo.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
-        Me.ToolbarComboBoxTwo.Name = "TC_divType"
-        Me.ToolbarComboBoxTwo.Size = New System.Drawing.Size(170, 25)
+        Me.CB_BP_GroupingBy.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.CB_BP_GroupingBy.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_BP_GroupingBy.Margin = New System.Windows.Forms.Padding(1, 0, 20, 0)
+        Me.CB_BP_GroupingBy.Name = "TC_divType"
+        Me.CB_BP_GroupingBy.Size = New System.Drawing.Size(170, 25)
         '
-        'ToolbarLabelOne
+        'L_BP_GroupingBy
         '
-        Me.ToolbarLabelOne.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolbarLabelOne.Margin = New System.Windows.Forms.Padding(20, 1, 0, 2)
-        Me.ToolbarLabelOne.Name = "L_version"
-        Me.ToolbarLabelOne.Size = New System.Drawing.Size(73, 22)
-        Me.ToolbarLabelOne.Text = "Budget para :"
+        Me.L_BP_GroupingBy.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.L_BP_GroupingBy.Margin = New System.Windows.Forms.Padding(20, 1, 0, 2)
+        Me.L_BP_GroupingBy.Name = "L_version"
+        Me.L_BP_GroupingBy.Size = New System.Drawing.Size(73, 22)
+        Me.L_BP_GroupingBy.Text = "Budget para :"
         '
-        'ToolbarLabelFour
+        'L_BP_Filter
         '
-        Me.ToolbarLabelFour.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
-        Me.ToolbarLabelFour.Name = "L_a_champ"
-        Me.ToolbarLabelFour.Size = New System.Drawing.Size(33, 15)
-        Me.ToolbarLabelFour.Text = "Poste"
+        Me.L_BP_Filter.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
+        Me.L_BP_Filter.Name = "L_a_champ"
+        Me.L_BP_Filter.Size = New System.Drawing.Size(33, 15)
+        Me.L_BP_Filter.Text = "Poste"
         '
-        'ToolbarLabelTwo
+        'L_BP_CurrencyAlert
         '
-        Me.ToolbarLabelTwo.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
-        Me.ToolbarLabelTwo.Name = "L_agregat"
-        Me.ToolbarLabelTwo.Size = New System.Drawing.Size(0, 0)
+        Me.L_BP_CurrencyAlert.Margin = New System.Windows.Forms.Padding(10, 1, 0, 2)
+        Me.L_BP_CurrencyAlert.Name = "L_agregat"
+        Me.L_BP_CurrencyAlert.Size = New System.Drawing.Size(0, 0)
         '
         'OuterSplitContainer
         '
@@ -329,8 +329,8 @@ Partial Class BudgetProvisionForm
         '
         'InnerSplitContainer.Panel1
         '
-        Me.InnerSplitContainer.Panel1.Controls.Add(Me.FilterCheckBoxOne)
-        Me.InnerSplitContainer.Panel1.Controls.Add(Me.FilterCheckBoxTwo)
+        Me.InnerSplitContainer.Panel1.Controls.Add(Me.CB_BP_DisplayDeltaCumul)
+        Me.InnerSplitContainer.Panel1.Controls.Add(Me.CB_BP_DisplayDelta)
         Me.InnerSplitContainer.Panel1.Controls.Add(Me.OptionsGroupBox)
         '
         'InnerSplitContainer.Panel2
@@ -340,34 +340,34 @@ Partial Class BudgetProvisionForm
         Me.InnerSplitContainer.SplitterDistance = 400
         Me.InnerSplitContainer.TabIndex = 1
         '
-        'FilterCheckBoxOne
+        'CB_BP_DisplayDeltaCumul
         '
-        Me.FilterCheckBoxOne.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_BP_DisplayDeltaCumul.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.FilterCheckBoxOne.AutoSize = True
-        Me.FilterCheckBoxOne.Location = New System.Drawing.Point(178, 30)
-        Me.FilterCheckBoxOne.Name = "cb_FAG_N0"
-        Me.FilterCheckBoxOne.Size = New System.Drawing.Size(132, 17)
-        Me.FilterCheckBoxOne.TabIndex = 3
-        Me.FilterCheckBoxOne.Text = "Uniquement N° FAG"
-        Me.FilterCheckBoxOne.UseVisualStyleBackColor = True
+        Me.CB_BP_DisplayDeltaCumul.AutoSize = True
+        Me.CB_BP_DisplayDeltaCumul.Location = New System.Drawing.Point(178, 30)
+        Me.CB_BP_DisplayDeltaCumul.Name = "cb_FAG_N0"
+        Me.CB_BP_DisplayDeltaCumul.Size = New System.Drawing.Size(132, 17)
+        Me.CB_BP_DisplayDeltaCumul.TabIndex = 3
+        Me.CB_BP_DisplayDeltaCumul.Text = "Uniquement N° FAG"
+        Me.CB_BP_DisplayDeltaCumul.UseVisualStyleBackColor = True
         '
-        'FilterCheckBoxTwo
+        'CB_BP_DisplayDelta
         '
-        Me.FilterCheckBoxTwo.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_BP_DisplayDelta.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.FilterCheckBoxTwo.AutoSize = True
-        Me.FilterCheckBoxTwo.Location = New System.Drawing.Point(178, 7)
-        Me.FilterCheckBoxTwo.Name = "cb_D_N0"
-        Me.FilterCheckBoxTwo.Size = New System.Drawing.Size(100, 17)
-        Me.FilterCheckBoxTwo.TabIndex = 2
-        Me.FilterCheckBoxTwo.Text = "Uniquement N°D"
-        Me.FilterCheckBoxTwo.UseVisualStyleBackColor = True
+        Me.CB_BP_DisplayDelta.AutoSize = True
+        Me.CB_BP_DisplayDelta.Location = New System.Drawing.Point(178, 7)
+        Me.CB_BP_DisplayDelta.Name = "cb_D_N0"
+        Me.CB_BP_DisplayDelta.Size = New System.Drawing.Size(100, 17)
+        Me.CB_BP_DisplayDelta.TabIndex = 2
+        Me.CB_BP_DisplayDelta.Text = "Uniquement N°D"
+        Me.CB_BP_DisplayDelta.UseVisualStyleBackColor = True
         '
         'OptionsGroupBox
         '
-        Me.OptionsGroupBox.Controls.Add(Me.OptionRadioOne)
-        Me.OptionsGroupBox.Controls.Add(Me.OptionRadioTwo)
+        Me.OptionsGroupBox.Controls.Add(Me.RB_BP_ByQuarter)
+        Me.OptionsGroupBox.Controls.Add(Me.RB_BP_ByMonth)
         Me.OptionsGroupBox.Location = New System.Drawing.Point(1, 3)
         Me.OptionsGroupBox.Name = "GroupBox1"
         Me.OptionsGroupBox.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -376,27 +376,27 @@ Partial Class BudgetProvisionForm
         Me.OptionsGroupBox.TabStop = False
         Me.OptionsGroupBox.Text = "Affichage"
         '
-        'OptionRadioOne
+        'RB_BP_ByQuarter
         '
-        Me.OptionRadioOne.AutoSize = True
-        Me.OptionRadioOne.Checked = True
-        Me.OptionRadioOne.Location = New System.Drawing.Point(6, 21)
-        Me.OptionRadioOne.Name = "rb_GF"
-        Me.OptionRadioOne.Size = New System.Drawing.Size(60, 17)
-        Me.OptionRadioOne.TabIndex = 1
-        Me.OptionRadioOne.TabStop = True
-        Me.OptionRadioOne.Text = "GF + N°"
-        Me.OptionRadioOne.UseVisualStyleBackColor = True
+        Me.RB_BP_ByQuarter.AutoSize = True
+        Me.RB_BP_ByQuarter.Checked = True
+        Me.RB_BP_ByQuarter.Location = New System.Drawing.Point(6, 21)
+        Me.RB_BP_ByQuarter.Name = "rb_GF"
+        Me.RB_BP_ByQuarter.Size = New System.Drawing.Size(60, 17)
+        Me.RB_BP_ByQuarter.TabIndex = 1
+        Me.RB_BP_ByQuarter.TabStop = True
+        Me.RB_BP_ByQuarter.Text = "GF + N°"
+        Me.RB_BP_ByQuarter.UseVisualStyleBackColor = True
         '
-        'OptionRadioTwo
+        'RB_BP_ByMonth
         '
-        Me.OptionRadioTwo.AutoSize = True
-        Me.OptionRadioTwo.Location = New System.Drawing.Point(6, 43)
-        Me.OptionRadioTwo.Name = "rb_G"
-        Me.OptionRadioTwo.Size = New System.Drawing.Size(55, 17)
-        Me.OptionRadioTwo.TabIndex = 2
-        Me.OptionRadioTwo.Text = "G + N°"
-        Me.OptionRadioTwo.UseVisualStyleBackColor = True
+        Me.RB_BP_ByMonth.AutoSize = True
+        Me.RB_BP_ByMonth.Location = New System.Drawing.Point(6, 43)
+        Me.RB_BP_ByMonth.Name = "rb_G"
+        Me.RB_BP_ByMonth.Size = New System.Drawing.Size(55, 17)
+        Me.RB_BP_ByMonth.TabIndex = 2
+        Me.RB_BP_ByMonth.Text = "G + N°"
+        Me.RB_BP_ByMonth.UseVisualStyleBackColor = True
         '
         'DataGrid
         '
@@ -406,7 +406,7 @@ Partial Class BudgetProvisionForm
         Me.DataGrid.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.DataGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGrid.ColumnHeadersVisible = False
-        Me.DataGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.GridTextColumnOne, Me.GridTextColumnTwo, Me.GridTextColumnThree, Me.GridTextColumnFour})
+        Me.DataGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DGV_BP_Name, Me.DGV_BP_Forecast, Me.DGV_BP_Real, Me.DGV_BP_Delta})
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
         DataGridViewCellStyle1.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -424,36 +424,36 @@ Partial Class BudgetProvisionForm
         Me.DataGrid.Size = New System.Drawing.Size(560, 93)
         Me.DataGrid.TabIndex = 1
         '
-        'GridTextColumnOne
+        'DGV_BP_Name
         '
-        Me.GridTextColumnOne.HeaderText = "Dcode"
-        Me.GridTextColumnOne.Name = "Dcode"
-        Me.GridTextColumnOne.ReadOnly = True
-        Me.GridTextColumnOne.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_BP_Name.HeaderText = "Dcode"
+        Me.DGV_BP_Name.Name = "Dcode"
+        Me.DGV_BP_Name.ReadOnly = True
+        Me.DGV_BP_Name.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'GridTextColumnTwo
+        'DGV_BP_Forecast
         '
-        Me.GridTextColumnTwo.HeaderText = "Dlib"
-        Me.GridTextColumnTwo.Name = "Dlib"
-        Me.GridTextColumnTwo.ReadOnly = True
-        Me.GridTextColumnTwo.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.GridTextColumnTwo.Width = 90
+        Me.DGV_BP_Forecast.HeaderText = "Dlib"
+        Me.DGV_BP_Forecast.Name = "Dlib"
+        Me.DGV_BP_Forecast.ReadOnly = True
+        Me.DGV_BP_Forecast.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_BP_Forecast.Width = 90
         '
-        'GridTextColumnThree
+        'DGV_BP_Real
         '
-        Me.GridTextColumnThree.HeaderText = "Cmnt"
-        Me.GridTextColumnThree.Name = "Cmnt"
-        Me.GridTextColumnThree.ReadOnly = True
-        Me.GridTextColumnThree.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.GridTextColumnThree.Width = 90
+        Me.DGV_BP_Real.HeaderText = "Cmnt"
+        Me.DGV_BP_Real.Name = "Cmnt"
+        Me.DGV_BP_Real.ReadOnly = True
+        Me.DGV_BP_Real.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_BP_Real.Width = 90
         '
-        'GridTextColumnFour
+        'DGV_BP_Delta
         '
-        Me.GridTextColumnFour.HeaderText = "allowZ"
-        Me.GridTextColumnFour.Name = "allowZ"
-        Me.GridTextColumnFour.ReadOnly = True
-        Me.GridTextColumnFour.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.GridTextColumnFour.Width = 90
+        Me.DGV_BP_Delta.HeaderText = "allowZ"
+        Me.DGV_BP_Delta.Name = "allowZ"
+        Me.DGV_BP_Delta.ReadOnly = True
+        Me.DGV_BP_Delta.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_BP_Delta.Width = 90
         '
         'ChartControl
         '
@@ -473,68 +473,68 @@ Partial Class BudgetProvisionForm
         Me.ChartControl.TabIndex = 3
         Me.ChartControl.TabStop = False
         '
-        'ChartContextMenu
+        'ContextMenu_BP
         '
-        Me.ChartContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolbarMenuItemSix, Me.ChartSeparatorOne, Me.ChartMenuItemOne, Me.ChartMenuItemTwo, Me.ChartSeparatorTwo, Me.ChartMenuItemThree, Me.ToolbarMenuItemSeven, Me.ChartMenuItemFour, Me.ToolbarSeparatorThree, Me.ChartMenuItemFive})
-        Me.ChartContextMenu.Name = "ContextMenuStrip1"
-        Me.ChartContextMenu.Size = New System.Drawing.Size(341, 176)
+        Me.ContextMenu_BP.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_BP_Modify, Me.M_BP_Separator1, Me.M_BP_Collapse, Me.M_BP_Expand, Me.M_BP_Separator2, Me.M_BP_Add, Me.M_BP_Editor, Me.M_BP_Generate, Me.M_BP_Separator3, Me.M_BP_Delete})
+        Me.ContextMenu_BP.Name = "ContextMenuStrip1"
+        Me.ContextMenu_BP.Size = New System.Drawing.Size(341, 176)
         '
-        'ToolbarMenuItemSix
+        'M_BP_Modify
         '
-        Me.ToolbarMenuItemSix.Name = "TM_desallouerGA"
-        Me.ToolbarMenuItemSix.Size = New System.Drawing.Size(340, 22)
-        Me.ToolbarMenuItemSix.Text = "désaffecter"
+        Me.M_BP_Modify.Name = "TM_desallouerGA"
+        Me.M_BP_Modify.Size = New System.Drawing.Size(340, 22)
+        Me.M_BP_Modify.Text = "désaffecter"
         '
-        'ChartSeparatorOne
+        'M_BP_Separator1
         '
-        Me.ChartSeparatorOne.Name = "ToolStripSeparator7"
-        Me.ChartSeparatorOne.Size = New System.Drawing.Size(337, 6)
+        Me.M_BP_Separator1.Name = "ToolStripSeparator7"
+        Me.M_BP_Separator1.Size = New System.Drawing.Size(337, 6)
         '
-        'ChartMenuItemOne
+        'M_BP_Collapse
         '
-        Me.ChartMenuItemOne.Name = "TM_reporterA"
-        Me.ChartMenuItemOne.Size = New System.Drawing.Size(340, 22)
-        Me.ChartMenuItemOne.Text = "reporter"
+        Me.M_BP_Collapse.Name = "TM_reporterA"
+        Me.M_BP_Collapse.Size = New System.Drawing.Size(340, 22)
+        Me.M_BP_Collapse.Text = "reporter"
         '
-        'ChartMenuItemTwo
+        'M_BP_Expand
         '
-        Me.ChartMenuItemTwo.Name = "rep_OFF"
-        Me.ChartMenuItemTwo.Size = New System.Drawing.Size(340, 22)
-        Me.ChartMenuItemTwo.Text = """report"" injustifié"
+        Me.M_BP_Expand.Name = "rep_OFF"
+        Me.M_BP_Expand.Size = New System.Drawing.Size(340, 22)
+        Me.M_BP_Expand.Text = """report"" injustifié"
         '
-        'ChartSeparatorTwo
+        'M_BP_Separator2
         '
-        Me.ChartSeparatorTwo.Name = "ToolStripSeparator8"
-        Me.ChartSeparatorTwo.Size = New System.Drawing.Size(337, 6)
+        Me.M_BP_Separator2.Name = "ToolStripSeparator8"
+        Me.M_BP_Separator2.Size = New System.Drawing.Size(337, 6)
         '
-        'ChartMenuItemThree
+        'M_BP_Add
         '
-        Me.ChartMenuItemThree.Name = "inv_CHK"
-        Me.ChartMenuItemThree.Size = New System.Drawing.Size(340, 22)
-        Me.ChartMenuItemThree.Text = "vérification intervenant"
+        Me.M_BP_Add.Name = "inv_CHK"
+        Me.M_BP_Add.Size = New System.Drawing.Size(340, 22)
+        Me.M_BP_Add.Text = "vérification intervenant"
         '
-        'ToolbarMenuItemSeven
+        'M_BP_Editor
         '
-        Me.ToolbarMenuItemSeven.Name = "TM_invA"
-        Me.ToolbarMenuItemSeven.Size = New System.Drawing.Size(340, 22)
-        Me.ToolbarMenuItemSeven.Text = "attribuer un intervenant"
+        Me.M_BP_Editor.Name = "TM_invA"
+        Me.M_BP_Editor.Size = New System.Drawing.Size(340, 22)
+        Me.M_BP_Editor.Text = "attribuer un intervenant"
         '
-        'ChartMenuItemFour
+        'M_BP_Generate
         '
-        Me.ChartMenuItemFour.Name = "TM_desinvA"
-        Me.ChartMenuItemFour.Size = New System.Drawing.Size(340, 22)
-        Me.ChartMenuItemFour.Text = "désattribuer un intervenant"
+        Me.M_BP_Generate.Name = "TM_desinvA"
+        Me.M_BP_Generate.Size = New System.Drawing.Size(340, 22)
+        Me.M_BP_Generate.Text = "désattribuer un intervenant"
         '
-        'ToolbarSeparatorThree
+        'M_BP_Separator3
         '
-        Me.ToolbarSeparatorThree.Name = "ToolStripSeparator1"
-        Me.ToolbarSeparatorThree.Size = New System.Drawing.Size(337, 6)
+        Me.M_BP_Separator3.Name = "ToolStripSeparator1"
+        Me.M_BP_Separator3.Size = New System.Drawing.Size(337, 6)
         '
-        'ChartMenuItemFive
+        'M_BP_Delete
         '
-        Me.ChartMenuItemFive.Name = "TM_SUPPRIMERok"
-        Me.ChartMenuItemFive.Size = New System.Drawing.Size(340, 22)
-        Me.ChartMenuItemFive.Text = "Supprimer l'action en cours"
+        Me.M_BP_Delete.Name = "TM_SUPPRIMERok"
+        Me.M_BP_Delete.Size = New System.Drawing.Size(340, 22)
+        Me.M_BP_Delete.Text = "Supprimer l'action en cours"
         '
         'HelpProviderComponent
         '
@@ -574,7 +574,7 @@ Partial Class BudgetProvisionForm
         Me.OptionsGroupBox.ResumeLayout(False)
         Me.OptionsGroupBox.PerformLayout()
         CType(Me.DataGrid, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.ChartContextMenu.ResumeLayout(False)
+        Me.ContextMenu_BP.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

@@ -62,24 +62,24 @@ Partial Public Class BudgetProvisionForm
                 If (stCurrencyEuro <> String.Empty OrElse oDataSetMain.Tables(Tags.TAG_CURRENCY).Rows.Count = 0) Then
                     _isLoading = True
 
-                    ToolbarLabelTwo.Text = String.Empty
+                    L_BP_CurrencyAlert.Text = String.Empty
 
-                    If (ToggleButtonOne.CheckState = CheckState.Checked) Then
-                        ToolbarLabelOne.Visible = True
-                        ToolbarComboBoxTwo.Visible = True
+                    If (Btn_BP_Grid.CheckState = CheckState.Checked) Then
+                        L_BP_GroupingBy.Visible = True
+                        CB_BP_GroupingBy.Visible = True
                     End If
-                    ToolbarLabelThree.Visible = True
-                    ToolbarComboBoxThree.Visible = True
+                    L_BP_DateReference.Visible = True
+                    CB_BP_DateReference.Visible = True
                 Else
                     ' A currency mismatch hides the controls that depend on the budget data and
                     ' shows the message instead.
                     _isLoading = False
-                    ToolbarLabelTwo.Text = oRM.GetString(Tags.TAG_CURRENCY_NOT_SAME)
+                    L_BP_CurrencyAlert.Text = oRM.GetString(Tags.TAG_CURRENCY_NOT_SAME)
 
-                    ToolbarLabelOne.Visible = False
-                    ToolbarComboBoxTwo.Visible = False
-                    ToolbarLabelThree.Visible = False
-                    ToolbarComboBoxThree.Visible = False
+                    L_BP_GroupingBy.Visible = False
+                    CB_BP_GroupingBy.Visible = False
+                    L_BP_DateReference.Visible = False
+                    CB_BP_DateReference.Visible = False
                 End If
                 ' Removed after the loop so it does not stay in oDataSetMain.
                 oDataSetMain.Tables.Remove(Tags.TAG_CURRENCY)
@@ -118,11 +118,11 @@ Partial Public Class BudgetProvisionForm
             If Not Me.Disposing AndAlso Not Me.IsDisposed AndAlso Me.Created Then
                 ' Only the views whose toggle is checked are refreshed. The need-update flags
                 ' decide whether the data is reloaded.
-                If (ToggleButtonOne.CheckState = CheckState.Checked) Then
+                If (Btn_BP_Grid.CheckState = CheckState.Checked) Then
                     RefreshGridData(BPSetting.bNeedUpdateModBPGrid)
                 End If
 
-                If (ToggleButtonTwo.CheckState = CheckState.Checked) Then
+                If (Btn_BP_Graph.CheckState = CheckState.Checked) Then
                     RefreshBudgetGraph(BPSetting.bNeedUpdateModBPGraph)
                 End If
 
@@ -175,20 +175,20 @@ Partial Public Class BudgetProvisionForm
             ' Unchecking the other toggle below may raise its handlers. The flag keeps them from
             ' running a second view switch.
             BRVariable.bGlobalInProgress = True
-            If (ToggleButtonOne.CheckState = CheckState.Checked) Then
-                ToggleButtonTwo.CheckState = CheckState.Unchecked
+            If (Btn_BP_Grid.CheckState = CheckState.Checked) Then
+                Btn_BP_Graph.CheckState = CheckState.Unchecked
 
-                ToolbarDropDownButton.Visible = True
+                Btn_BP_Print.Visible = True
                 ToolbarSeparatorTwo.Visible = True
-                ToolbarButtonFour.Visible = True
-                ToolbarButtonFive.Visible = True
+                Btn_BP_Collapse.Visible = True
+                Btn_BP_Expand.Visible = True
 
                 If (_isLoading = True) Then
 
-                    ToolbarLabelOne.Visible = True
-                    ToolbarComboBoxTwo.Visible = True
-                    ToolbarLabelThree.Visible = True
-                    ToolbarComboBoxThree.Visible = True
+                    L_BP_GroupingBy.Visible = True
+                    CB_BP_GroupingBy.Visible = True
+                    L_BP_DateReference.Visible = True
+                    CB_BP_DateReference.Visible = True
 
                 End If
                 MainToolStrip.Invalidate()
@@ -206,7 +206,7 @@ Partial Public Class BudgetProvisionForm
             Else
                 ' Calling this with the grid toggle unchecked checks it again, so one of the two
                 ' views always stays selected.
-                ToggleButtonOne.CheckState = CheckState.Checked
+                Btn_BP_Grid.CheckState = CheckState.Checked
             End If
             BRVariable.bGlobalInProgress = False
         Catch ex As Exception
@@ -226,23 +226,23 @@ Partial Public Class BudgetProvisionForm
     Public Sub Btn_BP_Graph_Check(ByVal bUpdateHistory As Boolean)
         Try
             BRVariable.bGlobalInProgress = True
-            If (ToggleButtonTwo.CheckState = CheckState.Checked) Then
-                ToggleButtonOne.CheckState = CheckState.Unchecked
+            If (Btn_BP_Graph.CheckState = CheckState.Checked) Then
+                Btn_BP_Grid.CheckState = CheckState.Unchecked
 
-                ToolbarDropDownButton.Visible = False
+                Btn_BP_Print.Visible = False
                 ToolbarSeparatorTwo.Visible = False
-                ToolbarButtonFour.Visible = False
-                ToolbarButtonFive.Visible = False
+                Btn_BP_Collapse.Visible = False
+                Btn_BP_Expand.Visible = False
 
                 ' The graph view always hides the date combo box. Only the second pair follows
                 ' _isLoading.
-                ToolbarLabelOne.Visible = False
-                ToolbarComboBoxTwo.Visible = False
+                L_BP_GroupingBy.Visible = False
+                CB_BP_GroupingBy.Visible = False
 
                 If (_isLoading = True) Then
 
-                    ToolbarLabelThree.Visible = True
-                    ToolbarComboBoxThree.Visible = True
+                    L_BP_DateReference.Visible = True
+                    CB_BP_DateReference.Visible = True
 
                 End If
                 MainToolStrip.Invalidate()
@@ -259,7 +259,7 @@ Partial Public Class BudgetProvisionForm
             Else
                 ' Calling this with the graph toggle unchecked checks it again, so one of the two
                 ' views always stays selected.
-                ToggleButtonTwo.CheckState = CheckState.Checked
+                Btn_BP_Graph.CheckState = CheckState.Checked
             End If
             BRVariable.bGlobalInProgress = False
         Catch ex As Exception
@@ -292,9 +292,9 @@ Partial Public Class BudgetProvisionForm
             If (bAll = False) Then
                 ' The label shows when some holder categories are unchecked, meaning the grid is
                 ' filtered.
-                ToolbarLabelFour.Visible = True
+                L_BP_Filter.Visible = True
             Else
-                ToolbarLabelFour.Visible = False
+                L_BP_Filter.Visible = False
             End If
 
             'HISTORY
@@ -349,7 +349,7 @@ Partial Public Class BudgetProvisionForm
                         Dim stDateKind As String
                         ' Index 0 groups by transaction date. Any other index groups by value
                         ' date.
-                        If (ToolbarComboBoxThree.SelectedIndex = 0) Then
+                        If (CB_BP_DateReference.SelectedIndex = 0) Then
                             stDateKind = "DateTransaction"
                         Else
                             stDateKind = "DateValeur"

@@ -17,38 +17,38 @@ Partial Public Class BudgetProvisionForm
     Public Function Translate_F_BP(ByVal oF_BP As BudgetProvisionForm) As Boolean
         Try
             With oF_BP
-                .ToggleButtonOne.Text = BddMod.oRM.GetString("tBP")
-                .ToggleButtonTwo.Text = BddMod.oRM.GetString("tBPSynthesis")
-                .ToolbarComboBoxOne.ToolTipText = BddMod.oRM.GetString("ToolTipBPCombo")
-                .ToolbarButtonOne.Text = BddMod.oRM.GetString("tMore")
-                .ToolbarButtonSeven.Text = BddMod.oRM.GetString("tLess")
-                .ToolbarButtonEight.Text = BddMod.oRM.GetString("tInsert")
-                .ToolbarButtonTwo.Text = BddMod.oRM.GetString("tAdd")
-                .ToolbarButtonFive.Text = BddMod.oRM.GetString("tCopy")
-                .ToolbarButtonFour.Text = BddMod.oRM.GetString("tDelete")
-                .ToolbarButtonSix.ToolTipText = BddMod.oRM.GetString("ToolTipAddInsert")
-                .ToolbarLabelFour.Text = BddMod.oRM.GetString("tLoad")
-                .ToolbarLabelOne.Text = BddMod.oRM.GetString("tComment")
-                .ToolbarLabelThree.Text = BddMod.oRM.GetString("tRowFormat")
+                .Btn_BP_Grid.Text = BddMod.oRM.GetString("tBP")
+                .Btn_BP_Graph.Text = BddMod.oRM.GetString("tBPSynthesis")
+                .CB_BP_Budget.ToolTipText = BddMod.oRM.GetString("ToolTipBPCombo")
+                .Btn_BP_Add.Text = BddMod.oRM.GetString("tMore")
+                .Btn_BP_Modify.Text = BddMod.oRM.GetString("tLess")
+                .Btn_BP_Editor.Text = BddMod.oRM.GetString("tInsert")
+                .Btn_BP_Generate.Text = BddMod.oRM.GetString("tAdd")
+                .Btn_BP_Expand.Text = BddMod.oRM.GetString("tCopy")
+                .Btn_BP_Collapse.Text = BddMod.oRM.GetString("tDelete")
+                .Btn_BP_Refresh.ToolTipText = BddMod.oRM.GetString("ToolTipAddInsert")
+                .L_BP_Filter.Text = BddMod.oRM.GetString("tLoad")
+                .L_BP_GroupingBy.Text = BddMod.oRM.GetString("tComment")
+                .L_BP_DateReference.Text = BddMod.oRM.GetString("tRowFormat")
                 ' The grouping combo is filled before ApplyGridHeaders runs, because column 0
                 ' takes its header from this combo's selected item. With no item selected that
                 ' header line throws and ApplyGridHeaders returns False.
-                Get_BudgetGroupingByCombo(.ToolbarComboBoxTwo.ComboBox, _
+                Get_BudgetGroupingByCombo(.CB_BP_GroupingBy.ComboBox, _
                                                     GetXml_KeyInteger(BddMod.XmlDocReference, "GlobalMaxRowToAddInsert", "MainBudget"), _
                                                     BRVariable.bGlobalInProgress)
-                Get_DateReferenceCombo(.ToolbarComboBoxThree.ComboBox, _
+                Get_DateReferenceCombo(.CB_BP_DateReference.ComboBox, _
                                                     GetXml_KeyInteger(BddMod.XmlDocReference, "DateReferenceKey", "MainBudget"), _
                                                     BRVariable.bGlobalInProgress)
-                .DropDownButton.Text = BddMod.oRM.GetString("tPrint")
-                .MenuItemOne.Text = BddMod.oRM.GetString("tChart")
-                .MenuItemTwo.Text = BddMod.oRM.GetString("tView1Line")
-                .ToolbarButtonThree.Text = BddMod.oRM.GetString("tFilter")
-                .ToolbarDropDownButton.Text = BddMod.oRM.GetString("tGraph")
-                .MenuItemEight.Text = BddMod.oRM.GetString("tFreeze")
-                .MenuItemNine.Text = BddMod.oRM.GetString("tSelectGraph")
-                .MenuItemTen.Text = BddMod.oRM.GetString("tExpand")
-                .MenuItemEleven.Text = BddMod.oRM.GetString("tCollapse")
-                .ToolbarTextBox.ToolTipText = BddMod.oRM.GetString("tOptionGraphFloat")
+                .Btn_BP_Column.Text = BddMod.oRM.GetString("tPrint")
+                .M_BP_ColumnDisplay.Text = BddMod.oRM.GetString("tChart")
+                .M_BP_ColumnReset.Text = BddMod.oRM.GetString("tView1Line")
+                .Btn_BP_Calc.Text = BddMod.oRM.GetString("tFilter")
+                .Btn_BP_Print.Text = BddMod.oRM.GetString("tGraph")
+                .M_BP_PrintProfile.Text = BddMod.oRM.GetString("tFreeze")
+                .M_BP_PageSetup.Text = BddMod.oRM.GetString("tSelectGraph")
+                .M_BP_PrintPreview.Text = BddMod.oRM.GetString("tExpand")
+                .M_BP_Print.Text = BddMod.oRM.GetString("tCollapse")
+                .TB_BP_PrintTitle.ToolTipText = BddMod.oRM.GetString("tOptionGraphFloat")
                 ' translated header column here during form load
                 If .IsHandleCreated = True AndAlso .MainPanel.Controls.Count > 0 Then
                     ' The cast expects the first control of MainPanel to be the tree grid. Any
@@ -59,18 +59,18 @@ Partial Public Class BudgetProvisionForm
                     ' refresh column header in plugins
                     Update_PluginTables("MainBudget", False, BddMod.MultiOrSingleMode.Multi)
                 End If
-                .ChartMenuItemOne.Text = BddMod.oRM.GetString("tDelete")
-                .ChartMenuItemTwo.Text = BddMod.oRM.GetString("tCopy")
-                .ChartMenuItemThree.Text = BddMod.oRM.GetString("tMore")
-                .ToolbarMenuItemSix.Text = BddMod.oRM.GetString("tLess")
-                .ToolbarMenuItemSeven.Text = BddMod.oRM.GetString("tInsert")
-                .ChartMenuItemFour.Text = BddMod.oRM.GetString("tAdd")
-                .ChartMenuItemFive.Text = BddMod.oRM.GetString("tClose")
+                .M_BP_Collapse.Text = BddMod.oRM.GetString("tDelete")
+                .M_BP_Expand.Text = BddMod.oRM.GetString("tCopy")
+                .M_BP_Add.Text = BddMod.oRM.GetString("tMore")
+                .M_BP_Modify.Text = BddMod.oRM.GetString("tLess")
+                .M_BP_Editor.Text = BddMod.oRM.GetString("tInsert")
+                .M_BP_Generate.Text = BddMod.oRM.GetString("tAdd")
+                .M_BP_Delete.Text = BddMod.oRM.GetString("tClose")
                 .OptionsGroupBox.Text = BddMod.oRM.GetString("tComment")
-                .OptionRadioOne.Text = BddMod.oRM.GetString("tGraph")
-                .OptionRadioTwo.Text = BddMod.oRM.GetString("tChart")
-                .FilterCheckBoxTwo.Text = BddMod.oRM.GetString("tSetting")
-                .FilterCheckBoxOne.Text = BddMod.oRM.GetString("tBar")
+                .RB_BP_ByQuarter.Text = BddMod.oRM.GetString("tGraph")
+                .RB_BP_ByMonth.Text = BddMod.oRM.GetString("tChart")
+                .CB_BP_DisplayDelta.Text = BddMod.oRM.GetString("tSetting")
+                .CB_BP_DisplayDeltaCumul.Text = BddMod.oRM.GetString("tBar")
                 ' translate header 
                 .DataGrid.RowTemplate.Height = 20
                 ' Four rows are added only when the grid is empty, so repeated calls reuse the
@@ -87,10 +87,10 @@ Partial Public Class BudgetProvisionForm
                     .Rows(3).Cells(0).Value = BddMod.oRM.GetString("tFinalCurrent")
                 End With
                 ' header text of the synthesis columns
-                .GridTextColumnOne.HeaderText = BddMod.oRM.GetString("tDebit")
-                .GridTextColumnTwo.HeaderText = BddMod.oRM.GetString("tCredit")
-                .GridTextColumnThree.HeaderText = BddMod.oRM.GetString("tBalance")
-                .GridTextColumnFour.HeaderText = BddMod.oRM.GetString("tPerf")
+                .DGV_BP_Name.HeaderText = BddMod.oRM.GetString("tDebit")
+                .DGV_BP_Forecast.HeaderText = BddMod.oRM.GetString("tCredit")
+                .DGV_BP_Real.HeaderText = BddMod.oRM.GetString("tBalance")
+                .DGV_BP_Delta.HeaderText = BddMod.oRM.GetString("tPerf")
             End With
             ' True only when every assignment above ran without an exception.
             Return True
@@ -109,8 +109,8 @@ Partial Public Class BudgetProvisionForm
         Try
             ' translate detail in column 0 with the grouping combobox
             With oTGV
-                ' The header of column 0 follows the grouping chosen in ToolbarComboBoxTwo.
-                .Columns(0).HeaderText = oF_BP.ToolbarComboBoxTwo.SelectedItem.ToString
+                ' The header of column 0 follows the grouping chosen in CB_BP_GroupingBy.
+                .Columns(0).HeaderText = oF_BP.CB_BP_GroupingBy.SelectedItem.ToString
                 .Columns("BField0").HeaderText = BddMod.oRM.GetString("tProposal")
                 .Columns("BDateReference").HeaderText = BddMod.oRM.GetString("tDate")
                 .Columns("BDateReference").ToolTipText = String.Format(BddMod.oRM.GetString("FormatDateYYYYMM"), BddMod.oRM.GetString("tProposal"))
@@ -142,43 +142,43 @@ Partial Public Class BudgetProvisionForm
             With oF_BP
                 .Font = BddMod.oFontMain
                 Set_ScalePanel(oF_BP, .Controls, Nothing)
-                .ToolbarButtonThree.Image = BddMod.oIcon.ImageList_generic.Images("IconSearch")
-                .DropDownButton.Image = BddMod.oIcon.ImageList_generic.Images("IconPrint")
-                .DropDownButton.DropDownDirection = System.Windows.Forms.ToolStripDropDownDirection.BelowLeft
-                .ToggleButtonOne.Image = BddMod.oIcon.ImageList_generic.Images("IconBudgetProv")
-                .ToggleButtonTwo.Image = BddMod.oIcon.ImageList_generic.Images("IconChart")
-                .ToolbarButtonOne.Image = BddMod.oIcon.ImageList_generic.Images("IconMore")
-                .ToolbarButtonSeven.Image = BddMod.oIcon.ImageList_generic.Images("IconLess")
-                .ToolbarButtonEight.Image = BddMod.oIcon.ImageList_generic.Images("IconInsert")
-                .ToolbarButtonTwo.Image = BddMod.oIcon.ImageList_generic.Images("IconAdd")
-                .ToolbarButtonFive.Image = BddMod.oIcon.ImageList_generic.Images("IconCopy")
-                .ToolbarButtonFour.Image = BddMod.oIcon.ImageList_generic.Images("IconDelete")
-                .ToolbarButtonSix.Image = BddMod.oIcon.ImageList_generic.Images("IconApostrophe")
+                .Btn_BP_Calc.Image = BddMod.oIcon.ImageList_generic.Images("IconSearch")
+                .Btn_BP_Column.Image = BddMod.oIcon.ImageList_generic.Images("IconPrint")
+                .Btn_BP_Column.DropDownDirection = System.Windows.Forms.ToolStripDropDownDirection.BelowLeft
+                .Btn_BP_Grid.Image = BddMod.oIcon.ImageList_generic.Images("IconBudgetProv")
+                .Btn_BP_Graph.Image = BddMod.oIcon.ImageList_generic.Images("IconChart")
+                .Btn_BP_Add.Image = BddMod.oIcon.ImageList_generic.Images("IconMore")
+                .Btn_BP_Modify.Image = BddMod.oIcon.ImageList_generic.Images("IconLess")
+                .Btn_BP_Editor.Image = BddMod.oIcon.ImageList_generic.Images("IconInsert")
+                .Btn_BP_Generate.Image = BddMod.oIcon.ImageList_generic.Images("IconAdd")
+                .Btn_BP_Expand.Image = BddMod.oIcon.ImageList_generic.Images("IconCopy")
+                .Btn_BP_Collapse.Image = BddMod.oIcon.ImageList_generic.Images("IconDelete")
+                .Btn_BP_Refresh.Image = BddMod.oIcon.ImageList_generic.Images("IconApostrophe")
                 ' Keeps the main font's name and size so the label differs only in style.
-                .ToolbarLabelTwo.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-                .ToolbarLabelTwo.ForeColor = GesFineColor.ColorTextAlert
-                .ChartMenuItemOne.Image = BddMod.oIcon.ImageList_generic.Images("IconDelete")
-                .ChartMenuItemTwo.Image = BddMod.oIcon.ImageList_generic.Images("IconCopy")
-                .ChartMenuItemThree.Image = BddMod.oIcon.ImageList_generic.Images("IconMore")
-                .ToolbarMenuItemSix.Image = BddMod.oIcon.ImageList_generic.Images("IconLess")
-                .ToolbarMenuItemSeven.Image = BddMod.oIcon.ImageList_generic.Images("IconInsert")
-                .ChartMenuItemFour.Image = BddMod.oIcon.ImageList_generic.Images("IconAdd")
-                .ChartMenuItemFive.Image = BddMod.oIcon.ImageList_generic.Images("IconCancel")
-                .ToolbarLabelOne.ForeColor = GesFineColor.ColorTextControl
-                .ToolbarLabelThree.ForeColor = GesFineColor.ColorTextControl
-                .ToolbarDropDownButton.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconGraph")
-                .MenuItemEight.Image = BddMod.oIcon.ImageList_generic.Images("IconLock")
-                .MenuItemNine.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconLegend")
-                .MenuItemTen.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconExpand")
-                .MenuItemEleven.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconGraph")
-                .ToolbarTextBox.ForeColor = GesFineColor.ColorTextSelect
-                .ToolbarDropDownButton.DropDownDirection = System.Windows.Forms.ToolStripDropDownDirection.BelowLeft
+                .L_BP_CurrencyAlert.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+                .L_BP_CurrencyAlert.ForeColor = GesFineColor.ColorTextAlert
+                .M_BP_Collapse.Image = BddMod.oIcon.ImageList_generic.Images("IconDelete")
+                .M_BP_Expand.Image = BddMod.oIcon.ImageList_generic.Images("IconCopy")
+                .M_BP_Add.Image = BddMod.oIcon.ImageList_generic.Images("IconMore")
+                .M_BP_Modify.Image = BddMod.oIcon.ImageList_generic.Images("IconLess")
+                .M_BP_Editor.Image = BddMod.oIcon.ImageList_generic.Images("IconInsert")
+                .M_BP_Generate.Image = BddMod.oIcon.ImageList_generic.Images("IconAdd")
+                .M_BP_Delete.Image = BddMod.oIcon.ImageList_generic.Images("IconCancel")
+                .L_BP_GroupingBy.ForeColor = GesFineColor.ColorTextControl
+                .L_BP_DateReference.ForeColor = GesFineColor.ColorTextControl
+                .Btn_BP_Print.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconGraph")
+                .M_BP_PrintProfile.Image = BddMod.oIcon.ImageList_generic.Images("IconLock")
+                .M_BP_PageSetup.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconLegend")
+                .M_BP_PrintPreview.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconExpand")
+                .M_BP_Print.Image = BddMod.oIcon.ImageList_graphmenu.Images("IconGraph")
+                .TB_BP_PrintTitle.ForeColor = GesFineColor.ColorTextSelect
+                .Btn_BP_Print.DropDownDirection = System.Windows.Forms.ToolStripDropDownDirection.BelowLeft
                 .OuterSplitContainer.Panel2.BackColor = GesFineColor.ColorGraphBackChart
                 .InnerSplitContainer.ForeColor = GesFineColor.ColorTextControl
                 .OptionsGroupBox.ForeColor = GesFineColor.ColorTextControl
-                .ToolbarLabelFour.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-                .ToolbarLabelFour.ForeColor = GesFineColor.ColorTextTitle
-                .ToolbarLabelFour.BackColor = GesFineColor.ColorBackFlash
+                .L_BP_Filter.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+                .L_BP_Filter.ForeColor = GesFineColor.ColorTextTitle
+                .L_BP_Filter.BackColor = GesFineColor.ColorBackFlash
                 .ChartControl.MasterPane.Border.Color = GesFineColor.ColorGraphBack
                 Presentation_DGVSynthesis(.DataGrid)
                 ' Rows(0) must already exist. The rows are created in Translate_F_BP, so with an
@@ -254,7 +254,7 @@ Partial Public Class BudgetProvisionForm
                 With .Y2Axis
                     ' The right axis is styled only when one of the two filter boxes is checked.
                     ' Otherwise it keeps the look it already had.
-                    If Me.FilterCheckBoxTwo.Checked = True OrElse Me.FilterCheckBoxOne.Checked = True Then
+                    If Me.CB_BP_DisplayDelta.Checked = True OrElse Me.CB_BP_DisplayDeltaCumul.Checked = True Then
                         .Scale.FontSpec.Size = BddMod.oFontMain.Height - 2
                         .Scale.FontSpec.FontColor = GesFineColor.ColorGraphLineSelect
                         .Color = GesFineColor.ColorGraphAxis
@@ -313,15 +313,15 @@ Partial Public Class BudgetProvisionForm
                                                PluginMainConst, _
                                                "GetVariableI_BP", _
                                                Nothing))
-                Get_BudgetProvCombo(Me.ToolbarComboBoxOne.ComboBox, _
+                Get_BudgetProvCombo(Me.CB_BP_Budget.ComboBox, _
                                     _iBP, _
                                     PluginBPConst, _
                                     BPSetting.iBP, _
                                     BRVariable.bGlobalInProgress)
                 ' With no selected item BPSetting.iBP keeps its previous value, and LoadBudgetData
                 ' still runs.
-                If Not Me.ToolbarComboBoxOne.SelectedItem Is Nothing Then
-                    BPSetting.iBP = CInt(Me.ToolbarComboBoxOne.ComboBox.SelectedValue)
+                If Not Me.CB_BP_Budget.SelectedItem Is Nothing Then
+                    BPSetting.iBP = CInt(Me.CB_BP_Budget.ComboBox.SelectedValue)
                 End If
                 LoadBudgetData()
             End If

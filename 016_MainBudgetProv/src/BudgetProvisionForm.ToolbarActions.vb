@@ -146,7 +146,7 @@ Partial Public Class BudgetProvisionForm
                             ' Combo index 0 groups by the category table and any other index by
                             ' the subcategory table. This changes which table's id becomes
                             ' FN_AccCatId.
-                            If ToolbarComboBoxThree.SelectedIndex = 0 Then
+                            If CB_BP_DateReference.SelectedIndex = 0 Then
                                 stTN_Cat = TN_AccountCat
                             Else
                                 stTN_Cat = TN_AccountSub
@@ -413,7 +413,7 @@ Partial Public Class BudgetProvisionForm
             ' trigger a reload.
             If bGlobalInProgress Then Exit Sub
             ' The selection is stored before SetXmlInMemoryFromAttribute and LoadBudgetData run.
-            BPSetting.iBP = ToolbarComboBoxOne.ComboBox.SelectedValue
+            BPSetting.iBP = CB_BP_Budget.ComboBox.SelectedValue
             Run_SubStaticFromPlugin(Path.Combine(oPlugin.Info.DirectoryPath,
                                                  A_FileNameBdd),
                                     A_NamespacePluginBdd,
@@ -433,7 +433,7 @@ Partial Public Class BudgetProvisionForm
             If bGlobalInProgress Then Exit Sub
             ' The chosen index is persisted even when no grid is shown yet. The grid is rebuilt
             ' only when one is hosted.
-            SetXml_KeyValue(A_NodeXmlYear, ToolbarComboBoxTwo.SelectedIndex, A_NamespacePluginBdd)
+            SetXml_KeyValue(A_NodeXmlYear, CB_BP_GroupingBy.SelectedIndex, A_NamespacePluginBdd)
             If MainPanel.Controls.Count > 0 Then
                 Dim mPlugin As Object = Get_Plugin(A_NamespacePluginBp, True)
                 ' Stays Nothing when the plugin is not loaded, and BuildBudgetGrid receives
@@ -454,7 +454,7 @@ Partial Public Class BudgetProvisionForm
             If bGlobalInProgress Then Exit Sub
             ' Changing the synthesis mode also changes the table used by a later provision
             ' rebuild, because that rebuild reads this combo.
-            SetXml_KeyValue(A_NodeXmlBPCat, ToolbarComboBoxThree.SelectedIndex, A_NamespacePluginBdd)
+            SetXml_KeyValue(A_NodeXmlBPCat, CB_BP_DateReference.SelectedIndex, A_NamespacePluginBdd)
             bNeedUpdateModBPGrid = True
             bNeedUpdateModBPGraph = True
             LoadMain(RefreshType.RefreshData)
@@ -564,7 +564,7 @@ Partial Public Class BudgetProvisionForm
         Try
             ' A checked toggle resets the forecast grid's columns. Unchecked resets the synthesis
             ' grid's columns.
-            If ToggleButtonOne.CheckState = CheckState.Checked Then
+            If Btn_BP_Grid.CheckState = CheckState.Checked Then
                 ' The default layout is saved to the settings before it is applied. The saved
                 ' value therefore holds even when no grid is currently hosted in the panel.
                 SetXml_KeyValue(A_NodeXmlBPGrid, ColumnDefault.BPGrid, A_NamespacePluginBdd)

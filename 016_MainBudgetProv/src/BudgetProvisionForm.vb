@@ -6,60 +6,60 @@ Partial Public Class BudgetProvisionForm
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToggleButtonOne As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToggleButtonTwo As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarComboBoxOne As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents Btn_BP_Grid As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_BP_Graph As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CB_BP_Budget As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolbarSeparatorOne As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolbarButtonOne As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarButtonTwo As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarButtonThree As System.Windows.Forms.ToolStripButton
-    Friend WithEvents DropDownButton As System.Windows.Forms.ToolStripDropDownButton
-    Friend WithEvents MenuItemOne As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuItemTwo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Btn_BP_Add As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_BP_Generate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_BP_Calc As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_BP_Column As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents M_BP_ColumnDisplay As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_ColumnReset As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolbarSeparatorTwo As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolbarButtonFour As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarButtonFive As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarButtonSix As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarLabelOne As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents ToolbarComboBoxTwo As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents Btn_BP_Collapse As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_BP_Expand As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_BP_Refresh As System.Windows.Forms.ToolStripButton
+    Friend WithEvents L_BP_GroupingBy As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents CB_BP_GroupingBy As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents OuterSplitContainer As System.Windows.Forms.SplitContainer
     Friend WithEvents InnerSplitContainer As System.Windows.Forms.SplitContainer
-    Friend WithEvents FilterCheckBoxOne As System.Windows.Forms.CheckBox
-    Friend WithEvents FilterCheckBoxTwo As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_BP_DisplayDeltaCumul As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_BP_DisplayDelta As System.Windows.Forms.CheckBox
     Friend WithEvents OptionsGroupBox As System.Windows.Forms.GroupBox
-    Friend WithEvents OptionRadioOne As System.Windows.Forms.RadioButton
-    Friend WithEvents OptionRadioTwo As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_BP_ByQuarter As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_BP_ByMonth As System.Windows.Forms.RadioButton
     Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
-    Friend WithEvents GridTextColumnOne As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents GridTextColumnTwo As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents GridTextColumnThree As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents GridTextColumnFour As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_BP_Name As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_BP_Forecast As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_BP_Real As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_BP_Delta As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ChartControl As ZedGraphControl
-    Friend WithEvents ChartContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ChartMenuItemOne As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ChartMenuItemTwo As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ChartSeparatorOne As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ChartMenuItemThree As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ChartMenuItemFour As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ChartSeparatorTwo As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ChartMenuItemFive As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenu_BP As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents M_BP_Collapse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_Expand As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_Separator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents M_BP_Add As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_Generate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_Separator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents M_BP_Delete As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpProviderComponent As System.Windows.Forms.HelpProvider
     Friend WithEvents MainPanel As System.Windows.Forms.Panel
-    Friend WithEvents ToolbarButtonSeven As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarMenuItemSix As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolbarSeparatorThree As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolbarButtonEight As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolbarMenuItemSeven As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolbarLabelTwo As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents ToolbarComboBoxThree As System.Windows.Forms.ToolStripComboBox
-    Friend WithEvents ToolbarLabelThree As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents ToolbarLabelFour As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents ToolbarDropDownButton As System.Windows.Forms.ToolStripDropDownButton
-    Friend WithEvents MenuItemEight As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuItemNine As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuItemTen As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuItemEleven As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolbarTextBox As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents Btn_BP_Modify As System.Windows.Forms.ToolStripButton
+    Friend WithEvents M_BP_Modify As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_Separator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Btn_BP_Editor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents M_BP_Editor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_BP_CurrencyAlert As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents CB_BP_DateReference As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents L_BP_DateReference As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents L_BP_Filter As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents Btn_BP_Print As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents M_BP_PrintProfile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_PageSetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_PrintPreview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_BP_Print As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TB_BP_PrintTitle As System.Windows.Forms.ToolStripTextBox
 
 #Region "Handler de la PlugInsInterface"
     ''' <summary>
@@ -75,27 +75,27 @@ Partial Public Class BudgetProvisionForm
             ' before creation would make every handler below run twice per event.
             If Me.Created = True Then Return
 
-            AddHandler ChartContextMenu.Closed, AddressOf ProcessPendingEvents
-            AddHandler ToggleButtonOne.CheckStateChanged, AddressOf RunGraphPlugin
-            AddHandler ToggleButtonTwo.CheckStateChanged, AddressOf OnGraphButtonClick
-            AddHandler ToolbarButtonOne.Click, AddressOf OnRefreshClick
-            AddHandler ToolbarButtonSeven.Click, AddressOf OpenBudgetEditor
-            AddHandler ToolbarButtonEight.Click, AddressOf GenerateProvisions
-            AddHandler ToolbarButtonTwo.Click, AddressOf CollapseTree
-            AddHandler ToolbarButtonFour.Click, AddressOf ExpandTree
-            AddHandler ToolbarButtonFive.Click, AddressOf OnExpandTreeClick
+            AddHandler ContextMenu_BP.Closed, AddressOf ProcessPendingEvents
+            AddHandler Btn_BP_Grid.CheckStateChanged, AddressOf RunGraphPlugin
+            AddHandler Btn_BP_Graph.CheckStateChanged, AddressOf OnGraphButtonClick
+            AddHandler Btn_BP_Add.Click, AddressOf OnRefreshClick
+            AddHandler Btn_BP_Modify.Click, AddressOf OpenBudgetEditor
+            AddHandler Btn_BP_Editor.Click, AddressOf GenerateProvisions
+            AddHandler Btn_BP_Generate.Click, AddressOf CollapseTree
+            AddHandler Btn_BP_Collapse.Click, AddressOf ExpandTree
+            AddHandler Btn_BP_Expand.Click, AddressOf OnExpandTreeClick
             ' SelectedIndexChanged also fires when the index is set in code, including while the
             ' combo boxes are filled.
-            AddHandler ToolbarComboBoxOne.SelectedIndexChanged, AddressOf OnBudgetSelectionChanged
-            AddHandler ToolbarComboBoxTwo.SelectedIndexChanged, AddressOf OnViewModeChanged
-            AddHandler ToolbarComboBoxThree.SelectedIndexChanged, AddressOf OnSynthesisModeChanged
-            AddHandler ToolbarMenuItemSix.Click, AddressOf OnRefreshToolClick
-            AddHandler ChartMenuItemThree.Click, AddressOf OnRefreshMenuClick
-            AddHandler ToolbarMenuItemSeven.Click, AddressOf OnOpenEditorClick
-            AddHandler ChartMenuItemFour.Click, AddressOf OnGenerateClick
-            AddHandler ChartMenuItemOne.Click, AddressOf OnCollapseClick
-            AddHandler ChartMenuItemTwo.Click, AddressOf OnExpandClick
-            AddHandler ChartMenuItemFive.Click, AddressOf OnDeleteBudgetClick
+            AddHandler CB_BP_Budget.SelectedIndexChanged, AddressOf OnBudgetSelectionChanged
+            AddHandler CB_BP_GroupingBy.SelectedIndexChanged, AddressOf OnViewModeChanged
+            AddHandler CB_BP_DateReference.SelectedIndexChanged, AddressOf OnSynthesisModeChanged
+            AddHandler M_BP_Modify.Click, AddressOf OnRefreshToolClick
+            AddHandler M_BP_Add.Click, AddressOf OnRefreshMenuClick
+            AddHandler M_BP_Editor.Click, AddressOf OnOpenEditorClick
+            AddHandler M_BP_Generate.Click, AddressOf OnGenerateClick
+            AddHandler M_BP_Collapse.Click, AddressOf OnCollapseClick
+            AddHandler M_BP_Expand.Click, AddressOf OnExpandClick
+            AddHandler M_BP_Delete.Click, AddressOf OnDeleteBudgetClick
             ' ZedGraph raises this each time the chart's context menu is about to open, so items
             ' added there are rebuilt on every right-click.
             AddHandler ChartControl.ContextMenuBuilder, AddressOf AddGraphContextMenu
@@ -106,29 +106,29 @@ Partial Public Class BudgetProvisionForm
             AddHandler ChartControl.MouseDownEvent, AddressOf HandleGraphClick
             ' CheckedChanged fires for the button being unchecked as well as the one being
             ' checked, so each switch runs both handlers.
-            AddHandler OptionRadioOne.CheckedChanged, AddressOf OnQuarterChecked
-            AddHandler OptionRadioTwo.CheckedChanged, AddressOf OnMonthChecked
+            AddHandler RB_BP_ByQuarter.CheckedChanged, AddressOf OnQuarterChecked
+            AddHandler RB_BP_ByMonth.CheckedChanged, AddressOf OnMonthChecked
             ' CheckedChanged fires whenever Checked is set, whether by the user or by code.
-            AddHandler FilterCheckBoxTwo.CheckedChanged, AddressOf OnGraphValueChanged
-            AddHandler FilterCheckBoxOne.CheckedChanged, AddressOf OnGraphFilterChanged
+            AddHandler CB_BP_DisplayDelta.CheckedChanged, AddressOf OnGraphValueChanged
+            AddHandler CB_BP_DisplayDeltaCumul.CheckedChanged, AddressOf OnGraphFilterChanged
             ' Both check boxes subscribe to KeyDown, so OnComboKeyUp also runs when a key is
-            ' pressed on FilterCheckBoxOne.
-            AddHandler FilterCheckBoxTwo.KeyDown, AddressOf OnComboKeyDown
-            AddHandler FilterCheckBoxOne.KeyDown, AddressOf OnComboKeyUp
-            AddHandler ToolbarButtonSix.Click, AddressOf RefreshPluginData
+            ' pressed on CB_BP_DisplayDeltaCumul.
+            AddHandler CB_BP_DisplayDelta.KeyDown, AddressOf OnComboKeyDown
+            AddHandler CB_BP_DisplayDeltaCumul.KeyDown, AddressOf OnComboKeyUp
+            AddHandler Btn_BP_Refresh.Click, AddressOf RefreshPluginData
             AddHandler DataGrid.LostFocus, AddressOf ToggleMultiSelect
             ' Width changes made in code, such as restoring saved widths, raise this event as well
             ' as user resizing.
             AddHandler DataGrid.ColumnWidthChanged, AddressOf SaveColumnWidth2
-            AddHandler MenuItemOne.Click, AddressOf OnLoadGridColumns
-            AddHandler MenuItemTwo.Click, AddressOf OnDisplayColumnsChanged
-            AddHandler ToolbarButtonThree.Click, AddressOf OnCalculateClick
+            AddHandler M_BP_ColumnDisplay.Click, AddressOf OnLoadGridColumns
+            AddHandler M_BP_ColumnReset.Click, AddressOf OnDisplayColumnsChanged
+            AddHandler Btn_BP_Calc.Click, AddressOf OnCalculateClick
             ' Runs on every opening of the drop-down, so its items are reloaded each time.
-            AddHandler ToolbarDropDownButton.DropDownOpening, AddressOf LoadProfileClick
-            AddHandler MenuItemEight.Click, AddressOf RunPluginActionClick
-            AddHandler MenuItemNine.Click, AddressOf PageSetupClick
-            AddHandler MenuItemTen.Click, AddressOf PrintPreviewClick
-            AddHandler MenuItemEleven.Click, AddressOf PrintClick
+            AddHandler Btn_BP_Print.DropDownOpening, AddressOf LoadProfileClick
+            AddHandler M_BP_PrintProfile.Click, AddressOf RunPluginActionClick
+            AddHandler M_BP_PageSetup.Click, AddressOf PageSetupClick
+            AddHandler M_BP_PrintPreview.Click, AddressOf PrintPreviewClick
+            AddHandler M_BP_Print.Click, AddressOf PrintClick
 
         Catch ex As Exception
             ' The error is shown, not rethrown, so the caller goes on with a partly wired form.

@@ -168,31 +168,31 @@ Public Class PluginClass
 
         'check type of column trough ticking radio
         Select Case CInt(tabstDisplayColumn(0))
-            ' Only 1 selects OptionRadioOne; 0 and every other number select OptionRadioTwo.
+            ' Only 1 selects RB_BP_ByQuarter; 0 and every other number select RB_BP_ByMonth.
             Case 0 'category
-                fform.OptionRadioTwo.Checked = True
+                fform.RB_BP_ByMonth.Checked = True
             Case 1 'sub
-                fform.OptionRadioOne.Checked = True
+                fform.RB_BP_ByQuarter.Checked = True
             Case Else 'category
-                fform.OptionRadioTwo.Checked = True
+                fform.RB_BP_ByMonth.Checked = True
         End Select
 
         'check
         If tabstDisplayColumn(1) = BddMod.Get_BoolToSQL(True) Then
             ' These boxes are only ever set to True here. A stored value that does not match
             ' Get_BoolToSQL(True) leaves the box at its designer state.
-            fform.FilterCheckBoxTwo.Checked = True
+            fform.CB_BP_DisplayDelta.Checked = True
         End If
 
         'check
         If tabstDisplayColumn(2) = BddMod.Get_BoolToSQL(True) Then
-            fform.FilterCheckBoxOne.Checked = True
+            fform.CB_BP_DisplayDeltaCumul.Checked = True
         End If
 
         'line type of display 'budget provisonnel' in grid
         BRVariable.bGlobalInProgress = True
         ' The flag stays True only while this assignment and any handlers it raises run.
-        fform.ToggleButtonOne.CheckState = CheckState.Checked 'grid display
+        fform.Btn_BP_Grid.CheckState = CheckState.Checked 'grid display
         BRVariable.bGlobalInProgress = False
 
         'update form first time
@@ -378,9 +378,9 @@ Public Class PluginClass
                                     ' past the item count. Non-numeric text fails in CInt.
                                     ' Either way control goes to the Catch below.
                                     Case StringLookup.GetString(-1076514926)
-                                        fform.ToolbarComboBoxTwo.SelectedIndex = CInt(stColumn(1).Trim)
+                                        fform.CB_BP_GroupingBy.SelectedIndex = CInt(stColumn(1).Trim)
                                     Case StringLookup.GetString(-1076514884)
-                                        fform.ToolbarComboBoxThree.SelectedIndex = CInt(stColumn(1).Trim)
+                                        fform.CB_BP_DateReference.SelectedIndex = CInt(stColumn(1).Trim)
 
                                     ' Only 0 and 1 change the radio buttons; any other number
                                     ' leaves them as they are.
@@ -388,25 +388,25 @@ Public Class PluginClass
                                         'this for column header type
                                         Select Case CInt(stColumn(1).Trim)
                                             Case 0
-                                                fform.OptionRadioTwo.Checked = True
+                                                fform.RB_BP_ByMonth.Checked = True
                                             Case 1
-                                                fform.OptionRadioOne.Checked = True
+                                                fform.RB_BP_ByQuarter.Checked = True
                                         End Select
                                     ' Zero unchecks the box and any other number checks it, so
                                     ' 2 and -1 both count as checked.
                                     Case StringLookup.GetString(-1076514977)
                                         'this for sort type
                                         If CInt(stColumn(1).Trim) = 0 Then
-                                            fform.FilterCheckBoxTwo.Checked = False
+                                            fform.CB_BP_DisplayDelta.Checked = False
                                         Else
-                                            fform.FilterCheckBoxTwo.Checked = True
+                                            fform.CB_BP_DisplayDelta.Checked = True
                                         End If
                                     Case StringLookup.GetString(-1076514964)
                                         'this for max value selection
                                         If CInt(stColumn(1).Trim) = 0 Then
-                                            fform.FilterCheckBoxOne.Checked = False
+                                            fform.CB_BP_DisplayDeltaCumul.Checked = False
                                         Else
-                                            fform.FilterCheckBoxOne.Checked = True
+                                            fform.CB_BP_DisplayDeltaCumul.Checked = True
                                         End If
 
                                     Case Else
@@ -448,7 +448,7 @@ Public Class PluginClass
                 Case 1 'sub plugin grid
                     'return the type of period available
                     'update parameters parameters
-                    Return StringLookup.GetString(-1076514946) & BPSetting.iBP & StringLookup.GetString(-1076514959) & fform.ToolbarComboBoxTwo.SelectedIndex & StringLookup.GetString(-1076515043) & fform.ToolbarComboBoxThree.SelectedIndex
+                    Return StringLookup.GetString(-1076514946) & BPSetting.iBP & StringLookup.GetString(-1076514959) & fform.CB_BP_GroupingBy.SelectedIndex & StringLookup.GetString(-1076515043) & fform.CB_BP_DateReference.SelectedIndex
                 Case 2 'sub plugin graph
                     'update parameters
                     'get graph criteria
@@ -457,7 +457,7 @@ Public Class PluginClass
                     ' Get_GraphCriteria must split into exactly three '|' parts. "a|b|c" is
                     ' emitted field by field; any other count returns an empty string.
                     If tabstConstPara.Length = 3 Then
-                        Return StringLookup.GetString(-1076514946) & BPSetting.iBP & StringLookup.GetString(-1076515043) & fform.ToolbarComboBoxThree.SelectedIndex & StringLookup.GetString(-1076515036) & tabstConstPara(0) & StringLookup.GetString(-1076515020) & tabstConstPara(1) & StringLookup.GetString(-1076515637) & tabstConstPara(2)
+                        Return StringLookup.GetString(-1076514946) & BPSetting.iBP & StringLookup.GetString(-1076515043) & fform.CB_BP_DateReference.SelectedIndex & StringLookup.GetString(-1076515036) & tabstConstPara(0) & StringLookup.GetString(-1076515020) & tabstConstPara(1) & StringLookup.GetString(-1076515637) & tabstConstPara(2)
                     Else
                         Return String.Empty
                     End If
@@ -585,12 +585,12 @@ Public Class PluginClass
             Select Case iIndexOfSubPlugin
                 Case 1
                     BRVariable.bGlobalInProgress = True
-                    fform.ToggleButtonOne.CheckState = CheckState.Checked
+                    fform.Btn_BP_Grid.CheckState = CheckState.Checked
                     BRVariable.bGlobalInProgress = False
                     fform.Btn_BP_Grid_Check(False)
                 Case 2 'use by subPlugin
                     BRVariable.bGlobalInProgress = True
-                    fform.ToggleButtonTwo.CheckState = CheckState.Checked
+                    fform.Btn_BP_Graph.CheckState = CheckState.Checked
                     BRVariable.bGlobalInProgress = False
                     fform.Btn_BP_Graph_Check(False)
             End Select

@@ -14,7 +14,7 @@ Public Class MainBudgetProvTests
         Return oForm.GetType().GetProperty(stName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(oForm)
     End Function
 
-    ''' <summary>The tree menu (ChartMenuItemTwo / ChartMenuItemOne, wired by Handler_F_BP) expands the budget grid one
+    ''' <summary>The tree menu (M_BP_Expand / M_BP_Collapse, wired by Handler_F_BP) expands the budget grid one
     ''' level, then collapses it again.</summary>
     <Fact>
     Public Sub TreeMenu_ExpandsThenCollapsesTheBudgetGridOneLevel()
@@ -25,11 +25,11 @@ Public Class MainBudgetProvTests
             Dim oTop As TreeGridNode = oTGV.Nodes.Add("Expenses")
             oTop.Nodes.Add("Food").Nodes.Add("January")
 
-            CType(Member(oForm, "ChartMenuItemTwo"), ToolStripMenuItem).PerformClick()
+            CType(Member(oForm, "M_BP_Expand"), ToolStripMenuItem).PerformClick()
             Assert.True(oTop.IsExpanded)
             Assert.False(oTop.Nodes(0).IsExpanded)
 
-            CType(Member(oForm, "ChartMenuItemOne"), ToolStripMenuItem).PerformClick()
+            CType(Member(oForm, "M_BP_Collapse"), ToolStripMenuItem).PerformClick()
             Assert.False(oTop.IsExpanded)
         End Using
     End Sub
@@ -46,7 +46,7 @@ Public Class MainBudgetProvTests
         End Using
     End Sub
 
-    ''' <summary>The graph toggle (ToggleButtonTwo) shows the chart, and the host then reads the graph's criteria
+    ''' <summary>The graph toggle (Btn_BP_Graph) shows the chart, and the host then reads the graph's criteria
     ''' (ReturnParametersSelected splits Get_GraphCriteria on its own separator).</summary>
     <Fact>
     Public Sub GraphButton_ShowsTheChart_AndTheHostReadsItsCriteria()
@@ -56,7 +56,7 @@ Public Class MainBudgetProvTests
             SelectFixture.Quiet(Sub() oPlugin.LoadDataAll(0))
             Dim oForm As Control = oPlugin.ReturnPlugin().Controls(0)
 
-            SelectFixture.Quiet(Sub() CType(Member(oForm, "ToggleButtonTwo"), ToolStripButton).PerformClick())
+            SelectFixture.Quiet(Sub() CType(Member(oForm, "Btn_BP_Graph"), ToolStripButton).PerformClick())
 
             Assert.True(CType(Member(oForm, "ChartControl"), Control).Visible)
             Assert.NotEmpty(oPlugin.ReturnParametersSelected())
