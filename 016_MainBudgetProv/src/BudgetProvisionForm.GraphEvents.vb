@@ -283,7 +283,7 @@ Partial Public Class BudgetProvisionForm
             End If
         End If
     End Sub
-    Private Sub OnGraphValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDisplayDeltaChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.IsHandleCreated = True AndAlso BRVariable.bGlobalInProgress = False Then
             SetXml_KeyValue(sBudget_GroupingCriteria, Get_GraphCriteria, "")
             BPSetting.bNeedUpdateModBPGraph = True
@@ -291,7 +291,7 @@ Partial Public Class BudgetProvisionForm
         End If
     End Sub
 
-    Private Sub OnGraphFilterChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDisplayDeltaCumulChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.IsHandleCreated = True AndAlso BRVariable.bGlobalInProgress = False Then
             SetXml_KeyValue(sBudget_GroupingCriteria, Get_GraphCriteria, "")
             BPSetting.bNeedUpdateModBPGraph = True
@@ -300,10 +300,10 @@ Partial Public Class BudgetProvisionForm
 
     End Sub
 
-    Private Sub OnComboKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnDisplayDeltaKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
-    Private Sub OnComboKeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnDisplayDeltaCumulKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
 

@@ -216,7 +216,7 @@ Partial Public Class BudgetProvisionForm
         End Try
     End Sub
 
-    Private Sub RunGraphPlugin(ByVal e As Object, ByVal s As System.EventArgs)
+    Private Sub OnGridButtonClick(ByVal e As Object, ByVal s As System.EventArgs)
         If (BRVariable.bGlobalInProgress = False) Then
             Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, Tags.TAG_BUDGET_PROV_DLL), Tags.TAG_BP_CLASS, Tags.TAG_BP_HISTORIQUE_BP, New Object() {Nothing, True})
             Btn_BP_Grid_Check(True)

@@ -26,7 +26,7 @@ Partial Public Class BudgetProvisionForm
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "Errore", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
-    Private Sub RunPluginActionClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PrintProfileClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             ' Only the first control in MainPanel is used, and it is cast to TreeGridView. If the
             ' panel is empty, the click does nothing. If the first control is another type, the

@@ -383,27 +383,27 @@ Partial Public Class BudgetProvisionForm
         End If
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAddButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         AddProvision()
     End Sub
 
-    Private Sub OpenBudgetEditor(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModifyButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ModifyProvision()
     End Sub
 
-    Private Sub GenerateProvisions(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnEditorButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         OpenBudgetEditor()
     End Sub
 
-    Private Sub CollapseTree(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnGenerateButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         GenerateProvisions()
     End Sub
 
-    Private Sub ExpandTree(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCollapseButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         CollapseTree()
     End Sub
 
-    Private Sub OnExpandTreeClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnExpandButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ExpandTree()
     End Sub
 
@@ -463,11 +463,11 @@ Partial Public Class BudgetProvisionForm
         End Try
     End Sub
 
-    Private Sub OnRefreshMenuClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAddMenuClick(ByVal sender As Object, ByVal e As System.EventArgs)
         AddProvision()
     End Sub
 
-    Private Sub OnRefreshToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModifyMenuClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ModifyProvision()
     End Sub
 
@@ -560,7 +560,7 @@ Partial Public Class BudgetProvisionForm
         End Try
     End Sub
 
-    Private Sub OnDisplayColumnsChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnColumnResetClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' A checked toggle resets the forecast grid's columns. Unchecked resets the synthesis
             ' grid's columns.

@@ -76,21 +76,21 @@ Partial Public Class BudgetProvisionForm
             If Me.Created = True Then Return
 
             AddHandler ContextMenu_BP.Closed, AddressOf ProcessPendingEvents
-            AddHandler Btn_BP_Grid.CheckStateChanged, AddressOf RunGraphPlugin
+            AddHandler Btn_BP_Grid.CheckStateChanged, AddressOf OnGridButtonClick
             AddHandler Btn_BP_Graph.CheckStateChanged, AddressOf OnGraphButtonClick
-            AddHandler Btn_BP_Add.Click, AddressOf OnRefreshClick
-            AddHandler Btn_BP_Modify.Click, AddressOf OpenBudgetEditor
-            AddHandler Btn_BP_Editor.Click, AddressOf GenerateProvisions
-            AddHandler Btn_BP_Generate.Click, AddressOf CollapseTree
-            AddHandler Btn_BP_Collapse.Click, AddressOf ExpandTree
-            AddHandler Btn_BP_Expand.Click, AddressOf OnExpandTreeClick
+            AddHandler Btn_BP_Add.Click, AddressOf OnAddButtonClick
+            AddHandler Btn_BP_Modify.Click, AddressOf OnModifyButtonClick
+            AddHandler Btn_BP_Editor.Click, AddressOf OnEditorButtonClick
+            AddHandler Btn_BP_Generate.Click, AddressOf OnGenerateButtonClick
+            AddHandler Btn_BP_Collapse.Click, AddressOf OnCollapseButtonClick
+            AddHandler Btn_BP_Expand.Click, AddressOf OnExpandButtonClick
             ' SelectedIndexChanged also fires when the index is set in code, including while the
             ' combo boxes are filled.
             AddHandler CB_BP_Budget.SelectedIndexChanged, AddressOf OnBudgetSelectionChanged
             AddHandler CB_BP_GroupingBy.SelectedIndexChanged, AddressOf OnViewModeChanged
             AddHandler CB_BP_DateReference.SelectedIndexChanged, AddressOf OnSynthesisModeChanged
-            AddHandler M_BP_Modify.Click, AddressOf OnRefreshToolClick
-            AddHandler M_BP_Add.Click, AddressOf OnRefreshMenuClick
+            AddHandler M_BP_Modify.Click, AddressOf OnModifyMenuClick
+            AddHandler M_BP_Add.Click, AddressOf OnAddMenuClick
             AddHandler M_BP_Editor.Click, AddressOf OnOpenEditorClick
             AddHandler M_BP_Generate.Click, AddressOf OnGenerateClick
             AddHandler M_BP_Collapse.Click, AddressOf OnCollapseClick
@@ -109,23 +109,21 @@ Partial Public Class BudgetProvisionForm
             AddHandler RB_BP_ByQuarter.CheckedChanged, AddressOf OnQuarterChecked
             AddHandler RB_BP_ByMonth.CheckedChanged, AddressOf OnMonthChecked
             ' CheckedChanged fires whenever Checked is set, whether by the user or by code.
-            AddHandler CB_BP_DisplayDelta.CheckedChanged, AddressOf OnGraphValueChanged
-            AddHandler CB_BP_DisplayDeltaCumul.CheckedChanged, AddressOf OnGraphFilterChanged
-            ' Both check boxes subscribe to KeyDown, so OnComboKeyUp also runs when a key is
-            ' pressed on CB_BP_DisplayDeltaCumul.
-            AddHandler CB_BP_DisplayDelta.KeyDown, AddressOf OnComboKeyDown
-            AddHandler CB_BP_DisplayDeltaCumul.KeyDown, AddressOf OnComboKeyUp
+            AddHandler CB_BP_DisplayDelta.CheckedChanged, AddressOf OnDisplayDeltaChanged
+            AddHandler CB_BP_DisplayDeltaCumul.CheckedChanged, AddressOf OnDisplayDeltaCumulChanged
+            AddHandler CB_BP_DisplayDelta.KeyDown, AddressOf OnDisplayDeltaKeyDown
+            AddHandler CB_BP_DisplayDeltaCumul.KeyDown, AddressOf OnDisplayDeltaCumulKeyDown
             AddHandler Btn_BP_Refresh.Click, AddressOf RefreshPluginData
             AddHandler DataGrid.LostFocus, AddressOf ToggleMultiSelect
             ' Width changes made in code, such as restoring saved widths, raise this event as well
             ' as user resizing.
             AddHandler DataGrid.ColumnWidthChanged, AddressOf SaveColumnWidth2
             AddHandler M_BP_ColumnDisplay.Click, AddressOf OnLoadGridColumns
-            AddHandler M_BP_ColumnReset.Click, AddressOf OnDisplayColumnsChanged
+            AddHandler M_BP_ColumnReset.Click, AddressOf OnColumnResetClick
             AddHandler Btn_BP_Calc.Click, AddressOf OnCalculateClick
             ' Runs on every opening of the drop-down, so its items are reloaded each time.
             AddHandler Btn_BP_Print.DropDownOpening, AddressOf LoadProfileClick
-            AddHandler M_BP_PrintProfile.Click, AddressOf RunPluginActionClick
+            AddHandler M_BP_PrintProfile.Click, AddressOf PrintProfileClick
             AddHandler M_BP_PageSetup.Click, AddressOf PageSetupClick
             AddHandler M_BP_PrintPreview.Click, AddressOf PrintPreviewClick
             AddHandler M_BP_Print.Click, AddressOf PrintClick
