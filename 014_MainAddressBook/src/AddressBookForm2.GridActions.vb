@@ -24,7 +24,7 @@ Partial Public Class AddressBookForm2
         Try
             ' No tooltips are produced while filters are being reset.
             If AddressVariable.bGlobalInProgress Then Return
-            If e.RowIndex < 0 OrElse (e.ColumnIndex <> TextBoxColumn3.Index AndAlso e.ColumnIndex <> ImageColumn.Index) Then Return
+            If e.RowIndex < 0 OrElse (e.ColumnIndex <> DGV_AD_f_address.Index AndAlso e.ColumnIndex <> ImageColumn.Index) Then Return
             ' The grid row index is used directly as the dialog table row index, so the table must
             ' be in the same order as the grid.
             If BddMod.oDataSetMain.Tables(AddressBook.cst_Table_AddressDialog) Is Nothing OrElse e.RowIndex >= BddMod.oDataSetMain.Tables(AddressBook.cst_Table_AddressDialog).Rows.Count Then Return
@@ -32,7 +32,7 @@ Partial Public Class AddressBookForm2
             Dim oRowTmp As DataRow = BddMod.oDataSetMain.Tables(AddressBook.cst_Table_AddressDialog).Rows(e.RowIndex)
 
             Select Case e.ColumnIndex
-                Case TextBoxColumn3.Index
+                Case DGV_AD_f_address.Index
                     If oRowTmp(AddressBook.cst_Col_Address) IsNot DBNull.Value AndAlso _
                     oRowTmp(AddressBook.cst_Col_Address2) IsNot DBNull.Value Then
                         e.ToolTipText = oRowTmp(AddressBook.cst_Col_Address).ToString & System.Environment.NewLine & _
@@ -63,7 +63,7 @@ Partial Public Class AddressBookForm2
             If e.RowIndex < 0 OrElse DataGridView.Columns(e.ColumnIndex).Name <> CheckBoxColumn.Name Then Return
 
             Dim bValueTmp As Boolean = e.Value
-            Dim iIdAddressTmp As Integer = DataGridView.Rows(e.RowIndex).Cells(TextBoxColumn13.Name).Value
+            Dim iIdAddressTmp As Integer = DataGridView.Rows(e.RowIndex).Cells(DGV_AD_id.Name).Value
             Dim oRowDialog As DataRow = BddMod.oDataSetMain.Tables(AddressBook.cst_Table_Address).Rows.Find(iIdAddressTmp)
 
             ' Ids missing from the address table are ignored and neither table is touched.
@@ -253,7 +253,7 @@ Partial Public Class AddressBookForm2
 
                     BddMod.Update_PluginData(BddMod.RefreshType.WithDataOnly, String.Empty)
 
-                    BddMod.DGV_SelectLineFromId(oAddress.iIdAddress.ToString, TextBoxColumn13.Index, DataGridView, iFirstDisplayedScrollingRowTmp)
+                    BddMod.DGV_SelectLineFromId(oAddress.iIdAddress.ToString, DGV_AD_id.Index, DataGridView, iFirstDisplayedScrollingRowTmp)
                 End If
             End If
 

@@ -108,8 +108,8 @@ Partial Class AddressBookForm2
                 .Label3.Text = oRM.GetString(TextLookup.ao(-302133673))
                 .Label2.Text = oRM.GetString(TextLookup.ao(-302133635))
                 .Label1.Text = oRM.GetString(TextLookup.ao(-302133658))
-                ' Label7 and TextBoxColumn2 use the same key, as do Label4 and TextBoxColumn11,
-                ' and Label6 and TextBoxColumn6. Change them together so the filter label and its
+                ' Label7 and DGV_AD_classification use the same key, as do Label4 and DGV_AD_f_mailinglist,
+                ' and Label6 and DGV_AD_f_country. Change them together so the filter label and its
                 ' column keep the same wording.
                 .Label7.Text = oRM.GetString(TextLookup.ao(-302131299))
                 .Label4.Text = oRM.GetString(TextLookup.ao(-302131594))
@@ -141,18 +141,18 @@ Partial Class AddressBookForm2
                 .CheckBoxColumn.ToolTipText = oRM.GetString(TextLookup.ao(-302124595))
                 .ImageColumn.HeaderText = String.Empty
                 .ImageColumn.ToolTipText = oRM.GetString(TextLookup.ao(-302131534))
-                .TextBoxColumn1.HeaderText = oRM.GetString(TextLookup.ao(-302130333))
-                .TextBoxColumn2.HeaderText = oRM.GetString(TextLookup.ao(-302131299))
-                .TextBoxColumn3.HeaderText = oRM.GetString(TextLookup.ao(-302131296))
-                .TextBoxColumn4.HeaderText = oRM.GetString(TextLookup.ao(-302137330))
-                .TextBoxColumn5.HeaderText = oRM.GetString(TextLookup.ao(-302137289))
-                .TextBoxColumn6.HeaderText = oRM.GetString(TextLookup.ao(-302131221))
-                .TextBoxColumn7.HeaderText = oRM.GetString(TextLookup.ao(-302131695))
-                .TextBoxColumn8.HeaderText = oRM.GetString(TextLookup.ao(-302131656))
-                .TextBoxColumn9.HeaderText = oRM.GetString(TextLookup.ao(-302131673))
-                .TextBoxColumn10.HeaderText = oRM.GetString(TextLookup.ao(-302131634))
-                .TextBoxColumn11.HeaderText = oRM.GetString(TextLookup.ao(-302131594))
-                .TextBoxColumn12.HeaderText = oRM.GetString(TextLookup.ao(-302131568))
+                .DGV_AD_f_name.HeaderText = oRM.GetString(TextLookup.ao(-302130333))
+                .DGV_AD_classification.HeaderText = oRM.GetString(TextLookup.ao(-302131299))
+                .DGV_AD_f_address.HeaderText = oRM.GetString(TextLookup.ao(-302131296))
+                .DGV_AD_f_code.HeaderText = oRM.GetString(TextLookup.ao(-302137330))
+                .DGV_AD_f_city.HeaderText = oRM.GetString(TextLookup.ao(-302137289))
+                .DGV_AD_f_country.HeaderText = oRM.GetString(TextLookup.ao(-302131221))
+                .DGV_AD_f_phone1.HeaderText = oRM.GetString(TextLookup.ao(-302131695))
+                .DGV_AD_f_phone2.HeaderText = oRM.GetString(TextLookup.ao(-302131656))
+                .DGV_AD_f_phone3.HeaderText = oRM.GetString(TextLookup.ao(-302131673))
+                .DGV_AD_f_mail.HeaderText = oRM.GetString(TextLookup.ao(-302131634))
+                .DGV_AD_f_mailinglist.HeaderText = oRM.GetString(TextLookup.ao(-302131594))
+                .DGV_AD_f_dateofbirth.HeaderText = oRM.GetString(TextLookup.ao(-302131568))
             End With
             Return True
         Catch
@@ -204,23 +204,23 @@ Partial Class AddressBookForm2
                 ' The shared read-only grid styling runs before the per-column styles below, so
                 ' those column settings are applied after it.
                 GesFineBdd.BddMod.Presentation_DGVReadOnly(oF_AdBM.DataGridView)
-                .TextBoxColumn1.DefaultCellStyle.ForeColor = GesFineColor.ColorTextControl
+                .DGV_AD_f_name.DefaultCellStyle.ForeColor = GesFineColor.ColorTextControl
 
                 ' The same six columns are centred here in the header and again in the cells. Keep
                 ' both lists matching.
-                .TextBoxColumn4.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn7.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn8.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn9.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn12.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn11.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_code.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_phone1.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_phone2.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_phone3.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_dateofbirth.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_mailinglist.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
-                .TextBoxColumn4.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn7.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn8.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn9.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn12.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .TextBoxColumn11.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_code.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_phone1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_phone2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_phone3.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_dateofbirth.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .DGV_AD_f_mailinglist.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                 ' DropDownButton2 and MenuItem17 use the same graphmenu image key. MenuItem14
                 ' takes its image from the generic list, unlike its siblings.

@@ -5,7 +5,7 @@ Partial Public Class AddressBookForm2
     Friend WithEvents DataGridView As System.Windows.Forms.DataGridView
     Friend WithEvents CheckBoxColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents ImageColumn As System.Windows.Forms.DataGridViewImageColumn
-    Friend WithEvents TextBoxColumn1, TextBoxColumn2, TextBoxColumn3, TextBoxColumn4, TextBoxColumn5, TextBoxColumn6, TextBoxColumn7, TextBoxColumn8, TextBoxColumn9, TextBoxColumn10, TextBoxColumn11, TextBoxColumn12, TextBoxColumn13 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_AD_f_name, DGV_AD_classification, DGV_AD_f_address, DGV_AD_f_code, DGV_AD_f_city, DGV_AD_f_country, DGV_AD_f_phone1, DGV_AD_f_phone2, DGV_AD_f_phone3, DGV_AD_f_mail, DGV_AD_f_mailinglist, DGV_AD_f_dateofbirth, DGV_AD_id As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend Shadows WithEvents ContextMenuStrip As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents ToolStripMenuItem1, ToolStripMenuItem2, ToolStripMenuItem3, ToolStripMenuItem4, ToolStripMenuItem5, ToolStripMenuItem6, ToolStripMenuItem7, ToolStripMenuItem8, ToolStripMenuItem9, ToolStripMenuItem10, ToolStripMenuItem11, ToolStripMenuItem12, ToolStripMenuItem13, ToolStripMenuItem14, ToolStripMenuItem15, ToolStripMenuItem16, ToolStripMenuItem17 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1, ToolStripSeparator2, ToolStripSeparator3, ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
@@ -27,19 +27,19 @@ Partial Public Class AddressBookForm2
         Me.DataGridView = New System.Windows.Forms.DataGridView()
         Me.CheckBoxColumn = New System.Windows.Forms.DataGridViewCheckBoxColumn()
         Me.ImageColumn = New System.Windows.Forms.DataGridViewImageColumn()
-        Me.TextBoxColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn5 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn6 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn7 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn8 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn9 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn10 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn11 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn12 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.TextBoxColumn13 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_name = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_classification = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_address = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_code = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_city = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_country = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_phone1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_phone2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_phone3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_mail = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_mailinglist = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_f_dateofbirth = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DGV_AD_id = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.ContextMenuStrip = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem()
@@ -107,7 +107,7 @@ Partial Public Class AddressBookForm2
         Me.DataGridView.AllowUserToOrderColumns = True
         Me.DataGridView.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.DataGridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DataGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.CheckBoxColumn, Me.ImageColumn, Me.TextBoxColumn1, Me.TextBoxColumn2, Me.TextBoxColumn3, Me.TextBoxColumn4, Me.TextBoxColumn5, Me.TextBoxColumn6, Me.TextBoxColumn7, Me.TextBoxColumn8, Me.TextBoxColumn9, Me.TextBoxColumn10, Me.TextBoxColumn11, Me.TextBoxColumn12, Me.TextBoxColumn13})
+        Me.DataGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.CheckBoxColumn, Me.ImageColumn, Me.DGV_AD_f_name, Me.DGV_AD_classification, Me.DGV_AD_f_address, Me.DGV_AD_f_code, Me.DGV_AD_f_city, Me.DGV_AD_f_country, Me.DGV_AD_f_phone1, Me.DGV_AD_f_phone2, Me.DGV_AD_f_phone3, Me.DGV_AD_f_mail, Me.DGV_AD_f_mailinglist, Me.DGV_AD_f_dateofbirth, Me.DGV_AD_id})
         Me.DataGridView.ContextMenuStrip = Me.ContextMenuStrip
         Me.DataGridView.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DataGridView.Location = New System.Drawing.Point(0, 0)
@@ -132,108 +132,108 @@ Partial Public Class AddressBookForm2
         Me.ImageColumn.ReadOnly = True
         Me.ImageColumn.Width = 19
         '
-        'TextBoxColumn1
+        'DGV_AD_f_name
         '
-        Me.TextBoxColumn1.HeaderText = "n"
-        Me.TextBoxColumn1.Name = "n"
-        Me.TextBoxColumn1.ReadOnly = True
-        Me.TextBoxColumn1.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
-        Me.TextBoxColumn1.Width = 160
+        Me.DGV_AD_f_name.HeaderText = "n"
+        Me.DGV_AD_f_name.Name = "n"
+        Me.DGV_AD_f_name.ReadOnly = True
+        Me.DGV_AD_f_name.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.DGV_AD_f_name.Width = 160
         '
-        'TextBoxColumn2
+        'DGV_AD_classification
         '
-        Me.TextBoxColumn2.HeaderText = "prenom"
-        Me.TextBoxColumn2.Name = "prenom"
-        Me.TextBoxColumn2.ReadOnly = True
-        Me.TextBoxColumn2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
-        Me.TextBoxColumn2.Width = 120
+        Me.DGV_AD_classification.HeaderText = "prenom"
+        Me.DGV_AD_classification.Name = "prenom"
+        Me.DGV_AD_classification.ReadOnly = True
+        Me.DGV_AD_classification.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.DGV_AD_classification.Width = 120
         '
-        'TextBoxColumn3
+        'DGV_AD_f_address
         '
-        Me.TextBoxColumn3.HeaderText = "nom"
-        Me.TextBoxColumn3.Name = "nom"
-        Me.TextBoxColumn3.ReadOnly = True
-        Me.TextBoxColumn3.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.TextBoxColumn3.Width = 140
+        Me.DGV_AD_f_address.HeaderText = "nom"
+        Me.DGV_AD_f_address.Name = "nom"
+        Me.DGV_AD_f_address.ReadOnly = True
+        Me.DGV_AD_f_address.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_AD_f_address.Width = 140
         '
-        'TextBoxColumn4
+        'DGV_AD_f_code
         '
-        Me.TextBoxColumn4.HeaderText = "societe"
-        Me.TextBoxColumn4.Name = "societe"
-        Me.TextBoxColumn4.ReadOnly = True
-        Me.TextBoxColumn4.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.TextBoxColumn4.Width = 80
+        Me.DGV_AD_f_code.HeaderText = "societe"
+        Me.DGV_AD_f_code.Name = "societe"
+        Me.DGV_AD_f_code.ReadOnly = True
+        Me.DGV_AD_f_code.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_AD_f_code.Width = 80
         '
-        'TextBoxColumn5
+        'DGV_AD_f_city
         '
-        Me.TextBoxColumn5.HeaderText = "eMail"
-        Me.TextBoxColumn5.Name = "eMail"
-        Me.TextBoxColumn5.ReadOnly = True
-        Me.TextBoxColumn5.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.TextBoxColumn5.Width = 120
+        Me.DGV_AD_f_city.HeaderText = "eMail"
+        Me.DGV_AD_f_city.Name = "eMail"
+        Me.DGV_AD_f_city.ReadOnly = True
+        Me.DGV_AD_f_city.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_AD_f_city.Width = 120
         '
-        'TextBoxColumn6
+        'DGV_AD_f_country
         '
-        Me.TextBoxColumn6.HeaderText = "adresses"
-        Me.TextBoxColumn6.Name = "adresses"
-        Me.TextBoxColumn6.ReadOnly = True
-        Me.TextBoxColumn6.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
-        Me.TextBoxColumn6.Width = 120
+        Me.DGV_AD_f_country.HeaderText = "adresses"
+        Me.DGV_AD_f_country.Name = "adresses"
+        Me.DGV_AD_f_country.ReadOnly = True
+        Me.DGV_AD_f_country.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.DGV_AD_f_country.Width = 120
         '
-        'TextBoxColumn7
+        'DGV_AD_f_phone1
         '
-        Me.TextBoxColumn7.HeaderText = "tags"
-        Me.TextBoxColumn7.Name = "tags"
-        Me.TextBoxColumn7.ReadOnly = True
-        Me.TextBoxColumn7.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.TextBoxColumn7.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_AD_f_phone1.HeaderText = "tags"
+        Me.DGV_AD_f_phone1.Name = "tags"
+        Me.DGV_AD_f_phone1.ReadOnly = True
+        Me.DGV_AD_f_phone1.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DGV_AD_f_phone1.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'TextBoxColumn8
+        'DGV_AD_f_phone2
         '
-        Me.TextBoxColumn8.HeaderText = "tel"
-        Me.TextBoxColumn8.Name = "tel"
-        Me.TextBoxColumn8.ReadOnly = True
-        Me.TextBoxColumn8.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.TextBoxColumn8.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_AD_f_phone2.HeaderText = "tel"
+        Me.DGV_AD_f_phone2.Name = "tel"
+        Me.DGV_AD_f_phone2.ReadOnly = True
+        Me.DGV_AD_f_phone2.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DGV_AD_f_phone2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'TextBoxColumn9
+        'DGV_AD_f_phone3
         '
-        Me.TextBoxColumn9.HeaderText = "portable"
-        Me.TextBoxColumn9.Name = "portable"
-        Me.TextBoxColumn9.ReadOnly = True
-        Me.TextBoxColumn9.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.TextBoxColumn9.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_AD_f_phone3.HeaderText = "portable"
+        Me.DGV_AD_f_phone3.Name = "portable"
+        Me.DGV_AD_f_phone3.ReadOnly = True
+        Me.DGV_AD_f_phone3.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DGV_AD_f_phone3.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'TextBoxColumn10
+        'DGV_AD_f_mail
         '
-        Me.TextBoxColumn10.HeaderText = "fax"
-        Me.TextBoxColumn10.Name = "fax"
-        Me.TextBoxColumn10.ReadOnly = True
-        Me.TextBoxColumn10.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.TextBoxColumn10.Width = 160
+        Me.DGV_AD_f_mail.HeaderText = "fax"
+        Me.DGV_AD_f_mail.Name = "fax"
+        Me.DGV_AD_f_mail.ReadOnly = True
+        Me.DGV_AD_f_mail.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_AD_f_mail.Width = 160
         '
-        'TextBoxColumn11
+        'DGV_AD_f_mailinglist
         '
-        Me.TextBoxColumn11.HeaderText = "anniv"
-        Me.TextBoxColumn11.Name = "anniv"
-        Me.TextBoxColumn11.ReadOnly = True
-        Me.TextBoxColumn11.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
-        Me.TextBoxColumn11.Width = 60
+        Me.DGV_AD_f_mailinglist.HeaderText = "anniv"
+        Me.DGV_AD_f_mailinglist.Name = "anniv"
+        Me.DGV_AD_f_mailinglist.ReadOnly = True
+        Me.DGV_AD_f_mailinglist.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.DGV_AD_f_mailinglist.Width = 60
         '
-        'TextBoxColumn12
+        'DGV_AD_f_dateofbirth
         '
-        Me.TextBoxColumn12.HeaderText = "industry"
-        Me.TextBoxColumn12.Name = "industry"
-        Me.TextBoxColumn12.ReadOnly = True
-        Me.TextBoxColumn12.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
-        Me.TextBoxColumn12.Width = 80
+        Me.DGV_AD_f_dateofbirth.HeaderText = "industry"
+        Me.DGV_AD_f_dateofbirth.Name = "industry"
+        Me.DGV_AD_f_dateofbirth.ReadOnly = True
+        Me.DGV_AD_f_dateofbirth.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.Programmatic
+        Me.DGV_AD_f_dateofbirth.Width = 80
         '
-        'TextBoxColumn13
+        'DGV_AD_id
         '
-        Me.TextBoxColumn13.HeaderText = "classification"
-        Me.TextBoxColumn13.Name = "classification"
-        Me.TextBoxColumn13.ReadOnly = True
-        Me.TextBoxColumn13.Visible = False
+        Me.DGV_AD_id.HeaderText = "classification"
+        Me.DGV_AD_id.Name = "classification"
+        Me.DGV_AD_id.ReadOnly = True
+        Me.DGV_AD_id.Visible = False
         '
         'ContextMenuStrip
         '

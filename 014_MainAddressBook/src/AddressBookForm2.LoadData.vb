@@ -371,36 +371,36 @@ Partial Public Class AddressBookForm2
                 DataGridView)
             If CurrentColumn IsNot Nothing Then
                 Select Case CurrentColumn.Name
-                    Case TextBoxColumn1.Name
-                        If TextBoxColumn1.HeaderCell.SortGlyphDirection = _
+                    Case DGV_AD_f_name.Name
+                        If DGV_AD_f_name.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123825)
                         Else
                             ColumnSort = TextLookup.ao(-302123783)
                         End If
-                    Case TextBoxColumn2.Name
-                        If TextBoxColumn2.HeaderCell.SortGlyphDirection = _
+                    Case DGV_AD_classification.Name
+                        If DGV_AD_classification.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123798)
                         Else
                             ColumnSort = TextLookup.ao(-302123237)
                         End If
-                    Case TextBoxColumn6.Name
-                        If TextBoxColumn6.HeaderCell.SortGlyphDirection = _
+                    Case DGV_AD_f_country.Name
+                        If DGV_AD_f_country.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123253)
                         Else
                             ColumnSort = TextLookup.ao(-302123260)
                         End If
-                    Case TextBoxColumn11.Name
-                        If TextBoxColumn11.HeaderCell.SortGlyphDirection = _
+                    Case DGV_AD_f_mailinglist.Name
+                        If DGV_AD_f_mailinglist.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123212)
                         Else
                             ColumnSort = TextLookup.ao(-302123227)
                         End If
-                    Case TextBoxColumn12.Name
-                        If TextBoxColumn12.HeaderCell.SortGlyphDirection = _
+                    Case DGV_AD_f_dateofbirth.Name
+                        If DGV_AD_f_dateofbirth.HeaderCell.SortGlyphDirection = _
                             SortOrder.Ascending Then
                             ColumnSort = TextLookup.ao(-302123179)
                         Else
@@ -499,13 +499,13 @@ Partial Public Class AddressBookForm2
                 Select Case e.ColumnIndex
                     Case CheckBoxColumn.Index
                         e.Value = row.Item(TextLookup.ao(-302124475))
-                    Case TextBoxColumn2.Index
+                    Case DGV_AD_classification.Index
                         ' This column shows its value only when a second field of the row is also
                         ' non-null.
                         If ((row.Item(TextLookup.ao(-302123094)) IsNot DBNull.Value) AndAlso (row.Item(TextLookup.ao(-302135821)) IsNot DBNull.Value)) Then
                             e.Value = row.Item(TextLookup.ao(-302135821)).ToString()
                         End If
-                    Case TextBoxColumn1.Index
+                    Case DGV_AD_f_name.Index
                         If (row.Item(TextLookup.ao(-302136733)) IsNot DBNull.Value) Then
                             ' A non-null value is cast to GenreLegal and its label is put before the
                             ' name, separated by one space.
@@ -513,19 +513,19 @@ Partial Public Class AddressBookForm2
                         Else
                             e.Value = row.Item(TextLookup.ao(-302130778)).ToString()
                         End If
-                    Case TextBoxColumn3.Index
+                    Case DGV_AD_f_address.Index
                         If (row.Item(TextLookup.ao(-302136680)) IsNot DBNull.Value) Then
                             e.Value = row.Item(TextLookup.ao(-302136680)).ToString()
                         End If
-                    Case TextBoxColumn4.Index
+                    Case DGV_AD_f_code.Index
                         If (row.Item(TextLookup.ao(-302136684)) IsNot DBNull.Value) Then
                             e.Value = row.Item(TextLookup.ao(-302136684)).ToString()
                         End If
-                    Case TextBoxColumn5.Index
+                    Case DGV_AD_f_city.Index
                         If (row.Item(TextLookup.ao(-302136703)) IsNot DBNull.Value) Then
                             e.Value = row.Item(TextLookup.ao(-302136703)).ToString()
                         End If
-                    Case TextBoxColumn6.Index
+                    Case DGV_AD_f_country.Index
                         ' Get the country label
                         If (row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value) Then
                             ' Rows.Find requires the country table filled for the country combo to
@@ -538,7 +538,7 @@ Partial Public Class AddressBookForm2
                                 e.Value = selectedRowForSearchCountry.Item(TextLookup.ao(-302131095)).ToString()
                             End If
                         End If
-                    Case TextBoxColumn7.Index
+                    Case DGV_AD_f_phone1.Index
                         If (row.Item(TextLookup.ao(-302136642)) IsNot DBNull.Value) Then
                             ' For one specific country value, the field is read as a Long and
                             ' printed with a fixed pattern. Text that is not numeric, such as the
@@ -549,7 +549,7 @@ Partial Public Class AddressBookForm2
                                 e.Value = row.Item(TextLookup.ao(-302136642)).ToString()
                             End If
                         End If
-                    Case TextBoxColumn8.Index
+                    Case DGV_AD_f_phone2.Index
                         If (row.Item(TextLookup.ao(-302136661)) IsNot DBNull.Value) Then
                             If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) AndAlso IsNumeric(row.Item(TextLookup.ao(-302136661))) Then
                                 e.Value = CLng(row.Item(TextLookup.ao(-302136661))).ToString(TextLookup.ao(-302130443))
@@ -557,7 +557,7 @@ Partial Public Class AddressBookForm2
                                 e.Value = row.Item(TextLookup.ao(-302136661)).ToString()
                             End If
                         End If
-                    Case TextBoxColumn9.Index
+                    Case DGV_AD_f_phone3.Index
                         If (row.Item(TextLookup.ao(-302136672)) IsNot DBNull.Value) Then
                             If row.Item(TextLookup.ao(-302135832)) IsNot DBNull.Value AndAlso row.Item(TextLookup.ao(-302135832)).ToString = TextLookup.ao(-302130434) AndAlso IsNumeric(row.Item(TextLookup.ao(-302136672))) Then
                                 e.Value = CLng(row.Item(TextLookup.ao(-302136672))).ToString(TextLookup.ao(-302130443))
@@ -565,15 +565,15 @@ Partial Public Class AddressBookForm2
                                 e.Value = row.Item(TextLookup.ao(-302136672)).ToString()
                             End If
                         End If
-                    Case TextBoxColumn10.Index
+                    Case DGV_AD_f_mail.Index
                         If (row.Item(TextLookup.ao(-302136611)) IsNot DBNull.Value) Then
                             e.Value = row.Item(TextLookup.ao(-302136611)).ToString()
                         End If
-                    Case TextBoxColumn11.Index
+                    Case DGV_AD_f_mailinglist.Index
                         ' There is no DBNull check here, so this column must never hold null for
                         ' the cast to Boolean to succeed.
                         e.Value = BddMod.Get_YesOrNo(CType(row.Item(TextLookup.ao(-302136630)), Boolean))
-                    Case TextBoxColumn12.Index
+                    Case DGV_AD_f_dateofbirth.Index
                         If (row.Item(TextLookup.ao(-302136633)) IsNot DBNull.Value) Then
                             ' The short date format follows the current culture.
                             e.Value = CType(row.Item(TextLookup.ao(-302136633)), Date).ToShortDateString()
@@ -585,7 +585,7 @@ Partial Public Class AddressBookForm2
                         Else
                             e.Value = BddMod.oIcon.ImageList_item.Images(TextLookup.ao(-302136034))
                         End If
-                    Case TextBoxColumn13.Index
+                    Case DGV_AD_id.Index
                         e.Value = _
                              CType(row.Item(TextLookup.ao(-302130359)), Integer)
                 End Select

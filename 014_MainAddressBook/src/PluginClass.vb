@@ -73,7 +73,7 @@ Public Class PluginClass
 
         '-default column display---------------------------------------------------------------------------
         ' Regarde dans le fichier xml si la variable la variable MaskColumn existe
-        ColumnDefault.Address = GesFineBdd.BddMod.DGV_Reset_DisplayColumn(F_AdBM.DataGridView.Columns, F_AdBM.TextBoxColumn13.Index)
+        ColumnDefault.Address = GesFineBdd.BddMod.DGV_Reset_DisplayColumn(F_AdBM.DataGridView.Columns, F_AdBM.DGV_AD_id.Index)
         ' Si MaskColumn existe alors control si le paramètrage est conforme, sinon False
         If GesFineBdd.BddMod.DGV_Ctrl_DisplayColumn(F_AdBM.DataGridView.Columns.Count, _
                                                     GesFineBdd.BddMod.GetXml_KeyString(GesFineBdd.BddMod.XmlDocReference, _
