@@ -103,49 +103,49 @@ Partial Public Class AddressBookForm2
         End If
     End Sub
 
-    Private Sub ComboBox1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub CB_Ticked_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub ComboBox2_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub CB_MailingList_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub ComboBox3_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub CB_BirthDay_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub ComboBox4_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub CB_Country_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub ComboBox5_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub CB_Classification_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CB_Ticked_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         If Not AddressVariable.bGlobalInProgress Then ApplyFilterAndSort()
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CB_MailingList_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         If Not AddressVariable.bGlobalInProgress Then ApplyFilterAndSort()
     End Sub
 
-    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CB_BirthDay_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         If Not AddressVariable.bGlobalInProgress Then ApplyFilterAndSort()
     End Sub
 
     ''' <summary>The country chosen is kept (AddressBookSetting.stCountry) for the next load and the saved parameters.</summary>
-    Private Sub ComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CB_Country_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         If AddressVariable.bGlobalInProgress Then Return
-        AddressBookSetting.stCountry = If(ComboBox4.SelectedValue, String.Empty).ToString
+        AddressBookSetting.stCountry = If(CB_Country.SelectedValue, String.Empty).ToString
         ApplyFilterAndSort()
     End Sub
 
     ''' <summary>The classification chosen is kept (AddressBookSetting.iClassification) for the next load and the saved parameters.</summary>
-    Private Sub ComboBox5_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CB_Classification_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         If AddressVariable.bGlobalInProgress Then Return
-        AddressBookSetting.iClassification = If(IsNumeric(ComboBox5.SelectedValue), CInt(ComboBox5.SelectedValue), 0)
+        AddressBookSetting.iClassification = If(IsNumeric(CB_Classification.SelectedValue), CInt(CB_Classification.SelectedValue), 0)
         ApplyFilterAndSort()
     End Sub
 
@@ -162,7 +162,7 @@ Partial Public Class AddressBookForm2
     End Sub
 
     Private Sub DateTimePicker_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
-        If Not bDateTimePickerDropped AndAlso Not AddressVariable.bGlobalInProgress AndAlso ComboBox3.SelectedIndex > 0 Then ApplyFilterAndSort()
+        If Not bDateTimePickerDropped AndAlso Not AddressVariable.bGlobalInProgress AndAlso CB_BirthDay.SelectedIndex > 0 Then ApplyFilterAndSort()
     End Sub
 
     Private Sub DateTimePicker_Validated(ByVal sender As Object, ByVal e As EventArgs)

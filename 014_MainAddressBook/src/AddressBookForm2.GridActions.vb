@@ -470,12 +470,12 @@ Partial Public Class AddressBookForm2
                 AddressVariable.bGlobalInProgress = True
 
                 TextBox.Text = String.Empty
-                ComboBox1.SelectedIndex = -1
-                ComboBox5.SelectedIndex = -1
+                CB_Ticked.SelectedIndex = -1
+                CB_Classification.SelectedIndex = -1
                 AddressBookSetting.iClassification = 0
-                ComboBox2.SelectedIndex = -1
-                ComboBox3.SelectedIndex = -1
-                ComboBox4.SelectedIndex = -1
+                CB_MailingList.SelectedIndex = -1
+                CB_BirthDay.SelectedIndex = -1
+                CB_Country.SelectedIndex = -1
                 AddressBookSetting.stCountry = String.Empty
 
                 AddressVariable.bGlobalInProgress = False

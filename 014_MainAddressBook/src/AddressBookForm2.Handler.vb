@@ -43,14 +43,14 @@ Partial Class AddressBookForm2
 
                 AddHandler TextBox.Validated, AddressOf TextBox_Validated
                 AddHandler TextBox.KeyPress, AddressOf TextBox_KeyPress
-                AddHandler ComboBox1.KeyDown, AddressOf ComboBox1_KeyDown
-                AddHandler ComboBox1.SelectedIndexChanged, AddressOf ComboBox1_SelectedIndexChanged
-                AddHandler ComboBox5.KeyDown, AddressOf ComboBox5_KeyDown
-                AddHandler ComboBox5.SelectedIndexChanged, AddressOf ComboBox5_SelectedIndexChanged
-                AddHandler ComboBox2.KeyDown, AddressOf ComboBox2_KeyDown
-                AddHandler ComboBox2.SelectedIndexChanged, AddressOf ComboBox2_SelectedIndexChanged
-                AddHandler ComboBox3.KeyDown, AddressOf ComboBox3_KeyDown
-                AddHandler ComboBox3.SelectedIndexChanged, AddressOf ComboBox3_SelectedIndexChanged
+                AddHandler CB_Ticked.KeyDown, AddressOf CB_Ticked_KeyDown
+                AddHandler CB_Ticked.SelectedIndexChanged, AddressOf CB_Ticked_SelectedIndexChanged
+                AddHandler CB_Classification.KeyDown, AddressOf CB_Classification_KeyDown
+                AddHandler CB_Classification.SelectedIndexChanged, AddressOf CB_Classification_SelectedIndexChanged
+                AddHandler CB_MailingList.KeyDown, AddressOf CB_MailingList_KeyDown
+                AddHandler CB_MailingList.SelectedIndexChanged, AddressOf CB_MailingList_SelectedIndexChanged
+                AddHandler CB_BirthDay.KeyDown, AddressOf CB_BirthDay_KeyDown
+                AddHandler CB_BirthDay.SelectedIndexChanged, AddressOf CB_BirthDay_SelectedIndexChanged
 
                 AddHandler DateTimePicker.KeyPress, AddressOf DateTimePicker_KeyPress
                 AddHandler DateTimePicker.Validated, AddressOf DateTimePicker_Validated
@@ -58,8 +58,8 @@ Partial Class AddressBookForm2
                 AddHandler DateTimePicker.DropDown, AddressOf DateTimePicker_DropDown
                 AddHandler DateTimePicker.CloseUp, AddressOf DateTimePicker_CloseUp
 
-                AddHandler ComboBox4.KeyDown, AddressOf ComboBox4_KeyDown
-                AddHandler ComboBox4.SelectedIndexChanged, AddressOf ComboBox4_SelectedIndexChanged
+                AddHandler CB_Country.KeyDown, AddressOf CB_Country_KeyDown
+                AddHandler CB_Country.SelectedIndexChanged, AddressOf CB_Country_SelectedIndexChanged
 
                 AddHandler ToolStripMenuItem4.Click, AddressOf ToolStripMenuItem4_Click
                 AddHandler ToolStripMenuItem3.Click, AddressOf ToolStripMenuItem3_Click
@@ -117,11 +117,11 @@ Partial Class AddressBookForm2
                 .Label6.Text = oRM.GetString(TextLookup.ao(-302131221))
                 ' Each combo's current SelectedIndex is read before the call and passed in,
                 ' together with the shared bGlobalInProgress flag.
-                GesFineBdd.BddMod.Get_YesNoCombo(.ComboBox1, True, .ComboBox1.SelectedIndex, AddressVariable.bGlobalInProgress)
-                GesFineBdd.BddMod.Get_YesNoCombo(.ComboBox2, True, .ComboBox2.SelectedIndex, AddressVariable.bGlobalInProgress)
+                GesFineBdd.BddMod.Get_YesNoCombo(.CB_Ticked, True, .CB_Ticked.SelectedIndex, AddressVariable.bGlobalInProgress)
+                GesFineBdd.BddMod.Get_YesNoCombo(.CB_MailingList, True, .CB_MailingList.SelectedIndex, AddressVariable.bGlobalInProgress)
                 ' This combo passes its SelectedValue rather than SelectedIndex, plus an extra
                 ' key.
-                GesFineBdd.BddMod.Get_BirthDayCombo(.ComboBox3, TextLookup.ao(-302133590), .ComboBox3.SelectedValue, True, AddressVariable.bGlobalInProgress)
+                GesFineBdd.BddMod.Get_BirthDayCombo(.CB_BirthDay, TextLookup.ao(-302133590), .CB_BirthDay.SelectedValue, True, AddressVariable.bGlobalInProgress)
                 ' MenuItem4 and MenuItem3 reuse the keys of ToolStripButton2 and ToolStripButton3,
                 ' so menu and toolbar show the same wording.
                 .ToolStripMenuItem4.Text = oRM.GetString(TextLookup.ao(-302133493))

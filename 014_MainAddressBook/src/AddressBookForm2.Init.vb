@@ -15,7 +15,7 @@ Partial Public Class AddressBookForm2
     Friend WithEvents ToolStripLabel As System.Windows.Forms.ToolStripLabel
     Friend WithEvents ToolStripTextBox As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents SplitContainer As System.Windows.Forms.SplitContainer
-    Friend WithEvents ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents CB_Ticked, CB_MailingList, CB_BirthDay, CB_Country, CB_Classification As System.Windows.Forms.ComboBox
     Friend WithEvents DateTimePicker As System.Windows.Forms.DateTimePicker
     Friend WithEvents TextBox As System.Windows.Forms.TextBox
     Friend WithEvents Label1, Label2, Label3, Label4, Label5, Label6, Label7 As System.Windows.Forms.Label
@@ -73,17 +73,17 @@ Partial Public Class AddressBookForm2
         Me.ToolStripMenuItem17 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripTextBox = New System.Windows.Forms.ToolStripTextBox()
         Me.SplitContainer = New System.Windows.Forms.SplitContainer()
-        Me.ComboBox5 = New System.Windows.Forms.ComboBox()
+        Me.CB_Classification = New System.Windows.Forms.ComboBox()
         Me.Label7 = New System.Windows.Forms.Label()
-        Me.ComboBox4 = New System.Windows.Forms.ComboBox()
+        Me.CB_Country = New System.Windows.Forms.ComboBox()
         Me.Label6 = New System.Windows.Forms.Label()
-        Me.ComboBox3 = New System.Windows.Forms.ComboBox()
+        Me.CB_BirthDay = New System.Windows.Forms.ComboBox()
         Me.DateTimePicker = New System.Windows.Forms.DateTimePicker()
         Me.Label5 = New System.Windows.Forms.Label()
-        Me.ComboBox2 = New System.Windows.Forms.ComboBox()
+        Me.CB_MailingList = New System.Windows.Forms.ComboBox()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.TextBox = New System.Windows.Forms.TextBox()
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.CB_Ticked = New System.Windows.Forms.ComboBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -455,17 +455,17 @@ Partial Public Class AddressBookForm2
         '
         'SplitContainer.Panel1
         '
-        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox5)
+        Me.SplitContainer.Panel1.Controls.Add(Me.CB_Classification)
         Me.SplitContainer.Panel1.Controls.Add(Me.Label7)
-        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox4)
+        Me.SplitContainer.Panel1.Controls.Add(Me.CB_Country)
         Me.SplitContainer.Panel1.Controls.Add(Me.Label6)
-        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox3)
+        Me.SplitContainer.Panel1.Controls.Add(Me.CB_BirthDay)
         Me.SplitContainer.Panel1.Controls.Add(Me.DateTimePicker)
         Me.SplitContainer.Panel1.Controls.Add(Me.Label5)
-        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox2)
+        Me.SplitContainer.Panel1.Controls.Add(Me.CB_MailingList)
         Me.SplitContainer.Panel1.Controls.Add(Me.Label4)
         Me.SplitContainer.Panel1.Controls.Add(Me.TextBox)
-        Me.SplitContainer.Panel1.Controls.Add(Me.ComboBox1)
+        Me.SplitContainer.Panel1.Controls.Add(Me.CB_Ticked)
         Me.SplitContainer.Panel1.Controls.Add(Me.Label1)
         Me.SplitContainer.Panel1.Controls.Add(Me.Label2)
         Me.SplitContainer.Panel1.Controls.Add(Me.Label3)
@@ -478,15 +478,15 @@ Partial Public Class AddressBookForm2
         Me.SplitContainer.TabIndex = 6
         Me.SplitContainer.TabStop = False
         '
-        'ComboBox5
+        'CB_Classification
         '
-        Me.ComboBox5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox5.FormattingEnabled = True
-        Me.ComboBox5.Location = New System.Drawing.Point(366, 23)
-        Me.ComboBox5.MaxDropDownItems = 30
-        Me.ComboBox5.Name = "B_visibiliteSousGroupe"
-        Me.ComboBox5.Size = New System.Drawing.Size(120, 21)
-        Me.ComboBox5.TabIndex = 7
+        Me.CB_Classification.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_Classification.FormattingEnabled = True
+        Me.CB_Classification.Location = New System.Drawing.Point(366, 23)
+        Me.CB_Classification.MaxDropDownItems = 30
+        Me.CB_Classification.Name = "B_visibiliteSousGroupe"
+        Me.CB_Classification.Size = New System.Drawing.Size(120, 21)
+        Me.CB_Classification.TabIndex = 7
         '
         'Label7
         '
@@ -498,15 +498,15 @@ Partial Public Class AddressBookForm2
         Me.Label7.Text = "Visibilité Sous-Group"
         Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'ComboBox4
+        'CB_Country
         '
-        Me.ComboBox4.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox4.FormattingEnabled = True
-        Me.ComboBox4.Location = New System.Drawing.Point(366, 47)
-        Me.ComboBox4.MaxDropDownItems = 30
-        Me.ComboBox4.Name = "B_triSousGroupes"
-        Me.ComboBox4.Size = New System.Drawing.Size(120, 21)
-        Me.ComboBox4.TabIndex = 9
+        Me.CB_Country.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_Country.FormattingEnabled = True
+        Me.CB_Country.Location = New System.Drawing.Point(366, 47)
+        Me.CB_Country.MaxDropDownItems = 30
+        Me.CB_Country.Name = "B_triSousGroupes"
+        Me.CB_Country.Size = New System.Drawing.Size(120, 21)
+        Me.CB_Country.TabIndex = 9
         '
         'Label6
         '
@@ -518,14 +518,14 @@ Partial Public Class AddressBookForm2
         Me.Label6.Text = "Tri Sous-groupe"
         Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'ComboBox3
+        'CB_BirthDay
         '
-        Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox3.FormattingEnabled = True
-        Me.ComboBox3.Location = New System.Drawing.Point(600, 47)
-        Me.ComboBox3.Name = "B_triGroupes"
-        Me.ComboBox3.Size = New System.Drawing.Size(120, 21)
-        Me.ComboBox3.TabIndex = 13
+        Me.CB_BirthDay.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_BirthDay.FormattingEnabled = True
+        Me.CB_BirthDay.Location = New System.Drawing.Point(600, 47)
+        Me.CB_BirthDay.Name = "B_triGroupes"
+        Me.CB_BirthDay.Size = New System.Drawing.Size(120, 21)
+        Me.CB_BirthDay.TabIndex = 13
         '
         'DateTimePicker
         '
@@ -545,14 +545,14 @@ Partial Public Class AddressBookForm2
         Me.Label5.Text = "Dern. Modif"
         Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'ComboBox2
+        'CB_MailingList
         '
-        Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox2.FormattingEnabled = True
-        Me.ComboBox2.Location = New System.Drawing.Point(600, 23)
-        Me.ComboBox2.Name = "B_VisibiliteGroupe"
-        Me.ComboBox2.Size = New System.Drawing.Size(120, 21)
-        Me.ComboBox2.TabIndex = 11
+        Me.CB_MailingList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_MailingList.FormattingEnabled = True
+        Me.CB_MailingList.Location = New System.Drawing.Point(600, 23)
+        Me.CB_MailingList.Name = "B_VisibiliteGroupe"
+        Me.CB_MailingList.Size = New System.Drawing.Size(120, 21)
+        Me.CB_MailingList.TabIndex = 11
         '
         'Label4
         '
@@ -572,14 +572,14 @@ Partial Public Class AddressBookForm2
         Me.TextBox.Size = New System.Drawing.Size(120, 20)
         Me.TextBox.TabIndex = 3
         '
-        'ComboBox1
+        'CB_Ticked
         '
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(129, 47)
-        Me.ComboBox1.Name = "B_visibiliteTag"
-        Me.ComboBox1.Size = New System.Drawing.Size(120, 21)
-        Me.ComboBox1.TabIndex = 5
+        Me.CB_Ticked.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_Ticked.FormattingEnabled = True
+        Me.CB_Ticked.Location = New System.Drawing.Point(129, 47)
+        Me.CB_Ticked.Name = "B_visibiliteTag"
+        Me.CB_Ticked.Size = New System.Drawing.Size(120, 21)
+        Me.CB_Ticked.TabIndex = 5
         '
         'Label1
         '

@@ -59,13 +59,13 @@ Partial Public Class AddressBookForm2
                                                     Nothing), Integer)
 
                 ' Construct classification scroll
-                BddMod.Get_AddressClassificationCombo(ComboBox5, _
+                BddMod.Get_AddressClassificationCombo(CB_Classification, _
                                                     TextLookup.ao(-302124165), _
                                                     LANGUAGE_ID, True, AddressBookSetting.iClassification, _
                                                     AddressVariable.bGlobalInProgress)
 
                 ' Construct country scroll
-                BddMod.Get_AddressCountryCombo(ComboBox4, _
+                BddMod.Get_AddressCountryCombo(CB_Country, _
                                                     TextLookup.ao(-302136534), _
                                                     LANGUAGE_ID, AddressBookSetting.stCountry, True, _
                                                     AddressVariable.bGlobalInProgress)
@@ -269,11 +269,11 @@ Partial Public Class AddressBookForm2
                 ' Index 0 of each combo is the unfiltered entry. The label shows as soon as any
                 ' one filter is active.
                 If TextBox.Text <> String.Empty _
-                    OrElse ComboBox1.SelectedIndex > 0 _
-                    OrElse ComboBox5.SelectedIndex > 0 _
-                    OrElse ComboBox2.SelectedIndex > 0 _
-                    OrElse ComboBox3.SelectedIndex > 0 _
-                    OrElse ComboBox4.SelectedIndex > 0 Then
+                    OrElse CB_Ticked.SelectedIndex > 0 _
+                    OrElse CB_Classification.SelectedIndex > 0 _
+                    OrElse CB_MailingList.SelectedIndex > 0 _
+                    OrElse CB_BirthDay.SelectedIndex > 0 _
+                    OrElse CB_Country.SelectedIndex > 0 Then
                     ToolStripLabel.Visible = True
                 Else
                     ToolStripLabel.Visible = False
@@ -285,7 +285,7 @@ Partial Public Class AddressBookForm2
             ' Build the search filter
             Dim SQLWhere As String = String.Empty
             If IsAdmin = True Then
-                Select Case ComboBox1.SelectedIndex
+                Select Case CB_Ticked.SelectedIndex
                     Case 1
                         SQLWhere += TextLookup.ao(-302124441) & Boolean.TrueString
                     Case 2
@@ -303,24 +303,24 @@ Partial Public Class AddressBookForm2
                                 TextLookup.ao(-302123709) & TextValue & TextLookup.ao(-302123670) & TextValue & _
                                 TextLookup.ao(-302123630)
                 End If
-                If ComboBox5.SelectedIndex > 0 Then
+                If CB_Classification.SelectedIndex > 0 Then
                     ' CInt throws if SelectedValue is not numeric; the error is caught and shown
                     ' below.
-                    SQLWhere += TextLookup.ao(-302130565) & CInt(ComboBox5.SelectedValue)
+                    SQLWhere += TextLookup.ao(-302130565) & CInt(CB_Classification.SelectedValue)
                 End If
 
-                If ComboBox2.SelectedIndex > 0 Then
-                    Select Case ComboBox2.SelectedIndex
+                If CB_MailingList.SelectedIndex > 0 Then
+                    Select Case CB_MailingList.SelectedIndex
                         Case 1
                             SQLWhere += TextLookup.ao(-302123640) & Boolean.TrueString
                         Case 2
                             SQLWhere += TextLookup.ao(-302123640) & Boolean.FalseString
                     End Select
                 End If
-                If ComboBox3.SelectedIndex > 0 Then
+                If CB_BirthDay.SelectedIndex > 0 Then
                     Dim ListId As String = String.Empty
                     ' Only period values 1 to 3 build a query, for day, week and month.
-                    Select Case CInt(ComboBox3.SelectedValue)
+                    Select Case CInt(CB_BirthDay.SelectedValue)
                         Case 1
                             ' Date is the day
                             ListId = TextLookup.ao(-302123587) & DateTimePicker.Value.Day.ToString( _
@@ -357,8 +357,8 @@ Partial Public Class AddressBookForm2
                         SQLWhere += TextLookup.ao(-302123855)
                     End If
                 End If
-                If ComboBox4.SelectedIndex > 0 Then
-                    SQLWhere += TextLookup.ao(-302123813) & ComboBox4.SelectedValue.ToString() & TextLookup.ao(-302131052)
+                If CB_Country.SelectedIndex > 0 Then
+                    SQLWhere += TextLookup.ao(-302123813) & CB_Country.SelectedValue.ToString() & TextLookup.ao(-302131052)
                 End If
             End If
 

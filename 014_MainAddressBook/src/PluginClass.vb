@@ -277,7 +277,7 @@ Public Class PluginClass
                                                     ' A non-numeric value makes this conversion throw;
                                                     ' the Catch below then shows the message and the
                                                     ' remaining entries are not applied.
-                                                    F_AdBM.ComboBox1.SelectedIndex = CType(stData(1).Trim, Integer)
+                                                    F_AdBM.CB_Ticked.SelectedIndex = CType(stData(1).Trim, Integer)
                                                     AddressVariable.bGlobalInProgress = False
                                                 ' This value is stored in AddressBookSetting without
                                                 ' touching a control, so the flag is not raised.
@@ -287,11 +287,11 @@ Public Class PluginClass
                                                     AddressBookSetting.stCountry = stData(1).Trim
                                                 Case AddressVariable.Language_ToInt32
                                                     AddressVariable.bGlobalInProgress = True
-                                                    F_AdBM.ComboBox2.SelectedIndex = CType(stData(1).Trim, Integer)
+                                                    F_AdBM.CB_MailingList.SelectedIndex = CType(stData(1).Trim, Integer)
                                                     AddressVariable.bGlobalInProgress = False
                                                 Case AddressVariable.ItemGroup_ToInt32
                                                     AddressVariable.bGlobalInProgress = True
-                                                    F_AdBM.ComboBox3.SelectedValue = CType(stData(1).Trim, Integer)
+                                                    F_AdBM.CB_BirthDay.SelectedValue = CType(stData(1).Trim, Integer)
                                                     AddressVariable.bGlobalInProgress = False
                                             End Select
                                         End If
@@ -335,11 +335,11 @@ Public Class PluginClass
             ' to 0. With no selection in the combo boxes, SelectedIndex gives -1.
             Return "" & AddressBDD.Address.ToString & "/" & AddressVariable.FirstName_ToInt32 & _
                           "=" & F_AdBM.TextBox.Text & _
-                         "," & AddressVariable.SelectCriteri_ToInt32 & "=" & F_AdBM.ComboBox1.SelectedIndex & _
+                         "," & AddressVariable.SelectCriteri_ToInt32 & "=" & F_AdBM.CB_Ticked.SelectedIndex & _
                          "," & AddressVariable.iClassification & "=" & AddressBookSetting.iClassification & _
                          "," & AddressVariable.Country_ToInt32 & "=" & AddressBookSetting.stCountry & _
-                         "," & AddressVariable.Language_ToInt32 & "=" & F_AdBM.ComboBox2.SelectedIndex & _
-                         "," & AddressVariable.ItemGroup_ToInt32 & "=" & CType(F_AdBM.ComboBox3.SelectedValue, Integer)
+                         "," & AddressVariable.Language_ToInt32 & "=" & F_AdBM.CB_MailingList.SelectedIndex & _
+                         "," & AddressVariable.ItemGroup_ToInt32 & "=" & CType(F_AdBM.CB_BirthDay.SelectedValue, Integer)
 
         End If
         ' An empty string is returned while the form is not created or is disposed.
