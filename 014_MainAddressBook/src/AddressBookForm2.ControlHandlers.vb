@@ -3,33 +3,33 @@ Imports GesFineBdd.BddMod
 
 ''' <summary>
 ''' The handlers that Handler_F_AdBM (AddressBookForm2.Handler) attaches to the controls of InitializeComponent, joined to
-''' the list's own methods. Toolbar: ToolStripButton2 add, ToolStripButton3 modify (the context menu's
-''' ToolStripMenuItem4 and ToolStripMenuItem3 share their captions and icons), ToolStripButton5 the search panel,
-''' ToolStripButton4 erase the filters, ToolStripButton1 the calculator, ToolStripDropDownButton1 the columns,
-''' ToolStripDropDownButton2 the printing. Context menu: 3 modify, 4 add, 13 copy, 5 delete, 12 delete the listed
+''' the list's own methods. Toolbar: Btn_Address_Add add, Btn_Address_Modify modify (the context menu's
+''' ToolStripMenuItem4 and ToolStripMenuItem3 share their captions and icons), Btn_Address_Search the search panel,
+''' Btn_Address_Erase erase the filters, Btn_Address_Calc the calculator, Btn_Address_Column the columns,
+''' Btn_Address_Print the printing. Context menu: 3 modify, 4 add, 13 copy, 5 delete, 12 delete the listed
 ''' contacts, 7 / 8 tick / untick all, 11 export, 6 copy the e-mails, 10 import, 9 change the classification.
 ''' </summary>
 Partial Public Class AddressBookForm2
 
 #Region "Toolbar"
 
-    Private Sub ToolStripButton2_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Btn_Address_Add_Click(ByVal sender As Object, ByVal e As EventArgs)
         AddNewAddress()
     End Sub
 
-    Private Sub ToolStripButton3_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Btn_Address_Modify_Click(ByVal sender As Object, ByVal e As EventArgs)
         EditSelectedAddress(FormType.Modify)
     End Sub
 
-    Private Sub ToolStripButton5_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Btn_Address_Search_Click(ByVal sender As Object, ByVal e As EventArgs)
         TogglePanelCollapsed(True)
     End Sub
 
-    Private Sub ToolStripButton4_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Btn_Address_Erase_Click(ByVal sender As Object, ByVal e As EventArgs)
         ResetSearchFilters(True, False)
     End Sub
 
-    Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Btn_Address_Calc_Click(ByVal sender As Object, ByVal e As EventArgs)
         Run_Calc()
     End Sub
 
@@ -62,12 +62,12 @@ Partial Public Class AddressBookForm2
 
 #Region "Printing"
 
-    Private Sub ToolStripDropDownButton2_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs)
-        PrintingProfiles_LoadItem(ToolStripDropDownButton2, AddressBDD.Address.ToString())
+    Private Sub Btn_Address_Print_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs)
+        PrintingProfiles_LoadItem(Btn_Address_Print, AddressBDD.Address.ToString())
     End Sub
 
     Private Sub ToolStripMenuItem14_Click(ByVal sender As Object, ByVal e As EventArgs)
-        PrintingProfiles_LoadItem(ToolStripDropDownButton2, AddressBDD.Address.ToString())
+        PrintingProfiles_LoadItem(Btn_Address_Print, AddressBDD.Address.ToString())
     End Sub
 
     Private Sub ToolStripMenuItem15_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -75,11 +75,11 @@ Partial Public Class AddressBookForm2
     End Sub
 
     Private Sub ToolStripMenuItem16_Click(ByVal sender As Object, ByVal e As EventArgs)
-        oPrintGrid.PrintPreview(Get_PrintTitle(), New DataGridView() {DataGridView}, DGVType.DGV, PrintingProfiles_GetItemChecked(ToolStripDropDownButton2), Nothing, Nothing)
+        oPrintGrid.PrintPreview(Get_PrintTitle(), New DataGridView() {DataGridView}, DGVType.DGV, PrintingProfiles_GetItemChecked(Btn_Address_Print), Nothing, Nothing)
     End Sub
 
     Private Sub ToolStripMenuItem17_Click(ByVal sender As Object, ByVal e As EventArgs)
-        oPrintGrid.PrintRun(Get_PrintTitle(), New DataGridView() {DataGridView}, DGVType.DGV, PrintingProfiles_GetItemChecked(ToolStripDropDownButton2), Nothing, Nothing)
+        oPrintGrid.PrintRun(Get_PrintTitle(), New DataGridView() {DataGridView}, DGVType.DGV, PrintingProfiles_GetItemChecked(Btn_Address_Print), Nothing, Nothing)
     End Sub
 
     ''' <summary>The title printed: the text typed in the print menu, else the plug-in's name.</summary>

@@ -445,10 +445,10 @@ Partial Public Class AddressBookForm2
         Try
             If SplitContainer.Panel1Collapsed Then
                 SplitContainer.Panel1Collapsed = False
-                ToolStripButton5.CheckState = CheckState.Checked
+                Btn_Address_Search.CheckState = CheckState.Checked
             Else
                 SplitContainer.Panel1Collapsed = True
-                ToolStripButton5.CheckState = CheckState.Unchecked
+                Btn_Address_Search.CheckState = CheckState.Unchecked
             End If
             ' The collapsed state is saved so ResetSearchFilters can read it, and the button check
             ' shows whether the panel is expanded.

@@ -24,18 +24,18 @@ Partial Class AddressBookForm2
                 AddHandler DataGridView.LostFocus, AddressOf DeselectRowsOnLostFocus
                 AddHandler DataGridView.MouseDown, AddressOf ShowRightClickSelection
 
-                AddHandler ToolStripButton2.Click, AddressOf ToolStripButton2_Click
-                AddHandler ToolStripButton3.Click, AddressOf ToolStripButton3_Click
-                AddHandler ToolStripButton5.Click, AddressOf ToolStripButton5_Click
-                AddHandler ToolStripButton4.Click, AddressOf ToolStripButton4_Click
+                AddHandler Btn_Address_Add.Click, AddressOf Btn_Address_Add_Click
+                AddHandler Btn_Address_Modify.Click, AddressOf Btn_Address_Modify_Click
+                AddHandler Btn_Address_Search.Click, AddressOf Btn_Address_Search_Click
+                AddHandler Btn_Address_Erase.Click, AddressOf Btn_Address_Erase_Click
                 AddHandler ToolStripMenuItem1.Click, AddressOf ToolStripMenuItem1_Click
                 AddHandler ToolStripMenuItem2.Click, AddressOf ToolStripMenuItem2_Click
                 AddHandler DataGridView.ColumnWidthChanged, AddressOf DataGridView_ColumnWidthChanged
                 AddHandler DataGridView.ColumnDisplayIndexChanged, AddressOf DataGridView_ColumnDisplayIndexChanged
 
-                AddHandler ToolStripButton1.Click, AddressOf ToolStripButton1_Click
+                AddHandler Btn_Address_Calc.Click, AddressOf Btn_Address_Calc_Click
 
-                AddHandler ToolStripDropDownButton2.DropDownOpening, AddressOf ToolStripDropDownButton2_DropDownOpening
+                AddHandler Btn_Address_Print.DropDownOpening, AddressOf Btn_Address_Print_DropDownOpening
                 AddHandler ToolStripMenuItem14.Click, AddressOf ToolStripMenuItem14_Click
                 AddHandler ToolStripMenuItem15.Click, AddressOf ToolStripMenuItem15_Click
                 AddHandler ToolStripMenuItem16.Click, AddressOf ToolStripMenuItem16_Click
@@ -90,16 +90,16 @@ Partial Class AddressBookForm2
             With oF_AdBM
                 ' ResourceManager.GetString gives Nothing for a key it does not find, which leaves
                 ' the caption empty rather than throwing.
-                .ToolStripButton2.Text = oRM.GetString(TextLookup.ao(-302133493))
-                .ToolStripButton3.Text = oRM.GetString(TextLookup.ao(-302133443))
-                .ToolStripDropDownButton1.Text = oRM.GetString(TextLookup.ao(-302133468))
+                .Btn_Address_Add.Text = oRM.GetString(TextLookup.ao(-302133493))
+                .Btn_Address_Modify.Text = oRM.GetString(TextLookup.ao(-302133443))
+                .Btn_Address_Column.Text = oRM.GetString(TextLookup.ao(-302133468))
                 .ToolStripMenuItem1.Text = oRM.GetString(TextLookup.ao(-302133428))
                 .ToolStripMenuItem2.Text = oRM.GetString(TextLookup.ao(-302133385))
-                .ToolStripButton1.Text = oRM.GetString(TextLookup.ao(-302133404))
-                .ToolStripButton5.Text = oRM.GetString(TextLookup.ao(-302133368))
-                .ToolStripButton4.ToolTipText = oRM.GetString(TextLookup.ao(-302133314))
+                .Btn_Address_Calc.Text = oRM.GetString(TextLookup.ao(-302133404))
+                .Btn_Address_Search.Text = oRM.GetString(TextLookup.ao(-302133368))
+                .Btn_Address_Erase.ToolTipText = oRM.GetString(TextLookup.ao(-302133314))
                 .ToolStripLabel.Text = oRM.GetString(TextLookup.ao(-302133331))
-                .ToolStripDropDownButton2.Text = oRM.GetString(TextLookup.ao(-302133293))
+                .Btn_Address_Print.Text = oRM.GetString(TextLookup.ao(-302133293))
                 .ToolStripMenuItem14.Text = oRM.GetString(TextLookup.ao(-302133310))
                 .ToolStripMenuItem15.Text = oRM.GetString(TextLookup.ao(-302133271))
                 .ToolStripMenuItem16.Text = oRM.GetString(TextLookup.ao(-302133741))
@@ -122,7 +122,7 @@ Partial Class AddressBookForm2
                 ' This combo passes its SelectedValue rather than SelectedIndex, plus an extra
                 ' key.
                 GesFineBdd.BddMod.Get_BirthDayCombo(.CB_BirthDay, TextLookup.ao(-302133590), .CB_BirthDay.SelectedValue, True, AddressVariable.bGlobalInProgress)
-                ' MenuItem4 and MenuItem3 reuse the keys of ToolStripButton2 and ToolStripButton3,
+                ' MenuItem4 and MenuItem3 reuse the keys of Btn_Address_Add and Btn_Address_Modify,
                 ' so menu and toolbar show the same wording.
                 .ToolStripMenuItem4.Text = oRM.GetString(TextLookup.ao(-302133493))
                 .ToolStripMenuItem3.Text = oRM.GetString(TextLookup.ao(-302133443))
@@ -175,17 +175,17 @@ Partial Class AddressBookForm2
 
                 ' ImageList.Images.Item with a key not in the list returns Nothing, so a missing
                 ' icon leaves the button without an image instead of throwing.
-                .ToolStripButton2.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
-                .ToolStripButton3.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
-                .ToolStripButton5.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124997))
-                .ToolStripButton4.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125011))
-                .ToolStripButton1.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124976))
-                .ToolStripDropDownButton1.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124988))
+                .Btn_Address_Add.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
+                .Btn_Address_Modify.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
+                .Btn_Address_Search.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124997))
+                .Btn_Address_Erase.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125011))
+                .Btn_Address_Calc.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124976))
+                .Btn_Address_Column.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124988))
                 ' Opens the drop-down below and to the left of the button.
-                .ToolStripDropDownButton1.DropDownDirection = ToolStripDropDownDirection.BelowLeft
+                .Btn_Address_Column.DropDownDirection = ToolStripDropDownDirection.BelowLeft
 
-                ' MenuItem4 and MenuItem3 reuse the icons of ToolStripButton2 and
-                ' ToolStripButton3, matching their shared captions.
+                ' MenuItem4 and MenuItem3 reuse the icons of Btn_Address_Add and
+                ' Btn_Address_Modify, matching their shared captions.
                 .ToolStripMenuItem4.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
                 .ToolStripMenuItem3.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
                 .ToolStripMenuItem5.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124947))
@@ -224,13 +224,13 @@ Partial Class AddressBookForm2
 
                 ' DropDownButton2 and MenuItem17 use the same graphmenu image key. MenuItem14
                 ' takes its image from the generic list, unlike its siblings.
-                .ToolStripDropDownButton2.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
+                .Btn_Address_Print.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
                 .ToolStripMenuItem14.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124852))
                 .ToolStripMenuItem15.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124811))
                 .ToolStripMenuItem16.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124260))
                 .ToolStripMenuItem17.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
                 .ToolStripTextBox.ForeColor = GesFineColor.ColorTextSelect
-                .ToolStripDropDownButton2.DropDownDirection = ToolStripDropDownDirection.BelowLeft
+                .Btn_Address_Print.DropDownDirection = ToolStripDropDownDirection.BelowLeft
             End With
             Return True
         Catch

@@ -10,8 +10,8 @@ Partial Public Class AddressBookForm2
     Friend WithEvents ToolStripMenuItem1, ToolStripMenuItem2, ToolStripMenuItem3, ToolStripMenuItem4, ToolStripMenuItem5, ToolStripMenuItem6, ToolStripMenuItem7, ToolStripMenuItem8, ToolStripMenuItem9, ToolStripMenuItem10, ToolStripMenuItem11, ToolStripMenuItem12, ToolStripMenuItem13, ToolStripMenuItem14, ToolStripMenuItem15, ToolStripMenuItem16, ToolStripMenuItem17 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1, ToolStripSeparator2, ToolStripSeparator3, ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToolStripButton1, ToolStripButton2, ToolStripButton3, ToolStripButton4, ToolStripButton5 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripDropDownButton1, ToolStripDropDownButton2 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents Btn_Address_Calc, Btn_Address_Add, Btn_Address_Modify, Btn_Address_Erase, Btn_Address_Search As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_Address_Column, Btn_Address_Print As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents ToolStripLabel As System.Windows.Forms.ToolStripLabel
     Friend WithEvents ToolStripTextBox As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents SplitContainer As System.Windows.Forms.SplitContainer
@@ -56,17 +56,17 @@ Partial Public Class AddressBookForm2
         Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStrip = New System.Windows.Forms.ToolStrip()
-        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripButton3 = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_Address_Add = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_Address_Modify = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripButton5 = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripButton4 = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripDropDownButton1 = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.Btn_Address_Search = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_Address_Erase = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_Address_Calc = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_Address_Column = New System.Windows.Forms.ToolStripDropDownButton()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripLabel = New System.Windows.Forms.ToolStripLabel()
-        Me.ToolStripDropDownButton2 = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.Btn_Address_Print = New System.Windows.Forms.ToolStripDropDownButton()
         Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem15 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem16 = New System.Windows.Forms.ToolStripMenuItem()
@@ -326,26 +326,26 @@ Partial Public Class AddressBookForm2
         '
         Me.ToolStrip.AutoSize = False
         Me.ToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton2, Me.ToolStripButton3, Me.ToolStripSeparator1, Me.ToolStripButton5, Me.ToolStripButton4, Me.ToolStripButton1, Me.ToolStripDropDownButton1, Me.ToolStripLabel, Me.ToolStripDropDownButton2})
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_Address_Add, Me.Btn_Address_Modify, Me.ToolStripSeparator1, Me.Btn_Address_Search, Me.Btn_Address_Erase, Me.Btn_Address_Calc, Me.Btn_Address_Column, Me.ToolStripLabel, Me.Btn_Address_Print})
         Me.ToolStrip.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip.Name = "TS_AdBM"
         Me.ToolStrip.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.ToolStrip.Size = New System.Drawing.Size(861, 25)
         Me.ToolStrip.TabIndex = 5
         '
-        'ToolStripButton2
+        'Btn_Address_Add
         '
-        Me.ToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton2.Name = "PS_Sauver"
-        Me.ToolStripButton2.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_Address_Add.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_Address_Add.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_Address_Add.Name = "PS_Sauver"
+        Me.Btn_Address_Add.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton3
+        'Btn_Address_Modify
         '
-        Me.ToolStripButton3.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton3.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton3.Name = "PS_SearchFab"
-        Me.ToolStripButton3.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_Address_Modify.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_Address_Modify.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_Address_Modify.Name = "PS_SearchFab"
+        Me.Btn_Address_Modify.Size = New System.Drawing.Size(23, 22)
         '
         'ToolStripSeparator1
         '
@@ -353,37 +353,37 @@ Partial Public Class AddressBookForm2
         Me.ToolStripSeparator1.Name = "ToolStripSeparator5"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 25)
         '
-        'ToolStripButton5
+        'Btn_Address_Search
         '
-        Me.ToolStripButton5.CheckOnClick = True
-        Me.ToolStripButton5.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton5.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton5.Name = "B_reseau"
-        Me.ToolStripButton5.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_Address_Search.CheckOnClick = True
+        Me.Btn_Address_Search.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_Address_Search.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_Address_Search.Name = "B_reseau"
+        Me.Btn_Address_Search.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton4
+        'Btn_Address_Erase
         '
-        Me.ToolStripButton4.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton4.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton4.Name = "B_Imprimer"
-        Me.ToolStripButton4.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_Address_Erase.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_Address_Erase.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_Address_Erase.Name = "B_Imprimer"
+        Me.Btn_Address_Erase.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton1
+        'Btn_Address_Calc
         '
-        Me.ToolStripButton1.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton1.Name = "B_annuRech"
-        Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_Address_Calc.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.Btn_Address_Calc.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_Address_Calc.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_Address_Calc.Name = "B_annuRech"
+        Me.Btn_Address_Calc.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripDropDownButton1
+        'Btn_Address_Column
         '
-        Me.ToolStripDropDownButton1.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolStripDropDownButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripDropDownButton1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripMenuItem2})
-        Me.ToolStripDropDownButton1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripDropDownButton1.Name = "B_meilleures"
-        Me.ToolStripDropDownButton1.Size = New System.Drawing.Size(13, 22)
+        Me.Btn_Address_Column.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.Btn_Address_Column.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_Address_Column.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripMenuItem2})
+        Me.Btn_Address_Column.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_Address_Column.Name = "B_meilleures"
+        Me.Btn_Address_Column.Size = New System.Drawing.Size(13, 22)
         '
         'ToolStripMenuItem1
         '
@@ -404,15 +404,15 @@ Partial Public Class AddressBookForm2
         Me.ToolStripLabel.Size = New System.Drawing.Size(33, 22)
         Me.ToolStripLabel.Text = "Accès"
         '
-        'ToolStripDropDownButton2
+        'Btn_Address_Print
         '
-        Me.ToolStripDropDownButton2.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolStripDropDownButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripDropDownButton2.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem14, Me.ToolStripMenuItem15, Me.ToolStripMenuItem16, Me.ToolStripMenuItem17, Me.ToolStripTextBox})
-        Me.ToolStripDropDownButton2.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripDropDownButton2.Margin = New System.Windows.Forms.Padding(0, 1, 5, 2)
-        Me.ToolStripDropDownButton2.Name = "B_SL"
-        Me.ToolStripDropDownButton2.Size = New System.Drawing.Size(13, 22)
+        Me.Btn_Address_Print.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.Btn_Address_Print.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_Address_Print.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem14, Me.ToolStripMenuItem15, Me.ToolStripMenuItem16, Me.ToolStripMenuItem17, Me.ToolStripTextBox})
+        Me.Btn_Address_Print.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_Address_Print.Margin = New System.Windows.Forms.Padding(0, 1, 5, 2)
+        Me.Btn_Address_Print.Name = "B_SL"
+        Me.Btn_Address_Print.Size = New System.Drawing.Size(13, 22)
         '
         'ToolStripMenuItem14
         '

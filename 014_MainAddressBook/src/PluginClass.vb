@@ -65,9 +65,9 @@ Public Class PluginClass
         ' The button state is the inverse of the hide flag: Checked means the panel is shown.
         F_AdBM.SplitContainer.Panel1Collapsed = bHidePanelGenerality
         If bHidePanelGenerality = True Then
-            F_AdBM.ToolStripButton5.CheckState = CheckState.Unchecked
+            F_AdBM.Btn_Address_Search.CheckState = CheckState.Unchecked
         Else
-            F_AdBM.ToolStripButton5.CheckState = CheckState.Checked
+            F_AdBM.Btn_Address_Search.CheckState = CheckState.Checked
         End If
         'End-------------------------------------------------------------------------------show/hide the panel divider-
 
