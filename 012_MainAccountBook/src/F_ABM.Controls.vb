@@ -7,21 +7,21 @@ Partial Public Class F_ABM
     Private decActivityBudget(4) As Decimal
     Private strAccountCurrent As String = String.Empty
 
-    Friend WithEvents __n036dcf7d584fa8f33908e458 As System.Windows.Forms.DataGridView
-    Friend WithEvents __n0767800bb21320714c9e15b3 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents __n2b1e1ccfc342c3cb6f91a40b As System.Windows.Forms.ComboBox
-    Friend WithEvents __n345e6115aee5ccf5a0b7215d As System.Windows.Forms.ComboBox
-    Friend WithEvents __n45cb1cbfc2de29d8acc5ab62 As System.Windows.Forms.DateTimePicker
-    Friend WithEvents __n5ff2871337320b2e61537439 As System.Windows.Forms.DateTimePicker
-    Friend WithEvents __n6ff6346f79ef6bd76653af69 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents __n76a8fe5b90f642b2105d9366 As System.Windows.Forms.ComboBox
-    Friend WithEvents __n81a102bbc92c141a3e41b99a As System.Windows.Forms.DataGridView
-    Friend WithEvents __n91adb6a06936dc2654bf82ff As System.Windows.Forms.ComboBox
-    Friend WithEvents __na3a1986ece6fff1adcbe7ab8 As System.Windows.Forms.ComboBox
-    Friend WithEvents __nc59f2c34302d32fbc3795238 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents __nf339194c489bb2ee2f1683f8 As System.Windows.Forms.ComboBox
-    Friend WithEvents __nf9c21cd0459d1218c91f22a0 As System.Windows.Forms.ComboBox
-    Friend WithEvents __nfcd9622c3d46863f455421bf As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents PaymentGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents FuturIdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents BankStatementCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents DateMaxCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents DateMaxPicker As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DateMinPicker As System.Windows.Forms.DateTimePicker
+    Friend WithEvents PaymentPriceColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DateMinCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents FuturGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents AccountCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBookKindCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents FuturPriceColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CheckBookCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents PaymentTypeCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents PaymentIdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents AccountIdentificationMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AllRowsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents B_OpenMultiModeAccount As System.Windows.Forms.Button

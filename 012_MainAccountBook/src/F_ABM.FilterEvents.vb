@@ -123,19 +123,19 @@ Partial Class F_ABM
         Dim iColumnId, iRow As Integer
         Try
             Dim iColumn As Integer, sTable As String, DGV As DataGridView
-            ' The grid is chosen by focus. Only when __n036dcf7d584fa8f33908e458 has focus is
+            ' The grid is chosen by focus. Only when PaymentGrid has focus is
             ' TABLE_PAYMENT used; in every other case, including when neither grid has focus,
             ' TABLE_FUTUR is used.
-            If __n036dcf7d584fa8f33908e458.Focused Then
-                DGV = __n036dcf7d584fa8f33908e458
+            If PaymentGrid.Focused Then
+                DGV = PaymentGrid
                 sTable = BddMod.TABLE_PAYMENT
-                iColumnId = __nfcd9622c3d46863f455421bf.Index
-                iColumn = __n6ff6346f79ef6bd76653af69.Index
+                iColumnId = PaymentIdColumn.Index
+                iColumn = PaymentPriceColumn.Index
             Else
-                DGV = __n81a102bbc92c141a3e41b99a
+                DGV = FuturGrid
                 sTable = BddMod.TABLE_FUTUR
-                iColumnId = __n0767800bb21320714c9e15b3.Index
-                iColumn = __nc59f2c34302d32fbc3795238.Index
+                iColumnId = FuturIdColumn.Index
+                iColumn = FuturPriceColumn.Index
             End If
             ' iRow is passed to DGV_Get_DataRowSelected and then used to repaint that row's price
             ' cell.
@@ -165,8 +165,8 @@ Partial Class F_ABM
             ' handlers below. The guard stops those changes from saving settings or reloading.
             If (Not AccountBookVariable.bGlobalInProgress) Then
                 ' The choice is saved under "General" before the min picker is recomputed from it.
-                BddMod.SetXml_KeyValue(BddMod.XCB_DateMin, CInt(__n76a8fe5b90f642b2105d9366.SelectedValue), "General")
-                BddMod.Get_DateMinDTP(__n5ff2871337320b2e61537439, CType(__n76a8fe5b90f642b2105d9366.SelectedValue, BddMod.CalendarDateMinFromDateMax), __n45cb1cbfc2de29d8acc5ab62, AccountBookVariable.bGlobalInProgress, False)
+                BddMod.SetXml_KeyValue(BddMod.XCB_DateMin, CInt(DateMinCombo.SelectedValue), "General")
+                BddMod.Get_DateMinDTP(DateMinPicker, CType(DateMinCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), DateMaxPicker, AccountBookVariable.bGlobalInProgress, False)
                 ' Acc stays a default AccountHolder unless exactly one account is checked. With
                 ' none or several checked, the reload gets the default value.
                 Dim Acc As New BddMod.AccountHolder
@@ -190,8 +190,8 @@ Partial Class F_ABM
             If (Not AccountBookVariable.bGlobalInProgress) Then
                 ' The max choice is saved, and then the max picker is recomputed from both the min
                 ' and max combos.
-                BddMod.SetXml_KeyValue(BddMod.XCB_DateMax, CInt(__n345e6115aee5ccf5a0b7215d.SelectedValue), "General")
-                BddMod.Get_DateMaxDTP(__n5ff2871337320b2e61537439, CType(__n76a8fe5b90f642b2105d9366.SelectedValue, BddMod.CalendarDateMinFromDateMax), __n45cb1cbfc2de29d8acc5ab62, CType(__n345e6115aee5ccf5a0b7215d.SelectedValue, BddMod.CalendarDateMaxFromToday), AccountBookVariable.bGlobalInProgress, False)
+                BddMod.SetXml_KeyValue(BddMod.XCB_DateMax, CInt(DateMaxCombo.SelectedValue), "General")
+                BddMod.Get_DateMaxDTP(DateMinPicker, CType(DateMinCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), DateMaxPicker, CType(DateMaxCombo.SelectedValue, BddMod.CalendarDateMaxFromToday), AccountBookVariable.bGlobalInProgress, False)
                 Dim Acc As New BddMod.AccountHolder
                 Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
                 Dim sItem As String = Nothing
@@ -220,10 +220,10 @@ Partial Class F_ABM
                 ' DateMin_SelectedValueChanged, which would save the combo value and reload a
                 ' second time.
                 AccountBookVariable.bGlobalInProgress = True
-                __n76a8fe5b90f642b2105d9366.SelectedIndex = 0
-                __n76a8fe5b90f642b2105d9366.Invalidate()
+                DateMinCombo.SelectedIndex = 0
+                DateMinCombo.Invalidate()
                 ' When the picker is unchecked, the saved DateMin goes back to 0.
-                If (Not __n5ff2871337320b2e61537439.Checked) Then
+                If (Not DateMinPicker.Checked) Then
                     BddMod.SetXml_KeyValue(BddMod.XCB_DateMin, 0, "General")
                 End If
                 ' The flag is cleared before the account lookup and reload, so later handlers are
@@ -252,15 +252,15 @@ Partial Class F_ABM
         Try
             If (Not AccountBookVariable.bGlobalInProgress) AndAlso hx Then
                 AccountBookVariable.bGlobalInProgress = True
-                __n345e6115aee5ccf5a0b7215d.SelectedIndex = 0
-                __n345e6115aee5ccf5a0b7215d.Invalidate()
-                If (Not __n45cb1cbfc2de29d8acc5ab62.Checked) Then
+                DateMaxCombo.SelectedIndex = 0
+                DateMaxCombo.Invalidate()
+                If (Not DateMaxPicker.Checked) Then
                     BddMod.SetXml_KeyValue(BddMod.XCB_DateMax, 0, "General")
                 End If
                 AccountBookVariable.bGlobalInProgress = False
                 ' The min picker is recomputed with the max picker passed in, after the max
                 ' change.
-                BddMod.Get_DateMinDTP(__n5ff2871337320b2e61537439, CType(__n76a8fe5b90f642b2105d9366.SelectedValue, BddMod.CalendarDateMinFromDateMax), __n45cb1cbfc2de29d8acc5ab62, AccountBookVariable.bGlobalInProgress, False)
+                BddMod.Get_DateMinDTP(DateMinPicker, CType(DateMinCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), DateMaxPicker, AccountBookVariable.bGlobalInProgress, False)
                 Dim Acc As New BddMod.AccountHolder
                 Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
                 Dim sItem As String = Nothing
@@ -290,24 +290,24 @@ Partial Class F_ABM
     Private Sub DateMinPicker_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The user-change handler is attached only while the picker has focus, and LostFocus
         ' removes it. Focus also forces hx and runs the handler once straight away.
-        AddHandler __n5ff2871337320b2e61537439.ValueChanged, AddressOf DateMinPicker_UserValueChanged
+        AddHandler DateMinPicker.ValueChanged, AddressOf DateMinPicker_UserValueChanged
         hx = True
         ' The handler does not read sender or e, so Nothing is passed for both.
         DateMinPicker_ValueChanged(Nothing, Nothing)
     End Sub
 
     Private Sub DateMaxPicker_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-        AddHandler __n45cb1cbfc2de29d8acc5ab62.ValueChanged, AddressOf DateMaxPicker_UserValueChanged
+        AddHandler DateMaxPicker.ValueChanged, AddressOf DateMaxPicker_UserValueChanged
         hx = True
         DateMaxPicker_ValueChanged(Nothing, Nothing)
     End Sub
 
     Private Sub DateMinPicker_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-        RemoveHandler __n5ff2871337320b2e61537439.ValueChanged, AddressOf DateMinPicker_UserValueChanged
+        RemoveHandler DateMinPicker.ValueChanged, AddressOf DateMinPicker_UserValueChanged
     End Sub
 
     Private Sub DateMaxPicker_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-        RemoveHandler __n45cb1cbfc2de29d8acc5ab62.ValueChanged, AddressOf DateMaxPicker_UserValueChanged
+        RemoveHandler DateMaxPicker.ValueChanged, AddressOf DateMaxPicker_UserValueChanged
     End Sub
 
     ''' <summary>
@@ -325,7 +325,7 @@ Partial Class F_ABM
     Private Sub Account_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If (Not AccountBookVariable.bGlobalInProgress) Then
             ' SelectedIndex is saved here, not SelectedValue.
-            BddMod.SetXml_KeyValue(BddMod.XCB_TBAccount, __n91adb6a06936dc2654bf82ff.SelectedIndex, "General")
+            BddMod.SetXml_KeyValue(BddMod.XCB_TBAccount, AccountCombo.SelectedIndex, "General")
 
             Dim Acc As New BddMod.AccountHolder
             Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
@@ -385,13 +385,13 @@ Partial Class F_ABM
     Private Sub PaymentType_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             If (Not AccountBookVariable.bGlobalInProgress) Then
-                ' Payment types 1, 2 and 14 set __na3a1986ece6fff1adcbe7ab8 to 0, and 3 sets it to
+                ' Payment types 1, 2 and 14 set CheckBookKindCombo to 0, and 3 sets it to
                 ' 1. Any other value leaves it as it is.
-                Select Case CInt(__nf9c21cd0459d1218c91f22a0.SelectedValue)
+                Select Case CInt(PaymentTypeCombo.SelectedValue)
                     Case 1, 2, 14
-                        __na3a1986ece6fff1adcbe7ab8.SelectedValue = 0
+                        CheckBookKindCombo.SelectedValue = 0
                     Case 3
-                        __na3a1986ece6fff1adcbe7ab8.SelectedValue = 1
+                        CheckBookKindCombo.SelectedValue = 1
                 End Select
 
                 Dim Acc As New BddMod.AccountHolder
@@ -427,8 +427,8 @@ Partial Class F_ABM
                     End If
                     ' A data-bound SelectedValue can be Nothing or DBNull, and both give
                     ' Date.MinValue.
-                    If (__n2b1e1ccfc342c3cb6f91a40b.SelectedValue IsNot Nothing) AndAlso (__n2b1e1ccfc342c3cb6f91a40b.SelectedValue IsNot DBNull.Value) Then
-                        AccountBookSetting.dBankStatement = CDate(__n2b1e1ccfc342c3cb6f91a40b.SelectedValue)
+                    If (BankStatementCombo.SelectedValue IsNot Nothing) AndAlso (BankStatementCombo.SelectedValue IsNot DBNull.Value) Then
+                        AccountBookSetting.dBankStatement = CDate(BankStatementCombo.SelectedValue)
                     Else
                         AccountBookSetting.dBankStatement = Date.MinValue
                     End If
@@ -458,13 +458,13 @@ Partial Class F_ABM
                 ' folder, called by type and method name.
                 Dim AccountBook As Integer = CInt(BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, "Options"), "PluginAccountBook_Setting.dll"), "Setting_Modules.AccountBook", "AccountBookCurrentGet", Nothing))
                 Dim iIdMinus1 As Integer = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, BddMod.CST_XA_AccountMinus1, String.Empty)
-                ' When __na3a1986ece6fff1adcbe7ab8 is 1, the combo is filled by Get_CheckBookCombo
+                ' When CheckBookKindCombo is 1, the combo is filled by Get_CheckBookCombo
                 ' with "ACB". For any other value it is filled by Get_CBCombo with "CB". Either
                 ' way it is refilled before the reload.
-                If (CInt(__na3a1986ece6fff1adcbe7ab8.SelectedValue) = 1) Then
-                    BddMod.Get_CheckBookCombo(__nf339194c489bb2ee2f1683f8, "ACB", Acc.iIdAccount, AccountBookSetting.iIdCheckBook, True, AccountBook, iIdMinus1, True, AccountBookVariable.bGlobalInProgress)
+                If (CInt(CheckBookKindCombo.SelectedValue) = 1) Then
+                    BddMod.Get_CheckBookCombo(CheckBookCombo, "ACB", Acc.iIdAccount, AccountBookSetting.iIdCheckBook, True, AccountBook, iIdMinus1, True, AccountBookVariable.bGlobalInProgress)
                 Else
-                    BddMod.Get_CBCombo(__nf339194c489bb2ee2f1683f8, "CB", Acc.iIdAccount, AccountBookSetting.iIdCB, True, AccountBook, iIdMinus1, True, AccountBookVariable.bGlobalInProgress)
+                    BddMod.Get_CBCombo(CheckBookCombo, "CB", Acc.iIdAccount, AccountBookSetting.iIdCB, True, AccountBook, iIdMinus1, True, AccountBookVariable.bGlobalInProgress)
                 End If
                 AccountBookLoadOldFutur(Acc)
             End If
