@@ -10,28 +10,28 @@ Partial Public Class F_ABM
 
 #Region "Attribut"
 
-    Private hv As Boolean
-    Private hy() As Decimal
+    Private bReadAccountBalances As Boolean
+    Private dcFormulaValues() As Decimal
 
 #End Region
 
 #Region "Methods"
     ''' <summary>
-    ''' Builds the formula text from hy and hands it to the plugin. The plugin first saves it and
+    ''' Builds the formula text from dcFormulaValues and hands it to the plugin. The plugin first saves it and
     ''' then reloads the state, so the reload sees what was just saved.
     ''' </summary>
-    Private Sub id()
+    Private Sub SaveBalanceFormula()
         Try
-            ' hy must hold at least five values. Indexes 0 and 1 fill the format string, and
+            ' dcFormulaValues must hold at least five values. Indexes 0 and 1 fill the format string, and
             ' indexes 2 to 4 are amounts formatted with the book's decimal settings.
-            Dim sParamFormulaDetailBank As String = BddMod.SpaceEx(1) & String.Format(oRM.GetString(GesFine.GlobalsConst.cDef_ValueFourString), hy(0), hy(1)) & BddMod.SpaceEx(5) & _
+            Dim sParamFormulaDetailBank As String = BddMod.SpaceEx(1) & String.Format(oRM.GetString(GesFine.GlobalsConst.cDef_ValueFourString), dcFormulaValues(0), dcFormulaValues(1)) & BddMod.SpaceEx(5) & _
                                                                         oRM.GetString(GesFine.GlobalsConst.cDef_ValueFivestring) & BddMod.SpaceEx(1) & c_DefToolTip & _
-                                                                        BddMod.SpaceEx(1) & BddMod.FormatNumber_Transaction(hy(2), AccountBookSetting.A_NbDecimalMax, AccountBookSetting.A_NbDecimalDisplay, True, False) & _
+                                                                        BddMod.SpaceEx(1) & BddMod.FormatNumber_Transaction(dcFormulaValues(2), AccountBookSetting.A_NbDecimalMax, AccountBookSetting.A_NbDecimalDisplay, True, False) & _
                                                                         BddMod.SpaceEx(5) & oRM.GetString(GesFine.GlobalsConst.cDef_Value2_String) & BddMod.SpaceEx(1) & c_DefToolTip & BddMod.SpaceEx(1) & _
-                                                                        BddMod.FormatNumber_Transaction(hy(3), AccountBookSetting.A_NbDecimalMax, AccountBookSetting.A_NbDecimalDisplay, True, False) & _
+                                                                        BddMod.FormatNumber_Transaction(dcFormulaValues(3), AccountBookSetting.A_NbDecimalMax, AccountBookSetting.A_NbDecimalDisplay, True, False) & _
                                                                         BddMod.SpaceEx(5) & oRM.GetString(GesFine.GlobalsConst.cDef_Value3_String) & _
                                                                         BddMod.SpaceEx(1) & c_DefToolTip & BddMod.SpaceEx(1) & _
-                                                                        BddMod.FormatNumber_Transaction(hy(4), AccountBookSetting.A_NbDecimalMax, AccountBookSetting.A_NbDecimalDisplay, True, False)
+                                                                        BddMod.FormatNumber_Transaction(dcFormulaValues(4), AccountBookSetting.A_NbDecimalMax, AccountBookSetting.A_NbDecimalDisplay, True, False)
 
             Dim sParamMethodBank As String = String.Empty
 
@@ -59,7 +59,7 @@ Partial Public Class F_ABM
     ''' Checks the reconciled balance against the statement amount stored in the status label, and
     ''' then fills the summary grid.
     ''' </summary>
-    Private Sub ib(ByVal bank As AccountHolder, ByRef aOriginalSumBalance As Decimal, ByRef aOriginalSumForecast As Decimal)
+    Private Sub CheckBalanceAndFillSummary(ByVal bank As AccountHolder, ByRef aOriginalSumBalance As Decimal, ByRef aOriginalSumForecast As Decimal)
         Try
             Dim dcAmountOutFinal As Decimal
             Dim dcAmountInFinal As Decimal
@@ -74,8 +74,8 @@ Partial Public Class F_ABM
                                                                      Nothing))
             Dim aForecast(1) As Decimal
             'Get decimal to save current state 
-            If hv = True Then
-                aForecast = ib(iIdAccount)
+            If bReadAccountBalances = True Then
+                aForecast = GetAccountBalances(iIdAccount)
                 aOriginalSumBalance = aForecast(0)
                 aOriginalSumForecast = aForecast(1)
             End If
@@ -99,11 +99,11 @@ Partial Public Class F_ABM
                         tssl_InformationComparedAmoutRealAfter.ToolTipText = tssl_InformationComparedAmoutRealAfter.Text
                     Else
                         ' When the pointed entries are already validated, no query is run and the
-                        ' balance from the earlier lookup is reused. If hv is False, that lookup
+                        ' balance from the earlier lookup is reused. If bReadAccountBalances is False, that lookup
                         ' never ran, so this value stays at 0.
                         Dim dcACR_Historical As Decimal = aForecast(0)
                         If Not bank.bValidatedCheckPointed Then
-                            ' This query is built like the real-balance query in ib(Integer), with
+                            ' This query is built like the real-balance query in GetAccountBalances(Integer), with
                             ' an extra upper date bound at the comparison date.
                             Dim strSql As String = c_b_DeletingNothing & _
                                                     GetXml_KeyInteger(XmlDocReference, XMLTagRoot_0, String.Empty) & _
@@ -203,7 +203,7 @@ Partial Public Class F_ABM
     ''' Returns a two-element array. Index 0 is the pointed balance of the account, and index 1 is
     ''' the balance of entries dated up to today.
     ''' </summary>
-    Private Function ib(ByVal iIdAccount As Integer) As Decimal()
+    Private Function GetAccountBalances(ByVal iIdAccount As Integer) As Decimal()
         Dim aResult(1) As Decimal
 
         Try
@@ -242,7 +242,7 @@ Partial Public Class F_ABM
         End Try
     End Function
 
-    Private Function acp() As Decimal
+    Private Function GetBalanceDisplayAccount() As Decimal
         Try
             Dim dcBalanceDisplayAccount As Decimal = CDec(0)
             ' Compute returns DBNull when no row matches the filter. Such results are skipped

@@ -12,7 +12,7 @@ Partial Public Class F_ABM
     ''' Builds one exchange text for the checked account from the rows listed in stTableFirst and
     ''' stTableNext. Any exception is shown in a dialog rather than rethrown.
     ''' </summary>
-    Private Sub ib(ByVal stTableFirst As String, ByVal stTableNext As String, ByVal fiFormat As FormatImport, ByRef sbExport As StringBuilder)
+    Private Sub BuildExchangeExport(ByVal stTableFirst As String, ByVal stTableNext As String, ByVal fiFormat As FormatImport, ByRef sbExport As StringBuilder)
         Try
             ' The text separator is cleared before fiFormat is passed to the Export* formatters
             ' below.

@@ -209,13 +209,13 @@ Partial Class F_ABM
     End Sub
 
     ''' <summary>
-    ''' hx is set by user changes and on focus. Each picker ValueChanged handler reloads only while
-    ''' hx is true, then clears it, so a second ValueChanged without new user input does nothing.
+    ''' bDatePickerUserChanged is set by user changes and on focus. Each picker ValueChanged handler reloads only while
+    ''' bDatePickerUserChanged is true, then clears it, so a second ValueChanged without new user input does nothing.
     ''' </summary>
-    Private hx As Boolean
+    Private bDatePickerUserChanged As Boolean
     Private Sub DateMinPicker_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If (Not AccountBookVariable.bGlobalInProgress) AndAlso hx Then
+            If (Not AccountBookVariable.bGlobalInProgress) AndAlso bDatePickerUserChanged Then
                 ' The flag is set so that setting SelectedIndex = 0 does not run
                 ' DateMin_SelectedValueChanged, which would save the combo value and reload a
                 ' second time.
@@ -239,7 +239,7 @@ Partial Class F_ABM
                     End If
                 End If
                 AccountBookLoadOldFutur(Acc)
-                hx = False
+                bDatePickerUserChanged = False
             End If
         Catch ex As Exception
             ' The flag is reset on failure; otherwise every guarded handler would stay disabled.
@@ -250,7 +250,7 @@ Partial Class F_ABM
 
     Private Sub DateMaxPicker_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If (Not AccountBookVariable.bGlobalInProgress) AndAlso hx Then
+            If (Not AccountBookVariable.bGlobalInProgress) AndAlso bDatePickerUserChanged Then
                 AccountBookVariable.bGlobalInProgress = True
                 DateMaxCombo.SelectedIndex = 0
                 DateMaxCombo.Invalidate()
@@ -271,7 +271,7 @@ Partial Class F_ABM
                     End If
                 End If
                 AccountBookLoadOldFutur(Acc)
-                hx = False
+                bDatePickerUserChanged = False
             End If
         Catch ex As Exception
             AccountBookVariable.bGlobalInProgress = False
@@ -281,24 +281,24 @@ Partial Class F_ABM
 
     Private Sub DateMinPicker_UserValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Only changes made outside a code-driven update mark the value as user-changed.
-        If (Not AccountBookVariable.bGlobalInProgress) Then hx = True
+        If (Not AccountBookVariable.bGlobalInProgress) Then bDatePickerUserChanged = True
     End Sub
     Private Sub DateMaxPicker_UserValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If (Not AccountBookVariable.bGlobalInProgress) Then hx = True
+        If (Not AccountBookVariable.bGlobalInProgress) Then bDatePickerUserChanged = True
     End Sub
 
     Private Sub DateMinPicker_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The user-change handler is attached only while the picker has focus, and LostFocus
-        ' removes it. Focus also forces hx and runs the handler once straight away.
+        ' removes it. Focus also forces bDatePickerUserChanged and runs the handler once straight away.
         AddHandler DateMinPicker.ValueChanged, AddressOf DateMinPicker_UserValueChanged
-        hx = True
+        bDatePickerUserChanged = True
         ' The handler does not read sender or e, so Nothing is passed for both.
         DateMinPicker_ValueChanged(Nothing, Nothing)
     End Sub
 
     Private Sub DateMaxPicker_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         AddHandler DateMaxPicker.ValueChanged, AddressOf DateMaxPicker_UserValueChanged
-        hx = True
+        bDatePickerUserChanged = True
         DateMaxPicker_ValueChanged(Nothing, Nothing)
     End Sub
 

@@ -10,7 +10,7 @@ Partial Public Class F_ABM
     ''' <summary>
     ''' First part of the SO table key used for the modify icon.
     ''' </summary>
-    Private hz As Integer
+    Private iSOKeyFirstPart As Integer
 
 #End Region
 
@@ -103,11 +103,11 @@ Partial Public Class F_ABM
                             e.Value = BddMod.oIcon.ImageList_item.Images(constIconTransactionNoNote)
                         End If
                     Case pfx & constDGRow ' modify icone
-                        ' The SO table is searched with a two-part key: hz first, then this row's
+                        ' The SO table is searched with a two-part key: iSOKeyFirstPart first, then this row's
                         ' TC id. With no match the cell gets the blank icon.
                         Dim oTCorSO As DataRow = _
                                 BddMod.oDataSetMain.Tables(constTable_SO).Rows.Find( _
-                                    New Object() {hz, CInt(oMyRow(cFld_Get_item_A_TC_ID))})
+                                    New Object() {iSOKeyFirstPart, CInt(oMyRow(cFld_Get_item_A_TC_ID))})
                         If oTCorSO IsNot Nothing Then
                             ' A value of 1 gives the yellow icon. Any other value gives the green
                             ' one.
@@ -409,7 +409,7 @@ Partial Public Class F_ABM
 
                         ' Recomputed only after both tables hold the new flag, so the pointed
                         ' total and the header and footer totals include this row's change.
-                        hy(4) = Calcul_PointedAmountDisplay()
+                        dcFormulaValues(4) = Calcul_PointedAmountDisplay()
                         ' mise à jour de l'affiche des totaux dans l'entete + pied
                         DisplayPointedTotal()
                     End If

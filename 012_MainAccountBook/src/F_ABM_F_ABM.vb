@@ -10,7 +10,7 @@ Imports GesFineBdd.BddMod
 Partial Public Class F_ABM
     Inherits System.Windows.Forms.Form
 
-    Private Sub ib(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellToolTipTextNeededEventArgs, ByVal stTableAccountHolders As String, ByVal stColumnName As String)
+    Private Sub SetCellToolTipText(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellToolTipTextNeededEventArgs, ByVal stTableAccountHolders As String, ByVal stColumnName As String)
 
         Try
             ' Skip tooltips while a global operation is running. The grid row index is used
@@ -85,8 +85,8 @@ Partial Public Class F_ABM
                     Case stColumnName & GesFineBdd.BddMod.Get_EnumDesign(662)
                         DataRowSelected = GesFineBdd.BddMod.oDataSetMain.Tables(stTableAccountHolders).Rows(e.RowIndex)
                         Dim oRows As DataRowCollection = GesFineBdd.BddMod.oDataSetMain.Tables(GesFineBdd.BddMod.Get_EnumDesign(1)).Rows
-                        'Note: La clefs primaires utilisées sont hz et TC.
-                        oDataRowCatRepart = oRows.Find(New Object() {hz, CInt(DataRowSelected(GesFineBdd.BddMod.Get_EnumDesign(593)))})
+                        'Note: La clefs primaires utilisées sont iSOKeyFirstPart et TC.
+                        oDataRowCatRepart = oRows.Find(New Object() {iSOKeyFirstPart, CInt(DataRowSelected(GesFineBdd.BddMod.Get_EnumDesign(593)))})
                         ' With no matching split row, the tooltip text is left unchanged.
                         If oDataRowCatRepart IsNot Nothing Then
                             Dim DCrypt As New GesFineClass.EncryptData(GesFineBdd.BddMod.Get_StringId(0, Integer.MaxValue), GesFineBdd.BddMod.Get_StringId(CInt(oDataRowCatRepart(GesFineBdd.BddMod.Get_EnumDesign(651))), Integer.MaxValue))
@@ -173,7 +173,7 @@ Partial Public Class F_ABM
     ''' Rows.Find, not a grid position. The steps are: update table 258, then the grid table, then
     ''' the linked row, then the database, then the balances.
     ''' </summary>
-    Private Sub ib(ByVal RowIndex As Integer, ByVal bCheckOrUnckeck As Boolean, ByVal stTableAccountHolders As String, ByVal oAccountData As GesFineBdd.BddMod.AccountHolder)
+    Private Sub CheckScheduledTransaction(ByVal RowIndex As Integer, ByVal bCheckOrUnckeck As Boolean, ByVal stTableAccountHolders As String, ByVal oAccountData As GesFineBdd.BddMod.AccountHolder)
 
         Try
             Dim DataRowCategory As DataRow = oDataSetMain.Tables(GesFineBdd.BddMod.Get_EnumDesign(258)).Rows.Find(RowIndex)
@@ -290,11 +290,11 @@ Partial Public Class F_ABM
                 GesFineBdd.BddMod.ExecuteSQLNonQuery(stSQL, GesFineBdd.BddMod.oConnection, True, True, True, Nothing, stError)
 
                 'account & balance
-                ib(oAccountData, DtAccountHoldersPerformedOld, DtAccountHoldersPerformedNew)
-                hy(2) = DtAccountHoldersPerformedOld
-                hy(3) = DtAccountHoldersPerformedNew
+                CheckBalanceAndFillSummary(oAccountData, DtAccountHoldersPerformedOld, DtAccountHoldersPerformedNew)
+                dcFormulaValues(2) = DtAccountHoldersPerformedOld
+                dcFormulaValues(3) = DtAccountHoldersPerformedNew
 
-                id()
+                SaveBalanceFormula()
             End If
 
         Catch ex As Exception
@@ -307,7 +307,7 @@ Partial Public Class F_ABM
     ''' Checks or unchecks all the scheduled transactions.
     ''' </summary>
     ''' <param name="bCheckOrUnckeck">True if we want to check, false otherwise.</param>
-    Private Sub ib(ByVal bCheckOrUnckeck As Boolean)
+    Private Sub CheckAllScheduledTransactions(ByVal bCheckOrUnckeck As Boolean)
         Try
             Dim stTitle As String
             If bCheckOrUnckeck Then
@@ -456,11 +456,11 @@ Partial Public Class F_ABM
                 DVGDétail.InvalidateColumn(costSolde.Index)
                 DVGEcriture.InvalidateColumn(stoAmount.Index)
 
-                ib(oAccountData, dtAccountHoldersPerformedOld, dtAccountHoldersPerformedNew)
-                hy(2) = dtAccountHoldersPerformedOld
-                hy(3) = dtAccountHoldersPerformedNew
+                CheckBalanceAndFillSummary(oAccountData, dtAccountHoldersPerformedOld, dtAccountHoldersPerformedNew)
+                dcFormulaValues(2) = dtAccountHoldersPerformedOld
+                dcFormulaValues(3) = dtAccountHoldersPerformedNew
 
-                id()
+                SaveBalanceFormula()
             End If
 
         Catch ex As Exception
