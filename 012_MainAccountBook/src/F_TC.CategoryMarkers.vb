@@ -12,28 +12,28 @@ Partial Public Class F_TC
     ''' Passed to F_TCV.Open, and cleared together with the expense and transaction tables whenever
     ''' a single sub-category is chosen.
     ''' </summary>
-    Private qc As ArrayList
+    Private aSQLCategoryRepart As ArrayList
     ''' <summary>
     ''' Pending marker changes as MarkerUpd entries; Z_MarkerSetFromNode keeps at most one entry per
     ''' marker id.
     ''' </summary>
-    Private qd As ArrayList
+    Private aMarkerChanges As ArrayList
     ''' <summary>
     ''' Read here only through Contains on marker ids, to tell whether a marker is already attached
     ''' to the transaction. ArrayList.Contains compares boxed values with Equals, so the stored ids
     ''' must have the same type as iIdMarker.
     ''' </summary>
-    Private qg As ArrayList
+    Private aMarkerIdsLinked As ArrayList
 
     '  variables generales liées à la fiche
 
     '  variables generales du module
-    Private ql As ToolTip
+    Private oCategoryToolTip As ToolTip
 
     '  interface avec les modules
 
     '  etat de la coche des markers
-    Private Shared qm As BddMod.CheckStatus
+    Private Shared _eInCheck As BddMod.CheckStatus
 #End Region
 
 #Region " Tab Cat "
@@ -50,18 +50,18 @@ Partial Public Class F_TC
             Dim oCategtoadd As BddMod.Category = CType(e.Tag, BddMod.Category)
             ' Stores the node's iSubCategory, which makes the transaction single-category; the
             ' rest of this form treats 0 as split.
-            px.iIdCategory = oCategtoadd.iSubCategory
+            oTransaction.iIdCategory = oCategtoadd.iSubCategory
 
             ' Raz de la grid et de la listbox
             BddMod.oDataSetMain.Tables(AccountBookLabel.TableExpense).Rows.Clear()
             BddMod.oDataSetMain.Tables(AccountBookLabel.TableTransaction).Rows.Clear()
-            qc.Clear()
+            aSQLCategoryRepart.Clear()
 
             ' Chargement de la nouvelle categorie
             tb_CatFullPath.Text = e.Parent.Text & BddMod.SpaceEx(1) & ">" & BddMod.SpaceEx(1) & e.Text
 
             ' Suppression du tooltip
-            ql.SetToolTip(tb_CatFullPath, String.Empty)
+            oCategoryToolTip.SetToolTip(tb_CatFullPath, String.Empty)
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, LabelKey.Func_LoadValue_Error, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -104,7 +104,7 @@ Partial Public Class F_TC
             Dim oForm As New F_TCV
             oForm.oHandleParent = Me.Handle
 
-            oForm.Open(tv_Category, px.iIdTransaction, qh.iIdAccount, px.iIdCategory, rb_Credit.Checked, px.dcAmount, qc)
+            oForm.Open(tv_Category, oTransaction.iIdTransaction, oAccountSelected.iIdAccount, oTransaction.iIdCategory, rb_Credit.Checked, oTransaction.dcAmount, aSQLCategoryRepart)
 
             ' positionnement des variables sur l'etat en cours
             qw()
@@ -130,7 +130,7 @@ Partial Public Class F_TC
             Dim would_delete As Boolean = False
 
             ' Validation  
-            If px.iIdCategory = 0 AndAlso BddMod.oDataSetMain.Tables(AccountBookLabel.TableExpense).Rows.Count > 0 Then
+            If oTransaction.iIdCategory = 0 AndAlso BddMod.oDataSetMain.Tables(AccountBookLabel.TableExpense).Rows.Count > 0 Then
 
                 ' Envoi d'un message d'avertissement
                 If BddMod.oMsg.ShowDialog(BddMod.oRM.GetString(AccountBookString.ModifyCategoryFromTransactionQuestion1), BddMod.oRM.GetString(AccountBookString.ModifyCategoryFromTransactionQuestion2), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
@@ -173,7 +173,7 @@ Partial Public Class F_TC
                 oCat = CType(tv_Category.SelectedNode.Tag, BddMod.Category)
                 If oCat.iLevel = 2 Then
                     Dim would_delete As Boolean = False
-                    If px.iIdCategory = 0 AndAlso BddMod.oDataSetMain.Tables(AccountBookLabel.TableExpense).Rows.Count > 0 Then
+                    If oTransaction.iIdCategory = 0 AndAlso BddMod.oDataSetMain.Tables(AccountBookLabel.TableExpense).Rows.Count > 0 Then
 
                         ' envoi d'un message d'avertissement 
                         If BddMod.oMsg.ShowDialog(BddMod.oRM.GetString(AccountBookString.ModifySubCategoryFromTransactionQuestion1) & Environment.NewLine & Environment.NewLine & BddMod.oRM.GetString(AccountBookString.ModifyCategoryFromTransactionQuestion3), BddMod.oRM.GetString(AccountBookString.ModifyCategoryFromTransactionQuestion2), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
@@ -269,7 +269,7 @@ Partial Public Class F_TC
     End Sub
 
     Private Sub CategoryModify_Click(ByVal e As Object, ByVal a As EventArgs)
-        BddMod.TVCategoryModifyEnter(tv_Category, tb_CatFullPath, px.iIdCategory)
+        BddMod.TVCategoryModifyEnter(tv_Category, tb_CatFullPath, oTransaction.iIdCategory)
     End Sub
 
     Private Sub CategoryUp_Click(ByVal e As Object, ByVal a As EventArgs)
@@ -289,7 +289,7 @@ Partial Public Class F_TC
     End Sub
 
     Private Sub CategoryModifyMenu_Click(ByVal e As Object, ByVal a As EventArgs)
-        BddMod.TVCategoryModifyEnter(tv_Category, tb_CatFullPath, px.iIdCategory)
+        BddMod.TVCategoryModifyEnter(tv_Category, tb_CatFullPath, oTransaction.iIdCategory)
     End Sub
 
     Private Sub CategoryCollapseMenu_Click(ByVal e As Object, ByVal a As EventArgs)
@@ -366,13 +366,13 @@ Partial Public Class F_TC
             Dim would_update As Boolean = False
 
             ' Validation  
-            If (px.iIdCategory > 0) Then
-                If BddMod.Get_SubCategoryData(tv_Category, px.iIdCategory).iSubCategory = 0 Then
+            If (oTransaction.iIdCategory > 0) Then
+                If BddMod.Get_SubCategoryData(tv_Category, oTransaction.iIdCategory).iSubCategory = 0 Then
                     would_update = True
                 End If
             End If
 
-            If px.iIdCategory = 0 AndAlso BddMod.oDataSetMain.Tables(AccountBookLabel.TableExpense).Rows.Count > 0 Then
+            If oTransaction.iIdCategory = 0 AndAlso BddMod.oDataSetMain.Tables(AccountBookLabel.TableExpense).Rows.Count > 0 Then
                 Dim oRow As DataRow
                 For Each oRow In BddMod.oDataSetMain.Tables(AccountBookLabel.TableExpense).Rows
                     If BddMod.Get_SubCategoryData(tv_Category, CType(oRow.Item(AccountBookLabel.ColumnIdCategory), Integer)).iSubCategory = 0 Then
@@ -402,8 +402,8 @@ Partial Public Class F_TC
     '  periemeres 
     Private Sub Z_MarkerSetFromNode(ByVal e As TreeNode)
         ' Records the change for one marker node. Any pending entry for that marker is removed
-        ' first. A Create is then queued only if the node is ticked and the id is not in qg, and a
-        ' Delete only if it is unticked and the id is in qg. Ticking and unticking back to the
+        ' first. A Create is then queued only if the node is ticked and the id is not in aMarkerIdsLinked, and a
+        ' Delete only if it is unticked and the id is in aMarkerIdsLinked. Ticking and unticking back to the
         ' original state therefore leaves nothing queued.
         Try
             BddMod.TVMarkerSortOnCheck(e)
@@ -413,16 +413,16 @@ Partial Public Class F_TC
 
             ' d'abord on supprime l'eventuel mouvement cree 
             Dim iMarkerUpd As Integer
-            ' The end value qd.Count - 1 is evaluated once, so after a removal the guard below
+            ' The end value aMarkerChanges.Count - 1 is evaluated once, so after a removal the guard below
             ' skips indexes past the new end, and stepping the index back rechecks the item that
             ' shifted into the freed slot. Example: with 3 entries and entry 0 removed, index 0 is
             ' checked again and index 2 is skipped.
-            For iMarkerUpd = 0 To qd.Count - 1
-                If iMarkerUpd < qd.Count Then
+            For iMarkerUpd = 0 To aMarkerChanges.Count - 1
+                If iMarkerUpd < aMarkerChanges.Count Then
                     ' on supprime tout (transactions et operations ventilees)
-                    Dim oMarkerUpd As BddMod.MarkerUpd = CType(qd.Item(iMarkerUpd), BddMod.MarkerUpd)
+                    Dim oMarkerUpd As BddMod.MarkerUpd = CType(aMarkerChanges.Item(iMarkerUpd), BddMod.MarkerUpd)
                     If oMarkerUpd.strMarker.iIdMarker = oMarkertoadd.iIdMarker Then
-                        qd.RemoveAt(iMarkerUpd)
+                        aMarkerChanges.RemoveAt(iMarkerUpd)
                         iMarkerUpd -= 1
                     End If
                 End If
@@ -433,17 +433,17 @@ Partial Public Class F_TC
 
             If e.Checked Then
                 ' on ajoute le Markerement seulement s'il n'est pas deja rattache a la transaction 
-                If Not qg.Contains(oMarkertoadd.iIdMarker) Then
-                    oData.iIdTransaction = px.iIdTransaction
+                If Not aMarkerIdsLinked.Contains(oMarkertoadd.iIdMarker) Then
+                    oData.iIdTransaction = oTransaction.iIdTransaction
                     oData.UpdateKind = BddMod.UpdateType.Create
-                    qd.Add(oData)
+                    aMarkerChanges.Add(oData)
                 End If
             Else
                 ' on supprime le Markerement seulement s'il est deja rattache a la transaction 
-                If qg.Contains(oMarkertoadd.iIdMarker) Then
-                    oData.iIdTransaction = px.iIdTransaction
+                If aMarkerIdsLinked.Contains(oMarkertoadd.iIdMarker) Then
+                    oData.iIdTransaction = oTransaction.iIdTransaction
                     oData.UpdateKind = BddMod.UpdateType.Delete
-                    qd.Add(oData)
+                    aMarkerChanges.Add(oData)
                 End If
             End If
 
@@ -555,15 +555,15 @@ Partial Public Class F_TC
     End Sub
 
     ''' <summary>
-    ''' Backed by the Shared field qm, so this state is common to every F_TC instance rather than
+    ''' Backed by the Shared field _eInCheck, so this state is common to every F_TC instance rather than
     ''' kept per form.
     ''' </summary>
     Public Shared Property eInCheck() As BddMod.CheckStatus
         Get
-            Return qm
+            Return _eInCheck
         End Get
         Set(ByVal value As BddMod.CheckStatus)
-            qm = value
+            _eInCheck = value
         End Set
     End Property
 
@@ -638,12 +638,12 @@ Partial Public Class F_TC
 
                 Dim oMark As BddMod.Marker = CType(tv_Mark.SelectedNode.Tag, BddMod.Marker)
                 Dim iMarkerUpd As Integer
-                For iMarkerUpd = 0 To qd.Count - 1
-                    If iMarkerUpd < qd.Count Then
+                For iMarkerUpd = 0 To aMarkerChanges.Count - 1
+                    If iMarkerUpd < aMarkerChanges.Count Then
                         ' on supprime tout (transactions et operations ventilees)
-                        Dim oMarkerUpd As BddMod.MarkerUpd = CType(qd.Item(iMarkerUpd), BddMod.MarkerUpd)
+                        Dim oMarkerUpd As BddMod.MarkerUpd = CType(aMarkerChanges.Item(iMarkerUpd), BddMod.MarkerUpd)
                         If oMarkerUpd.strMarker.iIdMarker = oMark.iIdMarker Then
-                            qd.RemoveAt(iMarkerUpd)
+                            aMarkerChanges.RemoveAt(iMarkerUpd)
                             iMarkerUpd -= 1
                         End If
                     End If

@@ -7,10 +7,10 @@ Partial Public Class F_TC
     ''' <summary>
     ''' Load uses these two values as the minimum width and height.
     ''' </summary>
-    Private pv, pw As Integer
+    Private iMinimumWidth, iMinimumHeight As Integer
 
 #Region "Variable"
-    Private px As GesFineBdd.BddMod.Transaction
+    Private oTransaction As GesFineBdd.BddMod.Transaction
 #End Region
 
 #Region "Add Control"
@@ -28,7 +28,7 @@ Partial Public Class F_TC
             ' Text/remark splitter sits at 72% of the height, so a height of 500 gives 360.
             frm.SplitContainer_TextRemark.SplitterDistance = CInt((frm.SplitContainer_TextRemark.Height / 10) * 7.2)
             Set_ScalePanel(frm, frm.Controls, Nothing)
-            Set_ScaleVariableForm(frm, 760, 655, pv, pw)
+            Set_ScaleVariableForm(frm, 760, 655, iMinimumWidth, iMinimumHeight)
             frm.Label_AccDestination.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
             frm.Label_AccReference.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
             frm.Label_AccSource.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
@@ -127,12 +127,12 @@ Partial Public Class F_TC
             ' Only the transaction form type uses the base minimum size. Every other type adds
             ' LastDataSplitScale to the height.
             If eFormType = FormType.oFormTrans Then
-                Me.MinimumSize = New Size(pv, pw)
-                ' A null px throws here, inside the Try. The separator lines, help namespace and
+                Me.MinimumSize = New Size(iMinimumWidth, iMinimumHeight)
+                ' A null oTransaction throws here, inside the Try. The separator lines, help namespace and
                 ' plugin call are then skipped and the error is shown instead.
-                If px.dDateReal = px.dDateValue Then Me.CheckBox_TransRef.Checked = False
+                If oTransaction.dDateReal = oTransaction.dDateValue Then Me.CheckBox_TransRef.Checked = False
             Else
-                Me.MinimumSize = New Size(pv, pw + LastDataSplitScale)
+                Me.MinimumSize = New Size(iMinimumWidth, iMinimumHeight + LastDataSplitScale)
             End If
             Add_ShapeLine(Me, Me.SplitContainer_CateMark.Panel1, New Integer() {126, 184, 247, 352}, 6, 417)
             ' A disabled free-amount label offsets the window by 50 pixels both ways from where it

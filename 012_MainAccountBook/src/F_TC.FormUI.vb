@@ -5,15 +5,15 @@ Partial Public Class F_TC
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' qh is reloaded from cbo_Account in Form_UIThirdParty. Its cheque mask and ids drive the
+    ''' oAccountSelected is reloaded from cbo_Account in Form_UIThirdParty. Its cheque mask and ids drive the
     ''' cheque field and the combos.
     ''' </summary>
-    Private qh As AccountHolder
+    Private oAccountSelected As AccountHolder
     ''' <summary>
-    ''' qi comes from the associated-accounts tree or from the linked transaction, and is Nothing
+    ''' oAccountAssociated comes from the associated-accounts tree or from the linked transaction, and is Nothing
     ''' when neither applies.
     ''' </summary>
-    Private qi As AccountHolder
+    Private oAccountAssociated As AccountHolder
 
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -30,7 +30,7 @@ Partial Public Class F_TC
         Try
             ' Rebuilds colours, the kind list, the category tree and the account-dependent combos
             ' for the chosen side.
-            If px.Kind <> TCType.None OrElse eFormType <> FormType.Modification Then
+            If oTransaction.Kind <> TCType.None OrElse eFormType <> FormType.Modification Then
                 Form_UIAmountColor(bReloadOrigian, bReloadOrigianAssociated)
 
                 Get_TransactionKindCombo(cbo_TCType, String.Empty, bReloadOrigian, eTCType, bGlobalInProgress)
@@ -40,11 +40,11 @@ Partial Public Class F_TC
                 pnl_Category.Tag = bReloadOrigianAssociated
                 TVCategoryLoad(CType(tvw_Category, TreeView), bReloadOrigianAssociated)
 
-                ' The account-dependent parts read qh, so they need a selected account.
+                ' The account-dependent parts read oAccountSelected, so they need a selected account.
                 If cbo_Account.SelectedIndex >= 0 Then
                     Form_UIAccountAssociated(bReloadOrigian)
                     'Charge Third party-combo
-                    Get_ThirdPartyCombo(Me.cbo_ThirdParty, String.Empty, qh.iIdAccount, bReloadOrigian, False, 0, bGlobalInProgress)
+                    Get_ThirdPartyCombo(Me.cbo_ThirdParty, String.Empty, oAccountSelected.iIdAccount, bReloadOrigian, False, 0, bGlobalInProgress)
                     qq()
                     qr()
                 End If
@@ -129,26 +129,26 @@ Partial Public Class F_TC
     Private Sub Form_UIThirdParty(ByVal bReload As Boolean, ByVal iSelectedIndex As Integer)
         Try
             If cbo_Account.SelectedIndex >= 0 Then
-                qh = Get_AccountData(CType(cbo_Account.SelectedValue, Integer))
-                Me.txt_Currency.Text = qh.stCurrency
+                oAccountSelected = Get_AccountData(CType(cbo_Account.SelectedValue, Integer))
+                Me.txt_Currency.Text = oAccountSelected.stCurrency
 
                 Form_UIAccountAssociated(bReload)
 
                 ' When editing a transaction of Kind None, the combo is loaded with True as the
                 ' reload flag, whichever side is chosen.
-                If px.Kind <> TCType.None OrElse eFormType <> FormType.Modification Then
+                If oTransaction.Kind <> TCType.None OrElse eFormType <> FormType.Modification Then
                     'Charge Third party-combo
-                    Get_ThirdPartyCombo(Me.cbo_ThirdParty, String.Empty, qh.iIdAccount, bReload, False, iSelectedIndex, bGlobalInProgress)
+                    Get_ThirdPartyCombo(Me.cbo_ThirdParty, String.Empty, oAccountSelected.iIdAccount, bReload, False, iSelectedIndex, bGlobalInProgress)
                 Else
                     'Charge Third party-combo
-                    Get_ThirdPartyCombo(Me.cbo_ThirdParty, String.Empty, qh.iIdAccount, True, False, iSelectedIndex, bGlobalInProgress)
+                    Get_ThirdPartyCombo(Me.cbo_ThirdParty, String.Empty, oAccountSelected.iIdAccount, True, False, iSelectedIndex, bGlobalInProgress)
                 End If
 
-                ' Relies on qi having been set by Form_UIAccountAssociated above. The flag makes
+                ' Relies on oAccountAssociated having been set by Form_UIAccountAssociated above. The flag makes
                 ' handlers that test bGlobalInProgress ignore this text change.
-                If px.IdKind = TCLinkType.TP_TO_TP Then
+                If oTransaction.IdKind = TCLinkType.TP_TO_TP Then
                     bGlobalInProgress = True
-                    Me.cbo_ThirdParty.Text = qi.stNameDecrypted
+                    Me.cbo_ThirdParty.Text = oAccountAssociated.stNameDecrypted
                     bGlobalInProgress = False
                 End If
 
@@ -162,10 +162,10 @@ Partial Public Class F_TC
                 bGlobalInProgress = False
                 chk_LinkAssociate.Visible = False
 
-                If eFormType = FormType.Modification AndAlso px.iIdLinkTransaction > 0 Then
-                    qi = Get_AccountFromIdTransaction(px.iIdLinkTransaction, TCorTCPorTSO.TC, False)
+                If eFormType = FormType.Modification AndAlso oTransaction.iIdLinkTransaction > 0 Then
+                    oAccountAssociated = Get_AccountFromIdTransaction(oTransaction.iIdLinkTransaction, TCorTCPorTSO.TC, False)
                 Else
-                    qi = Nothing
+                    oAccountAssociated = Nothing
                 End If
             End If
 
@@ -182,18 +182,18 @@ Partial Public Class F_TC
     Private Sub Form_UIAccountAssociated(ByVal bReload As Boolean)
         Try
             ' The link option appears only when creating, on a LIVRET account with an associated
-            ' current account id above 0. qi is then read from the associated-accounts plugin
+            ' current account id above 0. oAccountAssociated is then read from the associated-accounts plugin
             ' tree.
-            If eFormType <> FormType.Modification AndAlso qh.Kind = AType.LIVRET AndAlso qh.iIdCurrentAssociated > 0 Then
+            If eFormType <> FormType.Modification AndAlso oAccountSelected.Kind = AType.LIVRET AndAlso oAccountSelected.iIdCurrentAssociated > 0 Then
                 Dim tvw_relatedAccounts As TreeView = CType(CType(Get_Plugin("TV_ACCOUNT_ASSOCIATED", True), PluginUIInterface.IPlugin).ReturnControlOfItems(), TreeView)
-                qi = Get_AccountAssociate(tvw_relatedAccounts, qh)
+                oAccountAssociated = Get_AccountAssociate(tvw_relatedAccounts, oAccountSelected)
 
                 ' Credit uses the K_TC_MANAGEMENT_LINK text and debit uses K_TC_MANAGEMENT_MODIFY.
-                ' Both show qi's name.
+                ' Both show oAccountAssociated's name.
                 If bReload Then
-                    Me.chk_LinkAssociate.Text = String.Format(oRM.GetString("K_TC_MANAGEMENT_LINK"), qi.stNameDecrypted)
+                    Me.chk_LinkAssociate.Text = String.Format(oRM.GetString("K_TC_MANAGEMENT_LINK"), oAccountAssociated.stNameDecrypted)
                 Else
-                    Me.chk_LinkAssociate.Text = String.Format(oRM.GetString("K_TC_MANAGEMENT_MODIFY"), qi.stNameDecrypted)
+                    Me.chk_LinkAssociate.Text = String.Format(oRM.GetString("K_TC_MANAGEMENT_MODIFY"), oAccountAssociated.stNameDecrypted)
                 End If
 
                 Form_UICheckAccountSideCategory()
@@ -209,12 +209,12 @@ Partial Public Class F_TC
                 Me.chk_LinkAssociate.Visible = False
                 Me.chk_ThirdParty.Visible = True
 
-                ' When editing a linked transaction, qi is the account of that linked transaction.
+                ' When editing a linked transaction, oAccountAssociated is the account of that linked transaction.
                 ' Otherwise it is Nothing.
-                If eFormType = FormType.Modification AndAlso px.iIdLinkTransaction > 0 Then
-                    qi = Get_AccountFromIdTransaction(px.iIdLinkTransaction, TCorTCPorTSO.TC, False)
+                If eFormType = FormType.Modification AndAlso oTransaction.iIdLinkTransaction > 0 Then
+                    oAccountAssociated = Get_AccountFromIdTransaction(oTransaction.iIdLinkTransaction, TCorTCPorTSO.TC, False)
                 Else
-                    qi = Nothing
+                    oAccountAssociated = Nothing
                 End If
             End If
 
@@ -228,7 +228,7 @@ Partial Public Class F_TC
         Try
             ' This is the same condition as in Form_UIAccountAssociated, so the box is only set
             ' where it is shown.
-            If eFormType <> FormType.Modification AndAlso qh.Kind = AType.LIVRET AndAlso qh.iIdCurrentAssociated > 0 Then
+            If eFormType <> FormType.Modification AndAlso oAccountSelected.Kind = AType.LIVRET AndAlso oAccountSelected.iIdCurrentAssociated > 0 Then
                 bGlobalInProgress = True
 
                 ' Card, cheque, debit and credit kinds default to linked. Transfer, withdrawal,
@@ -257,7 +257,7 @@ Partial Public Class F_TC
 
         Try
             If Not bGlobalInProgress Then
-                If px.Kind <> TCType.None OrElse eFormType <> FormType.Modification Then
+                If oTransaction.Kind <> TCType.None OrElse eFormType <> FormType.Modification Then
 
                     Form_UICurrency(radio_Amount_Credit.Checked, False, False, False, 0, 0)
 
@@ -273,8 +273,8 @@ Partial Public Class F_TC
 
     Private Sub cbo_Account_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Not bGlobalInProgress Then
-            ' This runs first because it reloads qh from the new account, and Form_UICurrency
-            ' below reads qh's cheque mask and ids.
+            ' This runs first because it reloads oAccountSelected from the new account, and Form_UICurrency
+            ' below reads oAccountSelected's cheque mask and ids.
             Form_UIThirdParty(radio_Amount_Credit.Checked, 0)
 
             Dim bExchangeRateAfterChangingCurrency As Boolean
@@ -305,9 +305,9 @@ Partial Public Class F_TC
     Private Sub Form_UICurrency(ByVal bReload As Boolean, ByVal bExchangeRateAfterChangingCurrency As Boolean, ByVal bReloadCurrency As Boolean, ByVal bReloadCantModifieCurrencies As Boolean, ByVal iSelectIndexCB_CheckBook As Integer, ByVal iSelectIndexCB_Cheque As Integer)
         Try
             ' Skipped only when editing a transaction whose Kind is still None. Otherwise the
-            ' fields are rebuilt, and px.Kind is then taken from cbo_TCType. Form_UI,
+            ' fields are rebuilt, and oTransaction.Kind is then taken from cbo_TCType. Form_UI,
             ' Form_UIThirdParty and radio_Amount_Click use the same test.
-            If px.Kind <> TCType.None OrElse eFormType <> FormType.Modification Then
+            If oTransaction.Kind <> TCType.None OrElse eFormType <> FormType.Modification Then
                 If bReload = False Then
                     ' Debit side. Card and transfer relabel the checkbook combo with
                     ' K_TC_DEBITED_DATE and take a free-text reference. Cheques use the account's
@@ -349,9 +349,9 @@ Partial Public Class F_TC
                                 ' The old text is converted to the account's mask before the new
                                 ' Mask is applied, for example when the account changes while
                                 ' editing.
-                                Me.txt_Cheque.Text = FormatCheque_MaskToMask(Me.txt_Cheque.Text, qh.stChequeMask)
+                                Me.txt_Cheque.Text = FormatCheque_MaskToMask(Me.txt_Cheque.Text, oAccountSelected.stChequeMask)
                             End If
-                            Me.txt_Cheque.Mask = qh.stChequeMask
+                            Me.txt_Cheque.Mask = oAccountSelected.stChequeMask
                             If bExchangeRateAfterChangingCurrency = True Then
                                 ' With several checkbooks and none chosen yet, no number is
                                 ' proposed. With one checkbook, or a chosen one, txt_Cheque takes
@@ -424,9 +424,9 @@ Partial Public Class F_TC
                             If bReloadCantModifieCurrencies = True Then
                                 Me.txt_Cheque.Text = String.Empty
                             Else
-                                Me.txt_Cheque.Text = FormatCheque_MaskToMask(Me.txt_Cheque.Text, qh.stChequeMask)
+                                Me.txt_Cheque.Text = FormatCheque_MaskToMask(Me.txt_Cheque.Text, oAccountSelected.stChequeMask)
                             End If
-                            Me.txt_Cheque.Mask = qh.stChequeMask
+                            Me.txt_Cheque.Mask = oAccountSelected.stChequeMask
                             Me.txt_Cheque.Select()
                         Case TCType.Direct_credit
                             Me.lbl_CheckBook.Text = oRM.GetString("K_TC_DEBITED_DATE")
@@ -457,8 +457,8 @@ Partial Public Class F_TC
                 End If
 
                 ' This stays last so the cases above work from the kind chosen in the combo, not
-                ' the previous px.Kind.
-                px.Kind = CType(CInt(cbo_TCType.SelectedValue), TCType)
+                ' the previous oTransaction.Kind.
+                oTransaction.Kind = CType(CInt(cbo_TCType.SelectedValue), TCType)
             End If
 
         Catch ex As Exception
@@ -507,11 +507,11 @@ Partial Public Class F_TC
         Try
             Dim iIdAccountLOC As Integer
             ' A linked LIVRET transaction lists the associated current account's entries.
-            ' Otherwise the entries of qh are listed.
-            If Me.chk_LinkAssociate.Checked = True AndAlso qh.Kind = AType.LIVRET AndAlso qh.iIdCurrentAssociated > 0 Then
-                iIdAccountLOC = qh.iIdCurrentAssociated
+            ' Otherwise the entries of oAccountSelected are listed.
+            If Me.chk_LinkAssociate.Checked = True AndAlso oAccountSelected.Kind = AType.LIVRET AndAlso oAccountSelected.iIdCurrentAssociated > 0 Then
+                iIdAccountLOC = oAccountSelected.iIdCurrentAssociated
             Else
-                iIdAccountLOC = qh.iIdAccount
+                iIdAccountLOC = oAccountSelected.iIdAccount
             End If
 
             Select Case eFormType
@@ -564,10 +564,10 @@ Partial Public Class F_TC
     Private Sub Form_UICheckBookCombo(ByVal bReload As Boolean, ByVal iSelectIndex As Integer)
         Try
             Dim iIdAccountLOC As Integer
-            If Me.chk_LinkAssociate.Checked = True AndAlso qh.Kind = AType.LIVRET AndAlso qh.iIdCurrentAssociated > 0 Then
-                iIdAccountLOC = qh.iIdCurrentAssociated
+            If Me.chk_LinkAssociate.Checked = True AndAlso oAccountSelected.Kind = AType.LIVRET AndAlso oAccountSelected.iIdCurrentAssociated > 0 Then
+                iIdAccountLOC = oAccountSelected.iIdCurrentAssociated
             Else
-                iIdAccountLOC = qh.iIdAccount
+                iIdAccountLOC = oAccountSelected.iIdAccount
             End If
 
             Select Case eFormType

@@ -6,13 +6,13 @@ Imports PluginUIInterface
 Partial Public Class F_TC
     Inherits System.Windows.Forms.Form
 
-    Private pz As Address
-    Private qe As ArrayList
+    Private oThirdPartyAddress As Address
+    Private aAddressChanges As ArrayList
 	#Region "ControlForm Numero Cheque"
     ''' <summary>
     ''' Suggests the next cheque number. A number already typed is returned as it stands, and
     ''' nothing is suggested while bGlobalInProgress is set. Example: a book from 1000 to 1024 whose
-    ''' highest recorded number is 1007 gives 1008, passed through qh.stChequeMask. If 1024 is
+    ''' highest recorded number is 1007 gives 1008, passed through oAccountSelected.stChequeMask. If 1024 is
     ''' recorded, the book is reported used up and an empty string comes back.
     ''' </summary>
     Private Function GetNumeroCheque() As String
@@ -25,7 +25,7 @@ Partial Public Class F_TC
                     If CInt(NBUD_CARNET_CHEQUE.SelectedValue) > 0 Then
                         Dim strSQL = vbLf & "SELECT " & OBJ_DBFIELD_MINIMUM & ", " & OBJ_DBFIELD_MAXIMUM & vbLf &
                                      "FROM " & TABLE_CHEQUEBOOK & vbLf &
-                                     "WHERE " & OBJ_DBFIELD_CHEQUEBOOK_IDACCOUNT & " = " & qh.iIdAccount & vbLf &
+                                     "WHERE " & OBJ_DBFIELD_CHEQUEBOOK_IDACCOUNT & " = " & oAccountSelected.iIdAccount & vbLf &
                                      "AND " & OBJ_DBFIELD_ID & " = " & CInt(NBUD_CARNET_CHEQUE.SelectedValue) & vbLf
                         LoadTableBddInTableDts(TABLE_CHEQUEBOOK, strSQL, oConnection, oDataSetMain)
                         ' Minimum and maximum stay 0 unless exactly one chequebook row matches.
@@ -40,7 +40,7 @@ Partial Public Class F_TC
 
                     Dim lstResult = oDataSetMain _
                                     .Tables(TABLE_SYSTEM) _
-                                    .Select(OBJ_DBFIELD_SYSTEM_VALUE_INT & " = " & qh.iIdAccount & " AND " & OBJ_DBFIELD_TYPE & " = " & ConstType.TypeCheck, OBJ_DBFIELD_KEY & " ASC")
+                                    .Select(OBJ_DBFIELD_SYSTEM_VALUE_INT & " = " & oAccountSelected.iIdAccount & " AND " & OBJ_DBFIELD_TYPE & " = " & ConstType.TypeCheck, OBJ_DBFIELD_KEY & " ASC")
 
                     For Each oRowResult In lstResult
                         ' Only what is left of the key after removing RGX_DIGITS matches is
@@ -78,7 +78,7 @@ Partial Public Class F_TC
         Return String.Empty
 	Case Else
         lLastNumberCheckAsLong += 1
-        Return FormatCheque_BddToMask(lLastNumberCheckAsLong.ToString, qh.stChequeMask)
+        Return FormatCheque_BddToMask(lLastNumberCheckAsLong.ToString, oAccountSelected.stChequeMask)
                     End Select
                 Else
                     Return String.Empty
@@ -123,9 +123,9 @@ Partial Public Class F_TC
         Call TB_KeyEnterToTab(e)
     End Sub
     Private Sub ValueChanged_CARNET_CHEQUE(sender As Object, e As EventArgs)
-        ' Reformats the amount with qh's maximum and displayed decimal counts when the chequebook
+        ' Reformats the amount with oAccountSelected's maximum and displayed decimal counts when the chequebook
         ' changes.
-        Call NUD_Format_Transaction(NBUD_Montant, qh.iNbDecimalMax, qh.iNbDecimalDisplay, bGlobalInProgress)
+        Call NUD_Format_Transaction(NBUD_Montant, oAccountSelected.iNbDecimalMax, oAccountSelected.iNbDecimalDisplay, bGlobalInProgress)
     End Sub
     Private Sub KeyPress_NBUD_Montant(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         Call NUD_KeyDecimalSeparator(sender, e)
@@ -141,7 +141,7 @@ Partial Public Class F_TC
             ' Skipped while bGlobalInProgress is set, so values written by code do not start a
             ' category lookup.
             If Not bGlobalInProgress Then
-                ' Reloads pz from the payee selected now, before looking up that payee's last
+                ' Reloads oThirdPartyAddress from the payee selected now, before looking up that payee's last
                 ' category.
                 Call CB_TIERS_SelectionChanged()
                 Dim iIdLastThird As Integer = 0
@@ -151,7 +151,7 @@ Partial Public Class F_TC
                 iIdCat = 0 : iIdSubCat = 0
 				
                 Dim LastKind As TCType
-                Call Get_LastCategoryForThirdParty(qh.iIdAccount, CHCK_CREDIT.Checked, CB_TIERS.SelectedValue, iIdLastThird, iIdLastCat, LastKind, iIdCat, iIdSubCat)
+                Call Get_LastCategoryForThirdParty(oAccountSelected.iIdAccount, CHCK_CREDIT.Checked, CB_TIERS.SelectedValue, iIdLastThird, iIdLastCat, LastKind, iIdCat, iIdSubCat)
                 ' Only an unset kind (0) is filled from the payee's last kind. The flag is raised
                 ' around the assignment so handlers testing bGlobalInProgress ignore it, then
                 ' Changed_KindReturn applies the last category and subcategory once.
@@ -197,7 +197,7 @@ Partial Public Class F_TC
                     iIdCat = 0 : iIdSubCat = 0
                     Dim LastKind As TCType
                     ' With no payee typed, the last category is looked up for third party 0.
-                    Call Get_LastCategoryForThirdParty(qh.iIdAccount, CHCK_CREDIT.Checked, 0, iIdLastThird, iIdLastCat, LastKind, iIdCat, iIdSubCat)
+                    Call Get_LastCategoryForThirdParty(oAccountSelected.iIdAccount, CHCK_CREDIT.Checked, 0, iIdLastThird, iIdLastCat, LastKind, iIdCat, iIdSubCat)
                     If CInt(CB_KIND.SelectedValue) = 0 Then
                         bGlobalInProgress = True
                         Me.CB_KIND.SelectedValue = LastKind
@@ -237,7 +237,7 @@ Partial Public Class F_TC
             ' Confirmation is asked when payee-category rows are loaded or the transaction already
             ' has another category, with No as the default. Otherwise the last category is applied
             ' without asking.
-            If oDataSetMain.Tables(TABLE_THIRDPARTY_CATEGORY).Rows.Count > 0 OrElse (px.iIdCategory > 0 AndAlso px.iIdCategory <> iIdCat) Then
+            If oDataSetMain.Tables(TABLE_THIRDPARTY_CATEGORY).Rows.Count > 0 OrElse (oTransaction.iIdCategory > 0 AndAlso oTransaction.iIdCategory <> iIdCat) Then
                 ' The message reads tnLastCategory.Parent, so the node needs a parent. A root node
                 ' throws into the Catch.
                 If oMsg.ShowDialog(String.Format(oRM.GetString(MSG_LOADCAT_VALID), (Me.TB_TIERS.Text.ToUpper), (tnLastCategory.Parent.Text.ToUpper & SPACE_PARENT & tnLastCategory.Text.ToUpper)), oRM.GetString(CST_CM_MSG_CONFIRMATION), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
@@ -282,40 +282,40 @@ Partial Public Class F_TC
 
             'Appel Form Address
             '-------------------
-            oAddress = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm2(Nothing, Me.Handle, New Object() {Me.BTN_CREATE_ADDRESS.Tag.ToString, qe})
+            oAddress = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm2(Nothing, Me.Handle, New Object() {Me.BTN_CREATE_ADDRESS.Tag.ToString, aAddressChanges})
             Application.DoEvents()
             ' An id above 0 means the address form inserted an address.
             If oAddress.iIdAddress > 0 Then 'Insert 
-                pz = oAddress
+                oThirdPartyAddress = oAddress
                 'Suppression possible d'AddressUpdate
-                For iCount = 0 To qe.Count - 1
+                For iCount = 0 To aAddressChanges.Count - 1
                     ' The For bound is fixed when the loop starts, so after RemoveAt the iCount <
-                    ' qe.Count test stops indexing past the shorter list, and iCount -= 1 rechecks
+                    ' aAddressChanges.Count test stops indexing past the shorter list, and iCount -= 1 rechecks
                     ' the item that moved into the freed slot. Only one pending CollectInsert is
                     ' left: the one added below.
-                    If iCount < qe.Count AndAlso CType(qe.Item(iCount), AddressUpd).UpdateKind = UpdateType.CollectInsert Then
-                        qe.RemoveAt(iCount)
+                    If iCount < aAddressChanges.Count AndAlso CType(aAddressChanges.Item(iCount), AddressUpd).UpdateKind = UpdateType.CollectInsert Then
+                        aAddressChanges.RemoveAt(iCount)
                         iCount -= 1
                     End If
                 Next
                 oAddressUpdate = Nothing
-                oAddressUpdate.strAddress = pz
+                oAddressUpdate.strAddress = oThirdPartyAddress
                 oAddressUpdate.UpdateKind = UpdateType.CollectInsert
-                qe.Add(oAddressUpdate)
+                aAddressChanges.Add(oAddressUpdate)
             Else
-                ' Otherwise pz takes the last pending CollectModify with its id, so the payee name
+                ' Otherwise oThirdPartyAddress takes the last pending CollectModify with its id, so the payee name
                 ' below shows edits not yet saved.
-                For iCount = 0 To qe.Count - 1
-                    If CType(qe.Item(iCount), AddressUpd).UpdateKind = UpdateType.CollectModify AndAlso CType(qe.Item(iCount), AddressUpd).strAddress.iIdAddress = pz.iIdAddress Then
-                        pz = CType(qe.Item(iCount), AddressUpd).strAddress
+                For iCount = 0 To aAddressChanges.Count - 1
+                    If CType(aAddressChanges.Item(iCount), AddressUpd).UpdateKind = UpdateType.CollectModify AndAlso CType(aAddressChanges.Item(iCount), AddressUpd).strAddress.iIdAddress = oThirdPartyAddress.iIdAddress Then
+                        oThirdPartyAddress = CType(aAddressChanges.Item(iCount), AddressUpd).strAddress
                     End If
                 Next
             End If
-            If pz.stNameDecrypted <> String.Empty Then
-                If CType(pz.oKind, GenreLegal) > 0 Then
-                    Me.CB_TIERS.Text = Get_Genre(CType(pz.oKind, GenreLegal)) & SpaceEx(1) & pz.stNameDecrypted
+            If oThirdPartyAddress.stNameDecrypted <> String.Empty Then
+                If CType(oThirdPartyAddress.oKind, GenreLegal) > 0 Then
+                    Me.CB_TIERS.Text = Get_Genre(CType(oThirdPartyAddress.oKind, GenreLegal)) & SpaceEx(1) & oThirdPartyAddress.stNameDecrypted
                 Else
-                    Me.CB_TIERS.Text = pz.stNameDecrypted
+                    Me.CB_TIERS.Text = oThirdPartyAddress.stNameDecrypted
                 End If
             End If
             Call KeyEnter_Category()
@@ -333,8 +333,8 @@ Partial Public Class F_TC
             Dim eFormType As FormType
 
             'Si pas de holder (Compte systeme) => Creation auto d'un holder
-            If pz.iIdHolder = 0 Then
-                pz.iIdHolder = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(My.Application.Info.DirectoryPath, FOLDER_PLUGINS_ADMIN), NM_DLL_ADMIN_ACCOUNT) _
+            If oThirdPartyAddress.iIdHolder = 0 Then
+                oThirdPartyAddress.iIdHolder = Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(My.Application.Info.DirectoryPath, FOLDER_PLUGINS_ADMIN), NM_DLL_ADMIN_ACCOUNT) _
                                                                         , CTRL_OPERATION_EXEC_FUNCTION_BY_REFLECTION_STATIC _
                                                                         , CST_FCT_HOLDER_CREATE_DEFAULT _
                                                                         , Nothing)
@@ -342,54 +342,54 @@ Partial Public Class F_TC
 
             ' Set before the address form opens. A change is queued and the payee name refreshed
             ' only when the flag is still set afterwards.
-            pz.bNeedUpdateData = True
-            If pz.iIdAddress > 0 Then 'Update
-                pz = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm1(FormType.Modify, Me.Handle, New Object() {pz, False})
+            oThirdPartyAddress.bNeedUpdateData = True
+            If oThirdPartyAddress.iIdAddress > 0 Then 'Update
+                oThirdPartyAddress = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm1(FormType.Modify, Me.Handle, New Object() {oThirdPartyAddress, False})
                 Application.DoEvents()
-                If pz.bNeedUpdateData Then
-                    For iCount = 0 To qe.Count - 1
+                If oThirdPartyAddress.bNeedUpdateData Then
+                    For iCount = 0 To aAddressChanges.Count - 1
                         ' Replaces any pending CollectModify for the same address, so one entry
                         ' per address remains.
-                        If iCount < qe.Count AndAlso CType(qe.Item(iCount), AddressUpd).UpdateKind = UpdateType.CollectModify AndAlso CType(qe.Item(iCount), AddressUpd).strAddress.iIdAddress = pz.iIdAddress Then
-                            qe.RemoveAt(iCount)
+                        If iCount < aAddressChanges.Count AndAlso CType(aAddressChanges.Item(iCount), AddressUpd).UpdateKind = UpdateType.CollectModify AndAlso CType(aAddressChanges.Item(iCount), AddressUpd).strAddress.iIdAddress = oThirdPartyAddress.iIdAddress Then
+                            aAddressChanges.RemoveAt(iCount)
                             iCount -= 1
                         End If
                     Next
                     oAddressUpdate = Nothing
-                    oAddressUpdate.strAddress = pz
+                    oAddressUpdate.strAddress = oThirdPartyAddress
                     oAddressUpdate.UpdateKind = UpdateType.CollectModify
-                    qe.Add(oAddressUpdate)
+                    aAddressChanges.Add(oAddressUpdate)
                 End If
             Else
                 ' An address with no id but with a name opens in Modify mode, and an empty one
                 ' opens as Insert. Either way it is queued as a CollectInsert.
-                If pz.stNameDecrypted <> String.Empty Then
+                If oThirdPartyAddress.stNameDecrypted <> String.Empty Then
                     eFormType = FormType.Modify
                 Else
                     eFormType = FormType.Insert
                 End If
-                pz = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm1(eFormType, Me.Handle, New Object() {pz, False})
+                oThirdPartyAddress = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm1(eFormType, Me.Handle, New Object() {oThirdPartyAddress, False})
                 Application.DoEvents()
-                If pz.bNeedUpdateData Then
-                    For iCount = 0 To qe.Count - 1
-                        If iCount < qe.Count AndAlso CType(qe.Item(iCount), AddressUpd).UpdateKind = UpdateType.CollectInsert Then
-                            qe.RemoveAt(iCount)
+                If oThirdPartyAddress.bNeedUpdateData Then
+                    For iCount = 0 To aAddressChanges.Count - 1
+                        If iCount < aAddressChanges.Count AndAlso CType(aAddressChanges.Item(iCount), AddressUpd).UpdateKind = UpdateType.CollectInsert Then
+                            aAddressChanges.RemoveAt(iCount)
                             iCount -= 1
                         End If
                     Next
                     oAddressUpdate = Nothing
-                    oAddressUpdate.strAddress = pz
+                    oAddressUpdate.strAddress = oThirdPartyAddress
                     oAddressUpdate.UpdateKind = UpdateType.CollectInsert
-                    qe.Add(oAddressUpdate)
+                    aAddressChanges.Add(oAddressUpdate)
                 End If
             End If
-            If pz.bNeedUpdateData Then
+            If oThirdPartyAddress.bNeedUpdateData Then
                 ' Raised so handlers testing bGlobalInProgress ignore the payee text set by code.
                 bGlobalInProgress = True
-                If CType(pz.oKind, GenreLegal) > 0 Then
-                    Me.CB_TIERS.Text = Get_Genre(CType(pz.oKind, GenreLegal)) & SpaceEx(1) & pz.stNameDecrypted
+                If CType(oThirdPartyAddress.oKind, GenreLegal) > 0 Then
+                    Me.CB_TIERS.Text = Get_Genre(CType(oThirdPartyAddress.oKind, GenreLegal)) & SpaceEx(1) & oThirdPartyAddress.stNameDecrypted
                 Else
-                    Me.CB_TIERS.Text = pz.stNameDecrypted
+                    Me.CB_TIERS.Text = oThirdPartyAddress.stNameDecrypted
                 End If
                 bGlobalInProgress = False
                 Call KeyEnter_Category()
@@ -407,35 +407,35 @@ Partial Public Class F_TC
             ' changes nothing. Both Yes and No drop every pending entry except CollectModify ones.
             Select Case oMsg.ShowDialog(oRM.GetString(MSG_DELETE_ADDRESS), oRM.GetString(CST_CM_MSG_CONFIRMATION), MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 Case Is = DialogResult.No
-                    For iCount = 0 To qe.Count - 1
-                        If iCount < qe.Count AndAlso CType(qe.Item(iCount), AddressUpd).UpdateKind <> UpdateType.CollectModify Then
-                            qe.RemoveAt(iCount)
+                    For iCount = 0 To aAddressChanges.Count - 1
+                        If iCount < aAddressChanges.Count AndAlso CType(aAddressChanges.Item(iCount), AddressUpd).UpdateKind <> UpdateType.CollectModify Then
+                            aAddressChanges.RemoveAt(iCount)
                             iCount -= 1
                         End If
                     Next
-                    pz = Nothing
+                    oThirdPartyAddress = Nothing
 
 					'Rupture du lien avec le numpiece (sauf si autre enreg avec une meme transaction)
-                    Dim oEnc As New EncryptData(Get_StringId(0, Int32.MaxValue), Get_StringId(qh.iIdAccount, Int32.MaxValue))
+                    Dim oEnc As New EncryptData(Get_StringId(0, Int32.MaxValue), Get_StringId(oAccountSelected.iIdAccount, Int32.MaxValue))
 
                     ' The CollectDelete entry carries the third-party id and the payee text,
-                    ' encrypted by an EncryptData built from qh.iIdAccount.
+                    ' encrypted by an EncryptData built from oAccountSelected.iIdAccount.
                     Dim oUpdAdd As AddressUpd = Nothing
-                    oUpdAdd.iIDTP = px.iIdThirdParty 'Info pour MAJ du numpiece qd 3emeTP mis à nul
+                    oUpdAdd.iIDTP = oTransaction.iIdThirdParty 'Info pour MAJ du numpiece qd 3emeTP mis à nul
                     oUpdAdd.stTPCrypted = oEnc.EncryptData(Me.CB_TIERS.Text)
                     oUpdAdd.UpdateKind = UpdateType.CollectDelete 'Suppression
-                    qe.Add(oUpdAdd)
+                    aAddressChanges.Add(oUpdAdd)
                     
 					Call KeyEnter_Category()
                     Call KeyEnter_Comment()
                 Case Is = DialogResult.Yes
-                    For iCount = 0 To qe.Count - 1
-                        If iCount < qe.Count AndAlso CType(qe.Item(iCount), AddressUpd).UpdateKind <> UpdateType.CollectModify Then
-                            qe.RemoveAt(iCount)
+                    For iCount = 0 To aAddressChanges.Count - 1
+                        If iCount < aAddressChanges.Count AndAlso CType(aAddressChanges.Item(iCount), AddressUpd).UpdateKind <> UpdateType.CollectModify Then
+                            aAddressChanges.RemoveAt(iCount)
                             iCount -= 1
                         End If
                     Next
-                    pz = Nothing
+                    oThirdPartyAddress = Nothing
                     Me.CB_TIERS.Text = String.Empty
 
                     AccountBookVariable.bGlobalInProgress = True
@@ -454,7 +454,7 @@ Partial Public Class F_TC
     Private Sub CB_TIERS_SelectionChanged()
         Try
             ' With no payee selected, SelectedValue is Nothing and CInt turns it into 0.
-            pz = Get_AddressFromTP(CInt(CB_TIERS.SelectedValue))
+            oThirdPartyAddress = Get_AddressFromTP(CInt(CB_TIERS.SelectedValue))
             Call KeyEnter_Category()
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, CST_RM_MSG_ERROR_CAPTION, MessageBoxButtons.OK, MessageBoxIcon.None)
