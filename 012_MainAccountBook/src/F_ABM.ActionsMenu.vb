@@ -207,7 +207,7 @@ Partial Public Class F_ABM
 				'Get AccountHolder from Accountbook plugin
 				Dim oAccountHolder As AccountHolder = Nothing
 				Dim oAccountHolderSelected As AccountHolder()
-				oAccountHolderSelected = CType(CType(BddMod.Get_Plugin(SC.setsuAccountBookPluginID, True), IPlugin).ReturnCheckedItem(Nothing), AccountHolder())
+				oAccountHolderSelected = CType(BddMod.Get_Plugin(SC.setsuAccountBookPluginID, True).ReturnCheckedItem(Nothing), AccountHolder())
 				' The holder is taken only when exactly one item is checked.
 				If oAccountHolderSelected IsNot Nothing AndAlso oAccountHolderSelected.Length = 1 Then oAccountHolder = oAccountHolderSelected(0)
 

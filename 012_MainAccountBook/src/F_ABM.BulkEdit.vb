@@ -11,7 +11,7 @@ Partial Public Class F_ABM
             Dim iCountDebit As Integer
             If Test_ChampActif_FromSel(bMulti, iCountCredit, iCountDebit) = True Then
                 Dim oAccount As AccountHolder = Nothing
-                Dim oPlugin_Account As PluginUIInterface.IPlugin = CType(Get_Plugin(PluginCode_Account, True), PluginUIInterface.IPlugin)
+                Dim oPlugin_Account As PluginUIInterface.IPlugin = Get_Plugin(PluginCode_Account, True)
                 Dim sError As String = Nothing
                 Dim oAccount_Array() As AccountHolder = CType(oPlugin_Account.ReturnCheckedItem(sError), AccountHolder())
                 ' oAccount stays Nothing unless exactly one account is checked in the account
@@ -152,7 +152,7 @@ Partial Public Class F_ABM
             Dim iCountDebit As Integer
             If Test_ChampActif_FromSel(bMulti, iCountCredit, iCountDebit) = True Then
                 Dim oAccount As AccountHolder = Nothing
-                Dim oPlugin_Account As PluginUIInterface.IPlugin = CType(Get_Plugin(PluginCode_Account, True), PluginUIInterface.IPlugin)
+                Dim oPlugin_Account As PluginUIInterface.IPlugin = Get_Plugin(PluginCode_Account, True)
                 Dim sError As String = Nothing
                 Dim oAccount_Array() As AccountHolder = CType(oPlugin_Account.ReturnCheckedItem(sError), AccountHolder())
                 If oAccount_Array IsNot Nothing AndAlso oAccount_Array.Length = 1 Then oAccount = oAccount_Array(0)
@@ -458,7 +458,7 @@ Partial Public Class F_ABM
                     Exit Sub
                 End If
 
-                Dim oplugin_UIOperation As IPlugin = CType(Get_Plugin(PluginCode_Category, True), PluginUIInterface.IPlugin)
+                Dim oplugin_UIOperation As IPlugin = Get_Plugin(PluginCode_Category, True)
 
                 If oplugin_UIOperation IsNot Nothing Then
 

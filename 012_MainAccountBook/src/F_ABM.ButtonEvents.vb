@@ -14,7 +14,7 @@ Partial Public Class F_ABM
             ' This whole action runs only while the multi-account setting is disabled.
             If AccountBookSetting.EnableMultiAccount = False Then
                 Dim oAccountHolderSelected As AccountHolder = Nothing
-                Dim oPluginMultiAccount As PluginUIInterface.IPlugin = CType(Get_Plugin(sFileMask_PluginMultiAccount, True), PluginUIInterface.IPlugin)
+                Dim oPluginMultiAccount As PluginUIInterface.IPlugin = Get_Plugin(sFileMask_PluginMultiAccount, True)
 
                 Dim stMessage As String = Nothing
                 Dim oAccountHolderChecked() As AccountHolder = CType(oPluginMultiAccount.ReturnCheckedItem(stMessage), AccountHolder())
@@ -231,7 +231,7 @@ Partial Public Class F_ABM
             If ComboBox_NameReport.Text <> String.Empty Then
                 stPluginName = ComboBox_NameReport.Text.Trim
                 Dim stMessage As String = Nothing
-                Dim oAccountHolderChecked() As AccountHolder = CType(CType(Get_Plugin(sFileMask_PluginMultiAccount, True), PluginUIInterface.IPlugin).ReturnCheckedItem(stMessage), AccountHolder())
+                Dim oAccountHolderChecked() As AccountHolder = CType(Get_Plugin(sFileMask_PluginMultiAccount, True).ReturnCheckedItem(stMessage), AccountHolder())
                 If oAccountHolderChecked IsNot Nothing Then
                     ' The holder's name is added in front only when exactly one holder is checked
                     ' and the text does not already start with it, so "Name  -  Report" is never
@@ -267,7 +267,7 @@ Partial Public Class F_ABM
             If ComboBox_NameReport.Text <> String.Empty Then
                 stPluginName = ComboBox_NameReport.Text.Trim
                 Dim stMessage As String = Nothing
-                Dim oAccountHolderChecked() As AccountHolder = CType(CType(Get_Plugin(sFileMask_PluginMultiAccount, True), PluginUIInterface.IPlugin).ReturnCheckedItem(stMessage), AccountHolder())
+                Dim oAccountHolderChecked() As AccountHolder = CType(Get_Plugin(sFileMask_PluginMultiAccount, True).ReturnCheckedItem(stMessage), AccountHolder())
                 If oAccountHolderChecked IsNot Nothing Then
                     If oAccountHolderChecked.Length = 1 Then
                         If ComboBox_NameReport.Text.StartsWith(oAccountHolderChecked(0).stNameDecrypted) = False Then

@@ -65,7 +65,7 @@ Partial Public Class F_ABM
             ' The account is taken only when exactly one item is checked. With none or several,
             ' aahAccount stays Nothing, the first member access below raises an exception, and the
             ' catch at the end shows it without appending anything.
-            Dim aahAccounts() As BddMod.AccountHolder = CType(Get_Plugin(g.ap(2123067340), True), PluginUIInterface.IPlugin).ReturnCheckedItem(Nothing)
+            Dim aahAccounts() As BddMod.AccountHolder = Get_Plugin(g.ap(2123067340), True).ReturnCheckedItem(Nothing)
 
             If aahAccounts IsNot Nothing AndAlso aahAccounts.Length = 1 Then
                 aahAccount = aahAccounts(0)

@@ -170,7 +170,7 @@ Partial Class F_ABM
                 ' Acc stays a default AccountHolder unless exactly one account is checked. With
                 ' none or several checked, the reload gets the default value.
                 Dim Acc As New BddMod.AccountHolder
-                Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+                Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
                 Dim sItem As String = Nothing
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
@@ -193,7 +193,7 @@ Partial Class F_ABM
                 BddMod.SetXml_KeyValue(BddMod.XCB_DateMax, CInt(DateMaxCombo.SelectedValue), "General")
                 BddMod.Get_DateMaxDTP(DateMinPicker, CType(DateMinCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), DateMaxPicker, CType(DateMaxCombo.SelectedValue, BddMod.CalendarDateMaxFromToday), AccountBookVariable.bGlobalInProgress, False)
                 Dim Acc As New BddMod.AccountHolder
-                Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+                Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
                 Dim sItem As String = Nothing
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
@@ -230,7 +230,7 @@ Partial Class F_ABM
                 ' not left blocked.
                 AccountBookVariable.bGlobalInProgress = False
                 Dim Acc As New BddMod.AccountHolder
-                Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+                Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
                 Dim sItem As String = Nothing
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
@@ -262,7 +262,7 @@ Partial Class F_ABM
                 ' change.
                 BddMod.Get_DateMinDTP(DateMinPicker, CType(DateMinCombo.SelectedValue, BddMod.CalendarDateMinFromDateMax), DateMaxPicker, AccountBookVariable.bGlobalInProgress, False)
                 Dim Acc As New BddMod.AccountHolder
-                Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+                Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
                 Dim sItem As String = Nothing
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
@@ -328,7 +328,7 @@ Partial Class F_ABM
             BddMod.SetXml_KeyValue(BddMod.XCB_TBAccount, AccountCombo.SelectedIndex, "General")
 
             Dim Acc As New BddMod.AccountHolder
-            Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+            Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
             Dim sItem As String = Nothing
             Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
             If (sAcc IsNot Nothing) Then
@@ -370,7 +370,7 @@ Partial Class F_ABM
     Private Sub Filter_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If (Not AccountBookVariable.bGlobalInProgress) Then
             Dim Acc As New BddMod.AccountHolder
-            Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+            Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
             Dim sItem As String = Nothing
             Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
             If (sAcc IsNot Nothing) Then
@@ -395,7 +395,7 @@ Partial Class F_ABM
                 End Select
 
                 Dim Acc As New BddMod.AccountHolder
-                Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+                Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
                 Dim sItem As String = Nothing
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
@@ -417,7 +417,7 @@ Partial Class F_ABM
                 ' With multi-account enabled, Acc stays default and the bank statement filter is
                 ' always Date.MinValue.
                 If (Not AccountBookSetting.EnableMultiAccount) Then
-                    Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+                    Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
                     Dim sItem As String = Nothing
                     Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                     If (sAcc IsNot Nothing) Then
@@ -446,7 +446,7 @@ Partial Class F_ABM
         Try
             If (Not AccountBookVariable.bGlobalInProgress) Then
                 Dim Acc As New BddMod.AccountHolder
-                Dim Plugin As IPlugin = CType(BddMod.Get_Plugin("AccountHolder", True), IPlugin)
+                Dim Plugin As IPlugin = BddMod.Get_Plugin("AccountHolder", True)
                 Dim sItem As String = Nothing
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then

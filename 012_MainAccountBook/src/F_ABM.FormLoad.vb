@@ -164,7 +164,7 @@ Partial Public Class F_ABM
             A_NbDecimalDisplay = CInt(Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(oPluginNumber.Info.DirectoryPath, "AccountBookSetting"), "AccountBookSetting.dll"), "AccountBookSetting", "GetDecimalDisplay", Nothing))
             NUD_Format_Transaction(NUDFiltreMontantMin, A_NbDecimalMax, A_NbDecimalDisplay, bGlobalInProgress)
 
-            Dim oTreeView As TreeView = CType(CType(Get_Plugin(SubNameN2, True), IPlugin).ReturnControlOfItems, TreeView)
+            Dim oTreeView As TreeView = CType(Get_Plugin(SubNameN2, True).ReturnControlOfItems, TreeView)
 
             Dim iCol_Account_IdInternationalCurrency As Integer
             Dim sInternationalCurrency As String = Get_AccountCommonCurrency(oTreeView, iCol_Account_IdInternationalCurrency)
@@ -321,7 +321,7 @@ Partial Public Class F_ABM
             ' With multi-account off, an account is used only when exactly one account is checked.
             ' Otherwise CurrentAccount stays Nothing.
             If Not EnableMultiAccount Then
-                Dim aAccountHolder() As AccountHolder = CType(CType(Get_Plugin(SubNameN2, True), IPlugin).ReturnCheckedItem(Nothing), AccountHolder())
+                Dim aAccountHolder() As AccountHolder = CType(Get_Plugin(SubNameN2, True).ReturnCheckedItem(Nothing), AccountHolder())
 
                 If aAccountHolder IsNot Nothing AndAlso
                     aAccountHolder.Length = 1 Then

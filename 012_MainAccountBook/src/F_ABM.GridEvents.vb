@@ -65,7 +65,7 @@ Partial Public Class F_ABM
                 ' appel au chargement des données de navigation
                 Dim oAccountHolder As New GesFineBdd.BddMod.AccountHolder
                 Dim aoReturnedAccount() As GesFineBdd.BddMod.AccountHolder = Nothing
-                With CType(GesFineBdd.BddMod.Get_Plugin(Cst_PluginName_TreeView_Left, True), PluginUIInterface.IPlugin)
+                With GesFineBdd.BddMod.Get_Plugin(Cst_PluginName_TreeView_Left, True)
                     aoReturnedAccount = .ReturnCheckedItem(Nothing)
                 End With
                 ' Only a single checked account is passed on. Zero or several checked accounts

@@ -192,7 +192,7 @@ Partial Public Class F_ABM
                     If AccountBookSetting.EnableMultiAccount = False Then
                         txbSearchId_Accounts = strAccountSingleTicked.iIdAccount.ToString
                     Else
-                        Dim objPluginAccount As IPlugin = CType(Get_Plugin("Account", True), IPlugin)
+                        Dim objPluginAccount As IPlugin = Get_Plugin("Account", True)
                         Dim Account() As AccountHolder = CType(objPluginAccount.ReturnCheckedItem(Nothing), AccountHolder())
                         For i As Integer = 0 To Account.Length - 1
                             If i = 0 Then

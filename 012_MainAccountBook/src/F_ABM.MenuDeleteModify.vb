@@ -400,7 +400,7 @@ Already_Ask:
 
             ' The flag is cleared while the plugin form is open, so a card selection is not
             ' dropped when focus leaves the grid.
-            CType(Get_Plugin("GesFine_CustomizeView.dll", True), PluginUIInterface.IPlugin).OpenForm1(FormType.TCPeriodicModifAndCustomizeView, Me.Handle, New Object() {oTCPeriodic, False, True, False, 0, True})
+            Get_Plugin("GesFine_CustomizeView.dll", True).OpenForm1(FormType.TCPeriodicModifAndCustomizeView, Me.Handle, New Object() {oTCPeriodic, False, True, False, 0, True})
 
             bDeSelectOnLostFocusMain = True
 

@@ -175,8 +175,8 @@ Partial Public Class F_ABM
                 ' several checked accounts are treated alike.
                 oAH = New AccountHolder
 
-                oSelectedItems = CType(CType(Get_Plugin(AccountBookVariable.sPluginLeftName, True),
-                                                IPlugin).ReturnCheckedItem(Nothing), AccountHolder())
+                oSelectedItems = CType(Get_Plugin(AccountBookVariable.sPluginLeftName, True).ReturnCheckedItem(Nothing),
+                                                AccountHolder())
 
                 If Not oSelectedItems Is Nothing Then
                     If oSelectedItems.Length = 1 Then oAH = oSelectedItems(0)
@@ -315,14 +315,14 @@ Partial Public Class F_ABM
                                 If CInt(oRow("LinkType")) = 3 Then
 
                                     If oTSO.oStatus = TSOStatus.Sold OrElse oTSO.oStatus = TSOStatus.Closed Then
-                                        CType(Get_Plugin("PluginSecurity", True), IPlugin).OpenForm2(FormType.ModifyValue, Me.Handle, New Object() {oTSO})
+                                        Get_Plugin("PluginSecurity", True).OpenForm2(FormType.ModifyValue, Me.Handle, New Object() {oTSO})
                                     Else
-                                        CType(Get_Plugin("PluginSecurity", True), IPlugin).OpenForm1(FormType.ModifyValue, Me.Handle, New Object() {oTSO})
+                                        Get_Plugin("PluginSecurity", True).OpenForm1(FormType.ModifyValue, Me.Handle, New Object() {oTSO})
                                     End If
 
                                 Else
 
-                                    CType(Get_Plugin("PluginSecurity", True), IPlugin).OpenForm3(FormType.ModifyValue, Me.Handle,
+                                    Get_Plugin("PluginSecurity", True).OpenForm3(FormType.ModifyValue, Me.Handle,
                                                                                                    New Object() {oTSO, CType(CInt(oRow("LinkType")), TCLinkType)})
 
                                 End If

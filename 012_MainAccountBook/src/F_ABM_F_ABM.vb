@@ -327,7 +327,7 @@ Partial Public Class F_ABM
                 ' In single-account mode the account comes from the plugin's checked items only
                 ' when exactly one is checked. Otherwise oAccountData stays Nothing.
                 If AccountBookSetting.EnableMultiAccount = False Then
-                    Dim ioAccountData As IPlugin = CType(GesFineBdd.BddMod.Get_Plugin(GesFineBdd.BddMod.Get_EnumDesign(9), True), IPlugin)
+                    Dim ioAccountData As IPlugin = GesFineBdd.BddMod.Get_Plugin(GesFineBdd.BddMod.Get_EnumDesign(9), True)
                     stError = Nothing
                     Dim oPositions() As GesFineBdd.BddMod.AccountHolder = CType(ioAccountData.ReturnCheckedItem(stError), GesFineBdd.BddMod.AccountHolder())
                     If Not oPositions Is Nothing AndAlso oPositions.Length = 1 Then

@@ -268,7 +268,7 @@ Public Class F_Input
 					' Unless exactly one holder is checked, the archived count uses a new
 					' AccountHolder's default account id.
 					Dim oAccountHolder As New AccountHolder
-					Dim InterfacePlugin As PluginUIInterface.IPlugin = CType(Get_Plugin(AccountBookVariable.AccountBookPlugin, True), PluginUIInterface.IPlugin)
+					Dim InterfacePlugin As PluginUIInterface.IPlugin = Get_Plugin(AccountBookVariable.AccountBookPlugin, True)
 					Dim oAccountHolderSelected() As AccountHolder = CType(InterfacePlugin.ReturnCheckedItem(Nothing), AccountHolder())
 					If Not oAccountHolderSelected Is Nothing AndAlso oAccountHolderSelected.Length = 1 Then
 						oAccountHolder = oAccountHolderSelected(0)
@@ -358,7 +358,7 @@ Public Class F_Input
 				If eTCType = TCType.Transfer OrElse eTCType = TCType.Move OrElse eTCType = TCType.Transfer_Cheque_Slip OrElse eTCType = TCType.Transfer_Check_Book Then
                     iIdAccountBook = CInt(Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, OTHER_ACCOUNTBOOK_SubDirectory), OTHER_ACCOUNTBOOK_FILE), ACCOUNTBOOK_Dll, "Get_ActiveAccountBook", Nothing))
                     iSortType = GetXml_KeyInteger(XmlDocReference, XMLNODE_ComboTransactionSortType, String.Empty)
-                    Dim InterfacePlugin As PluginUIInterface.IPlugin = CType(Get_Plugin(AccountBookVariable.AccountBookPlugin, True), PluginUIInterface.IPlugin)
+                    Dim InterfacePlugin As PluginUIInterface.IPlugin = Get_Plugin(AccountBookVariable.AccountBookPlugin, True)
                     Dim oAccountHolderSelected() As AccountHolder = CType(InterfacePlugin.ReturnCheckedItem(Nothing), AccountHolder())
                     If Not oAccountHolderSelected Is Nothing AndAlso oAccountHolderSelected.Length = 1 Then
                         oAccountHolderSender = oAccountHolderSelected(0)

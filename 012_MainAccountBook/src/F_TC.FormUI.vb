@@ -185,7 +185,7 @@ Partial Public Class F_TC
             ' current account id above 0. oAccountAssociated is then read from the associated-accounts plugin
             ' tree.
             If eFormType <> FormType.Modification AndAlso oAccountSelected.Kind = AType.LIVRET AndAlso oAccountSelected.iIdCurrentAssociated > 0 Then
-                Dim tvw_relatedAccounts As TreeView = CType(CType(Get_Plugin("TV_ACCOUNT_ASSOCIATED", True), PluginUIInterface.IPlugin).ReturnControlOfItems(), TreeView)
+                Dim tvw_relatedAccounts As TreeView = CType(Get_Plugin("TV_ACCOUNT_ASSOCIATED", True).ReturnControlOfItems(), TreeView)
                 oAccountAssociated = Get_AccountAssociate(tvw_relatedAccounts, oAccountSelected)
 
                 ' Credit uses the K_TC_MANAGEMENT_LINK text and debit uses K_TC_MANAGEMENT_MODIFY.

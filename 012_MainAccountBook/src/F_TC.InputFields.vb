@@ -167,7 +167,7 @@ Partial Public Class F_TC
                 If iIdLastThird > 0 AndAlso iIdLastCat > 0 Then
                     If Me.CB_TIERS.Text <> String.Empty Then
                         Dim oTreeView As TreeView
-                        oTreeView = CType(Get_Plugin(STFORMCATEGORIE, True), IPlugin).ReturnControlOfItems
+                        oTreeView = Get_Plugin(STFORMCATEGORIE, True).ReturnControlOfItems
 
                         Dim tnLastCategory = Get_CatNodeFromID(oTreeView, True, iIdLastThird, iIdLastCat)
                         Call EnterCategoryMgt(tnLastCategory, iIdLastCat)
@@ -206,7 +206,7 @@ Partial Public Class F_TC
                     End If
                     If iIdLastThird > 0 AndAlso iIdLastCat > 0 Then
                         Dim oTreeView As TreeView
-                        oTreeView = CType(Get_Plugin(STFORMCATEGORIE, True), IPlugin).ReturnControlOfItems()
+                        oTreeView = Get_Plugin(STFORMCATEGORIE, True).ReturnControlOfItems()
                         Dim tnLastCategory = Get_CatNodeFromID(oTreeView, True, iIdLastThird, iIdLastCat)
                         Call EnterCategoryMgt(tnLastCategory, iIdLastCat)
                     End If
@@ -282,7 +282,7 @@ Partial Public Class F_TC
 
             'Appel Form Address
             '-------------------
-            oAddress = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm2(Nothing, Me.Handle, New Object() {Me.BTN_CREATE_ADDRESS.Tag.ToString, aAddressChanges})
+            oAddress = Get_Plugin(NM_FORM_ADDRESS, True).OpenForm2(Nothing, Me.Handle, New Object() {Me.BTN_CREATE_ADDRESS.Tag.ToString, aAddressChanges})
             Application.DoEvents()
             ' An id above 0 means the address form inserted an address.
             If oAddress.iIdAddress > 0 Then 'Insert 
@@ -344,7 +344,7 @@ Partial Public Class F_TC
             ' only when the flag is still set afterwards.
             oThirdPartyAddress.bNeedUpdateData = True
             If oThirdPartyAddress.iIdAddress > 0 Then 'Update
-                oThirdPartyAddress = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm1(FormType.Modify, Me.Handle, New Object() {oThirdPartyAddress, False})
+                oThirdPartyAddress = Get_Plugin(NM_FORM_ADDRESS, True).OpenForm1(FormType.Modify, Me.Handle, New Object() {oThirdPartyAddress, False})
                 Application.DoEvents()
                 If oThirdPartyAddress.bNeedUpdateData Then
                     For iCount = 0 To aAddressChanges.Count - 1
@@ -368,7 +368,7 @@ Partial Public Class F_TC
                 Else
                     eFormType = FormType.Insert
                 End If
-                oThirdPartyAddress = CType(Get_Plugin(NM_FORM_ADDRESS, True), IPlugin).OpenForm1(eFormType, Me.Handle, New Object() {oThirdPartyAddress, False})
+                oThirdPartyAddress = Get_Plugin(NM_FORM_ADDRESS, True).OpenForm1(eFormType, Me.Handle, New Object() {oThirdPartyAddress, False})
                 Application.DoEvents()
                 If oThirdPartyAddress.bNeedUpdateData Then
                     For iCount = 0 To aAddressChanges.Count - 1

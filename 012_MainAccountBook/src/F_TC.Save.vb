@@ -1182,7 +1182,7 @@ SuiteControleDate:
                                                             oAccount1.dDateBeginToTerm = dtp_date_budget.Value.Date
                                                             oAccount1.dcInitialBalance = decTCAmount
 
-                                                            Dim tvAccount As TreeView = CType(CType(Get_Plugin(ACCOUNTMANAGEMENT, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
+                                                            Dim tvAccount As TreeView = CType(Get_Plugin(ACCOUNTMANAGEMENT, True).ReturnControlOfItems, TreeView)
                                                             ' The tree node is found by classification id and
                                                             ' then by encrypted name. Its Tag is replaced so the
                                                             ' account tree keeps the updated balance and start
@@ -1475,7 +1475,7 @@ SuiteControleDate:
                                                     ' edit form with the new amount. bLineDone then
                                                     ' stops the linked one from being updated here.
                                                     If tcpMat.iIdCategory = Nothing Then
-                                                        Dim oPluginContainer As PluginUIInterface.IPlugin = CType(Get_Plugin(MATURITY, True), PluginUIInterface.IPlugin)
+                                                        Dim oPluginContainer As PluginUIInterface.IPlugin = Get_Plugin(MATURITY, True)
                                                         oPluginContainer.OpenForm1(FormType.MODIF, Me.Handle, New Object() {tcpMat, True, False, False, decTCAmount, False})
                                                         Application.DoEvents()
                                                         bLineDone = True
@@ -1487,7 +1487,7 @@ SuiteControleDate:
                                                     If bLineDone = False _
                                                         AndAlso tcpLinked.iIdTransaction > 0 Then
                                                         If tcpLinked.iIdCategory = Nothing Then
-                                                            Dim oPluginContainer As PluginUIInterface.IPlugin = CType(Get_Plugin(MATURITY, True), PluginUIInterface.IPlugin)
+                                                            Dim oPluginContainer As PluginUIInterface.IPlugin = Get_Plugin(MATURITY, True)
                                                             oPluginContainer.OpenForm1(FormType.MODIF, Me.Handle, New Object() {tcpLinked, True, False, True, decTCAmountAccount2, False})
                                                             Application.DoEvents()
                                                         Else

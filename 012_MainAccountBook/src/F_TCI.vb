@@ -1000,11 +1000,11 @@ Public Class F_TCI
 
           Dim stName_Rec, Thirdparty, MarkerRes, key As String, kind As TCType
           Dim accountSelected As BddMod.AccountHolder = Nothing
-          Dim arrAccountHolder() As BddMod.AccountHolder = CType(CType(Get_Plugin(_Pl_AcBookAC, True), PluginUIInterface.IPlugin).ReturnCheckedItem(Nothing), BddMod.AccountHolder())
+          Dim arrAccountHolder() As BddMod.AccountHolder = CType(Get_Plugin(_Pl_AcBookAC, True).ReturnCheckedItem(Nothing), BddMod.AccountHolder())
           If Not arrAccountHolder Is Nothing AndAlso arrAccountHolder.Length = 1 Then accountSelected = arrAccountHolder(0)
           ' Third-party texts of this account are decrypted with a key built from the account id.
           encryptThirdParty = New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(ahAccountSelected.iIdAccount, Integer.MaxValue))
-          Dim tree As System.Windows.Forms.TreeView = CType(CType(Get_Plugin(_Pl_AcBook, True), PluginUIInterface.IPlugin).ReturnControlOfItems(), System.Windows.Forms.TreeView)
+          Dim tree As System.Windows.Forms.TreeView = CType(Get_Plugin(_Pl_AcBook, True).ReturnControlOfItems(), System.Windows.Forms.TreeView)
           Dim stCat, stThirdParty, stDbfC, stIdTC, stFormatCheque As String, dr, drCheque As DataRow, dcAmount As Decimal, bAmountCreditOrDebit As Boolean
           Dim drForCheckCategorie() As DataRow
           For Each row As DataRow In drForComparison

@@ -1002,7 +1002,7 @@ Public Class F_TCT
         Dim oHandle As IntPtr
 
         'Open the form of the category plugin
-        CType(Get_Plugin(c_strPlugInCategory, False), IPlugin).OpenForm3(Nothing, oHandle, Nothing)
+        Get_Plugin(c_strPlugInCategory, False).OpenForm3(Nothing, oHandle, Nothing)
 
         'Reload the categories of the current side
         If TV_Category.Nodes.Count > 0 AndAlso True.ToString = TV_Category.Nodes(0).Name Then

@@ -65,7 +65,7 @@ Public Class F_TCV
 
             'Put origin repartition in buffer
             If iIdSubCategory > 0 AndAlso oDataSetMain.Tables(DB_TableTransactionCategory).Rows.Count = 0 Then
-                Dim tvSourceRepart As TreeView = CType(CType(Get_Plugin(GFP_CategoryViewer, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
+                Dim tvSourceRepart As TreeView = CType(Get_Plugin(GFP_CategoryViewer, True).ReturnControlOfItems, TreeView)
                 Dim oCategory As Category = Get_SubCategoryData(tvSourceRepart, iIdSubCategory)
 
                 Dim drRepartSource As DataRow = oDataSetMain.Tables(DB_TableTransactionCategory).NewRow
@@ -383,7 +383,7 @@ Public Class F_TCV
             ElseIf iCol = DGV_CategoryRepart_id_cts.Index Then
                 e.Value = DR.Item(DB_TC_id_cs).ToString
             ElseIf iCol = DGV_CategoryRepart_f_d.Index Then
-                Dim tv As TreeView = CType(CType(Get_Plugin(GFP_CategoryViewer, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
+                Dim tv As TreeView = CType(Get_Plugin(GFP_CategoryViewer, True).ReturnControlOfItems, TreeView)
                 ' The description is shown as "Category > Subcategory", taken from the category
                 ' viewer plugin's tree.
                 e.Value = Get_CatNodeFromID(tv, False, CInt(DR.Item(DB_TC_id_c)), 0).Text + SpaceEx(1) + ">" + SpaceEx(1) + Get_CatNodeFromID(tv, True, CInt(DR.Item(DB_TC_id_c)), CInt(DR.Item(DB_TC_id_cs))).Text
@@ -530,7 +530,7 @@ Public Class F_TCV
             End If
 
             Dim DR As DataRow = oDataSetMain.Tables(DB_TableTransactionCategory).Rows(e.RowIndex)
-            Dim tv As TreeView = CType(CType(Get_Plugin(GFP_CategoryViewer, True), PluginUIInterface.IPlugin).ReturnControlOfItems, TreeView)
+            Dim tv As TreeView = CType(Get_Plugin(GFP_CategoryViewer, True).ReturnControlOfItems, TreeView)
             e.ToolTipText = Get_CatNodeFromID(tv, False, CType(DR.Item(DB_TC_id_c), Integer), 0).Text
 
         Catch ex As Exception
@@ -1003,7 +1003,7 @@ Public Class F_TCV
     End Sub
 
     Private Sub TSMI_CategorySortAsc_Click(ByVal sender As Object, ByVal e As EventArgs)
-        CType(Get_Plugin(GFP_CategoryViewer, False), PluginUIInterface.IPlugin).OpenForm3(Nothing, Nothing, Nothing)
+        Get_Plugin(GFP_CategoryViewer, False).OpenForm3(Nothing, Nothing, Nothing)
         ' After sorting, the tree is reloaded with the kind currently shown, kept in the swap Tag.
         TVCategoryLoad(TV_Category, CType(Btn_CategoryRepartSwap.Tag, Boolean))
         Treeview_Expand1Level(TV_Category, 1)

@@ -158,7 +158,7 @@ Partial Public Class F_TC
             ' Without a category, kinds ordered before Budget and negative amounts count as False.
             ' Example: a Budget transaction of 50 with no category gives True.
             If oTC.iIdCategory > 0 Then
-                Dim TV As TreeView = CType(CType(Get_Plugin(ApplicationCategoryDLLName, True), IPlugin).ReturnControlOfItems(), TreeView)
+                Dim TV As TreeView = CType(Get_Plugin(ApplicationCategoryDLLName, True).ReturnControlOfItems(), TreeView)
 
                 CatData = Get_SubCategoryData(TV, oTC.iIdCategory)
                 bCategoryKind = CatData.Kind
