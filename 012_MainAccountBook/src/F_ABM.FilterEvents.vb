@@ -175,7 +175,7 @@ Partial Class F_ABM
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
                     If (sAcc.Length = 1) Then
-                        Acc = CType(sAcc(0), BddMod.AccountHolder)
+                        Acc = sAcc(0)
                     End If
                 End If
                 AccountBookLoadOldFutur(Acc)
@@ -198,7 +198,7 @@ Partial Class F_ABM
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
                     If (sAcc.Length = 1) Then
-                        Acc = CType(sAcc(0), BddMod.AccountHolder)
+                        Acc = sAcc(0)
                     End If
                 End If
                 AccountBookLoadOldFutur(Acc)
@@ -235,7 +235,7 @@ Partial Class F_ABM
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
                     If (sAcc.Length = 1) Then
-                        Acc = CType(sAcc(0), BddMod.AccountHolder)
+                        Acc = sAcc(0)
                     End If
                 End If
                 AccountBookLoadOldFutur(Acc)
@@ -267,7 +267,7 @@ Partial Class F_ABM
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
                     If (sAcc.Length = 1) Then
-                        Acc = CType(sAcc(0), BddMod.AccountHolder)
+                        Acc = sAcc(0)
                     End If
                 End If
                 AccountBookLoadOldFutur(Acc)
@@ -333,7 +333,7 @@ Partial Class F_ABM
             Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
             If (sAcc IsNot Nothing) Then
                 If (sAcc.Length = 1) Then
-                    Acc = CType(sAcc(0), BddMod.AccountHolder)
+                    Acc = sAcc(0)
                 End If
             End If
             AccountBookLoadOldFutur(Acc)
@@ -375,7 +375,7 @@ Partial Class F_ABM
             Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
             If (sAcc IsNot Nothing) Then
                 If (sAcc.Length = 1) Then
-                    Acc = CType(sAcc(0), BddMod.AccountHolder)
+                    Acc = sAcc(0)
                 End If
             End If
             AccountBookLoadOldFutur(Acc)
@@ -400,7 +400,7 @@ Partial Class F_ABM
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
                     If (sAcc.Length = 1) Then
-                        Acc = CType(sAcc(0), BddMod.AccountHolder)
+                        Acc = sAcc(0)
                     End If
                 End If
                 AccountBookLoadOldFutur(Acc)
@@ -422,7 +422,7 @@ Partial Class F_ABM
                     Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                     If (sAcc IsNot Nothing) Then
                         If (sAcc.Length = 1) Then
-                            Acc = CType(sAcc(0), BddMod.AccountHolder)
+                            Acc = sAcc(0)
                         End If
                     End If
                     ' A data-bound SelectedValue can be Nothing or DBNull, and both give
@@ -451,7 +451,7 @@ Partial Class F_ABM
                 Dim sAcc As BddMod.AccountHolder() = CType(Plugin.ReturnCheckedItem(sItem), BddMod.AccountHolder())
                 If (sAcc IsNot Nothing) Then
                     If (sAcc.Length = 1) Then
-                        Acc = CType(sAcc(0), BddMod.AccountHolder)
+                        Acc = sAcc(0)
                     End If
                 End If
                 ' The current account book is read from the setting plugin DLL in the Options

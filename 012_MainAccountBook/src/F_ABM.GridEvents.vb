@@ -16,8 +16,8 @@ Partial Public Class F_ABM
                 ComboBox_Filter_DateTypeOperator1.Invalidate()
                 ComboBox_Filter_DateTypeOperator2.Invalidate()
 
-                CType(Filter_DateDay, DateTimePicker).Checked = False
-                CType(Filter_DateDay_End, DateTimePicker).Checked = False
+                Filter_DateDay.Checked = False
+                Filter_DateDay_End.Checked = False
 
                 ComboBox_Filter_AmountTypeOperator.SelectedIndex = 0
                 ComboBox_NumberOperators2.SelectedIndex = 0

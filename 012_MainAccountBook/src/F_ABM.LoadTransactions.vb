@@ -58,7 +58,7 @@ Partial Public Class F_ABM
             'Indicateur de filtre actif
             If bBudgetCtrlAllCheckUnCheck = True AndAlso bMarkerCtrlAllCheckUnCheck = True AndAlso bThirdPartyCtrlAllCheckUnCheck = True AndAlso _
                (bHistory = False OrElse _
-                (CType(txdDateMin, DateTimePicker).Checked = False AndAlso CType(txdDateMax, DateTimePicker).Checked = False AndAlso _
+                (txdDateMin.Checked = False AndAlso txdDateMax.Checked = False AndAlso _
                  cboAmountOperator.SelectedItem.ToString = String.Empty AndAlso txbSearch.Text = String.Empty AndAlso _
                  cboPtMethod.SelectedIndex <= 0 AndAlso cboTypeTransaction.SelectedIndex <= 0 AndAlso cboTypePaymentDate.SelectedIndex <= 0 AndAlso _
                  cboOptionView.SelectedIndex <= 0 AndAlso CInt(cboCurrency.SelectedValue) <= 0)) Then
@@ -150,8 +150,8 @@ Partial Public Class F_ABM
                 ' value date.
                 If cboDateType.SelectedIndex = 1 Then strFieldDate = AccountBookDB.C_DB_T_BUDGET & "." & AccountBookDB.C_DB_F_BUDGET_D_DATE_VALUE
 
-                If CType(txdDateMin, DateTimePicker).Checked = True Then strWhere &= " AND (" & strFieldDate & ">=" & FormatDate_DateToBdd(CType(txdDateMin, DateTimePicker).Value) & ")"
-                If CType(txdDateMax, DateTimePicker).Checked = True Then strWhere &= " AND (" & strFieldDate & "<=" & FormatDate_DateToBdd(CType(txdDateMax, DateTimePicker).Value) & ")"
+                If txdDateMin.Checked = True Then strWhere &= " AND (" & strFieldDate & ">=" & FormatDate_DateToBdd(txdDateMin.Value) & ")"
+                If txdDateMax.Checked = True Then strWhere &= " AND (" & strFieldDate & "<=" & FormatDate_DateToBdd(txdDateMax.Value) & ")"
 
                 If cboAmountOperator.SelectedItem.ToString <> String.Empty Then
                     Dim strHead As String = Get_OperatorCondition(cboAmountOperator.SelectedItem.ToString, txdAmount.Value, cboDigitSeparatorComma.SelectedItem.ToString, txdAmountComma.Value, AccountBookDB.C_DB_F_BUDGET_F_AMOUNT, True)
