@@ -87,11 +87,11 @@ Partial Public Class SelectAccountForm
         End Try
     End Sub
 
-    Private Sub OnAmountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnAccountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         TB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub OnFormLoad2(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCurrencyClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' The plugin gets this form's handle.
             Run_SubStaticFromPlugin(IO.Path.Combine(My.Application.Info.DirectoryPath, StringLookup.ao(1398026204)), StringLookup.ao(1398026190), StringLookup.ao(1398019904), New Object() {Me.Handle})

@@ -33,19 +33,19 @@ Imports SelectAccount.PILOTAGE
 Partial Public Class SelectAccountForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnDayKeyDecimalSeparator(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnAlert2KeyDecimalSeparator(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         NUD_KeyDecimalSeparator(sender, e)
     End Sub
-    Private Sub OnDayKeyEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnAlert2KeyEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         NUD_KeyEnterToTab(e)
     End Sub
-    Private Sub OnMinValueSelected(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAlert2Enter(ByVal sender As Object, ByVal e As System.EventArgs)
         NUD_Select(NumericUpDown6, BddMod.FormType.Modify)
     End Sub
     ''' <summary>
     ''' Keeps NumericUpDown03 consistent with NumericUpDown6 once the user leaves the field.
     ''' </summary>
-    Private Sub OnDayValueLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAlert3ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
 
             ' While bGlobalInProgress is set, leaving the field neither reformats it nor updates
@@ -69,13 +69,13 @@ Partial Public Class SelectAccountForm
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, "eyJQcm9qZWN0TmFtZSI6Ikdlc0ZpbmUiLCJDaGVja3N1bSI6InFhUG9VMGtQVzNBT3hGK0s4RTZIQlE9PSIsIkZvcm1OYW1lIjoiRl9BIiwiT2JmdXNjYXRlIjpmYWxzZX0=", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
     End Sub
-    Private Sub OnPeriodKeyDecimalSeparator(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnAlert3KeyDecimalSeparator(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         NUD_KeyDecimalSeparator(sender, e)
     End Sub
-    Private Sub OnPeriodKeyEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnAlert3KeyEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         NUD_KeyEnterToTab(e)
     End Sub
-    Private Sub OnPeriodValueSelected(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAlert3Enter(ByVal sender As Object, ByVal e As System.EventArgs)
         NUD_Select(NumericUpDown03, BddMod.FormType.Modify)
     End Sub
     Private Sub OnCardKeyEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)

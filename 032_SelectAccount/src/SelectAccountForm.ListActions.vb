@@ -21,7 +21,7 @@ Partial Public Class SelectAccountForm
         End Try
     End Sub
 
-    Private Sub MarkSelectedRowForUpdate()
+    Private Sub MoveCardDebitToBottom()
         Try
             Dim rowIndex As Integer
             Dim selectedRow As Data.DataRow = DGV_Get_DataRowSelected(DataGridView29, StringLookup.ao(1398022886), rowIndex)
@@ -113,13 +113,11 @@ Partial Public Class SelectAccountForm
         End Try
     End Function
 
-    Private Sub OnSortLastClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Forwards to ModifyCardDebit; ReloadAndSortLast is not called from here.
+    Private Sub OnCardDebitModifyClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ModifyCardDebit()
     End Sub
 
-    Private Sub OnSortDownClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Forwards to AddCardDebit; ReloadAndSortDown is not called from here.
+    Private Sub OnCardDebitAddClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         AddCardDebit()
     End Sub
 
@@ -131,7 +129,7 @@ Partial Public Class SelectAccountForm
         MoveCardDebitDown()
     End Sub
 
-    Private Sub OnAccountGridRightMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnCardDebitGridRightMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         DGV_SelectMouseRight(DataGridView29, e) ' Selection de la cellule sur laquelle le click droit est active
     End Sub
 
@@ -155,19 +153,19 @@ Partial Public Class SelectAccountForm
         End If
     End Sub
 
-    Private Sub OnSortLastMenuClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCardDebitModifyMenuClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ModifyCardDebit()
     End Sub
 
-    Private Sub OnSortDownMenuClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCardDebitAddMenuClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         AddCardDebit()
     End Sub
 
-    Private Sub OnShiftRowMenuClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnCardDebitDeleteMenuClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
         DeleteCardDebit()
     End Sub
 
-    Private Sub OnShiftLeftMenuClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnMoveToTopMenuClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
         MoveCardDebitToTop()
     End Sub
 
@@ -180,8 +178,8 @@ Partial Public Class SelectAccountForm
         MoveCardDebitDown()
     End Sub
 
-    Private Sub OnSelectMenuClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        MarkSelectedRowForUpdate()
+    Private Sub OnMoveToBottomMenuClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        MoveCardDebitToBottom()
     End Sub
 
     Private Sub ProcessEventsOnDropDownClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs)

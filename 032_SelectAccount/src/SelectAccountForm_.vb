@@ -27,8 +27,8 @@ Partial Public Class SelectAccountForm
                 AddHandler Button41().Click, AddressOf SaveAccount
                 AddHandler Button42().Click, AddressOf OnCloseClick
                 AddHandler TextBox1.Validated, AddressOf ValidateAccountName
-                AddHandler TextBox1.KeyPress, AddressOf OnAmountKeyPress
-                AddHandler Button3.Click, AddressOf OnFormLoad2
+                AddHandler TextBox1.KeyPress, AddressOf OnAccountKeyPress
+                AddHandler Button3.Click, AddressOf OnCurrencyClick
                 AddHandler Button67().Click, AddressOf OnConvertAmountClick
                 AddHandler ComboBox5.KeyDown, AddressOf OnComboBoxKeyDown
                 AddHandler Button47().Click, AddressOf OnAddClassificationClick
@@ -92,16 +92,16 @@ Partial Public Class SelectAccountForm
                 AddHandler NumericUpDown01().KeyDown, AddressOf NumericKeyEnterToTabSix
                 AddHandler NumericUpDown01().Enter, AddressOf NumericSelectFormTypeSix
                 AddHandler NumericUpDown6.ValueChanged, AddressOf NumericFormatOnChangeSix
-                AddHandler NumericUpDown6.KeyPress, AddressOf OnDayKeyDecimalSeparator
-                AddHandler NumericUpDown6.KeyDown, AddressOf OnDayKeyEnterToTab
-                AddHandler NumericUpDown6.Enter, AddressOf OnMinValueSelected
-                AddHandler NumericUpDown03().ValueChanged, AddressOf OnDayValueLeave
-                AddHandler NumericUpDown03().KeyPress, AddressOf OnPeriodKeyDecimalSeparator
-                AddHandler NumericUpDown03().KeyDown, AddressOf OnPeriodKeyEnterToTab
-                AddHandler NumericUpDown03().Enter, AddressOf OnPeriodValueSelected
+                AddHandler NumericUpDown6.KeyPress, AddressOf OnAlert2KeyDecimalSeparator
+                AddHandler NumericUpDown6.KeyDown, AddressOf OnAlert2KeyEnterToTab
+                AddHandler NumericUpDown6.Enter, AddressOf OnAlert2Enter
+                AddHandler NumericUpDown03().ValueChanged, AddressOf OnAlert3ValueChanged
+                AddHandler NumericUpDown03().KeyPress, AddressOf OnAlert3KeyDecimalSeparator
+                AddHandler NumericUpDown03().KeyDown, AddressOf OnAlert3KeyEnterToTab
+                AddHandler NumericUpDown03().Enter, AddressOf OnAlert3Enter
                 AddHandler CheckBox2.KeyDown, AddressOf OnCardKeyEnterToTab
-                AddHandler ToolStripButton26().Click, AddressOf OnSortLastClicked
-                AddHandler ToolStripButton25().Click, AddressOf OnSortDownClicked
+                AddHandler ToolStripButton26().Click, AddressOf OnCardDebitModifyClicked
+                AddHandler ToolStripButton25().Click, AddressOf OnCardDebitAddClicked
                 AddHandler ToolStripButton28().Click, AddressOf OnMoveUpClicked
                 AddHandler ToolStripButton27().Click, AddressOf OnMoveDownClicked
                 ' This grid also runs in virtual mode. Values come from OnCellValueNeeded, and
@@ -109,16 +109,16 @@ Partial Public Class SelectAccountForm
                 AddHandler DataGridView29().CellValueNeeded, AddressOf OnCellValueNeeded
                 AddHandler DataGridView29().CellValuePushed, AddressOf CommitCbCheckChange
                 AddHandler DataGridView29().CellDoubleClick, AddressOf RefreshOnCellClick
-                AddHandler DataGridView29().MouseDown, AddressOf OnAccountGridRightMouse
+                AddHandler DataGridView29().MouseDown, AddressOf OnCardDebitGridRightMouse
                 AddHandler DataGridView29().CellMouseUp, AddressOf EndEditOnCheckColumns
                 AddHandler DataGridView29().LostFocus, AddressOf OnSelectionRefreshed
-                AddHandler ToolStripMenuItem1.Click, AddressOf OnSortLastMenuClicked
-                AddHandler ToolStripMenuItem6.Click, AddressOf OnSortDownMenuClicked
-                AddHandler ToolStripMenuItem7.Click, AddressOf OnShiftRowMenuClicked
-                AddHandler ToolStripMenuItem2.Click, AddressOf OnShiftLeftMenuClicked
+                AddHandler ToolStripMenuItem1.Click, AddressOf OnCardDebitModifyMenuClicked
+                AddHandler ToolStripMenuItem6.Click, AddressOf OnCardDebitAddMenuClicked
+                AddHandler ToolStripMenuItem7.Click, AddressOf OnCardDebitDeleteMenuClicked
+                AddHandler ToolStripMenuItem2.Click, AddressOf OnMoveToTopMenuClicked
                 AddHandler ToolStripMenuItem3.Click, AddressOf OnMoveUpMenuClicked
                 AddHandler ToolStripMenuItem4.Click, AddressOf OnMoveDownMenuClicked
-                AddHandler ToolStripMenuItem5.Click, AddressOf OnSelectMenuClicked
+                AddHandler ToolStripMenuItem5.Click, AddressOf OnMoveToBottomMenuClicked
                 ' Closed is raised however the context menu closes, including when the user
                 ' dismisses it without choosing an item.
                 AddHandler ContextMenuStrip1.Closed, AddressOf ProcessEventsOnDropDownClosed
