@@ -307,9 +307,9 @@ Public Class DebitRuleForm
             If String.Compare(TbCb.Text.Trim, StrCB_Selected.stNameDecrypted, True) <> 0 Then
                 Dim FlagLineExists As Boolean = False
                 ' oHandleParent must be the handle of an open SelectAccountForm. Names are read
-                ' from column DataGridViewTextBoxColumn76 of DataGridView29 and compared ignoring
+                ' from column DataGridViewTextBoxColumn76 of DGV_CB and compared ignoring
                 ' case.
-                For Each Row As DataGridViewRow In CType(FromHandle(oHandleParent), SelectAccountForm).DataGridView29.Rows
+                For Each Row As DataGridViewRow In CType(FromHandle(oHandleParent), SelectAccountForm).DGV_CB.Rows
                     If String.Compare(Row.Cells.Item(CType(FromHandle(oHandleParent), SelectAccountForm).DataGridViewTextBoxColumn76.Index).Value.ToString, TbCb.Text.Trim, True) = 0 Then
                         FlagLineExists = True
                         Exit For

@@ -111,7 +111,7 @@ Partial Public Class SelectAccountForm
                 Me.TextBox1.Select()
 
                 ' Set treeview
-                DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).Nodes(Me.TabPage1.Name)
+                DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).Nodes(Me.TabPage1.Name)
 
                 ' Affiche le menu et interdit le reste
                 Me.TopMost = True
@@ -203,8 +203,8 @@ Partial Public Class SelectAccountForm
 
                     ' Clears the grid's default selection of its first visible cell. The check
                     ' avoids a null when the grid shows no cell.
-                    If Me.DataGridView1.FirstDisplayedCell IsNot Nothing Then
-                        Me.DataGridView1.FirstDisplayedCell.Selected = False
+                    If Me.DGV_Rate.FirstDisplayedCell IsNot Nothing Then
+                        Me.DGV_Rate.FirstDisplayedCell.Selected = False
 
                     End If
 
@@ -362,9 +362,9 @@ Partial Public Class SelectAccountForm
                     ' The start page is chosen by tree node key, which is the tab page's name. If
                     ' no node has that key, no node gets selected.
                     If bSelectTabKind Then
-                        DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).Nodes(Me.TabPage16.Name)
+                        DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).Nodes(Me.TabPage16.Name)
                     Else
-                        DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.BufferedTreeView1, System.Windows.Forms.TreeView).Nodes(Me.TabPage1.Name)
+                        DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).Nodes(Me.TabPage1.Name)
                     End If
 
                     ' Affiche le menu et interdit le reste

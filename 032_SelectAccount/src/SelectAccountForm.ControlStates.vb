@@ -356,9 +356,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.SelectTab(TabPage2)
                     TabControl2.Visible = True
 
-                    DataGridView29.Enabled = True
+                    DGV_CB.Enabled = True
                     ToolStrip24.Enabled = True
-                    DataGridView54.Enabled = True
+                    DGV_CheckBook.Enabled = True
                     ToolStrip51.Enabled = True
 
                     TextBox3.Enabled = True
@@ -373,9 +373,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.SelectTab(TabPage3)
                     TabControl2.Visible = True
 
-                    DataGridView29.Enabled = False
+                    DGV_CB.Enabled = False
                     ToolStrip24.Enabled = False
-                    DataGridView54.Enabled = False
+                    DGV_CheckBook.Enabled = False
                     ToolStrip51.Enabled = False
 
                     TextBox3.Enabled = True
@@ -392,16 +392,16 @@ Partial Public Class SelectAccountForm
 
                     If RadioButton1.Checked = True Then
 
-                        DataGridView29.Enabled = False
+                        DGV_CB.Enabled = False
                         ToolStrip24.Enabled = False
-                        DataGridView54.Enabled = False
+                        DGV_CheckBook.Enabled = False
                         ToolStrip51.Enabled = False
 
                     Else
 
-                        DataGridView29.Enabled = True
+                        DGV_CB.Enabled = True
                         ToolStrip24.Enabled = True
-                        DataGridView54.Enabled = True
+                        DGV_CheckBook.Enabled = True
                         ToolStrip51.Enabled = True
 
                     End If
@@ -424,9 +424,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.SelectTab(TabPage2)
                     TabControl2.Visible = True
 
-                    DataGridView29.Enabled = True
+                    DGV_CB.Enabled = True
                     ToolStrip24.Enabled = True
-                    DataGridView54.Enabled = True
+                    DGV_CheckBook.Enabled = True
                     ToolStrip51.Enabled = True
 
                     TextBox3.Enabled = True
@@ -443,16 +443,16 @@ Partial Public Class SelectAccountForm
 
                     If RadioButton1.Checked = True Then
 
-                        DataGridView29.Enabled = False
+                        DGV_CB.Enabled = False
                         ToolStrip24.Enabled = False
-                        DataGridView54.Enabled = False
+                        DGV_CheckBook.Enabled = False
                         ToolStrip51.Enabled = False
 
                     Else
 
-                        DataGridView29.Enabled = True
+                        DGV_CB.Enabled = True
                         ToolStrip24.Enabled = True
-                        DataGridView54.Enabled = True
+                        DGV_CheckBook.Enabled = True
                         ToolStrip51.Enabled = True
 
                     End If
@@ -475,9 +475,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.SelectTab(TabPage3)
                     TabControl2.Visible = True
 
-                    DataGridView29.Enabled = False
+                    DGV_CB.Enabled = False
                     ToolStrip24.Enabled = False
-                    DataGridView54.Enabled = False
+                    DGV_CheckBook.Enabled = False
                     ToolStrip51.Enabled = False
 
                     TextBox3.Enabled = False
@@ -491,9 +491,9 @@ Partial Public Class SelectAccountForm
 
                     TabControl2.Visible = False
 
-                    DataGridView29.Enabled = False
+                    DGV_CB.Enabled = False
                     ToolStrip24.Enabled = False
-                    DataGridView54.Enabled = False
+                    DGV_CheckBook.Enabled = False
                     ToolStrip51.Enabled = False
 
                     TextBox3.Enabled = False
@@ -521,14 +521,14 @@ Partial Public Class SelectAccountForm
                 TabControl3.SelectTab(TabPage5)
                 _isLocked = False
 
-                ' Only DataGridView29 and ToolStrip24 follow the options; DataGridView54 and
+                ' Only DGV_CB and ToolStrip24 follow the options; DGV_CheckBook and
                 ' ToolStrip51 keep the state RefreshControlStates gave them.
-                DataGridView29.Enabled = False
+                DGV_CB.Enabled = False
                 ToolStrip24.Enabled = False
 
             Else
 
-                DataGridView29.Enabled = True
+                DGV_CB.Enabled = True
                 ToolStrip24.Enabled = True
 
             End If
@@ -548,12 +548,12 @@ Partial Public Class SelectAccountForm
                 TabControl3.SelectTab(TabPage6)
                 _isLocked = False
 
-                DataGridView29.Enabled = True
+                DGV_CB.Enabled = True
                 ToolStrip24.Enabled = True
 
             Else
 
-                DataGridView29.Enabled = False
+                DGV_CB.Enabled = False
                 ToolStrip24.Enabled = False
 
             End If

@@ -107,7 +107,7 @@ Partial Public Class SelectAccountForm
                 oNewRow("IdCB") = stCB.iIdCB
                 oNewRow("Archived") = stCB.bArchived
                 ' The new card goes after the last grid row, and InsertAt uses the same position.
-                oNewRow("IndexLineDGV") = DataGridView29.Rows.Count
+                oNewRow("IndexLineDGV") = DGV_CB.Rows.Count
                 oNewRow("IdAccount") = stCB.iIdAccount
                 oNewRow("NameCB") = oEncrypt.EncryptData(stCB.stNameDecrypted)
                 oNewRow("WorkingDayDebit") = stCB.bWorkingDayDebit
@@ -115,20 +115,20 @@ Partial Public Class SelectAccountForm
                 oNewRow("DefferedDebit") = stCB.bDefferedDebit
                 oNewRow("FixedDay") = stCB.iFixedDay
                 oNewRow("DebitDay") = stCB.iDebitDay
-                oDataSetMain.Tables("CB").Rows.InsertAt(oNewRow, DataGridView29.Rows.Count)
+                oDataSetMain.Tables("CB").Rows.InsertAt(oNewRow, DGV_CB.Rows.Count)
                 ' The row is marked unchanged; the database write is left to the queued AddCB
                 ' entry.
                 oDataSetMain.Tables("CB").AcceptChanges()
                 ' Setting RowCount to 0 and then to the table count makes the grid drop and
                 ' re-request every row.
-                DataGridView29.RowCount = 0
-                DataGridView29.RowCount = oDataSetMain.Tables("CB").Rows.Count
+                DGV_CB.RowCount = 0
+                DGV_CB.RowCount = oDataSetMain.Tables("CB").Rows.Count
                 Dim oAddDelete As BddMod.CardDebitUpdate
                 oAddDelete.strCB = stCB
                 oAddDelete.UpdateKind = BddMod.UpdateType.AddCB
                 _pendingAccountUpdates.Add(oAddDelete)
                 ' The new row is found and selected by its decrypted name.
-                DGV_SelectLineFromId(stCB.stNameDecrypted, DataGridViewTextBoxColumn76.Index, DataGridView29, -1)
+                DGV_SelectLineFromId(stCB.stNameDecrypted, DataGridViewTextBoxColumn76.Index, DGV_CB, -1)
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, "eyJQcm9qZWN0TmFtZSI6Ikdlc0ZpbmUiLCJDaGVja3N1bSI6InFhUG9VMGtQVzNBT3hGK0s4RTZIQlE9PSIsIkZvcm1OYW1lIjoiRl9BIiwiT2JmdXNjYXRlIjpmYWxzZX0=", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -189,7 +189,7 @@ Partial Public Class SelectAccountForm
     Private Sub ModifyCardDebit()
         Try
             Dim iLine As Integer
-            Dim oRow As DataRow = DGV_Get_DataRowSelected(DataGridView29, "CB", iLine)
+            Dim oRow As DataRow = DGV_Get_DataRowSelected(DGV_CB, "CB", iLine)
             If oRow IsNot Nothing Then
                 ' _isBusy stays False while the dialog is open and is set back to True afterwards,
                 ' including in the Catch.
@@ -216,7 +216,7 @@ Partial Public Class SelectAccountForm
                 oF_CB.Modify(stCB)
                 Application.DoEvents()
                 If stCB.iIndexLineDGV >= 0 Then
-                    Dim iRowFirstDisplayed As Integer = DataGridView29.FirstDisplayedScrollingRowIndex
+                    Dim iRowFirstDisplayed As Integer = DGV_CB.FirstDisplayedScrollingRowIndex
                     oRow.BeginEdit()
                     oRow("Archived") = stCB.bArchived
                     oRow("IndexLineDGV") = stCB.iIndexLineDGV
@@ -232,7 +232,7 @@ Partial Public Class SelectAccountForm
                     ' ModifyCB entry.
                     oRow.AcceptChanges()
 
-                    DataGridView29.InvalidateRow(stCB.iIndexLineDGV)
+                    DGV_CB.InvalidateRow(stCB.iIndexLineDGV)
 
                     If stNameCBOld <> stCB.stNameDecrypted Then
                         ' Queued entries find their card by decrypted name. After a rename,
@@ -292,10 +292,10 @@ Partial Public Class SelectAccountForm
     Private Sub DeleteCardDebit()
         Try
             Dim iLine As Integer
-            Dim oRow As DataRow = DGV_Get_DataRowSelected(DataGridView29, "CB", iLine)
+            Dim oRow As DataRow = DGV_Get_DataRowSelected(DGV_CB, "CB", iLine)
             If oRow IsNot Nothing Then
                 Me._isBusy = False
-                If oMsg.ShowDialog(String.Format(oRM.GetString("Message_21"), DataGridView29.Rows(iLine).Cells(DataGridViewTextBoxColumn76.Name).Value.ToString.ToUpper) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString("Message_22"), oRM.GetString("Message_7"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+                If oMsg.ShowDialog(String.Format(oRM.GetString("Message_21"), DGV_CB.Rows(iLine).Cells(DataGridViewTextBoxColumn76.Name).Value.ToString.ToUpper) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString("Message_22"), oRM.GetString("Message_7"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                     Dim oRowFound As DataRow()
                     Dim stTableName As String = "CBAddOrDelete"
                     ' CBAddOrDelete is loaded into a temporary AddOrDelete table only for this
@@ -322,13 +322,13 @@ Partial Public Class SelectAccountForm
                         ' same order as the grid rows.
                         oDataSetMain.Tables("CB").Rows(iLine).Delete()
                         oDataSetMain.Tables("CB").AcceptChanges()
-                        DataGridView29.RowCount = 0
-                        DataGridView29.RowCount = oDataSetMain.Tables("CB").Rows.Count
+                        DGV_CB.RowCount = 0
+                        DGV_CB.RowCount = oDataSetMain.Tables("CB").Rows.Count
                         Dim oAddDelete As BddMod.CardDebitUpdate
                         oAddDelete.strCB = stCB
                         oAddDelete.UpdateKind = BddMod.UpdateType.DeleteCB
                         _pendingAccountUpdates.Add(oAddDelete)
-                        If DataGridView29.FirstDisplayedCell IsNot Nothing Then DataGridView29.FirstDisplayedCell.Selected = False
+                        If DGV_CB.FirstDisplayedCell IsNot Nothing Then DGV_CB.FirstDisplayedCell.Selected = False
                     Else
                         oMsg.ShowDialog(oRM.GetString("Message_247") & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString("Message_8"), oRM.GetString("Message_7"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
@@ -363,7 +363,7 @@ Partial Public Class SelectAccountForm
     Private Sub MoveCardDebitToTop()
         Try
             Dim iLine As Integer
-            Dim oRow As DataRow = DGV_Get_DataRowSelected(DataGridView29, "CB", iLine)
+            Dim oRow As DataRow = DGV_Get_DataRowSelected(DGV_CB, "CB", iLine)
             'Dérouler vers le haut
             If oRow IsNot Nothing AndAlso iLine > 0 Then
                 Dim iLineSelected As BddMod.CardDebitUpdate
@@ -372,11 +372,11 @@ Partial Public Class SelectAccountForm
                 _pendingAccountUpdates.Add(iLineSelected)
                 ' Switching MultiSelect off and back on clears the current selection, so only the
                 ' moved row ends up selected.
-                DataGridView29.MultiSelect = False
-                DataGridView29.MultiSelect = True
-                DataGridView29.Rows(0).Selected = True
-                If DataGridView29.Rows(0).Displayed = False AndAlso DataGridView29.Rows.Count > 0 Then
-                    DataGridView29.FirstDisplayedScrollingRowIndex = DataGridView29.Rows(0).Index
+                DGV_CB.MultiSelect = False
+                DGV_CB.MultiSelect = True
+                DGV_CB.Rows(0).Selected = True
+                If DGV_CB.Rows(0).Displayed = False AndAlso DGV_CB.Rows.Count > 0 Then
+                    DGV_CB.FirstDisplayedScrollingRowIndex = DGV_CB.Rows(0).Index
                 End If
             End If
         Catch ex As Exception
@@ -402,17 +402,17 @@ Partial Public Class SelectAccountForm
     Private Sub MoveCardDebitUp()
         Try
             Dim iLine As Integer
-            Dim oRow As DataRow = DGV_Get_DataRowSelected(DataGridView29, "CB", iLine)
+            Dim oRow As DataRow = DGV_Get_DataRowSelected(DGV_CB, "CB", iLine)
             If oRow IsNot Nothing AndAlso iLine > 0 Then
                 Dim iLineSelected As BddMod.CardDebitUpdate
                 iLineSelected.strCB = ReadCbRowAndReposition(oRow.Item("IdCB"), iLine, iLine - 1)
                 iLineSelected.UpdateKind = BddMod.UpdateType.UpCB
                 _pendingAccountUpdates.Add(iLineSelected)
-                DataGridView29.MultiSelect = False
-                DataGridView29.MultiSelect = True
-                DataGridView29.Rows(iLine - 1).Selected = True
-                If DataGridView29.Rows(iLine - 1).Displayed = False AndAlso DataGridView29.Rows.Count > 0 Then
-                    DataGridView29.FirstDisplayedScrollingRowIndex = DataGridView29.Rows(iLine - 1).Index
+                DGV_CB.MultiSelect = False
+                DGV_CB.MultiSelect = True
+                DGV_CB.Rows(iLine - 1).Selected = True
+                If DGV_CB.Rows(iLine - 1).Displayed = False AndAlso DGV_CB.Rows.Count > 0 Then
+                    DGV_CB.FirstDisplayedScrollingRowIndex = DGV_CB.Rows(iLine - 1).Index
                 End If
             End If
         Catch ex As Exception
@@ -435,22 +435,22 @@ Partial Public Class SelectAccountForm
     Private Sub MoveCardDebitDown()
         Try
             Dim iLine As Integer
-            Dim oRow As DataRow = DGV_Get_DataRowSelected(DataGridView29, "CB", iLine)
+            Dim oRow As DataRow = DGV_Get_DataRowSelected(DGV_CB, "CB", iLine)
             'Descendre d'un cran
-            If oRow IsNot Nothing AndAlso iLine < DataGridView29.RowCount - 1 Then
+            If oRow IsNot Nothing AndAlso iLine < DGV_CB.RowCount - 1 Then
                 Dim iLineSelected As BddMod.CardDebitUpdate
                 ' Unlike the up move, the target is iLine + 2. For example, moving row 1 down to
                 ' row 2 passes 3.
                 iLineSelected.strCB = ReadCbRowAndReposition(oRow.Item("IdCB"), iLine, iLine + 2)
                 iLineSelected.UpdateKind = BddMod.UpdateType.DownCB
                 _pendingAccountUpdates.Add(iLineSelected)
-                DataGridView29.MultiSelect = False
-                DataGridView29.MultiSelect = True
-                DataGridView29.Rows(iLine + 1).Selected = True
-                If DataGridView29.Rows(iLine + 1).Displayed = False AndAlso DataGridView29.Rows.Count > 0 Then
+                DGV_CB.MultiSelect = False
+                DGV_CB.MultiSelect = True
+                DGV_CB.Rows(iLine + 1).Selected = True
+                If DGV_CB.Rows(iLine + 1).Displayed = False AndAlso DGV_CB.Rows.Count > 0 Then
                     ' Scrolls so the moved row is the last fully shown one. For example, with row 12
                     ' and 10 fully shown rows, the first displayed row becomes 12 - 10 + 1 = 3.
-                    DataGridView29.FirstDisplayedScrollingRowIndex = DataGridView29.Rows(iLine + 1).Index - Math.Max(DataGridView29.DisplayedRowCount(False), 1) + 1
+                    DGV_CB.FirstDisplayedScrollingRowIndex = DGV_CB.Rows(iLine + 1).Index - Math.Max(DGV_CB.DisplayedRowCount(False), 1) + 1
                 End If
             End If
         Catch ex As Exception

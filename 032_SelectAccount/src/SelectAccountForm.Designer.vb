@@ -61,7 +61,7 @@ Partial Class SelectAccountForm
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton
         Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
-        Me.DataGridView1 = New System.Windows.Forms.DataGridView
+        Me.DGV_Rate = New System.Windows.Forms.DataGridView
         Me.Button2 = New System.Windows.Forms.Button
         Me.ComboBox2 = New System.Windows.Forms.ComboBox
         Me.GetLabel10 = New System.Windows.Forms.Label
@@ -122,7 +122,7 @@ Partial Class SelectAccountForm
         Me.Button21 = New System.Windows.Forms.Button
         Me.Label22 = New System.Windows.Forms.Label
         Me.TabPage23 = New System.Windows.Forms.TabPage
-        Me.DataGridView29 = New System.Windows.Forms.DataGridView
+        Me.DGV_CB = New System.Windows.Forms.DataGridView
         Me.ToolStrip24 = New System.Windows.Forms.ToolStrip
         Me.ToolStripButton25 = New System.Windows.Forms.ToolStripButton
         Me.ToolStripButton26 = New System.Windows.Forms.ToolStripButton
@@ -143,7 +143,7 @@ Partial Class SelectAccountForm
         Me.Label39 = New System.Windows.Forms.Label
         Me.NumericUpDown40 = New System.Windows.Forms.NumericUpDown
         Me.TabPage50 = New System.Windows.Forms.TabPage
-        Me.DataGridView54 = New System.Windows.Forms.DataGridView
+        Me.DGV_CheckBook = New System.Windows.Forms.DataGridView
         Me.DataGridViewCheckBoxColumn60 = New System.Windows.Forms.DataGridViewCheckBoxColumn
         Me.ContextMenuStrip55 = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.ToolStripMenuItem56 = New System.Windows.Forms.ToolStripMenuItem
@@ -167,8 +167,8 @@ Partial Class SelectAccountForm
         Me.DataGridViewTextBoxColumn64 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DataGridViewTextBoxColumn65 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DataGridViewTextBoxColumn66 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.BufferedTreeView1 = New GesFineClass.BufferedTreeView
-        Me.BufferedTreeView43 = New GesFineClass.BufferedTreeView
+        Me.TV_Account = New GesFineClass.BufferedTreeView
+        Me.TV_Holder = New GesFineClass.BufferedTreeView
         Me.DataGridViewCheckBoxColumn75 = New System.Windows.Forms.DataGridViewCheckBoxColumn
         Me.DataGridViewTextBoxColumn76 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DataGridViewTextBoxColumn77 = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -193,7 +193,7 @@ Partial Class SelectAccountForm
         CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Panel74.SuspendLayout()
         Me.ToolStrip1.SuspendLayout()
-        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DGV_Rate, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         Me.TabPage7.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
@@ -208,7 +208,7 @@ Partial Class SelectAccountForm
         CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage16.SuspendLayout()
         Me.TabPage23.SuspendLayout()
-        CType(Me.DataGridView29, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DGV_CB, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ToolStrip24.SuspendLayout()
         Me.TabPage30.SuspendLayout()
         Me.ToolStrip31.SuspendLayout()
@@ -216,7 +216,7 @@ Partial Class SelectAccountForm
         CType(Me.NumericUpDown37, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumericUpDown40, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage50.SuspendLayout()
-        CType(Me.DataGridView54, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DGV_CheckBook, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ContextMenuStrip55.SuspendLayout()
         Me.ToolStrip51.SuspendLayout()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -646,7 +646,7 @@ Partial Class SelectAccountForm
         Me.TabPage6.Controls.Add(Me.NumericUpDown5)
         Me.TabPage6.Controls.Add(Me.Label9)
         Me.TabPage6.Controls.Add(Me.Panel74)
-        Me.TabPage6.Controls.Add(Me.DataGridView1)
+        Me.TabPage6.Controls.Add(Me.DGV_Rate)
         Me.TabPage6.Controls.Add(Me.Button2)
         Me.TabPage6.Controls.Add(Me.ComboBox2)
         Me.TabPage6.Controls.Add(Me.GetLabel10)
@@ -734,19 +734,19 @@ Partial Class SelectAccountForm
         Me.ToolStripButton2.Name = "ToolStripButton10"
         Me.ToolStripButton2.Size = New System.Drawing.Size(23, 22)
         '
-        'DataGridView1
+        'DGV_Rate
         '
-        Me.DataGridView1.AllowUserToAddRows = False
-        Me.DataGridView1.AllowUserToDeleteRows = False
-        Me.DataGridView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.DGV_Rate.AllowUserToAddRows = False
+        Me.DGV_Rate.AllowUserToDeleteRows = False
+        Me.DGV_Rate.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.DataGridView1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.DGV_Rate.BorderStyle = System.Windows.Forms.BorderStyle.None
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.DataGridView1.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
-        Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn68, Me.DataGridViewTextBoxColumn69, Me.DataGridViewTextBoxColumn70})
+        Me.DGV_Rate.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
+        Me.DGV_Rate.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DGV_Rate.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn68, Me.DataGridViewTextBoxColumn69, Me.DataGridViewTextBoxColumn70})
         DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle2.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle2.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -754,15 +754,15 @@ Partial Class SelectAccountForm
         DataGridViewCellStyle2.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.DataGridView1.DefaultCellStyle = DataGridViewCellStyle2
-        Me.DataGridView1.Location = New System.Drawing.Point(225, 30)
-        Me.DataGridView1.Name = "DataGridView_MoveAccount"
-        Me.DataGridView1.RowHeadersWidth = 21
-        Me.DataGridView1.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.DataGridView1.Size = New System.Drawing.Size(258, 93)
-        Me.DataGridView1.TabIndex = 18
-        Me.DataGridView1.TabStop = False
-        Me.DataGridView1.VirtualMode = True
+        Me.DGV_Rate.DefaultCellStyle = DataGridViewCellStyle2
+        Me.DGV_Rate.Location = New System.Drawing.Point(225, 30)
+        Me.DGV_Rate.Name = "DataGridView_MoveAccount"
+        Me.DGV_Rate.RowHeadersWidth = 21
+        Me.DGV_Rate.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DGV_Rate.Size = New System.Drawing.Size(258, 93)
+        Me.DGV_Rate.TabIndex = 18
+        Me.DGV_Rate.TabStop = False
+        Me.DGV_Rate.VirtualMode = True
         '
         'Button2
         '
@@ -1508,7 +1508,7 @@ Partial Class SelectAccountForm
         '
         'TabPage23
         '
-        Me.TabPage23.Controls.Add(Me.DataGridView29)
+        Me.TabPage23.Controls.Add(Me.DGV_CB)
         Me.TabPage23.Controls.Add(Me.ToolStrip24)
         Me.HelpProvider1.SetHelpKeyword(Me.TabPage23, Global.SelectAccount.My.Resources.Ressource_GesFine.R00339)
         Me.HelpProvider1.SetHelpNavigator(Me.TabPage23, System.Windows.Forms.HelpNavigator.TopicId)
@@ -1521,17 +1521,17 @@ Partial Class SelectAccountForm
         Me.TabPage23.Text = "TabPage23"
         Me.TabPage23.UseVisualStyleBackColor = True
         '
-        'DataGridView29
+        'DGV_CB
         '
-        Me.DataGridView29.AllowUserToAddRows = False
-        Me.DataGridView29.AllowUserToDeleteRows = False
-        Me.DataGridView29.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.DGV_CB.AllowUserToAddRows = False
+        Me.DGV_CB.AllowUserToDeleteRows = False
+        Me.DGV_CB.BorderStyle = System.Windows.Forms.BorderStyle.None
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.DataGridView29.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
-        Me.DataGridView29.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DataGridView29.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn75, Me.DataGridViewTextBoxColumn76, Me.DataGridViewTextBoxColumn77, Me.DataGridViewCheckBoxColumn78, Me.DataGridViewCheckBoxColumn79, Me.DataGridViewTextBoxColumn80, Me.DgvCbFDdColumn, Me.DgvCbIdCbColumn})
-        Me.DataGridView29.ContextMenuStrip = Me.ContextMenuStrip1
+        Me.DGV_CB.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
+        Me.DGV_CB.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DGV_CB.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn75, Me.DataGridViewTextBoxColumn76, Me.DataGridViewTextBoxColumn77, Me.DataGridViewCheckBoxColumn78, Me.DataGridViewCheckBoxColumn79, Me.DataGridViewTextBoxColumn80, Me.DgvCbFDdColumn, Me.DgvCbIdCbColumn})
+        Me.DGV_CB.ContextMenuStrip = Me.ContextMenuStrip1
         DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle4.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle4.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1539,16 +1539,16 @@ Partial Class SelectAccountForm
         DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.DataGridView29.DefaultCellStyle = DataGridViewCellStyle4
-        Me.DataGridView29.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.DataGridView29.Location = New System.Drawing.Point(3, 28)
-        Me.DataGridView29.Name = "DataGridView_Root"
-        Me.DataGridView29.RowHeadersWidth = 21
-        Me.DataGridView29.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
-        Me.DataGridView29.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.DataGridView29.Size = New System.Drawing.Size(495, 357)
-        Me.DataGridView29.TabIndex = 0
-        Me.DataGridView29.VirtualMode = True
+        Me.DGV_CB.DefaultCellStyle = DataGridViewCellStyle4
+        Me.DGV_CB.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DGV_CB.Location = New System.Drawing.Point(3, 28)
+        Me.DGV_CB.Name = "DataGridView_Root"
+        Me.DGV_CB.RowHeadersWidth = 21
+        Me.DGV_CB.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.DGV_CB.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DGV_CB.Size = New System.Drawing.Size(495, 357)
+        Me.DGV_CB.TabIndex = 0
+        Me.DGV_CB.VirtualMode = True
         '
         'ToolStrip24
         '
@@ -1593,7 +1593,7 @@ Partial Class SelectAccountForm
         '
         'TabPage30
         '
-        Me.TabPage30.Controls.Add(Me.BufferedTreeView43)
+        Me.TabPage30.Controls.Add(Me.TV_Holder)
         Me.TabPage30.Controls.Add(Me.ToolStrip31)
         Me.HelpProvider1.SetHelpKeyword(Me.TabPage30, "TabPage30")
         Me.HelpProvider1.SetHelpNavigator(Me.TabPage30, System.Windows.Forms.HelpNavigator.TopicId)
@@ -1752,7 +1752,7 @@ Partial Class SelectAccountForm
         '
         'TabPage50
         '
-        Me.TabPage50.Controls.Add(Me.DataGridView54)
+        Me.TabPage50.Controls.Add(Me.DGV_CheckBook)
         Me.TabPage50.Controls.Add(Me.ToolStrip51)
         Me.HelpProvider1.SetHelpKeyword(Me.TabPage50, Global.SelectAccount.My.Resources.Ressource_GesFine.R00342)
         Me.HelpProvider1.SetHelpNavigator(Me.TabPage50, System.Windows.Forms.HelpNavigator.TopicId)
@@ -1765,17 +1765,17 @@ Partial Class SelectAccountForm
         Me.TabPage50.Text = "TabPage_Options"
         Me.TabPage50.UseVisualStyleBackColor = True
         '
-        'DataGridView54
+        'DGV_CheckBook
         '
-        Me.DataGridView54.AllowUserToAddRows = False
-        Me.DataGridView54.AllowUserToDeleteRows = False
-        Me.DataGridView54.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.DGV_CheckBook.AllowUserToAddRows = False
+        Me.DGV_CheckBook.AllowUserToDeleteRows = False
+        Me.DGV_CheckBook.BorderStyle = System.Windows.Forms.BorderStyle.None
         DataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle5.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.DataGridView54.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle5
-        Me.DataGridView54.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DataGridView54.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn60, Me.DataGridViewTextBoxColumn61, Me.DataGridViewTextBoxColumn62, Me.DataGridViewTextBoxColumn63, Me.DataGridViewTextBoxColumn64, Me.DataGridViewTextBoxColumn65, Me.DataGridViewTextBoxColumn66})
-        Me.DataGridView54.ContextMenuStrip = Me.ContextMenuStrip55
+        Me.DGV_CheckBook.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle5
+        Me.DGV_CheckBook.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DGV_CheckBook.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn60, Me.DataGridViewTextBoxColumn61, Me.DataGridViewTextBoxColumn62, Me.DataGridViewTextBoxColumn63, Me.DataGridViewTextBoxColumn64, Me.DataGridViewTextBoxColumn65, Me.DataGridViewTextBoxColumn66})
+        Me.DGV_CheckBook.ContextMenuStrip = Me.ContextMenuStrip55
         DataGridViewCellStyle6.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle6.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle6.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1783,15 +1783,15 @@ Partial Class SelectAccountForm
         DataGridViewCellStyle6.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle6.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle6.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.DataGridView54.DefaultCellStyle = DataGridViewCellStyle6
-        Me.DataGridView54.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.DataGridView54.Location = New System.Drawing.Point(3, 28)
-        Me.DataGridView54.Name = "DataGridView_Filter_Result"
-        Me.DataGridView54.RowHeadersWidth = 21
-        Me.DataGridView54.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
-        Me.DataGridView54.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.DataGridView54.Size = New System.Drawing.Size(495, 357)
-        Me.DataGridView54.TabIndex = 0
+        Me.DGV_CheckBook.DefaultCellStyle = DataGridViewCellStyle6
+        Me.DGV_CheckBook.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DGV_CheckBook.Location = New System.Drawing.Point(3, 28)
+        Me.DGV_CheckBook.Name = "DataGridView_Filter_Result"
+        Me.DGV_CheckBook.RowHeadersWidth = 21
+        Me.DGV_CheckBook.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.DGV_CheckBook.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DGV_CheckBook.Size = New System.Drawing.Size(495, 357)
+        Me.DGV_CheckBook.TabIndex = 0
         '
         'DataGridViewCheckBoxColumn60
         '
@@ -1886,7 +1886,7 @@ Partial Class SelectAccountForm
         '
         'SplitContainer2.Panel1
         '
-        Me.SplitContainer2.Panel1.Controls.Add(Me.BufferedTreeView1)
+        Me.SplitContainer2.Panel1.Controls.Add(Me.TV_Account)
         '
         'SplitContainer2.Panel2
         '
@@ -2004,24 +2004,24 @@ Partial Class SelectAccountForm
         Me.DataGridViewTextBoxColumn66.ReadOnly = True
         Me.DataGridViewTextBoxColumn66.Visible = False
         '
-        'BufferedTreeView1
+        'TV_Account
         '
-        Me.BufferedTreeView1.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.BufferedTreeView1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.BufferedTreeView1.HideSelection = False
-        Me.BufferedTreeView1.Location = New System.Drawing.Point(0, 0)
-        Me.BufferedTreeView1.Name = "BufferedTreeView2"
-        Me.BufferedTreeView1.Size = New System.Drawing.Size(186, 397)
-        Me.BufferedTreeView1.TabIndex = 0
+        Me.TV_Account.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TV_Account.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TV_Account.HideSelection = False
+        Me.TV_Account.Location = New System.Drawing.Point(0, 0)
+        Me.TV_Account.Name = "BufferedTreeView2"
+        Me.TV_Account.Size = New System.Drawing.Size(186, 397)
+        Me.TV_Account.TabIndex = 0
         '
-        'BufferedTreeView43
+        'TV_Holder
         '
-        Me.BufferedTreeView43.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.BufferedTreeView43.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.BufferedTreeView43.Location = New System.Drawing.Point(3, 28)
-        Me.BufferedTreeView43.Name = "BufferedTreeView1"
-        Me.BufferedTreeView43.Size = New System.Drawing.Size(495, 357)
-        Me.BufferedTreeView43.TabIndex = 0
+        Me.TV_Holder.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TV_Holder.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TV_Holder.Location = New System.Drawing.Point(3, 28)
+        Me.TV_Holder.Name = "BufferedTreeView1"
+        Me.TV_Holder.Size = New System.Drawing.Size(495, 357)
+        Me.TV_Holder.TabIndex = 0
         '
         'DataGridViewCheckBoxColumn75
         '
@@ -2117,7 +2117,7 @@ Partial Class SelectAccountForm
         Me.Panel74.ResumeLayout(False)
         Me.ToolStrip1.ResumeLayout(False)
         Me.ToolStrip1.PerformLayout()
-        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DGV_Rate, System.ComponentModel.ISupportInitialize).EndInit()
         Me.GroupBox1.ResumeLayout(False)
         Me.TabPage7.ResumeLayout(False)
         Me.TabPage7.PerformLayout()
@@ -2135,7 +2135,7 @@ Partial Class SelectAccountForm
         Me.TabPage16.ResumeLayout(False)
         Me.TabPage16.PerformLayout()
         Me.TabPage23.ResumeLayout(False)
-        CType(Me.DataGridView29, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DGV_CB, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ToolStrip24.ResumeLayout(False)
         Me.ToolStrip24.PerformLayout()
         Me.TabPage30.ResumeLayout(False)
@@ -2146,7 +2146,7 @@ Partial Class SelectAccountForm
         CType(Me.NumericUpDown37, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NumericUpDown40, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage50.ResumeLayout(False)
-        CType(Me.DataGridView54, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DGV_CheckBook, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ContextMenuStrip55.ResumeLayout(False)
         Me.ToolStrip51.ResumeLayout(False)
         Me.ToolStrip51.PerformLayout()
@@ -2212,7 +2212,7 @@ Partial Class SelectAccountForm
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents DGV_Rate As System.Windows.Forms.DataGridView
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
     Friend WithEvents GetLabel10 As System.Windows.Forms.Label
@@ -2273,7 +2273,7 @@ Partial Class SelectAccountForm
     Friend WithEvents Button21 As System.Windows.Forms.Button
     Friend WithEvents Label22 As System.Windows.Forms.Label
     Friend WithEvents TabPage23 As System.Windows.Forms.TabPage
-    Friend WithEvents DataGridView29 As System.Windows.Forms.DataGridView
+    Friend WithEvents DGV_CB As System.Windows.Forms.DataGridView
     Friend WithEvents ToolStrip24 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripButton25 As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripButton26 As System.Windows.Forms.ToolStripButton
@@ -2294,7 +2294,7 @@ Partial Class SelectAccountForm
     Friend WithEvents Label39 As System.Windows.Forms.Label
     Friend WithEvents NumericUpDown40 As System.Windows.Forms.NumericUpDown
     Friend WithEvents TabPage50 As System.Windows.Forms.TabPage
-    Friend WithEvents DataGridView54 As System.Windows.Forms.DataGridView
+    Friend WithEvents DGV_CheckBook As System.Windows.Forms.DataGridView
     Friend WithEvents DataGridViewCheckBoxColumn60 As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents ContextMenuStrip55 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents ToolStripMenuItem56 As System.Windows.Forms.ToolStripMenuItem
@@ -2318,8 +2318,8 @@ Partial Class SelectAccountForm
     Friend WithEvents DataGridViewTextBoxColumn64 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn65 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn66 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents BufferedTreeView1 As GesFineClass.BufferedTreeView
-    Friend WithEvents BufferedTreeView43 As GesFineClass.BufferedTreeView
+    Friend WithEvents TV_Account As GesFineClass.BufferedTreeView
+    Friend WithEvents TV_Holder As GesFineClass.BufferedTreeView
     Friend WithEvents DataGridViewCheckBoxColumn75 As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn76 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn77 As System.Windows.Forms.DataGridViewTextBoxColumn

@@ -33,9 +33,9 @@ Partial Public Class SelectAccountForm
 
             ' The columns of the three grids are scaled after the panels, in the same pass as the
             ' rest of the form.
-            Set_ScaleDGVColumns(_oForm, _oForm.DataGridView1)
-            Set_ScaleDGVColumns(_oForm, _oForm.DataGridView29)
-            Set_ScaleDGVColumns(_oForm, _oForm.DataGridView54)
+            Set_ScaleDGVColumns(_oForm, _oForm.DGV_Rate)
+            Set_ScaleDGVColumns(_oForm, _oForm.DGV_CB)
+            Set_ScaleDGVColumns(_oForm, _oForm.DGV_CheckBook)
 
             '---------------------------------------------
             'Changer les dimensions minimales en variables
@@ -80,14 +80,14 @@ Partial Public Class SelectAccountForm
             _oForm.NumericUpDown6.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
             _oForm.NumericUpDown03.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
 
-            _oForm.BufferedTreeView43.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+            _oForm.TV_Holder.Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
 
             ' Both tree views take their colours from GesFineColor, not from their designer
             ' settings.
-            _oForm.BufferedTreeView1.BackColor = GesFineColor.ColorBack
-            _oForm.BufferedTreeView1.ForeColor = GesFineColor.ColorText
-            _oForm.BufferedTreeView43.BackColor = GesFineColor.ColorBack
-            _oForm.BufferedTreeView43.ForeColor = GesFineColor.ColorText
+            _oForm.TV_Account.BackColor = GesFineColor.ColorBack
+            _oForm.TV_Account.ForeColor = GesFineColor.ColorText
+            _oForm.TV_Holder.BackColor = GesFineColor.ColorBack
+            _oForm.TV_Holder.ForeColor = GesFineColor.ColorText
 
             '---------------------------------------------
             'Change Image
@@ -103,7 +103,7 @@ Partial Public Class SelectAccountForm
             _oForm.ToolStripButton2.Image = oIcon.ImageList_generic.Images(Icon_generic07)
 
             ' The id column is right-aligned after the grid is made read-only.
-            Presentation_DGVReadOnly(_oForm.DataGridView1)
+            Presentation_DGVReadOnly(_oForm.DGV_Rate)
             _oForm.DataGridViewTextBoxColumn70.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             _oForm.PictureBox3.Image = oIcon.ImageList_flag.Images(Index_Account01)
             _oForm.PictureBox2.Image = oIcon.ImageList_flag.Images(Index_Account03)
@@ -122,7 +122,7 @@ Partial Public Class SelectAccountForm
             _oForm.ToolStripMenuItem4.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
             _oForm.ToolStripMenuItem5.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_up)
 
-            Presentation_DGVReadOnly(_oForm.DataGridView29)
+            Presentation_DGVReadOnly(_oForm.DGV_CB)
             ' The header and the cells of this column are both left-aligned so that the header
             ' lines up with the values.
             _oForm.DataGridViewTextBoxColumn76.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -133,13 +133,13 @@ Partial Public Class SelectAccountForm
             _oForm.ToolStripMenuItem56.Image = oIcon.ImageList_generic.Images(Icon_contrelevee)
             _oForm.ToolStripMenuItem59.Image = oIcon.ImageList_generic.Images(Icon_generic08)
 
-            Presentation_DGVReadOnly(_oForm.DataGridView54)
+            Presentation_DGVReadOnly(_oForm.DGV_CheckBook)
             _oForm.DataGridViewTextBoxColumn62.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
             _oForm.DataGridViewTextBoxColumn62.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
             ' The tree view's node images come from ImageList_h, so node image indexes must refer
             ' to that list.
-            _oForm.BufferedTreeView43.ImageList = oIcon.ImageList_h
+            _oForm.TV_Holder.ImageList = oIcon.ImageList_h
 
             _oForm.ToolStripButton33.Image = oIcon.ImageList_generic.Images(Icon_ajouter)
             _oForm.ToolStripButton34.Image = oIcon.ImageList_generic.Images(Icon_corbeille)
@@ -256,11 +256,11 @@ Partial Public Class SelectAccountForm
             LoadTableBddInTableDts(s_V_Transactions_s, sRequete, oConnection, oDataSetMain, Nothing)
 
             'Le nombre de ligne disponnible dans le DGV
-            Me.DataGridView29.RowCount = 0
+            Me.DGV_CB.RowCount = 0
             ' The grid is in virtual mode: going to zero first throws away the rows already drawn,
             ' so every cell is asked again through OnCellValueNeeded even when the new account has
             ' the same number of transactions as the last one.
-            Me.DataGridView29.RowCount = oDataSetMain.Tables(s_V_Transactions_s).Rows.Count
+            Me.DGV_CB.RowCount = oDataSetMain.Tables(s_V_Transactions_s).Rows.Count
 
         Catch ex As Exception
             ' If the load fails, the row count is not updated and the grid keeps whatever count it

@@ -27,25 +27,25 @@ Partial Public Class SelectAccountForm
 
                     If e.ColumnIndex = Me.DataGridViewCheckBoxColumn75.Index Then
                         oCB.bArchived = bNewValue
-                        oCB.bDefferedDebit = CBool(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn79.Index).Value)
-                        oCB.bWorkingDayDebit = CBool(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn78.Index).Value)
+                        oCB.bDefferedDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn79.Index).Value)
+                        oCB.bWorkingDayDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn78.Index).Value)
                     ElseIf e.ColumnIndex = Me.DataGridViewCheckBoxColumn79.Index Then
                         oCB.bDefferedDebit = bNewValue
-                        oCB.bArchived = CBool(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn75.Index).Value)
-                        oCB.bWorkingDayDebit = CBool(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn78.Index).Value)
+                        oCB.bArchived = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn75.Index).Value)
+                        oCB.bWorkingDayDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn78.Index).Value)
                     Else
                         oCB.bWorkingDayDebit = bNewValue
-                        oCB.bArchived = CBool(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn75.Index).Value)
-                        oCB.bDefferedDebit = CBool(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn79.Index).Value)
+                        oCB.bArchived = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn75.Index).Value)
+                        oCB.bDefferedDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn79.Index).Value)
                     End If
 
                     ' A cell that does not convert throws here, before the DataSet or the queue is
                     ' touched, so a failed edit changes nothing.
-                    oCB.iIdCB = CInt(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DgvCbIdCbColumn.Index).Value)
+                    oCB.iIdCB = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DgvCbIdCbColumn.Index).Value)
                     oCB.iIdAccount = Me._accountId
-                    oCB.stNameDecrypted = CStr(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn76.Index).Value.ToString)
-                    oCB.iDebitDay = CInt(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DgvCbFDdColumn.Index).Value)
-                    oCB.iFixedDay = CInt(Me.DataGridView29.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn80.Index).Value)
+                    oCB.stNameDecrypted = CStr(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn76.Index).Value.ToString)
+                    oCB.iDebitDay = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DgvCbFDdColumn.Index).Value)
+                    oCB.iFixedDay = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn80.Index).Value)
                     oCB.iIndexLineDGV = e.RowIndex
 
                     ' Grid row index is used directly as the table row index, so the grid and the
@@ -70,7 +70,7 @@ Partial Public Class SelectAccountForm
 
 
                     ' Repaints the row so it shows the values just stored.
-                    Me.DataGridView29.InvalidateRow(e.RowIndex)
+                    Me.DGV_CB.InvalidateRow(e.RowIndex)
 
                 End If
             End If
@@ -107,7 +107,7 @@ Partial Public Class SelectAccountForm
             Dim dRow As DataRow
             Dim oCheckBook As CheckBook
 
-            Me.DataGridView54.Rows.Clear()
+            Me.DGV_CheckBook.Rows.Clear()
             strSql = String.Concat(StringLookup.ao(1398021522), CStr(iIdAccount), StringLookup.ao(1398021565))
 
             BddMod.LoadTableBddInTableDts(StringLookup.ao(1398021212), strSql, BddMod.oConnection, BddMod.oDataSetMain, Nothing)
@@ -115,14 +115,14 @@ Partial Public Class SelectAccountForm
             For Each dRow In BddMod.oDataSetMain.Tables(StringLookup.ao(1398021212)).Rows
                 oCheckBook = BddMod.Get_CheckBookFromDataRow(dRow)
                 oDgvRow = New DataGridViewRow
-                oDgvRow.CreateCells(Me.DataGridView54)
+                oDgvRow.CreateCells(Me.DGV_CheckBook)
                 Me.FillCheckBookRow(oDgvRow, oCheckBook)
-                Me.DataGridView54.Rows.Add(oDgvRow)
+                Me.DGV_CheckBook.Rows.Add(oDgvRow)
             Next
             BddMod.oDataSetMain.Tables.Remove(StringLookup.ao(1398021212))
             ' Clears the automatic selection of the first cell so no check book appears selected
             ' after loading.
-            If Me.DataGridView54.FirstDisplayedCell IsNot Nothing Then Me.DataGridView54.FirstDisplayedCell.Selected = False
+            If Me.DGV_CheckBook.FirstDisplayedCell IsNot Nothing Then Me.DGV_CheckBook.FirstDisplayedCell.Selected = False
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -164,7 +164,7 @@ Partial Public Class SelectAccountForm
                 If e.RowIndex >= 0 AndAlso e.ColumnIndex = Me.DataGridViewCheckBoxColumn60.Index Then
                     Dim iIDatagridViewRow As Integer
                     Dim oCheckBook, oCheckBookOld As CheckBook
-                    Dim oTag As Object = BddMod.DGV_Get_TagRowSelected(Me.DataGridView54, iIDatagridViewRow)
+                    Dim oTag As Object = BddMod.DGV_Get_TagRowSelected(Me.DGV_CheckBook, iIDatagridViewRow)
                     If oTag IsNot Nothing Then
                         oCheckBook = CType(oTag, CheckBook)
                         oCheckBookOld = oCheckBook
@@ -176,7 +176,7 @@ Partial Public Class SelectAccountForm
 
                         ' Refilling the row raises bGlobalInProgress, so the cell change made here
                         ' does not re-enter this handler.
-                        Me.FillCheckBookRow(Me.DataGridView54.Rows(iIDatagridViewRow), oCheckBookUpdate.strCheckBook)
+                        Me.FillCheckBookRow(Me.DGV_CheckBook.Rows(iIDatagridViewRow), oCheckBookUpdate.strCheckBook)
 
                         BddMod.Set_ArrayUpdateCheckBook(Me._checkBookUpdates, oCheckBookUpdate, oCheckBookOld)
                     End If
@@ -203,8 +203,8 @@ Partial Public Class SelectAccountForm
             strSql = String.Concat(StringLookup.ao(1398021216), CStr(iIdAccount), StringLookup.ao(1398021173))
             BddMod.LoadTableBddInTableDts(StringLookup.ao(1398025942), strSql, BddMod.oConnection, BddMod.oDataSetMain, Nothing)
 
-            Me.DataGridView1.RowCount = 0
-            Me.DataGridView1.RowCount = BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows.Count
+            Me.DGV_Rate.RowCount = 0
+            Me.DGV_Rate.RowCount = BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows.Count
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -248,7 +248,7 @@ Partial Public Class SelectAccountForm
             Dim oEncrptData As EncryptData
             Dim bDecryptValid As Boolean
 
-            CType(Me.BufferedTreeView43, TreeView).Nodes.Clear()
+            CType(Me.TV_Holder, TreeView).Nodes.Clear()
 
             strSql = String.Concat(StringLookup.ao(1398021345), CStr(iIdAccount), StringLookup.ao(1398022013))
 
@@ -287,20 +287,20 @@ Partial Public Class SelectAccountForm
                             ' whether a password is stored.
                             If oHolder.bArchived Then
                                 If oHolder.stPassCrypted <> String.Empty Then
-                                    CType(Me.BufferedTreeView43, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398022018))
+                                    CType(Me.TV_Holder, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398022018))
                                 Else
-                                    CType(Me.BufferedTreeView43, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398022056))
+                                    CType(Me.TV_Holder, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398022056))
                                 End If
                             Else
                                 If oHolder.stPassCrypted <> String.Empty Then
-                                    CType(Me.BufferedTreeView43, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398021747))
+                                    CType(Me.TV_Holder, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398021747))
                                 Else
-                                    CType(Me.BufferedTreeView43, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398021649))
+                                    CType(Me.TV_Holder, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398021649))
                                 End If
                             End If
                             ' Nodes are keyed by the encrypted name. With two equal keys this
                             ' lookup returns the first node, so only that node gets a Tag.
-                            CType(Me.BufferedTreeView43, TreeView).Nodes(oHolder.stNameCrypted).Tag = oHolder
+                            CType(Me.TV_Holder, TreeView).Nodes(oHolder.stNameCrypted).Tag = oHolder
 
                         End If
                     End If
@@ -319,7 +319,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnTreeNodeSelected(ByVal sender As Object, ByVal e As TreeViewEventArgs)
         Try
-            Select Case CType(Me.BufferedTreeView1, TreeView).SelectedNode.Name
+            Select Case CType(Me.TV_Account, TreeView).SelectedNode.Name
                 Case Me.TabPage1.Name
                     Me.TabControl1.SelectTab(Me.TabPage1)
                     e.Node.SelectedImageKey = StringLookup.ao(1398025859)
@@ -349,7 +349,7 @@ Partial Public Class SelectAccountForm
 
             ' The first caption appears only in edit mode, when the selected node is not the last
             ' one, and when the TabPage35 node has not been chosen.
-            If Me.eFormType = FormType.Add AndAlso CType(Me.BufferedTreeView1, TreeView).SelectedNode.Index < CType(Me.BufferedTreeView1, TreeView).Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
+            If Me.eFormType = FormType.Add AndAlso CType(Me.TV_Account, TreeView).SelectedNode.Index < CType(Me.TV_Account, TreeView).Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021680)))
             Else
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021664)))
@@ -366,7 +366,7 @@ Partial Public Class SelectAccountForm
     ''' </summary>
     Private Sub OnTabIndexSynced(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            CType(Me.BufferedTreeView1, TreeView).SelectedNode = CType(Me.BufferedTreeView1, TreeView).Nodes(Me.TabControl1.SelectedIndex)
+            CType(Me.TV_Account, TreeView).SelectedNode = CType(Me.TV_Account, TreeView).Nodes(Me.TabControl1.SelectedIndex)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

@@ -18,19 +18,19 @@ Partial Public Class SelectAccountForm
             Dim oTT As New ToolTip
             oTT.AutoPopDelay = 10000
 
-            frm.BufferedTreeView1.ImageList = oIcon.ImageList_generic
+            frm.TV_Account.ImageList = oIcon.ImageList_generic
             ' Clearing first keeps a repeated call from adding a second set of nodes.
-            frm.BufferedTreeView1.Nodes.Clear()
+            frm.TV_Account.Nodes.Clear()
             ' Each node's key is the tab page's Name, so a selected node's key can find its page.
             ' The order of these calls sets the order shown in the tree.
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage1.Name, oRM.GetString(StringLookup.ao(1398025960)), StringLookup.ao(1398025859))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage7.Name, oRM.GetString(StringLookup.ao(1398025917)), StringLookup.ao(1398024531))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage06.Name, oRM.GetString(StringLookup.ao(1398024518)), StringLookup.ao(1398024546))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage16.Name, oRM.GetString(StringLookup.ao(1398024452)), StringLookup.ao(1398024504))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage23.Name, oRM.GetString(StringLookup.ao(1398024656)), StringLookup.ao(1398024645))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage50.Name, oRM.GetString(StringLookup.ao(1398024695)), StringLookup.ao(1398024593))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage30.Name, oRM.GetString(StringLookup.ao(1398024583)), StringLookup.ao(1398024636))
-            frm.BufferedTreeView1.Nodes.Add(frm.TabPage35.Name, oRM.GetString(StringLookup.ao(1398024274)), StringLookup.ao(1398024262))
+            frm.TV_Account.Nodes.Add(frm.TabPage1.Name, oRM.GetString(StringLookup.ao(1398025960)), StringLookup.ao(1398025859))
+            frm.TV_Account.Nodes.Add(frm.TabPage7.Name, oRM.GetString(StringLookup.ao(1398025917)), StringLookup.ao(1398024531))
+            frm.TV_Account.Nodes.Add(frm.TabPage06.Name, oRM.GetString(StringLookup.ao(1398024518)), StringLookup.ao(1398024546))
+            frm.TV_Account.Nodes.Add(frm.TabPage16.Name, oRM.GetString(StringLookup.ao(1398024452)), StringLookup.ao(1398024504))
+            frm.TV_Account.Nodes.Add(frm.TabPage23.Name, oRM.GetString(StringLookup.ao(1398024656)), StringLookup.ao(1398024645))
+            frm.TV_Account.Nodes.Add(frm.TabPage50.Name, oRM.GetString(StringLookup.ao(1398024695)), StringLookup.ao(1398024593))
+            frm.TV_Account.Nodes.Add(frm.TabPage30.Name, oRM.GetString(StringLookup.ao(1398024583)), StringLookup.ao(1398024636))
+            frm.TV_Account.Nodes.Add(frm.TabPage35.Name, oRM.GetString(StringLookup.ao(1398024274)), StringLookup.ao(1398024262))
 
             ' Only Creation and Modification set the title. Any other form type keeps the designer
             ' title and gets none of the tooltips from the Modification branch.

@@ -41,8 +41,8 @@ Partial Public Class SelectAccountForm
 
             ' Switching MultiSelect off and back on drops the current selection and leaves
             ' multi-select enabled.
-            DataGridView1.MultiSelect = False
-            DataGridView1.MultiSelect = True
+            DGV_Rate.MultiSelect = False
+            DGV_Rate.MultiSelect = True
 
         End If
 
@@ -398,14 +398,14 @@ Partial Public Class SelectAccountForm
 
                 ' The grid row count is set directly rather than bound. Dropping it to zero first
                 ' makes every row be read again from the table.
-                DataGridView1.RowCount = 0
-                DataGridView1.RowCount = oDataSetMain.Tables(StringLookup.GetText(1398025942)).Rows.Count
+                DGV_Rate.RowCount = 0
+                DGV_Rate.RowCount = oDataSetMain.Tables(StringLookup.GetText(1398025942)).Rows.Count
 
                 ' Clears the cell selected when rows reappear, so the next delete only acts on a
                 ' row the user picks.
-                If DataGridView1.FirstDisplayedCell IsNot Nothing Then
+                If DGV_Rate.FirstDisplayedCell IsNot Nothing Then
 
-                    DataGridView1.FirstDisplayedCell.Selected = False
+                    DGV_Rate.FirstDisplayedCell.Selected = False
 
                 End If
 
@@ -429,13 +429,13 @@ Partial Public Class SelectAccountForm
 
         Try
 
-            If DataGridView1.RowCount > 0 Then
+            If DGV_Rate.RowCount > 0 Then
 
-                Call DGV_SelectLineFromCell(DataGridView1)
+                Call DGV_SelectLineFromCell(DGV_Rate)
 
-                If DataGridView1.SelectedRows.Count > 0 Then
+                If DGV_Rate.SelectedRows.Count > 0 Then
 
-                    For Each Row As DataGridViewRow In DataGridView1.SelectedRows
+                    For Each Row As DataGridViewRow In DGV_Rate.SelectedRows
 
                         ' Only the first selected row is used. Its grid index is its table index,
                         ' because the grid's rows mirror the table's order.
@@ -471,12 +471,12 @@ Partial Public Class SelectAccountForm
                         ' match the grid again.
                         oRow.AcceptChanges()
 
-                        DataGridView1.RowCount = 0
-                        DataGridView1.RowCount = oDataSetMain.Tables(StringLookup.GetText(1398025942)).Rows.Count
+                        DGV_Rate.RowCount = 0
+                        DGV_Rate.RowCount = oDataSetMain.Tables(StringLookup.GetText(1398025942)).Rows.Count
 
-                        If DataGridView1.FirstDisplayedCell IsNot Nothing Then
+                        If DGV_Rate.FirstDisplayedCell IsNot Nothing Then
 
-                            DataGridView1.FirstDisplayedCell.Selected = False
+                            DGV_Rate.FirstDisplayedCell.Selected = False
 
                         End If
 
@@ -510,7 +510,7 @@ Partial Public Class SelectAccountForm
         Try
 
             ' Needs a choice in both combos and at least one rate row.
-            If ComboBox3.SelectedIndex >= 0 AndAlso ComboBox4.SelectedIndex >= 0 AndAlso DataGridView1.RowCount >= 1 Then
+            If ComboBox3.SelectedIndex >= 0 AndAlso ComboBox4.SelectedIndex >= 0 AndAlso DGV_Rate.RowCount >= 1 Then
 
                 ' Any other value leaves dEndDate at Date's default value.
                 Select Case CInt(ComboBox4.SelectedValue)

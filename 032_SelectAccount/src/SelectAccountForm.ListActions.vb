@@ -24,10 +24,10 @@ Partial Public Class SelectAccountForm
     Private Sub MoveCardDebitToBottom()
         Try
             Dim rowIndex As Integer
-            Dim selectedRow As Data.DataRow = DGV_Get_DataRowSelected(DataGridView29, StringLookup.ao(1398022886), rowIndex)
+            Dim selectedRow As Data.DataRow = DGV_Get_DataRowSelected(DGV_CB, StringLookup.ao(1398022886), rowIndex)
             If Not selectedRow Is Nothing Then
                 ' The last row is already at the bottom, so it is neither moved nor queued.
-                If rowIndex <> DataGridView29.Rows.Count - 1 Then
+                If rowIndex <> DGV_CB.Rows.Count - 1 Then
                     Dim cardDebitUpdate As New CardDebitUpdate
                     ' Passing the row count as the new position moves the selected card to the end
                     ' of the table.
@@ -38,16 +38,16 @@ Partial Public Class SelectAccountForm
                     _pendingAccountUpdates.Add(cardDebitUpdate)
                     ' Turning MultiSelect off and on again clears the selection, so only the row
                     ' selected next stays highlighted.
-                    DataGridView29.MultiSelect = False
-                    DataGridView29.MultiSelect = True
+                    DGV_CB.MultiSelect = False
+                    DGV_CB.MultiSelect = True
                     ' The moved card is now the last row, so that row is selected.
-                    DataGridView29.Rows(DataGridView29.RowCount - 1).Selected = True
-                    If DataGridView29.Rows(DataGridView29.RowCount - 1).Displayed = False AndAlso _
-                    DataGridView29.Rows.Count > 0 Then
+                    DGV_CB.Rows(DGV_CB.RowCount - 1).Selected = True
+                    If DGV_CB.Rows(DGV_CB.RowCount - 1).Displayed = False AndAlso _
+                    DGV_CB.Rows.Count > 0 Then
                         ' Scrolls so the last row comes into view. Example: with 30 rows and 10
                         ' fully shown, the first shown row becomes 29 - 10 + 1 = 20.
-                        DataGridView29.FirstDisplayedScrollingRowIndex = _
-                        DataGridView29.Rows(DataGridView29.RowCount - 1).Index - Math.Max(DataGridView29.DisplayedRowCount(False), 1) + 1
+                        DGV_CB.FirstDisplayedScrollingRowIndex = _
+                        DGV_CB.Rows(DGV_CB.RowCount - 1).Index - Math.Max(DGV_CB.DisplayedRowCount(False), 1) + 1
                     End If
                 End If
             End If
@@ -82,13 +82,13 @@ Partial Public Class SelectAccountForm
             ' Mise a jour du dataset 
             cardDebitData.iIdCB = cbId
             cardDebitData.iIdAccount = _accountId
-            cardDebitData.stNameDecrypted = DataGridView29.Rows(rowIndex).Cells(DataGridViewTextBoxColumn76.Index).Value.ToString
-            cardDebitData.bDefferedDebit = CBool(DataGridView29.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn79.Index).Value)
-            cardDebitData.iDebitDay = CInt(DataGridView29.Rows(rowIndex).Cells(DgvCbFDdColumn.Index).Value)
-            cardDebitData.iFixedDay = CInt(DataGridView29.Rows(rowIndex).Cells(DataGridViewTextBoxColumn80.Index).Value)
-            cardDebitData.bWorkingDayDebit = CBool(DataGridView29.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn78.Index).Value)
-            cardDebitData.iPeriodOfConsideration = CInt(DataGridView29.Rows(rowIndex).Cells(DataGridViewTextBoxColumn77.Index).Value)
-            cardDebitData.bArchived = CBool(DataGridView29.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn75.Index).Value)
+            cardDebitData.stNameDecrypted = DGV_CB.Rows(rowIndex).Cells(DataGridViewTextBoxColumn76.Index).Value.ToString
+            cardDebitData.bDefferedDebit = CBool(DGV_CB.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn79.Index).Value)
+            cardDebitData.iDebitDay = CInt(DGV_CB.Rows(rowIndex).Cells(DgvCbFDdColumn.Index).Value)
+            cardDebitData.iFixedDay = CInt(DGV_CB.Rows(rowIndex).Cells(DataGridViewTextBoxColumn80.Index).Value)
+            cardDebitData.bWorkingDayDebit = CBool(DGV_CB.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn78.Index).Value)
+            cardDebitData.iPeriodOfConsideration = CInt(DGV_CB.Rows(rowIndex).Cells(DataGridViewTextBoxColumn77.Index).Value)
+            cardDebitData.bArchived = CBool(DGV_CB.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn75.Index).Value)
             cardDebitData.iIndexLineDGV = rowIndex
             ' Grid cells and table rows are read with the same rowIndex, so the grid must show the
             ' table rows in the same order.
@@ -103,7 +103,7 @@ Partial Public Class SelectAccountForm
             oDataSetMain.Tables(StringLookup.ao(1398022886)).Rows.InsertAt(newRow, newPosition)
             ' AcceptChanges accepts every pending change in this table, not only the moved row.
             oDataSetMain.Tables(StringLookup.ao(1398022886)).AcceptChanges()
-            DataGridView29.Invalidate()
+            DGV_CB.Invalidate()
 
             Return cardDebitData
         Catch ex As Exception
@@ -130,7 +130,7 @@ Partial Public Class SelectAccountForm
     End Sub
 
     Private Sub OnCardDebitGridRightMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        DGV_SelectMouseRight(DataGridView29, e) ' Selection de la cellule sur laquelle le click droit est active
+        DGV_SelectMouseRight(DGV_CB, e) ' Selection de la cellule sur laquelle le click droit est active
     End Sub
 
 
@@ -140,7 +140,7 @@ Partial Public Class SelectAccountForm
         If e.RowIndex >= 0 AndAlso _
         (e.ColumnIndex = DataGridViewCheckBoxColumn75.Index OrElse _
          e.ColumnIndex = DataGridViewCheckBoxColumn79.Index) Then
-            DataGridView29.EndEdit()
+            DGV_CB.EndEdit()
         End If
     End Sub
 
@@ -148,8 +148,8 @@ Partial Public Class SelectAccountForm
         ' _isBusy is False while the check-book edit and delete dialogs run, so the selection is
         ' left as is during them; otherwise each refresh clears it.
         If _isBusy = True Then
-            DataGridView29.MultiSelect = False
-            DataGridView29.MultiSelect = True
+            DGV_CB.MultiSelect = False
+            DGV_CB.MultiSelect = True
         End If
     End Sub
 
@@ -196,18 +196,18 @@ Partial Public Class SelectAccountForm
             Dim checkBookDialog As New CheckBookForm
             checkBookDialog.eFormType = FormType.Add
             checkBookDialog.oHandleParent = Me.Handle
-            checkBookDialog.Add(checkBookUpdate, DataGridView54)
+            checkBookDialog.Add(checkBookUpdate, DGV_CheckBook)
             Application.DoEvents() ' Nécessaire car updateform
             ' Only a confirmed add sets Insert_Line; the new check book then goes to the top of
             ' the grid and is queued with no previous value.
             If checkBookUpdate.UpdateKind = UpdateType.Insert_Line Then
                 Dim newRow As New DataGridViewRow
-                newRow.CreateCells(DataGridView54)
+                newRow.CreateCells(DGV_CheckBook)
                 FillCheckBookRow(newRow, checkBookUpdate.strCheckBook)
-                DataGridView54.Rows.Insert(0, newRow)
+                DGV_CheckBook.Rows.Insert(0, newRow)
                 Set_ArrayUpdateCheckBook(_checkBookUpdates, checkBookUpdate, Nothing)
-                DataGridView54.MultiSelect = False
-                DataGridView54.MultiSelect = True
+                DGV_CheckBook.MultiSelect = False
+                DGV_CheckBook.MultiSelect = True
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & _
@@ -218,7 +218,7 @@ Partial Public Class SelectAccountForm
     Private Sub ModifyCheckBook()
         Try
             Dim rowIndex As Integer
-            Dim rowTag As Object = DGV_Get_TagRowSelected(DataGridView54, rowIndex)
+            Dim rowTag As Object = DGV_Get_TagRowSelected(DGV_CheckBook, rowIndex)
             If Not rowTag Is Nothing Then
                 ' Keeps the selection handlers from clearing the selection while the dialog is
                 ' open; both the normal path and the error path set it back to True.
@@ -230,12 +230,12 @@ Partial Public Class SelectAccountForm
                 Dim checkBookDialog As New CheckBookForm
                 checkBookDialog.eFormType = FormType.Modify
                 checkBookDialog.oHandleParent = Me.Handle
-                checkBookDialog.Modify(checkBookUpdate, DataGridView54)
+                checkBookDialog.Modify(checkBookUpdate, DGV_CheckBook)
                 Application.DoEvents() ' Nécessaire car updateform
                 ' The dialog reports a confirmed edit through UpdateKind; any other value leaves
                 ' the row and the queue untouched.
                 If checkBookUpdate.UpdateKind = UpdateType.Update_Line Then
-                    FillCheckBookRow(DataGridView54.Rows(rowIndex), checkBookUpdate.strCheckBook)
+                    FillCheckBookRow(DGV_CheckBook.Rows(rowIndex), checkBookUpdate.strCheckBook)
                     Set_ArrayUpdateCheckBook(_checkBookUpdates, checkBookUpdate, oldCheckBook)
                 End If
                 _isBusy = True
@@ -250,7 +250,7 @@ Partial Public Class SelectAccountForm
     Private Sub DeleteCheckBook()
         Try
             Dim rowIndex As Integer
-            Dim rowTag As Object = DGV_Get_TagRowSelected(DataGridView54, rowIndex)
+            Dim rowTag As Object = DGV_Get_TagRowSelected(DGV_CheckBook, rowIndex)
             If Not rowTag Is Nothing Then
                 _isBusy = False
                 ' The default button is No, so pressing Enter keeps the check book.
@@ -264,7 +264,7 @@ Partial Public Class SelectAccountForm
                     checkBookUpdate.UpdateKind = UpdateType.Delete_Order
                     ' The grid row is removed before the delete is queued, so a failing removal
                     ' queues nothing.
-                    DataGridView54.Rows.RemoveAt(rowIndex)
+                    DGV_CheckBook.Rows.RemoveAt(rowIndex)
                     Set_ArrayUpdateCheckBook(_checkBookUpdates, checkBookUpdate, oldCheckBook)
                 End If
                 _isBusy = True
@@ -285,20 +285,20 @@ Partial Public Class SelectAccountForm
     End Sub
 
     Private Sub OnCheckBookGridRightMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        DGV_SelectMouseRight(DataGridView54, e) ' Selection de la cellule sur laquelle le click droit est active
+        DGV_SelectMouseRight(DGV_CheckBook, e) ' Selection de la cellule sur laquelle le click droit est active
     End Sub
 
     Private Sub EndEditOnCheckBookColumn(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
         ' Same as for the card grid: commits the checkbox click at once, header clicks excluded.
         If e.RowIndex >= 0 AndAlso e.ColumnIndex = DataGridViewCheckBoxColumn60.Index Then
-            DataGridView54.EndEdit()
+            DGV_CheckBook.EndEdit()
         End If
     End Sub
 
     Private Sub OnCheckBookSelectionRefreshed(ByVal sender As Object, ByVal e As System.EventArgs)
         If _isBusy = True Then
-            DataGridView54.MultiSelect = False
-            DataGridView54.MultiSelect = True
+            DGV_CheckBook.MultiSelect = False
+            DGV_CheckBook.MultiSelect = True
         End If
     End Sub
 
@@ -322,13 +322,13 @@ Partial Public Class SelectAccountForm
         Try
             ' Tree nodes are matched to tab pages by name, so each node must carry its page's
             ' name; showing a grid's page clears that grid's selection.
-            If CType(BufferedTreeView1, TreeView).SelectedNode.Name = TabPage23.Name Then
-                DataGridView29.MultiSelect = False
-                DataGridView29.MultiSelect = True
+            If CType(TV_Account, TreeView).SelectedNode.Name = TabPage23.Name Then
+                DGV_CB.MultiSelect = False
+                DGV_CB.MultiSelect = True
             End If
-            If CType(BufferedTreeView1, TreeView).SelectedNode.Name = TabPage50.Name Then
-                DataGridView54.MultiSelect = False
-                DataGridView54.MultiSelect = True
+            If CType(TV_Account, TreeView).SelectedNode.Name = TabPage50.Name Then
+                DGV_CheckBook.MultiSelect = False
+                DGV_CheckBook.MultiSelect = True
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), _
@@ -354,7 +354,7 @@ Partial Public Class SelectAccountForm
                     Dim isNewNode As Boolean = True
                     ' Duplicates are found by the displayed decrypted name, while nodes are keyed
                     ' by the crypted name.
-                    For Each node As TreeNode In CType(BufferedTreeView43, TreeView).Nodes
+                    For Each node As TreeNode In CType(TV_Holder, TreeView).Nodes
                         If node.Text = newHolder.stNameDecrypted Then
                             isNewNode = False
                             Exit For
@@ -363,7 +363,7 @@ Partial Public Class SelectAccountForm
                     ' Creation TreeView pour le cas où il n'existe pas
                     If isNewNode = True Then
                         Dim insertIndex As Integer = 0
-                        For Each node As TreeNode In CType(BufferedTreeView43, TreeView).Nodes
+                        For Each node As TreeNode In CType(TV_Holder, TreeView).Nodes
                             ' Stops at the first node whose text sorts after the new name, which
                             ' keeps the list ordered if it already is. Example: nodes Alice, Bob,
                             ' Dan and a new Carl give insertIndex 2. The comparison follows the
@@ -377,22 +377,22 @@ Partial Public Class SelectAccountForm
                         ' OnHolderNodeSelected uses the same four keys for the selected image.
                         If newHolder.bArchived = True Then
                             If newHolder.stPassCrypted <> String.Empty Then
-                                CType(BufferedTreeView43, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398022018))
+                                CType(TV_Holder, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398022018))
                             Else
-                                CType(BufferedTreeView43, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398022056))
+                                CType(TV_Holder, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398022056))
                             End If
                         Else
                             If newHolder.stPassCrypted <> String.Empty Then
-                                CType(BufferedTreeView43, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398021747))
+                                CType(TV_Holder, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398021747))
                             Else
-                                CType(BufferedTreeView43, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398021649))
+                                CType(TV_Holder, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398021649))
                             End If
                         End If
                         ' The node is looked up by the crypted name used as its key, so that key
                         ' must be unique among the nodes.
-                        CType(BufferedTreeView43, TreeView).Nodes(newHolder.stNameCrypted).Tag = newHolder
-                        CType(BufferedTreeView43, TreeView).SelectedNode = CType(BufferedTreeView43, TreeView).Nodes(newHolder.stNameCrypted)
-                        CType(BufferedTreeView43, TreeView).SelectedNode.EnsureVisible()
+                        CType(TV_Holder, TreeView).Nodes(newHolder.stNameCrypted).Tag = newHolder
+                        CType(TV_Holder, TreeView).SelectedNode = CType(TV_Holder, TreeView).Nodes(newHolder.stNameCrypted)
+                        CType(TV_Holder, TreeView).SelectedNode.EnsureVisible()
                         holderUpdate.strHolder = newHolder
                         holderUpdate.strAccount = Nothing
                         holderUpdate.UpdateKind = UpdateType.Insert_Line
@@ -419,13 +419,13 @@ Partial Public Class SelectAccountForm
     Private Sub OnRemoveHolderClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Suppression
         Try
-            If CType(BufferedTreeView43, TreeView).SelectedNode Is Nothing Then
+            If CType(TV_Holder, TreeView).SelectedNode Is Nothing Then
                 ' Rien
-            ElseIf CType(BufferedTreeView43, TreeView).Nodes.Count <= 1 Then
+            ElseIf CType(TV_Holder, TreeView).Nodes.Count <= 1 Then
                 oMsg.ShowDialog(oRM.GetString(StringLookup.ao(1398018015)), oRM.GetString(StringLookup.ao(1398025978)), _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
-                Dim selectedHolder As Holder = CType(CType(BufferedTreeView43, TreeView).SelectedNode.Tag, Holder)
+                Dim selectedHolder As Holder = CType(CType(TV_Holder, TreeView).SelectedNode.Tag, Holder)
                 ' A holder that still has associated accounts is refused; only the first such
                 ' account is named in the message.
                 Dim associatedAccounts As AccountHolder() = Get_AccountFromAccountAssociated(selectedHolder.iIdHolder, _accountId)
@@ -435,7 +435,7 @@ Partial Public Class SelectAccountForm
                     TextBox1.Text.ToUpper, associatedAccounts(0).stNameDecrypted.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
-                    If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017880)), TextBox1.Text.ToUpper, CType(BufferedTreeView43, TreeView).SelectedNode.Text.ToUpper), _
+                    If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017880)), TextBox1.Text.ToUpper, CType(TV_Holder, TreeView).SelectedNode.Text.ToUpper), _
                     oRM.GetString(StringLookup.ao(1398025978)), _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
@@ -479,7 +479,7 @@ Partial Public Class SelectAccountForm
                         If isPasswordValid = True Then
                             ' Only the tree node is removed and the delete queued; the database is
                             ' not changed here.
-                            CType(BufferedTreeView43, TreeView).SelectedNode.Remove()
+                            CType(TV_Holder, TreeView).SelectedNode.Remove()
                             Dim holderUpdate As New HolderAccountAssociateUpd
                             holderUpdate.strHolder = selectedHolder
                             holderUpdate.strAccount = Nothing

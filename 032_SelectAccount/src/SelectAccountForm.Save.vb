@@ -15,9 +15,9 @@ Partial Public Class SelectAccountForm
             ' SelectedNode must not be Nothing, or the Catch handles the exception.
             If eFormType = GesFineBdd.BddMod.FormType.Add Then
                 ' Count - 1 > Index means the selected node is not the last top-level node.
-                If Me.BufferedTreeView1.Nodes.Count - 1 > Me.BufferedTreeView1.SelectedNode.Index Then
+                If Me.TV_Account.Nodes.Count - 1 > Me.TV_Account.SelectedNode.Index Then
                     If _isCustomNodeSelected = False Then
-                        Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.BufferedTreeView1.SelectedNode.Index + 1)
+                        Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TV_Account.SelectedNode.Index + 1)
                         Exit Sub
                     End If
                 End If
@@ -53,7 +53,7 @@ Partial Public Class SelectAccountForm
             ' The name, the type and ComboBox5 are required. ComboBox5's SelectedItem is written
             ' later as Sit, so an index below 0 would otherwise fail there.
             If Me.TextBox1.Text.Trim = String.Empty OrElse Me.ComboBox2.SelectedIndex < 0 OrElse Me.ComboBox5.SelectedIndex < 0 Then
-                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
+                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorName"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
 
@@ -70,7 +70,7 @@ Partial Public Class SelectAccountForm
                             If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorHolderCB") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                 bOk = True
                             Else
-                                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
+                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
                             End If
                         Else
                             bOk = True
@@ -82,7 +82,7 @@ Partial Public Class SelectAccountForm
                             If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorHolder") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                 bOk = True
                             Else
-                                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
+                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
                             End If
                         Else
                             bOk = True
@@ -92,7 +92,7 @@ Partial Public Class SelectAccountForm
                         If Me.RadioButton1.Checked = True Then
 
                             If Me.NumericUpDown4.Value = 0 OrElse (Me.NumericUpDown3.Value = 0 OrElse Me.NumericUpDown2.Value = 0) Then
-                                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
+                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorCredit"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
 
@@ -102,9 +102,9 @@ Partial Public Class SelectAccountForm
                         If Me.RadioButton2.Checked = True Then
                             ' Period mode needs both methods chosen and at least one dated row in
                             ' the grid.
-                            If Me.ComboBox3.SelectedIndex < 0 OrElse Me.ComboBox4.SelectedIndex < 0 OrElse Me.DataGridView1.RowCount < 1 Then
+                            If Me.ComboBox3.SelectedIndex < 0 OrElse Me.ComboBox4.SelectedIndex < 0 OrElse Me.DGV_Rate.RowCount < 1 Then
 
-                                Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
+                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDate"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
@@ -117,7 +117,7 @@ Partial Public Class SelectAccountForm
                                     ' cell that CDate cannot convert throws.
                                     Dim dCurrentPeriodicDateSmall As Date = Date.MaxValue.Date
 
-                                    For Each strItem As DataGridViewRow In Me.DataGridView1.Rows
+                                    For Each strItem As DataGridViewRow In Me.DGV_Rate.Rows
                                         If CDate(strItem.Cells(0).Value) < dCurrentPeriodicDateSmall Then
                                             dCurrentPeriodicDateSmall = CDate(strItem.Cells(0).Value)
                                         End If
@@ -129,7 +129,7 @@ Partial Public Class SelectAccountForm
                                         If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDateBefore") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                             bOk = True
                                         Else
-                                            Me.BufferedTreeView1.SelectedNode = Me.BufferedTreeView1.Nodes(Me.TabPage1.Name)
+                                            Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
                                         End If
                                     Else
                                         bOk = True
@@ -524,7 +524,7 @@ Partial Public Class SelectAccountForm
 
                                         If Me.RadioButton2.Checked = True Then
 
-                                            If _kindList.Count > 0 AndAlso Me.DataGridView1.RowCount > 0 Then
+                                            If _kindList.Count > 0 AndAlso Me.DGV_Rate.RowCount > 0 Then
 
 
                                                 stSQL = GesFineBdd.BddMod.Get_SQLUpdateAccountRate(_accountId, _kindList)
@@ -625,7 +625,7 @@ Partial Public Class SelectAccountForm
 
                     End If
 
-                    If Me.DataGridView29.Enabled = True AndAlso _pendingAccountUpdates.Count > 0 AndAlso _accountId > 0 Then
+                    If Me.DGV_CB.Enabled = True AndAlso _pendingAccountUpdates.Count > 0 AndAlso _accountId > 0 Then
 
 
 
@@ -708,7 +708,7 @@ Partial Public Class SelectAccountForm
 
                     End If
 
-                    If Me.DataGridView54.Enabled = True AndAlso _checkBookUpdates.Count > 0 AndAlso _accountId > 0 Then
+                    If Me.DGV_CheckBook.Enabled = True AndAlso _checkBookUpdates.Count > 0 AndAlso _accountId > 0 Then
                         Dim i3 As Integer = 0
                         For i3 = 0 To _checkBookUpdates.Count - 1
                             Dim checkBookUpdate As GesFineBdd.BddMod.CheckBookUpd = CType(_checkBookUpdates(i3), GesFineBdd.BddMod.CheckBookUpd)

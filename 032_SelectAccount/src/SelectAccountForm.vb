@@ -21,7 +21,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents TSMI_CBAdd As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TSMI_CBDelete As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
-    Friend WithEvents TV_Account As GesFineClass.BufferedTreeView
     Friend WithEvents TC_Account As System.Windows.Forms.TabControl
     Friend WithEvents TP_Kind As System.Windows.Forms.TabPage
     Friend WithEvents TC_Kind As System.Windows.Forms.TabControl
@@ -53,7 +52,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Tool_Rate As System.Windows.Forms.ToolStrip
     Friend WithEvents Btn_RateAdd As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_RateDelete As System.Windows.Forms.ToolStripButton
-    Friend WithEvents DGV_Rate As System.Windows.Forms.DataGridView
     Friend WithEvents Btn_SimulByPeriod As System.Windows.Forms.Button
     Friend WithEvents CB_PaymentDate As System.Windows.Forms.ComboBox
     Friend WithEvents L_PaymentDate As System.Windows.Forms.Label
@@ -118,7 +116,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Btn_CBModify As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_CBDown As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_CBUp As System.Windows.Forms.ToolStripButton
-    Friend WithEvents DGV_CB As System.Windows.Forms.DataGridView
     Friend WithEvents TP_Holder As System.Windows.Forms.TabPage
     Friend WithEvents Tool_Holder As System.Windows.Forms.ToolStrip
     Friend WithEvents TSL_Associate As System.Windows.Forms.ToolStripLabel
@@ -132,7 +129,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents NUD_NbDecimalMax As System.Windows.Forms.NumericUpDown
     Friend WithEvents OK As System.Windows.Forms.Button
     Friend WithEvents Cancel As System.Windows.Forms.Button
-    Friend WithEvents TV_Holder As GesFineClass.BufferedTreeView
     Friend WithEvents CB_CheckPointed As System.Windows.Forms.CheckBox
     Friend WithEvents L_Classification As System.Windows.Forms.Label
     Friend WithEvents Btn_ClassificationModify As System.Windows.Forms.Button
@@ -143,7 +139,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Tool_Cheque As System.Windows.Forms.ToolStrip
     Friend WithEvents Btn_ChequeAdd As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_ChequeModify As System.Windows.Forms.ToolStripButton
-    Friend WithEvents DGV_CheckBook As System.Windows.Forms.DataGridView
     Friend WithEvents ContextMenu_Cheque As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents TSMI_ChequeModify As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TSMI_ChequeAdd As System.Windows.Forms.ToolStripMenuItem

@@ -22,7 +22,7 @@ Partial Public Class SelectAccountForm
                 AddHandler FormClosing, AddressOf OnFormClosing
                 AddHandler FormClosed, AddressOf OnFormClosed
 
-                AddHandler BufferedTreeView1.AfterSelect, AddressOf OnTreeNodeSelected
+                AddHandler TV_Account.AfterSelect, AddressOf OnTreeNodeSelected
                 AddHandler TabControl1.SelectedIndexChanged, AddressOf OnTabIndexSynced
                 AddHandler Button41().Click, AddressOf SaveAccount
                 AddHandler Button42().Click, AddressOf OnCloseClick
@@ -53,14 +53,14 @@ Partial Public Class SelectAccountForm
                 AddHandler NumericUpDown1.KeyPress, AddressOf NumericKeyDecimalSeparator
                 AddHandler NumericUpDown1.KeyDown, AddressOf NumericKeyEnterToTab
                 AddHandler NumericUpDown1.Enter, AddressOf NumericSelectFormTypeOne
-                AddHandler DataGridView1.LostFocus, AddressOf ToggleGridMultiSelect
+                AddHandler DGV_Rate.LostFocus, AddressOf ToggleGridMultiSelect
                 AddHandler DateTimePicker1.KeyPress, AddressOf TextBoxKeyEnterToTab
                 AddHandler CheckBox1.CheckedChanged, AddressOf ApplyAccountRestrictions
                 AddHandler CheckBox1.KeyDown, AddressOf ComboBoxKeyEnterToTabTwo
                 AddHandler DateTimePicker2.KeyPress, AddressOf TextBoxKeyEnterToTabTwo
                 ' CellValueNeeded is raised only while the grid's VirtualMode is on. In that mode
                 ' FormatCellValue supplies what each cell displays.
-                AddHandler DataGridView1.CellValueNeeded, AddressOf FormatCellValue
+                AddHandler DGV_Rate.CellValueNeeded, AddressOf FormatCellValue
                 AddHandler NumericUpDown3.KeyDown, AddressOf NumericKeyEnterToTabTwo
                 AddHandler NumericUpDown3.Enter, AddressOf NumericSelectFormTypeTwo
                 AddHandler NumericUpDown2.ValueChanged, AddressOf NumericFormatOnChangeTwo
@@ -106,12 +106,12 @@ Partial Public Class SelectAccountForm
                 AddHandler ToolStripButton27().Click, AddressOf OnMoveDownClicked
                 ' This grid also runs in virtual mode. Values come from OnCellValueNeeded, and
                 ' user edits go back through the CellValuePushed handler below.
-                AddHandler DataGridView29().CellValueNeeded, AddressOf OnCellValueNeeded
-                AddHandler DataGridView29().CellValuePushed, AddressOf CommitCbCheckChange
-                AddHandler DataGridView29().CellDoubleClick, AddressOf RefreshOnCellClick
-                AddHandler DataGridView29().MouseDown, AddressOf OnCardDebitGridRightMouse
-                AddHandler DataGridView29().CellMouseUp, AddressOf EndEditOnCheckColumns
-                AddHandler DataGridView29().LostFocus, AddressOf OnSelectionRefreshed
+                AddHandler DGV_CB().CellValueNeeded, AddressOf OnCellValueNeeded
+                AddHandler DGV_CB().CellValuePushed, AddressOf CommitCbCheckChange
+                AddHandler DGV_CB().CellDoubleClick, AddressOf RefreshOnCellClick
+                AddHandler DGV_CB().MouseDown, AddressOf OnCardDebitGridRightMouse
+                AddHandler DGV_CB().CellMouseUp, AddressOf EndEditOnCheckColumns
+                AddHandler DGV_CB().LostFocus, AddressOf OnSelectionRefreshed
                 AddHandler ToolStripMenuItem1.Click, AddressOf OnCardDebitModifyMenuClicked
                 AddHandler ToolStripMenuItem6.Click, AddressOf OnCardDebitAddMenuClicked
                 AddHandler ToolStripMenuItem7.Click, AddressOf OnCardDebitDeleteMenuClicked
@@ -124,24 +124,24 @@ Partial Public Class SelectAccountForm
                 AddHandler ContextMenuStrip1.Closed, AddressOf ProcessEventsOnDropDownClosed
                 AddHandler ToolStripButton53().Click, AddressOf OnCheckBookEditClicked
                 AddHandler ToolStripButton52().Click, AddressOf OnCheckBookAddClicked
-                AddHandler DataGridView54().CellDoubleClick, AddressOf HandleCheckBookCellClick
+                AddHandler DGV_CheckBook().CellDoubleClick, AddressOf HandleCheckBookCellClick
                 ' CellValueChanged is raised only after an edit is committed. For a check box cell
                 ' that usually means after the edit ends, not on each click.
-                AddHandler DataGridView54().CellValueChanged, AddressOf ToggleCheckBookArchived
-                AddHandler DataGridView54().MouseDown, AddressOf OnCheckBookGridRightMouse
-                AddHandler DataGridView54().CellMouseUp, AddressOf EndEditOnCheckBookColumn
-                AddHandler DataGridView54().LostFocus, AddressOf OnCheckBookSelectionRefreshed
+                AddHandler DGV_CheckBook().CellValueChanged, AddressOf ToggleCheckBookArchived
+                AddHandler DGV_CheckBook().MouseDown, AddressOf OnCheckBookGridRightMouse
+                AddHandler DGV_CheckBook().CellMouseUp, AddressOf EndEditOnCheckBookColumn
+                AddHandler DGV_CheckBook().LostFocus, AddressOf OnCheckBookSelectionRefreshed
                 AddHandler ToolStripMenuItem56().Click, AddressOf OnCheckBookEditMenuClicked
                 AddHandler ToolStripMenuItem58().Click, AddressOf OnCheckBookAddMenuClicked
                 AddHandler ToolStripMenuItem59().Click, AddressOf OnCheckBookDeleteMenuClicked
                 AddHandler ContextMenuStrip55().Closed, AddressOf ProcessCheckBookEventsOnDropDownClosed
                 ' The account tree handles both AfterSelect and Enter. Entering the tree runs
                 ' OnTreeSelectionChanged even when the selected node stays the same.
-                AddHandler BufferedTreeView1.Enter, AddressOf OnTreeSelectionChanged
+                AddHandler TV_Account.Enter, AddressOf OnTreeSelectionChanged
                 AddHandler ToolStripButton33().Click, AddressOf OnAddHolderClicked
                 AddHandler ToolStripButton34().Click, AddressOf OnRemoveHolderClicked
-                AddHandler BufferedTreeView43().AfterSelect, AddressOf OnHolderNodeSelected
-                AddHandler BufferedTreeView43().NodeMouseClick, AddressOf OnTreeNodeMouseClick
+                AddHandler TV_Holder().AfterSelect, AddressOf OnHolderNodeSelected
+                AddHandler TV_Holder().NodeMouseClick, AddressOf OnTreeNodeMouseClick
                 AddHandler CheckBox12().CheckedChanged, AddressOf OnOptionCheckedChanged
                 AddHandler NumericUpDown15().KeyDown, AddressOf OnFirstNumericKeyDown
                 AddHandler NumericUpDown15().Enter, AddressOf OnFirstNumericEnter
