@@ -111,7 +111,7 @@ Partial Public Class SelectAccountForm
                 Me.TextBox1.Select()
 
                 ' Set treeview
-                DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).Nodes(Me.TabPage1.Name)
+                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
 
                 ' Affiche le menu et interdit le reste
                 Me.TopMost = True
@@ -362,9 +362,9 @@ Partial Public Class SelectAccountForm
                     ' The start page is chosen by tree node key, which is the tab page's name. If
                     ' no node has that key, no node gets selected.
                     If bSelectTabKind Then
-                        DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).Nodes(Me.TabPage16.Name)
+                        Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage16.Name)
                     Else
-                        DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).SelectedNode = DirectCast(Me.TV_Account, System.Windows.Forms.TreeView).Nodes(Me.TabPage1.Name)
+                        Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
                     End If
 
                     ' Affiche le menu et interdit le reste

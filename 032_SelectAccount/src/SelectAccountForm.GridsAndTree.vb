@@ -248,7 +248,7 @@ Partial Public Class SelectAccountForm
             Dim oEncrptData As EncryptData
             Dim bDecryptValid As Boolean
 
-            CType(Me.TV_Holder, TreeView).Nodes.Clear()
+            Me.TV_Holder.Nodes.Clear()
 
             strSql = String.Concat(StringLookup.ao(1398021345), CStr(iIdAccount), StringLookup.ao(1398022013))
 
@@ -287,20 +287,20 @@ Partial Public Class SelectAccountForm
                             ' whether a password is stored.
                             If oHolder.bArchived Then
                                 If oHolder.stPassCrypted <> String.Empty Then
-                                    CType(Me.TV_Holder, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398022018))
+                                    Me.TV_Holder.Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398022018))
                                 Else
-                                    CType(Me.TV_Holder, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398022056))
+                                    Me.TV_Holder.Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398022056))
                                 End If
                             Else
                                 If oHolder.stPassCrypted <> String.Empty Then
-                                    CType(Me.TV_Holder, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398021747))
+                                    Me.TV_Holder.Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398021747))
                                 Else
-                                    CType(Me.TV_Holder, TreeView).Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398021649))
+                                    Me.TV_Holder.Nodes.Add(oHolder.stNameCrypted, oHolder.stNameDecrypted, StringLookup.ao(1398021649))
                                 End If
                             End If
                             ' Nodes are keyed by the encrypted name. With two equal keys this
                             ' lookup returns the first node, so only that node gets a Tag.
-                            CType(Me.TV_Holder, TreeView).Nodes(oHolder.stNameCrypted).Tag = oHolder
+                            Me.TV_Holder.Nodes(oHolder.stNameCrypted).Tag = oHolder
 
                         End If
                     End If
@@ -319,7 +319,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnTreeNodeSelected(ByVal sender As Object, ByVal e As TreeViewEventArgs)
         Try
-            Select Case CType(Me.TV_Account, TreeView).SelectedNode.Name
+            Select Case Me.TV_Account.SelectedNode.Name
                 Case Me.TabPage1.Name
                     Me.TabControl1.SelectTab(Me.TabPage1)
                     e.Node.SelectedImageKey = StringLookup.ao(1398025859)
@@ -349,7 +349,7 @@ Partial Public Class SelectAccountForm
 
             ' The first caption appears only in edit mode, when the selected node is not the last
             ' one, and when the TabPage35 node has not been chosen.
-            If Me.eFormType = FormType.Add AndAlso CType(Me.TV_Account, TreeView).SelectedNode.Index < CType(Me.TV_Account, TreeView).Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
+            If Me.eFormType = FormType.Add AndAlso Me.TV_Account.SelectedNode.Index < Me.TV_Account.Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021680)))
             Else
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021664)))
@@ -366,7 +366,7 @@ Partial Public Class SelectAccountForm
     ''' </summary>
     Private Sub OnTabIndexSynced(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            CType(Me.TV_Account, TreeView).SelectedNode = CType(Me.TV_Account, TreeView).Nodes(Me.TabControl1.SelectedIndex)
+            Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabControl1.SelectedIndex)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

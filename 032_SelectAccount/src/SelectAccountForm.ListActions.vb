@@ -322,11 +322,11 @@ Partial Public Class SelectAccountForm
         Try
             ' Tree nodes are matched to tab pages by name, so each node must carry its page's
             ' name; showing a grid's page clears that grid's selection.
-            If CType(TV_Account, TreeView).SelectedNode.Name = TabPage23.Name Then
+            If TV_Account.SelectedNode.Name = TabPage23.Name Then
                 DGV_CB.MultiSelect = False
                 DGV_CB.MultiSelect = True
             End If
-            If CType(TV_Account, TreeView).SelectedNode.Name = TabPage50.Name Then
+            If TV_Account.SelectedNode.Name = TabPage50.Name Then
                 DGV_CheckBook.MultiSelect = False
                 DGV_CheckBook.MultiSelect = True
             End If
@@ -354,7 +354,7 @@ Partial Public Class SelectAccountForm
                     Dim isNewNode As Boolean = True
                     ' Duplicates are found by the displayed decrypted name, while nodes are keyed
                     ' by the crypted name.
-                    For Each node As TreeNode In CType(TV_Holder, TreeView).Nodes
+                    For Each node As TreeNode In TV_Holder.Nodes
                         If node.Text = newHolder.stNameDecrypted Then
                             isNewNode = False
                             Exit For
@@ -363,7 +363,7 @@ Partial Public Class SelectAccountForm
                     ' Creation TreeView pour le cas où il n'existe pas
                     If isNewNode = True Then
                         Dim insertIndex As Integer = 0
-                        For Each node As TreeNode In CType(TV_Holder, TreeView).Nodes
+                        For Each node As TreeNode In TV_Holder.Nodes
                             ' Stops at the first node whose text sorts after the new name, which
                             ' keeps the list ordered if it already is. Example: nodes Alice, Bob,
                             ' Dan and a new Carl give insertIndex 2. The comparison follows the
@@ -377,22 +377,22 @@ Partial Public Class SelectAccountForm
                         ' OnHolderNodeSelected uses the same four keys for the selected image.
                         If newHolder.bArchived = True Then
                             If newHolder.stPassCrypted <> String.Empty Then
-                                CType(TV_Holder, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398022018))
+                                TV_Holder.Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398022018))
                             Else
-                                CType(TV_Holder, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398022056))
+                                TV_Holder.Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398022056))
                             End If
                         Else
                             If newHolder.stPassCrypted <> String.Empty Then
-                                CType(TV_Holder, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398021747))
+                                TV_Holder.Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398021747))
                             Else
-                                CType(TV_Holder, TreeView).Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398021649))
+                                TV_Holder.Nodes.Insert(insertIndex, newHolder.stNameCrypted, newHolder.stNameDecrypted, StringLookup.ao(1398021649))
                             End If
                         End If
                         ' The node is looked up by the crypted name used as its key, so that key
                         ' must be unique among the nodes.
-                        CType(TV_Holder, TreeView).Nodes(newHolder.stNameCrypted).Tag = newHolder
-                        CType(TV_Holder, TreeView).SelectedNode = CType(TV_Holder, TreeView).Nodes(newHolder.stNameCrypted)
-                        CType(TV_Holder, TreeView).SelectedNode.EnsureVisible()
+                        TV_Holder.Nodes(newHolder.stNameCrypted).Tag = newHolder
+                        TV_Holder.SelectedNode = TV_Holder.Nodes(newHolder.stNameCrypted)
+                        TV_Holder.SelectedNode.EnsureVisible()
                         holderUpdate.strHolder = newHolder
                         holderUpdate.strAccount = Nothing
                         holderUpdate.UpdateKind = UpdateType.Insert_Line
@@ -419,13 +419,13 @@ Partial Public Class SelectAccountForm
     Private Sub OnRemoveHolderClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Suppression
         Try
-            If CType(TV_Holder, TreeView).SelectedNode Is Nothing Then
+            If TV_Holder.SelectedNode Is Nothing Then
                 ' Rien
-            ElseIf CType(TV_Holder, TreeView).Nodes.Count <= 1 Then
+            ElseIf TV_Holder.Nodes.Count <= 1 Then
                 oMsg.ShowDialog(oRM.GetString(StringLookup.ao(1398018015)), oRM.GetString(StringLookup.ao(1398025978)), _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
-                Dim selectedHolder As Holder = CType(CType(TV_Holder, TreeView).SelectedNode.Tag, Holder)
+                Dim selectedHolder As Holder = CType(TV_Holder.SelectedNode.Tag, Holder)
                 ' A holder that still has associated accounts is refused; only the first such
                 ' account is named in the message.
                 Dim associatedAccounts As AccountHolder() = Get_AccountFromAccountAssociated(selectedHolder.iIdHolder, _accountId)
@@ -435,7 +435,7 @@ Partial Public Class SelectAccountForm
                     TextBox1.Text.ToUpper, associatedAccounts(0).stNameDecrypted.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
-                    If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017880)), TextBox1.Text.ToUpper, CType(TV_Holder, TreeView).SelectedNode.Text.ToUpper), _
+                    If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017880)), TextBox1.Text.ToUpper, TV_Holder.SelectedNode.Text.ToUpper), _
                     oRM.GetString(StringLookup.ao(1398025978)), _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
@@ -479,7 +479,7 @@ Partial Public Class SelectAccountForm
                         If isPasswordValid = True Then
                             ' Only the tree node is removed and the delete queued; the database is
                             ' not changed here.
-                            CType(TV_Holder, TreeView).SelectedNode.Remove()
+                            TV_Holder.SelectedNode.Remove()
                             Dim holderUpdate As New HolderAccountAssociateUpd
                             holderUpdate.strHolder = selectedHolder
                             holderUpdate.strAccount = Nothing

@@ -15,7 +15,7 @@ Partial Public Class SelectAccountForm
 
         Try
             'On positionne la sélection sur le nœud cliqué
-            CType(TV_Holder, TreeView).SelectedNode = e.Node
+            TV_Holder.SelectedNode = e.Node
 
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
