@@ -43,16 +43,16 @@ Partial Public Class SelectAccountForm
                 ' Init currency combo
                 strCurrency = GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, StringLookup.GetString(1398026204)), StringLookup.GetString(1398026001), StringLookup.GetString(1398026121), Nothing).ToString
 
-                Call Get_CurrencyCombo(Me.ComboBox5, False, strCurrency, AccountVariable.bGlobalInProgress)
+                Call Get_CurrencyCombo(Me.CB_Currency, False, strCurrency, AccountVariable.bGlobalInProgress)
 
                 ' Init Classification Combo
-                Call Get_AccountClassificationCombo(Me.ComboBox49, StringLookup.GetString(1398026147), True, -1, AccountVariable.bGlobalInProgress)
+                Call Get_AccountClassificationCombo(Me.CB_Classification, StringLookup.GetString(1398026147), True, -1, AccountVariable.bGlobalInProgress)
 
                 ' Init type
                 Me.RadioButton2.Checked = True
 
                 ' Init account kind combo
-                Call Get_AccountKindCombo(Me.ComboBox2, StringLookup.GetString(1398025793), AType.None, AccountVariable.bGlobalInProgress)
+                Call Get_AccountKindCombo(Me.CB_Kind, StringLookup.GetString(1398025793), AType.None, AccountVariable.bGlobalInProgress)
 
                 Call RefreshControlStates()
 
@@ -85,7 +85,7 @@ Partial Public Class SelectAccountForm
                 Call LoadCheckBooks(0)
 
                 ' Init some variable
-                _originalName = Me.TextBox1.Text
+                _originalName = Me.TB_Account.Text
                 ' These snapshots are taken after the defaults and loaders above.
                 _isAccountFormOpen = Me.CheckBox1.Checked
                 _initialAlert1 = Me.NumericUpDown01.Value
@@ -93,7 +93,7 @@ Partial Public Class SelectAccountForm
                 _decimalCount = Me.NumericUpDown03.Value
 
                 ' Notifications start on, and a new account cannot be created archived.
-                Me.CheckBox2.Checked = True
+                Me.CB_Notification.Checked = True
                 Me.Button2.Enabled = False
                 Me.CheckBox1.Enabled = False
 
@@ -108,7 +108,7 @@ Partial Public Class SelectAccountForm
                 Me.Size = New System.Drawing.Size(_formWidth, _currencyIndex)
 
                 ' Change focus
-                Me.TextBox1.Select()
+                Me.TB_Account.Select()
 
                 ' Set treeview
                 Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
@@ -178,9 +178,9 @@ Partial Public Class SelectAccountForm
                     Me.TextBox71.Text = strAccountChanged.stChequeMask
 
                     ' Init currency combo
-                    Get_CurrencyCombo(Me.ComboBox5, False, strAccountChanged.stCurrency, AccountVariable.bGlobalInProgress)
+                    Get_CurrencyCombo(Me.CB_Currency, False, strAccountChanged.stCurrency, AccountVariable.bGlobalInProgress)
 
-                    Call Get_AccountClassificationCombo(Me.ComboBox49, StringLookup.GetString(1398026147), True, strAccountChanged.iIdClassification, AccountVariable.bGlobalInProgress)
+                    Call Get_AccountClassificationCombo(Me.CB_Classification, StringLookup.GetString(1398026147), True, strAccountChanged.iIdClassification, AccountVariable.bGlobalInProgress)
 
                     If strAccountChanged.KindPaid = APaidType.Debit Then
                         Me.RadioButton1.Checked = True
@@ -190,7 +190,7 @@ Partial Public Class SelectAccountForm
                         Me.RadioButton2.Checked = True
                     End If
 
-                    Get_AccountKindCombo(Me.ComboBox2, StringLookup.GetString(1398025793), strAccountChanged.Kind, AccountVariable.bGlobalInProgress)
+                    Get_AccountKindCombo(Me.CB_Kind, StringLookup.GetString(1398025793), strAccountChanged.Kind, AccountVariable.bGlobalInProgress)
 
                     Call RefreshControlStates()
 
@@ -208,7 +208,7 @@ Partial Public Class SelectAccountForm
 
                     End If
 
-                    Me.TextBox1.Text = strAccountChanged.stNameDecrypted
+                    Me.TB_Account.Text = strAccountChanged.stNameDecrypted
                     ' The flag is raised while the archived box is set, so change handlers that
                     ' read it can tell a load from a user edit. It must be lowered again, and the
                     ' Catch also lowers it if an exception escapes first.
@@ -267,7 +267,7 @@ Partial Public Class SelectAccountForm
                     Me.NumericUpDown03.Value = strAccountChanged.iAlert3
                     AccountVariable.bGlobalInProgress = False
 
-                    Me.CheckBox2.Checked = strAccountChanged.bEnableNotification
+                    Me.CB_Notification.Checked = strAccountChanged.bEnableNotification
 
                     If strAccountChanged.stNotesCrypted <> String.Empty Then
                         Try
@@ -341,7 +341,7 @@ Partial Public Class SelectAccountForm
                     ' Snapshots are taken after every loader has run, so they hold exactly what
                     ' the user starts from. Each initial/original pair holds the same value at
                     ' load.
-                    _originalName = Me.TextBox1.Text
+                    _originalName = Me.TB_Account.Text
                     _isAccountFormOpen = Me.CheckBox1.Checked
                     _initialAlert1 = Me.NumericUpDown01.Value
                     _initialAlert2 = Me.NumericUpDown6.Value

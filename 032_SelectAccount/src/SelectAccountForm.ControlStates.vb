@@ -31,7 +31,7 @@ Partial Public Class SelectAccountForm
         Try
             ' The typed name is trimmed and compared ignoring case, so changing only the case of
             ' the original name skips the lookup.
-            If String.Compare(_originalName, TextBox1.Text.Trim, True) <> 0 Then
+            If String.Compare(_originalName, TB_Account.Text.Trim, True) <> 0 Then
 
                 Dim sRequestSQL As String
                 Dim dr As DataRow
@@ -45,13 +45,13 @@ Partial Public Class SelectAccountForm
 
                 bExist = False
                 oEncryptData = New GesFineClass.EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(0, Integer.MaxValue))
-                sEncryptData = oEncryptData.EncryptData(TextBox1.Text.Trim)
+                sEncryptData = oEncryptData.EncryptData(TB_Account.Text.Trim)
 
                 ' Names are stored encrypted, so each stored value is decrypted and compared here
                 ' rather than matched in the query. The comparison ignores case, so "Bank" and
                 ' "BANK" count as duplicates, and the loop stops at the first match.
                 For Each dr In oDataSetMain.Tables(StringLookup.ao(1398019250)).Rows
-                    If String.Compare(oEncryptData.DecryptData(dr(StringLookup.ao(1398019235)).ToString), TextBox1.Text.Trim, True) = 0 Then
+                    If String.Compare(oEncryptData.DecryptData(dr(StringLookup.ao(1398019235)).ToString), TB_Account.Text.Trim, True) = 0 Then
                         bExist = True
                         Exit For
                     End If
@@ -67,14 +67,14 @@ Partial Public Class SelectAccountForm
                     ' the field; any other form type keeps the text as typed.
                     Select Case eFormType
                         Case FormType.Modification
-                            TextBox1.Text = _originalName.Trim
+                            TB_Account.Text = _originalName.Trim
                         Case FormType.Add
-                            TextBox1.Text = String.Empty
+                            TB_Account.Text = String.Empty
                     End Select
 
                     ' Focus goes back to the name field before the message, so the user lands on
                     ' it once the box is closed.
-                    TextBox1.Select()
+                    TB_Account.Select()
 
                     oMsg.ShowDialog(oRM.GetString(StringLookup.ao(1398019245)), oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -98,10 +98,10 @@ Partial Public Class SelectAccountForm
 
             ' The current currency stays selected when the combo is reloaded; with no selection,
             ' an empty string is passed.
-            If ComboBox5.SelectedItem IsNot Nothing Then
-                Get_CurrencyCombo(ComboBox5, False, ComboBox5.SelectedItem.ToString, AccountVariable.bGlobalInProgress)
+            If CB_Currency.SelectedItem IsNot Nothing Then
+                Get_CurrencyCombo(CB_Currency, False, CB_Currency.SelectedItem.ToString, AccountVariable.bGlobalInProgress)
             Else
-                Get_CurrencyCombo(ComboBox5, False, String.Empty, AccountVariable.bGlobalInProgress)
+                Get_CurrencyCombo(CB_Currency, False, String.Empty, AccountVariable.bGlobalInProgress)
             End If
 
         Catch ex As Exception
@@ -126,7 +126,7 @@ Partial Public Class SelectAccountForm
                 ' before the next modal box opens.
                 Application.DoEvents()
 
-                If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398019961)), TextBox1.Text.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
+                If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398019961)), TB_Account.Text.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
                                    MessageBoxButtons.YesNo, _
                                    MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) _
                               = Windows.Forms.DialogResult.Yes Then
@@ -232,7 +232,7 @@ Partial Public Class SelectAccountForm
                 End If
 
                 ' The current value is passed back so the selection survives the reload.
-                Get_AccountClassificationCombo(ComboBox49, StringLookup.ao(1398026147), True, ComboBox49.SelectedValue, AccountVariable.bGlobalInProgress)
+                Get_AccountClassificationCombo(CB_Classification, StringLookup.ao(1398026147), True, CB_Classification.SelectedValue, AccountVariable.bGlobalInProgress)
             End If
 
         Catch ex As Exception
@@ -244,13 +244,13 @@ Partial Public Class SelectAccountForm
         Try
 
             ' Index 0 is the placeholder item, so only a real classification can be edited.
-            If ComboBox49.SelectedIndex > 0 Then
+            If CB_Classification.SelectedIndex > 0 Then
 
                 Dim oResult As String = String.Empty
 
                 Dim oParametersSQL As New ArrayList
                 oParametersSQL.Add(FormType.ModificationForm)
-                oParametersSQL.Add(ComboBox49.Text)
+                oParametersSQL.Add(CB_Classification.Text)
 
                 Dim OF_Classif As New F_Classif
                 OF_Classif.oHandleParent = Me.Handle
@@ -264,14 +264,14 @@ Partial Public Class SelectAccountForm
 
                     ' Read before the combo is reloaded below, since the reload rebuilds its
                     ' items.
-                    Dim iAccountClassificationId As Integer = ComboBox49.SelectedValue
+                    Dim iAccountClassificationId As Integer = CB_Classification.SelectedValue
                     Dim sRequestSQL As String = StringLookup.ao(1398018442) & oEncryptData.EncryptData(oResult) & StringLookup.ao(1398018474) & iAccountClassificationId & StringLookup.ao(1398021610)
 
                     ExecuteSQLNonQuery(sRequestSQL, oConnection, True, True, True, Nothing, String.Empty)
 
                     ' The current value is passed back so the renamed classification stays
                     ' selected.
-                    Get_AccountClassificationCombo(ComboBox49, StringLookup.ao(1398026147), True, ComboBox49.SelectedValue, AccountVariable.bGlobalInProgress)
+                    Get_AccountClassificationCombo(CB_Classification, StringLookup.ao(1398026147), True, CB_Classification.SelectedValue, AccountVariable.bGlobalInProgress)
                 End If
 
             End If
@@ -284,14 +284,14 @@ Partial Public Class SelectAccountForm
     Private Sub OnDeleteClassificationClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
 
-            If ComboBox49.SelectedIndex > 0 Then ' Permet de supprimer l'élément "sélectionner"
+            If CB_Classification.SelectedIndex > 0 Then ' Permet de supprimer l'élément "sélectionner"
 
-                If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398018115)), ComboBox49.Text.ToString.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+                If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398018115)), CB_Classification.Text.ToString.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
 
                     ' Set once the user confirms, even when the deletion is then refused below.
                     _hasChanges = True
 
-                    Dim iIdAccountClassif As Integer = ComboBox49.SelectedValue
+                    Dim iIdAccountClassif As Integer = CB_Classification.SelectedValue
                     Dim sRequestSQL As String
 
                     ' On vérifie qu'il n'y a pas de comptes associés à cette classification
@@ -310,7 +310,7 @@ Partial Public Class SelectAccountForm
                         ExecuteSQLNonQuery(sRequestSQL, oConnection, True, True, True, Nothing, String.Empty)
 
                         ' -1 because the deleted item no longer exists in the list.
-                        Get_AccountClassificationCombo(ComboBox49, StringLookup.ao(1398026147), True, -1, AccountVariable.bGlobalInProgress)
+                        Get_AccountClassificationCombo(CB_Classification, StringLookup.ao(1398026147), True, -1, AccountVariable.bGlobalInProgress)
 
                     Else ' Si présence de compte associés
 
@@ -346,7 +346,7 @@ Partial Public Class SelectAccountForm
 
             ' An unselected combo gives Nothing, which CInt turns into 0, so it falls to Case Else
             ' with the tabs hidden and everything disabled.
-            Select Case CInt(ComboBox2.SelectedValue)
+            Select Case CInt(CB_Kind.SelectedValue)
 
                 Case 1
 

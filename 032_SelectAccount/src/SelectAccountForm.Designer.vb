@@ -30,7 +30,7 @@ Partial Class SelectAccountForm
         Me.Button46 = New System.Windows.Forms.Button
         Me.Button47 = New System.Windows.Forms.Button
         Me.Button48 = New System.Windows.Forms.Button
-        Me.ComboBox49 = New System.Windows.Forms.ComboBox
+        Me.CB_Classification = New System.Windows.Forms.ComboBox
         Me.TabControl2 = New System.Windows.Forms.TabControl
         Me.TabPage2 = New System.Windows.Forms.TabPage
         Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
@@ -63,7 +63,7 @@ Partial Class SelectAccountForm
         Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
         Me.DGV_Rate = New System.Windows.Forms.DataGridView
         Me.Button2 = New System.Windows.Forms.Button
-        Me.ComboBox2 = New System.Windows.Forms.ComboBox
+        Me.CB_Kind = New System.Windows.Forms.ComboBox
         Me.GetLabel10 = New System.Windows.Forms.Label
         Me.ComboBox3 = New System.Windows.Forms.ComboBox
         Me.Label11 = New System.Windows.Forms.Label
@@ -73,13 +73,13 @@ Partial Class SelectAccountForm
         Me.Button3 = New System.Windows.Forms.Button
         Me.Label12 = New System.Windows.Forms.Label
         Me.CheckBox1 = New System.Windows.Forms.CheckBox
-        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.TB_Account = New System.Windows.Forms.TextBox
         Me.ComboBox4 = New System.Windows.Forms.ComboBox
-        Me.ComboBox5 = New System.Windows.Forms.ComboBox
+        Me.CB_Currency = New System.Windows.Forms.ComboBox
         Me.GetLabel13 = New System.Windows.Forms.Label
         Me.GetLabel14 = New System.Windows.Forms.Label
         Me.TabPage7 = New System.Windows.Forms.TabPage
-        Me.CheckBox2 = New System.Windows.Forms.CheckBox
+        Me.CB_Notification = New System.Windows.Forms.CheckBox
         Me.TextBox2 = New System.Windows.Forms.TextBox
         Me.Label15 = New System.Windows.Forms.Label
         Me.Label16 = New System.Windows.Forms.Label
@@ -299,14 +299,14 @@ Partial Class SelectAccountForm
         Me.TabPage1.Controls.Add(Me.Button46)
         Me.TabPage1.Controls.Add(Me.Button47)
         Me.TabPage1.Controls.Add(Me.Button48)
-        Me.TabPage1.Controls.Add(Me.ComboBox49)
+        Me.TabPage1.Controls.Add(Me.CB_Classification)
         Me.TabPage1.Controls.Add(Me.TabControl2)
         Me.TabPage1.Controls.Add(Me.Button3)
         Me.TabPage1.Controls.Add(Me.Label12)
         Me.TabPage1.Controls.Add(Me.CheckBox1)
-        Me.TabPage1.Controls.Add(Me.TextBox1)
+        Me.TabPage1.Controls.Add(Me.TB_Account)
         Me.TabPage1.Controls.Add(Me.ComboBox4)
-        Me.TabPage1.Controls.Add(Me.ComboBox5)
+        Me.TabPage1.Controls.Add(Me.CB_Currency)
         Me.TabPage1.Controls.Add(Me.GetLabel13)
         Me.TabPage1.Controls.Add(Me.GetLabel14)
         Me.HelpProvider1.SetHelpKeyword(Me.TabPage1, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
@@ -370,17 +370,17 @@ Partial Class SelectAccountForm
         Me.Button48.TabStop = False
         Me.Button48.UseVisualStyleBackColor = True
         '
-        'ComboBox49
+        'CB_Classification
         '
-        Me.ComboBox49.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_Classification.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBox49.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox49.FormattingEnabled = True
-        Me.ComboBox49.Location = New System.Drawing.Point(231, 63)
-        Me.ComboBox49.MaxDropDownItems = 30
-        Me.ComboBox49.Name = "ComboBox1"
-        Me.ComboBox49.Size = New System.Drawing.Size(187, 21)
-        Me.ComboBox49.TabIndex = 7
+        Me.CB_Classification.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_Classification.FormattingEnabled = True
+        Me.CB_Classification.Location = New System.Drawing.Point(231, 63)
+        Me.CB_Classification.MaxDropDownItems = 30
+        Me.CB_Classification.Name = "ComboBox1"
+        Me.CB_Classification.Size = New System.Drawing.Size(187, 21)
+        Me.CB_Classification.TabIndex = 7
         '
         'TabControl2
         '
@@ -648,7 +648,7 @@ Partial Class SelectAccountForm
         Me.TabPage6.Controls.Add(Me.Panel74)
         Me.TabPage6.Controls.Add(Me.DGV_Rate)
         Me.TabPage6.Controls.Add(Me.Button2)
-        Me.TabPage6.Controls.Add(Me.ComboBox2)
+        Me.TabPage6.Controls.Add(Me.CB_Kind)
         Me.TabPage6.Controls.Add(Me.GetLabel10)
         Me.TabPage6.Controls.Add(Me.ComboBox3)
         Me.TabPage6.Controls.Add(Me.Label11)
@@ -776,15 +776,15 @@ Partial Class SelectAccountForm
         Me.Button2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.Button2.UseVisualStyleBackColor = True
         '
-        'ComboBox2
+        'CB_Kind
         '
-        Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox2.FormattingEnabled = True
-        Me.ComboBox2.Location = New System.Drawing.Point(6, 78)
-        Me.ComboBox2.MaxDropDownItems = 30
-        Me.ComboBox2.Name = "ComboBox_RootType"
-        Me.ComboBox2.Size = New System.Drawing.Size(189, 21)
-        Me.ComboBox2.TabIndex = 12
+        Me.CB_Kind.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_Kind.FormattingEnabled = True
+        Me.CB_Kind.Location = New System.Drawing.Point(6, 78)
+        Me.CB_Kind.MaxDropDownItems = 30
+        Me.CB_Kind.Name = "ComboBox_RootType"
+        Me.CB_Kind.Size = New System.Drawing.Size(189, 21)
+        Me.CB_Kind.TabIndex = 12
         '
         'GetLabel10
         '
@@ -886,15 +886,15 @@ Partial Class SelectAccountForm
         Me.CheckBox1.Text = "Extraire toute la hiérarchie du compte"
         Me.CheckBox1.UseVisualStyleBackColor = True
         '
-        'TextBox1
+        'TB_Account
         '
-        Me.TextBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TB_Account.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox1.Location = New System.Drawing.Point(231, 3)
-        Me.TextBox1.MaxLength = 40
-        Me.TextBox1.Name = "TextBox_FromAccount"
-        Me.TextBox1.Size = New System.Drawing.Size(265, 20)
-        Me.TextBox1.TabIndex = 2
+        Me.TB_Account.Location = New System.Drawing.Point(231, 3)
+        Me.TB_Account.MaxLength = 40
+        Me.TB_Account.Name = "TextBox_FromAccount"
+        Me.TB_Account.Size = New System.Drawing.Size(265, 20)
+        Me.TB_Account.TabIndex = 2
         '
         'ComboBox4
         '
@@ -907,17 +907,17 @@ Partial Class SelectAccountForm
         Me.ComboBox4.Size = New System.Drawing.Size(187, 21)
         Me.ComboBox4.TabIndex = 12
         '
-        'ComboBox5
+        'CB_Currency
         '
-        Me.ComboBox5.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_Currency.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBox5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox5.FormattingEnabled = True
-        Me.ComboBox5.Location = New System.Drawing.Point(231, 33)
-        Me.ComboBox5.MaxDropDownItems = 30
-        Me.ComboBox5.Name = "ComboBox_MoveAccount_ToType"
-        Me.ComboBox5.Size = New System.Drawing.Size(187, 21)
-        Me.ComboBox5.TabIndex = 4
+        Me.CB_Currency.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_Currency.FormattingEnabled = True
+        Me.CB_Currency.Location = New System.Drawing.Point(231, 33)
+        Me.CB_Currency.MaxDropDownItems = 30
+        Me.CB_Currency.Name = "ComboBox_MoveAccount_ToType"
+        Me.CB_Currency.Size = New System.Drawing.Size(187, 21)
+        Me.CB_Currency.TabIndex = 4
         '
         'GetLabel13
         '
@@ -943,7 +943,7 @@ Partial Class SelectAccountForm
         '
         'TabPage7
         '
-        Me.TabPage7.Controls.Add(Me.CheckBox2)
+        Me.TabPage7.Controls.Add(Me.CB_Notification)
         Me.TabPage7.Controls.Add(Me.TextBox2)
         Me.TabPage7.Controls.Add(Me.Label15)
         Me.TabPage7.Controls.Add(Me.Label16)
@@ -965,19 +965,19 @@ Partial Class SelectAccountForm
         Me.TabPage7.Text = "Informations"
         Me.TabPage7.UseVisualStyleBackColor = True
         '
-        'CheckBox2
+        'CB_Notification
         '
-        Me.CheckBox2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_Notification.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox2.AutoEllipsis = True
-        Me.CheckBox2.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox2.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox2.Location = New System.Drawing.Point(45, 58)
-        Me.CheckBox2.Name = "CheckBox_Information_HideRewindStatements"
-        Me.CheckBox2.Size = New System.Drawing.Size(411, 21)
-        Me.CheckBox2.TabIndex = 15
-        Me.CheckBox2.Text = "Afficher seulement les comptes contenant ce code dans son historique"
+        Me.CB_Notification.AutoEllipsis = True
+        Me.CB_Notification.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_Notification.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_Notification.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_Notification.Location = New System.Drawing.Point(45, 58)
+        Me.CB_Notification.Name = "CheckBox_Information_HideRewindStatements"
+        Me.CB_Notification.Size = New System.Drawing.Size(411, 21)
+        Me.CB_Notification.TabIndex = 15
+        Me.CB_Notification.Text = "Afficher seulement les comptes contenant ce code dans son historique"
         '
         'TextBox2
         '
@@ -2181,7 +2181,7 @@ Partial Class SelectAccountForm
     Friend WithEvents Button46 As System.Windows.Forms.Button
     Friend WithEvents Button47 As System.Windows.Forms.Button
     Friend WithEvents Button48 As System.Windows.Forms.Button
-    Friend WithEvents ComboBox49 As System.Windows.Forms.ComboBox
+    Friend WithEvents CB_Classification As System.Windows.Forms.ComboBox
     Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
     Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
@@ -2214,7 +2214,7 @@ Partial Class SelectAccountForm
     Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents DGV_Rate As System.Windows.Forms.DataGridView
     Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents CB_Kind As System.Windows.Forms.ComboBox
     Friend WithEvents GetLabel10 As System.Windows.Forms.Label
     Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
     Friend WithEvents Label11 As System.Windows.Forms.Label
@@ -2224,13 +2224,13 @@ Partial Class SelectAccountForm
     Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents Label12 As System.Windows.Forms.Label
     Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Account As System.Windows.Forms.TextBox
     Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
-    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents CB_Currency As System.Windows.Forms.ComboBox
     Friend WithEvents GetLabel13 As System.Windows.Forms.Label
     Friend WithEvents GetLabel14 As System.Windows.Forms.Label
     Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
-    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_Notification As System.Windows.Forms.CheckBox
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents Label16 As System.Windows.Forms.Label

@@ -121,7 +121,7 @@ Partial Public Class SelectAccountForm
             frm.Label19.Text = oRM.GetString(StringLookup.ao(1398023655))
 
             frm.Label15.Text = oRM.GetString(StringLookup.ao(1398023579))
-            frm.CheckBox2.Text = oRM.GetString(StringLookup.ao(1398023562))
+            frm.CB_Notification.Text = oRM.GetString(StringLookup.ao(1398023562))
 
             oTT.SetToolTip(frm.NumericUpDown01, oRM.GetString(StringLookup.ao(1398023591)))
             oTT.SetToolTip(frm.NumericUpDown6, oRM.GetString(StringLookup.ao(1398023258)))

@@ -69,7 +69,7 @@ Partial Public Class SelectAccountForm
 
                         ' Any returned row blocks turning interest on, and the box is unticked
                         ' again.
-                        sQuery = "SELECT AK_Id FROM T_AccountKind WHERE AK_Interest = " & Get_BoolToSQL(False) & " AND AK_Id = " & CInt(ComboBox2.SelectedValue) & " ORDER BY AK_Sort"
+                        sQuery = "SELECT AK_Id FROM T_AccountKind WHERE AK_Interest = " & Get_BoolToSQL(False) & " AND AK_Id = " & CInt(CB_Kind.SelectedValue) & " ORDER BY AK_Sort"
 
                         Call LoadTableBddInTableDts("T_AccountKindCredit", sQuery, oConnection, oDataSetMain, Nothing)
 
@@ -92,8 +92,8 @@ Partial Public Class SelectAccountForm
 
                     End If
 
-                    ' Only for ComboBox2 values 2 and 6, and only when interest is off.
-                    If CInt(ComboBox2.SelectedValue) = 2 OrElse CInt(ComboBox2.SelectedValue) = 6 Then
+                    ' Only for CB_Kind values 2 and 6, and only when interest is off.
+                    If CInt(CB_Kind.SelectedValue) = 2 OrElse CInt(CB_Kind.SelectedValue) = 6 Then
 
                         If Not CheckBox1.Checked Then
 
@@ -222,7 +222,7 @@ Partial Public Class SelectAccountForm
 
             ' All three inputs must be non-zero and a currency item chosen before an estimate is
             ' shown.
-            If NumericUpDown4.Value = 0 OrElse NumericUpDown3.Value = 0 OrElse NumericUpDown2.Value = 0 OrElse ComboBox5.SelectedItem Is Nothing Then
+            If NumericUpDown4.Value = 0 OrElse NumericUpDown3.Value = 0 OrElse NumericUpDown2.Value = 0 OrElse CB_Currency.SelectedItem Is Nothing Then
 
                 oMsg.ShowDialog(oRM.GetString("msg_AbsentValue"), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -234,7 +234,7 @@ Partial Public Class SelectAccountForm
             ' January plus 1 month gives the end of February.
             dEndDate = DateTimePicker2.Value.AddMonths(Convert.ToInt32(NumericUpDown3.Value))
 
-            oMsg.ShowDialog(oRM.GetString("msg_InterestMaxValue") & " " & dEndDate.ToShortDateString() & " = " & FormatNumber_Transaction(Get_InterestAccountToTerm(Convert.ToInt32(NumericUpDown40.Value), NumericUpDown4.Value, Convert.ToInt32(NumericUpDown3.Value), NumericUpDown2.Value), Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & ComboBox5.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            oMsg.ShowDialog(oRM.GetString("msg_InterestMaxValue") & " " & dEndDate.ToShortDateString() & " = " & FormatNumber_Transaction(Get_InterestAccountToTerm(Convert.ToInt32(NumericUpDown40.Value), NumericUpDown4.Value, Convert.ToInt32(NumericUpDown3.Value), NumericUpDown2.Value), Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & CB_Currency.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch oExcept As Exception
 
@@ -562,7 +562,7 @@ Partial Public Class SelectAccountForm
 
                 End Select
 
-                oMsg.ShowDialog(oRM.GetString("msg_InterestMaxDate") & " " & FormatNumber_Transaction(dcInterestAmount, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & ComboBox5.SelectedItem.ToString() & System.Environment.NewLine & System.Environment.NewLine & sAdditionalLine & " " & sInterestAmount & SpaceEx(3) & ComboBox5.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+                oMsg.ShowDialog(oRM.GetString("msg_InterestMaxDate") & " " & FormatNumber_Transaction(dcInterestAmount, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & CB_Currency.SelectedItem.ToString() & System.Environment.NewLine & System.Environment.NewLine & sAdditionalLine & " " & sInterestAmount & SpaceEx(3) & CB_Currency.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             Else
 

@@ -399,7 +399,7 @@ Partial Public Class SelectAccountForm
                         ' The holder is only queued as an insert, with no account attached.
                         _holderList.Add(holderUpdate)
                     Else ' Doublon
-                        oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017179)), TextBox1.Text.ToUpper, newHolder.stNameDecrypted.ToUpper), _
+                        oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017179)), TB_Account.Text.ToUpper, newHolder.stNameDecrypted.ToUpper), _
                         oRM.GetString(StringLookup.ao(1398025978)), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
 
@@ -432,10 +432,10 @@ Partial Public Class SelectAccountForm
                 If Not associatedAccounts Is Nothing Then
                     ' Suppression interdite à cause des comptes associés
                     oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017189)), _
-                    TextBox1.Text.ToUpper, associatedAccounts(0).stNameDecrypted.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
+                    TB_Account.Text.ToUpper, associatedAccounts(0).stNameDecrypted.ToUpper), oRM.GetString(StringLookup.ao(1398025978)), _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
-                    If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017880)), TextBox1.Text.ToUpper, TV_Holder.SelectedNode.Text.ToUpper), _
+                    If oMsg.ShowDialog(String.Format(oRM.GetString(StringLookup.ao(1398017880)), TB_Account.Text.ToUpper, TV_Holder.SelectedNode.Text.ToUpper), _
                     oRM.GetString(StringLookup.ao(1398025978)), _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then

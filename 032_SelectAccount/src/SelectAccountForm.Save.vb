@@ -50,9 +50,9 @@ Partial Public Class SelectAccountForm
             Dim stTestUpdate As String
 
 
-            ' The name, the type and ComboBox5 are required. ComboBox5's SelectedItem is written
+            ' The name, the type and CB_Currency are required. CB_Currency's SelectedItem is written
             ' later as Sit, so an index below 0 would otherwise fail there.
-            If Me.TextBox1.Text.Trim = String.Empty OrElse Me.ComboBox2.SelectedIndex < 0 OrElse Me.ComboBox5.SelectedIndex < 0 Then
+            If Me.TB_Account.Text.Trim = String.Empty OrElse Me.CB_Kind.SelectedIndex < 0 OrElse Me.CB_Currency.SelectedIndex < 0 Then
                 Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorName"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
@@ -62,7 +62,7 @@ Partial Public Class SelectAccountForm
                 ' loan or insurance with neither option button checked, bOk stays False and
                 ' nothing is saved.
                 bOk = False
-                Select Case CInt(Me.ComboBox2.SelectedValue)
+                Select Case CInt(Me.CB_Kind.SelectedValue)
                     Case GesFineBdd.BddMod.AType.CheckBook
                         If CInt(Me.ComboBox1.SelectedValue) = 0 Then
                             ' The default button is No, so pressing Enter cancels and returns to
@@ -162,7 +162,7 @@ Partial Public Class SelectAccountForm
 
 
                     'crypt
-                    stName = _EncryptData.EncryptData(Me.TextBox1.Text.Trim)
+                    stName = _EncryptData.EncryptData(Me.TB_Account.Text.Trim)
                     ' Each optional value is either quoted ciphertext or the unquoted SQLNull, so
                     ' it can be pasted as is into both the INSERT and the UPDATE. A disabled box
                     ' stores NULL even if it still holds text.
@@ -200,8 +200,8 @@ Partial Public Class SelectAccountForm
 
                     ' CInt of an empty selection gives 0, so no selection or a value of 0 or below
                     ' stores NULL.
-                    If CInt(Me.ComboBox49.SelectedValue) > 0 Then
-                        stIdLinked = CInt(Me.ComboBox49.SelectedValue).ToString
+                    If CInt(Me.CB_Classification.SelectedValue) > 0 Then
+                        stIdLinked = CInt(Me.CB_Classification.SelectedValue).ToString
                     Else
                         stIdLinked = GesFineBdd.BddMod.SQLNull
                     End If
@@ -225,7 +225,7 @@ Partial Public Class SelectAccountForm
                     stPaymentDate = GesFineBdd.BddMod.SQLNull
 
 
-                    Select Case CInt(Me.ComboBox2.SelectedValue)
+                    Select Case CInt(Me.CB_Kind.SelectedValue)
                         Case GesFineBdd.BddMod.AType.CheckBook, GesFineBdd.BddMod.AType.Cash
                             If CInt(Me.ComboBox1.SelectedValue) > 0 Then
                                 stIdCurrentAssociated = CInt(Me.ComboBox1.SelectedValue).ToString
@@ -294,21 +294,21 @@ Partial Public Class SelectAccountForm
                                    ",DefaultMethodCheck=" & CInt(Me.ComboBox08.SelectedValue) & ",DefaultProfil=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox12.Checked) & _
                                    ",DefaultPeriodicity=" & CInt(Me.CheckBox44.Checked) & ",Visible=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
                                    ",DesCurrencyCrypted=" & stCurrency & ",IdHolder=" & stConnect & ",DesOverDraftCrypted=" & stOverdraft & _
-                                   ",DesCashCrypted=" & stlwater & ",IdKind=" & CInt(Me.ComboBox2.SelectedValue) & ",Kind=" & _
+                                   ",DesCashCrypted=" & stlwater & ",IdKind=" & CInt(Me.CB_Kind.SelectedValue) & ",Kind=" & _
                                    stKind & ",ValueDate=" & stValueDate & _
                                    ",DateKey=" & stDateKey & ",DateRef=" & stDateRef & ",ValueCalendar=" & stValueCalendar & _
                                    ",ValuePeriod=" & stValuePeriod & ",PaymentDate=" & stPaymentDate & _
                                    ",IdCurrentAssociated=" & stIdCurrentAssociated & ",IdLinked=" & stIdLinked & _
-                                   ",Sit='" & Me.ComboBox5.SelectedItem.ToString & "',LimitGraph=" & Convert.ToInt32(Me.NumericUpDown01.Value) & _
+                                   ",Sit='" & Me.CB_Currency.SelectedItem.ToString & "',LimitGraph=" & Convert.ToInt32(Me.NumericUpDown01.Value) & _
                                    ",NumberCOutstanding=" & Convert.ToInt32(Me.NumericUpDown6.Value) & ",DefaultValue=" & Convert.ToInt32(Me.NumericUpDown03.Value) & _
-                                   ",AlertEnabled=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox2.Checked) & ",FAccountCrypted=" & stFolderfile & _
+                                   ",AlertEnabled=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_Notification.Checked) & ",FAccountCrypted=" & stFolderfile & _
                                    ",Description=" & stDescription & " Where IdAccount=" & _accountId & ";")
 
                             ' The Thing rows are rewritten only when the name changed, the name
                             ' has leading or trailing spaces, or _isAccountFormOpen differs from
                             ' the archive checkbox. That guarantees at least one of the two parts
                             ' built below is non-empty.
-                            If _originalName <> Me.TextBox1.Text OrElse Me.TextBox1.Text.Trim <> Me.TextBox1.Text OrElse _isAccountFormOpen <> Me.CheckBox1.Checked Then
+                            If _originalName <> Me.TB_Account.Text OrElse Me.TB_Account.Text.Trim <> Me.TB_Account.Text OrElse _isAccountFormOpen <> Me.CheckBox1.Checked Then
 
                                 stTestUpdate = "Select * from Account WHERE IdAccount=" & _accountId & ";"
 
@@ -318,7 +318,7 @@ Partial Public Class SelectAccountForm
                                     'check
                                     Dim stCheckChangeAccount As String = String.Empty
 
-                                    If _originalName <> Me.TextBox1.Text OrElse Me.TextBox1.Text.Trim <> Me.TextBox1.Text Then
+                                    If _originalName <> Me.TB_Account.Text OrElse Me.TB_Account.Text.Trim <> Me.TB_Account.Text Then
                                         Dim _EncryptData_Test As EncryptData
                                         _EncryptData_Test = New EncryptData(GesFineBdd.BddMod.Get_StringId(0, Int32.MaxValue), strRow("IdAccount").ToString & strRow("DateLast").ToString.Substring(0, 9) & _accountId.ToString & stName.Substring(0, 9))
 
@@ -367,7 +367,7 @@ Partial Public Class SelectAccountForm
                             ' A loan or insurance in period mode appends its rate statements.
                             ' Every other type gets the DateLast and version bump. A loan or
                             ' insurance in term mode gets neither.
-                            If (CInt(Me.ComboBox2.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me.ComboBox2.SelectedValue) = GesFineBdd.BddMod.AType.Loan) Then
+                            If (CInt(Me.CB_Kind.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me.CB_Kind.SelectedValue) = GesFineBdd.BddMod.AType.Loan) Then
                                 If Me.RadioButton2.Checked = True AndAlso _kindList.Count > 0 Then
 
                                     stSQL = stSQL & Environment.NewLine & GesFineBdd.BddMod.Get_SQLUpdateAccountRate(_accountId, _kindList)
@@ -397,10 +397,10 @@ Partial Public Class SelectAccountForm
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorAddModify") & System.Environment.NewLine & System.Environment.NewLine & stError, "ErrorTitleDatabase", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Else
 
-                                If Me._originalName <> Me.TextBox1.Text OrElse Me.TextBox1.Text.Trim <> Me.TextBox1.Text Then
+                                If Me._originalName <> Me.TB_Account.Text OrElse Me.TB_Account.Text.Trim <> Me.TB_Account.Text Then
                                     ' Third parties are renamed only after the batch succeeds,
                                     ' using the trimmed new name.
-                                    GesFineBdd.BddMod.Set_ThirdPartyRename(Me._originalName, Me.TextBox1.Text.Trim)
+                                    GesFineBdd.BddMod.Set_ThirdPartyRename(Me._originalName, Me.TB_Account.Text.Trim)
                                 End If
                             End If
                             'refresh if archive
@@ -433,9 +433,9 @@ Partial Public Class SelectAccountForm
                                     stName & "'," & Convert.ToInt32(Me.NumericUpDown40.Value) & "," & Convert.ToInt32(Me.NumericUpDown37.Value) & _
                                     "," & Convert.ToInt32(Me.NumericUpDown15.Value) & "," & CInt(Me.ComboBox08.SelectedValue) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox12.Checked) & _
                                     "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox44.Checked) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
-                                    ",'" & Me.ComboBox5.SelectedItem.ToString & "'," & Convert.ToInt32(Me.NumericUpDown01.Value) & _
+                                    ",'" & Me.CB_Currency.SelectedItem.ToString & "'," & Convert.ToInt32(Me.NumericUpDown01.Value) & _
                                     "," & Convert.ToInt32(Me.NumericUpDown6.Value) & "," & Convert.ToInt32(Me.NumericUpDown03.Value) & _
-                                    "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox2.Checked) & "," & CInt(Me.ComboBox2.SelectedValue) & _
+                                    "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_Notification.Checked) & "," & CInt(Me.CB_Kind.SelectedValue) & _
                                     "," & stKind & "," & stValueDate & _
                                     "," & stDateKey & "," & stDateRef & "," & stValueCalendar & "," & stValuePeriod & _
                                     "," & stPaymentDate & "," & stIdCurrentAssociated & "," & stIdLinked & "," & stConnect & "," & stOverdraft & _
@@ -482,7 +482,7 @@ Partial Public Class SelectAccountForm
                                 iCTR = New GesFineBdd.BddMod.Transaction
                                 Dim bCreateTransactionR As Boolean = False
 
-                                Select Case CInt(Me.ComboBox2.SelectedValue)
+                                Select Case CInt(Me.CB_Kind.SelectedValue)
                                     Case GesFineBdd.BddMod.AType.Asset, GesFineBdd.BddMod.AType.Linvest
                                         ' An amount of zero creates no opening transaction. A
                                         ' positive amount is a credit and a negative one a debit.
@@ -608,7 +608,7 @@ Partial Public Class SelectAccountForm
                             holderUpdate.strAccount.stNameCrypted = stName
 
                             holderUpdate.strAccount.bArchived = Me.CheckBox1.Checked
-                            holderUpdate.strAccount.Kind = CType(CInt(Me.ComboBox2.SelectedValue), GesFineBdd.BddMod.AType)
+                            holderUpdate.strAccount.Kind = CType(CInt(Me.CB_Kind.SelectedValue), GesFineBdd.BddMod.AType)
                             holderUpdate.strAccount.iIdCurrentAssociated = CInt(Me.ComboBox1.SelectedValue)
 
                             Select Case holderUpdate.UpdateKind
@@ -725,7 +725,7 @@ Partial Public Class SelectAccountForm
                     End If
 
 
-                    If CInt(Me.ComboBox2.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me.ComboBox2.SelectedValue) = GesFineBdd.BddMod.AType.Loan Then
+                    If CInt(Me.CB_Kind.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me.CB_Kind.SelectedValue) = GesFineBdd.BddMod.AType.Loan Then
                         ' Schedules are recalculated only for accounts that are not archived.
                         If Me.CheckBox1.Checked = False Then
                             If Me.RadioButton1.Checked = True Then
@@ -776,7 +776,7 @@ Partial Public Class SelectAccountForm
                     End If
 
                     ' This is updated before closing, so a later comparison sees the saved name.
-                    _originalName = Me.TextBox1.Text
+                    _originalName = Me.TB_Account.Text
 
 
                     Me.Close()

@@ -63,13 +63,9 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Btn_Currency As System.Windows.Forms.Button
     Friend WithEvents L_Kind As System.Windows.Forms.Label
     Friend WithEvents CB_Archived As System.Windows.Forms.CheckBox
-    Friend WithEvents TB_Account As System.Windows.Forms.TextBox
-    Friend WithEvents CB_Kind As System.Windows.Forms.ComboBox
-    Friend WithEvents CB_Currency As System.Windows.Forms.ComboBox
     Friend WithEvents L_Currency As System.Windows.Forms.Label
     Friend WithEvents L_Account As System.Windows.Forms.Label
     Friend WithEvents TP_Property As System.Windows.Forms.TabPage
-    Friend WithEvents CB_Notification As System.Windows.Forms.CheckBox
     Friend WithEvents TB_Notes As System.Windows.Forms.TextBox
     Friend WithEvents L_Notes As System.Windows.Forms.Label
     Friend WithEvents L_Bank As System.Windows.Forms.Label
@@ -134,7 +130,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Btn_ClassificationModify As System.Windows.Forms.Button
     Friend WithEvents Btn_ClassificationAdd As System.Windows.Forms.Button
     Friend WithEvents Btn_ClassificationDel As System.Windows.Forms.Button
-    Friend WithEvents CB_Classification As System.Windows.Forms.ComboBox
     Friend WithEvents TP_Cheque As System.Windows.Forms.TabPage
     Friend WithEvents Tool_Cheque As System.Windows.Forms.ToolStrip
     Friend WithEvents Btn_ChequeAdd As System.Windows.Forms.ToolStripButton

@@ -26,19 +26,19 @@ Partial Public Class SelectAccountForm
                 AddHandler TabControl1.SelectedIndexChanged, AddressOf OnTabIndexSynced
                 AddHandler Button41().Click, AddressOf SaveAccount
                 AddHandler Button42().Click, AddressOf OnCloseClick
-                AddHandler TextBox1.Validated, AddressOf ValidateAccountName
-                AddHandler TextBox1.KeyPress, AddressOf OnAccountKeyPress
+                AddHandler TB_Account.Validated, AddressOf ValidateAccountName
+                AddHandler TB_Account.KeyPress, AddressOf OnAccountKeyPress
                 AddHandler Button3.Click, AddressOf OnCurrencyClick
                 AddHandler Button67().Click, AddressOf OnConvertAmountClick
-                AddHandler ComboBox5.KeyDown, AddressOf OnComboBoxKeyDown
+                AddHandler CB_Currency.KeyDown, AddressOf OnComboBoxKeyDown
                 AddHandler Button47().Click, AddressOf OnAddClassificationClick
                 AddHandler Button46().Click, AddressOf OnEditClassificationClick
                 AddHandler Button48().Click, AddressOf OnDeleteClassificationClick
-                AddHandler ComboBox49().KeyPress, AddressOf OnNameKeyPress
+                AddHandler CB_Classification().KeyPress, AddressOf OnNameKeyPress
                 ' SelectedIndexChanged is also raised when code changes the selection, not only
                 ' the user. OnModeChanged can therefore run while the form is being filled.
-                AddHandler ComboBox2.SelectedIndexChanged, AddressOf OnModeChanged
-                AddHandler ComboBox2.KeyDown, AddressOf OnNameComboKeyDown
+                AddHandler CB_Kind.SelectedIndexChanged, AddressOf OnModeChanged
+                AddHandler CB_Kind.KeyDown, AddressOf OnNameComboKeyDown
                 ' Switching between two radio buttons in the same group raises CheckedChanged on
                 ' both of them. One selection change therefore runs both this handler and the one
                 ' below, so each handler has to check the current Checked state.
@@ -99,7 +99,7 @@ Partial Public Class SelectAccountForm
                 AddHandler NumericUpDown03().KeyPress, AddressOf OnAlert3KeyDecimalSeparator
                 AddHandler NumericUpDown03().KeyDown, AddressOf OnAlert3KeyEnterToTab
                 AddHandler NumericUpDown03().Enter, AddressOf OnAlert3Enter
-                AddHandler CheckBox2.KeyDown, AddressOf OnCardKeyEnterToTab
+                AddHandler CB_Notification.KeyDown, AddressOf OnCardKeyEnterToTab
                 AddHandler ToolStripButton26().Click, AddressOf OnCardDebitModifyClicked
                 AddHandler ToolStripButton25().Click, AddressOf OnCardDebitAddClicked
                 AddHandler ToolStripButton28().Click, AddressOf OnMoveUpClicked
