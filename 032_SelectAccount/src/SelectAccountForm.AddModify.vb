@@ -35,8 +35,8 @@ Partial Public Class SelectAccountForm
                 Me.ComboBox1.Visible = False
 
                 ' Init value increment
-                Me.NumericUpDown40.Value = New Decimal(2L)
-                Me.NumericUpDown37.Value = New Decimal(2L)
+                Me.NUD_NbDecimalMax.Value = New Decimal(2L)
+                Me.NUD_NbDecimalDisplay.Value = New Decimal(2L)
 
                 Me.Button67.Enabled = False
 
@@ -88,9 +88,9 @@ Partial Public Class SelectAccountForm
                 _originalName = Me.TB_Account.Text
                 ' These snapshots are taken after the defaults and loaders above.
                 _isAccountFormOpen = Me.CheckBox1.Checked
-                _initialAlert1 = Me.NumericUpDown01.Value
-                _initialAlert2 = Me.NumericUpDown6.Value
-                _decimalCount = Me.NumericUpDown03.Value
+                _initialAlert1 = Me.NUD_Alert1.Value
+                _initialAlert2 = Me.NUD_Alert2.Value
+                _decimalCount = Me.NUD_Alert3.Value
 
                 ' Notifications start on, and a new account cannot be created archived.
                 Me.CB_Notification.Checked = True
@@ -171,8 +171,8 @@ Partial Public Class SelectAccountForm
                     Call ApplyScalingAndFonts(Me)
 
                     ' Init value increment
-                    Me.NumericUpDown40.Value = New Decimal(strAccountChanged.iNbDecimalMax)
-                    Me.NumericUpDown37.Value = New Decimal(strAccountChanged.iNbDecimalDisplay)
+                    Me.NUD_NbDecimalMax.Value = New Decimal(strAccountChanged.iNbDecimalMax)
+                    Me.NUD_NbDecimalDisplay.Value = New Decimal(strAccountChanged.iNbDecimalDisplay)
 
                     ' Init cheque mask
                     Me.TextBox71.Text = strAccountChanged.stChequeMask
@@ -262,9 +262,9 @@ Partial Public Class SelectAccountForm
                     ' Same flag guard as for the archived box, this time around the three alert
                     ' values.
                     AccountVariable.bGlobalInProgress = True
-                    Me.NumericUpDown01.Value = strAccountChanged.iAlert1
-                    Me.NumericUpDown6.Value = strAccountChanged.iAlert2
-                    Me.NumericUpDown03.Value = strAccountChanged.iAlert3
+                    Me.NUD_Alert1.Value = strAccountChanged.iAlert1
+                    Me.NUD_Alert2.Value = strAccountChanged.iAlert2
+                    Me.NUD_Alert3.Value = strAccountChanged.iAlert3
                     AccountVariable.bGlobalInProgress = False
 
                     Me.CB_Notification.Checked = strAccountChanged.bEnableNotification
@@ -343,9 +343,9 @@ Partial Public Class SelectAccountForm
                     ' load.
                     _originalName = Me.TB_Account.Text
                     _isAccountFormOpen = Me.CheckBox1.Checked
-                    _initialAlert1 = Me.NumericUpDown01.Value
-                    _initialAlert2 = Me.NumericUpDown6.Value
-                    _decimalCount = Me.NumericUpDown03.Value
+                    _initialAlert1 = Me.NUD_Alert1.Value
+                    _initialAlert2 = Me.NUD_Alert2.Value
+                    _decimalCount = Me.NUD_Alert3.Value
                     _originalAlert1 = _initialAlert1
                     _displayMonths = _initialAlert2
                     _maxDecimals = _decimalCount

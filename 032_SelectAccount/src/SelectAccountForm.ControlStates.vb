@@ -155,30 +155,30 @@ Partial Public Class SelectAccountForm
 
                         ' The rate is written with the invariant culture so the decimal separator
                         ' is always a dot, e.g. 0.25 and not 0,25 under a French locale. CInt
-                        ' rounds NumericUpDown40.Value half to even, so 2.5 gives 2.
+                        ' rounds NUD_NbDecimalMax.Value half to even, so 2.5 gives 2.
                         sRequestSQL = _
                             StringLookup.ao(1398019949) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
-                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398019894) & _accountId & StringLookup.ao(1398021610)
+                            CInt(NUD_NbDecimalMax.Value) & StringLookup.ao(1398019894) & _accountId & StringLookup.ao(1398021610)
 
                         sRequestSQL &= _
                             Environment.NewLine & _
                             StringLookup.ao(1398019884) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
-                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398019894) & _accountId & StringLookup.ao(1398021610)
+                            CInt(NUD_NbDecimalMax.Value) & StringLookup.ao(1398019894) & _accountId & StringLookup.ao(1398021610)
 
                         sRequestSQL &= _
                             Environment.NewLine & _
                             StringLookup.ao(1398020088) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
-                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398019972) & _accountId & StringLookup.ao(1398020763)
+                            CInt(NUD_NbDecimalMax.Value) & StringLookup.ao(1398019972) & _accountId & StringLookup.ao(1398020763)
 
                         sRequestSQL &= _
                             Environment.NewLine & _
                             StringLookup.ao(1398019585) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
-                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398019628) & _accountId & StringLookup.ao(1398020763)
+                            CInt(NUD_NbDecimalMax.Value) & StringLookup.ao(1398019628) & _accountId & StringLookup.ao(1398020763)
 
                         sRequestSQL &= _
                             Environment.NewLine & _
                             StringLookup.ao(1398018384) & oRateValue.ToString(Globalization.CultureInfo.InvariantCulture) & StringLookup.ao(1398029666) & _
-                            CInt(NumericUpDown40.Value) & StringLookup.ao(1398018431) & _accountId & StringLookup.ao(1398020763)
+                            CInt(NUD_NbDecimalMax.Value) & StringLookup.ao(1398018431) & _accountId & StringLookup.ao(1398020763)
 
                         ' The five statements are joined by newlines and sent in a single call,
                         ' all with the same rate and the same rounded value.

@@ -40,10 +40,10 @@ Partial Public Class SelectAccountForm
         NUD_KeyEnterToTab(e)
     End Sub
     Private Sub OnAlert2Enter(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(NumericUpDown6, BddMod.FormType.Modify)
+        NUD_Select(NUD_Alert2, BddMod.FormType.Modify)
     End Sub
     ''' <summary>
-    ''' Keeps NumericUpDown03 consistent with NumericUpDown6 once the user leaves the field.
+    ''' Keeps NUD_Alert3 consistent with NUD_Alert2 once the user leaves the field.
     ''' </summary>
     Private Sub OnAlert3ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
@@ -52,15 +52,15 @@ Partial Public Class SelectAccountForm
             ' _decimalCount.
             If AccountVariable.bGlobalInProgress = False Then
 
-                NUD_Format_Transaction(NumericUpDown03, 0, 0, AccountVariable.bGlobalInProgress)
+                NUD_Format_Transaction(NUD_Alert3, 0, 0, AccountVariable.bGlobalInProgress)
 
-                ' Zero is always accepted. A non-zero value below NumericUpDown6 is replaced by
-                ' the last accepted value. For example, with NumericUpDown6 at 5, entering 3
+                ' Zero is always accepted. A non-zero value below NUD_Alert2 is replaced by
+                ' the last accepted value. For example, with NUD_Alert2 at 5, entering 3
                 ' restores the previous value, while 0 or 7 is kept and stored.
-                If NumericUpDown03.Value <> 0 AndAlso NumericUpDown03.Value < NumericUpDown6.Value Then
-                    NumericUpDown03.Value = _decimalCount
+                If NUD_Alert3.Value <> 0 AndAlso NUD_Alert3.Value < NUD_Alert2.Value Then
+                    NUD_Alert3.Value = _decimalCount
                 Else
-                    _decimalCount = NumericUpDown03.Value
+                    _decimalCount = NUD_Alert3.Value
                 End If
 
             End If
@@ -76,7 +76,7 @@ Partial Public Class SelectAccountForm
         NUD_KeyEnterToTab(e)
     End Sub
     Private Sub OnAlert3Enter(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(NumericUpDown03, BddMod.FormType.Modify)
+        NUD_Select(NUD_Alert3, BddMod.FormType.Modify)
     End Sub
     Private Sub OnCardKeyEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         CB_KeyEnterToTab(e)

@@ -90,7 +90,7 @@ Partial Class SelectAccountForm
         Me.TextBox4 = New System.Windows.Forms.TextBox
         Me.Label19 = New System.Windows.Forms.Label
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
-        Me.NumericUpDown6 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_Alert2 = New System.Windows.Forms.NumericUpDown
         Me.Label24 = New System.Windows.Forms.Label
         Me.Label21 = New System.Windows.Forms.Label
         Me.Label25 = New System.Windows.Forms.Label
@@ -98,9 +98,9 @@ Partial Class SelectAccountForm
         Me.PictureBox2 = New System.Windows.Forms.PictureBox
         Me.PictureBox3 = New System.Windows.Forms.PictureBox
         Me.Label23 = New System.Windows.Forms.Label
-        Me.NumericUpDown01 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_Alert1 = New System.Windows.Forms.NumericUpDown
         Me.Label02 = New System.Windows.Forms.Label
-        Me.NumericUpDown03 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_Alert3 = New System.Windows.Forms.NumericUpDown
         Me.Label04 = New System.Windows.Forms.Label
         Me.PictureBox05 = New System.Windows.Forms.PictureBox
         Me.TabPage06 = New System.Windows.Forms.TabPage
@@ -138,10 +138,10 @@ Partial Class SelectAccountForm
         Me.Label72 = New System.Windows.Forms.Label
         Me.Label73 = New System.Windows.Forms.Label
         Me.Label36 = New System.Windows.Forms.Label
-        Me.NumericUpDown37 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_NbDecimalDisplay = New System.Windows.Forms.NumericUpDown
         Me.Label38 = New System.Windows.Forms.Label
         Me.Label39 = New System.Windows.Forms.Label
-        Me.NumericUpDown40 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_NbDecimalMax = New System.Windows.Forms.NumericUpDown
         Me.TabPage50 = New System.Windows.Forms.TabPage
         Me.DGV_CheckBook = New System.Windows.Forms.DataGridView
         Me.DataGridViewCheckBoxColumn60 = New System.Windows.Forms.DataGridViewCheckBoxColumn
@@ -197,12 +197,12 @@ Partial Class SelectAccountForm
         Me.GroupBox1.SuspendLayout()
         Me.TabPage7.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
-        CType(Me.NumericUpDown6, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_Alert2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.NumericUpDown01, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.NumericUpDown03, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_Alert1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox05, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage06.SuspendLayout()
         CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -213,8 +213,8 @@ Partial Class SelectAccountForm
         Me.TabPage30.SuspendLayout()
         Me.ToolStrip31.SuspendLayout()
         Me.TabPage35.SuspendLayout()
-        CType(Me.NumericUpDown37, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.NumericUpDown40, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_NbDecimalDisplay, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_NbDecimalMax, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage50.SuspendLayout()
         CType(Me.DGV_CheckBook, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ContextMenuStrip55.SuspendLayout()
@@ -1103,7 +1103,7 @@ Partial Class SelectAccountForm
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 89.0!))
-        Me.TableLayoutPanel1.Controls.Add(Me.NumericUpDown6, 6, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.NUD_Alert2, 6, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Label24, 5, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Label21, 3, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Label25, 1, 0)
@@ -1111,9 +1111,9 @@ Partial Class SelectAccountForm
         Me.TableLayoutPanel1.Controls.Add(Me.PictureBox2, 4, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.PictureBox3, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Label23, 7, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.NumericUpDown01, 2, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.NUD_Alert1, 2, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Label02, 9, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.NumericUpDown03, 10, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.NUD_Alert3, 10, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Label04, 11, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.PictureBox05, 12, 0)
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(6, 27)
@@ -1123,19 +1123,19 @@ Partial Class SelectAccountForm
         Me.TableLayoutPanel1.Size = New System.Drawing.Size(489, 22)
         Me.TableLayoutPanel1.TabIndex = 0
         '
-        'NumericUpDown6
+        'NUD_Alert2
         '
-        Me.NumericUpDown6.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.NumericUpDown6.Increment = New Decimal(New Integer() {100, 0, 0, 0})
-        Me.NumericUpDown6.Location = New System.Drawing.Point(195, 0)
-        Me.NumericUpDown6.Margin = New System.Windows.Forms.Padding(0)
-        Me.NumericUpDown6.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
-        Me.NumericUpDown6.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
-        Me.NumericUpDown6.Name = "NumericUpDown_Information_AccountBalancePartiallyNegativeGreenTarget"
-        Me.NumericUpDown6.Size = New System.Drawing.Size(95, 20)
-        Me.NumericUpDown6.TabIndex = 8
-        Me.NumericUpDown6.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.NumericUpDown6.ThousandsSeparator = True
+        Me.NUD_Alert2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.NUD_Alert2.Increment = New Decimal(New Integer() {100, 0, 0, 0})
+        Me.NUD_Alert2.Location = New System.Drawing.Point(195, 0)
+        Me.NUD_Alert2.Margin = New System.Windows.Forms.Padding(0)
+        Me.NUD_Alert2.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
+        Me.NUD_Alert2.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
+        Me.NUD_Alert2.Name = "NumericUpDown_Information_AccountBalancePartiallyNegativeGreenTarget"
+        Me.NUD_Alert2.Size = New System.Drawing.Size(95, 20)
+        Me.NUD_Alert2.TabIndex = 8
+        Me.NUD_Alert2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_Alert2.ThousandsSeparator = True
         '
         'Label24
         '
@@ -1211,19 +1211,19 @@ Partial Class SelectAccountForm
         Me.Label23.Text = "-"
         Me.Label23.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'NumericUpDown01
+        'NUD_Alert1
         '
-        Me.NumericUpDown01.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.NumericUpDown01.Increment = New Decimal(New Integer() {100, 0, 0, 0})
-        Me.NumericUpDown01.Location = New System.Drawing.Point(40, 0)
-        Me.NumericUpDown01.Margin = New System.Windows.Forms.Padding(0)
-        Me.NumericUpDown01.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
-        Me.NumericUpDown01.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
-        Me.NumericUpDown01.Name = "NumericUpDown_Information_AccountBalanceTotallyPositiveGreenTarget"
-        Me.NumericUpDown01.Size = New System.Drawing.Size(95, 20)
-        Me.NumericUpDown01.TabIndex = 4
-        Me.NumericUpDown01.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.NumericUpDown01.ThousandsSeparator = True
+        Me.NUD_Alert1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.NUD_Alert1.Increment = New Decimal(New Integer() {100, 0, 0, 0})
+        Me.NUD_Alert1.Location = New System.Drawing.Point(40, 0)
+        Me.NUD_Alert1.Margin = New System.Windows.Forms.Padding(0)
+        Me.NUD_Alert1.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
+        Me.NUD_Alert1.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
+        Me.NUD_Alert1.Name = "NumericUpDown_Information_AccountBalanceTotallyPositiveGreenTarget"
+        Me.NUD_Alert1.Size = New System.Drawing.Size(95, 20)
+        Me.NUD_Alert1.TabIndex = 4
+        Me.NUD_Alert1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_Alert1.ThousandsSeparator = True
         '
         'Label02
         '
@@ -1236,19 +1236,19 @@ Partial Class SelectAccountForm
         Me.Label02.Text = "-"
         Me.Label02.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'NumericUpDown03
+        'NUD_Alert3
         '
-        Me.NumericUpDown03.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.NumericUpDown03.Increment = New Decimal(New Integer() {100, 0, 0, 0})
-        Me.NumericUpDown03.Location = New System.Drawing.Point(350, 0)
-        Me.NumericUpDown03.Margin = New System.Windows.Forms.Padding(0)
-        Me.NumericUpDown03.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
-        Me.NumericUpDown03.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
-        Me.NumericUpDown03.Name = "NumericUpDown_Information_AccountBalanceTotallyNegativeRedTarget"
-        Me.NumericUpDown03.Size = New System.Drawing.Size(95, 20)
-        Me.NumericUpDown03.TabIndex = 12
-        Me.NumericUpDown03.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.NumericUpDown03.ThousandsSeparator = True
+        Me.NUD_Alert3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.NUD_Alert3.Increment = New Decimal(New Integer() {100, 0, 0, 0})
+        Me.NUD_Alert3.Location = New System.Drawing.Point(350, 0)
+        Me.NUD_Alert3.Margin = New System.Windows.Forms.Padding(0)
+        Me.NUD_Alert3.Maximum = New Decimal(New Integer() {1000000, 0, 0, 0})
+        Me.NUD_Alert3.Minimum = New Decimal(New Integer() {1000000, 0, 0, -2147483648})
+        Me.NUD_Alert3.Name = "NumericUpDown_Information_AccountBalanceTotallyNegativeRedTarget"
+        Me.NUD_Alert3.Size = New System.Drawing.Size(95, 20)
+        Me.NUD_Alert3.TabIndex = 12
+        Me.NUD_Alert3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_Alert3.ThousandsSeparator = True
         '
         'Label04
         '
@@ -1643,10 +1643,10 @@ Partial Class SelectAccountForm
         Me.TabPage35.Controls.Add(Me.Label72)
         Me.TabPage35.Controls.Add(Me.Label73)
         Me.TabPage35.Controls.Add(Me.Label36)
-        Me.TabPage35.Controls.Add(Me.NumericUpDown37)
+        Me.TabPage35.Controls.Add(Me.NUD_NbDecimalDisplay)
         Me.TabPage35.Controls.Add(Me.Label38)
         Me.TabPage35.Controls.Add(Me.Label39)
-        Me.TabPage35.Controls.Add(Me.NumericUpDown40)
+        Me.TabPage35.Controls.Add(Me.NUD_NbDecimalMax)
         Me.HelpProvider1.SetHelpKeyword(Me.TabPage35, "TabPage35")
         Me.HelpProvider1.SetHelpNavigator(Me.TabPage35, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TabPage35.Location = New System.Drawing.Point(4, 5)
@@ -1704,16 +1704,16 @@ Partial Class SelectAccountForm
         Me.Label36.Text = "Seuls inclure les évènements acienne que"
         Me.Label36.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'NumericUpDown37
+        'NUD_NbDecimalDisplay
         '
-        Me.NumericUpDown37.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown37.Location = New System.Drawing.Point(430, 57)
-        Me.NumericUpDown37.Maximum = New Decimal(New Integer() {6, 0, 0, 0})
-        Me.NumericUpDown37.Name = "NumericUpDown_History_Number"
-        Me.NumericUpDown37.Size = New System.Drawing.Size(66, 20)
-        Me.NumericUpDown37.TabIndex = 5
-        Me.NumericUpDown37.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.NumericUpDown37.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NUD_NbDecimalDisplay.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NUD_NbDecimalDisplay.Location = New System.Drawing.Point(430, 57)
+        Me.NUD_NbDecimalDisplay.Maximum = New Decimal(New Integer() {6, 0, 0, 0})
+        Me.NUD_NbDecimalDisplay.Name = "NumericUpDown_History_Number"
+        Me.NUD_NbDecimalDisplay.Size = New System.Drawing.Size(66, 20)
+        Me.NUD_NbDecimalDisplay.TabIndex = 5
+        Me.NUD_NbDecimalDisplay.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_NbDecimalDisplay.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'Label38
         '
@@ -1739,16 +1739,16 @@ Partial Class SelectAccountForm
         Me.Label39.Text = "Saisie de valeur"
         Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'NumericUpDown40
+        'NUD_NbDecimalMax
         '
-        Me.NumericUpDown40.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown40.Location = New System.Drawing.Point(430, 29)
-        Me.NumericUpDown40.Maximum = New Decimal(New Integer() {6, 0, 0, 0})
-        Me.NumericUpDown40.Name = "NumericUpDown_Information_MaxDigits"
-        Me.NumericUpDown40.Size = New System.Drawing.Size(66, 20)
-        Me.NumericUpDown40.TabIndex = 3
-        Me.NumericUpDown40.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.NumericUpDown40.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NUD_NbDecimalMax.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NUD_NbDecimalMax.Location = New System.Drawing.Point(430, 29)
+        Me.NUD_NbDecimalMax.Maximum = New Decimal(New Integer() {6, 0, 0, 0})
+        Me.NUD_NbDecimalMax.Name = "NumericUpDown_Information_MaxDigits"
+        Me.NUD_NbDecimalMax.Size = New System.Drawing.Size(66, 20)
+        Me.NUD_NbDecimalMax.TabIndex = 3
+        Me.NUD_NbDecimalMax.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_NbDecimalMax.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'TabPage50
         '
@@ -2123,12 +2123,12 @@ Partial Class SelectAccountForm
         Me.TabPage7.PerformLayout()
         Me.TableLayoutPanel1.ResumeLayout(False)
         Me.TableLayoutPanel1.PerformLayout()
-        CType(Me.NumericUpDown6, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_Alert2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.NumericUpDown01, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.NumericUpDown03, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_Alert1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox05, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage06.ResumeLayout(False)
         CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).EndInit()
@@ -2143,8 +2143,8 @@ Partial Class SelectAccountForm
         Me.ToolStrip31.PerformLayout()
         Me.TabPage35.ResumeLayout(False)
         Me.TabPage35.PerformLayout()
-        CType(Me.NumericUpDown37, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.NumericUpDown40, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_NbDecimalDisplay, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_NbDecimalMax, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage50.ResumeLayout(False)
         CType(Me.DGV_CheckBook, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ContextMenuStrip55.ResumeLayout(False)
@@ -2241,7 +2241,7 @@ Partial Class SelectAccountForm
     Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
     Friend WithEvents Label19 As System.Windows.Forms.Label
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents NumericUpDown6 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_Alert2 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label24 As System.Windows.Forms.Label
     Friend WithEvents Label21 As System.Windows.Forms.Label
     Friend WithEvents Label25 As System.Windows.Forms.Label
@@ -2249,9 +2249,9 @@ Partial Class SelectAccountForm
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
     Friend WithEvents Label23 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown01 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_Alert1 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label02 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown03 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_Alert3 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label04 As System.Windows.Forms.Label
     Friend WithEvents PictureBox05 As System.Windows.Forms.PictureBox
     Friend WithEvents TabPage06 As System.Windows.Forms.TabPage
@@ -2289,10 +2289,10 @@ Partial Class SelectAccountForm
     Friend WithEvents Label72 As System.Windows.Forms.Label
     Friend WithEvents Label73 As System.Windows.Forms.Label
     Friend WithEvents Label36 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown37 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_NbDecimalDisplay As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label38 As System.Windows.Forms.Label
     Friend WithEvents Label39 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown40 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_NbDecimalMax As System.Windows.Forms.NumericUpDown
     Friend WithEvents TabPage50 As System.Windows.Forms.TabPage
     Friend WithEvents DGV_CheckBook As System.Windows.Forms.DataGridView
     Friend WithEvents DataGridViewCheckBoxColumn60 As System.Windows.Forms.DataGridViewCheckBoxColumn

@@ -226,9 +226,9 @@ Partial Public Class SelectAccountForm
                         ' 20.
                         e.Value = (CDec(BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows(e.RowIndex).Item(StringLookup.ao(1398021343))) / 100).ToString(StringLookup.ao(1398021321))
                     Case Me.DataGridViewTextBoxColumn70.Index
-                        ' NumericUpDown40 and NumericUpDown37 are passed as formatting settings,
+                        ' NUD_NbDecimalMax and NUD_NbDecimalDisplay are passed as formatting settings,
                         ' so changing them changes how amounts appear.
-                        e.Value = BddMod.FormatNumber_Transaction(CDec(BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows(e.RowIndex).Item(StringLookup.ao(1398021367))), CInt(Me.NumericUpDown40.Value), CInt(Me.NumericUpDown37.Value), True, False)
+                        e.Value = BddMod.FormatNumber_Transaction(CDec(BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows(e.RowIndex).Item(StringLookup.ao(1398021367))), CInt(Me.NUD_NbDecimalMax.Value), CInt(Me.NUD_NbDecimalDisplay.Value), True, False)
                 End Select
             End If
         Catch ex As Exception

@@ -123,10 +123,10 @@ Partial Public Class SelectAccountForm
             frm.Label15.Text = oRM.GetString(StringLookup.ao(1398023579))
             frm.CB_Notification.Text = oRM.GetString(StringLookup.ao(1398023562))
 
-            oTT.SetToolTip(frm.NumericUpDown01, oRM.GetString(StringLookup.ao(1398023591)))
-            oTT.SetToolTip(frm.NumericUpDown6, oRM.GetString(StringLookup.ao(1398023258)))
+            oTT.SetToolTip(frm.NUD_Alert1, oRM.GetString(StringLookup.ao(1398023591)))
+            oTT.SetToolTip(frm.NUD_Alert2, oRM.GetString(StringLookup.ao(1398023258)))
 
-            oTT.SetToolTip(frm.NumericUpDown03, oRM.GetString(StringLookup.ao(1398023281)))
+            oTT.SetToolTip(frm.NUD_Alert3, oRM.GetString(StringLookup.ao(1398023281)))
 
             frm.Label13.Text = oRM.GetString(StringLookup.ao(1398023268))
             frm.Label14.Text = oRM.GetString(StringLookup.ao(1398023198))

@@ -13,7 +13,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericFormatOnChange(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -166,8 +166,8 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericFormatOnChangeTwo(ByVal sender As Object, ByVal e As EventArgs)
 
-        ' Unlike the amount fields, this one always uses 2 and 2, whatever NumericUpDown40 and
-        ' NumericUpDown37 hold.
+        ' Unlike the amount fields, this one always uses 2 and 2, whatever NUD_NbDecimalMax and
+        ' NUD_NbDecimalDisplay hold.
         Call NUD_Format_Transaction(NumericUpDown2, 2, 2, AccountVariable.bGlobalInProgress)
 
     End Sub
@@ -192,7 +192,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericFormatOnChangeThree(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -234,7 +234,7 @@ Partial Public Class SelectAccountForm
             ' January plus 1 month gives the end of February.
             dEndDate = DateTimePicker2.Value.AddMonths(Convert.ToInt32(NumericUpDown3.Value))
 
-            oMsg.ShowDialog(oRM.GetString("msg_InterestMaxValue") & " " & dEndDate.ToShortDateString() & " = " & FormatNumber_Transaction(Get_InterestAccountToTerm(Convert.ToInt32(NumericUpDown40.Value), NumericUpDown4.Value, Convert.ToInt32(NumericUpDown3.Value), NumericUpDown2.Value), Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & CB_Currency.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            oMsg.ShowDialog(oRM.GetString("msg_InterestMaxValue") & " " & dEndDate.ToShortDateString() & " = " & FormatNumber_Transaction(Get_InterestAccountToTerm(Convert.ToInt32(NUD_NbDecimalMax.Value), NumericUpDown4.Value, Convert.ToInt32(NumericUpDown3.Value), NumericUpDown2.Value), Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), True, False) & SpaceEx(3) & CB_Currency.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch oExcept As Exception
 
@@ -252,7 +252,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericFormatOnChangeFour(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -540,7 +540,7 @@ Partial Public Class SelectAccountForm
 
                 ' dcInterestAmount is passed in here and read back for the first figure of the
                 ' message below.
-                sInterestAmount = FormatNumber_Transaction(Get_InterestAccountByPeriod(iIdCurrency, _accountId, Convert.ToInt32(NumericUpDown40.Value), CType(ComboBox3.SelectedValue, APaidValuePeriod), CType(ComboBox4.SelectedValue, APaidPaymentDate), CultureInfo.CurrentCulture, bLoadingGesFine, dEndDate, dcInterestAmount), Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False)
+                sInterestAmount = FormatNumber_Transaction(Get_InterestAccountByPeriod(iIdCurrency, _accountId, Convert.ToInt32(NUD_NbDecimalMax.Value), CType(ComboBox3.SelectedValue, APaidValuePeriod), CType(ComboBox4.SelectedValue, APaidPaymentDate), CultureInfo.CurrentCulture, bLoadingGesFine, dEndDate, dcInterestAmount), Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), True, False)
 
                 sAdditionalLine = String.Empty
 
@@ -562,7 +562,7 @@ Partial Public Class SelectAccountForm
 
                 End Select
 
-                oMsg.ShowDialog(oRM.GetString("msg_InterestMaxDate") & " " & FormatNumber_Transaction(dcInterestAmount, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), True, False) & SpaceEx(3) & CB_Currency.SelectedItem.ToString() & System.Environment.NewLine & System.Environment.NewLine & sAdditionalLine & " " & sInterestAmount & SpaceEx(3) & CB_Currency.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+                oMsg.ShowDialog(oRM.GetString("msg_InterestMaxDate") & " " & FormatNumber_Transaction(dcInterestAmount, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), True, False) & SpaceEx(3) & CB_Currency.SelectedItem.ToString() & System.Environment.NewLine & System.Environment.NewLine & sAdditionalLine & " " & sInterestAmount & SpaceEx(3) & CB_Currency.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             Else
 
@@ -604,17 +604,17 @@ Partial Public Class SelectAccountForm
 
                 ' Formatted with 0 and 0. Convert.ToInt32 below rounds any fraction to the nearest
                 ' even integer.
-                Call NUD_Format_Transaction(NumericUpDown01, 0, 0, AccountVariable.bGlobalInProgress)
+                Call NUD_Format_Transaction(NUD_Alert1, 0, 0, AccountVariable.bGlobalInProgress)
 
                 ' The first alert may not exceed the second. An out-of-range value goes back to
                 ' the last accepted one; otherwise it becomes the new fallback.
-                If NumericUpDown01.Value > NumericUpDown6.Value Then
+                If NUD_Alert1.Value > NUD_Alert2.Value Then
 
-                    NumericUpDown01.Value = _initialAlert1
+                    NUD_Alert1.Value = _initialAlert1
 
                 Else
 
-                    _initialAlert1 = Convert.ToInt32(NumericUpDown01.Value)
+                    _initialAlert1 = Convert.ToInt32(NUD_Alert1.Value)
 
                 End If
 
@@ -642,7 +642,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeSix(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(NumericUpDown01, FormType.Credit)
+        Call NUD_Select(NUD_Alert1, FormType.Credit)
 
     End Sub
 
@@ -652,18 +652,18 @@ Partial Public Class SelectAccountForm
 
             If Not AccountVariable.bGlobalInProgress Then
 
-                Call NUD_Format_Transaction(NumericUpDown6, 0, 0, AccountVariable.bGlobalInProgress)
+                Call NUD_Format_Transaction(NUD_Alert2, 0, 0, AccountVariable.bGlobalInProgress)
 
-                ' The second alert must be at least the first and, when NumericUpDown03 is
+                ' The second alert must be at least the first and, when NUD_Alert3 is
                 ' non-zero, at most that value; 0 means no upper limit. With the first alert at 10
                 ' and a limit of 50, 40 is kept and 60 is reverted.
-                If NumericUpDown6.Value < NumericUpDown01.Value OrElse (NumericUpDown03.Value <> 0 AndAlso (NumericUpDown03.Value < NumericUpDown6.Value)) Then
+                If NUD_Alert2.Value < NUD_Alert1.Value OrElse (NUD_Alert3.Value <> 0 AndAlso (NUD_Alert3.Value < NUD_Alert2.Value)) Then
 
-                    NumericUpDown6.Value = _initialAlert2
+                    NUD_Alert2.Value = _initialAlert2
 
                 Else
 
-                    _initialAlert2 = Convert.ToInt32(NumericUpDown6.Value)
+                    _initialAlert2 = Convert.ToInt32(NUD_Alert2.Value)
 
                 End If
 

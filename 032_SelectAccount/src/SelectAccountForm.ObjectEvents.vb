@@ -138,13 +138,13 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnSecondNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        BddMod.NUD_Select(NumericUpDown40, BddMod.FormType.FormUpdate)
+        BddMod.NUD_Select(NUD_NbDecimalMax, BddMod.FormType.FormUpdate)
 
     End Sub
 
     Private Sub OnThirdNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        BddMod.NUD_Select(NumericUpDown37, BddMod.FormType.FormUpdate)
+        BddMod.NUD_Select(NUD_NbDecimalDisplay, BddMod.FormType.FormUpdate)
 
     End Sub
 
@@ -167,15 +167,15 @@ Partial Public Class SelectAccountForm
     End Sub
 
     ''' <summary>
-    ''' NumericUpDown40 and NumericUpDown37 supply the two format parameters for all three
+    ''' NUD_NbDecimalMax and NUD_NbDecimalDisplay supply the two format parameters for all three
     ''' transaction number controls. Convert.ToInt32 rounds a decimal Value half to even, so 2.5
     ''' becomes 2 and 3.5 becomes 4. A value outside the Int32 range throws here, and nothing in
     ''' this handler catches it.
     ''' </summary>
     Private Sub OnFormatAllTransactions(ByVal sender As Object, ByVal e As System.EventArgs)
-        BddMod.NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
     End Sub
 
     ''' <summary>
@@ -183,9 +183,9 @@ Partial Public Class SelectAccountForm
     ''' in both.
     ''' </summary>
     Private Sub OnRefreshTransactionFormats(ByVal sender As Object, ByVal e As System.EventArgs)
-        BddMod.NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NumericUpDown40.Value), Convert.ToInt32(NumericUpDown37.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
     End Sub
 
 #End Region

@@ -289,8 +289,8 @@ Partial Public Class SelectAccountForm
 
                             ' The UPDATE overwrites every column, including the NULL type fields
                             ' set above.
-                            stSQL = ("Update Account Set DesHolderCrypted='" & stName & "',IdCurrent=" & Convert.ToInt32(Me.NumericUpDown40.Value) & _
-                                   ",AlertLow=" & Convert.ToInt32(Me.NumericUpDown37.Value) & ",TauxAverageIn=" & Convert.ToInt32(Me.NumericUpDown15.Value) & _
+                            stSQL = ("Update Account Set DesHolderCrypted='" & stName & "',IdCurrent=" & Convert.ToInt32(Me.NUD_NbDecimalMax.Value) & _
+                                   ",AlertLow=" & Convert.ToInt32(Me.NUD_NbDecimalDisplay.Value) & ",TauxAverageIn=" & Convert.ToInt32(Me.NumericUpDown15.Value) & _
                                    ",DefaultMethodCheck=" & CInt(Me.ComboBox08.SelectedValue) & ",DefaultProfil=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox12.Checked) & _
                                    ",DefaultPeriodicity=" & CInt(Me.CheckBox44.Checked) & ",Visible=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
                                    ",DesCurrencyCrypted=" & stCurrency & ",IdHolder=" & stConnect & ",DesOverDraftCrypted=" & stOverdraft & _
@@ -299,8 +299,8 @@ Partial Public Class SelectAccountForm
                                    ",DateKey=" & stDateKey & ",DateRef=" & stDateRef & ",ValueCalendar=" & stValueCalendar & _
                                    ",ValuePeriod=" & stValuePeriod & ",PaymentDate=" & stPaymentDate & _
                                    ",IdCurrentAssociated=" & stIdCurrentAssociated & ",IdLinked=" & stIdLinked & _
-                                   ",Sit='" & Me.CB_Currency.SelectedItem.ToString & "',LimitGraph=" & Convert.ToInt32(Me.NumericUpDown01.Value) & _
-                                   ",NumberCOutstanding=" & Convert.ToInt32(Me.NumericUpDown6.Value) & ",DefaultValue=" & Convert.ToInt32(Me.NumericUpDown03.Value) & _
+                                   ",Sit='" & Me.CB_Currency.SelectedItem.ToString & "',LimitGraph=" & Convert.ToInt32(Me.NUD_Alert1.Value) & _
+                                   ",NumberCOutstanding=" & Convert.ToInt32(Me.NUD_Alert2.Value) & ",DefaultValue=" & Convert.ToInt32(Me.NUD_Alert3.Value) & _
                                    ",AlertEnabled=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_Notification.Checked) & ",FAccountCrypted=" & stFolderfile & _
                                    ",Description=" & stDescription & " Where IdAccount=" & _accountId & ";")
 
@@ -383,7 +383,7 @@ Partial Public Class SelectAccountForm
                             ' This is the last statement in the batch and has no trailing
                             ' semicolon. Anything appended after it must add a ";" first. The row
                             ' stores today's date with Period1..Period6 set to 1..6.
-                            If _originalAlert1 <> CInt(Me.NumericUpDown01.Value) OrElse _displayMonths <> CInt(Me.NumericUpDown6.Value) OrElse _maxDecimals <> CInt(Me.NumericUpDown03.Value) Then
+                            If _originalAlert1 <> CInt(Me.NUD_Alert1.Value) OrElse _displayMonths <> CInt(Me.NUD_Alert2.Value) OrElse _maxDecimals <> CInt(Me.NUD_Alert3.Value) Then
                                 stSQL = String.Concat(stSQL, Environment.NewLine, "INSERT INTO Account_PeriodicDate(IdAccount, DateDate, Period1, Period2, Period3, Period4, Period5, Period6) VALUES (", _
                                     _accountId, ", '", GesFineBdd.BddMod.FormatDate_DateToBdd(Date.Today), _
                                     "', ", 1, ",", 2, ",", 3, ",", 4, ",", 5, ",", 6, ")")
@@ -430,11 +430,11 @@ Partial Public Class SelectAccountForm
                             stSQL = ("Insert into Account (DesHolderCrypted,IdCurrent,AlertLow,TauxAverageIn,DefaultMethodCheck,DefaultProfil,DefaultPeriodicity,Visible," & _
                                     "Sit,LimitGraph,NumberCOutstanding,DefaultValue,AlertEnabled,IdKind,Kind,ValueDate,DateKey,DateRef,ValueCalendar,ValuePeriod,PaymentDate," & _
                                     "IdCurrentAssociated,IdLinked,IdHolder,DesOverDraftCrypted,DesCashCrypted,FAccountCrypted,DesCurrencyCrypted,Description) Values('" & _
-                                    stName & "'," & Convert.ToInt32(Me.NumericUpDown40.Value) & "," & Convert.ToInt32(Me.NumericUpDown37.Value) & _
+                                    stName & "'," & Convert.ToInt32(Me.NUD_NbDecimalMax.Value) & "," & Convert.ToInt32(Me.NUD_NbDecimalDisplay.Value) & _
                                     "," & Convert.ToInt32(Me.NumericUpDown15.Value) & "," & CInt(Me.ComboBox08.SelectedValue) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox12.Checked) & _
                                     "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox44.Checked) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
-                                    ",'" & Me.CB_Currency.SelectedItem.ToString & "'," & Convert.ToInt32(Me.NumericUpDown01.Value) & _
-                                    "," & Convert.ToInt32(Me.NumericUpDown6.Value) & "," & Convert.ToInt32(Me.NumericUpDown03.Value) & _
+                                    ",'" & Me.CB_Currency.SelectedItem.ToString & "'," & Convert.ToInt32(Me.NUD_Alert1.Value) & _
+                                    "," & Convert.ToInt32(Me.NUD_Alert2.Value) & "," & Convert.ToInt32(Me.NUD_Alert3.Value) & _
                                     "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_Notification.Checked) & "," & CInt(Me.CB_Kind.SelectedValue) & _
                                     "," & stKind & "," & stValueDate & _
                                     "," & stDateKey & "," & stDateRef & "," & stValueCalendar & "," & stValuePeriod & _
@@ -730,7 +730,7 @@ Partial Public Class SelectAccountForm
                         If Me.CheckBox1.Checked = False Then
                             If Me.RadioButton1.Checked = True Then
 
-                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.DateTimePicker2.Value.Date, Me.NumericUpDown4.Value, Convert.ToInt32(Me.NumericUpDown3.Value), Me.NumericUpDown2.Value, False)
+                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.DateTimePicker2.Value.Date, Me.NumericUpDown4.Value, Convert.ToInt32(Me.NumericUpDown3.Value), Me.NumericUpDown2.Value, False)
 
                             End If
                             If Me.RadioButton2.Checked Then
@@ -741,9 +741,9 @@ Partial Public Class SelectAccountForm
                                 ' one starts from today.
                                 If eFormType = GesFineBdd.BddMod.FormType.Add Then
 
-                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.ComboBox3.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.ComboBox4.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Me.DateTimePicker3.Value, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
+                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.ComboBox3.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.ComboBox4.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Me.DateTimePicker3.Value, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
                                 Else
-                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NumericUpDown40.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.ComboBox3.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.ComboBox4.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Date.Today, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
+                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.ComboBox3.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.ComboBox4.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Date.Today, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
 
                                 End If
 

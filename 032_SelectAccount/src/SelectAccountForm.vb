@@ -76,7 +76,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents TB_BIC As System.Windows.Forms.TextBox
     Friend WithEvents L_Alert As System.Windows.Forms.Label
     Friend WithEvents TLP_Alert As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents NUD_Alert2 As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_Alert3 As System.Windows.Forms.Label
     Friend WithEvents L_Alert2 As System.Windows.Forms.Label
     Friend WithEvents L_Alert1 As System.Windows.Forms.Label
@@ -84,9 +83,7 @@ Partial Public Class SelectAccountForm
     Friend WithEvents PB_Med1 As System.Windows.Forms.PictureBox
     Friend WithEvents PB_Inf As System.Windows.Forms.PictureBox
     Friend WithEvents L_Alert4 As System.Windows.Forms.Label
-    Friend WithEvents NUD_Alert1 As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_Alert5 As System.Windows.Forms.Label
-    Friend WithEvents NUD_Alert3 As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_Alert6 As System.Windows.Forms.Label
     Friend WithEvents PB_Sup As System.Windows.Forms.PictureBox
     Friend WithEvents TP_Transaction As System.Windows.Forms.TabPage
@@ -119,10 +116,8 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Btn_HolderDelete As System.Windows.Forms.ToolStripButton
     Friend WithEvents TP_Advanced As System.Windows.Forms.TabPage
     Friend WithEvents L_NbDecimalDisplay As System.Windows.Forms.Label
-    Friend WithEvents NUD_NbDecimalDisplay As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_Precision As System.Windows.Forms.Label
     Friend WithEvents L_NbDecimalMax As System.Windows.Forms.Label
-    Friend WithEvents NUD_NbDecimalMax As System.Windows.Forms.NumericUpDown
     Friend WithEvents OK As System.Windows.Forms.Button
     Friend WithEvents Cancel As System.Windows.Forms.Button
     Friend WithEvents CB_CheckPointed As System.Windows.Forms.CheckBox

@@ -87,18 +87,18 @@ Partial Public Class SelectAccountForm
                 AddHandler TextBox3.KeyPress, AddressOf TextBoxKeyEnterToTabFour
                 AddHandler MaskedTextBox1.KeyPress, AddressOf TextBoxKeyEnterToTabFive
                 AddHandler TextBox4.KeyPress, AddressOf TextBoxKeyEnterToTabSix
-                AddHandler NumericUpDown01().ValueChanged, AddressOf NumericFormatOnChangeFive
-                AddHandler NumericUpDown01().KeyPress, AddressOf NumericKeyDecimalSeparatorFive
-                AddHandler NumericUpDown01().KeyDown, AddressOf NumericKeyEnterToTabSix
-                AddHandler NumericUpDown01().Enter, AddressOf NumericSelectFormTypeSix
-                AddHandler NumericUpDown6.ValueChanged, AddressOf NumericFormatOnChangeSix
-                AddHandler NumericUpDown6.KeyPress, AddressOf OnAlert2KeyDecimalSeparator
-                AddHandler NumericUpDown6.KeyDown, AddressOf OnAlert2KeyEnterToTab
-                AddHandler NumericUpDown6.Enter, AddressOf OnAlert2Enter
-                AddHandler NumericUpDown03().ValueChanged, AddressOf OnAlert3ValueChanged
-                AddHandler NumericUpDown03().KeyPress, AddressOf OnAlert3KeyDecimalSeparator
-                AddHandler NumericUpDown03().KeyDown, AddressOf OnAlert3KeyEnterToTab
-                AddHandler NumericUpDown03().Enter, AddressOf OnAlert3Enter
+                AddHandler NUD_Alert1().ValueChanged, AddressOf NumericFormatOnChangeFive
+                AddHandler NUD_Alert1().KeyPress, AddressOf NumericKeyDecimalSeparatorFive
+                AddHandler NUD_Alert1().KeyDown, AddressOf NumericKeyEnterToTabSix
+                AddHandler NUD_Alert1().Enter, AddressOf NumericSelectFormTypeSix
+                AddHandler NUD_Alert2.ValueChanged, AddressOf NumericFormatOnChangeSix
+                AddHandler NUD_Alert2.KeyPress, AddressOf OnAlert2KeyDecimalSeparator
+                AddHandler NUD_Alert2.KeyDown, AddressOf OnAlert2KeyEnterToTab
+                AddHandler NUD_Alert2.Enter, AddressOf OnAlert2Enter
+                AddHandler NUD_Alert3().ValueChanged, AddressOf OnAlert3ValueChanged
+                AddHandler NUD_Alert3().KeyPress, AddressOf OnAlert3KeyDecimalSeparator
+                AddHandler NUD_Alert3().KeyDown, AddressOf OnAlert3KeyEnterToTab
+                AddHandler NUD_Alert3().Enter, AddressOf OnAlert3Enter
                 AddHandler CB_Notification.KeyDown, AddressOf OnCardKeyEnterToTab
                 AddHandler ToolStripButton26().Click, AddressOf OnCardDebitModifyClicked
                 AddHandler ToolStripButton25().Click, AddressOf OnCardDebitAddClicked
@@ -151,12 +151,12 @@ Partial Public Class SelectAccountForm
                 AddHandler ComboBox08().KeyDown, AddressOf OnFourthComboKeyDown
                 AddHandler Button21().Click, AddressOf OnBrowseFolderClick
                 AddHandler TextBox19().KeyPress, AddressOf OnFirstTextKeyPress
-                AddHandler NumericUpDown40().ValueChanged, AddressOf OnFormatAllTransactions
-                AddHandler NumericUpDown40().KeyDown, AddressOf OnSecondNumericKeyDown
-                AddHandler NumericUpDown40().Enter, AddressOf OnSecondNumericEnter
-                AddHandler NumericUpDown37().ValueChanged, AddressOf OnRefreshTransactionFormats
-                AddHandler NumericUpDown37().KeyDown, AddressOf OnThirdNumericKeyDown
-                AddHandler NumericUpDown37().Enter, AddressOf OnThirdNumericEnter
+                AddHandler NUD_NbDecimalMax().ValueChanged, AddressOf OnFormatAllTransactions
+                AddHandler NUD_NbDecimalMax().KeyDown, AddressOf OnSecondNumericKeyDown
+                AddHandler NUD_NbDecimalMax().Enter, AddressOf OnSecondNumericEnter
+                AddHandler NUD_NbDecimalDisplay().ValueChanged, AddressOf OnRefreshTransactionFormats
+                AddHandler NUD_NbDecimalDisplay().KeyDown, AddressOf OnThirdNumericKeyDown
+                AddHandler NUD_NbDecimalDisplay().Enter, AddressOf OnThirdNumericEnter
                 AddHandler TextBox71().KeyPress, AddressOf OnSecondTextKeyPress
 
             End If
