@@ -90,7 +90,7 @@ Partial Public Class SelectAccountForm
                 _isAccountFormOpen = Me.CheckBox1.Checked
                 _initialAlert1 = Me.NUD_Alert1.Value
                 _initialAlert2 = Me.NUD_Alert2.Value
-                _decimalCount = Me.NUD_Alert3.Value
+                _initialAlert3 = Me.NUD_Alert3.Value
 
                 ' Notifications start on, and a new account cannot be created archived.
                 Me.CB_Notification.Checked = True
@@ -345,10 +345,10 @@ Partial Public Class SelectAccountForm
                     _isAccountFormOpen = Me.CheckBox1.Checked
                     _initialAlert1 = Me.NUD_Alert1.Value
                     _initialAlert2 = Me.NUD_Alert2.Value
-                    _decimalCount = Me.NUD_Alert3.Value
+                    _initialAlert3 = Me.NUD_Alert3.Value
                     _originalAlert1 = _initialAlert1
-                    _displayMonths = _initialAlert2
-                    _maxDecimals = _decimalCount
+                    _originalAlert2 = _initialAlert2
+                    _originalAlert3 = _initialAlert3
                     _blankValue = strAccountChanged.stDocDirectoryDecrypted
                     _paidValuePeriod = strAccountChanged.ValuePeriodByPeriod
                     _paidPaymentDate = strAccountChanged.PaymentDateByPeriod

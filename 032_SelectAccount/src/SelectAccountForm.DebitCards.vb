@@ -49,7 +49,7 @@ Partial Public Class SelectAccountForm
         Try
 
             ' While bGlobalInProgress is set, leaving the field neither reformats it nor updates
-            ' _decimalCount.
+            ' _initialAlert3.
             If AccountVariable.bGlobalInProgress = False Then
 
                 NUD_Format_Transaction(NUD_Alert3, 0, 0, AccountVariable.bGlobalInProgress)
@@ -58,9 +58,9 @@ Partial Public Class SelectAccountForm
                 ' the last accepted value. For example, with NUD_Alert2 at 5, entering 3
                 ' restores the previous value, while 0 or 7 is kept and stored.
                 If NUD_Alert3.Value <> 0 AndAlso NUD_Alert3.Value < NUD_Alert2.Value Then
-                    NUD_Alert3.Value = _decimalCount
+                    NUD_Alert3.Value = _initialAlert3
                 Else
-                    _decimalCount = NUD_Alert3.Value
+                    _initialAlert3 = NUD_Alert3.Value
                 End If
 
             End If

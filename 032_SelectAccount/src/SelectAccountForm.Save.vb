@@ -383,7 +383,7 @@ Partial Public Class SelectAccountForm
                             ' This is the last statement in the batch and has no trailing
                             ' semicolon. Anything appended after it must add a ";" first. The row
                             ' stores today's date with Period1..Period6 set to 1..6.
-                            If _originalAlert1 <> CInt(Me.NUD_Alert1.Value) OrElse _displayMonths <> CInt(Me.NUD_Alert2.Value) OrElse _maxDecimals <> CInt(Me.NUD_Alert3.Value) Then
+                            If _originalAlert1 <> CInt(Me.NUD_Alert1.Value) OrElse _originalAlert2 <> CInt(Me.NUD_Alert2.Value) OrElse _originalAlert3 <> CInt(Me.NUD_Alert3.Value) Then
                                 stSQL = String.Concat(stSQL, Environment.NewLine, "INSERT INTO Account_PeriodicDate(IdAccount, DateDate, Period1, Period2, Period3, Period4, Period5, Period6) VALUES (", _
                                     _accountId, ", '", GesFineBdd.BddMod.FormatDate_DateToBdd(Date.Today), _
                                     "', ", 1, ",", 2, ",", 3, ",", 4, ",", 5, ",", 6, ")")

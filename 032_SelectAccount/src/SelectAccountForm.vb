@@ -172,9 +172,9 @@ Partial Public Class SelectAccountForm
     Private _initialAlert1 As Integer
     Private _originalAlert1 As Integer
     Private _initialAlert2 As Integer
-    Private _displayMonths As Integer
-    Private _decimalCount As Integer
-    Private _maxDecimals As Integer
+    Private _originalAlert2 As Integer
+    Private _initialAlert3 As Integer
+    Private _originalAlert3 As Integer
     Private _paidValuePeriod As APaidValuePeriod
     Private _paidPaymentDate As APaidPaymentDate
     Private _alertCount As Integer
