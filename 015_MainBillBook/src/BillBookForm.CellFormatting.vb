@@ -26,7 +26,7 @@ Partial Public Class BillBookForm
                 vrRowView = oDataSetMain.Tables(TABLE_TC).Rows(e.RowIndex)
 
                 Select Case e.ColumnIndex
-                    Case GetDataGridViewImageColumn1().Index             'link
+                    Case GetLinkTypeColumn().Index             'link
                         Dim oImgOk As System.Drawing.Image, oImgKo As System.Drawing.Image
                         If vrRowView.Item(FIELD_TC_Link_TypeOf) IsNot DBNull.Value Then
                             Select Case CType(vrRowView.Item(FIELD_TC_Link_TypeOf), TCLinkType)
@@ -58,7 +58,7 @@ Partial Public Class BillBookForm
                             e.Value = oImgOk
                         End If
 
-                    Case GetDataGridViewImageColumn4().Index                    'category
+                    Case GetMarkerColumn().Index                    'category
                         Dim stColorCat As String = String.Empty
                         Dim stImageIndex As String = Get_stMarkerFromTC(vrRowView.Item(FIELD_TC_ID), TCorTCPorTSO.TC, stColorCat)
                         If stImageIndex <> String.Empty Then
@@ -71,7 +71,7 @@ Partial Public Class BillBookForm
                             e.Value = oIcon.ImageList_item.Images(GC_IMG_SUB_NO_SUBCAT)
                         End If
 
-                    Case GetDataGridViewTextBoxColumn9().Index                           'kind transaction
+                    Case GetKindTcColumn().Index                           'kind transaction
                         'ajout du type si virement ou prêt
                         Dim oTCType As TCType = vrRowView.Item(FIELD_TC_Type)
                         ' Only transfers and lending can get the estimated prefix.
@@ -90,7 +90,7 @@ Partial Public Class BillBookForm
                             e.Value = Get_KindTransaction(oTCType)
                         End If
 
-                    Case GetDataGridViewTextBoxColumn14().Index                              'frequency
+                    Case GetNbColumn().Index                              'frequency
                         ' The same date rule marks the schedule as ended here. Past or today
                         ' shows the ended text, and null shows the no-scheduler text.
                         If vrRowView.Item(FIELD_TC_Date_Confirmed) IsNot DBNull.Value Then
@@ -123,10 +123,10 @@ Partial Public Class BillBookForm
                             e.Value = oRM.GetString(RM_STR_Scheduler_no)
                         End If
 
-                    Case GetDataGridViewTextBoxColumn8().Index                            'omit transaction
+                    Case GetOmitTransactionColumn().Index                            'omit transaction
                         e.Value = Get_YesOrNo(vrRowView.Item(FIELD_TC_OmitTransaction))
 
-                    Case GetDataGridViewImageColumn2().Index
+                    Case GetNoteColumn().Index
                         ' A null note and an empty note both show the no-note icon.
                         If vrRowView.Item(FIELD_TC_Note) IsNot DBNull.Value AndAlso vrRowView.Item(FIELD_TC_Note).ToString <> String.Empty Then
                             e.Value = oIcon.ImageList_item.Images(GC_IMG_FILTER_DEF)
@@ -134,7 +134,7 @@ Partial Public Class BillBookForm
                             e.Value = oIcon.ImageList_item.Images(GC_IMG_SUB_NO_SUBCAT)
                         End If
 
-                    Case GetDataGridViewImageColumn5().Index    'budget planning
+                    Case GetBudgetColumn().Index    'budget planning
                         Dim rowcat As DataRow = oDataSetMain.Tables(TABLE_CAT).Rows.Find(CInt(vrRowView.Item(FIELD_TC_CategoryID)))
                         If rowcat IsNot Nothing Then
                             e.Value = oIcon.ImageList_item.Images(GC_IMG_BUD)
@@ -142,7 +142,7 @@ Partial Public Class BillBookForm
                             e.Value = oIcon.ImageList_item.Images(GC_IMG_SUB_NO_SUBCAT)
                         End If
 
-                    Case GetDataGridViewImageColumn3().Index                              'link
+                    Case GetLinkColumn().Index                              'link
                         If vrRowView.Item(FIELD_TC_LinkID) IsNot DBNull.Value AndAlso vrRowView.Item(FIELD_TC_LinkID).ToString <> String.Empty Then
                             Dim oAccountData As AccountHolder = Get_AccountData(vrRowView.Item(FIELD_TC_Account_OtherECurrencyID))
                             e.Value = Get_IconLink(oAccountData, vrRowView.Item(FIELD_TC_LinkID).ToString, True)
@@ -150,14 +150,14 @@ Partial Public Class BillBookForm
                             e.Value = oIcon.ImageList_item.Images(GC_IMG_SUB_NO_SUBCAT)
                         End If
 
-                    Case GetDataGridViewTextBoxColumn6().Index                                'date
+                    Case GetDateColumn().Index                                'date
                         e.Value = (CDate(vrRowView.Item(FIELD_TC_Date))).ToShortDateString
 
-                    Case GetDataGridViewTextBoxColumn7().Index                                         'date confirmed
+                    Case GetDateConfirmedColumn().Index                                         'date confirmed
                         If vrRowView.Item(FIELD_TC_Date_Confirmed) IsNot DBNull.Value Then
                             e.Value = (CDate(vrRowView.Item(FIELD_TC_Date_Confirmed))).ToShortDateString
                         End If
-                    Case GetDataGridViewTextBoxColumn13().Index                                                         'date dispo
+                    Case GetDateDispoColumn().Index                                                         'date dispo
                         If vrRowView.Item(FIELD_TC_Date_Dispo) IsNot DBNull.Value Then
                             Dim d_Dispo As Date = vrRowView.Item(FIELD_TC_Date_Dispo)
                             ' Date.MaxValue.Date leaves the cell blank, as a null date does.
@@ -196,10 +196,10 @@ Partial Public Class BillBookForm
                             End If
                         End If
 
-                    Case GetDataGridViewTextBoxColumn5().Index                                        'periodicity
+                    Case GetPeriodicityColumn().Index                                        'periodicity
                         e.Value = Get_KindTransactionPeriodic(vrRowView.Item(FIELD_TC_Period_Type))
 
-                    Case GetDataGridViewTextBoxColumn10().Index                                        'mode of payment
+                    Case GetPaymentModeColumn().Index                                        'mode of payment
                         If vrRowView.Item(FIELD_TC_PaymentByID) IsNot DBNull.Value Then
                             Dim rowmodepayment As DataRow = oDataSetMain.Tables(TABLE_PAYMENTBY).Rows.Find(CInt(vrRowView.Item(FIELD_TC_PaymentByID)))
                             If rowmodepayment IsNot Nothing Then
@@ -207,7 +207,7 @@ Partial Public Class BillBookForm
                             End If
                         End If
 
-                    Case GetDataGridViewTextBoxColumn11().Index                                'Category
+                    Case GetCategoryColumn().Index                                'Category
                         ' Without the main plugin the category cell stays empty.
                         Dim oPlugIn As Object = Get_Plugin(FORM_MAIN_IDENTIFIER, False)
                         If oPlugIn IsNot Nothing Then
@@ -237,12 +237,12 @@ Partial Public Class BillBookForm
                             End If
                         End If
 
-                    Case GetDataGridViewTextBoxColumn12().Index                                             'amount
+                    Case GetAmountColumn().Index                                             'amount
                         e.Value = FormatNumber_Transaction(vrRowView.Item(FIELD_TC_Amount), BillBookSetting.A_NbDecimalMax, BillBookSetting.A_NbDecimalDisplay, bEndZero:=True, bHTML:=False)
 
-                    Case GetDataGridViewCheckBoxColumn1().Index        'check
+                    Case GetCheckColumn().Index        'check
                         e.Value = vrRowView.Item(FIELD_TC_Done)
-                    Case GetDataGridViewTextBoxColumn15().Index        'ID
+                    Case GetIdColumn().Index        'ID
                         ' ToggleCheckboxValue reads this column to find the row, so it must
                         ' keep carrying FIELD_TC_ID.
                         e.Value = CInt(vrRowView.Item(FIELD_TC_ID))
@@ -264,15 +264,15 @@ Partial Public Class BillBookForm
     Private Sub ToggleCheckboxValue(sender As Object, e As DataGridViewCellValueEventArgs)
 
         Try
-            If e.RowIndex >= 0 AndAlso e.ColumnIndex = GetDataGridViewCheckBoxColumn1().Index Then
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex = GetCheckColumn().Index Then
                 Dim bDoIt As Boolean = False
                 Dim bNewValue As Boolean = CBool(e.Value)
                 ' The ID cell is filled from FIELD_TC_ID, so it is the key for both table
                 ' lookups below.
-                Dim iTC As Integer = CInt(GetDataGridView2().Rows(e.RowIndex).Cells(GetDataGridViewTextBoxColumn15().Index).Value)
+                Dim iTC As Integer = CInt(GetMainGrid().Rows(e.RowIndex).Cells(GetIdColumn().Index).Value)
                 If bNewValue Then
                     'validation d'un élément
-                    If GetDataGridView2().Rows(e.RowIndex).Cells(GetDataGridViewTextBoxColumn7().Index).Value Is Nothing OrElse CDate(GetDataGridView2().Rows(e.RowIndex).Cells(GetDataGridViewTextBoxColumn7().Index).Value) > Today Then
+                    If GetMainGrid().Rows(e.RowIndex).Cells(GetDateConfirmedColumn().Index).Value Is Nothing OrElse CDate(GetMainGrid().Rows(e.RowIndex).Cells(GetDateConfirmedColumn().Index).Value) > Today Then
                         ' The default button is No, and declining leaves bDoIt False, so
                         ' nothing is written.
                         If oMsg.ShowDialog(oRM.GetString(RM_STR_SETDONE), oRM.GetString(RM_STR_DA_SETDONE), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then bDoIt = True
@@ -325,7 +325,7 @@ Partial Public Class BillBookForm
 
         If BillBookVariable.bGlobalInProgress = False Then
             Select Case e.ColumnIndex
-                Case GetDataGridViewTextBoxColumn12().Index
+                Case GetAmountColumn().Index
                     DGVFormatting_CellForecolor(e)
             End Select
         End If

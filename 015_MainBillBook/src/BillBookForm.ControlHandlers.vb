@@ -35,29 +35,29 @@ Partial Public Class BillBookForm
                 BillBookVariable.bGlobalInProgress = True
 
                 'réinitialisations des contrôles de critères de recherche
-                ComboBox2.SelectedIndex = fp
-                cbo_Book.SelectedIndex = fp
+                MinDateComboBox.SelectedIndex = fp
+                MaxDateComboBox.SelectedIndex = fp
 
                 'rafraichissement de l'affichage des données
-                ComboBox2.Invalidate()
-                cbo_Book.Invalidate()
+                MinDateComboBox.Invalidate()
+                MaxDateComboBox.Invalidate()
 
                 ' Unchecked pickers carry no date, so the date criteria are emptied rather
                 ' than set to some date.
-                BufferedDateTimePicker2.Checked = False
-                BufferedDateTimePicker1.Checked = False
-                ComboBox6.SelectedIndex = fp
-                NumericUpDown2.Value = fp
-                bplusminus_second.SelectedIndex = fp
-                NumericUpDown1.Value = fp
+                MinDatePicker.Checked = False
+                MaxDatePicker.Checked = False
+                AmountComboBox.SelectedIndex = fp
+                AmountUpDown.Value = fp
+                AmountTwoComboBox.SelectedIndex = fp
+                AmountTwoUpDown.Value = fp
                 ' Called only after both operator combos and both numeric values are reset, so
                 ' the displayed operators match the values.
-                BddMod.Set_OperatorNUDDisplay(ComboBox6, bplusminus_second, NumericUpDown1)
+                BddMod.Set_OperatorNUDDisplay(AmountComboBox, AmountTwoComboBox, AmountTwoUpDown)
 
                 ' These two get -1 (no item selected), unlike the combos above, which go back
                 ' to index 0.
-                ComboBox4.SelectedIndex = -1
-                ComboBox3.SelectedIndex = -1
+                KindComboBox.SelectedIndex = -1
+                KindTcComboBox.SelectedIndex = -1
 
                 TextBox1.Text = String.Empty
 
@@ -138,24 +138,24 @@ Partial Public Class BillBookForm
                     oCurrentAccount = asAccountHolder(0)
                 End If
             End If
-            BddMod.DGV_CellOpenLink(oCurrentAccount, DataGridView2, e.RowIndex, e.ColumnIndex)
+            BddMod.DGV_CellOpenLink(oCurrentAccount, MainGrid, e.RowIndex, e.ColumnIndex)
         End If
     End Sub
 
     Private Sub OnGridCellMouseEnterHandCursor(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
-        BddMod.DGV_CellMouseEnterCursorHand(DataGridView2, e.RowIndex, e.ColumnIndex, 2)
+        BddMod.DGV_CellMouseEnterCursorHand(MainGrid, e.RowIndex, e.ColumnIndex, 2)
     End Sub
 
     Private Sub OnGridCellMouseLeaveDefaultCursor(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
-        BddMod.DGV_CellMouseEnterCursorDefault(DataGridView2, e.RowIndex, e.ColumnIndex, 2)
+        BddMod.DGV_CellMouseEnterCursorDefault(MainGrid, e.RowIndex, e.ColumnIndex, 2)
     End Sub
 
     Private Sub OnGridCellMouseDownEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
         ' Ends the edit at once so the checkbox value is committed on the click, instead of
         ' staying in edit mode until the cell is left.
-        If e.RowIndex >= 0 AndAlso e.ColumnIndex = Me.DataGridViewCheckBoxColumn1.Index Then
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex = Me.CheckColumn.Index Then
             'corriger le problème de la checkbox
-            Me.DataGridView2.EndEdit()
+            Me.MainGrid.EndEdit()
         End If
     End Sub
 
@@ -164,8 +164,8 @@ Partial Public Class BillBookForm
         ' selection isn't cleared during that step.
         If BillBookVariable.bDeSelectOnLostFocusMain = True Then
             'remove all selected object
-            DataGridView2.MultiSelect = False
-            DataGridView2.MultiSelect = True
+            MainGrid.MultiSelect = False
+            MainGrid.MultiSelect = True
         End If
     End Sub
 
@@ -185,7 +185,7 @@ Partial Public Class BillBookForm
             Dim sList As String = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "TCP", BillBookFormKey.bbm)
             ' Passes the whole column collection rather than e.Column, so the stored order is
             ' rebuilt from every column's display index.
-            BddMod.DGV_Set_DisplayColumnIndex(Me.DataGridView2.Columns, sList)
+            BddMod.DGV_Set_DisplayColumnIndex(Me.MainGrid.Columns, sList)
             BddMod.SetXml_KeyValue("TCP", sList, BillBookFormKey.bbm)
         End If
     End Sub
@@ -194,12 +194,12 @@ Partial Public Class BillBookForm
 #Region " MouseRightClicked "
 
     Private Sub OnGridMouseRightSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        BddMod.DGV_SelectMouseRight(DataGridView2, e)
+        BddMod.DGV_SelectMouseRight(MainGrid, e)
     End Sub
 
     Private Sub OnSecondGridResetSelection(ByVal sender As Object, ByVal e As System.EventArgs)
-        DataGridView1.MultiSelect = False
-        DataGridView1.MultiSelect = True
+        SynthesisGrid.MultiSelect = False
+        SynthesisGrid.MultiSelect = True
     End Sub
 
     Private Sub OnSecondGridColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs)
@@ -275,10 +275,10 @@ Partial Public Class BillBookForm
 #Region " Load Data "
     Private Sub OnFirstPanelCheckToggled(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If CheckBox1.Checked = True Then
-                CheckBox1.Checked = False
+            If ArchivedDisplayCheckBox.Checked = True Then
+                ArchivedDisplayCheckBox.Checked = False
             Else
-                CheckBox1.Checked = True
+                ArchivedDisplayCheckBox.Checked = True
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -286,16 +286,16 @@ Partial Public Class BillBookForm
     End Sub
 
     ''' <summary>
-    ''' The button state is read back from DataGridView1.Visible after ToggleSidePanel runs, so
+    ''' The button state is read back from SynthesisGrid.Visible after ToggleSidePanel runs, so
     ''' it shows the real panel state rather than an assumed toggle.
     ''' </summary>
     Private Sub OnSecondGridVisibleCheckChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ToggleSidePanel()
-            If DataGridView1.Visible = True Then
-                ToolStripButton6.CheckState = CheckState.Checked
+            If SynthesisGrid.Visible = True Then
+                SynthesisButton.CheckState = CheckState.Checked
             Else
-                ToolStripButton6.CheckState = CheckState.Unchecked
+                SynthesisButton.CheckState = CheckState.Unchecked
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -307,10 +307,10 @@ Partial Public Class BillBookForm
             ToggleLeftPanel(True)
             ' Same reasoning: the button follows the panel's actual collapsed state after the
             ' toggle.
-            If SplitContainer2.Panel1Collapsed Then
-                ToolStripButton4.CheckState = CheckState.Unchecked
+            If SearchSplit.Panel1Collapsed Then
+                SearchButton.CheckState = CheckState.Unchecked
             Else
-                ToolStripButton4.CheckState = CheckState.Checked
+                SearchButton.CheckState = CheckState.Checked
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -340,21 +340,21 @@ Partial Public Class BillBookForm
 
 #Region " Context menu Grid "
     Private Sub OnGridRowCheckToggled(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Toggles the check cell of the selected row. When checking a row while CheckBox1 is
-        ' off, it also turns CheckBox1 on and brings the same row back into view.
+        ' Toggles the check cell of the selected row. When checking a row while ArchivedDisplayCheckBox is
+        ' off, it also turns ArchivedDisplayCheckBox on and brings the same row back into view.
         Try
             'Value = RowIndex sens plugin
             Dim sRecordingReal As Integer = -1
 
             'recp la ligne de donnée sélectionnée
-            BddMod.DGV_Get_DataRowSelected(DataGridView2, String.Empty, sRecordingReal)
+            BddMod.DGV_Get_DataRowSelected(MainGrid, String.Empty, sRecordingReal)
 
             'si on a une ligne selectionnée
             If sRecordingReal >= 0 Then
-                ' The id is read before CheckBox1 changes, so the row can be found again by id
+                ' The id is read before ArchivedDisplayCheckBox changes, so the row can be found again by id
                 ' rather than by its old index.
-                Dim nIdRecording As Integer = CInt(DataGridView2.Rows(sRecordingReal).Cells(DataGridViewTextBoxColumn15.Name).Value)
-                Dim nCheck As DataGridViewCell = DataGridView2.Rows(sRecordingReal).Cells(Me.DataGridViewCheckBoxColumn1.Name)
+                Dim nIdRecording As Integer = CInt(MainGrid.Rows(sRecordingReal).Cells(IdColumn.Name).Value)
+                Dim nCheck As DataGridViewCell = MainGrid.Rows(sRecordingReal).Cells(Me.CheckColumn.Name)
                 If CBool(nCheck.Value) = True Then
                     'la suselectionner
                     nCheck.Value = False
@@ -363,14 +363,14 @@ Partial Public Class BillBookForm
                     BillBookVariable.bDeSelectOnLostFocusMain = False
                     nCheck.Value = True
                     BillBookVariable.bDeSelectOnLostFocusMain = True
-                    If CheckBox1.Checked = False Then
+                    If ArchivedDisplayCheckBox.Checked = False Then
                         'recup scrollbar
-                        Dim scroll As Integer = DataGridView2.FirstDisplayedScrollingRowIndex
+                        Dim scroll As Integer = MainGrid.FirstDisplayedScrollingRowIndex
 
-                        CheckBox1.Checked = True
+                        ArchivedDisplayCheckBox.Checked = True
 
                         'affichange de cette ligne
-                        BddMod.DGV_SelectLineFromId(nIdRecording.ToString, Me.DataGridViewTextBoxColumn15.Index, DataGridView2, scroll)
+                        BddMod.DGV_SelectLineFromId(nIdRecording.ToString, Me.IdColumn.Index, MainGrid, scroll)
 
                     End If
                 End If
@@ -398,14 +398,14 @@ Partial Public Class BillBookForm
             'populate informations from this list
             lc.stPluginName = BillBookFormKey.bbm
             lc.stBoardName = oRM.GetString("mnuDGVB_Grouping")
-            lc.oColumns = New DataGridViewColumnCollection() {Me.DataGridView2.Columns}
+            lc.oColumns = New DataGridViewColumnCollection() {Me.MainGrid.Columns}
             lc.stKeyRegistry = "TCP"
 
             'list column to grouping
             lc.stColumnSetting = BddMod.GetXml_KeyString(BddMod.XmlDocReference, "TCP", BillBookFormKey.bbm)
             ' The main grid passes the index of its id column, and the synthesis grid passes
             ' -1.
-            lc.iColumnBeginIndexAlwaysInvisible = DataGridViewTextBoxColumn15.Index
+            lc.iColumnBeginIndexAlwaysInvisible = IdColumn.Index
 
             'load information
             sl.Add(0, lc)
@@ -413,7 +413,7 @@ Partial Public Class BillBookForm
             'populate informations from this list
             lc.stBoardName = oRM.GetString("mnuSEP_Synthesis")
             ' Entry 1 reuses lc, so the stPluginName set for entry 0 also applies to entry 1.
-            lc.oColumns = New DataGridViewColumnCollection() {Me.DataGridView1.Columns}
+            lc.oColumns = New DataGridViewColumnCollection() {Me.SynthesisGrid.Columns}
             lc.stKeyRegistry = BillBookFormKey.bbm_synthesis
 
             'list column to grouping
@@ -441,12 +441,12 @@ Partial Public Class BillBookForm
             'insert in setting default column
             BddMod.SetXml_KeyValue("TCP", ColumnDefault.TCP, BillBookFormKey.bbm)
             'show it in interface
-            BddMod.DGV_Apply_DisplayColumn(Me.DataGridView2.Columns, ColumnDefault.TCP, BillBookVariable.bGlobalInProgress)
+            BddMod.DGV_Apply_DisplayColumn(Me.MainGrid.Columns, ColumnDefault.TCP, BillBookVariable.bGlobalInProgress)
 
             'insert in setting default column
             BddMod.SetXml_KeyValue(BillBookFormKey.bbm_synthesis, ColumnDefault.TCPSynthesis, BillBookFormKey.bbm)
             'show it in interface
-            BddMod.DGV_Apply_DisplayColumn(Me.DataGridView1.Columns, CType(ColumnDefault.TCPSynthesis, String), BillBookVariable.bGlobalInProgress)
+            BddMod.DGV_Apply_DisplayColumn(Me.SynthesisGrid.Columns, CType(ColumnDefault.TCPSynthesis, String), BillBookVariable.bGlobalInProgress)
 
             BillBookSetting.bOnlySortData = True
 
@@ -481,7 +481,7 @@ Partial Public Class BillBookForm
             End If
 
             Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_getCurrentAccountTransaction, Nothing)).ToString
-            BddMod.PrintingProfiles_LoadItem(Me.ToolStripDropDownButton2, stAccount)
+            BddMod.PrintingProfiles_LoadItem(Me.PrintDropDown, stAccount)
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -492,7 +492,7 @@ Partial Public Class BillBookForm
         Try
             Dim stAccount As String = (BddMod.Run_FunctionStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_getCurrentAccountTransaction, Nothing)).ToString
             Dim sName As String = BddMod.Get_PluginNameDisplay(stAccount)
-            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_ViewInAPrintGrid, New Object() {Me.Handle, stAccount, sName, Me.DataGridView2.Columns, BddMod.PrintingProfiles_GetItemChecked(Me.ToolStripDropDownButton2)})
+            BddMod.Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, BillBookFormKey.incident), BillBookFormKey.ices, BillBookFormKey.ices_ViewInAPrintGrid, New Object() {Me.Handle, stAccount, sName, Me.MainGrid.Columns, BddMod.PrintingProfiles_GetItemChecked(Me.PrintDropDown)})
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -534,11 +534,11 @@ Partial Public Class BillBookForm
                 End If
             End If
 
-            ' The bs_BoolChecked column index is mapped to False and passed as the last
+            ' The CheckColumn column index is mapped to False and passed as the last
             ' argument. OnPrintClicked builds the same list, so preview and print match.
             Dim oFromBodySynthesis As New SortedList
-            oFromBodySynthesis.Add(Me.bs_BoolChecked.Index, False)
-            BddMod.oPrintGrid.PrintPreview(sName, New DataGridView() {Me.DataGridView2}, BddMod.DGVType.bb, BddMod.PrintingProfiles_GetItemChecked(Me.ToolStripDropDownButton2), Nothing, oFromBodySynthesis)
+            oFromBodySynthesis.Add(Me.CheckColumn.Index, False)
+            BddMod.oPrintGrid.PrintPreview(sName, New DataGridView() {Me.MainGrid}, BddMod.DGVType.bb, BddMod.PrintingProfiles_GetItemChecked(Me.PrintDropDown), Nothing, oFromBodySynthesis)
             oFromBodySynthesis = Nothing
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -569,8 +569,8 @@ Partial Public Class BillBookForm
             End If
 
             Dim oFromBodySynthesis As New SortedList
-            oFromBodySynthesis.Add(Me.bs_BoolChecked.Index, False)
-            BddMod.oPrintGrid.PrintRun(sName, New DataGridView() {Me.DataGridView2}, BddMod.DGVType.bb, BddMod.PrintingProfiles_GetItemChecked(Me.ToolStripDropDownButton2), Nothing, oFromBodySynthesis)
+            oFromBodySynthesis.Add(Me.CheckColumn.Index, False)
+            BddMod.oPrintGrid.PrintRun(sName, New DataGridView() {Me.MainGrid}, BddMod.DGVType.bb, BddMod.PrintingProfiles_GetItemChecked(Me.PrintDropDown), Nothing, oFromBodySynthesis)
             oFromBodySynthesis = Nothing
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message + Environment.NewLine + ex.StackTrace, BillBookFormKey.bbm, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -585,15 +585,15 @@ Partial Public Class BillBookForm
     ''' </summary>
     Private Sub OnDateRangeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            ' Skipped while BillBookSearchErase resets ComboBox2, so the reset doesn't save
+            ' Skipped while BillBookSearchErase resets MinDateComboBox, so the reset doesn't save
             ' the account or reload the grid once per control change.
             If BillBookVariable.bGlobalInProgress = False Then
                 ' The account selection is saved before the date limits and the grid are
                 ' refreshed.
-                BddMod.SetXml_KeyValue("Account", CInt(ComboBox2.SelectedValue), BillBookFormKey.bbm)
+                BddMod.SetXml_KeyValue("Account", CInt(MinDateComboBox.SelectedValue), BillBookFormKey.bbm)
 
                 'set min of date time picker if it's book of bank
-                BddMod.Get_DateMinDTP(BufferedDateTimePicker2, CType(ComboBox2.SelectedValue, BddMod.CalendarDateMinFromDateMax), BufferedDateTimePicker1, BillBookVariable.bGlobalInProgress, False)
+                BddMod.Get_DateMinDTP(MinDatePicker, CType(MinDateComboBox.SelectedValue, BddMod.CalendarDateMinFromDateMax), MaxDatePicker, BillBookVariable.bGlobalInProgress, False)
 
                 'update data
                 Dim asAccountHolder() As BddMod.AccountHolder = Nothing

@@ -33,7 +33,7 @@ Partial Public Class BillBookForm
             SetXml_KeyValue(StringLookup.GetString(-1841029212), CInt(GetDateMaxComboBox().SelectedValue), StringLookup.GetString(-1841029243))
             ' Runs after the setting is saved, so the pickers are recomputed from the new combo
             ' choice.
-            Get_DateMaxDTP(GetBufferedDateTimePicker2(), GetComboBox2().SelectedValue, GetBufferedDateTimePicker1(), GetDateMaxComboBox().SelectedValue, bGlobalInProgress, False)
+            Get_DateMaxDTP(GetMinDatePicker(), GetDateMinComboBox().SelectedValue, GetMaxDatePicker(), GetDateMaxComboBox().SelectedValue, bGlobalInProgress, False)
             Dim oActiveAccount As AccountHolder = Nothing
             Dim oPluginIn As PluginUIInterface.IPlugin = Get_Plugin(StringLookup.GetString(-1841035193), True)
             Dim sdumyForTreeView As String = Nothing
@@ -62,10 +62,10 @@ Partial Public Class BillBookForm
             ' bGlobalInProgress return at once instead of saving settings or refreshing in the
             ' middle of the reset.
             bGlobalInProgress = True
-            GetComboBox2().SelectedIndex = 0
-            GetComboBox2().Invalidate()
+            GetDateMinComboBox().SelectedIndex = 0
+            GetDateMinComboBox().Invalidate()
             'the date is not checked so uncheck it 
-            If Not GetBufferedDateTimePicker2().Checked Then
+            If Not GetMinDatePicker().Checked Then
                 SetXml_KeyValue(StringLookup.GetString(-1841029226), 0, StringLookup.GetString(-1841029243))
             End If
             ' Cleared before the refresh. If it stayed set, every handler in this region would
@@ -101,13 +101,13 @@ Partial Public Class BillBookForm
             GetDateMaxComboBox().SelectedIndex = 0
             GetDateMaxComboBox().Invalidate()
             'the date is not checked so uncheck it 
-            If Not GetBufferedDateTimePicker1().Checked Then
+            If Not GetMaxDatePicker().Checked Then
                 SetXml_KeyValue(StringLookup.GetString(-1841029212), 0, StringLookup.GetString(-1841029243))
             End If
             ' Cleared before Get_DateMinDTP, so that call sees the flag as False, unlike the combo
             ' change just above.
             bGlobalInProgress = False
-            Get_DateMinDTP(GetBufferedDateTimePicker2(), GetComboBox2().SelectedValue, GetBufferedDateTimePicker1(), bGlobalInProgress, False)
+            Get_DateMinDTP(GetMinDatePicker(), GetDateMinComboBox().SelectedValue, GetMaxDatePicker(), bGlobalInProgress, False)
             Dim oActiveAccount As AccountHolder = Nothing
             Dim oPluginIn As PluginUIInterface.IPlugin = Get_Plugin(StringLookup.GetString(-1841035193), True)
             Dim sdumyForTreeView As String = Nothing
@@ -136,7 +136,7 @@ Partial Public Class BillBookForm
     End Sub
 
     Private Sub SubscribeMinDatePicker(ByVal sender As Object, ByVal e As System.EventArgs)
-        AddHandler GetBufferedDateTimePicker2().ValueChanged, AddressOf OnMinDateValueChanged
+        AddHandler GetMinDatePicker().ValueChanged, AddressOf OnMinDateValueChanged
         ' Forced True so the reset below runs right away, even if the picker value has not
         ' changed. Calling this twice without the matching Unsubscribe adds the handler twice; the
         ' extra call only sets the same flag again.
@@ -145,7 +145,7 @@ Partial Public Class BillBookForm
     End Sub
 
     Private Sub SubscribeMaxDatePicker(ByVal sender As Object, ByVal e As System.EventArgs)
-        AddHandler GetBufferedDateTimePicker1().ValueChanged, AddressOf OnMaxDateValueChanged
+        AddHandler GetMaxDatePicker().ValueChanged, AddressOf OnMaxDateValueChanged
         _isLoading = True
         ResetMaxDateFilter(Nothing, Nothing)
     End Sub
@@ -153,11 +153,11 @@ Partial Public Class BillBookForm
     Private Sub UnsubscribeMinDatePicker(ByVal sender As Object, ByVal e As System.EventArgs)
         ' RemoveHandler matches on the same method of this instance. If the handler is not
         ' attached, nothing is removed.
-        RemoveHandler GetBufferedDateTimePicker2().ValueChanged, AddressOf OnMinDateValueChanged
+        RemoveHandler GetMinDatePicker().ValueChanged, AddressOf OnMinDateValueChanged
     End Sub
 
     Private Sub UnsubscribeMaxDatePicker(ByVal sender As Object, ByVal e As System.EventArgs)
-        RemoveHandler GetBufferedDateTimePicker1().ValueChanged, AddressOf OnMaxDateValueChanged
+        RemoveHandler GetMaxDatePicker().ValueChanged, AddressOf OnMaxDateValueChanged
     End Sub
 
     Private Sub TextBoxKeyPressEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -206,7 +206,7 @@ Partial Public Class BillBookForm
 
     Private Sub SetOperatorDisplayFirst(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If bGlobalInProgress Then Exit Sub
-        Set_OperatorNUDDisplay(GetComboBox6(), GetAmountSeparator(), GetNumericUpDown1())
+        Set_OperatorNUDDisplay(GetAmountComboBox(), GetAmountTwoComboBox(), GetAmountTwoUpDown())
 
         FormatTransactionFirst(Nothing, Nothing)
 
@@ -223,7 +223,7 @@ Partial Public Class BillBookForm
             oActiveAccount = oAccountList(0)
         End If
 
-        NUD_Format_Transaction(GetNumericUpDown2(), oActiveAccount.iNbDecimalMax, oActiveAccount.iNbDecimalDisplay, bGlobalInProgress)
+        NUD_Format_Transaction(GetAmountUpDown(), oActiveAccount.iNbDecimalMax, oActiveAccount.iNbDecimalDisplay, bGlobalInProgress)
 
         RefreshTransactionGrid(oActiveAccount)
 
@@ -238,7 +238,7 @@ Partial Public Class BillBookForm
     End Sub
 
     Private Sub SelectNumericFirst(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(GetNumericUpDown2(), FormType.BillBook)
+        NUD_Select(GetAmountUpDown(), FormType.BillBook)
     End Sub
 
     Private Sub ComboBoxKeyEnterToTabFourth(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
@@ -247,7 +247,7 @@ Partial Public Class BillBookForm
 
     Private Sub SetOperatorDisplaySecond(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If bGlobalInProgress Then Exit Sub
-        Set_OperatorNUDDisplay(GetComboBox6(), GetAmountSeparator(), GetNumericUpDown1())
+        Set_OperatorNUDDisplay(GetAmountComboBox(), GetAmountTwoComboBox(), GetAmountTwoUpDown())
 
         FormatTransactionSecond(Nothing, Nothing)
 
@@ -264,7 +264,7 @@ Partial Public Class BillBookForm
             oActiveAccount = oAccountList(0)
         End If
 
-        NUD_Format_Transaction(GetNumericUpDown1(), oActiveAccount.iNbDecimalMax, oActiveAccount.iNbDecimalDisplay, bGlobalInProgress)
+        NUD_Format_Transaction(GetAmountTwoUpDown(), oActiveAccount.iNbDecimalMax, oActiveAccount.iNbDecimalDisplay, bGlobalInProgress)
 
         RefreshTransactionGrid(oActiveAccount)
 
@@ -279,7 +279,7 @@ Partial Public Class BillBookForm
     End Sub
 
     Private Sub SelectNumericSecond(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(GetNumericUpDown1(), FormType.BillBook)
+        NUD_Select(GetAmountTwoUpDown(), FormType.BillBook)
     End Sub
 
     Private Sub TextBoxKeyPressEnterToTabThird(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)

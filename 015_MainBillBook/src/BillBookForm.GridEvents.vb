@@ -28,7 +28,7 @@ Partial Public Class BillBookForm
                     oDataSetMain.Tables(sT_TC) IsNot Nothing AndAlso
                     e.RowIndex < oDataSetMain.Tables(sT_TC).Rows.Count Then
                     Select Case e.ColumnIndex
-                        Case GetDataGridViewImageColumn1.Index
+                        Case GetLinkTypeColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             ' A schedule type of 2 gives the scheduled/repetitive pair of texts; a
                             ' null or any other value gives the potential/occasional pair.
@@ -55,10 +55,10 @@ Partial Public Class BillBookForm
                             Else
                                 e.ToolTipText = dS
                             End If
-                        Case GetDataGridViewImageColumn4.Index
+                        Case GetMarkerColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             e.ToolTipText = Get_stMarkerFromTC(CInt(drV.Item(sC_Account)), TCorTCPorTSO.TC, Nothing)
-                        Case GetDataGridViewImageColumn5.Index
+                        Case GetBudgetColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             Dim rowMethpmt As DataRow = oDataSetMain.Tables(sT_AccountHolders).Rows.Find(CInt(drV.Item(sC_Account)))
                             If rowMethpmt IsNot Nothing Then
@@ -83,7 +83,7 @@ Partial Public Class BillBookForm
                                 End If
                                 e.ToolTipText = strReturn
                             End If
-                        Case GetDataGridViewTextBoxColumn9.Index
+                        Case GetKindTcColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             InvValue = New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(CInt(drV.Item(sC_IdMTh)), Integer.MaxValue))
                             eTypeTC = CInt(drV.Item(sC_TypeTC))
@@ -100,7 +100,7 @@ Partial Public Class BillBookForm
                                         End Try
                                     End If
                             End Select
-                        Case GetDataGridViewImageColumn2.Index
+                        Case GetNoteColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             If drV.Item(sC_IntituleCategorie) IsNot DBNull.Value AndAlso drV.Item(sC_IntituleCategorie).ToString <> String.Empty Then
                                 Dim rowCat As DataRow = oDataSetMain.Tables(sT_categorie).Rows.Find(CInt(drV.Item(sC_Account)))
@@ -108,7 +108,7 @@ Partial Public Class BillBookForm
                                     e.ToolTipText = rowCat.Item(sC_IntituleCategorie).ToString
                                 End If
                             End If
-                        Case GetDataGridViewImageColumn3.Index
+                        Case GetLinkColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             EncryptValue = New EncryptData(Get_StringId(0, Integer.MaxValue), Get_StringId(CInt(drV.Item(sC_IdMTh)), Integer.MaxValue))
                             If drV.Item(sC_comment) IsNot DBNull.Value AndAlso drV.Item(sC_comment).ToString <> String.Empty Then
@@ -118,7 +118,7 @@ Partial Public Class BillBookForm
                                     e.ToolTipText = oRM.GetString(sL_Plugin_crypted)
                                 End Try
                             End If
-                        Case GetDataGridViewTextBoxColumn13.Index
+                        Case GetDateDispoColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             ' CDate on a null transaction date throws, which lands in the outer
                             ' Catch and shows the error dialog.
@@ -151,7 +151,7 @@ Partial Public Class BillBookForm
                                     e.ToolTipText = oRM.GetString(sL_InRetard)
                                 End If
                             End If
-                        Case GetDataGridViewTextBoxColumn11.Index
+                        Case GetCategoryColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             ' No tooltip for a blank universal row, that is, Universal with no
                             ' transfer category and a zero amount.
@@ -176,7 +176,7 @@ Partial Public Class BillBookForm
                                                                                  TCorTCPorTSO.TC, A_NbDecimalMax, A_NbDecimalDisplay)
                                 End If
                             End If
-                        Case GetDataGridViewTextBoxColumn10.Index
+                        Case GetPaymentModeColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             If drV.Item(sC_IdAddressVirement) IsNot DBNull.Value Then
                                 Dim rowAdd As DataRow = oDataSetMain.Tables(sT_address).Rows.Find(CInt(drV.Item(sC_IdAddressVirement)))
@@ -214,14 +214,14 @@ Partial Public Class BillBookForm
     Private Sub HandleHeaderSortClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
         Dim sNameConfigFile As String
         Try
-            If GetDataGridView2.Columns(e.ColumnIndex).SortMode = DataGridViewColumnSortMode.Programmatic Then
+            If GetMainGrid.Columns(e.ColumnIndex).SortMode = DataGridViewColumnSortMode.Programmatic Then
                 Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, sD_Plugin), sN_Plugin,
                                         sFN_RefreshDisplay, New Object() {oRM.GetString(sL_Plugin_Tooltip_SortData),
                                         True})
-                DGV_Set_ColumnWithGlyph(GetDataGridView2, e.ColumnIndex)
+                DGV_Set_ColumnWithGlyph(GetMainGrid, e.ColumnIndex)
                 sNameConfigFile = GetXml_KeyString(XmlDocReference, sN_TreeViewMain, sError)
-                DGV_Set_DisplayColumnSort(GetDataGridView2.Columns, sNameConfigFile, e.ColumnIndex,
-                                          GetDataGridView2.Columns.Item(e.ColumnIndex).HeaderCell.SortGlyphDirection)
+                DGV_Set_DisplayColumnSort(GetMainGrid.Columns, sNameConfigFile, e.ColumnIndex,
+                                          GetMainGrid.Columns.Item(e.ColumnIndex).HeaderCell.SortGlyphDirection)
                 SetXml_KeyValue(sN_TreeViewMain, sNameConfigFile, sError)
 
                 ' Must be set before RefreshTransactionGrid, which then runs with this flag on.
@@ -258,56 +258,56 @@ Partial Public Class BillBookForm
         Dim oEnum As IEnumerator, RowFocus As DataRow, oDGVR As DataGridViewRow
         Dim indexRow As Integer
         Try
-            If GetCheckBox1.Checked Then
-                GetToolStripMenuItem4.Image = oIcon.ImageList_generic.Images.Item(i_generic_ok)
-                GetToolStripMenuItem4.CheckState = CheckState.Checked
+            If GetArchivedDisplayCheckBox.Checked Then
+                GetShowArchivedMenu.Image = oIcon.ImageList_generic.Images.Item(i_generic_ok)
+                GetShowArchivedMenu.CheckState = CheckState.Checked
             Else
-                GetToolStripMenuItem4.Image = Nothing
-                GetToolStripMenuItem4.CheckState = CheckState.Unchecked
+                GetShowArchivedMenu.Image = Nothing
+                GetShowArchivedMenu.CheckState = CheckState.Unchecked
             End If
-            If GetDataGridView1.Visible Then
-                GetToolStripMenuItem6.CheckState = CheckState.Checked
+            If GetSynthesisGrid.Visible Then
+                GetSynthesisMenu.CheckState = CheckState.Checked
             Else
-                GetToolStripMenuItem6.CheckState = CheckState.Unchecked
+                GetSynthesisMenu.CheckState = CheckState.Unchecked
             End If
-            If GetSplitContainer2.Panel1Collapsed Then
-                GetToolStripMenuItem5.CheckState = CheckState.Unchecked
+            If GetSearchSplit.Panel1Collapsed Then
+                GetSearchMenu.CheckState = CheckState.Unchecked
             Else
-                GetToolStripMenuItem5.CheckState = CheckState.Checked
+                GetSearchMenu.CheckState = CheckState.Checked
             End If
 
             ' Each selected row overwrites the check state, so the last row enumerated decides it.
-            oEnum = GetDataGridView2.SelectedRows.GetEnumerator
-            If GetDataGridView2.SelectedRows.Count > 0 Then
+            oEnum = GetMainGrid.SelectedRows.GetEnumerator
+            If GetMainGrid.SelectedRows.Count > 0 Then
                 While oEnum.MoveNext
                     oDGVR = CType(oEnum.Current, DataGridViewRow)
-                    If CBool(oDGVR.Cells.Item(GetDataGridViewCheckBoxColumn1.Name).Value) Then
-                        GetToolStripMenuItem11.CheckState = CheckState.Checked
+                    If CBool(oDGVR.Cells.Item(GetCheckColumn.Name).Value) Then
+                        GetCheckMenu.CheckState = CheckState.Checked
                     Else
-                        GetToolStripMenuItem11.CheckState = CheckState.Unchecked
+                        GetCheckMenu.CheckState = CheckState.Unchecked
                     End If
                 End While
 
-                GetToolStripMenuItem11.Enabled = True
-                GetToolStripMenuItem3.Enabled = True
-                GetToolStripMenuItem8.Enabled = True
-                GetToolStripMenuItem9.Enabled = True
+                GetCheckMenu.Enabled = True
+                GetModifyMenu.Enabled = True
+                GetCopyMenu.Enabled = True
+                GetDeleteMenu.Enabled = True
 
-                RowFocus = DGV_Get_DataRowSelected(GetDataGridView2, sT_TC, indexRow)
+                RowFocus = DGV_Get_DataRowSelected(GetMainGrid, sT_TC, indexRow)
                 ' Item 12 is enabled only for a row that has a schedule type other than 1 and a
                 ' positive parent transaction id.
                 If RowFocus IsNot Nothing AndAlso RowFocus.Item(sC_planifier_Istype) IsNot DBNull.Value AndAlso
                     CInt(RowFocus.Item(sC_planifier_Istype)) <> 1 AndAlso
                     RowFocus.Item(sC_TCParent) IsNot DBNull.Value AndAlso CInt(RowFocus.Item(sC_TCParent)) > 0 Then
-                    GetToolStripMenuItem12.Enabled = True
+                    GetModifyAssociatedMenu.Enabled = True
                 Else
-                    GetToolStripMenuItem12.Enabled = False
+                    GetModifyAssociatedMenu.Enabled = False
                 End If
             Else
-                GetToolStripMenuItem11.Enabled = False
-                GetToolStripMenuItem3.Enabled = False
-                GetToolStripMenuItem8.Enabled = False
-                GetToolStripMenuItem9.Enabled = False
+                GetCheckMenu.Enabled = False
+                GetModifyMenu.Enabled = False
+                GetCopyMenu.Enabled = False
+                GetDeleteMenu.Enabled = False
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine &
@@ -347,9 +347,9 @@ Partial Public Class BillBookForm
                     ' If the new transaction is archived while archived rows are hidden, the
                     ' checkbox is turned on so the row becomes visible. The flag is raised around
                     ' the change so handlers that test it, such as the tooltip handler, stay idle.
-                    If oTransP.bArchived AndAlso Not GetCheckBox1.Checked Then
+                    If oTransP.bArchived AndAlso Not GetArchivedDisplayCheckBox.Checked Then
                         BillBookVariable.bGlobalInProgress = True
-                        GetCheckBox1.Checked = True
+                        GetArchivedDisplayCheckBox.Checked = True
                         BillBookVariable.bGlobalInProgress = False
                     End If
                     ' Runs after the checkbox change so the refresh reflects the new archived

@@ -1,50 +1,50 @@
 ' BillBookForm's designer code (New() calls InitializeComponent): it creates the controls
-' BillBookForm.Designer.vb declares and lays them out; the other files reach the same controls by the generic names
-' below (GetXxx(), DataGridView1/2 ...), which point at them.
+' BillBookForm.Designer.vb declares and lays them out; the other files reach the same controls by the names
+' below (GetXxx(), MainGrid, SynthesisGrid ...), which point at them.
 Partial Class BillBookForm
 
 
-    Friend ReadOnly Property DataGridView2 As System.Windows.Forms.DataGridView
+    Friend ReadOnly Property MainGrid As System.Windows.Forms.DataGridView
         Get
             Return Me._mainGrid
         End Get
     End Property
-    Friend Function GetDataGridView2() As System.Windows.Forms.DataGridView
+    Friend Function GetMainGrid() As System.Windows.Forms.DataGridView
         Return Me._mainGrid
     End Function
-    Friend ReadOnly Property DataGridView1 As System.Windows.Forms.DataGridView
+    Friend ReadOnly Property SynthesisGrid As System.Windows.Forms.DataGridView
         Get
             Return Me._synthesisGrid
         End Get
     End Property
-    Friend Function GetDataGridView1() As System.Windows.Forms.DataGridView
+    Friend Function GetSynthesisGrid() As System.Windows.Forms.DataGridView
         Return Me._synthesisGrid
     End Function
-    Friend ReadOnly Property BufferedDateTimePicker2 As GesFineClass.BufferedDateTimePicker
+    Friend ReadOnly Property MinDatePicker As GesFineClass.BufferedDateTimePicker
         Get
             Return Me._dateMinPicker
         End Get
     End Property
-    Friend Function GetBufferedDateTimePicker2() As GesFineClass.BufferedDateTimePicker
+    Friend Function GetMinDatePicker() As GesFineClass.BufferedDateTimePicker
         Return Me._dateMinPicker
     End Function
-    Friend ReadOnly Property BufferedDateTimePicker1 As GesFineClass.BufferedDateTimePicker
+    Friend ReadOnly Property MaxDatePicker As GesFineClass.BufferedDateTimePicker
         Get
             Return Me._dateMaxPicker
         End Get
     End Property
-    Friend Function GetBufferedDateTimePicker1() As GesFineClass.BufferedDateTimePicker
+    Friend Function GetMaxDatePicker() As GesFineClass.BufferedDateTimePicker
         Return Me._dateMaxPicker
     End Function
-    Friend ReadOnly Property ComboBox2 As System.Windows.Forms.ComboBox
+    Friend ReadOnly Property MinDateComboBox As System.Windows.Forms.ComboBox
         Get
             Return Me._dateMinComboBox
         End Get
     End Property
-    Friend Function GetComboBox2() As System.Windows.Forms.ComboBox
+    Friend Function GetDateMinComboBox() As System.Windows.Forms.ComboBox
         Return Me._dateMinComboBox
     End Function
-    Friend Function GetComboBox1() As System.Windows.Forms.ComboBox
+    Friend Function GetDateMaxComboBox() As System.Windows.Forms.ComboBox
         Return Me._dateMaxComboBox
     End Function
     Friend ReadOnly Property MaxDateComboBox As System.Windows.Forms.ComboBox
@@ -52,73 +52,52 @@ Partial Class BillBookForm
             Return Me._dateMaxComboBox
         End Get
     End Property
-    Friend Function GetDateMaxComboBox() As System.Windows.Forms.ComboBox
-        Return Me._dateMaxComboBox
-    End Function
-    Friend ReadOnly Property cbo_Book As System.Windows.Forms.ComboBox
-        Get
-            Return Me._dateMaxComboBox
-        End Get
-    End Property
-    Friend ReadOnly Property ComboBox3 As System.Windows.Forms.ComboBox
+    Friend ReadOnly Property KindTcComboBox As System.Windows.Forms.ComboBox
         Get
             Return Me._kindTcComboBox
         End Get
     End Property
-    Friend Function GetComboBox3() As System.Windows.Forms.ComboBox
+    Friend Function GetKindTcComboBox() As System.Windows.Forms.ComboBox
         Return Me._kindTcComboBox
     End Function
-    Friend ReadOnly Property ComboBox4 As System.Windows.Forms.ComboBox
+    Friend ReadOnly Property KindComboBox As System.Windows.Forms.ComboBox
         Get
             Return Me._kindComboBox
         End Get
     End Property
-    Friend Function GetComboBox4() As System.Windows.Forms.ComboBox
+    Friend Function GetKindComboBox() As System.Windows.Forms.ComboBox
         Return Me._kindComboBox
     End Function
-    Friend ReadOnly Property ComboBox6 As System.Windows.Forms.ComboBox
+    Friend ReadOnly Property AmountComboBox As System.Windows.Forms.ComboBox
         Get
             Return Me._amountComboBox
         End Get
     End Property
-    Friend Function GetComboBox6() As System.Windows.Forms.ComboBox
+    Friend Function GetAmountComboBox() As System.Windows.Forms.ComboBox
         Return Me._amountComboBox
     End Function
-    Friend ReadOnly Property ComboBox5 As System.Windows.Forms.ComboBox
+    Friend ReadOnly Property AmountTwoComboBox As System.Windows.Forms.ComboBox
         Get
             Return Me._amountTwoComboBox
         End Get
     End Property
-    Friend Function GetComboBox5() As System.Windows.Forms.ComboBox
+    Friend Function GetAmountTwoComboBox() As System.Windows.Forms.ComboBox
         Return Me._amountTwoComboBox
     End Function
-    Friend ReadOnly Property LogicalOperatorComboBox As System.Windows.Forms.ComboBox
-        Get
-            Return Me._amountTwoComboBox
-        End Get
-    End Property
-    Friend ReadOnly Property bplusminus_second As System.Windows.Forms.ComboBox
-        Get
-            Return Me._amountTwoComboBox
-        End Get
-    End Property
-    Friend Function GetAmountSeparator() As System.Windows.Forms.ComboBox
-        Return Me._amountTwoComboBox
-    End Function
-    Friend ReadOnly Property NumericUpDown2 As System.Windows.Forms.NumericUpDown
+    Friend ReadOnly Property AmountUpDown As System.Windows.Forms.NumericUpDown
         Get
             Return Me._amountUpDown
         End Get
     End Property
-    Friend Function GetNumericUpDown2() As System.Windows.Forms.NumericUpDown
+    Friend Function GetAmountUpDown() As System.Windows.Forms.NumericUpDown
         Return Me._amountUpDown
     End Function
-    Friend ReadOnly Property NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend ReadOnly Property AmountTwoUpDown As System.Windows.Forms.NumericUpDown
         Get
             Return Me._amountTwoUpDown
         End Get
     End Property
-    Friend Function GetNumericUpDown1() As System.Windows.Forms.NumericUpDown
+    Friend Function GetAmountTwoUpDown() As System.Windows.Forms.NumericUpDown
         Return Me._amountTwoUpDown
     End Function
     Friend ReadOnly Property TextBox1 As System.Windows.Forms.TextBox
@@ -129,165 +108,160 @@ Partial Class BillBookForm
     Friend Function GetTextBox1() As System.Windows.Forms.TextBox
         Return Me._textBox
     End Function
-    Friend ReadOnly Property CheckBox1 As System.Windows.Forms.CheckBox
+    Friend ReadOnly Property ArchivedDisplayCheckBox As System.Windows.Forms.CheckBox
         Get
             Return Me._archivedDisplayCheckBox
         End Get
     End Property
-    Friend Function GetCheckBox1() As System.Windows.Forms.CheckBox
+    Friend Function GetArchivedDisplayCheckBox() As System.Windows.Forms.CheckBox
         Return Me._archivedDisplayCheckBox
     End Function
-    Friend ReadOnly Property SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend ReadOnly Property MainSplit As System.Windows.Forms.SplitContainer
         Get
             Return Me._mainSplit
         End Get
     End Property
-    Friend Function GetSplitContainer1() As System.Windows.Forms.SplitContainer
+    Friend Function GetMainSplit() As System.Windows.Forms.SplitContainer
         Return Me._mainSplit
     End Function
-    Friend ReadOnly Property SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend ReadOnly Property SearchSplit As System.Windows.Forms.SplitContainer
         Get
             Return Me._searchSplit
         End Get
     End Property
-    Friend Function GetSplitContainer2() As System.Windows.Forms.SplitContainer
+    Friend Function GetSearchSplit() As System.Windows.Forms.SplitContainer
         Return Me._searchSplit
     End Function
-    Friend Function GetSplitContainer3() As System.Windows.Forms.SplitContainer
+    Friend Function GetSynthesisSplit() As System.Windows.Forms.SplitContainer
         Return Me._synthesisSplit
     End Function
-    Friend ReadOnly Property RefreshButton As System.Windows.Forms.ToolStripButton
+    Friend ReadOnly Property AddButton As System.Windows.Forms.ToolStripButton
         Get
             Return Me._addButton
         End Get
     End Property
-    Friend ReadOnly Property btnAddFamilly As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me._addButton
-        End Get
-    End Property
-    Friend Function GetToolStripButton2() As System.Windows.Forms.ToolStripButton
+    Friend Function GetModifyButton() As System.Windows.Forms.ToolStripButton
         Return Me._modifyButton
     End Function
-    Friend Function GetToolStripButton3() As System.Windows.Forms.ToolStripButton
+    Friend Function GetTransfersButton() As System.Windows.Forms.ToolStripButton
         Return Me._transfersButton
     End Function
-    Friend Function GetToolStripButton4() As System.Windows.Forms.ToolStripButton
+    Friend Function GetSearchButton() As System.Windows.Forms.ToolStripButton
         Return Me._searchButton
     End Function
-    Friend ReadOnly Property ToolStripButton4 As System.Windows.Forms.ToolStripButton
+    Friend ReadOnly Property SearchButton As System.Windows.Forms.ToolStripButton
         Get
             Return Me._searchButton
         End Get
     End Property
-    Friend ReadOnly Property SearchButton As System.Windows.Forms.ToolStripButton
+    Friend ReadOnly Property EraseButton As System.Windows.Forms.ToolStripButton
         Get
             Return Me._eraseButton
         End Get
     End Property
-    Friend Function GetToolStripButton6() As System.Windows.Forms.ToolStripButton
+    Friend Function GetSynthesisButton() As System.Windows.Forms.ToolStripButton
         Return Me._synthesisButton
     End Function
-    Friend ReadOnly Property ToolStripButton6 As System.Windows.Forms.ToolStripButton
+    Friend ReadOnly Property SynthesisButton As System.Windows.Forms.ToolStripButton
         Get
             Return Me._synthesisButton
         End Get
     End Property
-    Friend Function GetToolStripButton7() As System.Windows.Forms.ToolStripButton
+    Friend Function GetCalcButton() As System.Windows.Forms.ToolStripButton
         Return Me._calcButton
     End Function
-    Friend Function GetToolStripDropDownButton1() As System.Windows.Forms.ToolStripDropDownButton
+    Friend Function GetColumnDropDown() As System.Windows.Forms.ToolStripDropDownButton
         Return Me._columnDropDown
     End Function
-    Friend Function GetToolStripDropDownButton2() As System.Windows.Forms.ToolStripDropDownButton
+    Friend Function GetPrintDropDown() As System.Windows.Forms.ToolStripDropDownButton
         Return Me._printDropDown
     End Function
-    Friend ReadOnly Property ToolStripDropDownButton2 As System.Windows.Forms.ToolStripDropDownButton
+    Friend ReadOnly Property PrintDropDown As System.Windows.Forms.ToolStripDropDownButton
         Get
             Return Me._printDropDown
         End Get
     End Property
-    Friend Function GetToolStripMenuItem1() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetColumnDisplayMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._columnDisplayMenu
     End Function
-    Friend Function GetToolStripMenuItem2() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetColumnResetMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._columnResetMenu
     End Function
-    Friend Function GetToolStripMenuItem3() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetModifyMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._modifyMenu
     End Function
-    Friend Function GetToolStripMenuItem4() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetShowArchivedMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._showArchivedMenu
     End Function
-    Friend Function GetToolStripMenuItem5() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetSearchMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._searchMenu
     End Function
-    Friend Function GetToolStripMenuItem6() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetSynthesisMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._synthesisMenu
     End Function
-    Friend Function GetToolStripMenuItem7() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetAddMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._addMenu
     End Function
-    Friend Function GetToolStripMenuItem8() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetCopyMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._copyMenu
     End Function
-    Friend Function GetToolStripMenuItem9() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetDeleteMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._deleteMenu
     End Function
-    Friend Function GetToolStripMenuItem10() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetTransfersMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._transfersMenu
     End Function
-    Friend Function GetToolStripMenuItem11() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetCheckMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._archiveMenu
     End Function
-    Friend ReadOnly Property fraManageCheck As System.Windows.Forms.ToolStripMenuItem
+    Friend ReadOnly Property CheckMenu As System.Windows.Forms.ToolStripMenuItem
         Get
             Return Me._archiveMenu
         End Get
     End Property
-    Friend Function GetToolStripMenuItem12() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetModifyAssociatedMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._modifyAssociatedMenu
     End Function
-    Friend Function GetToolStripMenuItem13() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetPrintProfileMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._printProfileMenu
     End Function
-    Friend Function GetToolStripMenuItem14() As System.Windows.Forms.ToolStripMenuItem
+    Friend Function GetPageSetupMenu() As System.Windows.Forms.ToolStripMenuItem
         Return Me._pageSetupMenu
     End Function
-    Friend Function GetToolStripLabel1() As System.Windows.Forms.ToolStripLabel
+    Friend Function GetFilterLabel() As System.Windows.Forms.ToolStripLabel
         Return Me._filterLabel
     End Function
-    Friend Function GetHelpProvider1() As System.Windows.Forms.HelpProvider
+    Friend Function GetHelpProvider() As System.Windows.Forms.HelpProvider
         Return Me._helpProvider
     End Function
-    Friend Function GetContextMenuStrip1() As System.Windows.Forms.ContextMenuStrip
+    Friend Function GetContextMenu() As System.Windows.Forms.ContextMenuStrip
         Return Me._contextMenu
     End Function
-    Friend Function GetLabel1() As System.Windows.Forms.Label
+    Friend Function GetKindTcLabel() As System.Windows.Forms.Label
         Return Me._kindTcLabel
     End Function
-    Friend Function GetLabel2() As System.Windows.Forms.Label
+    Friend Function GetTextLabel() As System.Windows.Forms.Label
         Return Me._textLabel
     End Function
-    Friend Function GetLabel3() As System.Windows.Forms.Label
+    Friend Function GetKindLabel() As System.Windows.Forms.Label
         Return Me._kindLabel
     End Function
-    Friend Function GetLabel4() As System.Windows.Forms.Label
+    Friend Function GetSearchLabel() As System.Windows.Forms.Label
         Return Me._searchLabel
     End Function
-    Friend Function GetLabel5() As System.Windows.Forms.Label
+    Friend Function GetDateSearchLabel() As System.Windows.Forms.Label
         Return Me._dateSearchLabel
     End Function
-    Friend Function GetLabel6() As System.Windows.Forms.Label
+    Friend Function GetTcpLabel() As System.Windows.Forms.Label
         Return Me._tcpLabel
     End Function
-    Friend Function GetLabel7() As System.Windows.Forms.Label
+    Friend Function GetDateMinLabel() As System.Windows.Forms.Label
         Return Me._dateMinLabel
     End Function
-    Friend Function GetLabel8() As System.Windows.Forms.Label
+    Friend Function GetDateMaxLabel() As System.Windows.Forms.Label
         Return Me._dateMaxLabel
     End Function
-    Friend Function GetLabel9() As System.Windows.Forms.Label
+    Friend Function GetAmountLabel() As System.Windows.Forms.Label
         Return Me._amountLabel
     End Function
     Friend ReadOnly Property AmountColumn As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -300,19 +274,14 @@ Partial Class BillBookForm
             Return Me._selectColumn
         End Get
     End Property
-    Friend ReadOnly Property DataGridViewCheckBoxColumn1 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend ReadOnly Property CheckColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
         Get
             Return Me._selectColumn
         End Get
     End Property
-    Friend Function GetDataGridViewCheckBoxColumn1() As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend Function GetCheckColumn() As System.Windows.Forms.DataGridViewCheckBoxColumn
         Return Me._selectColumn
     End Function
-    Friend ReadOnly Property bs_BoolChecked As System.Windows.Forms.DataGridViewCheckBoxColumn
-        Get
-            Return Me._selectColumn
-        End Get
-    End Property
     Friend ReadOnly Property colBalance As System.Windows.Forms.DataGridViewTextBoxColumn
         Get
             Return Me._balanceColumn
@@ -323,69 +292,69 @@ Partial Class BillBookForm
             Return Me._nbColumn
         End Get
     End Property
-    Friend ReadOnly Property DataGridViewTextBoxColumn15 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend ReadOnly Property IdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
         Get
             Return Me._idColumn
         End Get
     End Property
-    Friend Function GetDataGridViewTextBoxColumn1() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetNameColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._nameColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn2() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetCreditColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._creditColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn3() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetDebitColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._debitColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn4() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetBalanceColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._balanceColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn5() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetPeriodicityColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._keyColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn6() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetDateColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._dateBColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn7() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetDateConfirmedColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._dateEColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn8() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetOmitTransactionColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._weekdayColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn9() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetKindTcColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._kindTcColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn10() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetPaymentModeColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._typeColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn11() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetCategoryColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._ctsColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn12() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetAmountColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._valueColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn13() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetDateDispoColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._dateLColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn14() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetNbColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._nbColumn
     End Function
-    Friend Function GetDataGridViewTextBoxColumn15() As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend Function GetIdColumn() As System.Windows.Forms.DataGridViewTextBoxColumn
         Return Me._idColumn
     End Function
-    Friend Function GetDataGridViewImageColumn1() As System.Windows.Forms.DataGridViewImageColumn
+    Friend Function GetLinkTypeColumn() As System.Windows.Forms.DataGridViewImageColumn
         Return Me._statusColumn
     End Function
-    Friend Function GetDataGridViewImageColumn2() As System.Windows.Forms.DataGridViewImageColumn
+    Friend Function GetNoteColumn() As System.Windows.Forms.DataGridViewImageColumn
         Return Me._noteColumn
     End Function
-    Friend Function GetDataGridViewImageColumn3() As System.Windows.Forms.DataGridViewImageColumn
+    Friend Function GetLinkColumn() As System.Windows.Forms.DataGridViewImageColumn
         Return Me._lockColumn
     End Function
-    Friend Function GetDataGridViewImageColumn4() As System.Windows.Forms.DataGridViewImageColumn
+    Friend Function GetMarkerColumn() As System.Windows.Forms.DataGridViewImageColumn
         Return Me._messageColumn
     End Function
-    Friend Function GetDataGridViewImageColumn5() As System.Windows.Forms.DataGridViewImageColumn
+    Friend Function GetBudgetColumn() As System.Windows.Forms.DataGridViewImageColumn
         Return Me._eventColumn
     End Function
 

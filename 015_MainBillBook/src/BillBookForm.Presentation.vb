@@ -13,67 +13,67 @@ Partial Public Class BillBookForm
         Try
             oF_BBM.Font = BddMod.oFontMain
             BddMod.Set_ScalePanel(oF_BBM, oF_BBM.Controls, Nothing)
-            oF_BBM.btnAddFamilly.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.plus)
-            oF_BBM.GetToolStripButton2.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.paste)
-            oF_BBM.GetToolStripButton3.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.cross)
-            oF_BBM.GetToolStripButton6.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.search)
-            oF_BBM.GetToolStripButton4.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.delete)
-            oF_BBM.GetToolStripButton7.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.edit)
-            oF_BBM.fraManageCheck.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.check)
-            oF_BBM.GetLabel7.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
-            oF_BBM.GetSplitContainer3.Panel1.BackColor = GesFineColor.ColorBackDark
-            oF_BBM.GetSplitContainer1.Panel1.ForeColor = GesFineColor.ColorTextControl
-            oF_BBM.GetLabel8.ForeColor = GesFineColor.ColorTextTitle
-            oF_BBM.GetToolStripLabel1.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            oF_BBM.GetToolStripLabel1.ForeColor = GesFineColor.ColorTextTitle
-            oF_BBM.GetToolStripLabel1.BackColor = GesFineColor.ColorBackFlash
-            BddMod.Presentation_DGVReadOnly(oF_BBM.GetDataGridView2)
-            oF_BBM.GetDataGridView2.ForeColor = GesFineColor.ColorText
-            oF_BBM.GetDataGridViewCheckBoxColumn1.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-            oF_BBM.GetDataGridViewTextBoxColumn6.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-            oF_BBM.GetDataGridViewTextBoxColumn7.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-            oF_BBM.GetDataGridViewTextBoxColumn13.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-            oF_BBM.GetDataGridViewTextBoxColumn8.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.AddButton.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.plus)
+            oF_BBM.GetModifyButton.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.paste)
+            oF_BBM.GetTransfersButton.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.cross)
+            oF_BBM.GetSynthesisButton.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.search)
+            oF_BBM.GetSearchButton.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.delete)
+            oF_BBM.GetCalcButton.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.edit)
+            oF_BBM.CheckMenu.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.check)
+            oF_BBM.GetDateMinLabel.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
+            oF_BBM.GetSynthesisSplit.Panel1.BackColor = GesFineColor.ColorBackDark
+            oF_BBM.GetMainSplit.Panel1.ForeColor = GesFineColor.ColorTextControl
+            oF_BBM.GetDateMaxLabel.ForeColor = GesFineColor.ColorTextTitle
+            oF_BBM.GetFilterLabel.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            oF_BBM.GetFilterLabel.ForeColor = GesFineColor.ColorTextTitle
+            oF_BBM.GetFilterLabel.BackColor = GesFineColor.ColorBackFlash
+            BddMod.Presentation_DGVReadOnly(oF_BBM.GetMainGrid)
+            oF_BBM.GetMainGrid.ForeColor = GesFineColor.ColorText
+            oF_BBM.GetCheckColumn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.GetDateColumn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.GetDateConfirmedColumn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.GetDateDispoColumn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.GetOmitTransactionColumn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
             oF_BBM.colBalance.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-            oF_BBM.GetDataGridViewTextBoxColumn6.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            oF_BBM.GetDataGridViewTextBoxColumn7.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            oF_BBM.GetDataGridViewTextBoxColumn13.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            oF_BBM.GetDataGridViewTextBoxColumn8.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.GetDateColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.GetDateConfirmedColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.GetDateDispoColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            oF_BBM.GetOmitTransactionColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             oF_BBM.colBalance.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            BddMod.Presentation_DGVSynthesis(oF_BBM.GetDataGridView1)
-            oF_BBM.GetDataGridViewTextBoxColumn1.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            oF_BBM.GetDataGridViewTextBoxColumn2.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            BddMod.Presentation_DGVSynthesis(oF_BBM.GetSynthesisGrid)
+            oF_BBM.GetNameColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            oF_BBM.GetCreditColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             oF_BBM.colResultTotal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            oF_BBM.GetDataGridViewTextBoxColumn4.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            oF_BBM.GetBalanceColumn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ' Rows(0) needs the summary grid to hold at least one row. Otherwise the exception
             ' makes this function return False.
-            For Each oCell As DataGridViewCell In oF_BBM.GetDataGridView1.Rows(0).Cells
+            For Each oCell As DataGridViewCell In oF_BBM.GetSynthesisGrid.Rows(0).Cells
                 oCell.Style.BackColor = SystemColors.Control
             Next
-            For Each oRow As DataGridViewRow In oF_BBM.GetDataGridView1.Rows
+            For Each oRow As DataGridViewRow In oF_BBM.GetSynthesisGrid.Rows
                 ' Every summary row takes its height from the reference XML key, and its first
                 ' cell is greyed like the first row.
                 oRow.Height = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, EnumXMLKey.DefaultRowHeightSummary, String.Empty)
                 oRow.Cells(0).Style.BackColor = SystemColors.Control
             Next
-            oF_BBM.GetDataGridView1.Rows(0).Cells(0).Style.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
-            oF_BBM.GetDataGridView1.ScrollBars = ScrollBars.None
-            oF_BBM.GetToolStripMenuItem3.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.paste)
-            oF_BBM.GetToolStripMenuItem6.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.search)
-            oF_BBM.GetToolStripMenuItem5.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.delete)
-            oF_BBM.GetToolStripMenuItem7.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.plus)
-            oF_BBM.GetToolStripMenuItem10.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.cross)
-            oF_BBM.GetToolStripMenuItem9.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.flag)
-            oF_BBM.GetToolStripDropDownButton1.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.article)
+            oF_BBM.GetSynthesisGrid.Rows(0).Cells(0).Style.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Underline))
+            oF_BBM.GetSynthesisGrid.ScrollBars = ScrollBars.None
+            oF_BBM.GetModifyMenu.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.paste)
+            oF_BBM.GetSynthesisMenu.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.search)
+            oF_BBM.GetSearchMenu.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.delete)
+            oF_BBM.GetAddMenu.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.plus)
+            oF_BBM.GetTransfersMenu.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.cross)
+            oF_BBM.GetDeleteMenu.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.flag)
+            oF_BBM.GetColumnDropDown.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.article)
             ' BelowLeft makes the drop-down open towards the left of its button.
-            oF_BBM.GetToolStripDropDownButton1.DropDownDirection = ToolStripDropDownDirection.BelowLeft
-            oF_BBM.GetToolStripDropDownButton2.Image = BddMod.oIcon.ImageList_graphmenu.Images(EnumIcon16_graphmenu.TransactionConvert)
-            oF_BBM.GetToolStripMenuItem13.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.copy)
-            oF_BBM.GetToolStripMenuItem14.Image = BddMod.oIcon.ImageList_graphmenu.Images(EnumIcon16_graphmenu.TransactionRealizeConvert)
+            oF_BBM.GetColumnDropDown.DropDownDirection = ToolStripDropDownDirection.BelowLeft
+            oF_BBM.GetPrintDropDown.Image = BddMod.oIcon.ImageList_graphmenu.Images(EnumIcon16_graphmenu.TransactionConvert)
+            oF_BBM.GetPrintProfileMenu.Image = BddMod.oIcon.ImageList_generic.Images(EnumIcon16.copy)
+            oF_BBM.GetPageSetupMenu.Image = BddMod.oIcon.ImageList_graphmenu.Images(EnumIcon16_graphmenu.TransactionRealizeConvert)
             oF_BBM.PrintPreviewMenuItem.Image = BddMod.oIcon.ImageList_graphmenu.Images(EnumIcon16_graphmenu.TransactionConvertToProvisionalForPeriodicTransaction)
             oF_BBM.PrintRunMenuItem.Image = BddMod.oIcon.ImageList_graphmenu.Images(EnumIcon16_graphmenu.TransactionConvert)
             oF_BBM.PrintNameTextBox.ForeColor = GesFineColor.ColorTextSelect
-            oF_BBM.GetToolStripDropDownButton2.DropDownDirection = ToolStripDropDownDirection.BelowLeft
+            oF_BBM.GetPrintDropDown.DropDownDirection = ToolStripDropDownDirection.BelowLeft
             Return True
 
         Catch ex As Exception
@@ -129,7 +129,7 @@ Partial Public Class BillBookForm
                     Dim sLimit As String = My.Resources.oSQLOrderByTransactionDate
 
                     'Vérifie que l'on affiche que les transactions réalisées ou toutes les transactions : 
-                    If GetCheckBox1.Checked = False Then
+                    If GetArchivedDisplayCheckBox.Checked = False Then
                         sSQL = sSQL & My.Resources.oSQLAnd & BddMod.Get_BoolToSQL(False)
 
                     End If
@@ -280,9 +280,9 @@ Partial Public Class BillBookForm
                         End If
                     End If
 
-                    Call BddMod.NUD_Format_Transaction(GetNumericUpDown2, oAccountHolder.iNbDecimalMax, oAccountHolder.iNbDecimalDisplay, BillBookVariable.bGlobalInProgress)
+                    Call BddMod.NUD_Format_Transaction(GetAmountUpDown, oAccountHolder.iNbDecimalMax, oAccountHolder.iNbDecimalDisplay, BillBookVariable.bGlobalInProgress)
                     'Mise à jour de la synthèse par rapport aux données affichées. 
-                    If Me.GetDataGridView1.FirstDisplayedCell IsNot Nothing Then Me.GetDataGridView1.FirstDisplayedCell.Selected = False
+                    If Me.GetSynthesisGrid.FirstDisplayedCell IsNot Nothing Then Me.GetSynthesisGrid.FirstDisplayedCell.Selected = False
 
                     Call RefreshTransactionGrid(oAccountHolder)
 

@@ -60,29 +60,29 @@ Partial Public Class BillBookForm
                 If bOkMarker = False Then GoTo gt_ShowResetButton
                 If bOkThirdParty = False Then GoTo gt_ShowResetButton
                 If TriDateAsc = False Then GoTo gt_HideResetButton
-                If GetBufferedDateTimePicker2().Checked = False Then
-                    If GetBufferedDateTimePicker1().Checked Then GoTo gt_ShowResetButton
+                If GetMinDatePicker().Checked = False Then
+                    If GetMaxDatePicker().Checked Then GoTo gt_ShowResetButton
                     ' SelectedItem must be non-null here and at the amount filter, or ToString
                     ' throws into the outer handler.
-                    If GetComboBox6().SelectedItem.ToString <> String.Empty Then GoTo gt_ShowResetButton
+                    If GetAmountComboBox().SelectedItem.ToString <> String.Empty Then GoTo gt_ShowResetButton
                     If GetTextBox1().Text <> String.Empty Then GoTo gt_ShowResetButton
-                    If CInt(GetComboBox4().SelectedValue) <= 0 AndAlso CInt(GetComboBox3().SelectedValue) <= 0 Then GoTo gt_HideResetButton
+                    If CInt(GetKindComboBox().SelectedValue) <= 0 AndAlso CInt(GetKindTcComboBox().SelectedValue) <= 0 Then GoTo gt_HideResetButton
                 End If
             End If
 
 gt_ShowResetButton:
-            GetToolStripLabel1().Visible = True
+            GetFilterLabel().Visible = True
             GoTo gt_ResetButtonDone
 
 gt_HideResetButton:
-            GetToolStripLabel1().Visible = False
+            GetFilterLabel().Visible = False
 gt_ResetButtonDone:
             '_____________
 
-            If GetCheckBox1().Checked = False Then
-                GetDataGridViewCheckBoxColumn1().Visible = False
+            If GetArchivedDisplayCheckBox().Checked = False Then
+                GetCheckColumn().Visible = False
             Else
-                GetDataGridViewCheckBoxColumn1().Visible = True
+                GetCheckColumn().Visible = True
             End If
             '_____________
             Dim sInclusionPlus As String = String.Empty
@@ -121,11 +121,11 @@ gt_ResetButtonDone:
             Dim sPaymentNumber As String = String.Empty
 
             If TriDateAsc = True Then
-                If GetBufferedDateTimePicker2().Checked = True Then sFilterQuery = sFilterQuery & StringLookup.ao(-1841035440) & BddMod.FormatDate_DateToBdd(GetBufferedDateTimePicker2().Value) & StringLookup.ao(-1841035417)
-                If GetBufferedDateTimePicker1().Checked = True Then sFilterQuery = sFilterQuery & StringLookup.ao(-1841035393) & BddMod.FormatDate_DateToBdd(GetBufferedDateTimePicker1().Value) & StringLookup.ao(-1841035629)
+                If GetMinDatePicker().Checked = True Then sFilterQuery = sFilterQuery & StringLookup.ao(-1841035440) & BddMod.FormatDate_DateToBdd(GetMinDatePicker().Value) & StringLookup.ao(-1841035417)
+                If GetMaxDatePicker().Checked = True Then sFilterQuery = sFilterQuery & StringLookup.ao(-1841035393) & BddMod.FormatDate_DateToBdd(GetMaxDatePicker().Value) & StringLookup.ao(-1841035629)
                 '______________
-                If GetComboBox6().SelectedItem.ToString <> String.Empty Then
-                    Dim sWhereSpecificAmount As String = BddMod.Get_OperatorCondition(GetComboBox6().SelectedItem.ToString, GetNumericUpDown2().Value, GetComboBox5().SelectedItem.ToString, GetNumericUpDown1().Value, StringLookup.ao(-1841035621), True)
+                If GetAmountComboBox().SelectedItem.ToString <> String.Empty Then
+                    Dim sWhereSpecificAmount As String = BddMod.Get_OperatorCondition(GetAmountComboBox().SelectedItem.ToString, GetAmountUpDown().Value, GetAmountTwoComboBox().SelectedItem.ToString, GetAmountTwoUpDown().Value, StringLookup.ao(-1841035621), True)
                     ' The amount condition is run against the split table first. The identifiers
                     ' it finds widen the main filter, so parents with a matching split line are
                     ' kept too.
@@ -139,12 +139,12 @@ gt_ResetButtonDone:
                     End If
                 End If
                 '______________
-                If GetComboBox4().SelectedIndex > 0 Then
-                    sFilterQuery = sFilterQuery & StringLookup.ao(-1841035544) & CInt(GetComboBox4().SelectedValue)
+                If GetKindComboBox().SelectedIndex > 0 Then
+                    sFilterQuery = sFilterQuery & StringLookup.ao(-1841035544) & CInt(GetKindComboBox().SelectedValue)
                 End If
                 '______________
-                If GetComboBox3().SelectedIndex > 0 Then
-                    sFilterQuery = sFilterQuery & StringLookup.ao(-1841035526) & CInt(GetComboBox3().SelectedValue)
+                If GetKindTcComboBox().SelectedIndex > 0 Then
+                    sFilterQuery = sFilterQuery & StringLookup.ao(-1841035526) & CInt(GetKindTcComboBox().SelectedValue)
                 End If
                 '______________
                 Dim IdentifierFilterByName As String = GetTextBox1().Text
@@ -199,24 +199,24 @@ gt_ResetButtonDone:
 
             ' Sort order follows the column showing a sort glyph. Any other column, or none, falls
             ' back to the default order.
-            Dim oDataGridViewColumn As DataGridViewColumn = BddMod.DGV_Get_ColumnWithGlyph(GetDataGridView2())
+            Dim oDataGridViewColumn As DataGridViewColumn = BddMod.DGV_Get_ColumnWithGlyph(GetMainGrid())
             Dim TriAscendingDate As String
             If oDataGridViewColumn Is Nothing = False Then
                 Select Case oDataGridViewColumn.Name
-                    Case GetDataGridViewCheckBoxColumn1().Name
-                        If GetDataGridViewCheckBoxColumn1().HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
+                    Case GetCheckColumn().Name
+                        If GetCheckColumn().HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
                             TriAscendingDate = StringLookup.ao(-1841035806)
                         Else
                             TriAscendingDate = StringLookup.ao(-1841036029)
                         End If
-                    Case GetDataGridViewTextBoxColumn5().Name
-                        If GetDataGridViewTextBoxColumn5().HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
+                    Case GetPeriodicityColumn().Name
+                        If GetPeriodicityColumn().HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
                             TriAscendingDate = StringLookup.ao(-1841035997)
                         Else
                             TriAscendingDate = StringLookup.ao(-1841035968)
                         End If
-                    Case GetDataGridViewTextBoxColumn13().Name
-                        If GetDataGridViewTextBoxColumn13().HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
+                    Case GetDateDispoColumn().Name
+                        If GetDateDispoColumn().HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
                             TriAscendingDate = StringLookup.ao(-1841035936)
                         Else
                             TriAscendingDate = StringLookup.ao(-1841036159)
@@ -302,26 +302,26 @@ gt_ResetButtonDone:
             If BillBookSetting.bOnlySortData = False Then
                 ' Dropping RowCount to 0 before setting the new count makes the grid discard the
                 ' rows it already holds.
-                GetDataGridView2().RowCount = 0
-                GetDataGridView2().RowCount = BddMod.oDataSetMain.Tables(StringLookup.ao(-1841029708)).Rows.Count
-                If GetDataGridView2().FirstDisplayedCell Is Nothing = False Then
-                    GetDataGridView2().FirstDisplayedCell.Selected = False
+                GetMainGrid().RowCount = 0
+                GetMainGrid().RowCount = BddMod.oDataSetMain.Tables(StringLookup.ao(-1841029708)).Rows.Count
+                If GetMainGrid().FirstDisplayedCell Is Nothing = False Then
+                    GetMainGrid().FirstDisplayedCell.Selected = False
                 End If
                 '_________
-                BddMod.DGV_CellForecolor(GetDataGridView1(), 1, 1, dbGlobalValuePositive, oAccount.iNbDecimalMax)
-                GetDataGridView1().Rows(1).Cells(1).Value = BddMod.FormatNumber_Transaction(dbGlobalValuePositive, oAccount.iNbDecimalMax, oAccount.iNbDecimalDisplay, True, False)
+                BddMod.DGV_CellForecolor(GetSynthesisGrid(), 1, 1, dbGlobalValuePositive, oAccount.iNbDecimalMax)
+                GetSynthesisGrid().Rows(1).Cells(1).Value = BddMod.FormatNumber_Transaction(dbGlobalValuePositive, oAccount.iNbDecimalMax, oAccount.iNbDecimalDisplay, True, False)
 
-                BddMod.DGV_CellForecolor(GetDataGridView1(), 1, 2, dbGlobalValueNegative, oAccount.iNbDecimalMax)
-                GetDataGridView1().Rows(1).Cells(2).Value = BddMod.FormatNumber_Transaction(dbGlobalValueNegative, oAccount.iNbDecimalMax, oAccount.iNbDecimalDisplay, True, False)
+                BddMod.DGV_CellForecolor(GetSynthesisGrid(), 1, 2, dbGlobalValueNegative, oAccount.iNbDecimalMax)
+                GetSynthesisGrid().Rows(1).Cells(2).Value = BddMod.FormatNumber_Transaction(dbGlobalValueNegative, oAccount.iNbDecimalMax, oAccount.iNbDecimalDisplay, True, False)
 
-                BddMod.DGV_CellForecolor(GetDataGridView1(), 1, 3, dbGlobalValuePositive + dbGlobalValueNegative, oAccount.iNbDecimalMax)
-                GetDataGridView1().Rows(1).Cells(3).Value = BddMod.FormatNumber_Transaction(dbGlobalValuePositive + dbGlobalValueNegative, oAccount.iNbDecimalMax, oAccount.iNbDecimalDisplay, True, False)
+                BddMod.DGV_CellForecolor(GetSynthesisGrid(), 1, 3, dbGlobalValuePositive + dbGlobalValueNegative, oAccount.iNbDecimalMax)
+                GetSynthesisGrid().Rows(1).Cells(3).Value = BddMod.FormatNumber_Transaction(dbGlobalValuePositive + dbGlobalValueNegative, oAccount.iNbDecimalMax, oAccount.iNbDecimalDisplay, True, False)
             Else
-                GetDataGridView2().Invalidate()
+                GetMainGrid().Invalidate()
             End If
             BillBookSetting.bOnlySortData = False
             '________ 
-            Dim Message As String = BddMod.SpaceEx(1) & String.Format(BddMod.oRM.GetString(StringLookup.ao(-1841036243)), GetDataGridView2().RowCount)
+            Dim Message As String = BddMod.SpaceEx(1) & String.Format(BddMod.oRM.GetString(StringLookup.ao(-1841036243)), GetMainGrid().RowCount)
             Dim bExpand As String = String.Empty
 
             '______________

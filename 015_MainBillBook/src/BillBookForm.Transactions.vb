@@ -21,7 +21,7 @@ Partial Public Class BillBookForm
             ' The grid row supplies only TC_No; the matching row of the Transaction table replaces
             ' it, so a row picked from the Txp view still edits the underlying transaction. If
             ' Find returns Nothing, the next field access throws and the catch block shows it.
-            Dim drBBM As DataRow = DGV_Get_DataRowSelected(Me.DataGridView2, "ID", 0)
+            Dim drBBM As DataRow = DGV_Get_DataRowSelected(Me.MainGrid, "ID", 0)
             If drBBM Is Nothing = False Then
                 'Exception pour retrouvée les TC via son Txp
                 drBBM = oDataSetMain.Tables("Transaction").Rows.Find(CInt(drBBM.Item("TC_No")))
@@ -127,21 +127,21 @@ Partial Public Class BillBookForm
                         bDeSelectOnLostFocusMain = True
                         Application.DoEvents()
                         ' When the edited transaction is archived and archived rows are hidden,
-                        ' CheckBox1 is turned on so the row can be reselected. The change is made
+                        ' ArchivedDisplayCheckBox is turned on so the row can be reselected. The change is made
                         ' with bGlobalInProgress set to True.
                         If oPeriodicTC.bArchived = True _
-                            AndAlso CheckBox1.Checked = False Then
+                            AndAlso ArchivedDisplayCheckBox.Checked = False Then
                             bGlobalInProgress = True
-                            CheckBox1.Checked = True
+                            ArchivedDisplayCheckBox.Checked = True
                             bGlobalInProgress = False
                         End If
                         ' The scroll position is read before the plugin refresh rebuilds the grid.
                         ' It is then used to reselect the row by its ID in column 15.
-                        Dim iScrollIndex As Integer = DataGridView2.FirstDisplayedScrollingRowIndex
+                        Dim iScrollIndex As Integer = MainGrid.FirstDisplayedScrollingRowIndex
 
                         Update_PluginData(RefreshType.PlugIn, String.Empty)
 
-                        DGV_SelectLineFromId(oPeriodicTC.iIdTransaction.ToString, DataGridViewTextBoxColumn15.Index, DataGridView2, iScrollIndex)
+                        DGV_SelectLineFromId(oPeriodicTC.iIdTransaction.ToString, IdColumn.Index, MainGrid, iScrollIndex)
                     End If
                 Else : oMsg.ShowDialog(oRM.GetString("msg_Error_IsAccountHolder"), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
@@ -165,7 +165,7 @@ Partial Public Class BillBookForm
         Dim iIndex As Integer
         Dim oLK As TCLinkType
         Try
-            Dim drBBM As DataRow = DGV_Get_DataRowSelected(Me.DataGridView2, "ID", iIndex)
+            Dim drBBM As DataRow = DGV_Get_DataRowSelected(Me.MainGrid, "ID", iIndex)
             If drBBM Is Nothing = False Then
                 bDeSelectOnLostFocusMain = False
                 Dim sMessage As String = String.Empty
@@ -260,12 +260,12 @@ Partial Public Class BillBookForm
 
                     ' FirstDisplayedScrollingRowIndex is -1 when no row is shown. It is only
                     ' restored when it is 0 or more and the grid still has rows.
-                    Dim iScrollIndex As Integer = Me.DataGridView2.FirstDisplayedScrollingRowIndex
+                    Dim iScrollIndex As Integer = Me.MainGrid.FirstDisplayedScrollingRowIndex
                     'DONNEES OBSOLETES Réupdate des pluggins
                     Update_PluginData(RefreshType.PlugIn, String.Empty)
                     'SELECTION NVLE TRANSACTION
-                    If iScrollIndex >= 0 AndAlso Me.DataGridView2.Rows.Count > 0 Then Me.DataGridView2.FirstDisplayedScrollingRowIndex = iScrollIndex
-                    If iIndex < Me.DataGridView2.Rows.Count Then Me.DataGridView2.Rows.Item(iIndex).Selected = True
+                    If iScrollIndex >= 0 AndAlso Me.MainGrid.Rows.Count > 0 Then Me.MainGrid.FirstDisplayedScrollingRowIndex = iScrollIndex
+                    If iIndex < Me.MainGrid.Rows.Count Then Me.MainGrid.Rows.Item(iIndex).Selected = True
 
                 End If
 
@@ -331,7 +331,7 @@ Partial Public Class BillBookForm
     '----------------------------------------------------------------------------
     Private Sub ModifyPeriodicTransaction()
         Try
-            Dim drBBM As DataRow = DGV_Get_DataRowSelected(Me.DataGridView2, "ID", 0)
+            Dim drBBM As DataRow = DGV_Get_DataRowSelected(Me.MainGrid, "ID", 0)
             If drBBM Is Nothing = False Then
                 'Exception pour retrouvée les TC via son Txp
                 drBBM = oDataSetMain.Tables("Transaction").Rows.Find(CInt(drBBM.Item("TC_No")))
@@ -354,16 +354,16 @@ Partial Public Class BillBookForm
                                 bDeSelectOnLostFocusMain = True
                                 Application.DoEvents()
                                 If oPeriodicTC.bArchived = True _
-                                    AndAlso CheckBox1.Checked = False Then
+                                    AndAlso ArchivedDisplayCheckBox.Checked = False Then
                                     bGlobalInProgress = True
-                                    CheckBox1.Checked = True
+                                    ArchivedDisplayCheckBox.Checked = True
                                     bGlobalInProgress = False
                                 End If
-                                Dim iScrollIndex As Integer = DataGridView2.FirstDisplayedScrollingRowIndex
+                                Dim iScrollIndex As Integer = MainGrid.FirstDisplayedScrollingRowIndex
 
                                 Update_PluginData(RefreshType.PlugIn, String.Empty)
 
-                                DGV_SelectLineFromId(oPeriodicTC.iIdTransaction.ToString, DataGridViewTextBoxColumn15.Index, DataGridView2, iScrollIndex)
+                                DGV_SelectLineFromId(oPeriodicTC.iIdTransaction.ToString, IdColumn.Index, MainGrid, iScrollIndex)
 
                             End If
                     End Select
@@ -388,21 +388,21 @@ Partial Public Class BillBookForm
     '----------------------------------------------------------------------------
     Private Sub ToggleLeftPanel(limitForPluginCompleted As Boolean)
         Try
-            If SplitContainer2.Panel1Collapsed = True Then
+            If SearchSplit.Panel1Collapsed = True Then
                 ' The accounts grid is hidden before the panel opens. It is shown again only if
                 ' BBM_CMI_AfficherCompte is True, so reopening respects the saved choice.
-                DataGridView1.Visible = False
-                SplitContainer2.Panel1Collapsed = False
-                If GetXml_KeyBoolean(XmlDocReference, "BBM_CMI_AfficherCompte", "Preferences") = True Then DataGridView1.Visible = True
-                ToolStripButton4.CheckState = CheckState.Checked
+                SynthesisGrid.Visible = False
+                SearchSplit.Panel1Collapsed = False
+                If GetXml_KeyBoolean(XmlDocReference, "BBM_CMI_AfficherCompte", "Preferences") = True Then SynthesisGrid.Visible = True
+                SearchButton.CheckState = CheckState.Checked
             Else
-                SplitContainer2.Panel1Collapsed = True
-                ToolStripButton4.CheckState = CheckState.Unchecked
+                SearchSplit.Panel1Collapsed = True
+                SearchButton.CheckState = CheckState.Unchecked
             End If
 
             'Stocke en Bdd la nouvelle valeure de la vue/des Panels
 
-            SetXml_KeyValue("BBM_SPC_Enabled", SplitContainer2.Panel1Collapsed, "Preferences")
+            SetXml_KeyValue("BBM_SPC_Enabled", SearchSplit.Panel1Collapsed, "Preferences")
 
             ' Reloading the transaction grid is optional. It uses the single checked account, or
             ' an empty AccountHolder otherwise.
@@ -420,10 +420,10 @@ Partial Public Class BillBookForm
             If GetXml_KeyBoolean(XmlDocReference, "BBM_SPC_Enabled", "Preferences") = True _
            AndAlso GetXml_KeyBoolean(XmlDocReference, "BBM_CMI_AfficherCompte", "Preferences") = False Then
                 ' BBM_SPC_Enabled holds Panel1Collapsed, so True means the left panel is hidden.
-                ' SplitContainer1's first panel collapses only when that is True and account
+                ' MainSplit's first panel collapses only when that is True and account
                 ' display is off.
-                SplitContainer1.Panel1Collapsed = True
-            Else : SplitContainer1.Panel1Collapsed = False
+                MainSplit.Panel1Collapsed = True
+            Else : MainSplit.Panel1Collapsed = False
             End If
 
         Catch ex As Exception
@@ -440,21 +440,21 @@ Partial Public Class BillBookForm
         Try
             ' This flips the accounts grid, saves the new state to the preferences, then applies
             ' the same collapse rule as ToggleLeftPanel.
-            If DataGridView1.Visible = True Then
-                DataGridView1.Visible = False
+            If SynthesisGrid.Visible = True Then
+                SynthesisGrid.Visible = False
                 SetXml_KeyValue("BBM_CMI_AfficherCompte", False, "Preferences")
-                ToolStripButton6.CheckState = CheckState.Unchecked
+                SynthesisButton.CheckState = CheckState.Unchecked
             Else
-                DataGridView1.Visible = True
+                SynthesisGrid.Visible = True
                 SetXml_KeyValue("BBM_CMI_AfficherCompte", True, "Preferences")
-                ToolStripButton6.CheckState = CheckState.Checked
+                SynthesisButton.CheckState = CheckState.Checked
             End If
 
             'Ce qui suit permet de figer les Panels de gauche dans la vue
             If GetXml_KeyBoolean(XmlDocReference, "BBM_SPC_Enabled", "Preferences") = True _
                 AndAlso GetXml_KeyBoolean(XmlDocReference, "BBM_CMI_AfficherCompte", "Preferences") = False Then
-                SplitContainer1.Panel1Collapsed = True
-            Else : SplitContainer1.Panel1Collapsed = False
+                MainSplit.Panel1Collapsed = True
+            Else : MainSplit.Panel1Collapsed = False
             End If
 
         Catch ex As Exception

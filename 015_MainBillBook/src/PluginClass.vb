@@ -61,13 +61,13 @@ Public Class PluginClass
         Me.ResumeLayout(False)
 
         ' Flag som référence pour arrêter les event
-        oType = oForm.GetDataGridView2().GetType()
+        oType = oForm.GetMainGrid().GetType()
         ' GetProperty returns Nothing when the grid type has no non-public instance property
         ' with this name, so renaming that property makes SetValue throw here, and nothing in
         ' this method catches it. The flag is raised before the columns, panels and handlers
         ' below are set up.
         oPropertyField = oType.GetProperty(G_X_BBM_STR_IN_PROGRESS, BindingFlags.Instance Or BindingFlags.NonPublic)
-        oPropertyField.SetValue(oForm.GetDataGridView2(), True, Nothing)
+        oPropertyField.SetValue(oForm.GetMainGrid(), True, Nothing)
 
         ' GET XML Parameters
         iMinDifference = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.WorkingDayMinDifference, G_XML_FORM_SECTION_PARAMETERS)
@@ -79,52 +79,52 @@ Public Class PluginClass
         If iMaxDifference > 200 OrElse iMaxDifference < 100 Then BddMod.SetXml_KeyValue(G_XML_FORM_KEY_PARAMETERS.WorkingDayMaxDifference, 0, G_XML_FORM_SECTION_PARAMETERS)
 
         ' Set Column frozen if required + set columns order
-        ColumnDefault.TCP = BddMod.DGV_Reset_DisplayColumn(oForm.GetDataGridView2().Columns, oForm.GetDataGridViewTextBoxColumn15().Index)
+        ColumnDefault.TCP = BddMod.DGV_Reset_DisplayColumn(oForm.GetMainGrid().Columns, oForm.GetIdColumn().Index)
         ' Any stored layout the check rejects is replaced by the default computed on the
         ' previous line, so the reset must run before the check.
-        If Not BddMod.DGV_Ctrl_DisplayColumn(oForm.GetDataGridView2().Columns.Count, BddMod.GetXml_KeyString(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.DisplayColumn, G_XML_FORM_SECTION_PARAMETERS)) Then BddMod.SetXml_KeyValue(G_XML_FORM_KEY_PARAMETERS.DisplayColumn, ColumnDefault.TCP, G_XML_FORM_SECTION_PARAMETERS)
-        ColumnDefault.TCPSynthesis = BddMod.DGV_Reset_DisplayColumn(oForm.GetDataGridView1().Columns, -1)
-        If Not BddMod.DGV_Ctrl_DisplayColumn(oForm.GetDataGridView1().Columns.Count, BddMod.GetXml_KeyString(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.DisplayColumnSynthesisTable, G_XML_FORM_SECTION_PARAMETERS)) Then BddMod.SetXml_KeyValue(G_XML_FORM_KEY_PARAMETERS.DisplayColumnSynthesisTable, ColumnDefault.TCPSynthesis, G_XML_FORM_SECTION_PARAMETERS)
+        If Not BddMod.DGV_Ctrl_DisplayColumn(oForm.GetMainGrid().Columns.Count, BddMod.GetXml_KeyString(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.DisplayColumn, G_XML_FORM_SECTION_PARAMETERS)) Then BddMod.SetXml_KeyValue(G_XML_FORM_KEY_PARAMETERS.DisplayColumn, ColumnDefault.TCP, G_XML_FORM_SECTION_PARAMETERS)
+        ColumnDefault.TCPSynthesis = BddMod.DGV_Reset_DisplayColumn(oForm.GetSynthesisGrid().Columns, -1)
+        If Not BddMod.DGV_Ctrl_DisplayColumn(oForm.GetSynthesisGrid().Columns.Count, BddMod.GetXml_KeyString(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.DisplayColumnSynthesisTable, G_XML_FORM_SECTION_PARAMETERS)) Then BddMod.SetXml_KeyValue(G_XML_FORM_KEY_PARAMETERS.DisplayColumnSynthesisTable, ColumnDefault.TCPSynthesis, G_XML_FORM_SECTION_PARAMETERS)
 
         ' Set PanelCollapsed
         bGetXml_Boolean = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.ShowSynthesisTable, G_XML_FORM_SECTION_PARAMETERS)
         bIsPanel1Collapsed = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.IsPanel1Collapsed, G_XML_FORM_SECTION_PARAMETERS)
-        oForm.GetDataGridView1().Visible = bGetXml_Boolean
-        oForm.GetSplitContainer2().Panel1Collapsed = bIsPanel1Collapsed
-        ' SplitContainer1's first panel collapses only when SplitContainer2's first panel is
+        oForm.GetSynthesisGrid().Visible = bGetXml_Boolean
+        oForm.GetSearchSplit().Panel1Collapsed = bIsPanel1Collapsed
+        ' MainSplit's first panel collapses only when SearchSplit's first panel is
         ' collapsed and the synthesis grid is hidden. Collapsed True with synthesis False
         ' gives True; every other combination gives False.
         If bIsPanel1Collapsed AndAlso bGetXml_Boolean = False Then
-            oForm.GetSplitContainer1().Panel1Collapsed = True
+            oForm.GetMainSplit().Panel1Collapsed = True
         Else
-            oForm.GetSplitContainer1().Panel1Collapsed = False
+            oForm.GetMainSplit().Panel1Collapsed = False
         End If
         ' The button state is the inverse of the collapsed flag.
         If bIsPanel1Collapsed Then
-            oForm.GetToolStripButton4().CheckState = CheckState.Unchecked
+            oForm.GetSearchButton().CheckState = CheckState.Unchecked
         Else
-            oForm.GetToolStripButton4().CheckState = CheckState.Checked
+            oForm.GetSearchButton().CheckState = CheckState.Checked
         End If
 
         ' Set synthemenu checked if required
         If bGetXml_Boolean Then
-            oForm.GetToolStripButton6().CheckState = CheckState.Checked
+            oForm.GetSynthesisButton().CheckState = CheckState.Checked
         Else
-            oForm.GetToolStripButton6().CheckState = CheckState.Unchecked
+            oForm.GetSynthesisButton().CheckState = CheckState.Unchecked
         End If
 
         ' Set display columns
         stKey = BddMod.GetXml_KeyString(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.DisplayColumn, G_XML_FORM_SECTION_PARAMETERS)
         stDisplaySynthesis = BddMod.GetXml_KeyString(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.DisplayColumnSynthesisTable, G_XML_FORM_SECTION_PARAMETERS)
-        BddMod.DGV_Apply_DisplayColumn(oForm.GetDataGridView2().Columns, stKey, False)
-        BddMod.DGV_Apply_DisplayColumn(oForm.GetDataGridView1().Columns, stDisplaySynthesis, False)
+        BddMod.DGV_Apply_DisplayColumn(oForm.GetMainGrid().Columns, stKey, False)
+        BddMod.DGV_Apply_DisplayColumn(oForm.GetSynthesisGrid().Columns, stDisplaySynthesis, False)
 
         oForm.Handler_F_BBM()
         oForm.Translate_F_BBM(oForm)
         oForm.Presentation_F_BBM(oForm)
 
         ' This key is read with an empty section name, unlike the other settings.
-        oForm.GetHelpProvider1().HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.Help, String.Empty)
+        oForm.GetHelpProvider().HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.Help, String.Empty)
 
         ' Diffusion de la Form à travers le plugin
         oForm.Show()
@@ -187,10 +187,10 @@ Public Class PluginClass
         ' be called on the thread that owns oForm.
         If Not oForm Is Nothing AndAlso oForm.IsHandleCreated AndAlso Not oForm.Disposing AndAlso Not oForm.IsDisposed Then
             ' Si et slmt si cmp recherche par date
-            If oForm.GetComboBox1().SelectedIndex > 0 Then
+            If oForm.GetDateMaxComboBox().SelectedIndex > 0 Then
                 iMinDifference = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.WorkingDayMinDifference, G_XML_FORM_SECTION_PARAMETERS)
                 iMaxDifference = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, G_XML_FORM_KEY_PARAMETERS.WorkingDayMaxDifference, G_XML_FORM_SECTION_PARAMETERS)
-                BddMod.Get_DateMaxDTP(oForm.GetBufferedDateTimePicker2(), CType(iMinDifference, BddMod.CalendarDateMinFromDateMax), oForm.GetBufferedDateTimePicker1(), CType(iMaxDifference, BddMod.CalendarDateMaxFromToday), BillBookVariable.bGlobalInProgress, False)
+                BddMod.Get_DateMaxDTP(oForm.GetMinDatePicker(), CType(iMinDifference, BddMod.CalendarDateMinFromDateMax), oForm.GetMaxDatePicker(), CType(iMaxDifference, BddMod.CalendarDateMaxFromToday), BillBookVariable.bGlobalInProgress, False)
             End If
         End If
     End Sub
@@ -206,7 +206,7 @@ Public Class PluginClass
     ''' groups whose trimmed text before the first '|' equals G_XML_FORM_SECTION_PARAMETERS are
     ''' applied. Text after a second '/' or a second '=' is ignored, so a value containing ';',
     ''' '/', ',' or '=' is cut at that character. Example: "&lt;section&gt;/State=2,Teacher=14"
-    ''' sets ComboBox2 to 2 and ComboBox4 to 14. Controls are assigned directly, not through
+    ''' sets MinDateComboBox to 2 and KindComboBox to 14. Controls are assigned directly, not through
     ''' Invoke, so the call must come on the thread that owns oForm.
     ''' </summary>
     Public Sub ApplyParameters(ByVal stParameters As String) Implements PluginUIInterface.IPlugin.ApplyParameters
@@ -254,21 +254,21 @@ Public Class PluginClass
                                                 ' is how ReturnParametersSelected tells State from
                                                 ' StartDate.
                                                 BillBookVariable.bGlobalInProgress = True
-                                                oForm.GetComboBox2().SelectedValue = CInt(stParameterKeyValue(1).Trim())
-                                                oForm.GetBufferedDateTimePicker2().Checked = False
+                                                oForm.GetDateMinComboBox().SelectedValue = CInt(stParameterKeyValue(1).Trim())
+                                                oForm.GetMinDatePicker().Checked = False
                                                 BillBookVariable.bGlobalInProgress = False
-                                                BddMod.Get_DateMinDTP(oForm.GetBufferedDateTimePicker2(), CType(CInt(stParameterKeyValue(1).Trim()), BddMod.CalendarDateMinFromDateMax), oForm.GetBufferedDateTimePicker1(), BillBookVariable.bGlobalInProgress, False)
+                                                BddMod.Get_DateMinDTP(oForm.GetMinDatePicker(), CType(CInt(stParameterKeyValue(1).Trim()), BddMod.CalendarDateMinFromDateMax), oForm.GetMaxDatePicker(), BillBookVariable.bGlobalInProgress, False)
                                             Case G_XML_FORM_SECTION_SEARCHCONTROL.StateEnd
                                                 BillBookVariable.bGlobalInProgress = True
-                                                oForm.GetComboBox1().SelectedValue = CInt(stParameterKeyValue(1).Trim())
-                                                oForm.GetBufferedDateTimePicker1().Checked = False
+                                                oForm.GetDateMaxComboBox().SelectedValue = CInt(stParameterKeyValue(1).Trim())
+                                                oForm.GetMaxDatePicker().Checked = False
                                                 BillBookVariable.bGlobalInProgress = False
-                                                ' The minimum side is recomputed from ComboBox2's
+                                                ' The minimum side is recomputed from MinDateComboBox's
                                                 ' current value, so a State pair must come before
                                                 ' StateEnd in the string for both to take effect.
                                                 ' ReturnParametersSelected writes State or StartDate
                                                 ' first.
-                                                BddMod.Get_DateMaxDTP(oForm.GetBufferedDateTimePicker2(), CType(CInt(oForm.GetComboBox2().SelectedValue), BddMod.CalendarDateMinFromDateMax), oForm.GetBufferedDateTimePicker1(), CType(CInt(stParameterKeyValue(1).Trim()), BddMod.CalendarDateMaxFromToday), BillBookVariable.bGlobalInProgress, False)
+                                                BddMod.Get_DateMaxDTP(oForm.GetMinDatePicker(), CType(CInt(oForm.GetDateMinComboBox().SelectedValue), BddMod.CalendarDateMinFromDateMax), oForm.GetMaxDatePicker(), CType(CInt(stParameterKeyValue(1).Trim()), BddMod.CalendarDateMaxFromToday), BillBookVariable.bGlobalInProgress, False)
                                             Case Else
                                                 ' CInt or CDec on a non-numeric value, a
                                                 ' SelectedIndex outside the item range, or a
@@ -279,30 +279,30 @@ Public Class PluginClass
                                                 BillBookVariable.bGlobalInProgress = True
                                                 Select Case stParameterKeyValue(0).Trim()
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.StartDate
-                                                        oForm.GetBufferedDateTimePicker2().Value = BddMod.FormatDate_BddToDate(stParameterKeyValue(1).Trim())
-                                                        oForm.GetBufferedDateTimePicker2().Checked = True
+                                                        oForm.GetMinDatePicker().Value = BddMod.FormatDate_BddToDate(stParameterKeyValue(1).Trim())
+                                                        oForm.GetMinDatePicker().Checked = True
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.EndDate
-                                                        oForm.GetBufferedDateTimePicker1().Value = BddMod.FormatDate_BddToDate(stParameterKeyValue(1).Trim())
-                                                        oForm.GetBufferedDateTimePicker1().Checked = True
+                                                        oForm.GetMaxDatePicker().Value = BddMod.FormatDate_BddToDate(stParameterKeyValue(1).Trim())
+                                                        oForm.GetMaxDatePicker().Checked = True
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.BillBook
                                                         ' BillBook and EncouragementFilter carry a
                                                         ' SelectedIndex, while Teacher, Customer and the
                                                         ' states carry a SelectedValue.
                                                         ' ReturnParametersSelected writes the same kinds, so
                                                         ' both sides must change together.
-                                                        oForm.GetComboBox6().SelectedIndex = CInt(stParameterKeyValue(1).Trim())
+                                                        oForm.GetAmountComboBox().SelectedIndex = CInt(stParameterKeyValue(1).Trim())
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.QuantityFrom
-                                                        oForm.GetNumericUpDown2().Value = CDec(stParameterKeyValue(1).Trim())
+                                                        oForm.GetAmountUpDown().Value = CDec(stParameterKeyValue(1).Trim())
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.EncouragementFilter
-                                                        oForm.GetComboBox5().SelectedIndex = CInt(stParameterKeyValue(1).Trim())
+                                                        oForm.GetAmountTwoComboBox().SelectedIndex = CInt(stParameterKeyValue(1).Trim())
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.QuantityToRemind
-                                                        oForm.GetNumericUpDown1().Value = CDec(stParameterKeyValue(1).Trim())
+                                                        oForm.GetAmountTwoUpDown().Value = CDec(stParameterKeyValue(1).Trim())
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.SampleModel
                                                         oForm.GetTextBox1().Text = stParameterKeyValue(1).Trim()
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.Teacher
-                                                        oForm.GetComboBox4().SelectedValue = CInt(stParameterKeyValue(1).Trim())
+                                                        oForm.GetKindComboBox().SelectedValue = CInt(stParameterKeyValue(1).Trim())
                                                     Case G_XML_FORM_SECTION_SEARCHCONTROL.Customer
-                                                        oForm.GetComboBox3().SelectedValue = CInt(stParameterKeyValue(1).Trim())
+                                                        oForm.GetKindTcComboBox().SelectedValue = CInt(stParameterKeyValue(1).Trim())
                                                 End Select
                                                 BillBookVariable.bGlobalInProgress = False
                                         End Select
@@ -333,18 +333,18 @@ Public Class PluginClass
         If Not oForm Is Nothing AndAlso oForm.IsHandleCreated AndAlso Not oForm.Disposing AndAlso Not oForm.IsDisposed Then
             ' CInt of a Nothing SelectedValue gives 0, so no selection counts as 0 and the
             ' checked picker's date is written instead.
-            If CInt(oForm.GetComboBox2().SelectedValue) = 0 AndAlso oForm.GetBufferedDateTimePicker2().Checked Then
-                stDate = G_XML_FORM_SECTION_SEARCHCONTROL.StartDate & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & BddMod.FormatDate_DateToBdd(oForm.GetBufferedDateTimePicker2().Value)
+            If CInt(oForm.GetDateMinComboBox().SelectedValue) = 0 AndAlso oForm.GetMinDatePicker().Checked Then
+                stDate = G_XML_FORM_SECTION_SEARCHCONTROL.StartDate & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & BddMod.FormatDate_DateToBdd(oForm.GetMinDatePicker().Value)
             Else
-                stDate = G_XML_FORM_SECTION_SEARCHCONTROL.State & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & CInt(oForm.GetComboBox2().SelectedValue)
+                stDate = G_XML_FORM_SECTION_SEARCHCONTROL.State & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & CInt(oForm.GetDateMinComboBox().SelectedValue)
             End If
-            If CInt(oForm.GetComboBox1().SelectedValue) = 0 AndAlso oForm.GetBufferedDateTimePicker1().Checked Then
-                stOthers = G_XML_FORM_SECTION_SEARCHCONTROL.EndDate & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & BddMod.FormatDate_DateToBdd(oForm.GetBufferedDateTimePicker1().Value)
+            If CInt(oForm.GetDateMaxComboBox().SelectedValue) = 0 AndAlso oForm.GetMaxDatePicker().Checked Then
+                stOthers = G_XML_FORM_SECTION_SEARCHCONTROL.EndDate & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & BddMod.FormatDate_DateToBdd(oForm.GetMaxDatePicker().Value)
             Else
-                stOthers = G_XML_FORM_SECTION_SEARCHCONTROL.StateEnd & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & CInt(oForm.GetComboBox1().SelectedValue)
+                stOthers = G_XML_FORM_SECTION_SEARCHCONTROL.StateEnd & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & CInt(oForm.GetDateMaxComboBox().SelectedValue)
             End If
 
-            Return (stDate & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & stOthers & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.BillBook & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetComboBox6().SelectedIndex & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.QuantityFrom & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetNumericUpDown2().Value & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.EncouragementFilter & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetComboBox5().SelectedIndex & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.QuantityToRemind & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetNumericUpDown1().Value & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.SampleModel & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetTextBox1().Text & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.Teacher & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & CInt(oForm.GetComboBox4().SelectedValue) & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.Customer & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & CInt(oForm.GetComboBox3().SelectedValue))
+            Return (stDate & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & stOthers & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.BillBook & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetAmountComboBox().SelectedIndex & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.QuantityFrom & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetAmountUpDown().Value & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.EncouragementFilter & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetAmountTwoComboBox().SelectedIndex & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.QuantityToRemind & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetAmountTwoUpDown().Value & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.SampleModel & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & oForm.GetTextBox1().Text & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.Teacher & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & CInt(oForm.GetKindComboBox().SelectedValue) & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyparameters & G_XML_FORM_SECTION_SEARCHCONTROL.Customer & G_XML_FORM_SECTION_SEARCHCONTROL.seperatorkeyvalue & CInt(oForm.GetKindTcComboBox().SelectedValue))
         End If
 
         Return String.Empty
@@ -359,7 +359,7 @@ Public Class PluginClass
     End Sub
 
     Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
-        If Not oForm Is Nothing AndAlso oForm.IsHandleCreated AndAlso Not oForm.Disposing AndAlso Not oForm.IsDisposed Then Return BddMod.DGV_Get_DataRowSelected(oForm.GetDataGridView2(), G_DT_FORM_CMP_TERM_BILLBOOK_ID, 0)
+        If Not oForm Is Nothing AndAlso oForm.IsHandleCreated AndAlso Not oForm.Disposing AndAlso Not oForm.IsDisposed Then Return BddMod.DGV_Get_DataRowSelected(oForm.GetMainGrid(), G_DT_FORM_CMP_TERM_BILLBOOK_ID, 0)
         Return Nothing
     End Function
 
@@ -375,7 +375,7 @@ Public Class PluginClass
     End Function
 
     Public Function ReturnControlOfItems() As Object Implements PluginUIInterface.IPlugin.ReturnControlOfItems
-        If Not oForm Is Nothing AndAlso oForm.IsHandleCreated AndAlso Not oForm.Disposing AndAlso Not oForm.IsDisposed Then Return oForm.GetDataGridView2()
+        If Not oForm Is Nothing AndAlso oForm.IsHandleCreated AndAlso Not oForm.Disposing AndAlso Not oForm.IsDisposed Then Return oForm.GetMainGrid()
         Return Nothing
     End Function
 
