@@ -217,14 +217,14 @@ Partial Public Class BillBookForm
 
 #Region " SectionInstruction "
 
-    Private Sub OnRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAddButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         AddPeriodicTransaction()
     End Sub
 
 #End Region
 
 #Region " Fin (form) "
-    Private Sub OnOpenSecondaryFormClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModifyButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         'creation dune fenetre
         OpenTransactionForm(BddMod.FormType.bbs_e)
     End Sub
@@ -233,15 +233,15 @@ Partial Public Class BillBookForm
 
 #Region " Print "
 
-    Private Sub OnFirstActionClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnTransfersButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         OpenTransactionFromPlugin()
     End Sub
 
-    Private Sub OnReloadDataClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSearchButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ToggleLeftPanel(True)
     End Sub
 
-    Private Sub OnSecondActionClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSynthesisButtonClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ToggleSidePanel()
     End Sub
 
@@ -249,7 +249,7 @@ Partial Public Class BillBookForm
         BddMod.Run_Calc()
     End Sub
 
-    Private Sub OnSearchClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnEraseClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         BillBookSearchErase(True, False)
     End Sub
 
@@ -257,7 +257,7 @@ Partial Public Class BillBookForm
 
 #Region " Setting "
 
-    Private Sub OnRefreshTypeZeroClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnArchivedDisplayChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If BillBookVariable.bGlobalInProgress = False Then
             RefreshTransactions(BddMod.RefreshType.All)
         End If
@@ -269,11 +269,11 @@ Partial Public Class BillBookForm
 
 
 #Region " Search DockPane "
-    Private Sub OnOpenDetailFormClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModifyMenuClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         OpenTransactionForm(BddMod.FormType.bbs_e)
     End Sub
 #Region " Load Data "
-    Private Sub OnFirstPanelCheckToggled(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnShowArchivedClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             If ArchivedDisplayCheckBox.Checked = True Then
                 ArchivedDisplayCheckBox.Checked = False
@@ -317,19 +317,19 @@ Partial Public Class BillBookForm
         End Try
     End Sub
 
-    Private Sub OnRefreshAltClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAddMenuClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         AddPeriodicTransaction()
     End Sub
 
-    Private Sub OnOpenThirdFormClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCopyMenuClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         OpenTransactionForm(BddMod.FormType.frmSearch)
     End Sub
 
-    Private Sub OnThirdActionClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnTransfersMenuClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         OpenTransactionFromPlugin()
     End Sub
 
-    Private Sub OnFourthActionClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModifyAssociatedClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ModifyPeriodicTransaction()
     End Sub
 
@@ -381,7 +381,7 @@ Partial Public Class BillBookForm
         End Try
     End Sub
 
-    Private Sub OnFlClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDeleteClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         DeleteSelectedTransaction()
     End Sub
 

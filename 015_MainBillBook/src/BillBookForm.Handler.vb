@@ -36,23 +36,23 @@ Partial Public Class BillBookForm
             AddHandler GetMainGrid.MouseDown, AddressOf Me.OnGridMouseRightSelect
             AddHandler GetSynthesisGrid.LostFocus, AddressOf Me.OnSecondGridResetSelection
             AddHandler GetSynthesisGrid.ColumnWidthChanged, AddressOf Me.OnSecondGridColumnWidthChanged
-            AddHandler AddButton.Click, AddressOf Me.OnRefreshRequested
-            AddHandler GetModifyButton.Click, AddressOf Me.OnOpenSecondaryFormClicked
-            AddHandler GetTransfersButton.Click, AddressOf Me.OnFirstActionClicked
-            AddHandler GetSearchButton.Click, AddressOf Me.OnReloadDataClicked
-            AddHandler GetSynthesisButton.Click, AddressOf Me.OnSecondActionClicked
+            AddHandler AddButton.Click, AddressOf Me.OnAddButtonClicked
+            AddHandler GetModifyButton.Click, AddressOf Me.OnModifyButtonClicked
+            AddHandler GetTransfersButton.Click, AddressOf Me.OnTransfersButtonClicked
+            AddHandler GetSearchButton.Click, AddressOf Me.OnSearchButtonClicked
+            AddHandler GetSynthesisButton.Click, AddressOf Me.OnSynthesisButtonClicked
             AddHandler GetCalcButton.Click, AddressOf Me.OnCalcClicked
-            AddHandler EraseButton.Click, AddressOf Me.OnSearchClicked
-            AddHandler GetArchivedDisplayCheckBox.CheckedChanged, AddressOf Me.OnRefreshTypeZeroClicked
-            AddHandler GetModifyMenu.Click, AddressOf Me.OnOpenDetailFormClicked
-            AddHandler GetShowArchivedMenu.Click, AddressOf Me.OnFirstPanelCheckToggled
+            AddHandler EraseButton.Click, AddressOf Me.OnEraseClicked
+            AddHandler GetArchivedDisplayCheckBox.CheckedChanged, AddressOf Me.OnArchivedDisplayChanged
+            AddHandler GetModifyMenu.Click, AddressOf Me.OnModifyMenuClicked
+            AddHandler GetShowArchivedMenu.Click, AddressOf Me.OnShowArchivedClicked
             AddHandler GetSynthesisMenu.Click, AddressOf Me.OnSecondGridVisibleCheckChanged
             AddHandler GetSearchMenu.Click, AddressOf Me.OnSplitPanelCheckToggled
-            AddHandler GetAddMenu.Click, AddressOf Me.OnRefreshAltClicked
-            AddHandler GetCopyMenu.Click, AddressOf Me.OnOpenThirdFormClicked
-            AddHandler GetDeleteMenu.Click, AddressOf Me.OnFlClicked
-            AddHandler GetTransfersMenu.Click, AddressOf Me.OnThirdActionClicked
-            AddHandler GetModifyAssociatedMenu.Click, AddressOf Me.OnFourthActionClicked
+            AddHandler GetAddMenu.Click, AddressOf Me.OnAddMenuClicked
+            AddHandler GetCopyMenu.Click, AddressOf Me.OnCopyMenuClicked
+            AddHandler GetDeleteMenu.Click, AddressOf Me.OnDeleteClicked
+            AddHandler GetTransfersMenu.Click, AddressOf Me.OnTransfersMenuClicked
+            AddHandler GetModifyAssociatedMenu.Click, AddressOf Me.OnModifyAssociatedClicked
             AddHandler GetCheckMenu.Click, AddressOf Me.OnGridRowCheckToggled
             AddHandler GetColumnDisplayMenu.Click, AddressOf Me.OnColumnLayoutPluginRequested
             AddHandler GetColumnResetMenu.Click, AddressOf Me.OnApplyDefaultColumnsClicked
