@@ -35,13 +35,13 @@ Partial Public Class F_TCP
             BillBookVariable.bGlobalInProgress = False
             RefreshForm(TSMI_CategoryInput.Checked, TSMI_CategoryInput.Checked, TCType.UnDefine)
             Treeview_Expand1Level(TV_Category, 1)
-            Get_AccountCombo(ComboBox5, "AccountTransaction", False, _periodicTransaction.iIdAccount, False, False, True, BillBookVariable.bGlobalInProgress, False)
+            Get_AccountCombo(CB_Account, "AccountTransaction", False, _periodicTransaction.iIdAccount, False, False, True, BillBookVariable.bGlobalInProgress, False)
             LoadAccountSelection(TSMI_CategoryInput.Checked, 0)
-            Get_TransactionPeriodicKindCombo(ComboBox4, "TransactionKind", False, TCPType.IsDefault, BillBookVariable.bGlobalInProgress)
+            Get_TransactionPeriodicKindCombo(CB_Kind, "TransactionKind", False, TCPType.IsDefault, BillBookVariable.bGlobalInProgress)
             UpdateThirdPartyState(TSMI_CategoryInput.Checked, 0)
             RefreshFilteredRows(_periodicTransaction.iIdTransaction)
             UpdateStatusIcon()
-            TVMarkerLoad(BufferedTreeView2)
+            TVMarkerLoad(TV_Marker)
             LoadCategoryRows(_periodicTransaction.iIdTransaction, TSMI_CategoryInput.Checked)
 
             RefreshCategorySelection()
@@ -50,13 +50,13 @@ Partial Public Class F_TCP
             _periodicTransaction.dDateBegin = Date.Today
 
             BillBookVariable.bGlobalInProgress = True
-            DateTimePicker2.Value = Date.Today
-            DateTimePicker1.Value = Date.Today
+            DTP_DateBegin.Value = Date.Today
+            DTP_DateEnd.Value = Date.Today
             ' An unchecked end picker means no end date. The count and maturity amount controls
             ' stay disabled until an end date exists.
-            DateTimePicker1.Checked = False
+            DTP_DateEnd.Checked = False
             Label6.Enabled = False
-            DateTimePicker1.Enabled = False
+            DTP_DateEnd.Enabled = False
             NudNumber.Enabled = False
             BtnMaturityAmount.Enabled = False
             BillBookVariable.bGlobalInProgress = False
@@ -79,7 +79,7 @@ Partial Public Class F_TCP
             Label16.Text = oRM.GetString("Lbl_Data")
 
             HandleResize(Nothing, Nothing)
-            ComboBox5.Select()
+            CB_Account.Select()
 
             Me.TopMost = True
             Me.ShowDialog()
@@ -175,23 +175,23 @@ Partial Public Class F_TCP
             End Select
             BillBookVariable.bGlobalInProgress = False
             RefreshForm(TSMI_CategoryInput.Checked, bInput, _periodicTransaction.KindTC)
-            Get_AccountCombo(ComboBox5, "AccountTransaction", False, _periodicTransaction.iIdAccount, Get_AccountData(_periodicTransaction.iIdAccount).bArchived, False, True, BillBookVariable.bGlobalInProgress, _accountNotAssociated)
+            Get_AccountCombo(CB_Account, "AccountTransaction", False, _periodicTransaction.iIdAccount, Get_AccountData(_periodicTransaction.iIdAccount).bArchived, False, True, BillBookVariable.bGlobalInProgress, _accountNotAssociated)
             LoadAccountSelection(TSMI_CategoryInput.Checked, _periodicTransaction.iIdThirdParty)
             UpdateThirdPartyState(TSMI_CategoryInput.Checked, _periodicTransaction.iIdCB)
-            Get_TransactionPeriodicKindCombo(ComboBox4, "TransactionKind", False, _periodicTransaction.Kind, BillBookVariable.bGlobalInProgress)
+            Get_TransactionPeriodicKindCombo(CB_Kind, "TransactionKind", False, _periodicTransaction.Kind, BillBookVariable.bGlobalInProgress)
             BillBookVariable.bGlobalInProgress = True
-            DateTimePicker2.Value = _periodicTransaction.dDateBegin
+            DTP_DateBegin.Value = _periodicTransaction.dDateBegin
 
 
             ' A default (Nothing) end date means no end date. The picker shows today but stays
             ' unchecked.
             If _periodicTransaction.dDateEnd = Nothing Then
-                DateTimePicker1.Value = Date.Today
-                DateTimePicker1.Checked = False
+                DTP_DateEnd.Value = Date.Today
+                DTP_DateEnd.Checked = False
                 NudNumber.Enabled = False
             Else
-                DateTimePicker1.Value = _periodicTransaction.dDateEnd
-                DateTimePicker1.Checked = True
+                DTP_DateEnd.Value = _periodicTransaction.dDateEnd
+                DTP_DateEnd.Checked = True
                 ' The count is derived from the stored dates and the period kind rather than
                 ' stored. The day before the start is passed as the reference date.
                 NudNumber.Value = Get_TCPNbFromDateRefToDateEnd(_periodicTransaction.dDateBegin, _periodicTransaction.dDateEnd, _periodicTransaction.dDateBegin.AddDays(-1), _periodicTransaction.Kind)
@@ -199,16 +199,16 @@ Partial Public Class F_TCP
             End If
             BillBookVariable.bGlobalInProgress = False
 
-            CheckBox1.Checked = _periodicTransaction.bWorkingDay
+            CB_WorkingDay.Checked = _periodicTransaction.bWorkingDay
 
             ' Zero means keep the stored amount, so a caller cannot force a zero amount through
             ' this argument.
             If dcNewAmount <> 0 Then
-                NumericUpDown1.Value = dcNewAmount
+                NUD_Amount.Value = dcNewAmount
             Else
-                NumericUpDown1.Value = _periodicTransaction.dcAmount
+                NUD_Amount.Value = _periodicTransaction.dcAmount
             End If
-            NUD_Format_Transaction(NumericUpDown1, _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, BillBookVariable.bGlobalInProgress)
+            NUD_Format_Transaction(NUD_Amount, _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, BillBookVariable.bGlobalInProgress)
 
             RefreshFilteredRows(_periodicTransaction.iIdTransaction)
 
@@ -237,21 +237,21 @@ Partial Public Class F_TCP
             End If
 
             UpdateStatusIcon()
-            TVMarkerLoad(BufferedTreeView2)
+            TVMarkerLoad(TV_Marker)
             ' The filter is built by concatenating the integer id. Markers whose node is not in
             ' the tree are skipped.
             Dim findedRows() As System.Data.DataRow = oDataSetMain.Tables("Marker").Select("IdTC=" & _periodicTransaction.iIdTransaction)
 
             BillBookVariable.bGlobalInProgress = True
             For Each rTmp As DataRow In findedRows
-                If BufferedTreeView2.Nodes(rTmp("IdMarker").ToString) IsNot Nothing Then
-                    BufferedTreeView2.Nodes(rTmp("IdMarker").ToString).Checked = True
+                If TV_Marker.Nodes(rTmp("IdMarker").ToString) IsNot Nothing Then
+                    TV_Marker.Nodes(rTmp("IdMarker").ToString).Checked = True
                     ' On copy, source markers are checked but not recorded as already associated,
                     ' so they are saved as new links for the copy.
                     If eFormType <> FormType.Duplicate Then
                         _checkedNodeIds.Add(CInt(rTmp("IdMarker")))
                     End If
-                    UpdateMarkerChecks(BufferedTreeView2.Nodes(rTmp("IdMarker").ToString))
+                    UpdateMarkerChecks(TV_Marker.Nodes(rTmp("IdMarker").ToString))
                 End If
             Next
             BillBookVariable.bGlobalInProgress = False
@@ -353,11 +353,11 @@ Partial Public Class F_TCP
                 HideEventControl()
             End If
 
-            TextBox1.Text = _periodicTransaction.stNoteDecrypted
+            TB_Notes.Text = _periodicTransaction.stNoteDecrypted
             ' NewTC_ModeA locks category editing. It and ModifyTC_WithNewValue both lock the
             ' maturity amount button.
             If _periodicTransaction.IdKind = TCLinkType.NewTC_ModeA Then
-                ComboBox3.Enabled = False
+                CB_CB.Enabled = False
                 Button4.Enabled = False
                 Btn_CategoryEdit.Enabled = False
                 AddDeleteButton.Enabled = False
@@ -370,11 +370,11 @@ Partial Public Class F_TCP
             ' An account not associated with the current holder makes categories and markers
             ' read-only.
             If _accountNotAssociated = True Then
-                ComboBox3.Enabled = False
+                CB_CB.Enabled = False
                 Button4.Enabled = False
                 Btn_CategoryEdit.Enabled = False
                 AddDeleteButton.Enabled = False
-                BufferedTreeView2.Enabled = False
+                TV_Marker.Enabled = False
                 ToolStrip2.Enabled = False
             End If
             ' Only copy mode restores the last saved height. Other modes hide Label16 and use the

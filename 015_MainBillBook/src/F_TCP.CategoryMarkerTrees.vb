@@ -51,7 +51,7 @@ Partial Public Class F_TCP
             Dim plPlugIn As PluginUIInterface.IPlugin = CType(BddMod.Get_Plugin(StringTable.GetString(-1841027895), True), PluginUIInterface.IPlugin)
             ' The list passed in is the current one; a result that is not an ArrayList makes CType
             ' throw, and the Catch below reports it.
-            _categories = CType(plPlugIn.OpenForm2(Nothing, Me.Handle, New Object() {TV_Category, _periodicTransaction.iIdTransaction, _accountHolder.iIdAccount, _periodicTransaction.iIdCategory, CHKB_DetailHideCurrent.Checked, NumericUpDown1.Value, _categories}), ArrayList)
+            _categories = CType(plPlugIn.OpenForm2(Nothing, Me.Handle, New Object() {TV_Category, _periodicTransaction.iIdTransaction, _accountHolder.iIdAccount, _periodicTransaction.iIdCategory, CHKB_DetailHideCurrent.Checked, NUD_Amount.Value, _categories}), ArrayList)
             RefreshCategorySelection()
             ' Reloads using the mode in BTN_TV_Category.Tag, so the revenue or expense view is
             ' kept after the plugin form closes.
@@ -115,7 +115,7 @@ Partial Public Class F_TCP
     '-------------------------------------------------------------------------------
     Private Sub FocusCategoryControl(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         Try
-            BufferedTreeView2.Select()
+            TV_Marker.Select()
         Catch Exc As Exception
             BddMod.oMsg.ShowDialog(Exc.Message + Environment.NewLine + Exc.StackTrace, StringTable.GetString(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -135,8 +135,8 @@ Partial Public Class F_TCP
     '-------------------------------------------------------------------------------
     Private Sub KeepTreeFocused(ByVal sender As Object, ByVal e As MouseEventArgs)
         Try
-            ' Focus moves only when ComboBox3 has it; otherwise it is left alone.
-            If ComboBox3.Focused Then
+            ' Focus moves only when CB_CB has it; otherwise it is left alone.
+            If CB_CB.Focused Then
                 TV_Category.Select()
             End If
         Catch Exc As Exception
@@ -377,7 +377,7 @@ Partial Public Class F_TCP
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 ' Same as for the category tree: context menu actions on markers use the clicked
                 ' node.
-                BufferedTreeView2.SelectedNode = e.Node
+                TV_Marker.SelectedNode = e.Node
             End If
         Catch Exc As Exception
             BddMod.oMsg.ShowDialog(Exc.Message + Environment.NewLine + Exc.StackTrace, StringTable.GetString(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -391,11 +391,11 @@ Partial Public Class F_TCP
     '-------------------------------------------------------------------------------
     Private Sub FocusMarkerTree(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            BufferedTreeView2.Focus()
+            TV_Marker.Focus()
             ' Same rule as FocusFirstCategory, for the marker tree.
-            If BufferedTreeView2.SelectedNode Is Nothing Then
-                If BufferedTreeView2.Nodes.Count > 0 Then
-                    BufferedTreeView2.SelectedNode = BufferedTreeView2.Nodes(0)
+            If TV_Marker.SelectedNode Is Nothing Then
+                If TV_Marker.Nodes.Count > 0 Then
+                    TV_Marker.SelectedNode = TV_Marker.Nodes(0)
                 End If
             End If
         Catch Exc As Exception
@@ -414,30 +414,30 @@ Partial Public Class F_TCP
     End Property
     '-------------------------------------------------------------------------------
     Private Sub AddMarkerClick(ByVal sender As Object, ByVal e As EventArgs)
-        BddMod.TVMarkerAdd(BufferedTreeView2)
+        BddMod.TVMarkerAdd(TV_Marker)
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub ModifyMarkerClick(ByVal sender As Object, ByVal e As EventArgs)
-        BddMod.TVMarkerModify(BufferedTreeView2)
+        BddMod.TVMarkerModify(TV_Marker)
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub ModifyMarkerMenuClick(ByVal sender As Object, ByVal e As EventArgs)
-        BddMod.TVMarkerModify(BufferedTreeView2)
+        BddMod.TVMarkerModify(TV_Marker)
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub AddMarkerMenuClick(ByVal sender As Object, ByVal e As EventArgs)
-        BddMod.TVMarkerAdd(BufferedTreeView2)
+        BddMod.TVMarkerAdd(TV_Marker)
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub DeleteMarkerClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If BufferedTreeView2.SelectedNode IsNot Nothing Then
+            If TV_Marker.SelectedNode IsNot Nothing Then
                 ' The marker name is shown in upper case, and No is the default button.
-                If BddMod.oMsg.ShowDialog(String.Format(BddMod.oRM.GetString(StringTable.GetString(-1841028014)), BufferedTreeView2.SelectedNode.Text.ToUpper), BddMod.oRM.GetString(StringTable.GetString(-1841024935)), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+                If BddMod.oMsg.ShowDialog(String.Format(BddMod.oRM.GetString(StringTable.GetString(-1841028014)), TV_Marker.SelectedNode.Text.ToUpper), BddMod.oRM.GetString(StringTable.GetString(-1841024935)), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                     ' Called before TVMarkerDelete, while the node to delete is still the selected
                     ' one.
                     RemoveSelectedMarkerUpdates()
-                    BddMod.TVMarkerDelete(BufferedTreeView2, False)
+                    BddMod.TVMarkerDelete(TV_Marker, False)
                 End If
             End If
         Catch Exc As Exception
@@ -447,10 +447,10 @@ Partial Public Class F_TCP
     '-------------------------------------------------------------------------------
     Private Sub MergeMarkerClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If BddMod.oMsg.ShowDialog(String.Format(BddMod.oRM.GetString(StringTable.GetString(-1841027994)), BufferedTreeView2.SelectedNode.Text.ToUpper) + Environment.NewLine + Environment.NewLine + BddMod.oRM.GetString(StringTable.GetString(-1841027974)), BddMod.oRM.GetString(StringTable.GetString(-1841024935)), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+            If BddMod.oMsg.ShowDialog(String.Format(BddMod.oRM.GetString(StringTable.GetString(-1841027994)), TV_Marker.SelectedNode.Text.ToUpper) + Environment.NewLine + Environment.NewLine + BddMod.oRM.GetString(StringTable.GetString(-1841027974)), BddMod.oRM.GetString(StringTable.GetString(-1841024935)), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 ' Pending updates are cleared before the merge, while the selection is unchanged.
                 RemoveSelectedMarkerUpdates()
-                BddMod.TVMarkerMerge(BufferedTreeView2, False)
+                BddMod.TVMarkerMerge(TV_Marker, False)
             End If
         Catch Exc As Exception
             BddMod.oMsg.ShowDialog(Exc.Message + Environment.NewLine + Exc.StackTrace, StringTable.GetString(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)

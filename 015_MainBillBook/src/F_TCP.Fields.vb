@@ -16,28 +16,28 @@ Partial Public Class F_TCP
 
     ''' <summary>
     ''' Rebuilds the kind list and category tree for the chosen direction. Lists that need the
-    ''' account are reloaded only when ComboBox5 has a selection, since they read _accountHolder.
+    ''' account are reloaded only when CB_Account has a selection, since they read _accountHolder.
     ''' </summary>
     Private Sub RefreshForm(ByVal isCredit As Boolean, ByVal isCategoryCredit As Boolean, ByVal kind As TCType)
         Try
             ApplyAmountColors(isCredit, isCategoryCredit)
-            BddMod.Get_TransactionKindCombo(ComboBox2, StringTable.Lookup(-1841027134), isCredit, kind, BillBookVariable.bGlobalInProgress)
+            BddMod.Get_TransactionKindCombo(CB_KindTC, StringTable.Lookup(-1841027134), isCredit, kind, BillBookVariable.bGlobalInProgress)
             ' The category direction is kept on the host control so other code can read which tree
             ' is loaded.
             CategoryHost.Tag = isCategoryCredit
             BddMod.TVCategoryLoad(CType(CategoryTree, TreeView), isCategoryCredit)
-            If ComboBox5.SelectedIndex >= 0 Then
+            If CB_Account.SelectedIndex >= 0 Then
                 LoadAssociatedAccount(isCredit)
-                BddMod.Get_ThirdPartyCombo(ComboBox3, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, 0, BillBookVariable.bGlobalInProgress)
+                BddMod.Get_ThirdPartyCombo(CB_CB, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, 0, BillBookVariable.bGlobalInProgress)
                 LoadAddressForSelectedThirdParty()
                 UpdateAddressMatch()
             End If
             ' When adding, earlier selections are cleared because the lists were just reloaded for
             ' the other direction.
             If eFormType = FormType.Add Then
-                ComboBox2.SelectedIndex = -1
-                ComboBox1.SelectedIndex = -1
-                ComboBox3.SelectedIndex = -1
+                CB_KindTC.SelectedIndex = -1
+                CB_ThirdParty.SelectedIndex = -1
+                CB_CB.SelectedIndex = -1
                 ResetCategories()
                 ClearAllTables()
             End If
@@ -51,15 +51,15 @@ Partial Public Class F_TCP
             If Not isCredit Then
                 DebitRadioButton.ForeColor = GesFineColor.ColorTextDebit
                 CreditRadioButton.ForeColor = GesFineColor.ColorTextValueDark
-                NumericUpDown1.ForeColor = GesFineColor.ColorTextDebit
+                NUD_Amount.ForeColor = GesFineColor.ColorTextDebit
                 Label4.ForeColor = GesFineColor.ColorTextDebit
-                CheckBox2.ForeColor = GesFineColor.ColorTextDebit
+                CB_AccountAssociated.ForeColor = GesFineColor.ColorTextDebit
             Else
                 DebitRadioButton.ForeColor = GesFineColor.ColorTextValueDark
                 CreditRadioButton.ForeColor = GesFineColor.ColorTextCredit
-                NumericUpDown1.ForeColor = GesFineColor.ColorTextCredit
+                NUD_Amount.ForeColor = GesFineColor.ColorTextCredit
                 Label4.ForeColor = GesFineColor.ColorTextCredit
-                CheckBox2.ForeColor = GesFineColor.ColorTextCredit
+                CB_AccountAssociated.ForeColor = GesFineColor.ColorTextCredit
             End If
             If Not isCategoryCredit Then
                 GetSelectedCategoryLabel.ForeColor = GesFineColor.ColorTextDebit
@@ -93,26 +93,26 @@ Partial Public Class F_TCP
 
     Private Sub LoadAccountSelection(ByVal isCredit As Boolean, ByVal thirdPartyId As Integer)
         Try
-            If ComboBox5.SelectedIndex >= 0 Then
-                _accountHolder = BddMod.Get_AccountData(CInt(ComboBox5.SelectedValue))
+            If CB_Account.SelectedIndex >= 0 Then
+                _accountHolder = BddMod.Get_AccountData(CInt(CB_Account.SelectedValue))
                 ' The amount field shows the selected account's currency.
                 Label4.Text = _accountHolder.stCurrency
                 LoadAssociatedAccount(isCredit)
-                BddMod.Get_ThirdPartyCombo(ComboBox3, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, thirdPartyId, BillBookVariable.bGlobalInProgress)
+                BddMod.Get_ThirdPartyCombo(CB_CB, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, thirdPartyId, BillBookVariable.bGlobalInProgress)
                 ' Relies on _periodicTransaction being set before the account combo is handled.
                 If _periodicTransaction.IdKind = TCLinkType.Transfer Then
-                    ' The flag is raised while the third-party text is set, so the ComboBox3
+                    ' The flag is raised while the third-party text is set, so the CB_CB
                     ' handlers that check it do nothing. For transfers the field shows the linked
                     ' account's name, which LoadAssociatedAccount must have loaded.
                     BillBookVariable.bGlobalInProgress = True
-                    ComboBox3.Text = _associatedAccount.stNameDecrypted
+                    CB_CB.Text = _associatedAccount.stNameDecrypted
                     BillBookVariable.bGlobalInProgress = False
                 End If
             Else
                 BillBookVariable.bGlobalInProgress = True
-                CheckBox2.Checked = False
+                CB_AccountAssociated.Checked = False
                 BillBookVariable.bGlobalInProgress = False
-                CheckBox2.Visible = False
+                CB_AccountAssociated.Visible = False
                 ' With no account selected, a transaction being modified still keeps the account
                 ' of its linked transaction. Otherwise there is none.
                 If eFormType = FormType.Modification AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
@@ -138,21 +138,21 @@ Partial Public Class F_TCP
                 Dim accountTree As TreeView = CType(CType(BddMod.Get_Plugin(StringTable.Lookup(-1841035193), True), PluginUIInterface.IPlugin).ReturnControlOfItems(), TreeView)
                 _associatedAccount = BddMod.Get_AccountAssociate(accountTree, _accountHolder)
                 If isCredit Then
-                    CheckBox2.Text = String.Format(BddMod.oRM.GetString(StringTable.Lookup(-1841027107)), _associatedAccount.stNameDecrypted)
+                    CB_AccountAssociated.Text = String.Format(BddMod.oRM.GetString(StringTable.Lookup(-1841027107)), _associatedAccount.stNameDecrypted)
                 Else
-                    CheckBox2.Text = String.Format(BddMod.oRM.GetString(StringTable.Lookup(-1841027325)), _associatedAccount.stNameDecrypted)
+                    CB_AccountAssociated.Text = String.Format(BddMod.oRM.GetString(StringTable.Lookup(-1841027325)), _associatedAccount.stNameDecrypted)
                 End If
                 UpdateAssociatedCheckState()
-                CheckBox2.Visible = True
+                CB_AccountAssociated.Visible = True
                 ' Leaves early so the hide-and-reset steps below do not undo the box just shown.
                 Exit Sub
             End If
             ' The box is unticked with the flag raised so its own change handler does not run. It
             ' is then hidden.
             BillBookVariable.bGlobalInProgress = True
-            CheckBox2.Checked = False
+            CB_AccountAssociated.Checked = False
             BillBookVariable.bGlobalInProgress = False
-            CheckBox2.Visible = False
+            CB_AccountAssociated.Visible = False
             If eFormType = FormType.Modification AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
                 _associatedAccount = BddMod.Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TCorTCPorTSO.TCP, False)
             Else
@@ -166,21 +166,21 @@ Partial Public Class F_TCP
 
     Private Sub UpdateAssociatedCheckState()
         Try
-            ' Applies only to the same card case that shows CheckBox2.
+            ' Applies only to the same card case that shows CB_AccountAssociated.
             If eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                 BillBookVariable.bGlobalInProgress = True
-                Select Case CInt(ComboBox2.SelectedValue)
+                Select Case CInt(CB_KindTC.SelectedValue)
                     ' The kind codes listed first tick the link box and disable the
                     ' maturity-amount button. All other codes untick it and enable the button. The
                     ' flag keeps the box's change handler quiet.
                     Case 1, 3, 4, 10, 11, 12, 14
-                        CheckBox2.Checked = True
+                        CB_AccountAssociated.Checked = True
                         GetMaturityAmountButton.Enabled = False
                     Case 2, 5, 13
-                        CheckBox2.Checked = False
+                        CB_AccountAssociated.Checked = False
                         GetMaturityAmountButton.Enabled = True
                     Case Else
-                        CheckBox2.Checked = False
+                        CB_AccountAssociated.Checked = False
                         GetMaturityAmountButton.Enabled = True
                 End Select
                 BillBookVariable.bGlobalInProgress = False
@@ -195,11 +195,11 @@ Partial Public Class F_TCP
         Try
             If Not BillBookVariable.bGlobalInProgress Then
                 UpdateThirdPartyState(CreditRadioButton.Checked, 0)
-                ComboBox3.Select()
+                CB_CB.Select()
                 ' Outside Modify mode, the maturity-amount button follows the link box for card
                 ' accounts with a linked current account.
                 If eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
-                    If CheckBox2.Checked Then
+                    If CB_AccountAssociated.Checked Then
                         GetMaturityAmountButton.Enabled = False
                     Else
                         GetMaturityAmountButton.Enabled = True
@@ -226,70 +226,70 @@ Partial Public Class F_TCP
         Try
             If Not isCredit Then
                 ' On the debit side only kinds 1 and 2 use the payment-means list. Every other
-                ' kind disables ComboBox1 and clears its selection.
-                Select Case CInt(ComboBox2.SelectedValue)
+                ' kind disables CB_ThirdParty and clears its selection.
+                Select Case CInt(CB_KindTC.SelectedValue)
                     Case 1, 2
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = True
-                        ComboBox1.Enabled = True
+                        CB_ThirdParty.Enabled = True
                         PopulateCombo(isCredit, selectedId)
                         ' With exactly one payment means available it is picked automatically, and
-                        ' focus skips to ComboBox4.
-                        If ComboBox1.Items.Count = 1 Then
-                            ComboBox1.SelectedItem = ComboBox1.Items(0)
-                            ComboBox4.Select()
+                        ' focus skips to CB_Kind.
+                        If CB_ThirdParty.Items.Count = 1 Then
+                            CB_ThirdParty.SelectedItem = CB_ThirdParty.Items(0)
+                            CB_Kind.Select()
                         Else
-                            ComboBox1.Select()
+                            CB_ThirdParty.Select()
                         End If
                     Case 3
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027267))
                         Label2.Enabled = False
-                        ComboBox1.Enabled = False
-                        ComboBox1.SelectedIndex = -1
-                        ComboBox4.Select()
+                        CB_ThirdParty.Enabled = False
+                        CB_ThirdParty.SelectedIndex = -1
+                        CB_Kind.Select()
                     Case 4, 5, 10
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = False
-                        ComboBox1.Enabled = False
-                        ComboBox1.SelectedIndex = -1
-                        ComboBox4.Select()
+                        CB_ThirdParty.Enabled = False
+                        CB_ThirdParty.SelectedIndex = -1
+                        CB_Kind.Select()
                     Case Else
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = False
-                        ComboBox1.Enabled = False
-                        ComboBox1.SelectedIndex = -1
+                        CB_ThirdParty.Enabled = False
+                        CB_ThirdParty.SelectedIndex = -1
                 End Select
             Else
-                Select Case CInt(ComboBox2.SelectedValue)
+                Select Case CInt(CB_KindTC.SelectedValue)
                     Case 10, 12, 13
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = False
-                        ComboBox1.Enabled = False
-                        ComboBox1.SelectedIndex = -1
-                        ComboBox4.Select()
+                        CB_ThirdParty.Enabled = False
+                        CB_ThirdParty.SelectedIndex = -1
+                        CB_Kind.Select()
                     Case 11
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027267))
                         Label2.Enabled = False
-                        ComboBox1.Enabled = False
-                        ComboBox1.SelectedIndex = -1
-                        ComboBox4.Select()
+                        CB_ThirdParty.Enabled = False
+                        CB_ThirdParty.SelectedIndex = -1
+                        CB_Kind.Select()
                     ' On the credit side only kind 14 enables the payment-means list.
                     Case 14
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = True
-                        ComboBox1.Enabled = True
+                        CB_ThirdParty.Enabled = True
                         PopulateCombo(isCredit, selectedId)
-                        ComboBox1.Select()
+                        CB_ThirdParty.Select()
                     Case Else
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = False
-                        ComboBox1.Enabled = False
-                        ComboBox1.SelectedIndex = -1
+                        CB_ThirdParty.Enabled = False
+                        CB_ThirdParty.SelectedIndex = -1
                 End Select
             End If
-            ' Runs after every branch, so the stored kind always matches ComboBox2 once this
+            ' Runs after every branch, so the stored kind always matches CB_KindTC once this
             ' method succeeds.
-            _periodicTransaction.KindTC = CType(ComboBox2.SelectedValue, TCType)
+            _periodicTransaction.KindTC = CType(CB_KindTC.SelectedValue, TCType)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.Lookup(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -315,18 +315,18 @@ Partial Public Class F_TCP
             Dim accountId As Integer
             ' With the link box ticked on a card that has a linked current account, payment means
             ' are loaded for the current account rather than the card.
-            If CheckBox2.Checked AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
+            If CB_AccountAssociated.Checked AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                 accountId = _accountHolder.iIdCurrentAssociated
             Else
                 accountId = _accountHolder.iIdAccount
             End If
-            ' Only Add, Modify and Duplicate load the list. Any other form type leaves ComboBox1
+            ' Only Add, Modify and Duplicate load the list. Any other form type leaves CB_ThirdParty
             ' as it is.
             Select Case eFormType
                 Case FormType.Add
-                    BddMod.Get_CBCombo(ComboBox1, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, False, BillBookVariable.bGlobalInProgress)
+                    BddMod.Get_CBCombo(CB_ThirdParty, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, False, BillBookVariable.bGlobalInProgress)
                 Case FormType.Modification, FormType.Duplicate
-                    BddMod.Get_CBCombo(ComboBox1, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, True, BillBookVariable.bGlobalInProgress)
+                    BddMod.Get_CBCombo(CB_ThirdParty, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, True, BillBookVariable.bGlobalInProgress)
             End Select
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.Lookup(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -336,7 +336,7 @@ Partial Public Class F_TCP
     Private Sub OnSelectThirdParty(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             If Not BillBookVariable.bGlobalInProgress Then
-                ComboBox4.Select()
+                CB_Kind.Select()
             End If
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.Lookup(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -352,19 +352,19 @@ Partial Public Class F_TCP
             If Not BillBookVariable.bGlobalInProgress Then
                 BillBookVariable.bGlobalInProgress = True
                 Label6.Enabled = True
-                DateTimePicker1.Enabled = True
+                DTP_DateEnd.Enabled = True
                 ' The count is derived from the start date, the end date, the day before the start
-                ' and the frequency in ComboBox4. An unchecked end date only disables the count
+                ' and the frequency in CB_Kind. An unchecked end date only disables the count
                 ' box.
-                If DateTimePicker1.Checked Then
-                    OccurrenceCountUpDown.Value = BddMod.Get_TCPNbFromDateRefToDateEnd(DateTimePicker2.Value.Date, DateTimePicker1.Value.Date, DateTimePicker2.Value.Date.AddDays(-1), CType(ComboBox4.SelectedValue, TCPType))
+                If DTP_DateEnd.Checked Then
+                    OccurrenceCountUpDown.Value = BddMod.Get_TCPNbFromDateRefToDateEnd(DTP_DateBegin.Value.Date, DTP_DateEnd.Value.Date, DTP_DateBegin.Value.Date.AddDays(-1), CType(CB_Kind.SelectedValue, TCPType))
                     OccurrenceCountUpDown.Enabled = True
                 Else
                     OccurrenceCountUpDown.Enabled = False
                 End If
                 ' The maturity-amount button is disabled for modified transfers and card debits,
                 ' and for new card entries linked to the current account.
-                If (eFormType = FormType.Modification AndAlso (_periodicTransaction.IdKind = TCLinkType.Transfer OrElse _periodicTransaction.IdKind = TCLinkType.CardDebit)) OrElse (eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso CheckBox2.Checked) Then
+                If (eFormType = FormType.Modification AndAlso (_periodicTransaction.IdKind = TCLinkType.Transfer OrElse _periodicTransaction.IdKind = TCLinkType.CardDebit)) OrElse (eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso CB_AccountAssociated.Checked) Then
                     GetMaturityAmountButton.Enabled = False
                 Else
                     GetMaturityAmountButton.Enabled = True
@@ -388,7 +388,7 @@ Partial Public Class F_TCP
     Private Sub OnDateBeginChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         UpdateOccurrenceCount()
         ' The start date is stored whether or not the flag is raised, unlike the end date.
-        _periodicTransaction.dDateBegin = DateTimePicker2.Value.Date
+        _periodicTransaction.dDateBegin = DTP_DateBegin.Value.Date
     End Sub
 
     Private Sub OnNumberKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -402,8 +402,8 @@ Partial Public Class F_TCP
     Private Sub OnDateEndChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         UpdateOccurrenceCount()
         If Not BillBookVariable.bGlobalInProgress Then
-            If DateTimePicker1.Checked Then
-                _periodicTransaction.dDateEnd = DateTimePicker1.Value.Date
+            If DTP_DateEnd.Checked Then
+                _periodicTransaction.dDateEnd = DTP_DateEnd.Value.Date
             Else
                 _periodicTransaction.dDateEnd = Nothing
             End If
@@ -414,10 +414,10 @@ Partial Public Class F_TCP
         Try
             If Not BillBookVariable.bGlobalInProgress Then
                 BillBookVariable.bGlobalInProgress = True
-                If DateTimePicker1.Checked Then
+                If DTP_DateEnd.Checked Then
                     ' The same count calculation as OnDateRangeChanged. Without an end date the
                     ' count is 0.
-                    OccurrenceCountUpDown.Value = BddMod.Get_TCPNbFromDateRefToDateEnd(DateTimePicker2.Value.Date, DateTimePicker1.Value.Date, DateTimePicker2.Value.Date.AddDays(-1), CType(ComboBox4.SelectedValue, TCPType))
+                    OccurrenceCountUpDown.Value = BddMod.Get_TCPNbFromDateRefToDateEnd(DTP_DateBegin.Value.Date, DTP_DateEnd.Value.Date, DTP_DateBegin.Value.Date.AddDays(-1), CType(CB_Kind.SelectedValue, TCPType))
                     OccurrenceCountUpDown.Enabled = True
                 Else
                     OccurrenceCountUpDown.Value = 0
@@ -440,22 +440,22 @@ Partial Public Class F_TCP
                 ' from recomputing the count and feeding it back into this handler.
                 BillBookVariable.bGlobalInProgress = True
                 If OccurrenceCountUpDown.Value > 0 Then
-                    DateTimePicker1.Checked = True
-                    Dim endDate As DateTime = DateTimePicker2.Value.Date
+                    DTP_DateEnd.Checked = True
+                    Dim endDate As DateTime = DTP_DateBegin.Value.Date
                     Dim i As Integer
                     ' The start date is the first occurrence, so only count minus one steps are
                     ' taken. A count of 3 takes two steps from the start date, and a count of 1
                     ' takes none, leaving the end date equal to the start date.
                     For i = 1 To CInt(OccurrenceCountUpDown.Value) - 1
-                        BddMod.UpdateTransactionPeriodicCalculDate(CType(ComboBox4.SelectedValue, TCPType), DateTimePicker2.Value.Date, endDate, endDate)
+                        BddMod.UpdateTransactionPeriodicCalculDate(CType(CB_Kind.SelectedValue, TCPType), DTP_DateBegin.Value.Date, endDate, endDate)
                     Next
-                    DateTimePicker1.Value = endDate
+                    DTP_DateEnd.Value = endDate
                 Else
                     ' Zero means no end date. The count box is disabled and the end date
                     ' unchecked, so UpdateOccurrenceCount will show 0 until an end date is checked
                     ' again.
                     OccurrenceCountUpDown.Enabled = False
-                    DateTimePicker1.Checked = False
+                    DTP_DateEnd.Checked = False
                 End If
                 BillBookVariable.bGlobalInProgress = False
             End If
@@ -476,7 +476,7 @@ Partial Public Class F_TCP
     Private Sub OnAmountFormat(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Decimal places come from the selected account, so _accountHolder must be loaded before
         ' the amount box is formatted.
-        BddMod.NUD_Format_Transaction(NumericUpDown1, _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, BillBookVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NUD_Amount, _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, BillBookVariable.bGlobalInProgress)
     End Sub
 
     Private Sub OnAmountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -488,7 +488,7 @@ Partial Public Class F_TCP
     End Sub
 
     Private Sub OnAccountEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        BddMod.NUD_Select(NumericUpDown1, eFormType)
+        BddMod.NUD_Select(NUD_Amount, eFormType)
     End Sub
 
 End Class

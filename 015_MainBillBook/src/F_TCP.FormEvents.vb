@@ -10,8 +10,8 @@ Partial Public Class F_TCP
         Try
             frm.Icon = BddMod.oIconLogoGesFine
             frm.tvw_Category.ImageList = BddMod.oIcon.ImageList_cat
-            frm.BufferedTreeView2.ImageList = BddMod.oIcon.ImageList_mrk
-            frm.BufferedTreeView2.StateImageList = BddMod.oIcon.ImageList_status
+            frm.TV_Marker.ImageList = BddMod.oIcon.ImageList_mrk
+            frm.TV_Marker.StateImageList = BddMod.oIcon.ImageList_status
             frm.Font = BddMod.oFontMain
             ' Puts the splitter at 60% of the width, e.g. 760 gives 456. The next line uses 71% of
             ' the height, e.g. 690 gives 489.9, rounded to 490.
@@ -24,20 +24,20 @@ Partial Public Class F_TCP
 
             ' Controls anchored Top, Left and Right stretch with the form's width. Those anchored
             ' Top and Right below stay pinned to the right edge.
-            frm.ComboBox5.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.ComboBox2.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.ComboBox1.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.ComboBox4.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.CheckBox1.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.ComboBox3.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.CB_Account.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.CB_KindTC.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.CB_ThirdParty.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.CB_Kind.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.CB_WorkingDay.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.CB_CB.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.GetSelectedCategoryLabel.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.Label10.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.DateTimePicker2.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.DTP_DateBegin.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Label6.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.DateTimePicker1.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.DTP_DateEnd.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.txt_FiscalCode.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.CheckBox2.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.NumericUpDown1.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.CB_AccountAssociated.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.NUD_Amount.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Label4.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.GetMaturityAmountButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Button4.Anchor = AnchorStyles.Top Or AnchorStyles.Right
@@ -54,22 +54,22 @@ Partial Public Class F_TCP
             ' Fills Panel1 down to its bottom, leaving a gap of 6 pixels at a 13-pixel font
             ' height, e.g. 12 pixels at height 26. The height is set before anchoring to all
             ' sides, so the gap is kept as the panel resizes.
-            frm.TextBox1.Height = frm.SplitContainer2.Panel1.Height - frm.TextBox1.Location.Y - CInt(6 * frm.CurrentAutoScaleDimensions.Height / 13)
-            frm.TextBox1.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.TB_Notes.Height = frm.SplitContainer2.Panel1.Height - frm.TB_Notes.Location.Y - CInt(6 * frm.CurrentAutoScaleDimensions.Height / 13)
+            frm.TB_Notes.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
 
             ' One point above the main font, in bold, with the main font's name.
             frm.txt_Info.Font = New Font(BddMod.oFontMain.Name, (BddMod.oFontMain.Size + 1), BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.txt_PhoneNumber02.Font = New Font(BddMod.oFontMain.Name, (BddMod.oFontMain.Size + 1), BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.ComboBox5.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.ComboBox2.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.ComboBox1.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.ComboBox4.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.DateTimePicker2.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.DateTimePicker1.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.CB_Account.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.CB_KindTC.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.CB_ThirdParty.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.CB_Kind.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.DTP_DateBegin.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.DTP_DateEnd.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.txt_FiscalCode.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.NumericUpDown1.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.NUD_Amount.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.Label4.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.ComboBox3.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.CB_CB.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.GetSelectedCategoryLabel.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             ' One point below the main font. A main font of size 1 or less makes this size zero or
             ' negative, the Font constructor throws, and the function returns False.
@@ -107,7 +107,7 @@ Partial Public Class F_TCP
             frm.ToolStripMenuItem13.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025574))
             frm.ToolStripMenuItem14.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025775))
             frm.ToolStripMenuItem12.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025547))
-            frm.BufferedTreeView2.BackColor = GesFineColor.ColorBack : frm.BufferedTreeView2.ForeColor = GesFineColor.ColorText
+            frm.TV_Marker.BackColor = GesFineColor.ColorBack : frm.TV_Marker.ForeColor = GesFineColor.ColorText
 
             ' Any exception ends styling midway and returns False, and the steps already done stay
             ' applied.

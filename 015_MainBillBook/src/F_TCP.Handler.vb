@@ -26,37 +26,37 @@ Partial Public Class F_TCP
 
                 AddHandler ExpandTreeCheckBox.CheckedChanged, AddressOf OnExpandTreeChecked
                 AddHandler AllTreeCheckBox.CheckedChanged, AddressOf OnAllTreeChecked
-                AddHandler ComboBox5.SelectedIndexChanged, AddressOf OnDisplayRefresh
-                AddHandler CheckBox2.CheckedChanged, AddressOf OnPartySelected
+                AddHandler CB_Account.SelectedIndexChanged, AddressOf OnDisplayRefresh
+                AddHandler CB_AccountAssociated.CheckedChanged, AddressOf OnPartySelected
 
-                AddHandler ComboBox5.KeyDown, AddressOf OnComboKeyDown
-                AddHandler ComboBox2.SelectedIndexChanged, AddressOf OnTreeRefresh
-                AddHandler ComboBox2.KeyDown, AddressOf OnComboKeyPress
-                AddHandler ComboBox1.SelectedIndexChanged, AddressOf OnSelectThirdParty
-                AddHandler ComboBox1.KeyDown, AddressOf OnComboKeyDownTab
+                AddHandler CB_Account.KeyDown, AddressOf OnComboKeyDown
+                AddHandler CB_KindTC.SelectedIndexChanged, AddressOf OnTreeRefresh
+                AddHandler CB_KindTC.KeyDown, AddressOf OnComboKeyPress
+                AddHandler CB_ThirdParty.SelectedIndexChanged, AddressOf OnSelectThirdParty
+                AddHandler CB_ThirdParty.KeyDown, AddressOf OnComboKeyDownTab
 
-                AddHandler ComboBox4.KeyDown, AddressOf OnNumberKeyDown
-                AddHandler ComboBox4.SelectedIndexChanged, AddressOf OnDateRangeChanged
+                AddHandler CB_Kind.KeyDown, AddressOf OnNumberKeyDown
+                AddHandler CB_Kind.SelectedIndexChanged, AddressOf OnDateRangeChanged
 
-                AddHandler DateTimePicker2.KeyPress, AddressOf OnTextKeyPress
-                AddHandler DateTimePicker2.ValueChanged, AddressOf OnDateBeginChanged
-                AddHandler DateTimePicker1.KeyPress, AddressOf OnNumberKeyPress
-                AddHandler DateTimePicker1.ValueChanged, AddressOf OnDateEndChanged
+                AddHandler DTP_DateBegin.KeyPress, AddressOf OnTextKeyPress
+                AddHandler DTP_DateBegin.ValueChanged, AddressOf OnDateBeginChanged
+                AddHandler DTP_DateEnd.KeyPress, AddressOf OnNumberKeyPress
+                AddHandler DTP_DateEnd.ValueChanged, AddressOf OnDateEndChanged
 
                 AddHandler OccurrenceNumericUpDown.ValueChanged, AddressOf OnOccurrenceCountChanged
                 AddHandler OccurrenceNumericUpDown.KeyDown, AddressOf OnOccurrenceKeyDown
                 AddHandler OccurrenceNumericUpDown.Enter, AddressOf OnCountEnter
 
-                AddHandler NumericUpDown1.ValueChanged, AddressOf OnAmountFormat
-                AddHandler NumericUpDown1.KeyPress, AddressOf OnAmountKeyPress
-                AddHandler NumericUpDown1.KeyDown, AddressOf OnAmountKeyDown
-                AddHandler NumericUpDown1.Enter, AddressOf OnAccountEnter
+                AddHandler NUD_Amount.ValueChanged, AddressOf OnAmountFormat
+                AddHandler NUD_Amount.KeyPress, AddressOf OnAmountKeyPress
+                AddHandler NUD_Amount.KeyDown, AddressOf OnAmountKeyDown
+                AddHandler NUD_Amount.Enter, AddressOf OnAccountEnter
 
                 AddHandler GetMaturityAmountButton.Click, AddressOf OpenTcpEditor
 
-                AddHandler ComboBox3.SelectedValueChanged, AddressOf LoadLastCategory
-                AddHandler ComboBox3.KeyDown, AddressOf HandleEnterOrTabKey
-                AddHandler ComboBox3.KeyPress, AddressOf CloseDropDownOnKeyPress
+                AddHandler CB_CB.SelectedValueChanged, AddressOf LoadLastCategory
+                AddHandler CB_CB.KeyDown, AddressOf HandleEnterOrTabKey
+                AddHandler CB_CB.KeyPress, AddressOf CloseDropDownOnKeyPress
 
                 AddHandler Button4.Click, AddressOf SelectAddressFromPlugin
                 AddHandler EditAddressButton.Click, AddressOf EditAddressDetails
@@ -105,11 +105,11 @@ Partial Public Class F_TCP
                 AddHandler ToolStripMenuItem11.Click, AddressOf MergeCategoryClick
 
 
-                AddHandler BufferedTreeView2.KeyPress, AddressOf TabOnEnterKey
-                AddHandler BufferedTreeView2.AfterCheck, AddressOf OnMarkerAfterCheck
-                AddHandler BufferedTreeView2.AfterSelect, AddressOf ShowMarkerColor
-                AddHandler BufferedTreeView2.NodeMouseDoubleClick, AddressOf ToggleMarkerCheckOnClick
-                AddHandler BufferedTreeView2.NodeMouseClick, AddressOf SelectMarkerNodeOnRightClick
+                AddHandler TV_Marker.KeyPress, AddressOf TabOnEnterKey
+                AddHandler TV_Marker.AfterCheck, AddressOf OnMarkerAfterCheck
+                AddHandler TV_Marker.AfterSelect, AddressOf ShowMarkerColor
+                AddHandler TV_Marker.NodeMouseDoubleClick, AddressOf ToggleMarkerCheckOnClick
+                AddHandler TV_Marker.NodeMouseClick, AddressOf SelectMarkerNodeOnRightClick
 
                 AddHandler ToolStrip2.MouseHover, AddressOf FocusMarkerTree
 
@@ -176,7 +176,7 @@ Partial Public Class F_TCP
 
             target.Label3.Text = oRM.GetString(StringTable.Lookup(-1841032906))
             target.Label12.Text = oRM.GetString(StringTable.Lookup(-1841032710))
-            target.CheckBox1.Text = oRM.GetString(StringTable.Lookup(-1841024534))
+            target.CB_WorkingDay.Text = oRM.GetString(StringTable.Lookup(-1841024534))
             target.GetDateLabel.Text = oRM.GetString(StringTable.Lookup(-1841024746))
             target.Label10.Text = oRM.GetString(StringTable.Lookup(-1841033725))
 

@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (Button1..8, ComboBox1..5, CategoryTreeView/tvw_Category/CategoryTree ...), which point at
+' controls under other names (Button1..8, CategoryTreeView/tvw_Category/CategoryTree ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -59,11 +59,6 @@ Partial Class F_TCP
             Return Me.TV_Category
         End Get
     End Property
-    Friend ReadOnly Property BufferedTreeView2 As GesFineClass.BufferedTreeView
-        Get
-            Return Me.TV_Marker
-        End Get
-    End Property
     Friend ReadOnly Property OccurrenceNumericUpDown As System.Windows.Forms.NumericUpDown
         Get
             Return Me.NUD_Number
@@ -72,11 +67,6 @@ Partial Class F_TCP
     Friend ReadOnly Property OccurrenceCountUpDown As System.Windows.Forms.NumericUpDown
         Get
             Return Me.NUD_Number
-        End Get
-    End Property
-    Friend ReadOnly Property NumericUpDown1 As System.Windows.Forms.NumericUpDown
-        Get
-            Return Me.NUD_Amount
         End Get
     End Property
     Friend ReadOnly Property CreditRadioButton As System.Windows.Forms.RadioButton
@@ -136,59 +126,9 @@ Partial Class F_TCP
             Return Me.Btn_ADDefine
         End Get
     End Property
-    Friend ReadOnly Property DateTimePicker1 As System.Windows.Forms.DateTimePicker
-        Get
-            Return Me.DTP_DateEnd
-        End Get
-    End Property
-    Friend ReadOnly Property DateTimePicker2 As System.Windows.Forms.DateTimePicker
-        Get
-            Return Me.DTP_DateBegin
-        End Get
-    End Property
-    Friend ReadOnly Property TextBox1 As System.Windows.Forms.TextBox
-        Get
-            Return Me.TB_Notes
-        End Get
-    End Property
-    Friend ReadOnly Property ComboBox1 As System.Windows.Forms.ComboBox
-        Get
-            Return Me.CB_ThirdParty
-        End Get
-    End Property
-    Friend ReadOnly Property ComboBox2 As System.Windows.Forms.ComboBox
-        Get
-            Return Me.CB_KindTC
-        End Get
-    End Property
-    Friend ReadOnly Property ComboBox3 As System.Windows.Forms.ComboBox
-        Get
-            Return Me.CB_CB
-        End Get
-    End Property
-    Friend ReadOnly Property ComboBox4 As System.Windows.Forms.ComboBox
-        Get
-            Return Me.CB_Kind
-        End Get
-    End Property
-    Friend ReadOnly Property ComboBox5 As System.Windows.Forms.ComboBox
-        Get
-            Return Me.CB_Account
-        End Get
-    End Property
     Friend ReadOnly Property FirstInputControl As System.Windows.Forms.ComboBox
         Get
             Return Me.CB_Account
-        End Get
-    End Property
-    Friend ReadOnly Property CheckBox1 As System.Windows.Forms.CheckBox
-        Get
-            Return Me.CB_WorkingDay
-        End Get
-    End Property
-    Friend ReadOnly Property CheckBox2 As System.Windows.Forms.CheckBox
-        Get
-            Return Me.CB_AccountAssociated
         End Get
     End Property
     Friend ReadOnly Property Button1 As System.Windows.Forms.Button

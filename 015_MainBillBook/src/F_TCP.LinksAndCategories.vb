@@ -18,13 +18,13 @@ Partial Public Class F_TCP
         Try
             ' Blank or whitespace-only text skips the lookup and clears the Tag, so a stale id
             ' list never survives an emptied field.
-            If ComboBox3.Text.Trim = String.Empty Then
+            If CB_CB.Text.Trim = String.Empty Then
                 '' aucune recherche si pas de texte associé
                 Button4.Tag = Nothing
                 Button4.Visible = False
             Else
                 '' recherche des adresses correspondantes
-                lAllAddressFound = GesFineBdd.BddMod.Get_AddressLikeText(ComboBox3.Text)
+                lAllAddressFound = GesFineBdd.BddMod.Get_AddressLikeText(CB_CB.Text)
 
                 '"Compter le nombre d'adresses déjà entrées
                 iMatchingAddress = 0
@@ -53,7 +53,7 @@ Partial Public Class F_TCP
                             stAddress = lAllAddressFound(iLink).stNameDecrypted
                         End If
 
-                        If stAddress = ComboBox3.Text Then
+                        If stAddress = CB_CB.Text Then
                             iMatchingAddress = 1 'notre variable servant au calcul ligne suivante
                         End If
                     End If
@@ -91,7 +91,7 @@ Partial Public Class F_TCP
             ' Kind 2 never offers address editing or deletion. Only the add icon is shown.
             If _periodicTransaction.IdKind <> 2 Then
                 If _address.stNameDecrypted <> String.Empty Then
-                    ComboBox3.Enabled = False
+                    CB_CB.Enabled = False
                     GetAddDeleteButton.Visible = True
                     _toolTip.SetToolTip(btn_AddOrUpd_AddressIcon, oRM.GetString("TTTCP_Update_Address"))
                     btn_AddOrUpd_AddressIcon.Image = oIcon.ImageList_generic.Images("EditLink.png")
@@ -108,13 +108,13 @@ Partial Public Class F_TCP
                     ' The flag is raised only around the combo and delete-button changes. The
                     ' Catch clears it too, so an exception never leaves it set.
                     BillBookVariable.bGlobalInProgress = True
-                    ComboBox3.Enabled = True
+                    CB_CB.Enabled = True
                     GetAddDeleteButton.Visible = False
                     BillBookVariable.bGlobalInProgress = False
                     _toolTip.SetToolTip(btn_AddOrUpd_AddressIcon, oRM.GetString("TTTCP_Add_Address"))
                     btn_AddOrUpd_AddressIcon.Image = oIcon.ImageList_generic.Images("AddLink.png")
                     btn_AddOrUpd_AddressIcon.Enabled = True
-                    ComboBox3.Select()
+                    CB_CB.Select()
 
                 End If
             Else

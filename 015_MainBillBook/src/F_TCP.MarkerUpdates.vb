@@ -11,8 +11,8 @@ Partial Public Class F_TCP
 
     Private Sub RemoveSelectedMarkerUpdates()
         Try
-            If CType(BufferedTreeView2(), TreeView).SelectedNode IsNot Nothing Then
-                Dim Mark As Marker = CType(CType(BufferedTreeView2(), TreeView).SelectedNode.Tag, Marker)
+            If TV_Marker.SelectedNode IsNot Nothing Then
+                Dim Mark As Marker = CType(TV_Marker.SelectedNode.Tag, Marker)
                 For i As Integer = 0 To _categoryItems.Count - 1
                     ' The For bound is fixed when the loop starts, so after removals i can run
                     ' past the shrunken Count; this guard skips those indexes.

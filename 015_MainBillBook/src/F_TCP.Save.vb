@@ -20,16 +20,16 @@ Partial Public Class F_TCP
 
             ' Kind, period and type must be chosen, a begin date set and the amount non-zero. The
             ' amount's sign is applied later from chkCredit.
-            If ComboBox5.SelectedIndex < 0 _
-            OrElse ComboBox4.SelectedIndex < 0 _
-            OrElse ComboBox2.SelectedIndex < 0 _
-            OrElse DateTimePicker2.Value = Date.MinValue _
-            OrElse NumericUpDown1.Value = 0 Then
+            If CB_Account.SelectedIndex < 0 _
+            OrElse CB_Kind.SelectedIndex < 0 _
+            OrElse CB_KindTC.SelectedIndex < 0 _
+            OrElse DTP_DateBegin.Value = Date.MinValue _
+            OrElse NUD_Amount.Value = 0 Then
                 oMsg.ShowDialog(oRM.GetString("msgNoCompleteData"), oRM.GetString("msgNewCategoryInfTitle"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-            ElseIf (CInt(ComboBox2.SelectedValue) = TCType.Releve_Fiscal _
-                OrElse CInt(ComboBox2.SelectedValue) = TCType.Versement_Interessement) _
-                AndAlso ComboBox1.SelectedIndex < 0 _
+            ElseIf (CInt(CB_KindTC.SelectedValue) = TCType.Releve_Fiscal _
+                OrElse CInt(CB_KindTC.SelectedValue) = TCType.Versement_Interessement) _
+                AndAlso CB_ThirdParty.SelectedIndex < 0 _
                 AndAlso _accountHolder.Kind <> AType.Titre Then
                 oMsg.ShowDialog(oRM.GetString("msgDeferredDateHelp") _
                                 & System.Environment.NewLine & System.Environment.NewLine _
@@ -61,12 +61,12 @@ Partial Public Class F_TCP
                     Next
 
                     If _periodicTransaction.iIdCategory = 0 AndAlso iCptSplit > 0 _
-                    AndAlso Math.Abs(NumericUpDown1.Value) <> Math.Abs(decSplitMontant) Then
+                    AndAlso Math.Abs(NUD_Amount.Value) <> Math.Abs(decSplitMontant) Then
                         oMsg.ShowDialog(oRM.GetString("msgNoCoherent"), oRM.GetString("msgNewCategoryInfTitle"), _
                                         MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-                    ElseIf DateTimePicker1.Checked _
-                    AndAlso DateTimePicker1.Value < DateTimePicker2.Value Then
+                    ElseIf DTP_DateEnd.Checked _
+                    AndAlso DTP_DateEnd.Value < DTP_DateBegin.Value Then
                         oMsg.ShowDialog(oRM.GetString("msgEndDateInferiorBegin"), oRM.GetString("msgNewCategoryInfTitle"), _
                             MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -77,10 +77,10 @@ Partial Public Class F_TCP
                         ' and last run date.
                         Dim dDateWithPeriodToControl As Date
                         If _periodicTransaction.dDateLast = Date.MinValue Then
-                            dDateWithPeriodToControl = DateTimePicker2.Value.Date
+                            dDateWithPeriodToControl = DTP_DateBegin.Value.Date
                         Else
-                            UpdateTransactionPeriodicCalculDate(CInt(ComboBox4.SelectedValue), _
-                                                                 DateTimePicker2.Value.Date, _periodicTransaction.dDateLast, dDateWithPeriodToControl)
+                            UpdateTransactionPeriodicCalculDate(CInt(CB_Kind.SelectedValue), _
+                                                                 DTP_DateBegin.Value.Date, _periodicTransaction.dDateLast, dDateWithPeriodToControl)
                         End If
 
                         Dim dDateToControl As Date
@@ -89,8 +89,8 @@ Partial Public Class F_TCP
                         ' and the control date becomes Date.MaxValue.Date. When no date was
                         ' computed, the begin date is used.
                         If dDateWithPeriodToControl <> Date.MinValue Then
-                            If DateTimePicker1.Checked Then
-                                If DateTimePicker1.Value.Date > dDateWithPeriodToControl Then
+                            If DTP_DateEnd.Checked Then
+                                If DTP_DateEnd.Value.Date > dDateWithPeriodToControl Then
                                     dDateToControl = dDateWithPeriodToControl
                                 Else
                                     dDateToControl = Date.MaxValue.Date
@@ -99,7 +99,7 @@ Partial Public Class F_TCP
                                 dDateToControl = dDateWithPeriodToControl
                             End If
                         Else
-                            dDateToControl = DateTimePicker2.Value.Date
+                            dDateToControl = DTP_DateBegin.Value.Date
                         End If
 
                         ' This is copied before the holder's deferred-date adjustment below, so
@@ -111,13 +111,13 @@ Partial Public Class F_TCP
 
                         ' The associated account is checked in two cases: when updating a row
                         ' already linked by check crossing or transfer, or when a new Titre entry
-                        ' is mirrored on its associated account through CheckBox2.
+                        ' is mirrored on its associated account through CB_AccountAssociated.
                         If (eFormType = FormType.Modification _
                                 AndAlso ((_periodicTransaction.IdKind = TCLinkType.CheckCrossing _
                                     OrElse _periodicTransaction.IdKind = TCLinkType.VirementLink) _
                                     AndAlso _periodicTransaction.iIdLinkTransaction > 0)) _
                         OrElse (eFormType <> FormType.Modification _
-                                AndAlso CheckBox2.Checked _
+                                AndAlso CB_AccountAssociated.Checked _
                                 AndAlso _accountHolder.Kind = AType.Titre _
                                 AndAlso _accountHolder.iIdCurrentAssociated > 0) Then
                             bAssociatedToVerif = True
@@ -126,9 +126,9 @@ Partial Public Class F_TCP
                             ' its kind and CB are taken from this form.
                             If eFormType = FormType.Modification AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
                                 oTPAssociated = Get_TCPData(_periodicTransaction.iIdLinkTransaction)
-                            ElseIf Not ComboBox1.Text = String.Empty Then
-                                oTPAssociated.KindTC = CInt(ComboBox2.SelectedValue)
-                                oTPAssociated.iIdCB = CInt(ComboBox1.SelectedValue)
+                            ElseIf Not CB_ThirdParty.Text = String.Empty Then
+                                oTPAssociated.KindTC = CInt(CB_KindTC.SelectedValue)
+                                oTPAssociated.iIdCB = CInt(CB_ThirdParty.SelectedValue)
                             End If
 
                         End If
@@ -137,12 +137,12 @@ Partial Public Class F_TCP
                         ' are controlled at the date Get_CBDateDeferred returns for the chosen CB,
                         ' never on Titre accounts. That is why the earlier check demands a CB for
                         ' the first two kinds.
-                        Dim iKindTP As TCType = CInt(ComboBox2.SelectedValue)
+                        Dim iKindTP As TCType = CInt(CB_KindTC.SelectedValue)
                         If Not _accountHolder.Kind = AType.Titre Then
                             If iKindTP = TCType.Releve_Fiscal _
                                 OrElse iKindTP = TCType.Versement_Interessement _
                                 OrElse iKindTP = TCType.Renouvellement_Depot_Terme Then
-                                dDateToControl = Get_CBDateDeferred(CInt(ComboBox1.SelectedValue), dDateToControl, iKindTP, False)
+                                dDateToControl = Get_CBDateDeferred(CInt(CB_ThirdParty.SelectedValue), dDateToControl, iKindTP, False)
                             End If
                         End If
                         ' The associated side uses the linked row's own kind and CB, and is
@@ -214,9 +214,9 @@ Partial Public Class F_TCP
                             ' example, 25.50 is stored as -25.50 for a debit and 25.50 for a
                             ' credit.
                             If Not chkCredit.Checked Then
-                                decValueTCP = -(Math.Abs(NumericUpDown1.Value))
+                                decValueTCP = -(Math.Abs(NUD_Amount.Value))
                             Else
-                                decValueTCP = Math.Abs(NumericUpDown1.Value)
+                                decValueTCP = Math.Abs(NUD_Amount.Value)
                             End If
 
                             Dim bContinueTransfer As Boolean = True
@@ -288,7 +288,7 @@ Partial Public Class F_TCP
                                     End If
                                 End If
 
-                                Dim strThirdParty As String = ComboBox3.Text
+                                Dim strThirdParty As String = CB_CB.Text
                                 Dim iIdThirdPartyNew As Integer
                                 Dim iIdThirdPartySaveAssociated As Integer
                                 Dim iIdThirdPartySaveRecipro As Integer
@@ -300,13 +300,13 @@ Partial Public Class F_TCP
                                     If CtrlAdd_ThirdParty(_accountHolder.iIdAccount, strThirdParty, chkCredit.Checked, iIdThirdPartyNew) _
                                             AndAlso eFormType <> FormType.Modification Then
                                         'Remplissage de la combo via cette fonction qui gere egalement les filles
-                                        Get_ThirdPartyCombo(ComboBox3, strSQLTableTreeViewTiersID, _accountHolder.iIdAccount, chkCredit.Checked, False, iIdThirdPartyNew, bGlobalInProgress)
-                                        ComboBox3.AutoCompleteSource = AutoCompleteSource.ListItems
+                                        Get_ThirdPartyCombo(CB_CB, strSQLTableTreeViewTiersID, _accountHolder.iIdAccount, chkCredit.Checked, False, iIdThirdPartyNew, bGlobalInProgress)
+                                        CB_CB.AutoCompleteSource = AutoCompleteSource.ListItems
                                     End If
 
                                     'Ajout Tiers dans le compte recipro
                                     If eFormType <> FormType.Modification _
-                                    AndAlso CheckBox2.Checked _
+                                    AndAlso CB_AccountAssociated.Checked _
                                     AndAlso _accountHolder.Kind = AType.Titre _
                                     AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                         ' A mirrored Titre entry gets the same third-party name in
@@ -360,7 +360,7 @@ Partial Public Class F_TCP
 
                                     'TCP auto a associer
                                     If eFormType <> FormType.Modification _
-                                    AndAlso CheckBox2.Checked _
+                                    AndAlso CB_AccountAssociated.Checked _
                                     AndAlso _accountHolder.Kind = AType.Titre _
                                     AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                         'Modif du compte et tiers correspondant au titre
@@ -407,10 +407,10 @@ Partial Public Class F_TCP
                                 ' receives the plain trimmed text, while the update SQL gets the
                                 ' encrypted stNote.
                                 Dim oNote As Object = DBNull.Value
-                                If Not TextBox1.Text.Trim = String.Empty Then
-                                    stNote = oCrypt.EncryptData(TextBox1.Text.Trim)
-                                    stNoteAssociated = oCryptAssociated.EncryptData(TextBox1.Text.Trim)
-                                    oNote = TextBox1.Text.Trim
+                                If Not TB_Notes.Text.Trim = String.Empty Then
+                                    stNote = oCrypt.EncryptData(TB_Notes.Text.Trim)
+                                    stNoteAssociated = oCryptAssociated.EncryptData(TB_Notes.Text.Trim)
+                                    oNote = TB_Notes.Text.Trim
                                 End If
 
                                 ' The payment mode id comes from the automatic payment plugin. It
@@ -425,19 +425,19 @@ Partial Public Class F_TCP
                                     Case FormType.Add, FormType.Duplicate
 
                                         _periodicTransaction.iIdAccount = _accountHolder.iIdAccount
-                                        _periodicTransaction.Kind = CInt(ComboBox4.SelectedValue)
-                                        _periodicTransaction.KindTC = CInt(ComboBox2.SelectedValue)
-                                        _periodicTransaction.dDateBegin = DateTimePicker2.Value.Date
-                                        If DateTimePicker1.Checked Then
-                                            _periodicTransaction.dDateEnd = DateTimePicker1.Value.Date
+                                        _periodicTransaction.Kind = CInt(CB_Kind.SelectedValue)
+                                        _periodicTransaction.KindTC = CInt(CB_KindTC.SelectedValue)
+                                        _periodicTransaction.dDateBegin = DTP_DateBegin.Value.Date
+                                        If DTP_DateEnd.Checked Then
+                                            _periodicTransaction.dDateEnd = DTP_DateEnd.Value.Date
                                         Else
                                             _periodicTransaction.dDateEnd = Nothing
                                         End If
 
-                                        _periodicTransaction.bWorkingDay = CheckBox1.Checked
+                                        _periodicTransaction.bWorkingDay = CB_WorkingDay.Checked
                                         _periodicTransaction.dcAmount = decValueTCP
                                         _periodicTransaction.iIdThirdParty = iIdThirdPartyNew
-                                        Dim iIdCBTP As Integer = CInt(ComboBox1.SelectedValue)
+                                        Dim iIdCBTP As Integer = CInt(CB_ThirdParty.SelectedValue)
                                         ' Titre accounts never carry a CB on their own row. The CB
                                         ' id is kept in iIdCBTP for the associated copy.
                                         If _accountHolder.Kind = AType.Titre Then
@@ -447,21 +447,21 @@ Partial Public Class F_TCP
                                         End If
                                         ' Only a mirrored Titre entry is stored with the
                                         ' VirementLink kind; every other new entry gets no link.
-                                        If CheckBox2.Checked _
+                                        If CB_AccountAssociated.Checked _
                                         AndAlso _accountHolder.Kind = AType.Titre _
                                         AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                             _periodicTransaction.IdKind = TCLinkType.VirementLink
                                         Else
                                             _periodicTransaction.IdKind = TCLinkType.None
                                         End If
-                                        _periodicTransaction.stNoteDecrypted = TextBox1.Text.Trim
+                                        _periodicTransaction.stNoteDecrypted = TB_Notes.Text.Trim
                                         ' The holder row's SQL is produced here, before the same
                                         ' _periodicTransaction is changed below for the associated
                                         ' copy. Building it after those assignments would insert
                                         ' the copy's values twice.
                                         Dim strSQLTP As String = Add_TransactionPeriodic(_periodicTransaction, False)
 
-                                        If CheckBox2.Checked _
+                                        If CB_AccountAssociated.Checked _
                                         AndAlso _accountHolder.Kind = AType.Titre _
                                         AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                             ' The associated copy reuses the same object, changing
@@ -500,7 +500,7 @@ Partial Public Class F_TCP
                                                                 strSQLTableTCP, oConnection, oDataSetMain)
 
                                                 'Mise a jour du lastID pour le virement auto
-                                                If CheckBox2.Checked _
+                                                If CB_AccountAssociated.Checked _
                                                 AndAlso _accountHolder.Kind = AType.Titre _
                                                 AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                                     ' Cross-links the two inserted rows: each row's
@@ -526,10 +526,10 @@ Partial Public Class F_TCP
                                                 ' The in-memory note table is kept in step for both
                                                 ' rows. AcceptChanges marks the added rows unchanged
                                                 ' so they are not treated as pending inserts.
-                                                If Not TextBox1.Text.Trim = String.Empty Then
+                                                If Not TB_Notes.Text.Trim = String.Empty Then
                                                     oDataSetMain.Tables(strSQLTableTCPNote).Rows.Add( _
                                                                     New Object() {iLastIdTransPeriodic, _accountHolder.iIdAccount, oNote})
-                                                    If CheckBox2.Checked _
+                                                    If CB_AccountAssociated.Checked _
                                                     AndAlso _accountHolder.Kind = AType.Titre _
                                                      AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                                         oDataSetMain.Tables(strSQLTableTCPNote).Rows.Add( _
@@ -545,7 +545,7 @@ Partial Public Class F_TCP
                                                     'Modification a ajouter par compte si auto-virement de TCP de titre
                                                     'sinon 1 fois
                                                     Dim cptLoop As Integer = 0
-                                                    If CheckBox2.Checked _
+                                                    If CB_AccountAssociated.Checked _
                                                     AndAlso _accountHolder.Kind = AType.Titre _
                                                      AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                                         cptLoop = 1
@@ -602,7 +602,7 @@ Partial Public Class F_TCP
                                                     'Modification a ajouter par compte si auto-virement de TCP de titre
                                                     'sinon 1 fois
                                                     Dim cptLoop As Integer = 0
-                                                    If CheckBox2.Checked _
+                                                    If CB_AccountAssociated.Checked _
                                                     AndAlso _accountHolder.Kind = AType.Titre _
                                                      AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                                         cptLoop = 1
@@ -707,7 +707,7 @@ Partial Public Class F_TCP
                                                     Dim cptLoop As Integer = 0
                                                     ' Markers follow the same one-or-two pass rule as
                                                     ' events and categories.
-                                                    If CheckBox2.Checked _
+                                                    If CB_AccountAssociated.Checked _
                                                 AndAlso _accountHolder.Kind = AType.Titre _
                                                 AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                                         cptLoop = 1
@@ -739,7 +739,7 @@ Partial Public Class F_TCP
                                                                                     _accountHolder.iNbMonthToDisplayTCP, _
                                                                                   CultureInfo.CurrentCulture, bLoadingGesFine, Nothing, Date.MinValue)
 
-                                                If CheckBox2.Checked _
+                                                If CB_AccountAssociated.Checked _
                                                 AndAlso _accountHolder.Kind = AType.Titre _
                                                 AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                                     Dim iIdAccAssociated() As Integer = {_associatedAccount.iIdAccount}
@@ -760,7 +760,7 @@ Partial Public Class F_TCP
                                                     End If
                                                 End If
 
-                                                If CheckBox2.Checked _
+                                                If CB_AccountAssociated.Checked _
                                                 AndAlso _accountHolder.Kind = AType.Titre _
                                                 AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                                                     If _associatedAccount.Kind = AType.AssuranceVie _
@@ -794,11 +794,11 @@ Partial Public Class F_TCP
                                                 End If
 
                                                 'Mise a jour des informations si transaction enregistrees
-                                                Label16.Text = stTypeOp & SpaceEx(2) & ComboBox5.Text _
+                                                Label16.Text = stTypeOp & SpaceEx(2) & CB_Account.Text _
                                                     & SpaceEx(2) & oRM.GetString("msgNewCategoryInfItemInfTotal") & SpaceEx(1) _
-                                                    & FormatNumber_Transaction(If(Not chkCredit.Checked, Math.Abs(NumericUpDown1.Value), -Math.Abs(NumericUpDown1.Value)), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, True, False) _
+                                                    & FormatNumber_Transaction(If(Not chkCredit.Checked, Math.Abs(NUD_Amount.Value), -Math.Abs(NUD_Amount.Value)), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, True, False) _
                                                     & SpaceEx(1) & _accountHolder.stCurrency _
-                                                    & SpaceEx(2) & oRM.GetString("msgNewCategoryNb") & SpaceEx(2) & ComboBox4.Text _
+                                                    & SpaceEx(2) & oRM.GetString("msgNewCategoryNb") & SpaceEx(2) & CB_Kind.Text _
                                                     & System.Environment.NewLine & oRM.GetString("msgNewCategoryInfSupp") & strSQLInfoSeparatorPoint & strThirdParty _
                                                     & System.Environment.NewLine & oRM.GetString("msgNewCategoryInfSupp2") & strSQLInfoSeparatorPoint & stCatLibel
 
@@ -807,7 +807,7 @@ Partial Public Class F_TCP
                                                 'reinit des champs
                                                 _periodicTransaction.dcAmount = Nothing
 
-                                                CheckBox1.Checked = False
+                                                CB_WorkingDay.Checked = False
 
                                                 ' A Duplicate form becomes Add after its first save,
                                                 ' so later saves go through as plain new entries,
@@ -818,15 +818,15 @@ Partial Public Class F_TCP
                                                     chkDebit.Enabled = True
                                                 End If
 
-                                                NumericUpDown1.Value = 0
+                                                NUD_Amount.Value = 0
                                                 ClearAllTables()
-                                                ComboBox3.Text = String.Empty
+                                                CB_CB.Text = String.Empty
                                                 bGlobalInProgress = True
-                                                ComboBox3.SelectedIndex = -1
+                                                CB_CB.SelectedIndex = -1
                                                 bGlobalInProgress = False
                                                 LoadAddressForSelectedThirdParty()
                                                 UpdateAddressMatch()
-                                                TextBox1.Text = String.Empty
+                                                TB_Notes.Text = String.Empty
                                                 ClearLink()
 
                                                 'Reinit des donnees de variation et d'evts
@@ -836,7 +836,7 @@ Partial Public Class F_TCP
                                                 _editedEvent = Nothing
                                                 HideEventControl()
 
-                                                TVMarkerLoad(BufferedTreeView2)
+                                                TVMarkerLoad(TV_Marker)
 
                                                 ResetCategories()
 
@@ -849,7 +849,7 @@ Partial Public Class F_TCP
 
                                                 'Selection du noeud qui va bien
                                                 TreeViewCategoryParent.SelectedNode = TreeViewCategoryParent.Nodes(0)
-                                                DateTimePicker2.Select()
+                                                DTP_DateBegin.Select()
 
                                             Else
                                                 oMsg.ShowDialog(oRM.GetString("msgErrRequest") _
@@ -862,8 +862,8 @@ Partial Public Class F_TCP
                                     Case FormType.Modification
 
                                         Dim strDateEnd As String
-                                        If DateTimePicker1.Checked Then
-                                            strDateEnd = strSQLQuote & FormatDate_DateToBdd(DateTimePicker1.Value) & strSQLQuote
+                                        If DTP_DateEnd.Checked Then
+                                            strDateEnd = strSQLQuote & FormatDate_DateToBdd(DTP_DateEnd.Value) & strSQLQuote
                                         Else
                                             strDateEnd = strSQLNull
                                         End If
@@ -877,19 +877,19 @@ Partial Public Class F_TCP
 
                                         Dim strSQLTP As String = strSQLChampArchivedSet & Get_BoolToSQL(_periodicTransaction.bArchived) _
                                             & strSQLChampAccountNoSet & CStr(_accountHolder.iIdAccount) _
-                                            & strSQLChampDateSet & FormatDate_DateToBdd(DateTimePicker2.Value) _
+                                            & strSQLChampDateSet & FormatDate_DateToBdd(DTP_DateBegin.Value) _
                                             & strSQLChampDateEndSet & strDateEnd _
-                                            & strSQLchampWorkingDay & Get_BoolToSQL(CheckBox1.Checked) _
+                                            & strSQLchampWorkingDay & Get_BoolToSQL(CB_WorkingDay.Checked) _
                                             & strSQLchampCategory & CStr(_periodicTransaction.iIdCategory) _
                                             & strSQLChampAmountSet & decValueTCP.ToString(CultureInfo.InvariantCulture) _
-                                            & strSQLChampTypeTCP & CStr(CInt(ComboBox4.SelectedValue)) _
-                                            & strSQLChampTypeTC & CStr(CInt(ComboBox2.SelectedValue))
+                                            & strSQLChampTypeTCP & CStr(CInt(CB_Kind.SelectedValue)) _
+                                            & strSQLChampTypeTC & CStr(CInt(CB_KindTC.SelectedValue))
 
                                         ' The CB is written only for non-Titre accounts with a CB
                                         ' chosen; otherwise the column is set to NULL.
-                                        If Not ComboBox1.Text = String.Empty _
+                                        If Not CB_ThirdParty.Text = String.Empty _
                                         AndAlso Not _accountHolder.Kind = AType.Titre Then
-                                            strSQLTP = strSQLTP & strSQLChampCheckBook & CStr(CInt(ComboBox1.SelectedValue))
+                                            strSQLTP = strSQLTP & strSQLChampCheckBook & CStr(CInt(CB_ThirdParty.SelectedValue))
                                         Else
                                             strSQLTP &= strSQLChampIdCBNULL
                                         End If
@@ -964,7 +964,7 @@ Partial Public Class F_TCP
                                         If ExecuteSQLNonQuery(strSQLTP, oConnection, True, False, True, Nothing, strUpdErr) Then
 
                                             'Modification de la note
-                                            If Not TextBox1.Text.Trim = _periodicTransaction.stNoteDecrypted Then
+                                            If Not TB_Notes.Text.Trim = _periodicTransaction.stNoteDecrypted Then
                                                 If _periodicTransaction.stNoteDecrypted = String.Empty Then
                                                     'Ajout info note
                                                     oDataSetMain.Tables(strSQLTableTCPNote).Rows.Add( _
@@ -977,10 +977,10 @@ Partial Public Class F_TCP
                                                     Dim rowResult As DataRow = oDataSetMain.Tables(strSQLTableTCPNote).Rows.Find( _
                                                                                 _periodicTransaction.iIdTransaction)
                                                     If Not rowResult Is Nothing Then
-                                                        If Not TextBox1.Text = String.Empty Then
+                                                        If Not TB_Notes.Text = String.Empty Then
                                                             rowResult.BeginEdit()
                                                             rowResult(strSQLChampIdAccount) = _accountHolder.iIdAccount
-                                                            rowResult(strSQLChampNote) = TextBox1.Text.Trim
+                                                            rowResult(strSQLChampNote) = TB_Notes.Text.Trim
                                                             rowResult.EndEdit()
                                                             rowResult.AcceptChanges()
                                                         Else
@@ -1035,9 +1035,9 @@ Partial Public Class F_TCP
                                                     End If
 
                                                     strSQLTP = strSQLUpdateTCP & Get_BoolToSQL(_periodicTransaction.bArchived) _
-                                                            & strSQLChampDateSet & FormatDate_DateToBdd(DateTimePicker2.Value) _
+                                                            & strSQLChampDateSet & FormatDate_DateToBdd(DTP_DateBegin.Value) _
                                                             & strSQLChampDateEndSet & strDateEnd _
-                                                            & strSQLChampTypeTCP & CStr(CInt(ComboBox4.SelectedValue)) _
+                                                            & strSQLChampTypeTCP & CStr(CInt(CB_Kind.SelectedValue)) _
                                                             & strValue & strFromCompte _
                                                             & strSQLWhereId & CStr(_periodicTransaction.iIdLinkTransaction) _
                                                             & strSQLSeparator
@@ -1117,21 +1117,21 @@ Partial Public Class F_TCP
                                             If _isDirty Then
                                                 'Controle si modification des donnees d'echeance
                                                 Dim bEndContinue As Boolean = False
-                                                If DateTimePicker1.Checked _
-                                                AndAlso DateTimePicker1.Value < _periodicTransaction.dDateLast Then
+                                                If DTP_DateEnd.Checked _
+                                                AndAlso DTP_DateEnd.Value < _periodicTransaction.dDateLast Then
                                                     If oMsg.ShowDialog(oRM.GetString("msgDeleteTCPWithLastAmount"), oRM.GetString("msgNewCategoryInfTitle"), _
                                                                         MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
 
                                                         Windows.Forms.Application.DoEvents()
                                                         'Suppression des montants d'echeance
                                                         bEndContinue = True
-                                                        DeleteTransactionMaturity(Me.Handle, _periodicTransaction.iIdTransaction.ToString, DateTimePicker1.Value)
+                                                        DeleteTransactionMaturity(Me.Handle, _periodicTransaction.iIdTransaction.ToString, DTP_DateEnd.Value)
 
                                                         'Suppression des echeances sur la contrepartie
                                                         If _periodicTransaction.IdKind = TCLinkType.CheckCrossing _
                                                         OrElse _periodicTransaction.IdKind = TCLinkType.VirementLink Then
                                                             If _periodicTransaction.iIdLinkTransaction > 0 Then
-                                                                DeleteTransactionMaturity(Me.Handle, _periodicTransaction.iIdLinkTransaction.ToString, DateTimePicker1.Value)
+                                                                DeleteTransactionMaturity(Me.Handle, _periodicTransaction.iIdLinkTransaction.ToString, DTP_DateEnd.Value)
                                                             End If
                                                         End If
                                                     End If
@@ -1153,8 +1153,8 @@ Partial Public Class F_TCP
                                                 ' moved before the last run, otherwise the amount
                                                 ' when the last run is today or later.
                                                 If Not bEndContinue Then
-                                                    If DateTimePicker1.Checked _
-                                                    AndAlso DateTimePicker1.Value < _periodicTransaction.dDateLast Then
+                                                    If DTP_DateEnd.Checked _
+                                                    AndAlso DTP_DateEnd.Value < _periodicTransaction.dDateLast Then
                                                         If _periodicTransaction.IdKind = TCLinkType.CheckCrossing Then
                                                             oMsg.ShowDialog(oRM.GetString("msgNewCategoryInfItemEndDateModif") _
                                                                             & System.Environment.NewLine & System.Environment.NewLine _

@@ -124,7 +124,7 @@ Partial Public Class F_TCP
             ' The markers list is handed to the editor itself, not a copy of it, so anything the
             ' editor does to it is what the form keeps.
             oTCPA.Open(_accountHolder, _periodicTransaction, cb_Sens_Credit.Checked,
-                       CType(ComboBox4.SelectedValue, TCPType),
+                       CType(CB_Kind.SelectedValue, TCPType),
                        _markers)
 
             ' The icon is refreshed after Open returns to reflect the current state of the limited
@@ -165,14 +165,14 @@ Partial Public Class F_TCP
                 ' ------------------------------------------------------------------------
                 Get_LastCategoryForThirdParty(_accountHolder.iIdAccount,
                                               cb_Sens_Credit.Checked,
-                                              CInt(ComboBox3.SelectedValue),
+                                              CInt(CB_CB.SelectedValue),
                                               iIdCat, iIdSub, oTypeCat, iKind, 0)
 
                 ' The type is filled in only when none has been chosen, so a choice the user
                 ' already made is kept.
-                If CInt(ComboBox2.SelectedValue) = 0 Then
+                If CInt(CB_KindTC.SelectedValue) = 0 Then
                     bGlobalInProgress = True
-                    ComboBox2.SelectedValue = oTypeCat
+                    CB_KindTC.SelectedValue = oTypeCat
                     bGlobalInProgress = False
                     UpdateThirdPartyState(cb_Sens_Credit.Checked, iKind)
                 End If
@@ -181,7 +181,7 @@ Partial Public Class F_TCP
 
                     ' The category tree of the plug-in is searched only when a third party name is
                     ' present.
-                    If ComboBox3.Text <> String.Empty Then
+                    If CB_CB.Text <> String.Empty Then
                         oTV = CType(CType(Get_Plugin(c_ModName_PluginBookOf, True), IPlugin).ReturnControlOfItems(), TreeView)
 
                         SelectCategoryNode(Get_CatNodeFromID(oTV, True, iIdCat, iIdSub), iIdSub)
@@ -217,12 +217,12 @@ Partial Public Class F_TCP
                 ' ------------------------------------------------------------------------
                 ' tab pas de focus puisque l'on change d'onglet
                 ' ------------------------------------------------------------------------
-                If BufferedTreeView2.Focused = False Then
+                If TV_Marker.Focused = False Then
                     F_TCP_TreeView.Select()
                 End If
                 ' With no third party text, the last category is looked up for third party id
                 ' zero.
-                If ComboBox3.Text = String.Empty Then
+                If CB_CB.Text = String.Empty Then
                     iIdCat = 0
                     iIdSub = 0
                     iKind = 0
@@ -234,9 +234,9 @@ Partial Public Class F_TCP
                                                   cb_Sens_Credit.Checked,
                                                   0, iIdCat, iIdSub, oTypeCat, iKind, 0)
                     ' ------------------------------------------------------------------------
-                    If CInt(ComboBox2.SelectedValue) = 0 Then
+                    If CInt(CB_KindTC.SelectedValue) = 0 Then
                         bGlobalInProgress = True
-                        ComboBox2.SelectedValue = oTypeCat
+                        CB_KindTC.SelectedValue = oTypeCat
                         bGlobalInProgress = False
                         UpdateThirdPartyState(cb_Sens_Credit.Checked, iKind)
                     End If
@@ -253,8 +253,8 @@ Partial Public Class F_TCP
                     '**********************************************
                     ' on recommence depuis l'attribut premier
                     '**********************************************
-                    ComboBox3.SelectionStart = 0
-                    ComboBox3.SelectionLength = 0
+                    CB_CB.SelectionStart = 0
+                    CB_CB.SelectionLength = 0
                 End If
             End If
 
@@ -269,9 +269,9 @@ Partial Public Class F_TCP
     '   CloseDropDownOnKeyPress
     ' *************************************************************************
     Private Sub CloseDropDownOnKeyPress(sender As Object, e As KeyPressEventArgs)
-        If ComboBox3.DroppedDown = True Then
+        If CB_CB.DroppedDown = True Then
             ' Any key press closes the open list so the typed characters go into the text.
-            ComboBox3.DroppedDown = False
+            CB_CB.DroppedDown = False
         End If
     End Sub
 
@@ -328,7 +328,7 @@ Partial Public Class F_TCP
             End If
 
             ' Focus moves to the second tree whatever the answer was.
-            BufferedTreeView2.Select()
+            TV_Marker.Select()
         Catch ex As Exception
             oMsg.ShowDialog(String.Concat(ex.Message, Environment.NewLine, ex.StackTrace), "F_TCP",
                             MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -391,10 +391,10 @@ Partial Public Class F_TCP
             ' one space before the name.
             If _address.stNameDecrypted <> String.Empty Then
                 If CInt(_address.oKind) > 0 Then
-                    ComboBox3.Text = String.Concat(Get_Genre(_address.oKind), SpaceEx(1),
+                    CB_CB.Text = String.Concat(Get_Genre(_address.oKind), SpaceEx(1),
                                                    _address.stNameDecrypted)
                 Else
-                    ComboBox3.Text = _address.stNameDecrypted
+                    CB_CB.Text = _address.stNameDecrypted
                 End If
             End If
 
@@ -511,10 +511,10 @@ Partial Public Class F_TCP
                 ' ------------------------------------------------------------------------
                 bGlobalInProgress = True
                 If CInt(_address.oKind) > 0 Then
-                    ComboBox3.Text = String.Concat(Get_Genre(_address.oKind), SpaceEx(1),
+                    CB_CB.Text = String.Concat(Get_Genre(_address.oKind), SpaceEx(1),
                                                    _address.stNameDecrypted)
                 Else
-                    ComboBox3.Text = _address.stNameDecrypted
+                    CB_CB.Text = _address.stNameDecrypted
                 End If
                 bGlobalInProgress = False
                 ' ------------------------------------------------------------------------
@@ -566,7 +566,7 @@ Partial Public Class F_TCP
 
                     [oN] = Nothing
                     [oN].iIDTP = _periodicTransaction.iIdThirdParty
-                    [oN].stTPCrypted = oED.EncryptData(ComboBox3.Text)
+                    [oN].stTPCrypted = oED.EncryptData(CB_CB.Text)
                     [oN].UpdateKind = UpdateType.DELETE
                     _addressUpdates.Add([oN])
                     UpdateLinkState()
@@ -585,11 +585,11 @@ Partial Public Class F_TCP
 
                     ' Yes also empties the third-party text and selection. No keeps the text and
                     ' only unlinks the address.
-                    ComboBox3.Text = String.Empty
+                    CB_CB.Text = String.Empty
                     ' Keeps the selection reset from running the category lookup in
                     ' LoadLastCategory.
                     bGlobalInProgress = True
-                    ComboBox3.SelectedIndex = -1
+                    CB_CB.SelectedIndex = -1
                     bGlobalInProgress = False
                     UpdateAddressMatch()
 
@@ -611,7 +611,7 @@ Partial Public Class F_TCP
         Try
             ' The selected value is read as a third-party id, and the address found for it
             ' replaces the current one.
-            _address = Get_AddressFromTP(CInt(ComboBox3.SelectedValue))
+            _address = Get_AddressFromTP(CInt(CB_CB.SelectedValue))
             UpdateLinkState()
         Catch ex As Exception
             oMsg.ShowDialog(String.Concat(ex.Message, Environment.NewLine, ex.StackTrace), "F_TCP",
