@@ -132,13 +132,13 @@ Public Class F_AM
                 ' -10, 50, 6000 and 1000 give red, orange, yellow and green. An Alert3 of 0 turns
                 ' yellow off.
                 If rowItem(KeyDBalance) IsNot DBNull.Value AndAlso CInt(rowItem(KeyMode)) > 0 Then
-                    Dim TimeMin As Double = CDbl(rowItem(KeyDBalance))
+                    Dim dBalance As Double = CDbl(rowItem(KeyDBalance))
 
-                    If TimeMin < CInt(rowItem(KeyAlert1)) Then
+                    If dBalance < CInt(rowItem(KeyAlert1)) Then
                         Key_image = AccountImage_AccessRed
-                    ElseIf TimeMin < CInt(rowItem(KeyAlert2)) Then
+                    ElseIf dBalance < CInt(rowItem(KeyAlert2)) Then
                         Key_image = AccountImage_AccessOrange
-                    ElseIf CInt(rowItem(KeyAlert3)) <> 0 AndAlso TimeMin >= CInt(rowItem(KeyAlert3)) Then
+                    ElseIf CInt(rowItem(KeyAlert3)) <> 0 AndAlso dBalance >= CInt(rowItem(KeyAlert3)) Then
                         Key_image = AccountImage_AccessYellow
                     Else
                         Key_image = AccountImage_AccessGreen
@@ -235,14 +235,14 @@ Public Class F_AM
     Private Sub LV_Account_ItemActivate(sender As Object, e As EventArgs)
         Try
 
-            Dim uId As AccountHolder = CType(CType(sender, ListView).FocusedItem.Tag, AccountHolder)
+            Dim oAccount As AccountHolder = CType(CType(sender, ListView).FocusedItem.Tag, AccountHolder)
 
             ' Kinds not listed here open nothing.
-            Select Case uId.Kind
+            Select Case oAccount.Kind
                 Case AType.Normal, AType.TypeFuture, AType.TypeMargin, AType.TypeSRD, AType.TypeCFD
-                    Select_PluginMain(PluginTransaction, True, QueryIdAccountEqual & CStr(uId.iIdAccount) & KeyAndLast)
+                    Select_PluginMain(PluginTransaction, True, QueryIdAccountEqual & CStr(oAccount.iIdAccount) & KeyAndLast)
                 Case AType.TypeTransfer
-                    Select_PluginMain(PluginTransfer, True, QueryIdAccountEqual & CStr(uId.iIdAccount) & KeyAndLast)
+                    Select_PluginMain(PluginTransfer, True, QueryIdAccountEqual & CStr(oAccount.iIdAccount) & KeyAndLast)
             End Select
 
         Catch ex As Exception
@@ -423,7 +423,7 @@ Public Class F_AM
                                     Select Case oAc.Kind
                                         Case AType.TypeTransfer, AType.TypeFuture, AType.TypeMargin
                                             If RateCurr <> 0 Then
-                                                Dim stIdAType As String = String.Empty
+                                                Dim stIsoCurr As String = String.Empty
                                                 Dim row() As DataRow = oDataSetMain.Tables(TlTransaction).Select(QuerySecurity_IdAccountEqual & oAc.iIdAccount, QueryOptOrder_Date)
                                                 Dim LastIdSecurity As Integer = 0
                                                 Dim LastIdAType As Integer = 0
@@ -443,10 +443,10 @@ Public Class F_AM
                                                     ' The rate lookup is reused while consecutive rows
                                                     ' share a currency. When a currency is not found,
                                                     ' its rate is 0.
-                                                    If String.Compare(stIdAType, rowItem(KeyIsoCurr).ToString, True) <> 0 Then
-                                                        stIdAType = rowItem(KeyIsoCurr).ToString
+                                                    If String.Compare(stIsoCurr, rowItem(KeyIsoCurr).ToString, True) <> 0 Then
+                                                        stIsoCurr = rowItem(KeyIsoCurr).ToString
 
-                                                        Dim rowCurrFrTS As DataRow = oDataSetMain.Tables(TlCurrency).Rows.Find(stIdAType)
+                                                        Dim rowCurrFrTS As DataRow = oDataSetMain.Tables(TlCurrency).Rows.Find(stIsoCurr)
                                                         If rowCurrFrTS IsNot Nothing Then
                                                             RateCurrFrTS = CDec(rowCurrFrTS(KeyDBalance))
                                                         Else
