@@ -29,10 +29,10 @@ Public Class PluginClass
         Dim iValueIniSearchSource As Integer
 
         'PensezBête set the indication PathString for recovering the XmlElement of Reference
-        Dim stPathTemp4074 As String = GesFineBdd.BddMod.Get_PathXmlSearch()
+        Dim stPathXmlSearch As String = GesFineBdd.BddMod.Get_PathXmlSearch()
         ' The path template is filled with the same two values later used to read and write the
         ' setting, so this checks exactly that key.
-        Dim oXmlNodeTemp As System.Xml.XmlNode = GesFineBdd.BddMod.XmlDocReference.SelectSingleNode(System.String.Format(stPathTemp4074, f.ao(1253947591), f.ao(1253947778)))
+        Dim oXmlNodeTemp As System.Xml.XmlNode = GesFineBdd.BddMod.XmlDocReference.SelectSingleNode(System.String.Format(stPathXmlSearch, f.ao(1253947591), f.ao(1253947778)))
 
         ' Writing 0 here ensures the integer read below finds a node.
         If oXmlNodeTemp Is Nothing Then
@@ -155,8 +155,8 @@ Public Class PluginClass
         ' Resets both reference dates to today's date, with no time part.
         If oF_StateC IsNot Nothing Then
             If oF_StateC.IsHandleCreated() = True AndAlso oF_StateC.Disposing = False AndAlso oF_StateC.IsDisposed = False Then
-                CType(oF_StateC.DateRef1Picker, System.Windows.Forms.DateTimePicker).Value() = System.DateTime.Today
-                CType(oF_StateC.DateRef2Picker, System.Windows.Forms.DateTimePicker).Value() = System.DateTime.Today
+                oF_StateC.DateRef1Picker.Value() = System.DateTime.Today
+                oF_StateC.DateRef2Picker.Value() = System.DateTime.Today
             End If
         End If
     End Sub
@@ -225,18 +225,18 @@ Public Class PluginClass
                                         ' ReturnParametersSelected, which writes nothing for a
                                         ' date equal to today.
                                         If Not arOperand(1).Trim() = System.String.Empty Then
-                                            CType(oF_StateC.DateRef1Picker, System.Windows.Forms.DateTimePicker).Value() = GesFineBdd.BddMod.FormatDate_BddToDate(arOperand(1).Trim())
+                                            oF_StateC.DateRef1Picker.Value() = GesFineBdd.BddMod.FormatDate_BddToDate(arOperand(1).Trim())
                                         Else
-                                            CType(oF_StateC.DateRef1Picker, System.Windows.Forms.DateTimePicker).Value() = System.DateTime.Today()
+                                            oF_StateC.DateRef1Picker.Value() = System.DateTime.Today()
                                         End If
                                         StateCVariable.bGlobalInProgress = False
 
                                     Case f.ao(1253945779)
                                         StateCVariable.bGlobalInProgress = True
                                         If Not arOperand(1).Trim() = System.String.Empty Then
-                                            CType(oF_StateC.DateRef2Picker, System.Windows.Forms.DateTimePicker).Value() = GesFineBdd.BddMod.FormatDate_BddToDate(arOperand(1).Trim())
+                                            oF_StateC.DateRef2Picker.Value() = GesFineBdd.BddMod.FormatDate_BddToDate(arOperand(1).Trim())
                                         Else
-                                            CType(oF_StateC.DateRef2Picker, System.Windows.Forms.DateTimePicker).Value() = System.DateTime.Today()
+                                            oF_StateC.DateRef2Picker.Value() = System.DateTime.Today()
                                         End If
                                         StateCVariable.bGlobalInProgress = False
 
@@ -284,12 +284,12 @@ Public Class PluginClass
                 stReturnParameters = f.ao(1253945774)
                 ' Only the date part is compared, so any time of day still counts as today. A date
                 ' equal to today is saved empty and reloads as the current day on a later date.
-                If Not CType(oF_StateC.DateRef1Picker, System.Windows.Forms.DateTimePicker).Value().Date() = System.DateTime.Today() Then
-                    stReturnParameters &= GesFineBdd.BddMod.FormatDate_DateToBdd(CType(oF_StateC.DateRef1Picker, System.Windows.Forms.DateTimePicker).Value())
+                If Not oF_StateC.DateRef1Picker.Value().Date() = System.DateTime.Today() Then
+                    stReturnParameters &= GesFineBdd.BddMod.FormatDate_DateToBdd(oF_StateC.DateRef1Picker.Value())
                 End If
                 stReturnParameters &= f.ao(1253945759)
-                If Not CType(oF_StateC.DateRef2Picker, System.Windows.Forms.DateTimePicker).Value().Date() = System.DateTime.Today() Then
-                    stReturnParameters &= GesFineBdd.BddMod.FormatDate_DateToBdd(CType(oF_StateC.DateRef2Picker, System.Windows.Forms.DateTimePicker).Value())
+                If Not oF_StateC.DateRef2Picker.Value().Date() = System.DateTime.Today() Then
+                    stReturnParameters &= GesFineBdd.BddMod.FormatDate_DateToBdd(oF_StateC.DateRef2Picker.Value())
                 End If
                 ' Values are written as integers: the combo index, the enum values cast to
                 ' Integer, and the classification ids.
@@ -355,7 +355,7 @@ Public Class PluginClass
             If Not oF_StateC Is Nothing Then
                 ' The chart is handed out only while the form is live. In every other case the
                 ' result is Nothing.
-                If CType(oF_StateC.IsHandleCreated(), Boolean) = True AndAlso CType(oF_StateC.Disposing(), Boolean) = False AndAlso CType(oF_StateC.IsDisposed(), Boolean) = False Then              'This member return to the calling plugin, a mode of control that will be apply on a selected element in the main screen, the element can be select whatever the type of return checked or selected
+                If oF_StateC.IsHandleCreated() = True AndAlso oF_StateC.Disposing() = False AndAlso oF_StateC.IsDisposed() = False Then              'This member return to the calling plugin, a mode of control that will be apply on a selected element in the main screen, the element can be select whatever the type of return checked or selected
                     oControl = oF_StateC.ChartGraph
 
                 Else
