@@ -214,14 +214,14 @@ Public Class F_StatePF
             End If
 
             'Chargement des TradeState
-            Dim bTestOne As Boolean = True
+            Dim bDataGridOptionSpecific As Boolean = True
             ' An Add that reaches here passes False. The 5-argument overload then recalculates the
             ' existing tree in place instead of rebuilding it.
             If oRefreshType = BddMod.RefreshType.Add Then
-                bTestOne = False
+                bDataGridOptionSpecific = False
             End If
 
-            ControlLoadMain(oRefreshType, bTestOne)
+            ControlLoadMain(oRefreshType, bDataGridOptionSpecific)
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, NameOfAssembly, MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -657,21 +657,21 @@ Public Class F_StatePF
             Dim oSortedList As New SortedList
 
             'Cadre
-            Dim oGot As BddMod.ListColumns
-            oGot.stPluginName = NameOfAssembly
-            oGot.stBoardName = oRM.GetString("gdw_portfolio")
+            Dim oListColumns As BddMod.ListColumns
+            oListColumns.stPluginName = NameOfAssembly
+            oListColumns.stBoardName = oRM.GetString("gdw_portfolio")
 
             ' Forces a load so that Controls(0) is the grid when its columns are read below.
             If Me.Controls.Count < 2 Then
                 ControlLoadMain(BddMod.RefreshType.All)
             End If
 
-            oGot.oColumns = New DataGridViewColumnCollection() {CType(Me.Controls(0), AdvancedDataGridView.TreeGridView).Columns}
-            oGot.stKeyRegistry = "pfcolumn"
-            oGot.stColumnSetting = GetXml_KeyString(XmlDocReference, "pfcolumn", NameOfAssembly)
+            oListColumns.oColumns = New DataGridViewColumnCollection() {CType(Me.Controls(0), AdvancedDataGridView.TreeGridView).Columns}
+            oListColumns.stKeyRegistry = "pfcolumn"
+            oListColumns.stColumnSetting = GetXml_KeyString(XmlDocReference, "pfcolumn", NameOfAssembly)
             ' Passing -1 means no column is forced to stay invisible.
-            oGot.iColumnBeginIndexAlwaysInvisible = -1
-            oSortedList.Add(0, oGot)
+            oListColumns.iColumnBeginIndexAlwaysInvisible = -1
+            oSortedList.Add(0, oListColumns)
             Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, PluginDir), NameOfDllPFColumn, NameSubControlOptionColumn, New Object() {Me.Handle, oSortedList, 0})
 
         Catch ex As Exception
