@@ -713,17 +713,17 @@ Public Class BookmarkForm
             ' A key containing '|' has the form plugin|index. The index picks a name from the
             ' plugin's '|'-separated list, which must hold more than two entries. For key P|2 and
             ' list a|b|c, the resource name is c.
-            Dim s_notused() As String = s_keyplugin.Split("|"c)
-            If s_notused.Length > 1 Then
-                Dim o_plugin As Object = Get_Plugin(s_notused(0), True)
+            Dim s_keyparts() As String = s_keyplugin.Split("|"c)
+            If s_keyparts.Length > 1 Then
+                Dim o_plugin As Object = Get_Plugin(s_keyparts(0), True)
                 If o_plugin IsNot Nothing Then
                     Dim s_registresfortext As String = CType(o_plugin, PluginUIInterface.IPlugin).ReturnIndexAndDisplayNamesOfSubPlugin
                     Dim s_value() As String = s_registresfortext.Split("|"c)
                     If s_value.Length > 2 Then
-                        If IsIntegerEx(s_notused(1).ToString) Then
+                        If IsIntegerEx(s_keyparts(1).ToString) Then
                             ' An index past the end of the list throws; the Catch reports it and
                             ' returns the raw key.
-                            Return oRM.GetString(s_value(CInt(s_notused(1))))
+                            Return oRM.GetString(s_value(CInt(s_keyparts(1))))
                         Else
                             Return s_keyplugin
                         End If
@@ -740,9 +740,9 @@ Public Class BookmarkForm
                     r_plugin = oDataSetMain.Tables(TB_PLUGINS).Rows.Find(s_keyplugin)
                 End SyncLock
                 If r_plugin IsNot Nothing Then
-                    Dim s_notused2() As String = r_plugin.Item(PLGN_FTNM).ToString.Split("|"c)
+                    Dim s_nameparts() As String = r_plugin.Item(PLGN_FTNM).ToString.Split("|"c)
                     ' The last '|' segment of PLGN_FTNM is used as the resource name.
-                    Return oRM.GetString(s_notused2(s_notused2.Length - 1))
+                    Return oRM.GetString(s_nameparts(s_nameparts.Length - 1))
                 Else
                     'si la recherche de texte tombe dans celle-ci, aucun plugin ne corrèspond au contexte, soit parce que le texte n'existe plus soit parce qu'il a été mal compilé. Donc retour direct du texte
                     Return s_keyplugin

@@ -132,7 +132,7 @@ Public Class PluginClass
     Public Function ReturnSelectedItem() As System.Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
         If Not oF_BM Is Nothing Then
             ' Returns the Tag of the tree's selected node, cast to a bookmark.
-            Return CType(CType(oF_BM.TV_B, System.Windows.Forms.TreeView).SelectedNode.Tag, GesFineBdd.BddMod.Bookmark)
+            Return CType(oF_BM.TV_B.SelectedNode.Tag, GesFineBdd.BddMod.Bookmark)
         Else : Return Nothing
         End If
     End Function 'ReturnSelectedItem
@@ -144,7 +144,7 @@ Public Class PluginClass
     Public Function ReturnAllItems() As System.Object Implements PluginUIInterface.IPlugin.ReturnAllItems
         If Not oF_BM Is Nothing Then
             ' Returns the tree's own node collection.
-            Return CType(oF_BM.TV_B, System.Windows.Forms.TreeView).Nodes
+            Return oF_BM.TV_B.Nodes
         Else
             Return Nothing
         End If
