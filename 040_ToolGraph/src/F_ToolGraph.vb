@@ -364,8 +364,8 @@ Partial Public Class F_ToolGraph
             ' OwnerItem is the drop-down button, and its Owner is Tool_Graph, whose Tag holds
             ' GraphTools. This only works while the menu items stay nested directly under a button
             ' on that strip.
-            ToolStripI = CType(oTSMI.OwnerItem, ToolStripItem)
-            ToolStripDDB = CType(ToolStripI.Owner, ToolStrip)
+            ToolStripI = oTSMI.OwnerItem
+            ToolStripDDB = ToolStripI.Owner
             oGraphTools = ToolStripDDB.Tag
             ' The width comes from the item's designer text, "1" to "5", so "3" gives 3. Text that
             ' is not a number throws and is reported by the Catch.
@@ -384,8 +384,8 @@ Partial Public Class F_ToolGraph
         Dim oGraphTools As GraphTools
         Dim sTemp As String
         Try
-            ToolStripI = CType(oTSMI.OwnerItem, ToolStripItem)
-            ToolStripDDB = CType(ToolStripI.Owner, ToolStrip)
+            ToolStripI = oTSMI.OwnerItem
+            ToolStripDDB = ToolStripI.Owner
             oGraphTools = ToolStripDDB.Tag
             sTemp = String.Empty
             ' The DashStyle values are Solid 0, Dash 1, Dot 2, DashDot 3, DashDotDot 4, which

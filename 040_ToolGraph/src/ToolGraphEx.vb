@@ -472,7 +472,7 @@ Public Class ToolGraphEx
                             Select Case oGraphObjectL
 
                                 Case GraphObject.RegChannelIn
-                                    Dim dblMaxY, dblMaxfoo As Double
+                                    Dim dblMaxY, dblDistance As Double
 
                                     'Find the initial maximum distance between the line and the data points
                                     For i = 0 To oPointPairList.Count - 1
@@ -480,10 +480,10 @@ Public Class ToolGraphEx
                                         ' between any point and the fitted line. If the line sits
                                         ' at 50 and the points span 47 to 54, dblMaxY is 4, so the
                                         ' upper line is at 54 and the lower at 46.
-                                        dblMaxfoo = Math.Abs(oPointPairList.Item(i).Y - (slope * oPointPairList.Item(i).X + constant))
+                                        dblDistance = Math.Abs(oPointPairList.Item(i).Y - (slope * oPointPairList.Item(i).X + constant))
 
-                                        If dblMaxfoo > dblMaxY Then
-                                            dblMaxY = dblMaxfoo
+                                        If dblDistance > dblMaxY Then
+                                            dblMaxY = dblDistance
                                         End If
                                     Next 'i
 
@@ -515,17 +515,17 @@ Public Class ToolGraphEx
                                     pointpairSu = New ZedGraph.PointPair
                                     pointpairIn = New ZedGraph.PointPair
                                     For i = 0 To oPointPairList.Count - 1
-                                        Dim dblMaxfoo As Double
-                                        dblMaxfoo = oPointPairList.Item(i).Y - (slope * oPointPairList.Item(i).X + constant)
-                                        If dblMaxfoo >= 0 Then
-                                            If dblMaxfoo > dblMaxY1 Then 'find max of 1st half above the line
-                                                dblMaxY1 = Math.Abs(dblMaxfoo)
+                                        Dim dblDistance As Double
+                                        dblDistance = oPointPairList.Item(i).Y - (slope * oPointPairList.Item(i).X + constant)
+                                        If dblDistance >= 0 Then
+                                            If dblDistance > dblMaxY1 Then 'find max of 1st half above the line
+                                                dblMaxY1 = Math.Abs(dblDistance)
                                                 pointpairSu.X = oPointPairList.Item(i).X
                                                 pointpairSu.Y = oPointPairList.Item(i).Y
                                             End If
                                         Else 'find max of 1st half below the line
-                                            If Math.Abs(dblMaxfoo) > dblMaxY2 Then
-                                                dblMaxY2 = Math.Abs(dblMaxfoo)
+                                            If Math.Abs(dblDistance) > dblMaxY2 Then
+                                                dblMaxY2 = Math.Abs(dblDistance)
                                                 pointpairIn.X = oPointPairList.Item(i).X
                                                 pointpairIn.Y = oPointPairList.Item(i).Y
                                             End If
