@@ -4,10 +4,9 @@ Imports GesFineBdd.BddMod
 ''' <summary>
 ''' The handlers that Handler_F_AdBM (AddressBookForm2.Handler) attaches to the controls of InitializeComponent, joined to
 ''' the list's own methods. Toolbar: Btn_Address_Add add, Btn_Address_Modify modify (the context menu's
-''' ToolStripMenuItem4 and ToolStripMenuItem3 share their captions and icons), Btn_Address_Search the search panel,
+''' TSMI_Address_Add and TSMI_Address_Modify share their captions and icons), Btn_Address_Search the search panel,
 ''' Btn_Address_Erase erase the filters, Btn_Address_Calc the calculator, Btn_Address_Column the columns,
-''' Btn_Address_Print the printing. Context menu: 3 modify, 4 add, 13 copy, 5 delete, 12 delete the listed
-''' contacts, 7 / 8 tick / untick all, 11 export, 6 copy the e-mails, 10 import, 9 change the classification.
+''' Btn_Address_Print the printing. The context menu's items (TSMI_Address_...) are named for what they do.
 ''' </summary>
 Partial Public Class AddressBookForm2
 
@@ -34,14 +33,14 @@ Partial Public Class AddressBookForm2
     End Sub
 
     ''' <summary>The saved column layout applied again.</summary>
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_ColumnDisplay_Click(ByVal sender As Object, ByVal e As EventArgs)
         DGV_Apply_DisplayColumn(DataGridView.Columns, GetXml_KeyString(XmlDocReference, AddressVariable.ColumnHidden_ToInt32(), AddressBDD.Address.ToString()), AddressVariable.bGlobalInProgress)
     End Sub
 
     ''' <summary>The default column layout applied and saved.</summary>
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_ColumnReset_Click(ByVal sender As Object, ByVal e As EventArgs)
         SetXml_KeyValue(AddressVariable.ColumnHidden_ToInt32(), ColumnDefault.Address, AddressBDD.Address.ToString())
-        ToolStripMenuItem1_Click(sender, e)
+        TSMI_ColumnDisplay_Click(sender, e)
     End Sub
 
     Private Sub DataGridView_ColumnWidthChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs)
@@ -66,19 +65,19 @@ Partial Public Class AddressBookForm2
         PrintingProfiles_LoadItem(Btn_Address_Print, AddressBDD.Address.ToString())
     End Sub
 
-    Private Sub ToolStripMenuItem14_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_PrintProfile_Click(ByVal sender As Object, ByVal e As EventArgs)
         PrintingProfiles_LoadItem(Btn_Address_Print, AddressBDD.Address.ToString())
     End Sub
 
-    Private Sub ToolStripMenuItem15_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_PageSetup_Click(ByVal sender As Object, ByVal e As EventArgs)
         oPrintGrid.PageSetup()
     End Sub
 
-    Private Sub ToolStripMenuItem16_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_PrintPreview_Click(ByVal sender As Object, ByVal e As EventArgs)
         oPrintGrid.PrintPreview(Get_PrintTitle(), New DataGridView() {DataGridView}, DGVType.DGV, PrintingProfiles_GetItemChecked(Btn_Address_Print), Nothing, Nothing)
     End Sub
 
-    Private Sub ToolStripMenuItem17_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_PrintRun_Click(ByVal sender As Object, ByVal e As EventArgs)
         oPrintGrid.PrintRun(Get_PrintTitle(), New DataGridView() {DataGridView}, DGVType.DGV, PrintingProfiles_GetItemChecked(Btn_Address_Print), Nothing, Nothing)
     End Sub
 
@@ -177,31 +176,31 @@ Partial Public Class AddressBookForm2
 
 #Region "Context menu"
 
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_Modify_Click(ByVal sender As Object, ByVal e As EventArgs)
         EditSelectedAddress(FormType.Modify)
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_Add_Click(ByVal sender As Object, ByVal e As EventArgs)
         AddNewAddress()
     End Sub
 
-    Private Sub ToolStripMenuItem13_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_Copy_Click(ByVal sender As Object, ByVal e As EventArgs)
         EditSelectedAddress(FormType.Copie)
     End Sub
 
-    Private Sub ToolStripMenuItem5_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_Delete_Click(ByVal sender As Object, ByVal e As EventArgs)
         DeleteSelectedAddress()
     End Sub
 
-    Private Sub ToolStripMenuItem12_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_DeleteAll_Click(ByVal sender As Object, ByVal e As EventArgs)
         DeleteMultipleAddresses()
     End Sub
 
-    Private Sub ToolStripMenuItem7_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_TickAll_Click(ByVal sender As Object, ByVal e As EventArgs)
         SetAllTicks(True)
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_UntickAll_Click(ByVal sender As Object, ByVal e As EventArgs)
         SetAllTicks(False)
     End Sub
 
@@ -213,12 +212,12 @@ Partial Public Class AddressBookForm2
         DataGridView.Invalidate()
     End Sub
 
-    Private Sub ToolStripMenuItem11_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_Export_Click(ByVal sender As Object, ByVal e As EventArgs)
         RunFormatExportDialog()
     End Sub
 
     ''' <summary>The e-mail addresses of the contacts listed, one a line, put on the clipboard.</summary>
-    Private Sub ToolStripMenuItem6_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_CopyMail_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim oTable As DataTable = oDataSetMain.Tables(AddressBook.cst_Table_AddressDialog)
         If oTable Is Nothing Then Return
         Dim astMail As New List(Of String)
@@ -229,11 +228,11 @@ Partial Public Class AddressBookForm2
     End Sub
 
     ''' <summary>The import of an address file (AddressBookForm2.AutoImport) is not in this build (see the project file).</summary>
-    Private Sub ToolStripMenuItem10_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_Import_Click(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
 
     ''' <summary>The classification chosen in F_Classif given to the contacts ticked.</summary>
-    Private Sub ToolStripMenuItem9_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TSMI_Address_ChangeClassification_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim oTable As DataTable = oDataSetMain.Tables(AddressBook.cst_Table_Address)
         If oTable Is Nothing Then Return
         Dim iIdClassification As Integer = -1

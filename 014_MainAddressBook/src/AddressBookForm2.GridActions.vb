@@ -143,20 +143,20 @@ Partial Public Class AddressBookForm2
 
     Private Sub UpdateContextMenuState(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Try
-            ' Items 3 and 5 need a selected row. Item 12 only needs the grid to have rows.
+            ' Modify and Delete need a selected row. DeleteAll only needs the grid to have rows.
             If DataGridView.SelectedRows.Count > 0 Then
-                ToolStripMenuItem3.Enabled = True
-                ToolStripMenuItem5.Enabled = True
+                TSMI_Address_Modify.Enabled = True
+                TSMI_Address_Delete.Enabled = True
             Else
-                ToolStripMenuItem3.Enabled = False
-                ToolStripMenuItem5.Enabled = False
+                TSMI_Address_Modify.Enabled = False
+                TSMI_Address_Delete.Enabled = False
             End If
 
 
             If DataGridView.RowCount > 0 Then
-                ToolStripMenuItem12.Enabled = True
+                TSMI_Address_DeleteAll.Enabled = True
             Else
-                ToolStripMenuItem12.Enabled = False
+                TSMI_Address_DeleteAll.Enabled = False
             End If
 
         Catch ex As Exception

@@ -28,18 +28,18 @@ Partial Class AddressBookForm2
                 AddHandler Btn_Address_Modify.Click, AddressOf Btn_Address_Modify_Click
                 AddHandler Btn_Address_Search.Click, AddressOf Btn_Address_Search_Click
                 AddHandler Btn_Address_Erase.Click, AddressOf Btn_Address_Erase_Click
-                AddHandler ToolStripMenuItem1.Click, AddressOf ToolStripMenuItem1_Click
-                AddHandler ToolStripMenuItem2.Click, AddressOf ToolStripMenuItem2_Click
+                AddHandler TSMI_ColumnDisplay.Click, AddressOf TSMI_ColumnDisplay_Click
+                AddHandler TSMI_ColumnReset.Click, AddressOf TSMI_ColumnReset_Click
                 AddHandler DataGridView.ColumnWidthChanged, AddressOf DataGridView_ColumnWidthChanged
                 AddHandler DataGridView.ColumnDisplayIndexChanged, AddressOf DataGridView_ColumnDisplayIndexChanged
 
                 AddHandler Btn_Address_Calc.Click, AddressOf Btn_Address_Calc_Click
 
                 AddHandler Btn_Address_Print.DropDownOpening, AddressOf Btn_Address_Print_DropDownOpening
-                AddHandler ToolStripMenuItem14.Click, AddressOf ToolStripMenuItem14_Click
-                AddHandler ToolStripMenuItem15.Click, AddressOf ToolStripMenuItem15_Click
-                AddHandler ToolStripMenuItem16.Click, AddressOf ToolStripMenuItem16_Click
-                AddHandler ToolStripMenuItem17.Click, AddressOf ToolStripMenuItem17_Click
+                AddHandler TSMI_PrintProfile.Click, AddressOf TSMI_PrintProfile_Click
+                AddHandler TSMI_PageSetup.Click, AddressOf TSMI_PageSetup_Click
+                AddHandler TSMI_PrintPreview.Click, AddressOf TSMI_PrintPreview_Click
+                AddHandler TSMI_PrintRun.Click, AddressOf TSMI_PrintRun_Click
 
                 AddHandler TextBox.Validated, AddressOf TextBox_Validated
                 AddHandler TextBox.KeyPress, AddressOf TextBox_KeyPress
@@ -61,17 +61,17 @@ Partial Class AddressBookForm2
                 AddHandler CB_Country.KeyDown, AddressOf CB_Country_KeyDown
                 AddHandler CB_Country.SelectedIndexChanged, AddressOf CB_Country_SelectedIndexChanged
 
-                AddHandler ToolStripMenuItem4.Click, AddressOf ToolStripMenuItem4_Click
-                AddHandler ToolStripMenuItem3.Click, AddressOf ToolStripMenuItem3_Click
-                AddHandler ToolStripMenuItem13.Click, AddressOf ToolStripMenuItem13_Click
-                AddHandler ToolStripMenuItem5.Click, AddressOf ToolStripMenuItem5_Click
-                AddHandler ToolStripMenuItem12.Click, AddressOf ToolStripMenuItem12_Click
-                AddHandler ToolStripMenuItem7.Click, AddressOf ToolStripMenuItem7_Click
-                AddHandler ToolStripMenuItem8.Click, AddressOf ToolStripMenuItem8_Click
-                AddHandler ToolStripMenuItem11.Click, AddressOf ToolStripMenuItem11_Click
-                AddHandler ToolStripMenuItem6.Click, AddressOf ToolStripMenuItem6_Click
-                AddHandler ToolStripMenuItem10.Click, AddressOf ToolStripMenuItem10_Click
-                AddHandler ToolStripMenuItem9.Click, AddressOf ToolStripMenuItem9_Click
+                AddHandler TSMI_Address_Add.Click, AddressOf TSMI_Address_Add_Click
+                AddHandler TSMI_Address_Modify.Click, AddressOf TSMI_Address_Modify_Click
+                AddHandler TSMI_Address_Copy.Click, AddressOf TSMI_Address_Copy_Click
+                AddHandler TSMI_Address_Delete.Click, AddressOf TSMI_Address_Delete_Click
+                AddHandler TSMI_Address_DeleteAll.Click, AddressOf TSMI_Address_DeleteAll_Click
+                AddHandler TSMI_Address_TickAll.Click, AddressOf TSMI_Address_TickAll_Click
+                AddHandler TSMI_Address_UntickAll.Click, AddressOf TSMI_Address_UntickAll_Click
+                AddHandler TSMI_Address_Export.Click, AddressOf TSMI_Address_Export_Click
+                AddHandler TSMI_Address_CopyMail.Click, AddressOf TSMI_Address_CopyMail_Click
+                AddHandler TSMI_Address_Import.Click, AddressOf TSMI_Address_Import_Click
+                AddHandler TSMI_Address_ChangeClassification.Click, AddressOf TSMI_Address_ChangeClassification_Click
             End If
         Catch ex As Exception
             ' Only failures while attaching handlers reach this box. It shows the message and
@@ -93,17 +93,17 @@ Partial Class AddressBookForm2
                 .Btn_Address_Add.Text = oRM.GetString(TextLookup.ao(-302133493))
                 .Btn_Address_Modify.Text = oRM.GetString(TextLookup.ao(-302133443))
                 .Btn_Address_Column.Text = oRM.GetString(TextLookup.ao(-302133468))
-                .ToolStripMenuItem1.Text = oRM.GetString(TextLookup.ao(-302133428))
-                .ToolStripMenuItem2.Text = oRM.GetString(TextLookup.ao(-302133385))
+                .TSMI_ColumnDisplay.Text = oRM.GetString(TextLookup.ao(-302133428))
+                .TSMI_ColumnReset.Text = oRM.GetString(TextLookup.ao(-302133385))
                 .Btn_Address_Calc.Text = oRM.GetString(TextLookup.ao(-302133404))
                 .Btn_Address_Search.Text = oRM.GetString(TextLookup.ao(-302133368))
                 .Btn_Address_Erase.ToolTipText = oRM.GetString(TextLookup.ao(-302133314))
                 .ToolStripLabel.Text = oRM.GetString(TextLookup.ao(-302133331))
                 .Btn_Address_Print.Text = oRM.GetString(TextLookup.ao(-302133293))
-                .ToolStripMenuItem14.Text = oRM.GetString(TextLookup.ao(-302133310))
-                .ToolStripMenuItem15.Text = oRM.GetString(TextLookup.ao(-302133271))
-                .ToolStripMenuItem16.Text = oRM.GetString(TextLookup.ao(-302133741))
-                .ToolStripMenuItem17.Text = oRM.GetString(TextLookup.ao(-302133702))
+                .TSMI_PrintProfile.Text = oRM.GetString(TextLookup.ao(-302133310))
+                .TSMI_PageSetup.Text = oRM.GetString(TextLookup.ao(-302133271))
+                .TSMI_PrintPreview.Text = oRM.GetString(TextLookup.ao(-302133741))
+                .TSMI_PrintRun.Text = oRM.GetString(TextLookup.ao(-302133702))
                 .ToolStripTextBox.ToolTipText = oRM.GetString(TextLookup.ao(-302133715))
                 .Label3.Text = oRM.GetString(TextLookup.ao(-302133673))
                 .Label2.Text = oRM.GetString(TextLookup.ao(-302133635))
@@ -122,19 +122,19 @@ Partial Class AddressBookForm2
                 ' This combo passes its SelectedValue rather than SelectedIndex, plus an extra
                 ' key.
                 GesFineBdd.BddMod.Get_BirthDayCombo(.CB_BirthDay, TextLookup.ao(-302133590), .CB_BirthDay.SelectedValue, True, AddressVariable.bGlobalInProgress)
-                ' MenuItem4 and MenuItem3 reuse the keys of Btn_Address_Add and Btn_Address_Modify,
+                ' TSMI_Address_Add and TSMI_Address_Modify reuse the keys of Btn_Address_Add and Btn_Address_Modify,
                 ' so menu and toolbar show the same wording.
-                .ToolStripMenuItem4.Text = oRM.GetString(TextLookup.ao(-302133493))
-                .ToolStripMenuItem3.Text = oRM.GetString(TextLookup.ao(-302133443))
-                .ToolStripMenuItem13.Text = oRM.GetString(TextLookup.ao(-302133554))
-                .ToolStripMenuItem5.Text = oRM.GetString(TextLookup.ao(-302133513))
-                .ToolStripMenuItem12.Text = oRM.GetString(TextLookup.ao(-302124770))
-                .ToolStripMenuItem7.Text = oRM.GetString(TextLookup.ao(-302124742))
-                .ToolStripMenuItem8.Text = oRM.GetString(TextLookup.ao(-302124761))
-                .ToolStripMenuItem11.Text = oRM.GetString(TextLookup.ao(-302124723))
-                .ToolStripMenuItem6.Text = oRM.GetString(TextLookup.ao(-302124698))
-                .ToolStripMenuItem10.Text = oRM.GetString(TextLookup.ao(-302124659))
-                .ToolStripMenuItem9.Text = oRM.GetString(TextLookup.ao(-302124620))
+                .TSMI_Address_Add.Text = oRM.GetString(TextLookup.ao(-302133493))
+                .TSMI_Address_Modify.Text = oRM.GetString(TextLookup.ao(-302133443))
+                .TSMI_Address_Copy.Text = oRM.GetString(TextLookup.ao(-302133554))
+                .TSMI_Address_Delete.Text = oRM.GetString(TextLookup.ao(-302133513))
+                .TSMI_Address_DeleteAll.Text = oRM.GetString(TextLookup.ao(-302124770))
+                .TSMI_Address_TickAll.Text = oRM.GetString(TextLookup.ao(-302124742))
+                .TSMI_Address_UntickAll.Text = oRM.GetString(TextLookup.ao(-302124761))
+                .TSMI_Address_Export.Text = oRM.GetString(TextLookup.ao(-302124723))
+                .TSMI_Address_CopyMail.Text = oRM.GetString(TextLookup.ao(-302124698))
+                .TSMI_Address_Import.Text = oRM.GetString(TextLookup.ao(-302124659))
+                .TSMI_Address_ChangeClassification.Text = oRM.GetString(TextLookup.ao(-302124620))
                 ' The check box and image columns have no header text. Their meaning is given only
                 ' through the tooltip.
                 .CheckBoxColumn.HeaderText = String.Empty
@@ -184,13 +184,13 @@ Partial Class AddressBookForm2
                 ' Opens the drop-down below and to the left of the button.
                 .Btn_Address_Column.DropDownDirection = ToolStripDropDownDirection.BelowLeft
 
-                ' MenuItem4 and MenuItem3 reuse the icons of Btn_Address_Add and
+                ' TSMI_Address_Add and TSMI_Address_Modify reuse the icons of Btn_Address_Add and
                 ' Btn_Address_Modify, matching their shared captions.
-                .ToolStripMenuItem4.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
-                .ToolStripMenuItem3.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
-                .ToolStripMenuItem5.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124947))
-                .ToolStripMenuItem6.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124917))
-                .ToolStripMenuItem10.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124878))
+                .TSMI_Address_Add.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124558))
+                .TSMI_Address_Modify.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302125032))
+                .TSMI_Address_Delete.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124947))
+                .TSMI_Address_CopyMail.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124917))
+                .TSMI_Address_Import.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124878))
 
                 .SplitContainer.Panel1.ForeColor = GesFineColor.ColorTextControl
 
@@ -222,13 +222,13 @@ Partial Class AddressBookForm2
                 .DGV_AD_f_dateofbirth.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                 .DGV_AD_f_mailinglist.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
-                ' DropDownButton2 and MenuItem17 use the same graphmenu image key. MenuItem14
+                ' Btn_Address_Print and TSMI_PrintRun use the same graphmenu image key. TSMI_PrintProfile
                 ' takes its image from the generic list, unlike its siblings.
                 .Btn_Address_Print.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
-                .ToolStripMenuItem14.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124852))
-                .ToolStripMenuItem15.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124811))
-                .ToolStripMenuItem16.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124260))
-                .ToolStripMenuItem17.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
+                .TSMI_PrintProfile.Image = oIcon.ImageList_generic.Images.Item(TextLookup.ao(-302124852))
+                .TSMI_PageSetup.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124811))
+                .TSMI_PrintPreview.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124260))
+                .TSMI_PrintRun.Image = oIcon.ImageList_graphmenu.Images.Item(TextLookup.ao(-302124839))
                 .ToolStripTextBox.ForeColor = GesFineColor.ColorTextSelect
                 .Btn_Address_Print.DropDownDirection = ToolStripDropDownDirection.BelowLeft
             End With

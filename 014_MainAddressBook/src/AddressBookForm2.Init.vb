@@ -7,7 +7,7 @@ Partial Public Class AddressBookForm2
     Friend WithEvents ImageColumn As System.Windows.Forms.DataGridViewImageColumn
     Friend WithEvents DGV_AD_f_name, DGV_AD_classification, DGV_AD_f_address, DGV_AD_f_code, DGV_AD_f_city, DGV_AD_f_country, DGV_AD_f_phone1, DGV_AD_f_phone2, DGV_AD_f_phone3, DGV_AD_f_mail, DGV_AD_f_mailinglist, DGV_AD_f_dateofbirth, DGV_AD_id As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend Shadows WithEvents ContextMenuStrip As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ToolStripMenuItem1, ToolStripMenuItem2, ToolStripMenuItem3, ToolStripMenuItem4, ToolStripMenuItem5, ToolStripMenuItem6, ToolStripMenuItem7, ToolStripMenuItem8, ToolStripMenuItem9, ToolStripMenuItem10, ToolStripMenuItem11, ToolStripMenuItem12, ToolStripMenuItem13, ToolStripMenuItem14, ToolStripMenuItem15, ToolStripMenuItem16, ToolStripMenuItem17 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_ColumnDisplay, TSMI_ColumnReset, TSMI_Address_Modify, TSMI_Address_Add, TSMI_Address_Delete, TSMI_Address_CopyMail, TSMI_Address_TickAll, TSMI_Address_UntickAll, TSMI_Address_ChangeClassification, TSMI_Address_Import, TSMI_Address_Export, TSMI_Address_DeleteAll, TSMI_Address_Copy, TSMI_PrintProfile, TSMI_PageSetup, TSMI_PrintPreview, TSMI_PrintRun As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1, ToolStripSeparator2, ToolStripSeparator3, ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
     Friend WithEvents Btn_Address_Calc, Btn_Address_Add, Btn_Address_Modify, Btn_Address_Erase, Btn_Address_Search As System.Windows.Forms.ToolStripButton
@@ -41,20 +41,20 @@ Partial Public Class AddressBookForm2
         Me.DGV_AD_f_dateofbirth = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.DGV_AD_id = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.ContextMenuStrip = New System.Windows.Forms.ContextMenuStrip(Me._components)
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem13 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_Modify = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_Add = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_Copy = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_Delete = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_DeleteAll = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_TickAll = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_UntickAll = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripMenuItem11 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_Export = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_CopyMail = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_Import = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_Address_ChangeClassification = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStrip = New System.Windows.Forms.ToolStrip()
         Me.Btn_Address_Add = New System.Windows.Forms.ToolStripButton()
         Me.Btn_Address_Modify = New System.Windows.Forms.ToolStripButton()
@@ -63,14 +63,14 @@ Partial Public Class AddressBookForm2
         Me.Btn_Address_Erase = New System.Windows.Forms.ToolStripButton()
         Me.Btn_Address_Calc = New System.Windows.Forms.ToolStripButton()
         Me.Btn_Address_Column = New System.Windows.Forms.ToolStripDropDownButton()
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_ColumnDisplay = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_ColumnReset = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripLabel = New System.Windows.Forms.ToolStripLabel()
         Me.Btn_Address_Print = New System.Windows.Forms.ToolStripDropDownButton()
-        Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem15 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem16 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem17 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_PrintProfile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_PageSetup = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_PrintPreview = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TSMI_PrintRun = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripTextBox = New System.Windows.Forms.ToolStripTextBox()
         Me.SplitContainer = New System.Windows.Forms.SplitContainer()
         Me.CB_Classification = New System.Windows.Forms.ComboBox()
@@ -237,90 +237,90 @@ Partial Public Class AddressBookForm2
         '
         'ContextMenuStrip
         '
-        Me.ContextMenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem3, Me.ToolStripMenuItem4, Me.ToolStripMenuItem13, Me.ToolStripMenuItem5, Me.ToolStripMenuItem12, Me.ToolStripSeparator2, Me.ToolStripMenuItem7, Me.ToolStripMenuItem8, Me.ToolStripSeparator3, Me.ToolStripMenuItem11, Me.ToolStripSeparator4, Me.ToolStripMenuItem6, Me.ToolStripMenuItem10, Me.ToolStripMenuItem9})
+        Me.ContextMenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TSMI_Address_Modify, Me.TSMI_Address_Add, Me.TSMI_Address_Copy, Me.TSMI_Address_Delete, Me.TSMI_Address_DeleteAll, Me.ToolStripSeparator2, Me.TSMI_Address_TickAll, Me.TSMI_Address_UntickAll, Me.ToolStripSeparator3, Me.TSMI_Address_Export, Me.ToolStripSeparator4, Me.TSMI_Address_CopyMail, Me.TSMI_Address_Import, Me.TSMI_Address_ChangeClassification})
         Me.ContextMenuStrip.Name = "cmsListe"
         Me.ContextMenuStrip.Size = New System.Drawing.Size(380, 264)
         '
-        'ToolStripMenuItem3
+        'TSMI_Address_Modify
         '
-        Me.ToolStripMenuItem3.Name = "editerFiche"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem3.Text = "Editer la fiche"
+        Me.TSMI_Address_Modify.Name = "editerFiche"
+        Me.TSMI_Address_Modify.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_Modify.Text = "Editer la fiche"
         '
-        'ToolStripMenuItem4
+        'TSMI_Address_Add
         '
-        Me.ToolStripMenuItem4.Name = "supprimerFiches"
-        Me.ToolStripMenuItem4.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem4.Text = "Supprimer la (les) fiche(s)"
+        Me.TSMI_Address_Add.Name = "supprimerFiches"
+        Me.TSMI_Address_Add.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_Add.Text = "Supprimer la (les) fiche(s)"
         '
-        'ToolStripMenuItem13
+        'TSMI_Address_Copy
         '
-        Me.ToolStripMenuItem13.Name = "imprimer"
-        Me.ToolStripMenuItem13.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem13.Text = "Imprimer la (les) fiche(s)"
+        Me.TSMI_Address_Copy.Name = "imprimer"
+        Me.TSMI_Address_Copy.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_Copy.Text = "Imprimer la (les) fiche(s)"
         '
-        'ToolStripMenuItem5
+        'TSMI_Address_Delete
         '
-        Me.ToolStripMenuItem5.Name = "envoiPdf"
-        Me.ToolStripMenuItem5.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem5.Text = "Envoyer au format PDF"
+        Me.TSMI_Address_Delete.Name = "envoiPdf"
+        Me.TSMI_Address_Delete.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_Delete.Text = "Envoyer au format PDF"
         '
-        'ToolStripMenuItem12
+        'TSMI_Address_DeleteAll
         '
-        Me.ToolStripMenuItem12.Name = "sonerie"
-        Me.ToolStripMenuItem12.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem12.Text = "Programmer une sonnerie"
+        Me.TSMI_Address_DeleteAll.Name = "sonerie"
+        Me.TSMI_Address_DeleteAll.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_DeleteAll.Text = "Programmer une sonnerie"
         '
         'ToolStripSeparator2
         '
         Me.ToolStripSeparator2.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator2.Size = New System.Drawing.Size(376, 6)
         '
-        'ToolStripMenuItem7
+        'TSMI_Address_TickAll
         '
-        Me.ToolStripMenuItem7.Name = "ctrsBL"
-        Me.ToolStripMenuItem7.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem7.Text = "Contrôle BL"
+        Me.TSMI_Address_TickAll.Name = "ctrsBL"
+        Me.TSMI_Address_TickAll.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_TickAll.Text = "Contrôle BL"
         '
-        'ToolStripMenuItem8
+        'TSMI_Address_UntickAll
         '
-        Me.ToolStripMenuItem8.Name = "ctrsTarif"
-        Me.ToolStripMenuItem8.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem8.Text = "Contrôle tarif"
+        Me.TSMI_Address_UntickAll.Name = "ctrsTarif"
+        Me.TSMI_Address_UntickAll.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_UntickAll.Text = "Contrôle tarif"
         '
         'ToolStripSeparator3
         '
         Me.ToolStripSeparator3.Name = "ToolStripSeparator7"
         Me.ToolStripSeparator3.Size = New System.Drawing.Size(376, 6)
         '
-        'ToolStripMenuItem11
+        'TSMI_Address_Export
         '
-        Me.ToolStripMenuItem11.Name = "cacherCol"
-        Me.ToolStripMenuItem11.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem11.Text = "Cacher cette colonne"
+        Me.TSMI_Address_Export.Name = "cacherCol"
+        Me.TSMI_Address_Export.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_Export.Text = "Cacher cette colonne"
         '
         'ToolStripSeparator4
         '
         Me.ToolStripSeparator4.Name = "ToolStripSeparator9"
         Me.ToolStripSeparator4.Size = New System.Drawing.Size(376, 6)
         '
-        'ToolStripMenuItem6
+        'TSMI_Address_CopyMail
         '
-        Me.ToolStripMenuItem6.Name = "initialColonne"
-        Me.ToolStripMenuItem6.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem6.Text = "Initialiser les colonnes"
+        Me.TSMI_Address_CopyMail.Name = "initialColonne"
+        Me.TSMI_Address_CopyMail.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_CopyMail.Text = "Initialiser les colonnes"
         '
-        'ToolStripMenuItem10
+        'TSMI_Address_Import
         '
-        Me.ToolStripMenuItem10.Name = "cacheRubuLocalis"
-        Me.ToolStripMenuItem10.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem10.Text = "Cacher RubuLocalis"
+        Me.TSMI_Address_Import.Name = "cacheRubuLocalis"
+        Me.TSMI_Address_Import.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_Import.Text = "Cacher RubuLocalis"
         '
-        'ToolStripMenuItem9
+        'TSMI_Address_ChangeClassification
         '
-        Me.ToolStripMenuItem9.Name = "rejoinRubuLocalis"
-        Me.ToolStripMenuItem9.Size = New System.Drawing.Size(379, 22)
-        Me.ToolStripMenuItem9.Text = "Rejoindre RubuLocalis"
+        Me.TSMI_Address_ChangeClassification.Name = "rejoinRubuLocalis"
+        Me.TSMI_Address_ChangeClassification.Size = New System.Drawing.Size(379, 22)
+        Me.TSMI_Address_ChangeClassification.Text = "Rejoindre RubuLocalis"
         '
         'ToolStrip
         '
@@ -380,22 +380,22 @@ Partial Public Class AddressBookForm2
         '
         Me.Btn_Address_Column.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
         Me.Btn_Address_Column.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_Address_Column.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripMenuItem2})
+        Me.Btn_Address_Column.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TSMI_ColumnDisplay, Me.TSMI_ColumnReset})
         Me.Btn_Address_Column.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.Btn_Address_Column.Name = "B_meilleures"
         Me.Btn_Address_Column.Size = New System.Drawing.Size(13, 22)
         '
-        'ToolStripMenuItem1
+        'TSMI_ColumnDisplay
         '
-        Me.ToolStripMenuItem1.Name = "B_M_MajMeilleures"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(257, 22)
-        Me.ToolStripMenuItem1.Text = "Mettre à jour les meilleures maintenant"
+        Me.TSMI_ColumnDisplay.Name = "B_M_MajMeilleures"
+        Me.TSMI_ColumnDisplay.Size = New System.Drawing.Size(257, 22)
+        Me.TSMI_ColumnDisplay.Text = "Mettre à jour les meilleures maintenant"
         '
-        'ToolStripMenuItem2
+        'TSMI_ColumnReset
         '
-        Me.ToolStripMenuItem2.Name = "B_aff_mm_menu"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(257, 22)
-        Me.ToolStripMenuItem2.Text = "(placeholder)"
+        Me.TSMI_ColumnReset.Name = "B_aff_mm_menu"
+        Me.TSMI_ColumnReset.Size = New System.Drawing.Size(257, 22)
+        Me.TSMI_ColumnReset.Text = "(placeholder)"
         '
         'ToolStripLabel
         '
@@ -408,35 +408,35 @@ Partial Public Class AddressBookForm2
         '
         Me.Btn_Address_Print.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
         Me.Btn_Address_Print.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Btn_Address_Print.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem14, Me.ToolStripMenuItem15, Me.ToolStripMenuItem16, Me.ToolStripMenuItem17, Me.ToolStripTextBox})
+        Me.Btn_Address_Print.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TSMI_PrintProfile, Me.TSMI_PageSetup, Me.TSMI_PrintPreview, Me.TSMI_PrintRun, Me.ToolStripTextBox})
         Me.Btn_Address_Print.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.Btn_Address_Print.Margin = New System.Windows.Forms.Padding(0, 1, 5, 2)
         Me.Btn_Address_Print.Name = "B_SL"
         Me.Btn_Address_Print.Size = New System.Drawing.Size(13, 22)
         '
-        'ToolStripMenuItem14
+        'TSMI_PrintProfile
         '
-        Me.ToolStripMenuItem14.Name = "B_SL_all"
-        Me.ToolStripMenuItem14.Size = New System.Drawing.Size(220, 22)
-        Me.ToolStripMenuItem14.Text = "« All Contacts »"
+        Me.TSMI_PrintProfile.Name = "B_SL_all"
+        Me.TSMI_PrintProfile.Size = New System.Drawing.Size(220, 22)
+        Me.TSMI_PrintProfile.Text = "« All Contacts »"
         '
-        'ToolStripMenuItem15
+        'TSMI_PageSetup
         '
-        Me.ToolStripMenuItem15.Name = "B_SL_droit"
-        Me.ToolStripMenuItem15.Size = New System.Drawing.Size(220, 22)
-        Me.ToolStripMenuItem15.Text = "Direct Link"
+        Me.TSMI_PageSetup.Name = "B_SL_droit"
+        Me.TSMI_PageSetup.Size = New System.Drawing.Size(220, 22)
+        Me.TSMI_PageSetup.Text = "Direct Link"
         '
-        'ToolStripMenuItem16
+        'TSMI_PrintPreview
         '
-        Me.ToolStripMenuItem16.Name = "B_SL_echappe"
-        Me.ToolStripMenuItem16.Size = New System.Drawing.Size(220, 22)
-        Me.ToolStripMenuItem16.Text = "Escaping Link"
+        Me.TSMI_PrintPreview.Name = "B_SL_echappe"
+        Me.TSMI_PrintPreview.Size = New System.Drawing.Size(220, 22)
+        Me.TSMI_PrintPreview.Text = "Escaping Link"
         '
-        'ToolStripMenuItem17
+        'TSMI_PrintRun
         '
-        Me.ToolStripMenuItem17.Name = "B_SL_unique"
-        Me.ToolStripMenuItem17.Size = New System.Drawing.Size(220, 22)
-        Me.ToolStripMenuItem17.Text = "Unique Link"
+        Me.TSMI_PrintRun.Name = "B_SL_unique"
+        Me.TSMI_PrintRun.Size = New System.Drawing.Size(220, 22)
+        Me.TSMI_PrintRun.Text = "Unique Link"
         '
         'ToolStripTextBox
         '

@@ -83,7 +83,7 @@ Public Class AddressImportForm
             End If
 
             'Divers Init Form
-            oParentHelper.ToolStripMenuItem10.Enabled = False
+            oParentHelper.TSMI_Address_Import.Enabled = False
             ' Form_Load reuses the same two values as MinimumSize, so the form opens at its
             ' minimum size.
             Me.Size = New System.Drawing.Size(iLastBigX, iLastBigY)
@@ -288,7 +288,7 @@ Public Class AddressImportForm
         Try
             Call BddMod.CloseFormTopMost(sender, oHandleParent, False)
             ' This re-enables the parent item that Open disabled.
-            oParentHelper.ToolStripMenuItem10.Enabled = True
+            oParentHelper.TSMI_Address_Import.Enabled = True
             ' Both import tables are removed from the shared oDataSetMain so the next import
             ' builds them fresh. The indexer returns Nothing for a missing name, hence the checks.
             If Not BddMod.oDataSetMain Is Nothing Then
