@@ -105,16 +105,16 @@ Partial Class AddressBookForm2
                 .TSMI_PrintPreview.Text = oRM.GetString(TextLookup.ao(-302133741))
                 .TSMI_PrintRun.Text = oRM.GetString(TextLookup.ao(-302133702))
                 .ToolStripTextBox.ToolTipText = oRM.GetString(TextLookup.ao(-302133715))
-                .Label3.Text = oRM.GetString(TextLookup.ao(-302133673))
-                .Label2.Text = oRM.GetString(TextLookup.ao(-302133635))
-                .Label1.Text = oRM.GetString(TextLookup.ao(-302133658))
-                ' Label7 and DGV_AD_classification use the same key, as do Label4 and DGV_AD_f_mailinglist,
-                ' and Label6 and DGV_AD_f_country. Change them together so the filter label and its
+                .L_Search.Text = oRM.GetString(TextLookup.ao(-302133673))
+                .L_SearchText.Text = oRM.GetString(TextLookup.ao(-302133635))
+                .L_Ticked.Text = oRM.GetString(TextLookup.ao(-302133658))
+                ' L_Classification and DGV_AD_classification use the same key, as do L_MailingList and DGV_AD_f_mailinglist,
+                ' and L_Country and DGV_AD_f_country. Change them together so the filter label and its
                 ' column keep the same wording.
-                .Label7.Text = oRM.GetString(TextLookup.ao(-302131299))
-                .Label4.Text = oRM.GetString(TextLookup.ao(-302131594))
-                .Label5.Text = oRM.GetString(TextLookup.ao(-302133619))
-                .Label6.Text = oRM.GetString(TextLookup.ao(-302131221))
+                .L_Classification.Text = oRM.GetString(TextLookup.ao(-302131299))
+                .L_MailingList.Text = oRM.GetString(TextLookup.ao(-302131594))
+                .L_BirthDay.Text = oRM.GetString(TextLookup.ao(-302133619))
+                .L_Country.Text = oRM.GetString(TextLookup.ao(-302131221))
                 ' Each combo's current SelectedIndex is read before the call and passed in,
                 ' together with the shared bGlobalInProgress flag.
                 GesFineBdd.BddMod.Get_YesNoCombo(.CB_Ticked, True, .CB_Ticked.SelectedIndex, AddressVariable.bGlobalInProgress)
@@ -196,7 +196,7 @@ Partial Class AddressBookForm2
 
                 ' A new Font is built on every call from oFontMain's name and size, with the style
                 ' passed through Set_FontStyleAddOnly. It does not reuse oFontMain itself.
-                .Label3.Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, GesFineBdd.BddMod.Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
+                .L_Search.Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, GesFineBdd.BddMod.Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Underline))
                 .ToolStripLabel.Font = New System.Drawing.Font(oFontMain.Name, oFontMain.Size, GesFineBdd.BddMod.Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
                 .ToolStripLabel.ForeColor = GesFineColor.ColorTextTitle
                 .ToolStripLabel.BackColor = GesFineColor.ColorBackFlash

@@ -18,7 +18,7 @@ Partial Public Class AddressBookForm2
     Friend WithEvents CB_Ticked, CB_MailingList, CB_BirthDay, CB_Country, CB_Classification As System.Windows.Forms.ComboBox
     Friend WithEvents DateTimePicker As System.Windows.Forms.DateTimePicker
     Friend WithEvents TextBox As System.Windows.Forms.TextBox
-    Friend WithEvents Label1, Label2, Label3, Label4, Label5, Label6, Label7 As System.Windows.Forms.Label
+    Friend WithEvents L_Ticked, L_SearchText, L_Search, L_MailingList, L_BirthDay, L_Country, L_Classification As System.Windows.Forms.Label
 
     <DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -74,19 +74,19 @@ Partial Public Class AddressBookForm2
         Me.ToolStripTextBox = New System.Windows.Forms.ToolStripTextBox()
         Me.SplitContainer = New System.Windows.Forms.SplitContainer()
         Me.CB_Classification = New System.Windows.Forms.ComboBox()
-        Me.Label7 = New System.Windows.Forms.Label()
+        Me.L_Classification = New System.Windows.Forms.Label()
         Me.CB_Country = New System.Windows.Forms.ComboBox()
-        Me.Label6 = New System.Windows.Forms.Label()
+        Me.L_Country = New System.Windows.Forms.Label()
         Me.CB_BirthDay = New System.Windows.Forms.ComboBox()
         Me.DateTimePicker = New System.Windows.Forms.DateTimePicker()
-        Me.Label5 = New System.Windows.Forms.Label()
+        Me.L_BirthDay = New System.Windows.Forms.Label()
         Me.CB_MailingList = New System.Windows.Forms.ComboBox()
-        Me.Label4 = New System.Windows.Forms.Label()
+        Me.L_MailingList = New System.Windows.Forms.Label()
         Me.TextBox = New System.Windows.Forms.TextBox()
         Me.CB_Ticked = New System.Windows.Forms.ComboBox()
-        Me.Label1 = New System.Windows.Forms.Label()
-        Me.Label2 = New System.Windows.Forms.Label()
-        Me.Label3 = New System.Windows.Forms.Label()
+        Me.L_Ticked = New System.Windows.Forms.Label()
+        Me.L_SearchText = New System.Windows.Forms.Label()
+        Me.L_Search = New System.Windows.Forms.Label()
         CType(Me.DataGridView, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ContextMenuStrip.SuspendLayout()
         Me.ToolStrip.SuspendLayout()
@@ -456,19 +456,19 @@ Partial Public Class AddressBookForm2
         'SplitContainer.Panel1
         '
         Me.SplitContainer.Panel1.Controls.Add(Me.CB_Classification)
-        Me.SplitContainer.Panel1.Controls.Add(Me.Label7)
+        Me.SplitContainer.Panel1.Controls.Add(Me.L_Classification)
         Me.SplitContainer.Panel1.Controls.Add(Me.CB_Country)
-        Me.SplitContainer.Panel1.Controls.Add(Me.Label6)
+        Me.SplitContainer.Panel1.Controls.Add(Me.L_Country)
         Me.SplitContainer.Panel1.Controls.Add(Me.CB_BirthDay)
         Me.SplitContainer.Panel1.Controls.Add(Me.DateTimePicker)
-        Me.SplitContainer.Panel1.Controls.Add(Me.Label5)
+        Me.SplitContainer.Panel1.Controls.Add(Me.L_BirthDay)
         Me.SplitContainer.Panel1.Controls.Add(Me.CB_MailingList)
-        Me.SplitContainer.Panel1.Controls.Add(Me.Label4)
+        Me.SplitContainer.Panel1.Controls.Add(Me.L_MailingList)
         Me.SplitContainer.Panel1.Controls.Add(Me.TextBox)
         Me.SplitContainer.Panel1.Controls.Add(Me.CB_Ticked)
-        Me.SplitContainer.Panel1.Controls.Add(Me.Label1)
-        Me.SplitContainer.Panel1.Controls.Add(Me.Label2)
-        Me.SplitContainer.Panel1.Controls.Add(Me.Label3)
+        Me.SplitContainer.Panel1.Controls.Add(Me.L_Ticked)
+        Me.SplitContainer.Panel1.Controls.Add(Me.L_SearchText)
+        Me.SplitContainer.Panel1.Controls.Add(Me.L_Search)
         '
         'SplitContainer.Panel2
         '
@@ -488,15 +488,15 @@ Partial Public Class AddressBookForm2
         Me.CB_Classification.Size = New System.Drawing.Size(120, 21)
         Me.CB_Classification.TabIndex = 7
         '
-        'Label7
+        'L_Classification
         '
-        Me.Label7.AutoEllipsis = True
-        Me.Label7.Location = New System.Drawing.Point(260, 23)
-        Me.Label7.Name = "B_lbl_visibiliteSous"
-        Me.Label7.Size = New System.Drawing.Size(104, 20)
-        Me.Label7.TabIndex = 6
-        Me.Label7.Text = "Visibilité Sous-Group"
-        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Classification.AutoEllipsis = True
+        Me.L_Classification.Location = New System.Drawing.Point(260, 23)
+        Me.L_Classification.Name = "B_lbl_visibiliteSous"
+        Me.L_Classification.Size = New System.Drawing.Size(104, 20)
+        Me.L_Classification.TabIndex = 6
+        Me.L_Classification.Text = "Visibilité Sous-Group"
+        Me.L_Classification.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CB_Country
         '
@@ -508,15 +508,15 @@ Partial Public Class AddressBookForm2
         Me.CB_Country.Size = New System.Drawing.Size(120, 21)
         Me.CB_Country.TabIndex = 9
         '
-        'Label6
+        'L_Country
         '
-        Me.Label6.AutoEllipsis = True
-        Me.Label6.Location = New System.Drawing.Point(260, 47)
-        Me.Label6.Name = "B_lbl_triSousGroupe"
-        Me.Label6.Size = New System.Drawing.Size(104, 20)
-        Me.Label6.TabIndex = 8
-        Me.Label6.Text = "Tri Sous-groupe"
-        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Country.AutoEllipsis = True
+        Me.L_Country.Location = New System.Drawing.Point(260, 47)
+        Me.L_Country.Name = "B_lbl_triSousGroupe"
+        Me.L_Country.Size = New System.Drawing.Size(104, 20)
+        Me.L_Country.TabIndex = 8
+        Me.L_Country.Text = "Tri Sous-groupe"
+        Me.L_Country.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CB_BirthDay
         '
@@ -535,15 +535,15 @@ Partial Public Class AddressBookForm2
         Me.DateTimePicker.Size = New System.Drawing.Size(100, 20)
         Me.DateTimePicker.TabIndex = 14
         '
-        'Label5
+        'L_BirthDay
         '
-        Me.Label5.AutoEllipsis = True
-        Me.Label5.Location = New System.Drawing.Point(494, 47)
-        Me.Label5.Name = "B_lblModif"
-        Me.Label5.Size = New System.Drawing.Size(104, 20)
-        Me.Label5.TabIndex = 12
-        Me.Label5.Text = "Dern. Modif"
-        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_BirthDay.AutoEllipsis = True
+        Me.L_BirthDay.Location = New System.Drawing.Point(494, 47)
+        Me.L_BirthDay.Name = "B_lblModif"
+        Me.L_BirthDay.Size = New System.Drawing.Size(104, 20)
+        Me.L_BirthDay.TabIndex = 12
+        Me.L_BirthDay.Text = "Dern. Modif"
+        Me.L_BirthDay.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CB_MailingList
         '
@@ -554,15 +554,15 @@ Partial Public Class AddressBookForm2
         Me.CB_MailingList.Size = New System.Drawing.Size(120, 21)
         Me.CB_MailingList.TabIndex = 11
         '
-        'Label4
+        'L_MailingList
         '
-        Me.Label4.AutoEllipsis = True
-        Me.Label4.Location = New System.Drawing.Point(494, 23)
-        Me.Label4.Name = "B_lblModes"
-        Me.Label4.Size = New System.Drawing.Size(104, 20)
-        Me.Label4.TabIndex = 10
-        Me.Label4.Text = "Visibilité groupe"
-        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_MailingList.AutoEllipsis = True
+        Me.L_MailingList.Location = New System.Drawing.Point(494, 23)
+        Me.L_MailingList.Name = "B_lblModes"
+        Me.L_MailingList.Size = New System.Drawing.Size(104, 20)
+        Me.L_MailingList.TabIndex = 10
+        Me.L_MailingList.Text = "Visibilité groupe"
+        Me.L_MailingList.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TextBox
         '
@@ -581,34 +581,34 @@ Partial Public Class AddressBookForm2
         Me.CB_Ticked.Size = New System.Drawing.Size(120, 21)
         Me.CB_Ticked.TabIndex = 5
         '
-        'Label1
+        'L_Ticked
         '
-        Me.Label1.AutoEllipsis = True
-        Me.Label1.Location = New System.Drawing.Point(3, 47)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(125, 20)
-        Me.Label1.TabIndex = 4
-        Me.Label1.Text = "Visibilité des tags"
-        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Ticked.AutoEllipsis = True
+        Me.L_Ticked.Location = New System.Drawing.Point(3, 47)
+        Me.L_Ticked.Name = "Label1"
+        Me.L_Ticked.Size = New System.Drawing.Size(125, 20)
+        Me.L_Ticked.TabIndex = 4
+        Me.L_Ticked.Text = "Visibilité des tags"
+        Me.L_Ticked.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label2
+        'L_SearchText
         '
-        Me.Label2.AutoEllipsis = True
-        Me.Label2.Location = New System.Drawing.Point(3, 23)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(125, 20)
-        Me.Label2.TabIndex = 2
-        Me.Label2.Text = "Recherche fiche contact"
-        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_SearchText.AutoEllipsis = True
+        Me.L_SearchText.Location = New System.Drawing.Point(3, 23)
+        Me.L_SearchText.Name = "Label2"
+        Me.L_SearchText.Size = New System.Drawing.Size(125, 20)
+        Me.L_SearchText.TabIndex = 2
+        Me.L_SearchText.Text = "Recherche fiche contact"
+        Me.L_SearchText.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label3
+        'L_Search
         '
-        Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(3, 3)
-        Me.Label3.Name = "Label7"
-        Me.Label3.Size = New System.Drawing.Size(41, 13)
-        Me.Label3.TabIndex = 1
-        Me.Label3.Text = "Label7"
+        Me.L_Search.AutoSize = True
+        Me.L_Search.Location = New System.Drawing.Point(3, 3)
+        Me.L_Search.Name = "Label7"
+        Me.L_Search.Size = New System.Drawing.Size(41, 13)
+        Me.L_Search.TabIndex = 1
+        Me.L_Search.Text = "Label7"
         '
         'AddressBookForm2
         '
