@@ -61,11 +61,11 @@ Partial Public Class F_TCP
             BtnMaturityAmount.Enabled = False
             BillBookVariable.bGlobalInProgress = False
 
-            Button7.Visible = False
-            Button5.Visible = False
+            Btn_LinkOpen.Visible = False
+            Btn_LinkDelete.Visible = False
 
-            Button6.Image = oIcon.ImageList_generic.Images(gnIcon_BrowseSimple)
-            _toolTip.SetToolTip(Button6, oRM.GetString("BrowseFile"))
+            Btn_LinkDef.Image = oIcon.ImageList_generic.Images(gnIcon_BrowseSimple)
+            _toolTip.SetToolTip(Btn_LinkDef, oRM.GetString("BrowseFile"))
             _documentPath = String.Empty
 
             HideEventControl()
@@ -289,36 +289,36 @@ Partial Public Class F_TCP
             ' relative to the holder's document directory. If neither file exists, no path is kept
             ' and the KO icon is shown.
             If _periodicTransaction.stLinkDecrypted = String.Empty Then
-                Button7.Visible = False
-                Button5.Visible = False
-                Button6.Image = oIcon.ImageList_generic.Images(gnIcon_BrowseSimple)
-                _toolTip.SetToolTip(Button6, oRM.GetString("BrowseFile"))
+                Btn_LinkOpen.Visible = False
+                Btn_LinkDelete.Visible = False
+                Btn_LinkDef.Image = oIcon.ImageList_generic.Images(gnIcon_BrowseSimple)
+                _toolTip.SetToolTip(Btn_LinkDef, oRM.GetString("BrowseFile"))
                 _documentPath = String.Empty
             Else
-                Button7.Visible = True
-                Button5.Visible = True
-                Button6.Image = oIcon.ImageList_generic.Images(gnIcon_OpenFile)
-                _toolTip.SetToolTip(Button6, oRM.GetString("OpenFile"))
+                Btn_LinkOpen.Visible = True
+                Btn_LinkDelete.Visible = True
+                Btn_LinkDef.Image = oIcon.ImageList_generic.Images(gnIcon_OpenFile)
+                _toolTip.SetToolTip(Btn_LinkDef, oRM.GetString("OpenFile"))
                 If oFileFolder.FileExists(_periodicTransaction.stLinkDecrypted) = True Then
                     _documentPath = _periodicTransaction.stLinkDecrypted
-                    Button7.Image = oIcon.ImageList_generic.Images(gnIcon_Check_OK)
+                    Btn_LinkOpen.Image = oIcon.ImageList_generic.Images(gnIcon_Check_OK)
                 Else
                     If _accountHolder.stDocDirectoryDecrypted <> String.Empty Then
                         _documentPath = Path.Combine(_accountHolder.stDocDirectoryDecrypted, _periodicTransaction.stLinkDecrypted)
                     End If
                     If oFileFolder.FileExists(_documentPath) = True Then
-                        Button7.Image = oIcon.ImageList_generic.Images(gnIcon_Check_OK)
+                        Btn_LinkOpen.Image = oIcon.ImageList_generic.Images(gnIcon_Check_OK)
                     Else
                         _documentPath = String.Empty
-                        Button7.Image = oIcon.ImageList_generic.Images(gnIcon_Check_KO)
+                        Btn_LinkOpen.Image = oIcon.ImageList_generic.Images(gnIcon_Check_KO)
                     End If
                 End If
             End If
             ' The tooltip tells whether the link resolved to an existing file.
             If _documentPath <> String.Empty Then
-                _toolTip.SetToolTip(Button7, oRM.GetString("LaunchFile"))
+                _toolTip.SetToolTip(Btn_LinkOpen, oRM.GetString("LaunchFile"))
             Else
-                _toolTip.SetToolTip(Button7, oRM.GetString("LaunchFileKO"))
+                _toolTip.SetToolTip(Btn_LinkOpen, oRM.GetString("LaunchFileKO"))
             End If
 
             ' When copying from another transaction, reminder handling is skipped and the
@@ -358,7 +358,7 @@ Partial Public Class F_TCP
             ' maturity amount button.
             If _periodicTransaction.IdKind = TCLinkType.NewTC_ModeA Then
                 CB_CB.Enabled = False
-                Button4.Enabled = False
+                Btn_ADExist.Enabled = False
                 Btn_CategoryEdit.Enabled = False
                 AddDeleteButton.Enabled = False
             End If
@@ -371,7 +371,7 @@ Partial Public Class F_TCP
             ' read-only.
             If _accountNotAssociated = True Then
                 CB_CB.Enabled = False
-                Button4.Enabled = False
+                Btn_ADExist.Enabled = False
                 Btn_CategoryEdit.Enabled = False
                 AddDeleteButton.Enabled = False
                 TV_Marker.Enabled = False
@@ -392,13 +392,13 @@ Partial Public Class F_TCP
             End If
             HandleResize(Nothing, Nothing)
 
-            ' Forced validation removes the control box and disables Button8, so the dialog cannot
+            ' Forced validation removes the control box and disables Cancel, so the dialog cannot
             ' be dismissed those ways.
             If bForceValidation = False Then
-                Button8.Select()
+                Cancel.Select()
             Else
                 Me.ControlBox = False
-                Button8.Enabled = False
+                Cancel.Enabled = False
                 FirstInputControl.Select()
             End If
             Me.TopMost = True

@@ -40,16 +40,16 @@ Partial Public Class F_TCP
             frm.NUD_Amount.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Label4.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.GetMaturityAmountButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Button4.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_ADExist.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.GetAddDeleteButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.txt_PrivateCustomer.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.bar_Marker_AddSkill.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Button3.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Button7.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Button5.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Button6.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Button1.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Button2.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_Repart.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_LinkOpen.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_LinkDelete.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_LinkDef.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_EventDelete.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_EventDef.Anchor = AnchorStyles.Top Or AnchorStyles.Right
 
             ' Fills Panel1 down to its bottom, leaving a gap of 6 pixels at a 13-pixel font
             ' height, e.g. 12 pixels at height 26. The height is set before anchoring to all
@@ -77,12 +77,12 @@ Partial Public Class F_TCP
 
             ' Images are looked up by key, and a key missing from the list yields Nothing, so the
             ' button shows no image. Several controls share one key.
-            frm.Button4.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025387))
+            frm.Btn_ADExist.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025387))
             frm.GetAddDeleteButton.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841034313))
             frm.bar_Marker_AddSkill.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025359))
-            frm.Button3.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025331))
-            frm.Button5.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841034313))
-            frm.Button1.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841034313))
+            frm.Btn_Repart.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025331))
+            frm.Btn_LinkDelete.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841034313))
+            frm.Btn_EventDelete.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841034313))
             frm.ToolStripButton3.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025300))
             frm.bar_Data_Size.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025527))
             frm.bar_Data_Alignament.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025497))
@@ -129,8 +129,8 @@ Partial Public Class F_TCP
 
             Call BddMod.Add_ShapeLine(CType(Me, Form), Me.SplitContainer2.Panel1, New Integer() {127, 225, 287, 392}, 6, 417)
 
-            ' When Button8 is disabled, the form is shifted 50 pixels right and 50 pixels down.
-            If Me.Button8.Enabled = False Then Me.Location = New Point(Me.Location.X + 50, Me.Location.Y + 50)
+            ' When Cancel is disabled, the form is shifted 50 pixels right and 50 pixels down.
+            If Me.Cancel.Enabled = False Then Me.Location = New Point(Me.Location.X + 50, Me.Location.Y + 50)
 
             ' Falls back to String.Empty when the XML document has no such key.
             Me.HelpProvider.HelpNamespace = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringTable.ao(-1841029346), String.Empty)

@@ -22,7 +22,7 @@ Partial Public Class F_TCP
                 AddHandler Me.FormClosed, AddressOf HandleFormClosed
 
                 AddHandler ValidateButton.Click, AddressOf SaveTransaction
-                AddHandler Button8.Click, AddressOf HandleCloseClick
+                AddHandler Cancel.Click, AddressOf HandleCloseClick
 
                 AddHandler ExpandTreeCheckBox.CheckedChanged, AddressOf OnExpandTreeChecked
                 AddHandler AllTreeCheckBox.CheckedChanged, AddressOf OnAllTreeChecked
@@ -58,15 +58,15 @@ Partial Public Class F_TCP
                 AddHandler CB_CB.KeyDown, AddressOf HandleEnterOrTabKey
                 AddHandler CB_CB.KeyPress, AddressOf CloseDropDownOnKeyPress
 
-                AddHandler Button4.Click, AddressOf SelectAddressFromPlugin
+                AddHandler Btn_ADExist.Click, AddressOf SelectAddressFromPlugin
                 AddHandler EditAddressButton.Click, AddressOf EditAddressDetails
                 AddHandler GetAddDeleteButton.Click, AddressOf ResetThirdPartyAddress
-                AddHandler Button6.Click, AddressOf OnBrowseDocumentClick
-                AddHandler Button5.Click, AddressOf OnClearLinkClick
-                AddHandler Button7.Click, AddressOf OnOpenLinkClick
-                AddHandler Button2.Click, AddressOf OnAddEventClick
-                AddHandler Button1.Click, AddressOf OnDeleteEventClick
-                AddHandler Button3.Click, AddressOf OpenTransactionForm
+                AddHandler Btn_LinkDef.Click, AddressOf OnBrowseDocumentClick
+                AddHandler Btn_LinkDelete.Click, AddressOf OnClearLinkClick
+                AddHandler Btn_LinkOpen.Click, AddressOf OnOpenLinkClick
+                AddHandler Btn_EventDef.Click, AddressOf OnAddEventClick
+                AddHandler Btn_EventDelete.Click, AddressOf OnDeleteEventClick
+                AddHandler Btn_Repart.Click, AddressOf OpenTransactionForm
                 AddHandler ReloadCategoriesButton.Click, AddressOf ConfirmReloadCategories
 
 
@@ -149,7 +149,7 @@ Partial Public Class F_TCP
                     ' The same looked-up prefix comes before both button texts in every branch. It
                     ' is added as is, not passed through oRM.GetString.
                     target.ValidateButton.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024499))
-                    target.Button8.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024486))
+                    target.Cancel.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024486))
                     target.Label17.Text = oRM.GetString(StringTable.Lookup(-1841024467))
                 Case FormType.Duplicate
                     ' When duplicating, alternate only chooses between two window titles. The
@@ -161,7 +161,7 @@ Partial Public Class F_TCP
                     End If
 
                     target.ValidateButton.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024598))
-                    target.Button8.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024579))
+                    target.Cancel.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024579))
                     ' Label17 is cleared while duplicating so that text left from a creation or
                     ' modification caption does not carry over.
                     target.Label17.Text = String.Empty
@@ -242,15 +242,15 @@ Partial Public Class F_TCP
             ' SetToolTip replaces any earlier text for that control. This lets repeated calls, for
             ' example after a change of form type, refresh the tooltips without stacking them.
             _toolTip.SetToolTip(target.GetMaturityAmountButton, oRM.GetString(StringTable.Lookup(-1841025104)))
-            _toolTip.SetToolTip(target.Button4, oRM.GetString(StringTable.Lookup(-1841025061)))
+            _toolTip.SetToolTip(target.Btn_ADExist, oRM.GetString(StringTable.Lookup(-1841025061)))
             _toolTip.SetToolTip(target.GetAddDeleteButton, oRM.GetString(StringTable.Lookup(-1841025032)))
 
 
             _toolTip.SetToolTip(target.ReloadCategoriesButton, oRM.GetString(StringTable.Lookup(-1841025256)))
-            _toolTip.SetToolTip(target.Button3, oRM.GetString(StringTable.Lookup(-1841025223)))
+            _toolTip.SetToolTip(target.Btn_Repart, oRM.GetString(StringTable.Lookup(-1841025223)))
 
-            _toolTip.SetToolTip(target.Button5, oRM.GetString(StringTable.Lookup(-1841025192)))
-            _toolTip.SetToolTip(target.Button1, oRM.GetString(StringTable.Lookup(-1841025161)))
+            _toolTip.SetToolTip(target.Btn_LinkDelete, oRM.GetString(StringTable.Lookup(-1841025192)))
+            _toolTip.SetToolTip(target.Btn_EventDelete, oRM.GetString(StringTable.Lookup(-1841025161)))
 
 
             ' Reached only when every caption and tooltip has been set.

@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (Button1..8, CategoryTreeView/tvw_Category/CategoryTree ...), which point at
+' controls under other names (CategoryTreeView/tvw_Category/CategoryTree ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -129,46 +129,6 @@ Partial Class F_TCP
     Friend ReadOnly Property FirstInputControl As System.Windows.Forms.ComboBox
         Get
             Return Me.CB_Account
-        End Get
-    End Property
-    Friend ReadOnly Property Button1 As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_EventDelete
-        End Get
-    End Property
-    Friend ReadOnly Property Button2 As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_EventDef
-        End Get
-    End Property
-    Friend ReadOnly Property Button3 As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_Repart
-        End Get
-    End Property
-    Friend ReadOnly Property Button4 As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_ADExist
-        End Get
-    End Property
-    Friend ReadOnly Property Button5 As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_LinkDelete
-        End Get
-    End Property
-    Friend ReadOnly Property Button6 As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_LinkDef
-        End Get
-    End Property
-    Friend ReadOnly Property Button7 As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_LinkOpen
-        End Get
-    End Property
-    Friend ReadOnly Property Button8 As System.Windows.Forms.Button
-        Get
-            Return Me.Cancel
         End Get
     End Property
     Friend ReadOnly Property ReloadCategoriesButton As System.Windows.Forms.Button

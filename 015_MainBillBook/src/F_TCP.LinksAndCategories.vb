@@ -20,8 +20,8 @@ Partial Public Class F_TCP
             ' list never survives an emptied field.
             If CB_CB.Text.Trim = String.Empty Then
                 '' aucune recherche si pas de texte associé
-                Button4.Tag = Nothing
-                Button4.Visible = False
+                Btn_ADExist.Tag = Nothing
+                Btn_ADExist.Visible = False
             Else
                 '' recherche des adresses correspondantes
                 lAllAddressFound = GesFineBdd.BddMod.Get_AddressLikeText(CB_CB.Text)
@@ -33,7 +33,7 @@ Partial Public Class F_TCP
                 '"Si au moins une sera déjà entrée
                 For iLink = 0 To lAllAddressFound.Length - 1
                     ' Builds a comma-separated id list such as "4,9,12" with no leading comma. It
-                    ' goes into Button4.Tag so an association that already exists can be
+                    ' goes into Btn_ADExist.Tag so an association that already exists can be
                     ' recognised.
                     If stListAddressFound = String.Empty Then
                         stListAddressFound = lAllAddressFound(iLink).iIdAddress.ToString
@@ -46,7 +46,7 @@ Partial Public Class F_TCP
 
                         ' The exact-match test applies only while an address is linked. With no
                         ' linked address iMatchingAddress stays 0, so any match at all shows
-                        ' Button4.
+                        ' Btn_ADExist.
                         If lAllAddressFound(iLink).oKind > 0 Then
                             stAddress = GesFineBdd.BddMod.Get_Genre(lAllAddressFound(iLink).oKind) & GesFineBdd.BddMod.SpaceEx(1) & lAllAddressFound(iLink).stNameDecrypted
                         Else
@@ -65,11 +65,11 @@ Partial Public Class F_TCP
                 ' match gives 0 and the button hides.
                 If lAllAddressFound.Length - iMatchingAddress > 0 Then
                     '"Configuration du Tag permettant de verifier que l'association que l'utilisateur veut effectuer n'existe pas déjà
-                    Button4.Tag = stListAddressFound
-                    Button4.Visible = True
+                    Btn_ADExist.Tag = stListAddressFound
+                    Btn_ADExist.Visible = True
                 Else
-                    Button4.Tag = Nothing
-                    Button4.Visible = False
+                    Btn_ADExist.Tag = Nothing
+                    Btn_ADExist.Visible = False
                 End If
 
             End If
@@ -230,13 +230,13 @@ Partial Public Class F_TCP
                     ' _documentPath always holds the full chosen path, even when the stored link
                     ' is relative. OnOpenLinkClick opens this path, not the stored link.
                     _documentPath = oOpenFileDialog.FileName
-                    Button7.Visible = True
-                    Button5.Visible = True
-                    Button6.Image = oIcon.ImageList_generic.Images("OpenLinkOn.png")
-                    _toolTip.SetToolTip(Button6, oRM.GetString("TTSubOn"))
+                    Btn_LinkOpen.Visible = True
+                    Btn_LinkDelete.Visible = True
+                    Btn_LinkDef.Image = oIcon.ImageList_generic.Images("OpenLinkOn.png")
+                    _toolTip.SetToolTip(Btn_LinkDef, oRM.GetString("TTSubOn"))
 
-                    Button7.Image = oIcon.ImageList_generic.Images("FlecheNext.png")
-                    _toolTip.SetToolTip(Button7, oRM.GetString("TTTCP_Open_LinkFile"))
+                    Btn_LinkOpen.Image = oIcon.ImageList_generic.Images("FlecheNext.png")
+                    _toolTip.SetToolTip(Btn_LinkOpen, oRM.GetString("TTTCP_Open_LinkFile"))
                 End If
             End If
 
@@ -254,11 +254,11 @@ Partial Public Class F_TCP
             _periodicTransaction.stLinkDecrypted = String.Empty
             _documentPath = String.Empty
 
-            Button7.Visible = False
-            Button5.Visible = False
+            Btn_LinkOpen.Visible = False
+            Btn_LinkDelete.Visible = False
 
-            Button6.Image = oIcon.ImageList_generic.Images("OpenLinkOff.png")
-            _toolTip.SetToolTip(Button6, oRM.GetString("TTOnlyDir"))
+            Btn_LinkDef.Image = oIcon.ImageList_generic.Images("OpenLinkOff.png")
+            _toolTip.SetToolTip(Btn_LinkDef, oRM.GetString("TTOnlyDir"))
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "strError", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -360,10 +360,10 @@ Partial Public Class F_TCP
 
     Private Sub HideEventControl()
         Try
-            Button1.Visible = False
+            Btn_EventDelete.Visible = False
 
-            _toolTip.SetToolTip(Button2, oRM.GetString("TTAddEvent"))
-            Button2.Image = oIcon.ImageList_generic.Images("Add.png")
+            _toolTip.SetToolTip(Btn_EventDef, oRM.GetString("TTAddEvent"))
+            Btn_EventDef.Image = oIcon.ImageList_generic.Images("Add.png")
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "strError", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try
@@ -371,10 +371,10 @@ Partial Public Class F_TCP
 
     Private Sub ShowEventControl()
         Try
-            Button1.Visible = True
+            Btn_EventDelete.Visible = True
 
-            _toolTip.SetToolTip(Button2, oRM.GetString("TTUpdEvent"))
-            Button2.Image = oIcon.ImageList_generic.Images("Edit.png")
+            _toolTip.SetToolTip(Btn_EventDef, oRM.GetString("TTUpdEvent"))
+            Btn_EventDef.Image = oIcon.ImageList_generic.Images("Edit.png")
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "strError", MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

@@ -346,7 +346,7 @@ Partial Public Class F_TCP
         Try
             oAddress = CType(CType(Get_Plugin(c_ModName_PluginIdentity, True), IPlugin) _
                                             .OpenForm2(Nothing, Me.Handle,
-                                                      {Button4.Tag.ToString, _addressUpdates}), Address)
+                                                      {Btn_ADExist.Tag.ToString, _addressUpdates}), Address)
             Application.DoEvents()
             ' An address id above zero replaces the current address. The earlier pending INSERT
             ' entries are dropped so that only one INSERT, for this address, stays pending.
