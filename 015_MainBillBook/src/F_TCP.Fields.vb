@@ -25,7 +25,7 @@ Partial Public Class F_TCP
             ' The category direction is kept on the host control so other code can read which tree
             ' is loaded.
             CategoryHost.Tag = isCategoryCredit
-            BddMod.TVCategoryLoad(CType(CategoryTree, TreeView), isCategoryCredit)
+            BddMod.TVCategoryLoad(TV_Category, isCategoryCredit)
             If CB_Account.SelectedIndex >= 0 Then
                 LoadAssociatedAccount(isCredit)
                 BddMod.Get_ThirdPartyCombo(CB_CB, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, 0, BillBookVariable.bGlobalInProgress)
@@ -79,7 +79,7 @@ Partial Public Class F_TCP
         If DebitRadioButton.Checked AndAlso Not BillBookVariable.bGlobalInProgress Then
             RefreshForm(CreditRadioButton.Checked, CreditRadioButton.Checked, TCType.None)
             UpdateThirdPartyState(CreditRadioButton.Checked, 0)
-            BddMod.Treeview_Expand1Level(CType(CategoryTree, TreeView), 1)
+            BddMod.Treeview_Expand1Level(TV_Category, 1)
         End If
     End Sub
 
@@ -87,7 +87,7 @@ Partial Public Class F_TCP
         If CreditRadioButton.Checked AndAlso Not BillBookVariable.bGlobalInProgress Then
             RefreshForm(CreditRadioButton.Checked, CreditRadioButton.Checked, TCType.None)
             UpdateThirdPartyState(CreditRadioButton.Checked, 0)
-            BddMod.Treeview_Expand1Level(CType(CategoryTree, TreeView), 1)
+            BddMod.Treeview_Expand1Level(TV_Category, 1)
         End If
     End Sub
 

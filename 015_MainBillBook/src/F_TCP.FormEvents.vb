@@ -9,7 +9,7 @@ Partial Public Class F_TCP
     Private Function ApplyFormStyling(ByVal frm As F_TCP) As Boolean
         Try
             frm.Icon = BddMod.oIconLogoGesFine
-            frm.tvw_Category.ImageList = BddMod.oIcon.ImageList_cat
+            frm.TV_Category.ImageList = BddMod.oIcon.ImageList_cat
             frm.TV_Marker.ImageList = BddMod.oIcon.ImageList_mrk
             frm.TV_Marker.StateImageList = BddMod.oIcon.ImageList_status
             frm.Font = BddMod.oFontMain
@@ -101,7 +101,7 @@ Partial Public Class F_TCP
             frm.ToolStripMenuItem6.Image = BddMod.oIcon.ImageList_nav.Images(StringTable.ao(-1841025449))
             frm.bar_Data_DownloadFile.Image = BddMod.oIcon.ImageList_nav.Images(StringTable.ao(-1841025594))
 
-            frm.tvw_Category.BackColor = GesFineColor.ColorBack
+            frm.TV_Category.BackColor = GesFineColor.ColorBack
             frm.ToolStripButton8.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025574))
             frm.ToolStripButton9.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025547))
             frm.ToolStripMenuItem13.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025574))
@@ -147,8 +147,8 @@ Partial Public Class F_TCP
         Me.TopMost = False
         ' The pair always leaves label editing off after each activation, whatever its state
         ' before.
-        Me.tvw_Category.LabelEdit = True
-        Me.tvw_Category.LabelEdit = False
+        Me.TV_Category.LabelEdit = True
+        Me.TV_Category.LabelEdit = False
     End Sub
 
     Private Sub HandleResize(ByVal sender As Object, ByVal e As System.EventArgs)

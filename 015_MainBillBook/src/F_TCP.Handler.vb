@@ -70,11 +70,11 @@ Partial Public Class F_TCP
                 AddHandler ReloadCategoriesButton.Click, AddressOf ConfirmReloadCategories
 
 
-                AddHandler CategoryTreeView.KeyPress, AddressOf FocusCategoryControl
-                AddHandler CategoryTreeView.AfterSelect, AddressOf OnCategoryAfterSelect
-                AddHandler CategoryTreeView.DoubleClick, AddressOf RemoveSelectedCategory
-                AddHandler CategoryTreeView.NodeMouseClick, AddressOf SelectNodeOnRightClick
-                AddHandler CategoryTreeView.MouseMove, AddressOf KeepTreeFocused
+                AddHandler TV_Category.KeyPress, AddressOf FocusCategoryControl
+                AddHandler TV_Category.AfterSelect, AddressOf OnCategoryAfterSelect
+                AddHandler TV_Category.DoubleClick, AddressOf RemoveSelectedCategory
+                AddHandler TV_Category.NodeMouseClick, AddressOf SelectNodeOnRightClick
+                AddHandler TV_Category.MouseMove, AddressOf KeepTreeFocused
 
                 AddHandler ToolStrip1.MouseHover, AddressOf FocusFirstCategory
 

@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (CategoryTreeView/tvw_Category/CategoryTree ...), which point at
+' controls under other names (CreditRadioButton/chkCredit/cb_Sens_Credit ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -29,36 +29,6 @@ Partial Class F_TCP
     Friend WithEvents txt_PrivateCustomer As System.Windows.Forms.TextBox
     Friend WithEvents CategoryHost As System.Windows.Forms.Panel
 
-    Friend ReadOnly Property tree_CAT_NodeRoot As GesFineClass.BufferedTreeView
-        Get
-            Return Me.TV_Category
-        End Get
-    End Property
-    Friend ReadOnly Property CategoryTreeView As GesFineClass.BufferedTreeView
-        Get
-            Return Me.TV_Category
-        End Get
-    End Property
-    Friend ReadOnly Property tvw_Category As GesFineClass.BufferedTreeView
-        Get
-            Return Me.TV_Category
-        End Get
-    End Property
-    Friend ReadOnly Property CategoryTree As GesFineClass.BufferedTreeView
-        Get
-            Return Me.TV_Category
-        End Get
-    End Property
-    Friend ReadOnly Property F_TCP_TreeView As GesFineClass.BufferedTreeView
-        Get
-            Return Me.TV_Category
-        End Get
-    End Property
-    Friend ReadOnly Property TreeViewCategoryParent As GesFineClass.BufferedTreeView
-        Get
-            Return Me.TV_Category
-        End Get
-    End Property
     Friend ReadOnly Property OccurrenceNumericUpDown As System.Windows.Forms.NumericUpDown
         Get
             Return Me.NUD_Number

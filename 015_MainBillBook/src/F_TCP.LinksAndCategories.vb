@@ -461,18 +461,18 @@ Partial Public Class F_TCP
 
                     If _periodicTransaction.iIdCategory > 0 Then
                         '"avec l'id de sous categorie chercher registre
-                        iIdMainCategoryFound = Get_SubCategoryData(tree_CAT_NodeRoot, _periodicTransaction.iIdCategory).iCategory
+                        iIdMainCategoryFound = Get_SubCategoryData(TV_Category, _periodicTransaction.iIdCategory).iCategory
 
                         '"Expand le noeud
-                        If tree_CAT_NodeRoot.Nodes(0).Nodes(iIdMainCategoryFound.ToString) IsNot Nothing Then
+                        If TV_Category.Nodes(0).Nodes(iIdMainCategoryFound.ToString) IsNot Nothing Then
 
                             '"definir le noeud 
-                            tree_CAT_NodeRoot.SelectedNode = tree_CAT_NodeRoot.Nodes(0).Nodes(iIdMainCategoryFound.ToString).Nodes(_periodicTransaction.iIdCategory.ToString)
-                            tree_CAT_NodeRoot.SelectedNode.Parent.Expand()
-                            tree_CAT_NodeRoot.SelectedNode.EnsureVisible()
+                            TV_Category.SelectedNode = TV_Category.Nodes(0).Nodes(iIdMainCategoryFound.ToString).Nodes(_periodicTransaction.iIdCategory.ToString)
+                            TV_Category.SelectedNode.Parent.Expand()
+                            TV_Category.SelectedNode.EnsureVisible()
 
                             '"appeler la procedure de remplissage
-                            ShowCategoryTransactions(tree_CAT_NodeRoot.SelectedNode)
+                            ShowCategoryTransactions(TV_Category.SelectedNode)
 
                         End If
                     Else
@@ -500,20 +500,20 @@ Partial Public Class F_TCP
                     End If
 
                     If bVariousIdSubCategories = False Then
-                        If tree_CAT_NodeRoot.Nodes(0).Nodes(iIdMainCategoryFound.ToString) IsNot Nothing Then
+                        If TV_Category.Nodes(0).Nodes(iIdMainCategoryFound.ToString) IsNot Nothing Then
                             '"definir le noeud 
-                            tree_CAT_NodeRoot.SelectedNode = tree_CAT_NodeRoot.Nodes(0).Nodes(iIdMainCategoryFound.ToString).Nodes(iIdSubCategoryFound.ToString)
-                            tree_CAT_NodeRoot.SelectedNode.Parent.Expand()
-                            tree_CAT_NodeRoot.SelectedNode.EnsureVisible()
+                            TV_Category.SelectedNode = TV_Category.Nodes(0).Nodes(iIdMainCategoryFound.ToString).Nodes(iIdSubCategoryFound.ToString)
+                            TV_Category.SelectedNode.Parent.Expand()
+                            TV_Category.SelectedNode.EnsureVisible()
 
                             '"appeler la procedure de remplissage
-                            ShowCategoryTransactions(tree_CAT_NodeRoot.SelectedNode)
+                            ShowCategoryTransactions(TV_Category.SelectedNode)
                         End If
                     Else
                         ' iIdCategory 0 marks the bill as having no single category. The label and
                         ' tooltip then describe the split instead.
                         _periodicTransaction.iIdCategory = 0
-                        tree_CAT_NodeRoot.Nodes(0).Expand()
+                        TV_Category.Nodes(0).Expand()
                         GetSelectedCategoryLabel.Text = oRM.GetString("AllSubCategory")
 
                         If chk_ChooseCategory.Checked Then
@@ -530,7 +530,7 @@ Partial Public Class F_TCP
 
                     ''3/ Il y a au minimum deux sous-catégories
                     _periodicTransaction.iIdCategory = 0
-                    tree_CAT_NodeRoot.Nodes(0).Expand()
+                    TV_Category.Nodes(0).Expand()
                     GetSelectedCategoryLabel.Text = oRM.GetString("AllSubCategory")
 
                     If chk_ChooseCategory.Checked Then

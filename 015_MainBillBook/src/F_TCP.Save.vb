@@ -774,7 +774,7 @@ Partial Public Class F_TCP
                                                 End If
 
                                                 'Pour la categorie parent
-                                                Dim iCatParent As Integer = Get_SubCategoryData(TreeViewCategoryParent, _periodicTransaction.iIdCategory).iCategory
+                                                Dim iCatParent As Integer = Get_SubCategoryData(TV_Category, _periodicTransaction.iIdCategory).iCategory
                                                 Dim stTypeOp As String
                                                 If Not chkCredit.Checked Then
                                                     stTypeOp = oRM.GetString("msgNewCategoryInfItemDebit")
@@ -789,8 +789,8 @@ Partial Public Class F_TCP
                                                 If _periodicTransaction.iIdCategory = 0 Then
                                                     stCatLibel = oRM.GetString("msgNewCategoryInfItemMultiCateg")
                                                 Else
-                                                    stCatLibel = Get_CatNodeFromID(TreeViewCategoryParent, False, iCatParent, 0).Text & _
-                                                     strSQLInfoSeparatorPoint & Get_CatNodeFromID(TreeViewCategoryParent, True, iCatParent, _periodicTransaction.iIdCategory).Text
+                                                    stCatLibel = Get_CatNodeFromID(TV_Category, False, iCatParent, 0).Text & _
+                                                     strSQLInfoSeparatorPoint & Get_CatNodeFromID(TV_Category, True, iCatParent, _periodicTransaction.iIdCategory).Text
                                                 End If
 
                                                 'Mise a jour des informations si transaction enregistrees
@@ -848,7 +848,7 @@ Partial Public Class F_TCP
                                                 End If
 
                                                 'Selection du noeud qui va bien
-                                                TreeViewCategoryParent.SelectedNode = TreeViewCategoryParent.Nodes(0)
+                                                TV_Category.SelectedNode = TV_Category.Nodes(0)
                                                 DTP_DateBegin.Select()
 
                                             Else

@@ -187,8 +187,8 @@ Partial Public Class F_TCP
                         SelectCategoryNode(Get_CatNodeFromID(oTV, True, iIdCat, iIdSub), iIdSub)
                     End If
                 Else
-                    F_TCP_TreeView.SelectedNode = F_TCP_TreeView.Nodes.Item(0)
-                    F_TCP_TreeView.Select()
+                    TV_Category.SelectedNode = TV_Category.Nodes.Item(0)
+                    TV_Category.Select()
                 End If
             End If
         Catch ex As Exception
@@ -218,7 +218,7 @@ Partial Public Class F_TCP
                 ' tab pas de focus puisque l'on change d'onglet
                 ' ------------------------------------------------------------------------
                 If TV_Marker.Focused = False Then
-                    F_TCP_TreeView.Select()
+                    TV_Category.Select()
                 End If
                 ' With no third party text, the last category is looked up for third party id
                 ' zero.
@@ -316,14 +316,14 @@ Partial Public Class F_TCP
                     ConfirmReloadCategories(Nothing, Nothing)
                 End If
                 ' --------------------------------------------------------------------------------------------
-                F_TCP_TreeView.SelectedNode = F_TCP_TreeView.Nodes.Item(oCat.Kind.ToString).Nodes _
+                TV_Category.SelectedNode = TV_Category.Nodes.Item(oCat.Kind.ToString).Nodes _
                                                             .Item(oCat.iCategory.ToString).Nodes _
                                                             .Item(oCat.iSubCategory.ToString)
 
-                If F_TCP_TreeView.SelectedNode IsNot Nothing Then
+                If TV_Category.SelectedNode IsNot Nothing Then
                     ShowCategoryTransactions(_oNewTNS)
-                    F_TCP_TreeView.SelectedNode.Parent.Expand()
-                    F_TCP_TreeView.SelectedNode.EnsureVisible()
+                    TV_Category.SelectedNode.Parent.Expand()
+                    TV_Category.SelectedNode.EnsureVisible()
                 End If
             End If
 
