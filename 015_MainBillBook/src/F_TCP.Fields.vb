@@ -49,14 +49,14 @@ Partial Public Class F_TCP
     Private Sub ApplyAmountColors(ByVal isCredit As Boolean, ByVal isCategoryCredit As Boolean)
         Try
             If Not isCredit Then
-                DebitRadioButton.ForeColor = GesFineColor.ColorTextDebit
-                CreditRadioButton.ForeColor = GesFineColor.ColorTextValueDark
+                RB_Debit.ForeColor = GesFineColor.ColorTextDebit
+                RB_Credit.ForeColor = GesFineColor.ColorTextValueDark
                 NUD_Amount.ForeColor = GesFineColor.ColorTextDebit
                 Label4.ForeColor = GesFineColor.ColorTextDebit
                 CB_AccountAssociated.ForeColor = GesFineColor.ColorTextDebit
             Else
-                DebitRadioButton.ForeColor = GesFineColor.ColorTextValueDark
-                CreditRadioButton.ForeColor = GesFineColor.ColorTextCredit
+                RB_Debit.ForeColor = GesFineColor.ColorTextValueDark
+                RB_Credit.ForeColor = GesFineColor.ColorTextCredit
                 NUD_Amount.ForeColor = GesFineColor.ColorTextCredit
                 Label4.ForeColor = GesFineColor.ColorTextCredit
                 CB_AccountAssociated.ForeColor = GesFineColor.ColorTextCredit
@@ -72,21 +72,21 @@ Partial Public Class F_TCP
     End Sub
 
     Private Sub OnExpandTreeChecked(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ' Acts only while DebitRadioButton is checked, and OnAllTreeChecked acts only while
-        ' CreditRadioButton is checked. Together they run the refresh once per debit/credit
-        ' switch. Here CreditRadioButton.Checked is False, so both transaction and category
+        ' Acts only while RB_Debit is checked, and OnAllTreeChecked acts only while
+        ' RB_Credit is checked. Together they run the refresh once per debit/credit
+        ' switch. Here RB_Credit.Checked is False, so both transaction and category
         ' direction become debit.
-        If DebitRadioButton.Checked AndAlso Not BillBookVariable.bGlobalInProgress Then
-            RefreshForm(CreditRadioButton.Checked, CreditRadioButton.Checked, TCType.None)
-            UpdateThirdPartyState(CreditRadioButton.Checked, 0)
+        If RB_Debit.Checked AndAlso Not BillBookVariable.bGlobalInProgress Then
+            RefreshForm(RB_Credit.Checked, RB_Credit.Checked, TCType.None)
+            UpdateThirdPartyState(RB_Credit.Checked, 0)
             BddMod.Treeview_Expand1Level(TV_Category, 1)
         End If
     End Sub
 
     Private Sub OnAllTreeChecked(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If CreditRadioButton.Checked AndAlso Not BillBookVariable.bGlobalInProgress Then
-            RefreshForm(CreditRadioButton.Checked, CreditRadioButton.Checked, TCType.None)
-            UpdateThirdPartyState(CreditRadioButton.Checked, 0)
+        If RB_Credit.Checked AndAlso Not BillBookVariable.bGlobalInProgress Then
+            RefreshForm(RB_Credit.Checked, RB_Credit.Checked, TCType.None)
+            UpdateThirdPartyState(RB_Credit.Checked, 0)
             BddMod.Treeview_Expand1Level(TV_Category, 1)
         End If
     End Sub
@@ -194,7 +194,7 @@ Partial Public Class F_TCP
     Private Sub OnPartySelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             If Not BillBookVariable.bGlobalInProgress Then
-                UpdateThirdPartyState(CreditRadioButton.Checked, 0)
+                UpdateThirdPartyState(RB_Credit.Checked, 0)
                 CB_CB.Select()
                 ' Outside Modify mode, the maturity-amount button follows the link box for card
                 ' accounts with a linked current account.
@@ -213,8 +213,8 @@ Partial Public Class F_TCP
 
     Private Sub OnDisplayRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Not BillBookVariable.bGlobalInProgress Then
-            LoadAccountSelection(CreditRadioButton.Checked, 0)
-            UpdateThirdPartyState(CreditRadioButton.Checked, 0)
+            LoadAccountSelection(RB_Credit.Checked, 0)
+            UpdateThirdPartyState(RB_Credit.Checked, 0)
         End If
     End Sub
 
@@ -299,7 +299,7 @@ Partial Public Class F_TCP
         Try
             If Not BillBookVariable.bGlobalInProgress Then
                 UpdateAssociatedCheckState()
-                UpdateThirdPartyState(CreditRadioButton.Checked, 0)
+                UpdateThirdPartyState(RB_Credit.Checked, 0)
             End If
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.Lookup(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)

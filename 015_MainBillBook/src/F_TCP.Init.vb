@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (CreditRadioButton/chkCredit/cb_Sens_Credit ...), which point at
+' controls under other names (OccurrenceCountUpDown/OccurrenceNumericUpDown ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -37,36 +37,6 @@ Partial Class F_TCP
     Friend ReadOnly Property OccurrenceCountUpDown As System.Windows.Forms.NumericUpDown
         Get
             Return Me.NUD_Number
-        End Get
-    End Property
-    Friend ReadOnly Property CreditRadioButton As System.Windows.Forms.RadioButton
-        Get
-            Return Me.RB_Credit
-        End Get
-    End Property
-    Friend ReadOnly Property chkCredit As System.Windows.Forms.RadioButton
-        Get
-            Return Me.RB_Credit
-        End Get
-    End Property
-    Friend ReadOnly Property cb_Sens_Credit As System.Windows.Forms.RadioButton
-        Get
-            Return Me.RB_Credit
-        End Get
-    End Property
-    Friend ReadOnly Property DebitRadioButton As System.Windows.Forms.RadioButton
-        Get
-            Return Me.RB_Debit
-        End Get
-    End Property
-    Friend ReadOnly Property chkDebit As System.Windows.Forms.RadioButton
-        Get
-            Return Me.RB_Debit
-        End Get
-    End Property
-    Friend ReadOnly Property cb_Sens_Debit As System.Windows.Forms.RadioButton
-        Get
-            Return Me.RB_Debit
         End Get
     End Property
     Friend ReadOnly Property ValidateButton As System.Windows.Forms.Button

@@ -19,7 +19,7 @@ Partial Public Class F_TCP
             Run_SubStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "WinOffice.dll"), "GESF_Office", "FormClosing_KO", New Object() {oRM.GetString("msgOffice02"), True})
 
             ' Kind, period and type must be chosen, a begin date set and the amount non-zero. The
-            ' amount's sign is applied later from chkCredit.
+            ' amount's sign is applied later from RB_Credit.
             If CB_Account.SelectedIndex < 0 _
             OrElse CB_Kind.SelectedIndex < 0 _
             OrElse CB_KindTC.SelectedIndex < 0 _
@@ -210,10 +210,10 @@ Partial Public Class F_TCP
                             System.Windows.Forms.Application.DoEvents()
 
                             Dim decValueTCP As Decimal
-                            ' The sign comes only from chkCredit, never from the number box. For
+                            ' The sign comes only from RB_Credit, never from the number box. For
                             ' example, 25.50 is stored as -25.50 for a debit and 25.50 for a
                             ' credit.
-                            If Not chkCredit.Checked Then
+                            If Not RB_Credit.Checked Then
                                 decValueTCP = -(Math.Abs(NUD_Amount.Value))
                             Else
                                 decValueTCP = Math.Abs(NUD_Amount.Value)
@@ -297,10 +297,10 @@ Partial Public Class F_TCP
                                 ' third-party ids at 0.
                                 If Not strThirdParty = String.Empty Then
                                     'Si tiers - Ajout si necessaire
-                                    If CtrlAdd_ThirdParty(_accountHolder.iIdAccount, strThirdParty, chkCredit.Checked, iIdThirdPartyNew) _
+                                    If CtrlAdd_ThirdParty(_accountHolder.iIdAccount, strThirdParty, RB_Credit.Checked, iIdThirdPartyNew) _
                                             AndAlso eFormType <> FormType.Modification Then
                                         'Remplissage de la combo via cette fonction qui gere egalement les filles
-                                        Get_ThirdPartyCombo(CB_CB, strSQLTableTreeViewTiersID, _accountHolder.iIdAccount, chkCredit.Checked, False, iIdThirdPartyNew, bGlobalInProgress)
+                                        Get_ThirdPartyCombo(CB_CB, strSQLTableTreeViewTiersID, _accountHolder.iIdAccount, RB_Credit.Checked, False, iIdThirdPartyNew, bGlobalInProgress)
                                         CB_CB.AutoCompleteSource = AutoCompleteSource.ListItems
                                     End If
 
@@ -312,7 +312,7 @@ Partial Public Class F_TCP
                                         ' A mirrored Titre entry gets the same third-party name in
                                         ' the associated account. Its id goes to the copy and to
                                         ' its address rows.
-                                        CtrlAdd_ThirdParty(_accountHolder.iIdCurrentAssociated, strThirdParty, chkCredit.Checked, iIdThirdPartySaveAssociated)
+                                        CtrlAdd_ThirdParty(_accountHolder.iIdCurrentAssociated, strThirdParty, RB_Credit.Checked, iIdThirdPartySaveAssociated)
                                     End If
 
                                     'Ajout Tiers dans le compte recipro si saisie tiers modifiee
@@ -324,7 +324,7 @@ Partial Public Class F_TCP
                                         ' opposite credit flag. That id is written to the linked
                                         ' row later.
                                         Dim oCBToCreditAdd As AccountHolder = Get_AccountFromIdTransaction(_periodicTransaction.iIdLinkTransaction, TCorTCPorTSO.TCP, True)
-                                        CtrlAdd_ThirdParty(oCBToCreditAdd.iIdAccount, _accountHolder.stNameDecrypted, Not chkCredit.Checked,
+                                        CtrlAdd_ThirdParty(oCBToCreditAdd.iIdAccount, _accountHolder.stNameDecrypted, Not RB_Credit.Checked,
                                                            iIdThirdPartySaveRecipro)
                                     End If
                                 End If
@@ -776,7 +776,7 @@ Partial Public Class F_TCP
                                                 'Pour la categorie parent
                                                 Dim iCatParent As Integer = Get_SubCategoryData(TV_Category, _periodicTransaction.iIdCategory).iCategory
                                                 Dim stTypeOp As String
-                                                If Not chkCredit.Checked Then
+                                                If Not RB_Credit.Checked Then
                                                     stTypeOp = oRM.GetString("msgNewCategoryInfItemDebit")
                                                 Else
                                                     stTypeOp = oRM.GetString("msgNewCategoryInfItemCredit")
@@ -796,7 +796,7 @@ Partial Public Class F_TCP
                                                 'Mise a jour des informations si transaction enregistrees
                                                 Label16.Text = stTypeOp & SpaceEx(2) & CB_Account.Text _
                                                     & SpaceEx(2) & oRM.GetString("msgNewCategoryInfItemInfTotal") & SpaceEx(1) _
-                                                    & FormatNumber_Transaction(If(Not chkCredit.Checked, Math.Abs(NUD_Amount.Value), -Math.Abs(NUD_Amount.Value)), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, True, False) _
+                                                    & FormatNumber_Transaction(If(Not RB_Credit.Checked, Math.Abs(NUD_Amount.Value), -Math.Abs(NUD_Amount.Value)), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, True, False) _
                                                     & SpaceEx(1) & _accountHolder.stCurrency _
                                                     & SpaceEx(2) & oRM.GetString("msgNewCategoryNb") & SpaceEx(2) & CB_Kind.Text _
                                                     & System.Environment.NewLine & oRM.GetString("msgNewCategoryInfSupp") & strSQLInfoSeparatorPoint & strThirdParty _
@@ -814,8 +814,8 @@ Partial Public Class F_TCP
                                                 ' and the credit/debit choice is unlocked.
                                                 If eFormType = FormType.Duplicate Then
                                                     eFormType = FormType.Add
-                                                    chkCredit.Enabled = True
-                                                    chkDebit.Enabled = True
+                                                    RB_Credit.Enabled = True
+                                                    RB_Debit.Enabled = True
                                                 End If
 
                                                 NUD_Amount.Value = 0
@@ -843,7 +843,7 @@ Partial Public Class F_TCP
                                                 ' CBautomaticThirdParty.Tag must hold a Boolean or
                                                 ' Nothing; CBool of Nothing is False. Categories are
                                                 ' reloaded when the credit choice differs from it.
-                                                If chkCredit.Checked <> CBool(CBautomaticThirdParty.Tag) Then
+                                                If RB_Credit.Checked <> CBool(CBautomaticThirdParty.Tag) Then
                                                     ConfirmReloadCategories(Nothing, Nothing)
                                                 End If
 

@@ -123,7 +123,7 @@ Partial Public Class F_TCP
 
             ' The markers list is handed to the editor itself, not a copy of it, so anything the
             ' editor does to it is what the form keeps.
-            oTCPA.Open(_accountHolder, _periodicTransaction, cb_Sens_Credit.Checked,
+            oTCPA.Open(_accountHolder, _periodicTransaction, RB_Credit.Checked,
                        CType(CB_Kind.SelectedValue, TCPType),
                        _markers)
 
@@ -164,7 +164,7 @@ Partial Public Class F_TCP
                 ' il faut trouver la bonne catégorie, et sous catégorie
                 ' ------------------------------------------------------------------------
                 Get_LastCategoryForThirdParty(_accountHolder.iIdAccount,
-                                              cb_Sens_Credit.Checked,
+                                              RB_Credit.Checked,
                                               CInt(CB_CB.SelectedValue),
                                               iIdCat, iIdSub, oTypeCat, iKind, 0)
 
@@ -174,7 +174,7 @@ Partial Public Class F_TCP
                     bGlobalInProgress = True
                     CB_KindTC.SelectedValue = oTypeCat
                     bGlobalInProgress = False
-                    UpdateThirdPartyState(cb_Sens_Credit.Checked, iKind)
+                    UpdateThirdPartyState(RB_Credit.Checked, iKind)
                 End If
 
                 If iIdCat > 0 AndAlso iIdSub > 0 Then
@@ -231,14 +231,14 @@ Partial Public Class F_TCP
                     ' il faut trouver la bonne catégorie, et sous catégorie
                     ' ------------------------------------------------------------------------
                     Get_LastCategoryForThirdParty(_accountHolder.iIdAccount,
-                                                  cb_Sens_Credit.Checked,
+                                                  RB_Credit.Checked,
                                                   0, iIdCat, iIdSub, oTypeCat, iKind, 0)
                     ' ------------------------------------------------------------------------
                     If CInt(CB_KindTC.SelectedValue) = 0 Then
                         bGlobalInProgress = True
                         CB_KindTC.SelectedValue = oTypeCat
                         bGlobalInProgress = False
-                        UpdateThirdPartyState(cb_Sens_Credit.Checked, iKind)
+                        UpdateThirdPartyState(RB_Credit.Checked, iKind)
                     End If
                     ' ------------------------------------------------------------------------
                     If iIdCat > 0 AndAlso iIdSub > 0 Then
@@ -312,7 +312,7 @@ Partial Public Class F_TCP
                 oCat = CType(_oNewTNS.Tag, Category)
 
                 ' Changement de ID_Type
-                If oCat.Kind <> CBool(cb_Sens_Debit.Tag) Then
+                If oCat.Kind <> CBool(RB_Debit.Tag) Then
                     ConfirmReloadCategories(Nothing, Nothing)
                 End If
                 ' --------------------------------------------------------------------------------------------
