@@ -9,7 +9,6 @@ Partial Public Class F_TCP
     Friend WithEvents AddDeleteButton As System.Windows.Forms.Button
     Friend WithEvents BtnCatSwap As System.Windows.Forms.Button
     Friend WithEvents CategorySortAscMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents NudNumber As System.Windows.Forms.NumericUpDown
     Friend WithEvents BtnMaturityAmount As System.Windows.Forms.Button
     Friend WithEvents DateLabel As System.Windows.Forms.Label
     Friend WithEvents LblSelectedCategoryInput As System.Windows.Forms.Label
@@ -57,7 +56,7 @@ Partial Public Class F_TCP
             DTP_DateEnd.Checked = False
             Label6.Enabled = False
             DTP_DateEnd.Enabled = False
-            NudNumber.Enabled = False
+            NUD_Number.Enabled = False
             BtnMaturityAmount.Enabled = False
             BillBookVariable.bGlobalInProgress = False
 
@@ -188,14 +187,14 @@ Partial Public Class F_TCP
             If _periodicTransaction.dDateEnd = Nothing Then
                 DTP_DateEnd.Value = Date.Today
                 DTP_DateEnd.Checked = False
-                NudNumber.Enabled = False
+                NUD_Number.Enabled = False
             Else
                 DTP_DateEnd.Value = _periodicTransaction.dDateEnd
                 DTP_DateEnd.Checked = True
                 ' The count is derived from the stored dates and the period kind rather than
                 ' stored. The day before the start is passed as the reference date.
-                NudNumber.Value = Get_TCPNbFromDateRefToDateEnd(_periodicTransaction.dDateBegin, _periodicTransaction.dDateEnd, _periodicTransaction.dDateBegin.AddDays(-1), _periodicTransaction.Kind)
-                NudNumber.Enabled = True
+                NUD_Number.Value = Get_TCPNbFromDateRefToDateEnd(_periodicTransaction.dDateBegin, _periodicTransaction.dDateEnd, _periodicTransaction.dDateBegin.AddDays(-1), _periodicTransaction.Kind)
+                NUD_Number.Enabled = True
             End If
             BillBookVariable.bGlobalInProgress = False
 

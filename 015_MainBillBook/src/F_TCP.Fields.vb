@@ -357,10 +357,10 @@ Partial Public Class F_TCP
                 ' and the frequency in CB_Kind. An unchecked end date only disables the count
                 ' box.
                 If DTP_DateEnd.Checked Then
-                    OccurrenceCountUpDown.Value = BddMod.Get_TCPNbFromDateRefToDateEnd(DTP_DateBegin.Value.Date, DTP_DateEnd.Value.Date, DTP_DateBegin.Value.Date.AddDays(-1), CType(CB_Kind.SelectedValue, TCPType))
-                    OccurrenceCountUpDown.Enabled = True
+                    NUD_Number.Value = BddMod.Get_TCPNbFromDateRefToDateEnd(DTP_DateBegin.Value.Date, DTP_DateEnd.Value.Date, DTP_DateBegin.Value.Date.AddDays(-1), CType(CB_Kind.SelectedValue, TCPType))
+                    NUD_Number.Enabled = True
                 Else
-                    OccurrenceCountUpDown.Enabled = False
+                    NUD_Number.Enabled = False
                 End If
                 ' The maturity-amount button is disabled for modified transfers and card debits,
                 ' and for new card entries linked to the current account.
@@ -417,11 +417,11 @@ Partial Public Class F_TCP
                 If DTP_DateEnd.Checked Then
                     ' The same count calculation as OnDateRangeChanged. Without an end date the
                     ' count is 0.
-                    OccurrenceCountUpDown.Value = BddMod.Get_TCPNbFromDateRefToDateEnd(DTP_DateBegin.Value.Date, DTP_DateEnd.Value.Date, DTP_DateBegin.Value.Date.AddDays(-1), CType(CB_Kind.SelectedValue, TCPType))
-                    OccurrenceCountUpDown.Enabled = True
+                    NUD_Number.Value = BddMod.Get_TCPNbFromDateRefToDateEnd(DTP_DateBegin.Value.Date, DTP_DateEnd.Value.Date, DTP_DateBegin.Value.Date.AddDays(-1), CType(CB_Kind.SelectedValue, TCPType))
+                    NUD_Number.Enabled = True
                 Else
-                    OccurrenceCountUpDown.Value = 0
-                    OccurrenceCountUpDown.Enabled = False
+                    NUD_Number.Value = 0
+                    NUD_Number.Enabled = False
                 End If
                 BillBookVariable.bGlobalInProgress = False
             End If
@@ -439,14 +439,14 @@ Partial Public Class F_TCP
                 ' Setting the end-date picker here raises its change handlers. The flag stops them
                 ' from recomputing the count and feeding it back into this handler.
                 BillBookVariable.bGlobalInProgress = True
-                If OccurrenceCountUpDown.Value > 0 Then
+                If NUD_Number.Value > 0 Then
                     DTP_DateEnd.Checked = True
                     Dim endDate As DateTime = DTP_DateBegin.Value.Date
                     Dim i As Integer
                     ' The start date is the first occurrence, so only count minus one steps are
                     ' taken. A count of 3 takes two steps from the start date, and a count of 1
                     ' takes none, leaving the end date equal to the start date.
-                    For i = 1 To CInt(OccurrenceCountUpDown.Value) - 1
+                    For i = 1 To CInt(NUD_Number.Value) - 1
                         BddMod.UpdateTransactionPeriodicCalculDate(CType(CB_Kind.SelectedValue, TCPType), DTP_DateBegin.Value.Date, endDate, endDate)
                     Next
                     DTP_DateEnd.Value = endDate
@@ -454,7 +454,7 @@ Partial Public Class F_TCP
                     ' Zero means no end date. The count box is disabled and the end date
                     ' unchecked, so UpdateOccurrenceCount will show 0 until an end date is checked
                     ' again.
-                    OccurrenceCountUpDown.Enabled = False
+                    NUD_Number.Enabled = False
                     DTP_DateEnd.Checked = False
                 End If
                 BillBookVariable.bGlobalInProgress = False
@@ -470,7 +470,7 @@ Partial Public Class F_TCP
     End Sub
 
     Private Sub OnCountEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        BddMod.NUD_Select(OccurrenceCountUpDown, FormType.Add)
+        BddMod.NUD_Select(NUD_Number, FormType.Add)
     End Sub
 
     Private Sub OnAmountFormat(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -43,9 +43,9 @@ Partial Public Class F_TCP
                 AddHandler DTP_DateEnd.KeyPress, AddressOf OnNumberKeyPress
                 AddHandler DTP_DateEnd.ValueChanged, AddressOf OnDateEndChanged
 
-                AddHandler OccurrenceNumericUpDown.ValueChanged, AddressOf OnOccurrenceCountChanged
-                AddHandler OccurrenceNumericUpDown.KeyDown, AddressOf OnOccurrenceKeyDown
-                AddHandler OccurrenceNumericUpDown.Enter, AddressOf OnCountEnter
+                AddHandler NUD_Number.ValueChanged, AddressOf OnOccurrenceCountChanged
+                AddHandler NUD_Number.KeyDown, AddressOf OnOccurrenceKeyDown
+                AddHandler NUD_Number.Enter, AddressOf OnCountEnter
 
                 AddHandler NUD_Amount.ValueChanged, AddressOf OnAmountFormat
                 AddHandler NUD_Amount.KeyPress, AddressOf OnAmountKeyPress

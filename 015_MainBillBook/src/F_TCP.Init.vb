@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (OccurrenceCountUpDown/OccurrenceNumericUpDown ...), which point at
+' controls under other names (GetMaturityAmountButton, ToolStripButton1..9 ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -29,16 +29,6 @@ Partial Class F_TCP
     Friend WithEvents txt_PrivateCustomer As System.Windows.Forms.TextBox
     Friend WithEvents CategoryHost As System.Windows.Forms.Panel
 
-    Friend ReadOnly Property OccurrenceNumericUpDown As System.Windows.Forms.NumericUpDown
-        Get
-            Return Me.NUD_Number
-        End Get
-    End Property
-    Friend ReadOnly Property OccurrenceCountUpDown As System.Windows.Forms.NumericUpDown
-        Get
-            Return Me.NUD_Number
-        End Get
-    End Property
     Friend ReadOnly Property ValidateButton As System.Windows.Forms.Button
         Get
             Return Me.OK
@@ -586,7 +576,6 @@ Partial Class F_TCP
         Me.AddDeleteButton = Me.Btn_ADDelete
         Me.BtnCatSwap = Me.Btn_CatSwap
         Me.CategorySortAscMenuItem = Me.TSMI_CategorySortAsc
-        Me.NudNumber = Me.NUD_Number
         Me.BtnMaturityAmount = Me.Btn_MaturityAmount
         Me.DateLabel = Me.L_Date
         Me.LblSelectedCategoryInput = Me.L_SelectedCategoryInput
