@@ -6,13 +6,6 @@ Imports GesFineMsg.Msg
 Partial Public Class F_TCP
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents AddDeleteButton As System.Windows.Forms.Button
-    Friend WithEvents BtnCatSwap As System.Windows.Forms.Button
-    Friend WithEvents CategorySortAscMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents BtnMaturityAmount As System.Windows.Forms.Button
-    Friend WithEvents DateLabel As System.Windows.Forms.Label
-    Friend WithEvents LblSelectedCategoryInput As System.Windows.Forms.Label
-
     ''' <summary>
     ''' Opens the dialog for a new recurring transaction. The ByRef argument is only replaced after
     ''' the dialog closes; if loading throws, the caller keeps what it passed in.
@@ -57,7 +50,7 @@ Partial Public Class F_TCP
             Label6.Enabled = False
             DTP_DateEnd.Enabled = False
             NUD_Number.Enabled = False
-            BtnMaturityAmount.Enabled = False
+            Btn_MaturityAmount.Enabled = False
             BillBookVariable.bGlobalInProgress = False
 
             Btn_LinkOpen.Visible = False
@@ -359,11 +352,11 @@ Partial Public Class F_TCP
                 CB_CB.Enabled = False
                 Btn_ADExist.Enabled = False
                 Btn_CategoryEdit.Enabled = False
-                AddDeleteButton.Enabled = False
+                Btn_ADDelete.Enabled = False
             End If
 
             If _periodicTransaction.IdKind = TCLinkType.NewTC_ModeA OrElse _periodicTransaction.IdKind = TCLinkType.ModifyTC_WithNewValue Then
-                BtnMaturityAmount.Enabled = False
+                Btn_MaturityAmount.Enabled = False
             End If
 
             ' An account not associated with the current holder makes categories and markers
@@ -372,7 +365,7 @@ Partial Public Class F_TCP
                 CB_CB.Enabled = False
                 Btn_ADExist.Enabled = False
                 Btn_CategoryEdit.Enabled = False
-                AddDeleteButton.Enabled = False
+                Btn_ADDelete.Enabled = False
                 TV_Marker.Enabled = False
                 ToolStrip2.Enabled = False
             End If
@@ -398,7 +391,7 @@ Partial Public Class F_TCP
             Else
                 Me.ControlBox = False
                 Cancel.Enabled = False
-                FirstInputControl.Select()
+                CB_Account.Select()
             End If
             Me.TopMost = True
             Me.ShowDialog()

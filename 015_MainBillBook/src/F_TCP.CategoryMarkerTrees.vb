@@ -17,9 +17,9 @@ Partial Public Class F_TCP
             _categories.Clear()
             ' Reads tmpNode.Parent, so the node must have a parent; RemoveSelectedCategory passes
             ' only level-2 nodes.
-            GetSelectedCategoryLabel().Text = tmpNode.Parent.Text + GesFineBdd.BddMod.SpaceEx(1) + StringTable.GetString(-1841036892) + GesFineBdd.BddMod.SpaceEx(1) + tmpNode.Text
+            L_SelectedCategory.Text = tmpNode.Parent.Text + GesFineBdd.BddMod.SpaceEx(1) + StringTable.GetString(-1841036892) + GesFineBdd.BddMod.SpaceEx(1) + tmpNode.Text
             ' An empty string removes any tooltip left on the label.
-            _toolTip.SetToolTip(GetSelectedCategoryLabel(), String.Empty)
+            _toolTip.SetToolTip(L_SelectedCategory, String.Empty)
         Catch Exc As Exception
             ' Each handler shows the message and stack trace in a dialog; the exception is not
             ' passed on.
@@ -33,9 +33,9 @@ Partial Public Class F_TCP
             ' Nothing into False.
             Dim bShowRevenue As Boolean = GesFineBdd.BddMod.Get_BooleanReverse(CBool(BTN_TV_Category.Tag))
             If bShowRevenue Then
-                GetSelectedCategoryLabel().ForeColor = GesFineBdd.GesFineColor.ColorTextCredit
+                L_SelectedCategory.ForeColor = GesFineBdd.GesFineColor.ColorTextCredit
             Else
-                GetSelectedCategoryLabel().ForeColor = GesFineBdd.GesFineColor.ColorTextDebit
+                L_SelectedCategory.ForeColor = GesFineBdd.GesFineColor.ColorTextDebit
             End If
             ' Stored back so the next toggle and the reloads in other handlers use the same mode.
             BTN_TV_Category.Tag = bShowRevenue
@@ -176,7 +176,7 @@ Partial Public Class F_TCP
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub EditCategoryClick(ByVal sender As Object, ByVal e As EventArgs)
-        BddMod.TVCategoryModifyEnter(TV_Category, GetSelectedCategoryLabel(), _periodicTransaction.iIdCategory)
+        BddMod.TVCategoryModifyEnter(TV_Category, L_SelectedCategory, _periodicTransaction.iIdCategory)
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub MoveCategoryUpClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -196,7 +196,7 @@ Partial Public Class F_TCP
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub EditCategoryMenuClick(ByVal sender As Object, ByVal e As EventArgs)
-        BddMod.TVCategoryModifyEnter(TV_Category, GetSelectedCategoryLabel(), _periodicTransaction.iIdCategory)
+        BddMod.TVCategoryModifyEnter(TV_Category, L_SelectedCategory, _periodicTransaction.iIdCategory)
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub CollapseTreeMenuClick(ByVal sender As Object, ByVal e As EventArgs)

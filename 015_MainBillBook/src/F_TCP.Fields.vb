@@ -62,9 +62,9 @@ Partial Public Class F_TCP
                 CB_AccountAssociated.ForeColor = GesFineColor.ColorTextCredit
             End If
             If Not isCategoryCredit Then
-                GetSelectedCategoryLabel.ForeColor = GesFineColor.ColorTextDebit
+                L_SelectedCategory.ForeColor = GesFineColor.ColorTextDebit
             Else
-                GetSelectedCategoryLabel.ForeColor = GesFineColor.ColorTextCredit
+                L_SelectedCategory.ForeColor = GesFineColor.ColorTextCredit
             End If
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.Lookup(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -175,13 +175,13 @@ Partial Public Class F_TCP
                     ' flag keeps the box's change handler quiet.
                     Case 1, 3, 4, 10, 11, 12, 14
                         CB_AccountAssociated.Checked = True
-                        GetMaturityAmountButton.Enabled = False
+                        Btn_MaturityAmount.Enabled = False
                     Case 2, 5, 13
                         CB_AccountAssociated.Checked = False
-                        GetMaturityAmountButton.Enabled = True
+                        Btn_MaturityAmount.Enabled = True
                     Case Else
                         CB_AccountAssociated.Checked = False
-                        GetMaturityAmountButton.Enabled = True
+                        Btn_MaturityAmount.Enabled = True
                 End Select
                 BillBookVariable.bGlobalInProgress = False
             End If
@@ -200,9 +200,9 @@ Partial Public Class F_TCP
                 ' accounts with a linked current account.
                 If eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
                     If CB_AccountAssociated.Checked Then
-                        GetMaturityAmountButton.Enabled = False
+                        Btn_MaturityAmount.Enabled = False
                     Else
-                        GetMaturityAmountButton.Enabled = True
+                        Btn_MaturityAmount.Enabled = True
                     End If
                 End If
             End If
@@ -365,9 +365,9 @@ Partial Public Class F_TCP
                 ' The maturity-amount button is disabled for modified transfers and card debits,
                 ' and for new card entries linked to the current account.
                 If (eFormType = FormType.Modification AndAlso (_periodicTransaction.IdKind = TCLinkType.Transfer OrElse _periodicTransaction.IdKind = TCLinkType.CardDebit)) OrElse (eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso CB_AccountAssociated.Checked) Then
-                    GetMaturityAmountButton.Enabled = False
+                    Btn_MaturityAmount.Enabled = False
                 Else
-                    GetMaturityAmountButton.Enabled = True
+                    Btn_MaturityAmount.Enabled = True
                 End If
                 BillBookVariable.bGlobalInProgress = False
             End If

@@ -30,7 +30,7 @@ Partial Public Class F_TCP
             frm.CB_Kind.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.CB_WorkingDay.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.CB_CB.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.GetSelectedCategoryLabel.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.L_SelectedCategory.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.Label10.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.DTP_DateBegin.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Label6.Anchor = AnchorStyles.Top Or AnchorStyles.Right
@@ -39,9 +39,9 @@ Partial Public Class F_TCP
             frm.CB_AccountAssociated.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.NUD_Amount.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Label4.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.GetMaturityAmountButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_MaturityAmount.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Btn_ADExist.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.GetAddDeleteButton.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.Btn_ADDelete.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.txt_PrivateCustomer.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.bar_Marker_AddSkill.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Btn_Repart.Anchor = AnchorStyles.Top Or AnchorStyles.Right
@@ -70,7 +70,7 @@ Partial Public Class F_TCP
             frm.NUD_Amount.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.Label4.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.CB_CB.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.GetSelectedCategoryLabel.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.L_SelectedCategory.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             ' One point below the main font. A main font of size 1 or less makes this size zero or
             ' negative, the Font constructor throws, and the function returns False.
             frm.Label16.Font = New Font(BddMod.oFontMain.Name, (BddMod.oFontMain.Size - 1), BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Regular))
@@ -78,7 +78,7 @@ Partial Public Class F_TCP
             ' Images are looked up by key, and a key missing from the list yields Nothing, so the
             ' button shows no image. Several controls share one key.
             frm.Btn_ADExist.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025387))
-            frm.GetAddDeleteButton.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841034313))
+            frm.Btn_ADDelete.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841034313))
             frm.bar_Marker_AddSkill.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025359))
             frm.Btn_Repart.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841025331))
             frm.Btn_LinkDelete.Image = BddMod.oIcon.ImageList_generic.Images(StringTable.ao(-1841034313))

@@ -21,7 +21,7 @@ Partial Public Class F_TCP
                 AddHandler Me.FormClosing, AddressOf HandleFormClosing
                 AddHandler Me.FormClosed, AddressOf HandleFormClosed
 
-                AddHandler ValidateButton.Click, AddressOf SaveTransaction
+                AddHandler OK.Click, AddressOf SaveTransaction
                 AddHandler Cancel.Click, AddressOf HandleCloseClick
 
                 AddHandler ExpandTreeCheckBox.CheckedChanged, AddressOf OnExpandTreeChecked
@@ -52,22 +52,22 @@ Partial Public Class F_TCP
                 AddHandler NUD_Amount.KeyDown, AddressOf OnAmountKeyDown
                 AddHandler NUD_Amount.Enter, AddressOf OnAccountEnter
 
-                AddHandler GetMaturityAmountButton.Click, AddressOf OpenTcpEditor
+                AddHandler Btn_MaturityAmount.Click, AddressOf OpenTcpEditor
 
                 AddHandler CB_CB.SelectedValueChanged, AddressOf LoadLastCategory
                 AddHandler CB_CB.KeyDown, AddressOf HandleEnterOrTabKey
                 AddHandler CB_CB.KeyPress, AddressOf CloseDropDownOnKeyPress
 
                 AddHandler Btn_ADExist.Click, AddressOf SelectAddressFromPlugin
-                AddHandler EditAddressButton.Click, AddressOf EditAddressDetails
-                AddHandler GetAddDeleteButton.Click, AddressOf ResetThirdPartyAddress
+                AddHandler Btn_ADDefine.Click, AddressOf EditAddressDetails
+                AddHandler Btn_ADDelete.Click, AddressOf ResetThirdPartyAddress
                 AddHandler Btn_LinkDef.Click, AddressOf OnBrowseDocumentClick
                 AddHandler Btn_LinkDelete.Click, AddressOf OnClearLinkClick
                 AddHandler Btn_LinkOpen.Click, AddressOf OnOpenLinkClick
                 AddHandler Btn_EventDef.Click, AddressOf OnAddEventClick
                 AddHandler Btn_EventDelete.Click, AddressOf OnDeleteEventClick
                 AddHandler Btn_Repart.Click, AddressOf OpenTransactionForm
-                AddHandler ReloadCategoriesButton.Click, AddressOf ConfirmReloadCategories
+                AddHandler Btn_CatSwap.Click, AddressOf ConfirmReloadCategories
 
 
                 AddHandler TV_Category.KeyPress, AddressOf FocusCategoryControl
@@ -148,7 +148,7 @@ Partial Public Class F_TCP
 
                     ' The same looked-up prefix comes before both button texts in every branch. It
                     ' is added as is, not passed through oRM.GetString.
-                    target.ValidateButton.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024499))
+                    target.OK.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024499))
                     target.Cancel.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024486))
                     target.Label17.Text = oRM.GetString(StringTable.Lookup(-1841024467))
                 Case FormType.Duplicate
@@ -160,7 +160,7 @@ Partial Public Class F_TCP
                         target.Text = oRM.GetString(StringTable.Lookup(-1841024392))
                     End If
 
-                    target.ValidateButton.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024598))
+                    target.OK.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024598))
                     target.Cancel.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024579))
                     ' Label17 is cleared while duplicating so that text left from a creation or
                     ' modification caption does not carry over.
@@ -177,7 +177,7 @@ Partial Public Class F_TCP
             target.Label3.Text = oRM.GetString(StringTable.Lookup(-1841032906))
             target.Label12.Text = oRM.GetString(StringTable.Lookup(-1841032710))
             target.CB_WorkingDay.Text = oRM.GetString(StringTable.Lookup(-1841024534))
-            target.GetDateLabel.Text = oRM.GetString(StringTable.Lookup(-1841024746))
+            target.L_Date.Text = oRM.GetString(StringTable.Lookup(-1841024746))
             target.Label10.Text = oRM.GetString(StringTable.Lookup(-1841033725))
 
             target.Label6.Text = oRM.GetString(StringTable.Lookup(-1841024730))
@@ -241,12 +241,12 @@ Partial Public Class F_TCP
 
             ' SetToolTip replaces any earlier text for that control. This lets repeated calls, for
             ' example after a change of form type, refresh the tooltips without stacking them.
-            _toolTip.SetToolTip(target.GetMaturityAmountButton, oRM.GetString(StringTable.Lookup(-1841025104)))
+            _toolTip.SetToolTip(target.Btn_MaturityAmount, oRM.GetString(StringTable.Lookup(-1841025104)))
             _toolTip.SetToolTip(target.Btn_ADExist, oRM.GetString(StringTable.Lookup(-1841025061)))
-            _toolTip.SetToolTip(target.GetAddDeleteButton, oRM.GetString(StringTable.Lookup(-1841025032)))
+            _toolTip.SetToolTip(target.Btn_ADDelete, oRM.GetString(StringTable.Lookup(-1841025032)))
 
 
-            _toolTip.SetToolTip(target.ReloadCategoriesButton, oRM.GetString(StringTable.Lookup(-1841025256)))
+            _toolTip.SetToolTip(target.Btn_CatSwap, oRM.GetString(StringTable.Lookup(-1841025256)))
             _toolTip.SetToolTip(target.Btn_Repart, oRM.GetString(StringTable.Lookup(-1841025223)))
 
             _toolTip.SetToolTip(target.Btn_LinkDelete, oRM.GetString(StringTable.Lookup(-1841025192)))

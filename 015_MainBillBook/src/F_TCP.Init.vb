@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (GetMaturityAmountButton, ToolStripButton1..9 ...), which point at
+' controls under other names (ToolStripButton1..9, ToolStripMenuItem1..14 ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -29,43 +29,6 @@ Partial Class F_TCP
     Friend WithEvents txt_PrivateCustomer As System.Windows.Forms.TextBox
     Friend WithEvents CategoryHost As System.Windows.Forms.Panel
 
-    Friend ReadOnly Property ValidateButton As System.Windows.Forms.Button
-        Get
-            Return Me.OK
-        End Get
-    End Property
-    Friend Function GetMaturityAmountButton() As System.Windows.Forms.Button
-        Return Me.Btn_MaturityAmount
-    End Function
-    Friend Function GetSelectedCategoryLabel() As System.Windows.Forms.Label
-        Return Me.L_SelectedCategory
-    End Function
-    Friend Function GetDateLabel() As System.Windows.Forms.Label
-        Return Me.L_Date
-    End Function
-    Friend Function GetAddDeleteButton() As System.Windows.Forms.Button
-        Return Me.Btn_ADDelete
-    End Function
-    Friend ReadOnly Property EditAddressButton As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_ADDefine
-        End Get
-    End Property
-    Friend ReadOnly Property btn_AddOrUpd_AddressIcon As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_ADDefine
-        End Get
-    End Property
-    Friend ReadOnly Property FirstInputControl As System.Windows.Forms.ComboBox
-        Get
-            Return Me.CB_Account
-        End Get
-    End Property
-    Friend ReadOnly Property ReloadCategoriesButton As System.Windows.Forms.Button
-        Get
-            Return Me.Btn_CatSwap
-        End Get
-    End Property
     Friend ReadOnly Property ToolStrip1 As System.Windows.Forms.ToolStrip
         Get
             Return Me.Tool_Category
@@ -573,12 +536,6 @@ Partial Class F_TCP
         Me.AcceptButton = Me.OK
         Me.CancelButton = Me.Cancel
         Me.ClientSize = New System.Drawing.Size(900, 560)
-        Me.AddDeleteButton = Me.Btn_ADDelete
-        Me.BtnCatSwap = Me.Btn_CatSwap
-        Me.CategorySortAscMenuItem = Me.TSMI_CategorySortAsc
-        Me.BtnMaturityAmount = Me.Btn_MaturityAmount
-        Me.DateLabel = Me.L_Date
-        Me.LblSelectedCategoryInput = Me.L_SelectedCategoryInput
         Me.Name = "F_TCP"
     End Sub
 

@@ -92,34 +92,34 @@ Partial Public Class F_TCP
             If _periodicTransaction.IdKind <> 2 Then
                 If _address.stNameDecrypted <> String.Empty Then
                     CB_CB.Enabled = False
-                    GetAddDeleteButton.Visible = True
-                    _toolTip.SetToolTip(btn_AddOrUpd_AddressIcon, oRM.GetString("TTTCP_Update_Address"))
-                    btn_AddOrUpd_AddressIcon.Image = oIcon.ImageList_generic.Images("EditLink.png")
+                    Btn_ADDelete.Visible = True
+                    _toolTip.SetToolTip(Btn_ADDefine, oRM.GetString("TTTCP_Update_Address"))
+                    Btn_ADDefine.Image = oIcon.ImageList_generic.Images("EditLink.png")
 
                     ' The edit button is enabled only when the linked address belongs to the
                     ' holder id returned by the TCA plugin.
                     Dim iIdHolderOwner As Integer = CInt(Run_FunctionStaticFromPlugin(System.IO.Path.Combine(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "TCA"), "TCA"), "TCA", "GetId_HolderOwner", Nothing))
                     If _address.iIdHolder = iIdHolderOwner Then
-                        btn_AddOrUpd_AddressIcon.Enabled = True
+                        Btn_ADDefine.Enabled = True
                     Else
-                        btn_AddOrUpd_AddressIcon.Enabled = False
+                        Btn_ADDefine.Enabled = False
                     End If
                 Else
                     ' The flag is raised only around the combo and delete-button changes. The
                     ' Catch clears it too, so an exception never leaves it set.
                     BillBookVariable.bGlobalInProgress = True
                     CB_CB.Enabled = True
-                    GetAddDeleteButton.Visible = False
+                    Btn_ADDelete.Visible = False
                     BillBookVariable.bGlobalInProgress = False
-                    _toolTip.SetToolTip(btn_AddOrUpd_AddressIcon, oRM.GetString("TTTCP_Add_Address"))
-                    btn_AddOrUpd_AddressIcon.Image = oIcon.ImageList_generic.Images("AddLink.png")
-                    btn_AddOrUpd_AddressIcon.Enabled = True
+                    _toolTip.SetToolTip(Btn_ADDefine, oRM.GetString("TTTCP_Add_Address"))
+                    Btn_ADDefine.Image = oIcon.ImageList_generic.Images("AddLink.png")
+                    Btn_ADDefine.Enabled = True
                     CB_CB.Select()
 
                 End If
             Else
-                btn_AddOrUpd_AddressIcon.Image = oIcon.ImageList_generic.Images("AddLink.png")
-                GetAddDeleteButton.Visible = False
+                Btn_ADDefine.Image = oIcon.ImageList_generic.Images("AddLink.png")
+                Btn_ADDelete.Visible = False
             End If
 
         Catch ex As Exception
@@ -476,8 +476,8 @@ Partial Public Class F_TCP
 
                         End If
                     Else
-                        GetSelectedCategoryLabel.Text = String.Empty
-                        _toolTip.SetToolTip(GetSelectedCategoryLabel, String.Empty)
+                        L_SelectedCategory.Text = String.Empty
+                        _toolTip.SetToolTip(L_SelectedCategory, String.Empty)
 
                     End If
 
@@ -514,7 +514,7 @@ Partial Public Class F_TCP
                         ' tooltip then describe the split instead.
                         _periodicTransaction.iIdCategory = 0
                         TV_Category.Nodes(0).Expand()
-                        GetSelectedCategoryLabel.Text = oRM.GetString("AllSubCategory")
+                        L_SelectedCategory.Text = oRM.GetString("AllSubCategory")
 
                         If chk_ChooseCategory.Checked Then
                             stType = "= TRUE"
@@ -523,7 +523,7 @@ Partial Public Class F_TCP
                         End If
 
                         tree_CAT = CType(CType(Get_Plugin("TCL", True), PluginUIInterface.IPlugin).ReturnControlOfItems(), Windows.Forms.TreeView)
-                        _toolTip.SetToolTip(GetSelectedCategoryLabel, Get_stCatRepartToolTipFromTCLabel(tree_CAT, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail " & stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
+                        _toolTip.SetToolTip(L_SelectedCategory, Get_stCatRepartToolTipFromTCLabel(tree_CAT, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail " & stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
                     End If
 
                 Case Is > 1
@@ -531,7 +531,7 @@ Partial Public Class F_TCP
                     ''3/ Il y a au minimum deux sous-catégories
                     _periodicTransaction.iIdCategory = 0
                     TV_Category.Nodes(0).Expand()
-                    GetSelectedCategoryLabel.Text = oRM.GetString("AllSubCategory")
+                    L_SelectedCategory.Text = oRM.GetString("AllSubCategory")
 
                     If chk_ChooseCategory.Checked Then
                         stType = "= TRUE"
@@ -540,7 +540,7 @@ Partial Public Class F_TCP
                     End If
 
                     tree_TCLabel = CType(CType(Get_Plugin("TCL", True), PluginUIInterface.IPlugin).ReturnControlOfItems(), Windows.Forms.TreeView)
-                    _toolTip.SetToolTip(GetSelectedCategoryLabel, Get_stCatRepartToolTipFromTCLabel(tree_TCLabel, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail " & stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
+                    _toolTip.SetToolTip(L_SelectedCategory, Get_stCatRepartToolTipFromTCLabel(tree_TCLabel, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail " & stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
 
             End Select
 
@@ -574,9 +574,9 @@ Partial Public Class F_TCP
 
             _categories.Clear()
 
-            GetSelectedCategoryLabel.Text = String.Empty
+            L_SelectedCategory.Text = String.Empty
 
-            _toolTip.SetToolTip(GetSelectedCategoryLabel, String.Empty)
+            _toolTip.SetToolTip(L_SelectedCategory, String.Empty)
 
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, "strError", MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -578,10 +578,10 @@ Partial Public Class F_TCP
                                                     Next
                                                 End If
                                                 ' Maturity amounts are saved only while
-                                                ' GetMaturityAmountButton is enabled, and only for
+                                                ' Btn_MaturityAmount is enabled, and only for
                                                 ' the holder row, never for the associated copy.
                                                 If _markers.Count > 0 _
-                                                AndAlso GetMaturityAmountButton.Enabled Then
+                                                AndAlso Btn_MaturityAmount.Enabled Then
                                                     For j As Integer = 0 To _markers.Count - 1
                                                         Dim oMaturityAmount As MaturityAmount = CType(_markers(j), MaturityAmount)
                                                         With oMaturityAmount

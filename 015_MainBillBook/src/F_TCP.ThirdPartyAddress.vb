@@ -100,9 +100,9 @@ Partial Public Class F_TCP
                 ' At least one scheduled row shows the validated icon, and none shows the
                 ' not-validated one.
                 If oDataSetMain.Tables(c_strMemoryTableTransactionPeriodicLIMITED).Rows.Count > 0 Then
-                    GetMaturityAmountButton.Image = oIcon.ImageList_generic.Images(c_int_Index_ImageValidate)
+                    Btn_MaturityAmount.Image = oIcon.ImageList_generic.Images(c_int_Index_ImageValidate)
                 Else
-                    GetMaturityAmountButton.Image = oIcon.ImageList_generic.Images(c_int_Index_ImageNoValidate)
+                    Btn_MaturityAmount.Image = oIcon.ImageList_generic.Images(c_int_Index_ImageNoValidate)
                 End If
             End If
         Catch ex As Exception
@@ -292,7 +292,7 @@ Partial Public Class F_TCP
                 ' --------------------------------------------------------------------------------------------
                 ' Ne serait ce qu'une seule, on demande
                 ' --------------------------------------------------------------------------------------------
-                If oMsg.ShowDialog(String.Format(oRM.GetString("TP_IsCatChange"), GetSelectedCategoryLabel.Text.ToUpper,
+                If oMsg.ShowDialog(String.Format(oRM.GetString("TP_IsCatChange"), L_SelectedCategory.Text.ToUpper,
                                                  String.Concat(_oNewTNS.Parent.Text.ToUpper, c_sep_ArrowSlash,
                                                                _oNewTNS.Text.ToUpper)),
                                                  oRM.GetString("FM_C_Message_TITLE"),
