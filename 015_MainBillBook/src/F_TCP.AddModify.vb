@@ -367,7 +367,7 @@ Partial Public Class F_TCP
                 Btn_CategoryEdit.Enabled = False
                 Btn_ADDelete.Enabled = False
                 TV_Marker.Enabled = False
-                ToolStrip2.Enabled = False
+                Tool_Marker.Enabled = False
             End If
             ' Only copy mode restores the last saved height. Other modes hide Label16 and use the
             ' base size.

@@ -76,33 +76,33 @@ Partial Public Class F_TCP
                 AddHandler TV_Category.NodeMouseClick, AddressOf SelectNodeOnRightClick
                 AddHandler TV_Category.MouseMove, AddressOf KeepTreeFocused
 
-                AddHandler ToolStrip1.MouseHover, AddressOf FocusFirstCategory
+                AddHandler Tool_Category.MouseHover, AddressOf FocusFirstCategory
 
-                AddHandler ToolStripButton3.Click, AddressOf AddCategoryClick
+                AddHandler Btn_CategoryAdd.Click, AddressOf AddCategoryClick
 
-                AddHandler AddSubCategoryToolStripButton.Click, AddressOf AddSubCategoryClick
-                AddHandler EditCategoryToolStripButton.Click, AddressOf EditCategoryClick
+                AddHandler Btn_CategorySubAdd.Click, AddressOf AddSubCategoryClick
+                AddHandler Btn_CategoryModify.Click, AddressOf EditCategoryClick
 
-                AddHandler ToolStripButton7.Click, AddressOf MoveCategoryUpClick
-                AddHandler ToolStripButton6.Click, AddressOf MoveCategoryDownClick
-                AddHandler ToolStripButton2.Click, AddressOf CollapseTreeClick
-                AddHandler ToolStripButton1.Click, AddressOf ExpandTreeClick
+                AddHandler Btn_CategoryUp.Click, AddressOf MoveCategoryUpClick
+                AddHandler Btn_CategoryDown.Click, AddressOf MoveCategoryDownClick
+                AddHandler Btn_CategoryCollapse.Click, AddressOf CollapseTreeClick
+                AddHandler Btn_CategoryExpand.Click, AddressOf ExpandTreeClick
 
-                AddHandler ToolStripMenuItem1.Click, AddressOf EditCategoryMenuClick
-                AddHandler ToolStripMenuItem2.Click, AddressOf CollapseTreeMenuClick
+                AddHandler TSMI_CategoryModify.Click, AddressOf EditCategoryMenuClick
+                AddHandler TSMI_CategoryCollapse.Click, AddressOf CollapseTreeMenuClick
 
-                AddHandler ToolStripMenuItem3.Click, AddressOf ExpandTreeMenuClick
-                AddHandler MoveFirstToolStripMenuItem.Click, AddressOf MoveCategoryFirstClick
-                AddHandler ToolStripMenuItem5.Click, AddressOf MoveCategoryUpMenuClick
-                AddHandler ToolStripMenuItem6.Click, AddressOf MoveCategoryDownMenuClick
+                AddHandler TSMI_CategoryExpand.Click, AddressOf ExpandTreeMenuClick
+                AddHandler TSMI_CategoryFirst.Click, AddressOf MoveCategoryFirstClick
+                AddHandler TSMI_CategoryUp.Click, AddressOf MoveCategoryUpMenuClick
+                AddHandler TSMI_CategoryDown.Click, AddressOf MoveCategoryDownMenuClick
 
-                AddHandler MoveLastToolStripMenuItem.Click, AddressOf MoveCategoryLastClick
+                AddHandler TSMI_CategoryLast.Click, AddressOf MoveCategoryLastClick
                 AddHandler PluginToolStripMenuItem.Click, AddressOf OpenPluginFormClick
 
-                AddHandler AddCategoryToolStripMenuItem.Click, AddressOf AddCategoryMenuClick
-                AddHandler ToolStripMenuItem9.Click, AddressOf AddSubCategoryMenuClick
-                AddHandler ToolStripMenuItem10.Click, AddressOf DeleteCategoryClick
-                AddHandler ToolStripMenuItem11.Click, AddressOf MergeCategoryClick
+                AddHandler TSMI_CategoryAdd.Click, AddressOf AddCategoryMenuClick
+                AddHandler TSMI_CategorySubAdd.Click, AddressOf AddSubCategoryMenuClick
+                AddHandler TSMI_CategoryDelete.Click, AddressOf DeleteCategoryClick
+                AddHandler TSMI_CategoryMerge.Click, AddressOf MergeCategoryClick
 
 
                 AddHandler TV_Marker.KeyPress, AddressOf TabOnEnterKey
@@ -111,14 +111,14 @@ Partial Public Class F_TCP
                 AddHandler TV_Marker.NodeMouseDoubleClick, AddressOf ToggleMarkerCheckOnClick
                 AddHandler TV_Marker.NodeMouseClick, AddressOf SelectMarkerNodeOnRightClick
 
-                AddHandler ToolStrip2.MouseHover, AddressOf FocusMarkerTree
+                AddHandler Tool_Marker.MouseHover, AddressOf FocusMarkerTree
 
-                AddHandler ToolStripButton8.Click, AddressOf AddMarkerClick
-                AddHandler ToolStripButton9.Click, AddressOf ModifyMarkerClick
-                AddHandler ToolStripMenuItem12.Click, AddressOf ModifyMarkerMenuClick
-                AddHandler ToolStripMenuItem13.Click, AddressOf AddMarkerMenuClick
-                AddHandler ToolStripMenuItem14.Click, AddressOf DeleteMarkerClick
-                AddHandler MergeMarkerToolStripMenuItem.Click, AddressOf MergeMarkerClick
+                AddHandler Btn_MarkerAdd.Click, AddressOf AddMarkerClick
+                AddHandler Btn_MarkerModify.Click, AddressOf ModifyMarkerClick
+                AddHandler TSMI_MarkerModify.Click, AddressOf ModifyMarkerMenuClick
+                AddHandler TSMI_MarkerAdd.Click, AddressOf AddMarkerMenuClick
+                AddHandler TSMI_MarkerDelete.Click, AddressOf DeleteMarkerClick
+                AddHandler TSMI_MarkerMerge.Click, AddressOf MergeMarkerClick
 
 
             End If
@@ -192,47 +192,47 @@ Partial Public Class F_TCP
             target.Label7.Text = oRM.GetString(StringTable.Lookup(-1841033568))
             target.HeaderLabel2.Text = oRM.GetString(StringTable.Lookup(-1841033606))
 
-            target.ToolStripButton3.Text = oRM.GetString(StringTable.Lookup(-1841024653))
+            target.Btn_CategoryAdd.Text = oRM.GetString(StringTable.Lookup(-1841024653))
 
 
-            target.AddSubCategoryToolStripButton.Text = oRM.GetString(StringTable.Lookup(-1841024892))
-            target.EditCategoryToolStripButton.Text = oRM.GetString(StringTable.Lookup(-1841024870))
+            target.Btn_CategorySubAdd.Text = oRM.GetString(StringTable.Lookup(-1841024892))
+            target.Btn_CategoryModify.Text = oRM.GetString(StringTable.Lookup(-1841024870))
 
-            target.ToolStripButton7.Text = oRM.GetString(StringTable.Lookup(-1841024848))
-            target.ToolStripButton6.Text = oRM.GetString(StringTable.Lookup(-1841024834))
+            target.Btn_CategoryUp.Text = oRM.GetString(StringTable.Lookup(-1841024848))
+            target.Btn_CategoryDown.Text = oRM.GetString(StringTable.Lookup(-1841024834))
 
-            target.ToolStripButton1.Text = oRM.GetString(StringTable.Lookup(-1841024818))
-            target.ToolStripButton2.Text = oRM.GetString(StringTable.Lookup(-1841024800))
+            target.Btn_CategoryExpand.Text = oRM.GetString(StringTable.Lookup(-1841024818))
+            target.Btn_CategoryCollapse.Text = oRM.GetString(StringTable.Lookup(-1841024800))
 
             ' Each context-menu item reuses the key of its matching toolbar button, so the two
             ' always show the same text. Change both together if one is renamed.
-            target.ToolStripMenuItem1.Text = oRM.GetString(StringTable.Lookup(-1841024870))
-            target.ToolStripMenuItem3.Text = oRM.GetString(StringTable.Lookup(-1841024818))
+            target.TSMI_CategoryModify.Text = oRM.GetString(StringTable.Lookup(-1841024870))
+            target.TSMI_CategoryExpand.Text = oRM.GetString(StringTable.Lookup(-1841024818))
 
-            target.ToolStripMenuItem2.Text = oRM.GetString(StringTable.Lookup(-1841024800))
-            target.MoveFirstToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841024780))
+            target.TSMI_CategoryCollapse.Text = oRM.GetString(StringTable.Lookup(-1841024800))
+            target.TSMI_CategoryFirst.Text = oRM.GetString(StringTable.Lookup(-1841024780))
 
-            target.ToolStripMenuItem5.Text = oRM.GetString(StringTable.Lookup(-1841024848))
-            target.ToolStripMenuItem6.Text = oRM.GetString(StringTable.Lookup(-1841024834))
+            target.TSMI_CategoryUp.Text = oRM.GetString(StringTable.Lookup(-1841024848))
+            target.TSMI_CategoryDown.Text = oRM.GetString(StringTable.Lookup(-1841024834))
 
-            target.MoveLastToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841025017))
+            target.TSMI_CategoryLast.Text = oRM.GetString(StringTable.Lookup(-1841025017))
             target.PluginToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841025001))
 
-            target.AddCategoryToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841024653))
-            target.ToolStripMenuItem9.Text = oRM.GetString(StringTable.Lookup(-1841024892))
-            target.ToolStripMenuItem10.Text = oRM.GetString(StringTable.Lookup(-1841024980))
-            target.ToolStripMenuItem11.Text = oRM.GetString(StringTable.Lookup(-1841024958))
+            target.TSMI_CategoryAdd.Text = oRM.GetString(StringTable.Lookup(-1841024653))
+            target.TSMI_CategorySubAdd.Text = oRM.GetString(StringTable.Lookup(-1841024892))
+            target.TSMI_CategoryDelete.Text = oRM.GetString(StringTable.Lookup(-1841024980))
+            target.TSMI_CategoryMerge.Text = oRM.GetString(StringTable.Lookup(-1841024958))
 
             target.Label15.Text = oRM.GetString(StringTable.Lookup(-1841024935))
-            target.ToolStripButton8.Text = oRM.GetString(StringTable.Lookup(-1841024924))
-            target.ToolStripButton9.Text = oRM.GetString(StringTable.Lookup(-1841024905))
-            ' The marker menu items reuse the texts of ToolStripButton9 and ToolStripButton8, in
+            target.Btn_MarkerAdd.Text = oRM.GetString(StringTable.Lookup(-1841024924))
+            target.Btn_MarkerModify.Text = oRM.GetString(StringTable.Lookup(-1841024905))
+            ' The marker menu items reuse the texts of Btn_MarkerModify and Btn_MarkerAdd, in
             ' swapped order, matching the handlers bound in BindEvents.
-            target.ToolStripMenuItem12.Text = oRM.GetString(StringTable.Lookup(-1841024905))
-            target.ToolStripMenuItem13.Text = oRM.GetString(StringTable.Lookup(-1841024924))
+            target.TSMI_MarkerModify.Text = oRM.GetString(StringTable.Lookup(-1841024905))
+            target.TSMI_MarkerAdd.Text = oRM.GetString(StringTable.Lookup(-1841024924))
 
-            target.ToolStripMenuItem14.Text = oRM.GetString(StringTable.Lookup(-1841025141))
-            target.MergeMarkerToolStripMenuItem.Text = oRM.GetString(StringTable.Lookup(-1841025121))
+            target.TSMI_MarkerDelete.Text = oRM.GetString(StringTable.Lookup(-1841025141))
+            target.TSMI_MarkerMerge.Text = oRM.GetString(StringTable.Lookup(-1841025121))
 
 
             ' Keeps a tooltip visible for 10000 ms, which is 10 seconds, while the pointer stays

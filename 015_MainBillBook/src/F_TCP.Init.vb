@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (ToolStripButton1..9, ToolStripMenuItem1..14 ...), which point at
+' controls under other names (Label2..17, SplitContainer2 ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -29,16 +29,6 @@ Partial Class F_TCP
     Friend WithEvents txt_PrivateCustomer As System.Windows.Forms.TextBox
     Friend WithEvents CategoryHost As System.Windows.Forms.Panel
 
-    Friend ReadOnly Property ToolStrip1 As System.Windows.Forms.ToolStrip
-        Get
-            Return Me.Tool_Category
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStrip2 As System.Windows.Forms.ToolStrip
-        Get
-            Return Me.Tool_Marker
-        End Get
-    End Property
     Friend ReadOnly Property SplitContainer2 As System.Windows.Forms.SplitContainer
         Get
             Return Me.SplitContainer3
@@ -47,151 +37,6 @@ Partial Class F_TCP
     Friend ReadOnly Property FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
         Get
             Return Me.FLP_Kind
-        End Get
-    End Property
-    Friend ReadOnly Property AddCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryAdd
-        End Get
-    End Property
-    Friend ReadOnly Property AddSubCategoryToolStripButton As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategorySubAdd
-        End Get
-    End Property
-    Friend ReadOnly Property EditCategoryToolStripButton As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategoryModify
-        End Get
-    End Property
-    Friend ReadOnly Property MergeMarkerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_MarkerMerge
-        End Get
-    End Property
-    Friend ReadOnly Property MoveFirstToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryFirst
-        End Get
-    End Property
-    Friend ReadOnly Property MoveLastToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryLast
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton1 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategoryExpand
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton2 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategoryCollapse
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton3 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategoryAdd
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton4 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategorySubAdd
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton5 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategoryModify
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton6 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategoryDown
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton7 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_CategoryUp
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton8 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_MarkerAdd
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripButton9 As System.Windows.Forms.ToolStripButton
-        Get
-            Return Me.Btn_MarkerModify
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryModify
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryCollapse
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryExpand
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryFirst
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryUp
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryDown
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryLast
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryAdd
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategorySubAdd
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryDelete
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem11 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_CategoryMerge
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem12 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_MarkerModify
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem13 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_MarkerAdd
-        End Get
-    End Property
-    Friend ReadOnly Property ToolStripMenuItem14 As System.Windows.Forms.ToolStripMenuItem
-        Get
-            Return Me.TSMI_MarkerDelete
         End Get
     End Property
     Friend ReadOnly Property Label2 As System.Windows.Forms.Label
