@@ -65,21 +65,20 @@ Partial Public Class BillBookForm
             AddHandler PrintRunMenuItem.Click, AddressOf Me.OnPrintClicked
             AddHandler GetDateMinComboBox.SelectedIndexChanged, AddressOf Me.OnDateRangeChanged
             AddHandler MaxDateComboBox.SelectedIndexChanged, AddressOf Me.ApplyMaxDateSelection
-            ' The picker is cast to Control for KeyPress and Validated and to DateTimePicker for
-            ' the date events. Each pair of lines handles the start picker and then the end
-            ' picker, and that pairing must match the one in Translate_F_BBM.
-            AddHandler CType(GetMinDatePicker, Control).KeyPress, AddressOf Me.TextBoxKeyPressEnterToTab
-            AddHandler CType(GetMaxDatePicker, Control).KeyPress, AddressOf Me.TextBoxKeyPressEnterToTabAlt
-            AddHandler CType(GetMinDatePicker, Control).Validated, AddressOf Me.ResetMinDateFilter
-            AddHandler CType(GetMaxDatePicker, Control).Validated, AddressOf Me.ResetMaxDateFilter
-            AddHandler CType(GetMinDatePicker, DateTimePicker).ValueChanged, AddressOf Me.OnMinDateValueChanged
-            AddHandler CType(GetMaxDatePicker, DateTimePicker).ValueChanged, AddressOf Me.OnMaxDateValueChanged
+            ' Each pair of lines handles the start picker and then the end picker, and that
+            ' pairing must match the one in Translate_F_BBM.
+            AddHandler GetMinDatePicker.KeyPress, AddressOf Me.TextBoxKeyPressEnterToTab
+            AddHandler GetMaxDatePicker.KeyPress, AddressOf Me.TextBoxKeyPressEnterToTabAlt
+            AddHandler GetMinDatePicker.Validated, AddressOf Me.ResetMinDateFilter
+            AddHandler GetMaxDatePicker.Validated, AddressOf Me.ResetMaxDateFilter
+            AddHandler GetMinDatePicker.ValueChanged, AddressOf Me.OnMinDateValueChanged
+            AddHandler GetMaxDatePicker.ValueChanged, AddressOf Me.OnMaxDateValueChanged
             ' DropDown and CloseUp are paired for each picker. Adding or removing one side without
             ' the other leaves the matching handler unbalanced.
-            AddHandler CType(GetMinDatePicker, DateTimePicker).DropDown, AddressOf Me.UnsubscribeMinDatePicker
-            AddHandler CType(GetMaxDatePicker, DateTimePicker).DropDown, AddressOf Me.UnsubscribeMaxDatePicker
-            AddHandler CType(GetMinDatePicker, DateTimePicker).CloseUp, AddressOf Me.SubscribeMinDatePicker
-            AddHandler CType(GetMaxDatePicker, DateTimePicker).CloseUp, AddressOf Me.SubscribeMaxDatePicker
+            AddHandler GetMinDatePicker.DropDown, AddressOf Me.UnsubscribeMinDatePicker
+            AddHandler GetMaxDatePicker.DropDown, AddressOf Me.UnsubscribeMaxDatePicker
+            AddHandler GetMinDatePicker.CloseUp, AddressOf Me.SubscribeMinDatePicker
+            AddHandler GetMaxDatePicker.CloseUp, AddressOf Me.SubscribeMaxDatePicker
             AddHandler GetKindComboBox.KeyDown, AddressOf Me.ComboBoxKeyEnterToTab
             AddHandler GetKindComboBox.SelectedIndexChanged, AddressOf Me.ApplySelectedHolderOnEnter
             AddHandler GetKindTcComboBox.KeyDown, AddressOf Me.ComboBoxKeyEnterToTabAlt
