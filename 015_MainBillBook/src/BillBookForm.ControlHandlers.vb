@@ -97,7 +97,7 @@ Partial Public Class BillBookForm
                 Dim asAccountHolder() As BddMod.AccountHolder = Nothing
                 Dim oCurrentAccount As BddMod.AccountHolder = Nothing
                 'récupération de la selection fait dans le contrôle de Affiliate
-                Dim iAffiliate As PluginUIInterface.IPlugin = CType(BddMod.Get_Plugin(Affiliate.form.sFin, True), PluginUIInterface.IPlugin)
+                Dim iAffiliate As PluginUIInterface.IPlugin = BddMod.Get_Plugin(Affiliate.form.sFin, True)
                 Dim sInfo As String = Nothing
                 asAccountHolder = CType(iAffiliate.ReturnCheckedItem(sInfo), BddMod.AccountHolder())
                 'si on a bien 1 compte
@@ -129,7 +129,7 @@ Partial Public Class BillBookForm
             Dim asAccountHolder() As BddMod.AccountHolder = Nothing
             Dim oCurrentAccount As BddMod.AccountHolder = Nothing
             'récupération de la selection fait dans le contrôle de Affiliate
-            Dim iAffiliate As PluginUIInterface.IPlugin = CType(BddMod.Get_Plugin(Affiliate.form.sFin, True), PluginUIInterface.IPlugin)
+            Dim iAffiliate As PluginUIInterface.IPlugin = BddMod.Get_Plugin(Affiliate.form.sFin, True)
             Dim sInfo As String = Nothing
             asAccountHolder = CType(iAffiliate.ReturnCheckedItem(sInfo), BddMod.AccountHolder())
             'si on a bien 1 compte
@@ -453,7 +453,7 @@ Partial Public Class BillBookForm
             Dim asAccountHolder() As BddMod.AccountHolder = Nothing
             Dim oCurrentAccount As BddMod.AccountHolder = Nothing
             'récupération de la selection fait dans le contrôle de Affiliate
-            Dim iAffiliate As PluginUIInterface.IPlugin = CType(BddMod.Get_Plugin(Affiliate.form.sFin, True), PluginUIInterface.IPlugin)
+            Dim iAffiliate As PluginUIInterface.IPlugin = BddMod.Get_Plugin(Affiliate.form.sFin, True)
             Dim sInfo As String = Nothing
             asAccountHolder = CType(iAffiliate.ReturnCheckedItem(sInfo), BddMod.AccountHolder())
             'si on a bien 1 compte
@@ -522,7 +522,7 @@ Partial Public Class BillBookForm
                 sName = PrintNameTextBox.Text.Trim
 
                 Dim sInfo As String = Nothing
-                Dim lAccount() As BddMod.AccountHolder = CType(CType(BddMod.Get_Plugin(Affiliate.form.sFin, True), PluginUIInterface.IPlugin).ReturnCheckedItem(sInfo), BddMod.AccountHolder())
+                Dim lAccount() As BddMod.AccountHolder = CType(BddMod.Get_Plugin(Affiliate.form.sFin, True).ReturnCheckedItem(sInfo), BddMod.AccountHolder())
                 If lAccount Is Nothing = False AndAlso lAccount.Length = 1 Then
                     ' The account name is added in front only when the untrimmed text doesn't
                     ' already start with it, so repeated prints don't double the prefix. For
@@ -558,7 +558,7 @@ Partial Public Class BillBookForm
                 'get name from textbox
                 sName = PrintNameTextBox.Text.Trim
                 Dim sInfo As String = Nothing
-                Dim lAccount() As BddMod.AccountHolder = CType(CType(BddMod.Get_Plugin(Affiliate.form.sFin, True), PluginUIInterface.IPlugin).ReturnCheckedItem(sInfo), BddMod.AccountHolder())
+                Dim lAccount() As BddMod.AccountHolder = CType(BddMod.Get_Plugin(Affiliate.form.sFin, True).ReturnCheckedItem(sInfo), BddMod.AccountHolder())
                 If lAccount Is Nothing = False AndAlso lAccount.Length = 1 Then
                     ' Keep this in step with OnPrintPreviewClicked: the two differ only in
                     ' calling PrintRun instead of PrintPreview.
@@ -599,7 +599,7 @@ Partial Public Class BillBookForm
                 Dim asAccountHolder() As BddMod.AccountHolder = Nothing
                 Dim oCurrentAccount As BddMod.AccountHolder = Nothing
                 'récupération de la selection fait dans le contrôle de Affiliate
-                Dim iAffiliate As PluginUIInterface.IPlugin = CType(BddMod.Get_Plugin(Affiliate.form.sFin, True), PluginUIInterface.IPlugin)
+                Dim iAffiliate As PluginUIInterface.IPlugin = BddMod.Get_Plugin(Affiliate.form.sFin, True)
                 Dim sInfo As String = Nothing
                 asAccountHolder = CType(iAffiliate.ReturnCheckedItem(sInfo), BddMod.AccountHolder())
                 'si on a bien 1 compte

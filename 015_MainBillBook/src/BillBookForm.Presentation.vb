@@ -269,7 +269,7 @@ Partial Public Class BillBookForm
                     ' checked account. With none or several, the numeric field is formatted from
                     ' the default holder's decimal counts.
                     Dim oAccountHolder As New BddMod.AccountHolder
-                    Dim oPlugin As IPlugin = CType(BddMod.Get_Plugin(My.Resources.oPSAccountCode, True), IPlugin)
+                    Dim oPlugin As IPlugin = BddMod.Get_Plugin(My.Resources.oPSAccountCode, True)
                     Dim sDescription As String = Nothing
 
                     Dim oArrayAccount() As BddMod.AccountHolder = CType(oPlugin.ReturnCheckedItem(sDescription), BddMod.AccountHolder())

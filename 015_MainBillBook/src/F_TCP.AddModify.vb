@@ -125,7 +125,7 @@ Partial Public Class F_TCP
             ' on the numeric order of TCType: kinds at or after CR_CB_WithdrawalAccount with a
             ' non-negative amount count as input.
             If _periodicTransaction.iIdCategory > 0 Then
-                Dim oTV As TreeView = CType(CType(Get_Plugin(c_stClassPlugin_BudgetPrevPlugin, True), PluginUIInterface.IPlugin).ReturnControlOfItems(), TreeView)
+                Dim oTV As TreeView = CType(Get_Plugin(c_stClassPlugin_BudgetPrevPlugin, True).ReturnControlOfItems(), TreeView)
                 Dim o_Category As Category = Get_SubCategoryData(oTV, _periodicTransaction.iIdCategory)
                 bInput = o_Category.Kind
             Else

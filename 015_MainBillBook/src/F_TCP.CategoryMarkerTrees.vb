@@ -48,7 +48,7 @@ Partial Public Class F_TCP
     '-------------------------------------------------------------------------------
     Private Sub OpenTransactionForm(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim plPlugIn As PluginUIInterface.IPlugin = CType(BddMod.Get_Plugin(StringTable.GetString(-1841027895), True), PluginUIInterface.IPlugin)
+            Dim plPlugIn As PluginUIInterface.IPlugin = BddMod.Get_Plugin(StringTable.GetString(-1841027895), True)
             ' The list passed in is the current one; a result that is not an ArrayList makes CType
             ' throw, and the Catch below reports it.
             _categories = CType(plPlugIn.OpenForm2(Nothing, Me.Handle, New Object() {TV_Category, _periodicTransaction.iIdTransaction, _accountHolder.iIdAccount, _periodicTransaction.iIdCategory, CHKB_DetailHideCurrent.Checked, NUD_Amount.Value, _categories}), ArrayList)
@@ -225,7 +225,7 @@ Partial Public Class F_TCP
     '-------------------------------------------------------------------------------
     Private Sub OpenPluginFormClick(ByVal sender As Object, ByVal e As EventArgs)
         Dim ptrHandle As IntPtr
-        CType(BddMod.Get_Plugin(StringTable.GetString(-1841035173), False), PluginUIInterface.IPlugin).OpenForm3(Nothing, ptrHandle, Nothing)
+        BddMod.Get_Plugin(StringTable.GetString(-1841035173), False).OpenForm3(Nothing, ptrHandle, Nothing)
         ' The tree is reloaded after the plugin form returns, in the current mode.
         BddMod.TVCategoryLoad(TV_Category, CBool(BTN_TV_Category.Tag))
         BddMod.Treeview_Expand1Level(TV_Category, 1)

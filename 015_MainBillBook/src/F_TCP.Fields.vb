@@ -135,7 +135,7 @@ Partial Public Class F_TCP
             ' a linked current account. In Modify mode the link comes from the stored transaction
             ' instead.
             If eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
-                Dim accountTree As TreeView = CType(CType(BddMod.Get_Plugin(StringTable.Lookup(-1841035193), True), PluginUIInterface.IPlugin).ReturnControlOfItems(), TreeView)
+                Dim accountTree As TreeView = CType(BddMod.Get_Plugin(StringTable.Lookup(-1841035193), True).ReturnControlOfItems(), TreeView)
                 _associatedAccount = BddMod.Get_AccountAssociate(accountTree, _accountHolder)
                 If isCredit Then
                     CB_AccountAssociated.Text = String.Format(BddMod.oRM.GetString(StringTable.Lookup(-1841027107)), _associatedAccount.stNameDecrypted)

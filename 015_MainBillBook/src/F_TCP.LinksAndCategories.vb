@@ -522,7 +522,7 @@ Partial Public Class F_TCP
                             stType = "= FALSE"
                         End If
 
-                        tree_CAT = CType(CType(Get_Plugin("TCL", True), PluginUIInterface.IPlugin).ReturnControlOfItems(), Windows.Forms.TreeView)
+                        tree_CAT = CType(Get_Plugin("TCL", True).ReturnControlOfItems(), Windows.Forms.TreeView)
                         _toolTip.SetToolTip(L_SelectedCategory, Get_stCatRepartToolTipFromTCLabel(tree_CAT, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail " & stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
                     End If
 
@@ -539,7 +539,7 @@ Partial Public Class F_TCP
                         stType = "= FALSE"
                     End If
 
-                    tree_TCLabel = CType(CType(Get_Plugin("TCL", True), PluginUIInterface.IPlugin).ReturnControlOfItems(), Windows.Forms.TreeView)
+                    tree_TCLabel = CType(Get_Plugin("TCL", True).ReturnControlOfItems(), Windows.Forms.TreeView)
                     _toolTip.SetToolTip(L_SelectedCategory, Get_stCatRepartToolTipFromTCLabel(tree_TCLabel, oDataSetMain.Tables(TableMoveLoad_CatAccumulation_name).Select("iTypeOfDetail " & stType), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay))
 
             End Select

@@ -182,7 +182,7 @@ Partial Public Class F_TCP
                     ' The category tree of the plug-in is searched only when a third party name is
                     ' present.
                     If CB_CB.Text <> String.Empty Then
-                        oTV = CType(CType(Get_Plugin(c_ModName_PluginBookOf, True), IPlugin).ReturnControlOfItems(), TreeView)
+                        oTV = CType(Get_Plugin(c_ModName_PluginBookOf, True).ReturnControlOfItems(), TreeView)
 
                         SelectCategoryNode(Get_CatNodeFromID(oTV, True, iIdCat, iIdSub), iIdSub)
                     End If
@@ -242,7 +242,7 @@ Partial Public Class F_TCP
                     End If
                     ' ------------------------------------------------------------------------
                     If iIdCat > 0 AndAlso iIdSub > 0 Then
-                        oTV = CType(CType(Get_Plugin(c_ModName_PluginBookOf, True), IPlugin).ReturnControlOfItems(), TreeView)
+                        oTV = CType(Get_Plugin(c_ModName_PluginBookOf, True).ReturnControlOfItems(), TreeView)
 
                         SelectCategoryNode(Get_CatNodeFromID(oTV, True, iIdCat, iIdSub), iIdSub)
                     End If
@@ -344,7 +344,7 @@ Partial Public Class F_TCP
         Dim oAddr As AddressUpd
 
         Try
-            oAddress = CType(CType(Get_Plugin(c_ModName_PluginIdentity, True), IPlugin) _
+            oAddress = CType(Get_Plugin(c_ModName_PluginIdentity, True) _
                                             .OpenForm2(Nothing, Me.Handle,
                                                       {Btn_ADExist.Tag.ToString, _addressUpdates}), Address)
             Application.DoEvents()
@@ -437,7 +437,7 @@ Partial Public Class F_TCP
             ' ------------------------------------------------------------------------
             If _address.iIdAddress > 0 Then
 
-                _address = CType(CType(Get_Plugin(c_ModName_PluginIdentity, True), IPlugin) _
+                _address = CType(Get_Plugin(c_ModName_PluginIdentity, True) _
                                               .OpenForm1(FormType.MAIN_FORM_MODIFY, Me.Handle,
                                                         {_address, False}), Address)
                 Application.DoEvents()
@@ -479,7 +479,7 @@ Partial Public Class F_TCP
                 End If
 
                 ' ------------------------------------------------------------------------
-                _address = CType(CType(Get_Plugin(c_ModName_PluginIdentity, True), IPlugin) _
+                _address = CType(Get_Plugin(c_ModName_PluginIdentity, True) _
                                       .OpenForm1(oFT, Me.Handle, {_address, False}), Address)
                 Application.DoEvents()
                 ' ------------------------------------------------------------------------------------------------------------------------

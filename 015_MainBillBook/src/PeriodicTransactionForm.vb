@@ -1399,7 +1399,7 @@ FinalStep:
     ''' </summary>
     Private Sub Category_SortAsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim bTarget As Boolean
-        Dim oPlugin As PluginUIInterface.IPlugin = CType(Get_Plugin(NamePluginGesFine, False), PluginUIInterface.IPlugin)
+        Dim oPlugin As PluginUIInterface.IPlugin = Get_Plugin(NamePluginGesFine, False)
         ' The sort order may change in the plugin form, so the tree is reloaded for the same side
         ' and expanded one level.
         oPlugin.OpenForm3(Nothing, IntPtr.Zero, Nothing)
