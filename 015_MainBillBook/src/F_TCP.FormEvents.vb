@@ -127,7 +127,7 @@ Partial Public Class F_TCP
                 Me.MinimumSize = New Size(_baseWidth, _baseHeight + BddMod.LastDataSplitScale)
             End If
 
-            Call BddMod.Add_ShapeLine(CType(Me, Form), Me.SplitContainer2.Panel1, New Integer() {127, 225, 287, 392}, 6, 417)
+            Call BddMod.Add_ShapeLine(Me, Me.SplitContainer2.Panel1, New Integer() {127, 225, 287, 392}, 6, 417)
 
             ' When Cancel is disabled, the form is shifted 50 pixels right and 50 pixels down.
             If Me.Cancel.Enabled = False Then Me.Location = New Point(Me.Location.X + 50, Me.Location.Y + 50)
