@@ -66,9 +66,9 @@ Partial Public Class F_TCP
             Dim lnHeight As Integer = SplitContainer1.SplitterDistance
             Me.Size = New Size(_baseWidth, _baseHeight + LastDataSplitScale)
             SplitContainer1.SplitterDistance = lnHeight
-            Label16.Height = LastDataHeightScale
-            Label16.Location = New Point(Label16.Location.X, LastDataLocationScale)
-            Label16.Text = oRM.GetString("Lbl_Data")
+            L_LastData.Height = LastDataHeightScale
+            L_LastData.Location = New Point(L_LastData.Location.X, LastDataLocationScale)
+            L_LastData.Text = oRM.GetString("Lbl_Data")
 
             HandleResize(Nothing, Nothing)
             CB_Account.Select()
@@ -369,17 +369,17 @@ Partial Public Class F_TCP
                 TV_Marker.Enabled = False
                 Tool_Marker.Enabled = False
             End If
-            ' Only copy mode restores the last saved height. Other modes hide Label16 and use the
+            ' Only copy mode restores the last saved height. Other modes hide L_LastData and use the
             ' base size.
             If eFormType = FormType.Duplicate Then
                 Dim lnHeight As Integer = SplitContainer1.SplitterDistance
                 Me.Size = New Size(_baseWidth, _baseHeight + LastDataSplitScale)
                 SplitContainer1.SplitterDistance = lnHeight
-                Label16.Height = LastDataHeightScale
-                Label16.Location = New Point(Label16.Location.X, LastDataLocationScale)
-                Label16.Text = oRM.GetString("Lbl_Data")
+                L_LastData.Height = LastDataHeightScale
+                L_LastData.Location = New Point(L_LastData.Location.X, LastDataLocationScale)
+                L_LastData.Text = oRM.GetString("Lbl_Data")
             Else
-                Label16.Visible = False
+                L_LastData.Visible = False
                 Me.Size = New Size(_baseWidth, _baseHeight)
             End If
             HandleResize(Nothing, Nothing)

@@ -73,7 +73,7 @@ Partial Public Class F_TCP
             frm.L_SelectedCategory.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             ' One point below the main font. A main font of size 1 or less makes this size zero or
             ' negative, the Font constructor throws, and the function returns False.
-            frm.Label16.Font = New Font(BddMod.oFontMain.Name, (BddMod.oFontMain.Size - 1), BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Regular))
+            frm.L_LastData.Font = New Font(BddMod.oFontMain.Name, (BddMod.oFontMain.Size - 1), BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Regular))
 
             ' Images are looked up by key, and a key missing from the list yields Nothing, so the
             ' button shows no image. Several controls share one key.

@@ -223,7 +223,7 @@ Partial Public Class F_TCP
             target.TSMI_CategoryDelete.Text = oRM.GetString(StringTable.Lookup(-1841024980))
             target.TSMI_CategoryMerge.Text = oRM.GetString(StringTable.Lookup(-1841024958))
 
-            target.Label15.Text = oRM.GetString(StringTable.Lookup(-1841024935))
+            target.L_Marker.Text = oRM.GetString(StringTable.Lookup(-1841024935))
             target.Btn_MarkerAdd.Text = oRM.GetString(StringTable.Lookup(-1841024924))
             target.Btn_MarkerModify.Text = oRM.GetString(StringTable.Lookup(-1841024905))
             ' The marker menu items reuse the texts of Btn_MarkerModify and Btn_MarkerAdd, in

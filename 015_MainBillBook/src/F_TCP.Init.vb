@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (Label2..17, SplitContainer2 ...), which point at
+' controls under other names (Label2..14, Label17, SplitContainer2 ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -102,16 +102,6 @@ Partial Class F_TCP
     Friend ReadOnly Property Label14 As System.Windows.Forms.Label
         Get
             Return Me.L_Category
-        End Get
-    End Property
-    Friend ReadOnly Property Label15 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Marker
-        End Get
-    End Property
-    Friend ReadOnly Property Label16 As System.Windows.Forms.Label
-        Get
-            Return Me.L_LastData
         End Get
     End Property
     Friend ReadOnly Property Label17 As System.Windows.Forms.Label

@@ -794,7 +794,7 @@ Partial Public Class F_TCP
                                                 End If
 
                                                 'Mise a jour des informations si transaction enregistrees
-                                                Label16.Text = stTypeOp & SpaceEx(2) & CB_Account.Text _
+                                                L_LastData.Text = stTypeOp & SpaceEx(2) & CB_Account.Text _
                                                     & SpaceEx(2) & oRM.GetString("msgNewCategoryInfItemInfTotal") & SpaceEx(1) _
                                                     & FormatNumber_Transaction(If(Not RB_Credit.Checked, Math.Abs(NUD_Amount.Value), -Math.Abs(NUD_Amount.Value)), _accountHolder.iNbDecimalMax, _accountHolder.iNbDecimalDisplay, True, False) _
                                                     & SpaceEx(1) & _accountHolder.stCurrency _
@@ -802,7 +802,7 @@ Partial Public Class F_TCP
                                                     & System.Environment.NewLine & oRM.GetString("msgNewCategoryInfSupp") & strSQLInfoSeparatorPoint & strThirdParty _
                                                     & System.Environment.NewLine & oRM.GetString("msgNewCategoryInfSupp2") & strSQLInfoSeparatorPoint & stCatLibel
 
-                                                Presentation_LastDataAdd(Label16)
+                                                Presentation_LastDataAdd(L_LastData)
 
                                                 'reinit des champs
                                                 _periodicTransaction.dcAmount = Nothing
