@@ -349,7 +349,7 @@ Partial Public Class F_TCP
             ' NewTC_ModeA locks category editing. It and ModifyTC_WithNewValue both lock the
             ' maturity amount button.
             If _periodicTransaction.IdKind = TCLinkType.NewTC_ModeA Then
-                CB_CB.Enabled = False
+                CB_ThirdParty.Enabled = False
                 Btn_ADExist.Enabled = False
                 Btn_CategoryEdit.Enabled = False
                 Btn_ADDelete.Enabled = False
@@ -362,7 +362,7 @@ Partial Public Class F_TCP
             ' An account not associated with the current holder makes categories and markers
             ' read-only.
             If _accountNotAssociated = True Then
-                CB_CB.Enabled = False
+                CB_ThirdParty.Enabled = False
                 Btn_ADExist.Enabled = False
                 Btn_CategoryEdit.Enabled = False
                 Btn_ADDelete.Enabled = False

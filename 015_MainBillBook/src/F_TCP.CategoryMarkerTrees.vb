@@ -135,8 +135,8 @@ Partial Public Class F_TCP
     '-------------------------------------------------------------------------------
     Private Sub KeepTreeFocused(ByVal sender As Object, ByVal e As MouseEventArgs)
         Try
-            ' Focus moves only when CB_CB has it; otherwise it is left alone.
-            If CB_CB.Focused Then
+            ' Focus moves only when CB_ThirdParty has it; otherwise it is left alone.
+            If CB_ThirdParty.Focused Then
                 TV_Category.Select()
             End If
         Catch Exc As Exception

@@ -28,7 +28,7 @@ Partial Public Class F_TCP
             BddMod.TVCategoryLoad(TV_Category, isCategoryCredit)
             If CB_Account.SelectedIndex >= 0 Then
                 LoadAssociatedAccount(isCredit)
-                BddMod.Get_ThirdPartyCombo(CB_CB, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, 0, BillBookVariable.bGlobalInProgress)
+                BddMod.Get_ThirdPartyCombo(CB_ThirdParty, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, 0, BillBookVariable.bGlobalInProgress)
                 LoadAddressForSelectedThirdParty()
                 UpdateAddressMatch()
             End If
@@ -36,8 +36,8 @@ Partial Public Class F_TCP
             ' the other direction.
             If eFormType = FormType.Add Then
                 CB_KindTC.SelectedIndex = -1
-                CB_ThirdParty.SelectedIndex = -1
                 CB_CB.SelectedIndex = -1
+                CB_ThirdParty.SelectedIndex = -1
                 ResetCategories()
                 ClearAllTables()
             End If
@@ -98,14 +98,14 @@ Partial Public Class F_TCP
                 ' The amount field shows the selected account's currency.
                 Label4.Text = _accountHolder.stCurrency
                 LoadAssociatedAccount(isCredit)
-                BddMod.Get_ThirdPartyCombo(CB_CB, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, thirdPartyId, BillBookVariable.bGlobalInProgress)
+                BddMod.Get_ThirdPartyCombo(CB_ThirdParty, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, thirdPartyId, BillBookVariable.bGlobalInProgress)
                 ' Relies on _periodicTransaction being set before the account combo is handled.
                 If _periodicTransaction.IdKind = TCLinkType.Transfer Then
-                    ' The flag is raised while the third-party text is set, so the CB_CB
+                    ' The flag is raised while the third-party text is set, so the CB_ThirdParty
                     ' handlers that check it do nothing. For transfers the field shows the linked
                     ' account's name, which LoadAssociatedAccount must have loaded.
                     BillBookVariable.bGlobalInProgress = True
-                    CB_CB.Text = _associatedAccount.stNameDecrypted
+                    CB_ThirdParty.Text = _associatedAccount.stNameDecrypted
                     BillBookVariable.bGlobalInProgress = False
                 End If
             Else
@@ -195,7 +195,7 @@ Partial Public Class F_TCP
         Try
             If Not BillBookVariable.bGlobalInProgress Then
                 UpdateThirdPartyState(RB_Credit.Checked, 0)
-                CB_CB.Select()
+                CB_ThirdParty.Select()
                 ' Outside Modify mode, the maturity-amount button follows the link box for card
                 ' accounts with a linked current account.
                 If eFormType <> FormType.Modification AndAlso _accountHolder.Kind = AType.CreditCard AndAlso _accountHolder.iIdCurrentAssociated > 0 Then
@@ -226,65 +226,65 @@ Partial Public Class F_TCP
         Try
             If Not isCredit Then
                 ' On the debit side only kinds 1 and 2 use the payment-means list. Every other
-                ' kind disables CB_ThirdParty and clears its selection.
+                ' kind disables CB_CB and clears its selection.
                 Select Case CInt(CB_KindTC.SelectedValue)
                     Case 1, 2
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = True
-                        CB_ThirdParty.Enabled = True
+                        CB_CB.Enabled = True
                         PopulateCombo(isCredit, selectedId)
                         ' With exactly one payment means available it is picked automatically, and
                         ' focus skips to CB_Kind.
-                        If CB_ThirdParty.Items.Count = 1 Then
-                            CB_ThirdParty.SelectedItem = CB_ThirdParty.Items(0)
+                        If CB_CB.Items.Count = 1 Then
+                            CB_CB.SelectedItem = CB_CB.Items(0)
                             CB_Kind.Select()
                         Else
-                            CB_ThirdParty.Select()
+                            CB_CB.Select()
                         End If
                     Case 3
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027267))
                         Label2.Enabled = False
-                        CB_ThirdParty.Enabled = False
-                        CB_ThirdParty.SelectedIndex = -1
+                        CB_CB.Enabled = False
+                        CB_CB.SelectedIndex = -1
                         CB_Kind.Select()
                     Case 4, 5, 10
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = False
-                        CB_ThirdParty.Enabled = False
-                        CB_ThirdParty.SelectedIndex = -1
+                        CB_CB.Enabled = False
+                        CB_CB.SelectedIndex = -1
                         CB_Kind.Select()
                     Case Else
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = False
-                        CB_ThirdParty.Enabled = False
-                        CB_ThirdParty.SelectedIndex = -1
+                        CB_CB.Enabled = False
+                        CB_CB.SelectedIndex = -1
                 End Select
             Else
                 Select Case CInt(CB_KindTC.SelectedValue)
                     Case 10, 12, 13
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = False
-                        CB_ThirdParty.Enabled = False
-                        CB_ThirdParty.SelectedIndex = -1
+                        CB_CB.Enabled = False
+                        CB_CB.SelectedIndex = -1
                         CB_Kind.Select()
                     Case 11
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027267))
                         Label2.Enabled = False
-                        CB_ThirdParty.Enabled = False
-                        CB_ThirdParty.SelectedIndex = -1
+                        CB_CB.Enabled = False
+                        CB_CB.SelectedIndex = -1
                         CB_Kind.Select()
                     ' On the credit side only kind 14 enables the payment-means list.
                     Case 14
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = True
-                        CB_ThirdParty.Enabled = True
+                        CB_CB.Enabled = True
                         PopulateCombo(isCredit, selectedId)
-                        CB_ThirdParty.Select()
+                        CB_CB.Select()
                     Case Else
                         Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
                         Label2.Enabled = False
-                        CB_ThirdParty.Enabled = False
-                        CB_ThirdParty.SelectedIndex = -1
+                        CB_CB.Enabled = False
+                        CB_CB.SelectedIndex = -1
                 End Select
             End If
             ' Runs after every branch, so the stored kind always matches CB_KindTC once this
@@ -320,13 +320,13 @@ Partial Public Class F_TCP
             Else
                 accountId = _accountHolder.iIdAccount
             End If
-            ' Only Add, Modify and Duplicate load the list. Any other form type leaves CB_ThirdParty
+            ' Only Add, Modify and Duplicate load the list. Any other form type leaves CB_CB
             ' as it is.
             Select Case eFormType
                 Case FormType.Add
-                    BddMod.Get_CBCombo(CB_ThirdParty, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, False, BillBookVariable.bGlobalInProgress)
+                    BddMod.Get_CBCombo(CB_CB, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, False, BillBookVariable.bGlobalInProgress)
                 Case FormType.Modification, FormType.Duplicate
-                    BddMod.Get_CBCombo(CB_ThirdParty, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, True, BillBookVariable.bGlobalInProgress)
+                    BddMod.Get_CBCombo(CB_CB, StringTable.Lookup(-1841027239), accountId, selectedId, isCredit, 0, 0, True, BillBookVariable.bGlobalInProgress)
             End Select
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringTable.Lookup(-1841029243), MessageBoxButtons.OK, MessageBoxIcon.None)

@@ -26,10 +26,10 @@ Partial Public Class F_TCP
             ' Top and Right below stay pinned to the right edge.
             frm.CB_Account.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.CB_KindTC.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.CB_ThirdParty.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.CB_CB.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.CB_Kind.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.CB_WorkingDay.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.CB_CB.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+            frm.CB_ThirdParty.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.L_SelectedCategory.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.Label10.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.DTP_DateBegin.Anchor = AnchorStyles.Top Or AnchorStyles.Right
@@ -62,14 +62,14 @@ Partial Public Class F_TCP
             frm.txt_PhoneNumber02.Font = New Font(BddMod.oFontMain.Name, (BddMod.oFontMain.Size + 1), BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.CB_Account.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.CB_KindTC.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.CB_ThirdParty.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.CB_CB.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.CB_Kind.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.DTP_DateBegin.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.DTP_DateEnd.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.txt_FiscalCode.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.NUD_Amount.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.Label4.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.CB_CB.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.CB_ThirdParty.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.L_SelectedCategory.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             ' One point below the main font. A main font of size 1 or less makes this size zero or
             ' negative, the Font constructor throws, and the function returns False.

@@ -32,8 +32,8 @@ Partial Public Class F_TCP
                 AddHandler CB_Account.KeyDown, AddressOf OnComboKeyDown
                 AddHandler CB_KindTC.SelectedIndexChanged, AddressOf OnTreeRefresh
                 AddHandler CB_KindTC.KeyDown, AddressOf OnComboKeyPress
-                AddHandler CB_ThirdParty.SelectedIndexChanged, AddressOf OnSelectThirdParty
-                AddHandler CB_ThirdParty.KeyDown, AddressOf OnComboKeyDownTab
+                AddHandler CB_CB.SelectedIndexChanged, AddressOf OnSelectThirdParty
+                AddHandler CB_CB.KeyDown, AddressOf OnComboKeyDownTab
 
                 AddHandler CB_Kind.KeyDown, AddressOf OnNumberKeyDown
                 AddHandler CB_Kind.SelectedIndexChanged, AddressOf OnDateRangeChanged
@@ -54,9 +54,9 @@ Partial Public Class F_TCP
 
                 AddHandler Btn_MaturityAmount.Click, AddressOf OpenTcpEditor
 
-                AddHandler CB_CB.SelectedValueChanged, AddressOf LoadLastCategory
-                AddHandler CB_CB.KeyDown, AddressOf HandleEnterOrTabKey
-                AddHandler CB_CB.KeyPress, AddressOf CloseDropDownOnKeyPress
+                AddHandler CB_ThirdParty.SelectedValueChanged, AddressOf LoadLastCategory
+                AddHandler CB_ThirdParty.KeyDown, AddressOf HandleEnterOrTabKey
+                AddHandler CB_ThirdParty.KeyPress, AddressOf CloseDropDownOnKeyPress
 
                 AddHandler Btn_ADExist.Click, AddressOf SelectAddressFromPlugin
                 AddHandler Btn_ADDefine.Click, AddressOf EditAddressDetails

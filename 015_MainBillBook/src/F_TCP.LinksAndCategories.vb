@@ -18,13 +18,13 @@ Partial Public Class F_TCP
         Try
             ' Blank or whitespace-only text skips the lookup and clears the Tag, so a stale id
             ' list never survives an emptied field.
-            If CB_CB.Text.Trim = String.Empty Then
+            If CB_ThirdParty.Text.Trim = String.Empty Then
                 '' aucune recherche si pas de texte associé
                 Btn_ADExist.Tag = Nothing
                 Btn_ADExist.Visible = False
             Else
                 '' recherche des adresses correspondantes
-                lAllAddressFound = GesFineBdd.BddMod.Get_AddressLikeText(CB_CB.Text)
+                lAllAddressFound = GesFineBdd.BddMod.Get_AddressLikeText(CB_ThirdParty.Text)
 
                 '"Compter le nombre d'adresses déjà entrées
                 iMatchingAddress = 0
@@ -53,7 +53,7 @@ Partial Public Class F_TCP
                             stAddress = lAllAddressFound(iLink).stNameDecrypted
                         End If
 
-                        If stAddress = CB_CB.Text Then
+                        If stAddress = CB_ThirdParty.Text Then
                             iMatchingAddress = 1 'notre variable servant au calcul ligne suivante
                         End If
                     End If
@@ -91,7 +91,7 @@ Partial Public Class F_TCP
             ' Kind 2 never offers address editing or deletion. Only the add icon is shown.
             If _periodicTransaction.IdKind <> 2 Then
                 If _address.stNameDecrypted <> String.Empty Then
-                    CB_CB.Enabled = False
+                    CB_ThirdParty.Enabled = False
                     Btn_ADDelete.Visible = True
                     _toolTip.SetToolTip(Btn_ADDefine, oRM.GetString("TTTCP_Update_Address"))
                     Btn_ADDefine.Image = oIcon.ImageList_generic.Images("EditLink.png")
@@ -108,13 +108,13 @@ Partial Public Class F_TCP
                     ' The flag is raised only around the combo and delete-button changes. The
                     ' Catch clears it too, so an exception never leaves it set.
                     BillBookVariable.bGlobalInProgress = True
-                    CB_CB.Enabled = True
+                    CB_ThirdParty.Enabled = True
                     Btn_ADDelete.Visible = False
                     BillBookVariable.bGlobalInProgress = False
                     _toolTip.SetToolTip(Btn_ADDefine, oRM.GetString("TTTCP_Add_Address"))
                     Btn_ADDefine.Image = oIcon.ImageList_generic.Images("AddLink.png")
                     Btn_ADDefine.Enabled = True
-                    CB_CB.Select()
+                    CB_ThirdParty.Select()
 
                 End If
             Else

@@ -29,7 +29,7 @@ Partial Public Class F_TCP
 
             ElseIf (CInt(CB_KindTC.SelectedValue) = TCType.Releve_Fiscal _
                 OrElse CInt(CB_KindTC.SelectedValue) = TCType.Versement_Interessement) _
-                AndAlso CB_ThirdParty.SelectedIndex < 0 _
+                AndAlso CB_CB.SelectedIndex < 0 _
                 AndAlso _accountHolder.Kind <> AType.Titre Then
                 oMsg.ShowDialog(oRM.GetString("msgDeferredDateHelp") _
                                 & System.Environment.NewLine & System.Environment.NewLine _
@@ -126,9 +126,9 @@ Partial Public Class F_TCP
                             ' its kind and CB are taken from this form.
                             If eFormType = FormType.Modification AndAlso _periodicTransaction.iIdLinkTransaction > 0 Then
                                 oTPAssociated = Get_TCPData(_periodicTransaction.iIdLinkTransaction)
-                            ElseIf Not CB_ThirdParty.Text = String.Empty Then
+                            ElseIf Not CB_CB.Text = String.Empty Then
                                 oTPAssociated.KindTC = CInt(CB_KindTC.SelectedValue)
-                                oTPAssociated.iIdCB = CInt(CB_ThirdParty.SelectedValue)
+                                oTPAssociated.iIdCB = CInt(CB_CB.SelectedValue)
                             End If
 
                         End If
@@ -142,7 +142,7 @@ Partial Public Class F_TCP
                             If iKindTP = TCType.Releve_Fiscal _
                                 OrElse iKindTP = TCType.Versement_Interessement _
                                 OrElse iKindTP = TCType.Renouvellement_Depot_Terme Then
-                                dDateToControl = Get_CBDateDeferred(CInt(CB_ThirdParty.SelectedValue), dDateToControl, iKindTP, False)
+                                dDateToControl = Get_CBDateDeferred(CInt(CB_CB.SelectedValue), dDateToControl, iKindTP, False)
                             End If
                         End If
                         ' The associated side uses the linked row's own kind and CB, and is
@@ -288,7 +288,7 @@ Partial Public Class F_TCP
                                     End If
                                 End If
 
-                                Dim strThirdParty As String = CB_CB.Text
+                                Dim strThirdParty As String = CB_ThirdParty.Text
                                 Dim iIdThirdPartyNew As Integer
                                 Dim iIdThirdPartySaveAssociated As Integer
                                 Dim iIdThirdPartySaveRecipro As Integer
@@ -300,8 +300,8 @@ Partial Public Class F_TCP
                                     If CtrlAdd_ThirdParty(_accountHolder.iIdAccount, strThirdParty, RB_Credit.Checked, iIdThirdPartyNew) _
                                             AndAlso eFormType <> FormType.Modification Then
                                         'Remplissage de la combo via cette fonction qui gere egalement les filles
-                                        Get_ThirdPartyCombo(CB_CB, strSQLTableTreeViewTiersID, _accountHolder.iIdAccount, RB_Credit.Checked, False, iIdThirdPartyNew, bGlobalInProgress)
-                                        CB_CB.AutoCompleteSource = AutoCompleteSource.ListItems
+                                        Get_ThirdPartyCombo(CB_ThirdParty, strSQLTableTreeViewTiersID, _accountHolder.iIdAccount, RB_Credit.Checked, False, iIdThirdPartyNew, bGlobalInProgress)
+                                        CB_ThirdParty.AutoCompleteSource = AutoCompleteSource.ListItems
                                     End If
 
                                     'Ajout Tiers dans le compte recipro
@@ -437,7 +437,7 @@ Partial Public Class F_TCP
                                         _periodicTransaction.bWorkingDay = CB_WorkingDay.Checked
                                         _periodicTransaction.dcAmount = decValueTCP
                                         _periodicTransaction.iIdThirdParty = iIdThirdPartyNew
-                                        Dim iIdCBTP As Integer = CInt(CB_ThirdParty.SelectedValue)
+                                        Dim iIdCBTP As Integer = CInt(CB_CB.SelectedValue)
                                         ' Titre accounts never carry a CB on their own row. The CB
                                         ' id is kept in iIdCBTP for the associated copy.
                                         If _accountHolder.Kind = AType.Titre Then
@@ -820,9 +820,9 @@ Partial Public Class F_TCP
 
                                                 NUD_Amount.Value = 0
                                                 ClearAllTables()
-                                                CB_CB.Text = String.Empty
+                                                CB_ThirdParty.Text = String.Empty
                                                 bGlobalInProgress = True
-                                                CB_CB.SelectedIndex = -1
+                                                CB_ThirdParty.SelectedIndex = -1
                                                 bGlobalInProgress = False
                                                 LoadAddressForSelectedThirdParty()
                                                 UpdateAddressMatch()
@@ -887,9 +887,9 @@ Partial Public Class F_TCP
 
                                         ' The CB is written only for non-Titre accounts with a CB
                                         ' chosen; otherwise the column is set to NULL.
-                                        If Not CB_ThirdParty.Text = String.Empty _
+                                        If Not CB_CB.Text = String.Empty _
                                         AndAlso Not _accountHolder.Kind = AType.Titre Then
-                                            strSQLTP = strSQLTP & strSQLChampCheckBook & CStr(CInt(CB_ThirdParty.SelectedValue))
+                                            strSQLTP = strSQLTP & strSQLChampCheckBook & CStr(CInt(CB_CB.SelectedValue))
                                         Else
                                             strSQLTP &= strSQLChampIdCBNULL
                                         End If

@@ -165,7 +165,7 @@ Partial Public Class F_TCP
                 ' ------------------------------------------------------------------------
                 Get_LastCategoryForThirdParty(_accountHolder.iIdAccount,
                                               RB_Credit.Checked,
-                                              CInt(CB_CB.SelectedValue),
+                                              CInt(CB_ThirdParty.SelectedValue),
                                               iIdCat, iIdSub, oTypeCat, iKind, 0)
 
                 ' The type is filled in only when none has been chosen, so a choice the user
@@ -181,7 +181,7 @@ Partial Public Class F_TCP
 
                     ' The category tree of the plug-in is searched only when a third party name is
                     ' present.
-                    If CB_CB.Text <> String.Empty Then
+                    If CB_ThirdParty.Text <> String.Empty Then
                         oTV = CType(Get_Plugin(c_ModName_PluginBookOf, True).ReturnControlOfItems(), TreeView)
 
                         SelectCategoryNode(Get_CatNodeFromID(oTV, True, iIdCat, iIdSub), iIdSub)
@@ -222,7 +222,7 @@ Partial Public Class F_TCP
                 End If
                 ' With no third party text, the last category is looked up for third party id
                 ' zero.
-                If CB_CB.Text = String.Empty Then
+                If CB_ThirdParty.Text = String.Empty Then
                     iIdCat = 0
                     iIdSub = 0
                     iKind = 0
@@ -253,8 +253,8 @@ Partial Public Class F_TCP
                     '**********************************************
                     ' on recommence depuis l'attribut premier
                     '**********************************************
-                    CB_CB.SelectionStart = 0
-                    CB_CB.SelectionLength = 0
+                    CB_ThirdParty.SelectionStart = 0
+                    CB_ThirdParty.SelectionLength = 0
                 End If
             End If
 
@@ -269,9 +269,9 @@ Partial Public Class F_TCP
     '   CloseDropDownOnKeyPress
     ' *************************************************************************
     Private Sub CloseDropDownOnKeyPress(sender As Object, e As KeyPressEventArgs)
-        If CB_CB.DroppedDown = True Then
+        If CB_ThirdParty.DroppedDown = True Then
             ' Any key press closes the open list so the typed characters go into the text.
-            CB_CB.DroppedDown = False
+            CB_ThirdParty.DroppedDown = False
         End If
     End Sub
 
@@ -391,10 +391,10 @@ Partial Public Class F_TCP
             ' one space before the name.
             If _address.stNameDecrypted <> String.Empty Then
                 If CInt(_address.oKind) > 0 Then
-                    CB_CB.Text = String.Concat(Get_Genre(_address.oKind), SpaceEx(1),
+                    CB_ThirdParty.Text = String.Concat(Get_Genre(_address.oKind), SpaceEx(1),
                                                    _address.stNameDecrypted)
                 Else
-                    CB_CB.Text = _address.stNameDecrypted
+                    CB_ThirdParty.Text = _address.stNameDecrypted
                 End If
             End If
 
@@ -511,10 +511,10 @@ Partial Public Class F_TCP
                 ' ------------------------------------------------------------------------
                 bGlobalInProgress = True
                 If CInt(_address.oKind) > 0 Then
-                    CB_CB.Text = String.Concat(Get_Genre(_address.oKind), SpaceEx(1),
+                    CB_ThirdParty.Text = String.Concat(Get_Genre(_address.oKind), SpaceEx(1),
                                                    _address.stNameDecrypted)
                 Else
-                    CB_CB.Text = _address.stNameDecrypted
+                    CB_ThirdParty.Text = _address.stNameDecrypted
                 End If
                 bGlobalInProgress = False
                 ' ------------------------------------------------------------------------
@@ -566,7 +566,7 @@ Partial Public Class F_TCP
 
                     [oN] = Nothing
                     [oN].iIDTP = _periodicTransaction.iIdThirdParty
-                    [oN].stTPCrypted = oED.EncryptData(CB_CB.Text)
+                    [oN].stTPCrypted = oED.EncryptData(CB_ThirdParty.Text)
                     [oN].UpdateKind = UpdateType.DELETE
                     _addressUpdates.Add([oN])
                     UpdateLinkState()
@@ -585,11 +585,11 @@ Partial Public Class F_TCP
 
                     ' Yes also empties the third-party text and selection. No keeps the text and
                     ' only unlinks the address.
-                    CB_CB.Text = String.Empty
+                    CB_ThirdParty.Text = String.Empty
                     ' Keeps the selection reset from running the category lookup in
                     ' LoadLastCategory.
                     bGlobalInProgress = True
-                    CB_CB.SelectedIndex = -1
+                    CB_ThirdParty.SelectedIndex = -1
                     bGlobalInProgress = False
                     UpdateAddressMatch()
 
@@ -611,7 +611,7 @@ Partial Public Class F_TCP
         Try
             ' The selected value is read as a third-party id, and the address found for it
             ' replaces the current one.
-            _address = Get_AddressFromTP(CInt(CB_CB.SelectedValue))
+            _address = Get_AddressFromTP(CInt(CB_ThirdParty.SelectedValue))
             UpdateLinkState()
         Catch ex As Exception
             oMsg.ShowDialog(String.Concat(ex.Message, Environment.NewLine, ex.StackTrace), "F_TCP",
