@@ -47,7 +47,7 @@ Partial Public Class F_TCP
             ' An unchecked end picker means no end date. The count and maturity amount controls
             ' stay disabled until an end date exists.
             DTP_DateEnd.Checked = False
-            Label6.Enabled = False
+            L_DateEnd.Enabled = False
             DTP_DateEnd.Enabled = False
             NUD_Number.Enabled = False
             Btn_MaturityAmount.Enabled = False

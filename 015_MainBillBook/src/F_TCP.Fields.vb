@@ -52,13 +52,13 @@ Partial Public Class F_TCP
                 RB_Debit.ForeColor = GesFineColor.ColorTextDebit
                 RB_Credit.ForeColor = GesFineColor.ColorTextValueDark
                 NUD_Amount.ForeColor = GesFineColor.ColorTextDebit
-                Label4.ForeColor = GesFineColor.ColorTextDebit
+                L_Currency.ForeColor = GesFineColor.ColorTextDebit
                 CB_AccountAssociated.ForeColor = GesFineColor.ColorTextDebit
             Else
                 RB_Debit.ForeColor = GesFineColor.ColorTextValueDark
                 RB_Credit.ForeColor = GesFineColor.ColorTextCredit
                 NUD_Amount.ForeColor = GesFineColor.ColorTextCredit
-                Label4.ForeColor = GesFineColor.ColorTextCredit
+                L_Currency.ForeColor = GesFineColor.ColorTextCredit
                 CB_AccountAssociated.ForeColor = GesFineColor.ColorTextCredit
             End If
             If Not isCategoryCredit Then
@@ -96,7 +96,7 @@ Partial Public Class F_TCP
             If CB_Account.SelectedIndex >= 0 Then
                 _accountHolder = BddMod.Get_AccountData(CInt(CB_Account.SelectedValue))
                 ' The amount field shows the selected account's currency.
-                Label4.Text = _accountHolder.stCurrency
+                L_Currency.Text = _accountHolder.stCurrency
                 LoadAssociatedAccount(isCredit)
                 BddMod.Get_ThirdPartyCombo(CB_ThirdParty, StringTable.Lookup(-1841025747), _accountHolder.iIdAccount, isCredit, False, thirdPartyId, BillBookVariable.bGlobalInProgress)
                 ' Relies on _periodicTransaction being set before the account combo is handled.
@@ -229,8 +229,8 @@ Partial Public Class F_TCP
                 ' kind disables CB_CB and clears its selection.
                 Select Case CInt(CB_KindTC.SelectedValue)
                     Case 1, 2
-                        Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
-                        Label2.Enabled = True
+                        L_CB.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
+                        L_CB.Enabled = True
                         CB_CB.Enabled = True
                         PopulateCombo(isCredit, selectedId)
                         ' With exactly one payment means available it is picked automatically, and
@@ -242,47 +242,47 @@ Partial Public Class F_TCP
                             CB_CB.Select()
                         End If
                     Case 3
-                        Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027267))
-                        Label2.Enabled = False
+                        L_CB.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027267))
+                        L_CB.Enabled = False
                         CB_CB.Enabled = False
                         CB_CB.SelectedIndex = -1
                         CB_Kind.Select()
                     Case 4, 5, 10
-                        Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
-                        Label2.Enabled = False
+                        L_CB.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
+                        L_CB.Enabled = False
                         CB_CB.Enabled = False
                         CB_CB.SelectedIndex = -1
                         CB_Kind.Select()
                     Case Else
-                        Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
-                        Label2.Enabled = False
+                        L_CB.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
+                        L_CB.Enabled = False
                         CB_CB.Enabled = False
                         CB_CB.SelectedIndex = -1
                 End Select
             Else
                 Select Case CInt(CB_KindTC.SelectedValue)
                     Case 10, 12, 13
-                        Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
-                        Label2.Enabled = False
+                        L_CB.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
+                        L_CB.Enabled = False
                         CB_CB.Enabled = False
                         CB_CB.SelectedIndex = -1
                         CB_Kind.Select()
                     Case 11
-                        Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027267))
-                        Label2.Enabled = False
+                        L_CB.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027267))
+                        L_CB.Enabled = False
                         CB_CB.Enabled = False
                         CB_CB.SelectedIndex = -1
                         CB_Kind.Select()
                     ' On the credit side only kind 14 enables the payment-means list.
                     Case 14
-                        Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
-                        Label2.Enabled = True
+                        L_CB.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
+                        L_CB.Enabled = True
                         CB_CB.Enabled = True
                         PopulateCombo(isCredit, selectedId)
                         CB_CB.Select()
                     Case Else
-                        Label2.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
-                        Label2.Enabled = False
+                        L_CB.Text = BddMod.oRM.GetString(StringTable.Lookup(-1841027290))
+                        L_CB.Enabled = False
                         CB_CB.Enabled = False
                         CB_CB.SelectedIndex = -1
                 End Select
@@ -351,7 +351,7 @@ Partial Public Class F_TCP
         Try
             If Not BillBookVariable.bGlobalInProgress Then
                 BillBookVariable.bGlobalInProgress = True
-                Label6.Enabled = True
+                L_DateEnd.Enabled = True
                 DTP_DateEnd.Enabled = True
                 ' The count is derived from the start date, the end date, the day before the start
                 ' and the frequency in CB_Kind. An unchecked end date only disables the count

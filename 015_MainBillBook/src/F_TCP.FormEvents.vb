@@ -31,14 +31,14 @@ Partial Public Class F_TCP
             frm.CB_WorkingDay.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.CB_ThirdParty.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             frm.L_SelectedCategory.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
-            frm.Label10.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.L_DateBegin.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.DTP_DateBegin.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Label6.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.L_DateEnd.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.DTP_DateEnd.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.txt_FiscalCode.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.CB_AccountAssociated.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.NUD_Amount.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            frm.Label4.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            frm.L_Currency.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Btn_MaturityAmount.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Btn_ADExist.Anchor = AnchorStyles.Top Or AnchorStyles.Right
             frm.Btn_ADDelete.Anchor = AnchorStyles.Top Or AnchorStyles.Right
@@ -68,7 +68,7 @@ Partial Public Class F_TCP
             frm.DTP_DateEnd.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.txt_FiscalCode.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.NUD_Amount.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
-            frm.Label4.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
+            frm.L_Currency.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.CB_ThirdParty.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             frm.L_SelectedCategory.Font = New Font(BddMod.oFontMain.Name, BddMod.oFontMain.Size, BddMod.Set_FontStyleAddOnly(BddMod.oFontMain.Style, FontStyle.Bold))
             ' One point below the main font. A main font of size 1 or less makes this size zero or

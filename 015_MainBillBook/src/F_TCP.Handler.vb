@@ -138,7 +138,7 @@ Partial Public Class F_TCP
     ''' </summary>
     Private Function RefreshCaptions(ByVal target As F_TCP, ByVal alternate As Boolean) As Boolean
         Try
-            ' The title, both action buttons and Label17 depend on the form type. Every caption
+            ' The title, both action buttons and L_Last depend on the form type. Every caption
             ' after the Select is the same for all types.
             Select Case target.eFormType
                 ' Creating and modifying an entry share one set of captions.
@@ -150,10 +150,10 @@ Partial Public Class F_TCP
                     ' is added as is, not passed through oRM.GetString.
                     target.OK.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024499))
                     target.Cancel.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024486))
-                    target.Label17.Text = oRM.GetString(StringTable.Lookup(-1841024467))
+                    target.L_Last.Text = oRM.GetString(StringTable.Lookup(-1841024467))
                 Case FormType.Duplicate
                     ' When duplicating, alternate only chooses between two window titles. The
-                    ' buttons and Label17 do not depend on it.
+                    ' buttons and L_Last do not depend on it.
                     If Not alternate Then
                         target.Text = oRM.GetString(StringTable.Lookup(-1841024432))
                     Else
@@ -162,34 +162,34 @@ Partial Public Class F_TCP
 
                     target.OK.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024598))
                     target.Cancel.Text = StringTable.Lookup(-1841024507) + oRM.GetString(StringTable.Lookup(-1841024579))
-                    ' Label17 is cleared while duplicating so that text left from a creation or
+                    ' L_Last is cleared while duplicating so that text left from a creation or
                     ' modification caption does not carry over.
-                    target.Label17.Text = String.Empty
+                    target.L_Last.Text = String.Empty
             End Select
 
             ' ToUpper uses the current culture's casing rules, so the result depends on the UI
             ' culture in effect.
             target.ExpandTreeCheckBox.Text = oRM.GetString(StringTable.Lookup(-1841033979)).ToUpper
             target.AllTreeCheckBox.Text = oRM.GetString(StringTable.Lookup(-1841033750)).ToUpper
-            target.Label13.Text = oRM.GetString(StringTable.Lookup(-1841024560))
+            target.L_Account.Text = oRM.GetString(StringTable.Lookup(-1841024560))
 
 
-            target.Label3.Text = oRM.GetString(StringTable.Lookup(-1841032906))
-            target.Label12.Text = oRM.GetString(StringTable.Lookup(-1841032710))
+            target.L_Event.Text = oRM.GetString(StringTable.Lookup(-1841032906))
+            target.L_Kind.Text = oRM.GetString(StringTable.Lookup(-1841032710))
             target.CB_WorkingDay.Text = oRM.GetString(StringTable.Lookup(-1841024534))
             target.L_Date.Text = oRM.GetString(StringTable.Lookup(-1841024746))
-            target.Label10.Text = oRM.GetString(StringTable.Lookup(-1841033725))
+            target.L_DateBegin.Text = oRM.GetString(StringTable.Lookup(-1841033725))
 
-            target.Label6.Text = oRM.GetString(StringTable.Lookup(-1841024730))
+            target.L_DateEnd.Text = oRM.GetString(StringTable.Lookup(-1841024730))
 
-            target.Label9.Text = oRM.GetString(StringTable.Lookup(-1841032852))
-            target.Label11.Text = oRM.GetString(StringTable.Lookup(-1841033633))
+            target.L_Amount.Text = oRM.GetString(StringTable.Lookup(-1841032852))
+            target.L_ThirdParty.Text = oRM.GetString(StringTable.Lookup(-1841033633))
 
-            target.Label8.Text = oRM.GetString(StringTable.Lookup(-1841024690))
-            target.Label5.Text = oRM.GetString(StringTable.Lookup(-1841033595))
+            target.L_Notes.Text = oRM.GetString(StringTable.Lookup(-1841024690))
+            target.L_KindTC.Text = oRM.GetString(StringTable.Lookup(-1841033595))
 
             target.HeaderLabel1.Text = oRM.GetString(StringTable.Lookup(-1841033531))
-            target.Label7.Text = oRM.GetString(StringTable.Lookup(-1841033568))
+            target.L_Link.Text = oRM.GetString(StringTable.Lookup(-1841033568))
             target.HeaderLabel2.Text = oRM.GetString(StringTable.Lookup(-1841033606))
 
             target.Btn_CategoryAdd.Text = oRM.GetString(StringTable.Lookup(-1841024653))

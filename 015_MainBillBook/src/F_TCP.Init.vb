@@ -1,6 +1,6 @@
 ' F_TCP's designer code (New() calls InitializeComponent; F_TCP.MarkerUpdates holds only an empty
 ' designer region): it creates the controls F_TCP.vb declares and lays them out. The other F_TCP files reach the same
-' controls under other names (Label2..14, Label17, SplitContainer2 ...), which point at
+' controls under other names (SplitContainer2 ...), which point at
 ' them below; the few controls no declared one matches are declared here.
 Partial Class F_TCP
 
@@ -37,76 +37,6 @@ Partial Class F_TCP
     Friend ReadOnly Property FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
         Get
             Return Me.FLP_Kind
-        End Get
-    End Property
-    Friend ReadOnly Property Label2 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Event
-        End Get
-    End Property
-    Friend ReadOnly Property Label3 As System.Windows.Forms.Label
-        Get
-            Return Me.L_CB
-        End Get
-    End Property
-    Friend ReadOnly Property Label4 As System.Windows.Forms.Label
-        Get
-            Return Me.L_KindTC
-        End Get
-    End Property
-    Friend ReadOnly Property Label5 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Currency
-        End Get
-    End Property
-    Friend ReadOnly Property Label6 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Link
-        End Get
-    End Property
-    Friend ReadOnly Property Label7 As System.Windows.Forms.Label
-        Get
-            Return Me.L_DateEnd
-        End Get
-    End Property
-    Friend ReadOnly Property Label8 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Notes
-        End Get
-    End Property
-    Friend ReadOnly Property Label9 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Amount
-        End Get
-    End Property
-    Friend ReadOnly Property Label10 As System.Windows.Forms.Label
-        Get
-            Return Me.L_DateBegin
-        End Get
-    End Property
-    Friend ReadOnly Property Label11 As System.Windows.Forms.Label
-        Get
-            Return Me.L_ThirdParty
-        End Get
-    End Property
-    Friend ReadOnly Property Label12 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Kind
-        End Get
-    End Property
-    Friend ReadOnly Property Label13 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Account
-        End Get
-    End Property
-    Friend ReadOnly Property Label14 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Category
-        End Get
-    End Property
-    Friend ReadOnly Property Label17 As System.Windows.Forms.Label
-        Get
-            Return Me.L_Last
         End Get
     End Property
 

@@ -110,27 +110,30 @@ Public Class MainBillBookTests
     End Sub
 
     ''' <summary>F_TCP lists the account's third parties in the third-party combo (beside its label and the address
-    ''' buttons) and the cards in the card combo, not the other way round.</summary>
+    ''' buttons), not in the card combo, and shows the account's currency beside the amount.</summary>
     <Fact>
-    Public Sub PeriodicTransaction_ListsTheAccountsThirdParties_InTheThirdPartyCombo()
+    Public Sub PeriodicTransaction_ShowsTheAccountsThirdPartiesAndCurrency_BesideTheirLabels()
         SelectFixture.New_Database()
         Dim oParam As New ParametersSQL
         oParam.Add("@name", SelectFixture.Encrypt(0, "Bank"))
         oParam.Add("@baker", SelectFixture.Encrypt(1, "Baker"))
         Assert.True(ExecuteSQLNonQuery("INSERT INTO TA_account (id_account, id_holder, account, Affichage) VALUES (1, " & SelectFixture.C_HOLDER & ", @name, 1);" &
+                                       "INSERT INTO Account (IdAccount, DesHolderCrypted, Sit) VALUES (1, @name, 'EUR');" &
                                        "INSERT INTO ThirdPartyMoneyTable (IdAccount, Credit, NameCrypted) VALUES (1, 0, @baker)", oConnection, False, False, False, oParam))
         Dim oTCP As New TransactionPeriodic With {.iIdAccount = 1, .dcAmount = -10D, .dDateBegin = Date.Today}
-        Dim astThirdParties As String() = Nothing, iCards As Integer = -1
+        Dim astThirdParties As String() = Nothing, iCards As Integer = -1, stCurrency As String = Nothing
 
         Run_WithTCP(Sub() Call New MainBillBook.PluginClass().OpenForm1(FormType.Add, IntPtr.Zero, New Object() {oTCP, False, False, False, 0D, False}),
                     Sub(oForm)
                         Dim oThirdParty As ComboBox = SelectFixture.Find(Of ComboBox)(oForm, "CB_ThirdParty")
                         astThirdParties = oThirdParty.Items.Cast(Of Object).Select(Function(o) oThirdParty.GetItemText(o)).ToArray()
                         iCards = SelectFixture.Find(Of ComboBox)(oForm, "CB_CB").Items.Count
+                        stCurrency = SelectFixture.Find(Of Label)(oForm, "L_Currency").Text
                     End Sub)
 
         Assert.Equal({"Baker"}, astThirdParties)
         Assert.Equal(0, iCards)
+        Assert.Equal("EUR", stCurrency)
     End Sub
 
     ''' <summary>A periodic transfer between two accounts (PeriodicTransactionForm, the bill book's transfer button): the
