@@ -6,7 +6,7 @@ Partial Class F_Setup
     'Ne la modifiez pas à l'aide de l'éditeur de code.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.HelpProvider01 = New System.Windows.Forms.HelpProvider
+        Me.HelpProvider = New System.Windows.Forms.HelpProvider
         Me.TabPage06 = New System.Windows.Forms.TabPage
         Me.DisplayFullScreenCheckBox = New System.Windows.Forms.CheckBox
         Me.Label80 = New System.Windows.Forms.Label
@@ -89,12 +89,12 @@ Partial Class F_Setup
         Me.Button73 = New System.Windows.Forms.Button
         Me.Label74 = New System.Windows.Forms.Label
         Me.Label75 = New System.Windows.Forms.Label
-        Me.SplitContainer02 = New System.Windows.Forms.SplitContainer
-        Me.SplitContainer03 = New System.Windows.Forms.SplitContainer
-        Me.BufferedTreeView04 = New GesFineClass.BufferedTreeView
-        Me.TabControl05 = New System.Windows.Forms.TabControl
-        Me.Button76 = New System.Windows.Forms.Button
-        Me.Button77 = New System.Windows.Forms.Button
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
+        Me.SplitContainer2 = New System.Windows.Forms.SplitContainer
+        Me.TV_Setup = New GesFineClass.BufferedTreeView
+        Me.TC_Setup = New System.Windows.Forms.TabControl
+        Me.OK = New System.Windows.Forms.Button
+        Me.Cancel = New System.Windows.Forms.Button
         Me.TabPage06.SuspendLayout()
         CType(Me.NumericUpDown81, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage13.SuspendLayout()
@@ -108,20 +108,20 @@ Partial Class F_Setup
         Me.TabPage57.SuspendLayout()
         CType(Me.NumericUpDown59, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage64.SuspendLayout()
-        CType(Me.SplitContainer02, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.SplitContainer02.Panel1.SuspendLayout()
-        Me.SplitContainer02.Panel2.SuspendLayout()
-        Me.SplitContainer02.SuspendLayout()
-        CType(Me.SplitContainer03, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.SplitContainer03.Panel1.SuspendLayout()
-        Me.SplitContainer03.Panel2.SuspendLayout()
-        Me.SplitContainer03.SuspendLayout()
-        Me.TabControl05.SuspendLayout()
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        CType(Me.SplitContainer2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer2.Panel1.SuspendLayout()
+        Me.SplitContainer2.Panel2.SuspendLayout()
+        Me.SplitContainer2.SuspendLayout()
+        Me.TC_Setup.SuspendLayout()
         Me.SuspendLayout()
         '
-        'HelpProvider01
+        'HelpProvider
         '
-        Me.HelpProvider01.HelpNamespace = ""
+        Me.HelpProvider.HelpNamespace = ""
         '
         'TabPage06
         '
@@ -136,12 +136,12 @@ Partial Class F_Setup
         Me.TabPage06.Controls.Add(Me.Button10)
         Me.TabPage06.Controls.Add(Me.Label11)
         Me.TabPage06.Controls.Add(Me.ComboBox12)
-        Me.HelpProvider01.SetHelpKeyword(Me.TabPage06, "Utilisation_du_logiciel/Configuration_du_logiciel/Compte.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage06, System.Windows.Forms.HelpNavigator.Topic)
+        Me.HelpProvider.SetHelpKeyword(Me.TabPage06, "Utilisation_du_logiciel/Configuration_du_logiciel/Compte.htm")
+        Me.HelpProvider.SetHelpNavigator(Me.TabPage06, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage06.Location = New System.Drawing.Point(4, 5)
         Me.TabPage06.Name = "TabPage06"
         Me.TabPage06.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider01.SetShowHelp(Me.TabPage06, True)
+        Me.HelpProvider.SetShowHelp(Me.TabPage06, True)
         Me.TabPage06.Size = New System.Drawing.Size(478, 432)
         Me.TabPage06.TabIndex = 2
         Me.TabPage06.UseVisualStyleBackColor = True
@@ -296,12 +296,12 @@ Partial Class F_Setup
         Me.TabPage13.Controls.Add(Me.TextBox21)
         Me.TabPage13.Controls.Add(Me.CheckBox22)
         Me.TabPage13.Controls.Add(Me.TextBox23)
-        Me.HelpProvider01.SetHelpKeyword(Me.TabPage13, "")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage13, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpKeyword(Me.TabPage13, "")
+        Me.HelpProvider.SetHelpNavigator(Me.TabPage13, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TabPage13.Location = New System.Drawing.Point(4, 5)
         Me.TabPage13.Name = "TabPage13"
         Me.TabPage13.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider01.SetShowHelp(Me.TabPage13, True)
+        Me.HelpProvider.SetShowHelp(Me.TabPage13, True)
         Me.TabPage13.Size = New System.Drawing.Size(478, 432)
         Me.TabPage13.TabIndex = 1
         Me.TabPage13.UseVisualStyleBackColor = True
@@ -453,11 +453,11 @@ Partial Class F_Setup
         Me.TabPage24.Controls.Add(Me.Label37)
         Me.TabPage24.Controls.Add(Me.Button38)
         Me.TabPage24.Controls.Add(Me.Label39)
-        Me.HelpProvider01.SetHelpKeyword(Me.TabPage24, "Utilisation_du_logiciel/Configuration_du_logiciel/Impressions.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage24, System.Windows.Forms.HelpNavigator.Topic)
+        Me.HelpProvider.SetHelpKeyword(Me.TabPage24, "Utilisation_du_logiciel/Configuration_du_logiciel/Impressions.htm")
+        Me.HelpProvider.SetHelpNavigator(Me.TabPage24, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage24.Location = New System.Drawing.Point(4, 5)
         Me.TabPage24.Name = "TabPage24"
-        Me.HelpProvider01.SetShowHelp(Me.TabPage24, True)
+        Me.HelpProvider.SetShowHelp(Me.TabPage24, True)
         Me.TabPage24.Size = New System.Drawing.Size(478, 432)
         Me.TabPage24.TabIndex = 0
         Me.TabPage24.UseVisualStyleBackColor = True
@@ -654,12 +654,12 @@ Partial Class F_Setup
         Me.TabPage40.Controls.Add(Me.Label50)
         Me.TabPage40.Controls.Add(Me.Label51)
         Me.TabPage40.Controls.Add(Me.Button52)
-        Me.HelpProvider01.SetHelpKeyword(Me.TabPage40, "Utilisation_du_logiciel/Configuration_du_logiciel/Rapports.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage40, System.Windows.Forms.HelpNavigator.Topic)
+        Me.HelpProvider.SetHelpKeyword(Me.TabPage40, "Utilisation_du_logiciel/Configuration_du_logiciel/Rapports.htm")
+        Me.HelpProvider.SetHelpNavigator(Me.TabPage40, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage40.Location = New System.Drawing.Point(4, 5)
         Me.TabPage40.Name = "TabPage40"
         Me.TabPage40.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider01.SetShowHelp(Me.TabPage40, True)
+        Me.HelpProvider.SetShowHelp(Me.TabPage40, True)
         Me.TabPage40.Size = New System.Drawing.Size(478, 432)
         Me.TabPage40.TabIndex = 8
         Me.TabPage40.UseVisualStyleBackColor = True
@@ -805,12 +805,12 @@ Partial Class F_Setup
         Me.TabPage53.Controls.Add(Me.ComboBox54)
         Me.TabPage53.Controls.Add(Me.Label55)
         Me.TabPage53.Controls.Add(Me.Label56)
-        Me.HelpProvider01.SetHelpKeyword(Me.TabPage53, "")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage53, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.HelpProvider.SetHelpKeyword(Me.TabPage53, "")
+        Me.HelpProvider.SetHelpNavigator(Me.TabPage53, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TabPage53.Location = New System.Drawing.Point(4, 5)
         Me.TabPage53.Name = "TabPage53"
         Me.TabPage53.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider01.SetShowHelp(Me.TabPage53, True)
+        Me.HelpProvider.SetShowHelp(Me.TabPage53, True)
         Me.TabPage53.Size = New System.Drawing.Size(478, 432)
         Me.TabPage53.TabIndex = 9
         Me.TabPage53.UseVisualStyleBackColor = True
@@ -887,13 +887,13 @@ Partial Class F_Setup
         Me.TabPage57.Controls.Add(Me.Label61)
         Me.TabPage57.Controls.Add(Me.Label62)
         Me.TabPage57.Controls.Add(Me.Label63)
-        Me.HelpProvider01.SetHelpKeyword(Me.TabPage57, "Utilisation_du_logiciel/Configuration_du_logiciel/Sauvegarde_automatique_des_" & _
+        Me.HelpProvider.SetHelpKeyword(Me.TabPage57, "Utilisation_du_logiciel/Configuration_du_logiciel/Sauvegarde_automatique_des_" & _
                 "données.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage57, System.Windows.Forms.HelpNavigator.Topic)
+        Me.HelpProvider.SetHelpNavigator(Me.TabPage57, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage57.Location = New System.Drawing.Point(4, 5)
         Me.TabPage57.Name = "TabPage57"
         Me.TabPage57.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider01.SetShowHelp(Me.TabPage57, True)
+        Me.HelpProvider.SetShowHelp(Me.TabPage57, True)
         Me.TabPage57.Size = New System.Drawing.Size(478, 432)
         Me.TabPage57.TabIndex = 5
         Me.TabPage57.UseVisualStyleBackColor = True
@@ -980,12 +980,12 @@ Partial Class F_Setup
         Me.TabPage64.Controls.Add(Me.Button73)
         Me.TabPage64.Controls.Add(Me.Label74)
         Me.TabPage64.Controls.Add(Me.Label75)
-        Me.HelpProvider01.SetHelpKeyword(Me.TabPage64, "Utilisation_du_logiciel/Configuration_du_logiciel/Impessions.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me.TabPage64, System.Windows.Forms.HelpNavigator.Topic)
+        Me.HelpProvider.SetHelpKeyword(Me.TabPage64, "Utilisation_du_logiciel/Configuration_du_logiciel/Impessions.htm")
+        Me.HelpProvider.SetHelpNavigator(Me.TabPage64, System.Windows.Forms.HelpNavigator.Topic)
         Me.TabPage64.Location = New System.Drawing.Point(4, 5)
         Me.TabPage64.Name = "TabPage64"
         Me.TabPage64.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider01.SetShowHelp(Me.TabPage64, True)
+        Me.HelpProvider.SetShowHelp(Me.TabPage64, True)
         Me.TabPage64.Size = New System.Drawing.Size(478, 432)
         Me.TabPage64.TabIndex = 3
         Me.TabPage64.UseVisualStyleBackColor = True
@@ -1156,109 +1156,109 @@ Partial Class F_Setup
         Me.Label75.TabIndex = 1
         Me.Label75.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'SplitContainer02
+        'SplitContainer1
         '
-        Me.SplitContainer02.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SplitContainer02.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
-        Me.SplitContainer02.IsSplitterFixed = True
-        Me.SplitContainer02.Location = New System.Drawing.Point(10, 10)
-        Me.SplitContainer02.Name = "SplitContainer02"
-        Me.SplitContainer02.Orientation = System.Windows.Forms.Orientation.Horizontal
+        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel2
+        Me.SplitContainer1.IsSplitterFixed = True
+        Me.SplitContainer1.Location = New System.Drawing.Point(10, 10)
+        Me.SplitContainer1.Name = "SplitContainer02"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
         '
-        'SplitContainer02.Panel1
+        'SplitContainer1.Panel1
         '
-        Me.SplitContainer02.Panel1.Controls.Add(Me.SplitContainer03)
-        Me.SplitContainer02.Panel1.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.SplitContainer2)
+        Me.SplitContainer1.Panel1.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
         '
-        'SplitContainer02.Panel2
+        'SplitContainer1.Panel2
         '
-        Me.SplitContainer02.Panel2.Controls.Add(Me.Button76)
-        Me.SplitContainer02.Panel2.Controls.Add(Me.Button77)
-        Me.SplitContainer02.Size = New System.Drawing.Size(684, 482)
-        Me.SplitContainer02.SplitterDistance = 451
-        Me.SplitContainer02.TabIndex = 1
+        Me.SplitContainer1.Panel2.Controls.Add(Me.OK)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Cancel)
+        Me.SplitContainer1.Size = New System.Drawing.Size(684, 482)
+        Me.SplitContainer1.SplitterDistance = 451
+        Me.SplitContainer1.TabIndex = 1
         '
-        'SplitContainer03
+        'SplitContainer2
         '
-        Me.SplitContainer03.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.SplitContainer03.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SplitContainer03.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
-        Me.SplitContainer03.Location = New System.Drawing.Point(0, 0)
-        Me.SplitContainer03.Name = "SplitContainer03"
+        Me.SplitContainer2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.SplitContainer2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer2.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer2.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer2.Name = "SplitContainer03"
         '
-        'SplitContainer03.Panel1
+        'SplitContainer2.Panel1
         '
-        Me.SplitContainer03.Panel1.Controls.Add(Me.BufferedTreeView04)
+        Me.SplitContainer2.Panel1.Controls.Add(Me.TV_Setup)
         '
-        'SplitContainer03.Panel2
+        'SplitContainer2.Panel2
         '
-        Me.SplitContainer03.Panel2.Controls.Add(Me.TabControl05)
-        Me.SplitContainer03.Size = New System.Drawing.Size(684, 445)
-        Me.SplitContainer03.SplitterDistance = 190
-        Me.SplitContainer03.TabIndex = 0
+        Me.SplitContainer2.Panel2.Controls.Add(Me.TC_Setup)
+        Me.SplitContainer2.Size = New System.Drawing.Size(684, 445)
+        Me.SplitContainer2.SplitterDistance = 190
+        Me.SplitContainer2.TabIndex = 0
         '
-        'BufferedTreeView04
+        'TV_Setup
         '
-        Me.BufferedTreeView04.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.BufferedTreeView04.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.BufferedTreeView04.HideSelection = False
-        Me.BufferedTreeView04.Location = New System.Drawing.Point(0, 0)
-        Me.BufferedTreeView04.Name = "BufferedTreeView04"
-        Me.BufferedTreeView04.Size = New System.Drawing.Size(186, 441)
-        Me.BufferedTreeView04.TabIndex = 0
+        Me.TV_Setup.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TV_Setup.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TV_Setup.HideSelection = False
+        Me.TV_Setup.Location = New System.Drawing.Point(0, 0)
+        Me.TV_Setup.Name = "BufferedTreeView04"
+        Me.TV_Setup.Size = New System.Drawing.Size(186, 441)
+        Me.TV_Setup.TabIndex = 0
         '
-        'TabControl05
+        'TC_Setup
         '
-        Me.TabControl05.Appearance = System.Windows.Forms.TabAppearance.Buttons
-        Me.TabControl05.Controls.Add(Me.TabPage06)
-        Me.TabControl05.Controls.Add(Me.TabPage13)
-        Me.TabControl05.Controls.Add(Me.TabPage24)
-        Me.TabControl05.Controls.Add(Me.TabPage40)
-        Me.TabControl05.Controls.Add(Me.TabPage53)
-        Me.TabControl05.Controls.Add(Me.TabPage57)
-        Me.TabControl05.Controls.Add(Me.TabPage64)
-        Me.TabControl05.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TabControl05.ItemSize = New System.Drawing.Size(0, 1)
-        Me.TabControl05.Location = New System.Drawing.Point(0, 0)
-        Me.TabControl05.Margin = New System.Windows.Forms.Padding(0)
-        Me.TabControl05.Multiline = True
-        Me.TabControl05.Name = "TabControl05"
-        Me.TabControl05.SelectedIndex = 0
-        Me.TabControl05.Size = New System.Drawing.Size(486, 441)
-        Me.TabControl05.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
-        Me.TabControl05.TabIndex = 1
-        Me.TabControl05.TabStop = False
+        Me.TC_Setup.Appearance = System.Windows.Forms.TabAppearance.Buttons
+        Me.TC_Setup.Controls.Add(Me.TabPage06)
+        Me.TC_Setup.Controls.Add(Me.TabPage13)
+        Me.TC_Setup.Controls.Add(Me.TabPage24)
+        Me.TC_Setup.Controls.Add(Me.TabPage40)
+        Me.TC_Setup.Controls.Add(Me.TabPage53)
+        Me.TC_Setup.Controls.Add(Me.TabPage57)
+        Me.TC_Setup.Controls.Add(Me.TabPage64)
+        Me.TC_Setup.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TC_Setup.ItemSize = New System.Drawing.Size(0, 1)
+        Me.TC_Setup.Location = New System.Drawing.Point(0, 0)
+        Me.TC_Setup.Margin = New System.Windows.Forms.Padding(0)
+        Me.TC_Setup.Multiline = True
+        Me.TC_Setup.Name = "TabControl05"
+        Me.TC_Setup.SelectedIndex = 0
+        Me.TC_Setup.Size = New System.Drawing.Size(486, 441)
+        Me.TC_Setup.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TC_Setup.TabIndex = 1
+        Me.TC_Setup.TabStop = False
         '
-        'Button76
+        'OK
         '
-        Me.Button76.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button76.Location = New System.Drawing.Point(489, 0)
-        Me.Button76.Name = "Button76"
-        Me.Button76.Size = New System.Drawing.Size(94, 25)
-        Me.Button76.TabIndex = 13
-        Me.Button76.Text = "Plein écran"
+        Me.OK.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.OK.Location = New System.Drawing.Point(489, 0)
+        Me.OK.Name = "Button76"
+        Me.OK.Size = New System.Drawing.Size(94, 25)
+        Me.OK.TabIndex = 13
+        Me.OK.Text = "Plein écran"
         '
-        'Button77
+        'Cancel
         '
-        Me.Button77.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button77.Location = New System.Drawing.Point(589, 0)
-        Me.Button77.Name = "Button77"
-        Me.Button77.Size = New System.Drawing.Size(94, 25)
-        Me.Button77.TabIndex = 14
-        Me.Button77.Text = "Aide"
+        Me.Cancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Cancel.Location = New System.Drawing.Point(589, 0)
+        Me.Cancel.Name = "Button77"
+        Me.Cancel.Size = New System.Drawing.Size(94, 25)
+        Me.Cancel.TabIndex = 14
+        Me.Cancel.Text = "Aide"
         '
         'F_Setup
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(704, 502)
-        Me.Controls.Add(Me.SplitContainer02)
-        Me.HelpProvider01.SetHelpKeyword(Me, "Utilisation_du_logiciel/Configuration_du_logiciel.htm")
-        Me.HelpProvider01.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
+        Me.Controls.Add(Me.SplitContainer1)
+        Me.HelpProvider.SetHelpKeyword(Me, "Utilisation_du_logiciel/Configuration_du_logiciel.htm")
+        Me.HelpProvider.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.Topic)
         Me.MinimumSize = New System.Drawing.Size(638, 454)
         Me.Name = "F_Setup"
         Me.Padding = New System.Windows.Forms.Padding(10)
-        Me.HelpProvider01.SetShowHelp(Me, True)
+        Me.HelpProvider.SetShowHelp(Me, True)
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
@@ -1278,15 +1278,15 @@ Partial Class F_Setup
         Me.TabPage57.PerformLayout()
         CType(Me.NumericUpDown59, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage64.ResumeLayout(False)
-        Me.SplitContainer02.Panel1.ResumeLayout(False)
-        Me.SplitContainer02.Panel2.ResumeLayout(False)
-        CType(Me.SplitContainer02, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.SplitContainer02.ResumeLayout(False)
-        Me.SplitContainer03.Panel1.ResumeLayout(False)
-        Me.SplitContainer03.Panel2.ResumeLayout(False)
-        CType(Me.SplitContainer03, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.SplitContainer03.ResumeLayout(False)
-        Me.TabControl05.ResumeLayout(False)
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer1.ResumeLayout(False)
+        Me.SplitContainer2.Panel1.ResumeLayout(False)
+        Me.SplitContainer2.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer2.ResumeLayout(False)
+        Me.TC_Setup.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

@@ -1,9 +1,6 @@
 Partial Class F_Setup
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents helpProvider As System.Windows.Forms.HelpProvider
-    Friend WithEvents splitContainer1 As System.Windows.Forms.SplitContainer
-    Friend WithEvents splitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents treeViewSetup As GesFineClass.BufferedTreeView
     Friend WithEvents tabControlSetup As System.Windows.Forms.TabControl
     Friend WithEvents tabLanguage As System.Windows.Forms.TabPage

@@ -34,8 +34,8 @@ Partial Public Class F_Setup
       [oF].GetLabel65().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetPrinterLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetGroupBox41().ForeColor = GesFineColor.ColorText
-      [oF].GetBufferedTreeView04().BackColor = GesFineColor.ColorBack
-      [oF].GetBufferedTreeView04().ForeColor = GesFineColor.ColorText
+      [oF].GetSetupTreeView().BackColor = GesFineColor.ColorBack
+      [oF].GetSetupTreeView().ForeColor = GesFineColor.ColorText
       Return True
     Catch ex As Exception
       Return False
@@ -43,13 +43,13 @@ Partial Public Class F_Setup
   End Function
   Private Sub InitializeSettingsView(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Try
-      GetBufferedTreeView04().SelectedNode = GetBufferedTreeView04().Nodes.Item(GetTabPage06().Name)
+      GetSetupTreeView().SelectedNode = GetSetupTreeView().Nodes.Item(GetTabPage06().Name)
       Me.MinimumSize = New System.Drawing.Size(_previousTabIndex, _currentTabIndex)
       ' With UseSystemPasswordChar set to True, the system character takes precedence over the
       ' asterisk.
       GetTextBox20().PasswordChar = "*"c
       GetTextBox20().UseSystemPasswordChar = True
-      GetHelpProvider01().HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
+      GetHelpProvider().HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
       TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
     Catch ex As Exception
       oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -95,25 +95,25 @@ Partial Public Class F_Setup
       Dim oKey As String = e.Node.Name
       Select Case oKey
         Case GetTabPage06().Name
-          GetTabControl05().SelectTab(GetTabPage06())
+          GetSetupTabControl().SelectTab(GetTabPage06())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179900)
         Case GetConnectionTabPage().Name
-          GetTabControl05().SelectTab(GetConnectionTabPage())
+          GetSetupTabControl().SelectTab(GetConnectionTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179945)
         Case GetBackupTabPage().Name
-          GetTabControl05().SelectTab(GetBackupTabPage())
+          GetSetupTabControl().SelectTab(GetBackupTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179932)
         Case GetTabPage53().Name
-          GetTabControl05().SelectTab(GetTabPage53())
+          GetSetupTabControl().SelectTab(GetTabPage53())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934108782)
         Case GetTabPage40().Name
-          GetTabControl05().SelectTab(GetTabPage40())
+          GetSetupTabControl().SelectTab(GetTabPage40())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180238)
         Case GetTabPage57().Name
-          GetTabControl05().SelectTab(GetTabPage57())
+          GetSetupTabControl().SelectTab(GetTabPage57())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180312)
         Case GetTabPage64().Name
-          GetTabControl05().SelectTab(GetTabPage64())
+          GetSetupTabControl().SelectTab(GetTabPage64())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180102)
       End Select
     Catch ex As Exception
@@ -124,7 +124,7 @@ Partial Public Class F_Setup
     Try
       ' Tree nodes are looked up by tab index here and by tab page name elsewhere. Node order must
       ' therefore match tab order, and node names must match tab page names.
-      GetBufferedTreeView04().SelectedNode = GetBufferedTreeView04().Nodes.Item(GetTabControl05().SelectedIndex)
+      GetSetupTreeView().SelectedNode = GetSetupTreeView().Nodes.Item(GetSetupTabControl().SelectedIndex)
     Catch ex As Exception
       oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)
     End Try
@@ -283,7 +283,7 @@ Partial Public Class F_Setup
       If Not SharedContext.IsRunning Then
         Thread.CurrentThread.CurrentUICulture = System.Globalization.CultureInfo.GetCultureInfo(CInt(GetComboBox12().SelectedValue))
         ApplyLocalization(Me)
-        GetBufferedTreeView04().Focus()
+        GetSetupTreeView().Focus()
       End If
     Catch ex As Exception
       oMsg.ShowDialog(ex.Message & Environment.NewLine & ex.StackTrace, StringDecoder.DecodeString(-1934141124), MessageBoxButtons.OK, MessageBoxIcon.None)

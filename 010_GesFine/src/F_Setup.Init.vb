@@ -9,14 +9,14 @@ Partial Public Class F_Setup
     Friend WithEvents GetProxyGetSystemCheckBox As CheckBox
 
     ' The controls that InitializeComponent (F_Setup.Designer) creates, by the names it gives them.
-    Friend WithEvents HelpProvider01 As HelpProvider
-    Friend WithEvents SplitContainer02, SplitContainer03 As SplitContainer
-    Friend WithEvents BufferedTreeView04 As GesFineClass.BufferedTreeView
-    Friend WithEvents TabControl05 As TabControl
+    Friend WithEvents HelpProvider As HelpProvider
+    Friend WithEvents SplitContainer1, SplitContainer2 As SplitContainer
+    Friend WithEvents TV_Setup As GesFineClass.BufferedTreeView
+    Friend WithEvents TC_Setup As TabControl
     Friend WithEvents TabPage06, TabPage13, TabPage24, TabPage40, TabPage53, TabPage57, TabPage64 As TabPage
     Friend WithEvents Label07, Label08, Label09, Label11, Label15, Label16, Label17, Label18, Label26, Label27, Label33, Label34, Label37, Label39, Label42, Label43, Label46, Label47 As Label
     Friend WithEvents Label48, Label50, Label51, Label55, Label56, Label58, Label61, Label62, Label63, Label65, Label67, Label69, Label72, Label74, Label75, Label80, Label82, Label83, PrinterLabel As Label
-    Friend WithEvents Button10, Button36, Button38, Button49, Button52, Button70, Button71, Button73, Button76, Button77, Button84 As Button
+    Friend WithEvents Button10, Button36, Button38, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Button84 As Button
     Friend WithEvents ComboBox12, ComboBox54 As ComboBox
     Friend WithEvents CheckBox14, CheckBox22, CheckBox29, CheckBox31, CheckBox32, CheckBox66, CheckBox68, CheckBox78, CheckBox79, CheckBox85, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
     Friend WithEvents NumericUpDown19, NumericUpDown28, NumericUpDown30, NumericUpDown59, NumericUpDown81 As NumericUpDown
@@ -26,8 +26,8 @@ Partial Public Class F_Setup
 
     ' The names the code gives these controls. Numbers 86 to 99 and the named ones are the controls the designer
     ' numbers otherwise (same place in the tabs, same settings key as the code reads and saves).
-    Friend Function GetBufferedTreeView04() As GesFineClass.BufferedTreeView
-        Return BufferedTreeView04 : End Function
+    Friend Function GetSetupTreeView() As GesFineClass.BufferedTreeView
+        Return TV_Setup : End Function
     Friend Function GetBusinessHoursCheckBox() As CheckBox
         Return CheckBox68 : End Function
     Friend Function GetButton10() As Button
@@ -44,10 +44,10 @@ Partial Public Class F_Setup
         Return Button70 : End Function
     Friend Function GetButton71() As Button
         Return Button71 : End Function
-    Friend Function GetButton76() As Button
-        Return Button76 : End Function
-    Friend Function GetButton77() As Button
-        Return Button77 : End Function
+    Friend Function GetOKButton() As Button
+        Return OK : End Function
+    Friend Function GetCancelButton() As Button
+        Return Cancel : End Function
     Friend Function GetButton84() As Button
         Return Button84 : End Function
     Friend Function GetResetImportStatusButton() As Button
@@ -90,8 +90,8 @@ Partial Public Class F_Setup
         Return NumericUpDown81 : End Function
     Friend Function GetGroupBox41() As GroupBox
         Return GroupBox41 : End Function
-    Friend Function GetHelpProvider01() As HelpProvider
-        Return HelpProvider01 : End Function
+    Friend Function GetHelpProvider() As HelpProvider
+        Return HelpProvider : End Function
     Friend Function GetLabel07() As Label
         Return Label07 : End Function
     Friend Function GetLabel08() As Label
@@ -188,8 +188,8 @@ Partial Public Class F_Setup
         Return RadioButton44 : End Function
     Friend Function GetRadioButton45() As RadioButton
         Return RadioButton45 : End Function
-    Friend Function GetTabControl05() As TabControl
-        Return TabControl05 : End Function
+    Friend Function GetSetupTabControl() As TabControl
+        Return TC_Setup : End Function
     Friend Function GetTabPage06() As TabPage
         Return TabPage06 : End Function
     Friend Function GetTabPage40() As TabPage
@@ -254,7 +254,7 @@ Partial Public Class F_Setup
 
             ' Nodes are keyed by tab page name in ApplyLocalization, so that call must come first.
             ' If the key is absent, Item returns Nothing and no node is selected.
-            GetBufferedTreeView04.SelectedNode = GetBufferedTreeView04.Nodes.Item(GetTabPage06.Name)
+            GetSetupTreeView.SelectedNode = GetSetupTreeView.Nodes.Item(GetTabPage06.Name)
 
             BddMod.Get_LangueCombo(GetComboBox12, StringDecoder.DecodeString(-1934180056), Threading.Thread.CurrentThread.CurrentUICulture, SharedContext.IsRunning)
 
@@ -315,7 +315,7 @@ Partial Public Class F_Setup
             GetDefaultPrinterCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104457), String.Empty)
 
             ' Initial focus goes to the button bound to ApplyFontAndClose.
-            GetButton77.Select()
+            GetCancelButton.Select()
 
             SharedContext.IsRunning = False
 
@@ -357,11 +357,11 @@ Partial Public Class F_Setup
                 AddHandler Disposed, AddressOf LoadLocaleSettings
                 AddHandler FormClosing, AddressOf HandleFormClosing
                 AddHandler FormClosed, AddressOf HandleFormClosed
-                AddHandler GetBufferedTreeView04.AfterSelect, AddressOf HandleTreeNodeSelected
+                AddHandler GetSetupTreeView.AfterSelect, AddressOf HandleTreeNodeSelected
 
-                AddHandler GetTabControl05.SelectedIndexChanged, AddressOf SyncTreeSelectionFromTab
-                AddHandler GetButton76.Click, AddressOf SaveSettings
-                AddHandler GetButton77.Click, AddressOf ApplyFontAndClose
+                AddHandler GetSetupTabControl.SelectedIndexChanged, AddressOf SyncTreeSelectionFromTab
+                AddHandler GetOKButton.Click, AddressOf SaveSettings
+                AddHandler GetCancelButton.Click, AddressOf ApplyFontAndClose
                 ' Get_LangueCombo fills this combo after binding, so this handler can fire during
                 ' Open.
                 AddHandler GetComboBox12.SelectedIndexChanged, AddressOf OnFormShown
@@ -426,34 +426,34 @@ Partial Public Class F_Setup
         ' False, and the remaining captions keep their designer text. Open ignores the result.
         Try
 
-            F.GetBufferedTreeView04.ImageList = BddMod.oIcon.ImageList_generic
+            F.GetSetupTreeView.ImageList = BddMod.oIcon.ImageList_generic
 
             ' Clearing first lets this run again without duplicating nodes.
-            F.GetBufferedTreeView04.Nodes.Clear()
+            F.GetSetupTreeView.Nodes.Clear()
 
             ' Each node's key is its tab page's Name, which ties a tree entry to its tab. Open
             ' looks nodes up by this key.
-            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage06.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179873)), StringDecoder.DecodeString(-1934179900))
+            F.GetSetupTreeView.Nodes.Add(F.GetTabPage06.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179873)), StringDecoder.DecodeString(-1934179900))
 
-            F.GetBufferedTreeView04.Nodes.Add(F.GetConnectionTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179860)), StringDecoder.DecodeString(-1934179945))
+            F.GetSetupTreeView.Nodes.Add(F.GetConnectionTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179860)), StringDecoder.DecodeString(-1934179945))
 
-            F.GetBufferedTreeView04.Nodes.Add(F.GetBackupTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179919)), StringDecoder.DecodeString(-1934179932))
+            F.GetSetupTreeView.Nodes.Add(F.GetBackupTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179919)), StringDecoder.DecodeString(-1934179932))
 
-            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage40.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180275)), StringDecoder.DecodeString(-1934180238))
+            F.GetSetupTreeView.Nodes.Add(F.GetTabPage40.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180275)), StringDecoder.DecodeString(-1934180238))
 
-            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage53.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180336)), StringDecoder.DecodeString(-1934108782))
+            F.GetSetupTreeView.Nodes.Add(F.GetTabPage53.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180336)), StringDecoder.DecodeString(-1934108782))
 
-            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage57.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180348)), StringDecoder.DecodeString(-1934180312))
+            F.GetSetupTreeView.Nodes.Add(F.GetTabPage57.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180348)), StringDecoder.DecodeString(-1934180312))
 
-            F.GetBufferedTreeView04.Nodes.Add(F.GetTabPage64.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180144)), StringDecoder.DecodeString(-1934180102))
+            F.GetSetupTreeView.Nodes.Add(F.GetTabPage64.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180144)), StringDecoder.DecodeString(-1934180102))
 
             F.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934216010))
 
             ' The same decoded prefix is placed before every button caption, here and on buttons
             ' 77, 10, 52, 49, 71, 70 and 91. Button 84 has no prefix.
-            F.GetButton76.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160112))
+            F.GetOKButton.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160112))
 
-            F.GetButton77.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160125))
+            F.GetCancelButton.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160125))
 
             F.GetLabel11.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180126))
 

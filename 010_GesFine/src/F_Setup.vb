@@ -20,8 +20,6 @@ Partial Public Class F_Setup
     'Requise par le Concepteur Windows Form
     Private _components As System.ComponentModel.IContainer
 
-    Friend WithEvents TV_Setup As GesFineClass.BufferedTreeView
-    Friend WithEvents TC_Setup As System.Windows.Forms.TabControl
     Friend WithEvents TP_Language As System.Windows.Forms.TabPage
     Friend WithEvents L_Display As System.Windows.Forms.Label
     Friend WithEvents L_FontDefault As System.Windows.Forms.Label
@@ -92,8 +90,6 @@ Partial Public Class F_Setup
     Friend WithEvents Btn_ResetBdd As System.Windows.Forms.Button
     Friend WithEvents L_Compact As System.Windows.Forms.Label
     Friend WithEvents L_Maintenance As System.Windows.Forms.Label
-    Friend WithEvents OK As System.Windows.Forms.Button
-    Friend WithEvents Cancel As System.Windows.Forms.Button
     Friend WithEvents CB_ResetDisplay As System.Windows.Forms.CheckBox
     Friend WithEvents CB_ResetColor As System.Windows.Forms.CheckBox
     Friend WithEvents L_RowHeight As System.Windows.Forms.Label
