@@ -50,7 +50,7 @@ Partial Public Class F_Setup
                 TryApplyStyling(Me)
 
                 '___ Display current font
-                GetLabel08.Text = oFontMain.Name
+                GetFontDefaultLabel.Text = oFontMain.Name
 
                 '___ Changed MsgBoxEx if the font is changed
                 oMsg = New MessageBoxEx(oFontMain, oIconLogoGesFine)

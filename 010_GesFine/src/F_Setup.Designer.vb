@@ -7,18 +7,18 @@ Partial Class F_Setup
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.HelpProvider = New System.Windows.Forms.HelpProvider
-        Me.TabPage06 = New System.Windows.Forms.TabPage
+        Me.TP_Language = New System.Windows.Forms.TabPage
         Me.DisplayFullScreenCheckBox = New System.Windows.Forms.CheckBox
         Me.Label80 = New System.Windows.Forms.Label
         Me.NumericUpDown81 = New System.Windows.Forms.NumericUpDown
         Me.CheckBox79 = New System.Windows.Forms.CheckBox
-        Me.CheckBox78 = New System.Windows.Forms.CheckBox
-        Me.Label07 = New System.Windows.Forms.Label
-        Me.Label08 = New System.Windows.Forms.Label
-        Me.Label09 = New System.Windows.Forms.Label
-        Me.Button10 = New System.Windows.Forms.Button
-        Me.Label11 = New System.Windows.Forms.Label
-        Me.ComboBox12 = New System.Windows.Forms.ComboBox
+        Me.CB_ResetDisplay = New System.Windows.Forms.CheckBox
+        Me.L_Display = New System.Windows.Forms.Label
+        Me.L_FontDefault = New System.Windows.Forms.Label
+        Me.L_Font = New System.Windows.Forms.Label
+        Me.Btn_Font = New System.Windows.Forms.Button
+        Me.L_Language = New System.Windows.Forms.Label
+        Me.CB_Language = New System.Windows.Forms.ComboBox
         Me.TabPage13 = New System.Windows.Forms.TabPage
         Me.CheckBox85 = New System.Windows.Forms.CheckBox
         Me.CheckBox14 = New System.Windows.Forms.CheckBox
@@ -95,7 +95,7 @@ Partial Class F_Setup
         Me.TC_Setup = New System.Windows.Forms.TabControl
         Me.OK = New System.Windows.Forms.Button
         Me.Cancel = New System.Windows.Forms.Button
-        Me.TabPage06.SuspendLayout()
+        Me.TP_Language.SuspendLayout()
         CType(Me.NumericUpDown81, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage13.SuspendLayout()
         CType(Me.NumericUpDown19, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -123,28 +123,28 @@ Partial Class F_Setup
         '
         Me.HelpProvider.HelpNamespace = ""
         '
-        'TabPage06
+        'TP_Language
         '
-        Me.TabPage06.Controls.Add(Me.DisplayFullScreenCheckBox)
-        Me.TabPage06.Controls.Add(Me.Label80)
-        Me.TabPage06.Controls.Add(Me.NumericUpDown81)
-        Me.TabPage06.Controls.Add(Me.CheckBox79)
-        Me.TabPage06.Controls.Add(Me.CheckBox78)
-        Me.TabPage06.Controls.Add(Me.Label07)
-        Me.TabPage06.Controls.Add(Me.Label08)
-        Me.TabPage06.Controls.Add(Me.Label09)
-        Me.TabPage06.Controls.Add(Me.Button10)
-        Me.TabPage06.Controls.Add(Me.Label11)
-        Me.TabPage06.Controls.Add(Me.ComboBox12)
-        Me.HelpProvider.SetHelpKeyword(Me.TabPage06, "Utilisation_du_logiciel/Configuration_du_logiciel/Compte.htm")
-        Me.HelpProvider.SetHelpNavigator(Me.TabPage06, System.Windows.Forms.HelpNavigator.Topic)
-        Me.TabPage06.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage06.Name = "TabPage06"
-        Me.TabPage06.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider.SetShowHelp(Me.TabPage06, True)
-        Me.TabPage06.Size = New System.Drawing.Size(478, 432)
-        Me.TabPage06.TabIndex = 2
-        Me.TabPage06.UseVisualStyleBackColor = True
+        Me.TP_Language.Controls.Add(Me.DisplayFullScreenCheckBox)
+        Me.TP_Language.Controls.Add(Me.Label80)
+        Me.TP_Language.Controls.Add(Me.NumericUpDown81)
+        Me.TP_Language.Controls.Add(Me.CheckBox79)
+        Me.TP_Language.Controls.Add(Me.CB_ResetDisplay)
+        Me.TP_Language.Controls.Add(Me.L_Display)
+        Me.TP_Language.Controls.Add(Me.L_FontDefault)
+        Me.TP_Language.Controls.Add(Me.L_Font)
+        Me.TP_Language.Controls.Add(Me.Btn_Font)
+        Me.TP_Language.Controls.Add(Me.L_Language)
+        Me.TP_Language.Controls.Add(Me.CB_Language)
+        Me.HelpProvider.SetHelpKeyword(Me.TP_Language, "Utilisation_du_logiciel/Configuration_du_logiciel/Compte.htm")
+        Me.HelpProvider.SetHelpNavigator(Me.TP_Language, System.Windows.Forms.HelpNavigator.Topic)
+        Me.TP_Language.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Language.Name = "TabPage06"
+        Me.TP_Language.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider.SetShowHelp(Me.TP_Language, True)
+        Me.TP_Language.Size = New System.Drawing.Size(478, 432)
+        Me.TP_Language.TabIndex = 2
+        Me.TP_Language.UseVisualStyleBackColor = True
         '
         'DisplayFullScreenCheckBox
         '
@@ -201,87 +201,87 @@ Partial Class F_Setup
         Me.CheckBox79.Text = "Enregistrer les montants en €uros sans les centimes"
         Me.CheckBox79.UseVisualStyleBackColor = True
         '
-        'CheckBox78
+        'CB_ResetDisplay
         '
-        Me.CheckBox78.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_ResetDisplay.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox78.AutoEllipsis = True
-        Me.CheckBox78.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox78.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox78.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox78.Location = New System.Drawing.Point(2, 216)
-        Me.CheckBox78.Name = "CheckBox78"
-        Me.CheckBox78.Size = New System.Drawing.Size(470, 25)
-        Me.CheckBox78.TabIndex = 10
-        Me.CheckBox78.Text = "Impression après enregistrement d'un investissement, d'un versement ou d'un créan" & _
+        Me.CB_ResetDisplay.AutoEllipsis = True
+        Me.CB_ResetDisplay.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_ResetDisplay.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_ResetDisplay.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_ResetDisplay.Location = New System.Drawing.Point(2, 216)
+        Me.CB_ResetDisplay.Name = "CheckBox78"
+        Me.CB_ResetDisplay.Size = New System.Drawing.Size(470, 25)
+        Me.CB_ResetDisplay.TabIndex = 10
+        Me.CB_ResetDisplay.Text = "Impression après enregistrement d'un investissement, d'un versement ou d'un créan" & _
             "cier"
-        Me.CheckBox78.UseVisualStyleBackColor = True
+        Me.CB_ResetDisplay.UseVisualStyleBackColor = True
         '
-        'Label07
+        'L_Display
         '
-        Me.Label07.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Display.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label07.AutoEllipsis = True
-        Me.Label07.Location = New System.Drawing.Point(3, 126)
-        Me.Label07.Name = "Label07"
-        Me.Label07.Size = New System.Drawing.Size(469, 20)
-        Me.Label07.TabIndex = 6
-        Me.Label07.Text = "Gestion classique > nombre d'unités monétaires sur lesquelles vous gérez"
-        Me.Label07.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Display.AutoEllipsis = True
+        Me.L_Display.Location = New System.Drawing.Point(3, 126)
+        Me.L_Display.Name = "Label07"
+        Me.L_Display.Size = New System.Drawing.Size(469, 20)
+        Me.L_Display.TabIndex = 6
+        Me.L_Display.Text = "Gestion classique > nombre d'unités monétaires sur lesquelles vous gérez"
+        Me.L_Display.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label08
+        'L_FontDefault
         '
-        Me.Label08.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_FontDefault.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label08.AutoEllipsis = True
-        Me.Label08.Location = New System.Drawing.Point(3, 91)
-        Me.Label08.Name = "Label08"
-        Me.Label08.Size = New System.Drawing.Size(369, 35)
-        Me.Label08.TabIndex = 4
+        Me.L_FontDefault.AutoEllipsis = True
+        Me.L_FontDefault.Location = New System.Drawing.Point(3, 91)
+        Me.L_FontDefault.Name = "Label08"
+        Me.L_FontDefault.Size = New System.Drawing.Size(369, 35)
+        Me.L_FontDefault.TabIndex = 4
         '
-        'Label09
+        'L_Font
         '
-        Me.Label09.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Font.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label09.AutoEllipsis = True
-        Me.Label09.Location = New System.Drawing.Point(3, 66)
-        Me.Label09.Name = "Label09"
-        Me.Label09.Size = New System.Drawing.Size(469, 20)
-        Me.Label09.TabIndex = 3
-        Me.Label09.Text = "Monnaie en cours"
-        Me.Label09.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Font.AutoEllipsis = True
+        Me.L_Font.Location = New System.Drawing.Point(3, 66)
+        Me.L_Font.Name = "Label09"
+        Me.L_Font.Size = New System.Drawing.Size(469, 20)
+        Me.L_Font.TabIndex = 3
+        Me.L_Font.Text = "Monnaie en cours"
+        Me.L_Font.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Button10
+        'Btn_Font
         '
-        Me.Button10.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button10.Location = New System.Drawing.Point(377, 88)
-        Me.Button10.Name = "Button10"
-        Me.Button10.Size = New System.Drawing.Size(98, 23)
-        Me.Button10.TabIndex = 5
-        Me.Button10.UseVisualStyleBackColor = True
+        Me.Btn_Font.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn_Font.Location = New System.Drawing.Point(377, 88)
+        Me.Btn_Font.Name = "Button10"
+        Me.Btn_Font.Size = New System.Drawing.Size(98, 23)
+        Me.Btn_Font.TabIndex = 5
+        Me.Btn_Font.UseVisualStyleBackColor = True
         '
-        'Label11
+        'L_Language
         '
-        Me.Label11.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Language.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label11.AutoEllipsis = True
-        Me.Label11.Location = New System.Drawing.Point(3, 3)
-        Me.Label11.Name = "Label11"
-        Me.Label11.Size = New System.Drawing.Size(469, 20)
-        Me.Label11.TabIndex = 1
-        Me.Label11.Text = "Activation du compte"
-        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Language.AutoEllipsis = True
+        Me.L_Language.Location = New System.Drawing.Point(3, 3)
+        Me.L_Language.Name = "Label11"
+        Me.L_Language.Size = New System.Drawing.Size(469, 20)
+        Me.L_Language.TabIndex = 1
+        Me.L_Language.Text = "Activation du compte"
+        Me.L_Language.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'ComboBox12
+        'CB_Language
         '
-        Me.ComboBox12.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_Language.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBox12.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox12.FormattingEnabled = True
-        Me.ComboBox12.Location = New System.Drawing.Point(6, 27)
-        Me.ComboBox12.Name = "ComboBox12"
-        Me.ComboBox12.Size = New System.Drawing.Size(289, 21)
-        Me.ComboBox12.TabIndex = 2
+        Me.CB_Language.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_Language.FormattingEnabled = True
+        Me.CB_Language.Location = New System.Drawing.Point(6, 27)
+        Me.CB_Language.Name = "ComboBox12"
+        Me.CB_Language.Size = New System.Drawing.Size(289, 21)
+        Me.CB_Language.TabIndex = 2
         '
         'TabPage13
         '
@@ -1210,7 +1210,7 @@ Partial Class F_Setup
         'TC_Setup
         '
         Me.TC_Setup.Appearance = System.Windows.Forms.TabAppearance.Buttons
-        Me.TC_Setup.Controls.Add(Me.TabPage06)
+        Me.TC_Setup.Controls.Add(Me.TP_Language)
         Me.TC_Setup.Controls.Add(Me.TabPage13)
         Me.TC_Setup.Controls.Add(Me.TabPage24)
         Me.TC_Setup.Controls.Add(Me.TabPage40)
@@ -1262,7 +1262,7 @@ Partial Class F_Setup
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.TabPage06.ResumeLayout(False)
+        Me.TP_Language.ResumeLayout(False)
         CType(Me.NumericUpDown81, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage13.ResumeLayout(False)
         Me.TabPage13.PerformLayout()

@@ -16,9 +16,9 @@ Partial Public Class F_Setup
       [oF].Font = oFontMain
       Set_ScalePanel([oF], [oF].Controls, Nothing)
       Set_ScaleVariableForm([oF], 720, 540, _previousTabIndex, _currentTabIndex)
-      [oF].GetLabel11().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel09().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel07().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLanguageLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetFontLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetDisplayLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetCheckBox22().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel67().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel39().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
@@ -43,7 +43,7 @@ Partial Public Class F_Setup
   End Function
   Private Sub InitializeSettingsView(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Try
-      GetSetupTreeView().SelectedNode = GetSetupTreeView().Nodes.Item(GetTabPage06().Name)
+      GetSetupTreeView().SelectedNode = GetSetupTreeView().Nodes.Item(GetLanguageTabPage().Name)
       Me.MinimumSize = New System.Drawing.Size(_previousTabIndex, _currentTabIndex)
       ' With UseSystemPasswordChar set to True, the system character takes precedence over the
       ' asterisk.
@@ -94,8 +94,8 @@ Partial Public Class F_Setup
     Try
       Dim oKey As String = e.Node.Name
       Select Case oKey
-        Case GetTabPage06().Name
-          GetSetupTabControl().SelectTab(GetTabPage06())
+        Case GetLanguageTabPage().Name
+          GetSetupTabControl().SelectTab(GetLanguageTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179900)
         Case GetConnectionTabPage().Name
           GetSetupTabControl().SelectTab(GetConnectionTabPage())
@@ -145,7 +145,7 @@ Partial Public Class F_Setup
       ' compared with the thread's current UI culture, while the value written comes from the
       ' combo box.
       If _fontChanged OrElse GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934102347), String.Empty) <> Thread.CurrentThread.CurrentUICulture.LCID OrElse GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934114623), String.Empty) <> CInt(GetFormScaleNumericUpDown().Value) Then
-        SetXml_KeyValue(StringDecoder.DecodeString(-1934102347), CInt(GetComboBox12().SelectedValue), String.Empty)
+        SetXml_KeyValue(StringDecoder.DecodeString(-1934102347), CInt(GetLanguageComboBox().SelectedValue), String.Empty)
         SetXml_KeyValue(StringDecoder.DecodeString(-1934114623), CInt(GetFormScaleNumericUpDown().Value), String.Empty)
         CallbackHub.SetSetupMaxWindowSize(Me)
         ' FontConverter formats through the current culture, so the culture is switched to
@@ -158,7 +158,7 @@ Partial Public Class F_Setup
         Thread.CurrentThread.CurrentCulture = oCultureNow
       End If
       SetXml_KeyValue(StringDecoder.DecodeString(-1934104138), GetDisplayFullScreenCheckBox().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934102054), GetCheckBox78().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934102054), GetResetDisplayCheckBox().Checked, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934102466), GetUpdateSearchCheckBox().Checked, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934104376), GetCheckBox22().Checked, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934104326), GetCheckBox85().Checked, String.Empty)
@@ -281,7 +281,7 @@ Partial Public Class F_Setup
   Private Sub OnFormShown(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Try
       If Not SharedContext.IsRunning Then
-        Thread.CurrentThread.CurrentUICulture = System.Globalization.CultureInfo.GetCultureInfo(CInt(GetComboBox12().SelectedValue))
+        Thread.CurrentThread.CurrentUICulture = System.Globalization.CultureInfo.GetCultureInfo(CInt(GetLanguageComboBox().SelectedValue))
         ApplyLocalization(Me)
         GetSetupTreeView().Focus()
       End If

@@ -13,12 +13,12 @@ Partial Public Class F_Setup
     Friend WithEvents SplitContainer1, SplitContainer2 As SplitContainer
     Friend WithEvents TV_Setup As GesFineClass.BufferedTreeView
     Friend WithEvents TC_Setup As TabControl
-    Friend WithEvents TabPage06, TabPage13, TabPage24, TabPage40, TabPage53, TabPage57, TabPage64 As TabPage
-    Friend WithEvents Label07, Label08, Label09, Label11, Label15, Label16, Label17, Label18, Label26, Label27, Label33, Label34, Label37, Label39, Label42, Label43, Label46, Label47 As Label
+    Friend WithEvents TP_Language, TabPage13, TabPage24, TabPage40, TabPage53, TabPage57, TabPage64 As TabPage
+    Friend WithEvents L_Display, L_FontDefault, L_Font, L_Language, Label15, Label16, Label17, Label18, Label26, Label27, Label33, Label34, Label37, Label39, Label42, Label43, Label46, Label47 As Label
     Friend WithEvents Label48, Label50, Label51, Label55, Label56, Label58, Label61, Label62, Label63, Label65, Label67, Label69, Label72, Label74, Label75, Label80, Label82, Label83, PrinterLabel As Label
-    Friend WithEvents Button10, Button36, Button38, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Button84 As Button
-    Friend WithEvents ComboBox12, ComboBox54 As ComboBox
-    Friend WithEvents CheckBox14, CheckBox22, CheckBox29, CheckBox31, CheckBox32, CheckBox66, CheckBox68, CheckBox78, CheckBox79, CheckBox85, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
+    Friend WithEvents Btn_Font, Button36, Button38, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Button84 As Button
+    Friend WithEvents CB_Language, ComboBox54 As ComboBox
+    Friend WithEvents CheckBox14, CheckBox22, CheckBox29, CheckBox31, CheckBox32, CheckBox66, CheckBox68, CB_ResetDisplay, CheckBox79, CheckBox85, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
     Friend WithEvents NumericUpDown19, NumericUpDown28, NumericUpDown30, NumericUpDown59, NumericUpDown81 As NumericUpDown
     Friend WithEvents TextBox20, TextBox21, TextBox23, TextBox25, TextBox35, TextBox60 As TextBox
     Friend WithEvents GroupBox41 As GroupBox
@@ -30,8 +30,8 @@ Partial Public Class F_Setup
         Return TV_Setup : End Function
     Friend Function GetBusinessHoursCheckBox() As CheckBox
         Return CheckBox68 : End Function
-    Friend Function GetButton10() As Button
-        Return Button10 : End Function
+    Friend Function GetFontButton() As Button
+        Return Btn_Font : End Function
     Friend Function GetButton36() As Button
         Return Button36 : End Function
     Friend Function GetButton38() As Button
@@ -64,16 +64,16 @@ Partial Public Class F_Setup
         Return CheckBox32 : End Function
     Friend Function GetCheckBox66() As CheckBox
         Return CheckBox66 : End Function
-    Friend Function GetCheckBox78() As CheckBox
-        Return CheckBox78 : End Function
+    Friend Function GetResetDisplayCheckBox() As CheckBox
+        Return CB_ResetDisplay : End Function
     Friend Function GetCheckBox85() As CheckBox
         Return CheckBox85 : End Function
     Friend Function GetCheckBox87() As CheckBox
         Return CheckBox79 : End Function
     Friend Function GetCheckBox90() As CheckBox
         Return CheckBox68 : End Function
-    Friend Function GetComboBox12() As ComboBox
-        Return ComboBox12 : End Function
+    Friend Function GetLanguageComboBox() As ComboBox
+        Return CB_Language : End Function
     Friend Function GetComboBox54() As ComboBox
         Return ComboBox54 : End Function
     Friend Function GetBackupCurrentDirectoryTextBox() As TextBox
@@ -92,14 +92,14 @@ Partial Public Class F_Setup
         Return GroupBox41 : End Function
     Friend Function GetHelpProvider() As HelpProvider
         Return HelpProvider : End Function
-    Friend Function GetLabel07() As Label
-        Return Label07 : End Function
-    Friend Function GetLabel08() As Label
-        Return Label08 : End Function
-    Friend Function GetLabel09() As Label
-        Return Label09 : End Function
-    Friend Function GetLabel11() As Label
-        Return Label11 : End Function
+    Friend Function GetDisplayLabel() As Label
+        Return L_Display : End Function
+    Friend Function GetFontDefaultLabel() As Label
+        Return L_FontDefault : End Function
+    Friend Function GetFontLabel() As Label
+        Return L_Font : End Function
+    Friend Function GetLanguageLabel() As Label
+        Return L_Language : End Function
     Friend Function GetLabel16() As Label
         Return Label16 : End Function
     Friend Function GetLabel17() As Label
@@ -190,8 +190,8 @@ Partial Public Class F_Setup
         Return RadioButton45 : End Function
     Friend Function GetSetupTabControl() As TabControl
         Return TC_Setup : End Function
-    Friend Function GetTabPage06() As TabPage
-        Return TabPage06 : End Function
+    Friend Function GetLanguageTabPage() As TabPage
+        Return TP_Language : End Function
     Friend Function GetTabPage40() As TabPage
         Return TabPage40 : End Function
     Friend Function GetTabPage53() As TabPage
@@ -254,17 +254,17 @@ Partial Public Class F_Setup
 
             ' Nodes are keyed by tab page name in ApplyLocalization, so that call must come first.
             ' If the key is absent, Item returns Nothing and no node is selected.
-            GetSetupTreeView.SelectedNode = GetSetupTreeView.Nodes.Item(GetTabPage06.Name)
+            GetSetupTreeView.SelectedNode = GetSetupTreeView.Nodes.Item(GetLanguageTabPage.Name)
 
-            BddMod.Get_LangueCombo(GetComboBox12, StringDecoder.DecodeString(-1934180056), Threading.Thread.CurrentThread.CurrentUICulture, SharedContext.IsRunning)
+            BddMod.Get_LangueCombo(GetLanguageComboBox, StringDecoder.DecodeString(-1934180056), Threading.Thread.CurrentThread.CurrentUICulture, SharedContext.IsRunning)
 
-            GetLabel08.Text = BddMod.oFontMain.Name
+            GetFontDefaultLabel.Text = BddMod.oFontMain.Name
             ' NumericUpDown.Value throws when the stored integer lies outside the control's
             ' Minimum and Maximum. The outer catch then shows the error and the dialog never
             ' opens.
             GetNumericUpDown86.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934114623), String.Empty)
             GetDisplayFullScreenCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104138), String.Empty)
-            GetCheckBox78.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102054), String.Empty)
+            GetResetDisplayCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102054), String.Empty)
             GetCheckBox87.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102466), String.Empty)
             GetCheckBox22.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104376), String.Empty)
             GetCheckBox85.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104326), String.Empty)
@@ -364,10 +364,10 @@ Partial Public Class F_Setup
                 AddHandler GetCancelButton.Click, AddressOf ApplyFontAndClose
                 ' Get_LangueCombo fills this combo after binding, so this handler can fire during
                 ' Open.
-                AddHandler GetComboBox12.SelectedIndexChanged, AddressOf OnFormShown
-                AddHandler GetComboBox12.KeyDown, AddressOf HandleKeyDown
-                AddHandler GetButton10.Click, AddressOf ChooseFont
-                AddHandler GetCheckBox78.KeyDown, AddressOf ComboKeyEnterToTab1
+                AddHandler GetLanguageComboBox.SelectedIndexChanged, AddressOf OnFormShown
+                AddHandler GetLanguageComboBox.KeyDown, AddressOf HandleKeyDown
+                AddHandler GetFontButton.Click, AddressOf ChooseFont
+                AddHandler GetResetDisplayCheckBox.KeyDown, AddressOf ComboKeyEnterToTab1
                 AddHandler GetCheckBox87.KeyDown, AddressOf ComboKeyEnterToTab2
                 AddHandler GetCheckBox22.CheckedChanged, AddressOf RefreshControlStates1
                 AddHandler GetCheckBox22.KeyDown, AddressOf ComboKeyEnterToTab3
@@ -433,7 +433,7 @@ Partial Public Class F_Setup
 
             ' Each node's key is its tab page's Name, which ties a tree entry to its tab. Open
             ' looks nodes up by this key.
-            F.GetSetupTreeView.Nodes.Add(F.GetTabPage06.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179873)), StringDecoder.DecodeString(-1934179900))
+            F.GetSetupTreeView.Nodes.Add(F.GetLanguageTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179873)), StringDecoder.DecodeString(-1934179900))
 
             F.GetSetupTreeView.Nodes.Add(F.GetConnectionTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179860)), StringDecoder.DecodeString(-1934179945))
 
@@ -455,19 +455,19 @@ Partial Public Class F_Setup
 
             F.GetCancelButton.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160125))
 
-            F.GetLabel11.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180126))
+            F.GetLanguageLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180126))
 
-            F.GetLabel09.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180215))
+            F.GetFontLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180215))
 
-            F.GetButton10.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180175))
+            F.GetFontButton.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180175))
 
-            F.GetLabel07.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180192))
+            F.GetDisplayLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180192))
 
             F.GetLabel80.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179500))
 
             F.GetDisplayFullScreenCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179462))
 
-            F.GetCheckBox78.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179560))
+            F.GetResetDisplayCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179560))
 
             F.GetCheckBox87.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179581))
 

@@ -20,13 +20,6 @@ Partial Public Class F_Setup
     'Requise par le Concepteur Windows Form
     Private _components As System.ComponentModel.IContainer
 
-    Friend WithEvents TP_Language As System.Windows.Forms.TabPage
-    Friend WithEvents L_Display As System.Windows.Forms.Label
-    Friend WithEvents L_FontDefault As System.Windows.Forms.Label
-    Friend WithEvents L_Font As System.Windows.Forms.Label
-    Friend WithEvents Btn_Font As System.Windows.Forms.Button
-    Friend WithEvents L_Language As System.Windows.Forms.Label
-    Friend WithEvents CB_Language As System.Windows.Forms.ComboBox
     Friend WithEvents TP_Connection As System.Windows.Forms.TabPage
     Friend WithEvents CB_ProxyDisplayPass As System.Windows.Forms.CheckBox
     Friend WithEvents L_ProxyPass As System.Windows.Forms.Label
@@ -90,7 +83,6 @@ Partial Public Class F_Setup
     Friend WithEvents Btn_ResetBdd As System.Windows.Forms.Button
     Friend WithEvents L_Compact As System.Windows.Forms.Label
     Friend WithEvents L_Maintenance As System.Windows.Forms.Label
-    Friend WithEvents CB_ResetDisplay As System.Windows.Forms.CheckBox
     Friend WithEvents CB_ResetColor As System.Windows.Forms.CheckBox
     Friend WithEvents L_RowHeight As System.Windows.Forms.Label
     Friend WithEvents NUD_RowHeight As System.Windows.Forms.NumericUpDown
