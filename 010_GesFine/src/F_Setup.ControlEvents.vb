@@ -111,46 +111,46 @@ Partial Public Class F_Setup
     Private Sub UpdateControlStates()
         Try
             ' When this box is unchecked, every proxy control is disabled whatever the state of
-            ' GetCheckBox85.
-            If GetCheckBox22.Checked = False Then
+            ' GetProxyGetSystemCheckBox.
+            If GetProxyEnabledCheckBox.Checked = False Then
 
-                GetCheckBox85.Enabled = False
-                GetLabel18.Enabled = False
-                GetTextBox23.Enabled = False
-                GetLabel16.Enabled = False
-                GetTextBox21.Enabled = False
+                GetProxyGetSystemCheckBox.Enabled = False
+                GetProxyNameLabel.Enabled = False
+                GetProxyNameTextBox.Enabled = False
+                GetProxyUserLabel.Enabled = False
+                GetProxyUserTextBox.Enabled = False
                 GetPasswordLabel.Enabled = False
-                GetTextBox20.Enabled = False
-                GetLabel17.Enabled = False
-                GetNumericUpDown19.Enabled = False
-                GetCheckBox14.Enabled = False
+                GetProxyPassTextBox.Enabled = False
+                GetProxyPortLabel.Enabled = False
+                GetProxyPortNumericUpDown.Enabled = False
+                GetProxyDisplayPassCheckBox.Enabled = False
 
             Else
 
-                GetCheckBox85.Enabled = True
+                GetProxyGetSystemCheckBox.Enabled = True
 
-                ' When GetCheckBox85 is checked, only GetCheckBox85 stays enabled, and the host,
+                ' When GetProxyGetSystemCheckBox is checked, only GetProxyGetSystemCheckBox stays enabled, and the host,
                 ' port and credential fields are disabled.
-                If GetCheckBox85.Checked = True Then
-                    GetLabel18.Enabled = False
-                    GetTextBox23.Enabled = False
-                    GetLabel17.Enabled = False
-                    GetNumericUpDown19.Enabled = False
-                    GetLabel16.Enabled = False
-                    GetTextBox21.Enabled = False
+                If GetProxyGetSystemCheckBox.Checked = True Then
+                    GetProxyNameLabel.Enabled = False
+                    GetProxyNameTextBox.Enabled = False
+                    GetProxyPortLabel.Enabled = False
+                    GetProxyPortNumericUpDown.Enabled = False
+                    GetProxyUserLabel.Enabled = False
+                    GetProxyUserTextBox.Enabled = False
                     GetPasswordLabel.Enabled = False
-                    GetTextBox20.Enabled = False
-                    GetCheckBox14.Enabled = False
+                    GetProxyPassTextBox.Enabled = False
+                    GetProxyDisplayPassCheckBox.Enabled = False
                 Else
-                    GetLabel18.Enabled = True
-                    GetTextBox23.Enabled = True
-                    GetLabel17.Enabled = True
-                    GetNumericUpDown19.Enabled = True
-                    GetLabel16.Enabled = True
-                    GetTextBox21.Enabled = True
+                    GetProxyNameLabel.Enabled = True
+                    GetProxyNameTextBox.Enabled = True
+                    GetProxyPortLabel.Enabled = True
+                    GetProxyPortNumericUpDown.Enabled = True
+                    GetProxyUserLabel.Enabled = True
+                    GetProxyUserTextBox.Enabled = True
                     GetPasswordLabel.Enabled = True
-                    GetTextBox20.Enabled = True
-                    GetCheckBox14.Enabled = True
+                    GetProxyPassTextBox.Enabled = True
+                    GetProxyDisplayPassCheckBox.Enabled = True
                 End If
 
             End If
@@ -167,15 +167,15 @@ Partial Public Class F_Setup
 
         Try
             ' Hiding sets both the mask character and the system password character.
-            If GetCheckBox14.Checked = False Then
-                GetTextBox20.PasswordChar = "*"c
-                GetTextBox20.UseSystemPasswordChar = True
+            If GetProxyDisplayPassCheckBox.Checked = False Then
+                GetProxyPassTextBox.PasswordChar = "*"c
+                GetProxyPassTextBox.UseSystemPasswordChar = True
             Else
                 ' Revealing clears the text first, so the password already typed is never shown in
                 ' clear.
-                GetTextBox20.Text = String.Empty
-                GetTextBox20.PasswordChar = Nothing
-                GetTextBox20.UseSystemPasswordChar = False
+                GetProxyPassTextBox.Text = String.Empty
+                GetProxyPassTextBox.PasswordChar = Nothing
+                GetProxyPassTextBox.UseSystemPasswordChar = False
             End If
         Catch ex As System.Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace,
@@ -208,7 +208,7 @@ Partial Public Class F_Setup
         ByVal sender As System.Object,
         ByVal e As System.EventArgs)
 
-        NUD_Select(GetNumericUpDown19, FormType.Main)
+        NUD_Select(GetProxyPortNumericUpDown, FormType.Main)
     End Sub ' NumericSelect1
 
     Private Sub TextKeyEnterToTab2(

@@ -19,18 +19,18 @@ Partial Class F_Setup
         Me.Btn_Font = New System.Windows.Forms.Button
         Me.L_Language = New System.Windows.Forms.Label
         Me.CB_Language = New System.Windows.Forms.ComboBox
-        Me.TabPage13 = New System.Windows.Forms.TabPage
-        Me.CheckBox85 = New System.Windows.Forms.CheckBox
-        Me.CheckBox14 = New System.Windows.Forms.CheckBox
-        Me.Label15 = New System.Windows.Forms.Label
-        Me.Label16 = New System.Windows.Forms.Label
-        Me.Label17 = New System.Windows.Forms.Label
-        Me.Label18 = New System.Windows.Forms.Label
-        Me.NumericUpDown19 = New System.Windows.Forms.NumericUpDown
-        Me.TextBox20 = New System.Windows.Forms.TextBox
-        Me.TextBox21 = New System.Windows.Forms.TextBox
-        Me.CheckBox22 = New System.Windows.Forms.CheckBox
-        Me.TextBox23 = New System.Windows.Forms.TextBox
+        Me.TP_Connection = New System.Windows.Forms.TabPage
+        Me.CB_ProxyGetSystem = New System.Windows.Forms.CheckBox
+        Me.CB_ProxyDisplayPass = New System.Windows.Forms.CheckBox
+        Me.L_ProxyPass = New System.Windows.Forms.Label
+        Me.L_ProxyUser = New System.Windows.Forms.Label
+        Me.L_ProxyPort = New System.Windows.Forms.Label
+        Me.L_ProxyName = New System.Windows.Forms.Label
+        Me.NUD_ProxyPort = New System.Windows.Forms.NumericUpDown
+        Me.TB_ProxyPass = New System.Windows.Forms.TextBox
+        Me.TB_ProxyUser = New System.Windows.Forms.TextBox
+        Me.CB_ProxyEnabled = New System.Windows.Forms.CheckBox
+        Me.TB_ProxyName = New System.Windows.Forms.TextBox
         Me.TabPage24 = New System.Windows.Forms.TabPage
         Me.TextBox25 = New System.Windows.Forms.TextBox
         Me.Label26 = New System.Windows.Forms.Label
@@ -97,8 +97,8 @@ Partial Class F_Setup
         Me.Cancel = New System.Windows.Forms.Button
         Me.TP_Language.SuspendLayout()
         CType(Me.NumericUpDown81, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabPage13.SuspendLayout()
-        CType(Me.NumericUpDown19, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TP_Connection.SuspendLayout()
+        CType(Me.NUD_ProxyPort, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage24.SuspendLayout()
         CType(Me.NumericUpDown28, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumericUpDown30, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -283,158 +283,158 @@ Partial Class F_Setup
         Me.CB_Language.Size = New System.Drawing.Size(289, 21)
         Me.CB_Language.TabIndex = 2
         '
-        'TabPage13
+        'TP_Connection
         '
-        Me.TabPage13.Controls.Add(Me.CheckBox85)
-        Me.TabPage13.Controls.Add(Me.CheckBox14)
-        Me.TabPage13.Controls.Add(Me.Label15)
-        Me.TabPage13.Controls.Add(Me.Label16)
-        Me.TabPage13.Controls.Add(Me.Label17)
-        Me.TabPage13.Controls.Add(Me.Label18)
-        Me.TabPage13.Controls.Add(Me.NumericUpDown19)
-        Me.TabPage13.Controls.Add(Me.TextBox20)
-        Me.TabPage13.Controls.Add(Me.TextBox21)
-        Me.TabPage13.Controls.Add(Me.CheckBox22)
-        Me.TabPage13.Controls.Add(Me.TextBox23)
-        Me.HelpProvider.SetHelpKeyword(Me.TabPage13, "")
-        Me.HelpProvider.SetHelpNavigator(Me.TabPage13, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage13.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage13.Name = "TabPage13"
-        Me.TabPage13.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider.SetShowHelp(Me.TabPage13, True)
-        Me.TabPage13.Size = New System.Drawing.Size(478, 432)
-        Me.TabPage13.TabIndex = 1
-        Me.TabPage13.UseVisualStyleBackColor = True
+        Me.TP_Connection.Controls.Add(Me.CB_ProxyGetSystem)
+        Me.TP_Connection.Controls.Add(Me.CB_ProxyDisplayPass)
+        Me.TP_Connection.Controls.Add(Me.L_ProxyPass)
+        Me.TP_Connection.Controls.Add(Me.L_ProxyUser)
+        Me.TP_Connection.Controls.Add(Me.L_ProxyPort)
+        Me.TP_Connection.Controls.Add(Me.L_ProxyName)
+        Me.TP_Connection.Controls.Add(Me.NUD_ProxyPort)
+        Me.TP_Connection.Controls.Add(Me.TB_ProxyPass)
+        Me.TP_Connection.Controls.Add(Me.TB_ProxyUser)
+        Me.TP_Connection.Controls.Add(Me.CB_ProxyEnabled)
+        Me.TP_Connection.Controls.Add(Me.TB_ProxyName)
+        Me.HelpProvider.SetHelpKeyword(Me.TP_Connection, "")
+        Me.HelpProvider.SetHelpNavigator(Me.TP_Connection, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Connection.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Connection.Name = "TabPage13"
+        Me.TP_Connection.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider.SetShowHelp(Me.TP_Connection, True)
+        Me.TP_Connection.Size = New System.Drawing.Size(478, 432)
+        Me.TP_Connection.TabIndex = 1
+        Me.TP_Connection.UseVisualStyleBackColor = True
         '
-        'CheckBox85
+        'CB_ProxyGetSystem
         '
-        Me.CheckBox85.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_ProxyGetSystem.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox85.AutoEllipsis = True
-        Me.CheckBox85.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox85.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox85.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox85.Location = New System.Drawing.Point(2, 26)
-        Me.CheckBox85.Name = "CheckBox85"
-        Me.CheckBox85.Size = New System.Drawing.Size(462, 21)
-        Me.CheckBox85.TabIndex = 2
-        Me.CheckBox85.Text = ""
-        Me.CheckBox85.UseVisualStyleBackColor = True
+        Me.CB_ProxyGetSystem.AutoEllipsis = True
+        Me.CB_ProxyGetSystem.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_ProxyGetSystem.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_ProxyGetSystem.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_ProxyGetSystem.Location = New System.Drawing.Point(2, 26)
+        Me.CB_ProxyGetSystem.Name = "CheckBox85"
+        Me.CB_ProxyGetSystem.Size = New System.Drawing.Size(462, 21)
+        Me.CB_ProxyGetSystem.TabIndex = 2
+        Me.CB_ProxyGetSystem.Text = ""
+        Me.CB_ProxyGetSystem.UseVisualStyleBackColor = True
         '
-        'CheckBox14
+        'CB_ProxyDisplayPass
         '
-        Me.CheckBox14.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_ProxyDisplayPass.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox14.AutoEllipsis = True
-        Me.CheckBox14.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox14.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox14.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox14.Location = New System.Drawing.Point(108, 136)
-        Me.CheckBox14.Name = "CheckBox14"
-        Me.CheckBox14.Size = New System.Drawing.Size(252, 20)
-        Me.CheckBox14.TabIndex = 10
-        Me.CheckBox14.Text = ""
-        Me.CheckBox14.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox14.UseVisualStyleBackColor = True
+        Me.CB_ProxyDisplayPass.AutoEllipsis = True
+        Me.CB_ProxyDisplayPass.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_ProxyDisplayPass.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_ProxyDisplayPass.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_ProxyDisplayPass.Location = New System.Drawing.Point(108, 136)
+        Me.CB_ProxyDisplayPass.Name = "CheckBox14"
+        Me.CB_ProxyDisplayPass.Size = New System.Drawing.Size(252, 20)
+        Me.CB_ProxyDisplayPass.TabIndex = 10
+        Me.CB_ProxyDisplayPass.Text = ""
+        Me.CB_ProxyDisplayPass.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_ProxyDisplayPass.UseVisualStyleBackColor = True
         '
-        'Label15
+        'L_ProxyPass
         '
-        Me.Label15.AutoEllipsis = True
-        Me.Label15.Location = New System.Drawing.Point(3, 136)
-        Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(99, 20)
-        Me.Label15.TabIndex = 9
-        Me.Label15.Text = ""
-        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_ProxyPass.AutoEllipsis = True
+        Me.L_ProxyPass.Location = New System.Drawing.Point(3, 136)
+        Me.L_ProxyPass.Name = "Label15"
+        Me.L_ProxyPass.Size = New System.Drawing.Size(99, 20)
+        Me.L_ProxyPass.TabIndex = 9
+        Me.L_ProxyPass.Text = ""
+        Me.L_ProxyPass.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label16
+        'L_ProxyUser
         '
-        Me.Label16.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_ProxyUser.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label16.AutoEllipsis = True
-        Me.Label16.Location = New System.Drawing.Point(3, 107)
-        Me.Label16.Name = "Label16"
-        Me.Label16.Size = New System.Drawing.Size(357, 20)
-        Me.Label16.TabIndex = 7
-        Me.Label16.Text = ""
-        Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_ProxyUser.AutoEllipsis = True
+        Me.L_ProxyUser.Location = New System.Drawing.Point(3, 107)
+        Me.L_ProxyUser.Name = "Label16"
+        Me.L_ProxyUser.Size = New System.Drawing.Size(357, 20)
+        Me.L_ProxyUser.TabIndex = 7
+        Me.L_ProxyUser.Text = ""
+        Me.L_ProxyUser.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label17
+        'L_ProxyPort
         '
-        Me.Label17.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_ProxyPort.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label17.AutoEllipsis = True
-        Me.Label17.Location = New System.Drawing.Point(3, 80)
-        Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(357, 20)
-        Me.Label17.TabIndex = 5
-        Me.Label17.Text = ""
-        Me.Label17.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_ProxyPort.AutoEllipsis = True
+        Me.L_ProxyPort.Location = New System.Drawing.Point(3, 80)
+        Me.L_ProxyPort.Name = "Label17"
+        Me.L_ProxyPort.Size = New System.Drawing.Size(357, 20)
+        Me.L_ProxyPort.TabIndex = 5
+        Me.L_ProxyPort.Text = ""
+        Me.L_ProxyPort.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label18
+        'L_ProxyName
         '
-        Me.Label18.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_ProxyName.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label18.AutoEllipsis = True
-        Me.Label18.Location = New System.Drawing.Point(3, 53)
-        Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(278, 20)
-        Me.Label18.TabIndex = 3
-        Me.Label18.Text = ""
-        Me.Label18.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_ProxyName.AutoEllipsis = True
+        Me.L_ProxyName.Location = New System.Drawing.Point(3, 53)
+        Me.L_ProxyName.Name = "Label18"
+        Me.L_ProxyName.Size = New System.Drawing.Size(278, 20)
+        Me.L_ProxyName.TabIndex = 3
+        Me.L_ProxyName.Text = ""
+        Me.L_ProxyName.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'NumericUpDown19
+        'NUD_ProxyPort
         '
-        Me.NumericUpDown19.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown19.Location = New System.Drawing.Point(366, 80)
-        Me.NumericUpDown19.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
-        Me.NumericUpDown19.Name = "NumericUpDown19"
-        Me.NumericUpDown19.Size = New System.Drawing.Size(105, 20)
-        Me.NumericUpDown19.TabIndex = 6
-        Me.NumericUpDown19.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.NumericUpDown19.ThousandsSeparator = True
+        Me.NUD_ProxyPort.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NUD_ProxyPort.Location = New System.Drawing.Point(366, 80)
+        Me.NUD_ProxyPort.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
+        Me.NUD_ProxyPort.Name = "NumericUpDown19"
+        Me.NUD_ProxyPort.Size = New System.Drawing.Size(105, 20)
+        Me.NUD_ProxyPort.TabIndex = 6
+        Me.NUD_ProxyPort.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_ProxyPort.ThousandsSeparator = True
         '
-        'TextBox20
+        'TB_ProxyPass
         '
-        Me.TextBox20.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox20.Location = New System.Drawing.Point(366, 134)
-        Me.TextBox20.Name = "TextBox20"
-        Me.TextBox20.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
-        Me.TextBox20.Size = New System.Drawing.Size(106, 20)
-        Me.TextBox20.TabIndex = 11
-        Me.TextBox20.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.TB_ProxyPass.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TB_ProxyPass.Location = New System.Drawing.Point(366, 134)
+        Me.TB_ProxyPass.Name = "TextBox20"
+        Me.TB_ProxyPass.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
+        Me.TB_ProxyPass.Size = New System.Drawing.Size(106, 20)
+        Me.TB_ProxyPass.TabIndex = 11
+        Me.TB_ProxyPass.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'TextBox21
+        'TB_ProxyUser
         '
-        Me.TextBox21.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox21.Location = New System.Drawing.Point(366, 107)
-        Me.TextBox21.Name = "TextBox21"
-        Me.TextBox21.Size = New System.Drawing.Size(105, 20)
-        Me.TextBox21.TabIndex = 8
-        Me.TextBox21.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.TB_ProxyUser.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TB_ProxyUser.Location = New System.Drawing.Point(366, 107)
+        Me.TB_ProxyUser.Name = "TextBox21"
+        Me.TB_ProxyUser.Size = New System.Drawing.Size(105, 20)
+        Me.TB_ProxyUser.TabIndex = 8
+        Me.TB_ProxyUser.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'CheckBox22
+        'CB_ProxyEnabled
         '
-        Me.CheckBox22.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_ProxyEnabled.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox22.AutoEllipsis = True
-        Me.CheckBox22.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox22.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox22.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox22.Location = New System.Drawing.Point(2, -1)
-        Me.CheckBox22.Name = "CheckBox22"
-        Me.CheckBox22.Size = New System.Drawing.Size(462, 25)
-        Me.CheckBox22.TabIndex = 1
-        Me.CheckBox22.Text = "Classe de prêts"
-        Me.CheckBox22.UseVisualStyleBackColor = True
+        Me.CB_ProxyEnabled.AutoEllipsis = True
+        Me.CB_ProxyEnabled.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_ProxyEnabled.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_ProxyEnabled.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_ProxyEnabled.Location = New System.Drawing.Point(2, -1)
+        Me.CB_ProxyEnabled.Name = "CheckBox22"
+        Me.CB_ProxyEnabled.Size = New System.Drawing.Size(462, 25)
+        Me.CB_ProxyEnabled.TabIndex = 1
+        Me.CB_ProxyEnabled.Text = "Classe de prêts"
+        Me.CB_ProxyEnabled.UseVisualStyleBackColor = True
         '
-        'TextBox23
+        'TB_ProxyName
         '
-        Me.TextBox23.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox23.Location = New System.Drawing.Point(288, 53)
-        Me.TextBox23.Name = "TextBox23"
-        Me.TextBox23.Size = New System.Drawing.Size(184, 20)
-        Me.TextBox23.TabIndex = 4
+        Me.TB_ProxyName.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TB_ProxyName.Location = New System.Drawing.Point(288, 53)
+        Me.TB_ProxyName.Name = "TextBox23"
+        Me.TB_ProxyName.Size = New System.Drawing.Size(184, 20)
+        Me.TB_ProxyName.TabIndex = 4
         '
         'TabPage24
         '
@@ -1211,7 +1211,7 @@ Partial Class F_Setup
         '
         Me.TC_Setup.Appearance = System.Windows.Forms.TabAppearance.Buttons
         Me.TC_Setup.Controls.Add(Me.TP_Language)
-        Me.TC_Setup.Controls.Add(Me.TabPage13)
+        Me.TC_Setup.Controls.Add(Me.TP_Connection)
         Me.TC_Setup.Controls.Add(Me.TabPage24)
         Me.TC_Setup.Controls.Add(Me.TabPage40)
         Me.TC_Setup.Controls.Add(Me.TabPage53)
@@ -1264,9 +1264,9 @@ Partial Class F_Setup
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.TP_Language.ResumeLayout(False)
         CType(Me.NumericUpDown81, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabPage13.ResumeLayout(False)
-        Me.TabPage13.PerformLayout()
-        CType(Me.NumericUpDown19, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TP_Connection.ResumeLayout(False)
+        Me.TP_Connection.PerformLayout()
+        CType(Me.NUD_ProxyPort, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage24.ResumeLayout(False)
         Me.TabPage24.PerformLayout()
         CType(Me.NumericUpDown28, System.ComponentModel.ISupportInitialize).EndInit()

@@ -19,7 +19,7 @@ Partial Public Class F_Setup
       [oF].GetLanguageLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetFontLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetDisplayLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetCheckBox22().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetProxyEnabledCheckBox().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel67().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel39().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetParametersLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
@@ -47,8 +47,8 @@ Partial Public Class F_Setup
       Me.MinimumSize = New System.Drawing.Size(_previousTabIndex, _currentTabIndex)
       ' With UseSystemPasswordChar set to True, the system character takes precedence over the
       ' asterisk.
-      GetTextBox20().PasswordChar = "*"c
-      GetTextBox20().UseSystemPasswordChar = True
+      GetProxyPassTextBox().PasswordChar = "*"c
+      GetProxyPassTextBox().UseSystemPasswordChar = True
       GetHelpProvider().HelpNamespace = SharedContext.MainForm.HelpSupport.HelpNamespace
       TSReset(SharedContext.MainForm, SharedContext.MainForm.StatusBar, True)
     Catch ex As Exception
@@ -160,16 +160,16 @@ Partial Public Class F_Setup
       SetXml_KeyValue(StringDecoder.DecodeString(-1934104138), GetDisplayFullScreenCheckBox().Checked, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934102054), GetResetDisplayCheckBox().Checked, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934102466), GetUpdateSearchCheckBox().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104376), GetCheckBox22().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104326), GetCheckBox85().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104352), GetTextBox23().Text, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104432), CInt(GetNumericUpDown19().Value), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104448), GetTextBox21().Text, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104376), GetProxyEnabledCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104326), GetProxyGetSystemCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104352), GetProxyNameTextBox().Text, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104432), CInt(GetProxyPortNumericUpDown().Value), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104448), GetProxyUserTextBox().Text, String.Empty)
       ' An empty password is stored as an empty string rather than encrypted, so clearing the box
       ' clears the saved value.
-      If GetTextBox20().Text <> String.Empty Then
+      If GetProxyPassTextBox().Text <> String.Empty Then
         oCrypt = New GesFineClass.EncryptData(Get_StringId(0, Int32.MaxValue), Get_StringId(0, Int32.MaxValue))
-        SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), oCrypt.EncryptData(GetTextBox20().Text), String.Empty)
+        SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), oCrypt.EncryptData(GetProxyPassTextBox().Text), String.Empty)
       Else
         SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), String.Empty, String.Empty)
       End If

@@ -6,21 +6,20 @@ Partial Public Class F_Setup
 
 #Region "Fields"
 
-    Friend WithEvents GetProxyGetSystemCheckBox As CheckBox
 
     ' The controls that InitializeComponent (F_Setup.Designer) creates, by the names it gives them.
     Friend WithEvents HelpProvider As HelpProvider
     Friend WithEvents SplitContainer1, SplitContainer2 As SplitContainer
     Friend WithEvents TV_Setup As GesFineClass.BufferedTreeView
     Friend WithEvents TC_Setup As TabControl
-    Friend WithEvents TP_Language, TabPage13, TabPage24, TabPage40, TabPage53, TabPage57, TabPage64 As TabPage
-    Friend WithEvents L_Display, L_FontDefault, L_Font, L_Language, Label15, Label16, Label17, Label18, Label26, Label27, Label33, Label34, Label37, Label39, Label42, Label43, Label46, Label47 As Label
+    Friend WithEvents TP_Language, TP_Connection, TabPage24, TabPage40, TabPage53, TabPage57, TabPage64 As TabPage
+    Friend WithEvents L_Display, L_FontDefault, L_Font, L_Language, L_ProxyPass, L_ProxyUser, L_ProxyPort, L_ProxyName, Label26, Label27, Label33, Label34, Label37, Label39, Label42, Label43, Label46, Label47 As Label
     Friend WithEvents Label48, Label50, Label51, Label55, Label56, Label58, Label61, Label62, Label63, Label65, Label67, Label69, Label72, Label74, Label75, Label80, Label82, Label83, PrinterLabel As Label
     Friend WithEvents Btn_Font, Button36, Button38, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Button84 As Button
     Friend WithEvents CB_Language, ComboBox54 As ComboBox
-    Friend WithEvents CheckBox14, CheckBox22, CheckBox29, CheckBox31, CheckBox32, CheckBox66, CheckBox68, CB_ResetDisplay, CheckBox79, CheckBox85, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
-    Friend WithEvents NumericUpDown19, NumericUpDown28, NumericUpDown30, NumericUpDown59, NumericUpDown81 As NumericUpDown
-    Friend WithEvents TextBox20, TextBox21, TextBox23, TextBox25, TextBox35, TextBox60 As TextBox
+    Friend WithEvents CB_ProxyDisplayPass, CB_ProxyEnabled, CheckBox29, CheckBox31, CheckBox32, CheckBox66, CheckBox68, CB_ResetDisplay, CheckBox79, CB_ProxyGetSystem, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
+    Friend WithEvents NUD_ProxyPort, NumericUpDown28, NumericUpDown30, NumericUpDown59, NumericUpDown81 As NumericUpDown
+    Friend WithEvents TB_ProxyPass, TB_ProxyUser, TB_ProxyName, TextBox25, TextBox35, TextBox60 As TextBox
     Friend WithEvents GroupBox41 As GroupBox
     Friend WithEvents RadioButton44, RadioButton45 As RadioButton
 
@@ -52,10 +51,10 @@ Partial Public Class F_Setup
         Return Button84 : End Function
     Friend Function GetResetImportStatusButton() As Button
         Return Button73 : End Function
-    Friend Function GetCheckBox14() As CheckBox
-        Return CheckBox14 : End Function
-    Friend Function GetCheckBox22() As CheckBox
-        Return CheckBox22 : End Function
+    Friend Function GetProxyDisplayPassCheckBox() As CheckBox
+        Return CB_ProxyDisplayPass : End Function
+    Friend Function GetProxyEnabledCheckBox() As CheckBox
+        Return CB_ProxyEnabled : End Function
     Friend Function GetCheckBox29() As CheckBox
         Return CheckBox29 : End Function
     Friend Function GetCheckBox31() As CheckBox
@@ -66,8 +65,8 @@ Partial Public Class F_Setup
         Return CheckBox66 : End Function
     Friend Function GetResetDisplayCheckBox() As CheckBox
         Return CB_ResetDisplay : End Function
-    Friend Function GetCheckBox85() As CheckBox
-        Return CheckBox85 : End Function
+    Friend Function GetProxyGetSystemCheckBox() As CheckBox
+        Return CB_ProxyGetSystem : End Function
     Friend Function GetCheckBox87() As CheckBox
         Return CheckBox79 : End Function
     Friend Function GetCheckBox90() As CheckBox
@@ -100,12 +99,12 @@ Partial Public Class F_Setup
         Return L_Font : End Function
     Friend Function GetLanguageLabel() As Label
         Return L_Language : End Function
-    Friend Function GetLabel16() As Label
-        Return Label16 : End Function
-    Friend Function GetLabel17() As Label
-        Return Label17 : End Function
-    Friend Function GetLabel18() As Label
-        Return Label18 : End Function
+    Friend Function GetProxyUserLabel() As Label
+        Return L_ProxyUser : End Function
+    Friend Function GetProxyPortLabel() As Label
+        Return L_ProxyPort : End Function
+    Friend Function GetProxyNameLabel() As Label
+        Return L_ProxyName : End Function
     Friend Function GetLabel26() As Label
         Return Label26 : End Function
     Friend Function GetLabel27() As Label
@@ -164,8 +163,8 @@ Partial Public Class F_Setup
         Return Label55 : End Function
     Friend Function GetMaxBackupFileNumericUpDown() As NumericUpDown
         Return NumericUpDown59 : End Function
-    Friend Function GetNumericUpDown19() As NumericUpDown
-        Return NumericUpDown19 : End Function
+    Friend Function GetProxyPortNumericUpDown() As NumericUpDown
+        Return NUD_ProxyPort : End Function
     Friend Function GetNumericUpDown28() As NumericUpDown
         Return NumericUpDown28 : End Function
     Friend Function GetNumericUpDown30() As NumericUpDown
@@ -177,9 +176,9 @@ Partial Public Class F_Setup
     Friend Function GetParametersLabel() As Label
         Return Label37 : End Function
     Friend Function GetPasswordLabel() As Label
-        Return Label15 : End Function
+        Return L_ProxyPass : End Function
     Friend Function GetConnectionTabPage() As TabPage
-        Return TabPage13 : End Function
+        Return TP_Connection : End Function
     Friend Function GetPrinterLabel() As Label
         Return PrinterLabel : End Function
     Friend Function GetProcessBackupLabel() As Label
@@ -200,12 +199,12 @@ Partial Public Class F_Setup
         Return TabPage57 : End Function
     Friend Function GetTabPage64() As TabPage
         Return TabPage64 : End Function
-    Friend Function GetTextBox20() As TextBox
-        Return TextBox20 : End Function
-    Friend Function GetTextBox21() As TextBox
-        Return TextBox21 : End Function
-    Friend Function GetTextBox23() As TextBox
-        Return TextBox23 : End Function
+    Friend Function GetProxyPassTextBox() As TextBox
+        Return TB_ProxyPass : End Function
+    Friend Function GetProxyUserTextBox() As TextBox
+        Return TB_ProxyUser : End Function
+    Friend Function GetProxyNameTextBox() As TextBox
+        Return TB_ProxyName : End Function
     Friend Function GetTextBox35() As TextBox
         Return TextBox35 : End Function
     Friend Function GetTextBox60() As TextBox
@@ -266,12 +265,12 @@ Partial Public Class F_Setup
             GetDisplayFullScreenCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104138), String.Empty)
             GetResetDisplayCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102054), String.Empty)
             GetCheckBox87.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102466), String.Empty)
-            GetCheckBox22.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104376), String.Empty)
-            GetCheckBox85.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104326), String.Empty)
-            GetTextBox23.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104352), String.Empty)
-            GetNumericUpDown19.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104432), String.Empty)
+            GetProxyEnabledCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104376), String.Empty)
+            GetProxyGetSystemCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104326), String.Empty)
+            GetProxyNameTextBox.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104352), String.Empty)
+            GetProxyPortNumericUpDown.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104432), String.Empty)
 
-            GetTextBox21.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104448), String.Empty)
+            GetProxyUserTextBox.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104448), String.Empty)
 
             ' Decryption is attempted only for a non-empty stored value. An empty key leaves the
             ' field as designed.
@@ -281,9 +280,9 @@ Partial Public Class F_Setup
                 ' saved key is cleared, so the next opening does not fail on it again and the
                 ' password must be entered anew.
                 Try
-                    GetTextBox20.Text = EncrypterData.DecryptData(BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104397), String.Empty))
+                    GetProxyPassTextBox.Text = EncrypterData.DecryptData(BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104397), String.Empty))
                 Catch ex As Exception
-                    GetTextBox20.Text = String.Empty
+                    GetProxyPassTextBox.Text = String.Empty
                     BddMod.SetXml_KeyValue(StringDecoder.DecodeString(-1934104397), String.Empty, String.Empty)
                 End Try
             End If
@@ -369,17 +368,17 @@ Partial Public Class F_Setup
                 AddHandler GetFontButton.Click, AddressOf ChooseFont
                 AddHandler GetResetDisplayCheckBox.KeyDown, AddressOf ComboKeyEnterToTab1
                 AddHandler GetCheckBox87.KeyDown, AddressOf ComboKeyEnterToTab2
-                AddHandler GetCheckBox22.CheckedChanged, AddressOf RefreshControlStates1
-                AddHandler GetCheckBox22.KeyDown, AddressOf ComboKeyEnterToTab3
-                AddHandler GetCheckBox85.CheckedChanged, AddressOf RefreshControlStates2
-                AddHandler GetCheckBox85.KeyDown, AddressOf ComboKeyEnterToTab4
-                AddHandler GetCheckBox14.CheckedChanged, AddressOf TogglePasswordVisibility
-                AddHandler GetCheckBox14.KeyDown, AddressOf ComboKeyEnterToTab5
-                AddHandler GetTextBox23.KeyPress, AddressOf TextKeyEnterToTab1
-                AddHandler GetNumericUpDown19.KeyDown, AddressOf NumericKeyEnterToTab1
-                AddHandler GetNumericUpDown19.Enter, AddressOf NumericSelect1
-                AddHandler GetTextBox21.KeyPress, AddressOf TextKeyEnterToTab2
-                AddHandler GetTextBox20.KeyPress, AddressOf TextKeyEnterToTab3
+                AddHandler GetProxyEnabledCheckBox.CheckedChanged, AddressOf RefreshControlStates1
+                AddHandler GetProxyEnabledCheckBox.KeyDown, AddressOf ComboKeyEnterToTab3
+                AddHandler GetProxyGetSystemCheckBox.CheckedChanged, AddressOf RefreshControlStates2
+                AddHandler GetProxyGetSystemCheckBox.KeyDown, AddressOf ComboKeyEnterToTab4
+                AddHandler GetProxyDisplayPassCheckBox.CheckedChanged, AddressOf TogglePasswordVisibility
+                AddHandler GetProxyDisplayPassCheckBox.KeyDown, AddressOf ComboKeyEnterToTab5
+                AddHandler GetProxyNameTextBox.KeyPress, AddressOf TextKeyEnterToTab1
+                AddHandler GetProxyPortNumericUpDown.KeyDown, AddressOf NumericKeyEnterToTab1
+                AddHandler GetProxyPortNumericUpDown.Enter, AddressOf NumericSelect1
+                AddHandler GetProxyUserTextBox.KeyPress, AddressOf TextKeyEnterToTab2
+                AddHandler GetProxyPassTextBox.KeyPress, AddressOf TextKeyEnterToTab3
                 AddHandler GetButton38.Click, AddressOf BrowseDatabaseFolder
                 AddHandler GetButton36.Click, AddressOf BrowseSecondaryFolder
                 AddHandler GetCheckBox32.CheckedChanged, AddressOf RefreshDependentControls
@@ -471,19 +470,19 @@ Partial Public Class F_Setup
 
             F.GetCheckBox87.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179581))
 
-            F.GetCheckBox22.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179544))
+            F.GetProxyEnabledCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179544))
 
-            F.GetCheckBox85.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179372))
+            F.GetProxyGetSystemCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179372))
 
-            F.GetLabel18.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179349))
+            F.GetProxyNameLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179349))
 
-            F.GetLabel17.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179445))
+            F.GetProxyPortLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179445))
 
-            F.GetLabel16.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179413))
+            F.GetProxyUserLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179413))
 
             F.GetPasswordLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098739))
 
-            F.GetCheckBox14.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098703))
+            F.GetProxyDisplayPassCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098703))
 
             F.GetLabel39.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179765))
 

@@ -20,17 +20,6 @@ Partial Public Class F_Setup
     'Requise par le Concepteur Windows Form
     Private _components As System.ComponentModel.IContainer
 
-    Friend WithEvents TP_Connection As System.Windows.Forms.TabPage
-    Friend WithEvents CB_ProxyDisplayPass As System.Windows.Forms.CheckBox
-    Friend WithEvents L_ProxyPass As System.Windows.Forms.Label
-    Friend WithEvents L_ProxyUser As System.Windows.Forms.Label
-    Friend WithEvents L_ProxyPort As System.Windows.Forms.Label
-    Friend WithEvents L_ProxyName As System.Windows.Forms.Label
-    Friend WithEvents NUD_ProxyPort As System.Windows.Forms.NumericUpDown
-    Friend WithEvents TB_ProxyPass As System.Windows.Forms.TextBox
-    Friend WithEvents TB_ProxyUser As System.Windows.Forms.TextBox
-    Friend WithEvents CB_ProxyEnabled As System.Windows.Forms.CheckBox
-    Friend WithEvents TB_ProxyName As System.Windows.Forms.TextBox
     Friend WithEvents TP_Backup As System.Windows.Forms.TabPage
     Friend WithEvents TB_BackupCurrentDirectory As System.Windows.Forms.TextBox
     Friend WithEvents L_BackupDeleteUnit As System.Windows.Forms.Label
@@ -89,7 +78,6 @@ Partial Public Class F_Setup
     Friend WithEvents L_PriceControl As System.Windows.Forms.Label
     Friend WithEvents L_PriceControlRun As System.Windows.Forms.Label
     Friend WithEvents Btn_PriceControlRun As System.Windows.Forms.Button
-    Friend WithEvents CB_ProxyGetSystem As System.Windows.Forms.CheckBox
     Friend WithEvents CB_DisplayFullScreen As System.Windows.Forms.CheckBox
     Friend WithEvents L_Printer As System.Windows.Forms.Label
     Friend WithEvents CB_SetWindowsDefaultPrinterToPrint As System.Windows.Forms.CheckBox
