@@ -268,8 +268,8 @@ Partial Public Class F_Setup
 
                 ' The same fallback applies to this folder: when the typed path does not exist,
                 ' the dialog starts in the database file's folder.
-                If oFileFolder.DirectoryExists(GetTextBox35.Text) Then
-                    .SelectedPath = GetTextBox35.Text
+                If oFileFolder.DirectoryExists(GetBackupAutomaticDirectoryTextBox.Text) Then
+                    .SelectedPath = GetBackupAutomaticDirectoryTextBox.Text
                 Else
                     .SelectedPath = System.IO.Path.GetDirectoryName(stPathFileDB)
                 End If
@@ -277,7 +277,7 @@ Partial Public Class F_Setup
 
             If oFolderBrowserDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 System.Windows.Forms.Application.DoEvents()
-                GetTextBox35.Text = oFolderBrowserDialog.SelectedPath
+                GetBackupAutomaticDirectoryTextBox.Text = oFolderBrowserDialog.SelectedPath
             End If
         Catch ex As System.Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace,
@@ -297,17 +297,17 @@ Partial Public Class F_Setup
     ''' <summary> Enabled/Disabled days to store </summary>
     Private Sub UpdateDependentControls()
         Try
-            ' Checking GetCheckBox32 also unchecks GetCheckBox31 and disables it. Unchecking
-            ' GetCheckBox32 re-enables it but does not restore its earlier value.
-            If GetCheckBox32.Checked = True Then
-                GetCheckBox31.Checked = False
-                GetCheckBox31.Enabled = False
-                GetNumericUpDown28.Enabled = False
-                GetLabel27.Enabled = False
+            ' Checking GetBackupOpeningCheckBox also unchecks GetBackupPeriodicCheckBox and disables it. Unchecking
+            ' GetBackupOpeningCheckBox re-enables it but does not restore its earlier value.
+            If GetBackupOpeningCheckBox.Checked = True Then
+                GetBackupPeriodicCheckBox.Checked = False
+                GetBackupPeriodicCheckBox.Enabled = False
+                GetBackupPeriodicNumericUpDown.Enabled = False
+                GetBackupPeriodicUnitLabel.Enabled = False
             Else
-                GetCheckBox31.Enabled = True
-                GetNumericUpDown28.Enabled = True
-                GetLabel27.Enabled = True
+                GetBackupPeriodicCheckBox.Enabled = True
+                GetBackupPeriodicNumericUpDown.Enabled = True
+                GetBackupPeriodicUnitLabel.Enabled = True
             End If
 
         Catch ex As System.Exception
@@ -341,7 +341,7 @@ Partial Public Class F_Setup
         ByVal sender As System.Object,
         ByVal e As System.EventArgs)
 
-        NUD_Select(GetNumericUpDown28, FormType.Main)
+        NUD_Select(GetBackupPeriodicNumericUpDown, FormType.Main)
     End Sub ' NumericSelect2
 
     Private Sub NumericKeyEnterToTab3(
@@ -355,7 +355,7 @@ Partial Public Class F_Setup
         ByVal sender As System.Object,
         ByVal e As System.EventArgs)
 
-        NUD_Select(GetNumericUpDown30, FormType.Main)
+        NUD_Select(GetBackupDeleteNumericUpDown, FormType.Main)
     End Sub ' NumericSelect3
 
     Private Sub ComboKeyEnterToTab6(

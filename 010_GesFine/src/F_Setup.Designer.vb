@@ -31,22 +31,22 @@ Partial Class F_Setup
         Me.TB_ProxyUser = New System.Windows.Forms.TextBox
         Me.CB_ProxyEnabled = New System.Windows.Forms.CheckBox
         Me.TB_ProxyName = New System.Windows.Forms.TextBox
-        Me.TabPage24 = New System.Windows.Forms.TabPage
-        Me.TextBox25 = New System.Windows.Forms.TextBox
-        Me.Label26 = New System.Windows.Forms.Label
-        Me.Label27 = New System.Windows.Forms.Label
-        Me.NumericUpDown28 = New System.Windows.Forms.NumericUpDown
-        Me.CheckBox29 = New System.Windows.Forms.CheckBox
-        Me.NumericUpDown30 = New System.Windows.Forms.NumericUpDown
-        Me.CheckBox31 = New System.Windows.Forms.CheckBox
-        Me.CheckBox32 = New System.Windows.Forms.CheckBox
-        Me.Label33 = New System.Windows.Forms.Label
-        Me.Label34 = New System.Windows.Forms.Label
-        Me.TextBox35 = New System.Windows.Forms.TextBox
-        Me.Button36 = New System.Windows.Forms.Button
+        Me.TP_Backup = New System.Windows.Forms.TabPage
+        Me.TB_BackupCurrentDirectory = New System.Windows.Forms.TextBox
+        Me.L_BackupDeleteUnit = New System.Windows.Forms.Label
+        Me.L_BackupPeriodicUnit = New System.Windows.Forms.Label
+        Me.NUD_BackupPeriodic = New System.Windows.Forms.NumericUpDown
+        Me.CB_BackupDelete = New System.Windows.Forms.CheckBox
+        Me.NUD_BackupDelete = New System.Windows.Forms.NumericUpDown
+        Me.CB_BackupPeriodic = New System.Windows.Forms.CheckBox
+        Me.CB_BackupOpening = New System.Windows.Forms.CheckBox
+        Me.L_BackupAutomaticDirectory = New System.Windows.Forms.Label
+        Me.L_BackupCurrentDirectory = New System.Windows.Forms.Label
+        Me.TB_BackupAutomaticDirectory = New System.Windows.Forms.TextBox
+        Me.B_BackupAutomaticDirectory = New System.Windows.Forms.Button
         Me.Label37 = New System.Windows.Forms.Label
-        Me.Button38 = New System.Windows.Forms.Button
-        Me.Label39 = New System.Windows.Forms.Label
+        Me.B_BackupCurrentDirectory = New System.Windows.Forms.Button
+        Me.L_BackupCurrent = New System.Windows.Forms.Label
         Me.TabPage40 = New System.Windows.Forms.TabPage
         Me.GroupBox41 = New System.Windows.Forms.GroupBox
         Me.Label42 = New System.Windows.Forms.Label
@@ -99,9 +99,9 @@ Partial Class F_Setup
         CType(Me.NumericUpDown81, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TP_Connection.SuspendLayout()
         CType(Me.NUD_ProxyPort, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabPage24.SuspendLayout()
-        CType(Me.NumericUpDown28, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.NumericUpDown30, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TP_Backup.SuspendLayout()
+        CType(Me.NUD_BackupPeriodic, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_BackupDelete, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage40.SuspendLayout()
         Me.GroupBox41.SuspendLayout()
         Me.TabPage53.SuspendLayout()
@@ -436,177 +436,177 @@ Partial Class F_Setup
         Me.TB_ProxyName.Size = New System.Drawing.Size(184, 20)
         Me.TB_ProxyName.TabIndex = 4
         '
-        'TabPage24
+        'TP_Backup
         '
-        Me.TabPage24.Controls.Add(Me.TextBox25)
-        Me.TabPage24.Controls.Add(Me.Label26)
-        Me.TabPage24.Controls.Add(Me.Label27)
-        Me.TabPage24.Controls.Add(Me.NumericUpDown28)
-        Me.TabPage24.Controls.Add(Me.CheckBox29)
-        Me.TabPage24.Controls.Add(Me.NumericUpDown30)
-        Me.TabPage24.Controls.Add(Me.CheckBox31)
-        Me.TabPage24.Controls.Add(Me.CheckBox32)
-        Me.TabPage24.Controls.Add(Me.Label33)
-        Me.TabPage24.Controls.Add(Me.Label34)
-        Me.TabPage24.Controls.Add(Me.TextBox35)
-        Me.TabPage24.Controls.Add(Me.Button36)
-        Me.TabPage24.Controls.Add(Me.Label37)
-        Me.TabPage24.Controls.Add(Me.Button38)
-        Me.TabPage24.Controls.Add(Me.Label39)
-        Me.HelpProvider.SetHelpKeyword(Me.TabPage24, "Utilisation_du_logiciel/Configuration_du_logiciel/Impressions.htm")
-        Me.HelpProvider.SetHelpNavigator(Me.TabPage24, System.Windows.Forms.HelpNavigator.Topic)
-        Me.TabPage24.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage24.Name = "TabPage24"
-        Me.HelpProvider.SetShowHelp(Me.TabPage24, True)
-        Me.TabPage24.Size = New System.Drawing.Size(478, 432)
-        Me.TabPage24.TabIndex = 0
-        Me.TabPage24.UseVisualStyleBackColor = True
+        Me.TP_Backup.Controls.Add(Me.TB_BackupCurrentDirectory)
+        Me.TP_Backup.Controls.Add(Me.L_BackupDeleteUnit)
+        Me.TP_Backup.Controls.Add(Me.L_BackupPeriodicUnit)
+        Me.TP_Backup.Controls.Add(Me.NUD_BackupPeriodic)
+        Me.TP_Backup.Controls.Add(Me.CB_BackupDelete)
+        Me.TP_Backup.Controls.Add(Me.NUD_BackupDelete)
+        Me.TP_Backup.Controls.Add(Me.CB_BackupPeriodic)
+        Me.TP_Backup.Controls.Add(Me.CB_BackupOpening)
+        Me.TP_Backup.Controls.Add(Me.L_BackupAutomaticDirectory)
+        Me.TP_Backup.Controls.Add(Me.L_BackupCurrentDirectory)
+        Me.TP_Backup.Controls.Add(Me.TB_BackupAutomaticDirectory)
+        Me.TP_Backup.Controls.Add(Me.B_BackupAutomaticDirectory)
+        Me.TP_Backup.Controls.Add(Me.Label37)
+        Me.TP_Backup.Controls.Add(Me.B_BackupCurrentDirectory)
+        Me.TP_Backup.Controls.Add(Me.L_BackupCurrent)
+        Me.HelpProvider.SetHelpKeyword(Me.TP_Backup, "Utilisation_du_logiciel/Configuration_du_logiciel/Impressions.htm")
+        Me.HelpProvider.SetHelpNavigator(Me.TP_Backup, System.Windows.Forms.HelpNavigator.Topic)
+        Me.TP_Backup.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Backup.Name = "TabPage24"
+        Me.HelpProvider.SetShowHelp(Me.TP_Backup, True)
+        Me.TP_Backup.Size = New System.Drawing.Size(478, 432)
+        Me.TP_Backup.TabIndex = 0
+        Me.TP_Backup.UseVisualStyleBackColor = True
         '
-        'TextBox25
+        'TB_BackupCurrentDirectory
         '
-        Me.TextBox25.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TB_BackupCurrentDirectory.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox25.BackColor = System.Drawing.SystemColors.Window
-        Me.TextBox25.Location = New System.Drawing.Point(6, 50)
-        Me.TextBox25.Name = "TextBox25"
-        Me.TextBox25.ReadOnly = True
-        Me.TextBox25.Size = New System.Drawing.Size(437, 20)
-        Me.TextBox25.TabIndex = 3
+        Me.TB_BackupCurrentDirectory.BackColor = System.Drawing.SystemColors.Window
+        Me.TB_BackupCurrentDirectory.Location = New System.Drawing.Point(6, 50)
+        Me.TB_BackupCurrentDirectory.Name = "TextBox25"
+        Me.TB_BackupCurrentDirectory.ReadOnly = True
+        Me.TB_BackupCurrentDirectory.Size = New System.Drawing.Size(437, 20)
+        Me.TB_BackupCurrentDirectory.TabIndex = 3
         '
-        'Label26
+        'L_BackupDeleteUnit
         '
-        Me.Label26.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label26.AutoEllipsis = True
-        Me.Label26.Location = New System.Drawing.Point(429, 232)
-        Me.Label26.Name = "Label26"
-        Me.Label26.Size = New System.Drawing.Size(43, 20)
-        Me.Label26.TabIndex = 15
-        Me.Label26.Text = "2"
-        Me.Label26.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_BackupDeleteUnit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.L_BackupDeleteUnit.AutoEllipsis = True
+        Me.L_BackupDeleteUnit.Location = New System.Drawing.Point(429, 232)
+        Me.L_BackupDeleteUnit.Name = "Label26"
+        Me.L_BackupDeleteUnit.Size = New System.Drawing.Size(43, 20)
+        Me.L_BackupDeleteUnit.TabIndex = 15
+        Me.L_BackupDeleteUnit.Text = "2"
+        Me.L_BackupDeleteUnit.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label27
+        'L_BackupPeriodicUnit
         '
-        Me.Label27.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label27.AutoEllipsis = True
-        Me.Label27.Location = New System.Drawing.Point(429, 194)
-        Me.Label27.Name = "Label27"
-        Me.Label27.Size = New System.Drawing.Size(46, 20)
-        Me.Label27.TabIndex = 12
-        Me.Label27.Text = "2"
-        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_BackupPeriodicUnit.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.L_BackupPeriodicUnit.AutoEllipsis = True
+        Me.L_BackupPeriodicUnit.Location = New System.Drawing.Point(429, 194)
+        Me.L_BackupPeriodicUnit.Name = "Label27"
+        Me.L_BackupPeriodicUnit.Size = New System.Drawing.Size(46, 20)
+        Me.L_BackupPeriodicUnit.TabIndex = 12
+        Me.L_BackupPeriodicUnit.Text = "2"
+        Me.L_BackupPeriodicUnit.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'NumericUpDown28
+        'NUD_BackupPeriodic
         '
-        Me.NumericUpDown28.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown28.Location = New System.Drawing.Point(357, 194)
-        Me.NumericUpDown28.Maximum = New Decimal(New Integer() {999, 0, 0, 0})
-        Me.NumericUpDown28.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.NumericUpDown28.Name = "NumericUpDown28"
-        Me.NumericUpDown28.Size = New System.Drawing.Size(66, 20)
-        Me.NumericUpDown28.TabIndex = 11
-        Me.NumericUpDown28.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.NumericUpDown28.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NUD_BackupPeriodic.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NUD_BackupPeriodic.Location = New System.Drawing.Point(357, 194)
+        Me.NUD_BackupPeriodic.Maximum = New Decimal(New Integer() {999, 0, 0, 0})
+        Me.NUD_BackupPeriodic.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NUD_BackupPeriodic.Name = "NumericUpDown28"
+        Me.NUD_BackupPeriodic.Size = New System.Drawing.Size(66, 20)
+        Me.NUD_BackupPeriodic.TabIndex = 11
+        Me.NUD_BackupPeriodic.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_BackupPeriodic.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
-        'CheckBox29
+        'CB_BackupDelete
         '
-        Me.CheckBox29.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_BackupDelete.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox29.AutoEllipsis = True
-        Me.CheckBox29.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox29.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox29.Location = New System.Drawing.Point(9, 232)
-        Me.CheckBox29.Name = "CheckBox29"
-        Me.CheckBox29.Size = New System.Drawing.Size(336, 24)
-        Me.CheckBox29.TabIndex = 13
-        Me.CheckBox29.Text = "Classe de prêts > Pas de la classe et du sous-compte :"
-        Me.CheckBox29.UseVisualStyleBackColor = True
+        Me.CB_BackupDelete.AutoEllipsis = True
+        Me.CB_BackupDelete.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_BackupDelete.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_BackupDelete.Location = New System.Drawing.Point(9, 232)
+        Me.CB_BackupDelete.Name = "CheckBox29"
+        Me.CB_BackupDelete.Size = New System.Drawing.Size(336, 24)
+        Me.CB_BackupDelete.TabIndex = 13
+        Me.CB_BackupDelete.Text = "Classe de prêts > Pas de la classe et du sous-compte :"
+        Me.CB_BackupDelete.UseVisualStyleBackColor = True
         '
-        'NumericUpDown30
+        'NUD_BackupDelete
         '
-        Me.NumericUpDown30.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown30.Location = New System.Drawing.Point(357, 232)
-        Me.NumericUpDown30.Maximum = New Decimal(New Integer() {999, 0, 0, 0})
-        Me.NumericUpDown30.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.NumericUpDown30.Name = "NumericUpDown30"
-        Me.NumericUpDown30.Size = New System.Drawing.Size(66, 20)
-        Me.NumericUpDown30.TabIndex = 14
-        Me.NumericUpDown30.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.NumericUpDown30.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NUD_BackupDelete.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NUD_BackupDelete.Location = New System.Drawing.Point(357, 232)
+        Me.NUD_BackupDelete.Maximum = New Decimal(New Integer() {999, 0, 0, 0})
+        Me.NUD_BackupDelete.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NUD_BackupDelete.Name = "NumericUpDown30"
+        Me.NUD_BackupDelete.Size = New System.Drawing.Size(66, 20)
+        Me.NUD_BackupDelete.TabIndex = 14
+        Me.NUD_BackupDelete.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_BackupDelete.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
-        'CheckBox31
+        'CB_BackupPeriodic
         '
-        Me.CheckBox31.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_BackupPeriodic.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox31.AutoEllipsis = True
-        Me.CheckBox31.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox31.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox31.Location = New System.Drawing.Point(9, 192)
-        Me.CheckBox31.Name = "CheckBox31"
-        Me.CheckBox31.Size = New System.Drawing.Size(336, 24)
-        Me.CheckBox31.TabIndex = 10
-        Me.CheckBox31.Text = ""
-        Me.CheckBox31.UseVisualStyleBackColor = True
+        Me.CB_BackupPeriodic.AutoEllipsis = True
+        Me.CB_BackupPeriodic.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_BackupPeriodic.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_BackupPeriodic.Location = New System.Drawing.Point(9, 192)
+        Me.CB_BackupPeriodic.Name = "CheckBox31"
+        Me.CB_BackupPeriodic.Size = New System.Drawing.Size(336, 24)
+        Me.CB_BackupPeriodic.TabIndex = 10
+        Me.CB_BackupPeriodic.Text = ""
+        Me.CB_BackupPeriodic.UseVisualStyleBackColor = True
         '
-        'CheckBox32
+        'CB_BackupOpening
         '
-        Me.CheckBox32.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_BackupOpening.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox32.AutoEllipsis = True
-        Me.CheckBox32.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox32.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox32.Location = New System.Drawing.Point(9, 164)
-        Me.CheckBox32.Name = "CheckBox32"
-        Me.CheckBox32.Size = New System.Drawing.Size(466, 24)
-        Me.CheckBox32.TabIndex = 9
-        Me.CheckBox32.Text = ""
-        Me.CheckBox32.UseVisualStyleBackColor = True
+        Me.CB_BackupOpening.AutoEllipsis = True
+        Me.CB_BackupOpening.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_BackupOpening.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_BackupOpening.Location = New System.Drawing.Point(9, 164)
+        Me.CB_BackupOpening.Name = "CheckBox32"
+        Me.CB_BackupOpening.Size = New System.Drawing.Size(466, 24)
+        Me.CB_BackupOpening.TabIndex = 9
+        Me.CB_BackupOpening.Text = ""
+        Me.CB_BackupOpening.UseVisualStyleBackColor = True
         '
-        'Label33
+        'L_BackupAutomaticDirectory
         '
-        Me.Label33.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_BackupAutomaticDirectory.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label33.AutoEllipsis = True
-        Me.Label33.Location = New System.Drawing.Point(3, 109)
-        Me.Label33.Name = "Label33"
-        Me.Label33.Size = New System.Drawing.Size(469, 20)
-        Me.Label33.TabIndex = 6
-        Me.Label33.Text = ""
-        Me.Label33.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_BackupAutomaticDirectory.AutoEllipsis = True
+        Me.L_BackupAutomaticDirectory.Location = New System.Drawing.Point(3, 109)
+        Me.L_BackupAutomaticDirectory.Name = "Label33"
+        Me.L_BackupAutomaticDirectory.Size = New System.Drawing.Size(469, 20)
+        Me.L_BackupAutomaticDirectory.TabIndex = 6
+        Me.L_BackupAutomaticDirectory.Text = ""
+        Me.L_BackupAutomaticDirectory.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label34
+        'L_BackupCurrentDirectory
         '
-        Me.Label34.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_BackupCurrentDirectory.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label34.AutoEllipsis = True
-        Me.Label34.Location = New System.Drawing.Point(3, 28)
-        Me.Label34.Name = "Label34"
-        Me.Label34.Size = New System.Drawing.Size(469, 20)
-        Me.Label34.TabIndex = 2
-        Me.Label34.Text = ""
-        Me.Label34.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_BackupCurrentDirectory.AutoEllipsis = True
+        Me.L_BackupCurrentDirectory.Location = New System.Drawing.Point(3, 28)
+        Me.L_BackupCurrentDirectory.Name = "Label34"
+        Me.L_BackupCurrentDirectory.Size = New System.Drawing.Size(469, 20)
+        Me.L_BackupCurrentDirectory.TabIndex = 2
+        Me.L_BackupCurrentDirectory.Text = ""
+        Me.L_BackupCurrentDirectory.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TextBox35
+        'TB_BackupAutomaticDirectory
         '
-        Me.TextBox35.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TB_BackupAutomaticDirectory.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox35.BackColor = System.Drawing.SystemColors.Window
-        Me.TextBox35.Location = New System.Drawing.Point(6, 131)
-        Me.TextBox35.Name = "TextBox35"
-        Me.TextBox35.ReadOnly = True
-        Me.TextBox35.Size = New System.Drawing.Size(437, 20)
-        Me.TextBox35.TabIndex = 7
+        Me.TB_BackupAutomaticDirectory.BackColor = System.Drawing.SystemColors.Window
+        Me.TB_BackupAutomaticDirectory.Location = New System.Drawing.Point(6, 131)
+        Me.TB_BackupAutomaticDirectory.Name = "TextBox35"
+        Me.TB_BackupAutomaticDirectory.ReadOnly = True
+        Me.TB_BackupAutomaticDirectory.Size = New System.Drawing.Size(437, 20)
+        Me.TB_BackupAutomaticDirectory.TabIndex = 7
         '
-        'Button36
+        'B_BackupAutomaticDirectory
         '
-        Me.Button36.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button36.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.Button36.Location = New System.Drawing.Point(449, 129)
-        Me.Button36.Name = "Button36"
-        Me.Button36.Size = New System.Drawing.Size(24, 23)
-        Me.Button36.TabIndex = 8
-        Me.Button36.Text = "..."
-        Me.Button36.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.Button36.UseVisualStyleBackColor = True
+        Me.B_BackupAutomaticDirectory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.B_BackupAutomaticDirectory.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.B_BackupAutomaticDirectory.Location = New System.Drawing.Point(449, 129)
+        Me.B_BackupAutomaticDirectory.Name = "Button36"
+        Me.B_BackupAutomaticDirectory.Size = New System.Drawing.Size(24, 23)
+        Me.B_BackupAutomaticDirectory.TabIndex = 8
+        Me.B_BackupAutomaticDirectory.Text = "..."
+        Me.B_BackupAutomaticDirectory.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.B_BackupAutomaticDirectory.UseVisualStyleBackColor = True
         '
         'Label37
         '
@@ -620,29 +620,29 @@ Partial Class F_Setup
         Me.Label37.Text = ""
         Me.Label37.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Button38
+        'B_BackupCurrentDirectory
         '
-        Me.Button38.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button38.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.Button38.Location = New System.Drawing.Point(449, 48)
-        Me.Button38.Name = "Button38"
-        Me.Button38.Size = New System.Drawing.Size(24, 23)
-        Me.Button38.TabIndex = 4
-        Me.Button38.Text = "..."
-        Me.Button38.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.Button38.UseVisualStyleBackColor = True
+        Me.B_BackupCurrentDirectory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.B_BackupCurrentDirectory.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.B_BackupCurrentDirectory.Location = New System.Drawing.Point(449, 48)
+        Me.B_BackupCurrentDirectory.Name = "Button38"
+        Me.B_BackupCurrentDirectory.Size = New System.Drawing.Size(24, 23)
+        Me.B_BackupCurrentDirectory.TabIndex = 4
+        Me.B_BackupCurrentDirectory.Text = "..."
+        Me.B_BackupCurrentDirectory.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.B_BackupCurrentDirectory.UseVisualStyleBackColor = True
         '
-        'Label39
+        'L_BackupCurrent
         '
-        Me.Label39.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_BackupCurrent.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label39.AutoEllipsis = True
-        Me.Label39.Location = New System.Drawing.Point(3, 3)
-        Me.Label39.Name = "Label39"
-        Me.Label39.Size = New System.Drawing.Size(469, 20)
-        Me.Label39.TabIndex = 1
-        Me.Label39.Text = "URL d'affichage des pdf"
-        Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_BackupCurrent.AutoEllipsis = True
+        Me.L_BackupCurrent.Location = New System.Drawing.Point(3, 3)
+        Me.L_BackupCurrent.Name = "Label39"
+        Me.L_BackupCurrent.Size = New System.Drawing.Size(469, 20)
+        Me.L_BackupCurrent.TabIndex = 1
+        Me.L_BackupCurrent.Text = "URL d'affichage des pdf"
+        Me.L_BackupCurrent.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TabPage40
         '
@@ -1212,7 +1212,7 @@ Partial Class F_Setup
         Me.TC_Setup.Appearance = System.Windows.Forms.TabAppearance.Buttons
         Me.TC_Setup.Controls.Add(Me.TP_Language)
         Me.TC_Setup.Controls.Add(Me.TP_Connection)
-        Me.TC_Setup.Controls.Add(Me.TabPage24)
+        Me.TC_Setup.Controls.Add(Me.TP_Backup)
         Me.TC_Setup.Controls.Add(Me.TabPage40)
         Me.TC_Setup.Controls.Add(Me.TabPage53)
         Me.TC_Setup.Controls.Add(Me.TabPage57)
@@ -1267,10 +1267,10 @@ Partial Class F_Setup
         Me.TP_Connection.ResumeLayout(False)
         Me.TP_Connection.PerformLayout()
         CType(Me.NUD_ProxyPort, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabPage24.ResumeLayout(False)
-        Me.TabPage24.PerformLayout()
-        CType(Me.NumericUpDown28, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.NumericUpDown30, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TP_Backup.ResumeLayout(False)
+        Me.TP_Backup.PerformLayout()
+        CType(Me.NUD_BackupPeriodic, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_BackupDelete, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage40.ResumeLayout(False)
         Me.GroupBox41.ResumeLayout(False)
         Me.TabPage53.ResumeLayout(False)

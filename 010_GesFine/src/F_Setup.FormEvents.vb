@@ -21,7 +21,7 @@ Partial Public Class F_Setup
       [oF].GetDisplayLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetProxyEnabledCheckBox().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel67().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel39().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetBackupCurrentLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetParametersLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel56().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel82().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
@@ -189,13 +189,13 @@ Partial Public Class F_Setup
         oFileFolder.FileMove(System.IO.Path.Combine(sFilePath, StringDecoder.DecodeString(-1934158961)), System.IO.Path.Combine(GetBackupCurrentDirectoryTextBox().Text, StringDecoder.DecodeString(-1934158961)), String.Empty)
       End If
 
-      If Not oFileFolder.DirectoryExists(GetTextBox35().Text) Then
-        If Not oFileFolder.DirectoryCreate(GetTextBox35().Text) Then
-          GetTextBox35().Text = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
+      If Not oFileFolder.DirectoryExists(GetBackupAutomaticDirectoryTextBox().Text) Then
+        If Not oFileFolder.DirectoryCreate(GetBackupAutomaticDirectoryTextBox().Text) Then
+          GetBackupAutomaticDirectoryTextBox().Text = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
         End If
       End If
       sFolderPath = GetXml_KeyString(XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
-      If oFileFolder.DirectoryExists(sFolderPath) AndAlso String.Compare(System.IO.Path.Combine(sFolderPath, String.Empty), System.IO.Path.Combine(GetTextBox35().Text, String.Empty), True) <> 0 Then
+      If oFileFolder.DirectoryExists(sFolderPath) AndAlso String.Compare(System.IO.Path.Combine(sFolderPath, String.Empty), System.IO.Path.Combine(GetBackupAutomaticDirectoryTextBox().Text, String.Empty), True) <> 0 Then
         oLs = New ArrayList()
         oLs = CallbackHub.GetBackupFileNumbers(sFolderPath)
         For iNoFile = 0 To oLs.Count - 1
@@ -204,18 +204,18 @@ Partial Public Class F_Setup
           ' marker on. The marker must occur in the template, because IndexOf returning -1 makes
           ' Substring throw, which the catch below reports. The same name is used in the old and
           ' the new folder.
-          oFileFolder.FileMove(System.IO.Path.Combine(sFolderPath, StringDecoder.DecodeString(-1934158868).Substring(0, StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)) & StringDecoder.DecodeString(-1934158953) & oLs.Item(iNoFile).ToString()) & StringDecoder.DecodeString(-1934158868).Substring(StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)), System.IO.Path.Combine(GetTextBox35().Text, StringDecoder.DecodeString(-1934158868).Substring(0, StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)) & StringDecoder.DecodeString(-1934158953) & oLs.Item(iNoFile).ToString()) & StringDecoder.DecodeString(-1934158868).Substring(StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)), String.Empty)
+          oFileFolder.FileMove(System.IO.Path.Combine(sFolderPath, StringDecoder.DecodeString(-1934158868).Substring(0, StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)) & StringDecoder.DecodeString(-1934158953) & oLs.Item(iNoFile).ToString()) & StringDecoder.DecodeString(-1934158868).Substring(StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)), System.IO.Path.Combine(GetBackupAutomaticDirectoryTextBox().Text, StringDecoder.DecodeString(-1934158868).Substring(0, StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)) & StringDecoder.DecodeString(-1934158953) & oLs.Item(iNoFile).ToString()) & StringDecoder.DecodeString(-1934158868).Substring(StringDecoder.DecodeString(-1934158868).IndexOf(StringDecoder.DecodeString(-1934158945), StringComparison.OrdinalIgnoreCase)), String.Empty)
         Next iNoFile
       End If
       ' These two writes come after both moves because the moves read the old values from the same
       ' keys.
       SetXml_KeyValue(StringDecoder.DecodeString(-1934161013), System.IO.Path.Combine(GetBackupCurrentDirectoryTextBox().Text, String.Empty), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103734), System.IO.Path.Combine(GetTextBox35().Text, String.Empty), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103805), GetCheckBox32().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103701), GetCheckBox31().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103588), CInt(GetNumericUpDown28().Value), String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103778), GetCheckBox29().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103753), CInt(GetNumericUpDown30().Value), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103734), System.IO.Path.Combine(GetBackupAutomaticDirectoryTextBox().Text, String.Empty), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103805), GetBackupOpeningCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103701), GetBackupPeriodicCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103588), CInt(GetBackupPeriodicNumericUpDown().Value), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103778), GetBackupDeleteCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103753), CInt(GetBackupDeleteNumericUpDown().Value), String.Empty)
       ' The stored flag is the inverse of this radio button: checked saves False.
       If GetRadioButton45().Checked Then
         SetXml_KeyValue(StringDecoder.DecodeString(-1934103583), False, String.Empty)

@@ -12,14 +12,14 @@ Partial Public Class F_Setup
     Friend WithEvents SplitContainer1, SplitContainer2 As SplitContainer
     Friend WithEvents TV_Setup As GesFineClass.BufferedTreeView
     Friend WithEvents TC_Setup As TabControl
-    Friend WithEvents TP_Language, TP_Connection, TabPage24, TabPage40, TabPage53, TabPage57, TabPage64 As TabPage
-    Friend WithEvents L_Display, L_FontDefault, L_Font, L_Language, L_ProxyPass, L_ProxyUser, L_ProxyPort, L_ProxyName, Label26, Label27, Label33, Label34, Label37, Label39, Label42, Label43, Label46, Label47 As Label
+    Friend WithEvents TP_Language, TP_Connection, TP_Backup, TabPage40, TabPage53, TabPage57, TabPage64 As TabPage
+    Friend WithEvents L_Display, L_FontDefault, L_Font, L_Language, L_ProxyPass, L_ProxyUser, L_ProxyPort, L_ProxyName, L_BackupDeleteUnit, L_BackupPeriodicUnit, L_BackupAutomaticDirectory, L_BackupCurrentDirectory, Label37, L_BackupCurrent, Label42, Label43, Label46, Label47 As Label
     Friend WithEvents Label48, Label50, Label51, Label55, Label56, Label58, Label61, Label62, Label63, Label65, Label67, Label69, Label72, Label74, Label75, Label80, Label82, Label83, PrinterLabel As Label
-    Friend WithEvents Btn_Font, Button36, Button38, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Button84 As Button
+    Friend WithEvents Btn_Font, B_BackupAutomaticDirectory, B_BackupCurrentDirectory, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Button84 As Button
     Friend WithEvents CB_Language, ComboBox54 As ComboBox
-    Friend WithEvents CB_ProxyDisplayPass, CB_ProxyEnabled, CheckBox29, CheckBox31, CheckBox32, CheckBox66, CheckBox68, CB_ResetDisplay, CheckBox79, CB_ProxyGetSystem, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
-    Friend WithEvents NUD_ProxyPort, NumericUpDown28, NumericUpDown30, NumericUpDown59, NumericUpDown81 As NumericUpDown
-    Friend WithEvents TB_ProxyPass, TB_ProxyUser, TB_ProxyName, TextBox25, TextBox35, TextBox60 As TextBox
+    Friend WithEvents CB_ProxyDisplayPass, CB_ProxyEnabled, CB_BackupDelete, CB_BackupPeriodic, CB_BackupOpening, CheckBox66, CheckBox68, CB_ResetDisplay, CheckBox79, CB_ProxyGetSystem, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
+    Friend WithEvents NUD_ProxyPort, NUD_BackupPeriodic, NUD_BackupDelete, NumericUpDown59, NumericUpDown81 As NumericUpDown
+    Friend WithEvents TB_ProxyPass, TB_ProxyUser, TB_ProxyName, TB_BackupCurrentDirectory, TB_BackupAutomaticDirectory, TextBox60 As TextBox
     Friend WithEvents GroupBox41 As GroupBox
     Friend WithEvents RadioButton44, RadioButton45 As RadioButton
 
@@ -31,10 +31,10 @@ Partial Public Class F_Setup
         Return CheckBox68 : End Function
     Friend Function GetFontButton() As Button
         Return Btn_Font : End Function
-    Friend Function GetButton36() As Button
-        Return Button36 : End Function
-    Friend Function GetButton38() As Button
-        Return Button38 : End Function
+    Friend Function GetBackupAutomaticDirectoryButton() As Button
+        Return B_BackupAutomaticDirectory : End Function
+    Friend Function GetBackupCurrentDirectoryButton() As Button
+        Return B_BackupCurrentDirectory : End Function
     Friend Function GetButton49() As Button
         Return Button49 : End Function
     Friend Function GetButton52() As Button
@@ -55,12 +55,12 @@ Partial Public Class F_Setup
         Return CB_ProxyDisplayPass : End Function
     Friend Function GetProxyEnabledCheckBox() As CheckBox
         Return CB_ProxyEnabled : End Function
-    Friend Function GetCheckBox29() As CheckBox
-        Return CheckBox29 : End Function
-    Friend Function GetCheckBox31() As CheckBox
-        Return CheckBox31 : End Function
-    Friend Function GetCheckBox32() As CheckBox
-        Return CheckBox32 : End Function
+    Friend Function GetBackupDeleteCheckBox() As CheckBox
+        Return CB_BackupDelete : End Function
+    Friend Function GetBackupPeriodicCheckBox() As CheckBox
+        Return CB_BackupPeriodic : End Function
+    Friend Function GetBackupOpeningCheckBox() As CheckBox
+        Return CB_BackupOpening : End Function
     Friend Function GetCheckBox66() As CheckBox
         Return CheckBox66 : End Function
     Friend Function GetResetDisplayCheckBox() As CheckBox
@@ -76,9 +76,9 @@ Partial Public Class F_Setup
     Friend Function GetComboBox54() As ComboBox
         Return ComboBox54 : End Function
     Friend Function GetBackupCurrentDirectoryTextBox() As TextBox
-        Return TextBox25 : End Function
+        Return TB_BackupCurrentDirectory : End Function
     Friend Function GetBackupTabPage() As TabPage
-        Return TabPage24 : End Function
+        Return TP_Backup : End Function
     Friend Function GetDefaultPrinterCheckBox() As CheckBox
         Return DefaultPrinterCheckBox : End Function
     Friend Function GetDisablePerfoDBCheckBox() As CheckBox
@@ -105,14 +105,14 @@ Partial Public Class F_Setup
         Return L_ProxyPort : End Function
     Friend Function GetProxyNameLabel() As Label
         Return L_ProxyName : End Function
-    Friend Function GetLabel26() As Label
-        Return Label26 : End Function
-    Friend Function GetLabel27() As Label
-        Return Label27 : End Function
-    Friend Function GetLabel33() As Label
-        Return Label33 : End Function
-    Friend Function GetLabel39() As Label
-        Return Label39 : End Function
+    Friend Function GetBackupDeleteUnitLabel() As Label
+        Return L_BackupDeleteUnit : End Function
+    Friend Function GetBackupPeriodicUnitLabel() As Label
+        Return L_BackupPeriodicUnit : End Function
+    Friend Function GetBackupAutomaticDirectoryLabel() As Label
+        Return L_BackupAutomaticDirectory : End Function
+    Friend Function GetBackupCurrentLabel() As Label
+        Return L_BackupCurrent : End Function
     Friend Function GetLabel42() As Label
         Return Label42 : End Function
     Friend Function GetLabel43() As Label
@@ -151,8 +151,8 @@ Partial Public Class F_Setup
         Return Label82 : End Function
     Friend Function GetLabel83() As Label
         Return Label83 : End Function
-    Friend Function GetLabel95() As Label
-        Return Label34 : End Function
+    Friend Function GetBackupCurrentDirectoryLabel() As Label
+        Return L_BackupCurrentDirectory : End Function
     Friend Function GetLabel96() As Label
         Return Label37 : End Function
     Friend Function GetLabel97() As Label
@@ -165,10 +165,10 @@ Partial Public Class F_Setup
         Return NumericUpDown59 : End Function
     Friend Function GetProxyPortNumericUpDown() As NumericUpDown
         Return NUD_ProxyPort : End Function
-    Friend Function GetNumericUpDown28() As NumericUpDown
-        Return NumericUpDown28 : End Function
-    Friend Function GetNumericUpDown30() As NumericUpDown
-        Return NumericUpDown30 : End Function
+    Friend Function GetBackupPeriodicNumericUpDown() As NumericUpDown
+        Return NUD_BackupPeriodic : End Function
+    Friend Function GetBackupDeleteNumericUpDown() As NumericUpDown
+        Return NUD_BackupDelete : End Function
     Friend Function GetNumericUpDown86() As NumericUpDown
         Return NumericUpDown81 : End Function
     Friend Function GetNumericUpDown89() As NumericUpDown
@@ -205,8 +205,8 @@ Partial Public Class F_Setup
         Return TB_ProxyUser : End Function
     Friend Function GetProxyNameTextBox() As TextBox
         Return TB_ProxyName : End Function
-    Friend Function GetTextBox35() As TextBox
-        Return TextBox35 : End Function
+    Friend Function GetBackupAutomaticDirectoryTextBox() As TextBox
+        Return TB_BackupAutomaticDirectory : End Function
     Friend Function GetTextBox60() As TextBox
         Return TextBox60 : End Function
     Friend Function GetTimeRefreshLabel() As Label
@@ -290,12 +290,12 @@ Partial Public Class F_Setup
             UpdateControlStates()
 
             GetBackupCurrentDirectoryTextBox.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934161013), String.Empty)
-            GetTextBox35.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
-            GetCheckBox32.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103805), String.Empty)
-            GetCheckBox31.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103701), String.Empty)
-            GetNumericUpDown28.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103588), String.Empty)
-            GetCheckBox29.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103778), String.Empty)
-            GetNumericUpDown30.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103753), String.Empty)
+            GetBackupAutomaticDirectoryTextBox.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103734), String.Empty)
+            GetBackupOpeningCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103805), String.Empty)
+            GetBackupPeriodicCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103701), String.Empty)
+            GetBackupPeriodicNumericUpDown.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103588), String.Empty)
+            GetBackupDeleteCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103778), String.Empty)
+            GetBackupDeleteNumericUpDown.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103753), String.Empty)
 
             UpdateDependentControls()
             ' A False or missing key checks 45, otherwise 44, so exactly one of the pair is set by
@@ -379,18 +379,18 @@ Partial Public Class F_Setup
                 AddHandler GetProxyPortNumericUpDown.Enter, AddressOf NumericSelect1
                 AddHandler GetProxyUserTextBox.KeyPress, AddressOf TextKeyEnterToTab2
                 AddHandler GetProxyPassTextBox.KeyPress, AddressOf TextKeyEnterToTab3
-                AddHandler GetButton38.Click, AddressOf BrowseDatabaseFolder
-                AddHandler GetButton36.Click, AddressOf BrowseSecondaryFolder
-                AddHandler GetCheckBox32.CheckedChanged, AddressOf RefreshDependentControls
+                AddHandler GetBackupCurrentDirectoryButton.Click, AddressOf BrowseDatabaseFolder
+                AddHandler GetBackupAutomaticDirectoryButton.Click, AddressOf BrowseSecondaryFolder
+                AddHandler GetBackupOpeningCheckBox.CheckedChanged, AddressOf RefreshDependentControls
                 AddHandler GetBackupCurrentDirectoryTextBox.KeyPress, AddressOf TextKeyEnterToTab4
-                AddHandler GetTextBox35.KeyPress, AddressOf TextKeyEnterToTab5
-                AddHandler GetNumericUpDown28.KeyDown, AddressOf NumericKeyEnterToTab2
-                AddHandler GetNumericUpDown28.Enter, AddressOf NumericSelect2
-                AddHandler GetNumericUpDown30.KeyDown, AddressOf NumericKeyEnterToTab3
-                AddHandler GetNumericUpDown30.Enter, AddressOf NumericSelect3
-                AddHandler GetCheckBox32.KeyDown, AddressOf ComboKeyEnterToTab6
-                AddHandler GetCheckBox31.KeyDown, AddressOf ComboKeyEnterToTab7
-                AddHandler GetCheckBox29.KeyDown, AddressOf ComboKeyEnterToTab8
+                AddHandler GetBackupAutomaticDirectoryTextBox.KeyPress, AddressOf TextKeyEnterToTab5
+                AddHandler GetBackupPeriodicNumericUpDown.KeyDown, AddressOf NumericKeyEnterToTab2
+                AddHandler GetBackupPeriodicNumericUpDown.Enter, AddressOf NumericSelect2
+                AddHandler GetBackupDeleteNumericUpDown.KeyDown, AddressOf NumericKeyEnterToTab3
+                AddHandler GetBackupDeleteNumericUpDown.Enter, AddressOf NumericSelect3
+                AddHandler GetBackupOpeningCheckBox.KeyDown, AddressOf ComboKeyEnterToTab6
+                AddHandler GetBackupPeriodicCheckBox.KeyDown, AddressOf ComboKeyEnterToTab7
+                AddHandler GetBackupDeleteCheckBox.KeyDown, AddressOf ComboKeyEnterToTab8
                 AddHandler GetComboBox54.KeyDown, AddressOf ComboKeyEnterToTab11
                 AddHandler GetButton84.Click, AddressOf GenerateReport
                 AddHandler GetButton52.Click, AddressOf ConfirmAndRunAction
@@ -484,24 +484,24 @@ Partial Public Class F_Setup
 
             F.GetProxyDisplayPassCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934098703))
 
-            F.GetLabel39.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179765))
+            F.GetBackupCurrentLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179765))
 
-            F.GetLabel95.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179723))
+            F.GetBackupCurrentDirectoryLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179723))
 
             F.GetLabel96.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179818))
 
-            F.GetLabel33.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179790))
+            F.GetBackupAutomaticDirectoryLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179790))
 
-            F.GetCheckBox32.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179639))
+            F.GetBackupOpeningCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179639))
 
-            F.GetCheckBox31.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179597))
+            F.GetBackupPeriodicCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179597))
 
-            F.GetCheckBox29.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179684))
+            F.GetBackupDeleteCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179684))
 
-            F.GetLabel27.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
+            F.GetBackupPeriodicUnitLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
 
             ' Labels 27 and 26 share one resource key and always show the same text.
-            F.GetLabel26.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
+            F.GetBackupDeleteUnitLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
 
             F.GetLabel97.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934157048))
 

@@ -20,22 +20,7 @@ Partial Public Class F_Setup
     'Requise par le Concepteur Windows Form
     Private _components As System.ComponentModel.IContainer
 
-    Friend WithEvents TP_Backup As System.Windows.Forms.TabPage
-    Friend WithEvents TB_BackupCurrentDirectory As System.Windows.Forms.TextBox
-    Friend WithEvents L_BackupDeleteUnit As System.Windows.Forms.Label
-    Friend WithEvents L_BackupPeriodicUnit As System.Windows.Forms.Label
-    Friend WithEvents NUD_BackupPeriodic As System.Windows.Forms.NumericUpDown
-    Friend WithEvents CB_BackupDelete As System.Windows.Forms.CheckBox
-    Friend WithEvents NUD_BackupDelete As System.Windows.Forms.NumericUpDown
-    Friend WithEvents CB_BackupPeriodic As System.Windows.Forms.CheckBox
-    Friend WithEvents CB_BackupOpening As System.Windows.Forms.CheckBox
-    Friend WithEvents L_BackupAutomaticDirectory As System.Windows.Forms.Label
-    Friend WithEvents L_BackupCurrentDirectory As System.Windows.Forms.Label
-    Friend WithEvents TB_BackupAutomaticDirectory As System.Windows.Forms.TextBox
-    Friend WithEvents B_BackupAutomaticDirectory As System.Windows.Forms.Button
     Friend WithEvents L_BackupAutomatic As System.Windows.Forms.Label
-    Friend WithEvents B_BackupCurrentDirectory As System.Windows.Forms.Button
-    Friend WithEvents L_BackupCurrent As System.Windows.Forms.Label
     Friend WithEvents TP_Security As System.Windows.Forms.TabPage
     Friend WithEvents GB_SecuritySellOption As System.Windows.Forms.GroupBox
     Friend WithEvents L_SecuritySellGroup As System.Windows.Forms.Label
