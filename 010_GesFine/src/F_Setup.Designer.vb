@@ -60,20 +60,20 @@ Partial Class F_Setup
         Me.Label50 = New System.Windows.Forms.Label
         Me.Label51 = New System.Windows.Forms.Label
         Me.Button52 = New System.Windows.Forms.Button
-        Me.TabPage53 = New System.Windows.Forms.TabPage
-        Me.Label83 = New System.Windows.Forms.Label
-        Me.Button84 = New System.Windows.Forms.Button
-        Me.Label82 = New System.Windows.Forms.Label
-        Me.ComboBox54 = New System.Windows.Forms.ComboBox
-        Me.Label55 = New System.Windows.Forms.Label
-        Me.Label56 = New System.Windows.Forms.Label
-        Me.TabPage57 = New System.Windows.Forms.TabPage
+        Me.TP_Price = New System.Windows.Forms.TabPage
+        Me.L_PriceControlRun = New System.Windows.Forms.Label
+        Me.Btn_PriceControlRun = New System.Windows.Forms.Button
+        Me.L_PriceControl = New System.Windows.Forms.Label
+        Me.CB_LiveFrequency = New System.Windows.Forms.ComboBox
+        Me.L_LiveFrequency = New System.Windows.Forms.Label
+        Me.L_PriceLive = New System.Windows.Forms.Label
+        Me.TP_Advanced = New System.Windows.Forms.TabPage
         Me.Label58 = New System.Windows.Forms.Label
         Me.NumericUpDown59 = New System.Windows.Forms.NumericUpDown
-        Me.TextBox60 = New System.Windows.Forms.TextBox
-        Me.Label61 = New System.Windows.Forms.Label
-        Me.Label62 = New System.Windows.Forms.Label
-        Me.Label63 = New System.Windows.Forms.Label
+        Me.TB_ToolCalc = New System.Windows.Forms.TextBox
+        Me.L_ToolCalc = New System.Windows.Forms.Label
+        Me.L_ToolsName = New System.Windows.Forms.Label
+        Me.L_Precision = New System.Windows.Forms.Label
         Me.TabPage64 = New System.Windows.Forms.TabPage
         Me.DisablePerfoDBCheckBox = New System.Windows.Forms.CheckBox
         Me.PrinterLabel = New System.Windows.Forms.Label
@@ -104,8 +104,8 @@ Partial Class F_Setup
         CType(Me.NUD_BackupDelete, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage40.SuspendLayout()
         Me.GroupBox41.SuspendLayout()
-        Me.TabPage53.SuspendLayout()
-        Me.TabPage57.SuspendLayout()
+        Me.TP_Price.SuspendLayout()
+        Me.TP_Advanced.SuspendLayout()
         CType(Me.NumericUpDown59, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage64.SuspendLayout()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -797,106 +797,106 @@ Partial Class F_Setup
         Me.Button52.TabIndex = 3
         Me.Button52.UseVisualStyleBackColor = True
         '
-        'TabPage53
+        'TP_Price
         '
-        Me.TabPage53.Controls.Add(Me.Label83)
-        Me.TabPage53.Controls.Add(Me.Button84)
-        Me.TabPage53.Controls.Add(Me.Label82)
-        Me.TabPage53.Controls.Add(Me.ComboBox54)
-        Me.TabPage53.Controls.Add(Me.Label55)
-        Me.TabPage53.Controls.Add(Me.Label56)
-        Me.HelpProvider.SetHelpKeyword(Me.TabPage53, "")
-        Me.HelpProvider.SetHelpNavigator(Me.TabPage53, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage53.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage53.Name = "TabPage53"
-        Me.TabPage53.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider.SetShowHelp(Me.TabPage53, True)
-        Me.TabPage53.Size = New System.Drawing.Size(478, 432)
-        Me.TabPage53.TabIndex = 9
-        Me.TabPage53.UseVisualStyleBackColor = True
+        Me.TP_Price.Controls.Add(Me.L_PriceControlRun)
+        Me.TP_Price.Controls.Add(Me.Btn_PriceControlRun)
+        Me.TP_Price.Controls.Add(Me.L_PriceControl)
+        Me.TP_Price.Controls.Add(Me.CB_LiveFrequency)
+        Me.TP_Price.Controls.Add(Me.L_LiveFrequency)
+        Me.TP_Price.Controls.Add(Me.L_PriceLive)
+        Me.HelpProvider.SetHelpKeyword(Me.TP_Price, "")
+        Me.HelpProvider.SetHelpNavigator(Me.TP_Price, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Price.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Price.Name = "TabPage53"
+        Me.TP_Price.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider.SetShowHelp(Me.TP_Price, True)
+        Me.TP_Price.Size = New System.Drawing.Size(478, 432)
+        Me.TP_Price.TabIndex = 9
+        Me.TP_Price.UseVisualStyleBackColor = True
         '
-        'Label83
+        'L_PriceControlRun
         '
-        Me.Label83.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_PriceControlRun.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label83.AutoEllipsis = True
-        Me.Label83.Location = New System.Drawing.Point(3, 94)
-        Me.Label83.Name = "Label83"
-        Me.Label83.Size = New System.Drawing.Size(366, 123)
-        Me.Label83.TabIndex = 5
+        Me.L_PriceControlRun.AutoEllipsis = True
+        Me.L_PriceControlRun.Location = New System.Drawing.Point(3, 94)
+        Me.L_PriceControlRun.Name = "Label83"
+        Me.L_PriceControlRun.Size = New System.Drawing.Size(366, 123)
+        Me.L_PriceControlRun.TabIndex = 5
         '
-        'Button84
+        'Btn_PriceControlRun
         '
-        Me.Button84.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button84.Location = New System.Drawing.Point(377, 91)
-        Me.Button84.Name = "Button84"
-        Me.Button84.Size = New System.Drawing.Size(98, 23)
-        Me.Button84.TabIndex = 6
-        Me.Button84.UseVisualStyleBackColor = True
+        Me.Btn_PriceControlRun.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn_PriceControlRun.Location = New System.Drawing.Point(377, 91)
+        Me.Btn_PriceControlRun.Name = "Button84"
+        Me.Btn_PriceControlRun.Size = New System.Drawing.Size(98, 23)
+        Me.Btn_PriceControlRun.TabIndex = 6
+        Me.Btn_PriceControlRun.UseVisualStyleBackColor = True
         '
-        'Label82
+        'L_PriceControl
         '
-        Me.Label82.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_PriceControl.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label82.AutoEllipsis = True
-        Me.Label82.Location = New System.Drawing.Point(3, 69)
-        Me.Label82.Name = "Label82"
-        Me.Label82.Size = New System.Drawing.Size(469, 20)
-        Me.Label82.TabIndex = 4
-        Me.Label82.Text = ""
-        Me.Label82.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_PriceControl.AutoEllipsis = True
+        Me.L_PriceControl.Location = New System.Drawing.Point(3, 69)
+        Me.L_PriceControl.Name = "Label82"
+        Me.L_PriceControl.Size = New System.Drawing.Size(469, 20)
+        Me.L_PriceControl.TabIndex = 4
+        Me.L_PriceControl.Text = ""
+        Me.L_PriceControl.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'ComboBox54
+        'CB_LiveFrequency
         '
-        Me.ComboBox54.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBox54.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox54.FormattingEnabled = True
-        Me.ComboBox54.Location = New System.Drawing.Point(377, 25)
-        Me.ComboBox54.Name = "ComboBox54"
-        Me.ComboBox54.Size = New System.Drawing.Size(97, 21)
-        Me.ComboBox54.TabIndex = 3
+        Me.CB_LiveFrequency.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CB_LiveFrequency.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_LiveFrequency.FormattingEnabled = True
+        Me.CB_LiveFrequency.Location = New System.Drawing.Point(377, 25)
+        Me.CB_LiveFrequency.Name = "ComboBox54"
+        Me.CB_LiveFrequency.Size = New System.Drawing.Size(97, 21)
+        Me.CB_LiveFrequency.TabIndex = 3
         '
-        'Label55
+        'L_LiveFrequency
         '
-        Me.Label55.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_LiveFrequency.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label55.AutoEllipsis = True
-        Me.Label55.Location = New System.Drawing.Point(3, 28)
-        Me.Label55.Name = "Label55"
-        Me.Label55.Size = New System.Drawing.Size(366, 35)
-        Me.Label55.TabIndex = 2
-        Me.Label55.Text = ""
+        Me.L_LiveFrequency.AutoEllipsis = True
+        Me.L_LiveFrequency.Location = New System.Drawing.Point(3, 28)
+        Me.L_LiveFrequency.Name = "Label55"
+        Me.L_LiveFrequency.Size = New System.Drawing.Size(366, 35)
+        Me.L_LiveFrequency.TabIndex = 2
+        Me.L_LiveFrequency.Text = ""
         '
-        'Label56
+        'L_PriceLive
         '
-        Me.Label56.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_PriceLive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label56.AutoEllipsis = True
-        Me.Label56.Location = New System.Drawing.Point(3, 3)
-        Me.Label56.Name = "Label56"
-        Me.Label56.Size = New System.Drawing.Size(469, 20)
-        Me.Label56.TabIndex = 1
-        Me.Label56.Text = ""
-        Me.Label56.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_PriceLive.AutoEllipsis = True
+        Me.L_PriceLive.Location = New System.Drawing.Point(3, 3)
+        Me.L_PriceLive.Name = "Label56"
+        Me.L_PriceLive.Size = New System.Drawing.Size(469, 20)
+        Me.L_PriceLive.TabIndex = 1
+        Me.L_PriceLive.Text = ""
+        Me.L_PriceLive.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TabPage57
+        'TP_Advanced
         '
-        Me.TabPage57.Controls.Add(Me.Label58)
-        Me.TabPage57.Controls.Add(Me.NumericUpDown59)
-        Me.TabPage57.Controls.Add(Me.TextBox60)
-        Me.TabPage57.Controls.Add(Me.Label61)
-        Me.TabPage57.Controls.Add(Me.Label62)
-        Me.TabPage57.Controls.Add(Me.Label63)
-        Me.HelpProvider.SetHelpKeyword(Me.TabPage57, "Utilisation_du_logiciel/Configuration_du_logiciel/Sauvegarde_automatique_des_" & _
+        Me.TP_Advanced.Controls.Add(Me.Label58)
+        Me.TP_Advanced.Controls.Add(Me.NumericUpDown59)
+        Me.TP_Advanced.Controls.Add(Me.TB_ToolCalc)
+        Me.TP_Advanced.Controls.Add(Me.L_ToolCalc)
+        Me.TP_Advanced.Controls.Add(Me.L_ToolsName)
+        Me.TP_Advanced.Controls.Add(Me.L_Precision)
+        Me.HelpProvider.SetHelpKeyword(Me.TP_Advanced, "Utilisation_du_logiciel/Configuration_du_logiciel/Sauvegarde_automatique_des_" & _
                 "données.htm")
-        Me.HelpProvider.SetHelpNavigator(Me.TabPage57, System.Windows.Forms.HelpNavigator.Topic)
-        Me.TabPage57.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage57.Name = "TabPage57"
-        Me.TabPage57.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider.SetShowHelp(Me.TabPage57, True)
-        Me.TabPage57.Size = New System.Drawing.Size(478, 432)
-        Me.TabPage57.TabIndex = 5
-        Me.TabPage57.UseVisualStyleBackColor = True
+        Me.HelpProvider.SetHelpNavigator(Me.TP_Advanced, System.Windows.Forms.HelpNavigator.Topic)
+        Me.TP_Advanced.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Advanced.Name = "TabPage57"
+        Me.TP_Advanced.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider.SetShowHelp(Me.TP_Advanced, True)
+        Me.TP_Advanced.Size = New System.Drawing.Size(478, 432)
+        Me.TP_Advanced.TabIndex = 5
+        Me.TP_Advanced.UseVisualStyleBackColor = True
         '
         'Label58
         '
@@ -921,48 +921,48 @@ Partial Class F_Setup
         Me.NumericUpDown59.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.NumericUpDown59.Value = New Decimal(New Integer() {3, 0, 0, 0})
         '
-        'TextBox60
+        'TB_ToolCalc
         '
-        Me.TextBox60.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TB_ToolCalc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox60.Location = New System.Drawing.Point(157, 94)
-        Me.TextBox60.Name = "TextBox60"
-        Me.TextBox60.Size = New System.Drawing.Size(317, 20)
-        Me.TextBox60.TabIndex = 22
+        Me.TB_ToolCalc.Location = New System.Drawing.Point(157, 94)
+        Me.TB_ToolCalc.Name = "TextBox60"
+        Me.TB_ToolCalc.Size = New System.Drawing.Size(317, 20)
+        Me.TB_ToolCalc.TabIndex = 22
         '
-        'Label61
+        'L_ToolCalc
         '
-        Me.Label61.AutoEllipsis = True
-        Me.Label61.Location = New System.Drawing.Point(3, 96)
-        Me.Label61.Name = "Label61"
-        Me.Label61.Size = New System.Drawing.Size(148, 20)
-        Me.Label61.TabIndex = 21
-        Me.Label61.Text = "Nombre de sauvegarde :"
-        Me.Label61.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_ToolCalc.AutoEllipsis = True
+        Me.L_ToolCalc.Location = New System.Drawing.Point(3, 96)
+        Me.L_ToolCalc.Name = "Label61"
+        Me.L_ToolCalc.Size = New System.Drawing.Size(148, 20)
+        Me.L_ToolCalc.TabIndex = 21
+        Me.L_ToolCalc.Text = "Nombre de sauvegarde :"
+        Me.L_ToolCalc.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label62
+        'L_ToolsName
         '
-        Me.Label62.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_ToolsName.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label62.AutoEllipsis = True
-        Me.Label62.Location = New System.Drawing.Point(3, 71)
-        Me.Label62.Name = "Label62"
-        Me.Label62.Size = New System.Drawing.Size(469, 20)
-        Me.Label62.TabIndex = 20
-        Me.Label62.Text = "Fréquence de sauvegarde :"
-        Me.Label62.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_ToolsName.AutoEllipsis = True
+        Me.L_ToolsName.Location = New System.Drawing.Point(3, 71)
+        Me.L_ToolsName.Name = "Label62"
+        Me.L_ToolsName.Size = New System.Drawing.Size(469, 20)
+        Me.L_ToolsName.TabIndex = 20
+        Me.L_ToolsName.Text = "Fréquence de sauvegarde :"
+        Me.L_ToolsName.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Label63
+        'L_Precision
         '
-        Me.Label63.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Precision.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label63.AutoEllipsis = True
-        Me.Label63.Location = New System.Drawing.Point(3, 3)
-        Me.Label63.Name = "Label63"
-        Me.Label63.Size = New System.Drawing.Size(469, 20)
-        Me.Label63.TabIndex = 1
-        Me.Label63.Text = ""
-        Me.Label63.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Precision.AutoEllipsis = True
+        Me.L_Precision.Location = New System.Drawing.Point(3, 3)
+        Me.L_Precision.Name = "Label63"
+        Me.L_Precision.Size = New System.Drawing.Size(469, 20)
+        Me.L_Precision.TabIndex = 1
+        Me.L_Precision.Text = ""
+        Me.L_Precision.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TabPage64
         '
@@ -1214,8 +1214,8 @@ Partial Class F_Setup
         Me.TC_Setup.Controls.Add(Me.TP_Connection)
         Me.TC_Setup.Controls.Add(Me.TP_Backup)
         Me.TC_Setup.Controls.Add(Me.TabPage40)
-        Me.TC_Setup.Controls.Add(Me.TabPage53)
-        Me.TC_Setup.Controls.Add(Me.TabPage57)
+        Me.TC_Setup.Controls.Add(Me.TP_Price)
+        Me.TC_Setup.Controls.Add(Me.TP_Advanced)
         Me.TC_Setup.Controls.Add(Me.TabPage64)
         Me.TC_Setup.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TC_Setup.ItemSize = New System.Drawing.Size(0, 1)
@@ -1273,9 +1273,9 @@ Partial Class F_Setup
         CType(Me.NUD_BackupDelete, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage40.ResumeLayout(False)
         Me.GroupBox41.ResumeLayout(False)
-        Me.TabPage53.ResumeLayout(False)
-        Me.TabPage57.ResumeLayout(False)
-        Me.TabPage57.PerformLayout()
+        Me.TP_Price.ResumeLayout(False)
+        Me.TP_Advanced.ResumeLayout(False)
+        Me.TP_Advanced.PerformLayout()
         CType(Me.NumericUpDown59, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage64.ResumeLayout(False)
         Me.SplitContainer1.Panel1.ResumeLayout(False)

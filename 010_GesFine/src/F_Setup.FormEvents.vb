@@ -23,14 +23,14 @@ Partial Public Class F_Setup
       [oF].GetLabel67().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetBackupCurrentLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetParametersLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel56().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel82().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetPriceLiveLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetPriceControlLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetProcessBackupLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel47().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetTimeRefreshLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel75().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel63().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel62().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetPrecisionLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetToolsNameLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel65().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetPrinterLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetGroupBox41().ForeColor = GesFineColor.ColorText
@@ -103,14 +103,14 @@ Partial Public Class F_Setup
         Case GetBackupTabPage().Name
           GetSetupTabControl().SelectTab(GetBackupTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934179932)
-        Case GetTabPage53().Name
-          GetSetupTabControl().SelectTab(GetTabPage53())
+        Case GetPriceTabPage().Name
+          GetSetupTabControl().SelectTab(GetPriceTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934108782)
         Case GetTabPage40().Name
           GetSetupTabControl().SelectTab(GetTabPage40())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180238)
-        Case GetTabPage57().Name
-          GetSetupTabControl().SelectTab(GetTabPage57())
+        Case GetAdvancedTabPage().Name
+          GetSetupTabControl().SelectTab(GetAdvancedTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180312)
         Case GetTabPage64().Name
           GetSetupTabControl().SelectTab(GetTabPage64())
@@ -222,7 +222,7 @@ Partial Public Class F_Setup
       Else
         SetXml_KeyValue(StringDecoder.DecodeString(-1934103583), True, String.Empty)
       End If
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104413), CInt(GetComboBox54().SelectedValue), String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104413), CInt(GetLiveFrequencyComboBox().SelectedValue), String.Empty)
       iCol = GetXml_KeyInteger(XmlDocReference, StringDecoder.DecodeString(-1934104413), String.Empty)
       ' The stored value counts minutes, so 10 gives 10 * 60 * 1000 = 600,000 ms. Zero or negative
       ' values leave the timer interval as it was. Values above 35,791 overflow Integer and throw.
@@ -238,7 +238,7 @@ Partial Public Class F_Setup
         Case 30
           SharedContext.MainForm.UpdateIntervalButton.Image = SharedContext.MainForm.Interval30MenuItem.Image
       End Select
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934103676), GetTextBox60().Text, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934103676), GetToolCalcTextBox().Text, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934103609), CInt(GetMaxBackupFileNumericUpDown().Value), String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934104497), GetDisablePerfoDBCheckBox().Checked, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934104531), GetBusinessHoursCheckBox().Checked, String.Empty)

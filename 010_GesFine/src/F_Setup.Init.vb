@@ -12,14 +12,14 @@ Partial Public Class F_Setup
     Friend WithEvents SplitContainer1, SplitContainer2 As SplitContainer
     Friend WithEvents TV_Setup As GesFineClass.BufferedTreeView
     Friend WithEvents TC_Setup As TabControl
-    Friend WithEvents TP_Language, TP_Connection, TP_Backup, TabPage40, TabPage53, TabPage57, TabPage64 As TabPage
+    Friend WithEvents TP_Language, TP_Connection, TP_Backup, TabPage40, TP_Price, TP_Advanced, TabPage64 As TabPage
     Friend WithEvents L_Display, L_FontDefault, L_Font, L_Language, L_ProxyPass, L_ProxyUser, L_ProxyPort, L_ProxyName, L_BackupDeleteUnit, L_BackupPeriodicUnit, L_BackupAutomaticDirectory, L_BackupCurrentDirectory, Label37, L_BackupCurrent, Label42, Label43, Label46, Label47 As Label
-    Friend WithEvents Label48, Label50, Label51, Label55, Label56, Label58, Label61, Label62, Label63, Label65, Label67, Label69, Label72, Label74, Label75, Label80, Label82, Label83, PrinterLabel As Label
-    Friend WithEvents Btn_Font, B_BackupAutomaticDirectory, B_BackupCurrentDirectory, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Button84 As Button
-    Friend WithEvents CB_Language, ComboBox54 As ComboBox
+    Friend WithEvents Label48, Label50, Label51, L_LiveFrequency, L_PriceLive, Label58, L_ToolCalc, L_ToolsName, L_Precision, Label65, Label67, Label69, Label72, Label74, Label75, Label80, L_PriceControl, L_PriceControlRun, PrinterLabel As Label
+    Friend WithEvents Btn_Font, B_BackupAutomaticDirectory, B_BackupCurrentDirectory, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Btn_PriceControlRun As Button
+    Friend WithEvents CB_Language, CB_LiveFrequency As ComboBox
     Friend WithEvents CB_ProxyDisplayPass, CB_ProxyEnabled, CB_BackupDelete, CB_BackupPeriodic, CB_BackupOpening, CheckBox66, CheckBox68, CB_ResetDisplay, CheckBox79, CB_ProxyGetSystem, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
     Friend WithEvents NUD_ProxyPort, NUD_BackupPeriodic, NUD_BackupDelete, NumericUpDown59, NumericUpDown81 As NumericUpDown
-    Friend WithEvents TB_ProxyPass, TB_ProxyUser, TB_ProxyName, TB_BackupCurrentDirectory, TB_BackupAutomaticDirectory, TextBox60 As TextBox
+    Friend WithEvents TB_ProxyPass, TB_ProxyUser, TB_ProxyName, TB_BackupCurrentDirectory, TB_BackupAutomaticDirectory, TB_ToolCalc As TextBox
     Friend WithEvents GroupBox41 As GroupBox
     Friend WithEvents RadioButton44, RadioButton45 As RadioButton
 
@@ -47,8 +47,8 @@ Partial Public Class F_Setup
         Return OK : End Function
     Friend Function GetCancelButton() As Button
         Return Cancel : End Function
-    Friend Function GetButton84() As Button
-        Return Button84 : End Function
+    Friend Function GetPriceControlRunButton() As Button
+        Return Btn_PriceControlRun : End Function
     Friend Function GetResetImportStatusButton() As Button
         Return Button73 : End Function
     Friend Function GetProxyDisplayPassCheckBox() As CheckBox
@@ -73,8 +73,8 @@ Partial Public Class F_Setup
         Return CheckBox68 : End Function
     Friend Function GetLanguageComboBox() As ComboBox
         Return CB_Language : End Function
-    Friend Function GetComboBox54() As ComboBox
-        Return ComboBox54 : End Function
+    Friend Function GetLiveFrequencyComboBox() As ComboBox
+        Return CB_LiveFrequency : End Function
     Friend Function GetBackupCurrentDirectoryTextBox() As TextBox
         Return TB_BackupCurrentDirectory : End Function
     Friend Function GetBackupTabPage() As TabPage
@@ -123,16 +123,16 @@ Partial Public Class F_Setup
         Return Label48 : End Function
     Friend Function GetLabel50() As Label
         Return Label50 : End Function
-    Friend Function GetLabel56() As Label
-        Return Label56 : End Function
+    Friend Function GetPriceLiveLabel() As Label
+        Return L_PriceLive : End Function
     Friend Function GetLabel58() As Label
         Return Label58 : End Function
-    Friend Function GetLabel61() As Label
-        Return Label61 : End Function
-    Friend Function GetLabel62() As Label
-        Return Label62 : End Function
-    Friend Function GetLabel63() As Label
-        Return Label63 : End Function
+    Friend Function GetToolCalcLabel() As Label
+        Return L_ToolCalc : End Function
+    Friend Function GetToolsNameLabel() As Label
+        Return L_ToolsName : End Function
+    Friend Function GetPrecisionLabel() As Label
+        Return L_Precision : End Function
     Friend Function GetLabel65() As Label
         Return Label65 : End Function
     Friend Function GetLabel67() As Label
@@ -147,10 +147,10 @@ Partial Public Class F_Setup
         Return Label75 : End Function
     Friend Function GetLabel80() As Label
         Return Label80 : End Function
-    Friend Function GetLabel82() As Label
-        Return Label82 : End Function
-    Friend Function GetLabel83() As Label
-        Return Label83 : End Function
+    Friend Function GetPriceControlLabel() As Label
+        Return L_PriceControl : End Function
+    Friend Function GetPriceControlRunLabel() As Label
+        Return L_PriceControlRun : End Function
     Friend Function GetBackupCurrentDirectoryLabel() As Label
         Return L_BackupCurrentDirectory : End Function
     Friend Function GetLabel96() As Label
@@ -159,8 +159,8 @@ Partial Public Class F_Setup
         Return Label51 : End Function
     Friend Function GetLabel98() As Label
         Return Label46 : End Function
-    Friend Function GetLabel99() As Label
-        Return Label55 : End Function
+    Friend Function GetLiveFrequencyLabel() As Label
+        Return L_LiveFrequency : End Function
     Friend Function GetMaxBackupFileNumericUpDown() As NumericUpDown
         Return NumericUpDown59 : End Function
     Friend Function GetProxyPortNumericUpDown() As NumericUpDown
@@ -193,10 +193,10 @@ Partial Public Class F_Setup
         Return TP_Language : End Function
     Friend Function GetTabPage40() As TabPage
         Return TabPage40 : End Function
-    Friend Function GetTabPage53() As TabPage
-        Return TabPage53 : End Function
-    Friend Function GetTabPage57() As TabPage
-        Return TabPage57 : End Function
+    Friend Function GetPriceTabPage() As TabPage
+        Return TP_Price : End Function
+    Friend Function GetAdvancedTabPage() As TabPage
+        Return TP_Advanced : End Function
     Friend Function GetTabPage64() As TabPage
         Return TabPage64 : End Function
     Friend Function GetProxyPassTextBox() As TextBox
@@ -207,8 +207,8 @@ Partial Public Class F_Setup
         Return TB_ProxyName : End Function
     Friend Function GetBackupAutomaticDirectoryTextBox() As TextBox
         Return TB_BackupAutomaticDirectory : End Function
-    Friend Function GetTextBox60() As TextBox
-        Return TextBox60 : End Function
+    Friend Function GetToolCalcTextBox() As TextBox
+        Return TB_ToolCalc : End Function
     Friend Function GetTimeRefreshLabel() As Label
         Return Label46 : End Function
     Friend Function GetUpdateSearchCheckBox() As CheckBox
@@ -306,7 +306,7 @@ Partial Public Class F_Setup
                 GetRadioButton44.Checked = True
             End If
             GetNumericUpDown89.Value = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103609), String.Empty)
-            GetTextBox60.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103676), String.Empty)
+            GetToolCalcTextBox.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103676), String.Empty)
 
             GetDisablePerfoDBCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104497), String.Empty)
             GetCheckBox90.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104531), String.Empty)
@@ -391,8 +391,8 @@ Partial Public Class F_Setup
                 AddHandler GetBackupOpeningCheckBox.KeyDown, AddressOf ComboKeyEnterToTab6
                 AddHandler GetBackupPeriodicCheckBox.KeyDown, AddressOf ComboKeyEnterToTab7
                 AddHandler GetBackupDeleteCheckBox.KeyDown, AddressOf ComboKeyEnterToTab8
-                AddHandler GetComboBox54.KeyDown, AddressOf ComboKeyEnterToTab11
-                AddHandler GetButton84.Click, AddressOf GenerateReport
+                AddHandler GetLiveFrequencyComboBox.KeyDown, AddressOf ComboKeyEnterToTab11
+                AddHandler GetPriceControlRunButton.Click, AddressOf GenerateReport
                 AddHandler GetButton52.Click, AddressOf ConfirmAndRunAction
                 AddHandler GetButton49.Click, AddressOf ConfirmAndExecuteSql
                 AddHandler GetRadioButton44.KeyDown, AddressOf ComboKeyEnterToTab9
@@ -404,7 +404,7 @@ Partial Public Class F_Setup
                 AddHandler GetCheckBox66.KeyDown, AddressOf ComboSecondKeyEnterToTab
                 AddHandler GetNumericUpDown89.KeyDown, AddressOf NumericKeyEnterToTab
                 AddHandler GetNumericUpDown89.Enter, AddressOf NumericSelectOnEnter
-                AddHandler GetTextBox60.KeyPress, AddressOf TextBoxKeyPressEnterToTab
+                AddHandler GetToolCalcTextBox.KeyPress, AddressOf TextBoxKeyPressEnterToTab
 
             End If
 
@@ -440,9 +440,9 @@ Partial Public Class F_Setup
 
             F.GetSetupTreeView.Nodes.Add(F.GetTabPage40.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180275)), StringDecoder.DecodeString(-1934180238))
 
-            F.GetSetupTreeView.Nodes.Add(F.GetTabPage53.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180336)), StringDecoder.DecodeString(-1934108782))
+            F.GetSetupTreeView.Nodes.Add(F.GetPriceTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180336)), StringDecoder.DecodeString(-1934108782))
 
-            F.GetSetupTreeView.Nodes.Add(F.GetTabPage57.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180348)), StringDecoder.DecodeString(-1934180312))
+            F.GetSetupTreeView.Nodes.Add(F.GetAdvancedTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180348)), StringDecoder.DecodeString(-1934180312))
 
             F.GetSetupTreeView.Nodes.Add(F.GetTabPage64.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180144)), StringDecoder.DecodeString(-1934180102))
 
@@ -527,19 +527,19 @@ Partial Public Class F_Setup
 
             F.GetLabel42.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179300))
 
-            F.GetLabel56.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934155891))
+            F.GetPriceLiveLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934155891))
 
-            F.GetLabel99.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179295))
+            F.GetLiveFrequencyLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179295))
 
             ' The frequency combo is filled here with SharedContext.IsRunning as it stands when
             ' ApplyLocalization is called. Open calls this before it raises the flag.
-            BddMod.Get_PriceLiveFrequencyCombo(GetComboBox54, StringDecoder.DecodeString(-1934179124), BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104413), String.Empty), SharedContext.IsRunning)
+            BddMod.Get_PriceLiveFrequencyCombo(GetLiveFrequencyComboBox, StringDecoder.DecodeString(-1934179124), BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104413), String.Empty), SharedContext.IsRunning)
 
-            F.GetLabel82.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179084))
+            F.GetPriceControlLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179084))
 
-            F.GetLabel83.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179169))
+            F.GetPriceControlRunLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179169))
 
-            F.GetButton84.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179139))
+            F.GetPriceControlRunButton.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179139))
 
             F.GetLabel75.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178471))
 
@@ -569,13 +569,13 @@ Partial Public Class F_Setup
 
             F.GetDefaultPrinterCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178705))
 
-            F.GetLabel63.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178803))
+            F.GetPrecisionLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178803))
 
             F.GetLabel58.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178768))
 
-            F.GetLabel62.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178608))
+            F.GetToolsNameLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178608))
 
-            F.GetLabel61.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178618))
+            F.GetToolCalcLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178618))
 
             Return True
 

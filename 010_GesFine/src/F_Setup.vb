@@ -34,17 +34,8 @@ Partial Public Class F_Setup
     Friend WithEvents L_SecurityIndiceRefresh As System.Windows.Forms.Label
     Friend WithEvents L_SecurityIndice As System.Windows.Forms.Label
     Friend WithEvents Btn_SecurityIndiceRefresh As System.Windows.Forms.Button
-    Friend WithEvents TP_Price As System.Windows.Forms.TabPage
-    Friend WithEvents CB_LiveFrequency As System.Windows.Forms.ComboBox
-    Friend WithEvents L_LiveFrequency As System.Windows.Forms.Label
-    Friend WithEvents L_PriceLive As System.Windows.Forms.Label
-    Friend WithEvents TP_Advanced As System.Windows.Forms.TabPage
     Friend WithEvents L_NbNumberMaxCurrency As System.Windows.Forms.Label
     Friend WithEvents NUD_NbNumberMaxCurrency As System.Windows.Forms.NumericUpDown
-    Friend WithEvents TB_ToolCalc As System.Windows.Forms.TextBox
-    Friend WithEvents L_ToolCalc As System.Windows.Forms.Label
-    Friend WithEvents L_ToolsName As System.Windows.Forms.Label
-    Friend WithEvents L_Precision As System.Windows.Forms.Label
     Friend WithEvents TP_Maintenance As System.Windows.Forms.TabPage
     Friend WithEvents L_Log As System.Windows.Forms.Label
     Friend WithEvents CB_EnablePerfoNextSession As System.Windows.Forms.CheckBox
@@ -60,9 +51,6 @@ Partial Public Class F_Setup
     Friend WithEvents CB_ResetColor As System.Windows.Forms.CheckBox
     Friend WithEvents L_RowHeight As System.Windows.Forms.Label
     Friend WithEvents NUD_RowHeight As System.Windows.Forms.NumericUpDown
-    Friend WithEvents L_PriceControl As System.Windows.Forms.Label
-    Friend WithEvents L_PriceControlRun As System.Windows.Forms.Label
-    Friend WithEvents Btn_PriceControlRun As System.Windows.Forms.Button
     Friend WithEvents CB_DisplayFullScreen As System.Windows.Forms.CheckBox
     Friend WithEvents L_Printer As System.Windows.Forms.Label
     Friend WithEvents CB_SetWindowsDefaultPrinterToPrint As System.Windows.Forms.CheckBox
