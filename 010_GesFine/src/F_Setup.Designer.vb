@@ -74,21 +74,21 @@ Partial Class F_Setup
         Me.L_ToolCalc = New System.Windows.Forms.Label
         Me.L_ToolsName = New System.Windows.Forms.Label
         Me.L_Precision = New System.Windows.Forms.Label
-        Me.TabPage64 = New System.Windows.Forms.TabPage
+        Me.TP_Maintenance = New System.Windows.Forms.TabPage
         Me.DisablePerfoDBCheckBox = New System.Windows.Forms.CheckBox
         Me.PrinterLabel = New System.Windows.Forms.Label
         Me.DefaultPrinterCheckBox = New System.Windows.Forms.CheckBox
-        Me.Label65 = New System.Windows.Forms.Label
-        Me.CheckBox66 = New System.Windows.Forms.CheckBox
-        Me.Label67 = New System.Windows.Forms.Label
-        Me.CheckBox68 = New System.Windows.Forms.CheckBox
+        Me.L_Log = New System.Windows.Forms.Label
+        Me.CB_EnablePerfoNextSession = New System.Windows.Forms.CheckBox
+        Me.L_Update = New System.Windows.Forms.Label
+        Me.CB_UpdateGesFineAtStartUp = New System.Windows.Forms.CheckBox
         Me.Label69 = New System.Windows.Forms.Label
         Me.Button70 = New System.Windows.Forms.Button
         Me.Button71 = New System.Windows.Forms.Button
         Me.Label72 = New System.Windows.Forms.Label
         Me.Button73 = New System.Windows.Forms.Button
         Me.Label74 = New System.Windows.Forms.Label
-        Me.Label75 = New System.Windows.Forms.Label
+        Me.L_Maintenance = New System.Windows.Forms.Label
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer
         Me.TV_Setup = New GesFineClass.BufferedTreeView
@@ -107,7 +107,7 @@ Partial Class F_Setup
         Me.TP_Price.SuspendLayout()
         Me.TP_Advanced.SuspendLayout()
         CType(Me.NumericUpDown59, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabPage64.SuspendLayout()
+        Me.TP_Maintenance.SuspendLayout()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SplitContainer1.Panel1.SuspendLayout()
         Me.SplitContainer1.Panel2.SuspendLayout()
@@ -964,31 +964,31 @@ Partial Class F_Setup
         Me.L_Precision.Text = ""
         Me.L_Precision.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TabPage64
+        'TP_Maintenance
         '
-        Me.TabPage64.Controls.Add(Me.DisablePerfoDBCheckBox)
-        Me.TabPage64.Controls.Add(Me.PrinterLabel)
-        Me.TabPage64.Controls.Add(Me.DefaultPrinterCheckBox)
-        Me.TabPage64.Controls.Add(Me.Label65)
-        Me.TabPage64.Controls.Add(Me.CheckBox66)
-        Me.TabPage64.Controls.Add(Me.Label67)
-        Me.TabPage64.Controls.Add(Me.CheckBox68)
-        Me.TabPage64.Controls.Add(Me.Label69)
-        Me.TabPage64.Controls.Add(Me.Button70)
-        Me.TabPage64.Controls.Add(Me.Button71)
-        Me.TabPage64.Controls.Add(Me.Label72)
-        Me.TabPage64.Controls.Add(Me.Button73)
-        Me.TabPage64.Controls.Add(Me.Label74)
-        Me.TabPage64.Controls.Add(Me.Label75)
-        Me.HelpProvider.SetHelpKeyword(Me.TabPage64, "Utilisation_du_logiciel/Configuration_du_logiciel/Impessions.htm")
-        Me.HelpProvider.SetHelpNavigator(Me.TabPage64, System.Windows.Forms.HelpNavigator.Topic)
-        Me.TabPage64.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage64.Name = "TabPage64"
-        Me.TabPage64.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider.SetShowHelp(Me.TabPage64, True)
-        Me.TabPage64.Size = New System.Drawing.Size(478, 432)
-        Me.TabPage64.TabIndex = 3
-        Me.TabPage64.UseVisualStyleBackColor = True
+        Me.TP_Maintenance.Controls.Add(Me.DisablePerfoDBCheckBox)
+        Me.TP_Maintenance.Controls.Add(Me.PrinterLabel)
+        Me.TP_Maintenance.Controls.Add(Me.DefaultPrinterCheckBox)
+        Me.TP_Maintenance.Controls.Add(Me.L_Log)
+        Me.TP_Maintenance.Controls.Add(Me.CB_EnablePerfoNextSession)
+        Me.TP_Maintenance.Controls.Add(Me.L_Update)
+        Me.TP_Maintenance.Controls.Add(Me.CB_UpdateGesFineAtStartUp)
+        Me.TP_Maintenance.Controls.Add(Me.Label69)
+        Me.TP_Maintenance.Controls.Add(Me.Button70)
+        Me.TP_Maintenance.Controls.Add(Me.Button71)
+        Me.TP_Maintenance.Controls.Add(Me.Label72)
+        Me.TP_Maintenance.Controls.Add(Me.Button73)
+        Me.TP_Maintenance.Controls.Add(Me.Label74)
+        Me.TP_Maintenance.Controls.Add(Me.L_Maintenance)
+        Me.HelpProvider.SetHelpKeyword(Me.TP_Maintenance, "Utilisation_du_logiciel/Configuration_du_logiciel/Impessions.htm")
+        Me.HelpProvider.SetHelpNavigator(Me.TP_Maintenance, System.Windows.Forms.HelpNavigator.Topic)
+        Me.TP_Maintenance.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Maintenance.Name = "TabPage64"
+        Me.TP_Maintenance.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider.SetShowHelp(Me.TP_Maintenance, True)
+        Me.TP_Maintenance.Size = New System.Drawing.Size(478, 432)
+        Me.TP_Maintenance.TabIndex = 3
+        Me.TP_Maintenance.UseVisualStyleBackColor = True
         '
         'DisablePerfoDBCheckBox
         '
@@ -1034,59 +1034,59 @@ Partial Class F_Setup
         Me.DefaultPrinterCheckBox.TextAlign = System.Drawing.ContentAlignment.TopLeft
         Me.DefaultPrinterCheckBox.UseVisualStyleBackColor = True
         '
-        'Label65
+        'L_Log
         '
-        Me.Label65.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Log.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label65.AutoEllipsis = True
-        Me.Label65.Location = New System.Drawing.Point(3, 263)
-        Me.Label65.Name = "Label65"
-        Me.Label65.Size = New System.Drawing.Size(469, 20)
-        Me.Label65.TabIndex = 10
-        Me.Label65.Text = ""
-        Me.Label65.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Log.AutoEllipsis = True
+        Me.L_Log.Location = New System.Drawing.Point(3, 263)
+        Me.L_Log.Name = "Label65"
+        Me.L_Log.Size = New System.Drawing.Size(469, 20)
+        Me.L_Log.TabIndex = 10
+        Me.L_Log.Text = ""
+        Me.L_Log.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'CheckBox66
+        'CB_EnablePerfoNextSession
         '
-        Me.CheckBox66.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_EnablePerfoNextSession.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox66.AutoEllipsis = True
-        Me.CheckBox66.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox66.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox66.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox66.Location = New System.Drawing.Point(2, 286)
-        Me.CheckBox66.Name = "CheckBox66"
-        Me.CheckBox66.Size = New System.Drawing.Size(470, 25)
-        Me.CheckBox66.TabIndex = 11
-        Me.CheckBox66.Text = ""
-        Me.CheckBox66.UseVisualStyleBackColor = True
+        Me.CB_EnablePerfoNextSession.AutoEllipsis = True
+        Me.CB_EnablePerfoNextSession.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_EnablePerfoNextSession.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_EnablePerfoNextSession.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_EnablePerfoNextSession.Location = New System.Drawing.Point(2, 286)
+        Me.CB_EnablePerfoNextSession.Name = "CheckBox66"
+        Me.CB_EnablePerfoNextSession.Size = New System.Drawing.Size(470, 25)
+        Me.CB_EnablePerfoNextSession.TabIndex = 11
+        Me.CB_EnablePerfoNextSession.Text = ""
+        Me.CB_EnablePerfoNextSession.UseVisualStyleBackColor = True
         '
-        'Label67
+        'L_Update
         '
-        Me.Label67.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Update.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label67.AutoEllipsis = True
-        Me.Label67.Location = New System.Drawing.Point(3, 209)
-        Me.Label67.Name = "Label67"
-        Me.Label67.Size = New System.Drawing.Size(469, 20)
-        Me.Label67.TabIndex = 8
-        Me.Label67.Text = ""
-        Me.Label67.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Update.AutoEllipsis = True
+        Me.L_Update.Location = New System.Drawing.Point(3, 209)
+        Me.L_Update.Name = "Label67"
+        Me.L_Update.Size = New System.Drawing.Size(469, 20)
+        Me.L_Update.TabIndex = 8
+        Me.L_Update.Text = ""
+        Me.L_Update.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'CheckBox68
+        'CB_UpdateGesFineAtStartUp
         '
-        Me.CheckBox68.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_UpdateGesFineAtStartUp.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox68.AutoEllipsis = True
-        Me.CheckBox68.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox68.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox68.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox68.Location = New System.Drawing.Point(2, 232)
-        Me.CheckBox68.Name = "CheckBox68"
-        Me.CheckBox68.Size = New System.Drawing.Size(470, 25)
-        Me.CheckBox68.TabIndex = 9
-        Me.CheckBox68.Text = ""
-        Me.CheckBox68.UseVisualStyleBackColor = True
+        Me.CB_UpdateGesFineAtStartUp.AutoEllipsis = True
+        Me.CB_UpdateGesFineAtStartUp.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_UpdateGesFineAtStartUp.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_UpdateGesFineAtStartUp.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_UpdateGesFineAtStartUp.Location = New System.Drawing.Point(2, 232)
+        Me.CB_UpdateGesFineAtStartUp.Name = "CheckBox68"
+        Me.CB_UpdateGesFineAtStartUp.Size = New System.Drawing.Size(470, 25)
+        Me.CB_UpdateGesFineAtStartUp.TabIndex = 9
+        Me.CB_UpdateGesFineAtStartUp.Text = ""
+        Me.CB_UpdateGesFineAtStartUp.UseVisualStyleBackColor = True
         '
         'Label69
         '
@@ -1145,16 +1145,16 @@ Partial Class F_Setup
         Me.Label74.Size = New System.Drawing.Size(366, 35)
         Me.Label74.TabIndex = 4
         '
-        'Label75
+        'L_Maintenance
         '
-        Me.Label75.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Maintenance.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label75.AutoEllipsis = True
-        Me.Label75.Location = New System.Drawing.Point(3, 3)
-        Me.Label75.Name = "Label75"
-        Me.Label75.Size = New System.Drawing.Size(469, 20)
-        Me.Label75.TabIndex = 1
-        Me.Label75.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Maintenance.AutoEllipsis = True
+        Me.L_Maintenance.Location = New System.Drawing.Point(3, 3)
+        Me.L_Maintenance.Name = "Label75"
+        Me.L_Maintenance.Size = New System.Drawing.Size(469, 20)
+        Me.L_Maintenance.TabIndex = 1
+        Me.L_Maintenance.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'SplitContainer1
         '
@@ -1216,7 +1216,7 @@ Partial Class F_Setup
         Me.TC_Setup.Controls.Add(Me.TabPage40)
         Me.TC_Setup.Controls.Add(Me.TP_Price)
         Me.TC_Setup.Controls.Add(Me.TP_Advanced)
-        Me.TC_Setup.Controls.Add(Me.TabPage64)
+        Me.TC_Setup.Controls.Add(Me.TP_Maintenance)
         Me.TC_Setup.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TC_Setup.ItemSize = New System.Drawing.Size(0, 1)
         Me.TC_Setup.Location = New System.Drawing.Point(0, 0)
@@ -1277,7 +1277,7 @@ Partial Class F_Setup
         Me.TP_Advanced.ResumeLayout(False)
         Me.TP_Advanced.PerformLayout()
         CType(Me.NumericUpDown59, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabPage64.ResumeLayout(False)
+        Me.TP_Maintenance.ResumeLayout(False)
         Me.SplitContainer1.Panel1.ResumeLayout(False)
         Me.SplitContainer1.Panel2.ResumeLayout(False)
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()

@@ -20,7 +20,7 @@ Partial Public Class F_Setup
       [oF].GetFontLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetDisplayLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetProxyEnabledCheckBox().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel67().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetUpdateLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetBackupCurrentLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetParametersLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetPriceLiveLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
@@ -28,10 +28,10 @@ Partial Public Class F_Setup
       [oF].GetProcessBackupLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetLabel47().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetTimeRefreshLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel75().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetMaintenanceLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetPrecisionLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetToolsNameLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
-      [oF].GetLabel65().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
+      [oF].GetLogLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetPrinterLabel().Font = New Font(oFontMain.Name, oFontMain.Size, Set_FontStyleAddOnly(oFontMain.Style, FontStyle.Bold))
       [oF].GetGroupBox41().ForeColor = GesFineColor.ColorText
       [oF].GetSetupTreeView().BackColor = GesFineColor.ColorBack
@@ -112,8 +112,8 @@ Partial Public Class F_Setup
         Case GetAdvancedTabPage().Name
           GetSetupTabControl().SelectTab(GetAdvancedTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180312)
-        Case GetTabPage64().Name
-          GetSetupTabControl().SelectTab(GetTabPage64())
+        Case GetMaintenanceTabPage().Name
+          GetSetupTabControl().SelectTab(GetMaintenanceTabPage())
           e.Node.SelectedImageKey = StringDecoder.DecodeString(-1934180102)
       End Select
     Catch ex As Exception
@@ -241,8 +241,8 @@ Partial Public Class F_Setup
       SetXml_KeyValue(StringDecoder.DecodeString(-1934103676), GetToolCalcTextBox().Text, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934103609), CInt(GetMaxBackupFileNumericUpDown().Value), String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934104497), GetDisablePerfoDBCheckBox().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934104531), GetBusinessHoursCheckBox().Checked, String.Empty)
-      SetXml_KeyValue(StringDecoder.DecodeString(-1934102316), GetCheckBox66().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934104531), GetUpdateGesFineAtStartUpCheckBox().Checked, String.Empty)
+      SetXml_KeyValue(StringDecoder.DecodeString(-1934102316), GetEnablePerfoNextSessionCheckBox().Checked, String.Empty)
       SetXml_KeyValue(StringDecoder.DecodeString(-1934104457), GetDefaultPrinterCheckBox().Checked, String.Empty)
       ' The form closes before the settings file is written, and DoEvents lets queued window
       ' messages run first. Any later error is still shown through oMsg after the form has gone.

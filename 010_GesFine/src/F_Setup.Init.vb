@@ -12,12 +12,12 @@ Partial Public Class F_Setup
     Friend WithEvents SplitContainer1, SplitContainer2 As SplitContainer
     Friend WithEvents TV_Setup As GesFineClass.BufferedTreeView
     Friend WithEvents TC_Setup As TabControl
-    Friend WithEvents TP_Language, TP_Connection, TP_Backup, TabPage40, TP_Price, TP_Advanced, TabPage64 As TabPage
+    Friend WithEvents TP_Language, TP_Connection, TP_Backup, TabPage40, TP_Price, TP_Advanced, TP_Maintenance As TabPage
     Friend WithEvents L_Display, L_FontDefault, L_Font, L_Language, L_ProxyPass, L_ProxyUser, L_ProxyPort, L_ProxyName, L_BackupDeleteUnit, L_BackupPeriodicUnit, L_BackupAutomaticDirectory, L_BackupCurrentDirectory, Label37, L_BackupCurrent, Label42, Label43, Label46, Label47 As Label
-    Friend WithEvents Label48, Label50, Label51, L_LiveFrequency, L_PriceLive, Label58, L_ToolCalc, L_ToolsName, L_Precision, Label65, Label67, Label69, Label72, Label74, Label75, Label80, L_PriceControl, L_PriceControlRun, PrinterLabel As Label
+    Friend WithEvents Label48, Label50, Label51, L_LiveFrequency, L_PriceLive, Label58, L_ToolCalc, L_ToolsName, L_Precision, L_Log, L_Update, Label69, Label72, Label74, L_Maintenance, Label80, L_PriceControl, L_PriceControlRun, PrinterLabel As Label
     Friend WithEvents Btn_Font, B_BackupAutomaticDirectory, B_BackupCurrentDirectory, Button49, Button52, Button70, Button71, Button73, OK, Cancel, Btn_PriceControlRun As Button
     Friend WithEvents CB_Language, CB_LiveFrequency As ComboBox
-    Friend WithEvents CB_ProxyDisplayPass, CB_ProxyEnabled, CB_BackupDelete, CB_BackupPeriodic, CB_BackupOpening, CheckBox66, CheckBox68, CB_ResetDisplay, CheckBox79, CB_ProxyGetSystem, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
+    Friend WithEvents CB_ProxyDisplayPass, CB_ProxyEnabled, CB_BackupDelete, CB_BackupPeriodic, CB_BackupOpening, CB_EnablePerfoNextSession, CB_UpdateGesFineAtStartUp, CB_ResetDisplay, CheckBox79, CB_ProxyGetSystem, DisplayFullScreenCheckBox, DisablePerfoDBCheckBox, DefaultPrinterCheckBox As CheckBox
     Friend WithEvents NUD_ProxyPort, NUD_BackupPeriodic, NUD_BackupDelete, NumericUpDown59, NumericUpDown81 As NumericUpDown
     Friend WithEvents TB_ProxyPass, TB_ProxyUser, TB_ProxyName, TB_BackupCurrentDirectory, TB_BackupAutomaticDirectory, TB_ToolCalc As TextBox
     Friend WithEvents GroupBox41 As GroupBox
@@ -27,8 +27,8 @@ Partial Public Class F_Setup
     ' numbers otherwise (same place in the tabs, same settings key as the code reads and saves).
     Friend Function GetSetupTreeView() As GesFineClass.BufferedTreeView
         Return TV_Setup : End Function
-    Friend Function GetBusinessHoursCheckBox() As CheckBox
-        Return CheckBox68 : End Function
+    Friend Function GetUpdateGesFineAtStartUpCheckBox() As CheckBox
+        Return CB_UpdateGesFineAtStartUp : End Function
     Friend Function GetFontButton() As Button
         Return Btn_Font : End Function
     Friend Function GetBackupAutomaticDirectoryButton() As Button
@@ -61,16 +61,14 @@ Partial Public Class F_Setup
         Return CB_BackupPeriodic : End Function
     Friend Function GetBackupOpeningCheckBox() As CheckBox
         Return CB_BackupOpening : End Function
-    Friend Function GetCheckBox66() As CheckBox
-        Return CheckBox66 : End Function
+    Friend Function GetEnablePerfoNextSessionCheckBox() As CheckBox
+        Return CB_EnablePerfoNextSession : End Function
     Friend Function GetResetDisplayCheckBox() As CheckBox
         Return CB_ResetDisplay : End Function
     Friend Function GetProxyGetSystemCheckBox() As CheckBox
         Return CB_ProxyGetSystem : End Function
     Friend Function GetCheckBox87() As CheckBox
         Return CheckBox79 : End Function
-    Friend Function GetCheckBox90() As CheckBox
-        Return CheckBox68 : End Function
     Friend Function GetLanguageComboBox() As ComboBox
         Return CB_Language : End Function
     Friend Function GetLiveFrequencyComboBox() As ComboBox
@@ -133,18 +131,18 @@ Partial Public Class F_Setup
         Return L_ToolsName : End Function
     Friend Function GetPrecisionLabel() As Label
         Return L_Precision : End Function
-    Friend Function GetLabel65() As Label
-        Return Label65 : End Function
-    Friend Function GetLabel67() As Label
-        Return Label67 : End Function
+    Friend Function GetLogLabel() As Label
+        Return L_Log : End Function
+    Friend Function GetUpdateLabel() As Label
+        Return L_Update : End Function
     Friend Function GetLabel69() As Label
         Return Label69 : End Function
     Friend Function GetLabel72() As Label
         Return Label72 : End Function
     Friend Function GetLabel74() As Label
         Return Label74 : End Function
-    Friend Function GetLabel75() As Label
-        Return Label75 : End Function
+    Friend Function GetMaintenanceLabel() As Label
+        Return L_Maintenance : End Function
     Friend Function GetLabel80() As Label
         Return Label80 : End Function
     Friend Function GetPriceControlLabel() As Label
@@ -197,8 +195,8 @@ Partial Public Class F_Setup
         Return TP_Price : End Function
     Friend Function GetAdvancedTabPage() As TabPage
         Return TP_Advanced : End Function
-    Friend Function GetTabPage64() As TabPage
-        Return TabPage64 : End Function
+    Friend Function GetMaintenanceTabPage() As TabPage
+        Return TP_Maintenance : End Function
     Friend Function GetProxyPassTextBox() As TextBox
         Return TB_ProxyPass : End Function
     Friend Function GetProxyUserTextBox() As TextBox
@@ -309,8 +307,8 @@ Partial Public Class F_Setup
             GetToolCalcTextBox.Text = BddMod.GetXml_KeyString(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934103676), String.Empty)
 
             GetDisablePerfoDBCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104497), String.Empty)
-            GetCheckBox90.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104531), String.Empty)
-            GetCheckBox66.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102316), String.Empty)
+            GetUpdateGesFineAtStartUpCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104531), String.Empty)
+            GetEnablePerfoNextSessionCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934102316), String.Empty)
             GetDefaultPrinterCheckBox.Checked = BddMod.GetXml_KeyBoolean(BddMod.XmlDocReference, StringDecoder.DecodeString(-1934104457), String.Empty)
 
             ' Initial focus goes to the button bound to ApplyFontAndClose.
@@ -400,8 +398,8 @@ Partial Public Class F_Setup
                 AddHandler GetButton71.Click, AddressOf PurgeAndLoadThirdParty
                 AddHandler GetButton70.Click, AddressOf ExportBddLog
                 AddHandler GetResetImportStatusButton.Click, AddressOf ResetImportStatus
-                AddHandler GetCheckBox90.KeyDown, AddressOf ComboFirstKeyEnterToTab
-                AddHandler GetCheckBox66.KeyDown, AddressOf ComboSecondKeyEnterToTab
+                AddHandler GetUpdateGesFineAtStartUpCheckBox.KeyDown, AddressOf ComboFirstKeyEnterToTab
+                AddHandler GetEnablePerfoNextSessionCheckBox.KeyDown, AddressOf ComboSecondKeyEnterToTab
                 AddHandler GetNumericUpDown89.KeyDown, AddressOf NumericKeyEnterToTab
                 AddHandler GetNumericUpDown89.Enter, AddressOf NumericSelectOnEnter
                 AddHandler GetToolCalcTextBox.KeyPress, AddressOf TextBoxKeyPressEnterToTab
@@ -444,7 +442,7 @@ Partial Public Class F_Setup
 
             F.GetSetupTreeView.Nodes.Add(F.GetAdvancedTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180348)), StringDecoder.DecodeString(-1934180312))
 
-            F.GetSetupTreeView.Nodes.Add(F.GetTabPage64.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180144)), StringDecoder.DecodeString(-1934180102))
+            F.GetSetupTreeView.Nodes.Add(F.GetMaintenanceTabPage.Name, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934180144)), StringDecoder.DecodeString(-1934180102))
 
             F.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934216010))
 
@@ -541,7 +539,7 @@ Partial Public Class F_Setup
 
             F.GetPriceControlRunButton.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179139))
 
-            F.GetLabel75.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178471))
+            F.GetMaintenanceLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178471))
 
             F.GetLabel74.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178496))
 
@@ -557,13 +555,13 @@ Partial Public Class F_Setup
 
             F.GetDisablePerfoDBCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178356))
 
-            F.GetLabel67.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178327))
+            F.GetUpdateLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178327))
 
-            F.GetCheckBox90.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178411))
+            F.GetUpdateGesFineAtStartUpCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178411))
 
-            F.GetLabel65.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178378))
+            F.GetLogLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178378))
 
-            F.GetCheckBox66.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178394))
+            F.GetEnablePerfoNextSessionCheckBox.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178394))
 
             F.GetPrinterLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934178693))
 

@@ -36,18 +36,12 @@ Partial Public Class F_Setup
     Friend WithEvents Btn_SecurityIndiceRefresh As System.Windows.Forms.Button
     Friend WithEvents L_NbNumberMaxCurrency As System.Windows.Forms.Label
     Friend WithEvents NUD_NbNumberMaxCurrency As System.Windows.Forms.NumericUpDown
-    Friend WithEvents TP_Maintenance As System.Windows.Forms.TabPage
-    Friend WithEvents L_Log As System.Windows.Forms.Label
-    Friend WithEvents CB_EnablePerfoNextSession As System.Windows.Forms.CheckBox
-    Friend WithEvents L_Update As System.Windows.Forms.Label
-    Friend WithEvents CB_UpdateGesFineAtStartUp As System.Windows.Forms.CheckBox
     Friend WithEvents L_Check As System.Windows.Forms.Label
     Friend WithEvents Btn_Check As System.Windows.Forms.Button
     Friend WithEvents Btn_Compact As System.Windows.Forms.Button
     Friend WithEvents L_ResetBdd As System.Windows.Forms.Label
     Friend WithEvents Btn_ResetBdd As System.Windows.Forms.Button
     Friend WithEvents L_Compact As System.Windows.Forms.Label
-    Friend WithEvents L_Maintenance As System.Windows.Forms.Label
     Friend WithEvents CB_ResetColor As System.Windows.Forms.CheckBox
     Friend WithEvents L_RowHeight As System.Windows.Forms.Label
     Friend WithEvents NUD_RowHeight As System.Windows.Forms.NumericUpDown
