@@ -231,8 +231,8 @@ Partial Public Class F_Setup
 
             BddMod.TSEnter(SharedContext.MainForm, SharedContext.MainForm.StatusBar, BddMod.oRM.GetString(StringDecoder.DecodeString(-1934157531)), True)
 
-            ' Handlers are bound before any saved value is loaded, so setting Checked on boxes 22,
-            ' 85 and 32, filling combo 12 and selecting the tree node below all raise their bound
+            ' Handlers are bound before any saved value is loaded, so setting Checked on CB_ProxyEnabled,
+            ' CB_ProxyGetSystem and CB_BackupOpening, filling CB_Language and selecting the tree node below all raise their bound
             ' handlers during loading.
             BindEvents()
             ApplyLocalization(Me)
@@ -447,7 +447,7 @@ Partial Public Class F_Setup
             F.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934216010))
 
             ' The same decoded prefix is placed before every button caption, here and on buttons
-            ' 77, 10, 52, 49, 71, 70 and 91. Button 84 has no prefix.
+            ' Cancel, Btn_Font, 52, 49, 71, 70 and the import-status reset. Btn_PriceControlRun has no prefix.
             F.GetOKButton.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160112))
 
             F.GetCancelButton.Text = StringDecoder.DecodeString(-1934160104) & BddMod.oRM.GetString(StringDecoder.DecodeString(-1934160125))
@@ -498,7 +498,7 @@ Partial Public Class F_Setup
 
             F.GetBackupPeriodicUnitLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
 
-            ' Labels 27 and 26 share one resource key and always show the same text.
+            ' L_BackupPeriodicUnit and L_BackupDeleteUnit share one resource key and always show the same text.
             F.GetBackupDeleteUnitLabel.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934179705))
 
             F.GetLabel97.Text = BddMod.oRM.GetString(StringDecoder.DecodeString(-1934157048))
