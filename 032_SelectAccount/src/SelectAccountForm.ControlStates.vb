@@ -357,9 +357,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.Visible = True
 
                     DGV_CB.Enabled = True
-                    ToolStrip24.Enabled = True
+                    Tool_CB.Enabled = True
                     DGV_CheckBook.Enabled = True
-                    ToolStrip51.Enabled = True
+                    Tool_Cheque.Enabled = True
 
                     TextBox3.Enabled = True
                     MaskedTextBox1.Enabled = True
@@ -374,9 +374,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.Visible = True
 
                     DGV_CB.Enabled = False
-                    ToolStrip24.Enabled = False
+                    Tool_CB.Enabled = False
                     DGV_CheckBook.Enabled = False
-                    ToolStrip51.Enabled = False
+                    Tool_Cheque.Enabled = False
 
                     TextBox3.Enabled = True
                     MaskedTextBox1.Enabled = True
@@ -393,16 +393,16 @@ Partial Public Class SelectAccountForm
                     If RadioButton1.Checked = True Then
 
                         DGV_CB.Enabled = False
-                        ToolStrip24.Enabled = False
+                        Tool_CB.Enabled = False
                         DGV_CheckBook.Enabled = False
-                        ToolStrip51.Enabled = False
+                        Tool_Cheque.Enabled = False
 
                     Else
 
                         DGV_CB.Enabled = True
-                        ToolStrip24.Enabled = True
+                        Tool_CB.Enabled = True
                         DGV_CheckBook.Enabled = True
-                        ToolStrip51.Enabled = True
+                        Tool_Cheque.Enabled = True
 
                     End If
 
@@ -425,9 +425,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.Visible = True
 
                     DGV_CB.Enabled = True
-                    ToolStrip24.Enabled = True
+                    Tool_CB.Enabled = True
                     DGV_CheckBook.Enabled = True
-                    ToolStrip51.Enabled = True
+                    Tool_Cheque.Enabled = True
 
                     TextBox3.Enabled = True
                     MaskedTextBox1.Enabled = True
@@ -444,16 +444,16 @@ Partial Public Class SelectAccountForm
                     If RadioButton1.Checked = True Then
 
                         DGV_CB.Enabled = False
-                        ToolStrip24.Enabled = False
+                        Tool_CB.Enabled = False
                         DGV_CheckBook.Enabled = False
-                        ToolStrip51.Enabled = False
+                        Tool_Cheque.Enabled = False
 
                     Else
 
                         DGV_CB.Enabled = True
-                        ToolStrip24.Enabled = True
+                        Tool_CB.Enabled = True
                         DGV_CheckBook.Enabled = True
-                        ToolStrip51.Enabled = True
+                        Tool_Cheque.Enabled = True
 
                     End If
 
@@ -476,9 +476,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.Visible = True
 
                     DGV_CB.Enabled = False
-                    ToolStrip24.Enabled = False
+                    Tool_CB.Enabled = False
                     DGV_CheckBook.Enabled = False
-                    ToolStrip51.Enabled = False
+                    Tool_Cheque.Enabled = False
 
                     TextBox3.Enabled = False
                     MaskedTextBox1.Enabled = False
@@ -492,9 +492,9 @@ Partial Public Class SelectAccountForm
                     TabControl2.Visible = False
 
                     DGV_CB.Enabled = False
-                    ToolStrip24.Enabled = False
+                    Tool_CB.Enabled = False
                     DGV_CheckBook.Enabled = False
-                    ToolStrip51.Enabled = False
+                    Tool_Cheque.Enabled = False
 
                     TextBox3.Enabled = False
                     MaskedTextBox1.Enabled = False
@@ -521,15 +521,15 @@ Partial Public Class SelectAccountForm
                 TabControl3.SelectTab(TabPage5)
                 _isLocked = False
 
-                ' Only DGV_CB and ToolStrip24 follow the options; DGV_CheckBook and
-                ' ToolStrip51 keep the state RefreshControlStates gave them.
+                ' Only DGV_CB and Tool_CB follow the options; DGV_CheckBook and
+                ' Tool_Cheque keep the state RefreshControlStates gave them.
                 DGV_CB.Enabled = False
-                ToolStrip24.Enabled = False
+                Tool_CB.Enabled = False
 
             Else
 
                 DGV_CB.Enabled = True
-                ToolStrip24.Enabled = True
+                Tool_CB.Enabled = True
 
             End If
         Catch ex As Exception
@@ -549,12 +549,12 @@ Partial Public Class SelectAccountForm
                 _isLocked = False
 
                 DGV_CB.Enabled = True
-                ToolStrip24.Enabled = True
+                Tool_CB.Enabled = True
 
             Else
 
                 DGV_CB.Enabled = False
-                ToolStrip24.Enabled = False
+                Tool_CB.Enabled = False
 
             End If
         Catch ex As Exception

@@ -13,16 +13,16 @@ Partial Class SelectAccountForm
         Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
         Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
         Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me._components)
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ContextMenu_CB = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.TSMI_CBModify = New System.Windows.Forms.ToolStripMenuItem
+        Me.TSMI_CBSeparator1 = New System.Windows.Forms.ToolStripSeparator
+        Me.TSMI_CBFirst = New System.Windows.Forms.ToolStripMenuItem
+        Me.TSMI_CBUp = New System.Windows.Forms.ToolStripMenuItem
+        Me.TSMI_CBDown = New System.Windows.Forms.ToolStripMenuItem
+        Me.TSMI_CBLast = New System.Windows.Forms.ToolStripMenuItem
+        Me.TSMI_CBSeparator2 = New System.Windows.Forms.ToolStripSeparator
+        Me.TSMI_CBAdd = New System.Windows.Forms.ToolStripMenuItem
+        Me.TSMI_CBDelete = New System.Windows.Forms.ToolStripMenuItem
         Me.HelpProvider1 = New System.Windows.Forms.HelpProvider
         Me.TabPage1 = New System.Windows.Forms.TabPage
         Me.Button67 = New System.Windows.Forms.Button
@@ -58,9 +58,9 @@ Partial Class SelectAccountForm
         Me.NumericUpDown5 = New System.Windows.Forms.NumericUpDown
         Me.Label9 = New System.Windows.Forms.Label
         Me.Panel74 = New System.Windows.Forms.Panel
-        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
-        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
+        Me.Tool_Rate = New System.Windows.Forms.ToolStrip
+        Me.Btn_RateAdd = New System.Windows.Forms.ToolStripButton
+        Me.Btn_RateDelete = New System.Windows.Forms.ToolStripButton
         Me.DGV_Rate = New System.Windows.Forms.DataGridView
         Me.Button2 = New System.Windows.Forms.Button
         Me.CB_Kind = New System.Windows.Forms.ComboBox
@@ -123,16 +123,16 @@ Partial Class SelectAccountForm
         Me.Label22 = New System.Windows.Forms.Label
         Me.TabPage23 = New System.Windows.Forms.TabPage
         Me.DGV_CB = New System.Windows.Forms.DataGridView
-        Me.ToolStrip24 = New System.Windows.Forms.ToolStrip
-        Me.ToolStripButton25 = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton26 = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton27 = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton28 = New System.Windows.Forms.ToolStripButton
+        Me.Tool_CB = New System.Windows.Forms.ToolStrip
+        Me.Btn_CBAdd = New System.Windows.Forms.ToolStripButton
+        Me.Btn_CBModify = New System.Windows.Forms.ToolStripButton
+        Me.Btn_CBDown = New System.Windows.Forms.ToolStripButton
+        Me.Btn_CBUp = New System.Windows.Forms.ToolStripButton
         Me.TabPage30 = New System.Windows.Forms.TabPage
-        Me.ToolStrip31 = New System.Windows.Forms.ToolStrip
-        Me.ToolStripLabel32 = New System.Windows.Forms.ToolStripLabel
-        Me.ToolStripButton33 = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton34 = New System.Windows.Forms.ToolStripButton
+        Me.Tool_Holder = New System.Windows.Forms.ToolStrip
+        Me.TSL_Associate = New System.Windows.Forms.ToolStripLabel
+        Me.Btn_HolderAssociate = New System.Windows.Forms.ToolStripButton
+        Me.Btn_HolderDelete = New System.Windows.Forms.ToolStripButton
         Me.TabPage35 = New System.Windows.Forms.TabPage
         Me.TextBox71 = New System.Windows.Forms.TextBox
         Me.Label72 = New System.Windows.Forms.Label
@@ -145,14 +145,14 @@ Partial Class SelectAccountForm
         Me.TabPage50 = New System.Windows.Forms.TabPage
         Me.DGV_CheckBook = New System.Windows.Forms.DataGridView
         Me.DataGridViewCheckBoxColumn60 = New System.Windows.Forms.DataGridViewCheckBoxColumn
-        Me.ContextMenuStrip55 = New System.Windows.Forms.ContextMenuStrip(Me._components)
-        Me.ToolStripMenuItem56 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ContextMenu_Cheque = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.TSMI_ChequeModify = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator57 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem58 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem59 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStrip51 = New System.Windows.Forms.ToolStrip
-        Me.ToolStripButton52 = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton53 = New System.Windows.Forms.ToolStripButton
+        Me.TSMI_ChequeAdd = New System.Windows.Forms.ToolStripMenuItem
+        Me.TSMI_ChequeDelete = New System.Windows.Forms.ToolStripMenuItem
+        Me.Tool_Cheque = New System.Windows.Forms.ToolStrip
+        Me.Btn_ChequeAdd = New System.Windows.Forms.ToolStripButton
+        Me.Btn_ChequeModify = New System.Windows.Forms.ToolStripButton
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer
         Me.TabControl1 = New System.Windows.Forms.TabControl
@@ -177,7 +177,7 @@ Partial Class SelectAccountForm
         Me.DataGridViewTextBoxColumn80 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DgvCbFDdColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DgvCbIdCbColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.ContextMenuStrip1.SuspendLayout()
+        Me.ContextMenu_CB.SuspendLayout()
         Me.TabPage1.SuspendLayout()
         Me.TabControl2.SuspendLayout()
         Me.TabPage2.SuspendLayout()
@@ -192,7 +192,7 @@ Partial Class SelectAccountForm
         Me.TabPage6.SuspendLayout()
         CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Panel74.SuspendLayout()
-        Me.ToolStrip1.SuspendLayout()
+        Me.Tool_Rate.SuspendLayout()
         CType(Me.DGV_Rate, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         Me.TabPage7.SuspendLayout()
@@ -209,16 +209,16 @@ Partial Class SelectAccountForm
         Me.TabPage16.SuspendLayout()
         Me.TabPage23.SuspendLayout()
         CType(Me.DGV_CB, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.ToolStrip24.SuspendLayout()
+        Me.Tool_CB.SuspendLayout()
         Me.TabPage30.SuspendLayout()
-        Me.ToolStrip31.SuspendLayout()
+        Me.Tool_Holder.SuspendLayout()
         Me.TabPage35.SuspendLayout()
         CType(Me.NUD_NbDecimalDisplay, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NUD_NbDecimalMax, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage50.SuspendLayout()
         CType(Me.DGV_CheckBook, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.ContextMenuStrip55.SuspendLayout()
-        Me.ToolStrip51.SuspendLayout()
+        Me.ContextMenu_Cheque.SuspendLayout()
+        Me.Tool_Cheque.SuspendLayout()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SplitContainer1.Panel1.SuspendLayout()
         Me.SplitContainer1.Panel2.SuspendLayout()
@@ -230,63 +230,63 @@ Partial Class SelectAccountForm
         Me.TabControl1.SuspendLayout()
         Me.SuspendLayout()
         '
-        'ContextMenuStrip1
+        'ContextMenu_CB
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripSeparator1, Me.ToolStripMenuItem2, Me.ToolStripMenuItem3, Me.ToolStripMenuItem4, Me.ToolStripMenuItem5, Me.ToolStripSeparator2, Me.ToolStripMenuItem6, Me.ToolStripMenuItem7})
-        Me.ContextMenuStrip1.Name = "ContextMenuStrip_AccountView_Result"
-        Me.ContextMenuStrip1.Size = New System.Drawing.Size(255, 170)
+        Me.ContextMenu_CB.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TSMI_CBModify, Me.TSMI_CBSeparator1, Me.TSMI_CBFirst, Me.TSMI_CBUp, Me.TSMI_CBDown, Me.TSMI_CBLast, Me.TSMI_CBSeparator2, Me.TSMI_CBAdd, Me.TSMI_CBDelete})
+        Me.ContextMenu_CB.Name = "ContextMenuStrip_AccountView_Result"
+        Me.ContextMenu_CB.Size = New System.Drawing.Size(255, 170)
         '
-        'ToolStripMenuItem1
+        'TSMI_CBModify
         '
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem_ExpandAll"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(254, 22)
-        Me.ToolStripMenuItem1.Text = "Tout afficher "
+        Me.TSMI_CBModify.Name = "ToolStripMenuItem_ExpandAll"
+        Me.TSMI_CBModify.Size = New System.Drawing.Size(254, 22)
+        Me.TSMI_CBModify.Text = "Tout afficher "
         '
-        'ToolStripSeparator1
+        'TSMI_CBSeparator1
         '
-        Me.ToolStripSeparator1.Name = "ToolStripSeparator3"
-        Me.ToolStripSeparator1.Size = New System.Drawing.Size(251, 6)
+        Me.TSMI_CBSeparator1.Name = "ToolStripSeparator3"
+        Me.TSMI_CBSeparator1.Size = New System.Drawing.Size(251, 6)
         '
-        'ToolStripMenuItem2
+        'TSMI_CBFirst
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem_Activate"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(254, 22)
-        Me.ToolStripMenuItem2.Text = "Activer"
+        Me.TSMI_CBFirst.Name = "ToolStripMenuItem_Activate"
+        Me.TSMI_CBFirst.Size = New System.Drawing.Size(254, 22)
+        Me.TSMI_CBFirst.Text = "Activer"
         '
-        'ToolStripMenuItem3
+        'TSMI_CBUp
         '
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem_Inactivate"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(254, 22)
-        Me.ToolStripMenuItem3.Text = "Desactiver"
+        Me.TSMI_CBUp.Name = "ToolStripMenuItem_Inactivate"
+        Me.TSMI_CBUp.Size = New System.Drawing.Size(254, 22)
+        Me.TSMI_CBUp.Text = "Desactiver"
         '
-        'ToolStripMenuItem4
+        'TSMI_CBDown
         '
-        Me.ToolStripMenuItem4.Name = "ToolStripMenuItem_ActivateAccountAndChildrens"
-        Me.ToolStripMenuItem4.Size = New System.Drawing.Size(254, 22)
-        Me.ToolStripMenuItem4.Text = "Activer avec les sous-comptes"
+        Me.TSMI_CBDown.Name = "ToolStripMenuItem_ActivateAccountAndChildrens"
+        Me.TSMI_CBDown.Size = New System.Drawing.Size(254, 22)
+        Me.TSMI_CBDown.Text = "Activer avec les sous-comptes"
         '
-        'ToolStripMenuItem5
+        'TSMI_CBLast
         '
-        Me.ToolStripMenuItem5.Name = "ToolStripMenuItem_InactivateAccountAndChildrens"
-        Me.ToolStripMenuItem5.Size = New System.Drawing.Size(254, 22)
-        Me.ToolStripMenuItem5.Text = "Desactiver avec les sous-comptes"
+        Me.TSMI_CBLast.Name = "ToolStripMenuItem_InactivateAccountAndChildrens"
+        Me.TSMI_CBLast.Size = New System.Drawing.Size(254, 22)
+        Me.TSMI_CBLast.Text = "Desactiver avec les sous-comptes"
         '
-        'ToolStripSeparator2
+        'TSMI_CBSeparator2
         '
-        Me.ToolStripSeparator2.Name = "ToolStripSeparator1"
-        Me.ToolStripSeparator2.Size = New System.Drawing.Size(251, 6)
+        Me.TSMI_CBSeparator2.Name = "ToolStripSeparator1"
+        Me.TSMI_CBSeparator2.Size = New System.Drawing.Size(251, 6)
         '
-        'ToolStripMenuItem6
+        'TSMI_CBAdd
         '
-        Me.ToolStripMenuItem6.Name = "ToolStripMenuItem_DeleteAccount"
-        Me.ToolStripMenuItem6.Size = New System.Drawing.Size(254, 22)
-        Me.ToolStripMenuItem6.Text = "Supprimer compte"
+        Me.TSMI_CBAdd.Name = "ToolStripMenuItem_DeleteAccount"
+        Me.TSMI_CBAdd.Size = New System.Drawing.Size(254, 22)
+        Me.TSMI_CBAdd.Text = "Supprimer compte"
         '
-        'ToolStripMenuItem7
+        'TSMI_CBDelete
         '
-        Me.ToolStripMenuItem7.Name = "ToolStripMenuItem_History"
-        Me.ToolStripMenuItem7.Size = New System.Drawing.Size(254, 22)
-        Me.ToolStripMenuItem7.Text = "Créer Evènements"
+        Me.TSMI_CBDelete.Name = "ToolStripMenuItem_History"
+        Me.TSMI_CBDelete.Size = New System.Drawing.Size(254, 22)
+        Me.TSMI_CBDelete.Text = "Créer Evènements"
         '
         'HelpProvider1
         '
@@ -702,37 +702,37 @@ Partial Class SelectAccountForm
         '
         Me.Panel74.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Panel74.Controls.Add(Me.ToolStrip1)
+        Me.Panel74.Controls.Add(Me.Tool_Rate)
         Me.Panel74.Location = New System.Drawing.Point(225, 4)
         Me.Panel74.Name = "Panel74"
         Me.Panel74.Size = New System.Drawing.Size(255, 25)
         Me.Panel74.TabIndex = 30
         '
-        'ToolStrip1
+        'Tool_Rate
         '
-        Me.ToolStrip1.AutoSize = False
-        Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton1, Me.ToolStripButton2})
-        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
-        Me.ToolStrip1.Name = "ToolStrip2"
-        Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
-        Me.ToolStrip1.Size = New System.Drawing.Size(255, 25)
-        Me.ToolStrip1.TabIndex = 17
-        Me.ToolStrip1.TabStop = True
+        Me.Tool_Rate.AutoSize = False
+        Me.Tool_Rate.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.Tool_Rate.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_RateAdd, Me.Btn_RateDelete})
+        Me.Tool_Rate.Location = New System.Drawing.Point(0, 0)
+        Me.Tool_Rate.Name = "ToolStrip2"
+        Me.Tool_Rate.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.Tool_Rate.Size = New System.Drawing.Size(255, 25)
+        Me.Tool_Rate.TabIndex = 17
+        Me.Tool_Rate.TabStop = True
         '
-        'ToolStripButton1
+        'Btn_RateAdd
         '
-        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton1.Name = "ToolStripButton9"
-        Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_RateAdd.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_RateAdd.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_RateAdd.Name = "ToolStripButton9"
+        Me.Btn_RateAdd.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton2
+        'Btn_RateDelete
         '
-        Me.ToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton2.Name = "ToolStripButton10"
-        Me.ToolStripButton2.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_RateDelete.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_RateDelete.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_RateDelete.Name = "ToolStripButton10"
+        Me.Btn_RateDelete.Size = New System.Drawing.Size(23, 22)
         '
         'DGV_Rate
         '
@@ -1509,7 +1509,7 @@ Partial Class SelectAccountForm
         'TabPage23
         '
         Me.TabPage23.Controls.Add(Me.DGV_CB)
-        Me.TabPage23.Controls.Add(Me.ToolStrip24)
+        Me.TabPage23.Controls.Add(Me.Tool_CB)
         Me.HelpProvider1.SetHelpKeyword(Me.TabPage23, Global.SelectAccount.My.Resources.Ressource_GesFine.R00339)
         Me.HelpProvider1.SetHelpNavigator(Me.TabPage23, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TabPage23.Location = New System.Drawing.Point(4, 5)
@@ -1531,7 +1531,7 @@ Partial Class SelectAccountForm
         Me.DGV_CB.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
         Me.DGV_CB.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DGV_CB.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn75, Me.DataGridViewTextBoxColumn76, Me.DataGridViewTextBoxColumn77, Me.DataGridViewCheckBoxColumn78, Me.DataGridViewCheckBoxColumn79, Me.DataGridViewTextBoxColumn80, Me.DgvCbFDdColumn, Me.DgvCbIdCbColumn})
-        Me.DGV_CB.ContextMenuStrip = Me.ContextMenuStrip1
+        Me.DGV_CB.ContextMenuStrip = Me.ContextMenu_CB
         DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle4.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle4.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1550,51 +1550,51 @@ Partial Class SelectAccountForm
         Me.DGV_CB.TabIndex = 0
         Me.DGV_CB.VirtualMode = True
         '
-        'ToolStrip24
+        'Tool_CB
         '
-        Me.ToolStrip24.AutoSize = False
-        Me.ToolStrip24.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip24.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton25, Me.ToolStripButton26, Me.ToolStripButton27, Me.ToolStripButton28})
-        Me.ToolStrip24.Location = New System.Drawing.Point(3, 3)
-        Me.ToolStrip24.Name = "ToolStrip24"
-        Me.ToolStrip24.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
-        Me.ToolStrip24.Size = New System.Drawing.Size(495, 25)
-        Me.ToolStrip24.TabIndex = 0
+        Me.Tool_CB.AutoSize = False
+        Me.Tool_CB.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.Tool_CB.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_CBAdd, Me.Btn_CBModify, Me.Btn_CBDown, Me.Btn_CBUp})
+        Me.Tool_CB.Location = New System.Drawing.Point(3, 3)
+        Me.Tool_CB.Name = "ToolStrip24"
+        Me.Tool_CB.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.Tool_CB.Size = New System.Drawing.Size(495, 25)
+        Me.Tool_CB.TabIndex = 0
         '
-        'ToolStripButton25
+        'Btn_CBAdd
         '
-        Me.ToolStripButton25.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton25.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton25.Name = "ToolStripButton25"
-        Me.ToolStripButton25.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_CBAdd.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_CBAdd.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_CBAdd.Name = "ToolStripButton25"
+        Me.Btn_CBAdd.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton26
+        'Btn_CBModify
         '
-        Me.ToolStripButton26.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton26.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton26.Name = "ToolStripButton26"
-        Me.ToolStripButton26.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_CBModify.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_CBModify.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_CBModify.Name = "ToolStripButton26"
+        Me.Btn_CBModify.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton27
+        'Btn_CBDown
         '
-        Me.ToolStripButton27.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolStripButton27.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton27.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton27.Name = "ToolStripButton27"
-        Me.ToolStripButton27.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_CBDown.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.Btn_CBDown.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_CBDown.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_CBDown.Name = "ToolStripButton27"
+        Me.Btn_CBDown.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton28
+        'Btn_CBUp
         '
-        Me.ToolStripButton28.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.ToolStripButton28.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton28.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton28.Name = "ToolStripButton28"
-        Me.ToolStripButton28.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_CBUp.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.Btn_CBUp.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_CBUp.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_CBUp.Name = "ToolStripButton28"
+        Me.Btn_CBUp.Size = New System.Drawing.Size(23, 22)
         '
         'TabPage30
         '
         Me.TabPage30.Controls.Add(Me.TV_Holder)
-        Me.TabPage30.Controls.Add(Me.ToolStrip31)
+        Me.TabPage30.Controls.Add(Me.Tool_Holder)
         Me.HelpProvider1.SetHelpKeyword(Me.TabPage30, "TabPage30")
         Me.HelpProvider1.SetHelpNavigator(Me.TabPage30, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TabPage30.Location = New System.Drawing.Point(4, 5)
@@ -1606,36 +1606,36 @@ Partial Class SelectAccountForm
         Me.TabPage30.Text = "TabPage30"
         Me.TabPage30.UseVisualStyleBackColor = True
         '
-        'ToolStrip31
+        'Tool_Holder
         '
-        Me.ToolStrip31.AutoSize = False
-        Me.ToolStrip31.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip31.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripLabel32, Me.ToolStripButton33, Me.ToolStripButton34})
-        Me.ToolStrip31.Location = New System.Drawing.Point(3, 3)
-        Me.ToolStrip31.Name = "ToolStrip3"
-        Me.ToolStrip31.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
-        Me.ToolStrip31.Size = New System.Drawing.Size(495, 25)
-        Me.ToolStrip31.TabIndex = 1
+        Me.Tool_Holder.AutoSize = False
+        Me.Tool_Holder.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.Tool_Holder.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TSL_Associate, Me.Btn_HolderAssociate, Me.Btn_HolderDelete})
+        Me.Tool_Holder.Location = New System.Drawing.Point(3, 3)
+        Me.Tool_Holder.Name = "ToolStrip3"
+        Me.Tool_Holder.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.Tool_Holder.Size = New System.Drawing.Size(495, 25)
+        Me.Tool_Holder.TabIndex = 1
         '
-        'ToolStripLabel32
+        'TSL_Associate
         '
-        Me.ToolStripLabel32.Name = "Label31"
-        Me.ToolStripLabel32.Size = New System.Drawing.Size(68, 22)
-        Me.ToolStripLabel32.Text = "Restaurer :"
+        Me.TSL_Associate.Name = "Label31"
+        Me.TSL_Associate.Size = New System.Drawing.Size(68, 22)
+        Me.TSL_Associate.Text = "Restaurer :"
         '
-        'ToolStripButton33
+        'Btn_HolderAssociate
         '
-        Me.ToolStripButton33.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton33.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton33.Name = "ToolStripButton11"
-        Me.ToolStripButton33.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_HolderAssociate.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_HolderAssociate.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_HolderAssociate.Name = "ToolStripButton11"
+        Me.Btn_HolderAssociate.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton34
+        'Btn_HolderDelete
         '
-        Me.ToolStripButton34.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton34.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton34.Name = "ToolStripButton12"
-        Me.ToolStripButton34.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_HolderDelete.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_HolderDelete.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_HolderDelete.Name = "ToolStripButton12"
+        Me.Btn_HolderDelete.Size = New System.Drawing.Size(23, 22)
         '
         'TabPage35
         '
@@ -1753,7 +1753,7 @@ Partial Class SelectAccountForm
         'TabPage50
         '
         Me.TabPage50.Controls.Add(Me.DGV_CheckBook)
-        Me.TabPage50.Controls.Add(Me.ToolStrip51)
+        Me.TabPage50.Controls.Add(Me.Tool_Cheque)
         Me.HelpProvider1.SetHelpKeyword(Me.TabPage50, Global.SelectAccount.My.Resources.Ressource_GesFine.R00342)
         Me.HelpProvider1.SetHelpNavigator(Me.TabPage50, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TabPage50.Location = New System.Drawing.Point(4, 5)
@@ -1775,7 +1775,7 @@ Partial Class SelectAccountForm
         Me.DGV_CheckBook.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle5
         Me.DGV_CheckBook.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DGV_CheckBook.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn60, Me.DataGridViewTextBoxColumn61, Me.DataGridViewTextBoxColumn62, Me.DataGridViewTextBoxColumn63, Me.DataGridViewTextBoxColumn64, Me.DataGridViewTextBoxColumn65, Me.DataGridViewTextBoxColumn66})
-        Me.DGV_CheckBook.ContextMenuStrip = Me.ContextMenuStrip55
+        Me.DGV_CheckBook.ContextMenuStrip = Me.ContextMenu_Cheque
         DataGridViewCellStyle6.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle6.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle6.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1800,59 +1800,59 @@ Partial Class SelectAccountForm
         Me.DataGridViewCheckBoxColumn60.Name = "Solde de fin exercice"
         Me.DataGridViewCheckBoxColumn60.Width = 91
         '
-        'ContextMenuStrip55
+        'ContextMenu_Cheque
         '
-        Me.ContextMenuStrip55.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem56, Me.ToolStripSeparator57, Me.ToolStripMenuItem58, Me.ToolStripMenuItem59})
-        Me.ContextMenuStrip55.Name = "ContextMenuStrip_AccountView_Result"
-        Me.ContextMenuStrip55.Size = New System.Drawing.Size(252, 76)
+        Me.ContextMenu_Cheque.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TSMI_ChequeModify, Me.ToolStripSeparator57, Me.TSMI_ChequeAdd, Me.TSMI_ChequeDelete})
+        Me.ContextMenu_Cheque.Name = "ContextMenuStrip_AccountView_Result"
+        Me.ContextMenu_Cheque.Size = New System.Drawing.Size(252, 76)
         '
-        'ToolStripMenuItem56
+        'TSMI_ChequeModify
         '
-        Me.ToolStripMenuItem56.Name = "ToolStripMenuItem_GotAccount"
-        Me.ToolStripMenuItem56.Size = New System.Drawing.Size(251, 22)
-        Me.ToolStripMenuItem56.Text = "Aller au compte "
+        Me.TSMI_ChequeModify.Name = "ToolStripMenuItem_GotAccount"
+        Me.TSMI_ChequeModify.Size = New System.Drawing.Size(251, 22)
+        Me.TSMI_ChequeModify.Text = "Aller au compte "
         '
         'ToolStripSeparator57
         '
         Me.ToolStripSeparator57.Name = "ToolStripSeparator4"
         Me.ToolStripSeparator57.Size = New System.Drawing.Size(248, 6)
         '
-        'ToolStripMenuItem58
+        'TSMI_ChequeAdd
         '
-        Me.ToolStripMenuItem58.Name = "ToolStripMenuItem_DeleteRecentVisitedAccount"
-        Me.ToolStripMenuItem58.Size = New System.Drawing.Size(251, 22)
-        Me.ToolStripMenuItem58.Text = "Supprimer l'entrée de cette liste"
+        Me.TSMI_ChequeAdd.Name = "ToolStripMenuItem_DeleteRecentVisitedAccount"
+        Me.TSMI_ChequeAdd.Size = New System.Drawing.Size(251, 22)
+        Me.TSMI_ChequeAdd.Text = "Supprimer l'entrée de cette liste"
         '
-        'ToolStripMenuItem59
+        'TSMI_ChequeDelete
         '
-        Me.ToolStripMenuItem59.Name = "ToolStripMenuItem_DeleteAllRecentVisitedAccount"
-        Me.ToolStripMenuItem59.Size = New System.Drawing.Size(251, 22)
-        Me.ToolStripMenuItem59.Text = "Vider la liste tout entier"
+        Me.TSMI_ChequeDelete.Name = "ToolStripMenuItem_DeleteAllRecentVisitedAccount"
+        Me.TSMI_ChequeDelete.Size = New System.Drawing.Size(251, 22)
+        Me.TSMI_ChequeDelete.Text = "Vider la liste tout entier"
         '
-        'ToolStrip51
+        'Tool_Cheque
         '
-        Me.ToolStrip51.AutoSize = False
-        Me.ToolStrip51.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip51.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton52, Me.ToolStripButton53})
-        Me.ToolStrip51.Location = New System.Drawing.Point(3, 3)
-        Me.ToolStrip51.Name = "ToolStrip1"
-        Me.ToolStrip51.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
-        Me.ToolStrip51.Size = New System.Drawing.Size(495, 25)
-        Me.ToolStrip51.TabIndex = 0
+        Me.Tool_Cheque.AutoSize = False
+        Me.Tool_Cheque.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.Tool_Cheque.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_ChequeAdd, Me.Btn_ChequeModify})
+        Me.Tool_Cheque.Location = New System.Drawing.Point(3, 3)
+        Me.Tool_Cheque.Name = "ToolStrip1"
+        Me.Tool_Cheque.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.Tool_Cheque.Size = New System.Drawing.Size(495, 25)
+        Me.Tool_Cheque.TabIndex = 0
         '
-        'ToolStripButton52
+        'Btn_ChequeAdd
         '
-        Me.ToolStripButton52.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton52.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton52.Name = "ToolStripButton6"
-        Me.ToolStripButton52.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_ChequeAdd.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_ChequeAdd.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_ChequeAdd.Name = "ToolStripButton6"
+        Me.Btn_ChequeAdd.Size = New System.Drawing.Size(23, 22)
         '
-        'ToolStripButton53
+        'Btn_ChequeModify
         '
-        Me.ToolStripButton53.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton53.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton53.Name = "ToolStripButton7"
-        Me.ToolStripButton53.Size = New System.Drawing.Size(23, 22)
+        Me.Btn_ChequeModify.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.Btn_ChequeModify.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.Btn_ChequeModify.Name = "ToolStripButton7"
+        Me.Btn_ChequeModify.Size = New System.Drawing.Size(23, 22)
         '
         'SplitContainer1
         '
@@ -2099,7 +2099,7 @@ Partial Class SelectAccountForm
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.ContextMenuStrip1.ResumeLayout(False)
+        Me.ContextMenu_CB.ResumeLayout(False)
         Me.TabPage1.ResumeLayout(False)
         Me.TabPage1.PerformLayout()
         Me.TabControl2.ResumeLayout(False)
@@ -2115,8 +2115,8 @@ Partial Class SelectAccountForm
         Me.TabPage6.ResumeLayout(False)
         CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Panel74.ResumeLayout(False)
-        Me.ToolStrip1.ResumeLayout(False)
-        Me.ToolStrip1.PerformLayout()
+        Me.Tool_Rate.ResumeLayout(False)
+        Me.Tool_Rate.PerformLayout()
         CType(Me.DGV_Rate, System.ComponentModel.ISupportInitialize).EndInit()
         Me.GroupBox1.ResumeLayout(False)
         Me.TabPage7.ResumeLayout(False)
@@ -2136,20 +2136,20 @@ Partial Class SelectAccountForm
         Me.TabPage16.PerformLayout()
         Me.TabPage23.ResumeLayout(False)
         CType(Me.DGV_CB, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.ToolStrip24.ResumeLayout(False)
-        Me.ToolStrip24.PerformLayout()
+        Me.Tool_CB.ResumeLayout(False)
+        Me.Tool_CB.PerformLayout()
         Me.TabPage30.ResumeLayout(False)
-        Me.ToolStrip31.ResumeLayout(False)
-        Me.ToolStrip31.PerformLayout()
+        Me.Tool_Holder.ResumeLayout(False)
+        Me.Tool_Holder.PerformLayout()
         Me.TabPage35.ResumeLayout(False)
         Me.TabPage35.PerformLayout()
         CType(Me.NUD_NbDecimalDisplay, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NUD_NbDecimalMax, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage50.ResumeLayout(False)
         CType(Me.DGV_CheckBook, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.ContextMenuStrip55.ResumeLayout(False)
-        Me.ToolStrip51.ResumeLayout(False)
-        Me.ToolStrip51.PerformLayout()
+        Me.ContextMenu_Cheque.ResumeLayout(False)
+        Me.Tool_Cheque.ResumeLayout(False)
+        Me.Tool_Cheque.PerformLayout()
         Me.SplitContainer1.Panel1.ResumeLayout(False)
         Me.SplitContainer1.Panel2.ResumeLayout(False)
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()
@@ -2164,16 +2164,16 @@ Partial Class SelectAccountForm
     End Sub
 
     Private _components As System.ComponentModel.IContainer
-    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenu_CB As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TSMI_CBModify As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TSMI_CBFirst As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBUp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBDown As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBLast As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TSMI_CBAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_CBDelete As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents Button67 As System.Windows.Forms.Button
@@ -2209,9 +2209,9 @@ Partial Class SelectAccountForm
     Friend WithEvents NumericUpDown5 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents Panel74 As System.Windows.Forms.Panel
-    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Tool_Rate As System.Windows.Forms.ToolStrip
+    Friend WithEvents Btn_RateAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_RateDelete As System.Windows.Forms.ToolStripButton
     Friend WithEvents DGV_Rate As System.Windows.Forms.DataGridView
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents CB_Kind As System.Windows.Forms.ComboBox
@@ -2274,16 +2274,16 @@ Partial Class SelectAccountForm
     Friend WithEvents Label22 As System.Windows.Forms.Label
     Friend WithEvents TabPage23 As System.Windows.Forms.TabPage
     Friend WithEvents DGV_CB As System.Windows.Forms.DataGridView
-    Friend WithEvents ToolStrip24 As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToolStripButton25 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton26 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton27 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton28 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Tool_CB As System.Windows.Forms.ToolStrip
+    Friend WithEvents Btn_CBAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_CBModify As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_CBDown As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_CBUp As System.Windows.Forms.ToolStripButton
     Friend WithEvents TabPage30 As System.Windows.Forms.TabPage
-    Friend WithEvents ToolStrip31 As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToolStripLabel32 As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents ToolStripButton33 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton34 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Tool_Holder As System.Windows.Forms.ToolStrip
+    Friend WithEvents TSL_Associate As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents Btn_HolderAssociate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_HolderDelete As System.Windows.Forms.ToolStripButton
     Friend WithEvents TabPage35 As System.Windows.Forms.TabPage
     Friend WithEvents TextBox71 As System.Windows.Forms.TextBox
     Friend WithEvents Label72 As System.Windows.Forms.Label
@@ -2296,14 +2296,14 @@ Partial Class SelectAccountForm
     Friend WithEvents TabPage50 As System.Windows.Forms.TabPage
     Friend WithEvents DGV_CheckBook As System.Windows.Forms.DataGridView
     Friend WithEvents DataGridViewCheckBoxColumn60 As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents ContextMenuStrip55 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ToolStripMenuItem56 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenu_Cheque As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TSMI_ChequeModify As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator57 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem58 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem59 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStrip51 As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToolStripButton52 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton53 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TSMI_ChequeAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSMI_ChequeDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Tool_Cheque As System.Windows.Forms.ToolStrip
+    Friend WithEvents Btn_ChequeAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_ChequeModify As System.Windows.Forms.ToolStripButton
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl

@@ -99,8 +99,8 @@ Partial Public Class SelectAccountForm
             _oForm.Button48.Image = oIcon.ImageList_generic.Images(Icon_generic05)
             _oForm.Button1.Image = oIcon.ImageList_generic.Images(Icon_check_vert)
             _oForm.Button2.Image = oIcon.ImageList_generic.Images(Icon_check_vert)
-            _oForm.ToolStripButton1.Image = oIcon.ImageList_generic.Images(Icon_generic06)
-            _oForm.ToolStripButton2.Image = oIcon.ImageList_generic.Images(Icon_generic07)
+            _oForm.Btn_RateAdd.Image = oIcon.ImageList_generic.Images(Icon_generic06)
+            _oForm.Btn_RateDelete.Image = oIcon.ImageList_generic.Images(Icon_generic07)
 
             ' The id column is right-aligned after the grid is made read-only.
             Presentation_DGVReadOnly(_oForm.DGV_Rate)
@@ -110,28 +110,28 @@ Partial Public Class SelectAccountForm
             _oForm.PictureBox1.Image = oIcon.ImageList_flag.Images(Index_Account02)
             _oForm.PictureBox05.Image = oIcon.ImageList_flag.Images(Index_Account04)
 
-            _oForm.ToolStripButton25.Image = oIcon.ImageList_generic.Images(Icon_information)
-            _oForm.ToolStripButton26.Image = oIcon.ImageList_generic.Images(Icon_attention)
-            _oForm.ToolStripButton28.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
-            _oForm.ToolStripButton27.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
-            _oForm.ToolStripMenuItem6.Image = oIcon.ImageList_generic.Images(Icon_information)
-            _oForm.ToolStripMenuItem1.Image = oIcon.ImageList_generic.Images(Icon_attention)
-            _oForm.ToolStripMenuItem7.Image = oIcon.ImageList_generic.Images(Icon_reduire)
-            _oForm.ToolStripMenuItem2.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_right)
-            _oForm.ToolStripMenuItem3.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
-            _oForm.ToolStripMenuItem4.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
-            _oForm.ToolStripMenuItem5.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_up)
+            _oForm.Btn_CBAdd.Image = oIcon.ImageList_generic.Images(Icon_information)
+            _oForm.Btn_CBModify.Image = oIcon.ImageList_generic.Images(Icon_attention)
+            _oForm.Btn_CBUp.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
+            _oForm.Btn_CBDown.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
+            _oForm.TSMI_CBAdd.Image = oIcon.ImageList_generic.Images(Icon_information)
+            _oForm.TSMI_CBModify.Image = oIcon.ImageList_generic.Images(Icon_attention)
+            _oForm.TSMI_CBDelete.Image = oIcon.ImageList_generic.Images(Icon_reduire)
+            _oForm.TSMI_CBFirst.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_right)
+            _oForm.TSMI_CBUp.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_down)
+            _oForm.TSMI_CBDown.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_left)
+            _oForm.TSMI_CBLast.Image = oIcon.ImageList_nav.Images(Index_nav_Arrow_up)
 
             Presentation_DGVReadOnly(_oForm.DGV_CB)
             ' The header and the cells of this column are both left-aligned so that the header
             ' lines up with the values.
             _oForm.DataGridViewTextBoxColumn76.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
             _oForm.DataGridViewTextBoxColumn76.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            _oForm.ToolStripButton52.Image = oIcon.ImageList_generic.Images(Icon_check_horizontal)
-            _oForm.ToolStripButton53.Image = oIcon.ImageList_generic.Images(Icon_contrelevee)
-            _oForm.ToolStripMenuItem58.Image = oIcon.ImageList_generic.Images(Icon_check_horizontal)
-            _oForm.ToolStripMenuItem56.Image = oIcon.ImageList_generic.Images(Icon_contrelevee)
-            _oForm.ToolStripMenuItem59.Image = oIcon.ImageList_generic.Images(Icon_generic08)
+            _oForm.Btn_ChequeAdd.Image = oIcon.ImageList_generic.Images(Icon_check_horizontal)
+            _oForm.Btn_ChequeModify.Image = oIcon.ImageList_generic.Images(Icon_contrelevee)
+            _oForm.TSMI_ChequeAdd.Image = oIcon.ImageList_generic.Images(Icon_check_horizontal)
+            _oForm.TSMI_ChequeModify.Image = oIcon.ImageList_generic.Images(Icon_contrelevee)
+            _oForm.TSMI_ChequeDelete.Image = oIcon.ImageList_generic.Images(Icon_generic08)
 
             Presentation_DGVReadOnly(_oForm.DGV_CheckBook)
             _oForm.DataGridViewTextBoxColumn62.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -141,8 +141,8 @@ Partial Public Class SelectAccountForm
             ' to that list.
             _oForm.TV_Holder.ImageList = oIcon.ImageList_h
 
-            _oForm.ToolStripButton33.Image = oIcon.ImageList_generic.Images(Icon_ajouter)
-            _oForm.ToolStripButton34.Image = oIcon.ImageList_generic.Images(Icon_corbeille)
+            _oForm.Btn_HolderAssociate.Image = oIcon.ImageList_generic.Images(Icon_ajouter)
+            _oForm.Btn_HolderDelete.Image = oIcon.ImageList_generic.Images(Icon_corbeille)
             Return True
         Catch ex As Exception
             Return False

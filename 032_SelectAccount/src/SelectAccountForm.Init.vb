@@ -107,8 +107,8 @@ Partial Public Class SelectAccountForm
             ' Both buttons share one caption. The tooltips set below are what tell them apart.
             frm.Button2.Text = oRM.GetString(StringLookup.ao(1398024890))
             frm.Button1.Text = oRM.GetString(StringLookup.ao(1398024890))
-            frm.ToolStripButton1.Text = oRM.GetString(StringLookup.ao(1398023507))
-            frm.ToolStripButton2.Text = oRM.GetString(StringLookup.ao(1398023497))
+            frm.Btn_RateAdd.Text = oRM.GetString(StringLookup.ao(1398023507))
+            frm.Btn_RateDelete.Text = oRM.GetString(StringLookup.ao(1398023497))
 
             oTT.SetToolTip(frm.Button1, oRM.GetString(StringLookup.ao(1398023520)))
             oTT.SetToolTip(frm.Button2, oRM.GetString(StringLookup.ao(1398023450)))
@@ -141,18 +141,18 @@ Partial Public Class SelectAccountForm
             frm.Label20.Text = oRM.GetString(StringLookup.ao(1398024046))
             frm.Label17.Text = oRM.GetString(StringLookup.ao(1398023950))
             frm.Label18.Text = oRM.GetString(StringLookup.ao(1398023977))
-            frm.ToolStripButton25.Text = oRM.GetString(StringLookup.ao(1398024130))
-            frm.ToolStripButton26.Text = oRM.GetString(StringLookup.ao(1398024177))
-            frm.ToolStripButton28.Text = oRM.GetString(StringLookup.ao(1398024161))
-            frm.ToolStripButton27.Text = oRM.GetString(StringLookup.ao(1398024175))
-            frm.ToolStripMenuItem1.Text = oRM.GetString(StringLookup.ao(1398024177))
-            frm.ToolStripMenuItem2.Text = oRM.GetString(StringLookup.ao(1398024095))
-            frm.ToolStripMenuItem3.Text = oRM.GetString(StringLookup.ao(1398024161))
-            frm.ToolStripMenuItem4.Text = oRM.GetString(StringLookup.ao(1398024175))
+            frm.Btn_CBAdd.Text = oRM.GetString(StringLookup.ao(1398024130))
+            frm.Btn_CBModify.Text = oRM.GetString(StringLookup.ao(1398024177))
+            frm.Btn_CBUp.Text = oRM.GetString(StringLookup.ao(1398024161))
+            frm.Btn_CBDown.Text = oRM.GetString(StringLookup.ao(1398024175))
+            frm.TSMI_CBModify.Text = oRM.GetString(StringLookup.ao(1398024177))
+            frm.TSMI_CBFirst.Text = oRM.GetString(StringLookup.ao(1398024095))
+            frm.TSMI_CBUp.Text = oRM.GetString(StringLookup.ao(1398024161))
+            frm.TSMI_CBDown.Text = oRM.GetString(StringLookup.ao(1398024175))
 
-            frm.ToolStripMenuItem5.Text = oRM.GetString(StringLookup.ao(1398024078))
-            frm.ToolStripMenuItem6.Text = oRM.GetString(StringLookup.ao(1398024130))
-            frm.ToolStripMenuItem7.Text = oRM.GetString(StringLookup.ao(1398024126))
+            frm.TSMI_CBLast.Text = oRM.GetString(StringLookup.ao(1398024078))
+            frm.TSMI_CBAdd.Text = oRM.GetString(StringLookup.ao(1398024130))
+            frm.TSMI_CBDelete.Text = oRM.GetString(StringLookup.ao(1398024126))
 
             frm.DataGridViewTextBoxColumn76.HeaderText = oRM.GetString(StringLookup.ao(1398024110))
             frm.DataGridViewCheckBoxColumn75.HeaderText = oRM.GetString(StringLookup.ao(1398023749))
@@ -162,14 +162,14 @@ Partial Public Class SelectAccountForm
             frm.DataGridViewTextBoxColumn77.HeaderText = oRM.GetString(StringLookup.ao(1398023734))
             frm.DataGridViewCheckBoxColumn78.HeaderText = oRM.GetString(StringLookup.ao(1398023896))
 
-            frm.ToolStripButton52.Text = oRM.GetString(StringLookup.ao(1398023886))
-            frm.ToolStripButton53.Text = oRM.GetString(StringLookup.ao(1398023906))
+            frm.Btn_ChequeAdd.Text = oRM.GetString(StringLookup.ao(1398023886))
+            frm.Btn_ChequeModify.Text = oRM.GetString(StringLookup.ao(1398023906))
             ' Each menu item reuses the resource of a toolbar button, so the menu and the toolbar
             ' show the same wording.
-            frm.ToolStripMenuItem56.Text = oRM.GetString(StringLookup.ao(1398023906))
-            frm.ToolStripMenuItem58.Text = oRM.GetString(StringLookup.ao(1398023886))
+            frm.TSMI_ChequeModify.Text = oRM.GetString(StringLookup.ao(1398023906))
+            frm.TSMI_ChequeAdd.Text = oRM.GetString(StringLookup.ao(1398023886))
 
-            frm.ToolStripMenuItem59.Text = oRM.GetString(StringLookup.ao(1398023835))
+            frm.TSMI_ChequeDelete.Text = oRM.GetString(StringLookup.ao(1398023835))
 
             frm.DataGridViewCheckBoxColumn60.HeaderText = oRM.GetString(StringLookup.ao(1398023856))
             frm.DataGridViewTextBoxColumn61.HeaderText = oRM.GetString(StringLookup.ao(1398023852))
@@ -178,12 +178,12 @@ Partial Public Class SelectAccountForm
             frm.DataGridViewTextBoxColumn63.HeaderText = oRM.GetString(StringLookup.ao(1398022500))
             frm.DataGridViewTextBoxColumn64.HeaderText = oRM.GetString(StringLookup.ao(1398022431))
 
-            frm.ToolStripLabel32.Text = oRM.GetString(StringLookup.ao(1398022452))
-            frm.ToolStripButton33.Text = oRM.GetString(StringLookup.ao(1398022617))
+            frm.TSL_Associate.Text = oRM.GetString(StringLookup.ao(1398022452))
+            frm.Btn_HolderAssociate.Text = oRM.GetString(StringLookup.ao(1398022617))
             ' fKey is trimmed here for every form type, so a caller opening a Creation form must
             ' still pass a non-Nothing key. Otherwise this line throws, and the function returns
             ' False with the captions below left unset.
-            frm.ToolStripButton34.Text = String.Format(oRM.GetString(StringLookup.ao(1398022647)), fKey.Trim)
+            frm.Btn_HolderDelete.Text = String.Format(oRM.GetString(StringLookup.ao(1398022647)), fKey.Trim)
             frm.Label38.Text = oRM.GetString(StringLookup.ao(1398022544))
             frm.Label39.Text = oRM.GetString(StringLookup.ao(1398022535))
             frm.Label36.Text = oRM.GetString(StringLookup.ao(1398022573))

@@ -10,16 +10,6 @@ Partial Public Class SelectAccountForm
     ''' handlers. Friend access also lets any code in the same assembly reach these controls
     ''' directly.
     ''' </summary>
-    Friend WithEvents ContextMenu_CB As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TSMI_CBModify As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_CBSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents TSMI_CBFirst As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_CBUp As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_CBDown As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_CBLast As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_CBSeparator2 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents TSMI_CBAdd As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_CBDelete As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
     Friend WithEvents TC_Account As System.Windows.Forms.TabControl
     Friend WithEvents TP_Kind As System.Windows.Forms.TabPage
@@ -49,9 +39,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents L_DateBeginByPeriod As System.Windows.Forms.Label
     Friend WithEvents NUD_InitialBalancePaidByPeriod As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_InitialBalancePaidByPeriod As System.Windows.Forms.Label
-    Friend WithEvents Tool_Rate As System.Windows.Forms.ToolStrip
-    Friend WithEvents Btn_RateAdd As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_RateDelete As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_SimulByPeriod As System.Windows.Forms.Button
     Friend WithEvents CB_PaymentDate As System.Windows.Forms.ComboBox
     Friend WithEvents L_PaymentDate As System.Windows.Forms.Label
@@ -104,16 +91,7 @@ Partial Public Class SelectAccountForm
     Friend WithEvents B_DocCurrentDirectory As System.Windows.Forms.Button
     Friend WithEvents L_DocCurrent As System.Windows.Forms.Label
     Friend WithEvents TP_CB As System.Windows.Forms.TabPage
-    Friend WithEvents Tool_CB As System.Windows.Forms.ToolStrip
-    Friend WithEvents Btn_CBAdd As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_CBModify As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_CBDown As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_CBUp As System.Windows.Forms.ToolStripButton
     Friend WithEvents TP_Holder As System.Windows.Forms.TabPage
-    Friend WithEvents Tool_Holder As System.Windows.Forms.ToolStrip
-    Friend WithEvents TSL_Associate As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents Btn_HolderAssociate As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_HolderDelete As System.Windows.Forms.ToolStripButton
     Friend WithEvents TP_Advanced As System.Windows.Forms.TabPage
     Friend WithEvents L_NbDecimalDisplay As System.Windows.Forms.Label
     Friend WithEvents L_Precision As System.Windows.Forms.Label
@@ -126,13 +104,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Btn_ClassificationAdd As System.Windows.Forms.Button
     Friend WithEvents Btn_ClassificationDel As System.Windows.Forms.Button
     Friend WithEvents TP_Cheque As System.Windows.Forms.TabPage
-    Friend WithEvents Tool_Cheque As System.Windows.Forms.ToolStrip
-    Friend WithEvents Btn_ChequeAdd As System.Windows.Forms.ToolStripButton
-    Friend WithEvents Btn_ChequeModify As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ContextMenu_Cheque As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TSMI_ChequeModify As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_ChequeAdd As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TSMI_ChequeDelete As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DGV_Cheque_a As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents DGV_Cheque_d_r As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Cheque_f_d As System.Windows.Forms.DataGridViewTextBoxColumn

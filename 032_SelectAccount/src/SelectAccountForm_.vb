@@ -81,8 +81,8 @@ Partial Public Class SelectAccountForm
                 AddHandler ComboBox3.Validated, AddressOf SyncPaidValuePeriodSelection
                 AddHandler ComboBox4.KeyDown, AddressOf ComboBoxKeyEnterToTabFour
                 AddHandler ComboBox4.Validated, AddressOf SyncPaidPaymentDateSelection
-                AddHandler ToolStripButton1.Click, AddressOf AddRateUpdate
-                AddHandler ToolStripButton2.Click, AddressOf DeleteSelectedRate
+                AddHandler Btn_RateAdd.Click, AddressOf AddRateUpdate
+                AddHandler Btn_RateDelete.Click, AddressOf DeleteSelectedRate
                 AddHandler Button2.Click, AddressOf ShowPaymentSummary
                 AddHandler TextBox3.KeyPress, AddressOf TextBoxKeyEnterToTabFour
                 AddHandler MaskedTextBox1.KeyPress, AddressOf TextBoxKeyEnterToTabFive
@@ -100,10 +100,10 @@ Partial Public Class SelectAccountForm
                 AddHandler NUD_Alert3().KeyDown, AddressOf OnAlert3KeyEnterToTab
                 AddHandler NUD_Alert3().Enter, AddressOf OnAlert3Enter
                 AddHandler CB_Notification.KeyDown, AddressOf OnCardKeyEnterToTab
-                AddHandler ToolStripButton26().Click, AddressOf OnCardDebitModifyClicked
-                AddHandler ToolStripButton25().Click, AddressOf OnCardDebitAddClicked
-                AddHandler ToolStripButton28().Click, AddressOf OnMoveUpClicked
-                AddHandler ToolStripButton27().Click, AddressOf OnMoveDownClicked
+                AddHandler Btn_CBModify().Click, AddressOf OnCardDebitModifyClicked
+                AddHandler Btn_CBAdd().Click, AddressOf OnCardDebitAddClicked
+                AddHandler Btn_CBUp().Click, AddressOf OnMoveUpClicked
+                AddHandler Btn_CBDown().Click, AddressOf OnMoveDownClicked
                 ' This grid also runs in virtual mode. Values come from OnCellValueNeeded, and
                 ' user edits go back through the CellValuePushed handler below.
                 AddHandler DGV_CB().CellValueNeeded, AddressOf OnCellValueNeeded
@@ -112,18 +112,18 @@ Partial Public Class SelectAccountForm
                 AddHandler DGV_CB().MouseDown, AddressOf OnCardDebitGridRightMouse
                 AddHandler DGV_CB().CellMouseUp, AddressOf EndEditOnCheckColumns
                 AddHandler DGV_CB().LostFocus, AddressOf OnSelectionRefreshed
-                AddHandler ToolStripMenuItem1.Click, AddressOf OnCardDebitModifyMenuClicked
-                AddHandler ToolStripMenuItem6.Click, AddressOf OnCardDebitAddMenuClicked
-                AddHandler ToolStripMenuItem7.Click, AddressOf OnCardDebitDeleteMenuClicked
-                AddHandler ToolStripMenuItem2.Click, AddressOf OnMoveToTopMenuClicked
-                AddHandler ToolStripMenuItem3.Click, AddressOf OnMoveUpMenuClicked
-                AddHandler ToolStripMenuItem4.Click, AddressOf OnMoveDownMenuClicked
-                AddHandler ToolStripMenuItem5.Click, AddressOf OnMoveToBottomMenuClicked
+                AddHandler TSMI_CBModify.Click, AddressOf OnCardDebitModifyMenuClicked
+                AddHandler TSMI_CBAdd.Click, AddressOf OnCardDebitAddMenuClicked
+                AddHandler TSMI_CBDelete.Click, AddressOf OnCardDebitDeleteMenuClicked
+                AddHandler TSMI_CBFirst.Click, AddressOf OnMoveToTopMenuClicked
+                AddHandler TSMI_CBUp.Click, AddressOf OnMoveUpMenuClicked
+                AddHandler TSMI_CBDown.Click, AddressOf OnMoveDownMenuClicked
+                AddHandler TSMI_CBLast.Click, AddressOf OnMoveToBottomMenuClicked
                 ' Closed is raised however the context menu closes, including when the user
                 ' dismisses it without choosing an item.
-                AddHandler ContextMenuStrip1.Closed, AddressOf ProcessEventsOnDropDownClosed
-                AddHandler ToolStripButton53().Click, AddressOf OnCheckBookEditClicked
-                AddHandler ToolStripButton52().Click, AddressOf OnCheckBookAddClicked
+                AddHandler ContextMenu_CB.Closed, AddressOf ProcessEventsOnDropDownClosed
+                AddHandler Btn_ChequeModify().Click, AddressOf OnCheckBookEditClicked
+                AddHandler Btn_ChequeAdd().Click, AddressOf OnCheckBookAddClicked
                 AddHandler DGV_CheckBook().CellDoubleClick, AddressOf HandleCheckBookCellClick
                 ' CellValueChanged is raised only after an edit is committed. For a check box cell
                 ' that usually means after the edit ends, not on each click.
@@ -131,15 +131,15 @@ Partial Public Class SelectAccountForm
                 AddHandler DGV_CheckBook().MouseDown, AddressOf OnCheckBookGridRightMouse
                 AddHandler DGV_CheckBook().CellMouseUp, AddressOf EndEditOnCheckBookColumn
                 AddHandler DGV_CheckBook().LostFocus, AddressOf OnCheckBookSelectionRefreshed
-                AddHandler ToolStripMenuItem56().Click, AddressOf OnCheckBookEditMenuClicked
-                AddHandler ToolStripMenuItem58().Click, AddressOf OnCheckBookAddMenuClicked
-                AddHandler ToolStripMenuItem59().Click, AddressOf OnCheckBookDeleteMenuClicked
-                AddHandler ContextMenuStrip55().Closed, AddressOf ProcessCheckBookEventsOnDropDownClosed
+                AddHandler TSMI_ChequeModify().Click, AddressOf OnCheckBookEditMenuClicked
+                AddHandler TSMI_ChequeAdd().Click, AddressOf OnCheckBookAddMenuClicked
+                AddHandler TSMI_ChequeDelete().Click, AddressOf OnCheckBookDeleteMenuClicked
+                AddHandler ContextMenu_Cheque().Closed, AddressOf ProcessCheckBookEventsOnDropDownClosed
                 ' The account tree handles both AfterSelect and Enter. Entering the tree runs
                 ' OnTreeSelectionChanged even when the selected node stays the same.
                 AddHandler TV_Account.Enter, AddressOf OnTreeSelectionChanged
-                AddHandler ToolStripButton33().Click, AddressOf OnAddHolderClicked
-                AddHandler ToolStripButton34().Click, AddressOf OnRemoveHolderClicked
+                AddHandler Btn_HolderAssociate().Click, AddressOf OnAddHolderClicked
+                AddHandler Btn_HolderDelete().Click, AddressOf OnRemoveHolderClicked
                 AddHandler TV_Holder().AfterSelect, AddressOf OnHolderNodeSelected
                 AddHandler TV_Holder().NodeMouseClick, AddressOf OnTreeNodeMouseClick
                 AddHandler CheckBox12().CheckedChanged, AddressOf OnOptionCheckedChanged
