@@ -111,7 +111,7 @@ Partial Public Class SelectAccountForm
                 Me.TB_Account.Select()
 
                 ' Set treeview
-                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
+                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
 
                 ' Affiche le menu et interdit le reste
                 Me.TopMost = True
@@ -362,9 +362,9 @@ Partial Public Class SelectAccountForm
                     ' The start page is chosen by tree node key, which is the tab page's name. If
                     ' no node has that key, no node gets selected.
                     If bSelectTabKind Then
-                        Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage16.Name)
+                        Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Doc.Name)
                     Else
-                        Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
+                        Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                     End If
 
                     ' Affiche le menu et interdit le reste

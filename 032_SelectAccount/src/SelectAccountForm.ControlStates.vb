@@ -353,8 +353,8 @@ Partial Public Class SelectAccountForm
                     Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    TabControl2.SelectTab(TabPage2)
-                    TabControl2.Visible = True
+                    TC_Kind.SelectTab(TP_Current)
+                    TC_Kind.Visible = True
 
                     DGV_CB.Enabled = True
                     Tool_CB.Enabled = True
@@ -370,8 +370,8 @@ Partial Public Class SelectAccountForm
                     Label3.Visible = True
                     ComboBox1.Visible = True
 
-                    TabControl2.SelectTab(TabPage3)
-                    TabControl2.Visible = True
+                    TC_Kind.SelectTab(TP_Security)
+                    TC_Kind.Visible = True
 
                     DGV_CB.Enabled = False
                     Tool_CB.Enabled = False
@@ -387,8 +387,8 @@ Partial Public Class SelectAccountForm
                     Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    TabControl2.SelectTab(TabPage4)
-                    TabControl2.Visible = True
+                    TC_Kind.SelectTab(TP_Paid)
+                    TC_Kind.Visible = True
 
                     If RadioButton1.Checked = True Then
 
@@ -421,8 +421,8 @@ Partial Public Class SelectAccountForm
                     Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    TabControl2.SelectTab(TabPage2)
-                    TabControl2.Visible = True
+                    TC_Kind.SelectTab(TP_Current)
+                    TC_Kind.Visible = True
 
                     DGV_CB.Enabled = True
                     Tool_CB.Enabled = True
@@ -438,8 +438,8 @@ Partial Public Class SelectAccountForm
                     Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    TabControl2.SelectTab(TabPage4)
-                    TabControl2.Visible = True
+                    TC_Kind.SelectTab(TP_Paid)
+                    TC_Kind.Visible = True
 
                     If RadioButton1.Checked = True Then
 
@@ -472,8 +472,8 @@ Partial Public Class SelectAccountForm
                     Label3.Visible = True
                     ComboBox1.Visible = True
 
-                    TabControl2.SelectTab(TabPage3)
-                    TabControl2.Visible = True
+                    TC_Kind.SelectTab(TP_Security)
+                    TC_Kind.Visible = True
 
                     DGV_CB.Enabled = False
                     Tool_CB.Enabled = False
@@ -489,7 +489,7 @@ Partial Public Class SelectAccountForm
                     Label3.Visible = False
                     ComboBox1.Visible = False
 
-                    TabControl2.Visible = False
+                    TC_Kind.Visible = False
 
                     DGV_CB.Enabled = False
                     Tool_CB.Enabled = False
@@ -518,7 +518,7 @@ Partial Public Class SelectAccountForm
                 ' _isLocked is raised only around SelectTab, so that OnTabSelectionChanged does
                 ' not write the radio buttons back while this handler is the one moving the tab.
                 _isLocked = True
-                TabControl3.SelectTab(TabPage5)
+                TC_KindPaid.SelectTab(TP_ToTerm)
                 _isLocked = False
 
                 ' Only DGV_CB and Tool_CB follow the options; DGV_CheckBook and
@@ -545,7 +545,7 @@ Partial Public Class SelectAccountForm
             If RadioButton2.Checked = True Then
 
                 _isLocked = True
-                TabControl3.SelectTab(TabPage6)
+                TC_KindPaid.SelectTab(TP_ByPeriod)
                 _isLocked = False
 
                 DGV_CB.Enabled = True
@@ -569,7 +569,7 @@ Partial Public Class SelectAccountForm
             ' nothing.
             If _isLocked = False Then
 
-                Select Case TabControl3.SelectedIndex
+                Select Case TC_KindPaid.SelectedIndex
                     Case 0
                         RadioButton1.Checked = True
 

@@ -24,25 +24,25 @@ Partial Class SelectAccountForm
         Me.TSMI_CBAdd = New System.Windows.Forms.ToolStripMenuItem
         Me.TSMI_CBDelete = New System.Windows.Forms.ToolStripMenuItem
         Me.HelpProvider1 = New System.Windows.Forms.HelpProvider
-        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.TP_Kind = New System.Windows.Forms.TabPage
         Me.Button67 = New System.Windows.Forms.Button
         Me.Label45 = New System.Windows.Forms.Label
         Me.Button46 = New System.Windows.Forms.Button
         Me.Button47 = New System.Windows.Forms.Button
         Me.Button48 = New System.Windows.Forms.Button
         Me.CB_Classification = New System.Windows.Forms.ComboBox
-        Me.TabControl2 = New System.Windows.Forms.TabControl
-        Me.TabPage2 = New System.Windows.Forms.TabPage
+        Me.TC_Kind = New System.Windows.Forms.TabControl
+        Me.TP_Current = New System.Windows.Forms.TabPage
         Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
         Me.Label1 = New System.Windows.Forms.Label
         Me.NumericUpDown1 = New System.Windows.Forms.NumericUpDown
         Me.Label2 = New System.Windows.Forms.Label
-        Me.TabPage3 = New System.Windows.Forms.TabPage
+        Me.TP_Security = New System.Windows.Forms.TabPage
         Me.Label3 = New System.Windows.Forms.Label
         Me.ComboBox1 = New System.Windows.Forms.ComboBox
-        Me.TabPage4 = New System.Windows.Forms.TabPage
-        Me.TabControl3 = New System.Windows.Forms.TabControl
-        Me.TabPage5 = New System.Windows.Forms.TabPage
+        Me.TP_Paid = New System.Windows.Forms.TabPage
+        Me.TC_KindPaid = New System.Windows.Forms.TabControl
+        Me.TP_ToTerm = New System.Windows.Forms.TabPage
         Me.NumericUpDown2 = New System.Windows.Forms.NumericUpDown
         Me.Label4 = New System.Windows.Forms.Label
         Me.NumericUpDown3 = New System.Windows.Forms.NumericUpDown
@@ -52,12 +52,12 @@ Partial Class SelectAccountForm
         Me.Label6 = New System.Windows.Forms.Label
         Me.NumericUpDown4 = New System.Windows.Forms.NumericUpDown
         Me.Label7 = New System.Windows.Forms.Label
-        Me.TabPage6 = New System.Windows.Forms.TabPage
+        Me.TP_ByPeriod = New System.Windows.Forms.TabPage
         Me.DateTimePicker3 = New System.Windows.Forms.DateTimePicker
         Me.Label8 = New System.Windows.Forms.Label
         Me.NumericUpDown5 = New System.Windows.Forms.NumericUpDown
         Me.Label9 = New System.Windows.Forms.Label
-        Me.Panel74 = New System.Windows.Forms.Panel
+        Me.Panel1 = New System.Windows.Forms.Panel
         Me.Tool_Rate = New System.Windows.Forms.ToolStrip
         Me.Btn_RateAdd = New System.Windows.Forms.ToolStripButton
         Me.Btn_RateDelete = New System.Windows.Forms.ToolStripButton
@@ -78,7 +78,7 @@ Partial Class SelectAccountForm
         Me.CB_Currency = New System.Windows.Forms.ComboBox
         Me.GetLabel13 = New System.Windows.Forms.Label
         Me.GetLabel14 = New System.Windows.Forms.Label
-        Me.TabPage7 = New System.Windows.Forms.TabPage
+        Me.TP_Property = New System.Windows.Forms.TabPage
         Me.CB_Notification = New System.Windows.Forms.CheckBox
         Me.TextBox2 = New System.Windows.Forms.TextBox
         Me.Label15 = New System.Windows.Forms.Label
@@ -103,7 +103,7 @@ Partial Class SelectAccountForm
         Me.NUD_Alert3 = New System.Windows.Forms.NumericUpDown
         Me.Label04 = New System.Windows.Forms.Label
         Me.PictureBox05 = New System.Windows.Forms.PictureBox
-        Me.TabPage06 = New System.Windows.Forms.TabPage
+        Me.TP_Transaction = New System.Windows.Forms.TabPage
         Me.CheckBox44 = New System.Windows.Forms.CheckBox
         Me.Label07 = New System.Windows.Forms.Label
         Me.ComboBox08 = New System.Windows.Forms.ComboBox
@@ -114,26 +114,26 @@ Partial Class SelectAccountForm
         Me.Label13 = New System.Windows.Forms.Label
         Me.Label14 = New System.Windows.Forms.Label
         Me.NumericUpDown15 = New System.Windows.Forms.NumericUpDown
-        Me.TabPage16 = New System.Windows.Forms.TabPage
+        Me.TP_Doc = New System.Windows.Forms.TabPage
         Me.Label17 = New System.Windows.Forms.Label
         Me.Label18 = New System.Windows.Forms.Label
         Me.TextBox19 = New System.Windows.Forms.TextBox
         Me.Label20 = New System.Windows.Forms.Label
         Me.Button21 = New System.Windows.Forms.Button
         Me.Label22 = New System.Windows.Forms.Label
-        Me.TabPage23 = New System.Windows.Forms.TabPage
+        Me.TP_CB = New System.Windows.Forms.TabPage
         Me.DGV_CB = New System.Windows.Forms.DataGridView
         Me.Tool_CB = New System.Windows.Forms.ToolStrip
         Me.Btn_CBAdd = New System.Windows.Forms.ToolStripButton
         Me.Btn_CBModify = New System.Windows.Forms.ToolStripButton
         Me.Btn_CBDown = New System.Windows.Forms.ToolStripButton
         Me.Btn_CBUp = New System.Windows.Forms.ToolStripButton
-        Me.TabPage30 = New System.Windows.Forms.TabPage
+        Me.TP_Holder = New System.Windows.Forms.TabPage
         Me.Tool_Holder = New System.Windows.Forms.ToolStrip
         Me.TSL_Associate = New System.Windows.Forms.ToolStripLabel
         Me.Btn_HolderAssociate = New System.Windows.Forms.ToolStripButton
         Me.Btn_HolderDelete = New System.Windows.Forms.ToolStripButton
-        Me.TabPage35 = New System.Windows.Forms.TabPage
+        Me.TP_Advanced = New System.Windows.Forms.TabPage
         Me.TextBox71 = New System.Windows.Forms.TextBox
         Me.Label72 = New System.Windows.Forms.Label
         Me.Label73 = New System.Windows.Forms.Label
@@ -142,7 +142,7 @@ Partial Class SelectAccountForm
         Me.Label38 = New System.Windows.Forms.Label
         Me.Label39 = New System.Windows.Forms.Label
         Me.NUD_NbDecimalMax = New System.Windows.Forms.NumericUpDown
-        Me.TabPage50 = New System.Windows.Forms.TabPage
+        Me.TP_Cheque = New System.Windows.Forms.TabPage
         Me.DGV_CheckBook = New System.Windows.Forms.DataGridView
         Me.DataGridViewCheckBoxColumn60 = New System.Windows.Forms.DataGridViewCheckBoxColumn
         Me.ContextMenu_Cheque = New System.Windows.Forms.ContextMenuStrip(Me._components)
@@ -155,7 +155,7 @@ Partial Class SelectAccountForm
         Me.Btn_ChequeModify = New System.Windows.Forms.ToolStripButton
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer
-        Me.TabControl1 = New System.Windows.Forms.TabControl
+        Me.TC_Account = New System.Windows.Forms.TabControl
         Me.Button41 = New System.Windows.Forms.Button
         Me.Button42 = New System.Windows.Forms.Button
         Me.DataGridViewTextBoxColumn68 = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -178,24 +178,24 @@ Partial Class SelectAccountForm
         Me.DgvCbFDdColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DgvCbIdCbColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.ContextMenu_CB.SuspendLayout()
-        Me.TabPage1.SuspendLayout()
-        Me.TabControl2.SuspendLayout()
-        Me.TabPage2.SuspendLayout()
+        Me.TP_Kind.SuspendLayout()
+        Me.TC_Kind.SuspendLayout()
+        Me.TP_Current.SuspendLayout()
         CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabPage3.SuspendLayout()
-        Me.TabPage4.SuspendLayout()
-        Me.TabControl3.SuspendLayout()
-        Me.TabPage5.SuspendLayout()
+        Me.TP_Security.SuspendLayout()
+        Me.TP_Paid.SuspendLayout()
+        Me.TC_KindPaid.SuspendLayout()
+        Me.TP_ToTerm.SuspendLayout()
         CType(Me.NumericUpDown2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumericUpDown3, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumericUpDown4, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabPage6.SuspendLayout()
+        Me.TP_ByPeriod.SuspendLayout()
         CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.Panel74.SuspendLayout()
+        Me.Panel1.SuspendLayout()
         Me.Tool_Rate.SuspendLayout()
         CType(Me.DGV_Rate, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
-        Me.TabPage7.SuspendLayout()
+        Me.TP_Property.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
         CType(Me.NUD_Alert2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -204,18 +204,18 @@ Partial Class SelectAccountForm
         CType(Me.NUD_Alert1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox05, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabPage06.SuspendLayout()
+        Me.TP_Transaction.SuspendLayout()
         CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabPage16.SuspendLayout()
-        Me.TabPage23.SuspendLayout()
+        Me.TP_Doc.SuspendLayout()
+        Me.TP_CB.SuspendLayout()
         CType(Me.DGV_CB, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Tool_CB.SuspendLayout()
-        Me.TabPage30.SuspendLayout()
+        Me.TP_Holder.SuspendLayout()
         Me.Tool_Holder.SuspendLayout()
-        Me.TabPage35.SuspendLayout()
+        Me.TP_Advanced.SuspendLayout()
         CType(Me.NUD_NbDecimalDisplay, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NUD_NbDecimalMax, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabPage50.SuspendLayout()
+        Me.TP_Cheque.SuspendLayout()
         CType(Me.DGV_CheckBook, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ContextMenu_Cheque.SuspendLayout()
         Me.Tool_Cheque.SuspendLayout()
@@ -227,7 +227,7 @@ Partial Class SelectAccountForm
         Me.SplitContainer2.Panel1.SuspendLayout()
         Me.SplitContainer2.Panel2.SuspendLayout()
         Me.SplitContainer2.SuspendLayout()
-        Me.TabControl1.SuspendLayout()
+        Me.TC_Account.SuspendLayout()
         Me.SuspendLayout()
         '
         'ContextMenu_CB
@@ -292,33 +292,33 @@ Partial Class SelectAccountForm
         '
         Me.HelpProvider1.HelpNamespace = String.Empty
         '
-        'TabPage1
+        'TP_Kind
         '
-        Me.TabPage1.Controls.Add(Me.Button67)
-        Me.TabPage1.Controls.Add(Me.Label45)
-        Me.TabPage1.Controls.Add(Me.Button46)
-        Me.TabPage1.Controls.Add(Me.Button47)
-        Me.TabPage1.Controls.Add(Me.Button48)
-        Me.TabPage1.Controls.Add(Me.CB_Classification)
-        Me.TabPage1.Controls.Add(Me.TabControl2)
-        Me.TabPage1.Controls.Add(Me.Button3)
-        Me.TabPage1.Controls.Add(Me.Label12)
-        Me.TabPage1.Controls.Add(Me.CheckBox1)
-        Me.TabPage1.Controls.Add(Me.TB_Account)
-        Me.TabPage1.Controls.Add(Me.ComboBox4)
-        Me.TabPage1.Controls.Add(Me.CB_Currency)
-        Me.TabPage1.Controls.Add(Me.GetLabel13)
-        Me.TabPage1.Controls.Add(Me.GetLabel14)
-        Me.HelpProvider1.SetHelpKeyword(Me.TabPage1, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
-        Me.HelpProvider1.SetHelpNavigator(Me.TabPage1, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage1.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage1.Name = "TabPage1"
-        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider1.SetShowHelp(Me.TabPage1, True)
-        Me.TabPage1.Size = New System.Drawing.Size(501, 388)
-        Me.TabPage1.TabIndex = 0
-        Me.TabPage1.Text = "Recherche"
-        Me.TabPage1.UseVisualStyleBackColor = True
+        Me.TP_Kind.Controls.Add(Me.Button67)
+        Me.TP_Kind.Controls.Add(Me.Label45)
+        Me.TP_Kind.Controls.Add(Me.Button46)
+        Me.TP_Kind.Controls.Add(Me.Button47)
+        Me.TP_Kind.Controls.Add(Me.Button48)
+        Me.TP_Kind.Controls.Add(Me.CB_Classification)
+        Me.TP_Kind.Controls.Add(Me.TC_Kind)
+        Me.TP_Kind.Controls.Add(Me.Button3)
+        Me.TP_Kind.Controls.Add(Me.Label12)
+        Me.TP_Kind.Controls.Add(Me.CheckBox1)
+        Me.TP_Kind.Controls.Add(Me.TB_Account)
+        Me.TP_Kind.Controls.Add(Me.ComboBox4)
+        Me.TP_Kind.Controls.Add(Me.CB_Currency)
+        Me.TP_Kind.Controls.Add(Me.GetLabel13)
+        Me.TP_Kind.Controls.Add(Me.GetLabel14)
+        Me.HelpProvider1.SetHelpKeyword(Me.TP_Kind, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
+        Me.HelpProvider1.SetHelpNavigator(Me.TP_Kind, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Kind.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Kind.Name = "TabPage1"
+        Me.TP_Kind.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TP_Kind, True)
+        Me.TP_Kind.Size = New System.Drawing.Size(501, 388)
+        Me.TP_Kind.TabIndex = 0
+        Me.TP_Kind.Text = "Recherche"
+        Me.TP_Kind.UseVisualStyleBackColor = True
         '
         'Button67
         '
@@ -382,38 +382,38 @@ Partial Class SelectAccountForm
         Me.CB_Classification.Size = New System.Drawing.Size(187, 21)
         Me.CB_Classification.TabIndex = 7
         '
-        'TabControl2
+        'TC_Kind
         '
-        Me.TabControl2.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.TC_Kind.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TabControl2.Appearance = System.Windows.Forms.TabAppearance.Buttons
-        Me.TabControl2.Controls.Add(Me.TabPage2)
-        Me.TabControl2.Controls.Add(Me.TabPage3)
-        Me.TabControl2.Controls.Add(Me.TabPage4)
-        Me.TabControl2.ItemSize = New System.Drawing.Size(0, 1)
-        Me.TabControl2.Location = New System.Drawing.Point(0, 117)
-        Me.TabControl2.Margin = New System.Windows.Forms.Padding(0)
-        Me.TabControl2.Multiline = True
-        Me.TabControl2.Name = "TabControl1"
-        Me.TabControl2.SelectedIndex = 0
-        Me.TabControl2.Size = New System.Drawing.Size(501, 241)
-        Me.TabControl2.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
-        Me.TabControl2.TabIndex = 15
-        Me.TabControl2.TabStop = False
+        Me.TC_Kind.Appearance = System.Windows.Forms.TabAppearance.Buttons
+        Me.TC_Kind.Controls.Add(Me.TP_Current)
+        Me.TC_Kind.Controls.Add(Me.TP_Security)
+        Me.TC_Kind.Controls.Add(Me.TP_Paid)
+        Me.TC_Kind.ItemSize = New System.Drawing.Size(0, 1)
+        Me.TC_Kind.Location = New System.Drawing.Point(0, 117)
+        Me.TC_Kind.Margin = New System.Windows.Forms.Padding(0)
+        Me.TC_Kind.Multiline = True
+        Me.TC_Kind.Name = "TabControl1"
+        Me.TC_Kind.SelectedIndex = 0
+        Me.TC_Kind.Size = New System.Drawing.Size(501, 241)
+        Me.TC_Kind.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TC_Kind.TabIndex = 15
+        Me.TC_Kind.TabStop = False
         '
-        'TabPage2
+        'TP_Current
         '
-        Me.TabPage2.Controls.Add(Me.DateTimePicker1)
-        Me.TabPage2.Controls.Add(Me.Label1)
-        Me.TabPage2.Controls.Add(Me.NumericUpDown1)
-        Me.TabPage2.Controls.Add(Me.Label2)
-        Me.TabPage2.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage2.Name = "TabPage_SearchByName"
-        Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage2.Size = New System.Drawing.Size(493, 232)
-        Me.TabPage2.TabIndex = 0
-        Me.TabPage2.UseVisualStyleBackColor = True
+        Me.TP_Current.Controls.Add(Me.DateTimePicker1)
+        Me.TP_Current.Controls.Add(Me.Label1)
+        Me.TP_Current.Controls.Add(Me.NumericUpDown1)
+        Me.TP_Current.Controls.Add(Me.Label2)
+        Me.TP_Current.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Current.Name = "TabPage_SearchByName"
+        Me.TP_Current.Padding = New System.Windows.Forms.Padding(3)
+        Me.TP_Current.Size = New System.Drawing.Size(493, 232)
+        Me.TP_Current.TabIndex = 0
+        Me.TP_Current.UseVisualStyleBackColor = True
         '
         'DateTimePicker1
         '
@@ -459,16 +459,16 @@ Partial Class SelectAccountForm
         Me.Label2.Text = "Et le "
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TabPage3
+        'TP_Security
         '
-        Me.TabPage3.Controls.Add(Me.Label3)
-        Me.TabPage3.Controls.Add(Me.ComboBox1)
-        Me.TabPage3.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage3.Name = "TabPage_SearchByLevel"
-        Me.TabPage3.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage3.Size = New System.Drawing.Size(493, 232)
-        Me.TabPage3.TabIndex = 2
-        Me.TabPage3.UseVisualStyleBackColor = True
+        Me.TP_Security.Controls.Add(Me.Label3)
+        Me.TP_Security.Controls.Add(Me.ComboBox1)
+        Me.TP_Security.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Security.Name = "TabPage_SearchByLevel"
+        Me.TP_Security.Padding = New System.Windows.Forms.Padding(3)
+        Me.TP_Security.Size = New System.Drawing.Size(493, 232)
+        Me.TP_Security.TabIndex = 2
+        Me.TP_Security.UseVisualStyleBackColor = True
         '
         'Label3
         '
@@ -494,53 +494,53 @@ Partial Class SelectAccountForm
         Me.ComboBox1.Size = New System.Drawing.Size(275, 21)
         Me.ComboBox1.TabIndex = 9
         '
-        'TabPage4
+        'TP_Paid
         '
-        Me.TabPage4.Controls.Add(Me.TabControl3)
-        Me.TabPage4.Controls.Add(Me.GroupBox1)
-        Me.TabPage4.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage4.Name = "TabPage_SearchByNumber"
-        Me.TabPage4.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
-        Me.TabPage4.Size = New System.Drawing.Size(493, 232)
-        Me.TabPage4.TabIndex = 1
-        Me.TabPage4.UseVisualStyleBackColor = True
+        Me.TP_Paid.Controls.Add(Me.TC_KindPaid)
+        Me.TP_Paid.Controls.Add(Me.GroupBox1)
+        Me.TP_Paid.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Paid.Name = "TabPage_SearchByNumber"
+        Me.TP_Paid.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
+        Me.TP_Paid.Size = New System.Drawing.Size(493, 232)
+        Me.TP_Paid.TabIndex = 1
+        Me.TP_Paid.UseVisualStyleBackColor = True
         '
-        'TabControl3
+        'TC_KindPaid
         '
-        Me.TabControl3.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.TC_KindPaid.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TabControl3.Appearance = System.Windows.Forms.TabAppearance.Buttons
-        Me.TabControl3.Controls.Add(Me.TabPage5)
-        Me.TabControl3.Controls.Add(Me.TabPage6)
-        Me.TabControl3.ItemSize = New System.Drawing.Size(0, 1)
-        Me.TabControl3.Location = New System.Drawing.Point(2, 73)
-        Me.TabControl3.Margin = New System.Windows.Forms.Padding(0)
-        Me.TabControl3.Multiline = True
-        Me.TabControl3.Name = "TabControl3"
-        Me.TabControl3.SelectedIndex = 0
-        Me.TabControl3.Size = New System.Drawing.Size(491, 163)
-        Me.TabControl3.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
-        Me.TabControl3.TabIndex = 24
-        Me.TabControl3.TabStop = False
+        Me.TC_KindPaid.Appearance = System.Windows.Forms.TabAppearance.Buttons
+        Me.TC_KindPaid.Controls.Add(Me.TP_ToTerm)
+        Me.TC_KindPaid.Controls.Add(Me.TP_ByPeriod)
+        Me.TC_KindPaid.ItemSize = New System.Drawing.Size(0, 1)
+        Me.TC_KindPaid.Location = New System.Drawing.Point(2, 73)
+        Me.TC_KindPaid.Margin = New System.Windows.Forms.Padding(0)
+        Me.TC_KindPaid.Multiline = True
+        Me.TC_KindPaid.Name = "TabControl3"
+        Me.TC_KindPaid.SelectedIndex = 0
+        Me.TC_KindPaid.Size = New System.Drawing.Size(491, 163)
+        Me.TC_KindPaid.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TC_KindPaid.TabIndex = 24
+        Me.TC_KindPaid.TabStop = False
         '
-        'TabPage5
+        'TP_ToTerm
         '
-        Me.TabPage5.Controls.Add(Me.NumericUpDown2)
-        Me.TabPage5.Controls.Add(Me.Label4)
-        Me.TabPage5.Controls.Add(Me.NumericUpDown3)
-        Me.TabPage5.Controls.Add(Me.Button1)
-        Me.TabPage5.Controls.Add(Me.Label5)
-        Me.TabPage5.Controls.Add(Me.DateTimePicker2)
-        Me.TabPage5.Controls.Add(Me.Label6)
-        Me.TabPage5.Controls.Add(Me.NumericUpDown4)
-        Me.TabPage5.Controls.Add(Me.Label7)
-        Me.TabPage5.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage5.Name = "TabPage5"
-        Me.TabPage5.Padding = New System.Windows.Forms.Padding(3)
-        Me.TabPage5.Size = New System.Drawing.Size(483, 154)
-        Me.TabPage5.TabIndex = 0
-        Me.TabPage5.UseVisualStyleBackColor = True
+        Me.TP_ToTerm.Controls.Add(Me.NumericUpDown2)
+        Me.TP_ToTerm.Controls.Add(Me.Label4)
+        Me.TP_ToTerm.Controls.Add(Me.NumericUpDown3)
+        Me.TP_ToTerm.Controls.Add(Me.Button1)
+        Me.TP_ToTerm.Controls.Add(Me.Label5)
+        Me.TP_ToTerm.Controls.Add(Me.DateTimePicker2)
+        Me.TP_ToTerm.Controls.Add(Me.Label6)
+        Me.TP_ToTerm.Controls.Add(Me.NumericUpDown4)
+        Me.TP_ToTerm.Controls.Add(Me.Label7)
+        Me.TP_ToTerm.Location = New System.Drawing.Point(4, 5)
+        Me.TP_ToTerm.Name = "TabPage5"
+        Me.TP_ToTerm.Padding = New System.Windows.Forms.Padding(3)
+        Me.TP_ToTerm.Size = New System.Drawing.Size(483, 154)
+        Me.TP_ToTerm.TabIndex = 0
+        Me.TP_ToTerm.UseVisualStyleBackColor = True
         '
         'NumericUpDown2
         '
@@ -639,25 +639,25 @@ Partial Class SelectAccountForm
         Me.Label7.Text = "Et le "
         Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TabPage6
+        'TP_ByPeriod
         '
-        Me.TabPage6.Controls.Add(Me.DateTimePicker3)
-        Me.TabPage6.Controls.Add(Me.Label8)
-        Me.TabPage6.Controls.Add(Me.NumericUpDown5)
-        Me.TabPage6.Controls.Add(Me.Label9)
-        Me.TabPage6.Controls.Add(Me.Panel74)
-        Me.TabPage6.Controls.Add(Me.DGV_Rate)
-        Me.TabPage6.Controls.Add(Me.Button2)
-        Me.TabPage6.Controls.Add(Me.CB_Kind)
-        Me.TabPage6.Controls.Add(Me.GetLabel10)
-        Me.TabPage6.Controls.Add(Me.ComboBox3)
-        Me.TabPage6.Controls.Add(Me.Label11)
-        Me.TabPage6.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage6.Name = "TabPage6"
-        Me.TabPage6.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
-        Me.TabPage6.Size = New System.Drawing.Size(483, 154)
-        Me.TabPage6.TabIndex = 1
-        Me.TabPage6.UseVisualStyleBackColor = True
+        Me.TP_ByPeriod.Controls.Add(Me.DateTimePicker3)
+        Me.TP_ByPeriod.Controls.Add(Me.Label8)
+        Me.TP_ByPeriod.Controls.Add(Me.NumericUpDown5)
+        Me.TP_ByPeriod.Controls.Add(Me.Label9)
+        Me.TP_ByPeriod.Controls.Add(Me.Panel1)
+        Me.TP_ByPeriod.Controls.Add(Me.DGV_Rate)
+        Me.TP_ByPeriod.Controls.Add(Me.Button2)
+        Me.TP_ByPeriod.Controls.Add(Me.CB_Kind)
+        Me.TP_ByPeriod.Controls.Add(Me.GetLabel10)
+        Me.TP_ByPeriod.Controls.Add(Me.ComboBox3)
+        Me.TP_ByPeriod.Controls.Add(Me.Label11)
+        Me.TP_ByPeriod.Location = New System.Drawing.Point(4, 5)
+        Me.TP_ByPeriod.Name = "TabPage6"
+        Me.TP_ByPeriod.Padding = New System.Windows.Forms.Padding(0, 0, 0, 6)
+        Me.TP_ByPeriod.Size = New System.Drawing.Size(483, 154)
+        Me.TP_ByPeriod.TabIndex = 1
+        Me.TP_ByPeriod.UseVisualStyleBackColor = True
         '
         'DateTimePicker3
         '
@@ -698,15 +698,15 @@ Partial Class SelectAccountForm
         Me.Label9.Text = "Et le "
         Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Panel74
+        'Panel1
         '
-        Me.Panel74.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.Panel1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Panel74.Controls.Add(Me.Tool_Rate)
-        Me.Panel74.Location = New System.Drawing.Point(225, 4)
-        Me.Panel74.Name = "Panel74"
-        Me.Panel74.Size = New System.Drawing.Size(255, 25)
-        Me.Panel74.TabIndex = 30
+        Me.Panel1.Controls.Add(Me.Tool_Rate)
+        Me.Panel1.Location = New System.Drawing.Point(225, 4)
+        Me.Panel1.Name = "Panel74"
+        Me.Panel1.Size = New System.Drawing.Size(255, 25)
+        Me.Panel1.TabIndex = 30
         '
         'Tool_Rate
         '
@@ -941,29 +941,29 @@ Partial Class SelectAccountForm
         Me.GetLabel14.Text = "Associer les hiérarchie du compte"
         Me.GetLabel14.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TabPage7
+        'TP_Property
         '
-        Me.TabPage7.Controls.Add(Me.CB_Notification)
-        Me.TabPage7.Controls.Add(Me.TextBox2)
-        Me.TabPage7.Controls.Add(Me.Label15)
-        Me.TabPage7.Controls.Add(Me.Label16)
-        Me.TabPage7.Controls.Add(Me.TextBox3)
-        Me.TabPage7.Controls.Add(Me.GetLabel17)
-        Me.TabPage7.Controls.Add(Me.MaskedTextBox1)
-        Me.TabPage7.Controls.Add(Me.GetLabel18)
-        Me.TabPage7.Controls.Add(Me.TextBox4)
-        Me.TabPage7.Controls.Add(Me.Label19)
-        Me.TabPage7.Controls.Add(Me.TableLayoutPanel1)
-        Me.HelpProvider1.SetHelpKeyword(Me.TabPage7, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
-        Me.HelpProvider1.SetHelpNavigator(Me.TabPage7, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage7.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage7.Name = "Recherche"
-        Me.TabPage7.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider1.SetShowHelp(Me.TabPage7, True)
-        Me.TabPage7.Size = New System.Drawing.Size(501, 388)
-        Me.TabPage7.TabIndex = 1
-        Me.TabPage7.Text = "Informations"
-        Me.TabPage7.UseVisualStyleBackColor = True
+        Me.TP_Property.Controls.Add(Me.CB_Notification)
+        Me.TP_Property.Controls.Add(Me.TextBox2)
+        Me.TP_Property.Controls.Add(Me.Label15)
+        Me.TP_Property.Controls.Add(Me.Label16)
+        Me.TP_Property.Controls.Add(Me.TextBox3)
+        Me.TP_Property.Controls.Add(Me.GetLabel17)
+        Me.TP_Property.Controls.Add(Me.MaskedTextBox1)
+        Me.TP_Property.Controls.Add(Me.GetLabel18)
+        Me.TP_Property.Controls.Add(Me.TextBox4)
+        Me.TP_Property.Controls.Add(Me.Label19)
+        Me.TP_Property.Controls.Add(Me.TableLayoutPanel1)
+        Me.HelpProvider1.SetHelpKeyword(Me.TP_Property, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
+        Me.HelpProvider1.SetHelpNavigator(Me.TP_Property, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Property.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Property.Name = "Recherche"
+        Me.TP_Property.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TP_Property, True)
+        Me.TP_Property.Size = New System.Drawing.Size(501, 388)
+        Me.TP_Property.TabIndex = 1
+        Me.TP_Property.Text = "Informations"
+        Me.TP_Property.UseVisualStyleBackColor = True
         '
         'CB_Notification
         '
@@ -1271,28 +1271,28 @@ Partial Class SelectAccountForm
         Me.PictureBox05.TabIndex = 19
         Me.PictureBox05.TabStop = False
         '
-        'TabPage06
+        'TP_Transaction
         '
-        Me.TabPage06.Controls.Add(Me.CheckBox44)
-        Me.TabPage06.Controls.Add(Me.Label07)
-        Me.TabPage06.Controls.Add(Me.ComboBox08)
-        Me.TabPage06.Controls.Add(Me.Label09)
-        Me.TabPage06.Controls.Add(Me.Label10)
-        Me.TabPage06.Controls.Add(Me.CheckBox11)
-        Me.TabPage06.Controls.Add(Me.CheckBox12)
-        Me.TabPage06.Controls.Add(Me.Label13)
-        Me.TabPage06.Controls.Add(Me.Label14)
-        Me.TabPage06.Controls.Add(Me.NumericUpDown15)
-        Me.HelpProvider1.SetHelpKeyword(Me.TabPage06, Global.SelectAccount.My.Resources.Ressource_GesFine.R00334)
-        Me.HelpProvider1.SetHelpNavigator(Me.TabPage06, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage06.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage06.Name = "TabPage_History"
-        Me.TabPage06.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider1.SetShowHelp(Me.TabPage06, True)
-        Me.TabPage06.Size = New System.Drawing.Size(501, 388)
-        Me.TabPage06.TabIndex = 4
-        Me.TabPage06.Text = "TabPage_History"
-        Me.TabPage06.UseVisualStyleBackColor = True
+        Me.TP_Transaction.Controls.Add(Me.CheckBox44)
+        Me.TP_Transaction.Controls.Add(Me.Label07)
+        Me.TP_Transaction.Controls.Add(Me.ComboBox08)
+        Me.TP_Transaction.Controls.Add(Me.Label09)
+        Me.TP_Transaction.Controls.Add(Me.Label10)
+        Me.TP_Transaction.Controls.Add(Me.CheckBox11)
+        Me.TP_Transaction.Controls.Add(Me.CheckBox12)
+        Me.TP_Transaction.Controls.Add(Me.Label13)
+        Me.TP_Transaction.Controls.Add(Me.Label14)
+        Me.TP_Transaction.Controls.Add(Me.NumericUpDown15)
+        Me.HelpProvider1.SetHelpKeyword(Me.TP_Transaction, Global.SelectAccount.My.Resources.Ressource_GesFine.R00334)
+        Me.HelpProvider1.SetHelpNavigator(Me.TP_Transaction, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Transaction.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Transaction.Name = "TabPage_History"
+        Me.TP_Transaction.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TP_Transaction, True)
+        Me.TP_Transaction.Size = New System.Drawing.Size(501, 388)
+        Me.TP_Transaction.TabIndex = 4
+        Me.TP_Transaction.Text = "TabPage_History"
+        Me.TP_Transaction.UseVisualStyleBackColor = True
         '
         'CheckBox44
         '
@@ -1416,24 +1416,24 @@ Partial Class SelectAccountForm
         Me.NumericUpDown15.TabIndex = 12
         Me.NumericUpDown15.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'TabPage16
+        'TP_Doc
         '
-        Me.TabPage16.Controls.Add(Me.Label17)
-        Me.TabPage16.Controls.Add(Me.Label18)
-        Me.TabPage16.Controls.Add(Me.TextBox19)
-        Me.TabPage16.Controls.Add(Me.Label20)
-        Me.TabPage16.Controls.Add(Me.Button21)
-        Me.TabPage16.Controls.Add(Me.Label22)
-        Me.HelpProvider1.SetHelpKeyword(Me.TabPage16, Global.SelectAccount.My.Resources.Ressource_GesFine.R00397)
-        Me.HelpProvider1.SetHelpNavigator(Me.TabPage16, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage16.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage16.Name = "TabPage_Limits"
-        Me.TabPage16.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider1.SetShowHelp(Me.TabPage16, True)
-        Me.TabPage16.Size = New System.Drawing.Size(501, 388)
-        Me.TabPage16.TabIndex = 6
-        Me.TabPage16.Text = "TabPage_Limits"
-        Me.TabPage16.UseVisualStyleBackColor = True
+        Me.TP_Doc.Controls.Add(Me.Label17)
+        Me.TP_Doc.Controls.Add(Me.Label18)
+        Me.TP_Doc.Controls.Add(Me.TextBox19)
+        Me.TP_Doc.Controls.Add(Me.Label20)
+        Me.TP_Doc.Controls.Add(Me.Button21)
+        Me.TP_Doc.Controls.Add(Me.Label22)
+        Me.HelpProvider1.SetHelpKeyword(Me.TP_Doc, Global.SelectAccount.My.Resources.Ressource_GesFine.R00397)
+        Me.HelpProvider1.SetHelpNavigator(Me.TP_Doc, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Doc.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Doc.Name = "TabPage_Limits"
+        Me.TP_Doc.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TP_Doc, True)
+        Me.TP_Doc.Size = New System.Drawing.Size(501, 388)
+        Me.TP_Doc.TabIndex = 6
+        Me.TP_Doc.Text = "TabPage_Limits"
+        Me.TP_Doc.UseVisualStyleBackColor = True
         '
         'Label17
         '
@@ -1506,20 +1506,20 @@ Partial Class SelectAccountForm
         Me.Label22.Text = "Balance dans le temps :"
         Me.Label22.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TabPage23
+        'TP_CB
         '
-        Me.TabPage23.Controls.Add(Me.DGV_CB)
-        Me.TabPage23.Controls.Add(Me.Tool_CB)
-        Me.HelpProvider1.SetHelpKeyword(Me.TabPage23, Global.SelectAccount.My.Resources.Ressource_GesFine.R00339)
-        Me.HelpProvider1.SetHelpNavigator(Me.TabPage23, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage23.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage23.Name = "TabPage23"
-        Me.TabPage23.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider1.SetShowHelp(Me.TabPage23, True)
-        Me.TabPage23.Size = New System.Drawing.Size(501, 388)
-        Me.TabPage23.TabIndex = 2
-        Me.TabPage23.Text = "TabPage23"
-        Me.TabPage23.UseVisualStyleBackColor = True
+        Me.TP_CB.Controls.Add(Me.DGV_CB)
+        Me.TP_CB.Controls.Add(Me.Tool_CB)
+        Me.HelpProvider1.SetHelpKeyword(Me.TP_CB, Global.SelectAccount.My.Resources.Ressource_GesFine.R00339)
+        Me.HelpProvider1.SetHelpNavigator(Me.TP_CB, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_CB.Location = New System.Drawing.Point(4, 5)
+        Me.TP_CB.Name = "TabPage23"
+        Me.TP_CB.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TP_CB, True)
+        Me.TP_CB.Size = New System.Drawing.Size(501, 388)
+        Me.TP_CB.TabIndex = 2
+        Me.TP_CB.Text = "TabPage23"
+        Me.TP_CB.UseVisualStyleBackColor = True
         '
         'DGV_CB
         '
@@ -1591,20 +1591,20 @@ Partial Class SelectAccountForm
         Me.Btn_CBUp.Name = "ToolStripButton28"
         Me.Btn_CBUp.Size = New System.Drawing.Size(23, 22)
         '
-        'TabPage30
+        'TP_Holder
         '
-        Me.TabPage30.Controls.Add(Me.TV_Holder)
-        Me.TabPage30.Controls.Add(Me.Tool_Holder)
-        Me.HelpProvider1.SetHelpKeyword(Me.TabPage30, "TabPage30")
-        Me.HelpProvider1.SetHelpNavigator(Me.TabPage30, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage30.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage30.Name = "TabPage30"
-        Me.TabPage30.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider1.SetShowHelp(Me.TabPage30, True)
-        Me.TabPage30.Size = New System.Drawing.Size(501, 388)
-        Me.TabPage30.TabIndex = 3
-        Me.TabPage30.Text = "TabPage30"
-        Me.TabPage30.UseVisualStyleBackColor = True
+        Me.TP_Holder.Controls.Add(Me.TV_Holder)
+        Me.TP_Holder.Controls.Add(Me.Tool_Holder)
+        Me.HelpProvider1.SetHelpKeyword(Me.TP_Holder, "TabPage30")
+        Me.HelpProvider1.SetHelpNavigator(Me.TP_Holder, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Holder.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Holder.Name = "TabPage30"
+        Me.TP_Holder.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TP_Holder, True)
+        Me.TP_Holder.Size = New System.Drawing.Size(501, 388)
+        Me.TP_Holder.TabIndex = 3
+        Me.TP_Holder.Text = "TabPage30"
+        Me.TP_Holder.UseVisualStyleBackColor = True
         '
         'Tool_Holder
         '
@@ -1637,26 +1637,26 @@ Partial Class SelectAccountForm
         Me.Btn_HolderDelete.Name = "ToolStripButton12"
         Me.Btn_HolderDelete.Size = New System.Drawing.Size(23, 22)
         '
-        'TabPage35
+        'TP_Advanced
         '
-        Me.TabPage35.Controls.Add(Me.TextBox71)
-        Me.TabPage35.Controls.Add(Me.Label72)
-        Me.TabPage35.Controls.Add(Me.Label73)
-        Me.TabPage35.Controls.Add(Me.Label36)
-        Me.TabPage35.Controls.Add(Me.NUD_NbDecimalDisplay)
-        Me.TabPage35.Controls.Add(Me.Label38)
-        Me.TabPage35.Controls.Add(Me.Label39)
-        Me.TabPage35.Controls.Add(Me.NUD_NbDecimalMax)
-        Me.HelpProvider1.SetHelpKeyword(Me.TabPage35, "TabPage35")
-        Me.HelpProvider1.SetHelpNavigator(Me.TabPage35, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage35.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage35.Name = "TabPage35"
-        Me.TabPage35.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider1.SetShowHelp(Me.TabPage35, True)
-        Me.TabPage35.Size = New System.Drawing.Size(501, 388)
-        Me.TabPage35.TabIndex = 5
-        Me.TabPage35.Text = "TabPage35"
-        Me.TabPage35.UseVisualStyleBackColor = True
+        Me.TP_Advanced.Controls.Add(Me.TextBox71)
+        Me.TP_Advanced.Controls.Add(Me.Label72)
+        Me.TP_Advanced.Controls.Add(Me.Label73)
+        Me.TP_Advanced.Controls.Add(Me.Label36)
+        Me.TP_Advanced.Controls.Add(Me.NUD_NbDecimalDisplay)
+        Me.TP_Advanced.Controls.Add(Me.Label38)
+        Me.TP_Advanced.Controls.Add(Me.Label39)
+        Me.TP_Advanced.Controls.Add(Me.NUD_NbDecimalMax)
+        Me.HelpProvider1.SetHelpKeyword(Me.TP_Advanced, "TabPage35")
+        Me.HelpProvider1.SetHelpNavigator(Me.TP_Advanced, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Advanced.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Advanced.Name = "TabPage35"
+        Me.TP_Advanced.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TP_Advanced, True)
+        Me.TP_Advanced.Size = New System.Drawing.Size(501, 388)
+        Me.TP_Advanced.TabIndex = 5
+        Me.TP_Advanced.Text = "TabPage35"
+        Me.TP_Advanced.UseVisualStyleBackColor = True
         '
         'TextBox71
         '
@@ -1750,20 +1750,20 @@ Partial Class SelectAccountForm
         Me.NUD_NbDecimalMax.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.NUD_NbDecimalMax.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
-        'TabPage50
+        'TP_Cheque
         '
-        Me.TabPage50.Controls.Add(Me.DGV_CheckBook)
-        Me.TabPage50.Controls.Add(Me.Tool_Cheque)
-        Me.HelpProvider1.SetHelpKeyword(Me.TabPage50, Global.SelectAccount.My.Resources.Ressource_GesFine.R00342)
-        Me.HelpProvider1.SetHelpNavigator(Me.TabPage50, System.Windows.Forms.HelpNavigator.TopicId)
-        Me.TabPage50.Location = New System.Drawing.Point(4, 5)
-        Me.TabPage50.Name = "TabPage_Options"
-        Me.TabPage50.Padding = New System.Windows.Forms.Padding(3)
-        Me.HelpProvider1.SetShowHelp(Me.TabPage50, True)
-        Me.TabPage50.Size = New System.Drawing.Size(501, 388)
-        Me.TabPage50.TabIndex = 7
-        Me.TabPage50.Text = "TabPage_Options"
-        Me.TabPage50.UseVisualStyleBackColor = True
+        Me.TP_Cheque.Controls.Add(Me.DGV_CheckBook)
+        Me.TP_Cheque.Controls.Add(Me.Tool_Cheque)
+        Me.HelpProvider1.SetHelpKeyword(Me.TP_Cheque, Global.SelectAccount.My.Resources.Ressource_GesFine.R00342)
+        Me.HelpProvider1.SetHelpNavigator(Me.TP_Cheque, System.Windows.Forms.HelpNavigator.TopicId)
+        Me.TP_Cheque.Location = New System.Drawing.Point(4, 5)
+        Me.TP_Cheque.Name = "TabPage_Options"
+        Me.TP_Cheque.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpProvider1.SetShowHelp(Me.TP_Cheque, True)
+        Me.TP_Cheque.Size = New System.Drawing.Size(501, 388)
+        Me.TP_Cheque.TabIndex = 7
+        Me.TP_Cheque.Text = "TabPage_Options"
+        Me.TP_Cheque.UseVisualStyleBackColor = True
         '
         'DGV_CheckBook
         '
@@ -1890,33 +1890,33 @@ Partial Class SelectAccountForm
         '
         'SplitContainer2.Panel2
         '
-        Me.SplitContainer2.Panel2.Controls.Add(Me.TabControl1)
+        Me.SplitContainer2.Panel2.Controls.Add(Me.TC_Account)
         Me.SplitContainer2.Size = New System.Drawing.Size(707, 401)
         Me.SplitContainer2.SplitterDistance = 190
         Me.SplitContainer2.TabIndex = 0
         '
-        'TabControl1
+        'TC_Account
         '
-        Me.TabControl1.Appearance = System.Windows.Forms.TabAppearance.Buttons
-        Me.TabControl1.Controls.Add(Me.TabPage1)
-        Me.TabControl1.Controls.Add(Me.TabPage7)
-        Me.TabControl1.Controls.Add(Me.TabPage06)
-        Me.TabControl1.Controls.Add(Me.TabPage16)
-        Me.TabControl1.Controls.Add(Me.TabPage23)
-        Me.TabControl1.Controls.Add(Me.TabPage50)
-        Me.TabControl1.Controls.Add(Me.TabPage30)
-        Me.TabControl1.Controls.Add(Me.TabPage35)
-        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TabControl1.ItemSize = New System.Drawing.Size(0, 1)
-        Me.TabControl1.Location = New System.Drawing.Point(0, 0)
-        Me.TabControl1.Margin = New System.Windows.Forms.Padding(0)
-        Me.TabControl1.Multiline = True
-        Me.TabControl1.Name = "TabControl2"
-        Me.TabControl1.SelectedIndex = 0
-        Me.TabControl1.Size = New System.Drawing.Size(509, 397)
-        Me.TabControl1.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
-        Me.TabControl1.TabIndex = 1
-        Me.TabControl1.TabStop = False
+        Me.TC_Account.Appearance = System.Windows.Forms.TabAppearance.Buttons
+        Me.TC_Account.Controls.Add(Me.TP_Kind)
+        Me.TC_Account.Controls.Add(Me.TP_Property)
+        Me.TC_Account.Controls.Add(Me.TP_Transaction)
+        Me.TC_Account.Controls.Add(Me.TP_Doc)
+        Me.TC_Account.Controls.Add(Me.TP_CB)
+        Me.TC_Account.Controls.Add(Me.TP_Cheque)
+        Me.TC_Account.Controls.Add(Me.TP_Holder)
+        Me.TC_Account.Controls.Add(Me.TP_Advanced)
+        Me.TC_Account.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TC_Account.ItemSize = New System.Drawing.Size(0, 1)
+        Me.TC_Account.Location = New System.Drawing.Point(0, 0)
+        Me.TC_Account.Margin = New System.Windows.Forms.Padding(0)
+        Me.TC_Account.Multiline = True
+        Me.TC_Account.Name = "TabControl2"
+        Me.TC_Account.SelectedIndex = 0
+        Me.TC_Account.Size = New System.Drawing.Size(509, 397)
+        Me.TC_Account.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TC_Account.TabIndex = 1
+        Me.TC_Account.TabStop = False
         '
         'Button41
         '
@@ -2100,27 +2100,27 @@ Partial Class SelectAccountForm
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.ContextMenu_CB.ResumeLayout(False)
-        Me.TabPage1.ResumeLayout(False)
-        Me.TabPage1.PerformLayout()
-        Me.TabControl2.ResumeLayout(False)
-        Me.TabPage2.ResumeLayout(False)
+        Me.TP_Kind.ResumeLayout(False)
+        Me.TP_Kind.PerformLayout()
+        Me.TC_Kind.ResumeLayout(False)
+        Me.TP_Current.ResumeLayout(False)
         CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabPage3.ResumeLayout(False)
-        Me.TabPage4.ResumeLayout(False)
-        Me.TabControl3.ResumeLayout(False)
-        Me.TabPage5.ResumeLayout(False)
+        Me.TP_Security.ResumeLayout(False)
+        Me.TP_Paid.ResumeLayout(False)
+        Me.TC_KindPaid.ResumeLayout(False)
+        Me.TP_ToTerm.ResumeLayout(False)
         CType(Me.NumericUpDown2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NumericUpDown3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NumericUpDown4, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabPage6.ResumeLayout(False)
+        Me.TP_ByPeriod.ResumeLayout(False)
         CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.Panel74.ResumeLayout(False)
+        Me.Panel1.ResumeLayout(False)
         Me.Tool_Rate.ResumeLayout(False)
         Me.Tool_Rate.PerformLayout()
         CType(Me.DGV_Rate, System.ComponentModel.ISupportInitialize).EndInit()
         Me.GroupBox1.ResumeLayout(False)
-        Me.TabPage7.ResumeLayout(False)
-        Me.TabPage7.PerformLayout()
+        Me.TP_Property.ResumeLayout(False)
+        Me.TP_Property.PerformLayout()
         Me.TableLayoutPanel1.ResumeLayout(False)
         Me.TableLayoutPanel1.PerformLayout()
         CType(Me.NUD_Alert2, System.ComponentModel.ISupportInitialize).EndInit()
@@ -2130,22 +2130,22 @@ Partial Class SelectAccountForm
         CType(Me.NUD_Alert1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox05, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabPage06.ResumeLayout(False)
+        Me.TP_Transaction.ResumeLayout(False)
         CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabPage16.ResumeLayout(False)
-        Me.TabPage16.PerformLayout()
-        Me.TabPage23.ResumeLayout(False)
+        Me.TP_Doc.ResumeLayout(False)
+        Me.TP_Doc.PerformLayout()
+        Me.TP_CB.ResumeLayout(False)
         CType(Me.DGV_CB, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Tool_CB.ResumeLayout(False)
         Me.Tool_CB.PerformLayout()
-        Me.TabPage30.ResumeLayout(False)
+        Me.TP_Holder.ResumeLayout(False)
         Me.Tool_Holder.ResumeLayout(False)
         Me.Tool_Holder.PerformLayout()
-        Me.TabPage35.ResumeLayout(False)
-        Me.TabPage35.PerformLayout()
+        Me.TP_Advanced.ResumeLayout(False)
+        Me.TP_Advanced.PerformLayout()
         CType(Me.NUD_NbDecimalDisplay, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NUD_NbDecimalMax, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabPage50.ResumeLayout(False)
+        Me.TP_Cheque.ResumeLayout(False)
         CType(Me.DGV_CheckBook, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ContextMenu_Cheque.ResumeLayout(False)
         Me.Tool_Cheque.ResumeLayout(False)
@@ -2158,7 +2158,7 @@ Partial Class SelectAccountForm
         Me.SplitContainer2.Panel2.ResumeLayout(False)
         CType(Me.SplitContainer2, System.ComponentModel.ISupportInitialize).EndInit()
         Me.SplitContainer2.ResumeLayout(False)
-        Me.TabControl1.ResumeLayout(False)
+        Me.TC_Account.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
@@ -2175,25 +2175,25 @@ Partial Class SelectAccountForm
     Friend WithEvents TSMI_CBAdd As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TSMI_CBDelete As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
-    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Kind As System.Windows.Forms.TabPage
     Friend WithEvents Button67 As System.Windows.Forms.Button
     Friend WithEvents Label45 As System.Windows.Forms.Label
     Friend WithEvents Button46 As System.Windows.Forms.Button
     Friend WithEvents Button47 As System.Windows.Forms.Button
     Friend WithEvents Button48 As System.Windows.Forms.Button
     Friend WithEvents CB_Classification As System.Windows.Forms.ComboBox
-    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
-    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents TC_Kind As System.Windows.Forms.TabControl
+    Friend WithEvents TP_Current As System.Windows.Forms.TabPage
     Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Security As System.Windows.Forms.TabPage
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
-    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
-    Friend WithEvents TabControl3 As System.Windows.Forms.TabControl
-    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Paid As System.Windows.Forms.TabPage
+    Friend WithEvents TC_KindPaid As System.Windows.Forms.TabControl
+    Friend WithEvents TP_ToTerm As System.Windows.Forms.TabPage
     Friend WithEvents NumericUpDown2 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents NumericUpDown3 As System.Windows.Forms.NumericUpDown
@@ -2203,12 +2203,12 @@ Partial Class SelectAccountForm
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents NumericUpDown4 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label7 As System.Windows.Forms.Label
-    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_ByPeriod As System.Windows.Forms.TabPage
     Friend WithEvents DateTimePicker3 As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents NumericUpDown5 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label9 As System.Windows.Forms.Label
-    Friend WithEvents Panel74 As System.Windows.Forms.Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Tool_Rate As System.Windows.Forms.ToolStrip
     Friend WithEvents Btn_RateAdd As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_RateDelete As System.Windows.Forms.ToolStripButton
@@ -2229,7 +2229,7 @@ Partial Class SelectAccountForm
     Friend WithEvents CB_Currency As System.Windows.Forms.ComboBox
     Friend WithEvents GetLabel13 As System.Windows.Forms.Label
     Friend WithEvents GetLabel14 As System.Windows.Forms.Label
-    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Property As System.Windows.Forms.TabPage
     Friend WithEvents CB_Notification As System.Windows.Forms.CheckBox
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
     Friend WithEvents Label15 As System.Windows.Forms.Label
@@ -2254,7 +2254,7 @@ Partial Class SelectAccountForm
     Friend WithEvents NUD_Alert3 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label04 As System.Windows.Forms.Label
     Friend WithEvents PictureBox05 As System.Windows.Forms.PictureBox
-    Friend WithEvents TabPage06 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Transaction As System.Windows.Forms.TabPage
     Friend WithEvents CheckBox44 As System.Windows.Forms.CheckBox
     Friend WithEvents Label07 As System.Windows.Forms.Label
     Friend WithEvents ComboBox08 As System.Windows.Forms.ComboBox
@@ -2265,26 +2265,26 @@ Partial Class SelectAccountForm
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents Label14 As System.Windows.Forms.Label
     Friend WithEvents NumericUpDown15 As System.Windows.Forms.NumericUpDown
-    Friend WithEvents TabPage16 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Doc As System.Windows.Forms.TabPage
     Friend WithEvents Label17 As System.Windows.Forms.Label
     Friend WithEvents Label18 As System.Windows.Forms.Label
     Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
     Friend WithEvents Label20 As System.Windows.Forms.Label
     Friend WithEvents Button21 As System.Windows.Forms.Button
     Friend WithEvents Label22 As System.Windows.Forms.Label
-    Friend WithEvents TabPage23 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_CB As System.Windows.Forms.TabPage
     Friend WithEvents DGV_CB As System.Windows.Forms.DataGridView
     Friend WithEvents Tool_CB As System.Windows.Forms.ToolStrip
     Friend WithEvents Btn_CBAdd As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_CBModify As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_CBDown As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_CBUp As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TabPage30 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Holder As System.Windows.Forms.TabPage
     Friend WithEvents Tool_Holder As System.Windows.Forms.ToolStrip
     Friend WithEvents TSL_Associate As System.Windows.Forms.ToolStripLabel
     Friend WithEvents Btn_HolderAssociate As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_HolderDelete As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TabPage35 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Advanced As System.Windows.Forms.TabPage
     Friend WithEvents TextBox71 As System.Windows.Forms.TextBox
     Friend WithEvents Label72 As System.Windows.Forms.Label
     Friend WithEvents Label73 As System.Windows.Forms.Label
@@ -2293,7 +2293,7 @@ Partial Class SelectAccountForm
     Friend WithEvents Label38 As System.Windows.Forms.Label
     Friend WithEvents Label39 As System.Windows.Forms.Label
     Friend WithEvents NUD_NbDecimalMax As System.Windows.Forms.NumericUpDown
-    Friend WithEvents TabPage50 As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Cheque As System.Windows.Forms.TabPage
     Friend WithEvents DGV_CheckBook As System.Windows.Forms.DataGridView
     Friend WithEvents DataGridViewCheckBoxColumn60 As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents ContextMenu_Cheque As System.Windows.Forms.ContextMenuStrip
@@ -2306,7 +2306,7 @@ Partial Class SelectAccountForm
     Friend WithEvents Btn_ChequeModify As System.Windows.Forms.ToolStripButton
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
-    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TC_Account As System.Windows.Forms.TabControl
     Friend WithEvents Button41 As System.Windows.Forms.Button
     Friend WithEvents Button42 As System.Windows.Forms.Button
     Friend WithEvents DataGridViewTextBoxColumn68 As System.Windows.Forms.DataGridViewTextBoxColumn

@@ -320,35 +320,35 @@ Partial Public Class SelectAccountForm
     Private Sub OnTreeNodeSelected(ByVal sender As Object, ByVal e As TreeViewEventArgs)
         Try
             Select Case Me.TV_Account.SelectedNode.Name
-                Case Me.TabPage1.Name
-                    Me.TabControl1.SelectTab(Me.TabPage1)
+                Case Me.TP_Kind.Name
+                    Me.TC_Account.SelectTab(Me.TP_Kind)
                     e.Node.SelectedImageKey = StringLookup.ao(1398025859)
-                Case Me.TabPage7.Name
-                    Me.TabControl1.SelectTab(Me.TabPage7)
+                Case Me.TP_Property.Name
+                    Me.TC_Account.SelectTab(Me.TP_Property)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024531)
-                Case Me.TabPage06.Name
-                    Me.TabControl1.SelectTab(Me.TabPage06)
+                Case Me.TP_Transaction.Name
+                    Me.TC_Account.SelectTab(Me.TP_Transaction)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024546)
-                Case Me.TabPage16.Name
-                    Me.TabControl1.SelectTab(Me.TabPage16)
+                Case Me.TP_Doc.Name
+                    Me.TC_Account.SelectTab(Me.TP_Doc)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024504)
-                Case Me.TabPage23.Name
-                    Me.TabControl1.SelectTab(Me.TabPage23)
+                Case Me.TP_CB.Name
+                    Me.TC_Account.SelectTab(Me.TP_CB)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024645)
-                Case Me.TabPage50.Name
-                    Me.TabControl1.SelectTab(Me.TabPage50)
+                Case Me.TP_Cheque.Name
+                    Me.TC_Account.SelectTab(Me.TP_Cheque)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024593)
-                Case Me.TabPage30.Name
-                    Me.TabControl1.SelectTab(Me.TabPage30)
+                Case Me.TP_Holder.Name
+                    Me.TC_Account.SelectTab(Me.TP_Holder)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024636)
-                Case Me.TabPage35.Name
-                    Me.TabControl1.SelectTab(Me.TabPage35)
+                Case Me.TP_Advanced.Name
+                    Me.TC_Account.SelectTab(Me.TP_Advanced)
                     e.Node.SelectedImageKey = StringLookup.ao(1398024262)
                     Me._isCustomNodeSelected = True
             End Select
 
             ' The first caption appears only in edit mode, when the selected node is not the last
-            ' one, and when the TabPage35 node has not been chosen.
+            ' one, and when the TP_Advanced node has not been chosen.
             If Me.eFormType = FormType.Add AndAlso Me.TV_Account.SelectedNode.Index < Me.TV_Account.Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
                 Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021680)))
             Else
@@ -366,7 +366,7 @@ Partial Public Class SelectAccountForm
     ''' </summary>
     Private Sub OnTabIndexSynced(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabControl1.SelectedIndex)
+            Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TC_Account.SelectedIndex)
         Catch ex As Exception
             BddMod.oMsg.ShowDialog(ex.Message + System.Environment.NewLine + ex.StackTrace, StringLookup.ao(1398029793), MessageBoxButtons.OK, MessageBoxIcon.None)
         End Try

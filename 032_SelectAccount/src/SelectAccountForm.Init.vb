@@ -23,14 +23,14 @@ Partial Public Class SelectAccountForm
             frm.TV_Account.Nodes.Clear()
             ' Each node's key is the tab page's Name, so a selected node's key can find its page.
             ' The order of these calls sets the order shown in the tree.
-            frm.TV_Account.Nodes.Add(frm.TabPage1.Name, oRM.GetString(StringLookup.ao(1398025960)), StringLookup.ao(1398025859))
-            frm.TV_Account.Nodes.Add(frm.TabPage7.Name, oRM.GetString(StringLookup.ao(1398025917)), StringLookup.ao(1398024531))
-            frm.TV_Account.Nodes.Add(frm.TabPage06.Name, oRM.GetString(StringLookup.ao(1398024518)), StringLookup.ao(1398024546))
-            frm.TV_Account.Nodes.Add(frm.TabPage16.Name, oRM.GetString(StringLookup.ao(1398024452)), StringLookup.ao(1398024504))
-            frm.TV_Account.Nodes.Add(frm.TabPage23.Name, oRM.GetString(StringLookup.ao(1398024656)), StringLookup.ao(1398024645))
-            frm.TV_Account.Nodes.Add(frm.TabPage50.Name, oRM.GetString(StringLookup.ao(1398024695)), StringLookup.ao(1398024593))
-            frm.TV_Account.Nodes.Add(frm.TabPage30.Name, oRM.GetString(StringLookup.ao(1398024583)), StringLookup.ao(1398024636))
-            frm.TV_Account.Nodes.Add(frm.TabPage35.Name, oRM.GetString(StringLookup.ao(1398024274)), StringLookup.ao(1398024262))
+            frm.TV_Account.Nodes.Add(frm.TP_Kind.Name, oRM.GetString(StringLookup.ao(1398025960)), StringLookup.ao(1398025859))
+            frm.TV_Account.Nodes.Add(frm.TP_Property.Name, oRM.GetString(StringLookup.ao(1398025917)), StringLookup.ao(1398024531))
+            frm.TV_Account.Nodes.Add(frm.TP_Transaction.Name, oRM.GetString(StringLookup.ao(1398024518)), StringLookup.ao(1398024546))
+            frm.TV_Account.Nodes.Add(frm.TP_Doc.Name, oRM.GetString(StringLookup.ao(1398024452)), StringLookup.ao(1398024504))
+            frm.TV_Account.Nodes.Add(frm.TP_CB.Name, oRM.GetString(StringLookup.ao(1398024656)), StringLookup.ao(1398024645))
+            frm.TV_Account.Nodes.Add(frm.TP_Cheque.Name, oRM.GetString(StringLookup.ao(1398024695)), StringLookup.ao(1398024593))
+            frm.TV_Account.Nodes.Add(frm.TP_Holder.Name, oRM.GetString(StringLookup.ao(1398024583)), StringLookup.ao(1398024636))
+            frm.TV_Account.Nodes.Add(frm.TP_Advanced.Name, oRM.GetString(StringLookup.ao(1398024274)), StringLookup.ao(1398024262))
 
             ' Only Creation and Modification set the title. Any other form type keeps the designer
             ' title and gets none of the tooltips from the Modification branch.

@@ -322,11 +322,11 @@ Partial Public Class SelectAccountForm
         Try
             ' Tree nodes are matched to tab pages by name, so each node must carry its page's
             ' name; showing a grid's page clears that grid's selection.
-            If TV_Account.SelectedNode.Name = TabPage23.Name Then
+            If TV_Account.SelectedNode.Name = TP_CB.Name Then
                 DGV_CB.MultiSelect = False
                 DGV_CB.MultiSelect = True
             End If
-            If TV_Account.SelectedNode.Name = TabPage50.Name Then
+            If TV_Account.SelectedNode.Name = TP_Cheque.Name Then
                 DGV_CheckBook.MultiSelect = False
                 DGV_CheckBook.MultiSelect = True
             End If

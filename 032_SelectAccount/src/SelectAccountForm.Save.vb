@@ -53,7 +53,7 @@ Partial Public Class SelectAccountForm
             ' The name, the type and CB_Currency are required. CB_Currency's SelectedItem is written
             ' later as Sit, so an index below 0 would otherwise fail there.
             If Me.TB_Account.Text.Trim = String.Empty OrElse Me.CB_Kind.SelectedIndex < 0 OrElse Me.CB_Currency.SelectedIndex < 0 Then
-                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
+                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorName"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
 
@@ -70,7 +70,7 @@ Partial Public Class SelectAccountForm
                             If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorHolderCB") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                 bOk = True
                             Else
-                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
+                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                             End If
                         Else
                             bOk = True
@@ -82,7 +82,7 @@ Partial Public Class SelectAccountForm
                             If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorHolder") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                 bOk = True
                             Else
-                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
+                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                             End If
                         Else
                             bOk = True
@@ -92,7 +92,7 @@ Partial Public Class SelectAccountForm
                         If Me.RadioButton1.Checked = True Then
 
                             If Me.NumericUpDown4.Value = 0 OrElse (Me.NumericUpDown3.Value = 0 OrElse Me.NumericUpDown2.Value = 0) Then
-                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
+                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorCredit"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
 
@@ -104,7 +104,7 @@ Partial Public Class SelectAccountForm
                             ' the grid.
                             If Me.ComboBox3.SelectedIndex < 0 OrElse Me.ComboBox4.SelectedIndex < 0 OrElse Me.DGV_Rate.RowCount < 1 Then
 
-                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
+                                Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDate"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
@@ -129,7 +129,7 @@ Partial Public Class SelectAccountForm
                                         If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDateBefore") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                             bOk = True
                                         Else
-                                            Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TabPage1.Name)
+                                            Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                                         End If
                                     Else
                                         bOk = True

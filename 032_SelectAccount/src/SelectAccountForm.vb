@@ -11,20 +11,12 @@ Partial Public Class SelectAccountForm
     ''' directly.
     ''' </summary>
     Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
-    Friend WithEvents TC_Account As System.Windows.Forms.TabControl
-    Friend WithEvents TP_Kind As System.Windows.Forms.TabPage
-    Friend WithEvents TC_Kind As System.Windows.Forms.TabControl
-    Friend WithEvents TP_Current As System.Windows.Forms.TabPage
     Friend WithEvents DTP_DateBeginCurrent As System.Windows.Forms.DateTimePicker
     Friend WithEvents L_DateBeginCurrent As System.Windows.Forms.Label
     Friend WithEvents NUD_InitialBalanceCurrent As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_InitialBalanceCurrent As System.Windows.Forms.Label
-    Friend WithEvents TP_Security As System.Windows.Forms.TabPage
     Friend WithEvents L_AccountCurrentAssociated As System.Windows.Forms.Label
     Friend WithEvents CB_AccountCurrentAssociated As System.Windows.Forms.ComboBox
-    Friend WithEvents TP_Paid As System.Windows.Forms.TabPage
-    Friend WithEvents TC_KindPaid As System.Windows.Forms.TabControl
-    Friend WithEvents TP_ToTerm As System.Windows.Forms.TabPage
     Friend WithEvents NUD_RateToTerm As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_RateToTerm As System.Windows.Forms.Label
     Friend WithEvents NUD_NbMonth As System.Windows.Forms.NumericUpDown
@@ -34,7 +26,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents L_DateBeginToTerm As System.Windows.Forms.Label
     Friend WithEvents NUD_InitialBalancePaidToTerm As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_InitialBalancePaidToTerm As System.Windows.Forms.Label
-    Friend WithEvents TP_ByPeriod As System.Windows.Forms.TabPage
     Friend WithEvents DTP_DateBeginByPeriod As System.Windows.Forms.DateTimePicker
     Friend WithEvents L_DateBeginByPeriod As System.Windows.Forms.Label
     Friend WithEvents NUD_InitialBalancePaidByPeriod As System.Windows.Forms.NumericUpDown
@@ -52,7 +43,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents CB_Archived As System.Windows.Forms.CheckBox
     Friend WithEvents L_Currency As System.Windows.Forms.Label
     Friend WithEvents L_Account As System.Windows.Forms.Label
-    Friend WithEvents TP_Property As System.Windows.Forms.TabPage
     Friend WithEvents TB_Notes As System.Windows.Forms.TextBox
     Friend WithEvents L_Notes As System.Windows.Forms.Label
     Friend WithEvents L_Bank As System.Windows.Forms.Label
@@ -73,7 +63,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents L_Alert5 As System.Windows.Forms.Label
     Friend WithEvents L_Alert6 As System.Windows.Forms.Label
     Friend WithEvents PB_Sup As System.Windows.Forms.PictureBox
-    Friend WithEvents TP_Transaction As System.Windows.Forms.TabPage
     Friend WithEvents L_Locking As System.Windows.Forms.Label
     Friend WithEvents CB_CheckDate As System.Windows.Forms.ComboBox
     Friend WithEvents L_CheckDate As System.Windows.Forms.Label
@@ -83,16 +72,12 @@ Partial Public Class SelectAccountForm
     Friend WithEvents L_DisplayDate As System.Windows.Forms.Label
     Friend WithEvents L_NbMonthToDisplayDate As System.Windows.Forms.Label
     Friend WithEvents NUD_NbMonthToDisplayDate As System.Windows.Forms.NumericUpDown
-    Friend WithEvents TP_Doc As System.Windows.Forms.TabPage
     Friend WithEvents L_DocCurrentRq As System.Windows.Forms.Label
     Friend WithEvents L_DocCurrentNote As System.Windows.Forms.Label
     Friend WithEvents TB_DocCurrentDirectory As System.Windows.Forms.TextBox
     Friend WithEvents L_DocCurrentDirectory As System.Windows.Forms.Label
     Friend WithEvents B_DocCurrentDirectory As System.Windows.Forms.Button
     Friend WithEvents L_DocCurrent As System.Windows.Forms.Label
-    Friend WithEvents TP_CB As System.Windows.Forms.TabPage
-    Friend WithEvents TP_Holder As System.Windows.Forms.TabPage
-    Friend WithEvents TP_Advanced As System.Windows.Forms.TabPage
     Friend WithEvents L_NbDecimalDisplay As System.Windows.Forms.Label
     Friend WithEvents L_Precision As System.Windows.Forms.Label
     Friend WithEvents L_NbDecimalMax As System.Windows.Forms.Label
@@ -103,7 +88,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Btn_ClassificationModify As System.Windows.Forms.Button
     Friend WithEvents Btn_ClassificationAdd As System.Windows.Forms.Button
     Friend WithEvents Btn_ClassificationDel As System.Windows.Forms.Button
-    Friend WithEvents TP_Cheque As System.Windows.Forms.TabPage
     Friend WithEvents DGV_Cheque_a As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents DGV_Cheque_d_r As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Cheque_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -118,7 +102,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents TB_RefMask As System.Windows.Forms.TextBox
     Friend WithEvents L_RefMask As System.Windows.Forms.Label
     Friend WithEvents L_Display As System.Windows.Forms.Label
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents DGV_CB_a As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents DGV_CB_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_CB_f_et As System.Windows.Forms.DataGridViewTextBoxColumn

@@ -23,7 +23,7 @@ Partial Public Class SelectAccountForm
                 AddHandler FormClosed, AddressOf OnFormClosed
 
                 AddHandler TV_Account.AfterSelect, AddressOf OnTreeNodeSelected
-                AddHandler TabControl1.SelectedIndexChanged, AddressOf OnTabIndexSynced
+                AddHandler TC_Account.SelectedIndexChanged, AddressOf OnTabIndexSynced
                 AddHandler Button41().Click, AddressOf SaveAccount
                 AddHandler Button42().Click, AddressOf OnCloseClick
                 AddHandler TB_Account.Validated, AddressOf ValidateAccountName
@@ -44,7 +44,7 @@ Partial Public Class SelectAccountForm
                 ' below, so each handler has to check the current Checked state.
                 AddHandler RadioButton1.CheckedChanged, AddressOf OnPrimaryOptionChanged
                 AddHandler RadioButton2.CheckedChanged, AddressOf OnSecondaryOptionChanged
-                AddHandler TabControl3.SelectedIndexChanged, AddressOf OnTabSelectionChanged
+                AddHandler TC_KindPaid.SelectedIndexChanged, AddressOf OnTabSelectionChanged
                 AddHandler ComboBox1.KeyDown, AddressOf ComboBoxKeyEnterToTab
                 ' Each numeric field gets its own group of ValueChanged, KeyPress, KeyDown and
                 ' Enter handlers. A new numeric field needs the same group wired to its own
