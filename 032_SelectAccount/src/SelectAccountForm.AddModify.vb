@@ -31,14 +31,14 @@ Partial Public Class SelectAccountForm
                 InitializeForm(Me, String.Empty)
                 ApplyScalingAndFonts(Me)
 
-                Me.Label3.Visible = False
-                Me.ComboBox1.Visible = False
+                Me.L_AccountCurrentAssociated.Visible = False
+                Me.CB_AccountCurrentAssociated.Visible = False
 
                 ' Init value increment
                 Me.NUD_NbDecimalMax.Value = New Decimal(2L)
                 Me.NUD_NbDecimalDisplay.Value = New Decimal(2L)
 
-                Me.Button67.Enabled = False
+                Me.Btn_ConvertAmount.Enabled = False
 
                 ' Init currency combo
                 strCurrency = GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(System.IO.Path.Combine(My.Application.Info.DirectoryPath, StringLookup.GetString(1398026204)), StringLookup.GetString(1398026001), StringLookup.GetString(1398026121), Nothing).ToString
@@ -49,7 +49,7 @@ Partial Public Class SelectAccountForm
                 Call Get_AccountClassificationCombo(Me.CB_Classification, StringLookup.GetString(1398026147), True, -1, AccountVariable.bGlobalInProgress)
 
                 ' Init type
-                Me.RadioButton2.Checked = True
+                Me.RB_ByPeriod.Checked = True
 
                 ' Init account kind combo
                 Call Get_AccountKindCombo(Me.CB_Kind, StringLookup.GetString(1398025793), AType.None, AccountVariable.bGlobalInProgress)
@@ -57,15 +57,15 @@ Partial Public Class SelectAccountForm
                 Call RefreshControlStates()
 
                 ' Init Account link to with combo
-                Call Get_AccountCombo(Me.ComboBox1, StringLookup.GetString(1398025845), True, 0, False, False, False, AccountVariable.bGlobalInProgress, False)
+                Call Get_AccountCombo(Me.CB_AccountCurrentAssociated, StringLookup.GetString(1398025845), True, 0, False, False, False, AccountVariable.bGlobalInProgress, False)
 
                 ' Init Value Period Paid combo
-                Call Get_AccountValuePeriodPaidCombo(Me.ComboBox3, StringLookup.GetString(1398025829), APaidValuePeriod.None, AccountVariable.bGlobalInProgress)
+                Call Get_AccountValuePeriodPaidCombo(Me.CB_ValuePeriod, StringLookup.GetString(1398025829), APaidValuePeriod.None, AccountVariable.bGlobalInProgress)
 
                 ' Init Payment Date Paid combo
-                Call Get_AccountPaymentDatePaidCombo(Me.ComboBox4, StringLookup.GetString(1398025758), APaidPaymentDate.None, AccountVariable.bGlobalInProgress)
+                Call Get_AccountPaymentDatePaidCombo(Me.CB_PaymentDate, StringLookup.GetString(1398025758), APaidPaymentDate.None, AccountVariable.bGlobalInProgress)
 
-                Me.DateTimePicker3.Visible = False
+                Me.DTP_DateBeginByPeriod.Visible = False
 
                 ' Default months to display for a new account. Modify fills this from
                 ' iNbMonthToDisplayTCP.
@@ -87,15 +87,15 @@ Partial Public Class SelectAccountForm
                 ' Init some variable
                 _originalName = Me.TB_Account.Text
                 ' These snapshots are taken after the defaults and loaders above.
-                _isAccountFormOpen = Me.CheckBox1.Checked
+                _isAccountFormOpen = Me.CB_Archived.Checked
                 _initialAlert1 = Me.NUD_Alert1.Value
                 _initialAlert2 = Me.NUD_Alert2.Value
                 _initialAlert3 = Me.NUD_Alert3.Value
 
                 ' Notifications start on, and a new account cannot be created archived.
                 Me.CB_Notification.Checked = True
-                Me.Button2.Enabled = False
-                Me.CheckBox1.Enabled = False
+                Me.Btn_SimulByPeriod.Enabled = False
+                Me.CB_Archived.Enabled = False
 
                 ' The table lives in the shared main dataset, so it is emptied before a new
                 ' account is entered. If the table does not exist, this step is skipped.
@@ -183,21 +183,21 @@ Partial Public Class SelectAccountForm
                     Call Get_AccountClassificationCombo(Me.CB_Classification, StringLookup.GetString(1398026147), True, strAccountChanged.iIdClassification, AccountVariable.bGlobalInProgress)
 
                     If strAccountChanged.KindPaid = APaidType.Debit Then
-                        Me.RadioButton1.Checked = True
+                        Me.RB_ToTerm.Checked = True
                     End If
 
                     If strAccountChanged.KindPaid = APaidType.Credit Then
-                        Me.RadioButton2.Checked = True
+                        Me.RB_ByPeriod.Checked = True
                     End If
 
                     Get_AccountKindCombo(Me.CB_Kind, StringLookup.GetString(1398025793), strAccountChanged.Kind, AccountVariable.bGlobalInProgress)
 
                     Call RefreshControlStates()
 
-                    Call GesFineBdd.BddMod.Get_AccountCombo(Me.ComboBox1, StringLookup.GetString(1398025845), True, strAccountChanged.iIdCurrentAssociated, strAccountChanged.bArchived, False, False, AccountVariable.bGlobalInProgress, False)
+                    Call GesFineBdd.BddMod.Get_AccountCombo(Me.CB_AccountCurrentAssociated, StringLookup.GetString(1398025845), True, strAccountChanged.iIdCurrentAssociated, strAccountChanged.bArchived, False, False, AccountVariable.bGlobalInProgress, False)
 
-                    Call Get_AccountValuePeriodPaidCombo(Me.ComboBox3, StringLookup.GetString(1398025829), strAccountChanged.ValuePeriodByPeriod, AccountVariable.bGlobalInProgress)
-                    Call Get_AccountPaymentDatePaidCombo(Me.ComboBox4, StringLookup.GetString(1398025758), strAccountChanged.PaymentDateByPeriod, AccountVariable.bGlobalInProgress)
+                    Call Get_AccountValuePeriodPaidCombo(Me.CB_ValuePeriod, StringLookup.GetString(1398025829), strAccountChanged.ValuePeriodByPeriod, AccountVariable.bGlobalInProgress)
+                    Call Get_AccountPaymentDatePaidCombo(Me.CB_PaymentDate, StringLookup.GetString(1398025758), strAccountChanged.PaymentDateByPeriod, AccountVariable.bGlobalInProgress)
 
                     Call LoadAccountRows2(strAccountChanged.iIdAccount)
 
@@ -213,15 +213,15 @@ Partial Public Class SelectAccountForm
                     ' read it can tell a load from a user edit. It must be lowered again, and the
                     ' Catch also lowers it if an exception escapes first.
                     AccountVariable.bGlobalInProgress = True
-                    Me.CheckBox1.Checked = strAccountChanged.bArchived
+                    Me.CB_Archived.Checked = strAccountChanged.bArchived
                     AccountVariable.bGlobalInProgress = False
 
                     ' NumericUpDown and DateTimePicker throw when a stored value falls outside
                     ' their range. The outer Catch then reports it and the form is not shown.
-                    Me.NumericUpDown4.Value = strAccountChanged.dcInitialBalance
-                    Me.NumericUpDown2.Value = strAccountChanged.dcRateToTerm
-                    Me.DateTimePicker2.Value = strAccountChanged.dDateBeginToTerm
-                    Me.NumericUpDown3.Value = New Decimal(strAccountChanged.iNbMOnthToTerm)
+                    Me.NUD_InitialBalancePaidToTerm.Value = strAccountChanged.dcInitialBalance
+                    Me.NUD_RateToTerm.Value = strAccountChanged.dcRateToTerm
+                    Me.DTP_DateBeginToTerm.Value = strAccountChanged.dDateBeginToTerm
+                    Me.NUD_NbMonth.Value = New Decimal(strAccountChanged.iNbMOnthToTerm)
 
                     ' One instance decrypts the bank name, IBAN, BIC and notes.
                     EncryptData = New GesFineClass.EncryptData(GesFineBdd.BddMod.Get_StringId(0, Integer.MaxValue), GesFineBdd.BddMod.Get_StringId(0, Integer.MaxValue))
@@ -297,43 +297,43 @@ Partial Public Class SelectAccountForm
                     Call LoadHolderTree(strAccountChanged.iIdAccount)
 
                     ' Init object visibility
-                    Me.NumericUpDown1.Visible = False
+                    Me.NUD_InitialBalanceCurrent.Visible = False
                     Me.Label2.Visible = False
-                    Me.DateTimePicker1.Visible = False
+                    Me.DTP_DateBeginCurrent.Visible = False
                     Me.Label1.Visible = False
-                    Me.NumericUpDown5.Visible = False
+                    Me.NUD_InitialBalancePaidByPeriod.Visible = False
                     Me.Label9.Visible = False
-                    Me.DateTimePicker3.Visible = False
+                    Me.DTP_DateBeginByPeriod.Visible = False
                     Me.Label8.Visible = False
 
                     ' Only the unchecked direction is disabled, so an existing account cannot
                     ' switch between debit and credit. If KindPaid was neither, the designer
                     ' default decides which radio stays checked.
-                    If Me.RadioButton1.Checked Then
-                        Me.RadioButton2.Enabled = False
+                    If Me.RB_ToTerm.Checked Then
+                        Me.RB_ByPeriod.Enabled = False
                     Else
-                        Me.RadioButton1.Enabled = False
+                        Me.RB_ToTerm.Enabled = False
                     End If
 
                     ' The initial balance and the start date are frozen by setting both bounds to
                     ' the loaded value, so an existing account keeps the balance and start date it
                     ' was created with. The grey background marks the balance field as not
                     ' editable.
-                    Me.NumericUpDown4.Maximum = Me.NumericUpDown4.Value
-                    Me.NumericUpDown4.Minimum = Me.NumericUpDown4.Value
-                    Me.NumericUpDown4.BackColor = System.Drawing.SystemColors.Control
-                    Me.DateTimePicker2.MaxDate = Me.DateTimePicker2.Value.Date
-                    Me.DateTimePicker2.MinDate = Me.DateTimePicker2.Value.Date
+                    Me.NUD_InitialBalancePaidToTerm.Maximum = Me.NUD_InitialBalancePaidToTerm.Value
+                    Me.NUD_InitialBalancePaidToTerm.Minimum = Me.NUD_InitialBalancePaidToTerm.Value
+                    Me.NUD_InitialBalancePaidToTerm.BackColor = System.Drawing.SystemColors.Control
+                    Me.DTP_DateBeginToTerm.MaxDate = Me.DTP_DateBeginToTerm.Value.Date
+                    Me.DTP_DateBeginToTerm.MinDate = Me.DTP_DateBeginToTerm.Value.Date
 
                     ' For the two kinds tested here, both period combos switch to Simple style and
                     ' are greyed, so their choice is shown as fixed.
                     If strAccountChanged.Kind = AType.Boursorama OrElse strAccountChanged.Kind = AType.LCl Then
-                        Me.ComboBox4.DropDownStyle = ComboBoxStyle.Simple
-                        Me.ComboBox3.DropDownStyle = ComboBoxStyle.Simple
+                        Me.CB_PaymentDate.DropDownStyle = ComboBoxStyle.Simple
+                        Me.CB_ValuePeriod.DropDownStyle = ComboBoxStyle.Simple
 
                         ' on grise les choix
-                        Me.ComboBox4.BackColor = System.Drawing.SystemColors.Control
-                        Me.ComboBox3.BackColor = System.Drawing.SystemColors.Control
+                        Me.CB_PaymentDate.BackColor = System.Drawing.SystemColors.Control
+                        Me.CB_ValuePeriod.BackColor = System.Drawing.SystemColors.Control
                     End If
 
                     ' Init value int the form
@@ -342,7 +342,7 @@ Partial Public Class SelectAccountForm
                     ' the user starts from. Each initial/original pair holds the same value at
                     ' load.
                     _originalName = Me.TB_Account.Text
-                    _isAccountFormOpen = Me.CheckBox1.Checked
+                    _isAccountFormOpen = Me.CB_Archived.Checked
                     _initialAlert1 = Me.NUD_Alert1.Value
                     _initialAlert2 = Me.NUD_Alert2.Value
                     _initialAlert3 = Me.NUD_Alert3.Value

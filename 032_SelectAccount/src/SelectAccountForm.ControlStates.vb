@@ -350,8 +350,8 @@ Partial Public Class SelectAccountForm
 
                 Case 1
 
-                    Label3.Visible = False
-                    ComboBox1.Visible = False
+                    L_AccountCurrentAssociated.Visible = False
+                    CB_AccountCurrentAssociated.Visible = False
 
                     TC_Kind.SelectTab(TP_Current)
                     TC_Kind.Visible = True
@@ -367,8 +367,8 @@ Partial Public Class SelectAccountForm
 
                 Case 2
 
-                    Label3.Visible = True
-                    ComboBox1.Visible = True
+                    L_AccountCurrentAssociated.Visible = True
+                    CB_AccountCurrentAssociated.Visible = True
 
                     TC_Kind.SelectTab(TP_Security)
                     TC_Kind.Visible = True
@@ -384,13 +384,13 @@ Partial Public Class SelectAccountForm
 
                 Case 3
 
-                    Label3.Visible = False
-                    ComboBox1.Visible = False
+                    L_AccountCurrentAssociated.Visible = False
+                    CB_AccountCurrentAssociated.Visible = False
 
                     TC_Kind.SelectTab(TP_Paid)
                     TC_Kind.Visible = True
 
-                    If RadioButton1.Checked = True Then
+                    If RB_ToTerm.Checked = True Then
 
                         DGV_CB.Enabled = False
                         Tool_CB.Enabled = False
@@ -408,8 +408,8 @@ Partial Public Class SelectAccountForm
 
                     ' The grids were set above while neither button was checked, through the Else
                     ' branch, which already matches the state of the second option defaulted here.
-                    If RadioButton1.Checked = False AndAlso RadioButton2.Checked = False Then
-                        RadioButton2.Checked = True
+                    If RB_ToTerm.Checked = False AndAlso RB_ByPeriod.Checked = False Then
+                        RB_ByPeriod.Checked = True
                     End If
 
                     TextBox3.Enabled = True
@@ -418,8 +418,8 @@ Partial Public Class SelectAccountForm
 
                 Case 4
 
-                    Label3.Visible = False
-                    ComboBox1.Visible = False
+                    L_AccountCurrentAssociated.Visible = False
+                    CB_AccountCurrentAssociated.Visible = False
 
                     TC_Kind.SelectTab(TP_Current)
                     TC_Kind.Visible = True
@@ -435,13 +435,13 @@ Partial Public Class SelectAccountForm
 
                 Case 5
 
-                    Label3.Visible = False
-                    ComboBox1.Visible = False
+                    L_AccountCurrentAssociated.Visible = False
+                    CB_AccountCurrentAssociated.Visible = False
 
                     TC_Kind.SelectTab(TP_Paid)
                     TC_Kind.Visible = True
 
-                    If RadioButton1.Checked = True Then
+                    If RB_ToTerm.Checked = True Then
 
                         DGV_CB.Enabled = False
                         Tool_CB.Enabled = False
@@ -457,8 +457,8 @@ Partial Public Class SelectAccountForm
 
                     End If
 
-                    If RadioButton1.Checked = False AndAlso RadioButton2.Checked = False Then
-                        RadioButton2.Checked = True
+                    If RB_ToTerm.Checked = False AndAlso RB_ByPeriod.Checked = False Then
+                        RB_ByPeriod.Checked = True
                     End If
 
                     TextBox3.Enabled = True
@@ -469,8 +469,8 @@ Partial Public Class SelectAccountForm
                 ' three text fields.
                 Case 6
 
-                    Label3.Visible = True
-                    ComboBox1.Visible = True
+                    L_AccountCurrentAssociated.Visible = True
+                    CB_AccountCurrentAssociated.Visible = True
 
                     TC_Kind.SelectTab(TP_Security)
                     TC_Kind.Visible = True
@@ -486,8 +486,8 @@ Partial Public Class SelectAccountForm
 
                 Case Else
 
-                    Label3.Visible = False
-                    ComboBox1.Visible = False
+                    L_AccountCurrentAssociated.Visible = False
+                    CB_AccountCurrentAssociated.Visible = False
 
                     TC_Kind.Visible = False
 
@@ -513,7 +513,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnPrimaryOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If RadioButton1.Checked = True Then
+            If RB_ToTerm.Checked = True Then
 
                 ' _isLocked is raised only around SelectTab, so that OnTabSelectionChanged does
                 ' not write the radio buttons back while this handler is the one moving the tab.
@@ -542,7 +542,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnSecondaryOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If RadioButton2.Checked = True Then
+            If RB_ByPeriod.Checked = True Then
 
                 _isLocked = True
                 TC_KindPaid.SelectTab(TP_ByPeriod)
@@ -571,10 +571,10 @@ Partial Public Class SelectAccountForm
 
                 Select Case TC_KindPaid.SelectedIndex
                     Case 0
-                        RadioButton1.Checked = True
+                        RB_ToTerm.Checked = True
 
                     Case 1
-                        RadioButton2.Checked = True
+                        RB_ByPeriod.Checked = True
                 End Select
             End If
         Catch ex As Exception

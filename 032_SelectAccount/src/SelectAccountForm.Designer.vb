@@ -25,59 +25,59 @@ Partial Class SelectAccountForm
         Me.TSMI_CBDelete = New System.Windows.Forms.ToolStripMenuItem
         Me.HelpProvider1 = New System.Windows.Forms.HelpProvider
         Me.TP_Kind = New System.Windows.Forms.TabPage
-        Me.Button67 = New System.Windows.Forms.Button
+        Me.Btn_ConvertAmount = New System.Windows.Forms.Button
         Me.Label45 = New System.Windows.Forms.Label
-        Me.Button46 = New System.Windows.Forms.Button
-        Me.Button47 = New System.Windows.Forms.Button
-        Me.Button48 = New System.Windows.Forms.Button
+        Me.Btn_ClassificationModify = New System.Windows.Forms.Button
+        Me.Btn_ClassificationAdd = New System.Windows.Forms.Button
+        Me.Btn_ClassificationDel = New System.Windows.Forms.Button
         Me.CB_Classification = New System.Windows.Forms.ComboBox
         Me.TC_Kind = New System.Windows.Forms.TabControl
         Me.TP_Current = New System.Windows.Forms.TabPage
-        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
+        Me.DTP_DateBeginCurrent = New System.Windows.Forms.DateTimePicker
         Me.Label1 = New System.Windows.Forms.Label
-        Me.NumericUpDown1 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_InitialBalanceCurrent = New System.Windows.Forms.NumericUpDown
         Me.Label2 = New System.Windows.Forms.Label
         Me.TP_Security = New System.Windows.Forms.TabPage
-        Me.Label3 = New System.Windows.Forms.Label
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox
+        Me.L_AccountCurrentAssociated = New System.Windows.Forms.Label
+        Me.CB_AccountCurrentAssociated = New System.Windows.Forms.ComboBox
         Me.TP_Paid = New System.Windows.Forms.TabPage
         Me.TC_KindPaid = New System.Windows.Forms.TabControl
         Me.TP_ToTerm = New System.Windows.Forms.TabPage
-        Me.NumericUpDown2 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_RateToTerm = New System.Windows.Forms.NumericUpDown
         Me.Label4 = New System.Windows.Forms.Label
-        Me.NumericUpDown3 = New System.Windows.Forms.NumericUpDown
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.NUD_NbMonth = New System.Windows.Forms.NumericUpDown
+        Me.Btn_SimulToTerm = New System.Windows.Forms.Button
         Me.Label5 = New System.Windows.Forms.Label
-        Me.DateTimePicker2 = New System.Windows.Forms.DateTimePicker
+        Me.DTP_DateBeginToTerm = New System.Windows.Forms.DateTimePicker
         Me.Label6 = New System.Windows.Forms.Label
-        Me.NumericUpDown4 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_InitialBalancePaidToTerm = New System.Windows.Forms.NumericUpDown
         Me.Label7 = New System.Windows.Forms.Label
         Me.TP_ByPeriod = New System.Windows.Forms.TabPage
-        Me.DateTimePicker3 = New System.Windows.Forms.DateTimePicker
+        Me.DTP_DateBeginByPeriod = New System.Windows.Forms.DateTimePicker
         Me.Label8 = New System.Windows.Forms.Label
-        Me.NumericUpDown5 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_InitialBalancePaidByPeriod = New System.Windows.Forms.NumericUpDown
         Me.Label9 = New System.Windows.Forms.Label
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.Tool_Rate = New System.Windows.Forms.ToolStrip
         Me.Btn_RateAdd = New System.Windows.Forms.ToolStripButton
         Me.Btn_RateDelete = New System.Windows.Forms.ToolStripButton
         Me.DGV_Rate = New System.Windows.Forms.DataGridView
-        Me.Button2 = New System.Windows.Forms.Button
+        Me.Btn_SimulByPeriod = New System.Windows.Forms.Button
         Me.CB_Kind = New System.Windows.Forms.ComboBox
-        Me.GetLabel10 = New System.Windows.Forms.Label
-        Me.ComboBox3 = New System.Windows.Forms.ComboBox
+        Me.L_PaymentDate = New System.Windows.Forms.Label
+        Me.CB_ValuePeriod = New System.Windows.Forms.ComboBox
         Me.Label11 = New System.Windows.Forms.Label
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
-        Me.RadioButton1 = New System.Windows.Forms.RadioButton
-        Me.RadioButton2 = New System.Windows.Forms.RadioButton
-        Me.Button3 = New System.Windows.Forms.Button
+        Me.RB_ToTerm = New System.Windows.Forms.RadioButton
+        Me.RB_ByPeriod = New System.Windows.Forms.RadioButton
+        Me.Btn_Currency = New System.Windows.Forms.Button
         Me.Label12 = New System.Windows.Forms.Label
-        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.CB_Archived = New System.Windows.Forms.CheckBox
         Me.TB_Account = New System.Windows.Forms.TextBox
-        Me.ComboBox4 = New System.Windows.Forms.ComboBox
+        Me.CB_PaymentDate = New System.Windows.Forms.ComboBox
         Me.CB_Currency = New System.Windows.Forms.ComboBox
-        Me.GetLabel13 = New System.Windows.Forms.Label
-        Me.GetLabel14 = New System.Windows.Forms.Label
+        Me.L_Currency = New System.Windows.Forms.Label
+        Me.L_Account = New System.Windows.Forms.Label
         Me.TP_Property = New System.Windows.Forms.TabPage
         Me.CB_Notification = New System.Windows.Forms.CheckBox
         Me.TextBox2 = New System.Windows.Forms.TextBox
@@ -181,16 +181,16 @@ Partial Class SelectAccountForm
         Me.TP_Kind.SuspendLayout()
         Me.TC_Kind.SuspendLayout()
         Me.TP_Current.SuspendLayout()
-        CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_InitialBalanceCurrent, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TP_Security.SuspendLayout()
         Me.TP_Paid.SuspendLayout()
         Me.TC_KindPaid.SuspendLayout()
         Me.TP_ToTerm.SuspendLayout()
-        CType(Me.NumericUpDown2, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.NumericUpDown3, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.NumericUpDown4, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_RateToTerm, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_NbMonth, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_InitialBalancePaidToTerm, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TP_ByPeriod.SuspendLayout()
-        CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_InitialBalancePaidByPeriod, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Panel1.SuspendLayout()
         Me.Tool_Rate.SuspendLayout()
         CType(Me.DGV_Rate, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -294,21 +294,21 @@ Partial Class SelectAccountForm
         '
         'TP_Kind
         '
-        Me.TP_Kind.Controls.Add(Me.Button67)
+        Me.TP_Kind.Controls.Add(Me.Btn_ConvertAmount)
         Me.TP_Kind.Controls.Add(Me.Label45)
-        Me.TP_Kind.Controls.Add(Me.Button46)
-        Me.TP_Kind.Controls.Add(Me.Button47)
-        Me.TP_Kind.Controls.Add(Me.Button48)
+        Me.TP_Kind.Controls.Add(Me.Btn_ClassificationModify)
+        Me.TP_Kind.Controls.Add(Me.Btn_ClassificationAdd)
+        Me.TP_Kind.Controls.Add(Me.Btn_ClassificationDel)
         Me.TP_Kind.Controls.Add(Me.CB_Classification)
         Me.TP_Kind.Controls.Add(Me.TC_Kind)
-        Me.TP_Kind.Controls.Add(Me.Button3)
+        Me.TP_Kind.Controls.Add(Me.Btn_Currency)
         Me.TP_Kind.Controls.Add(Me.Label12)
-        Me.TP_Kind.Controls.Add(Me.CheckBox1)
+        Me.TP_Kind.Controls.Add(Me.CB_Archived)
         Me.TP_Kind.Controls.Add(Me.TB_Account)
-        Me.TP_Kind.Controls.Add(Me.ComboBox4)
+        Me.TP_Kind.Controls.Add(Me.CB_PaymentDate)
         Me.TP_Kind.Controls.Add(Me.CB_Currency)
-        Me.TP_Kind.Controls.Add(Me.GetLabel13)
-        Me.TP_Kind.Controls.Add(Me.GetLabel14)
+        Me.TP_Kind.Controls.Add(Me.L_Currency)
+        Me.TP_Kind.Controls.Add(Me.L_Account)
         Me.HelpProvider1.SetHelpKeyword(Me.TP_Kind, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
         Me.HelpProvider1.SetHelpNavigator(Me.TP_Kind, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TP_Kind.Location = New System.Drawing.Point(4, 5)
@@ -320,15 +320,15 @@ Partial Class SelectAccountForm
         Me.TP_Kind.Text = "Recherche"
         Me.TP_Kind.UseVisualStyleBackColor = True
         '
-        'Button67
+        'Btn_ConvertAmount
         '
-        Me.Button67.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button67.Location = New System.Drawing.Point(472, 32)
-        Me.Button67.Name = "Button_SearchAccountCriteria"
-        Me.Button67.Size = New System.Drawing.Size(24, 23)
-        Me.Button67.TabIndex = 5
-        Me.Button67.TabStop = False
-        Me.Button67.UseVisualStyleBackColor = True
+        Me.Btn_ConvertAmount.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn_ConvertAmount.Location = New System.Drawing.Point(472, 32)
+        Me.Btn_ConvertAmount.Name = "Button_SearchAccountCriteria"
+        Me.Btn_ConvertAmount.Size = New System.Drawing.Size(24, 23)
+        Me.Btn_ConvertAmount.TabIndex = 5
+        Me.Btn_ConvertAmount.TabStop = False
+        Me.Btn_ConvertAmount.UseVisualStyleBackColor = True
         '
         'Label45
         '
@@ -340,35 +340,35 @@ Partial Class SelectAccountForm
         Me.Label45.Text = "Liste des comptes potentiels :"
         Me.Label45.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Button46
+        'Btn_ClassificationModify
         '
-        Me.Button46.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button46.Location = New System.Drawing.Point(447, 62)
-        Me.Button46.Name = "Button_ClearSearchAccount"
-        Me.Button46.Size = New System.Drawing.Size(24, 23)
-        Me.Button46.TabIndex = 9
-        Me.Button46.TabStop = False
-        Me.Button46.UseVisualStyleBackColor = True
+        Me.Btn_ClassificationModify.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn_ClassificationModify.Location = New System.Drawing.Point(447, 62)
+        Me.Btn_ClassificationModify.Name = "Button_ClearSearchAccount"
+        Me.Btn_ClassificationModify.Size = New System.Drawing.Size(24, 23)
+        Me.Btn_ClassificationModify.TabIndex = 9
+        Me.Btn_ClassificationModify.TabStop = False
+        Me.Btn_ClassificationModify.UseVisualStyleBackColor = True
         '
-        'Button47
+        'Btn_ClassificationAdd
         '
-        Me.Button47.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button47.Location = New System.Drawing.Point(422, 62)
-        Me.Button47.Name = "Button_SearchAccount"
-        Me.Button47.Size = New System.Drawing.Size(24, 23)
-        Me.Button47.TabIndex = 8
-        Me.Button47.TabStop = False
-        Me.Button47.UseVisualStyleBackColor = True
+        Me.Btn_ClassificationAdd.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn_ClassificationAdd.Location = New System.Drawing.Point(422, 62)
+        Me.Btn_ClassificationAdd.Name = "Button_SearchAccount"
+        Me.Btn_ClassificationAdd.Size = New System.Drawing.Size(24, 23)
+        Me.Btn_ClassificationAdd.TabIndex = 8
+        Me.Btn_ClassificationAdd.TabStop = False
+        Me.Btn_ClassificationAdd.UseVisualStyleBackColor = True
         '
-        'Button48
+        'Btn_ClassificationDel
         '
-        Me.Button48.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button48.Location = New System.Drawing.Point(472, 62)
-        Me.Button48.Name = "Button4"
-        Me.Button48.Size = New System.Drawing.Size(24, 23)
-        Me.Button48.TabIndex = 10
-        Me.Button48.TabStop = False
-        Me.Button48.UseVisualStyleBackColor = True
+        Me.Btn_ClassificationDel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn_ClassificationDel.Location = New System.Drawing.Point(472, 62)
+        Me.Btn_ClassificationDel.Name = "Button4"
+        Me.Btn_ClassificationDel.Size = New System.Drawing.Size(24, 23)
+        Me.Btn_ClassificationDel.TabIndex = 10
+        Me.Btn_ClassificationDel.TabStop = False
+        Me.Btn_ClassificationDel.UseVisualStyleBackColor = True
         '
         'CB_Classification
         '
@@ -404,9 +404,9 @@ Partial Class SelectAccountForm
         '
         'TP_Current
         '
-        Me.TP_Current.Controls.Add(Me.DateTimePicker1)
+        Me.TP_Current.Controls.Add(Me.DTP_DateBeginCurrent)
         Me.TP_Current.Controls.Add(Me.Label1)
-        Me.TP_Current.Controls.Add(Me.NumericUpDown1)
+        Me.TP_Current.Controls.Add(Me.NUD_InitialBalanceCurrent)
         Me.TP_Current.Controls.Add(Me.Label2)
         Me.TP_Current.Location = New System.Drawing.Point(4, 5)
         Me.TP_Current.Name = "TabPage_SearchByName"
@@ -415,13 +415,13 @@ Partial Class SelectAccountForm
         Me.TP_Current.TabIndex = 0
         Me.TP_Current.UseVisualStyleBackColor = True
         '
-        'DateTimePicker1
+        'DTP_DateBeginCurrent
         '
-        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
-        Me.DateTimePicker1.Location = New System.Drawing.Point(3, 25)
-        Me.DateTimePicker1.Name = "DateTimePicker2"
-        Me.DateTimePicker1.Size = New System.Drawing.Size(130, 20)
-        Me.DateTimePicker1.TabIndex = 7
+        Me.DTP_DateBeginCurrent.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.DTP_DateBeginCurrent.Location = New System.Drawing.Point(3, 25)
+        Me.DTP_DateBeginCurrent.Name = "DateTimePicker2"
+        Me.DTP_DateBeginCurrent.Size = New System.Drawing.Size(130, 20)
+        Me.DTP_DateBeginCurrent.TabIndex = 7
         '
         'Label1
         '
@@ -433,19 +433,19 @@ Partial Class SelectAccountForm
         Me.Label1.Text = "Entre le "
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'NumericUpDown1
+        'NUD_InitialBalanceCurrent
         '
-        Me.NumericUpDown1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.NUD_InitialBalanceCurrent.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown1.DecimalPlaces = 2
-        Me.NumericUpDown1.Location = New System.Drawing.Point(3, 74)
-        Me.NumericUpDown1.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
-        Me.NumericUpDown1.Minimum = New Decimal(New Integer() {-727379968, 232, 0, -2147483648})
-        Me.NumericUpDown1.Name = "NumericUpDown2"
-        Me.NumericUpDown1.Size = New System.Drawing.Size(179, 20)
-        Me.NumericUpDown1.TabIndex = 9
-        Me.NumericUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.NumericUpDown1.ThousandsSeparator = True
+        Me.NUD_InitialBalanceCurrent.DecimalPlaces = 2
+        Me.NUD_InitialBalanceCurrent.Location = New System.Drawing.Point(3, 74)
+        Me.NUD_InitialBalanceCurrent.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
+        Me.NUD_InitialBalanceCurrent.Minimum = New Decimal(New Integer() {-727379968, 232, 0, -2147483648})
+        Me.NUD_InitialBalanceCurrent.Name = "NumericUpDown2"
+        Me.NUD_InitialBalanceCurrent.Size = New System.Drawing.Size(179, 20)
+        Me.NUD_InitialBalanceCurrent.TabIndex = 9
+        Me.NUD_InitialBalanceCurrent.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NUD_InitialBalanceCurrent.ThousandsSeparator = True
         '
         'Label2
         '
@@ -461,8 +461,8 @@ Partial Class SelectAccountForm
         '
         'TP_Security
         '
-        Me.TP_Security.Controls.Add(Me.Label3)
-        Me.TP_Security.Controls.Add(Me.ComboBox1)
+        Me.TP_Security.Controls.Add(Me.L_AccountCurrentAssociated)
+        Me.TP_Security.Controls.Add(Me.CB_AccountCurrentAssociated)
         Me.TP_Security.Location = New System.Drawing.Point(4, 5)
         Me.TP_Security.Name = "TabPage_SearchByLevel"
         Me.TP_Security.Padding = New System.Windows.Forms.Padding(3)
@@ -470,29 +470,29 @@ Partial Class SelectAccountForm
         Me.TP_Security.TabIndex = 2
         Me.TP_Security.UseVisualStyleBackColor = True
         '
-        'Label3
+        'L_AccountCurrentAssociated
         '
-        Me.Label3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_AccountCurrentAssociated.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label3.AutoEllipsis = True
-        Me.Label3.Location = New System.Drawing.Point(6, 3)
-        Me.Label3.Name = "Label15"
-        Me.Label3.Size = New System.Drawing.Size(272, 20)
-        Me.Label3.TabIndex = 8
-        Me.Label3.Text = "Niveau :"
-        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_AccountCurrentAssociated.AutoEllipsis = True
+        Me.L_AccountCurrentAssociated.Location = New System.Drawing.Point(6, 3)
+        Me.L_AccountCurrentAssociated.Name = "Label15"
+        Me.L_AccountCurrentAssociated.Size = New System.Drawing.Size(272, 20)
+        Me.L_AccountCurrentAssociated.TabIndex = 8
+        Me.L_AccountCurrentAssociated.Text = "Niveau :"
+        Me.L_AccountCurrentAssociated.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'ComboBox1
+        'CB_AccountCurrentAssociated
         '
-        Me.ComboBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_AccountCurrentAssociated.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(6, 25)
-        Me.ComboBox1.MaxDropDownItems = 30
-        Me.ComboBox1.Name = "ComboBox_SearchByLevel_Level"
-        Me.ComboBox1.Size = New System.Drawing.Size(275, 21)
-        Me.ComboBox1.TabIndex = 9
+        Me.CB_AccountCurrentAssociated.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_AccountCurrentAssociated.FormattingEnabled = True
+        Me.CB_AccountCurrentAssociated.Location = New System.Drawing.Point(6, 25)
+        Me.CB_AccountCurrentAssociated.MaxDropDownItems = 30
+        Me.CB_AccountCurrentAssociated.Name = "ComboBox_SearchByLevel_Level"
+        Me.CB_AccountCurrentAssociated.Size = New System.Drawing.Size(275, 21)
+        Me.CB_AccountCurrentAssociated.TabIndex = 9
         '
         'TP_Paid
         '
@@ -526,14 +526,14 @@ Partial Class SelectAccountForm
         '
         'TP_ToTerm
         '
-        Me.TP_ToTerm.Controls.Add(Me.NumericUpDown2)
+        Me.TP_ToTerm.Controls.Add(Me.NUD_RateToTerm)
         Me.TP_ToTerm.Controls.Add(Me.Label4)
-        Me.TP_ToTerm.Controls.Add(Me.NumericUpDown3)
-        Me.TP_ToTerm.Controls.Add(Me.Button1)
+        Me.TP_ToTerm.Controls.Add(Me.NUD_NbMonth)
+        Me.TP_ToTerm.Controls.Add(Me.Btn_SimulToTerm)
         Me.TP_ToTerm.Controls.Add(Me.Label5)
-        Me.TP_ToTerm.Controls.Add(Me.DateTimePicker2)
+        Me.TP_ToTerm.Controls.Add(Me.DTP_DateBeginToTerm)
         Me.TP_ToTerm.Controls.Add(Me.Label6)
-        Me.TP_ToTerm.Controls.Add(Me.NumericUpDown4)
+        Me.TP_ToTerm.Controls.Add(Me.NUD_InitialBalancePaidToTerm)
         Me.TP_ToTerm.Controls.Add(Me.Label7)
         Me.TP_ToTerm.Location = New System.Drawing.Point(4, 5)
         Me.TP_ToTerm.Name = "TabPage5"
@@ -542,16 +542,16 @@ Partial Class SelectAccountForm
         Me.TP_ToTerm.TabIndex = 0
         Me.TP_ToTerm.UseVisualStyleBackColor = True
         '
-        'NumericUpDown2
+        'NUD_RateToTerm
         '
-        Me.NumericUpDown2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown2.DecimalPlaces = 2
-        Me.NumericUpDown2.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
-        Me.NumericUpDown2.Location = New System.Drawing.Point(387, 25)
-        Me.NumericUpDown2.Name = "NumericUpDown2"
-        Me.NumericUpDown2.Size = New System.Drawing.Size(94, 20)
-        Me.NumericUpDown2.TabIndex = 14
-        Me.NumericUpDown2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NUD_RateToTerm.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NUD_RateToTerm.DecimalPlaces = 2
+        Me.NUD_RateToTerm.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.NUD_RateToTerm.Location = New System.Drawing.Point(387, 25)
+        Me.NUD_RateToTerm.Name = "NumericUpDown2"
+        Me.NUD_RateToTerm.Size = New System.Drawing.Size(94, 20)
+        Me.NUD_RateToTerm.TabIndex = 14
+        Me.NUD_RateToTerm.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'Label4
         '
@@ -564,29 +564,29 @@ Partial Class SelectAccountForm
         Me.Label4.Text = "Label4"
         Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'NumericUpDown3
+        'NUD_NbMonth
         '
-        Me.NumericUpDown3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.NUD_NbMonth.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown3.Location = New System.Drawing.Point(144, 25)
-        Me.NumericUpDown3.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
-        Me.NumericUpDown3.Name = "NumericUpDown3"
-        Me.NumericUpDown3.Size = New System.Drawing.Size(142, 20)
-        Me.NumericUpDown3.TabIndex = 12
-        Me.NumericUpDown3.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.NumericUpDown3.ThousandsSeparator = True
+        Me.NUD_NbMonth.Location = New System.Drawing.Point(144, 25)
+        Me.NUD_NbMonth.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
+        Me.NUD_NbMonth.Name = "NumericUpDown3"
+        Me.NUD_NbMonth.Size = New System.Drawing.Size(142, 20)
+        Me.NUD_NbMonth.TabIndex = 12
+        Me.NUD_NbMonth.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NUD_NbMonth.ThousandsSeparator = True
         '
-        'Button1
+        'Btn_SimulToTerm
         '
-        Me.Button1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.Btn_SimulToTerm.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.AutoEllipsis = True
-        Me.Button1.Location = New System.Drawing.Point(225, 127)
-        Me.Button1.Name = "Button_Cancel"
-        Me.Button1.Size = New System.Drawing.Size(255, 25)
-        Me.Button1.TabIndex = 17
-        Me.Button1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.Btn_SimulToTerm.AutoEllipsis = True
+        Me.Btn_SimulToTerm.Location = New System.Drawing.Point(225, 127)
+        Me.Btn_SimulToTerm.Name = "Button_Cancel"
+        Me.Btn_SimulToTerm.Size = New System.Drawing.Size(255, 25)
+        Me.Btn_SimulToTerm.TabIndex = 17
+        Me.Btn_SimulToTerm.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.Btn_SimulToTerm.UseVisualStyleBackColor = True
         '
         'Label5
         '
@@ -600,13 +600,13 @@ Partial Class SelectAccountForm
         Me.Label5.Text = "Label5"
         Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'DateTimePicker2
+        'DTP_DateBeginToTerm
         '
-        Me.DateTimePicker2.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
-        Me.DateTimePicker2.Location = New System.Drawing.Point(6, 25)
-        Me.DateTimePicker2.Name = "DateTimePicker2"
-        Me.DateTimePicker2.Size = New System.Drawing.Size(123, 20)
-        Me.DateTimePicker2.TabIndex = 10
+        Me.DTP_DateBeginToTerm.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.DTP_DateBeginToTerm.Location = New System.Drawing.Point(6, 25)
+        Me.DTP_DateBeginToTerm.Name = "DateTimePicker2"
+        Me.DTP_DateBeginToTerm.Size = New System.Drawing.Size(123, 20)
+        Me.DTP_DateBeginToTerm.TabIndex = 10
         '
         'Label6
         '
@@ -618,16 +618,16 @@ Partial Class SelectAccountForm
         Me.Label6.Text = "Entre le "
         Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'NumericUpDown4
+        'NUD_InitialBalancePaidToTerm
         '
-        Me.NumericUpDown4.DecimalPlaces = 2
-        Me.NumericUpDown4.Location = New System.Drawing.Point(6, 74)
-        Me.NumericUpDown4.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
-        Me.NumericUpDown4.Name = "NumericUpDown4"
-        Me.NumericUpDown4.Size = New System.Drawing.Size(123, 20)
-        Me.NumericUpDown4.TabIndex = 16
-        Me.NumericUpDown4.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.NumericUpDown4.ThousandsSeparator = True
+        Me.NUD_InitialBalancePaidToTerm.DecimalPlaces = 2
+        Me.NUD_InitialBalancePaidToTerm.Location = New System.Drawing.Point(6, 74)
+        Me.NUD_InitialBalancePaidToTerm.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
+        Me.NUD_InitialBalancePaidToTerm.Name = "NumericUpDown4"
+        Me.NUD_InitialBalancePaidToTerm.Size = New System.Drawing.Size(123, 20)
+        Me.NUD_InitialBalancePaidToTerm.TabIndex = 16
+        Me.NUD_InitialBalancePaidToTerm.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NUD_InitialBalancePaidToTerm.ThousandsSeparator = True
         '
         'Label7
         '
@@ -641,16 +641,16 @@ Partial Class SelectAccountForm
         '
         'TP_ByPeriod
         '
-        Me.TP_ByPeriod.Controls.Add(Me.DateTimePicker3)
+        Me.TP_ByPeriod.Controls.Add(Me.DTP_DateBeginByPeriod)
         Me.TP_ByPeriod.Controls.Add(Me.Label8)
-        Me.TP_ByPeriod.Controls.Add(Me.NumericUpDown5)
+        Me.TP_ByPeriod.Controls.Add(Me.NUD_InitialBalancePaidByPeriod)
         Me.TP_ByPeriod.Controls.Add(Me.Label9)
         Me.TP_ByPeriod.Controls.Add(Me.Panel1)
         Me.TP_ByPeriod.Controls.Add(Me.DGV_Rate)
-        Me.TP_ByPeriod.Controls.Add(Me.Button2)
+        Me.TP_ByPeriod.Controls.Add(Me.Btn_SimulByPeriod)
         Me.TP_ByPeriod.Controls.Add(Me.CB_Kind)
-        Me.TP_ByPeriod.Controls.Add(Me.GetLabel10)
-        Me.TP_ByPeriod.Controls.Add(Me.ComboBox3)
+        Me.TP_ByPeriod.Controls.Add(Me.L_PaymentDate)
+        Me.TP_ByPeriod.Controls.Add(Me.CB_ValuePeriod)
         Me.TP_ByPeriod.Controls.Add(Me.Label11)
         Me.TP_ByPeriod.Location = New System.Drawing.Point(4, 5)
         Me.TP_ByPeriod.Name = "TabPage6"
@@ -659,13 +659,13 @@ Partial Class SelectAccountForm
         Me.TP_ByPeriod.TabIndex = 1
         Me.TP_ByPeriod.UseVisualStyleBackColor = True
         '
-        'DateTimePicker3
+        'DTP_DateBeginByPeriod
         '
-        Me.DateTimePicker3.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
-        Me.DateTimePicker3.Location = New System.Drawing.Point(6, 128)
-        Me.DateTimePicker3.Name = "DateTimePicker1"
-        Me.DateTimePicker3.Size = New System.Drawing.Size(106, 20)
-        Me.DateTimePicker3.TabIndex = 14
+        Me.DTP_DateBeginByPeriod.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.DTP_DateBeginByPeriod.Location = New System.Drawing.Point(6, 128)
+        Me.DTP_DateBeginByPeriod.Name = "DateTimePicker1"
+        Me.DTP_DateBeginByPeriod.Size = New System.Drawing.Size(106, 20)
+        Me.DTP_DateBeginByPeriod.TabIndex = 14
         '
         'Label8
         '
@@ -677,16 +677,16 @@ Partial Class SelectAccountForm
         Me.Label8.Text = "Entre le "
         Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'NumericUpDown5
+        'NUD_InitialBalancePaidByPeriod
         '
-        Me.NumericUpDown5.DecimalPlaces = 2
-        Me.NumericUpDown5.Location = New System.Drawing.Point(118, 128)
-        Me.NumericUpDown5.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
-        Me.NumericUpDown5.Name = "NumericUpDown1"
-        Me.NumericUpDown5.Size = New System.Drawing.Size(101, 20)
-        Me.NumericUpDown5.TabIndex = 16
-        Me.NumericUpDown5.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.NumericUpDown5.ThousandsSeparator = True
+        Me.NUD_InitialBalancePaidByPeriod.DecimalPlaces = 2
+        Me.NUD_InitialBalancePaidByPeriod.Location = New System.Drawing.Point(118, 128)
+        Me.NUD_InitialBalancePaidByPeriod.Maximum = New Decimal(New Integer() {-727379968, 232, 0, 0})
+        Me.NUD_InitialBalancePaidByPeriod.Name = "NumericUpDown1"
+        Me.NUD_InitialBalancePaidByPeriod.Size = New System.Drawing.Size(101, 20)
+        Me.NUD_InitialBalancePaidByPeriod.TabIndex = 16
+        Me.NUD_InitialBalancePaidByPeriod.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NUD_InitialBalancePaidByPeriod.ThousandsSeparator = True
         '
         'Label9
         '
@@ -764,17 +764,17 @@ Partial Class SelectAccountForm
         Me.DGV_Rate.TabStop = False
         Me.DGV_Rate.VirtualMode = True
         '
-        'Button2
+        'Btn_SimulByPeriod
         '
-        Me.Button2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.Btn_SimulByPeriod.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button2.AutoEllipsis = True
-        Me.Button2.Location = New System.Drawing.Point(225, 127)
-        Me.Button2.Name = "Button_MoveAccountCriteria"
-        Me.Button2.Size = New System.Drawing.Size(255, 25)
-        Me.Button2.TabIndex = 19
-        Me.Button2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.Btn_SimulByPeriod.AutoEllipsis = True
+        Me.Btn_SimulByPeriod.Location = New System.Drawing.Point(225, 127)
+        Me.Btn_SimulByPeriod.Name = "Button_MoveAccountCriteria"
+        Me.Btn_SimulByPeriod.Size = New System.Drawing.Size(255, 25)
+        Me.Btn_SimulByPeriod.TabIndex = 19
+        Me.Btn_SimulByPeriod.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.Btn_SimulByPeriod.UseVisualStyleBackColor = True
         '
         'CB_Kind
         '
@@ -786,25 +786,25 @@ Partial Class SelectAccountForm
         Me.CB_Kind.Size = New System.Drawing.Size(189, 21)
         Me.CB_Kind.TabIndex = 12
         '
-        'GetLabel10
+        'L_PaymentDate
         '
-        Me.GetLabel10.AutoEllipsis = True
-        Me.GetLabel10.Location = New System.Drawing.Point(6, 56)
-        Me.GetLabel10.Name = "Label1"
-        Me.GetLabel10.Size = New System.Drawing.Size(213, 20)
-        Me.GetLabel10.TabIndex = 11
-        Me.GetLabel10.Text = "Niveaux racines"
-        Me.GetLabel10.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_PaymentDate.AutoEllipsis = True
+        Me.L_PaymentDate.Location = New System.Drawing.Point(6, 56)
+        Me.L_PaymentDate.Name = "Label1"
+        Me.L_PaymentDate.Size = New System.Drawing.Size(213, 20)
+        Me.L_PaymentDate.TabIndex = 11
+        Me.L_PaymentDate.Text = "Niveaux racines"
+        Me.L_PaymentDate.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'ComboBox3
+        'CB_ValuePeriod
         '
-        Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox3.FormattingEnabled = True
-        Me.ComboBox3.Location = New System.Drawing.Point(6, 30)
-        Me.ComboBox3.MaxDropDownItems = 30
-        Me.ComboBox3.Name = "ComboBox3"
-        Me.ComboBox3.Size = New System.Drawing.Size(189, 21)
-        Me.ComboBox3.TabIndex = 10
+        Me.CB_ValuePeriod.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_ValuePeriod.FormattingEnabled = True
+        Me.CB_ValuePeriod.Location = New System.Drawing.Point(6, 30)
+        Me.CB_ValuePeriod.MaxDropDownItems = 30
+        Me.CB_ValuePeriod.Name = "ComboBox3"
+        Me.CB_ValuePeriod.Size = New System.Drawing.Size(189, 21)
+        Me.CB_ValuePeriod.TabIndex = 10
         '
         'Label11
         '
@@ -818,8 +818,8 @@ Partial Class SelectAccountForm
         '
         'GroupBox1
         '
-        Me.GroupBox1.Controls.Add(Me.RadioButton1)
-        Me.GroupBox1.Controls.Add(Me.RadioButton2)
+        Me.GroupBox1.Controls.Add(Me.RB_ToTerm)
+        Me.GroupBox1.Controls.Add(Me.RB_ByPeriod)
         Me.GroupBox1.Dock = System.Windows.Forms.DockStyle.Top
         Me.GroupBox1.Location = New System.Drawing.Point(0, 0)
         Me.GroupBox1.Name = "GroupBox1"
@@ -829,37 +829,37 @@ Partial Class SelectAccountForm
         Me.GroupBox1.TabStop = False
         Me.GroupBox1.Text = "Options d'extraction"
         '
-        'RadioButton1
+        'RB_ToTerm
         '
-        Me.RadioButton1.AutoEllipsis = True
-        Me.RadioButton1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.RadioButton1.Location = New System.Drawing.Point(14, 44)
-        Me.RadioButton1.Name = "RadioButton_IsRangeCanMovedAccounts"
-        Me.RadioButton1.Size = New System.Drawing.Size(473, 26)
-        Me.RadioButton1.TabIndex = 1
-        Me.RadioButton1.TabStop = True
-        Me.RadioButton1.Text = "Extraire seulement les comptes qui sont autoriser à l'extraction "
+        Me.RB_ToTerm.AutoEllipsis = True
+        Me.RB_ToTerm.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.RB_ToTerm.Location = New System.Drawing.Point(14, 44)
+        Me.RB_ToTerm.Name = "RadioButton_IsRangeCanMovedAccounts"
+        Me.RB_ToTerm.Size = New System.Drawing.Size(473, 26)
+        Me.RB_ToTerm.TabIndex = 1
+        Me.RB_ToTerm.TabStop = True
+        Me.RB_ToTerm.Text = "Extraire seulement les comptes qui sont autoriser à l'extraction "
         '
-        'RadioButton2
+        'RB_ByPeriod
         '
-        Me.RadioButton2.AutoEllipsis = True
-        Me.RadioButton2.Dock = System.Windows.Forms.DockStyle.Top
-        Me.RadioButton2.Location = New System.Drawing.Point(14, 19)
-        Me.RadioButton2.Name = "RadioButton_IsRangeCanNotMovedAccounts"
-        Me.RadioButton2.Size = New System.Drawing.Size(473, 23)
-        Me.RadioButton2.TabIndex = 2
-        Me.RadioButton2.TabStop = True
-        Me.RadioButton2.Text = "Extraire seulement les comptes qui seront désactiver"
+        Me.RB_ByPeriod.AutoEllipsis = True
+        Me.RB_ByPeriod.Dock = System.Windows.Forms.DockStyle.Top
+        Me.RB_ByPeriod.Location = New System.Drawing.Point(14, 19)
+        Me.RB_ByPeriod.Name = "RadioButton_IsRangeCanNotMovedAccounts"
+        Me.RB_ByPeriod.Size = New System.Drawing.Size(473, 23)
+        Me.RB_ByPeriod.TabIndex = 2
+        Me.RB_ByPeriod.TabStop = True
+        Me.RB_ByPeriod.Text = "Extraire seulement les comptes qui seront désactiver"
         '
-        'Button3
+        'Btn_Currency
         '
-        Me.Button3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button3.Location = New System.Drawing.Point(447, 32)
-        Me.Button3.Name = "Button_MoveFrom"
-        Me.Button3.Size = New System.Drawing.Size(24, 23)
-        Me.Button3.TabIndex = 5
-        Me.Button3.TabStop = False
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.Btn_Currency.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn_Currency.Location = New System.Drawing.Point(447, 32)
+        Me.Btn_Currency.Name = "Button_MoveFrom"
+        Me.Btn_Currency.Size = New System.Drawing.Size(24, 23)
+        Me.Btn_Currency.TabIndex = 5
+        Me.Btn_Currency.TabStop = False
+        Me.Btn_Currency.UseVisualStyleBackColor = True
         '
         'Label12
         '
@@ -871,20 +871,20 @@ Partial Class SelectAccountForm
         Me.Label12.Text = "Inclure les sous-comptes "
         Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'CheckBox1
+        'CB_Archived
         '
-        Me.CheckBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_Archived.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox1.AutoEllipsis = True
-        Me.CheckBox1.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.CheckBox1.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox1.Location = New System.Drawing.Point(1, 360)
-        Me.CheckBox1.Name = "CheckBox_MoveAccount_Subtree"
-        Me.CheckBox1.Size = New System.Drawing.Size(467, 24)
-        Me.CheckBox1.TabIndex = 30
-        Me.CheckBox1.Text = "Extraire toute la hiérarchie du compte"
-        Me.CheckBox1.UseVisualStyleBackColor = True
+        Me.CB_Archived.AutoEllipsis = True
+        Me.CB_Archived.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CB_Archived.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_Archived.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_Archived.Location = New System.Drawing.Point(1, 360)
+        Me.CB_Archived.Name = "CheckBox_MoveAccount_Subtree"
+        Me.CB_Archived.Size = New System.Drawing.Size(467, 24)
+        Me.CB_Archived.TabIndex = 30
+        Me.CB_Archived.Text = "Extraire toute la hiérarchie du compte"
+        Me.CB_Archived.UseVisualStyleBackColor = True
         '
         'TB_Account
         '
@@ -896,16 +896,16 @@ Partial Class SelectAccountForm
         Me.TB_Account.Size = New System.Drawing.Size(265, 20)
         Me.TB_Account.TabIndex = 2
         '
-        'ComboBox4
+        'CB_PaymentDate
         '
-        Me.ComboBox4.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_PaymentDate.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBox4.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox4.FormattingEnabled = True
-        Me.ComboBox4.Location = New System.Drawing.Point(231, 93)
-        Me.ComboBox4.Name = "ComboBox_MoveAccount_Account"
-        Me.ComboBox4.Size = New System.Drawing.Size(187, 21)
-        Me.ComboBox4.TabIndex = 12
+        Me.CB_PaymentDate.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_PaymentDate.FormattingEnabled = True
+        Me.CB_PaymentDate.Location = New System.Drawing.Point(231, 93)
+        Me.CB_PaymentDate.Name = "ComboBox_MoveAccount_Account"
+        Me.CB_PaymentDate.Size = New System.Drawing.Size(187, 21)
+        Me.CB_PaymentDate.TabIndex = 12
         '
         'CB_Currency
         '
@@ -919,27 +919,27 @@ Partial Class SelectAccountForm
         Me.CB_Currency.Size = New System.Drawing.Size(187, 21)
         Me.CB_Currency.TabIndex = 4
         '
-        'GetLabel13
+        'L_Currency
         '
-        Me.GetLabel13.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Currency.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GetLabel13.AutoEllipsis = True
-        Me.GetLabel13.Location = New System.Drawing.Point(3, 32)
-        Me.GetLabel13.Name = "Label11"
-        Me.GetLabel13.Size = New System.Drawing.Size(226, 20)
-        Me.GetLabel13.TabIndex = 3
-        Me.GetLabel13.Text = "Transférer hiérarchie du niveau :"
-        Me.GetLabel13.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Currency.AutoEllipsis = True
+        Me.L_Currency.Location = New System.Drawing.Point(3, 32)
+        Me.L_Currency.Name = "Label11"
+        Me.L_Currency.Size = New System.Drawing.Size(226, 20)
+        Me.L_Currency.TabIndex = 3
+        Me.L_Currency.Text = "Transférer hiérarchie du niveau :"
+        Me.L_Currency.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'GetLabel14
+        'L_Account
         '
-        Me.GetLabel14.AutoEllipsis = True
-        Me.GetLabel14.Location = New System.Drawing.Point(3, 2)
-        Me.GetLabel14.Name = "Label6"
-        Me.GetLabel14.Size = New System.Drawing.Size(226, 20)
-        Me.GetLabel14.TabIndex = 1
-        Me.GetLabel14.Text = "Associer les hiérarchie du compte"
-        Me.GetLabel14.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Account.AutoEllipsis = True
+        Me.L_Account.Location = New System.Drawing.Point(3, 2)
+        Me.L_Account.Name = "Label6"
+        Me.L_Account.Size = New System.Drawing.Size(226, 20)
+        Me.L_Account.TabIndex = 1
+        Me.L_Account.Text = "Associer les hiérarchie du compte"
+        Me.L_Account.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TP_Property
         '
@@ -2104,16 +2104,16 @@ Partial Class SelectAccountForm
         Me.TP_Kind.PerformLayout()
         Me.TC_Kind.ResumeLayout(False)
         Me.TP_Current.ResumeLayout(False)
-        CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_InitialBalanceCurrent, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TP_Security.ResumeLayout(False)
         Me.TP_Paid.ResumeLayout(False)
         Me.TC_KindPaid.ResumeLayout(False)
         Me.TP_ToTerm.ResumeLayout(False)
-        CType(Me.NumericUpDown2, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.NumericUpDown3, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.NumericUpDown4, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_RateToTerm, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_NbMonth, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_InitialBalancePaidToTerm, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TP_ByPeriod.ResumeLayout(False)
-        CType(Me.NumericUpDown5, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_InitialBalancePaidByPeriod, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Panel1.ResumeLayout(False)
         Me.Tool_Rate.ResumeLayout(False)
         Me.Tool_Rate.PerformLayout()
@@ -2176,59 +2176,59 @@ Partial Class SelectAccountForm
     Friend WithEvents TSMI_CBDelete As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents TP_Kind As System.Windows.Forms.TabPage
-    Friend WithEvents Button67 As System.Windows.Forms.Button
+    Friend WithEvents Btn_ConvertAmount As System.Windows.Forms.Button
     Friend WithEvents Label45 As System.Windows.Forms.Label
-    Friend WithEvents Button46 As System.Windows.Forms.Button
-    Friend WithEvents Button47 As System.Windows.Forms.Button
-    Friend WithEvents Button48 As System.Windows.Forms.Button
+    Friend WithEvents Btn_ClassificationModify As System.Windows.Forms.Button
+    Friend WithEvents Btn_ClassificationAdd As System.Windows.Forms.Button
+    Friend WithEvents Btn_ClassificationDel As System.Windows.Forms.Button
     Friend WithEvents CB_Classification As System.Windows.Forms.ComboBox
     Friend WithEvents TC_Kind As System.Windows.Forms.TabControl
     Friend WithEvents TP_Current As System.Windows.Forms.TabPage
-    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DTP_DateBeginCurrent As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_InitialBalanceCurrent As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents TP_Security As System.Windows.Forms.TabPage
-    Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents L_AccountCurrentAssociated As System.Windows.Forms.Label
+    Friend WithEvents CB_AccountCurrentAssociated As System.Windows.Forms.ComboBox
     Friend WithEvents TP_Paid As System.Windows.Forms.TabPage
     Friend WithEvents TC_KindPaid As System.Windows.Forms.TabControl
     Friend WithEvents TP_ToTerm As System.Windows.Forms.TabPage
-    Friend WithEvents NumericUpDown2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_RateToTerm As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown3 As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents NUD_NbMonth As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Btn_SimulToTerm As System.Windows.Forms.Button
     Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents DateTimePicker2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DTP_DateBeginToTerm As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label6 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown4 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_InitialBalancePaidToTerm As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents TP_ByPeriod As System.Windows.Forms.TabPage
-    Friend WithEvents DateTimePicker3 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DTP_DateBeginByPeriod As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label8 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown5 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_InitialBalancePaidByPeriod As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Tool_Rate As System.Windows.Forms.ToolStrip
     Friend WithEvents Btn_RateAdd As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_RateDelete As System.Windows.Forms.ToolStripButton
     Friend WithEvents DGV_Rate As System.Windows.Forms.DataGridView
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Btn_SimulByPeriod As System.Windows.Forms.Button
     Friend WithEvents CB_Kind As System.Windows.Forms.ComboBox
-    Friend WithEvents GetLabel10 As System.Windows.Forms.Label
-    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents L_PaymentDate As System.Windows.Forms.Label
+    Friend WithEvents CB_ValuePeriod As System.Windows.Forms.ComboBox
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
-    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents RB_ToTerm As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_ByPeriod As System.Windows.Forms.RadioButton
+    Friend WithEvents Btn_Currency As System.Windows.Forms.Button
     Friend WithEvents Label12 As System.Windows.Forms.Label
-    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_Archived As System.Windows.Forms.CheckBox
     Friend WithEvents TB_Account As System.Windows.Forms.TextBox
-    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents CB_PaymentDate As System.Windows.Forms.ComboBox
     Friend WithEvents CB_Currency As System.Windows.Forms.ComboBox
-    Friend WithEvents GetLabel13 As System.Windows.Forms.Label
-    Friend WithEvents GetLabel14 As System.Windows.Forms.Label
+    Friend WithEvents L_Currency As System.Windows.Forms.Label
+    Friend WithEvents L_Account As System.Windows.Forms.Label
     Friend WithEvents TP_Property As System.Windows.Forms.TabPage
     Friend WithEvents CB_Notification As System.Windows.Forms.CheckBox
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox

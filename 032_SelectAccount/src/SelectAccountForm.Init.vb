@@ -56,33 +56,33 @@ Partial Public Class SelectAccountForm
 
                     ' These two tooltips exist only when editing, so in Creation mode the controls
                     ' show none.
-                    oTT.SetToolTip(frm.NumericUpDown4, oRM.GetString(StringLookup.ao(1398024402)))
-                    oTT.SetToolTip(frm.DateTimePicker2, oRM.GetString(StringLookup.ao(1398024402)))
+                    oTT.SetToolTip(frm.NUD_InitialBalancePaidToTerm, oRM.GetString(StringLookup.ao(1398024402)))
+                    oTT.SetToolTip(frm.DTP_DateBeginToTerm, oRM.GetString(StringLookup.ao(1398024402)))
             End Select
 
             ' This caption starts with a fixed prefix outside the resource manager, so changing
             ' the language leaves that prefix unchanged.
             frm.Button42.Text = StringLookup.ao(1398024396) & oRM.GetString(StringLookup.ao(1398024436))
-            frm.GetLabel14.Text = oRM.GetString(StringLookup.ao(1398024427))
-            frm.GetLabel13.Text = oRM.GetString(StringLookup.ao(1398024325))
-            oTT.SetToolTip(frm.Button3, oRM.GetString(StringLookup.ao(1398024377)))
+            frm.L_Account.Text = oRM.GetString(StringLookup.ao(1398024427))
+            frm.L_Currency.Text = oRM.GetString(StringLookup.ao(1398024325))
+            oTT.SetToolTip(frm.Btn_Currency, oRM.GetString(StringLookup.ao(1398024377)))
 
 
-            oTT.SetToolTip(frm.Button67, oRM.GetString(StringLookup.ao(1398025043)))
+            oTT.SetToolTip(frm.Btn_ConvertAmount, oRM.GetString(StringLookup.ao(1398025043)))
             frm.Label45.Text = oRM.GetString(StringLookup.ao(1398025039))
 
             oTT.AutoPopDelay = 10000
-            oTT.SetToolTip(frm.Button47, oRM.GetString(StringLookup.ao(1398025065)))
-            oTT.SetToolTip(frm.Button46, oRM.GetString(StringLookup.ao(1398024964)))
-            oTT.SetToolTip(frm.Button48, oRM.GetString(StringLookup.ao(1398024996)))
+            oTT.SetToolTip(frm.Btn_ClassificationAdd, oRM.GetString(StringLookup.ao(1398025065)))
+            oTT.SetToolTip(frm.Btn_ClassificationModify, oRM.GetString(StringLookup.ao(1398024964)))
+            oTT.SetToolTip(frm.Btn_ClassificationDel, oRM.GetString(StringLookup.ao(1398024996)))
 
             frm.Label02.Text = oRM.GetString(StringLookup.ao(1398025155))
             frm.Label23.Text = oRM.GetString(StringLookup.ao(1398025187))
-            oTT.SetToolTip(frm.Button3, oRM.GetString(StringLookup.ao(1398025108)))
+            oTT.SetToolTip(frm.Btn_Currency, oRM.GetString(StringLookup.ao(1398025108)))
             frm.GroupBox1.Text = oRM.GetString(StringLookup.ao(1398025102))
-            frm.RadioButton1.Text = oRM.GetString(StringLookup.ao(1398025127))
+            frm.RB_ToTerm.Text = oRM.GetString(StringLookup.ao(1398025127))
 
-            frm.RadioButton2.Text = oRM.GetString(StringLookup.ao(1398024794))
+            frm.RB_ByPeriod.Text = oRM.GetString(StringLookup.ao(1398024794))
             frm.Label2.Text = oRM.GetString(StringLookup.ao(1398024819))
             ' These three labels, like the next group of three, share one resource entry. Changing
             ' that entry renames all of them.
@@ -95,7 +95,7 @@ Partial Public Class SelectAccountForm
 
             frm.Label5.Text = oRM.GetString(StringLookup.ao(1398024737))
 
-            frm.GetLabel10.Text = oRM.GetString(StringLookup.ao(1398024919))
+            frm.L_PaymentDate.Text = oRM.GetString(StringLookup.ao(1398024919))
             frm.Label11.Text = oRM.GetString(StringLookup.ao(1398024945))
 
 
@@ -105,13 +105,13 @@ Partial Public Class SelectAccountForm
 
 
             ' Both buttons share one caption. The tooltips set below are what tell them apart.
-            frm.Button2.Text = oRM.GetString(StringLookup.ao(1398024890))
-            frm.Button1.Text = oRM.GetString(StringLookup.ao(1398024890))
+            frm.Btn_SimulByPeriod.Text = oRM.GetString(StringLookup.ao(1398024890))
+            frm.Btn_SimulToTerm.Text = oRM.GetString(StringLookup.ao(1398024890))
             frm.Btn_RateAdd.Text = oRM.GetString(StringLookup.ao(1398023507))
             frm.Btn_RateDelete.Text = oRM.GetString(StringLookup.ao(1398023497))
 
-            oTT.SetToolTip(frm.Button1, oRM.GetString(StringLookup.ao(1398023520)))
-            oTT.SetToolTip(frm.Button2, oRM.GetString(StringLookup.ao(1398023450)))
+            oTT.SetToolTip(frm.Btn_SimulToTerm, oRM.GetString(StringLookup.ao(1398023520)))
+            oTT.SetToolTip(frm.Btn_SimulByPeriod, oRM.GetString(StringLookup.ao(1398023450)))
 
 
             frm.Label12.Text = oRM.GetString(StringLookup.ao(1398023478))

@@ -13,7 +13,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericFormatOnChange(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NUD_InitialBalanceCurrent, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -31,7 +31,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeOne(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(NumericUpDown1, FormType.Debit)
+        Call NUD_Select(NUD_InitialBalanceCurrent, FormType.Debit)
 
     End Sub
 
@@ -65,7 +65,7 @@ Partial Public Class SelectAccountForm
 
                 If Not AccountVariable.bGlobalInProgress Then
 
-                    If CheckBox1.Checked Then
+                    If CB_Archived.Checked Then
 
                         ' Any returned row blocks turning interest on, and the box is unticked
                         ' again.
@@ -82,7 +82,7 @@ Partial Public Class SelectAccountForm
                             ' checks. Without it the revert would query again and show the warning
                             ' a second time.
                             AccountVariable.bGlobalInProgress = True
-                            CheckBox1.Checked = False
+                            CB_Archived.Checked = False
                             AccountVariable.bGlobalInProgress = False
 
                         End If
@@ -95,9 +95,9 @@ Partial Public Class SelectAccountForm
                     ' Only for CB_Kind values 2 and 6, and only when interest is off.
                     If CInt(CB_Kind.SelectedValue) = 2 OrElse CInt(CB_Kind.SelectedValue) = 6 Then
 
-                        If Not CheckBox1.Checked Then
+                        If Not CB_Archived.Checked Then
 
-                            sQueryDebit = "SELECT AK_SearchBalance FROM T_AccountKind WHERE AK_Id = " & _accountType & " AND AK_Interest = " & CInt(ComboBox1.SelectedValue) & " ORDER BY AK_Sort"
+                            sQueryDebit = "SELECT AK_SearchBalance FROM T_AccountKind WHERE AK_Id = " & _accountType & " AND AK_Interest = " & CInt(CB_AccountCurrentAssociated.SelectedValue) & " ORDER BY AK_Sort"
 
                             Call LoadTableBddInTableDts("T_AccountKindCredit", sQueryDebit, oConnection, oDataSetMain, Nothing)
 
@@ -110,14 +110,14 @@ Partial Public Class SelectAccountForm
                                     oMsg.ShowDialog(oRM.GetString("msg_NoSearchBalance"), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                                     AccountVariable.bGlobalInProgress = True
-                                    CheckBox1.Checked = True
+                                    CB_Archived.Checked = True
                                     AccountVariable.bGlobalInProgress = False
 
                                 End If
 
                             End If
 
-                            Call Get_AccountCombo(ComboBox1, StringLookup.GetText(1398025845), True, CInt(ComboBox1.SelectedValue), _isAccountFormOpen, False, False, AccountVariable.bGlobalInProgress, False)
+                            Call Get_AccountCombo(CB_AccountCurrentAssociated, StringLookup.GetText(1398025845), True, CInt(CB_AccountCurrentAssociated.SelectedValue), _isAccountFormOpen, False, False, AccountVariable.bGlobalInProgress, False)
 
                             oDataSetMain.Tables.Remove("T_AccountKindCredit")
 
@@ -160,7 +160,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeTwo(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(NumericUpDown3, FormType.Credit)
+        Call NUD_Select(NUD_NbMonth, FormType.Credit)
 
     End Sub
 
@@ -168,7 +168,7 @@ Partial Public Class SelectAccountForm
 
         ' Unlike the amount fields, this one always uses 2 and 2, whatever NUD_NbDecimalMax and
         ' NUD_NbDecimalDisplay hold.
-        Call NUD_Format_Transaction(NumericUpDown2, 2, 2, AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NUD_RateToTerm, 2, 2, AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -186,13 +186,13 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeThree(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(NumericUpDown2, FormType.Credit)
+        Call NUD_Select(NUD_RateToTerm, FormType.Credit)
 
     End Sub
 
     Private Sub NumericFormatOnChangeThree(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NUD_InitialBalancePaidToTerm, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -210,7 +210,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeFour(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(NumericUpDown4, FormType.Debit)
+        Call NUD_Select(NUD_InitialBalancePaidToTerm, FormType.Debit)
 
     End Sub
 
@@ -222,7 +222,7 @@ Partial Public Class SelectAccountForm
 
             ' All three inputs must be non-zero and a currency item chosen before an estimate is
             ' shown.
-            If NumericUpDown4.Value = 0 OrElse NumericUpDown3.Value = 0 OrElse NumericUpDown2.Value = 0 OrElse CB_Currency.SelectedItem Is Nothing Then
+            If NUD_InitialBalancePaidToTerm.Value = 0 OrElse NUD_NbMonth.Value = 0 OrElse NUD_RateToTerm.Value = 0 OrElse CB_Currency.SelectedItem Is Nothing Then
 
                 oMsg.ShowDialog(oRM.GetString("msg_AbsentValue"), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -232,9 +232,9 @@ Partial Public Class SelectAccountForm
 
             ' The term in months is added to the start date; AddMonths clamps the day, so 31
             ' January plus 1 month gives the end of February.
-            dEndDate = DateTimePicker2.Value.AddMonths(Convert.ToInt32(NumericUpDown3.Value))
+            dEndDate = DTP_DateBeginToTerm.Value.AddMonths(Convert.ToInt32(NUD_NbMonth.Value))
 
-            oMsg.ShowDialog(oRM.GetString("msg_InterestMaxValue") & " " & dEndDate.ToShortDateString() & " = " & FormatNumber_Transaction(Get_InterestAccountToTerm(Convert.ToInt32(NUD_NbDecimalMax.Value), NumericUpDown4.Value, Convert.ToInt32(NumericUpDown3.Value), NumericUpDown2.Value), Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), True, False) & SpaceEx(3) & CB_Currency.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            oMsg.ShowDialog(oRM.GetString("msg_InterestMaxValue") & " " & dEndDate.ToShortDateString() & " = " & FormatNumber_Transaction(Get_InterestAccountToTerm(Convert.ToInt32(NUD_NbDecimalMax.Value), NUD_InitialBalancePaidToTerm.Value, Convert.ToInt32(NUD_NbMonth.Value), NUD_RateToTerm.Value), Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), True, False) & SpaceEx(3) & CB_Currency.SelectedItem.ToString(), oRM.GetString("msg_Warning"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch oExcept As Exception
 
@@ -252,7 +252,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericFormatOnChangeFour(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        Call NUD_Format_Transaction(NUD_InitialBalancePaidByPeriod, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
@@ -270,7 +270,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub NumericSelectFormTypeFive(ByVal sender As Object, ByVal e As EventArgs)
 
-        Call NUD_Select(NumericUpDown5, FormType.Debit)
+        Call NUD_Select(NUD_InitialBalancePaidByPeriod, FormType.Debit)
 
     End Sub
 
@@ -286,7 +286,7 @@ Partial Public Class SelectAccountForm
 
             ' Stored enum values start at 1 and 0 means not set, so the index is value - 1. A
             ' value of 3 selects index 2. The combo items must follow the enum order.
-            ComboBox3.SelectedIndex = CInt(_paidValuePeriod) - 1
+            CB_ValuePeriod.SelectedIndex = CInt(_paidValuePeriod) - 1
 
         End If
 
@@ -302,7 +302,7 @@ Partial Public Class SelectAccountForm
 
         If eFormType = FormType.Modification AndAlso _paidPaymentDate <> 0 Then
 
-            ComboBox4.SelectedIndex = CInt(_paidPaymentDate) - 1
+            CB_PaymentDate.SelectedIndex = CInt(_paidPaymentDate) - 1
 
         End If
 
@@ -326,7 +326,7 @@ Partial Public Class SelectAccountForm
             ' A value left in F_MdAcRate_Id after Open is taken as a RateUpd.
             If F_MdAcRate_Id IsNot Nothing Then
 
-                Button2.Enabled = False
+                Btn_SimulByPeriod.Enabled = False
 
                 Dim bFound As Boolean
                 Dim iIndex As Integer
@@ -454,7 +454,7 @@ Partial Public Class SelectAccountForm
 
                     If oMsg.ShowDialog(oRM.GetString("msg_DeleteRate"), oRM.GetString("msg_Warning"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
-                        Button2.Enabled = False
+                        Btn_SimulByPeriod.Enabled = False
 
                         ' A delete carries rate 0. Begin date and begin amount are what identify
                         ' the removed row.
@@ -510,10 +510,10 @@ Partial Public Class SelectAccountForm
         Try
 
             ' Needs a choice in both combos and at least one rate row.
-            If ComboBox3.SelectedIndex >= 0 AndAlso ComboBox4.SelectedIndex >= 0 AndAlso DGV_Rate.RowCount >= 1 Then
+            If CB_ValuePeriod.SelectedIndex >= 0 AndAlso CB_PaymentDate.SelectedIndex >= 0 AndAlso DGV_Rate.RowCount >= 1 Then
 
                 ' Any other value leaves dEndDate at Date's default value.
-                Select Case CInt(ComboBox4.SelectedValue)
+                Select Case CInt(CB_PaymentDate.SelectedValue)
 
                     Case APaidPaymentDate.EndOfYear
 
@@ -540,11 +540,11 @@ Partial Public Class SelectAccountForm
 
                 ' dcInterestAmount is passed in here and read back for the first figure of the
                 ' message below.
-                sInterestAmount = FormatNumber_Transaction(Get_InterestAccountByPeriod(iIdCurrency, _accountId, Convert.ToInt32(NUD_NbDecimalMax.Value), CType(ComboBox3.SelectedValue, APaidValuePeriod), CType(ComboBox4.SelectedValue, APaidPaymentDate), CultureInfo.CurrentCulture, bLoadingGesFine, dEndDate, dcInterestAmount), Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), True, False)
+                sInterestAmount = FormatNumber_Transaction(Get_InterestAccountByPeriod(iIdCurrency, _accountId, Convert.ToInt32(NUD_NbDecimalMax.Value), CType(CB_ValuePeriod.SelectedValue, APaidValuePeriod), CType(CB_PaymentDate.SelectedValue, APaidPaymentDate), CultureInfo.CurrentCulture, bLoadingGesFine, dEndDate, dcInterestAmount), Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), True, False)
 
                 sAdditionalLine = String.Empty
 
-                ' The label follows the stored _paidPaymentDate, not the current ComboBox4
+                ' The label follows the stored _paidPaymentDate, not the current CB_PaymentDate
                 ' choice. A value of 0 or any other value leaves it empty.
                 Select Case _paidPaymentDate
 

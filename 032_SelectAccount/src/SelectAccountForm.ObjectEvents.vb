@@ -173,9 +173,9 @@ Partial Public Class SelectAccountForm
     ''' this handler catches it.
     ''' </summary>
     Private Sub OnFormatAllTransactions(ByVal sender As Object, ByVal e As System.EventArgs)
-        BddMod.NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NUD_InitialBalanceCurrent, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NUD_InitialBalancePaidByPeriod, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NUD_InitialBalancePaidToTerm, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
     End Sub
 
     ''' <summary>
@@ -183,9 +183,9 @@ Partial Public Class SelectAccountForm
     ''' in both.
     ''' </summary>
     Private Sub OnRefreshTransactionFormats(ByVal sender As Object, ByVal e As System.EventArgs)
-        BddMod.NUD_Format_Transaction(NumericUpDown1, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(NumericUpDown5, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
-        BddMod.NUD_Format_Transaction(NumericUpDown4, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NUD_InitialBalanceCurrent, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NUD_InitialBalancePaidByPeriod, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
+        BddMod.NUD_Format_Transaction(NUD_InitialBalancePaidToTerm, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
     End Sub
 
 #End Region

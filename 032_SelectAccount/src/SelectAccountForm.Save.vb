@@ -64,7 +64,7 @@ Partial Public Class SelectAccountForm
                 bOk = False
                 Select Case CInt(Me.CB_Kind.SelectedValue)
                     Case GesFineBdd.BddMod.AType.CheckBook
-                        If CInt(Me.ComboBox1.SelectedValue) = 0 Then
+                        If CInt(Me.CB_AccountCurrentAssociated.SelectedValue) = 0 Then
                             ' The default button is No, so pressing Enter cancels and returns to
                             ' the first page.
                             If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorHolderCB") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
@@ -78,7 +78,7 @@ Partial Public Class SelectAccountForm
 
 
                     Case GesFineBdd.BddMod.AType.Cash
-                        If CInt(Me.ComboBox1.SelectedValue) = 0 Then
+                        If CInt(Me.CB_AccountCurrentAssociated.SelectedValue) = 0 Then
                             If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorHolder") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                 bOk = True
                             Else
@@ -89,9 +89,9 @@ Partial Public Class SelectAccountForm
                         End If
                     Case GesFineBdd.BddMod.AType.LifeInsurance, GesFineBdd.BddMod.AType.Loan
 
-                        If Me.RadioButton1.Checked = True Then
+                        If Me.RB_ToTerm.Checked = True Then
 
-                            If Me.NumericUpDown4.Value = 0 OrElse (Me.NumericUpDown3.Value = 0 OrElse Me.NumericUpDown2.Value = 0) Then
+                            If Me.NUD_InitialBalancePaidToTerm.Value = 0 OrElse (Me.NUD_NbMonth.Value = 0 OrElse Me.NUD_RateToTerm.Value = 0) Then
                                 Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorCredit"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
@@ -99,10 +99,10 @@ Partial Public Class SelectAccountForm
                                 bOk = True
                             End If
                         End If
-                        If Me.RadioButton2.Checked = True Then
+                        If Me.RB_ByPeriod.Checked = True Then
                             ' Period mode needs both methods chosen and at least one dated row in
                             ' the grid.
-                            If Me.ComboBox3.SelectedIndex < 0 OrElse Me.ComboBox4.SelectedIndex < 0 OrElse Me.DGV_Rate.RowCount < 1 Then
+                            If Me.CB_ValuePeriod.SelectedIndex < 0 OrElse Me.CB_PaymentDate.SelectedIndex < 0 OrElse Me.DGV_Rate.RowCount < 1 Then
 
                                 Me.TV_Account.SelectedNode = Me.TV_Account.Nodes(Me.TP_Kind.Name)
                                 GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDate"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -124,8 +124,8 @@ Partial Public Class SelectAccountForm
                                     Next
 
                                     ' Only new accounts are checked. When the earliest periodic
-                                    ' date falls after DateTimePicker3, the user must confirm.
-                                    If dCurrentPeriodicDateSmall > CDate(Me.DateTimePicker3.Value).Date Then
+                                    ' date falls after DTP_DateBeginByPeriod, the user must confirm.
+                                    If dCurrentPeriodicDateSmall > CDate(Me.DTP_DateBeginByPeriod.Value).Date Then
                                         If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDateBefore") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                             bOk = True
                                         Else
@@ -196,7 +196,7 @@ Partial Public Class SelectAccountForm
 
                     ' This value is not written to Account. It is used only in the Thing update
                     ' and in the Account_LVersion row.
-                    stDisplayArchivedAccount = GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox1.Checked)
+                    stDisplayArchivedAccount = GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_Archived.Checked)
 
                     ' CInt of an empty selection gives 0, so no selection or a value of 0 or below
                     ' stores NULL.
@@ -227,28 +227,28 @@ Partial Public Class SelectAccountForm
 
                     Select Case CInt(Me.CB_Kind.SelectedValue)
                         Case GesFineBdd.BddMod.AType.CheckBook, GesFineBdd.BddMod.AType.Cash
-                            If CInt(Me.ComboBox1.SelectedValue) > 0 Then
-                                stIdCurrentAssociated = CInt(Me.ComboBox1.SelectedValue).ToString
+                            If CInt(Me.CB_AccountCurrentAssociated.SelectedValue) > 0 Then
+                                stIdCurrentAssociated = CInt(Me.CB_AccountCurrentAssociated.SelectedValue).ToString
                             End If
                         Case GesFineBdd.BddMod.AType.LifeInsurance, GesFineBdd.BddMod.AType.Loan
-                            If Me.RadioButton1.Checked = True Then
+                            If Me.RB_ToTerm.Checked = True Then
                                 ' Kind is "1" for the term mode and "2" for the period mode.
                                 stKind = "1"
                                 ' InvariantCulture keeps a dot as the decimal separator, because
                                 ' these values are pasted straight into the SQL. In a culture
                                 ' using a comma, 1234.5 would print as 1234,5 and split into two
                                 ' SQL values.
-                                stValueDate = Me.NumericUpDown4.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
-                                stDateKey = Me.NumericUpDown2.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
-                                stDateRef = "'" & GesFineBdd.BddMod.FormatDate_DateToBdd(Me.DateTimePicker2.Value) & "'"
+                                stValueDate = Me.NUD_InitialBalancePaidToTerm.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                                stDateKey = Me.NUD_RateToTerm.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
+                                stDateRef = "'" & GesFineBdd.BddMod.FormatDate_DateToBdd(Me.DTP_DateBeginToTerm.Value) & "'"
                                 ' Convert.ToInt32 on a Decimal rounds halves to even: 2.5 gives 2,
                                 ' 3.5 gives 4.
-                                stValueCalendar = Convert.ToInt32(Me.NumericUpDown3.Value).ToString
+                                stValueCalendar = Convert.ToInt32(Me.NUD_NbMonth.Value).ToString
                             End If
-                            If Me.RadioButton2.Checked = True Then
+                            If Me.RB_ByPeriod.Checked = True Then
                                 stKind = "2"
-                                stValuePeriod = CInt(Me.ComboBox3.SelectedValue).ToString
-                                stPaymentDate = CInt(Me.ComboBox4.SelectedValue).ToString
+                                stValuePeriod = CInt(Me.CB_ValuePeriod.SelectedValue).ToString
+                                stPaymentDate = CInt(Me.CB_PaymentDate.SelectedValue).ToString
                             End If
 
                     End Select
@@ -308,7 +308,7 @@ Partial Public Class SelectAccountForm
                             ' has leading or trailing spaces, or _isAccountFormOpen differs from
                             ' the archive checkbox. That guarantees at least one of the two parts
                             ' built below is non-empty.
-                            If _originalName <> Me.TB_Account.Text OrElse Me.TB_Account.Text.Trim <> Me.TB_Account.Text OrElse _isAccountFormOpen <> Me.CheckBox1.Checked Then
+                            If _originalName <> Me.TB_Account.Text OrElse Me.TB_Account.Text.Trim <> Me.TB_Account.Text OrElse _isAccountFormOpen <> Me.CB_Archived.Checked Then
 
                                 stTestUpdate = "Select * from Account WHERE IdAccount=" & _accountId & ";"
 
@@ -330,8 +330,8 @@ Partial Public Class SelectAccountForm
 
                                     Dim strArchived As String = String.Empty
 
-                                    If _isAccountFormOpen <> Me.CheckBox1.Checked Then
-                                        If Me.CheckBox1.Checked = False Then
+                                    If _isAccountFormOpen <> Me.CB_Archived.Checked Then
+                                        If Me.CB_Archived.Checked = False Then
                                             strArchived = "DisplayArchivedAccount = " & stDisplayArchivedAccount
                                         Else
                                             ' The in-memory setting changes before the batch runs
@@ -368,7 +368,7 @@ Partial Public Class SelectAccountForm
                             ' Every other type gets the DateLast and version bump. A loan or
                             ' insurance in term mode gets neither.
                             If (CInt(Me.CB_Kind.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me.CB_Kind.SelectedValue) = GesFineBdd.BddMod.AType.Loan) Then
-                                If Me.RadioButton2.Checked = True AndAlso _kindList.Count > 0 Then
+                                If Me.RB_ByPeriod.Checked = True AndAlso _kindList.Count > 0 Then
 
                                     stSQL = stSQL & Environment.NewLine & GesFineBdd.BddMod.Get_SQLUpdateAccountRate(_accountId, _kindList)
 
@@ -404,7 +404,7 @@ Partial Public Class SelectAccountForm
                                 End If
                             End If
                             'refresh if archive
-                            If (_isAccountFormOpen = True AndAlso Me.CheckBox1.Checked = False) Then
+                            If (_isAccountFormOpen = True AndAlso Me.CB_Archived.Checked = False) Then
                                 ' The caches are reloaded only when an archived account is brought
                                 ' back.
                                 Dim date0 As Integer = CInt(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin_Calendar"), "plugin_calendar.dll"), "plugin_calendar.PluginCalendar", "CD_GetDate", Nothing))
@@ -486,11 +486,11 @@ Partial Public Class SelectAccountForm
                                     Case GesFineBdd.BddMod.AType.Asset, GesFineBdd.BddMod.AType.Linvest
                                         ' An amount of zero creates no opening transaction. A
                                         ' positive amount is a credit and a negative one a debit.
-                                        If Me.NumericUpDown1.Value <> 0 Then
-                                            iCTR.dcAmount = Me.NumericUpDown1.Value
-                                            iCTR.dDateReal = CDate(Me.DateTimePicker1.Value).Date
-                                            iCTR.dDateValue = CDate(Me.DateTimePicker1.Value).Date
-                                            If Me.NumericUpDown1.Value > 0 Then
+                                        If Me.NUD_InitialBalanceCurrent.Value <> 0 Then
+                                            iCTR.dcAmount = Me.NUD_InitialBalanceCurrent.Value
+                                            iCTR.dDateReal = CDate(Me.DTP_DateBeginCurrent.Value).Date
+                                            iCTR.dDateValue = CDate(Me.DTP_DateBeginCurrent.Value).Date
+                                            If Me.NUD_InitialBalanceCurrent.Value > 0 Then
                                                 iCTR.Kind = GesFineBdd.BddMod.TCType.Credit
                                                 iCTR.iIdCategory = GesFineBdd.BddMod.Get_IdSubCategoryFromG(4)
                                             Else
@@ -506,11 +506,11 @@ Partial Public Class SelectAccountForm
                                         End If
                                     Case GesFineBdd.BddMod.AType.LifeInsurance, GesFineBdd.BddMod.AType.Loan
 
-                                        If Me.RadioButton1.Checked = True Then
+                                        If Me.RB_ToTerm.Checked = True Then
 
-                                            iCTR.dcAmount = Me.NumericUpDown4.Value
-                                            iCTR.dDateReal = Me.DateTimePicker2.Value.Date
-                                            iCTR.dDateValue = Me.DateTimePicker2.Value.Date
+                                            iCTR.dcAmount = Me.NUD_InitialBalancePaidToTerm.Value
+                                            iCTR.dDateReal = Me.DTP_DateBeginToTerm.Value.Date
+                                            iCTR.dDateValue = Me.DTP_DateBeginToTerm.Value.Date
                                             iCTR.Kind = GesFineBdd.BddMod.TCType.Credit
                                             iCTR.iIdCategory = GesFineBdd.BddMod.Get_IdSubCategoryFromG(4) 'investment
                                             iCTR.IdKind = GesFineBdd.BddMod.TCLinkType.Link_AP
@@ -522,7 +522,7 @@ Partial Public Class SelectAccountForm
 
                                         End If
 
-                                        If Me.RadioButton2.Checked = True Then
+                                        If Me.RB_ByPeriod.Checked = True Then
 
                                             If _kindList.Count > 0 AndAlso Me.DGV_Rate.RowCount > 0 Then
 
@@ -532,14 +532,14 @@ Partial Public Class SelectAccountForm
                                                 GesFineBdd.BddMod.ExecuteSQLNonQuery(stSQL, GesFineBdd.BddMod.oConnection, True, True, True, Nothing, String.Empty)
                                             End If
 
-                                            If Me.RadioButton2.Checked Then
-                                                If Me.NumericUpDown5.Value <> 0 Then
+                                            If Me.RB_ByPeriod.Checked Then
+                                                If Me.NUD_InitialBalancePaidByPeriod.Value <> 0 Then
 
 
-                                                    iCTR.dcAmount = Me.NumericUpDown5.Value
-                                                    iCTR.dDateReal = Me.DateTimePicker3.Value.Date
-                                                    iCTR.dDateValue = Me.DateTimePicker3.Value.Date
-                                                    If Me.NumericUpDown5.Value > 0 Then
+                                                    iCTR.dcAmount = Me.NUD_InitialBalancePaidByPeriod.Value
+                                                    iCTR.dDateReal = Me.DTP_DateBeginByPeriod.Value.Date
+                                                    iCTR.dDateValue = Me.DTP_DateBeginByPeriod.Value.Date
+                                                    If Me.NUD_InitialBalancePaidByPeriod.Value > 0 Then
                                                         iCTR.Kind = GesFineBdd.BddMod.TCType.Credit
                                                         iCTR.iIdCategory = GesFineBdd.BddMod.Get_IdSubCategoryFromG(4) 'investment
                                                     Else
@@ -607,9 +607,9 @@ Partial Public Class SelectAccountForm
                             holderUpdate.strAccount.iIdAccount = _accountId
                             holderUpdate.strAccount.stNameCrypted = stName
 
-                            holderUpdate.strAccount.bArchived = Me.CheckBox1.Checked
+                            holderUpdate.strAccount.bArchived = Me.CB_Archived.Checked
                             holderUpdate.strAccount.Kind = CType(CInt(Me.CB_Kind.SelectedValue), GesFineBdd.BddMod.AType)
-                            holderUpdate.strAccount.iIdCurrentAssociated = CInt(Me.ComboBox1.SelectedValue)
+                            holderUpdate.strAccount.iIdCurrentAssociated = CInt(Me.CB_AccountCurrentAssociated.SelectedValue)
 
                             Select Case holderUpdate.UpdateKind
                                 Case GesFineBdd.BddMod.UpdateType.Add
@@ -727,23 +727,23 @@ Partial Public Class SelectAccountForm
 
                     If CInt(Me.CB_Kind.SelectedValue) = GesFineBdd.BddMod.AType.LifeInsurance OrElse CInt(Me.CB_Kind.SelectedValue) = GesFineBdd.BddMod.AType.Loan Then
                         ' Schedules are recalculated only for accounts that are not archived.
-                        If Me.CheckBox1.Checked = False Then
-                            If Me.RadioButton1.Checked = True Then
+                        If Me.CB_Archived.Checked = False Then
+                            If Me.RB_ToTerm.Checked = True Then
 
-                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.DateTimePicker2.Value.Date, Me.NumericUpDown4.Value, Convert.ToInt32(Me.NumericUpDown3.Value), Me.NumericUpDown2.Value, False)
+                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.DTP_DateBeginToTerm.Value.Date, Me.NUD_InitialBalancePaidToTerm.Value, Convert.ToInt32(Me.NUD_NbMonth.Value), Me.NUD_RateToTerm.Value, False)
 
                             End If
-                            If Me.RadioButton2.Checked Then
+                            If Me.RB_ByPeriod.Checked Then
                                 'by period
                                 Dim scenarioplaning As Integer = CInt(GesFineBdd.BddMod.Run_FunctionStaticFromPlugin(IO.Path.Combine(IO.Path.Combine(My.Application.Info.DirectoryPath, "Plugin_Calendar"), "plugin_calendar.dll"), "plugin_calendar.PluginCalendar", "CD_GetDate", Nothing))
 
-                                ' A new account starts its schedule at DateTimePicker3. An edited
+                                ' A new account starts its schedule at DTP_DateBeginByPeriod. An edited
                                 ' one starts from today.
                                 If eFormType = GesFineBdd.BddMod.FormType.Add Then
 
-                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.ComboBox3.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.ComboBox4.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Me.DateTimePicker3.Value, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
+                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.CB_ValuePeriod.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.CB_PaymentDate.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Me.DTP_DateBeginByPeriod.Value, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
                                 Else
-                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.ComboBox3.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.ComboBox4.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Date.Today, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
+                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.CB_ValuePeriod.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.CB_PaymentDate.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Date.Today, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
 
                                 End If
 

@@ -11,38 +11,17 @@ Partial Public Class SelectAccountForm
     ''' directly.
     ''' </summary>
     Friend WithEvents HelpProvider As System.Windows.Forms.HelpProvider
-    Friend WithEvents DTP_DateBeginCurrent As System.Windows.Forms.DateTimePicker
     Friend WithEvents L_DateBeginCurrent As System.Windows.Forms.Label
-    Friend WithEvents NUD_InitialBalanceCurrent As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_InitialBalanceCurrent As System.Windows.Forms.Label
-    Friend WithEvents L_AccountCurrentAssociated As System.Windows.Forms.Label
-    Friend WithEvents CB_AccountCurrentAssociated As System.Windows.Forms.ComboBox
-    Friend WithEvents NUD_RateToTerm As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_RateToTerm As System.Windows.Forms.Label
-    Friend WithEvents NUD_NbMonth As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Btn_SimulToTerm As System.Windows.Forms.Button
     Friend WithEvents L_NbMonth As System.Windows.Forms.Label
-    Friend WithEvents DTP_DateBeginToTerm As System.Windows.Forms.DateTimePicker
     Friend WithEvents L_DateBeginToTerm As System.Windows.Forms.Label
-    Friend WithEvents NUD_InitialBalancePaidToTerm As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_InitialBalancePaidToTerm As System.Windows.Forms.Label
-    Friend WithEvents DTP_DateBeginByPeriod As System.Windows.Forms.DateTimePicker
     Friend WithEvents L_DateBeginByPeriod As System.Windows.Forms.Label
-    Friend WithEvents NUD_InitialBalancePaidByPeriod As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_InitialBalancePaidByPeriod As System.Windows.Forms.Label
-    Friend WithEvents Btn_SimulByPeriod As System.Windows.Forms.Button
-    Friend WithEvents CB_PaymentDate As System.Windows.Forms.ComboBox
-    Friend WithEvents L_PaymentDate As System.Windows.Forms.Label
-    Friend WithEvents CB_ValuePeriod As System.Windows.Forms.ComboBox
     Friend WithEvents L_ValuePeriod As System.Windows.Forms.Label
     Friend WithEvents GP_PaidKind As System.Windows.Forms.GroupBox
-    Friend WithEvents RB_ToTerm As System.Windows.Forms.RadioButton
-    Friend WithEvents RB_ByPeriod As System.Windows.Forms.RadioButton
-    Friend WithEvents Btn_Currency As System.Windows.Forms.Button
     Friend WithEvents L_Kind As System.Windows.Forms.Label
-    Friend WithEvents CB_Archived As System.Windows.Forms.CheckBox
-    Friend WithEvents L_Currency As System.Windows.Forms.Label
-    Friend WithEvents L_Account As System.Windows.Forms.Label
     Friend WithEvents TB_Notes As System.Windows.Forms.TextBox
     Friend WithEvents L_Notes As System.Windows.Forms.Label
     Friend WithEvents L_Bank As System.Windows.Forms.Label
@@ -85,9 +64,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents Cancel As System.Windows.Forms.Button
     Friend WithEvents CB_CheckPointed As System.Windows.Forms.CheckBox
     Friend WithEvents L_Classification As System.Windows.Forms.Label
-    Friend WithEvents Btn_ClassificationModify As System.Windows.Forms.Button
-    Friend WithEvents Btn_ClassificationAdd As System.Windows.Forms.Button
-    Friend WithEvents Btn_ClassificationDel As System.Windows.Forms.Button
     Friend WithEvents DGV_Cheque_a As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents DGV_Cheque_d_r As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Cheque_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -95,7 +71,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents DGV_Cheque_f_e As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Cheque_id_a As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Cheque_id_ch As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Btn_ConvertAmount As System.Windows.Forms.Button
     Friend WithEvents DGV_Rate_d As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Rate_f_r As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Rate_f_m As System.Windows.Forms.DataGridViewTextBoxColumn

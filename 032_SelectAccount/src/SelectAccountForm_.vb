@@ -28,12 +28,12 @@ Partial Public Class SelectAccountForm
                 AddHandler Button42().Click, AddressOf OnCloseClick
                 AddHandler TB_Account.Validated, AddressOf ValidateAccountName
                 AddHandler TB_Account.KeyPress, AddressOf OnAccountKeyPress
-                AddHandler Button3.Click, AddressOf OnCurrencyClick
-                AddHandler Button67().Click, AddressOf OnConvertAmountClick
+                AddHandler Btn_Currency.Click, AddressOf OnCurrencyClick
+                AddHandler Btn_ConvertAmount().Click, AddressOf OnConvertAmountClick
                 AddHandler CB_Currency.KeyDown, AddressOf OnComboBoxKeyDown
-                AddHandler Button47().Click, AddressOf OnAddClassificationClick
-                AddHandler Button46().Click, AddressOf OnEditClassificationClick
-                AddHandler Button48().Click, AddressOf OnDeleteClassificationClick
+                AddHandler Btn_ClassificationAdd().Click, AddressOf OnAddClassificationClick
+                AddHandler Btn_ClassificationModify().Click, AddressOf OnEditClassificationClick
+                AddHandler Btn_ClassificationDel().Click, AddressOf OnDeleteClassificationClick
                 AddHandler CB_Classification().KeyPress, AddressOf OnNameKeyPress
                 ' SelectedIndexChanged is also raised when code changes the selection, not only
                 ' the user. OnModeChanged can therefore run while the form is being filled.
@@ -42,48 +42,48 @@ Partial Public Class SelectAccountForm
                 ' Switching between two radio buttons in the same group raises CheckedChanged on
                 ' both of them. One selection change therefore runs both this handler and the one
                 ' below, so each handler has to check the current Checked state.
-                AddHandler RadioButton1.CheckedChanged, AddressOf OnPrimaryOptionChanged
-                AddHandler RadioButton2.CheckedChanged, AddressOf OnSecondaryOptionChanged
+                AddHandler RB_ToTerm.CheckedChanged, AddressOf OnPrimaryOptionChanged
+                AddHandler RB_ByPeriod.CheckedChanged, AddressOf OnSecondaryOptionChanged
                 AddHandler TC_KindPaid.SelectedIndexChanged, AddressOf OnTabSelectionChanged
-                AddHandler ComboBox1.KeyDown, AddressOf ComboBoxKeyEnterToTab
+                AddHandler CB_AccountCurrentAssociated.KeyDown, AddressOf ComboBoxKeyEnterToTab
                 ' Each numeric field gets its own group of ValueChanged, KeyPress, KeyDown and
                 ' Enter handlers. A new numeric field needs the same group wired to its own
                 ' methods.
-                AddHandler NumericUpDown1.ValueChanged, AddressOf NumericFormatOnChange
-                AddHandler NumericUpDown1.KeyPress, AddressOf NumericKeyDecimalSeparator
-                AddHandler NumericUpDown1.KeyDown, AddressOf NumericKeyEnterToTab
-                AddHandler NumericUpDown1.Enter, AddressOf NumericSelectFormTypeOne
+                AddHandler NUD_InitialBalanceCurrent.ValueChanged, AddressOf NumericFormatOnChange
+                AddHandler NUD_InitialBalanceCurrent.KeyPress, AddressOf NumericKeyDecimalSeparator
+                AddHandler NUD_InitialBalanceCurrent.KeyDown, AddressOf NumericKeyEnterToTab
+                AddHandler NUD_InitialBalanceCurrent.Enter, AddressOf NumericSelectFormTypeOne
                 AddHandler DGV_Rate.LostFocus, AddressOf ToggleGridMultiSelect
-                AddHandler DateTimePicker1.KeyPress, AddressOf TextBoxKeyEnterToTab
-                AddHandler CheckBox1.CheckedChanged, AddressOf ApplyAccountRestrictions
-                AddHandler CheckBox1.KeyDown, AddressOf ComboBoxKeyEnterToTabTwo
-                AddHandler DateTimePicker2.KeyPress, AddressOf TextBoxKeyEnterToTabTwo
+                AddHandler DTP_DateBeginCurrent.KeyPress, AddressOf TextBoxKeyEnterToTab
+                AddHandler CB_Archived.CheckedChanged, AddressOf ApplyAccountRestrictions
+                AddHandler CB_Archived.KeyDown, AddressOf ComboBoxKeyEnterToTabTwo
+                AddHandler DTP_DateBeginToTerm.KeyPress, AddressOf TextBoxKeyEnterToTabTwo
                 ' CellValueNeeded is raised only while the grid's VirtualMode is on. In that mode
                 ' FormatCellValue supplies what each cell displays.
                 AddHandler DGV_Rate.CellValueNeeded, AddressOf FormatCellValue
-                AddHandler NumericUpDown3.KeyDown, AddressOf NumericKeyEnterToTabTwo
-                AddHandler NumericUpDown3.Enter, AddressOf NumericSelectFormTypeTwo
-                AddHandler NumericUpDown2.ValueChanged, AddressOf NumericFormatOnChangeTwo
-                AddHandler NumericUpDown2.KeyPress, AddressOf NumericKeyDecimalSeparatorTwo
-                AddHandler NumericUpDown2.KeyDown, AddressOf NumericKeyEnterToTabThree
-                AddHandler NumericUpDown2.Enter, AddressOf NumericSelectFormTypeThree
-                AddHandler NumericUpDown4.ValueChanged, AddressOf NumericFormatOnChangeThree
-                AddHandler NumericUpDown4.KeyPress, AddressOf NumericKeyDecimalSeparatorThree
-                AddHandler NumericUpDown4.KeyDown, AddressOf NumericKeyEnterToTabFour
-                AddHandler NumericUpDown4.Enter, AddressOf NumericSelectFormTypeFour
-                AddHandler Button1.Click, AddressOf ShowNextRateDates
+                AddHandler NUD_NbMonth.KeyDown, AddressOf NumericKeyEnterToTabTwo
+                AddHandler NUD_NbMonth.Enter, AddressOf NumericSelectFormTypeTwo
+                AddHandler NUD_RateToTerm.ValueChanged, AddressOf NumericFormatOnChangeTwo
+                AddHandler NUD_RateToTerm.KeyPress, AddressOf NumericKeyDecimalSeparatorTwo
+                AddHandler NUD_RateToTerm.KeyDown, AddressOf NumericKeyEnterToTabThree
+                AddHandler NUD_RateToTerm.Enter, AddressOf NumericSelectFormTypeThree
+                AddHandler NUD_InitialBalancePaidToTerm.ValueChanged, AddressOf NumericFormatOnChangeThree
+                AddHandler NUD_InitialBalancePaidToTerm.KeyPress, AddressOf NumericKeyDecimalSeparatorThree
+                AddHandler NUD_InitialBalancePaidToTerm.KeyDown, AddressOf NumericKeyEnterToTabFour
+                AddHandler NUD_InitialBalancePaidToTerm.Enter, AddressOf NumericSelectFormTypeFour
+                AddHandler Btn_SimulToTerm.Click, AddressOf ShowNextRateDates
                 AddHandler TextBox2.KeyPress, AddressOf TextBoxKeyEnterToTabThree
-                AddHandler NumericUpDown5.ValueChanged, AddressOf NumericFormatOnChangeFour
-                AddHandler NumericUpDown5.KeyPress, AddressOf NumericKeyDecimalSeparatorFour
-                AddHandler NumericUpDown5.KeyDown, AddressOf NumericKeyEnterToTabFive
-                AddHandler NumericUpDown5.Enter, AddressOf NumericSelectFormTypeFive
-                AddHandler ComboBox3.KeyDown, AddressOf ComboBoxKeyEnterToTabThree
-                AddHandler ComboBox3.Validated, AddressOf SyncPaidValuePeriodSelection
-                AddHandler ComboBox4.KeyDown, AddressOf ComboBoxKeyEnterToTabFour
-                AddHandler ComboBox4.Validated, AddressOf SyncPaidPaymentDateSelection
+                AddHandler NUD_InitialBalancePaidByPeriod.ValueChanged, AddressOf NumericFormatOnChangeFour
+                AddHandler NUD_InitialBalancePaidByPeriod.KeyPress, AddressOf NumericKeyDecimalSeparatorFour
+                AddHandler NUD_InitialBalancePaidByPeriod.KeyDown, AddressOf NumericKeyEnterToTabFive
+                AddHandler NUD_InitialBalancePaidByPeriod.Enter, AddressOf NumericSelectFormTypeFive
+                AddHandler CB_ValuePeriod.KeyDown, AddressOf ComboBoxKeyEnterToTabThree
+                AddHandler CB_ValuePeriod.Validated, AddressOf SyncPaidValuePeriodSelection
+                AddHandler CB_PaymentDate.KeyDown, AddressOf ComboBoxKeyEnterToTabFour
+                AddHandler CB_PaymentDate.Validated, AddressOf SyncPaidPaymentDateSelection
                 AddHandler Btn_RateAdd.Click, AddressOf AddRateUpdate
                 AddHandler Btn_RateDelete.Click, AddressOf DeleteSelectedRate
-                AddHandler Button2.Click, AddressOf ShowPaymentSummary
+                AddHandler Btn_SimulByPeriod.Click, AddressOf ShowPaymentSummary
                 AddHandler TextBox3.KeyPress, AddressOf TextBoxKeyEnterToTabFour
                 AddHandler MaskedTextBox1.KeyPress, AddressOf TextBoxKeyEnterToTabFive
                 AddHandler TextBox4.KeyPress, AddressOf TextBoxKeyEnterToTabSix
