@@ -231,32 +231,32 @@ Partial Public Class SelectAccountForm
                     ' IBAN, BIC and notes.
                     If strAccountChanged.stBankCrypted <> String.Empty Then
                         Try
-                            Me.TextBox3.Text = EncryptData.DecryptData(strAccountChanged.stBankCrypted)
+                            Me.TB_Bank.Text = EncryptData.DecryptData(strAccountChanged.stBankCrypted)
                         Catch ex As Exception
-                            Me.TextBox3.Text = String.Empty
+                            Me.TB_Bank.Text = String.Empty
                         End Try
                     Else
-                        Me.TextBox3.Text = String.Empty
+                        Me.TB_Bank.Text = String.Empty
                     End If
 
                     If strAccountChanged.stIBANCrypted <> String.Empty Then
                         Try
-                            Me.MaskedTextBox1.Text = EncryptData.DecryptData(strAccountChanged.stIBANCrypted)
+                            Me.MTB_IBAN.Text = EncryptData.DecryptData(strAccountChanged.stIBANCrypted)
                         Catch ex As Exception
-                            Me.MaskedTextBox1.Text = String.Empty
+                            Me.MTB_IBAN.Text = String.Empty
                         End Try
                     Else
-                        Me.MaskedTextBox1.Text = String.Empty
+                        Me.MTB_IBAN.Text = String.Empty
                     End If
 
                     If strAccountChanged.stBICCrypted <> String.Empty Then
                         Try
-                            Me.TextBox4.Text = EncryptData.DecryptData(strAccountChanged.stBICCrypted)
+                            Me.TB_BIC.Text = EncryptData.DecryptData(strAccountChanged.stBICCrypted)
                         Catch ex As Exception
-                            Me.TextBox4.Text = String.Empty
+                            Me.TB_BIC.Text = String.Empty
                         End Try
                     Else
-                        Me.TextBox4.Text = String.Empty
+                        Me.TB_BIC.Text = String.Empty
                     End If
 
                     ' Same flag guard as for the archived box, this time around the three alert
@@ -271,12 +271,12 @@ Partial Public Class SelectAccountForm
 
                     If strAccountChanged.stNotesCrypted <> String.Empty Then
                         Try
-                            Me.TextBox2.Text = EncryptData.DecryptData(strAccountChanged.stNotesCrypted)
+                            Me.TB_Notes.Text = EncryptData.DecryptData(strAccountChanged.stNotesCrypted)
                         Catch ex As Exception
-                            Me.TextBox2.Text = String.Empty
+                            Me.TB_Notes.Text = String.Empty
                         End Try
                     Else
-                        Me.TextBox2.Text = String.Empty
+                        Me.TB_Notes.Text = String.Empty
                     End If
 
                     Me.NumericUpDown15.Value = New Decimal(strAccountChanged.iNbMonthToDisplayTCP)

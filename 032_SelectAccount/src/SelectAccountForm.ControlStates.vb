@@ -361,9 +361,9 @@ Partial Public Class SelectAccountForm
                     DGV_CheckBook.Enabled = True
                     Tool_Cheque.Enabled = True
 
-                    TextBox3.Enabled = True
-                    MaskedTextBox1.Enabled = True
-                    TextBox4.Enabled = True
+                    TB_Bank.Enabled = True
+                    MTB_IBAN.Enabled = True
+                    TB_BIC.Enabled = True
 
                 Case 2
 
@@ -378,9 +378,9 @@ Partial Public Class SelectAccountForm
                     DGV_CheckBook.Enabled = False
                     Tool_Cheque.Enabled = False
 
-                    TextBox3.Enabled = True
-                    MaskedTextBox1.Enabled = True
-                    TextBox4.Enabled = True
+                    TB_Bank.Enabled = True
+                    MTB_IBAN.Enabled = True
+                    TB_BIC.Enabled = True
 
                 Case 3
 
@@ -412,9 +412,9 @@ Partial Public Class SelectAccountForm
                         RB_ByPeriod.Checked = True
                     End If
 
-                    TextBox3.Enabled = True
-                    MaskedTextBox1.Enabled = True
-                    TextBox4.Enabled = True
+                    TB_Bank.Enabled = True
+                    MTB_IBAN.Enabled = True
+                    TB_BIC.Enabled = True
 
                 Case 4
 
@@ -429,9 +429,9 @@ Partial Public Class SelectAccountForm
                     DGV_CheckBook.Enabled = True
                     Tool_Cheque.Enabled = True
 
-                    TextBox3.Enabled = True
-                    MaskedTextBox1.Enabled = True
-                    TextBox4.Enabled = True
+                    TB_Bank.Enabled = True
+                    MTB_IBAN.Enabled = True
+                    TB_BIC.Enabled = True
 
                 Case 5
 
@@ -461,9 +461,9 @@ Partial Public Class SelectAccountForm
                         RB_ByPeriod.Checked = True
                     End If
 
-                    TextBox3.Enabled = True
-                    MaskedTextBox1.Enabled = True
-                    TextBox4.Enabled = True
+                    TB_Bank.Enabled = True
+                    MTB_IBAN.Enabled = True
+                    TB_BIC.Enabled = True
 
                 ' Like type 2, this shows the reference combo and tab, but it also disables the
                 ' three text fields.
@@ -480,9 +480,9 @@ Partial Public Class SelectAccountForm
                     DGV_CheckBook.Enabled = False
                     Tool_Cheque.Enabled = False
 
-                    TextBox3.Enabled = False
-                    MaskedTextBox1.Enabled = False
-                    TextBox4.Enabled = False
+                    TB_Bank.Enabled = False
+                    MTB_IBAN.Enabled = False
+                    TB_BIC.Enabled = False
 
                 Case Else
 
@@ -496,9 +496,9 @@ Partial Public Class SelectAccountForm
                     DGV_CheckBook.Enabled = False
                     Tool_Cheque.Enabled = False
 
-                    TextBox3.Enabled = False
-                    MaskedTextBox1.Enabled = False
-                    TextBox4.Enabled = False
+                    TB_Bank.Enabled = False
+                    MTB_IBAN.Enabled = False
+                    TB_BIC.Enabled = False
 
             End Select
 

@@ -80,14 +80,14 @@ Partial Class SelectAccountForm
         Me.L_Account = New System.Windows.Forms.Label
         Me.TP_Property = New System.Windows.Forms.TabPage
         Me.CB_Notification = New System.Windows.Forms.CheckBox
-        Me.TextBox2 = New System.Windows.Forms.TextBox
+        Me.TB_Notes = New System.Windows.Forms.TextBox
         Me.Label15 = New System.Windows.Forms.Label
         Me.Label16 = New System.Windows.Forms.Label
-        Me.TextBox3 = New System.Windows.Forms.TextBox
-        Me.GetLabel17 = New System.Windows.Forms.Label
-        Me.MaskedTextBox1 = New System.Windows.Forms.MaskedTextBox
-        Me.GetLabel18 = New System.Windows.Forms.Label
-        Me.TextBox4 = New System.Windows.Forms.TextBox
+        Me.TB_Bank = New System.Windows.Forms.TextBox
+        Me.L_IBAN = New System.Windows.Forms.Label
+        Me.MTB_IBAN = New System.Windows.Forms.MaskedTextBox
+        Me.L_BIC = New System.Windows.Forms.Label
+        Me.TB_BIC = New System.Windows.Forms.TextBox
         Me.Label19 = New System.Windows.Forms.Label
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
         Me.NUD_Alert2 = New System.Windows.Forms.NumericUpDown
@@ -99,10 +99,10 @@ Partial Class SelectAccountForm
         Me.PictureBox3 = New System.Windows.Forms.PictureBox
         Me.Label23 = New System.Windows.Forms.Label
         Me.NUD_Alert1 = New System.Windows.Forms.NumericUpDown
-        Me.Label02 = New System.Windows.Forms.Label
+        Me.L_Alert5 = New System.Windows.Forms.Label
         Me.NUD_Alert3 = New System.Windows.Forms.NumericUpDown
-        Me.Label04 = New System.Windows.Forms.Label
-        Me.PictureBox05 = New System.Windows.Forms.PictureBox
+        Me.L_Alert6 = New System.Windows.Forms.Label
+        Me.PB_Sup = New System.Windows.Forms.PictureBox
         Me.TP_Transaction = New System.Windows.Forms.TabPage
         Me.CheckBox44 = New System.Windows.Forms.CheckBox
         Me.Label07 = New System.Windows.Forms.Label
@@ -203,7 +203,7 @@ Partial Class SelectAccountForm
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NUD_Alert1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox05, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PB_Sup, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TP_Transaction.SuspendLayout()
         CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TP_Doc.SuspendLayout()
@@ -944,14 +944,14 @@ Partial Class SelectAccountForm
         'TP_Property
         '
         Me.TP_Property.Controls.Add(Me.CB_Notification)
-        Me.TP_Property.Controls.Add(Me.TextBox2)
+        Me.TP_Property.Controls.Add(Me.TB_Notes)
         Me.TP_Property.Controls.Add(Me.Label15)
         Me.TP_Property.Controls.Add(Me.Label16)
-        Me.TP_Property.Controls.Add(Me.TextBox3)
-        Me.TP_Property.Controls.Add(Me.GetLabel17)
-        Me.TP_Property.Controls.Add(Me.MaskedTextBox1)
-        Me.TP_Property.Controls.Add(Me.GetLabel18)
-        Me.TP_Property.Controls.Add(Me.TextBox4)
+        Me.TP_Property.Controls.Add(Me.TB_Bank)
+        Me.TP_Property.Controls.Add(Me.L_IBAN)
+        Me.TP_Property.Controls.Add(Me.MTB_IBAN)
+        Me.TP_Property.Controls.Add(Me.L_BIC)
+        Me.TP_Property.Controls.Add(Me.TB_BIC)
         Me.TP_Property.Controls.Add(Me.Label19)
         Me.TP_Property.Controls.Add(Me.TableLayoutPanel1)
         Me.HelpProvider1.SetHelpKeyword(Me.TP_Property, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
@@ -979,20 +979,20 @@ Partial Class SelectAccountForm
         Me.CB_Notification.TabIndex = 15
         Me.CB_Notification.Text = "Afficher seulement les comptes contenant ce code dans son historique"
         '
-        'TextBox2
+        'TB_Notes
         '
-        Me.TextBox2.AcceptsReturn = True
-        Me.TextBox2.AcceptsTab = True
-        Me.TextBox2.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.TB_Notes.AcceptsReturn = True
+        Me.TB_Notes.AcceptsTab = True
+        Me.TB_Notes.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox2.Location = New System.Drawing.Point(3, 264)
-        Me.TextBox2.Multiline = True
-        Me.TextBox2.Name = "TextBox_Information_Notes"
-        Me.TextBox2.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.TextBox2.Size = New System.Drawing.Size(495, 121)
-        Me.TextBox2.TabIndex = 23
-        Me.TextBox2.TabStop = False
+        Me.TB_Notes.Location = New System.Drawing.Point(3, 264)
+        Me.TB_Notes.Multiline = True
+        Me.TB_Notes.Name = "TextBox_Information_Notes"
+        Me.TB_Notes.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TB_Notes.Size = New System.Drawing.Size(495, 121)
+        Me.TB_Notes.TabIndex = 23
+        Me.TB_Notes.TabStop = False
         '
         'Label15
         '
@@ -1018,60 +1018,60 @@ Partial Class SelectAccountForm
         Me.Label16.Text = "Nom :"
         Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TextBox3
+        'TB_Bank
         '
-        Me.TextBox3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TB_Bank.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox3.Location = New System.Drawing.Point(3, 118)
-        Me.TextBox3.MaxLength = 50
-        Me.TextBox3.Name = "TextBox_Information_Name"
-        Me.TextBox3.Size = New System.Drawing.Size(495, 20)
-        Me.TextBox3.TabIndex = 17
+        Me.TB_Bank.Location = New System.Drawing.Point(3, 118)
+        Me.TB_Bank.MaxLength = 50
+        Me.TB_Bank.Name = "TextBox_Information_Name"
+        Me.TB_Bank.Size = New System.Drawing.Size(495, 20)
+        Me.TB_Bank.TabIndex = 17
         '
-        'GetLabel17
+        'L_IBAN
         '
-        Me.GetLabel17.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_IBAN.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GetLabel17.AutoEllipsis = True
-        Me.GetLabel17.Location = New System.Drawing.Point(46, 144)
-        Me.GetLabel17.Name = "Label36"
-        Me.GetLabel17.Size = New System.Drawing.Size(380, 20)
-        Me.GetLabel17.TabIndex = 18
-        Me.GetLabel17.Text = "Code comptable :"
-        Me.GetLabel17.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_IBAN.AutoEllipsis = True
+        Me.L_IBAN.Location = New System.Drawing.Point(46, 144)
+        Me.L_IBAN.Name = "Label36"
+        Me.L_IBAN.Size = New System.Drawing.Size(380, 20)
+        Me.L_IBAN.TabIndex = 18
+        Me.L_IBAN.Text = "Code comptable :"
+        Me.L_IBAN.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'MaskedTextBox1
+        'MTB_IBAN
         '
-        Me.MaskedTextBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.MTB_IBAN.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.MaskedTextBox1.Culture = New System.Globalization.CultureInfo("")
-        Me.MaskedTextBox1.Location = New System.Drawing.Point(46, 166)
-        Me.MaskedTextBox1.Mask = "L"
-        Me.MaskedTextBox1.Name = "MaskedTextBox_Information_Code"
-        Me.MaskedTextBox1.Size = New System.Drawing.Size(380, 20)
-        Me.MaskedTextBox1.TabIndex = 19
+        Me.MTB_IBAN.Culture = New System.Globalization.CultureInfo("")
+        Me.MTB_IBAN.Location = New System.Drawing.Point(46, 166)
+        Me.MTB_IBAN.Mask = "L"
+        Me.MTB_IBAN.Name = "MaskedTextBox_Information_Code"
+        Me.MTB_IBAN.Size = New System.Drawing.Size(380, 20)
+        Me.MTB_IBAN.TabIndex = 19
         '
-        'GetLabel18
+        'L_BIC
         '
-        Me.GetLabel18.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_BIC.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GetLabel18.AutoEllipsis = True
-        Me.GetLabel18.Location = New System.Drawing.Point(46, 192)
-        Me.GetLabel18.Name = "Label39"
-        Me.GetLabel18.Size = New System.Drawing.Size(380, 20)
-        Me.GetLabel18.TabIndex = 20
-        Me.GetLabel18.Text = "Toujours ois la balance est :"
-        Me.GetLabel18.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_BIC.AutoEllipsis = True
+        Me.L_BIC.Location = New System.Drawing.Point(46, 192)
+        Me.L_BIC.Name = "Label39"
+        Me.L_BIC.Size = New System.Drawing.Size(380, 20)
+        Me.L_BIC.TabIndex = 20
+        Me.L_BIC.Text = "Toujours ois la balance est :"
+        Me.L_BIC.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TextBox4
+        'TB_BIC
         '
-        Me.TextBox4.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TB_BIC.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox4.Location = New System.Drawing.Point(46, 214)
-        Me.TextBox4.MaxLength = 50
-        Me.TextBox4.Name = "TextBox_Information_AccountBalanceTriggerPrevention_TriggerValue"
-        Me.TextBox4.Size = New System.Drawing.Size(380, 20)
-        Me.TextBox4.TabIndex = 21
+        Me.TB_BIC.Location = New System.Drawing.Point(46, 214)
+        Me.TB_BIC.MaxLength = 50
+        Me.TB_BIC.Name = "TextBox_Information_AccountBalanceTriggerPrevention_TriggerValue"
+        Me.TB_BIC.Size = New System.Drawing.Size(380, 20)
+        Me.TB_BIC.TabIndex = 21
         '
         'Label19
         '
@@ -1112,10 +1112,10 @@ Partial Class SelectAccountForm
         Me.TableLayoutPanel1.Controls.Add(Me.PictureBox3, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Label23, 7, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.NUD_Alert1, 2, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.Label02, 9, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.L_Alert5, 9, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.NUD_Alert3, 10, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.Label04, 11, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.PictureBox05, 12, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.L_Alert6, 11, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.PB_Sup, 12, 0)
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(6, 27)
         Me.TableLayoutPanel1.Name = "TableLayoutPanel2"
         Me.TableLayoutPanel1.RowCount = 1
@@ -1225,16 +1225,16 @@ Partial Class SelectAccountForm
         Me.NUD_Alert1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.NUD_Alert1.ThousandsSeparator = True
         '
-        'Label02
+        'L_Alert5
         '
-        Me.Label02.AutoSize = True
-        Me.Label02.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label02.Location = New System.Drawing.Point(333, 0)
-        Me.Label02.Name = "Label45"
-        Me.Label02.Size = New System.Drawing.Size(14, 22)
-        Me.Label02.TabIndex = 11
-        Me.Label02.Text = "-"
-        Me.Label02.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.L_Alert5.AutoSize = True
+        Me.L_Alert5.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.L_Alert5.Location = New System.Drawing.Point(333, 0)
+        Me.L_Alert5.Name = "Label45"
+        Me.L_Alert5.Size = New System.Drawing.Size(14, 22)
+        Me.L_Alert5.TabIndex = 11
+        Me.L_Alert5.Text = "-"
+        Me.L_Alert5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'NUD_Alert3
         '
@@ -1250,26 +1250,26 @@ Partial Class SelectAccountForm
         Me.NUD_Alert3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.NUD_Alert3.ThousandsSeparator = True
         '
-        'Label04
+        'L_Alert6
         '
-        Me.Label04.AutoSize = True
-        Me.Label04.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label04.Location = New System.Drawing.Point(448, 0)
-        Me.Label04.Name = "Label46"
-        Me.Label04.Size = New System.Drawing.Size(14, 22)
-        Me.Label04.TabIndex = 13
-        Me.Label04.Text = "-"
-        Me.Label04.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.L_Alert6.AutoSize = True
+        Me.L_Alert6.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.L_Alert6.Location = New System.Drawing.Point(448, 0)
+        Me.L_Alert6.Name = "Label46"
+        Me.L_Alert6.Size = New System.Drawing.Size(14, 22)
+        Me.L_Alert6.TabIndex = 13
+        Me.L_Alert6.Text = "-"
+        Me.L_Alert6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'PictureBox05
+        'PB_Sup
         '
-        Me.PictureBox05.Dock = System.Windows.Forms.DockStyle.Left
-        Me.PictureBox05.Location = New System.Drawing.Point(468, 3)
-        Me.PictureBox05.Name = "PictureBox1"
-        Me.PictureBox05.Size = New System.Drawing.Size(14, 16)
-        Me.PictureBox05.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.PictureBox05.TabIndex = 19
-        Me.PictureBox05.TabStop = False
+        Me.PB_Sup.Dock = System.Windows.Forms.DockStyle.Left
+        Me.PB_Sup.Location = New System.Drawing.Point(468, 3)
+        Me.PB_Sup.Name = "PictureBox1"
+        Me.PB_Sup.Size = New System.Drawing.Size(14, 16)
+        Me.PB_Sup.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PB_Sup.TabIndex = 19
+        Me.PB_Sup.TabStop = False
         '
         'TP_Transaction
         '
@@ -2129,7 +2129,7 @@ Partial Class SelectAccountForm
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NUD_Alert1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox05, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PB_Sup, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TP_Transaction.ResumeLayout(False)
         CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TP_Doc.ResumeLayout(False)
@@ -2231,14 +2231,14 @@ Partial Class SelectAccountForm
     Friend WithEvents L_Account As System.Windows.Forms.Label
     Friend WithEvents TP_Property As System.Windows.Forms.TabPage
     Friend WithEvents CB_Notification As System.Windows.Forms.CheckBox
-    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Notes As System.Windows.Forms.TextBox
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents Label16 As System.Windows.Forms.Label
-    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
-    Friend WithEvents GetLabel17 As System.Windows.Forms.Label
-    Friend WithEvents MaskedTextBox1 As System.Windows.Forms.MaskedTextBox
-    Friend WithEvents GetLabel18 As System.Windows.Forms.Label
-    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Bank As System.Windows.Forms.TextBox
+    Friend WithEvents L_IBAN As System.Windows.Forms.Label
+    Friend WithEvents MTB_IBAN As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents L_BIC As System.Windows.Forms.Label
+    Friend WithEvents TB_BIC As System.Windows.Forms.TextBox
     Friend WithEvents Label19 As System.Windows.Forms.Label
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents NUD_Alert2 As System.Windows.Forms.NumericUpDown
@@ -2250,10 +2250,10 @@ Partial Class SelectAccountForm
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
     Friend WithEvents Label23 As System.Windows.Forms.Label
     Friend WithEvents NUD_Alert1 As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Label02 As System.Windows.Forms.Label
+    Friend WithEvents L_Alert5 As System.Windows.Forms.Label
     Friend WithEvents NUD_Alert3 As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Label04 As System.Windows.Forms.Label
-    Friend WithEvents PictureBox05 As System.Windows.Forms.PictureBox
+    Friend WithEvents L_Alert6 As System.Windows.Forms.Label
+    Friend WithEvents PB_Sup As System.Windows.Forms.PictureBox
     Friend WithEvents TP_Transaction As System.Windows.Forms.TabPage
     Friend WithEvents CheckBox44 As System.Windows.Forms.CheckBox
     Friend WithEvents Label07 As System.Windows.Forms.Label

@@ -108,7 +108,7 @@ Partial Public Class SelectAccountForm
             _oForm.PictureBox3.Image = oIcon.ImageList_flag.Images(Index_Account01)
             _oForm.PictureBox2.Image = oIcon.ImageList_flag.Images(Index_Account03)
             _oForm.PictureBox1.Image = oIcon.ImageList_flag.Images(Index_Account02)
-            _oForm.PictureBox05.Image = oIcon.ImageList_flag.Images(Index_Account04)
+            _oForm.PB_Sup.Image = oIcon.ImageList_flag.Images(Index_Account04)
 
             _oForm.Btn_CBAdd.Image = oIcon.ImageList_generic.Images(Icon_information)
             _oForm.Btn_CBModify.Image = oIcon.ImageList_generic.Images(Icon_attention)

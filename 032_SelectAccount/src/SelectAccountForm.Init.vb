@@ -76,7 +76,7 @@ Partial Public Class SelectAccountForm
             oTT.SetToolTip(frm.Btn_ClassificationModify, oRM.GetString(StringLookup.ao(1398024964)))
             oTT.SetToolTip(frm.Btn_ClassificationDel, oRM.GetString(StringLookup.ao(1398024996)))
 
-            frm.Label02.Text = oRM.GetString(StringLookup.ao(1398025155))
+            frm.L_Alert5.Text = oRM.GetString(StringLookup.ao(1398025155))
             frm.Label23.Text = oRM.GetString(StringLookup.ao(1398025187))
             oTT.SetToolTip(frm.Btn_Currency, oRM.GetString(StringLookup.ao(1398025108)))
             frm.GroupBox1.Text = oRM.GetString(StringLookup.ao(1398025102))
@@ -116,8 +116,8 @@ Partial Public Class SelectAccountForm
 
             frm.Label12.Text = oRM.GetString(StringLookup.ao(1398023478))
             frm.Label16.Text = oRM.GetString(StringLookup.ao(1398023471))
-            frm.GetLabel17.Text = oRM.GetString(StringLookup.ao(1398023616))
-            frm.GetLabel18.Text = oRM.GetString(StringLookup.ao(1398023669))
+            frm.L_IBAN.Text = oRM.GetString(StringLookup.ao(1398023616))
+            frm.L_BIC.Text = oRM.GetString(StringLookup.ao(1398023669))
             frm.Label19.Text = oRM.GetString(StringLookup.ao(1398023655))
 
             frm.Label15.Text = oRM.GetString(StringLookup.ao(1398023579))

@@ -166,29 +166,29 @@ Partial Public Class SelectAccountForm
                     ' Each optional value is either quoted ciphertext or the unquoted SQLNull, so
                     ' it can be pasted as is into both the INSERT and the UPDATE. A disabled box
                     ' stores NULL even if it still holds text.
-                    If Me.TextBox3.Enabled = True AndAlso Me.TextBox3.Text.Trim <> String.Empty Then
-                        stConnect = "'" & _EncryptData.EncryptData(Me.TextBox3.Text.Trim) & "'"
+                    If Me.TB_Bank.Enabled = True AndAlso Me.TB_Bank.Text.Trim <> String.Empty Then
+                        stConnect = "'" & _EncryptData.EncryptData(Me.TB_Bank.Text.Trim) & "'"
                     Else
                         stConnect = GesFineBdd.BddMod.SQLNull
                     End If
                     ' Characters matching SpaceEx(1) are removed before the emptiness test, so a
                     ' mask holding only those characters stores NULL.
-                    If Me.MaskedTextBox1.Enabled = True AndAlso Me.MaskedTextBox1.Text.Replace(GesFineBdd.BddMod.SpaceEx(1), String.Empty).Trim <> String.Empty Then
-                        stOverdraft = "'" & _EncryptData.EncryptData(Me.MaskedTextBox1.Text.Replace(GesFineBdd.BddMod.SpaceEx(1), String.Empty)) & "'"
+                    If Me.MTB_IBAN.Enabled = True AndAlso Me.MTB_IBAN.Text.Replace(GesFineBdd.BddMod.SpaceEx(1), String.Empty).Trim <> String.Empty Then
+                        stOverdraft = "'" & _EncryptData.EncryptData(Me.MTB_IBAN.Text.Replace(GesFineBdd.BddMod.SpaceEx(1), String.Empty)) & "'"
                     Else
                         stOverdraft = GesFineBdd.BddMod.SQLNull
                     End If
 
-                    If Me.TextBox4.Enabled = True AndAlso Me.TextBox4.Text.Trim <> String.Empty Then
-                        stlwater = "'" & _EncryptData.EncryptData(Me.TextBox4.Text.Trim) & "'"
+                    If Me.TB_BIC.Enabled = True AndAlso Me.TB_BIC.Text.Trim <> String.Empty Then
+                        stlwater = "'" & _EncryptData.EncryptData(Me.TB_BIC.Text.Trim) & "'"
                     Else
                         stlwater = GesFineBdd.BddMod.SQLNull
                     End If
 
                     ' The currency is stored whenever it has text, whether or not the box is
                     ' enabled.
-                    If Me.TextBox2.Text.Trim <> String.Empty Then
-                        stCurrency = "'" & _EncryptData.EncryptData(Me.TextBox2.Text.Trim) & "'"
+                    If Me.TB_Notes.Text.Trim <> String.Empty Then
+                        stCurrency = "'" & _EncryptData.EncryptData(Me.TB_Notes.Text.Trim) & "'"
                     Else
                         stCurrency = GesFineBdd.BddMod.SQLNull
                     End If

@@ -22,14 +22,8 @@ Partial Public Class SelectAccountForm
     Friend WithEvents L_ValuePeriod As System.Windows.Forms.Label
     Friend WithEvents GP_PaidKind As System.Windows.Forms.GroupBox
     Friend WithEvents L_Kind As System.Windows.Forms.Label
-    Friend WithEvents TB_Notes As System.Windows.Forms.TextBox
     Friend WithEvents L_Notes As System.Windows.Forms.Label
     Friend WithEvents L_Bank As System.Windows.Forms.Label
-    Friend WithEvents TB_Bank As System.Windows.Forms.TextBox
-    Friend WithEvents L_IBAN As System.Windows.Forms.Label
-    Friend WithEvents MTB_IBAN As System.Windows.Forms.MaskedTextBox
-    Friend WithEvents L_BIC As System.Windows.Forms.Label
-    Friend WithEvents TB_BIC As System.Windows.Forms.TextBox
     Friend WithEvents L_Alert As System.Windows.Forms.Label
     Friend WithEvents TLP_Alert As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents L_Alert3 As System.Windows.Forms.Label
@@ -39,9 +33,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents PB_Med1 As System.Windows.Forms.PictureBox
     Friend WithEvents PB_Inf As System.Windows.Forms.PictureBox
     Friend WithEvents L_Alert4 As System.Windows.Forms.Label
-    Friend WithEvents L_Alert5 As System.Windows.Forms.Label
-    Friend WithEvents L_Alert6 As System.Windows.Forms.Label
-    Friend WithEvents PB_Sup As System.Windows.Forms.PictureBox
     Friend WithEvents L_Locking As System.Windows.Forms.Label
     Friend WithEvents CB_CheckDate As System.Windows.Forms.ComboBox
     Friend WithEvents L_CheckDate As System.Windows.Forms.Label

@@ -72,7 +72,7 @@ Partial Public Class SelectAccountForm
                 AddHandler NUD_InitialBalancePaidToTerm.KeyDown, AddressOf NumericKeyEnterToTabFour
                 AddHandler NUD_InitialBalancePaidToTerm.Enter, AddressOf NumericSelectFormTypeFour
                 AddHandler Btn_SimulToTerm.Click, AddressOf ShowNextRateDates
-                AddHandler TextBox2.KeyPress, AddressOf TextBoxKeyEnterToTabThree
+                AddHandler TB_Notes.KeyPress, AddressOf TextBoxKeyEnterToTabThree
                 AddHandler NUD_InitialBalancePaidByPeriod.ValueChanged, AddressOf NumericFormatOnChangeFour
                 AddHandler NUD_InitialBalancePaidByPeriod.KeyPress, AddressOf NumericKeyDecimalSeparatorFour
                 AddHandler NUD_InitialBalancePaidByPeriod.KeyDown, AddressOf NumericKeyEnterToTabFive
@@ -84,9 +84,9 @@ Partial Public Class SelectAccountForm
                 AddHandler Btn_RateAdd.Click, AddressOf AddRateUpdate
                 AddHandler Btn_RateDelete.Click, AddressOf DeleteSelectedRate
                 AddHandler Btn_SimulByPeriod.Click, AddressOf ShowPaymentSummary
-                AddHandler TextBox3.KeyPress, AddressOf TextBoxKeyEnterToTabFour
-                AddHandler MaskedTextBox1.KeyPress, AddressOf TextBoxKeyEnterToTabFive
-                AddHandler TextBox4.KeyPress, AddressOf TextBoxKeyEnterToTabSix
+                AddHandler TB_Bank.KeyPress, AddressOf TextBoxKeyEnterToTabFour
+                AddHandler MTB_IBAN.KeyPress, AddressOf TextBoxKeyEnterToTabFive
+                AddHandler TB_BIC.KeyPress, AddressOf TextBoxKeyEnterToTabSix
                 AddHandler NUD_Alert1().ValueChanged, AddressOf NumericFormatOnChangeFive
                 AddHandler NUD_Alert1().KeyPress, AddressOf NumericKeyDecimalSeparatorFive
                 AddHandler NUD_Alert1().KeyDown, AddressOf NumericKeyEnterToTabSix
