@@ -69,15 +69,15 @@ Partial Public Class SelectAccountForm
 
                 ' Default months to display for a new account. Modify fills this from
                 ' iNbMonthToDisplayTCP.
-                Me.NumericUpDown15.Value = New Decimal(2L)
+                Me.NUD_NbMonthToDisplayDate.Value = New Decimal(2L)
 
                 ' All three validation options start enabled for a new account. Modify fills them
                 ' from the stored validation flags.
-                Me.CheckBox11.Checked = True
-                Me.CheckBox12.Checked = True
-                Me.CheckBox44.Checked = True
+                Me.CB_AddLine.Checked = True
+                Me.CB_CheckBalance.Checked = True
+                Me.CB_CheckPointed.Checked = True
 
-                Call Get_KindCompareCombo(Me.ComboBox08, StringLookup.GetString(1398025786), ACtrlDateType.Less, AccountVariable.bGlobalInProgress)
+                Call Get_KindCompareCombo(Me.CB_CheckDate, StringLookup.GetString(1398025786), ACtrlDateType.Less, AccountVariable.bGlobalInProgress)
 
                 ' Id 0 stands for an account not yet stored, because Modify only accepts ids above
                 ' 0.
@@ -175,7 +175,7 @@ Partial Public Class SelectAccountForm
                     Me.NUD_NbDecimalDisplay.Value = New Decimal(strAccountChanged.iNbDecimalDisplay)
 
                     ' Init cheque mask
-                    Me.TextBox71.Text = strAccountChanged.stChequeMask
+                    Me.TB_RefMask.Text = strAccountChanged.stChequeMask
 
                     ' Init currency combo
                     Get_CurrencyCombo(Me.CB_Currency, False, strAccountChanged.stCurrency, AccountVariable.bGlobalInProgress)
@@ -279,17 +279,17 @@ Partial Public Class SelectAccountForm
                         Me.TB_Notes.Text = String.Empty
                     End If
 
-                    Me.NumericUpDown15.Value = New Decimal(strAccountChanged.iNbMonthToDisplayTCP)
+                    Me.NUD_NbMonthToDisplayDate.Value = New Decimal(strAccountChanged.iNbMonthToDisplayTCP)
 
-                    Me.CheckBox11.Checked = strAccountChanged.bValidatedAddLine
-                    Me.CheckBox12.Checked = strAccountChanged.bValidatedCheckBalance
-                    Me.CheckBox44.Checked = strAccountChanged.bValidatedCheckPointed
+                    Me.CB_AddLine.Checked = strAccountChanged.bValidatedAddLine
+                    Me.CB_CheckBalance.Checked = strAccountChanged.bValidatedCheckBalance
+                    Me.CB_CheckPointed.Checked = strAccountChanged.bValidatedCheckPointed
                     ' Runs after the three validation boxes are set, so the dependent controls
                     ' follow the loaded values.
                     Call UpdateDependentControls()
 
-                    Call Get_KindCompareCombo(Me.ComboBox08, StringLookup.GetString(1398025786), strAccountChanged.oValidatedCheckDate, AccountVariable.bGlobalInProgress)
-                    Me.TextBox19.Text = strAccountChanged.stDocDirectoryDecrypted
+                    Call Get_KindCompareCombo(Me.CB_CheckDate, StringLookup.GetString(1398025786), strAccountChanged.oValidatedCheckDate, AccountVariable.bGlobalInProgress)
+                    Me.TB_DocCurrentDirectory.Text = strAccountChanged.stDocDirectoryDecrypted
 
                     ' Init data in treeview or datagridview or datawindow
                     Call LoadAccountRows(strAccountChanged.iIdAccount)
@@ -357,7 +357,7 @@ Partial Public Class SelectAccountForm
                     Me.Size = New System.Drawing.Size(_formWidth, _currencyIndex)
 
                     ' Change focus
-                    Me.Button42.Select()
+                    Me.Cancel.Select()
 
                     ' The start page is chosen by tree node key, which is the tab page's name. If
                     ' no node has that key, no node gets selected.

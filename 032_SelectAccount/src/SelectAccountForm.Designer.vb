@@ -104,22 +104,22 @@ Partial Class SelectAccountForm
         Me.L_Alert6 = New System.Windows.Forms.Label
         Me.PB_Sup = New System.Windows.Forms.PictureBox
         Me.TP_Transaction = New System.Windows.Forms.TabPage
-        Me.CheckBox44 = New System.Windows.Forms.CheckBox
-        Me.Label07 = New System.Windows.Forms.Label
-        Me.ComboBox08 = New System.Windows.Forms.ComboBox
-        Me.Label09 = New System.Windows.Forms.Label
+        Me.CB_CheckPointed = New System.Windows.Forms.CheckBox
+        Me.L_Locking = New System.Windows.Forms.Label
+        Me.CB_CheckDate = New System.Windows.Forms.ComboBox
+        Me.L_CheckDate = New System.Windows.Forms.Label
         Me.Label10 = New System.Windows.Forms.Label
-        Me.CheckBox11 = New System.Windows.Forms.CheckBox
-        Me.CheckBox12 = New System.Windows.Forms.CheckBox
+        Me.CB_AddLine = New System.Windows.Forms.CheckBox
+        Me.CB_CheckBalance = New System.Windows.Forms.CheckBox
         Me.Label13 = New System.Windows.Forms.Label
         Me.Label14 = New System.Windows.Forms.Label
-        Me.NumericUpDown15 = New System.Windows.Forms.NumericUpDown
+        Me.NUD_NbMonthToDisplayDate = New System.Windows.Forms.NumericUpDown
         Me.TP_Doc = New System.Windows.Forms.TabPage
         Me.Label17 = New System.Windows.Forms.Label
         Me.Label18 = New System.Windows.Forms.Label
-        Me.TextBox19 = New System.Windows.Forms.TextBox
+        Me.TB_DocCurrentDirectory = New System.Windows.Forms.TextBox
         Me.Label20 = New System.Windows.Forms.Label
-        Me.Button21 = New System.Windows.Forms.Button
+        Me.B_DocCurrentDirectory = New System.Windows.Forms.Button
         Me.Label22 = New System.Windows.Forms.Label
         Me.TP_CB = New System.Windows.Forms.TabPage
         Me.DGV_CB = New System.Windows.Forms.DataGridView
@@ -134,7 +134,7 @@ Partial Class SelectAccountForm
         Me.Btn_HolderAssociate = New System.Windows.Forms.ToolStripButton
         Me.Btn_HolderDelete = New System.Windows.Forms.ToolStripButton
         Me.TP_Advanced = New System.Windows.Forms.TabPage
-        Me.TextBox71 = New System.Windows.Forms.TextBox
+        Me.TB_RefMask = New System.Windows.Forms.TextBox
         Me.Label72 = New System.Windows.Forms.Label
         Me.Label73 = New System.Windows.Forms.Label
         Me.Label36 = New System.Windows.Forms.Label
@@ -156,8 +156,8 @@ Partial Class SelectAccountForm
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer
         Me.TC_Account = New System.Windows.Forms.TabControl
-        Me.Button41 = New System.Windows.Forms.Button
-        Me.Button42 = New System.Windows.Forms.Button
+        Me.OK = New System.Windows.Forms.Button
+        Me.Cancel = New System.Windows.Forms.Button
         Me.DataGridViewTextBoxColumn68 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DataGridViewTextBoxColumn69 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.DataGridViewTextBoxColumn70 = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -205,7 +205,7 @@ Partial Class SelectAccountForm
         CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PB_Sup, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TP_Transaction.SuspendLayout()
-        CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.NUD_NbMonthToDisplayDate, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TP_Doc.SuspendLayout()
         Me.TP_CB.SuspendLayout()
         CType(Me.DGV_CB, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -1273,16 +1273,16 @@ Partial Class SelectAccountForm
         '
         'TP_Transaction
         '
-        Me.TP_Transaction.Controls.Add(Me.CheckBox44)
-        Me.TP_Transaction.Controls.Add(Me.Label07)
-        Me.TP_Transaction.Controls.Add(Me.ComboBox08)
-        Me.TP_Transaction.Controls.Add(Me.Label09)
+        Me.TP_Transaction.Controls.Add(Me.CB_CheckPointed)
+        Me.TP_Transaction.Controls.Add(Me.L_Locking)
+        Me.TP_Transaction.Controls.Add(Me.CB_CheckDate)
+        Me.TP_Transaction.Controls.Add(Me.L_CheckDate)
         Me.TP_Transaction.Controls.Add(Me.Label10)
-        Me.TP_Transaction.Controls.Add(Me.CheckBox11)
-        Me.TP_Transaction.Controls.Add(Me.CheckBox12)
+        Me.TP_Transaction.Controls.Add(Me.CB_AddLine)
+        Me.TP_Transaction.Controls.Add(Me.CB_CheckBalance)
         Me.TP_Transaction.Controls.Add(Me.Label13)
         Me.TP_Transaction.Controls.Add(Me.Label14)
-        Me.TP_Transaction.Controls.Add(Me.NumericUpDown15)
+        Me.TP_Transaction.Controls.Add(Me.NUD_NbMonthToDisplayDate)
         Me.HelpProvider1.SetHelpKeyword(Me.TP_Transaction, Global.SelectAccount.My.Resources.Ressource_GesFine.R00334)
         Me.HelpProvider1.SetHelpNavigator(Me.TP_Transaction, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TP_Transaction.Location = New System.Drawing.Point(4, 5)
@@ -1294,53 +1294,53 @@ Partial Class SelectAccountForm
         Me.TP_Transaction.Text = "TabPage_History"
         Me.TP_Transaction.UseVisualStyleBackColor = True
         '
-        'CheckBox44
+        'CB_CheckPointed
         '
-        Me.CheckBox44.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_CheckPointed.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox44.CheckAlign = System.Drawing.ContentAlignment.TopRight
-        Me.CheckBox44.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox44.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox44.Location = New System.Drawing.Point(3, 284)
-        Me.CheckBox44.Name = "CheckBox_ShowAccountCodeHistoty"
-        Me.CheckBox44.Size = New System.Drawing.Size(492, 42)
-        Me.CheckBox44.TabIndex = 18
-        Me.CheckBox44.Text = "Afficher seulement les comptes contenant ce code dans son historique"
-        Me.CheckBox44.TextAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.CB_CheckPointed.CheckAlign = System.Drawing.ContentAlignment.TopRight
+        Me.CB_CheckPointed.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_CheckPointed.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_CheckPointed.Location = New System.Drawing.Point(3, 284)
+        Me.CB_CheckPointed.Name = "CheckBox_ShowAccountCodeHistoty"
+        Me.CB_CheckPointed.Size = New System.Drawing.Size(492, 42)
+        Me.CB_CheckPointed.TabIndex = 18
+        Me.CB_CheckPointed.Text = "Afficher seulement les comptes contenant ce code dans son historique"
+        Me.CB_CheckPointed.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
-        'Label07
+        'L_Locking
         '
-        Me.Label07.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_Locking.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label07.AutoEllipsis = True
-        Me.Label07.Location = New System.Drawing.Point(4, 85)
-        Me.Label07.Name = "Label25"
-        Me.Label07.Size = New System.Drawing.Size(492, 20)
-        Me.Label07.TabIndex = 13
-        Me.Label07.Text = "Niveau de la racine :"
-        Me.Label07.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.L_Locking.AutoEllipsis = True
+        Me.L_Locking.Location = New System.Drawing.Point(4, 85)
+        Me.L_Locking.Name = "Label25"
+        Me.L_Locking.Size = New System.Drawing.Size(492, 20)
+        Me.L_Locking.TabIndex = 13
+        Me.L_Locking.Text = "Niveau de la racine :"
+        Me.L_Locking.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'ComboBox08
+        'CB_CheckDate
         '
-        Me.ComboBox08.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_CheckDate.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBox08.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox08.FormattingEnabled = True
-        Me.ComboBox08.Location = New System.Drawing.Point(6, 182)
-        Me.ComboBox08.Name = "ComboBox_History_Level"
-        Me.ComboBox08.Size = New System.Drawing.Size(489, 21)
-        Me.ComboBox08.TabIndex = 15
+        Me.CB_CheckDate.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CB_CheckDate.FormattingEnabled = True
+        Me.CB_CheckDate.Location = New System.Drawing.Point(6, 182)
+        Me.CB_CheckDate.Name = "ComboBox_History_Level"
+        Me.CB_CheckDate.Size = New System.Drawing.Size(489, 21)
+        Me.CB_CheckDate.TabIndex = 15
         '
-        'Label09
+        'L_CheckDate
         '
-        Me.Label09.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.L_CheckDate.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label09.AutoEllipsis = True
-        Me.Label09.Location = New System.Drawing.Point(3, 110)
-        Me.Label09.Name = "Label27"
-        Me.Label09.Size = New System.Drawing.Size(492, 71)
-        Me.Label09.TabIndex = 14
-        Me.Label09.Text = "Niveau :"
+        Me.L_CheckDate.AutoEllipsis = True
+        Me.L_CheckDate.Location = New System.Drawing.Point(3, 110)
+        Me.L_CheckDate.Name = "Label27"
+        Me.L_CheckDate.Size = New System.Drawing.Size(492, 71)
+        Me.L_CheckDate.TabIndex = 14
+        Me.L_CheckDate.Text = "Niveau :"
         '
         'Label10
         '
@@ -1354,34 +1354,34 @@ Partial Class SelectAccountForm
         Me.Label10.Text = "Dont succède :"
         Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'CheckBox11
+        'CB_AddLine
         '
-        Me.CheckBox11.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_AddLine.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox11.CheckAlign = System.Drawing.ContentAlignment.TopRight
-        Me.CheckBox11.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox11.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox11.Location = New System.Drawing.Point(3, 329)
-        Me.CheckBox11.Name = "NumericUpDown_History_Level"
-        Me.CheckBox11.Size = New System.Drawing.Size(492, 42)
-        Me.CheckBox11.TabIndex = 19
-        Me.CheckBox11.Text = "Afficher seulement les comptes concernés par cet niveau dans son historique"
-        Me.CheckBox11.TextAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.CB_AddLine.CheckAlign = System.Drawing.ContentAlignment.TopRight
+        Me.CB_AddLine.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_AddLine.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_AddLine.Location = New System.Drawing.Point(3, 329)
+        Me.CB_AddLine.Name = "NumericUpDown_History_Level"
+        Me.CB_AddLine.Size = New System.Drawing.Size(492, 42)
+        Me.CB_AddLine.TabIndex = 19
+        Me.CB_AddLine.Text = "Afficher seulement les comptes concernés par cet niveau dans son historique"
+        Me.CB_AddLine.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
-        'CheckBox12
+        'CB_CheckBalance
         '
-        Me.CheckBox12.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.CB_CheckBalance.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CheckBox12.CheckAlign = System.Drawing.ContentAlignment.TopRight
-        Me.CheckBox12.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox12.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBox12.Location = New System.Drawing.Point(3, 239)
-        Me.CheckBox12.Name = "Button_History_Search"
-        Me.CheckBox12.Size = New System.Drawing.Size(492, 42)
-        Me.CheckBox12.TabIndex = 17
-        Me.CheckBox12.Text = "Afficher seulement les comptes contenant duquel des codes suivant de son historiqu" & _
+        Me.CB_CheckBalance.CheckAlign = System.Drawing.ContentAlignment.TopRight
+        Me.CB_CheckBalance.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CB_CheckBalance.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CB_CheckBalance.Location = New System.Drawing.Point(3, 239)
+        Me.CB_CheckBalance.Name = "Button_History_Search"
+        Me.CB_CheckBalance.Size = New System.Drawing.Size(492, 42)
+        Me.CB_CheckBalance.TabIndex = 17
+        Me.CB_CheckBalance.Text = "Afficher seulement les comptes contenant duquel des codes suivant de son historiqu" & _
             "e"
-        Me.CheckBox12.TextAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.CB_CheckBalance.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'Label13
         '
@@ -1406,23 +1406,23 @@ Partial Class SelectAccountForm
         Me.Label14.TabIndex = 11
         Me.Label14.Text = "Seuls inclure les évènements entre cette date, et "
         '
-        'NumericUpDown15
+        'NUD_NbMonthToDisplayDate
         '
-        Me.NumericUpDown15.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.NumericUpDown15.Location = New System.Drawing.Point(429, 29)
-        Me.NumericUpDown15.Maximum = New Decimal(New Integer() {12, 0, 0, 0})
-        Me.NumericUpDown15.Name = "DateTimePicker3"
-        Me.NumericUpDown15.Size = New System.Drawing.Size(66, 20)
-        Me.NumericUpDown15.TabIndex = 12
-        Me.NumericUpDown15.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.NUD_NbMonthToDisplayDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.NUD_NbMonthToDisplayDate.Location = New System.Drawing.Point(429, 29)
+        Me.NUD_NbMonthToDisplayDate.Maximum = New Decimal(New Integer() {12, 0, 0, 0})
+        Me.NUD_NbMonthToDisplayDate.Name = "DateTimePicker3"
+        Me.NUD_NbMonthToDisplayDate.Size = New System.Drawing.Size(66, 20)
+        Me.NUD_NbMonthToDisplayDate.TabIndex = 12
+        Me.NUD_NbMonthToDisplayDate.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'TP_Doc
         '
         Me.TP_Doc.Controls.Add(Me.Label17)
         Me.TP_Doc.Controls.Add(Me.Label18)
-        Me.TP_Doc.Controls.Add(Me.TextBox19)
+        Me.TP_Doc.Controls.Add(Me.TB_DocCurrentDirectory)
         Me.TP_Doc.Controls.Add(Me.Label20)
-        Me.TP_Doc.Controls.Add(Me.Button21)
+        Me.TP_Doc.Controls.Add(Me.B_DocCurrentDirectory)
         Me.TP_Doc.Controls.Add(Me.Label22)
         Me.HelpProvider1.SetHelpKeyword(Me.TP_Doc, Global.SelectAccount.My.Resources.Ressource_GesFine.R00397)
         Me.HelpProvider1.SetHelpNavigator(Me.TP_Doc, System.Windows.Forms.HelpNavigator.TopicId)
@@ -1459,16 +1459,16 @@ Partial Class SelectAccountForm
         Me.Label18.Text = "Par période indéfinissable. La première ou la dernière transaction délimite la pé" & _
             "riode temporelle."
         '
-        'TextBox19
+        'TB_DocCurrentDirectory
         '
-        Me.TextBox19.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TB_DocCurrentDirectory.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox19.BackColor = System.Drawing.SystemColors.Window
-        Me.TextBox19.Location = New System.Drawing.Point(6, 52)
-        Me.TextBox19.Name = "TextBox19"
-        Me.TextBox19.ReadOnly = True
-        Me.TextBox19.Size = New System.Drawing.Size(459, 20)
-        Me.TextBox19.TabIndex = 9
+        Me.TB_DocCurrentDirectory.BackColor = System.Drawing.SystemColors.Window
+        Me.TB_DocCurrentDirectory.Location = New System.Drawing.Point(6, 52)
+        Me.TB_DocCurrentDirectory.Name = "TextBox19"
+        Me.TB_DocCurrentDirectory.ReadOnly = True
+        Me.TB_DocCurrentDirectory.Size = New System.Drawing.Size(459, 20)
+        Me.TB_DocCurrentDirectory.TabIndex = 9
         '
         'Label20
         '
@@ -1482,17 +1482,17 @@ Partial Class SelectAccountForm
         Me.Label20.Text = "Fréquentielle transformationnel, dans le temps par intervales. "
         Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'Button21
+        'B_DocCurrentDirectory
         '
-        Me.Button21.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button21.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.Button21.Location = New System.Drawing.Point(471, 51)
-        Me.Button21.Name = "Button21"
-        Me.Button21.Size = New System.Drawing.Size(24, 23)
-        Me.Button21.TabIndex = 10
-        Me.Button21.Text = "Button21"
-        Me.Button21.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.Button21.UseVisualStyleBackColor = True
+        Me.B_DocCurrentDirectory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.B_DocCurrentDirectory.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.B_DocCurrentDirectory.Location = New System.Drawing.Point(471, 51)
+        Me.B_DocCurrentDirectory.Name = "Button21"
+        Me.B_DocCurrentDirectory.Size = New System.Drawing.Size(24, 23)
+        Me.B_DocCurrentDirectory.TabIndex = 10
+        Me.B_DocCurrentDirectory.Text = "Button21"
+        Me.B_DocCurrentDirectory.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.B_DocCurrentDirectory.UseVisualStyleBackColor = True
         '
         'Label22
         '
@@ -1639,7 +1639,7 @@ Partial Class SelectAccountForm
         '
         'TP_Advanced
         '
-        Me.TP_Advanced.Controls.Add(Me.TextBox71)
+        Me.TP_Advanced.Controls.Add(Me.TB_RefMask)
         Me.TP_Advanced.Controls.Add(Me.Label72)
         Me.TP_Advanced.Controls.Add(Me.Label73)
         Me.TP_Advanced.Controls.Add(Me.Label36)
@@ -1658,15 +1658,15 @@ Partial Class SelectAccountForm
         Me.TP_Advanced.Text = "TabPage35"
         Me.TP_Advanced.UseVisualStyleBackColor = True
         '
-        'TextBox71
+        'TB_RefMask
         '
-        Me.TextBox71.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox71.Location = New System.Drawing.Point(312, 122)
-        Me.TextBox71.MaxLength = 20
-        Me.TextBox71.Name = "TextBox71"
-        Me.TextBox71.Size = New System.Drawing.Size(183, 20)
-        Me.TextBox71.TabIndex = 8
-        Me.TextBox71.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.TB_RefMask.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TB_RefMask.Location = New System.Drawing.Point(312, 122)
+        Me.TB_RefMask.MaxLength = 20
+        Me.TB_RefMask.Name = "TextBox71"
+        Me.TB_RefMask.Size = New System.Drawing.Size(183, 20)
+        Me.TB_RefMask.TabIndex = 8
+        Me.TB_RefMask.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'Label72
         '
@@ -1870,8 +1870,8 @@ Partial Class SelectAccountForm
         '
         'SplitContainer1.Panel2
         '
-        Me.SplitContainer1.Panel2.Controls.Add(Me.Button41)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.Button42)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.OK)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Cancel)
         Me.SplitContainer1.Size = New System.Drawing.Size(707, 438)
         Me.SplitContainer1.SplitterDistance = 407
         Me.SplitContainer1.TabIndex = 4
@@ -1918,23 +1918,23 @@ Partial Class SelectAccountForm
         Me.TC_Account.TabIndex = 1
         Me.TC_Account.TabStop = False
         '
-        'Button41
+        'OK
         '
-        Me.Button41.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button41.Location = New System.Drawing.Point(512, 0)
-        Me.Button41.Name = "Button_DescendLevel"
-        Me.Button41.Size = New System.Drawing.Size(94, 25)
-        Me.Button41.TabIndex = 24
-        Me.Button41.Text = "Réduire"
+        Me.OK.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.OK.Location = New System.Drawing.Point(512, 0)
+        Me.OK.Name = "Button_DescendLevel"
+        Me.OK.Size = New System.Drawing.Size(94, 25)
+        Me.OK.TabIndex = 24
+        Me.OK.Text = "Réduire"
         '
-        'Button42
+        'Cancel
         '
-        Me.Button42.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button42.Location = New System.Drawing.Point(612, 0)
-        Me.Button42.Name = "Button_IncreaseLevel"
-        Me.Button42.Size = New System.Drawing.Size(94, 25)
-        Me.Button42.TabIndex = 25
-        Me.Button42.Text = "Augmenter"
+        Me.Cancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Cancel.Location = New System.Drawing.Point(612, 0)
+        Me.Cancel.Name = "Button_IncreaseLevel"
+        Me.Cancel.Size = New System.Drawing.Size(94, 25)
+        Me.Cancel.TabIndex = 25
+        Me.Cancel.Text = "Augmenter"
         '
         'DataGridViewTextBoxColumn68
         '
@@ -2131,7 +2131,7 @@ Partial Class SelectAccountForm
         CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PB_Sup, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TP_Transaction.ResumeLayout(False)
-        CType(Me.NumericUpDown15, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.NUD_NbMonthToDisplayDate, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TP_Doc.ResumeLayout(False)
         Me.TP_Doc.PerformLayout()
         Me.TP_CB.ResumeLayout(False)
@@ -2255,22 +2255,22 @@ Partial Class SelectAccountForm
     Friend WithEvents L_Alert6 As System.Windows.Forms.Label
     Friend WithEvents PB_Sup As System.Windows.Forms.PictureBox
     Friend WithEvents TP_Transaction As System.Windows.Forms.TabPage
-    Friend WithEvents CheckBox44 As System.Windows.Forms.CheckBox
-    Friend WithEvents Label07 As System.Windows.Forms.Label
-    Friend WithEvents ComboBox08 As System.Windows.Forms.ComboBox
-    Friend WithEvents Label09 As System.Windows.Forms.Label
+    Friend WithEvents CB_CheckPointed As System.Windows.Forms.CheckBox
+    Friend WithEvents L_Locking As System.Windows.Forms.Label
+    Friend WithEvents CB_CheckDate As System.Windows.Forms.ComboBox
+    Friend WithEvents L_CheckDate As System.Windows.Forms.Label
     Friend WithEvents Label10 As System.Windows.Forms.Label
-    Friend WithEvents CheckBox11 As System.Windows.Forms.CheckBox
-    Friend WithEvents CheckBox12 As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_AddLine As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_CheckBalance As System.Windows.Forms.CheckBox
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents Label14 As System.Windows.Forms.Label
-    Friend WithEvents NumericUpDown15 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NUD_NbMonthToDisplayDate As System.Windows.Forms.NumericUpDown
     Friend WithEvents TP_Doc As System.Windows.Forms.TabPage
     Friend WithEvents Label17 As System.Windows.Forms.Label
     Friend WithEvents Label18 As System.Windows.Forms.Label
-    Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
+    Friend WithEvents TB_DocCurrentDirectory As System.Windows.Forms.TextBox
     Friend WithEvents Label20 As System.Windows.Forms.Label
-    Friend WithEvents Button21 As System.Windows.Forms.Button
+    Friend WithEvents B_DocCurrentDirectory As System.Windows.Forms.Button
     Friend WithEvents Label22 As System.Windows.Forms.Label
     Friend WithEvents TP_CB As System.Windows.Forms.TabPage
     Friend WithEvents DGV_CB As System.Windows.Forms.DataGridView
@@ -2285,7 +2285,7 @@ Partial Class SelectAccountForm
     Friend WithEvents Btn_HolderAssociate As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_HolderDelete As System.Windows.Forms.ToolStripButton
     Friend WithEvents TP_Advanced As System.Windows.Forms.TabPage
-    Friend WithEvents TextBox71 As System.Windows.Forms.TextBox
+    Friend WithEvents TB_RefMask As System.Windows.Forms.TextBox
     Friend WithEvents Label72 As System.Windows.Forms.Label
     Friend WithEvents Label73 As System.Windows.Forms.Label
     Friend WithEvents Label36 As System.Windows.Forms.Label
@@ -2307,8 +2307,8 @@ Partial Class SelectAccountForm
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents TC_Account As System.Windows.Forms.TabControl
-    Friend WithEvents Button41 As System.Windows.Forms.Button
-    Friend WithEvents Button42 As System.Windows.Forms.Button
+    Friend WithEvents OK As System.Windows.Forms.Button
+    Friend WithEvents Cancel As System.Windows.Forms.Button
     Friend WithEvents DataGridViewTextBoxColumn68 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn69 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn70 As System.Windows.Forms.DataGridViewTextBoxColumn

@@ -350,9 +350,9 @@ Partial Public Class SelectAccountForm
             ' The first caption appears only in edit mode, when the selected node is not the last
             ' one, and when the TP_Advanced node has not been chosen.
             If Me.eFormType = FormType.Add AndAlso Me.TV_Account.SelectedNode.Index < Me.TV_Account.Nodes.Count - 1 AndAlso Not Me._isCustomNodeSelected Then
-                Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021680)))
+                Me.OK.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021680)))
             Else
-                Me.Button41.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021664)))
+                Me.OK.Text = String.Concat(StringLookup.ao(1398024396), BddMod.oRM.GetString(StringLookup.ao(1398021664)))
             End If
 
         Catch ex As Exception

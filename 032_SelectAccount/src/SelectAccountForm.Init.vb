@@ -62,7 +62,7 @@ Partial Public Class SelectAccountForm
 
             ' This caption starts with a fixed prefix outside the resource manager, so changing
             ' the language leaves that prefix unchanged.
-            frm.Button42.Text = StringLookup.ao(1398024396) & oRM.GetString(StringLookup.ao(1398024436))
+            frm.Cancel.Text = StringLookup.ao(1398024396) & oRM.GetString(StringLookup.ao(1398024436))
             frm.L_Account.Text = oRM.GetString(StringLookup.ao(1398024427))
             frm.L_Currency.Text = oRM.GetString(StringLookup.ao(1398024325))
             oTT.SetToolTip(frm.Btn_Currency, oRM.GetString(StringLookup.ao(1398024377)))
@@ -130,13 +130,13 @@ Partial Public Class SelectAccountForm
 
             frm.Label13.Text = oRM.GetString(StringLookup.ao(1398023268))
             frm.Label14.Text = oRM.GetString(StringLookup.ao(1398023198))
-            frm.Label07.Text = oRM.GetString(StringLookup.ao(1398023203))
-            frm.Label09.Text = oRM.GetString(StringLookup.ao(1398023385))
+            frm.L_Locking.Text = oRM.GetString(StringLookup.ao(1398023203))
+            frm.L_CheckDate.Text = oRM.GetString(StringLookup.ao(1398023385))
             frm.Label10.Text = oRM.GetString(StringLookup.ao(1398023416))
-            frm.CheckBox12.Text = oRM.GetString(StringLookup.ao(1398023312))
-            frm.CheckBox44.Text = oRM.GetString(StringLookup.ao(1398023348))
+            frm.CB_CheckBalance.Text = oRM.GetString(StringLookup.ao(1398023312))
+            frm.CB_CheckPointed.Text = oRM.GetString(StringLookup.ao(1398023348))
 
-            frm.CheckBox11.Text = oRM.GetString(StringLookup.ao(1398024024))
+            frm.CB_AddLine.Text = oRM.GetString(StringLookup.ao(1398024024))
             frm.Label22.Text = oRM.GetString(StringLookup.ao(1398024057))
             frm.Label20.Text = oRM.GetString(StringLookup.ao(1398024046))
             frm.Label17.Text = oRM.GetString(StringLookup.ao(1398023950))

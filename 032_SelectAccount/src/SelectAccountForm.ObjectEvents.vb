@@ -34,7 +34,7 @@ Partial Public Class SelectAccountForm
     End Sub
 
     ''' <summary>
-    ''' CheckBox12 controls the format settings for the balance reset entry. Its four dependent
+    ''' CB_CheckBalance controls the format settings for the balance reset entry. Its four dependent
     ''' controls are enabled or disabled together, so a control added to one branch must also be
     ''' added to the other.
     ''' </summary>
@@ -43,19 +43,19 @@ Partial Public Class SelectAccountForm
         'Activation/Desactivation des informations de format de l'écriture comptable de réinitialisation de la balance
         Try
 
-            If Not (CheckBox12.Checked = True) Then
+            If Not (CB_CheckBalance.Checked = True) Then
 
-                Label09.Enabled = False
-                ComboBox08.Enabled = False
-                CheckBox44.Enabled = False
-                CheckBox11.Enabled = False
+                L_CheckDate.Enabled = False
+                CB_CheckDate.Enabled = False
+                CB_CheckPointed.Enabled = False
+                CB_AddLine.Enabled = False
 
             Else
 
-                Label09.Enabled = True
-                ComboBox08.Enabled = True
-                CheckBox44.Enabled = True
-                CheckBox11.Enabled = True
+                L_CheckDate.Enabled = True
+                CB_CheckDate.Enabled = True
+                CB_CheckPointed.Enabled = True
+                CB_AddLine.Enabled = True
 
             End If
 
@@ -94,8 +94,8 @@ Partial Public Class SelectAccountForm
 #Region "Button"
 
     ''' <summary>
-    ''' If TextBox19 holds an existing folder, the browser opens there; otherwise it opens in My
-    ''' Documents. TextBox19 changes only when the user confirms with OK, so Cancel keeps the
+    ''' If TB_DocCurrentDirectory holds an existing folder, the browser opens there; otherwise it opens in My
+    ''' Documents. TB_DocCurrentDirectory changes only when the user confirms with OK, so Cancel keeps the
     ''' previous path.
     ''' </summary>
     Private Sub OnBrowseFolderClick(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -106,8 +106,8 @@ Partial Public Class SelectAccountForm
                 .Description = BddMod.oRM.GetString(StringLookup.ao(1398017941))
                 .RootFolder = Environment.SpecialFolder.Desktop
                 .ShowNewFolderButton = True
-                If BddMod.oFileFolder.DirectoryExists(TextBox19.Text) Then
-                    .SelectedPath = TextBox19.Text
+                If BddMod.oFileFolder.DirectoryExists(TB_DocCurrentDirectory.Text) Then
+                    .SelectedPath = TB_DocCurrentDirectory.Text
                 Else
                     .SelectedPath = My.Computer.FileSystem.SpecialDirectories.MyDocuments
                 End If
@@ -117,7 +117,7 @@ Partial Public Class SelectAccountForm
                 ' Pending window messages from the closing dialog are processed before the text
                 ' box is updated.
                 Application.DoEvents()
-                TextBox19.Text = BddMod.oFolderBrowserDialog.SelectedPath
+                TB_DocCurrentDirectory.Text = BddMod.oFolderBrowserDialog.SelectedPath
             End If
 
         Catch ex As Exception
@@ -132,7 +132,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub OnFirstNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        BddMod.NUD_Select(NumericUpDown15, BddMod.FormType.FormUpdate)
+        BddMod.NUD_Select(NUD_NbMonthToDisplayDate, BddMod.FormType.FormUpdate)
 
     End Sub
 

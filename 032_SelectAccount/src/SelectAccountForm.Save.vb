@@ -206,9 +206,9 @@ Partial Public Class SelectAccountForm
                         stIdLinked = GesFineBdd.BddMod.SQLNull
                     End If
 
-                    If Me.TextBox71.Text.Trim <> String.Empty Then
+                    If Me.TB_RefMask.Text.Trim <> String.Empty Then
                         ' The description is stored as quoted plain text, not encrypted.
-                        stDescription = "'" & GesFineBdd.BddMod.SQLQuoteSecure(Me.TextBox71.Text.Trim) & "'"
+                        stDescription = "'" & GesFineBdd.BddMod.SQLQuoteSecure(Me.TB_RefMask.Text.Trim) & "'"
                     Else
                         stDescription = GesFineBdd.BddMod.SQLNull
                     End If
@@ -254,22 +254,22 @@ Partial Public Class SelectAccountForm
                     End Select
 
 
-                    If Me.TextBox19.Text <> String.Empty Then
+                    If Me.TB_DocCurrentDirectory.Text <> String.Empty Then
                         ' A new folder is created only when the path does not exist yet. If
                         ' creation fails, the box falls back to _blankValue.
-                        If GesFineBdd.BddMod.oFileFolder.DirectoryExists(Me.TextBox19.Text) = False Then
-                            If GesFineBdd.BddMod.oFileFolder.DirectoryCreate(Path.Combine(Me.TextBox19.Text, String.Empty)) = False Then
-                                Me.TextBox19.Text = _blankValue
+                        If GesFineBdd.BddMod.oFileFolder.DirectoryExists(Me.TB_DocCurrentDirectory.Text) = False Then
+                            If GesFineBdd.BddMod.oFileFolder.DirectoryCreate(Path.Combine(Me.TB_DocCurrentDirectory.Text, String.Empty)) = False Then
+                                Me.TB_DocCurrentDirectory.Text = _blankValue
                             Else
 
                                 If _blankValue <> String.Empty Then
                                     ' Path.Combine with an empty string leaves the path unchanged.
                                     ' The two paths are compared ignoring case, so a change of
                                     ' letter case alone moves nothing.
-                                    If String.Compare(Path.Combine(_blankValue, String.Empty), Path.Combine(Me.TextBox19.Text, String.Empty), True) <> 0 Then
+                                    If String.Compare(Path.Combine(_blankValue, String.Empty), Path.Combine(Me.TB_DocCurrentDirectory.Text, String.Empty), True) <> 0 Then
                                         ' The old folder is deleted only after a successful copy,
                                         ' so a failed copy keeps both folders.
-                                        If GesFineBdd.BddMod.oFileFolder.DirectoryCopy(Path.Combine(_blankValue, String.Empty), Path.Combine(Me.TextBox19.Text, String.Empty)) = True Then
+                                        If GesFineBdd.BddMod.oFileFolder.DirectoryCopy(Path.Combine(_blankValue, String.Empty), Path.Combine(Me.TB_DocCurrentDirectory.Text, String.Empty)) = True Then
                                             GesFineBdd.BddMod.oFileFolder.DirectoryDelete(Path.Combine(_blankValue, String.Empty))
                                         End If
                                     End If
@@ -277,7 +277,7 @@ Partial Public Class SelectAccountForm
 
                             End If
                         End If
-                        stFolderfile = "'" & _EncryptData.EncryptData(Path.Combine(Me.TextBox19.Text, String.Empty)) & "'"
+                        stFolderfile = "'" & _EncryptData.EncryptData(Path.Combine(Me.TB_DocCurrentDirectory.Text, String.Empty)) & "'"
                     Else
                         stFolderfile = GesFineBdd.BddMod.SQLNull
                     End If
@@ -290,9 +290,9 @@ Partial Public Class SelectAccountForm
                             ' The UPDATE overwrites every column, including the NULL type fields
                             ' set above.
                             stSQL = ("Update Account Set DesHolderCrypted='" & stName & "',IdCurrent=" & Convert.ToInt32(Me.NUD_NbDecimalMax.Value) & _
-                                   ",AlertLow=" & Convert.ToInt32(Me.NUD_NbDecimalDisplay.Value) & ",TauxAverageIn=" & Convert.ToInt32(Me.NumericUpDown15.Value) & _
-                                   ",DefaultMethodCheck=" & CInt(Me.ComboBox08.SelectedValue) & ",DefaultProfil=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox12.Checked) & _
-                                   ",DefaultPeriodicity=" & CInt(Me.CheckBox44.Checked) & ",Visible=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
+                                   ",AlertLow=" & Convert.ToInt32(Me.NUD_NbDecimalDisplay.Value) & ",TauxAverageIn=" & Convert.ToInt32(Me.NUD_NbMonthToDisplayDate.Value) & _
+                                   ",DefaultMethodCheck=" & CInt(Me.CB_CheckDate.SelectedValue) & ",DefaultProfil=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_CheckBalance.Checked) & _
+                                   ",DefaultPeriodicity=" & CInt(Me.CB_CheckPointed.Checked) & ",Visible=" & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_AddLine.Checked) & _
                                    ",DesCurrencyCrypted=" & stCurrency & ",IdHolder=" & stConnect & ",DesOverDraftCrypted=" & stOverdraft & _
                                    ",DesCashCrypted=" & stlwater & ",IdKind=" & CInt(Me.CB_Kind.SelectedValue) & ",Kind=" & _
                                    stKind & ",ValueDate=" & stValueDate & _
@@ -431,8 +431,8 @@ Partial Public Class SelectAccountForm
                                     "Sit,LimitGraph,NumberCOutstanding,DefaultValue,AlertEnabled,IdKind,Kind,ValueDate,DateKey,DateRef,ValueCalendar,ValuePeriod,PaymentDate," & _
                                     "IdCurrentAssociated,IdLinked,IdHolder,DesOverDraftCrypted,DesCashCrypted,FAccountCrypted,DesCurrencyCrypted,Description) Values('" & _
                                     stName & "'," & Convert.ToInt32(Me.NUD_NbDecimalMax.Value) & "," & Convert.ToInt32(Me.NUD_NbDecimalDisplay.Value) & _
-                                    "," & Convert.ToInt32(Me.NumericUpDown15.Value) & "," & CInt(Me.ComboBox08.SelectedValue) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox12.Checked) & _
-                                    "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox44.Checked) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CheckBox11.Checked) & _
+                                    "," & Convert.ToInt32(Me.NUD_NbMonthToDisplayDate.Value) & "," & CInt(Me.CB_CheckDate.SelectedValue) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_CheckBalance.Checked) & _
+                                    "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_CheckPointed.Checked) & "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_AddLine.Checked) & _
                                     ",'" & Me.CB_Currency.SelectedItem.ToString & "'," & Convert.ToInt32(Me.NUD_Alert1.Value) & _
                                     "," & Convert.ToInt32(Me.NUD_Alert2.Value) & "," & Convert.ToInt32(Me.NUD_Alert3.Value) & _
                                     "," & GesFineBdd.BddMod.Get_BoolToSQL(Me.CB_Notification.Checked) & "," & CInt(Me.CB_Kind.SelectedValue) & _
@@ -730,7 +730,7 @@ Partial Public Class SelectAccountForm
                         If Me.CB_Archived.Checked = False Then
                             If Me.RB_ToTerm.Checked = True Then
 
-                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), Me.DTP_DateBeginToTerm.Value.Date, Me.NUD_InitialBalancePaidToTerm.Value, Convert.ToInt32(Me.NUD_NbMonth.Value), Me.NUD_RateToTerm.Value, False)
+                                GesFineBdd.BddMod.UpdatePaidAccountToTerm(_accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NUD_NbMonthToDisplayDate.Value), Me.DTP_DateBeginToTerm.Value.Date, Me.NUD_InitialBalancePaidToTerm.Value, Convert.ToInt32(Me.NUD_NbMonth.Value), Me.NUD_RateToTerm.Value, False)
 
                             End If
                             If Me.RB_ByPeriod.Checked Then
@@ -741,9 +741,9 @@ Partial Public Class SelectAccountForm
                                 ' one starts from today.
                                 If eFormType = GesFineBdd.BddMod.FormType.Add Then
 
-                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.CB_ValuePeriod.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.CB_PaymentDate.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Me.DTP_DateBeginByPeriod.Value, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
+                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NUD_NbMonthToDisplayDate.Value), CType(Me.CB_ValuePeriod.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.CB_PaymentDate.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Me.DTP_DateBeginByPeriod.Value, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
                                 Else
-                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NumericUpDown15.Value), CType(Me.CB_ValuePeriod.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.CB_PaymentDate.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Date.Today, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
+                                    GesFineBdd.BddMod.UpdatePaidAccountByPeriod(scenarioplaning, _accountId, Convert.ToInt32(Me.NUD_NbDecimalMax.Value), Convert.ToInt32(Me.NUD_NbMonthToDisplayDate.Value), CType(Me.CB_ValuePeriod.SelectedValue, GesFineBdd.BddMod.APaidValuePeriod), CType(Me.CB_PaymentDate.SelectedValue, GesFineBdd.BddMod.APaidPaymentDate), Date.Today, System.Globalization.CultureInfo.CurrentCulture, GesFineBdd.BddMod.bLoadingGesFine, False)
 
                                 End If
 

@@ -33,27 +33,16 @@ Partial Public Class SelectAccountForm
     Friend WithEvents PB_Med1 As System.Windows.Forms.PictureBox
     Friend WithEvents PB_Inf As System.Windows.Forms.PictureBox
     Friend WithEvents L_Alert4 As System.Windows.Forms.Label
-    Friend WithEvents L_Locking As System.Windows.Forms.Label
-    Friend WithEvents CB_CheckDate As System.Windows.Forms.ComboBox
-    Friend WithEvents L_CheckDate As System.Windows.Forms.Label
     Friend WithEvents L_Validated As System.Windows.Forms.Label
-    Friend WithEvents CB_AddLine As System.Windows.Forms.CheckBox
-    Friend WithEvents CB_CheckBalance As System.Windows.Forms.CheckBox
     Friend WithEvents L_DisplayDate As System.Windows.Forms.Label
     Friend WithEvents L_NbMonthToDisplayDate As System.Windows.Forms.Label
-    Friend WithEvents NUD_NbMonthToDisplayDate As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_DocCurrentRq As System.Windows.Forms.Label
     Friend WithEvents L_DocCurrentNote As System.Windows.Forms.Label
-    Friend WithEvents TB_DocCurrentDirectory As System.Windows.Forms.TextBox
     Friend WithEvents L_DocCurrentDirectory As System.Windows.Forms.Label
-    Friend WithEvents B_DocCurrentDirectory As System.Windows.Forms.Button
     Friend WithEvents L_DocCurrent As System.Windows.Forms.Label
     Friend WithEvents L_NbDecimalDisplay As System.Windows.Forms.Label
     Friend WithEvents L_Precision As System.Windows.Forms.Label
     Friend WithEvents L_NbDecimalMax As System.Windows.Forms.Label
-    Friend WithEvents OK As System.Windows.Forms.Button
-    Friend WithEvents Cancel As System.Windows.Forms.Button
-    Friend WithEvents CB_CheckPointed As System.Windows.Forms.CheckBox
     Friend WithEvents L_Classification As System.Windows.Forms.Label
     Friend WithEvents DGV_Cheque_a As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents DGV_Cheque_d_r As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -65,7 +54,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents DGV_Rate_d As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Rate_f_r As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DGV_Rate_f_m As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents TB_RefMask As System.Windows.Forms.TextBox
     Friend WithEvents L_RefMask As System.Windows.Forms.Label
     Friend WithEvents L_Display As System.Windows.Forms.Label
     Friend WithEvents DGV_CB_a As System.Windows.Forms.DataGridViewCheckBoxColumn

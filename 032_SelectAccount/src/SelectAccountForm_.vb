@@ -24,8 +24,8 @@ Partial Public Class SelectAccountForm
 
                 AddHandler TV_Account.AfterSelect, AddressOf OnTreeNodeSelected
                 AddHandler TC_Account.SelectedIndexChanged, AddressOf OnTabIndexSynced
-                AddHandler Button41().Click, AddressOf SaveAccount
-                AddHandler Button42().Click, AddressOf OnCloseClick
+                AddHandler OK().Click, AddressOf SaveAccount
+                AddHandler Cancel().Click, AddressOf OnCloseClick
                 AddHandler TB_Account.Validated, AddressOf ValidateAccountName
                 AddHandler TB_Account.KeyPress, AddressOf OnAccountKeyPress
                 AddHandler Btn_Currency.Click, AddressOf OnCurrencyClick
@@ -142,22 +142,22 @@ Partial Public Class SelectAccountForm
                 AddHandler Btn_HolderDelete().Click, AddressOf OnRemoveHolderClicked
                 AddHandler TV_Holder().AfterSelect, AddressOf OnHolderNodeSelected
                 AddHandler TV_Holder().NodeMouseClick, AddressOf OnTreeNodeMouseClick
-                AddHandler CheckBox12().CheckedChanged, AddressOf OnOptionCheckedChanged
-                AddHandler NumericUpDown15().KeyDown, AddressOf OnFirstNumericKeyDown
-                AddHandler NumericUpDown15().Enter, AddressOf OnFirstNumericEnter
-                AddHandler CheckBox12().KeyDown, AddressOf OnFirstComboKeyDown
-                AddHandler CheckBox44().KeyDown, AddressOf OnSecondComboKeyDown
-                AddHandler CheckBox11().KeyDown, AddressOf OnThirdComboKeyDown
-                AddHandler ComboBox08().KeyDown, AddressOf OnFourthComboKeyDown
-                AddHandler Button21().Click, AddressOf OnBrowseFolderClick
-                AddHandler TextBox19().KeyPress, AddressOf OnFirstTextKeyPress
+                AddHandler CB_CheckBalance().CheckedChanged, AddressOf OnOptionCheckedChanged
+                AddHandler NUD_NbMonthToDisplayDate().KeyDown, AddressOf OnFirstNumericKeyDown
+                AddHandler NUD_NbMonthToDisplayDate().Enter, AddressOf OnFirstNumericEnter
+                AddHandler CB_CheckBalance().KeyDown, AddressOf OnFirstComboKeyDown
+                AddHandler CB_CheckPointed().KeyDown, AddressOf OnSecondComboKeyDown
+                AddHandler CB_AddLine().KeyDown, AddressOf OnThirdComboKeyDown
+                AddHandler CB_CheckDate().KeyDown, AddressOf OnFourthComboKeyDown
+                AddHandler B_DocCurrentDirectory().Click, AddressOf OnBrowseFolderClick
+                AddHandler TB_DocCurrentDirectory().KeyPress, AddressOf OnFirstTextKeyPress
                 AddHandler NUD_NbDecimalMax().ValueChanged, AddressOf OnFormatAllTransactions
                 AddHandler NUD_NbDecimalMax().KeyDown, AddressOf OnSecondNumericKeyDown
                 AddHandler NUD_NbDecimalMax().Enter, AddressOf OnSecondNumericEnter
                 AddHandler NUD_NbDecimalDisplay().ValueChanged, AddressOf OnRefreshTransactionFormats
                 AddHandler NUD_NbDecimalDisplay().KeyDown, AddressOf OnThirdNumericKeyDown
                 AddHandler NUD_NbDecimalDisplay().Enter, AddressOf OnThirdNumericEnter
-                AddHandler TextBox71().KeyPress, AddressOf OnSecondTextKeyPress
+                AddHandler TB_RefMask().KeyPress, AddressOf OnSecondTextKeyPress
 
             End If
 
