@@ -307,10 +307,10 @@ Public Class DebitRuleForm
             If String.Compare(TbCb.Text.Trim, StrCB_Selected.stNameDecrypted, True) <> 0 Then
                 Dim FlagLineExists As Boolean = False
                 ' oHandleParent must be the handle of an open SelectAccountForm. Names are read
-                ' from column DataGridViewTextBoxColumn76 of DGV_CB and compared ignoring
+                ' from column DGV_CB_f_d of DGV_CB and compared ignoring
                 ' case.
                 For Each Row As DataGridViewRow In CType(FromHandle(oHandleParent), SelectAccountForm).DGV_CB.Rows
-                    If String.Compare(Row.Cells.Item(CType(FromHandle(oHandleParent), SelectAccountForm).DataGridViewTextBoxColumn76.Index).Value.ToString, TbCb.Text.Trim, True) = 0 Then
+                    If String.Compare(Row.Cells.Item(CType(FromHandle(oHandleParent), SelectAccountForm).DGV_CB_f_d.Index).Value.ToString, TbCb.Text.Trim, True) = 0 Then
                         FlagLineExists = True
                         Exit For
                     End If

@@ -128,7 +128,7 @@ Partial Public Class SelectAccountForm
                 oAddDelete.UpdateKind = BddMod.UpdateType.AddCB
                 _pendingAccountUpdates.Add(oAddDelete)
                 ' The new row is found and selected by its decrypted name.
-                DGV_SelectLineFromId(stCB.stNameDecrypted, DataGridViewTextBoxColumn76.Index, DGV_CB, -1)
+                DGV_SelectLineFromId(stCB.stNameDecrypted, DGV_CB_f_d.Index, DGV_CB, -1)
             End If
         Catch ex As Exception
             oMsg.ShowDialog(ex.Message & System.Environment.NewLine & ex.StackTrace, "eyJQcm9qZWN0TmFtZSI6Ikdlc0ZpbmUiLCJDaGVja3N1bSI6InFhUG9VMGtQVzNBT3hGK0s4RTZIQlE9PSIsIkZvcm1OYW1lIjoiRl9BIiwiT2JmdXNjYXRlIjpmYWxzZX0=", MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -295,7 +295,7 @@ Partial Public Class SelectAccountForm
             Dim oRow As DataRow = DGV_Get_DataRowSelected(DGV_CB, "CB", iLine)
             If oRow IsNot Nothing Then
                 Me._isBusy = False
-                If oMsg.ShowDialog(String.Format(oRM.GetString("Message_21"), DGV_CB.Rows(iLine).Cells(DataGridViewTextBoxColumn76.Name).Value.ToString.ToUpper) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString("Message_22"), oRM.GetString("Message_7"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+                If oMsg.ShowDialog(String.Format(oRM.GetString("Message_21"), DGV_CB.Rows(iLine).Cells(DGV_CB_f_d.Name).Value.ToString.ToUpper) & System.Environment.NewLine & System.Environment.NewLine & oRM.GetString("Message_22"), oRM.GetString("Message_7"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                     Dim oRowFound As DataRow()
                     Dim stTableName As String = "CBAddOrDelete"
                     ' CBAddOrDelete is loaded into a temporary AddOrDelete table only for this

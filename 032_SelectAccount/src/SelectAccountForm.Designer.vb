@@ -144,7 +144,7 @@ Partial Class SelectAccountForm
         Me.NUD_NbDecimalMax = New System.Windows.Forms.NumericUpDown
         Me.TP_Cheque = New System.Windows.Forms.TabPage
         Me.DGV_CheckBook = New System.Windows.Forms.DataGridView
-        Me.DataGridViewCheckBoxColumn60 = New System.Windows.Forms.DataGridViewCheckBoxColumn
+        Me.DGV_Cheque_a = New System.Windows.Forms.DataGridViewCheckBoxColumn
         Me.ContextMenu_Cheque = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.TSMI_ChequeModify = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator57 = New System.Windows.Forms.ToolStripSeparator
@@ -158,25 +158,25 @@ Partial Class SelectAccountForm
         Me.TC_Account = New System.Windows.Forms.TabControl
         Me.OK = New System.Windows.Forms.Button
         Me.Cancel = New System.Windows.Forms.Button
-        Me.DataGridViewTextBoxColumn68 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn69 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn70 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn61 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn62 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn63 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn64 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn65 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn66 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Rate_d = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Rate_f_r = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Rate_f_m = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Cheque_d_r = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Cheque_f_d = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Cheque_f_b = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Cheque_f_e = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Cheque_id_a = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_Cheque_id_ch = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.TV_Account = New GesFineClass.BufferedTreeView
         Me.TV_Holder = New GesFineClass.BufferedTreeView
-        Me.DataGridViewCheckBoxColumn75 = New System.Windows.Forms.DataGridViewCheckBoxColumn
-        Me.DataGridViewTextBoxColumn76 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewTextBoxColumn77 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DataGridViewCheckBoxColumn78 = New System.Windows.Forms.DataGridViewCheckBoxColumn
-        Me.DataGridViewCheckBoxColumn79 = New System.Windows.Forms.DataGridViewCheckBoxColumn
-        Me.DataGridViewTextBoxColumn80 = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DgvCbFDdColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.DgvCbIdCbColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_CB_a = New System.Windows.Forms.DataGridViewCheckBoxColumn
+        Me.DGV_CB_f_d = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_CB_f_et = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_CB_f_dwd = New System.Windows.Forms.DataGridViewCheckBoxColumn
+        Me.DGV_CB_f_k = New System.Windows.Forms.DataGridViewCheckBoxColumn
+        Me.DGV_CB_f_df = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_CB_f_dd = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.DGV_CB_id_cb = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.ContextMenu_CB.SuspendLayout()
         Me.TP_Kind.SuspendLayout()
         Me.TC_Kind.SuspendLayout()
@@ -746,7 +746,7 @@ Partial Class SelectAccountForm
         DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.DGV_Rate.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
         Me.DGV_Rate.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DGV_Rate.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn68, Me.DataGridViewTextBoxColumn69, Me.DataGridViewTextBoxColumn70})
+        Me.DGV_Rate.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DGV_Rate_d, Me.DGV_Rate_f_r, Me.DGV_Rate_f_m})
         DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle2.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle2.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1530,7 +1530,7 @@ Partial Class SelectAccountForm
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.DGV_CB.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
         Me.DGV_CB.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DGV_CB.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn75, Me.DataGridViewTextBoxColumn76, Me.DataGridViewTextBoxColumn77, Me.DataGridViewCheckBoxColumn78, Me.DataGridViewCheckBoxColumn79, Me.DataGridViewTextBoxColumn80, Me.DgvCbFDdColumn, Me.DgvCbIdCbColumn})
+        Me.DGV_CB.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DGV_CB_a, Me.DGV_CB_f_d, Me.DGV_CB_f_et, Me.DGV_CB_f_dwd, Me.DGV_CB_f_k, Me.DGV_CB_f_df, Me.DGV_CB_f_dd, Me.DGV_CB_id_cb})
         Me.DGV_CB.ContextMenuStrip = Me.ContextMenu_CB
         DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle4.BackColor = System.Drawing.SystemColors.Window
@@ -1774,7 +1774,7 @@ Partial Class SelectAccountForm
         DataGridViewCellStyle5.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.DGV_CheckBook.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle5
         Me.DGV_CheckBook.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DGV_CheckBook.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn60, Me.DataGridViewTextBoxColumn61, Me.DataGridViewTextBoxColumn62, Me.DataGridViewTextBoxColumn63, Me.DataGridViewTextBoxColumn64, Me.DataGridViewTextBoxColumn65, Me.DataGridViewTextBoxColumn66})
+        Me.DGV_CheckBook.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DGV_Cheque_a, Me.DGV_Cheque_d_r, Me.DGV_Cheque_f_d, Me.DGV_Cheque_f_b, Me.DGV_Cheque_f_e, Me.DGV_Cheque_id_a, Me.DGV_Cheque_id_ch})
         Me.DGV_CheckBook.ContextMenuStrip = Me.ContextMenu_Cheque
         DataGridViewCellStyle6.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle6.BackColor = System.Drawing.SystemColors.Window
@@ -1793,12 +1793,12 @@ Partial Class SelectAccountForm
         Me.DGV_CheckBook.Size = New System.Drawing.Size(495, 357)
         Me.DGV_CheckBook.TabIndex = 0
         '
-        'DataGridViewCheckBoxColumn60
+        'DGV_Cheque_a
         '
-        Me.DataGridViewCheckBoxColumn60.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
-        Me.DataGridViewCheckBoxColumn60.HeaderText = "Solde de fin exercice"
-        Me.DataGridViewCheckBoxColumn60.Name = "Solde de fin exercice"
-        Me.DataGridViewCheckBoxColumn60.Width = 91
+        Me.DGV_Cheque_a.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DGV_Cheque_a.HeaderText = "Solde de fin exercice"
+        Me.DGV_Cheque_a.Name = "Solde de fin exercice"
+        Me.DGV_Cheque_a.Width = 91
         '
         'ContextMenu_Cheque
         '
@@ -1936,73 +1936,73 @@ Partial Class SelectAccountForm
         Me.Cancel.TabIndex = 25
         Me.Cancel.Text = "Augmenter"
         '
-        'DataGridViewTextBoxColumn68
+        'DGV_Rate_d
         '
-        Me.DataGridViewTextBoxColumn68.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
-        Me.DataGridViewTextBoxColumn68.HeaderText = "Compte Cible"
-        Me.DataGridViewTextBoxColumn68.Name = "Compte Cible"
-        Me.DataGridViewTextBoxColumn68.ReadOnly = True
-        Me.DataGridViewTextBoxColumn68.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.DataGridViewTextBoxColumn68.Width = 85
+        Me.DGV_Rate_d.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
+        Me.DGV_Rate_d.HeaderText = "Compte Cible"
+        Me.DGV_Rate_d.Name = "Compte Cible"
+        Me.DGV_Rate_d.ReadOnly = True
+        Me.DGV_Rate_d.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_Rate_d.Width = 85
         '
-        'DataGridViewTextBoxColumn69
+        'DGV_Rate_f_r
         '
-        Me.DataGridViewTextBoxColumn69.HeaderText = "Type"
-        Me.DataGridViewTextBoxColumn69.Name = "Type"
-        Me.DataGridViewTextBoxColumn69.ReadOnly = True
-        Me.DataGridViewTextBoxColumn69.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_Rate_f_r.HeaderText = "Type"
+        Me.DGV_Rate_f_r.Name = "Type"
+        Me.DGV_Rate_f_r.ReadOnly = True
+        Me.DGV_Rate_f_r.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'DataGridViewTextBoxColumn70
+        'DGV_Rate_f_m
         '
-        Me.DataGridViewTextBoxColumn70.HeaderText = "Compte"
-        Me.DataGridViewTextBoxColumn70.Name = "Compte"
-        Me.DataGridViewTextBoxColumn70.ReadOnly = True
-        Me.DataGridViewTextBoxColumn70.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.DataGridViewTextBoxColumn70.Width = 80
+        Me.DGV_Rate_f_m.HeaderText = "Compte"
+        Me.DGV_Rate_f_m.Name = "Compte"
+        Me.DGV_Rate_f_m.ReadOnly = True
+        Me.DGV_Rate_f_m.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_Rate_f_m.Width = 80
         '
-        'DataGridViewTextBoxColumn61
+        'DGV_Cheque_d_r
         '
-        Me.DataGridViewTextBoxColumn61.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
-        Me.DataGridViewTextBoxColumn61.HeaderText = "Type"
-        Me.DataGridViewTextBoxColumn61.Name = "Type"
-        Me.DataGridViewTextBoxColumn61.ReadOnly = True
-        Me.DataGridViewTextBoxColumn61.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_Cheque_d_r.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DGV_Cheque_d_r.HeaderText = "Type"
+        Me.DGV_Cheque_d_r.Name = "Type"
+        Me.DGV_Cheque_d_r.ReadOnly = True
+        Me.DGV_Cheque_d_r.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'DataGridViewTextBoxColumn62
+        'DGV_Cheque_f_d
         '
-        Me.DataGridViewTextBoxColumn62.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
-        Me.DataGridViewTextBoxColumn62.HeaderText = "Compte"
-        Me.DataGridViewTextBoxColumn62.Name = "Compte"
-        Me.DataGridViewTextBoxColumn62.ReadOnly = True
-        Me.DataGridViewTextBoxColumn62.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_Cheque_f_d.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.DGV_Cheque_f_d.HeaderText = "Compte"
+        Me.DGV_Cheque_f_d.Name = "Compte"
+        Me.DGV_Cheque_f_d.ReadOnly = True
+        Me.DGV_Cheque_f_d.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'DataGridViewTextBoxColumn63
+        'DGV_Cheque_f_b
         '
-        Me.DataGridViewTextBoxColumn63.HeaderText = "Code"
-        Me.DataGridViewTextBoxColumn63.Name = "Code"
-        Me.DataGridViewTextBoxColumn63.ReadOnly = True
-        Me.DataGridViewTextBoxColumn63.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_Cheque_f_b.HeaderText = "Code"
+        Me.DGV_Cheque_f_b.Name = "Code"
+        Me.DGV_Cheque_f_b.ReadOnly = True
+        Me.DGV_Cheque_f_b.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'DataGridViewTextBoxColumn64
+        'DGV_Cheque_f_e
         '
-        Me.DataGridViewTextBoxColumn64.HeaderText = "Vers la balance"
-        Me.DataGridViewTextBoxColumn64.Name = "Vers la balance"
-        Me.DataGridViewTextBoxColumn64.ReadOnly = True
-        Me.DataGridViewTextBoxColumn64.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_Cheque_f_e.HeaderText = "Vers la balance"
+        Me.DGV_Cheque_f_e.Name = "Vers la balance"
+        Me.DGV_Cheque_f_e.ReadOnly = True
+        Me.DGV_Cheque_f_e.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'DataGridViewTextBoxColumn65
+        'DGV_Cheque_id_a
         '
-        Me.DataGridViewTextBoxColumn65.HeaderText = "Style"
-        Me.DataGridViewTextBoxColumn65.Name = "Style"
-        Me.DataGridViewTextBoxColumn65.ReadOnly = True
-        Me.DataGridViewTextBoxColumn65.Visible = False
+        Me.DGV_Cheque_id_a.HeaderText = "Style"
+        Me.DGV_Cheque_id_a.Name = "Style"
+        Me.DGV_Cheque_id_a.ReadOnly = True
+        Me.DGV_Cheque_id_a.Visible = False
         '
-        'DataGridViewTextBoxColumn66
+        'DGV_Cheque_id_ch
         '
-        Me.DataGridViewTextBoxColumn66.HeaderText = "DataGridViewTextBoxColumn66"
-        Me.DataGridViewTextBoxColumn66.Name = "DataGridViewTextBoxColumn66"
-        Me.DataGridViewTextBoxColumn66.ReadOnly = True
-        Me.DataGridViewTextBoxColumn66.Visible = False
+        Me.DGV_Cheque_id_ch.HeaderText = "DataGridViewTextBoxColumn66"
+        Me.DGV_Cheque_id_ch.Name = "DataGridViewTextBoxColumn66"
+        Me.DGV_Cheque_id_ch.ReadOnly = True
+        Me.DGV_Cheque_id_ch.Visible = False
         '
         'TV_Account
         '
@@ -2023,67 +2023,67 @@ Partial Class SelectAccountForm
         Me.TV_Holder.Size = New System.Drawing.Size(495, 357)
         Me.TV_Holder.TabIndex = 0
         '
-        'DataGridViewCheckBoxColumn75
+        'DGV_CB_a
         '
-        Me.DataGridViewCheckBoxColumn75.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
-        Me.DataGridViewCheckBoxColumn75.HeaderText = "Compte Cible"
-        Me.DataGridViewCheckBoxColumn75.Name = "Compte Cible"
-        Me.DataGridViewCheckBoxColumn75.Width = 68
+        Me.DGV_CB_a.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DGV_CB_a.HeaderText = "Compte Cible"
+        Me.DGV_CB_a.Name = "Compte Cible"
+        Me.DGV_CB_a.Width = 68
         '
-        'DataGridViewTextBoxColumn76
+        'DGV_CB_f_d
         '
-        Me.DataGridViewTextBoxColumn76.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
-        Me.DataGridViewTextBoxColumn76.HeaderText = "Compte"
-        Me.DataGridViewTextBoxColumn76.Name = "Compte"
-        Me.DataGridViewTextBoxColumn76.ReadOnly = True
-        Me.DataGridViewTextBoxColumn76.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_CB_f_d.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.DGV_CB_f_d.HeaderText = "Compte"
+        Me.DGV_CB_f_d.Name = "Compte"
+        Me.DGV_CB_f_d.ReadOnly = True
+        Me.DGV_CB_f_d.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '
-        'DataGridViewTextBoxColumn77
+        'DGV_CB_f_et
         '
-        Me.DataGridViewTextBoxColumn77.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
-        Me.DataGridViewTextBoxColumn77.HeaderText = "Code"
-        Me.DataGridViewTextBoxColumn77.Name = "Code"
-        Me.DataGridViewTextBoxColumn77.ReadOnly = True
-        Me.DataGridViewTextBoxColumn77.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.DataGridViewTextBoxColumn77.Width = 80
+        Me.DGV_CB_f_et.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DGV_CB_f_et.HeaderText = "Code"
+        Me.DGV_CB_f_et.Name = "Code"
+        Me.DGV_CB_f_et.ReadOnly = True
+        Me.DGV_CB_f_et.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_CB_f_et.Width = 80
         '
-        'DataGridViewCheckBoxColumn78
+        'DGV_CB_f_dwd
         '
-        Me.DataGridViewCheckBoxColumn78.HeaderText = "Vers la balance"
-        Me.DataGridViewCheckBoxColumn78.Name = "Vers la balance"
-        Me.DataGridViewCheckBoxColumn78.Width = 68
+        Me.DGV_CB_f_dwd.HeaderText = "Vers la balance"
+        Me.DGV_CB_f_dwd.Name = "Vers la balance"
+        Me.DGV_CB_f_dwd.Width = 68
         '
-        'DataGridViewCheckBoxColumn79
+        'DGV_CB_f_k
         '
-        Me.DataGridViewCheckBoxColumn79.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
-        Me.DataGridViewCheckBoxColumn79.HeaderText = "DataGridViewCheckBoxColumn79"
-        Me.DataGridViewCheckBoxColumn79.Name = "DataGridViewCheckBoxColumn79"
-        Me.DataGridViewCheckBoxColumn79.Width = 77
+        Me.DGV_CB_f_k.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DGV_CB_f_k.HeaderText = "DataGridViewCheckBoxColumn79"
+        Me.DGV_CB_f_k.Name = "DataGridViewCheckBoxColumn79"
+        Me.DGV_CB_f_k.Width = 77
         '
-        'DataGridViewTextBoxColumn80
+        'DGV_CB_f_df
         '
-        Me.DataGridViewTextBoxColumn80.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
-        Me.DataGridViewTextBoxColumn80.HeaderText = "DataGridViewTextBoxColumn80"
-        Me.DataGridViewTextBoxColumn80.Name = "DataGridViewTextBoxColumn80"
-        Me.DataGridViewTextBoxColumn80.ReadOnly = True
-        Me.DataGridViewTextBoxColumn80.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.DataGridViewTextBoxColumn80.Width = 80
+        Me.DGV_CB_f_df.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DGV_CB_f_df.HeaderText = "DataGridViewTextBoxColumn80"
+        Me.DGV_CB_f_df.Name = "DataGridViewTextBoxColumn80"
+        Me.DGV_CB_f_df.ReadOnly = True
+        Me.DGV_CB_f_df.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_CB_f_df.Width = 80
         '
-        'DgvCbFDdColumn
+        'DGV_CB_f_dd
         '
-        Me.DgvCbFDdColumn.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
-        Me.DgvCbFDdColumn.HeaderText = "Contre Balance"
-        Me.DgvCbFDdColumn.Name = "Contre Balance"
-        Me.DgvCbFDdColumn.ReadOnly = True
-        Me.DgvCbFDdColumn.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.DgvCbFDdColumn.Width = 83
+        Me.DGV_CB_f_dd.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.DGV_CB_f_dd.HeaderText = "Contre Balance"
+        Me.DGV_CB_f_dd.Name = "Contre Balance"
+        Me.DGV_CB_f_dd.ReadOnly = True
+        Me.DGV_CB_f_dd.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.DGV_CB_f_dd.Width = 83
         '
-        'DgvCbIdCbColumn
+        'DGV_CB_id_cb
         '
-        Me.DgvCbIdCbColumn.HeaderText = "Style"
-        Me.DgvCbIdCbColumn.Name = "Style"
-        Me.DgvCbIdCbColumn.ReadOnly = True
-        Me.DgvCbIdCbColumn.Visible = False
+        Me.DGV_CB_id_cb.HeaderText = "Style"
+        Me.DGV_CB_id_cb.Name = "Style"
+        Me.DGV_CB_id_cb.ReadOnly = True
+        Me.DGV_CB_id_cb.Visible = False
         '
         'SelectAccountForm
         '
@@ -2295,7 +2295,7 @@ Partial Class SelectAccountForm
     Friend WithEvents NUD_NbDecimalMax As System.Windows.Forms.NumericUpDown
     Friend WithEvents TP_Cheque As System.Windows.Forms.TabPage
     Friend WithEvents DGV_CheckBook As System.Windows.Forms.DataGridView
-    Friend WithEvents DataGridViewCheckBoxColumn60 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DGV_Cheque_a As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents ContextMenu_Cheque As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents TSMI_ChequeModify As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator57 As System.Windows.Forms.ToolStripSeparator
@@ -2309,24 +2309,24 @@ Partial Class SelectAccountForm
     Friend WithEvents TC_Account As System.Windows.Forms.TabControl
     Friend WithEvents OK As System.Windows.Forms.Button
     Friend WithEvents Cancel As System.Windows.Forms.Button
-    Friend WithEvents DataGridViewTextBoxColumn68 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn69 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn70 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn61 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn62 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn63 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn64 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn65 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn66 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Rate_d As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Rate_f_r As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Rate_f_m As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_d_r As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_f_b As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_f_e As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_id_a As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_Cheque_id_ch As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents TV_Account As GesFineClass.BufferedTreeView
     Friend WithEvents TV_Holder As GesFineClass.BufferedTreeView
-    Friend WithEvents DataGridViewCheckBoxColumn75 As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn76 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn77 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewCheckBoxColumn78 As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents DataGridViewCheckBoxColumn79 As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn80 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DgvCbFDdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DgvCbIdCbColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_a As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DGV_CB_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_f_et As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_f_dwd As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DGV_CB_f_k As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DGV_CB_f_df As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_f_dd As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGV_CB_id_cb As System.Windows.Forms.DataGridViewTextBoxColumn
 
 End Class

@@ -104,7 +104,7 @@ Partial Public Class SelectAccountForm
 
             ' The id column is right-aligned after the grid is made read-only.
             Presentation_DGVReadOnly(_oForm.DGV_Rate)
-            _oForm.DataGridViewTextBoxColumn70.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            _oForm.DGV_Rate_f_m.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             _oForm.PictureBox3.Image = oIcon.ImageList_flag.Images(Index_Account01)
             _oForm.PictureBox2.Image = oIcon.ImageList_flag.Images(Index_Account03)
             _oForm.PictureBox1.Image = oIcon.ImageList_flag.Images(Index_Account02)
@@ -125,8 +125,8 @@ Partial Public Class SelectAccountForm
             Presentation_DGVReadOnly(_oForm.DGV_CB)
             ' The header and the cells of this column are both left-aligned so that the header
             ' lines up with the values.
-            _oForm.DataGridViewTextBoxColumn76.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
-            _oForm.DataGridViewTextBoxColumn76.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            _oForm.DGV_CB_f_d.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
+            _oForm.DGV_CB_f_d.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             _oForm.Btn_ChequeAdd.Image = oIcon.ImageList_generic.Images(Icon_check_horizontal)
             _oForm.Btn_ChequeModify.Image = oIcon.ImageList_generic.Images(Icon_contrelevee)
             _oForm.TSMI_ChequeAdd.Image = oIcon.ImageList_generic.Images(Icon_check_horizontal)
@@ -134,8 +134,8 @@ Partial Public Class SelectAccountForm
             _oForm.TSMI_ChequeDelete.Image = oIcon.ImageList_generic.Images(Icon_generic08)
 
             Presentation_DGVReadOnly(_oForm.DGV_CheckBook)
-            _oForm.DataGridViewTextBoxColumn62.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
-            _oForm.DataGridViewTextBoxColumn62.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            _oForm.DGV_Cheque_f_d.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
+            _oForm.DGV_Cheque_f_d.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
             ' The tree view's node images come from ImageList_h, so node image indexes must refer
             ' to that list.
@@ -286,7 +286,7 @@ Partial Public Class SelectAccountForm
 
                     Select Case e.ColumnIndex
 
-                        Case Me.DataGridViewTextBoxColumn76.Index
+                        Case Me.DGV_CB_f_d.Index
                             ' The decryptor is rebuilt for each id cell from _accountId. A failed
                             ' decryption is caught here so one bad id shows the error text in its
                             ' cell instead of reaching the outer handler's dialog.
@@ -299,21 +299,21 @@ Partial Public Class SelectAccountForm
                                 e.Value = oRM.GetString("error_decrypt_id")
                             End Try
 
-                        Case Me.DataGridViewCheckBoxColumn75.Index
+                        Case Me.DGV_CB_a.Index
                             ' A DBNull in any of these columns makes CType throw, and the outer
                             ' handler then shows a dialog for every cell the grid requests.
                             e.Value = CType(oRowData.Item(s_IsSame_s), Boolean)
 
-                        Case Me.DataGridViewCheckBoxColumn78.Index
+                        Case Me.DGV_CB_f_dwd.Index
                             e.Value = CType(oRowData.Item(s_IsInvisible_s), Boolean)
 
-                        Case Me.DataGridViewTextBoxColumn77.Index
+                        Case Me.DGV_CB_f_et.Index
                             e.Value = CType(oRowData.Item(s_KeySimilarity_s), Integer)
 
-                        Case Me.DataGridViewCheckBoxColumn79.Index
+                        Case Me.DGV_CB_f_k.Index
                             e.Value = CType(oRowData.Item(s_IsSimilar_s), Boolean)
 
-                        Case Me.DataGridViewTextBoxColumn80.Index
+                        Case Me.DGV_CB_f_df.Index
                             ' The two sound values are only filled for similar transactions; for
                             ' the others e.Value stays as the grid gave it and the cell shows
                             ' nothing.
@@ -321,12 +321,12 @@ Partial Public Class SelectAccountForm
                                 e.Value = CType(oRowData.Item(s_IsInvisible_Sound_s), Integer)
                             End If
 
-                        Case Me.DgvCbFDdColumn.Index
+                        Case Me.DGV_CB_f_dd.Index
                             If CType(oRowData.Item(s_IsSimilar_s), Boolean) Then
                                 e.Value = CType(oRowData.Item(s_IsVisible_Sound_s), Integer)
                             End If
 
-                        Case Me.DgvCbIdCbColumn.Index
+                        Case Me.DGV_CB_id_cb.Index
                             ' The account key is shown as read from the row, not taken from
                             ' _accountId.
                             e.Value = CType(oRowData.Item(s_KeyAccount_s), Integer)

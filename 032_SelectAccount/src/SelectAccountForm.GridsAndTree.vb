@@ -20,32 +20,32 @@ Partial Public Class SelectAccountForm
         Try
             If e.RowIndex >= 0 Then
 
-                If e.ColumnIndex = Me.DataGridViewCheckBoxColumn75.Index OrElse e.ColumnIndex = Me.DataGridViewCheckBoxColumn79.Index OrElse e.ColumnIndex = Me.DataGridViewCheckBoxColumn78.Index Then
+                If e.ColumnIndex = Me.DGV_CB_a.Index OrElse e.ColumnIndex = Me.DGV_CB_f_k.Index OrElse e.ColumnIndex = Me.DGV_CB_f_dwd.Index Then
                     Dim bNewValue As Boolean = CBool(e.Value)
                     Dim drRow As DataRow
                     Dim oCB As New CardDebit
 
-                    If e.ColumnIndex = Me.DataGridViewCheckBoxColumn75.Index Then
+                    If e.ColumnIndex = Me.DGV_CB_a.Index Then
                         oCB.bArchived = bNewValue
-                        oCB.bDefferedDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn79.Index).Value)
-                        oCB.bWorkingDayDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn78.Index).Value)
-                    ElseIf e.ColumnIndex = Me.DataGridViewCheckBoxColumn79.Index Then
+                        oCB.bDefferedDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_k.Index).Value)
+                        oCB.bWorkingDayDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_dwd.Index).Value)
+                    ElseIf e.ColumnIndex = Me.DGV_CB_f_k.Index Then
                         oCB.bDefferedDebit = bNewValue
-                        oCB.bArchived = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn75.Index).Value)
-                        oCB.bWorkingDayDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn78.Index).Value)
+                        oCB.bArchived = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_a.Index).Value)
+                        oCB.bWorkingDayDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_dwd.Index).Value)
                     Else
                         oCB.bWorkingDayDebit = bNewValue
-                        oCB.bArchived = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn75.Index).Value)
-                        oCB.bDefferedDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewCheckBoxColumn79.Index).Value)
+                        oCB.bArchived = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_a.Index).Value)
+                        oCB.bDefferedDebit = CBool(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_k.Index).Value)
                     End If
 
                     ' A cell that does not convert throws here, before the DataSet or the queue is
                     ' touched, so a failed edit changes nothing.
-                    oCB.iIdCB = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DgvCbIdCbColumn.Index).Value)
+                    oCB.iIdCB = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_id_cb.Index).Value)
                     oCB.iIdAccount = Me._accountId
-                    oCB.stNameDecrypted = CStr(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn76.Index).Value.ToString)
-                    oCB.iDebitDay = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DgvCbFDdColumn.Index).Value)
-                    oCB.iFixedDay = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DataGridViewTextBoxColumn80.Index).Value)
+                    oCB.stNameDecrypted = CStr(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_d.Index).Value.ToString)
+                    oCB.iDebitDay = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_dd.Index).Value)
+                    oCB.iFixedDay = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_df.Index).Value)
                     oCB.iIndexLineDGV = e.RowIndex
 
                     ' Grid row index is used directly as the table row index, so the grid and the
@@ -139,13 +139,13 @@ Partial Public Class SelectAccountForm
             oRow.Tag = oCheckBook
             oRow.Height = BddMod.GetXml_KeyInteger(BddMod.XmlDocReference, StringLookup.ao(1398021195), String.Empty)
 
-            oRow.Cells(Me.DataGridViewTextBoxColumn66.Index).Value = oCheckBook.iIdCH
-            oRow.Cells(Me.DataGridViewTextBoxColumn65.Index).Value = oCheckBook.iIdAccount
-            oRow.Cells(Me.DataGridViewCheckBoxColumn60.Index).Value = oCheckBook.bArchived
-            oRow.Cells(Me.DataGridViewTextBoxColumn61.Index).Value = oCheckBook.dDateReceipt.ToShortDateString
-            oRow.Cells(Me.DataGridViewTextBoxColumn62.Index).Value = oCheckBook.stNameDecrypted
-            oRow.Cells(Me.DataGridViewTextBoxColumn63.Index).Value = oCheckBook.iNumBegin
-            oRow.Cells(Me.DataGridViewTextBoxColumn64.Index).Value = oCheckBook.iNumEnd
+            oRow.Cells(Me.DGV_Cheque_id_ch.Index).Value = oCheckBook.iIdCH
+            oRow.Cells(Me.DGV_Cheque_id_a.Index).Value = oCheckBook.iIdAccount
+            oRow.Cells(Me.DGV_Cheque_a.Index).Value = oCheckBook.bArchived
+            oRow.Cells(Me.DGV_Cheque_d_r.Index).Value = oCheckBook.dDateReceipt.ToShortDateString
+            oRow.Cells(Me.DGV_Cheque_f_d.Index).Value = oCheckBook.stNameDecrypted
+            oRow.Cells(Me.DGV_Cheque_f_b.Index).Value = oCheckBook.iNumBegin
+            oRow.Cells(Me.DGV_Cheque_f_e.Index).Value = oCheckBook.iNumEnd
             AccountVariable.bGlobalInProgress = False
 
         Catch ex As Exception
@@ -161,7 +161,7 @@ Partial Public Class SelectAccountForm
     Private Sub ToggleCheckBookArchived(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
         Try
             If AccountVariable.bGlobalInProgress = False Then
-                If e.RowIndex >= 0 AndAlso e.ColumnIndex = Me.DataGridViewCheckBoxColumn60.Index Then
+                If e.RowIndex >= 0 AndAlso e.ColumnIndex = Me.DGV_Cheque_a.Index Then
                     Dim iIDatagridViewRow As Integer
                     Dim oCheckBook, oCheckBookOld As CheckBook
                     Dim oTag As Object = BddMod.DGV_Get_TagRowSelected(Me.DGV_CheckBook, iIDatagridViewRow)
@@ -219,13 +219,13 @@ Partial Public Class SelectAccountForm
             If BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)) IsNot Nothing AndAlso e.RowIndex < BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows.Count Then
 
                 Select Case e.ColumnIndex
-                    Case Me.DataGridViewTextBoxColumn68.Index
+                    Case Me.DGV_Rate_d.Index
                         e.Value = CDate(BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows(e.RowIndex).Item(StringLookup.ao(1398021335))).ToShortDateString
-                    Case Me.DataGridViewTextBoxColumn69.Index
+                    Case Me.DGV_Rate_f_r.Index
                         ' The stored value is divided by 100 before formatting, e.g. 2000 gives
                         ' 20.
                         e.Value = (CDec(BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows(e.RowIndex).Item(StringLookup.ao(1398021343))) / 100).ToString(StringLookup.ao(1398021321))
-                    Case Me.DataGridViewTextBoxColumn70.Index
+                    Case Me.DGV_Rate_f_m.Index
                         ' NUD_NbDecimalMax and NUD_NbDecimalDisplay are passed as formatting settings,
                         ' so changing them changes how amounts appear.
                         e.Value = BddMod.FormatNumber_Transaction(CDec(BddMod.oDataSetMain.Tables(StringLookup.ao(1398025942)).Rows(e.RowIndex).Item(StringLookup.ao(1398021367))), CInt(Me.NUD_NbDecimalMax.Value), CInt(Me.NUD_NbDecimalDisplay.Value), True, False)

@@ -99,9 +99,9 @@ Partial Public Class SelectAccountForm
             frm.Label11.Text = oRM.GetString(StringLookup.ao(1398024945))
 
 
-            frm.DataGridViewTextBoxColumn68.HeaderText = oRM.GetString(StringLookup.ao(1398024939))
-            frm.DataGridViewTextBoxColumn69.HeaderText = oRM.GetString(StringLookup.ao(1398024814))
-            frm.DataGridViewTextBoxColumn70.HeaderText = oRM.GetString(StringLookup.ao(1398024832))
+            frm.DGV_Rate_d.HeaderText = oRM.GetString(StringLookup.ao(1398024939))
+            frm.DGV_Rate_f_r.HeaderText = oRM.GetString(StringLookup.ao(1398024814))
+            frm.DGV_Rate_f_m.HeaderText = oRM.GetString(StringLookup.ao(1398024832))
 
 
             ' Both buttons share one caption. The tooltips set below are what tell them apart.
@@ -154,13 +154,13 @@ Partial Public Class SelectAccountForm
             frm.TSMI_CBAdd.Text = oRM.GetString(StringLookup.ao(1398024130))
             frm.TSMI_CBDelete.Text = oRM.GetString(StringLookup.ao(1398024126))
 
-            frm.DataGridViewTextBoxColumn76.HeaderText = oRM.GetString(StringLookup.ao(1398024110))
-            frm.DataGridViewCheckBoxColumn75.HeaderText = oRM.GetString(StringLookup.ao(1398023749))
-            frm.DataGridViewCheckBoxColumn79.HeaderText = oRM.GetString(StringLookup.ao(1398023800))
-            frm.DataGridViewTextBoxColumn80.HeaderText = oRM.GetString(StringLookup.ao(1398023698))
-            frm.DgvCbFDdColumn.HeaderText = oRM.GetString(StringLookup.ao(1398023684))
-            frm.DataGridViewTextBoxColumn77.HeaderText = oRM.GetString(StringLookup.ao(1398023734))
-            frm.DataGridViewCheckBoxColumn78.HeaderText = oRM.GetString(StringLookup.ao(1398023896))
+            frm.DGV_CB_f_d.HeaderText = oRM.GetString(StringLookup.ao(1398024110))
+            frm.DGV_CB_a.HeaderText = oRM.GetString(StringLookup.ao(1398023749))
+            frm.DGV_CB_f_k.HeaderText = oRM.GetString(StringLookup.ao(1398023800))
+            frm.DGV_CB_f_df.HeaderText = oRM.GetString(StringLookup.ao(1398023698))
+            frm.DGV_CB_f_dd.HeaderText = oRM.GetString(StringLookup.ao(1398023684))
+            frm.DGV_CB_f_et.HeaderText = oRM.GetString(StringLookup.ao(1398023734))
+            frm.DGV_CB_f_dwd.HeaderText = oRM.GetString(StringLookup.ao(1398023896))
 
             frm.Btn_ChequeAdd.Text = oRM.GetString(StringLookup.ao(1398023886))
             frm.Btn_ChequeModify.Text = oRM.GetString(StringLookup.ao(1398023906))
@@ -171,12 +171,12 @@ Partial Public Class SelectAccountForm
 
             frm.TSMI_ChequeDelete.Text = oRM.GetString(StringLookup.ao(1398023835))
 
-            frm.DataGridViewCheckBoxColumn60.HeaderText = oRM.GetString(StringLookup.ao(1398023856))
-            frm.DataGridViewTextBoxColumn61.HeaderText = oRM.GetString(StringLookup.ao(1398023852))
+            frm.DGV_Cheque_a.HeaderText = oRM.GetString(StringLookup.ao(1398023856))
+            frm.DGV_Cheque_d_r.HeaderText = oRM.GetString(StringLookup.ao(1398023852))
 
-            frm.DataGridViewTextBoxColumn62.HeaderText = oRM.GetString(StringLookup.ao(1398022472))
-            frm.DataGridViewTextBoxColumn63.HeaderText = oRM.GetString(StringLookup.ao(1398022500))
-            frm.DataGridViewTextBoxColumn64.HeaderText = oRM.GetString(StringLookup.ao(1398022431))
+            frm.DGV_Cheque_f_d.HeaderText = oRM.GetString(StringLookup.ao(1398022472))
+            frm.DGV_Cheque_f_b.HeaderText = oRM.GetString(StringLookup.ao(1398022500))
+            frm.DGV_Cheque_f_e.HeaderText = oRM.GetString(StringLookup.ao(1398022431))
 
             frm.TSL_Associate.Text = oRM.GetString(StringLookup.ao(1398022452))
             frm.Btn_HolderAssociate.Text = oRM.GetString(StringLookup.ao(1398022617))

@@ -439,8 +439,8 @@ Partial Public Class SelectAccountForm
 
                         ' Only the first selected row is used. Its grid index is its table index,
                         ' because the grid's rows mirror the table's order.
-                        dBeginDate = CDate(Row.Cells(DataGridViewTextBoxColumn68.Index).Value)
-                        dcBeginAmount = CDec(Row.Cells(DataGridViewTextBoxColumn70.Index).Value)
+                        dBeginDate = CDate(Row.Cells(DGV_Rate_d.Index).Value)
+                        dcBeginAmount = CDec(Row.Cells(DGV_Rate_f_m.Index).Value)
                         iIdInterest = Row.Index
 
                         Exit For

@@ -82,13 +82,13 @@ Partial Public Class SelectAccountForm
             ' Mise a jour du dataset 
             cardDebitData.iIdCB = cbId
             cardDebitData.iIdAccount = _accountId
-            cardDebitData.stNameDecrypted = DGV_CB.Rows(rowIndex).Cells(DataGridViewTextBoxColumn76.Index).Value.ToString
-            cardDebitData.bDefferedDebit = CBool(DGV_CB.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn79.Index).Value)
-            cardDebitData.iDebitDay = CInt(DGV_CB.Rows(rowIndex).Cells(DgvCbFDdColumn.Index).Value)
-            cardDebitData.iFixedDay = CInt(DGV_CB.Rows(rowIndex).Cells(DataGridViewTextBoxColumn80.Index).Value)
-            cardDebitData.bWorkingDayDebit = CBool(DGV_CB.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn78.Index).Value)
-            cardDebitData.iPeriodOfConsideration = CInt(DGV_CB.Rows(rowIndex).Cells(DataGridViewTextBoxColumn77.Index).Value)
-            cardDebitData.bArchived = CBool(DGV_CB.Rows(rowIndex).Cells(DataGridViewCheckBoxColumn75.Index).Value)
+            cardDebitData.stNameDecrypted = DGV_CB.Rows(rowIndex).Cells(DGV_CB_f_d.Index).Value.ToString
+            cardDebitData.bDefferedDebit = CBool(DGV_CB.Rows(rowIndex).Cells(DGV_CB_f_k.Index).Value)
+            cardDebitData.iDebitDay = CInt(DGV_CB.Rows(rowIndex).Cells(DGV_CB_f_dd.Index).Value)
+            cardDebitData.iFixedDay = CInt(DGV_CB.Rows(rowIndex).Cells(DGV_CB_f_df.Index).Value)
+            cardDebitData.bWorkingDayDebit = CBool(DGV_CB.Rows(rowIndex).Cells(DGV_CB_f_dwd.Index).Value)
+            cardDebitData.iPeriodOfConsideration = CInt(DGV_CB.Rows(rowIndex).Cells(DGV_CB_f_et.Index).Value)
+            cardDebitData.bArchived = CBool(DGV_CB.Rows(rowIndex).Cells(DGV_CB_a.Index).Value)
             cardDebitData.iIndexLineDGV = rowIndex
             ' Grid cells and table rows are read with the same rowIndex, so the grid must show the
             ' table rows in the same order.
@@ -138,8 +138,8 @@ Partial Public Class SelectAccountForm
         ' Header clicks (row -1) are ignored; EndEdit commits a checkbox click at once instead of
         ' waiting for the cell to be left.
         If e.RowIndex >= 0 AndAlso _
-        (e.ColumnIndex = DataGridViewCheckBoxColumn75.Index OrElse _
-         e.ColumnIndex = DataGridViewCheckBoxColumn79.Index) Then
+        (e.ColumnIndex = DGV_CB_a.Index OrElse _
+         e.ColumnIndex = DGV_CB_f_k.Index) Then
             DGV_CB.EndEdit()
         End If
     End Sub
@@ -290,7 +290,7 @@ Partial Public Class SelectAccountForm
 
     Private Sub EndEditOnCheckBookColumn(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
         ' Same as for the card grid: commits the checkbox click at once, header clicks excluded.
-        If e.RowIndex >= 0 AndAlso e.ColumnIndex = DataGridViewCheckBoxColumn60.Index Then
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex = DGV_Cheque_a.Index Then
             DGV_CheckBook.EndEdit()
         End If
     End Sub

@@ -44,26 +44,8 @@ Partial Public Class SelectAccountForm
     Friend WithEvents L_Precision As System.Windows.Forms.Label
     Friend WithEvents L_NbDecimalMax As System.Windows.Forms.Label
     Friend WithEvents L_Classification As System.Windows.Forms.Label
-    Friend WithEvents DGV_Cheque_a As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents DGV_Cheque_d_r As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_Cheque_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_Cheque_f_b As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_Cheque_f_e As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_Cheque_id_a As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_Cheque_id_ch As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_Rate_d As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_Rate_f_r As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_Rate_f_m As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents L_RefMask As System.Windows.Forms.Label
     Friend WithEvents L_Display As System.Windows.Forms.Label
-    Friend WithEvents DGV_CB_a As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents DGV_CB_f_d As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_CB_f_et As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_CB_f_dwd As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents DGV_CB_f_k As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents DGV_CB_f_df As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_CB_f_dd As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DGV_CB_id_cb As System.Windows.Forms.DataGridViewTextBoxColumn
 
     ''' <summary>
     ''' Until assigned, the Integer fields hold 0 and the Boolean fields hold False.
