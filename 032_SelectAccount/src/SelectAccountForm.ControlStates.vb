@@ -197,11 +197,11 @@ Partial Public Class SelectAccountForm
         End Try
     End Sub
 
-    Private Sub OnComboBoxKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnCurrencyKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub OnNameKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnClassificationKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         TB_KeyEnterToTab(e)
     End Sub
 
@@ -507,11 +507,11 @@ Partial Public Class SelectAccountForm
         End Try
     End Sub
 
-    Private Sub OnNameComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnKindKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub OnPrimaryOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnToTermCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             If RB_ToTerm.Checked = True Then
 
@@ -540,7 +540,7 @@ Partial Public Class SelectAccountForm
         End Try
     End Sub
 
-    Private Sub OnSecondaryOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnByPeriodCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             If RB_ByPeriod.Checked = True Then
 

@@ -78,7 +78,7 @@ Partial Public Class SelectAccountForm
     Private Sub OnAlert3Enter(ByVal sender As Object, ByVal e As System.EventArgs)
         NUD_Select(NUD_Alert3, BddMod.FormType.Modify)
     End Sub
-    Private Sub OnCardKeyEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnNotificationKeyEnterToTab(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         CB_KeyEnterToTab(e)
     End Sub
     ''' <summary>

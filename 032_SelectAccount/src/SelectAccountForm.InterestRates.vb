@@ -5,31 +5,31 @@ Imports System.IO
 Partial Public Class SelectAccountForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub ComboBoxKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnAccountCurrentAssociatedKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call CB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericFormatOnChange(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnInitialBalanceCurrentValueChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Format_Transaction(NUD_InitialBalanceCurrent, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
-    Private Sub NumericKeyDecimalSeparator(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnInitialBalanceCurrentKeyDecimalSeparator(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call NUD_KeyDecimalSeparator(sender, e)
 
     End Sub
 
-    Private Sub NumericKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnInitialBalanceCurrentKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call NUD_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericSelectFormTypeOne(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnInitialBalanceCurrentEnter(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Select(NUD_InitialBalanceCurrent, FormType.Debit)
 
@@ -48,7 +48,7 @@ Partial Public Class SelectAccountForm
 
     End Sub
 
-    Private Sub TextBoxKeyEnterToTab(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnDateBeginCurrentKeyEnterToTab(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call TB_KeyEnterToTab(e)
 
@@ -140,31 +140,31 @@ Partial Public Class SelectAccountForm
 
     End Sub
 
-    Private Sub ComboBoxKeyEnterToTabTwo(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnArchivedKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call CB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub TextBoxKeyEnterToTabTwo(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnDateBeginToTermKeyEnterToTab(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call TB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericKeyEnterToTabTwo(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnNbMonthKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call NUD_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericSelectFormTypeTwo(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnNbMonthEnter(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Select(NUD_NbMonth, FormType.Credit)
 
     End Sub
 
-    Private Sub NumericFormatOnChangeTwo(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnRateToTermValueChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Unlike the amount fields, this one always uses 2 and 2, whatever NUD_NbDecimalMax and
         ' NUD_NbDecimalDisplay hold.
@@ -172,43 +172,43 @@ Partial Public Class SelectAccountForm
 
     End Sub
 
-    Private Sub NumericKeyDecimalSeparatorTwo(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnRateToTermKeyDecimalSeparator(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call NUD_KeyDecimalSeparator(sender, e)
 
     End Sub
 
-    Private Sub NumericKeyEnterToTabThree(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnRateToTermKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call NUD_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericSelectFormTypeThree(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnRateToTermEnter(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Select(NUD_RateToTerm, FormType.Credit)
 
     End Sub
 
-    Private Sub NumericFormatOnChangeThree(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnInitialBalancePaidToTermValueChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Format_Transaction(NUD_InitialBalancePaidToTerm, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
-    Private Sub NumericKeyDecimalSeparatorThree(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnInitialBalancePaidToTermKeyDecimalSeparator(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call NUD_KeyDecimalSeparator(sender, e)
 
     End Sub
 
-    Private Sub NumericKeyEnterToTabFour(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnInitialBalancePaidToTermKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call NUD_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericSelectFormTypeFour(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnInitialBalancePaidToTermEnter(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Select(NUD_InitialBalancePaidToTerm, FormType.Debit)
 
@@ -244,37 +244,37 @@ Partial Public Class SelectAccountForm
 
     End Sub
 
-    Private Sub TextBoxKeyEnterToTabThree(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnNotesKeyEnterToTab(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call TB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericFormatOnChangeFour(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnInitialBalancePaidByPeriodValueChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Format_Transaction(NUD_InitialBalancePaidByPeriod, Convert.ToInt32(NUD_NbDecimalMax.Value), Convert.ToInt32(NUD_NbDecimalDisplay.Value), AccountVariable.bGlobalInProgress)
 
     End Sub
 
-    Private Sub NumericKeyDecimalSeparatorFour(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnInitialBalancePaidByPeriodKeyDecimalSeparator(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call NUD_KeyDecimalSeparator(sender, e)
 
     End Sub
 
-    Private Sub NumericKeyEnterToTabFive(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnInitialBalancePaidByPeriodKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call NUD_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericSelectFormTypeFive(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnInitialBalancePaidByPeriodEnter(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Select(NUD_InitialBalancePaidByPeriod, FormType.Debit)
 
     End Sub
 
-    Private Sub ComboBoxKeyEnterToTabThree(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnValuePeriodKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call CB_KeyEnterToTab(e)
 
@@ -292,7 +292,7 @@ Partial Public Class SelectAccountForm
 
     End Sub
 
-    Private Sub ComboBoxKeyEnterToTabFour(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnPaymentDateKeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call CB_KeyEnterToTab(e)
 
@@ -578,25 +578,25 @@ Partial Public Class SelectAccountForm
 
     End Sub
 
-    Private Sub TextBoxKeyEnterToTabFour(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnBankKeyEnterToTab(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call TB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub TextBoxKeyEnterToTabFive(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnIbanKeyEnterToTab(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call TB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub TextBoxKeyEnterToTabSix(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnBicKeyEnterToTab(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call TB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericFormatOnChangeFive(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnAlert1ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
 
@@ -628,25 +628,25 @@ Partial Public Class SelectAccountForm
 
     End Sub
 
-    Private Sub NumericKeyDecimalSeparatorFive(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnAlert1KeyDecimalSeparator(ByVal sender As Object, ByVal e As KeyPressEventArgs)
 
         Call NUD_KeyDecimalSeparator(sender, e)
 
     End Sub
 
-    Private Sub NumericKeyEnterToTabSix(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnAlert1KeyEnterToTab(ByVal sender As Object, ByVal e As KeyEventArgs)
 
         Call NUD_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub NumericSelectFormTypeSix(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnAlert1Enter(ByVal sender As Object, ByVal e As EventArgs)
 
         Call NUD_Select(NUD_Alert1, FormType.Credit)
 
     End Sub
 
-    Private Sub NumericFormatOnChangeSix(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnAlert2ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
 

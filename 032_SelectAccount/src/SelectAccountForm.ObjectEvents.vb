@@ -27,7 +27,7 @@ Partial Public Class SelectAccountForm
 
 #Region "CB"
 
-    Private Sub OnOptionCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCheckBalanceCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 
         UpdateDependentControls()
 
@@ -65,25 +65,25 @@ Partial Public Class SelectAccountForm
 
     End Sub
 
-    Private Sub OnFirstComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnCheckBalanceKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
         BddMod.CB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub OnSecondComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnCheckPointedKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
         BddMod.CB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub OnThirdComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnAddLineKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
         BddMod.CB_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub OnFourthComboKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnCheckDateKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
         BddMod.CB_KeyEnterToTab(e)
 
@@ -130,37 +130,37 @@ Partial Public Class SelectAccountForm
 
 #Region "NUD"
 
-    Private Sub OnFirstNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnNbMonthToDisplayDateEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
         BddMod.NUD_Select(NUD_NbMonthToDisplayDate, BddMod.FormType.FormUpdate)
 
     End Sub
 
-    Private Sub OnSecondNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnNbDecimalMaxEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
         BddMod.NUD_Select(NUD_NbDecimalMax, BddMod.FormType.FormUpdate)
 
     End Sub
 
-    Private Sub OnThirdNumericEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnNbDecimalDisplayEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
         BddMod.NUD_Select(NUD_NbDecimalDisplay, BddMod.FormType.FormUpdate)
 
     End Sub
 
-    Private Sub OnFirstNumericKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnNbMonthToDisplayDateKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
         BddMod.NUD_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub OnSecondNumericKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnNbDecimalMaxKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
         BddMod.NUD_KeyEnterToTab(e)
 
     End Sub
 
-    Private Sub OnThirdNumericKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnNbDecimalDisplayKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
         BddMod.NUD_KeyEnterToTab(e)
 
@@ -192,11 +192,11 @@ Partial Public Class SelectAccountForm
 
 #Region "TB"
 
-    Private Sub OnFirstTextKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnDocCurrentDirectoryKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         BddMod.TB_KeyEnterToTab(e)
     End Sub
 
-    Private Sub OnSecondTextKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnRefMaskKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         BddMod.TB_KeyEnterToTab(e)
     End Sub
 

@@ -30,68 +30,68 @@ Partial Public Class SelectAccountForm
                 AddHandler TB_Account.KeyPress, AddressOf OnAccountKeyPress
                 AddHandler Btn_Currency.Click, AddressOf OnCurrencyClick
                 AddHandler Btn_ConvertAmount().Click, AddressOf OnConvertAmountClick
-                AddHandler CB_Currency.KeyDown, AddressOf OnComboBoxKeyDown
+                AddHandler CB_Currency.KeyDown, AddressOf OnCurrencyKeyDown
                 AddHandler Btn_ClassificationAdd().Click, AddressOf OnAddClassificationClick
                 AddHandler Btn_ClassificationModify().Click, AddressOf OnEditClassificationClick
                 AddHandler Btn_ClassificationDel().Click, AddressOf OnDeleteClassificationClick
-                AddHandler CB_Classification().KeyPress, AddressOf OnNameKeyPress
+                AddHandler CB_Classification().KeyPress, AddressOf OnClassificationKeyPress
                 ' SelectedIndexChanged is also raised when code changes the selection, not only
                 ' the user. OnModeChanged can therefore run while the form is being filled.
                 AddHandler CB_Kind.SelectedIndexChanged, AddressOf OnModeChanged
-                AddHandler CB_Kind.KeyDown, AddressOf OnNameComboKeyDown
+                AddHandler CB_Kind.KeyDown, AddressOf OnKindKeyDown
                 ' Switching between two radio buttons in the same group raises CheckedChanged on
                 ' both of them. One selection change therefore runs both this handler and the one
                 ' below, so each handler has to check the current Checked state.
-                AddHandler RB_ToTerm.CheckedChanged, AddressOf OnPrimaryOptionChanged
-                AddHandler RB_ByPeriod.CheckedChanged, AddressOf OnSecondaryOptionChanged
+                AddHandler RB_ToTerm.CheckedChanged, AddressOf OnToTermCheckedChanged
+                AddHandler RB_ByPeriod.CheckedChanged, AddressOf OnByPeriodCheckedChanged
                 AddHandler TC_KindPaid.SelectedIndexChanged, AddressOf OnTabSelectionChanged
-                AddHandler CB_AccountCurrentAssociated.KeyDown, AddressOf ComboBoxKeyEnterToTab
+                AddHandler CB_AccountCurrentAssociated.KeyDown, AddressOf OnAccountCurrentAssociatedKeyEnterToTab
                 ' Each numeric field gets its own group of ValueChanged, KeyPress, KeyDown and
                 ' Enter handlers. A new numeric field needs the same group wired to its own
                 ' methods.
-                AddHandler NUD_InitialBalanceCurrent.ValueChanged, AddressOf NumericFormatOnChange
-                AddHandler NUD_InitialBalanceCurrent.KeyPress, AddressOf NumericKeyDecimalSeparator
-                AddHandler NUD_InitialBalanceCurrent.KeyDown, AddressOf NumericKeyEnterToTab
-                AddHandler NUD_InitialBalanceCurrent.Enter, AddressOf NumericSelectFormTypeOne
+                AddHandler NUD_InitialBalanceCurrent.ValueChanged, AddressOf OnInitialBalanceCurrentValueChanged
+                AddHandler NUD_InitialBalanceCurrent.KeyPress, AddressOf OnInitialBalanceCurrentKeyDecimalSeparator
+                AddHandler NUD_InitialBalanceCurrent.KeyDown, AddressOf OnInitialBalanceCurrentKeyEnterToTab
+                AddHandler NUD_InitialBalanceCurrent.Enter, AddressOf OnInitialBalanceCurrentEnter
                 AddHandler DGV_Rate.LostFocus, AddressOf ToggleGridMultiSelect
-                AddHandler DTP_DateBeginCurrent.KeyPress, AddressOf TextBoxKeyEnterToTab
+                AddHandler DTP_DateBeginCurrent.KeyPress, AddressOf OnDateBeginCurrentKeyEnterToTab
                 AddHandler CB_Archived.CheckedChanged, AddressOf ApplyAccountRestrictions
-                AddHandler CB_Archived.KeyDown, AddressOf ComboBoxKeyEnterToTabTwo
-                AddHandler DTP_DateBeginToTerm.KeyPress, AddressOf TextBoxKeyEnterToTabTwo
+                AddHandler CB_Archived.KeyDown, AddressOf OnArchivedKeyEnterToTab
+                AddHandler DTP_DateBeginToTerm.KeyPress, AddressOf OnDateBeginToTermKeyEnterToTab
                 ' CellValueNeeded is raised only while the grid's VirtualMode is on. In that mode
                 ' FormatCellValue supplies what each cell displays.
                 AddHandler DGV_Rate.CellValueNeeded, AddressOf FormatCellValue
-                AddHandler NUD_NbMonth.KeyDown, AddressOf NumericKeyEnterToTabTwo
-                AddHandler NUD_NbMonth.Enter, AddressOf NumericSelectFormTypeTwo
-                AddHandler NUD_RateToTerm.ValueChanged, AddressOf NumericFormatOnChangeTwo
-                AddHandler NUD_RateToTerm.KeyPress, AddressOf NumericKeyDecimalSeparatorTwo
-                AddHandler NUD_RateToTerm.KeyDown, AddressOf NumericKeyEnterToTabThree
-                AddHandler NUD_RateToTerm.Enter, AddressOf NumericSelectFormTypeThree
-                AddHandler NUD_InitialBalancePaidToTerm.ValueChanged, AddressOf NumericFormatOnChangeThree
-                AddHandler NUD_InitialBalancePaidToTerm.KeyPress, AddressOf NumericKeyDecimalSeparatorThree
-                AddHandler NUD_InitialBalancePaidToTerm.KeyDown, AddressOf NumericKeyEnterToTabFour
-                AddHandler NUD_InitialBalancePaidToTerm.Enter, AddressOf NumericSelectFormTypeFour
+                AddHandler NUD_NbMonth.KeyDown, AddressOf OnNbMonthKeyEnterToTab
+                AddHandler NUD_NbMonth.Enter, AddressOf OnNbMonthEnter
+                AddHandler NUD_RateToTerm.ValueChanged, AddressOf OnRateToTermValueChanged
+                AddHandler NUD_RateToTerm.KeyPress, AddressOf OnRateToTermKeyDecimalSeparator
+                AddHandler NUD_RateToTerm.KeyDown, AddressOf OnRateToTermKeyEnterToTab
+                AddHandler NUD_RateToTerm.Enter, AddressOf OnRateToTermEnter
+                AddHandler NUD_InitialBalancePaidToTerm.ValueChanged, AddressOf OnInitialBalancePaidToTermValueChanged
+                AddHandler NUD_InitialBalancePaidToTerm.KeyPress, AddressOf OnInitialBalancePaidToTermKeyDecimalSeparator
+                AddHandler NUD_InitialBalancePaidToTerm.KeyDown, AddressOf OnInitialBalancePaidToTermKeyEnterToTab
+                AddHandler NUD_InitialBalancePaidToTerm.Enter, AddressOf OnInitialBalancePaidToTermEnter
                 AddHandler Btn_SimulToTerm.Click, AddressOf ShowNextRateDates
-                AddHandler TB_Notes.KeyPress, AddressOf TextBoxKeyEnterToTabThree
-                AddHandler NUD_InitialBalancePaidByPeriod.ValueChanged, AddressOf NumericFormatOnChangeFour
-                AddHandler NUD_InitialBalancePaidByPeriod.KeyPress, AddressOf NumericKeyDecimalSeparatorFour
-                AddHandler NUD_InitialBalancePaidByPeriod.KeyDown, AddressOf NumericKeyEnterToTabFive
-                AddHandler NUD_InitialBalancePaidByPeriod.Enter, AddressOf NumericSelectFormTypeFive
-                AddHandler CB_ValuePeriod.KeyDown, AddressOf ComboBoxKeyEnterToTabThree
+                AddHandler TB_Notes.KeyPress, AddressOf OnNotesKeyEnterToTab
+                AddHandler NUD_InitialBalancePaidByPeriod.ValueChanged, AddressOf OnInitialBalancePaidByPeriodValueChanged
+                AddHandler NUD_InitialBalancePaidByPeriod.KeyPress, AddressOf OnInitialBalancePaidByPeriodKeyDecimalSeparator
+                AddHandler NUD_InitialBalancePaidByPeriod.KeyDown, AddressOf OnInitialBalancePaidByPeriodKeyEnterToTab
+                AddHandler NUD_InitialBalancePaidByPeriod.Enter, AddressOf OnInitialBalancePaidByPeriodEnter
+                AddHandler CB_ValuePeriod.KeyDown, AddressOf OnValuePeriodKeyEnterToTab
                 AddHandler CB_ValuePeriod.Validated, AddressOf SyncPaidValuePeriodSelection
-                AddHandler CB_PaymentDate.KeyDown, AddressOf ComboBoxKeyEnterToTabFour
+                AddHandler CB_PaymentDate.KeyDown, AddressOf OnPaymentDateKeyEnterToTab
                 AddHandler CB_PaymentDate.Validated, AddressOf SyncPaidPaymentDateSelection
                 AddHandler Btn_RateAdd.Click, AddressOf AddRateUpdate
                 AddHandler Btn_RateDelete.Click, AddressOf DeleteSelectedRate
                 AddHandler Btn_SimulByPeriod.Click, AddressOf ShowPaymentSummary
-                AddHandler TB_Bank.KeyPress, AddressOf TextBoxKeyEnterToTabFour
-                AddHandler MTB_IBAN.KeyPress, AddressOf TextBoxKeyEnterToTabFive
-                AddHandler TB_BIC.KeyPress, AddressOf TextBoxKeyEnterToTabSix
-                AddHandler NUD_Alert1().ValueChanged, AddressOf NumericFormatOnChangeFive
-                AddHandler NUD_Alert1().KeyPress, AddressOf NumericKeyDecimalSeparatorFive
-                AddHandler NUD_Alert1().KeyDown, AddressOf NumericKeyEnterToTabSix
-                AddHandler NUD_Alert1().Enter, AddressOf NumericSelectFormTypeSix
-                AddHandler NUD_Alert2.ValueChanged, AddressOf NumericFormatOnChangeSix
+                AddHandler TB_Bank.KeyPress, AddressOf OnBankKeyEnterToTab
+                AddHandler MTB_IBAN.KeyPress, AddressOf OnIbanKeyEnterToTab
+                AddHandler TB_BIC.KeyPress, AddressOf OnBicKeyEnterToTab
+                AddHandler NUD_Alert1().ValueChanged, AddressOf OnAlert1ValueChanged
+                AddHandler NUD_Alert1().KeyPress, AddressOf OnAlert1KeyDecimalSeparator
+                AddHandler NUD_Alert1().KeyDown, AddressOf OnAlert1KeyEnterToTab
+                AddHandler NUD_Alert1().Enter, AddressOf OnAlert1Enter
+                AddHandler NUD_Alert2.ValueChanged, AddressOf OnAlert2ValueChanged
                 AddHandler NUD_Alert2.KeyPress, AddressOf OnAlert2KeyDecimalSeparator
                 AddHandler NUD_Alert2.KeyDown, AddressOf OnAlert2KeyEnterToTab
                 AddHandler NUD_Alert2.Enter, AddressOf OnAlert2Enter
@@ -99,7 +99,7 @@ Partial Public Class SelectAccountForm
                 AddHandler NUD_Alert3().KeyPress, AddressOf OnAlert3KeyDecimalSeparator
                 AddHandler NUD_Alert3().KeyDown, AddressOf OnAlert3KeyEnterToTab
                 AddHandler NUD_Alert3().Enter, AddressOf OnAlert3Enter
-                AddHandler CB_Notification.KeyDown, AddressOf OnCardKeyEnterToTab
+                AddHandler CB_Notification.KeyDown, AddressOf OnNotificationKeyEnterToTab
                 AddHandler Btn_CBModify().Click, AddressOf OnCardDebitModifyClicked
                 AddHandler Btn_CBAdd().Click, AddressOf OnCardDebitAddClicked
                 AddHandler Btn_CBUp().Click, AddressOf OnMoveUpClicked
@@ -142,22 +142,22 @@ Partial Public Class SelectAccountForm
                 AddHandler Btn_HolderDelete().Click, AddressOf OnRemoveHolderClicked
                 AddHandler TV_Holder().AfterSelect, AddressOf OnHolderNodeSelected
                 AddHandler TV_Holder().NodeMouseClick, AddressOf OnTreeNodeMouseClick
-                AddHandler CB_CheckBalance().CheckedChanged, AddressOf OnOptionCheckedChanged
-                AddHandler NUD_NbMonthToDisplayDate().KeyDown, AddressOf OnFirstNumericKeyDown
-                AddHandler NUD_NbMonthToDisplayDate().Enter, AddressOf OnFirstNumericEnter
-                AddHandler CB_CheckBalance().KeyDown, AddressOf OnFirstComboKeyDown
-                AddHandler CB_CheckPointed().KeyDown, AddressOf OnSecondComboKeyDown
-                AddHandler CB_AddLine().KeyDown, AddressOf OnThirdComboKeyDown
-                AddHandler CB_CheckDate().KeyDown, AddressOf OnFourthComboKeyDown
+                AddHandler CB_CheckBalance().CheckedChanged, AddressOf OnCheckBalanceCheckedChanged
+                AddHandler NUD_NbMonthToDisplayDate().KeyDown, AddressOf OnNbMonthToDisplayDateKeyDown
+                AddHandler NUD_NbMonthToDisplayDate().Enter, AddressOf OnNbMonthToDisplayDateEnter
+                AddHandler CB_CheckBalance().KeyDown, AddressOf OnCheckBalanceKeyDown
+                AddHandler CB_CheckPointed().KeyDown, AddressOf OnCheckPointedKeyDown
+                AddHandler CB_AddLine().KeyDown, AddressOf OnAddLineKeyDown
+                AddHandler CB_CheckDate().KeyDown, AddressOf OnCheckDateKeyDown
                 AddHandler B_DocCurrentDirectory().Click, AddressOf OnBrowseFolderClick
-                AddHandler TB_DocCurrentDirectory().KeyPress, AddressOf OnFirstTextKeyPress
+                AddHandler TB_DocCurrentDirectory().KeyPress, AddressOf OnDocCurrentDirectoryKeyPress
                 AddHandler NUD_NbDecimalMax().ValueChanged, AddressOf OnFormatAllTransactions
-                AddHandler NUD_NbDecimalMax().KeyDown, AddressOf OnSecondNumericKeyDown
-                AddHandler NUD_NbDecimalMax().Enter, AddressOf OnSecondNumericEnter
+                AddHandler NUD_NbDecimalMax().KeyDown, AddressOf OnNbDecimalMaxKeyDown
+                AddHandler NUD_NbDecimalMax().Enter, AddressOf OnNbDecimalMaxEnter
                 AddHandler NUD_NbDecimalDisplay().ValueChanged, AddressOf OnRefreshTransactionFormats
-                AddHandler NUD_NbDecimalDisplay().KeyDown, AddressOf OnThirdNumericKeyDown
-                AddHandler NUD_NbDecimalDisplay().Enter, AddressOf OnThirdNumericEnter
-                AddHandler TB_RefMask().KeyPress, AddressOf OnSecondTextKeyPress
+                AddHandler NUD_NbDecimalDisplay().KeyDown, AddressOf OnNbDecimalDisplayKeyDown
+                AddHandler NUD_NbDecimalDisplay().Enter, AddressOf OnNbDecimalDisplayEnter
+                AddHandler TB_RefMask().KeyPress, AddressOf OnRefMaskKeyPress
 
             End If
 
