@@ -76,7 +76,7 @@ Public Class AccountPickerDialog
             Dim oNodes As TreeNodeCollection
 
             'Get Holder
-            oNodes = CType(CType(BddMod.Get_Plugin(StringLookup.ao(1398017871), True), PluginUIInterface.IPlugin).ReturnAllItems(), TreeNodeCollection)
+            oNodes = CType(BddMod.Get_Plugin(StringLookup.ao(1398017871), True).ReturnAllItems(), TreeNodeCollection)
             ' Holder id excluded from the list.
             iIdTarget = CInt(BddMod.Run_FunctionStaticFromPlugin(Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, StringLookup.ao(1398026050)), StringLookup.ao(1398026104)), StringLookup.ao(1398026001), StringLookup.ao(1398025989), Nothing))
             For Each oNodeT In oNodes

@@ -87,7 +87,7 @@ Public Class PluginClass
                         Dim bListsJoined As Boolean
                         ' Only the second level of the tree holds accounts, and their Tag must be
                         ' an AccountHolder. Root nodes are never ticked or read.
-                        For Each oNode As TreeNode In CType(Principal_UC_SA.TV_A, TreeView).Nodes
+                        For Each oNode As TreeNode In Principal_UC_SA.TV_A.Nodes
                             For Each oChildNode As TreeNode In oNode.Nodes
                                 oAccount = oChildNode.Tag
                                 bListsJoined = BddMod.Ctrl_IfListsJoined(oAccount.iIdAccount.ToString, oStrTemp3(0), String.Empty)
@@ -127,8 +127,8 @@ Public Class PluginClass
     Public Function ReturnSelectedItem() As Object Implements PluginUIInterface.IPlugin.ReturnSelectedItem
         If Not Principal_UC_SA Is Nothing AndAlso Principal_UC_SA.IsHandleCreated AndAlso Not Principal_UC_SA.Disposing AndAlso Not Principal_UC_SA.IsDisposed Then
             ' Level 1 restricts the result to account nodes. A selected root node returns Nothing.
-            If CType(Principal_UC_SA.TV_A, TreeView).SelectedNode IsNot Nothing AndAlso CType(Principal_UC_SA.TV_A, TreeView).SelectedNode.Level = 1 Then
-                Return CType(CType(Principal_UC_SA.TV_A, TreeView).SelectedNode.Tag, AccountHolder)
+            If Principal_UC_SA.TV_A.SelectedNode IsNot Nothing AndAlso Principal_UC_SA.TV_A.SelectedNode.Level = 1 Then
+                Return CType(Principal_UC_SA.TV_A.SelectedNode.Tag, AccountHolder)
             Else
                 Return Nothing
             End If
@@ -146,7 +146,7 @@ Public Class PluginClass
                 Dim iStrBuildUnChecked As New StringBuilder
                 Dim iIndexCheck, iCountChecked, iCountUnChecked As Integer
                 iIndexCheck = -1
-                For Each oNode As TreeNode In CType(Principal_UC_SA.TV_A, TreeView).Nodes
+                For Each oNode As TreeNode In Principal_UC_SA.TV_A.Nodes
                     For Each oChildNode As TreeNode In oNode.Nodes
                         If oChildNode.Checked Then
                             iIndexCheck = iIndexCheck + 1
@@ -198,7 +198,7 @@ Public Class PluginClass
         If Not Principal_UC_SA Is Nothing AndAlso Principal_UC_SA.IsHandleCreated AndAlso Not Principal_UC_SA.Disposing AndAlso Not Principal_UC_SA.IsDisposed Then
             ' This returns the live root collection of the tree, not a copy, so callers see later
             ' changes.
-            Return CType(Principal_UC_SA.TV_A, TreeView).Nodes
+            Return Principal_UC_SA.TV_A.Nodes
         Else
             Return Nothing
         End If

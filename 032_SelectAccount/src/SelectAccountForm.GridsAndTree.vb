@@ -43,7 +43,7 @@ Partial Public Class SelectAccountForm
                     ' touched, so a failed edit changes nothing.
                     oCB.iIdCB = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_id_cb.Index).Value)
                     oCB.iIdAccount = Me._accountId
-                    oCB.stNameDecrypted = CStr(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_d.Index).Value.ToString)
+                    oCB.stNameDecrypted = Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_d.Index).Value.ToString
                     oCB.iDebitDay = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_dd.Index).Value)
                     oCB.iFixedDay = CInt(Me.DGV_CB.Rows(e.RowIndex).Cells(Me.DGV_CB_f_df.Index).Value)
                     oCB.iIndexLineDGV = e.RowIndex

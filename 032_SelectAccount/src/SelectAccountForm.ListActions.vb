@@ -440,7 +440,7 @@ Partial Public Class SelectAccountForm
                     MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                         Application.DoEvents()
-                        Dim holderPlugin As IPlugin = CType(Get_Plugin(StringLookup.ao(1398017871), True), IPlugin)
+                        Dim holderPlugin As IPlugin = Get_Plugin(StringLookup.ao(1398017871), True)
                         Dim checkedName As String = Nothing
                         Dim checkedItem As Holder = CType(holderPlugin.ReturnCheckedItem(checkedName), Holder)
                         Dim checkedHolder As Holder = checkedItem

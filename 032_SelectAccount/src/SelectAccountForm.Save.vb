@@ -125,7 +125,7 @@ Partial Public Class SelectAccountForm
 
                                     ' Only new accounts are checked. When the earliest periodic
                                     ' date falls after DTP_DateBeginByPeriod, the user must confirm.
-                                    If dCurrentPeriodicDateSmall > CDate(Me.DTP_DateBeginByPeriod.Value).Date Then
+                                    If dCurrentPeriodicDateSmall > Me.DTP_DateBeginByPeriod.Value.Date Then
                                         If GesFineBdd.BddMod.oMsg.ShowDialog(GesFineBdd.BddMod.oRM.GetString("ErrorPeriodicDateBefore") & System.Environment.NewLine & System.Environment.NewLine & GesFineBdd.BddMod.oRM.GetString("ContinueC"), GesFineBdd.BddMod.oRM.GetString("Error"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                             bOk = True
                                         Else
@@ -488,8 +488,8 @@ Partial Public Class SelectAccountForm
                                         ' positive amount is a credit and a negative one a debit.
                                         If Me.NUD_InitialBalanceCurrent.Value <> 0 Then
                                             iCTR.dcAmount = Me.NUD_InitialBalanceCurrent.Value
-                                            iCTR.dDateReal = CDate(Me.DTP_DateBeginCurrent.Value).Date
-                                            iCTR.dDateValue = CDate(Me.DTP_DateBeginCurrent.Value).Date
+                                            iCTR.dDateReal = Me.DTP_DateBeginCurrent.Value.Date
+                                            iCTR.dDateValue = Me.DTP_DateBeginCurrent.Value.Date
                                             If Me.NUD_InitialBalanceCurrent.Value > 0 Then
                                                 iCTR.Kind = GesFineBdd.BddMod.TCType.Credit
                                                 iCTR.iIdCategory = GesFineBdd.BddMod.Get_IdSubCategoryFromG(4)

@@ -1173,7 +1173,7 @@ Public Class SelectAccountForm2
                             bConfirmation = True
                         End If
                     Else
-                        Dim chCheque As Holder = CType(CType(Get_Plugin("Holder", True), IPlugin).ReturnCheckedItem(Nothing), Holder)
+                        Dim chCheque As Holder = CType(Get_Plugin("Holder", True).ReturnCheckedItem(Nothing), Holder)
                         Dim stHolder As String = chCheque.stNameDecrypted
                         If oMsg.ShowDialog(String.Format(oRM.GetString("acs_m03"), TV_A.SelectedNode.Text.ToUpper, stHolder.ToUpper), oRM.GetString("L_A"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                             bConfirmation = True
