@@ -89,15 +89,15 @@ Partial Class SelectAccountForm
         Me.L_BIC = New System.Windows.Forms.Label
         Me.TB_BIC = New System.Windows.Forms.TextBox
         Me.Label19 = New System.Windows.Forms.Label
-        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
+        Me.TLP_Alert = New System.Windows.Forms.TableLayoutPanel
         Me.NUD_Alert2 = New System.Windows.Forms.NumericUpDown
-        Me.Label24 = New System.Windows.Forms.Label
-        Me.Label21 = New System.Windows.Forms.Label
-        Me.Label25 = New System.Windows.Forms.Label
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox
-        Me.PictureBox2 = New System.Windows.Forms.PictureBox
-        Me.PictureBox3 = New System.Windows.Forms.PictureBox
-        Me.Label23 = New System.Windows.Forms.Label
+        Me.L_Alert3 = New System.Windows.Forms.Label
+        Me.L_Alert2 = New System.Windows.Forms.Label
+        Me.L_Alert1 = New System.Windows.Forms.Label
+        Me.PB_Med2 = New System.Windows.Forms.PictureBox
+        Me.PB_Med1 = New System.Windows.Forms.PictureBox
+        Me.PB_Inf = New System.Windows.Forms.PictureBox
+        Me.L_Alert4 = New System.Windows.Forms.Label
         Me.NUD_Alert1 = New System.Windows.Forms.NumericUpDown
         Me.L_Alert5 = New System.Windows.Forms.Label
         Me.NUD_Alert3 = New System.Windows.Forms.NumericUpDown
@@ -196,11 +196,11 @@ Partial Class SelectAccountForm
         CType(Me.DGV_Rate, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         Me.TP_Property.SuspendLayout()
-        Me.TableLayoutPanel1.SuspendLayout()
+        Me.TLP_Alert.SuspendLayout()
         CType(Me.NUD_Alert2, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PB_Med2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PB_Med1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PB_Inf, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NUD_Alert1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PB_Sup, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -953,7 +953,7 @@ Partial Class SelectAccountForm
         Me.TP_Property.Controls.Add(Me.L_BIC)
         Me.TP_Property.Controls.Add(Me.TB_BIC)
         Me.TP_Property.Controls.Add(Me.Label19)
-        Me.TP_Property.Controls.Add(Me.TableLayoutPanel1)
+        Me.TP_Property.Controls.Add(Me.TLP_Alert)
         Me.HelpProvider1.SetHelpKeyword(Me.TP_Property, Global.SelectAccount.My.Resources.Ressource_GesFine.R00341)
         Me.HelpProvider1.SetHelpNavigator(Me.TP_Property, System.Windows.Forms.HelpNavigator.TopicId)
         Me.TP_Property.Location = New System.Drawing.Point(4, 5)
@@ -1085,43 +1085,43 @@ Partial Class SelectAccountForm
         Me.Label19.Text = "Prévention contre la volatilité du solde :"
         Me.Label19.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'TableLayoutPanel1
+        'TLP_Alert
         '
-        Me.TableLayoutPanel1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TLP_Alert.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TableLayoutPanel1.ColumnCount = 13
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 89.0!))
-        Me.TableLayoutPanel1.Controls.Add(Me.NUD_Alert2, 6, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.Label24, 5, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.Label21, 3, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.Label25, 1, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.PictureBox1, 8, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.PictureBox2, 4, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.PictureBox3, 0, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.Label23, 7, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.NUD_Alert1, 2, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.L_Alert5, 9, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.NUD_Alert3, 10, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.L_Alert6, 11, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.PB_Sup, 12, 0)
-        Me.TableLayoutPanel1.Location = New System.Drawing.Point(6, 27)
-        Me.TableLayoutPanel1.Name = "TableLayoutPanel2"
-        Me.TableLayoutPanel1.RowCount = 1
-        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel1.Size = New System.Drawing.Size(489, 22)
-        Me.TableLayoutPanel1.TabIndex = 0
+        Me.TLP_Alert.ColumnCount = 13
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 95.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Alert.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 89.0!))
+        Me.TLP_Alert.Controls.Add(Me.NUD_Alert2, 6, 0)
+        Me.TLP_Alert.Controls.Add(Me.L_Alert3, 5, 0)
+        Me.TLP_Alert.Controls.Add(Me.L_Alert2, 3, 0)
+        Me.TLP_Alert.Controls.Add(Me.L_Alert1, 1, 0)
+        Me.TLP_Alert.Controls.Add(Me.PB_Med2, 8, 0)
+        Me.TLP_Alert.Controls.Add(Me.PB_Med1, 4, 0)
+        Me.TLP_Alert.Controls.Add(Me.PB_Inf, 0, 0)
+        Me.TLP_Alert.Controls.Add(Me.L_Alert4, 7, 0)
+        Me.TLP_Alert.Controls.Add(Me.NUD_Alert1, 2, 0)
+        Me.TLP_Alert.Controls.Add(Me.L_Alert5, 9, 0)
+        Me.TLP_Alert.Controls.Add(Me.NUD_Alert3, 10, 0)
+        Me.TLP_Alert.Controls.Add(Me.L_Alert6, 11, 0)
+        Me.TLP_Alert.Controls.Add(Me.PB_Sup, 12, 0)
+        Me.TLP_Alert.Location = New System.Drawing.Point(6, 27)
+        Me.TLP_Alert.Name = "TableLayoutPanel2"
+        Me.TLP_Alert.RowCount = 1
+        Me.TLP_Alert.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TLP_Alert.Size = New System.Drawing.Size(489, 22)
+        Me.TLP_Alert.TabIndex = 0
         '
         'NUD_Alert2
         '
@@ -1137,79 +1137,79 @@ Partial Class SelectAccountForm
         Me.NUD_Alert2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.NUD_Alert2.ThousandsSeparator = True
         '
-        'Label24
+        'L_Alert3
         '
-        Me.Label24.AutoSize = True
-        Me.Label24.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label24.Location = New System.Drawing.Point(178, 0)
-        Me.Label24.Name = "Label41"
-        Me.Label24.Size = New System.Drawing.Size(14, 22)
-        Me.Label24.TabIndex = 7
-        Me.Label24.Text = "-"
-        Me.Label24.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.L_Alert3.AutoSize = True
+        Me.L_Alert3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.L_Alert3.Location = New System.Drawing.Point(178, 0)
+        Me.L_Alert3.Name = "Label41"
+        Me.L_Alert3.Size = New System.Drawing.Size(14, 22)
+        Me.L_Alert3.TabIndex = 7
+        Me.L_Alert3.Text = "-"
+        Me.L_Alert3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'Label21
+        'L_Alert2
         '
-        Me.Label21.AutoSize = True
-        Me.Label21.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label21.Location = New System.Drawing.Point(138, 0)
-        Me.Label21.Name = "Label42"
-        Me.Label21.Size = New System.Drawing.Size(14, 22)
-        Me.Label21.TabIndex = 5
-        Me.Label21.Text = "-"
-        Me.Label21.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.L_Alert2.AutoSize = True
+        Me.L_Alert2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.L_Alert2.Location = New System.Drawing.Point(138, 0)
+        Me.L_Alert2.Name = "Label42"
+        Me.L_Alert2.Size = New System.Drawing.Size(14, 22)
+        Me.L_Alert2.TabIndex = 5
+        Me.L_Alert2.Text = "-"
+        Me.L_Alert2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'Label25
+        'L_Alert1
         '
-        Me.Label25.AutoSize = True
-        Me.Label25.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label25.Location = New System.Drawing.Point(23, 0)
-        Me.Label25.Name = "Label43"
-        Me.Label25.Size = New System.Drawing.Size(14, 22)
-        Me.Label25.TabIndex = 3
-        Me.Label25.Text = "-"
-        Me.Label25.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.L_Alert1.AutoSize = True
+        Me.L_Alert1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.L_Alert1.Location = New System.Drawing.Point(23, 0)
+        Me.L_Alert1.Name = "Label43"
+        Me.L_Alert1.Size = New System.Drawing.Size(14, 22)
+        Me.L_Alert1.TabIndex = 3
+        Me.L_Alert1.Text = "-"
+        Me.L_Alert1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'PictureBox1
+        'PB_Med2
         '
-        Me.PictureBox1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.PictureBox1.Location = New System.Drawing.Point(313, 3)
-        Me.PictureBox1.Name = "PictureBox_Information_AccountBalanceTotallyNegativeIcon"
-        Me.PictureBox1.Size = New System.Drawing.Size(14, 16)
-        Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.PictureBox1.TabIndex = 0
-        Me.PictureBox1.TabStop = False
+        Me.PB_Med2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PB_Med2.Location = New System.Drawing.Point(313, 3)
+        Me.PB_Med2.Name = "PictureBox_Information_AccountBalanceTotallyNegativeIcon"
+        Me.PB_Med2.Size = New System.Drawing.Size(14, 16)
+        Me.PB_Med2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PB_Med2.TabIndex = 0
+        Me.PB_Med2.TabStop = False
         '
-        'PictureBox2
+        'PB_Med1
         '
-        Me.PictureBox2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.PictureBox2.Location = New System.Drawing.Point(158, 3)
-        Me.PictureBox2.Name = "PictureBox_Information_AccountBalancePartiallyNegativeIcon"
-        Me.PictureBox2.Size = New System.Drawing.Size(14, 16)
-        Me.PictureBox2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.PictureBox2.TabIndex = 1
-        Me.PictureBox2.TabStop = False
+        Me.PB_Med1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PB_Med1.Location = New System.Drawing.Point(158, 3)
+        Me.PB_Med1.Name = "PictureBox_Information_AccountBalancePartiallyNegativeIcon"
+        Me.PB_Med1.Size = New System.Drawing.Size(14, 16)
+        Me.PB_Med1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PB_Med1.TabIndex = 1
+        Me.PB_Med1.TabStop = False
         '
-        'PictureBox3
+        'PB_Inf
         '
-        Me.PictureBox3.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.PictureBox3.Location = New System.Drawing.Point(3, 3)
-        Me.PictureBox3.Name = "PictureBox_Information_AccountBalanceTotallyPositiveIcon"
-        Me.PictureBox3.Size = New System.Drawing.Size(14, 16)
-        Me.PictureBox3.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.PictureBox3.TabIndex = 2
-        Me.PictureBox3.TabStop = False
+        Me.PB_Inf.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PB_Inf.Location = New System.Drawing.Point(3, 3)
+        Me.PB_Inf.Name = "PictureBox_Information_AccountBalanceTotallyPositiveIcon"
+        Me.PB_Inf.Size = New System.Drawing.Size(14, 16)
+        Me.PB_Inf.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.PB_Inf.TabIndex = 2
+        Me.PB_Inf.TabStop = False
         '
-        'Label23
+        'L_Alert4
         '
-        Me.Label23.AutoSize = True
-        Me.Label23.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label23.Location = New System.Drawing.Point(293, 0)
-        Me.Label23.Name = "Label44"
-        Me.Label23.Size = New System.Drawing.Size(14, 22)
-        Me.Label23.TabIndex = 9
-        Me.Label23.Text = "-"
-        Me.Label23.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.L_Alert4.AutoSize = True
+        Me.L_Alert4.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.L_Alert4.Location = New System.Drawing.Point(293, 0)
+        Me.L_Alert4.Name = "Label44"
+        Me.L_Alert4.Size = New System.Drawing.Size(14, 22)
+        Me.L_Alert4.TabIndex = 9
+        Me.L_Alert4.Text = "-"
+        Me.L_Alert4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'NUD_Alert1
         '
@@ -2121,12 +2121,12 @@ Partial Class SelectAccountForm
         Me.GroupBox1.ResumeLayout(False)
         Me.TP_Property.ResumeLayout(False)
         Me.TP_Property.PerformLayout()
-        Me.TableLayoutPanel1.ResumeLayout(False)
-        Me.TableLayoutPanel1.PerformLayout()
+        Me.TLP_Alert.ResumeLayout(False)
+        Me.TLP_Alert.PerformLayout()
         CType(Me.NUD_Alert2, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PB_Med2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PB_Med1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PB_Inf, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NUD_Alert1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NUD_Alert3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PB_Sup, System.ComponentModel.ISupportInitialize).EndInit()
@@ -2240,15 +2240,15 @@ Partial Class SelectAccountForm
     Friend WithEvents L_BIC As System.Windows.Forms.Label
     Friend WithEvents TB_BIC As System.Windows.Forms.TextBox
     Friend WithEvents Label19 As System.Windows.Forms.Label
-    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TLP_Alert As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents NUD_Alert2 As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Label24 As System.Windows.Forms.Label
-    Friend WithEvents Label21 As System.Windows.Forms.Label
-    Friend WithEvents Label25 As System.Windows.Forms.Label
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
-    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents L_Alert3 As System.Windows.Forms.Label
+    Friend WithEvents L_Alert2 As System.Windows.Forms.Label
+    Friend WithEvents L_Alert1 As System.Windows.Forms.Label
+    Friend WithEvents PB_Med2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PB_Med1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PB_Inf As System.Windows.Forms.PictureBox
+    Friend WithEvents L_Alert4 As System.Windows.Forms.Label
     Friend WithEvents NUD_Alert1 As System.Windows.Forms.NumericUpDown
     Friend WithEvents L_Alert5 As System.Windows.Forms.Label
     Friend WithEvents NUD_Alert3 As System.Windows.Forms.NumericUpDown

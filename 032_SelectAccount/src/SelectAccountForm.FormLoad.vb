@@ -105,9 +105,9 @@ Partial Public Class SelectAccountForm
             ' The id column is right-aligned after the grid is made read-only.
             Presentation_DGVReadOnly(_oForm.DGV_Rate)
             _oForm.DGV_Rate_f_m.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            _oForm.PictureBox3.Image = oIcon.ImageList_flag.Images(Index_Account01)
-            _oForm.PictureBox2.Image = oIcon.ImageList_flag.Images(Index_Account03)
-            _oForm.PictureBox1.Image = oIcon.ImageList_flag.Images(Index_Account02)
+            _oForm.PB_Inf.Image = oIcon.ImageList_flag.Images(Index_Account01)
+            _oForm.PB_Med1.Image = oIcon.ImageList_flag.Images(Index_Account03)
+            _oForm.PB_Med2.Image = oIcon.ImageList_flag.Images(Index_Account02)
             _oForm.PB_Sup.Image = oIcon.ImageList_flag.Images(Index_Account04)
 
             _oForm.Btn_CBAdd.Image = oIcon.ImageList_generic.Images(Icon_information)

@@ -77,7 +77,7 @@ Partial Public Class SelectAccountForm
             oTT.SetToolTip(frm.Btn_ClassificationDel, oRM.GetString(StringLookup.ao(1398024996)))
 
             frm.L_Alert5.Text = oRM.GetString(StringLookup.ao(1398025155))
-            frm.Label23.Text = oRM.GetString(StringLookup.ao(1398025187))
+            frm.L_Alert4.Text = oRM.GetString(StringLookup.ao(1398025187))
             oTT.SetToolTip(frm.Btn_Currency, oRM.GetString(StringLookup.ao(1398025108)))
             frm.GroupBox1.Text = oRM.GetString(StringLookup.ao(1398025102))
             frm.RB_ToTerm.Text = oRM.GetString(StringLookup.ao(1398025127))

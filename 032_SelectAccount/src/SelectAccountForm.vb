@@ -25,14 +25,6 @@ Partial Public Class SelectAccountForm
     Friend WithEvents L_Notes As System.Windows.Forms.Label
     Friend WithEvents L_Bank As System.Windows.Forms.Label
     Friend WithEvents L_Alert As System.Windows.Forms.Label
-    Friend WithEvents TLP_Alert As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents L_Alert3 As System.Windows.Forms.Label
-    Friend WithEvents L_Alert2 As System.Windows.Forms.Label
-    Friend WithEvents L_Alert1 As System.Windows.Forms.Label
-    Friend WithEvents PB_Med2 As System.Windows.Forms.PictureBox
-    Friend WithEvents PB_Med1 As System.Windows.Forms.PictureBox
-    Friend WithEvents PB_Inf As System.Windows.Forms.PictureBox
-    Friend WithEvents L_Alert4 As System.Windows.Forms.Label
     Friend WithEvents L_Validated As System.Windows.Forms.Label
     Friend WithEvents L_DisplayDate As System.Windows.Forms.Label
     Friend WithEvents L_NbMonthToDisplayDate As System.Windows.Forms.Label
