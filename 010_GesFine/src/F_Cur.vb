@@ -835,6 +835,8 @@ Public Class F_Cur
                     'Get the new source the same if it is an update or an insert
                     If RowChanged IsNot Nothing AndAlso RowChanged("id_sd") IsNot DBNull.Value Then
                         oCurrency.iIDSource = CInt(RowChanged("id_sd"))
+                    Else
+                        oCurrency.iIDSource = 0
                     End If
 
 

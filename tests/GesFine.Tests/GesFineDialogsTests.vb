@@ -129,6 +129,25 @@ Public Class GesFineDialogsTests
     End Sub
 
     <Fact>
+    Public Sub F_Cur_SelectingACurrencyWithASourceAndANewOne_GivesTheNewOneNoSource()
+        ExecuteSQLNonQuery("INSERT INTO TableCurrency (id_cn, id_cy, nm_en) VALUES (1, 'EUR', 'Euro'), (2, 'USD', 'Dollar');" &
+                           "INSERT INTO TableCurrencyManaged (id_cy, id_cn, id_sd) VALUES ('USD', 2, '5');", oConnection)
+
+        Use_Dialog(New F_Cur, Sub(oDlg) oDlg.Open(),
+                             Sub(oDlg)
+                                 Dim oList As DataGridView = Find(oDlg, "DGV_CurrencyList")
+                                 oList.Rows(0).Selected = True
+                                 oList.Rows(1).Selected = True
+                                 Find(oDlg, "Btn_CurrencySelect").PerformClick()
+                                 Find(oDlg, "CB_Currency").SelectedItem = "USD"
+                                 Find(oDlg, "OK").PerformClick()
+                             End Sub)
+
+        Assert.Equal("5", Scalar("SELECT id_sd FROM TableCurrencyManaged WHERE id_cy='USD'"))
+        Assert.Equal(DBNull.Value, Scalar("SELECT id_sd FROM TableCurrencyManaged WHERE id_cy='EUR'"))
+    End Sub
+
+    <Fact>
     Public Sub FormatDetailForm_OK_StoresTheFormatWithItsColumns()
         Use_Dialog(New FormatDetailForm, Sub(oDlg) oDlg.Open(FormatDataType.Transaction, 0),
                                         Sub(oDlg)
