@@ -204,12 +204,12 @@ Partial Public Class F_BR
 
             'Others section
             '----------------------
-            obj = menuStrip.Items.Item("Minimum")
+            obj = menuStrip.Items.Item("Account")
             ' Items.Item returns Nothing for an unknown name, and AddHandler on Nothing throws.
             ' Both names must match items already in the menu.
             AddHandler obj.Click, AddressOf graph_ShowMultiAccountMenuClick
 
-            obj = menuStrip.Items.Item("Account")
+            obj = menuStrip.Items.Item("Minimum")
             AddHandler obj.Click, AddressOf graph_AutoScaleMenuClick
 
         Catch ex As Exception
