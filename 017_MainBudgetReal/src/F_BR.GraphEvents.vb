@@ -340,7 +340,7 @@ Partial Public Class F_BR
             End If
 
             If rb_QuaterDisplay.Checked Then
-                stResult = oRM.GetString("L_BR_QuarterTitle") & CStr(Math.Floor((Date.FromOADate(dDate).Month + 1) / 3) + 1) & " - " & Date.FromOADate(dDate).Year.ToString
+                stResult = oRM.GetString("L_BR_QuarterTitle") & CStr(Math.Floor((Date.FromOADate(dDate).Month - 1) / 3) + 1) & " - " & Date.FromOADate(dDate).Year.ToString
             End If
 
             If rb_MonthDisplay.Checked Then

@@ -104,4 +104,18 @@ Public Class MainBudgetRealTests
         Assert.Equal(New RectangleF(1, 1, oGraph.Width - 2, oGraph.Height - 2), oGraph.MasterPane.PaneList(0).Rect)
     End Sub
 
+    ''' <summary>Grouped by quarter, a graph point's tooltip names the quarter of the point's month.</summary>
+    <Fact>
+    Public Sub QuarterTooltip_NamesTheQuarterOfThePointsMonth()
+        Dim oForm As Form = Find(Of Control)(oHosts(0), "Graph_BR").FindForm()
+        Dim Hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        For Each stRadio As String In {"rb_DailyDisplay", "rb_MonthDisplay", "rb_QuaterDisplay"}
+            CType(oForm.GetType().GetField(stRadio, Hidden).GetValue(oForm), RadioButton).Checked = (stRadio = "rb_QuaterDisplay")
+        Next
+        Dim Get_Text As Func(Of Date, String) = Function(d) CStr(oForm.GetType().GetMethod("Get_TooltipTextDate", Hidden).Invoke(oForm, {CDec(d.ToOADate)}))
+
+        Assert.EndsWith("1 - 2024", Get_Text(New Date(2024, 2, 15)))
+        Assert.EndsWith("4 - 2024", Get_Text(New Date(2024, 12, 1)))
+    End Sub
+
 End Class
