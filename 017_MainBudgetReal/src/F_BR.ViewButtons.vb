@@ -479,8 +479,8 @@ Partial Public Class F_BR
                         Dim sIdCategoryWhere As String = Get_IdCategoryEnabled(trvCategory, Nothing, True)
 
                         ' We add in the final request a filter from all category selected
-                        sCategoryWhere = "OR (Seg_SousSegmentPointer0 IN (" + sIdCategoryWhere + "))"
-                        sCategoryFilter = "OR (Seg_SousSegmentPointer0 IN (" + sIdCategoryWhere + "))"
+                        sCategoryWhere = "AND (Seg_SousSegmentPointer" + sCategoryType + " IN (" + sIdCategoryWhere + "))"
+                        sCategoryFilter = "AND (Seg_SousSegmentPointer" + sCategoryType + " IN (" + sIdCategoryWhere + "))"
 
                     End If
 
