@@ -270,17 +270,17 @@ Partial Public Class F_SG
 
             Dim iCMN As Integer = GetXml_KeyInteger(XmlDocReference, _s_WDateMinLong, STR_PluginNameSecurityGain)
 
-            ' iCMX is passed as the CalendarDateMinFromDateMax value and iCMN as the
+            ' iCMN is passed as the CalendarDateMinFromDateMax value and iCMX as the
             ' CalendarDateMaxFromToday value. These are the same pairings the picker call
             ' below uses.
-            Get_DateMinCombo(oF_SG.d_Cmb_Month2, _sQUO_MinimumCalendarYear, CType(iCMX, CalendarDateMinFromDateMax), bGlobalInProgress)
+            Get_DateMinCombo(oF_SG.d_Cmb_Month2, _sQUO_MinimumCalendarYear, CType(iCMN, CalendarDateMinFromDateMax), bGlobalInProgress)
 
-            Get_DateMaxCombo(oF_SG.d_Cmb_Month, _sQUO_MaximumCalendarYearFromToday, CType(iCMN, CalendarDateMaxFromToday), bGlobalInProgress)
+            Get_DateMaxCombo(oF_SG.d_Cmb_Month, _sQUO_MaximumCalendarYearFromToday, CType(iCMX, CalendarDateMaxFromToday), bGlobalInProgress)
 
             ' Both pickers are set from the same two settings as the combos above, so the
             ' combos and the pickers start in step. Changing how either value is read or cast
             ' means changing all three calls together.
-            Get_DateMaxDTP(oF_SG.Tpick2, CType(iCMX, CalendarDateMinFromDateMax), oF_SG.tpick, CType(iCMN, CalendarDateMaxFromToday), bGlobalInProgress, False)
+            Get_DateMaxDTP(oF_SG.Tpick2, CType(iCMN, CalendarDateMinFromDateMax), oF_SG.tpick, CType(iCMX, CalendarDateMaxFromToday), bGlobalInProgress, False)
 
 #End Region
 

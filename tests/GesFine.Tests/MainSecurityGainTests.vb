@@ -96,4 +96,21 @@ Public Class MainSecurityGainTests
         End Using
     End Sub
 
+    ''' <summary>The saved length of the period fills the length combo, the saved end the end combo and the end date.</summary>
+    <Fact>
+    Public Sub SavedPeriod_FillsTheLengthAndTheEndCombos()
+        Using oHost As New Form
+            Dim oPlugin As New MainSecurityGain.PluginClass
+            Dim oForm As Form = Show_Gain(oHost, oPlugin)
+            SetXml_KeyValue("_s_WDateMinLong", CInt(CalendarDateMinFromDateMax.ThreeMonths), "MainSecurityGain")
+            SetXml_KeyValue("_s_WDateMaxLong", CInt(CalendarDateMaxFromToday.Yesterday), "MainSecurityGain")
+
+            Assert.Empty(RunClosingDialogs(Sub() oPlugin.ReloadUserInterface()))
+
+            Assert.Equal(CInt(CalendarDateMinFromDateMax.ThreeMonths), CInt(CType(oForm.Controls.Find("d_Cmb_Month2", True)(0), ComboBox).SelectedValue))
+            Assert.Equal(CInt(CalendarDateMaxFromToday.Yesterday), CInt(CType(oForm.Controls.Find("d_Cmb_Month", True)(0), ComboBox).SelectedValue))
+            Assert.Equal(Date.Today.AddDays(-1), CType(oForm.Controls.Find("tpick", True)(0), DateTimePicker).Value.Date)
+        End Using
+    End Sub
+
 End Class
