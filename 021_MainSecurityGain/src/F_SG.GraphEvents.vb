@@ -304,7 +304,7 @@ Partial Public Class F_SG
         Try
 
             ' The handler acts only when the graph sits three form levels deep.
-            If Chart.ParentForm.ParentForm.ParentForm Is Nothing = False Then
+            If Chart.ParentForm?.ParentForm?.ParentForm Is Nothing = False Then
 
                 'on resize control
 
@@ -336,7 +336,7 @@ Partial Public Class F_SG
 
     Private Sub StockGraph_Invalidated(ByVal sender As System.Object, ByVal e As EventArgs)
 
-        If Chart.ParentForm.ParentForm.ParentForm Is Nothing = False Then
+        If Chart.ParentForm?.ParentForm?.ParentForm Is Nothing = False Then
 
             oToolGraph.Graph_ZoomEvent(CType(Chart, ZedGraph.ZedGraphControl), False)
 

@@ -350,7 +350,7 @@ Partial Public Class F_SGraph
     Private Sub ZedControlIndicator_onZoomEvt(ByVal sender As Object, ByVal e As EventArgs)
         ' In the main form, zoom handling runs only once four nested parent forms exist above the
         ' graph control. Other windows always handle it.
-        If Not bMainForm OrElse (bMainForm AndAlso graphique.ParentForm.ParentForm.ParentForm.ParentForm IsNot Nothing) Then
+        If Not bMainForm OrElse (bMainForm AndAlso graphique.ParentForm?.ParentForm?.ParentForm?.ParentForm IsNot Nothing) Then
             Call Graph_onZoomEvt(graphique, mnuAutoScale, BddMod.GetXml_KeyBoolean(XmlDocReference, stGraphFollowupDisplayTransact, stPlugInFollowupName))
             Call oToolGraph.Graph_ZoomEvent(graphique, False)
         End If

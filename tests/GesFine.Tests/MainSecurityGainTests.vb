@@ -113,4 +113,13 @@ Public Class MainSecurityGainTests
         End Using
     End Sub
 
+    ''' <summary>The gain form outside the plug-in's window (no parent form): a resize of its chart shows no error.</summary>
+    <Fact>
+    Public Sub ChartResize_WithoutParentForm_ShowsNoError()
+        Using oForm As New MainSecurityGain.F_SG
+            oForm.Handler_F_SG()
+            Assert.Empty(RunClosingDialogs(Sub() oForm.Controls.Find("Chart", True)(0).Width += 10))
+        End Using
+    End Sub
+
 End Class

@@ -60,6 +60,18 @@ Public Class MainSecurityGraphTests
         End Try
     End Sub
 
+    ''' <summary>The followed panel with its chart form, outside the plug-in's window (no form above it): a resize of the chart throws nothing.</summary>
+    <Fact>
+    Public Sub GraphResize_WithTheFollowedPanelOutsideThePluginWindow_ThrowsNothing()
+        Using oFollow As New MainSecurityGraph.F_SFollow
+            Dim oGraph As New MainSecurityGraph.F_SGraph With {.TopLevel = False}
+            M(Of SplitContainer)(oFollow, "Split_S_Followed1").Panel1.Controls.Add(oGraph)
+            oGraph.Handler_F_SGraph()
+            Dim oChart As ZedGraph.ZedGraphControl = M(Of ZedGraph.ZedGraphControl)(oGraph, "graphique")
+            GetType(Control).GetMethod("OnResize", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oChart, {EventArgs.Empty})
+        End Using
+    End Sub
+
     <Fact>
     Public Sub OpenForm2_GainCalculator_ComputesTheGainAndTheBreakEvenPriceFromThePricesTyped()
         Quiet(Sub() oPlugin.OpenForm2(FormType.Main, oHost.Handle, Nothing))
