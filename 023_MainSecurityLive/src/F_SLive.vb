@@ -822,7 +822,7 @@ Public Class F_SLive
     Private Sub DGV_S_Live_ColumnReset(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
-            Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, "BoutonsPlugins.dll"), "BoutonsPlugins.BoutonsPlugins", "handler_Question", New Object() {oRM.GetString("TextSettingReset"), True})
+            If oMsg.ShowDialog(oRM.GetString("TextSettingReset"), oRM.GetString("go_S_Live"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
 
             SetXml_KeyValue("SLiveStock_List", ColumnDefault.SLive, "Livestock_List_GesFine.DLL")
 

@@ -112,6 +112,19 @@ Public Class MainSecurityLiveTests
         End Using
     End Sub
 
+    ''' <summary>The column reset asks first: answered No, the saved layout is kept.</summary>
+    <Fact>
+    Public Sub ColumnReset_AnsweredNo_KeepsTheSavedLayout()
+        Using oForm As MainSecurityLive.F_SLive = Show_LiveList()
+            SetXml_KeyValue("SLiveStock_List", "saved", "Livestock_List_GesFine.DLL")
+            Dim oMenu As ToolStripMenuItem = CType(CType(Find(Of ToolStrip)(oForm, "Tool_S_Live").Items("TSMI_S_LiveColumn"), ToolStripDropDownItem).DropDownItems("TSMI_S_LiveColumnReset"), ToolStripMenuItem)
+
+            Assert.Empty(Run_WithDialogs(Sub() oMenu.PerformClick(), Answer(DialogResult.No)))
+
+            Assert.Equal("saved", GetXml_KeyString(XmlDocReference, "SLiveStock_List", "Livestock_List_GesFine.DLL"))
+        End Using
+    End Sub
+
     ''' <summary>The column menu opens the main program's column dialog (F_Col); a column taken out there is saved in the list's setting and hidden.</summary>
     <Fact>
     Public Sub ColumnMenu_TakesAColumnOutInTheColumnDialog_SavedAndHidden()
