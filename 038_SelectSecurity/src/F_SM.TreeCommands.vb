@@ -69,7 +69,8 @@ Partial Public Class F_SM
                     End If
 
                     oTreeView.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, oTVNodeNew)
-                    TreeViewSecurity.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, oTVNodeNew)
+                    ' The shown tree gets its own copy, since a TreeNode can belong to only one tree.
+                    TreeViewSecurity.Nodes.Item((-4).ToString()).Nodes.Insert(iCpt, CType(oTVNodeNew.Clone, TreeNode))
                 End If
                 ' The counter advances on every row, skipped or not, so a new node is inserted at
                 ' the index of its row and keeps the table order.
