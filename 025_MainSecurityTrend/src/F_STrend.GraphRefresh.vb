@@ -336,11 +336,11 @@ Partial Public Class F_STrend
 
                             If oDR_FoundSplit.Length > 0 AndAlso iIndexSplit < oDR_FoundSplit.Length Then
 
-                                ' Walking forward in date order undoes one split each time a trend
+                                ' Walking forward in date order undoes each split once a trend
                                 ' row reaches its date. After every split has been passed, the
-                                ' ratio is back to 1. Only one split is consumed per row, and
-                                ' splits dated before the first row are applied at that row.
-                                If (CDate(oDR_FoundTrend(x1).Item(XTSMT_RcdDate)) >= CDate(oDR_FoundSplit(iIndexSplit).Item(XTSMT_RcdDate))) Then
+                                ' ratio is back to 1. Every split reached by a row is consumed at
+                                ' that row, and splits dated before the first row at that row.
+                                Do While iIndexSplit < oDR_FoundSplit.Length AndAlso (CDate(oDR_FoundTrend(x1).Item(XTSMT_RcdDate)) >= CDate(oDR_FoundSplit(iIndexSplit).Item(XTSMT_RcdDate)))
 
                                     If CBool(oDR_FoundSplit(iIndexSplit).Item(FCT_IsSplitted)) = True Then
                                         dbRatio *= CDbl(oDR_FoundSplit(iIndexSplit).Item(FCT_Factor))
@@ -349,7 +349,7 @@ Partial Public Class F_STrend
                                     End If
 
                                     iIndexSplit += 1
-                                End If
+                                Loop
                             End If
 
                             ' Each adjusted price is rounded to that row's own precision before
