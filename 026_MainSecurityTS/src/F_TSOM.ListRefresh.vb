@@ -169,7 +169,7 @@ Partial Public Class F_TSOM
                         ' This replaces all earlier conditions, not only appends to them. psWhere
                         ' is then non-empty, so the loop compares every row against the filtered
                         ' id list.
-                        psWhere = "AND 0"
+                        psWhere = " AND 1=0"
                     End If
 
                 End If
