@@ -440,7 +440,7 @@ Partial Public Class F_TSOM
     End Sub
 
     Private Sub NUD_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(RONUD_TSOPercentDiskFree, FormType.Plugin)
+        NUD_Select(RONUD_TSONumberNUC, FormType.Plugin)
     End Sub
 
     Private Sub CB_KeyPress6(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
@@ -453,7 +453,7 @@ Partial Public Class F_TSOM
 
     Private Sub CHKB2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Not SecurityTSVariable.bGlobalInProgress Then
-            Set_OperatorNUDDisplay(CHKB_TSONumberNUC, NUD_TSONumberNUC, RONUD_TSONumberNUC)
+            Set_OperatorNUDDisplay(CHKB_TSOPercentDiskFree, NUD_TSOPercentDiskFree, RONUD_TSOPercentDiskFree)
             NUD_ValueChanged2(Nothing, Nothing)
         End If
     End Sub
@@ -473,7 +473,7 @@ Partial Public Class F_TSOM
     End Sub
 
     Private Sub NUD_Enter2(ByVal sender As Object, ByVal e As System.EventArgs)
-        NUD_Select(RONUD_TSONumberNUC, FormType.Plugin)
+        NUD_Select(RONUD_TSOPercentDiskFree, FormType.Plugin)
     End Sub
 
 #End Region
