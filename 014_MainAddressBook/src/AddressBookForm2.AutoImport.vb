@@ -298,7 +298,7 @@ Partial Public Class AddressBookForm2
                             Application.DoEvents()
                             Run_SubStaticFromPlugin(IO.Path.Combine(AppHost.Current_Plugin.Info.DirectoryPath, "GesFineIcon.dll"), "GesFineIcon.Get_MainProgressBar", enumAction.ShowWait, oRM.GetString("Action_ImportContact"), True)
                             Dim oFormatFile As FormatFile = CType(oFormatChoose, FormatFile)
-                            ImportAddressFile(iFormatExport, oFormatFile.iIdFormat, oFormatFile.stFile)
+                            ImportAddressFile(Get_IdHolderChecked(), oFormatFile.iIdFormat, oFormatFile.stFile)
                             ' The progress display is closed after ImportAddressFile returns,
                             ' whether it succeeded or caught an error.
                             Run_SubStaticFromPlugin(IO.Path.Combine(AppHost.Current_Plugin.Info.DirectoryPath, "GesFineIcon.dll"), "GesFineIcon.Get_MainProgressBar", enumAction.ImportComplete, True)
