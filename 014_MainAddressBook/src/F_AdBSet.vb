@@ -247,7 +247,7 @@ Public Class F_AdBSet
                                                                               mainAddrBookPluginCurrentIdUserDBF, _
                                                                               Nothing)
 
-            SQL = "SELECT * FROM User WHERE id=" & lngIdUserEncrypt & ";"
+            SQL = "SELECT Id AS classification, IdHolder AS idUser, NameX AS f_name FROM " & Get_TableName_ADDRESS_CLASSIFICATION() & ";"
             LoadTableBddInTableDts("Class", SQL, oConnection, oDataSetMain, Nothing)
 
             oDataSetMain.Tables("Class").PrimaryKey = New DataColumn() {oDataSetMain.Tables("Class").Columns("classification")} 'Can't call function Find with index field on a table without primary key
