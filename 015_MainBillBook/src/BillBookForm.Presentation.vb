@@ -130,7 +130,7 @@ Partial Public Class BillBookForm
 
                     'Vérifie que l'on affiche que les transactions réalisées ou toutes les transactions : 
                     If GetArchivedDisplayCheckBox.Checked = False Then
-                        sSQL = sSQL & My.Resources.oSQLAnd & BddMod.Get_BoolToSQL(False)
+                        sSQL = sSQL & My.Resources.oSQLAnd & "archived" & My.Resources.oSQLEqual & BddMod.Get_BoolToSQL(False)
 
                     End If
                     ' The full request is the select, then the depth, account and validation
