@@ -103,7 +103,7 @@ Partial Public Class BillBookForm
                         Case GetNoteColumn.Index
                             drV = oDataSetMain.Tables(sT_TC).Rows(e.RowIndex)
                             If drV.Item(sC_IntituleCategorie) IsNot DBNull.Value AndAlso drV.Item(sC_IntituleCategorie).ToString <> String.Empty Then
-                                Dim rowCat As DataRow = oDataSetMain.Tables(sT_categorie).Rows.Find(CInt(drV.Item(sC_Account)))
+                                Dim rowCat As DataRow = oDataSetMain.Tables(sT_categorie).Rows.Find(CInt(drV.Item(sC_idCatVir)))
                                 If rowCat IsNot Nothing Then
                                     e.ToolTipText = rowCat.Item(sC_IntituleCategorie).ToString
                                 End If
