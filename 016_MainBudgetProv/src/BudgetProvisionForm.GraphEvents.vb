@@ -109,7 +109,7 @@ Partial Public Class BudgetProvisionForm
     End Function
     Private Sub ResizeGraphPane(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If ChartControl.ParentForm.ParentForm.ParentForm IsNot Nothing Then
+            If ChartControl.ParentForm?.ParentForm?.ParentForm IsNot Nothing Then
                 If ChartControl.MasterPane.PaneList.Count > 0 Then
                     Dim myPane As GraphPane = ChartControl.MasterPane.PaneList(0)
                     ' This leaves a 1-pixel margin on every side, so a 400 by 300 control gets a

@@ -771,7 +771,7 @@ Public Class F_CurM
     ''' </summary>
     Private Sub Graph_S_Currency_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If GraphControl.ParentForm.ParentForm.ParentForm Is Nothing = False Then
+            If GraphControl.ParentForm?.ParentForm?.ParentForm Is Nothing = False Then
                 If Me.GraphControl.MasterPane.PaneList.Count > 0 Then
                     Me.GraphControl.MasterPane.PaneList(0).Rect = New Rectangle(1, 1, GraphControl.Width - 2, GraphControl.Height - 2)
                 End If
@@ -787,7 +787,7 @@ Public Class F_CurM
     End Sub
 
     Private Sub F_CurM_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-        If GraphControl.ParentForm.ParentForm.ParentForm Is Nothing = False Then
+        If GraphControl.ParentForm?.ParentForm?.ParentForm Is Nothing = False Then
             Call oToolGraph.Graph_ZoomEvent(GraphControl, False)
         End If
     End Sub

@@ -1098,7 +1098,7 @@ Partial Public Class F_StateS
         Try
             ' A Nothing sender marks a direct call from LoadGraph, which lays out the panes
             ' whatever the parent chain.
-            If (Graph_StateS.ParentForm.ParentForm.ParentForm IsNot Nothing) OrElse (sender Is Nothing) Then
+            If (Graph_StateS.ParentForm?.ParentForm?.ParentForm IsNot Nothing) OrElse (sender Is Nothing) Then
                 Dim rect As System.Drawing.Rectangle
 
                 ' One pane means the empty chart; otherwise the three-pane order built in

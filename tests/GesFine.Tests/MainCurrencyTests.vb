@@ -159,4 +159,13 @@ Public Class MainCurrencyTests
         Assert.Equal(1L, SelectFixture.Scalar("SELECT COUNT(*) FROM CurrencyValue WHERE IdCurrency = 'USD'"))
     End Sub
 
+    ''' <summary>The rate form outside the plug-in's window (no parent form): a resize of its graph shows no error.</summary>
+    <Fact>
+    Public Sub GraphResize_WithoutParentForm_ShowsNoError()
+        Using oRates As New MainCurrency.F_CurM
+            oRates.Handler_F_CurM()
+            Assert.Empty(RunClosingDialogs(Sub() SelectFixture.Find(Of Control)(oRates, "GraphControl").Width += 10))
+        End Using
+    End Sub
+
 End Class
