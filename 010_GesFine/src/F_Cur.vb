@@ -963,7 +963,7 @@ Public Class F_Cur
                         End If
 
                         'Remove from the combobox the currency
-                        If String.Compare(idCy, CB_Currency.SelectedItem.ToString, True) = 0 Then
+                        If String.Compare(idCy, CB_Currency.SelectedItem?.ToString, True) = 0 Then
                             bDeSelectCurrencyDefault = True
                         End If
 

@@ -148,6 +148,30 @@ Public Class GesFineDialogsTests
     End Sub
 
     <Fact>
+    Public Sub F_Cur_RemovingANewManagedCurrencyWhileNoDefaultIsChosen_DeletesIt()
+        ExecuteSQLNonQuery("INSERT INTO TableCurrency (id_cn, id_cy, nm_en) VALUES (1, 'EUR', 'Euro'), (2, 'USD', 'Dollar');", oConnection)
+
+        Use_Dialog(New F_Cur, Sub(oDlg) oDlg.Open(),
+                             Sub(oDlg)
+                                 Dim oList As DataGridView = Find(oDlg, "DGV_CurrencyList")
+                                 oList.Rows(0).Selected = True
+                                 oList.Rows(1).Selected = True
+                                 Find(oDlg, "Btn_CurrencySelect").PerformClick()
+                                 Dim oManaged As DataGridView = Find(oDlg, "DGV_CurrencyManaged")
+                                 oManaged.ClearSelection()
+                                 For Each oRow As DataGridViewRow In oManaged.Rows
+                                     If oRow.Cells("DGV_CurrencyManaged_id_cn").Value.ToString = "USD" Then oRow.Selected = True
+                                 Next
+                                 Find(oDlg, "Btn_CurrencyDeselect").PerformClick()
+                                 Find(oDlg, "CB_Currency").SelectedItem = "EUR"
+                                 Find(oDlg, "OK").PerformClick()
+                             End Sub)
+
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM TableCurrencyManaged WHERE id_cy='USD'"))
+        Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM TableCurrencyManaged WHERE id_cy='EUR'"))
+    End Sub
+
+    <Fact>
     Public Sub FormatDetailForm_OK_StoresTheFormatWithItsColumns()
         Use_Dialog(New FormatDetailForm, Sub(oDlg) oDlg.Open(FormatDataType.Transaction, 0),
                                         Sub(oDlg)
