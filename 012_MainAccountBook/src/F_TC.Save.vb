@@ -514,7 +514,7 @@ SuiteControleDate:
 
                                         Case UpdateType.Modify
                                             'Remove the link to the third party when it has changed
-                                            If oThirdPartyInit.stNameDecrypted <> String.Empty OrElse iAccount1ThirdPartyId <> AddressTPCur.iIDTP Then AddressTPCur.iIDTP = Nothing
+                                            If oThirdPartyInit.stNameDecrypted <> String.Empty AndAlso iAccount1ThirdPartyId <> AddressTPCur.iIDTP Then AddressTPCur.iIDTP = Nothing
                                             aAddressUpd.Item(iCmptTP) = AddressTPCur
                                     End Select
                                 Next iCmptTP
