@@ -1207,9 +1207,9 @@ SuiteControleDate:
 
                                                     transAccount2.bArchived = False
                                                     ' Account 2's archive flag is compared with the
-                                                    ' value date typed for account 1, because the
-                                                    ' counterpart's own date is not recalculated in this
-                                                    ' update.
+                                                    ' value date typed for account 1, not with the
+                                                    ' counterpart's own value date, which is moved only
+                                                    ' further down.
                                                     If dDateLastArchiveAccount2 <> Nothing Then
                                                         Dim iYearLastArchivTC As Integer = dDateLastArchiveAccount2.Year
 
@@ -1261,7 +1261,7 @@ SuiteControleDate:
                                                     ' real date, and always the real date on a maturity
                                                     ' account.
                                                     If transAccount2.dDateValue < cal_transaction_to.Value.Date OrElse oAccount2.Kind = AType.Maturity Then
-                                                        stDateTransactionAccount2 = "," & FIELD_DTS_DATE & "='" & FormatDate_DateToBdd(cal_transaction_to.Value) & "'"
+                                                        stDateTransactionAccount2 = "," & FIELD_DTS_VALUEDATE & "='" & FormatDate_DateToBdd(cal_transaction_to.Value) & "'"
                                                     End If
 
                                                     stSQLTC = "UPDATE " & TABLE_NAME_SQL_TRANSACTIONCURRENT & " SET " & FIELD_NAME_Archived & "=" & Get_BoolToSQL(transAccount2.bArchived) & _
