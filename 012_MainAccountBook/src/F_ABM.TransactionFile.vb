@@ -290,7 +290,7 @@ Partial Public Class F_ABM
                                 _stValue = _stHelp
                             End If
                         Case 20
-                            _stValue = ExportFormatText(Get_KindTransaction(CType(_oDataRowTransaction(_stIdAbmCol), TCType)), oFormatImport)
+                            _stValue = ExportFormatText(Get_KindTransaction(CType(_oDataRowTransaction("Kind"), TCType)), oFormatImport)
                         Case 25
                             Dim _stDecrypt As String
                             _stDecrypt = _oDataRowTransaction(_stInfo2Col).ToString
