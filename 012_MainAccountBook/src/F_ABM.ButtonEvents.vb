@@ -334,13 +334,21 @@ Partial Public Class F_ABM
                                     Run_SubStaticFromPlugin(Path.Combine(My.Application.Info.DirectoryPath, sFileMask_PluginDGBV), stNameSpace_PluginCD, "SetOperationInDeferred", New Object() {oRM.GetString("IDS__24003"), True})
 
                                     ' The non-empty check above guarantees at least one character,
-                                    ' so Substring(1) does not throw; the update applies to every
-                                    ' row whose delete-row field is 0.
-                                    Dim stQuery As String = "UPDATE " + stTable_AccountBook + " SET '" + stField_DateExecute + "'=" + FormatDate_DateToBdd(oExecuteDate) + ", " + stField_OperationInDeferred + "=" + stNameCategoryFound.Substring(1) + " WHERE " + stField_DeleteRow + "=0;"
+                                    ' so Substring(1) does not throw; the update applies to the
+                                    ' found rows whose delete-row field is 0.
+                                    Dim oParameters As New GesFineBdd.ParametersSQL
+                                    oParameters.Add("@DateExecute", FormatDate_DateToBdd(oExecuteDate))
+                                    oParameters.Add("@OperationInDeferred", stNameCategoryFound.Substring(1))
+                                    Dim astIndexFounds As New List(Of String)
+                                    For Each oIndexFound As Object In slIndexFounds.Keys
+                                        astIndexFounds.Add("@IndexFound" + CStr(astIndexFounds.Count))
+                                        oParameters.Add(astIndexFounds(astIndexFounds.Count - 1), oIndexFound, DbType.Int32)
+                                    Next
+                                    Dim stQuery As String = "UPDATE " + stTable_AccountBook + " SET '" + stField_DateExecute + "'=@DateExecute, " + stField_OperationInDeferred + "=@OperationInDeferred WHERE " + stField_DeleteRow + "=0 AND " + stField_Id + " IN (" + String.Join(", ", astIndexFounds) + ");"
                                     Dim stexecuteQuery As String = String.Empty
                                     ' A failed update shows the returned message, but the data is
                                     ' still refreshed and the plugin still marked done.
-                                    If ExecuteSQLNonQuery(stQuery, oConnection, True, False, True, Nothing, stexecuteQuery) = False Then
+                                    If ExecuteSQLNonQuery(stQuery, oConnection, True, False, True, oParameters, stexecuteQuery) = False Then
                                         oMsg.ShowDialog(oRM.GetString("IDS__52001") + Environment.NewLine + Environment.NewLine + stexecuteQuery, oRM.GetString("IDS__52002"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                                     End If
 

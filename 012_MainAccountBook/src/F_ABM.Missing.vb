@@ -197,7 +197,7 @@ Partial Public Class F_ABM
     Private Sub MenuAction6()
     End Sub
 
-    ''' <summary>Not known: the deferred transactions searched are in tables whose names are hidden; nothing is found.</summary>
+    ''' <summary>Not known: the deferred transactions searched are in tables whose names are hidden; nothing is found (slFound takes the found rows' ids as keys).</summary>
     Private Function Search_Deferred(ByVal slFound As SortedList, ByRef stCategory As String, ByRef stAccount As String, ByRef iNbOperation As Integer, ByRef iNbDeferred As Integer, ByVal bOption As Boolean, ByVal dDate As Date, ByRef bCategoryFound As Boolean) As Boolean
         Return False
     End Function
