@@ -18,7 +18,7 @@ Partial Public Class F_BR
 
             If txt_FilterPartyName.Text <> String.Empty Then
 
-                Dim adr_Select As DataRow() = oDataSetMain.Tables(DbTableName.A_PARTY).Select(DbCol.REF & " = '" & BddMod.SQLQuoteSecure(BddMod.SQLLikeSecure(txt_FilterPartyName.Text)) & "'")
+                Dim adr_Select As DataRow() = oDataSetMain.Tables(DbTableName.A_PARTY).Select(DbCol.REF & " LIKE '" & BddMod.SQLQuoteSecure(BddMod.SQLLikeSecure(txt_FilterPartyName.Text)) & "'")
                 ' ByRef output: callers receive the bare condition without the leading " AND ".
                 If adr_Select.Length > 0 Then
                     e_stCriteria = Get_SQLWhereFromDataRow(BddMod.DbCol.PerID, adr_Select, False)

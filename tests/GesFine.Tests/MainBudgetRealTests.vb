@@ -118,7 +118,7 @@ Public Class MainBudgetRealTests
         Assert.EndsWith("4 - 2024", Get_Text(New Date(2024, 12, 1)))
     End Sub
 
-    ''' <summary>A party name typed in the graph's filter box selects that party's id.</summary>
+    ''' <summary>A party name typed in the graph's filter box, brackets and all, selects that party's id.</summary>
     <Fact>
     Public Sub PartyFilter_SelectsThePartyOfTheTypedName()
         Dim oForm As Form = Find(Of Control)(oHosts(0), "Graph_BR").FindForm()
@@ -127,12 +127,13 @@ Public Class MainBudgetRealTests
         oParty.Columns.Add(DbCol.PerID, GetType(Integer))
         oParty.Columns.Add(DbCol.REF, GetType(String))
         oParty.Rows.Add(5, "Smith")
+        oParty.Rows.Add(6, "Shop [Paris]")
         oDataSetMain.Tables.Add(oParty)
         Try
-            oForm.GetType().GetField("txt_FilterPartyName", Hidden).SetValue(oForm, New TextBox With {.Text = "Smith"})
+            oForm.GetType().GetField("txt_FilterPartyName", Hidden).SetValue(oForm, New TextBox With {.Text = "Shop [Paris]"})
             Dim aoArgs As Object() = {String.Empty}
             Quiet(Sub() oForm.GetType().GetMethod("Get_Criteria_Where", Hidden).Invoke(oForm, aoArgs))
-            Assert.Equal("5", aoArgs(0))
+            Assert.Equal("6", aoArgs(0))
         Finally
             oDataSetMain.Tables.Remove(oParty)
         End Try
