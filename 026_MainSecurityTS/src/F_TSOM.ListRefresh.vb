@@ -398,7 +398,7 @@ Partial Public Class F_TSOM
                         ' gValueCumulTotalSecurity, so it does not enter the row 1 percentage
                         ' base.
                         Case TSStatus.Deleted_ValidatedequalOperated
-                            gValueCumulTotalConfirmFees += CDec(ODRDisplaylisttemp("VALUE3TS"))
+                            If ODRDisplaylisttemp("VALUE3TS") IsNot DBNull.Value Then gValueCumulTotalConfirmFees += CDec(ODRDisplaylisttemp("VALUE3TS"))
                             gValueCumulTotalConfirm += CDec(ODRDisplaylisttemp("VALUEQUANTITYTS"))
                     End Select
 
