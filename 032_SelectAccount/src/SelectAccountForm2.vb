@@ -1229,16 +1229,11 @@ Public Class SelectAccountForm2
             strRequest = strRequest & ";" & Environment.NewLine &
                     "DELETE FROM TA_account WHERE id_account = '" & iIdAccount & "'" & If(bAlsoDeleteAccount, String.Empty, " AND id_holder = '" & iIdHolder & "'")
 
-            ' In SQL, AND binds before OR. Inside the parentheses this reads id_account = account
-            ' OR (id_holder_dest = holder AND presence = 1). With the outer conditions, it removes
-            ' the holder's present events that either use this account or have the holder as their
-            ' destination.
+            ' It removes the holder's present events that use this account.
             strRequest = strRequest & ";" & Environment.NewLine &
                           "DELETE FROM TW_event WHERE id_holder = '" & iIdHolder &
                           "' AND presence = '" & 1 &
-                          "' AND (id_account = '" & iIdAccount &
-                          "' OR id_holder_dest = '" & iIdHolder &
-                          "' AND presence = '" & 1 & "')"
+                          "' AND (id_account = '" & iIdAccount & "')"
 
             strRequest = strRequest & ";" & Environment.NewLine &
                           "DELETE FROM TA_scenario WHERE (id_account = '" & iIdAccount &

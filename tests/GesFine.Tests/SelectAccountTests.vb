@@ -120,6 +120,16 @@ Public Class SelectAccountTests
     End Sub
 
     <Fact>
+    Public Sub Delete_KeepsTheHolderEventsOfTheOtherAccounts()
+        ExecuteSQLNonQuery("INSERT INTO TW_event (id_holder, id_holder_dest, id_account, presence) VALUES (" & C_HOLDER & ", " & C_HOLDER & ", 2, 1), (" & C_HOLDER & ", " & C_HOLDER & ", 3, 1)", oConnection, False)
+        Tree.SelectedNode = Tree.Nodes(0).Nodes(1)
+
+        Assert.Empty(Run_WithDialogs(Sub() Menu("TSMI_A_Delete"), Answer(DialogResult.Yes)))
+
+        Assert.Equal(3L, Scalar("SELECT id_account FROM TW_event"))
+    End Sub
+
+    <Fact>
     Public Sub ShowArchived_ListsTheArchivedAccountToo_UntilHiddenAgain()
         ExecuteSQLNonQuery("UPDATE TA_account SET Archiver = 1 WHERE id_account = 3", oConnection, False)
         Assert.Empty(RunClosingDialogs(Sub() oPlugin.LoadDataAll(0)))
